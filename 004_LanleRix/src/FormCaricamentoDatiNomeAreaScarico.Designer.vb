@@ -1,0 +1,78 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormCaricamentoDatiNomeAreaScarico
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla nella finestra dell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormCaricamentoDatiNomeAreaScarico))
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.LabelNomeAreaScarico = New System.Windows.Forms.Label()
+        Me.TextBoxNomeAreaScarico = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'LabelNomeAreaScarico
+        '
+        Me.LabelNomeAreaScarico.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        resources.ApplyResources(Me.LabelNomeAreaScarico, "LabelNomeAreaScarico")
+        Me.LabelNomeAreaScarico.Name = "LabelNomeAreaScarico"
+        '
+        'TextBoxNomeAreaScarico
+        '
+        resources.ApplyResources(Me.TextBoxNomeAreaScarico, "TextBoxNomeAreaScarico")
+        Me.TextBoxNomeAreaScarico.Name = "TextBoxNomeAreaScarico"
+        '
+        'FormCaricamentoDatiNomeAreaScarico
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.ControlBox = False
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.Controls.Add(Me.LabelNomeAreaScarico)
+        Me.Controls.Add(Me.TextBoxNomeAreaScarico)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormCaricamentoDatiNomeAreaScarico"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents LabelNomeAreaScarico As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNomeAreaScarico As System.Windows.Forms.TextBox
+End Class

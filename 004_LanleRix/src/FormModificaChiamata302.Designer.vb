@@ -1,0 +1,157 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormModificaChiamata302
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.
+    'Non modificarla usando l'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormModificaChiamata302))
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
+        Me.ButtonLogSospensioni = New System.Windows.Forms.Button()
+        Me.ButtonLogModifiche = New System.Windows.Forms.Button()
+        Me.ButtonSalvaEInvia = New System.Windows.Forms.Button()
+        Me.ButtonSalva = New System.Windows.Forms.Button()
+        Me.ButtonIndietro = New System.Windows.Forms.Button()
+        Me.ButtonAvanti = New System.Windows.Forms.Button()
+        Me.ButtonApplica = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.ButtonStampaChiamata = New System.Windows.Forms.Button()
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.OggettoModificaChiamata = New LanleRix.Forms.ModificaChiamata302()
+        Me.SuspendLayout()
+        '
+        'ImageListBottoni
+        '
+        Me.ImageListBottoni.ImageStream = CType(resources.GetObject("ImageListBottoni.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListBottoni.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.ImageListBottoni.Images.SetKeyName(0, "AllegaEInvia")
+        Me.ImageListBottoni.Images.SetKeyName(1, "Salva")
+        Me.ImageListBottoni.Images.SetKeyName(2, "Stampa")
+        Me.ImageListBottoni.Images.SetKeyName(3, "Log")
+        Me.ImageListBottoni.Images.SetKeyName(4, "Sospensione")
+        '
+        'ButtonLogSospensioni
+        '
+        resources.ApplyResources(Me.ButtonLogSospensioni, "ButtonLogSospensioni")
+        Me.ButtonLogSospensioni.ImageList = Me.ImageListBottoni
+        Me.ButtonLogSospensioni.Name = "ButtonLogSospensioni"
+        '
+        'ButtonLogModifiche
+        '
+        resources.ApplyResources(Me.ButtonLogModifiche, "ButtonLogModifiche")
+        Me.ButtonLogModifiche.ImageList = Me.ImageListBottoni
+        Me.ButtonLogModifiche.Name = "ButtonLogModifiche"
+        '
+        'ButtonSalvaEInvia
+        '
+        resources.ApplyResources(Me.ButtonSalvaEInvia, "ButtonSalvaEInvia")
+        Me.ButtonSalvaEInvia.ImageList = Me.ImageListBottoni
+        Me.ButtonSalvaEInvia.Name = "ButtonSalvaEInvia"
+        '
+        'ButtonSalva
+        '
+        resources.ApplyResources(Me.ButtonSalva, "ButtonSalva")
+        Me.ButtonSalva.ImageList = Me.ImageListBottoni
+        Me.ButtonSalva.Name = "ButtonSalva"
+        '
+        'ButtonIndietro
+        '
+        resources.ApplyResources(Me.ButtonIndietro, "ButtonIndietro")
+        Me.ButtonIndietro.Name = "ButtonIndietro"
+        '
+        'ButtonAvanti
+        '
+        resources.ApplyResources(Me.ButtonAvanti, "ButtonAvanti")
+        Me.ButtonAvanti.Name = "ButtonAvanti"
+        '
+        'ButtonApplica
+        '
+        resources.ApplyResources(Me.ButtonApplica, "ButtonApplica")
+        Me.ButtonApplica.Name = "ButtonApplica"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'ButtonStampaChiamata
+        '
+        resources.ApplyResources(Me.ButtonStampaChiamata, "ButtonStampaChiamata")
+        Me.ButtonStampaChiamata.ImageList = Me.ImageListBottoni
+        Me.ButtonStampaChiamata.Name = "ButtonStampaChiamata"
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'OggettoModificaChiamata
+        '
+        resources.ApplyResources(Me.OggettoModificaChiamata, "OggettoModificaChiamata")
+        Me.OggettoModificaChiamata.Name = "OggettoModificaChiamata"
+        '
+        'FormModificaChiamata302
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.OggettoModificaChiamata)
+        Me.Controls.Add(Me.ButtonLogSospensioni)
+        Me.Controls.Add(Me.ButtonLogModifiche)
+        Me.Controls.Add(Me.ButtonSalvaEInvia)
+        Me.Controls.Add(Me.ButtonSalva)
+        Me.Controls.Add(Me.ButtonIndietro)
+        Me.Controls.Add(Me.ButtonAvanti)
+        Me.Controls.Add(Me.ButtonApplica)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.Controls.Add(Me.ButtonStampaChiamata)
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormModificaChiamata302"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents ButtonLogSospensioni As System.Windows.Forms.Button
+    Friend WithEvents ButtonLogModifiche As System.Windows.Forms.Button
+    Friend WithEvents ButtonSalvaEInvia As System.Windows.Forms.Button
+    Friend WithEvents ButtonSalva As System.Windows.Forms.Button
+    Friend WithEvents ButtonIndietro As System.Windows.Forms.Button
+    Friend WithEvents ButtonAvanti As System.Windows.Forms.Button
+    Friend WithEvents ButtonApplica As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents ButtonStampaChiamata As System.Windows.Forms.Button
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents OggettoModificaChiamata As LanleRix.Forms.ModificaChiamata302
+End Class

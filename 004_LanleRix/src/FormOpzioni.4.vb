@@ -1,0 +1,8 @@
+Partial Public Class FormOpzioni
+    Inherits System.Windows.Forms.Form
+
+#Region "Variabili"
+
+#End Region
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class FormOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ImageListBottoniGrandi As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListBottoniPiccoli As System.Windows.Forms.ImageList
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonImposta As System.Windows.Forms.Button
+    Friend WithEvents TabControlOpzioni As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageOggetti As System.Windows.Forms.TabPage
+    Friend WithEvents RadioButtonOrdinaNomeNetBIOS As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonOrdinaTipoProduttoreModello As System.Windows.Forms.RadioButton
+    Friend WithEvents TabPageRemoteControl As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonEliminaRemoteControl6 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl6 As System.Windows.Forms.Button
+    Friend WithEvents ButtonEliminaRemoteControl5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonEliminaRemoteControl4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonEliminaRemoteControl3 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl3 As System.Windows.Forms.Button
+    Friend WithEvents ButtonEliminaRemoteControl2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonEliminaRemoteControl1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteControl1 As System.Windows.Forms.Button
+    Friend WithEvents TabPageGrafici As System.Windows.Forms.TabPage
+    Friend WithEvents RadioButtonMostraGraficoComeTorta As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonMostraGraficoComeBarre As System.Windows.Forms.RadioButton
+    Friend WithEvents LabelMostraGraficoCome As System.Windows.Forms.Label
+    Friend WithEvents RadioButtonMostraGraficoComeLinea As System.Windows.Forms.RadioButton
+    Friend WithEvents TabControlGrafici As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageGraficiGrafico As System.Windows.Forms.TabPage
+    Friend WithEvents UpDownGraficiGraficoLarghezzaBordo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LabelGraficiGraficoQualitàAntiAliasingTesto As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxGraficiGraficoQualitàAntiAliasingTesto As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxGraficiGraficoAntiAliasing As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelGraficiGraficoAntiAliasing As System.Windows.Forms.Label
+    Friend WithEvents LabelGraficiGraficoMotivoSfondo As System.Windows.Forms.Label
+    Friend WithEvents LabelGraficiGraficoSecondoColoreSfondo As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxGraficiGraficoSecondoColoreSfondo As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxGraficiGraficoMotivoSfondo As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxGraficiGraficoGradienteSfondo As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelGraficiGraficoGradienteSfondo As System.Windows.Forms.Label
+    Friend WithEvents LabelGraficiGraficoPrimoColoreSfondo As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxGraficiGraficoPrimoColoreSfondo As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelGraficiGraficoLarghezzaBordo As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxGraficiGraficoStileBordo As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelGraficiGraficoStileBordo As System.Windows.Forms.Label
+End Class

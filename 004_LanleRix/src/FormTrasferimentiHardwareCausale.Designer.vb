@@ -1,0 +1,77 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class FormTrasferimentiHardwareCausale
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormTrasferimentiHardwareCausale))
+        Me.TextBoxCausaleTrasferimento = New System.Windows.Forms.TextBox
+        Me.LabelCausaleTrasferimento = New System.Windows.Forms.Label
+        Me.ButtonAnnulla = New System.Windows.Forms.Button
+        Me.ButtonOK = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'TextBoxCausaleTrasferimento
+        '
+        resources.ApplyResources(Me.TextBoxCausaleTrasferimento, "TextBoxCausaleTrasferimento")
+        Me.TextBoxCausaleTrasferimento.Name = "TextBoxCausaleTrasferimento"
+        '
+        'LabelCausaleTrasferimento
+        '
+        Me.LabelCausaleTrasferimento.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        resources.ApplyResources(Me.LabelCausaleTrasferimento, "LabelCausaleTrasferimento")
+        Me.LabelCausaleTrasferimento.Name = "LabelCausaleTrasferimento"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'FormTrasferisciHardwareCausale
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.TextBoxCausaleTrasferimento)
+        Me.Controls.Add(Me.LabelCausaleTrasferimento)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormTrasferisciHardwareCausale"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TextBoxCausaleTrasferimento As System.Windows.Forms.TextBox
+    Friend WithEvents LabelCausaleTrasferimento As System.Windows.Forms.Label
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+End Class

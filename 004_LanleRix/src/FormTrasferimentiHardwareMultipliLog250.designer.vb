@@ -1,0 +1,92 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormTrasferimentiHardwareMultipliLog250
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormTrasferimentiHardwareMultipliLog250))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.ButtonChiudi = New System.Windows.Forms.Button()
+        Me.GrigliaDatiVB = New System.Windows.Forms.DataGridView()
+        Me.FlowLayoutPanelDestra = New System.Windows.Forms.FlowLayoutPanel()
+        CType(Me.GrigliaDatiVB, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.FlowLayoutPanelDestra.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ButtonChiudi
+        '
+        Me.ButtonChiudi.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonChiudi, "ButtonChiudi")
+        Me.ButtonChiudi.Name = "ButtonChiudi"
+        Me.ButtonChiudi.UseVisualStyleBackColor = True
+        '
+        'GrigliaDatiVB
+        '
+        Me.GrigliaDatiVB.AllowUserToAddRows = False
+        Me.GrigliaDatiVB.AllowUserToDeleteRows = False
+        Me.GrigliaDatiVB.AllowUserToResizeRows = False
+        resources.ApplyResources(Me.GrigliaDatiVB, "GrigliaDatiVB")
+        Me.GrigliaDatiVB.BorderStyle = System.Windows.Forms.BorderStyle.None
+        DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle1.ForeColor = System.Drawing.SystemColors.WindowText
+        DataGridViewCellStyle1.SelectionBackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.GrigliaDatiVB.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.GrigliaDatiVB.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.GrigliaDatiVB.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.GrigliaDatiVB.MultiSelect = False
+        Me.GrigliaDatiVB.Name = "GrigliaDatiVB"
+        Me.GrigliaDatiVB.RowHeadersVisible = False
+        Me.GrigliaDatiVB.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.GrigliaDatiVB.RowTemplate.Height = 20
+        Me.GrigliaDatiVB.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        '
+        'FlowLayoutPanelDestra
+        '
+        resources.ApplyResources(Me.FlowLayoutPanelDestra, "FlowLayoutPanelDestra")
+        Me.FlowLayoutPanelDestra.Controls.Add(Me.ButtonChiudi)
+        Me.FlowLayoutPanelDestra.Name = "FlowLayoutPanelDestra"
+        '
+        'FormTrasferimentiHardwareMultipliLog250
+        '
+        Me.AcceptButton = Me.ButtonChiudi
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonChiudi
+        Me.Controls.Add(Me.FlowLayoutPanelDestra)
+        Me.Controls.Add(Me.GrigliaDatiVB)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormTrasferimentiHardwareMultipliLog250"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        CType(Me.GrigliaDatiVB, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FlowLayoutPanelDestra.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonChiudi As System.Windows.Forms.Button
+    Friend WithEvents GrigliaDatiVB As System.Windows.Forms.DataGridView
+    Friend WithEvents FlowLayoutPanelDestra As System.Windows.Forms.FlowLayoutPanel
+End Class

@@ -1,0 +1,103 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormWizardNuovaChiamata350
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla mediante l'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ControlloWizardNuovaChiamata = New LanleRix.Forms.WizardApriChiamata350()
+        Me.ButtonAvanti = New System.Windows.Forms.Button()
+        Me.ButtonIndietro = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonCrea = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ControlloWizardNuovaChiamata
+        '
+        Me.ControlloWizardNuovaChiamata.Location = New System.Drawing.Point(0, 0)
+        Me.ControlloWizardNuovaChiamata.Name = "ControlloWizardNuovaChiamata"
+        Me.ControlloWizardNuovaChiamata.Size = New System.Drawing.Size(712, 400)
+        Me.ControlloWizardNuovaChiamata.TabIndex = 0
+        '
+        'ButtonAvanti
+        '
+        Me.ButtonAvanti.Location = New System.Drawing.Point(464, 400)
+        Me.ButtonAvanti.Name = "ButtonAvanti"
+        Me.ButtonAvanti.Size = New System.Drawing.Size(75, 23)
+        Me.ButtonAvanti.TabIndex = 1
+        Me.ButtonAvanti.Text = "Avanti"
+        Me.ButtonAvanti.UseVisualStyleBackColor = True
+        '
+        'ButtonIndietro
+        '
+        Me.ButtonIndietro.Location = New System.Drawing.Point(384, 400)
+        Me.ButtonIndietro.Name = "ButtonIndietro"
+        Me.ButtonIndietro.Size = New System.Drawing.Size(75, 23)
+        Me.ButtonIndietro.TabIndex = 2
+        Me.ButtonIndietro.Text = "Indietro"
+        Me.ButtonIndietro.UseVisualStyleBackColor = True
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonAnnulla.Location = New System.Drawing.Point(624, 400)
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        Me.ButtonAnnulla.Size = New System.Drawing.Size(75, 23)
+        Me.ButtonAnnulla.TabIndex = 3
+        Me.ButtonAnnulla.Text = "Annulla"
+        Me.ButtonAnnulla.UseVisualStyleBackColor = True
+        '
+        'ButtonCrea
+        '
+        Me.ButtonCrea.Location = New System.Drawing.Point(544, 400)
+        Me.ButtonCrea.Name = "ButtonCrea"
+        Me.ButtonCrea.Size = New System.Drawing.Size(75, 23)
+        Me.ButtonCrea.TabIndex = 4
+        Me.ButtonCrea.Text = "Crea"
+        Me.ButtonCrea.UseVisualStyleBackColor = True
+        '
+        'WizardNuovaChiamata350
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.ClientSize = New System.Drawing.Size(711, 427)
+        Me.Controls.Add(Me.ButtonCrea)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonIndietro)
+        Me.Controls.Add(Me.ButtonAvanti)
+        Me.Controls.Add(Me.ControlloWizardNuovaChiamata)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormWizardNuovaChiamata350"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "WizardNuovaChiamata350"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ControlloWizardNuovaChiamata As LanleRix.Forms.WizardApriChiamata350
+    Friend WithEvents ButtonAvanti As System.Windows.Forms.Button
+    Friend WithEvents ButtonIndietro As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonCrea As System.Windows.Forms.Button
+End Class

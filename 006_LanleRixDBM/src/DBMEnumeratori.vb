@@ -1,0 +1,51 @@
+Public Enum RitornoFinestra
+    AVANTI 'next
+    INDIETRO 'previous or back
+    CHIUDI 'close
+    OK 'ok
+    AGGIORNA 'update
+    CREA 'create
+    ATTIVA 'activate
+End Enum
+
+Public Enum TipoPanel As Byte
+    SPLASH
+    CONNESSIONE_SERVER
+    NOME_DATABASE
+    AVVISO_LICENZA_NECESSARIA
+    BACKUP
+    RIEPILOGO_FINALE
+    PROGRESSO_OPERAZIONI
+End Enum
+
+Public Enum TipoAzioneServizio As Byte
+    ARRESTA
+    AVVIA
+End Enum
+
+''' <summary>
+''' Values 0 to 4 follow the Windows service start type order, so reordering changes their numbers;
+''' UNSPECIFIED_ERROR is 5.
+''' </summary>
+Public Enum ModalitàAvvioServizio
+    BOOT
+    SYSTEM
+    AUTO
+    MANUAL
+    DISABLED
+    UNSPECIFIED_ERROR
+End Enum
+
+Public Enum StatoLicenza As Byte
+    LICENZIATO_OK
+    LICENZIATO_DA_AGGIORNARE
+    DEMO_DA_LICENZIARE
+    DEMO_OK
+End Enum
+
+Friend Enum TipoLicenza As Byte
+    DEMO
+    [ASSET]
+    STANDARD
+    ENTERPRISE
+End Enum

@@ -1,0 +1,52 @@
+Partial Class ControlloOggettoHardware250
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents CalendarioPersonalizzatoDataBIOS As LanleRix.ImageControls.CalendarioPersonalizzato
+    Friend WithEvents TextBoxVersioneBIOS As System.Windows.Forms.TextBox
+    Friend WithEvents LabelVersioneBIOS As System.Windows.Forms.Label
+    Friend WithEvents TextBoxRAM As System.Windows.Forms.TextBox
+    Friend WithEvents LabelRAM As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNumeroCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelVelocitàCPU As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTipoCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTipoCPU As System.Windows.Forms.Label
+    Friend WithEvents TextBoxVelocitàCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNumeroCPU As System.Windows.Forms.Label
+    Friend WithEvents LabelIndirizzoIP As System.Windows.Forms.Label
+    Friend WithEvents TextBoxIndirizzoIP As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxPasswordBIOS As System.Windows.Forms.TextBox
+    Friend WithEvents LabelPasswordBIOS As System.Windows.Forms.Label
+    Friend WithEvents LabelDataBIOS As System.Windows.Forms.Label
+    Friend WithEvents TextBoxLinguaSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelLinguaSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxServicePackSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelServicePackSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxVersioneSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelVersioneSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNomeSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNomeSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents LabelNomeUtente1 As System.Windows.Forms.Label
+    Friend WithEvents LabelLoginUtente1 As System.Windows.Forms.Label
+    Friend WithEvents LabelDataUltimaLogin1 As System.Windows.Forms.Label
+    Friend WithEvents LabelNomeUtente2 As System.Windows.Forms.Label
+    Friend WithEvents LabelLoginUtente2 As System.Windows.Forms.Label
+    Friend WithEvents LabelDataUltimaLogin2 As System.Windows.Forms.Label
+    Friend WithEvents ImageComboTipiCopertura As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiPriorità As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboContratti As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents PictureBoxGraficoNascostoVietato As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGraficoNascosto As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGrafico As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelTipoContratto As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix2 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse2 As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiCopertura As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiPriorità As System.Windows.Forms.Label
+    Friend WithEvents LabelContratti As System.Windows.Forms.Label
+    Friend WithEvents CalendarioPersonalizzatoDataBolla As LanleRix.ImageControls.CalendarioPersonalizzato
+    Friend WithEvents ImageComboFornitori As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubSubCosto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubCosto As LanleRix.ImageControls.ImageComboBox
+End Class

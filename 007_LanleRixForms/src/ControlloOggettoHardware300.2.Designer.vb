@@ -1,0 +1,56 @@
+Partial Class ControlloOggettoHardware300
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListBottoniGrossi As System.Windows.Forms.ImageList
+    Friend WithEvents ToolTipBottoni As System.Windows.Forms.ToolTip
+    Friend WithEvents TextBoxDescrizioneHardware As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDescrizioneHardware As System.Windows.Forms.Label
+    Friend WithEvents TabControlHardware As System.Windows.Forms.TabControl
+    Friend WithEvents TabModello As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonAccessori As System.Windows.Forms.Button
+    Friend WithEvents ButtonDatiRilevati As System.Windows.Forms.Button
+    Friend WithEvents TextBoxPartNumber As System.Windows.Forms.TextBox
+    Friend WithEvents LabelPartNumber As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteModello As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNoteModello As System.Windows.Forms.Label
+    Friend WithEvents LabelDocumentiModello As System.Windows.Forms.Label
+    Friend WithEvents ElencoDocumentiModelloHardware As ElencoDocumenti
+    Friend WithEvents ImageComboModelliHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboProduttoriHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents LabelTipiHardware As System.Windows.Forms.Label
+    Friend WithEvents TabDocumenti As System.Windows.Forms.TabPage
+    Friend WithEvents TextBoxDataCreazione As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxOperatoreCreazione As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxDataModifica As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxOperatoreUltimaModifica As System.Windows.Forms.TextBox
+    Friend WithEvents LabelCreazione As System.Windows.Forms.Label
+    Friend WithEvents ButtonEliminaDocumentoDaHardware As System.Windows.Forms.Button
+    Friend WithEvents ButtonAggiungiDocumentoAHardware As System.Windows.Forms.Button
+    Friend WithEvents ElencoDocumentiHardware As ElencoDocumenti
+    Friend WithEvents TextBoxNote As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNote As System.Windows.Forms.Label
+    Friend WithEvents LabelUltimaModifica As System.Windows.Forms.Label
+    Friend WithEvents TabAssistenza As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonCopiaMatricola As System.Windows.Forms.Button
+    Friend WithEvents ButtonCopiaSerialNumber As System.Windows.Forms.Button
+    Friend WithEvents ButtonCopiaUUID As System.Windows.Forms.Button
+    Friend WithEvents LabelGaranzia As System.Windows.Forms.Label
+    Friend WithEvents LabelGruppiSupporto As System.Windows.Forms.Label
+    Friend WithEvents ImageComboGruppiSupporto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents TextBoxDurataGaranziaMesi As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxUUIDRilevato As System.Windows.Forms.TextBox
+    Friend WithEvents LabelUUIDRilevato As System.Windows.Forms.Label
+    Friend WithEvents TextBoxUUID As System.Windows.Forms.TextBox
+    Friend WithEvents LabelUUID As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMatricolaRilevata As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxSerialNumberRilevato As System.Windows.Forms.TextBox
+    Friend WithEvents LabelSerialNumberRilevato As System.Windows.Forms.Label
+    Friend WithEvents LabelMatricolaRilevata As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMatricola As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxSerialNumber As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxAttivaAssistenzaHardware As System.Windows.Forms.CheckBox
+    Friend WithEvents LabelDataDecorrenzaGaranzia As System.Windows.Forms.Label
+    Friend WithEvents LabelDurataGaranziaMesi As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,56 @@
+Partial Class ControlloOggettoHardware302
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ImageListBottoni As ImageList
+    Friend WithEvents ImageListBottoniGrossi As ImageList
+    Friend WithEvents ToolTipBottoni As ToolTip
+    Friend WithEvents TextBoxDescrizioneHardware As TextBox
+    Friend WithEvents LabelDescrizioneHardware As Label
+    Friend WithEvents TabControlHardware As TabControl
+    Friend WithEvents TabModello As TabPage
+    Friend WithEvents ButtonAccessori As Button
+    Friend WithEvents ButtonDatiRilevati As Button
+    Friend WithEvents TextBoxPartNumber As TextBox
+    Friend WithEvents LabelPartNumber As Label
+    Friend WithEvents TextBoxNoteModello As TextBox
+    Friend WithEvents LabelNoteModello As Label
+    Friend WithEvents LabelDocumentiModello As Label
+    Friend WithEvents ElencoDocumentiModelloHardware As ElencoDocumenti
+    Friend WithEvents ImageComboModelliHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboProduttoriHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiHardware As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents LabelTipiHardware As Label
+    Friend WithEvents TabDocumenti As TabPage
+    Friend WithEvents TextBoxDataCreazione As TextBox
+    Friend WithEvents TextBoxOperatoreCreazione As TextBox
+    Friend WithEvents TextBoxDataModifica As TextBox
+    Friend WithEvents TextBoxOperatoreUltimaModifica As TextBox
+    Friend WithEvents LabelCreazione As Label
+    Friend WithEvents ButtonEliminaDocumentoDaHardware As Button
+    Friend WithEvents ButtonAggiungiDocumentoAHardware As Button
+    Friend WithEvents ElencoDocumentiHardware As ElencoDocumenti
+    Friend WithEvents TextBoxNote As TextBox
+    Friend WithEvents LabelNote As Label
+    Friend WithEvents LabelUltimaModifica As Label
+    Friend WithEvents TabAssistenza As TabPage
+    Friend WithEvents ButtonCopiaMatricola As Button
+    Friend WithEvents ButtonCopiaSerialNumber As Button
+    Friend WithEvents ButtonCopiaUUID As Button
+    Friend WithEvents LabelGruppiSupporto As Label
+    Friend WithEvents ImageComboGruppiSupporto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents TextBoxDurataGaranziaMesi As TextBox
+    Friend WithEvents TextBoxUUIDRilevato As TextBox
+    Friend WithEvents LabelUUIDRilevato As Label
+    Friend WithEvents TextBoxUUID As TextBox
+    Friend WithEvents LabelUUID As Label
+    Friend WithEvents TextBoxMatricolaRilevata As TextBox
+    Friend WithEvents TextBoxSerialNumberRilevato As TextBox
+    Friend WithEvents LabelSerialNumberRilevato As Label
+    Friend WithEvents LabelMatricolaRilevata As Label
+    Friend WithEvents TextBoxMatricola As TextBox
+    Friend WithEvents TextBoxSerialNumber As TextBox
+    Friend WithEvents CheckBoxAttivaAssistenzaHardware As CheckBox
+    Friend WithEvents LabelDataDecorrenzaGaranzia As Label
+    Friend WithEvents LabelDurataGaranziaMesi As Label
+    Friend WithEvents LabelSerialNumber As Label
+End Class

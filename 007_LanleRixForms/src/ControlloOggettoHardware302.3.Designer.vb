@@ -1,0 +1,52 @@
+Partial Class ControlloOggettoHardware302
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents LabelMatricola As Label
+    Friend WithEvents TabGenerale As TabPage
+    Friend WithEvents GroupBoxAggiornamentoMACAddress As GroupBox
+    Friend WithEvents LabelIndirizzoMAC As Label
+    Friend WithEvents TextBoxIndirizzoMAC As TextBox
+    Friend WithEvents GroupBoxAggiornamentoNetBIOS As GroupBox
+    Friend WithEvents TextBoxNomeNetBIOS As TextBox
+    Friend WithEvents LabelNomeNetBIOS As Label
+    Friend WithEvents TextBoxDominioWorkgroup As TextBox
+    Friend WithEvents LabelDominioWorkgroup As Label
+    Friend WithEvents LabelDataUltimoAggiornamentoAutomatico1 As Label
+    Friend WithEvents LabelDataUltimoAggiornamentoAutomatico2 As Label
+    Friend WithEvents CheckBoxAttivaAggiornamentoAutomatico As CheckBox
+    Friend WithEvents TabDatiTecnici As TabPage
+    Friend WithEvents TextBoxIndirizzoIPv6 As TextBox
+    Friend WithEvents LabelIndirizzoIPv6 As Label
+    Friend WithEvents TextBoxIndirizzoIPv4 As TextBox
+    Friend WithEvents TextBoxNomeUtente As TextBox
+    Friend WithEvents TextBoxLoginUtente As TextBox
+    Friend WithEvents TextBoxDataUltimaLogin As TextBox
+    Friend WithEvents LabelNomeUtente As Label
+    Friend WithEvents LabelLoginUtente As Label
+    Friend WithEvents LabelDataUltimaLogin As Label
+    Friend WithEvents TextBoxVersioneBIOS As TextBox
+    Friend WithEvents LabelVersioneBIOS As Label
+    Friend WithEvents TextBoxRAM As TextBox
+    Friend WithEvents LabelRAM As Label
+    Friend WithEvents TextBoxNumeroVCPU As TextBox
+    Friend WithEvents LabelVelocitàCPU As Label
+    Friend WithEvents TextBoxTipoCPU As TextBox
+    Friend WithEvents LabelTipoCPU As Label
+    Friend WithEvents TextBoxVelocitàCPU As TextBox
+    Friend WithEvents LabelNumeroCPU As Label
+    Friend WithEvents LabelIndirizzoIPv4 As Label
+    Friend WithEvents TextBoxPasswordBIOS As TextBox
+    Friend WithEvents LabelPasswordBIOS As Label
+    Friend WithEvents LabelDataBIOS As Label
+    Friend WithEvents TextBoxLinguaSistemaOperativo As TextBox
+    Friend WithEvents LabelLinguaSistemaOperativo As Label
+    Friend WithEvents TextBoxServicePackSistemaOperativo As TextBox
+    Friend WithEvents LabelServicePackSistemaOperativo As Label
+    Friend WithEvents TextBoxVersioneSistemaOperativo As TextBox
+    Friend WithEvents LabelVersioneSistemaOperativo As Label
+    Friend WithEvents TextBoxNomeSistemaOperativo As TextBox
+    Friend WithEvents LabelNomeSistemaOperativo As Label
+    Friend WithEvents TabSLA As TabPage
+    Friend WithEvents ImageComboTipiCopertura As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiPriorità As ImageControls.ImageComboBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class ControlloOggettoHardware302
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ImageComboContratti As ImageControls.ImageComboBox
+    Friend WithEvents PictureBoxGraficoNascostoVietato As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGraficoNascosto As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGrafico As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelTipoContratto As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix2 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse2 As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiCopertura As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiPriorità As System.Windows.Forms.Label
+    Friend WithEvents LabelContratti As System.Windows.Forms.Label
+    Friend WithEvents TabControlloRemoto As System.Windows.Forms.TabPage
+    Friend WithEvents TabContabilità As System.Windows.Forms.TabPage
+    Friend WithEvents ImageComboFornitori As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubSubCosto As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubCosto As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriCosto As ImageControls.ImageComboBox
+    Friend WithEvents LabelCentriSubSubCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelCentriSubCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelCentriCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelFornitori As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNumeroBolla As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDataBolla As System.Windows.Forms.Label
+    Friend WithEvents LabelNumeroBolla As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxGaranzia As System.Windows.Forms.GroupBox
+    Friend WithEvents TabFonia As System.Windows.Forms.TabPage
+    Friend WithEvents TabFlag As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxSIM As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelPUK As System.Windows.Forms.Label
+    Friend WithEvents TextBoxPUK As System.Windows.Forms.TextBox
+    Friend WithEvents LabelMSISDN As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMSISDN As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBoxTelefono As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelIMEI As System.Windows.Forms.Label
+    Friend WithEvents TextBoxIMEI As System.Windows.Forms.TextBox
+    Friend WithEvents ImageComboTipiFlag3Hardware As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiFlag2Hardware As ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiFlag1Hardware As ImageControls.ImageComboBox
+    Friend WithEvents LabelFlag3Hardware As System.Windows.Forms.Label
+    Friend WithEvents LabelFlag2Hardware As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteFlag1Hardware As System.Windows.Forms.TextBox
+    Friend WithEvents LabelFlag1Hardware As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteFlag3Hardware As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxNoteFlag2Hardware As System.Windows.Forms.TextBox
+    Friend WithEvents CalendarioPersonalizzatoDataBIOS As ImageControls.CalendarioPersonalizzato
+    Friend WithEvents CalendarioPersonalizzatoDataBolla As ImageControls.CalendarioPersonalizzato
+End Class

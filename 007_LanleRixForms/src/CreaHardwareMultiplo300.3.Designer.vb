@@ -1,0 +1,53 @@
+Partial Class CreaHardwareMultiplo300
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents TextBoxNumeroCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelVelocitàCPU As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTipoCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTipoCPU As System.Windows.Forms.Label
+    Friend WithEvents TextBoxVelocitàCPU As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNumeroCPU As System.Windows.Forms.Label
+    Friend WithEvents LabelIndirizzoIPv4 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxIndirizzoIPv4 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxPasswordBIOS As System.Windows.Forms.TextBox
+    Friend WithEvents LabelPasswordBIOS As System.Windows.Forms.Label
+    Friend WithEvents LabelDataBIOS As System.Windows.Forms.Label
+    Friend WithEvents TextBoxLinguaSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelLinguaSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxServicePackSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelServicePackSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxVersioneSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelVersioneSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNomeSistemaOperativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNomeSistemaOperativo As System.Windows.Forms.Label
+    Friend WithEvents TabSLA As System.Windows.Forms.TabPage
+    Friend WithEvents ImageComboTipiCopertura As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiPriorità As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboContratti As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents PictureBoxGraficoNascostoVietato As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGraficoNascosto As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGrafico As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelTipoContratto As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix2 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse1 As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiResponse2 As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiCopertura As System.Windows.Forms.Label
+    Friend WithEvents LabelTipiPriorità As System.Windows.Forms.Label
+    Friend WithEvents LabelContratti As System.Windows.Forms.Label
+    Friend WithEvents TabContabilità As System.Windows.Forms.TabPage
+    Friend WithEvents ImageComboFornitori As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubSubCosto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriSubCosto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboCentriCosto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents LabelCentriSubSubCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelCentriSubCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelCentriCosto As System.Windows.Forms.Label
+    Friend WithEvents LabelFornitori As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNumeroBolla As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDataBolla As System.Windows.Forms.Label
+    Friend WithEvents LabelNumeroBolla As System.Windows.Forms.Label
+    Friend WithEvents LabelNumeroOggettiDaCreare As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneHardware As System.Windows.Forms.Label
+    Friend WithEvents CalendarioPersonalizzatoDataDecorrenzaGaranzia As LanleRix.ImageControls.CalendarioPersonalizzato
+End Class

@@ -1,0 +1,75 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormChiusuraChiamata250
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If (disposing AndAlso components IsNot Nothing) Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla nell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormChiusuraChiamata250))
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.OggettoChiusura = New LanleRix.Forms.ChiudiChiamata250()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonChiudi = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'OggettoChiusura
+        '
+        resources.ApplyResources(Me.OggettoChiusura, "OggettoChiusura")
+        Me.OggettoChiusura.Name = "OggettoChiusura"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonChiudi
+        '
+        resources.ApplyResources(Me.ButtonChiudi, "ButtonChiudi")
+        Me.ButtonChiudi.Name = "ButtonChiudi"
+        '
+        'FormChiusuraChiamata
+        '
+        Me.AcceptButton = Me.ButtonChiudi
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.OggettoChiusura)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonChiudi)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormChiusuraChiamata"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonHelp As Button
+    Friend WithEvents OggettoChiusura As ChiudiChiamata250
+    Friend WithEvents ButtonAnnulla As Button
+    Friend WithEvents ButtonChiudi As Button
+End Class

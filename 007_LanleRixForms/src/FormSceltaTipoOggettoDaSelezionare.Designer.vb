@@ -1,0 +1,137 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormSceltaTipoOggettoDaSelezionare
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata usando Progettazione Windows Form.  
+    'Non modificarla nell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormSceltaTipoOggettoDaSelezionare))
+        Me.ButtonSelezionaServizioEnterprise = New System.Windows.Forms.Button()
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
+        Me.ButtonSelezionaPostazione = New System.Windows.Forms.Button()
+        Me.ButtonSelezionaOggettoHardware = New System.Windows.Forms.Button()
+        Me.LabelDescrizioneTipoOggettoDaSelezionare = New System.Windows.Forms.Label()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ButtonSelezionaServizioEnterprise
+        '
+        Me.ButtonSelezionaServizioEnterprise.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaServizioEnterprise.ImageKey = "ServizioEnterprise"
+        Me.ButtonSelezionaServizioEnterprise.ImageList = Me.ImageListBottoni
+        Me.ButtonSelezionaServizioEnterprise.Location = New System.Drawing.Point(280, 32)
+        Me.ButtonSelezionaServizioEnterprise.Name = "ButtonSelezionaServizioEnterprise"
+        Me.ButtonSelezionaServizioEnterprise.Size = New System.Drawing.Size(128, 32)
+        Me.ButtonSelezionaServizioEnterprise.TabIndex = 0
+        Me.ButtonSelezionaServizioEnterprise.Text = "Servizio enterprise"
+        Me.ButtonSelezionaServizioEnterprise.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaServizioEnterprise.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.ButtonSelezionaServizioEnterprise.UseVisualStyleBackColor = True
+        '
+        'ImageListBottoni
+        '
+        Me.ImageListBottoni.ImageStream = CType(resources.GetObject("ImageListBottoni.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListBottoni.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.ImageListBottoni.Images.SetKeyName(0, "ServizioEnterprise")
+        Me.ImageListBottoni.Images.SetKeyName(1, "Postazione")
+        Me.ImageListBottoni.Images.SetKeyName(2, "OggettoHardware")
+        '
+        'ButtonSelezionaPostazione
+        '
+        Me.ButtonSelezionaPostazione.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaPostazione.ImageKey = "Postazione"
+        Me.ButtonSelezionaPostazione.ImageList = Me.ImageListBottoni
+        Me.ButtonSelezionaPostazione.Location = New System.Drawing.Point(144, 32)
+        Me.ButtonSelezionaPostazione.Name = "ButtonSelezionaPostazione"
+        Me.ButtonSelezionaPostazione.Size = New System.Drawing.Size(128, 32)
+        Me.ButtonSelezionaPostazione.TabIndex = 1
+        Me.ButtonSelezionaPostazione.Text = "Postazione"
+        Me.ButtonSelezionaPostazione.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaPostazione.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.ButtonSelezionaPostazione.UseVisualStyleBackColor = True
+        '
+        'ButtonSelezionaOggettoHardware
+        '
+        Me.ButtonSelezionaOggettoHardware.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaOggettoHardware.ImageKey = "OggettoHardware"
+        Me.ButtonSelezionaOggettoHardware.ImageList = Me.ImageListBottoni
+        Me.ButtonSelezionaOggettoHardware.Location = New System.Drawing.Point(8, 32)
+        Me.ButtonSelezionaOggettoHardware.Name = "ButtonSelezionaOggettoHardware"
+        Me.ButtonSelezionaOggettoHardware.Size = New System.Drawing.Size(128, 32)
+        Me.ButtonSelezionaOggettoHardware.TabIndex = 2
+        Me.ButtonSelezionaOggettoHardware.Text = "Oggetto hardware"
+        Me.ButtonSelezionaOggettoHardware.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSelezionaOggettoHardware.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.ButtonSelezionaOggettoHardware.UseVisualStyleBackColor = True
+        '
+        'LabelDescrizioneTipoOggettoDaSelezionare
+        '
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.Location = New System.Drawing.Point(8, 8)
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.Name = "LabelDescrizioneTipoOggettoDaSelezionare"
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.Size = New System.Drawing.Size(536, 16)
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.TabIndex = 87
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.Text = "Tipo di oggetto da selezionare"
+        Me.LabelDescrizioneTipoOggettoDaSelezionare.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonAnnulla.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonAnnulla.ImageKey = "(none)"
+        Me.ButtonAnnulla.Location = New System.Drawing.Point(416, 32)
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        Me.ButtonAnnulla.Size = New System.Drawing.Size(128, 32)
+        Me.ButtonAnnulla.TabIndex = 92
+        Me.ButtonAnnulla.Text = "Annulla"
+        Me.ButtonAnnulla.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.ButtonAnnulla.UseVisualStyleBackColor = True
+        '
+        'FormSceltaTipoOggettoDaSelezionare
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.ClientSize = New System.Drawing.Size(550, 72)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.LabelDescrizioneTipoOggettoDaSelezionare)
+        Me.Controls.Add(Me.ButtonSelezionaOggettoHardware)
+        Me.Controls.Add(Me.ButtonSelezionaPostazione)
+        Me.Controls.Add(Me.ButtonSelezionaServizioEnterprise)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormSceltaTipoOggettoDaSelezionare"
+        Me.ShowIcon = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "FormSceltaTipoOggettoDaSelezionare"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonSelezionaServizioEnterprise As System.Windows.Forms.Button
+    Friend WithEvents ButtonSelezionaPostazione As System.Windows.Forms.Button
+    Friend WithEvents ButtonSelezionaOggettoHardware As System.Windows.Forms.Button
+    Friend WithEvents LabelDescrizioneTipoOggettoDaSelezionare As System.Windows.Forms.Label
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+End Class

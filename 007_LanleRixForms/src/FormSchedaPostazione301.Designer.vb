@@ -1,0 +1,112 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormSchedaPostazione301
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla in nell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormSchedaPostazione301))
+        Me.ButtonApplica = New System.Windows.Forms.Button
+        Me.ButtonSalva = New System.Windows.Forms.Button
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
+        Me.ButtonInviaA = New System.Windows.Forms.Button
+        Me.ButtonHelp = New System.Windows.Forms.Button
+        Me.ButtonAnnulla = New System.Windows.Forms.Button
+        Me.ButtonOK = New System.Windows.Forms.Button
+        Me.OggettoProprietàPostazione301 = New LanleRix.Forms.ModificaPostazione301
+        Me.SuspendLayout()
+        '
+        'ButtonApplica
+        '
+        resources.ApplyResources(Me.ButtonApplica, "ButtonApplica")
+        Me.ButtonApplica.Name = "ButtonApplica"
+        '
+        'ButtonSalva
+        '
+        resources.ApplyResources(Me.ButtonSalva, "ButtonSalva")
+        Me.ButtonSalva.ImageList = Me.ImageListBottoni
+        Me.ButtonSalva.Name = "ButtonSalva"
+        '
+        'ImageListBottoni
+        '
+        Me.ImageListBottoni.ImageStream = CType(resources.GetObject("ImageListBottoni.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListBottoni.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.ImageListBottoni.Images.SetKeyName(0, "AllegaEInvia")
+        Me.ImageListBottoni.Images.SetKeyName(1, "Salva")
+        Me.ImageListBottoni.Images.SetKeyName(2, "Stampa")
+        Me.ImageListBottoni.Images.SetKeyName(3, "Trova")
+        '
+        'ButtonInviaA
+        '
+        resources.ApplyResources(Me.ButtonInviaA, "ButtonInviaA")
+        Me.ButtonInviaA.ImageList = Me.ImageListBottoni
+        Me.ButtonInviaA.Name = "ButtonInviaA"
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'OggettoProprietàPostazione301
+        '
+        resources.ApplyResources(Me.OggettoProprietàPostazione301, "OggettoProprietàPostazione301")
+        Me.OggettoProprietàPostazione301.Name = "OggettoProprietàPostazione301"
+        '
+        'FormSchedaPostazione301
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.ButtonApplica)
+        Me.Controls.Add(Me.ButtonSalva)
+        Me.Controls.Add(Me.ButtonInviaA)
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.Controls.Add(Me.OggettoProprietàPostazione301)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormSchedaPostazione301"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+    End Sub
+    Friend WithEvents ButtonApplica As System.Windows.Forms.Button
+    Friend WithEvents ButtonSalva As System.Windows.Forms.Button
+    Friend WithEvents ButtonInviaA As System.Windows.Forms.Button
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents OggettoProprietàPostazione301 As LanleRix.Forms.ModificaPostazione301
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+End Class

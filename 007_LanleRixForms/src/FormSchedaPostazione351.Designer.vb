@@ -1,0 +1,115 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormSchedaPostazione351
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormSchedaPostazione351))
+        Me.ButtonSalva = New System.Windows.Forms.Button()
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
+        Me.ButtonInviaA = New System.Windows.Forms.Button()
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.ButtonLogModifiche = New System.Windows.Forms.Button()
+        Me.ControlloProprietàPostazione351 = New LanleRix.Forms.ControlloPostazione351()
+        Me.SuspendLayout()
+        '
+        'ButtonSalva
+        '
+        resources.ApplyResources(Me.ButtonSalva, "ButtonSalva")
+        Me.ButtonSalva.ImageList = Me.ImageListBottoni
+        Me.ButtonSalva.Name = "ButtonSalva"
+        '
+        'ImageListBottoni
+        '
+        Me.ImageListBottoni.ImageStream = CType(resources.GetObject("ImageListBottoni.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListBottoni.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.ImageListBottoni.Images.SetKeyName(0, "Salva")
+        Me.ImageListBottoni.Images.SetKeyName(1, "AllegaEInvia")
+        Me.ImageListBottoni.Images.SetKeyName(2, "Stampa")
+        Me.ImageListBottoni.Images.SetKeyName(3, "Trova")
+        Me.ImageListBottoni.Images.SetKeyName(4, "ElencoModifiche")
+        '
+        'ButtonInviaA
+        '
+        resources.ApplyResources(Me.ButtonInviaA, "ButtonInviaA")
+        Me.ButtonInviaA.ImageList = Me.ImageListBottoni
+        Me.ButtonInviaA.Name = "ButtonInviaA"
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'ButtonAnnulla
+        '
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'ButtonLogModifiche
+        '
+        resources.ApplyResources(Me.ButtonLogModifiche, "ButtonLogModifiche")
+        Me.ButtonLogModifiche.ImageList = Me.ImageListBottoni
+        Me.ButtonLogModifiche.Name = "ButtonLogModifiche"
+        '
+        'ControlloProprietàPostazione351
+        '
+        resources.ApplyResources(Me.ControlloProprietàPostazione351, "ControlloProprietàPostazione351")
+        Me.ControlloProprietàPostazione351.Name = "ControlloProprietàPostazione351"
+        '
+        'FormSchedaPostazione351
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.ControlloProprietàPostazione351)
+        Me.Controls.Add(Me.ButtonLogModifiche)
+        Me.Controls.Add(Me.ButtonSalva)
+        Me.Controls.Add(Me.ButtonInviaA)
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormSchedaPostazione351"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonSalva As System.Windows.Forms.Button
+    Friend WithEvents ButtonInviaA As System.Windows.Forms.Button
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents ButtonLogModifiche As System.Windows.Forms.Button
+    Friend WithEvents ControlloProprietàPostazione351 As ControlloPostazione351
+End Class

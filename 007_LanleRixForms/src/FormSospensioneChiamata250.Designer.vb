@@ -1,0 +1,75 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormSospensioneChiamata250
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormSospensioneChiamata250))
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.ControlloSospensione250 = New LanleRix.Forms.SospendiChiamata250()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonSospendi = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'ControlloSospensione250
+        '
+        resources.ApplyResources(Me.ControlloSospensione250, "ControlloSospensione250")
+        Me.ControlloSospensione250.Name = "ControlloSospensione250"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonSospendi
+        '
+        resources.ApplyResources(Me.ButtonSospendi, "ButtonSospendi")
+        Me.ButtonSospendi.Name = "ButtonSospendi"
+        '
+        'FormSospensioneChiamata250
+        '
+        Me.AcceptButton = Me.ButtonSospendi
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.ControlloSospensione250)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonSospendi)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormSospensioneChiamata250"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonHelp As Button
+    Friend WithEvents ControlloSospensione250 As SospendiChiamata250
+    Friend WithEvents ButtonAnnulla As Button
+    Friend WithEvents ButtonSospendi As Button
+End Class

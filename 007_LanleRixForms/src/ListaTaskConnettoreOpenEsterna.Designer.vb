@@ -1,0 +1,62 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ListaTaskConnettoreOpenEsterna
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla nell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ScrollBarVerticale = New System.Windows.Forms.VScrollBar()
+        Me.ListaTicketConnettoreOpenInterna = New LanleRix.Forms.ListaTaskConnettoreOpenInterna()
+        Me.SuspendLayout()
+        '
+        'ScrollBarVerticale
+        '
+        Me.ScrollBarVerticale.Dock = System.Windows.Forms.DockStyle.Right
+        Me.ScrollBarVerticale.LargeChange = 100
+        Me.ScrollBarVerticale.Location = New System.Drawing.Point(288, 0)
+        Me.ScrollBarVerticale.Name = "ScrollBarVerticale"
+        Me.ScrollBarVerticale.Size = New System.Drawing.Size(17, 150)
+        Me.ScrollBarVerticale.SmallChange = 10
+        Me.ScrollBarVerticale.TabIndex = 6
+        '
+        'ListaTicketConnettoreOpenInterna
+        '
+        Me.ListaTicketConnettoreOpenInterna.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ListaTicketConnettoreOpenInterna.Location = New System.Drawing.Point(0, 0)
+        Me.ListaTicketConnettoreOpenInterna.Name = "ListaTicketConnettoreOpenInterna"
+        Me.ListaTicketConnettoreOpenInterna.Size = New System.Drawing.Size(288, 112)
+        Me.ListaTicketConnettoreOpenInterna.TabIndex = 7
+        '
+        'ListaTaskConnettoreOpenEsterna
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.ScrollBarVerticale)
+        Me.Controls.Add(Me.ListaTicketConnettoreOpenInterna)
+        Me.Name = "ListaTicketConnettoreOpenEsterna"
+        Me.Size = New System.Drawing.Size(305, 150)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents ScrollBarVerticale As VScrollBar
+    Friend WithEvents ListaTicketConnettoreOpenInterna As ListaTaskConnettoreOpenInterna
+End Class

@@ -1,0 +1,37 @@
+Partial Class MailForm350CorpoMail
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents MenuElementoTicketSupportoInternoModificaOperatoreImmagine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoSospensioneDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuElementoTicketSupportoInternoChiusuraTipoSoluzione1Descrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoChiusuraTipoSoluzione2Descrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoChiusuraTipoSoluzione3Descrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoChiusuraNoteSoluzione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurata As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataSecondi As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataSecondiTotali As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataMinuti As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataMinutiTotali As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataOre As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataOreTotali As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataGiorni As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoLavorazioneDurataGiorniTotali As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketServiziAccessoriUltimoServizioAccessorioInseritoORimossoOperatoreLogin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketServiziAccessoriUltimoServizioAccessorioInseritoORimossoOperatoreImmagine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuElementoTicketServiziAccessoriUltimoServizioAccessorioInseritoORimossoOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuElementoTicketDocumentiUltimoDocumentoInseritoORimossoOperatoreLogin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketDocumentiUltimoDocumentoInseritoORimossoOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketDocumentiUltimoDocumentoInseritoORimossoOperatoreImmagine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketDocumentiUltimoDocumentoInseritoORimossoEstensioneFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketDocumentiUltimoDocumentoInseritoORimossoEstensioneFileIcona As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuElementoTicketNoteUltimaNotaInseritaOperatoreLogin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketNoteUltimaNotaInseritaOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketNoteUltimaNotaInseritaOperatoreImmagine As System.Windows.Forms.ToolStripMenuItem
+
+End Class

@@ -1,0 +1,39 @@
+Partial Class MailForm350CorpoMail
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents MenuElementoTicketSupportoInternoAperturaOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoAssegnazionePrimaAssegnazioneOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoAssegnazioneAssegnazioneCorrenteOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoApprovazioneOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoSospensioneOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoRiattivazioneOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoChiusuraOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents MenuElementoTicketSupportoInternoModificaOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents MenuElementoTicketValutazioneOperatore As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketValutazioneOperatoreLogin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketValutazioneOperatoreImmagine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketValutazioneOperatoreDescrizione As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoRiapertura As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoRiaperturaOperatoreLogin As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoRiaperturaOperatoreImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketSupportoInternoRiaperturaOperatoreDescrizione As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristino As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoAnnullamento As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoAnnullamentoOperatoreLogin As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoAnnullamentoOperatoreImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoAnnullamentoOperatoreDescrizione As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoRipristino As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoRipristinoOperatoreLogin As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoRipristinoOperatoreImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketAnnullamentoRipristinoRipristinoOperatoreDescrizione As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketEliminazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketEliminazioneOperatoreLogin As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketEliminazioneOperatoreImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketEliminazioneOperatoreDescrizione As ToolStripMenuItem
+    Friend WithEvents MenuElementoTicketOggettoIconaOggetto As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem20 As ToolStripSeparator
+    Friend WithEvents MenuElementoOggettoHardwareCreazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoOggettoHardwareCreazioneData As ToolStripMenuItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class ModificaChiamata300
+    Inherits System.Windows.Forms.UserControl
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class ModificaPostazione302
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents TabControlPostazione As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageGenerale As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageAssistiti As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonInviaEMail As System.Windows.Forms.Button
+    Friend WithEvents TextBoxUtenteDominioAssociato As System.Windows.Forms.TextBox
+    Friend WithEvents LabelUtenteDominioAssociato As System.Windows.Forms.Label
+    Friend WithEvents TextBoxEMail As System.Windows.Forms.TextBox
+    Friend WithEvents LabelEMail As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefono As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefono As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizionePostazione As System.Windows.Forms.Label
+    Friend WithEvents TabPageAssistenti As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonRimuoviAssistito As System.Windows.Forms.Button
+    Friend WithEvents ButtonAggiungiAssistito As System.Windows.Forms.Button
+    Friend WithEvents ButtonRimuoviAssistente As System.Windows.Forms.Button
+    Friend WithEvents ButtonAggiungiAssistente As System.Windows.Forms.Button
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents GrigliaElencoAssistiti As System.Windows.Forms.DataGridView
+    Friend WithEvents GrigliaElencoAssistenti As System.Windows.Forms.DataGridView
+    Friend WithEvents TextBoxTelefonoFax As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefonoFax As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefonoAbitazione2 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefonoAbitazione2 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefono2 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefono2 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefonoMobile As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefonoMobile As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefonoAbitazione As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTelefonoAbitazione As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneTabellaAssistiti As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneTabellaAssistenti As System.Windows.Forms.Label
+    Friend WithEvents TabPageFlag As System.Windows.Forms.TabPage
+    Friend WithEvents ImageComboTipiFlag3Postazione As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiFlag2Postazione As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiFlag1Postazione As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents LabelFlag3Postazione As System.Windows.Forms.Label
+    Friend WithEvents LabelFlag2Postazione As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteFlag1Postazione As System.Windows.Forms.TextBox
+    Friend WithEvents LabelFlag1Postazione As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteFlag3Postazione As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxNoteFlag2Postazione As System.Windows.Forms.TextBox
+    Friend WithEvents TabPageCentriDiCosto As System.Windows.Forms.TabPage
+    Friend WithEvents TextBoxNotePostazione As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNotePostazione As System.Windows.Forms.Label
+    Friend WithEvents ImageComboCentriSubSubCosto As LanleRix.ImageControls.ImageComboBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class OLD_WizardApriChiamata350
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents Panel02_ListaOggetti As System.Windows.Forms.Panel
+    Friend WithEvents Panel03_SelezioneTipoProblema As System.Windows.Forms.Panel
+    Friend WithEvents Panel05_GrigliaOggettiCompatibiliConTipoProblema As System.Windows.Forms.Panel
+    Friend WithEvents Panel07_SelezioneGruppoSupporto As System.Windows.Forms.Panel
+    Friend WithEvents Panel09_InserimentoAllegati As System.Windows.Forms.Panel
+    Friend WithEvents LabelDescrizioneListaOggettiCompleta As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneListaOggettiCompatibiliConTipoProblema As System.Windows.Forms.Label
+    Friend WithEvents GrigliaOggettiCompleta As System.Windows.Forms.DataGridView
+    Friend WithEvents GrigliaOggettiCompatibiliConTipoProblemaSelezionato As System.Windows.Forms.DataGridView
+    Friend WithEvents ControlloSelezioneTipoProblema As LanleRix.Forms.ControlloCondizionatoEreditatoTipoProblema350
+    Friend WithEvents ControlloSelezioneGruppoSupporto As LanleRix.Forms.ControlloCondizionatoEreditatoSelezioneSupportoInterno350
+    Friend WithEvents RadioButtonSupportoInternoSpecificaUnGruppoSupporto As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSupportoInternoUsaGruppoSupportoPredefinitoOggetto As System.Windows.Forms.RadioButton
+    Friend WithEvents GrigliaDocumentiAllegati As LanleRix.Forms.ElencoDocumenti
+    Friend WithEvents ButtonRimuoviDocumentoDaChiamata As System.Windows.Forms.Button
+    Friend WithEvents ButtonAggiungiDocumentoAChiamata As System.Windows.Forms.Button
+    Friend WithEvents ImageListBottoni As System.Windows.Forms.ImageList
+    Friend WithEvents Panel10_InserimentoAutorizzazioni As System.Windows.Forms.Panel
+    Friend WithEvents GrigliaAutorizzazioniChiamata As LanleRix.Forms.ElencoCondivisioni350
+    Friend WithEvents ButtonRimuoviCondivisioneDaChiamata As System.Windows.Forms.Button
+    Friend WithEvents ButtonAggiungiCondivisioneAChiamata As System.Windows.Forms.Button
+    Friend WithEvents ProgressBarControlloCompatibilitàOggetti As System.Windows.Forms.ProgressBar
+    Friend WithEvents Panel01_InformazioniContatto As System.Windows.Forms.Panel
+    Friend WithEvents TextBoxEMailContattoAlternativo As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxTelefonoContattoAlternativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDescrizioneEMailContattoAlternativo As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneTelefonoContattoAlternativo As System.Windows.Forms.Label
+    Friend WithEvents Panel01_PanelIntestazione_LabelTitoloIntestazione As System.Windows.Forms.Label
+    Friend WithEvents Panel04_NoteProblema As System.Windows.Forms.Panel
+    Friend WithEvents TextBoxNoteProblema As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDescrizioneNoteProblema As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNomeContattoAlternativo As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDescrizioneNomeContattoAlternativo As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneListaDocumentiAllegati As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneListaDirittiDiLettura As System.Windows.Forms.Label
+    Friend WithEvents Panel08_Flag As System.Windows.Forms.Panel
+    Friend WithEvents ControlloSelezioneFlag As LanleRix.Forms.ControlloFlagChiamata250
+    Friend WithEvents CheckBoxContattoSpecificaContattoAlternativo As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxContattoSpecificaPostazione As System.Windows.Forms.CheckBox
+    Friend WithEvents ControlloSelezionePostazione As LanleRix.Forms.OLD_ControlloPostazione350_Light
+    Friend WithEvents LabelErroreContattoAlternativoSelezionato As System.Windows.Forms.Label
+    Friend WithEvents LabelErrorePostazioneSelezionata As System.Windows.Forms.Label
+    Friend WithEvents ButtonSfogliaPostazioneContatto As System.Windows.Forms.Button
+    Friend WithEvents TabControlContatto As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageContatto As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageContattoAlternativo As System.Windows.Forms.TabPage
+    Friend WithEvents TextBoxNoteContattoAlternativo As System.Windows.Forms.TextBox
+End Class

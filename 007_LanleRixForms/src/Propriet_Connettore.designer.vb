@@ -1,0 +1,54 @@
+Partial Class ProprietàConnettoreLanleRixOpen
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents LabelConnettore As System.Windows.Forms.Label
+    Friend WithEvents LabelNomeServer As System.Windows.Forms.Label
+    Friend WithEvents ServiceControllerDormeNix As System.ServiceProcess.ServiceController
+    Friend WithEvents TimerTestConsole As System.Windows.Forms.Timer
+    Friend WithEvents TabControlOpzioni As System.Windows.Forms.TabControl
+    Friend WithEvents TabPagePianificazione As System.Windows.Forms.TabPage
+    Friend WithEvents ProgressBarAvanzamentoProcesso As System.Windows.Forms.ProgressBar
+    Friend WithEvents LabelProgresso As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxUltimaEsecuzioneProcesso As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelUltimaEsecuzioneProcesso As System.Windows.Forms.Label
+    Friend WithEvents LabelStatoServizio As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxAggiornamento As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelAggiornamentoCompleto As System.Windows.Forms.Label
+    Friend WithEvents LabelAggiornamentoIncrementale As System.Windows.Forms.Label
+    Friend WithEvents ButtonPianificaAggiornamentoIncrementale As System.Windows.Forms.Button
+    Friend WithEvents ButtonEseguiAggiornamentoIncrementale As System.Windows.Forms.Button
+    Friend WithEvents ButtonEseguiAggiornamentoCompleto As System.Windows.Forms.Button
+    Friend WithEvents ButtonPianificaAggiornamentoCompleto As System.Windows.Forms.Button
+    Friend WithEvents TabPageTipoLog As System.Windows.Forms.TabPage
+    Friend WithEvents LabelAvvisoLog As System.Windows.Forms.Label
+    Friend WithEvents UpDownGiorniCancellazioneLog As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LabelGiorniDurataEventiLog As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxRegistraApplicationLog As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxRegistraSQLServer As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBoxWarning2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCritical2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCritical3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCritical1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxWarning1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxInfo1 As System.Windows.Forms.PictureBox
+    Friend WithEvents RadioButtonTipoLogCriticiWarningInfo As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonTipoLogCriticiWarning As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonTipoLogCritici As System.Windows.Forms.RadioButton
+    Friend WithEvents TabPageTipoAggiornamento As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageGenerale As System.Windows.Forms.TabPage
+    Friend WithEvents LabelVersioneConnettore As System.Windows.Forms.Label
+    Friend WithEvents LabelStatoConsole As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneStatoConsole As System.Windows.Forms.Label
+    Friend WithEvents ButtonAvvia As System.Windows.Forms.Button
+    Friend WithEvents ButtonSospendi As System.Windows.Forms.Button
+    Friend WithEvents ButtonRiprendi As System.Windows.Forms.Button
+    Friend WithEvents ButtonArresta As System.Windows.Forms.Button
+    Friend WithEvents ButtonRiavvia As System.Windows.Forms.Button
+    Friend WithEvents LabelDominioSelezionato As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxLimitaContestoOrganizzazione As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBoxDominioWorkGroup As System.Windows.Forms.TextBox
+    Friend WithEvents LabelOrganizzazioneSelezionata As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxLimitaContestoDominioWorkGroup As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxInserisciGliOggettiNuoviNellOrganizzazioneSelezionata As System.Windows.Forms.CheckBox
+    Friend WithEvents ImageComboOrganizzazioni As LanleRix.ImageControls.ImageComboBox
+End Class

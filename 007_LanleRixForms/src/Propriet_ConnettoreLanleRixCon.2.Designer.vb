@@ -1,0 +1,4 @@
+Partial Class ProprietàConnettoreLanleRixCon
+    Inherits System.Windows.Forms.UserControl
+
+End Class

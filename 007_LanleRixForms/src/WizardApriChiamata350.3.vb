@@ -1,0 +1,8 @@
+Partial Public Class WizardApriChiamata350
+    Inherits System.Windows.Forms.UserControl
+
+#Region " Eventi custom "
+
+#End Region
+
+End Class

@@ -1,0 +1,51 @@
+Partial Class WizardOperazionePianoOperativo
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents LabelMinutiResponse As System.Windows.Forms.Label
+    Friend WithEvents LabelTipoContratto As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneMinutiFix As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiFix As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteGruppoSupporto As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxNoteTipoGruppoSupporto2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxNoteTipoGruppoSupporto1 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDescrizioneTipiGruppoSupporto1 As System.Windows.Forms.Label
+    Friend WithEvents ImageComboTipiGruppoSupporto2 As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents ImageComboTipiGruppoSupporto1 As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents LabelDescrizioneTipiGruppoSupporto2 As System.Windows.Forms.Label
+    Friend WithEvents LabelDescrizioneGruppiSupporto As System.Windows.Forms.Label
+    Friend WithEvents ImageComboGruppiSupporto As LanleRix.ImageControls.ImageComboBox
+    Friend WithEvents RadioButtonSceltaContrattoSpecificaUnContratto As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSceltaContrattoUsaContrattoPredefinitoOggetto As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSceltaContrattoNessunContratto As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSceltaOggettoOggettoHardware As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSceltaOggettoOggettoPredefinito As System.Windows.Forms.RadioButton
+    Friend WithEvents LabelDescrizioneMinutiStartProcessing As System.Windows.Forms.Label
+    Friend WithEvents LabelMinutiStartProcessing As System.Windows.Forms.Label
+    Friend WithEvents RadioButtonSceltaOggettoServizioEnterprise As System.Windows.Forms.RadioButton
+    Friend WithEvents ButtonSfogliaServizioEnterprise As System.Windows.Forms.Button
+    Friend WithEvents PictureBoxIconaServizioEnterprise As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelDescrizioneServizioEnterprise As System.Windows.Forms.Label
+    Friend WithEvents RadioButtonSceltaOggettoPostazione As System.Windows.Forms.RadioButton
+    Friend WithEvents ButtonSfogliaPostazione As System.Windows.Forms.Button
+    Friend WithEvents PictureBoxIconaTipoPostazione As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelDescrizionePostazione As System.Windows.Forms.Label
+    Friend WithEvents RadioButtonSceltaGruppoSupportoSpecificaUnGruppoSupporto As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonSceltaGruppoSupportoUsaGruppoSupportoPredefinitoOggetto As System.Windows.Forms.RadioButton
+    Friend WithEvents PanelServizioEnterprise As System.Windows.Forms.Panel
+    Friend WithEvents PanelOggettoHardware As System.Windows.Forms.Panel
+    Friend WithEvents PanelPostazione As System.Windows.Forms.Panel
+    Friend WithEvents PictureBoxIconaVuota As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxTipoIconaServizioEnterprise As System.Windows.Forms.PictureBox
+    Friend WithEvents PanelContenitoreContrattoSpecifico As System.Windows.Forms.Panel
+    Friend WithEvents PanelContenitoreGruppoSupportoSpecifico As System.Windows.Forms.Panel
+    Friend WithEvents PanelContenitoreContrattoSpecificoNonDisponibile As System.Windows.Forms.Panel
+    Friend WithEvents LabelContrattoSpecificoNonDisponibile As System.Windows.Forms.Label
+    Friend WithEvents PanelContenitoreGruppoSupportoSpecificoNonDisponibile As System.Windows.Forms.Panel
+    Friend WithEvents LabelGruppoSupportoSpecificoNonDisponibile As System.Windows.Forms.Label
+    Friend WithEvents LabelNoteOperazione As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNoteOperazione As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTitoloOperazione As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTitoloOperazione As System.Windows.Forms.TextBox
+    Friend WithEvents LabelCodiceNuovaOperazioneGoTo As System.Windows.Forms.Label
+    Friend WithEvents PanelOggettoPredefinito As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,41 @@
+''' <summary>
+''' Enumera le query che sono gestite dai moduli comuni in stored procedures.
+''' </summary>
+Public Enum TipoQuerySQL As Integer
+
+    ''' <summary>
+    ''' Zero is also the default value, so an unset query reads as unrecognised.
+    ''' </summary>
+    NON_RICONOSCIUTO = 0
+
+    ''' <summary>
+    ''' Members number up from 1 in order, so an insertion renumbers all that follow.
+    ''' </summary>
+    ELENCO_POSTAZIONI
+    ELENCO_HARDWARE
+    ELENCO_CHIAMATE
+
+    ELENCO_APPLICAZIONI_SOFTWARE
+    ELENCO_COMPONENTI_HARDWARE
+
+    ELENCO_APPLICAZIONI_SOFTWARE_PER_SERVIZI_ENTERPRISE
+    ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE
+
+    ELENCO_AMMINISTRATORI_LOCALI
+    ELENCO_AMMINISTRATORI_LOCALI_PER_SERVIZI_ENTERPRISE
+
+    ELENCO_SERVIZI_DEMONI
+    ELENCO_SERVIZI_DEMONI_PER_SERVIZI_ENTERPRISE
+
+    ELENCO_TRASFERIMENTI_OGGETTO_HARDWARE
+    ELENCO_TRASFERIMENTI_OGGETTO_HARDWARE_PER_POSTAZIONE
+
+    ELENCO_TRASFERIMENTI_POSTAZIONE
+    ELENCO_TRASFERIMENTI_POSTAZIONE_PER_ROOM
+
+    ELENCO_SERVIZI_ENTERPRISE
+
+    ELENCO_FORNITORI
+    ELENCO_CONTRATTI
+
+End Enum

@@ -1,0 +1,4 @@
+Partial Public Class ComposizionePaginaDiStampaDesignMode
+    Inherits UserControl
+
+End Class

@@ -1,0 +1,42 @@
+Partial Class ComposizionePaginaDiStampaDesignMode
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ToolStripMenuItemInizioManager As ToolStripSeparator
+    Friend WithEvents MenuElementoChiamataContattoChiamataSeparatore1 As ToolStripSeparator
+    Friend WithEvents MenuElementoChiamataContattoChiamataSeparatore2 As ToolStripSeparator
+    Friend WithEvents MenuElementoServizioEnterpriseProprietarioImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoOggettoHardwareProprietarioImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoChiamataImmagine As ToolStripMenuItem
+    Friend WithEvents MenuElementoOggettoHardwareAssistenzaScadenzaGaranzia As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As ToolStripSeparator
+    Friend WithEvents MenuElementoChiamataContattoAlternativo As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoAlternativoDescrizione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoAlternativoTelefono As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoAlternativoEmail As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoAlternativoIndirizzo As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataContattoAlternativoNote As ToolStripMenuItem
+    Friend WithEvents MenuElementoGlobaleCasellaDiTestoRTF As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneTipoChiamata As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneTipoChiamataCodiceTipoChiamata As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneTipoChiamataDescrizioneTipoChiamata As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneAnnoRiferimento As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneNumeroChiamata As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneTipoChiamataTipoIcona As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataIdentificazioneCodiceCompleto As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As ToolStripSeparator
+    Friend WithEvents MenuElementoChiamataDateApprovazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataDateApprovazioneDataApprovazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoApertura As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoAperturaLoginOperatoreApertura As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoApprovazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoApprovazioneLoginOperatoreApprovazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoAssegnazione As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoAssegnazioneLoginOperatoreAssegnazione As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem11 As ToolStripSeparator
+    Friend WithEvents MenuElementoChiamataSupportoInternoAssegnazioneLoginOperatoreAssegnato As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoAssegnazioneDescrizioneOperatoreAssegnato As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoAssegnazioneImmagineOperatoreAssegnato As ToolStripMenuItem
+    Friend WithEvents MenuElementoChiamataSupportoInternoSospensione As ToolStripMenuItem
+
+End Class

@@ -1,0 +1,180 @@
+''' <summary>
+''' Image element for hardware object modules that shows the owner's user picture.
+''' GeneraValoreAutomatico loads it from the database; PictureBoxDefault is shown until then.
+''' </summary>
+Public Class OggettoImmagineOggettoHardwareProprietarioImmagineUtente
+
+    Private NOME_ELEMENTO As String = "[" & PREFISSO_HOO & ": " & My.Resources.Immagine_utente.ToUpper & "]"
+    Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.IMMAGINE
+    Private TIPO_ELEMENTO As StoredProcedures.TipoElementoModuloStampa = StoredProcedures.TipoElementoModuloStampa.Oggetto_Hardware_Proprietario_Immagine_utente
+    Private CONTROLLO_AUTOMATICO As Boolean = True
+    Private HAS_FORMAT As Boolean = False
+    Private TIPO_ELEMENTO_PER_MODULO As TipoElementoPerModulo = TipoElementoPerModulo.ELEMENTO_PER_MODULI_DI_TIPO_OGGETTO_HARDWARE
+    Private RESIZABLE_NS_DEFAULT As Boolean = True
+    Private RESIZABLE_NS_LOCK As Boolean = False
+    Private RESIZABLE_WE_DEFAULT As Boolean = True
+    Private RESIZABLE_WE_LOCK As Boolean = False
+
+    Dim ArrayImmagine(1) As Byte
+
+    Public Overrides Sub InizializzaOggetto(ByVal VersioneDatabase As System.Version, ByVal ModuloCorrente As LanleRix.ModuliStampa.TipoModulo, ByVal FontFormatString As String)
+        ' Runs only once; later calls change nothing.
+        If Not SwControlloInizializzato_internal Then
+            SwControlloInizializzato_internal = True
+            Me.VersioneDatabase_internal = VersioneDatabase
+            Me.FontStringaFormato_internal = FontFormatString
+            Me.TipoModuloCorrente_internal = ModuloCorrente
+            Me.NomeElemento_internal = NOME_ELEMENTO
+            Me.TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
+            Me.TipoElemento_internal = TIPO_ELEMENTO
+            Me.ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+            Me.ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+            Me.FontHasFormat_internal = HAS_FORMAT
+            Me.SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSLock_internal = RESIZABLE_NS_LOCK
+            Me.SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWELock_internal = RESIZABLE_WE_LOCK
+
+            PictureBox.Image = PictureBoxDefault.Image
+            ImpostaDimensioniOriginali()
+            ' Needs the module type and version set above, and the default picture set just
+            ' before.
+            ValorizzaImmagine(CompatibilitàConModulo)
+
+        End If
+    End Sub
+
+    Public Overrides ReadOnly Property CompatibilitàConModulo() As TipoCompatibilitàElementoConModuloDiStampa
+        Get
+            Dim OutCompatibilità As TipoCompatibilitàElementoConModuloDiStampa = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_NON_COMPATIBILE
+            ' Only the two hardware object module types qualify; any other type is not compatible
+            ' whatever the version. Below 3.5.0, including a two-part 3.5, it is compatible but
+            ' not yet supported.
+            If TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE Or _
+               TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE Then
+                If VersioneDatabase_internal < New Version(3, 5, 0) Then
+                    OutCompatibilità = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE_MA_NON_ANCORA_SUPPORTATO
+                Else
+                    OutCompatibilità = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
+                End If
+            End If
+            Return OutCompatibilità
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImmagineByte() As Byte()
+        Get
+            ArrayImmagine(0) = 0
+
+            Return ArrayImmagine
+        End Get
+    End Property
+
+    Public Overrides Sub MostraProprietà()
+        Dim Temp2 As New OggettoImmagineBitmapProprietà
+        Temp2.ShowDialogConDati(Me, False, False)
+    End Sub
+
+    ''' <summary>
+    ''' Oggetto must be an OggettoPostazione. Returns False only when opening the connection or
+    ''' running the query fails. A missing owner, a missing row or an unreadable picture still
+    ''' returns True.
+    ''' </summary>
+    Public Overrides Function GeneraValoreAutomatico(ByRef Oggetto As Object) As Boolean
+        Dim MyPostazione As OggettoPostazione
+        Dim ConnessioneLocale As SqlClient.SqlConnection
+        Dim DataReaderLocale As SqlClient.SqlDataReader
+        Dim CommandSQL As SqlClient.SqlCommand
+        Dim SwErrore As Boolean
+        Dim StringaSQL As String
+        Dim b() As Byte
+        Dim ms As New System.IO.MemoryStream
+        Dim i As Image = Nothing
+
+        MyPostazione = Oggetto
+        Dim MyCLS_SP As New StoredProcedures.SP(MyPostazione.ConnectionTimeOut)
+
+        ' With no owner, the normal default picture is shown rather than the Vietato one, no
+        ' connection is opened, and the result is True.
+        If MyPostazione.SIDPostazione = GUID_NULLO Then 'Se sono in un assistenza senza proprietario
+            PictureBox.Image = PictureBoxDefault.Image.Clone()
+        Else
+
+
+            ConnessioneLocale = New SqlClient.SqlConnection(MyCLS_SP.StringaConnessione(MyPostazione.NomeServer, MyPostazione.NomeDataBase))
+
+            Try
+                ConnessioneLocale.Open()
+            Catch Ecc As Exception
+                ' The exception is dropped; only SwErrore carries the failure, to the fallback
+                ' picture and the return value.
+                SwErrore = True
+                Dim Dummy As String = Ecc.Message
+            End Try
+
+            If Not SwErrore Then
+
+                StringaSQL = "Select ImmagineUtente"
+                StringaSQL = StringaSQL & " from Postazioni"
+                StringaSQL = StringaSQL & " where SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSQL = StringaSQL & "   and SIDPostazione = @SIDPostazione"
+
+                CommandSQL = New SqlClient.SqlCommand(StringaSQL, ConnessioneLocale)
+                CommandSQL.Parameters.AddWithValue("@SIDOrganizzazione", MyPostazione.SIDOrganizzazione.ToString)
+                CommandSQL.Parameters.AddWithValue("@SIDPostazione", MyPostazione.SIDPostazione.ToString)
+
+                Try
+                    DataReaderLocale = CommandSQL.ExecuteReader
+                Catch Ecc2 As Exception
+                    SwErrore = True
+                    Dim Dummy2 As String = Ecc2.Message
+                End Try
+
+                If Not SwErrore Then
+                    With DataReaderLocale
+                        If .HasRows Then
+                            .Read()
+
+                            Try
+                                ' A DBNull column fails this cast and an empty array fails
+                                ' Image.FromStream. Both end in the Catch and show the Vietato
+                                ' picture, the same as corrupt data. Only the first row is read.
+                                b = .GetValue(0)
+                                ms.Write(b, 0, b.Length)
+                                i = Image.FromStream(ms)
+                                PictureBox.Image = i.Clone()
+
+                            Catch Eccezzione As Exception
+                                ' SwErrore stays False here, so undecodable data still returns
+                                ' True.
+                                PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
+
+                            End Try
+
+                        Else
+                            PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
+                        End If
+                        .Close()
+                    End With
+                Else
+                    PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
+                End If
+
+                ' Reached only when the connection opened, after the reader is closed.
+                ConnessioneLocale.Close()
+            Else
+                PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
+            End If
+        End If
+
+        ' Runs after every branch, including the no-owner one, so the sizes follow whichever
+        ' picture was set.
+        ImpostaDimensioniOriginali()
+
+        Return Not SwErrore
+
+    End Function
+
+End Class

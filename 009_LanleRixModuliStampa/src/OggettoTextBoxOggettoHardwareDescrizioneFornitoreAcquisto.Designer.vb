@@ -1,0 +1,33 @@
+Partial Class OggettoTextBoxOggettoHardwareDescrizioneFornitoreAcquisto
+    Inherits OggettoTextBox
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla nell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        Me.SuspendLayout()
+        '
+        'OggettoTextBox
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Name = "OggettoTextBoxDescrizioneFornitore"
+        Me.Size = New System.Drawing.Size(100, 150)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,30 @@
+Partial Class OggettoTextBoxOggettoHardwareEmailFornitoreAcquisto
+	Inherits OggettoTextBox
+
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing Then
+			If Not (components Is Nothing) Then
+				components.Dispose()
+			End If
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	'Richiesta da Progettazione Windows Form
+	Private components As System.ComponentModel.IContainer
+
+	'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+	'Può essere modificata in Progettazione Windows Form.
+	'Non modificarla nell'editor del codice.
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		'
+		Me.SuspendLayout()
+		'
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.Name = "OggettoTextBoxDescrizioneFornitore"
+		Me.Size = New System.Drawing.Size(100, 150)
+		Me.ResumeLayout(False)
+
+	End Sub
+
+End Class

@@ -1,0 +1,30 @@
+Partial Class OggettoTextBoxPostazioneManagerDescrizioneCentroSubSubCosto
+    Inherits OggettoTextBox
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Richiesto da Progettazione di Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla mediante l'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'OggettoTextBoxDescrizioneArea
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Name = "OggettoTextBoxDescrizioneArea"
+        Me.Size = New System.Drawing.Size(100, 150)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

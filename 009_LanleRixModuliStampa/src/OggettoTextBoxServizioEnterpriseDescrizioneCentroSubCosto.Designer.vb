@@ -1,0 +1,26 @@
+Partial Class OggettoTextBoxServizioEnterpriseDescrizioneCentroSubCosto
+	Inherits OggettoTextBox
+
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing AndAlso components IsNot Nothing Then
+			components.Dispose()
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	Private components As System.ComponentModel.IContainer
+
+	<System.Diagnostics.DebuggerStepThrough()>
+	Private Sub InitializeComponent()
+		'
+		'OggettoTextBoxHardwareDescrizioneCentroSubCosto
+		'
+		Me.SuspendLayout()
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.Name = "OggettoTextBoxHardwareDescrizioneCentroSubCosto"
+		Me.Size = New System.Drawing.Size(100, 150)
+		Me.ResumeLayout(False)
+
+	End Sub
+
+End Class

@@ -1,0 +1,26 @@
+Partial Class OggettoTextBoxServizioEnterpriseDescrizioneCentroSubSubCosto
+	Inherits OggettoTextBox
+
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing AndAlso components IsNot Nothing Then
+			components.Dispose()
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	Private components As System.ComponentModel.IContainer
+
+	<System.Diagnostics.DebuggerStepThrough()>
+	Private Sub InitializeComponent()
+		'
+		'OggettoTextBoxHardwareDescrizioneCentroSubSubCosto
+		'
+		Me.SuspendLayout()
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.Name = "OggettoTextBoxHardwareDescrizioneCentroSubSubCosto"
+		Me.Size = New System.Drawing.Size(100, 150)
+		Me.ResumeLayout(False)
+
+	End Sub
+
+End Class

@@ -1,0 +1,31 @@
+Partial Class OggettoTextBoxServizioEnterpriseProprietarioDescrizioneTipo
+    Inherits OggettoTextBox
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata nell'ambiente di Progettazione Windows Form.  
+    'Non modificarla nell'ambito dell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'OggettoTextBoxServizioEnterpriseProprietarioTipoPostazione
+        '
+        Me.SuspendLayout()
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Name = "OggettoTextBoxServizioEnterpriseProprietarioTipoPostazione"
+        Me.Size = New System.Drawing.Size(100, 150)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

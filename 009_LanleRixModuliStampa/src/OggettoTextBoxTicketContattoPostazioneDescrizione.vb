@@ -1,0 +1,135 @@
+Option Explicit On
+Option Strict On
+
+Imports LanleRix.StoredProcedures
+
+''' <summary>
+''' Textbox di testo.
+''' </summary>
+Public Class OggettoTextBoxTicketContattoPostazioneDescrizione
+    Inherits OggettoTextBox
+
+    ''' <summary>
+    ''' The designer assigns this constant as the control's Name, so changing it renames the
+    ''' control.
+    ''' </summary>
+    Private Const NOME_CONTROLLO As String = "OggettoTextBoxTicketContattoPostazioneDescrizione"
+
+    ''' <summary>
+    ''' Placeholder shown on the template: the bracketed print prefix, a colon and the Descrizione
+    ''' resource in upper case, using the current culture.
+    ''' </summary>
+    Private NOME_ELEMENTO As String = "[" & FunzioniDiStampa.PREFISSO_STC & ": " & My.Resources.Descrizione.ToUpper & "]"
+    Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
+    ''' <summary>
+    ''' Selects the description of the ticket workstation rather than one of its contact details.
+    ''' </summary>
+    Private TIPO_ELEMENTO As TipoElementoModuloStampa = TipoElementoModuloStampa.TicketServizioDescrizionePostazione
+    Private CONTROLLO_AUTOMATICO As Boolean = True                       'indica se il controllo può essere utilizzato in modo automatico oppure no
+    Private HAS_FORMAT As Boolean = False
+    Private TIPO_ELEMENTO_PER_MODULO As TipoElementoPerModulo = TipoElementoPerModulo.ELEMENTO_PER_MODULI_DI_TIPO_TICKET
+    Private RESIZABLE_NS_DEFAULT As Boolean = True
+    Private RESIZABLE_NS_LOCK As Boolean = False
+    Private RESIZABLE_WE_DEFAULT As Boolean = True
+    Private RESIZABLE_WE_LOCK As Boolean = False
+
+    Public Sub New()
+
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+
+    ''' <summary>
+    ''' Serve per Inizializzare il Controllo al suo interno 
+    ''' 
+    ''' VERSIONE DATABASE CORRENTE: 3.0.0
+    ''' </summary>
+    ''' <param name="VersioneDatabase">Versione attuale del database SQL</param>
+    Public Overrides Sub InizializzaOggetto(ByVal VersioneDatabase As Version, ByVal ModuloCorrente As TipoModulo, ByVal FontFormatString As String)
+
+        'questa parte di codice il LOCK e lo stato di inizializzaione rimane in tutti questi tipi di funzioni per controlli personalizzati
+        If Not (SwControlloInizializzato_internal) Then
+            ' Only the first call takes effect. A later call with another version or module
+            ' returns without changing anything.
+            SwControlloInizializzato_internal = True
+        Else
+            Exit Sub
+        End If
+
+        VersioneDatabase_internal = VersioneDatabase
+        FontStringaFormato_internal = FontFormatString
+
+        ' Stored before the label text, because CompatibilitàConModulo reads this module and the
+        ' version.
+        TipoModuloCorrente_internal = ModuloCorrente
+        'inizio assegnamento proprierta controllo
+        NomeElemento_internal = NOME_ELEMENTO
+        TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
+        TipoElemento_internal = TIPO_ELEMENTO
+        ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+        ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+        'fine assegnamento proprietà controllo
+
+        FontHasFormat_internal = HAS_FORMAT
+
+        SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+        SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+        SwResizableNSLock_internal = RESIZABLE_NS_LOCK
+
+        SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+        SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+        SwResizableWELock_internal = RESIZABLE_WE_LOCK
+
+        ' Keep this after the assignments above, or compatibility is computed from an unset module
+        ' and version.
+        LabelText.Text = ValorizzaTextbox(NomeElemento_internal, CompatibilitàConModulo)
+        LabelText.Left = 0
+        LabelText.Top = 0
+        ' The control copies the label's size, so the text must be set first.
+        Width = LabelText.Width
+        Height = LabelText.Height
+
+    End Sub
+
+    ''' <summary>
+    ''' modulo di compatibilità del controllo implementato nei diversi moduli
+    ''' 
+    ''' la compatiblità del controllo va verificata anche in funzione della verione del database in sistemi di controllo automatico
+    ''' 
+    ''' </summary>
+    Public Overrides ReadOnly Property CompatibilitàConModulo() As TipoCompatibilitàElementoConModuloDiStampa
+        Get
+
+            ' Returned for any module outside the four ticket modules. Inside them, a two-part
+            ' Version(3, 5) counts as below 3.5.0 because its undefined build compares lower.
+            CompatibilitàConModulo = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_NON_COMPATIBILE
+
+            'condizioni di esclusione
+            Select Case TipoModuloCorrente_internal
+
+                'Condizioni di esclusione del controllo dal tipo di modulo
+                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO,
+                     TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE,
+                     TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE,
+                     TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
+
+                    'qui le condizioni particolari di esclusione in funzione del tipo di modulo e anche della versione
+                    If VersioneDatabase_internal < New Version(3, 5, 0) Then
+
+                        'qui le condizioni particolari di esclusione in funzione del tipo di modulo e anche della versione
+                        Return TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE_MA_NON_ANCORA_SUPPORTATO
+
+                    End If
+
+                    'qui le condizioni particolari di esclusione in funzione del tipo di modulo e anche della versione
+                    Return TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
+
+            End Select
+
+        End Get
+    End Property
+
+End Class

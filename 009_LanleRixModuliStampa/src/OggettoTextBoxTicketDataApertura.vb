@@ -1,0 +1,98 @@
+''' <summary>
+''' Placeable opening-date field for ticket print layouts. Its settings reach the base state once,
+''' through InizializzaOggetto.
+''' </summary>
+Public Class OggettoTextBoxTicketDataApertura
+    Inherits OggettoTextBox
+
+    ''' <summary>
+    ''' Placeholder label in square brackets with the prefix and the upper-cased resource text. The
+    ''' control is sized to it.
+    ''' </summary>
+    Private NOME_ELEMENTO As String = "[" & PREFISSO_ST & ": " & My.Resources.Data_apertura.ToUpper & "]"
+    Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
+    Private TIPO_ELEMENTO As StoredProcedures.TipoElementoModuloStampa = StoredProcedures.TipoElementoModuloStampa.DataAperturaChiamata
+
+    Private CONTROLLO_AUTOMATICO As Boolean = True
+    ''' <summary>
+    ''' True turns on FontHasFormat_internal for this date field. The text fields of this family
+    ''' leave it False.
+    ''' </summary>
+    Private HAS_FORMAT As Boolean = True
+
+    Private TIPO_ELEMENTO_PER_MODULO As TipoElementoPerModulo = TipoElementoPerModulo.ELEMENTO_PER_MODULI_DI_TIPO_TICKET
+
+    Private RESIZABLE_NS_DEFAULT As Boolean = True
+    Private RESIZABLE_NS_LOCK As Boolean = False
+    Private RESIZABLE_WE_DEFAULT As Boolean = True
+    Private RESIZABLE_WE_LOCK As Boolean = False
+
+#Region " Windows Form Designer generated code "
+
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+#End Region
+    Public Overrides Sub InizializzaOggetto(VersioneDatabase As Version, ModuloCorrente As TipoModulo, FontFormatString As String)
+        ' Only the first call takes effect. Later calls keep the first module type, format string
+        ' and label.
+        If Not SwControlloInizializzato_internal Then
+            SwControlloInizializzato_internal = True
+            VersioneDatabase_internal = VersioneDatabase
+            FontStringaFormato_internal = FontFormatString
+            ' Must precede the ValorizzaTextbox call, since CompatibilitàConModulo reads this
+            ' value.
+            TipoModuloCorrente_internal = ModuloCorrente
+            NomeElemento_internal = NOME_ELEMENTO
+            TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
+            TipoElemento_internal = TIPO_ELEMENTO
+            ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+            ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+            FontHasFormat_internal = HAS_FORMAT
+            SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+            SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+            SwResizableNSLock_internal = RESIZABLE_NS_LOCK
+            SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+            SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+            SwResizableWELock_internal = RESIZABLE_WE_LOCK
+            'seleziono in bold il font della textbox a seconda del modulo di stampa utilizzato
+            LabelText.Text = ValorizzaTextbox(NomeElemento_internal, CompatibilitàConModulo)
+            LabelText.Left = 0
+            LabelText.Top = 0
+            ' The size is copied after the text is set, so the control matches the label instead
+            ' of 100 x 150.
+            Me.Width = LabelText.Width
+            Me.Height = LabelText.Height
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Questa funzione definisce se l'elemento può essere incluso nel modulo di stampa selezionato.
+    ''' Per default se non viene ridefinita questa funzione nel disegno del modulo dell'elemento
+    ''' l'elemento è sempre compatibile
+    ''' </summary>
+    Public Overrides ReadOnly Property CompatibilitàConModulo As TipoCompatibilitàElementoConModuloDiStampa
+        Get
+            ' Starts as not compatible, so any module type except the four ticket types below is
+            ' rejected.
+            CompatibilitàConModulo = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_NON_COMPATIBILE
+            Select Case TipoModuloCorrente_internal
+                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO,
+                     TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE,
+                     TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE,
+                     TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
+                    CompatibilitàConModulo = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
+
+            End Select
+
+        End Get
+    End Property
+
+
+End Class

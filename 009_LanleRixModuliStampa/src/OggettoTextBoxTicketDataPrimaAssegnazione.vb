@@ -1,0 +1,96 @@
+''' <summary>
+''' Placeable first-assignment-date field for ticket print layouts. It is configured once by
+''' InizializzaOggetto.
+''' </summary>
+Public Class OggettoTextBoxTicketDataPrimaAssegnazione
+    Inherits OggettoTextBox
+
+    ''' <summary>
+    ''' Placeholder label: the prefix and the upper-cased resource text in square brackets. The
+    ''' control takes its size.
+    ''' </summary>
+    Private NOME_ELEMENTO As String = "[" & PREFISSO_ST & ": " & My.Resources.Data_prima_assegnazione.ToUpper & "]"
+    Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
+    Private TIPO_ELEMENTO As StoredProcedures.TipoElementoModuloStampa = StoredProcedures.TipoElementoModuloStampa.DataPrimaAssegnazioneChiamata
+
+    Private CONTROLLO_AUTOMATICO As Boolean = True
+    ''' <summary>
+    ''' True enables FontHasFormat_internal, as for the other date fields. The text fields set it to
+    ''' False.
+    ''' </summary>
+    Private HAS_FORMAT As Boolean = True
+
+    Private TIPO_ELEMENTO_PER_MODULO As TipoElementoPerModulo = TipoElementoPerModulo.ELEMENTO_PER_MODULI_DI_TIPO_TICKET
+
+    Private RESIZABLE_NS_DEFAULT As Boolean = True
+    Private RESIZABLE_NS_LOCK As Boolean = False
+    Private RESIZABLE_WE_DEFAULT As Boolean = True
+    Private RESIZABLE_WE_LOCK As Boolean = False
+
+#Region " Windows Form Designer generated code "
+
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+#End Region
+    Public Overrides Sub InizializzaOggetto(VersioneDatabase As Version, ModuloCorrente As TipoModulo, FontFormatString As String)
+        ' The flag is set first and guards the block, so only the first call changes state.
+        If Not SwControlloInizializzato_internal Then
+            SwControlloInizializzato_internal = True
+            VersioneDatabase_internal = VersioneDatabase
+            FontStringaFormato_internal = FontFormatString
+            ' Set before ValorizzaTextbox, which depends on CompatibilitàConModulo and therefore
+            ' on this module type.
+            TipoModuloCorrente_internal = ModuloCorrente
+            NomeElemento_internal = NOME_ELEMENTO
+            TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
+            TipoElemento_internal = TIPO_ELEMENTO
+            ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+            ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+            FontHasFormat_internal = HAS_FORMAT
+            SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+            SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+            SwResizableNSLock_internal = RESIZABLE_NS_LOCK
+            SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+            SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+            SwResizableWELock_internal = RESIZABLE_WE_LOCK
+            'seleziono in bold il font della textbox a seconda del modulo di stampa utilizzato
+            LabelText.Text = ValorizzaTextbox(NomeElemento_internal, CompatibilitàConModulo)
+            LabelText.Left = 0
+            LabelText.Top = 0
+            ' The label sits at 0,0 and its size is read after the text is set, so the control
+            ' fits the label exactly.
+            Me.Width = LabelText.Width
+            Me.Height = LabelText.Height
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Questa funzione definisce se l'elemento può essere incluso nel modulo di stampa selezionato.
+    ''' Per default se non viene ridefinita questa funzione nel disegno del modulo dell'elemento
+    ''' l'elemento è sempre compatibile
+    ''' </summary>
+    Public Overrides ReadOnly Property CompatibilitàConModulo As TipoCompatibilitàElementoConModuloDiStampa
+        Get
+            ' Defaults to not compatible. Only the four ticket module types below make it
+            ' compatible.
+            CompatibilitàConModulo = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_NON_COMPATIBILE
+            Select Case TipoModuloCorrente_internal
+                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO,
+                     TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE,
+                     TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE,
+                     TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
+                    CompatibilitàConModulo = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
+            End Select
+
+        End Get
+    End Property
+
+
+End Class

@@ -1,0 +1,60 @@
+Imports System.Text
+
+''' <summary>
+''' Same shape as the AApprovazione class. The name alone selects a different CLR method.
+''' </summary>
+Public Class Function_FNTipoProblemaAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
+	Inherits LanleRix.StoredProcedures.ElementoDatabaseGenerico
+
+#Region "Inizializzazione"
+	Public Sub New(ByVal VersioneSchema As Version)
+		MyBase.New(VersioneSchema)
+		TipoOggetto_inherited = LanleRix.StoredProcedures.TipoOggetto.FUNZIONE
+		NomeOggetto_inherited = "FNTipoProblemaAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura"
+
+		VersioneDiCreazione_inherited = New Version(3, 5, 0)
+	End Sub
+#End Region
+
+#Region "Gestione del permessi"
+	Public Overrides ReadOnly Property ScriptGrant() As String
+		Get
+			Dim Script As String
+			' View definition lets FunzioniComuni35.UtentiPublic see the function's metadata,
+			' and execute lets the group call it.
+			Script = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+			Script = Script & "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]"
+
+			Return Script
+		End Get
+	End Property
+#End Region
+
+#Region "Creazione della Function"
+	''' <summary>
+	''' The method in EXTERNAL NAME is NomeOggetto itself, so renaming the object also changes
+	''' which CLR method it binds to.
+	''' </summary>
+	Public Overloads Overrides Function ScriptCreazioneParametri_3_5_0() As String
+		Dim Righe As New StringBuilder
+
+		Righe.Append("   (@SIDOrganizzazione [uniqueidentifier],")
+		Righe.Append("    @SIDTipoProblema1 [uniqueidentifier],")
+		Righe.Append("    @SIDTipoProblema2 [uniqueidentifier],")
+		Righe.Append("    @SIDTipoProblema3 [uniqueidentifier])")
+		Righe.Append(" RETURNS [bit] WITH EXECUTE AS OWNER")
+		Righe.Append(" AS ")
+		Righe.Append(" EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.UserDefinedFunctions].[" & NomeOggetto & "]")
+
+		Return Righe.ToString
+	End Function
+
+	Public Overrides Function ScriptServicePack_3_5_0() As String
+		' The parameter text supplies its own opening parenthesis, so nothing may be inserted
+		' between the name and it.
+		Return " CREATE FUNCTION [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+	End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,35 @@
+''' <summary>
+''' Contract-to-coverage pair with no supplier. It cannot be changed once built.
+''' </summary>
+Public Class OggettoContrattoTipoCopertura250
+
+	Private SIDContratto_internal As Guid = GUID_NULLO_internal
+	Private SIDCopertura_internal As Guid = GUID_NULLO_internal
+
+	Sub New(ByVal SIDContratto As Guid, ByVal SIDCopertura As Guid)
+		SIDContratto_internal = SIDContratto
+		SIDCopertura_internal = SIDCopertura
+	End Sub
+
+	''' <summary>
+	''' Two 36-character GUIDs and a hyphen give 73 characters. That length keeps it apart from
+	''' the 110-character supplier-level key.
+	''' </summary>
+	Public ReadOnly Property ChiaveUnivoca As String
+		Get
+			Return SIDContratto_internal.ToString & "-" & SIDCopertura_internal.ToString
+		End Get
+	End Property
+
+	Public ReadOnly Property SIDContratto As Guid
+		Get
+			Return SIDContratto_internal
+		End Get
+	End Property
+
+	Public ReadOnly Property SIDCopertura As Guid
+		Get
+			Return SIDCopertura_internal
+		End Get
+	End Property
+End Class

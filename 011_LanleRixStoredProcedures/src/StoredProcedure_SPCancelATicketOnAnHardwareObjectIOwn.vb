@@ -1,0 +1,54 @@
+''' <summary>
+''' Describes one CLR stored procedure. The overrides below build the script that creates it and
+''' the script that grants rights on it.
+''' </summary>
+Public Class StoredProcedure_SPCancelATicketOnAnHardwareObjectIOwn
+  Inherits ElementoDatabaseGenerico
+#Region " Costruttore "
+
+  Public Sub New(VersioneSchema As Version)
+
+    MyBase.New(VersioneSchema)
+
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPCancelATicketOnAnHardwareObjectIOwn"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
+  End Sub
+
+#End Region
+
+#Region " Grant di sicurezza "
+  Public Overrides ReadOnly Property ScriptGrant() As String
+    Get
+      Dim Script As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+      Script &= "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]"
+      Return Script
+    End Get
+  End Property
+#End Region
+
+
+  Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+    ' Parameter order and SQL types must match the CLR method signature, or CREATE PROCEDURE
+    ' fails. OUTPUT parameters map to by-reference arguments.
+    Return "   @Ritorno [int] OUTPUT," &
+     "   @StringaErrore [nvarchar](4000) OUTPUT," &
+     "   @SwTestaDirittiEsecuzione [bit]," &
+    "   @SIDOrganizzazione [uniqueidentifier]," &
+    "   @SIDTipoChiamata [uniqueidentifier]," &
+    "   @AnnoRiferimento [smallint]," &
+    "   @NumeroChiamata [int]," &
+    "   @TestoWorkinfo [nvarchar](max)," &
+     "   @SwPublic [bit]" &
+      " WITH EXECUTE AS OWNER" &
+      " AS" &
+    " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+
+  End Function
+
+  Public Overrides Function ScriptServicePack_3_5_0() As String
+    ' This is a plain CREATE, so the procedure must not already exist.
+    Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+  End Function
+
+End Class

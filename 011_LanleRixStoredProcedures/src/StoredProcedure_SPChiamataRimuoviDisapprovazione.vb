@@ -1,0 +1,56 @@
+Public Class StoredProcedure_SPChiamataRimuoviDisapprovazione
+  Inherits ElementoDatabaseGenerico
+
+#Region " Costruttore "
+
+  Public Sub New(VersioneSchema As Version)
+
+    MyBase.New(VersioneSchema)
+
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataRimuoviDisapprovazione"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
+  End Sub
+
+#End Region
+
+#Region " Grant di sicurezza "
+  Public Overrides ReadOnly Property ScriptGrant() As String
+    Get
+      Dim Script As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+      ' Execute is restricted to SupervisoriLanleRix, while view definition stays with
+      ' UtentiPublic.
+      Script &= "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+      Return Script
+    End Get
+  End Property
+#End Region
+
+  Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+    ' Uses the same two OUTPUT parameters and seven inputs as SPChiamataRimuoviApprovazione and
+    ' SPChiamataMiaApprova.
+    Return "   @Ritorno [int] OUTPUT," &
+     "   @StringaErrore [nvarchar](4000) OUTPUT," &
+     "   @SwTestaDirittiEsecuzione [bit]," &
+    "   @SIDOrganizzazione [uniqueidentifier]," &
+    "   @SIDTipoChiamata [uniqueidentifier]," &
+    "   @AnnoRiferimento [smallint]," &
+    "   @NumeroChiamata [int]," &
+    "   @TestoWorkInfo [nvarchar](MAX)," &
+     "   @SwPublic [bit]" &
+      " WITH EXECUTE AS OWNER" &
+      " AS" &
+    " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+
+  End Function
+
+  Public Overrides Function ScriptServicePack_3_5_0() As String
+    ' Example output: " CREATE PROCEDURE [dbo].[SPChiamataRimuoviDisapprovazione]   @Ritorno
+    ' [int] OUTPUT, ...", ending in EXTERNAL NAME
+    ' [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[SPChiamataRimuoviDisapprovazione].
+    Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+
+  End Function
+
+
+End Class

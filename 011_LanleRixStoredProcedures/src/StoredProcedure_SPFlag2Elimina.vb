@@ -1,0 +1,92 @@
+Imports LanleRix.StoredProcedures.BaseDati35
+Imports LanleRix.StoredProcedures.FunzioniComuni35
+''' <summary>
+''' Upgrade object for the CLR procedure SPFlag2Elimina. Each ScriptServicePack method returns the
+''' full CREATE text for the parameter list of one schema version.
+''' </summary>
+Public Class StoredProcedure_SPFlag2Elimina
+    Inherits ElementoDatabaseGenerico
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.new(VersioneSchema)
+        TipoOggetto_inherited = LanleRix.StoredProcedures.TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPFlag2Elimina"
+        VersioneDiCreazione_inherited = New Version(2, 5, 0)
+    End Sub
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim sTmp As String
+            ' The two GRANT statements are separated by vbCr alone. UtentiPublic may read the
+            ' definition, and only SupervisoriLanleRix may execute.
+            sTmp = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
+            sTmp = sTmp & "grant execute on [dbo].[" & NomeOggetto & "] to [" & SupervisoriLanleRix & "]"
+            Return sTmp
+        End Get
+    End Property
+    Public Overrides Function ScriptCreazioneParametri_2_5_9() As String
+        Dim sTmp As String
+        ' SQL Server binds these parameters by position to the CLR method named in EXTERNAL NAME,
+        ' so their order and types must match its signature. The pieces are joined without
+        ' separators, so each one starts with a space.
+        sTmp = "   @Ritorno [int] OUTPUT," & _
+               "   @SIDOrganizzazione [uniqueidentifier]," & _
+               "   @SIDFlag2 [uniqueidentifier]" & _
+               " WITH EXECUTE AS OWNER" & _
+               " AS" & _
+               " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return sTmp
+    End Function
+    Public Overrides Function ScriptServicePack_2_5_9() As String
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_2_5_9()
+    End Function
+    ''' <summary>
+    ''' Same list as 2.5.9.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_0_0() As String
+        Dim sTmp As String
+        sTmp = "   @Ritorno [int] OUTPUT," & _
+               "   @SIDOrganizzazione [uniqueidentifier]," & _
+               "   @SIDFlag2 [uniqueidentifier]" & _
+               " WITH EXECUTE AS OWNER" & _
+               " AS" & _
+               " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return sTmp
+    End Function
+    Public Overrides Function ScriptServicePack_3_0_0() As String
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_0_0()
+    End Function
+
+    Public Overrides Function ScriptCreazioneParametri_3_0_3() As String
+        Dim sTmp As String
+        ' From 3.0.3 @StringaErrore is the second parameter, which moves both identifiers one
+        ' place down.
+        sTmp = "   @Ritorno [int] OUTPUT," & _
+               "   @StringaErrore [nvarchar](4000) OUTPUT," & _
+               "   @SIDOrganizzazione [uniqueidentifier]," & _
+               "   @SIDFlag2 [uniqueidentifier]" & _
+               " WITH EXECUTE AS OWNER" & _
+               " AS" & _
+               " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return sTmp
+    End Function
+    Public Overrides Function ScriptServicePack_3_0_3() As String
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_0_3()
+    End Function
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim sTmp As String
+        ' From 3.5.0 @SwTestaDirittiEsecuzione is third, and the identifiers move to fourth and
+        ' fifth.
+        sTmp = "   @Ritorno [int] OUTPUT," & _
+               "   @StringaErrore [nvarchar](4000) OUTPUT," & _
+               "   @SwTestaDirittiEsecuzione bit," & _
+               "   @SIDOrganizzazione [uniqueidentifier]," & _
+               "   @SIDFlag2 [uniqueidentifier]" & _
+               " WITH EXECUTE AS OWNER" & _
+               " AS" & _
+               " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return sTmp
+    End Function
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+    End Function
+End Class

@@ -1,0 +1,52 @@
+Imports System.Text
+
+''' <summary>
+''' Builds the scripts for the CLR procedure that removes a whole network interface from a hardware
+''' item. It is created in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPHardwareInterfacciaElimina
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+
+        Me.TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        Me.NomeOggetto_inherited = "SPHardwareInterfacciaElimina"
+
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim sc As New StringBuilder
+
+            sc.Append("grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr)
+            ' Execute rights go to supervisors only; operators cannot run this procedure.
+            sc.Append("grant execute on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]")
+
+            Return sc.ToString
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim sc As New StringBuilder
+
+        ' The interface is identified only by @SIDInterfaccia under the given organization and
+        ' hardware. The order must match the CLR method.
+        sc.Append("   @Ritorno [int] OUTPUT," &
+                  "   @StringaErrore [nvarchar](4000) OUTPUT," &
+                  "   @SwTestaDirittiEsecuzione [bit]," &
+                  "   @SIDOrganizzazione [uniqueidentifier]," &
+                  "   @SIDHardware [uniqueidentifier]," &
+                  "   @SIDInterfaccia [uniqueidentifier]" &
+                  " WITH EXECUTE AS OWNER" &
+                  " AS" &
+                  " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & Me.NomeOggetto & "]")
+
+        Return sc.ToString
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        Return " CREATE PROCEDURE [dbo].[" & Me.NomeOggetto & "]" & Me.ScriptCreazioneParametri_3_5_0()
+    End Function
+End Class

@@ -1,0 +1,55 @@
+Imports System.Text
+
+''' <summary>
+''' Builds the scripts for the CLR procedure that removes one IP address from a network interface of
+''' a hardware item. It is created in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPHardwareInterfacciaIndirizzoIPElimina
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+
+        Me.TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        Me.NomeOggetto_inherited = "SPHardwareInterfacciaIndirizzoIPElimina"
+
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim sc As New StringBuilder
+
+            sc.Append("grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr)
+            ' Unlike the component and disk procedures, execute rights go to supervisors only.
+            ' Operators get no execute grant here.
+            sc.Append("grant execute on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]")
+
+            Return sc.ToString
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim sc As New StringBuilder
+
+        ' The address is identified by @SIDInterfaccia together with @IndirizzoIP. The signature
+        ' is the same as the manual-add procedure, so both must change together.
+        sc.Append("   @Ritorno [int] OUTPUT," &
+                  "   @StringaErrore [nvarchar](4000) OUTPUT," &
+                  "   @SwTestaDirittiEsecuzione [bit]," &
+                  "   @SIDOrganizzazione [uniqueidentifier]," &
+                  "   @SIDHardware [uniqueidentifier]," &
+                  "   @SIDInterfaccia [uniqueidentifier]," &
+                  "   @IndirizzoIP [nvarchar](4000)" &
+                  " WITH EXECUTE AS OWNER" &
+                  " AS" &
+                  " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & Me.NomeOggetto & "]")
+
+        Return sc.ToString
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        ' The leading space separates the procedure name from the parameter text.
+        Return " CREATE PROCEDURE [dbo].[" & Me.NomeOggetto & "]" & Me.ScriptCreazioneParametri_3_5_0()
+    End Function
+End Class

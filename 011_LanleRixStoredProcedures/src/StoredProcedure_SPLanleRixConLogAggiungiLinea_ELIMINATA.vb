@@ -1,0 +1,69 @@
+''' <summary>
+''' Describes the CLR-backed log procedure SPLanleRixConLogAggiungiLinea, created at 2.5.0 and retired
+''' at 3.5.0. It overrides only the 2.5.9 and 3.0.0 scripts.
+''' </summary>
+Public Class StoredProcedure_SPLanleRixConLogAggiungiLinea_ELIMINATA
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        MyBase.TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        MyBase.NomeOggetto_inherited = "SPLanleRixConLogAggiungiLinea"
+        MyBase.VersioneDiCreazione_inherited = New Version(2, 5, 0)
+        MyBase.VersioneDiEliminazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            Dim ComandoGrant As String
+            ComandoGrant = "grant view definition on [dbo].[" & MyBase.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            ' Execute goes to ConnettoriLanleRix rather than SupervisoriLanleRix, as with the other
+            ' connector procedures.
+            ComandoGrant &= "grant execute on [dbo].[" & MyBase.NomeOggetto & "] to [" & FunzioniComuni35.ConnettoriLanleRix & "]"
+
+            Return ComandoGrant
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_2_5_9() As String
+        ' @StringaErrore is already second at 2.5.9. @Indent, @CodiceRiga and @TipoOggetto are
+        ' tinyint, so each accepts only 0 to 255 or NULL. The order must match the CLR method
+        ' signature.
+        Return "   @Ritorno [int] OUTPUT," & _
+            "   @StringaErrore [nvarchar](4000) OUTPUT," & _
+            "   @NomeServerConnettore [nvarchar](4000)," & _
+            "   @NomeServizioNT [nvarchar](4000)," & _
+            "   @Indent [tinyint]," & _
+            "   @CodiceRiga [tinyint]," & _
+            "   @RigaLog [nvarchar](4000)," & _
+            "   @TipoOggetto [tinyint]," & _
+            "   @NomeOggetto [nvarchar](4000)" & _
+            " WITH EXECUTE AS OWNER" & _
+            " AS" & _
+            " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & MyBase.NomeOggetto & "]"
+
+    End Function
+    Public Overrides Function ScriptServicePack_2_5_9() As String
+        Return " CREATE PROCEDURE [dbo].[" & MyBase.NomeOggetto & "]" & ScriptCreazioneParametri_2_5_9()
+    End Function
+    Public Overrides Function ScriptCreazioneParametri_3_0_0() As String
+        ' Same names, order and types as the 2.5.9 list.
+        Return "   @Ritorno [int] OUTPUT," & _
+            "   @StringaErrore [nvarchar](4000) OUTPUT," & _
+            "   @NomeServerConnettore [nvarchar](4000)," & _
+            "   @NomeServizioNT [nvarchar](4000)," & _
+            "   @Indent [tinyint]," & _
+            "   @CodiceRiga [tinyint]," & _
+            "   @RigaLog [nvarchar](4000)," & _
+            "   @TipoOggetto [tinyint]," & _
+            "   @NomeOggetto [nvarchar](4000)" & _
+            " WITH EXECUTE AS OWNER" & _
+            " AS" & _
+            " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & MyBase.NomeOggetto & "]"
+
+    End Function
+    Public Overrides Function ScriptServicePack_3_0_0() As String
+        Return " CREATE PROCEDURE [dbo].[" & MyBase.NomeOggetto & "]" & ScriptCreazioneParametri_3_0_0()
+    End Function
+
+End Class

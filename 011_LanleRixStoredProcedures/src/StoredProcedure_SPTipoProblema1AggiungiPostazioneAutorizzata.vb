@@ -1,0 +1,49 @@
+''' <summary>
+''' Scripts for a CLR-backed stored procedure introduced in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPTipoProblema1AggiungiPostazioneAutorizzata
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.StoredProcedure
+        NomeOggetto_inherited = "SPTipoProblema1AggiungiPostazioneAutorizzata"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            ' Definition visible to public users; execution limited to supervisors.
+            Dim Letture As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            Dim Esecuzioni As String = "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+
+            Return Letture & Esecuzioni
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Six parameters; changing their order or types requires the same change in the CLR method.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim ScriptCreazione As String = ""
+        ScriptCreazione &= "   @Ritorno [int] OUTPUT,"
+        ScriptCreazione &= "   @StringaErrore [nvarchar](4000) OUTPUT,"
+        ScriptCreazione &= "   @SwTestaDirittiEsecuzione [bit],"
+        ScriptCreazione &= "   @SIDOrganizzazione [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema1 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDPostazione [uniqueidentifier]"
+        ScriptCreazione &= " WITH EXECUTE AS OWNER"
+        ScriptCreazione &= " AS"
+        ' The CLR method is resolved by the procedure's name, so renaming one means renaming both.
+        ScriptCreazione &= " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return ScriptCreazione
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+
+        Dim ScriptCreazione As String
+        ScriptCreazione = " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]"
+        ScriptCreazione &= ScriptCreazioneParametri_3_5_0()
+        Return ScriptCreazione
+    End Function
+End Class

@@ -1,0 +1,44 @@
+Public Class StoredProcedure_SPTipoProblema1AggiungiTipoSoluzioneAutorizzatoChiusura
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        Me.TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        Me.NomeOggetto_inherited = "SPTipoProblema1AggiungiTipoSoluzioneAutorizzatoChiusura"
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim StringaGrant As String
+            StringaGrant = ""
+            StringaGrant = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
+            ' Execute goes to SupervisoriLanleRix only, whereas the level-1 remove procedure
+            ' also grants execute to operators and call center.
+            StringaGrant = StringaGrant & "grant execute on [dbo].[" & NomeOggetto & "] to [" & SupervisoriLanleRix & "]"
+            Return StringaGrant
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        ' Binding to the CLR method is by position, so the order of these eight parameters
+        ' must match it.
+        Return "   @Ritorno [int] OUTPUT," & _
+                "   @StringaErrore [nvarchar](4000) OUTPUT," & _
+                 "   @SwTestaDirittiEsecuzione [bit]," & _
+                "   @SIDOrganizzazione [uniqueidentifier]," & _
+                "   @SIDTipoProblema1 [uniqueidentifier]," & _
+                "   @SIDTipoSoluzione1 [uniqueidentifier]," & _
+                "   @SIDTipoSoluzione2 [uniqueidentifier]," & _
+                "   @SIDTipoSoluzione3 [uniqueidentifier]" & _
+                " WITH EXECUTE AS OWNER" & _
+                " AS" & _
+                " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+
+    End Function
+
+End Class

@@ -1,0 +1,50 @@
+''' <summary>
+''' Generates the scripts for a CLR-backed stored procedure that first appears in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPTipoProblema1RimuoviOggettoHardwareAutorizzato
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.StoredProcedure
+        NomeOggetto_inherited = "SPTipoProblema1RimuoviOggettoHardwareAutorizzato"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            ' Public users may only read the definition; execute is granted to supervisors alone.
+            Dim Letture As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            Dim Esecuzioni As String = "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+
+            Return Letture & Esecuzioni
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' These six parameters must match the CLR method in number, order and type, so change both
+    ''' together.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim ScriptCreazione As String = ""
+        ScriptCreazione &= "   @Ritorno [int] OUTPUT,"
+        ScriptCreazione &= "   @StringaErrore [nvarchar](4000) OUTPUT,"
+        ScriptCreazione &= "   @SwTestaDirittiEsecuzione [bit],"
+        ScriptCreazione &= "   @SIDOrganizzazione [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema1 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDHardware [uniqueidentifier]"
+        ScriptCreazione &= " WITH EXECUTE AS OWNER"
+        ScriptCreazione &= " AS"
+        ' The procedure name doubles as the CLR method name.
+        ScriptCreazione &= " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return ScriptCreazione
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+
+        Dim ScriptCreazione As String
+        ScriptCreazione = " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]"
+        ScriptCreazione &= ScriptCreazioneParametri_3_5_0()
+        Return ScriptCreazione
+    End Function
+End Class

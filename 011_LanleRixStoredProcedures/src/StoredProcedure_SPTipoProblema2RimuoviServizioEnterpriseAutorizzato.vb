@@ -1,0 +1,52 @@
+''' <summary>
+''' Scripts for a CLR stored procedure created in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPTipoProblema2RimuoviServizioEnterpriseAutorizzato
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.StoredProcedure
+        NomeOggetto_inherited = "SPTipoProblema2RimuoviServizioEnterpriseAutorizzato"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            ' Two grants separated by a carriage return: view for public users, execute for
+            ' supervisors only.
+            Dim Letture As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            Dim Esecuzioni As String = "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+
+            Return Letture & Esecuzioni
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Seven parameters with level 1 and 2 SIDs before the enterprise service; they must line up
+    ''' with the CLR method's signature.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim ScriptCreazione As String = ""
+        ScriptCreazione &= "   @Ritorno [int] OUTPUT,"
+        ScriptCreazione &= "   @StringaErrore [nvarchar](4000) OUTPUT,"
+        ScriptCreazione &= "   @SwTestaDirittiEsecuzione [bit],"
+        ScriptCreazione &= "   @SIDOrganizzazione [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema1 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema2 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDServizioEnterprise [uniqueidentifier]"
+        ScriptCreazione &= " WITH EXECUTE AS OWNER"
+        ScriptCreazione &= " AS"
+        ' The method name equals the procedure name.
+        ScriptCreazione &= " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return ScriptCreazione
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+
+        Dim ScriptCreazione As String
+        ScriptCreazione = " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]"
+        ScriptCreazione &= ScriptCreazioneParametri_3_5_0()
+        Return ScriptCreazione
+    End Function
+End Class

@@ -1,0 +1,53 @@
+''' <summary>
+''' Scripts for a CLR stored procedure introduced in schema 3.5.0.
+''' </summary>
+Public Class StoredProcedure_SPTipoProblema3RimuoviPostazioneAutorizzata
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.StoredProcedure
+        NomeOggetto_inherited = "SPTipoProblema3RimuoviPostazioneAutorizzata"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            ' Public users may view the definition; only supervisors may execute.
+            Dim Letture As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            Dim Esecuzioni As String = "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+
+            Return Letture & Esecuzioni
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' All three problem-type SIDs precede the workstation SID, eight parameters in all, in the
+    ''' order and types the CLR method expects.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim ScriptCreazione As String = ""
+        ScriptCreazione &= "   @Ritorno [int] OUTPUT,"
+        ScriptCreazione &= "   @StringaErrore [nvarchar](4000) OUTPUT,"
+        ScriptCreazione &= "   @SwTestaDirittiEsecuzione [bit],"
+        ScriptCreazione &= "   @SIDOrganizzazione [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema1 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema2 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDTipoProblema3 [uniqueidentifier],"
+        ScriptCreazione &= "   @SIDPostazione [uniqueidentifier]"
+        ' Runs in the owner's security context, not the caller's.
+        ScriptCreazione &= " WITH EXECUTE AS OWNER"
+        ScriptCreazione &= " AS"
+        ' NomeOggetto doubles as the CLR method name.
+        ScriptCreazione &= " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+        Return ScriptCreazione
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+
+        Dim ScriptCreazione As String
+        ScriptCreazione = " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]"
+        ScriptCreazione &= ScriptCreazioneParametri_3_5_0()
+        Return ScriptCreazione
+    End Function
+End Class

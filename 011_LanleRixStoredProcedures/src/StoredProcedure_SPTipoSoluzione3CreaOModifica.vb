@@ -1,0 +1,57 @@
+''' <summary>
+''' Describes SPTipoSoluzione3CreaOModifica, created at 3.5.0 and scripted only for that
+''' version.
+''' </summary>
+Public Class StoredProcedure_SPTipoSoluzione3CreaOModifica
+    Inherits ElementoDatabaseGenerico
+
+    Public Sub New(VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+
+        NomeOggetto_inherited = "SPTipoSoluzione3CreaOModifica"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    ''' <summary>
+    ''' View definition goes to UtentiPublic. EXECUTE is limited to SupervisoriLanleRix.
+    ''' </summary>
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            Dim OutputGRANT As String = ""
+
+            OutputGRANT &= "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            OutputGRANT &= "grant execute on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
+
+            Return OutputGRANT
+
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+
+        Return "" &
+           "   @Ritorno [int] OUTPUT," &
+           "   @StringaErrore [nvarchar](4000) OUTPUT," &
+           "   @SwTestaDirittiEsecuzione [bit]," &
+           "   @SIDOrganizzazione [uniqueidentifier]," &
+           "   @SIDTipoSoluzione1 [uniqueidentifier]," &
+           "   @SIDTipoSoluzione2 [uniqueidentifier]," &
+           "   @SIDTipoSoluzione3 [uniqueidentifier]," &
+           "   @DescrizioneTipoSoluzione3 [nvarchar](100)," &
+           "   @SwDisabled [bit]," &
+           "   @NoteTipoSoluzione3 [nvarchar](max)" &
+           " WITH EXECUTE AS OWNER" &
+           " AS" &
+           " EXTERNAL NAME [LanleRixDatabase].[LanleRix.Database.StoredProcedures].[" & NomeOggetto & "]"
+
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+
+        Return " CREATE PROCEDURE [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+
+    End Function
+
+
+End Class

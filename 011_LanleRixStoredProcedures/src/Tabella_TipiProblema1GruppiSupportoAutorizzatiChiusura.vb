@@ -1,0 +1,94 @@
+''' <summary>
+''' Created by the 3.5.0 upgrade. It is keyed on organization, first-level problem type, both
+''' support-group types and support group.
+''' </summary>
+Public Class Tabella_TipiProblema1GruppiSupportoAutorizzatiChiusura
+    Inherits ElementoDatabaseGenerico
+    Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.TABELLA
+        NomeOggetto_inherited = "TipiProblema1GruppiSupportoAutorizzatiChiusura"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim Tmp_Script As String
+            ' ControlChars.Cr alone separates the two grants, and SQL Server reads it as
+            ' whitespace.
+            Tmp_Script = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & ControlChars.Cr
+            ' Only SELECT is granted, so these roles get no write rights from this script.
+            Tmp_Script = Tmp_Script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "], [" & FunzioniComuni35.OperatoriLanleRix & "], [" & FunzioniComuni35.CallCenterLanleRix & "], [" & FunzioniComuni35.ConnettoriLanleRix & "]"
+            Return Tmp_Script
+        End Get
+    End Property
+
+    Public Overloads Overrides Function ScriptCreazioneColonne_3_5_0() As String
+        Dim Tmp_Script As String = ""
+
+        Tmp_Script = ""
+        ' This text follows "CREATE TABLE dbo.<name>" directly, so it starts with its own space
+        ' and parenthesis.
+        Tmp_Script = Tmp_Script & " ("
+        Tmp_Script = Tmp_Script & " [SIDOrganizzazione] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoProblema1] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoGruppoSupporto1] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoGruppoSupporto2] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDGruppoSupporto] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDOperatoreModifica] [varbinary](85) NOT NULL,"
+        Tmp_Script = Tmp_Script & " [DataModifica] [datetime] NOT NULL"
+        Tmp_Script = Tmp_Script & "	) ON [PRIMARY]"
+
+        Return Tmp_Script
+    End Function
+
+    Public Overloads Overrides Function ScriptAggiuntaConstraint_3_5_0() As String
+        Dim Tmp_Script As String = ""
+
+        Tmp_Script = ""
+        ' The leading space keeps ALTER apart from the ON [PRIMARY] that ends the column list.
+        Tmp_Script = Tmp_Script & " ALTER TABLE dbo." & NomeOggetto & " ADD CONSTRAINT"
+        ' "PK_" plus the name is 49 characters. The 80-byte key is five 16-byte uniqueidentifiers,
+        ' within the 900-byte clustered key limit.
+        Tmp_Script = Tmp_Script & "  PK_" & NomeOggetto & " PRIMARY KEY CLUSTERED"
+        Tmp_Script = Tmp_Script & "  ("
+        Tmp_Script = Tmp_Script & "  [SIDOrganizzazione] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoProblema1] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoGruppoSupporto1] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoGruppoSupporto2] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDGruppoSupporto] ASC"
+        Tmp_Script = Tmp_Script & "  ) WITH( STATISTICS_NORECOMPUTE = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]"
+
+        Return Tmp_Script
+    End Function
+
+    Public Overloads Overrides Function ScriptServicePack_3_5_0() As String
+        ScriptServicePack_3_5_0 = MyBase.ScriptServicePack_3_5_0
+        Dim VersioneModifica As New Version(3, 5, 0)
+        Dim Tmp_ScriptCreazioneColonne As String
+        Dim Tmp_ScriptAggiuntaColonne As String
+        Dim Tmp_ScriptAggiuntaConstraint As String
+
+        Tmp_ScriptCreazioneColonne = ScriptCreazioneColonne_3_5_0()
+        Tmp_ScriptAggiuntaConstraint = ScriptAggiuntaConstraint_3_5_0()
+
+        Tmp_ScriptAggiuntaColonne = ""
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "  BEGIN TRANSACTION"
+        ' Comparing upper() of both sides finds the table whatever its case or collation. An
+        ' object of any type or schema with this name blocks creation.
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto_inherited.ToUpper & "')"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     BEGIN"
+        ' VersioneModifica.ToString yields "3.5.0" for the printed message.
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       PRINT 'Versione " & VersioneModifica.ToString & " - Creazione oggetto " & NomeOggetto & "'"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       CREATE TABLE dbo." & NomeOggetto & Tmp_ScriptCreazioneColonne & Tmp_ScriptAggiuntaConstraint
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     END"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "   ELSE"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     BEGIN"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       PRINT 'Versione " & VersioneModifica.ToString & " - Aggiornamento oggetto " & NomeOggetto & " - Nessuna modifica rispetto alla versione precedente'"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     END"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & " COMMIT"
+
+        Return Tmp_ScriptAggiuntaColonne
+    End Function
+
+End Class

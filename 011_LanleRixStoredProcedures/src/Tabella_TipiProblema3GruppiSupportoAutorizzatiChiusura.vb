@@ -1,0 +1,98 @@
+''' <summary>
+''' Created by the 3.5.0 upgrade. Rows are keyed on organization, the three problem-type levels,
+''' both support-group types and the support group.
+''' </summary>
+Public Class Tabella_TipiProblema3GruppiSupportoAutorizzatiChiusura
+    Inherits ElementoDatabaseGenerico
+    Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = TipoOggetto.TABELLA
+        NomeOggetto_inherited = "TipiProblema3GruppiSupportoAutorizzatiChiusura"
+        ' Keep this in step with the _3_5_0 overrides and VersioneModifica below.
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            Dim Tmp_Script As String
+            ' ControlChars.Cr alone splits the two grants, and SQL Server counts it as whitespace.
+            Tmp_Script = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & ControlChars.Cr
+            ' Only SELECT is granted, so no write permission comes from this script.
+            Tmp_Script = Tmp_Script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "], [" & FunzioniComuni35.OperatoriLanleRix & "], [" & FunzioniComuni35.CallCenterLanleRix & "], [" & FunzioniComuni35.ConnettoriLanleRix & "]"
+            Return Tmp_Script
+        End Get
+    End Property
+
+    Public Overloads Overrides Function ScriptCreazioneColonne_3_5_0() As String
+        Dim Tmp_Script As String = ""
+
+        Tmp_Script = ""
+        ' This text is appended directly after "CREATE TABLE dbo.<name>", so it opens with its own
+        ' space.
+        Tmp_Script = Tmp_Script & " ("
+        Tmp_Script = Tmp_Script & " [SIDOrganizzazione] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoProblema1] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoProblema2] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoProblema3] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoGruppoSupporto1] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDTipoGruppoSupporto2] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDGruppoSupporto] [uniqueidentifier] NOT NULL,"
+        Tmp_Script = Tmp_Script & " [SIDOperatoreModifica] [varbinary](85) NOT NULL,"
+        Tmp_Script = Tmp_Script & " [DataModifica] [datetime] NOT NULL"
+        Tmp_Script = Tmp_Script & "	) ON [PRIMARY]"
+
+        Return Tmp_Script
+    End Function
+
+    Public Overloads Overrides Function ScriptAggiuntaConstraint_3_5_0() As String
+        Dim Tmp_Script As String = ""
+
+        Tmp_Script = ""
+        Tmp_Script = Tmp_Script & " ALTER TABLE dbo." & NomeOggetto & " ADD CONSTRAINT"
+        ' "PK_" plus the name is 49 characters. The seven key columns total 112 bytes, within the
+        ' 900-byte clustered key limit.
+        Tmp_Script = Tmp_Script & "  PK_" & NomeOggetto & " PRIMARY KEY CLUSTERED"
+        Tmp_Script = Tmp_Script & "  ("
+        Tmp_Script = Tmp_Script & "  [SIDOrganizzazione] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoProblema1] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoProblema2] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoProblema3] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoGruppoSupporto1] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDTipoGruppoSupporto2] ASC,"
+        Tmp_Script = Tmp_Script & "  [SIDGruppoSupporto] ASC"
+        ' With IGNORE_DUP_KEY OFF, a duplicate key fails the insert.
+        Tmp_Script = Tmp_Script & "  ) WITH( STATISTICS_NORECOMPUTE = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]"
+
+        Return Tmp_Script
+    End Function
+
+    Public Overloads Overrides Function ScriptServicePack_3_5_0() As String
+        ScriptServicePack_3_5_0 = MyBase.ScriptServicePack_3_5_0
+        Dim VersioneModifica As New Version(3, 5, 0)
+        Dim Tmp_ScriptCreazioneColonne As String
+        Dim Tmp_ScriptAggiuntaColonne As String
+        Dim Tmp_ScriptAggiuntaConstraint As String
+
+        Tmp_ScriptCreazioneColonne = ScriptCreazioneColonne_3_5_0()
+        Tmp_ScriptAggiuntaConstraint = ScriptAggiuntaConstraint_3_5_0()
+
+        Tmp_ScriptAggiuntaColonne = ""
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "  BEGIN TRANSACTION"
+        ' The upper() comparison finds the table whatever its case. Any same-named object, of any
+        ' type or schema, skips creation.
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto_inherited.ToUpper & "')"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     BEGIN"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       PRINT 'Versione " & VersioneModifica.ToString & " - Creazione oggetto " & NomeOggetto & "'"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       CREATE TABLE dbo." & NomeOggetto & Tmp_ScriptCreazioneColonne & Tmp_ScriptAggiuntaConstraint
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     END"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "   ELSE"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     BEGIN"
+        ' An existing table is never altered here, so reruns only print this message.
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "       PRINT 'Versione " & VersioneModifica.ToString & " - Aggiornamento oggetto " & NomeOggetto & " - Nessuna modifica rispetto alla versione precedente'"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & "     END"
+        Tmp_ScriptAggiuntaColonne = Tmp_ScriptAggiuntaColonne & " COMMIT"
+
+        Return Tmp_ScriptAggiuntaColonne
+    End Function
+
+End Class

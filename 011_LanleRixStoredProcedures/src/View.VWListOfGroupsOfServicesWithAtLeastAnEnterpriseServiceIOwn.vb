@@ -1,0 +1,63 @@
+''' <summary>
+''' View over SEGruppiDiServizi filtered through
+''' dbo.FNIsAGroupOfServicesWithAtLeastAnEnterpriseServiceIOwn, created in schema version 3.5.0.
+''' </summary>
+Public Class View_VWListOfGroupsOfServicesWithAtLeastAnEnterpriseServiceIOwn
+    Inherits [LanleRix].StoredProcedures.ElementoDatabaseGenerico
+
+#Region "Costruttore"
+
+    Public Sub New(ByVal VersioneSchema As System.Version)
+        MyBase.New(VersioneSchema)
+        Me.TipoOggetto_inherited = LanleRix.StoredProcedures.TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfGroupsOfServicesWithAtLeastAnEnterpriseServiceIOwn"
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+#End Region
+
+#Region "Proprietà"
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            Dim Stringa As String = ""
+            ' Both rights go to UtentiPublic, and the statements are joined by a lone carriage
+            ' return.
+            Stringa = "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            Stringa &= "grant select on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]"
+            Return Stringa
+        End Get
+    End Property
+
+#End Region
+
+#Region "Script 3.5.0"
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Dim Stringa As String
+        ' The columns match VWListOfAllGroupsOfServices. The function gets the organization and
+        ' group keys; only a return of exactly 1 keeps the row, so NULL excludes it.
+        Stringa = " AS" & _
+                  " select SIDOrganizzazione, " & _
+                  "   SIDGruppoDiServizi," & _
+                  "   DescrizioneGruppoDiServizi," & _
+                  "   SIDOperatoreModifica," & _
+                  "   DataModifica," & _
+                  "   SIDOperatoreCreazione," & _
+                  "   DataCreazione" & _
+                  " from SEGruppiDiServizi" & _
+                  " where dbo.FNIsAGroupOfServicesWithAtLeastAnEnterpriseServiceIOwn(SIDOrganizzazione, SIDGruppoDiServizi) = 1"
+
+        Return Stringa
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        Dim Stringa As String
+        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa &= Me.ScriptCreazioneParametri_3_5_0
+        Return Stringa
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,82 @@
+Public Class View_VWListOfAllTicketsPublicWorkLog : Inherits ElementoDatabaseGenerico
+
+#Region " Costruttori "
+
+  Public Sub New(ByVal VersioneSchema As System.Version)
+    MyBase.New(VersioneSchema)
+
+    Me.TipoOggetto_inherited = TipoOggetto.VIEW
+    Me.NomeOggetto_inherited = "VWListOfAllTicketsPublicWorkLog"
+    Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+
+  End Sub
+
+#End Region
+
+#Region " Restituzione query di creazione degli oggetti "
+
+  Public Overrides ReadOnly Property ScriptGrant As String
+    Get
+      Dim SP As String = ""
+
+      ' vbCr separates the two statements in the returned text.
+      SP &= "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
+
+      ' Select is limited to the three listed principals, while view definition alone goes to
+      ' UtentiPublic. From these grants alone, UtentiPublic can see the definition but cannot
+      ' select rows.
+      SP &= "grant select on [dbo].[" & Me.NomeOggetto & "] to [" & SupervisoriLanleRix & "], [" & TeamLeadersLanleRix & "], [" & CallCenterLanleRix & "]"
+
+      Return SP
+    End Get
+  End Property
+
+  ''' <summary>
+  ''' I parameters che precedono la query di creazione dell'oggetto con le relative congiunzioni "AS" erano in origine presenti in N stringhe, aventi come suffisso l'apice "'" e prefisso la congiunzione d'addizione " + "
+  ''' </summary>
+  Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+    Dim SP As String = ""
+
+    ' The leading space is needed because this text is appended right after "]" in CREATE VIEW.
+    SP &= " AS"
+
+    SP &= " select StoricoChiamate.SIDOrganizzazione,"
+    SP &= "   StoricoChiamate.SIDTipoChiamata,"
+    SP &= " 	StoricoChiamate.AnnoRiferimento,"
+    SP &= " 	StoricoChiamate.NumeroChiamata,"
+
+    SP &= "   StoricoChiamateWorkLog.DataCreazione,"
+    SP &= "   StoricoChiamateWorkLog.SIDUnico,"
+    SP &= "   StoricoChiamateWorkLog.TestoWorkinfo,"
+    SP &= " 	StoricoChiamateWorkLog.SwPublic,"
+    SP &= " 	StoricoChiamateWorkLog.SIDOperatoreCreazione,"
+    ' This is evaluated per row for the entry's author.
+    SP &= "   dbo.FNUserImage(StoricoChiamateWorkLog.SIDOrganizzazione, StoricoChiamateWorkLog.SIDOperatoreCreazione) as CreatorUserImage"
+
+    SP &= " from StoricoChiamate"
+
+    SP &= " inner join StoricoChiamateWorkLog"
+    ' This is the four-column ticket key, and tickets with no entries are absent.
+    SP &= "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateWorkLog.SIDOrganizzazione"
+    SP &= "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata"
+    SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
+    SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
+
+    ' There is no per-user condition, so every public entry of every ticket is returned.
+    SP &= " where StoricoChiamateWorklog.SwPublic = 1"
+
+    Return SP
+  End Function
+
+  ''' <summary>
+  ''' Viene creata una query di creazione completa che accorpa la creazione dei parametri e la definizione della sp
+  ''' </summary>
+  Public Overrides Function ScriptServicePack_3_5_0() As String
+    ' questo metodo può essere omesso se la versione ServicePack si riduce solamente alla ricreazione dell'oggetto
+    ' IN QUESTO CASO verrà utilizzato il metodo equivalente della classe "ElementoDatabaseGenerico"
+    Return " CREATE VIEW [dbo].[" + Me.NomeOggetto + "]" + Me.ScriptCreazioneParametri_3_5_0()
+  End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,58 @@
+''' <summary>
+''' Builds the script for a view of every work-log entry of every ticket, with no per-user
+''' filter.
+''' </summary>
+Public Class View_VWListOfAllTicketsWorkLog
+    Inherits ElementoDatabaseGenerico
+
+    ''' <summary>
+    ''' Costruttore dell'oggetto che permette la generazione degli script di creazione/aggiornamento in base alla versione dello schema
+    ''' </summary>
+    ''' <param name="VersioneSchema">Versione dello schema</param>
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = StoredProcedures.TipoOggetto.VIEW
+
+        Me.NomeOggetto_inherited = "VWListOfAllTicketsWorkLog"
+
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            ' Access is limited only by this grant: select goes to supervisors, team leaders
+            ' and call center, not to operators.
+            Dim script As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            script = script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "], [" & FunzioniComuni35.TeamLeadersLanleRix & "], [" & FunzioniComuni35.CallCenterLanleRix & "]"
+
+            Return script
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        ' There is no where clause, so rows are not tied to the caller. Tickets without
+        ' work-log entries still drop out through the inner join.
+        Return " AS" &
+            " select StoricoChiamate.SIDOrganizzazione," &
+            "   StoricoChiamate.SIDTipoChiamata," &
+            " " & vbTab & "StoricoChiamate.AnnoRiferimento," &
+            " " & vbTab & "StoricoChiamate.NumeroChiamata," &
+            "   StoricoChiamateWorkLog.DataCreazione," &
+            "   StoricoChiamateWorkLog.SIDUnico," &
+            "   StoricoChiamateWorkLog.TestoWorkinfo," &
+            " " & vbTab & "StoricoChiamateWorkLog.SwPublic," &
+            " " & vbTab & "StoricoChiamateWorkLog.SIDOperatoreCreazione," &
+            "   dbo.FNUserImage(StoricoChiamateWorkLog.SIDOrganizzazione, StoricoChiamateWorkLog.SIDOperatoreCreazione) as CreatorUserImage" &
+            " from StoricoChiamate" &
+            " inner join StoricoChiamateWorkLog" &
+            "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateWorkLog.SIDOrganizzazione" &
+            "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
+            "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
+            "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        ' CREATE VIEW must be the only statement in its batch and fails if the view exists.
+        Return " CREATE VIEW [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+    End Function
+End Class

@@ -1,0 +1,82 @@
+Public Class View_VWListOfTicketsOnEnterpriseServicesImConnectedWithPublicWorkLog : Inherits ElementoDatabaseGenerico
+
+#Region " Costruttori "
+
+  Public Sub New(ByVal VersioneSchema As System.Version)
+    MyBase.New(VersioneSchema)
+
+    Me.TipoOggetto_inherited = TipoOggetto.VIEW
+    Me.NomeOggetto_inherited = "VWListOfTicketsOnEnterpriseServicesImConnectedWithPublicWorkLog"
+    Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+
+  End Sub
+
+#End Region
+
+#Region " Restituzione query di creazione degli oggetti "
+
+  Public Overrides ReadOnly Property ScriptGrant As String
+    Get
+      Dim SP As String = ""
+
+      ' Viewing the definition and selecting are granted to the same principal.
+      SP &= "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
+
+      SP &= "grant select on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]"
+
+      Return SP
+    End Get
+  End Property
+
+  ''' <summary>
+  ''' I parameters che precedono la query di creazione dell'oggetto con le relative congiunzioni "AS" erano in origine presenti in N stringhe, aventi come suffisso l'apice "'" e prefisso la congiunzione d'addizione " + "
+  ''' </summary>
+  Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+    Dim SP As String = ""
+
+    SP &= " AS"
+
+    SP &= " select StoricoChiamate.SIDOrganizzazione,"
+    SP &= "   StoricoChiamate.SIDTipoChiamata,"
+    SP &= " 	StoricoChiamate.AnnoRiferimento,"
+    SP &= " 	StoricoChiamate.NumeroChiamata,"
+
+    SP &= "   StoricoChiamateWorkLog.DataCreazione,"
+    SP &= "   StoricoChiamateWorkLog.SIDUnico,"
+    SP &= "   StoricoChiamateWorkLog.TestoWorkinfo,"
+    SP &= " 	StoricoChiamateWorkLog.SwPublic,"
+    SP &= " 	StoricoChiamateWorkLog.SIDOperatoreCreazione,"
+    ' This is evaluated for each row, using the organization and SID of the entry's author.
+    SP &= "   dbo.FNUserImage(StoricoChiamateWorkLog.SIDOrganizzazione, StoricoChiamateWorkLog.SIDOperatoreCreazione) as CreatorUserImage"
+
+    SP &= " from StoricoChiamate"
+
+    SP &= " inner join StoricoChiamateWorkLog"
+    ' The join needs all four key columns. Matching on fewer would attach entries of another
+    ' ticket with the same number in a different year or type.
+    SP &= "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateWorkLog.SIDOrganizzazione"
+    SP &= "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata"
+    SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
+    SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
+
+    ' original_login() ignores context switches, so the row set follows the connecting login even
+    ' under EXECUTE AS. A null assignee yields no match.
+    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Private entries are excluded, and so are any whose SwPublic is null.
+    SP &= "   and StoricoChiamateWorklog.SwPublic = 1"
+
+    Return SP
+  End Function
+
+  ''' <summary>
+  ''' Viene creata una query di creazione completa che accorpa la creazione dei parametri e la definizione della sp
+  ''' </summary>
+  Public Overrides Function ScriptServicePack_3_5_0() As String
+    ' questo metodo può essere omesso se la versione ServicePack si riduce solamente alla ricreazione dell'oggetto
+    ' IN QUESTO CASO verrà utilizzato il metodo equivalente della classe "ElementoDatabaseGenerico"
+    Return " CREATE VIEW [dbo].[" + Me.NomeOggetto + "]" + Me.ScriptCreazioneParametri_3_5_0()
+  End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,81 @@
+Public Class View_VWListOfTicketsOnHardwareObjectsIAssistWorkLog : Inherits ElementoDatabaseGenerico
+
+#Region " Costruttori "
+
+  Public Sub New(ByVal VersioneSchema As System.Version)
+    MyBase.New(VersioneSchema)
+
+    Me.TipoOggetto_inherited = TipoOggetto.VIEW
+    Me.NomeOggetto_inherited = "VWListOfTicketsOnHardwareObjectsIAssistWorkLog"
+    Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+
+  End Sub
+
+#End Region
+
+#Region " Restituzione query di creazione degli oggetti "
+
+  Public Overrides ReadOnly Property ScriptGrant As String
+    Get
+      Dim SP As String = ""
+
+      SP &= "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
+
+      ' Select goes only to Supervisori, Operatori and CallCenter, while UtentiPublic receives
+      ' view definition alone.
+      SP &= "grant select on [dbo].[" & Me.NomeOggetto & "] to [" & SupervisoriLanleRix & "], [" & OperatoriLanleRix & "], [" & CallCenterLanleRix & "]"
+
+      Return SP
+    End Get
+  End Property
+
+  ''' <summary>
+  ''' I parameters che precedono la query di creazione dell'oggetto con le relative congiunzioni "AS" erano in origine presenti in N stringhe, aventi come suffisso l'apice "'" e prefisso la congiunzione d'addizione " + "
+  ''' </summary>
+  Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+    Dim SP As String = ""
+
+    SP &= " AS"
+
+    SP &= " select StoricoChiamate.SIDOrganizzazione,"
+    SP &= "   StoricoChiamate.SIDTipoChiamata,"
+    SP &= " 	StoricoChiamate.AnnoRiferimento,"
+    SP &= " 	StoricoChiamate.NumeroChiamata,"
+
+    SP &= "   StoricoChiamateWorkLog.DataCreazione,"
+    SP &= "   StoricoChiamateWorkLog.SIDUnico,"
+    SP &= "   StoricoChiamateWorkLog.TestoWorkinfo,"
+    ' SwPublic is still exposed, so readers can tell public entries from private ones.
+    SP &= " 	StoricoChiamateWorkLog.SwPublic,"
+    SP &= " 	StoricoChiamateWorkLog.SIDOperatoreCreazione,"
+    SP &= "   dbo.FNUserImage(StoricoChiamateWorkLog.SIDOrganizzazione, StoricoChiamateWorkLog.SIDOperatoreCreazione) as CreatorUserImage"
+
+    ' The leading space keeps "from" apart from the preceding alias.
+    SP &= " from StoricoChiamate"
+
+    SP &= " inner join StoricoChiamateWorkLog"
+    ' All four key columns must match, and a ticket with no entries yields no rows.
+    SP &= "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateWorkLog.SIDOrganizzazione"
+    SP &= "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata"
+    SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
+    SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
+
+    ' There is no SwPublic filter here, so private entries of assigned tickets are returned too.
+    ' The login comes from original_login() and is unaffected by EXECUTE AS.
+    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+
+    Return SP
+  End Function
+
+  ''' <summary>
+  ''' Viene creata una query di creazione completa che accorpa la creazione dei parametri e la definizione della sp
+  ''' </summary>
+  Public Overrides Function ScriptServicePack_3_5_0() As String
+    ' questo metodo può essere omesso se la versione ServicePack si riduce solamente alla ricreazione dell'oggetto
+    ' IN QUESTO CASO verrà utilizzato il metodo equivalente della classe "ElementoDatabaseGenerico"
+    Return " CREATE VIEW [dbo].[" + Me.NomeOggetto + "]" + Me.ScriptCreazioneParametri_3_5_0()
+  End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,66 @@
+''' <summary>
+''' Lists the attachments of tickets on hardware objects the current user owns, one row per
+''' attachment. It exists from schema 3.5.0.
+''' </summary>
+Public Class View_VWListOfTicketsOnHardwareObjectsIOwnAttachments
+    Inherits LanleRix.StoredProcedures.ElementoDatabaseGenerico
+
+    Public Sub New(VersioneSchema As System.Version)
+        MyBase.New(VersioneSchema)
+
+        Me.TipoOggetto_inherited = StoredProcedures.TipoOggetto.VIEW
+
+        Me.NomeOggetto_inherited = "VWListOfTicketsOnHardwareObjectsIOwnAttachments"
+
+        Me.VersioneDiCreazione_inherited = New System.Version(3, 5, 0)
+
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant As String
+        Get
+            ' Both the definition and select rights go to UtentiPublic, so any public user can
+            ' query the view and the WHERE clause alone decides the rows.
+            Return _
+                "grant view definition on [dbo].[" & Me.NomeOggetto.ToString & "] to [" & StoredProcedures.FunzioniComuni35.UtentiPublic & "]" & vbCr &
+                "grant select on [dbo].[" & Me.NomeOggetto.ToString & "] to [" & StoredProcedures.FunzioniComuni35.UtentiPublic & "]"
+
+        End Get
+    End Property
+
+
+    ''' <summary>
+    ''' The inner join on the four-part ticket key yields one row per attachment and none for
+    ''' tickets without attachments. The filter keeps a row only when FNIsAnHardwareObjectIOwn
+    ''' returns 1, and a NULL result drops it.
+    ''' </summary>
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        Return _
+            " AS" &
+            " select StoricoChiamate.SIDOrganizzazione," &
+            "   StoricoChiamate.SIDTipoChiamata," &
+            " 	StoricoChiamate.AnnoRiferimento," &
+            " 	StoricoChiamate.NumeroChiamata," &
+            "   StoricoChiamateDocumenti.SIDDocumento," &
+            "   StoricoChiamateDocumenti.NomeDocumento," &
+            "   StoricoChiamateDocumenti.IsLink," &
+            "   StoricoChiamateDocumenti.ImageDocumento," &
+            " 	StoricoChiamateDocumenti.SIDOperatoreModifica," &
+            " 	StoricoChiamateDocumenti.DataModifica," &
+            "   dbo.FNUserImage(StoricoChiamateDocumenti.SIDOrganizzazione, StoricoChiamateDocumenti.SIDOperatoreModifica) as CreatorUserImage" &
+            " from StoricoChiamate" &
+            " inner join StoricoChiamateDocumenti" &
+            "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateDocumenti.SIDOrganizzazione" &
+            "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateDocumenti.SIDTipoChiamata" &
+            "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateDocumenti.AnnoRiferimento" &
+            "   and StoricoChiamate.NumeroChiamata = StoricoChiamateDocumenti.NumeroChiamata" &
+            " where dbo.FNIsAnHardwareObjectIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
+
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        Return _
+            " CREATE VIEW [dbo].[" & Me.NomeOggetto.ToString & "]" & Me.ScriptCreazioneParametri_3_5_0
+
+    End Function
+
+End Class

@@ -1,0 +1,61 @@
+''' <summary>
+''' Builds the script for a view with one row per work-log entry of tickets assigned to the
+''' current login.
+''' </summary>
+Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnWorkLog
+    Inherits ElementoDatabaseGenerico
+
+    ''' <summary>
+    ''' Costruttore dell'oggetto che permette la generazione degli script di creazione/aggiornamento in base alla versione dello schema
+    ''' </summary>
+    ''' <param name="VersioneSchema">Versione dello schema</param>
+    Public Sub New(ByVal VersioneSchema As Version)
+        MyBase.New(VersioneSchema)
+        TipoOggetto_inherited = StoredProcedures.TipoOggetto.VIEW
+
+        Me.NomeOggetto_inherited = "VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnWorkLog"
+
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
+    End Sub
+
+    Public Overrides ReadOnly Property ScriptGrant() As String
+        Get
+            ' The grants are split only by a carriage return, which SQL Server reads as
+            ' whitespace. Select goes to supervisors, operators and call center only.
+            Dim script As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            script = script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "], [" & FunzioniComuni35.OperatoriLanleRix & "], [" & FunzioniComuni35.CallCenterLanleRix & "]"
+
+            Return script
+        End Get
+    End Property
+
+    Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
+        ' The inner join skips tickets without work-log entries. original_login() keeps the
+        ' filter on the connecting login under EXECUTE AS. NULL assigned operators never
+        ' match.
+        Return " AS" &
+            " select StoricoChiamate.SIDOrganizzazione," &
+            "   StoricoChiamate.SIDTipoChiamata," &
+            " " & vbTab & "StoricoChiamate.AnnoRiferimento," &
+            " " & vbTab & "StoricoChiamate.NumeroChiamata," &
+            "   StoricoChiamateWorkLog.DataCreazione," &
+            "   StoricoChiamateWorkLog.SIDUnico," &
+            "   StoricoChiamateWorkLog.TestoWorkinfo," &
+            " " & vbTab & "StoricoChiamateWorkLog.SwPublic," &
+            " " & vbTab & "StoricoChiamateWorkLog.SIDOperatoreCreazione," &
+            "   dbo.FNUserImage(StoricoChiamateWorkLog.SIDOrganizzazione, StoricoChiamateWorkLog.SIDOperatoreCreazione) as CreatorUserImage" &
+            " from StoricoChiamate" &
+            " inner join StoricoChiamateWorkLog" &
+            "   on StoricoChiamate.SIDOrganizzazione = StoricoChiamateWorkLog.SIDOrganizzazione" &
+            "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
+            "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
+            "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
+            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    End Function
+
+    Public Overrides Function ScriptServicePack_3_5_0() As String
+        ' CREATE VIEW must be the only statement in its batch and fails if the view already
+        ' exists.
+        Return " CREATE VIEW [dbo].[" & NomeOggetto & "]" & ScriptCreazioneParametri_3_5_0()
+    End Function
+End Class

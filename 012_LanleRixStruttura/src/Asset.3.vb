@@ -1,0 +1,9 @@
+Partial Public Class Asset
+    Inherits UserControl
+
+#Region "Eventi"
+
+
+#End Region
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class Asset
+    Inherits System.Windows.Forms.UserControl
+
+End Class

@@ -1,0 +1,95 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class FormNuovaLoginSistema
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing Then
+                If Not (components Is Nothing) Then
+                    components.Dispose()
+                End If
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form.
+    Private components As System.ComponentModel.IContainer
+
+    ' NOTA: la procedura che segue è richiesta da Progettazione Windows Form.
+    ' Può essere modificata in Progettazione Windows Form.
+    ' Non modificarla all'interno dell'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormNuovaLoginSistema))
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.LabelNota = New System.Windows.Forms.Label()
+        Me.TextBoxNuovaLogin = New System.Windows.Forms.TextBox()
+        Me.LabelNuovaLogin = New System.Windows.Forms.Label()
+        Me.SuspendLayout()
+        '
+        'ButtonHelp
+        '
+        resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
+        Me.ButtonHelp.Name = "ButtonHelp"
+        '
+        'ButtonAnnulla
+        '
+        resources.ApplyResources(Me.ButtonAnnulla, "ButtonAnnulla")
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        '
+        'ButtonOK
+        '
+        resources.ApplyResources(Me.ButtonOK, "ButtonOK")
+        Me.ButtonOK.Name = "ButtonOK"
+        '
+        'LabelNota
+        '
+        resources.ApplyResources(Me.LabelNota, "LabelNota")
+        Me.LabelNota.Name = "LabelNota"
+        '
+        'TextBoxNuovaLogin
+        '
+        resources.ApplyResources(Me.TextBoxNuovaLogin, "TextBoxNuovaLogin")
+        Me.TextBoxNuovaLogin.Name = "TextBoxNuovaLogin"
+        '
+        'LabelNuovaLogin
+        '
+        resources.ApplyResources(Me.LabelNuovaLogin, "LabelNuovaLogin")
+        Me.LabelNuovaLogin.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.LabelNuovaLogin.Name = "LabelNuovaLogin"
+        '
+        'FormNuovaLoginSistema
+        '
+        Me.AcceptButton = Me.ButtonOK
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.Controls.Add(Me.LabelNota)
+        Me.Controls.Add(Me.TextBoxNuovaLogin)
+        Me.Controls.Add(Me.LabelNuovaLogin)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormNuovaLoginSistema"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents LabelNota As System.Windows.Forms.Label
+    Friend WithEvents TextBoxNuovaLogin As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNuovaLogin As System.Windows.Forms.Label
+
+End Class

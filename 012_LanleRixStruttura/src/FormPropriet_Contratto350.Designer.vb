@@ -1,0 +1,93 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormProprietàContratto350
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in modalità Progettazione Windows Form.  
+    'Non modificarlo mediante l'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ButtonHelp = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.ControlloContratto350 = New LanleRix.Forms.ProprietàContratto350()
+        Me.SuspendLayout()
+        '
+        'ButtonHelp
+        '
+        Me.ButtonHelp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.ButtonHelp.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.ButtonHelp.Location = New System.Drawing.Point(8, 596)
+        Me.ButtonHelp.Name = "ButtonHelp"
+        Me.ButtonHelp.Size = New System.Drawing.Size(24, 23)
+        Me.ButtonHelp.TabIndex = 85
+        Me.ButtonHelp.Text = "?"
+        '
+        'ButtonAnnulla
+        '
+        Me.ButtonAnnulla.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ButtonAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonAnnulla.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.ButtonAnnulla.Location = New System.Drawing.Point(472, 596)
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
+        Me.ButtonAnnulla.Size = New System.Drawing.Size(80, 24)
+        Me.ButtonAnnulla.TabIndex = 84
+        Me.ButtonAnnulla.Text = "Annulla"
+        '
+        'ButtonOK
+        '
+        Me.ButtonOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ButtonOK.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.ButtonOK.Location = New System.Drawing.Point(384, 596)
+        Me.ButtonOK.Name = "ButtonOK"
+        Me.ButtonOK.Size = New System.Drawing.Size(80, 24)
+        Me.ButtonOK.TabIndex = 83
+        Me.ButtonOK.Text = "OK"
+        '
+        'ControlloContratto350
+        '
+        Me.ControlloContratto350.Location = New System.Drawing.Point(0, 0)
+        Me.ControlloContratto350.Name = "ControlloContratto350"
+        Me.ControlloContratto350.Size = New System.Drawing.Size(560, 592)
+        Me.ControlloContratto350.TabIndex = 86
+        '
+        'FormProprietàContratto350
+        '
+        Me.AcceptButton = Me.ButtonOK
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.ButtonAnnulla
+        Me.ClientSize = New System.Drawing.Size(558, 625)
+        Me.Controls.Add(Me.ButtonHelp)
+        Me.Controls.Add(Me.ButtonAnnulla)
+        Me.Controls.Add(Me.ButtonOK)
+        Me.Controls.Add(Me.ControlloContratto350)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormProprietàContratto350"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "FormProprietàContratto350"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ButtonHelp As System.Windows.Forms.Button
+    Friend WithEvents ButtonAnnulla As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents ControlloContratto350 As LanleRix.Forms.ProprietàContratto350
+End Class

@@ -1,0 +1,153 @@
+Imports System.Windows.Forms
+Imports LanleRix.ModuliComuni
+
+''' <summary>
+''' Modal editor for a supplier support contract. It works like the help-desk dialog but also
+''' returns the disabled flag.
+''' </summary>
+Public Class FormProprietàContratto350
+
+    ''' <summary>
+    ''' Becomes True only after OK saves. Cancel or the title-bar close leaves it False.
+    ''' </summary>
+    Private ValoreRitorno_internal As Boolean = False
+    Private SwValoriModificati_internal As Boolean = False
+    Private DescrizioneContratto_internal As String = ""
+    Private SwDisabled_internal As Boolean = False
+
+    ''' <summary>
+    ''' Returns True only if the contract was saved. If CaricaDati fails, the window never opens,
+    ''' both ByRef arguments are left untouched and the result is False.
+    ''' </summary>
+    Public Function ShowDialogConDati(ByVal NomeServer As String, _
+                                      ByVal NomeDataBase As String, _
+                                      ByVal ConnectionTimeOut As Int16, _
+                                      ByVal SIDOrganizzazione As System.Guid, _
+                                      ByVal SIDFornitore As System.Guid, _
+                                      ByVal SIDContratto As System.Guid, _
+                                      ByRef DescrizioneContratto As String, _
+                                      ByRef SwDisabled As Boolean) As Boolean
+
+        If ControlloContratto350.CaricaDati(NomeServer, _
+                                            NomeDataBase, _
+                                            ConnectionTimeOut, _
+                                            SIDOrganizzazione, _
+                                            SIDFornitore, _
+                                            SIDContratto) = True Then
+
+            ' Seeded before showing, so a cancelled dialog hands back the loaded description and
+            ' flag rather than the field defaults.
+            DescrizioneContratto_internal = ControlloContratto350.DescrizioneContratto
+            SwDisabled_internal = ControlloContratto350.SwDisabled
+
+            Me.ShowDialog()
+
+            DescrizioneContratto = DescrizioneContratto_internal
+            SwDisabled = SwDisabled_internal
+
+        End If
+
+        Return ValoreRitorno_internal
+
+    End Function
+
+    Private Sub FormProprietàContratto350_FormClosing(ByVal sender As Object, _
+                                                      ByVal e As System.Windows.Forms.FormClosingEventArgs) _
+                                                      Handles Me.FormClosing
+        ' Cancel and the title-bar close both come through here. Answering No keeps the window
+        ' open.
+        If SwValoriModificati_internal = True Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo _
+            Or MsgBoxStyle.Exclamation, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                e.Cancel = False
+            Else
+                e.Cancel = True
+            End If
+        Else
+            e.Cancel = False
+        End If
+    End Sub
+
+    Private Sub FormProprietàContratto350_Load(ByVal sender As Object, _
+                                               ByVal e As System.EventArgs) _
+                                               Handles Me.Load
+        Dim intTabIndex As Integer
+
+        GlobalizzaControlli()
+
+        ' INDICE DEL TABULATORE
+        intTabIndex = 0
+
+        ' Replaces the designer indices (Help 85, OK 83, Annulla 84) with 0, 1 and 2, so the
+        ' buttons come before the embedded editor (86) in tab order.
+        Me.ButtonHelp.TabIndex = intTabIndex
+        intTabIndex = intTabIndex + 1
+        Me.ButtonOK.TabIndex = intTabIndex
+        intTabIndex = intTabIndex + 1
+        Me.ButtonAnnulla.TabIndex = intTabIndex
+
+    End Sub
+
+    Private Sub FormProprietàContratto350_Shown(ByVal sender As Object, _
+                                                ByVal e As System.EventArgs) _
+                                                Handles Me.Shown
+
+        ' Shown fires once, after the first display, when focus can be moved into the editor.
+        ControlloContratto350.SetFocusIniziale()
+
+    End Sub
+
+    Public Sub GlobalizzaControlli()
+
+        Me.Text = My.Resources.Proprietà_del_contratto
+
+        Me.ButtonOK.Text = My.Resources.OK
+        Me.ButtonAnnulla.Text = My.Resources.Annulla
+
+    End Sub
+
+    Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
+        Dim HelpFile As New StoredProcedures.Help35
+        Dim ModuliComuni30 As New ModuliComuni.ModuliComuni(30)
+
+        ModuliComuni30.ShowHelp(Me, HelpFile.HelpFile, CStr(HelpNavigator.Topic), HelpFile.TPFornitoriSupportoContratti)
+    End Sub
+
+    Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
+
+    End Sub
+
+    Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
+
+        ' On a failed save the window stays open, because ButtonOK has no DialogResult.
+        If ControlloContratto350.SPContrattoCreaOModifica() = True Then
+
+            DescrizioneContratto_internal = ControlloContratto350.DescrizioneContratto
+            SwDisabled_internal = ControlloContratto350.SwDisabled
+
+            ValoreRitorno_internal = True
+
+            ' Close raises FormClosing, which still asks for confirmation unless ValoriSalvati has
+            ' cleared the flag.
+            Me.Close()
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The Handles clause, not the method name, binds these handlers to ControlloContratto350.
+    ''' </summary>
+    Private Sub ControlloContratto302_ValoriModificati() Handles ControlloContratto350.ValoriModificati
+
+        SwValoriModificati_internal = True
+
+    End Sub
+
+    Private Sub ControlloContratto302_ValoriSalvati() Handles ControlloContratto350.ValoriSalvati
+
+        SwValoriModificati_internal = False
+
+    End Sub
+
+End Class

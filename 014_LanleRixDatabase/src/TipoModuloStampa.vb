@@ -1,0 +1,12 @@
+''' <summary>
+''' The ticket forms are 0, 4, 5 and 6, so the values are not grouped by kind.
+''' </summary>
+Public Enum TipoModuloStampa As Byte
+    MODULO_STAMPA_CHIAMATE_OGGETTO_HARDWARE = 0
+    MODULO_STAMPA_POSTAZIONE = 1
+    MODULO_STAMPA_OGGETTO_HARDWARE = 2
+    MODULO_STAMPA_SERVIZIO_ENTERPRISE = 3
+    MODULO_STAMPA_CHIAMATE_GENERICO = 4
+    MODULO_STAMPA_CHIAMATE_POSTAZIONE = 5
+    MODULO_STAMPA_CHIAMATE_SERVIZIO_ENTERPRISE = 6
+End Enum
