@@ -21,7 +21,7 @@ Partial Public Class ChiaviRegistro
         Dim ChiaveSoftwareCU As RegistryKey
         ' Opened writable. If Software\GarbeVo is absent this returns Nothing and nothing is
         ' saved, not even the delete.
-        ChiaveSoftwareCU = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveSoftwareCU = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         If ChiaveSoftwareCU IsNot Nothing Then
 
             Try

@@ -296,9 +296,9 @@ Partial Public Class ChiaviRegistro
         ' Impostazione architettura
         If WoW64() = True Then
             ' Architecture depends only on WoW64, not on anything read for this instance.
-            Architettura = TipoArchitetturaSQLServer.Sistema32BitOn64Bit
+            Architettura = TipoArchitetturaSQLServer.x86_su_x64
         Else
-            Architettura = TipoArchitetturaSQLServer.Sistema32Bit
+            Architettura = TipoArchitetturaSQLServer.x86
         End If
         Registro = Microsoft.Win32.Registry.LocalMachine
         'Operazione ValueNames
@@ -469,7 +469,7 @@ Partial Public Class ChiaviRegistro
         Nodo8 = ""
         Dim BinaryRoot As String = ""
         Dim DataRoot As String = ""
-        Dim Architettura As TipoArchitetturaSQLServer = TipoArchitetturaSQLServer.Sistema64Bit
+        Dim Architettura As TipoArchitetturaSQLServer = TipoArchitetturaSQLServer.x64
 
         Registro = Microsoft.Win32.Registry.LocalMachine
         'Operazione ValueNames

@@ -67,7 +67,7 @@ Partial Public Class ChiaviRegistro
         ' RegistryKey non mantiene nemmeno il puntamento esatto già impiegato per scrivere la chiave, quindi il register view in cui è
         ' stata scritta la chiave LogiXtica può essere ottenuto solo da Registry.LocalMachine, che espone la variabile View direttamente
         ' con il valore inserito nel momento della richiesta della sua apertura
-        Dim KeyLogiXtica As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXtica As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Dim errore As Boolean = False
 
@@ -103,9 +103,9 @@ Partial Public Class ChiaviRegistro
         ' RegistryKey non mantiene nemmeno il puntamento esatto già impiegato per scrivere la chiave, quindi il register view in cui è
         ' stata scritta la chiave LogiXtica può essere ottenuto solo da Registry.LocalMachine, che espone la variabile View direttamente
         ' con il valore inserito nel momento della richiesta della sua apertura
-        Dim RegistryChiaveMacchinaManager As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Registry.LocalMachine
+        Dim RegistryChiaveMacchinaManager As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim errore As Boolean = False
 
         Try
@@ -149,10 +149,10 @@ Partial Public Class ChiaviRegistro
         ' RegistryKey non mantiene nemmeno il puntamento esatto già impiegato per scrivere la chiave, quindi il register view in cui è
         ' stata scritta la chiave LogiXtica può essere ottenuto solo da Registry.LocalMachine, che espone la variabile View direttamente
         ' con il valore inserito nel momento della richiesta della sua apertura
-        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Dim errore As Boolean = False
-        Dim KeyLogiXticaConnettori As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXticaConnettori As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Try
             ' Connettori must sit under LogiXtica. InstallazioneConnettoriLeggiChiaveLogiXtica is
@@ -177,9 +177,9 @@ Partial Public Class ChiaviRegistro
     ''' <returns>Valore True o False in caso di errore di creazione</returns>
     Private Function InstallazioneConnettoriCreaChiaveLogiXticaConnettori() As Boolean
 
-        Dim RegistryChiaveMacchinaManager As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Registry.LocalMachine
+        Dim RegistryChiaveMacchinaManager As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Dim errore As Boolean = False
 
@@ -215,7 +215,7 @@ Partial Public Class ChiaviRegistro
     Public Function InstallazioneConnettoriScriviChiaveLanleRixCon(ByVal CulturaDiDefault As CultureInfo) As Boolean
 
         Dim errore As Boolean = False
-        Dim KeyLogiXticaConnettoriLanleRixCon As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXticaConnettoriLanleRixCon As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Try
             ' Opening for write may throw for lack of rights. A missing key returns Nothing
@@ -298,7 +298,7 @@ Partial Public Class ChiaviRegistro
                                                                ) As Boolean
 
         Dim errore As Boolean = False
-        Dim KeyLogiXticaConnettoriLanleRixCon As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXticaConnettoriLanleRixCon As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Try
             KeyLogiXticaConnettoriLanleRixCon = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_LanleRixCon, True)
@@ -371,8 +371,8 @@ Partial Public Class ChiaviRegistro
     ''' <returns>Valore True o False in caso di errore di creazione</returns>
     Private Function InstallazioneConnettoriCreaChiaveLanleRixCon() As Boolean
 
-        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim errore As Boolean = False
 
         Try
@@ -412,7 +412,7 @@ Partial Public Class ChiaviRegistro
         ' This BrariDex method mirrors the LanleRixCon one. The two connectors keep the same value
         ' layout under their own subkeys.
         Dim errore As Boolean = False
-        Dim KeyLogiXticaConnettoriBrariDex As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXticaConnettoriBrariDex As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Try
             KeyLogiXticaConnettoriBrariDex = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_BrariDex, True)
@@ -479,7 +479,7 @@ Partial Public Class ChiaviRegistro
                                                                 ByVal Dominio As String) As Boolean
 
         Dim errore As Boolean = False
-        Dim KeyLogiXticaConnettoriBrariDex As RegistryKey = Registry.LocalMachine
+        Dim KeyLogiXticaConnettoriBrariDex As RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
         Try
             KeyLogiXticaConnettoriBrariDex = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_BrariDex, True)
@@ -534,8 +534,8 @@ Partial Public Class ChiaviRegistro
     ''' <summary>Crea la chiave BrariDex all'interno di LocalMachine\Software\LogiXtica\Connettori nel registro di sistema</summary>
     ''' <returns>Valore True o False in caso di errore di creazione</returns>
     Private Function InstallazioneConnettoriCreaChiaveBrariDex() As Boolean
-        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Registry.LocalMachine
-        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitCon64bitWOW As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim RegistryChiaveMacchinaSoftware32bitEn64bit As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim errore As Boolean = False
         Try
             ' The parent Connettori key must exist and be writable; if it is missing, nothing is
@@ -580,7 +580,7 @@ Partial Public Class ChiaviRegistro
         Try
             ' HKLM\SYSTEM is shared by 32-bit and 64-bit programs, so Registry.LocalMachine is
             ' used directly here, not the 32-bit Software root.
-            keyLocalMachineCurrentControlSetControlSessionManager = Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LM_SYSTEM_CURRENTCONTROLSET_CONTROL_SESSION_MANAGER, False)
+            keyLocalMachineCurrentControlSetControlSessionManager = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LM_SYSTEM_CURRENTCONTROLSET_CONTROL_SESSION_MANAGER, False)
         Catch ex As Exception
             MsgBox(My.Resources.Resources.Errore_durante_il_controllo_delle_richieste_di_riavvio_in_sospeso + " " + My.Resources.Resources.Il_sistema_ha_risposto_con_il_messaggio + " " + ex.Message, _
                    MsgBoxStyle.Critical, _
@@ -636,7 +636,7 @@ Partial Public Class ChiaviRegistro
         Try
             ' Only the existence of the RebootPending key matters. None of its values are read,
             ' and the key is opened read-only.
-            keyRegistryMachineSoftwareMicrosoftWindowsCurrentVersionComponentBasedServicingRebootPending = Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LM_SOFTWARE_MICROSOFT_WINDOWS_CURRENTVERSION_COMPONENTBASEDSERVICING_REBOOTPENDING, False)
+            keyRegistryMachineSoftwareMicrosoftWindowsCurrentVersionComponentBasedServicingRebootPending = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LM_SOFTWARE_MICROSOFT_WINDOWS_CURRENTVERSION_COMPONENTBASEDSERVICING_REBOOTPENDING, False)
         Catch ex As Exception
             MsgBox(My.Resources.Resources.Errore_durante_il_controllo_delle_richieste_di_riavvio_in_sospeso + " " + My.Resources.Resources.Il_sistema_ha_risposto_con_il_messaggio + " " + ex.Message, _
                     MsgBoxStyle.Critical, _
