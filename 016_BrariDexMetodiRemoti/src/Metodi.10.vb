@@ -13,8 +13,6 @@ Partial Public Class Metodi
 #Region "Costanti Private e Variabili Private"
 
 #Region "REGISTRY"
-    Private REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex As String
-    Private REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento As String
 #Region "Registrazione Servizio/Impostazioni Avanzate"
 #End Region
 
@@ -59,7 +57,7 @@ Partial Public Class Metodi
             ' OpenSubKey returns Nothing rather than throwing when the key is absent, so a
             ' missing key does not reach this Catch. It fails at the first GetValue below and
             ' returns LETTURA_INFORMAZIONI_FALLITA, not LETTURA_CHIAVE_CONNETTORE_FALLITA.
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
 
         Catch ex As Exception
 
@@ -150,7 +148,7 @@ Partial Public Class Metodi
         Dim ChiaviRegistro As New ChiaviRegistro
         Dim RKL As RegistryKey = Registry.LocalMachine
         Try
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
         Catch ex As Exception
 
             ErroreRilevato = True
@@ -198,7 +196,7 @@ Partial Public Class Metodi
 
 #Region "ProductVersion"
 
-    Public Function LeggiVersioneConnettoreDaRegistry() As Version
+    Public Function VersioneConnettore() As Version
 
         Dim RegistryKeyApplications As RegistryKey
         Dim ErroreRilevato As Boolean = False
@@ -210,7 +208,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
 
         Catch ex As Exception
 
@@ -270,7 +268,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
 
         Catch ex As Exception
 
@@ -344,7 +342,7 @@ Partial Public Class Metodi
         Dim ChiaviRegistro As New ChiaviRegistro
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
 
         Catch ex As Exception
 
@@ -416,7 +414,7 @@ Partial Public Class Metodi
             ' The key is opened writable. A missing key returns Nothing, so the first SetValue
             ' throws and the result is SCRITTURA_ULTIMA_ESECUZIONE_FALLITA rather than
             ' LETTURA_CHIAVE_CONNETTORE_FALLITA.
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, True)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
 
         Catch ex As Exception
 
@@ -485,7 +483,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
 
         Catch ex As Exception
 
@@ -579,7 +577,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento, True)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, True)
 
         Catch ex As Exception
 
@@ -595,7 +593,7 @@ Partial Public Class Metodi
 
                 Try
 
-                    RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento)
+                    RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento)
 
                 Catch ex As Exception
 
@@ -676,7 +674,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento, True)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, True)
 
         Catch ex As Exception
 
@@ -690,7 +688,7 @@ Partial Public Class Metodi
 
                 Try
 
-                    RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento)
+                    RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento)
 
                 Catch ex As Exception
 
@@ -772,7 +770,7 @@ Partial Public Class Metodi
 
         Try
 
-            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori_BrariDex_Aggiornamento, False)
+            RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, False)
 
         Catch ex As Exception
 

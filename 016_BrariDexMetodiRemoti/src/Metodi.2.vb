@@ -90,7 +90,7 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
                     ' For any other execution type, Initializing stays empty and the log lines
                     ' show "()".
                     Select Case TipoEsecuzioneAggiornamento
-                        Case EsecuzioneTipoAggiornamento.AGGIORNAMENTO_COMPLETO
+                        Case EsecuzioneTipoAggiornamento.AGGIORNAMENTO_TOTALE
                             Initializing = My.Resources.Resources.completo
                         Case EsecuzioneTipoAggiornamento.AGGIORNAMENTO_INCREMENTALE
                             Initializing = My.Resources.Resources.incrementale

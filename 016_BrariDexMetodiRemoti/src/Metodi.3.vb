@@ -408,7 +408,7 @@ Partial Public Class Metodi
                                                     ObjMacchinaComputer.GiornoRilevazione = CByte(DataRilevamentoRALBETO.Day)
 
                                                     'Definisce la descrizione della macchina in base al tipo di aggiornamento
-                                                    If TipoAggiornamento = TipoAggiornamento.AGGIORNAMENTO_PER_NOME_NETBIOS Then
+                                                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                         ' In MAC mode the MAC query has not run yet for this
                                                         ' machine. The text therefore holds the MAC value
                                                         ' the new OggettoHardware starts with, not the
@@ -1495,7 +1495,7 @@ Partial Public Class Metodi
                                                         Else
 
                                                             'La connessione al database RALBETO è stata chiusa inaspettatamente
-                                                            If TipoAggiornamento = TipoAggiornamento.AGGIORNAMENTO_PER_NOME_NETBIOS Then
+                                                            If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                                 ' Reached when the detail connection closed during
                                                                 ' the detail blocks. The machine is not written and
                                                                 ' not counted, so the final summary reports errors.

@@ -372,7 +372,7 @@ Partial Public Class Metodi
                                                     ' appears as [CORP\PC01]; any other type uses the
                                                     ' MAC:name form.
                                                     Select Case TipoAggiornamento
-                                                        Case BrariDex.MetodiRemoti.TipoAggiornamento.TIPO_NETBIOS
+                                                        Case BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                                                             DescrizioneIntervento = "[" & OggettoRecord.DominioWorkgroup & "\" & OggettoRecord.NomeNetBIOS & "]"
                                                         Case Else
                                                             DescrizioneIntervento = "[" & OggettoRecord.IndirizzoMAC & ":" & OggettoRecord.NomeNetBIOS & "]"
@@ -1984,7 +1984,7 @@ Partial Public Class Metodi
                                                             '  all'interno del ciclo, quindi segnala un errore e prosegue
                                                             '  con l'esecuzione di un nuovo computer
                                                             Select Case TipoAggiornamento
-                                                                Case BrariDex.MetodiRemoti.TipoAggiornamento.TIPO_NETBIOS
+                                                                Case BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                                                                     ' The RALBETO connection dropped during the blocks
                                                                     ' above. Nothing is written to LanleRix for this
                                                                     ' computer, it is not counted, and the loop moves on

@@ -377,7 +377,7 @@ Partial Public Class Metodi
 
                                                     'Messaggio di inizio aggiornamento oggetto
 
-                                                    If TipoAggiornamento = TipoAggiornamento.TIPO_AGGIORNAMENTO_NORMALE Then
+                                                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                         'L'univoco è il dominio/workgroup\nome
                                                         RALBETOUniqueID = "[" & objOggettoHardware.DominioWorkgroup & "\" & objOggettoHardware.NomeNetBIOS & "]"
                                                     Else
@@ -2320,7 +2320,7 @@ Partial Public Class Metodi
                                                             ' The machine is named with the same kind of key
                                                             ' chosen for the start-of-update message, either
                                                             ' dominio\nome or the MAC address.
-                                                            If TipoAggiornamento = TipoAggiornamento.TIPO_AGGIORNAMENTO_NORMALE Then
+                                                            If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
 
                                                                 'Se è la query è andata in time-out segnala quale macchina non è stata aggiornata
                                                                 ErrorMessage = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto & " [" &

@@ -83,11 +83,11 @@ Partial Public Class Metodi
         Select Case TipoAggiornamento
 
             Case TipoAggiornamento.AGGIORNA_NET_BIOS
-                HardwareType = LanleRix.StoredProcedures.TipoAggiornamento.NetBIOS
+                HardwareType = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_DOMINIOWORKGROUP_E_NOME_NET_BIOS
                 SottoSopra = "[" & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "]"
 
             Case TipoAggiornamento.AGGIORNA_MAC_ADDRESS
-                HardwareType = LanleRix.StoredProcedures.TipoAggiornamento.MACAddress
+                HardwareType = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_MAC_ADDRESS
                 SottoSopra = "[" & OggettoHardware.NomeNetBIOS & "\" & OggettoHardware.IndirizzoMAC & "]"
 
         End Select

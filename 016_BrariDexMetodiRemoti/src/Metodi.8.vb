@@ -105,12 +105,12 @@ Partial Public Class Metodi
         ' its default and Oggetto empty.
         Select Case TipoAggiornamento
             Case BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
-                TipoAggiorna = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_NET_BIOS
+                TipoAggiorna = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_DOMINIOWORKGROUP_E_NOME_NET_BIOS
                 ' Oggetto is used only as a label in log lines: [domain\NetBIOS] for NetBIOS
                 ' updates and [NetBIOS\MAC] for MAC updates.
                 Oggetto = "[" & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "]"
             Case BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
-                TipoAggiorna = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+                TipoAggiorna = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_MAC_ADDRESS
                 Oggetto = "[" & OggettoHardware.NomeNetBIOS & "\" & OggettoHardware.IndirizzoMAC & "]"
         End Select
 

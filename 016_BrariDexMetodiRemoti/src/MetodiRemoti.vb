@@ -434,7 +434,7 @@ Partial Public Class Metodi
                                                     OggettoHardware.MeseRilevazione = DataRilevazione.Month
                                                     OggettoHardware.GiornoRilevazione = DataRilevazione.Day
 
-                                                    If TipoAggiornamento = ModuloFunzioni.TipoAggiornamento.NOME_COMPUTER Then
+                                                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                         DescrizioneOggetto = "[" & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "]"
                                                     Else
                                                         DescrizioneOggetto = "[" & OggettoHardware.IndirizzoMAC & ":" & OggettoHardware.NomeNetBIOS & "]"
@@ -2333,7 +2333,7 @@ Partial Public Class Metodi
                                                         ' open or dropped during the detail reads. The
                                                         ' machine is not sent to LanleRix and is not counted as
                                                         ' updated.
-                                                        If TipoAggiornamento = ModuloFunzioni.TipoAggiornamento.NOME_COMPUTER Then
+                                                        If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                             Info_Aux = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto & " [" & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "] " & My.Resources.non_verrà_aggiornato_in_LanleRix
                                                         Else
                                                             Info_Aux = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto_con_indirizzo_MAC & " [" & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_verrà_aggiornato_in_LanleRix
