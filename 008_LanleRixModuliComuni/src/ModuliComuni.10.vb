@@ -30,7 +30,7 @@ Partial Public Class ModuliComuni
                                              ParametroPUK As String) As Boolean
 
         Dim Lettura As Boolean = True
-        Dim sp As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim sp As New SP(ConnectionTimeOut)
         ' The connection is opened once and reused for every check. It is closed only on the path
         ' where opening succeeded.
         Dim cnn As New SqlClient.SqlConnection(sp.StringaConnessione(NomeServer, NomeDatabase))

@@ -185,12 +185,12 @@ Partial Public Class ModuliComuni
     Public Function LeggiProprietarioOggetto(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Int16, ByVal VersioneDatabase As Version, ByVal SIDOrganizzazione As Guid, ByVal TipoOggetto As StoredProcedures.TipoOggettoChiamata, ByVal SIDOggetto As Guid) As Guid
         LeggiProprietarioOggetto = GUID_NULLO
         Select Case TipoOggetto
-            Case TipoOggettoChiamata.ServizioEnterprise
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 LeggiProprietarioOggetto = LeggiProprietarioServizioEnterprise302(NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, SIDOggetto)
             Case TipoOggettoChiamata.Postazione
                 ' A workstation is its own owner, so its SID is returned with no database read.
                 LeggiProprietarioOggetto = SIDOggetto
-            Case TipoOggettoChiamata.OggettoHardware
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 LeggiProprietarioOggetto = LeggiProprietarioOggettoHardware302(NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, SIDOggetto)
         End Select
     End Function
@@ -481,7 +481,7 @@ Partial Public Class ModuliComuni
             ' The same column names are read from whichever table matches the object type, so each
             ' of the three tables must carry them, read here in this order.
             Select Case TipoOggetto
-                Case TipoOggettoChiamata.OggettoHardware
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Istruzione = Istruzione & "  from Hardware"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDHardware = '" & SIDOggetto.ToString & "'"
@@ -489,7 +489,7 @@ Partial Public Class ModuliComuni
                     Istruzione = Istruzione & "  from Postazioni"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDPostazione = '" & SIDOggetto.ToString & "'"
-                Case StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+                Case StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     Istruzione = Istruzione & "  from SEGruppiDiServiziServiziEnterprise"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDServizioEnterprise = '" & SIDOggetto.ToString & "'"
@@ -543,7 +543,7 @@ Partial Public Class ModuliComuni
         If Not Errore Then
             Istruzione = "select SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto"
             Select Case TipoOggetto
-                Case TipoOggettoChiamata.OggettoHardware
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Istruzione = Istruzione & "  from Hardware"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDHardware = '" & SIDOggetto.ToString & "'"
@@ -551,7 +551,7 @@ Partial Public Class ModuliComuni
                     Istruzione = Istruzione & "  from Postazioni"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDPostazione = '" & SIDOggetto.ToString & "'"
-                Case StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+                Case StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     Istruzione = Istruzione & "  from SEGruppiDiServiziServiziEnterprise"
                     Istruzione = Istruzione & "  where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Istruzione = Istruzione & "    and SIDServizioEnterprise = '" & SIDOggetto.ToString & "'"

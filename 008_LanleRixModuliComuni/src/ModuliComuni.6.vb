@@ -633,43 +633,43 @@ Partial Public Class ModuliComuni
         Select Case StatusChiamata
             Case LanleRix.StoredProcedures.StatusChiamata.Indefinito
                 StatusChiamataDescrizione = My.Resources.Indefinito
-            Case LanleRix.StoredProcedures.StatusChiamata.Aperto
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA
                 StatusChiamataDescrizione = My.Resources.Aperto
-            Case LanleRix.StoredProcedures.StatusChiamata.In_attesa_di_approvazione
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.In_attesa_di_approvazione
-            Case LanleRix.StoredProcedures.StatusChiamata.Approvato
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_APPROVATA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Approvato
-            Case LanleRix.StoredProcedures.StatusChiamata.Assegnato
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Assegnato
-            Case LanleRix.StoredProcedures.StatusChiamata.In_attesa_di_approvazione_e_Assegnato
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.In_attesa_di_approvazione + Separatore + My.Resources.Assegnato
-            Case LanleRix.StoredProcedures.StatusChiamata.Approvato_e_Assegnato
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_APPROVATA_ASSEGNATA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Approvato + Separatore + My.Resources.Assegnato
             ' The in-progress states always list Assegnato before In_lavorazione.
-            Case LanleRix.StoredProcedures.StatusChiamata.Lavorazione
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Assegnato + Separatore + My.Resources.In_lavorazione
-            Case LanleRix.StoredProcedures.StatusChiamata.In_attesa_di_approvazione_e_In_lavorazione
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.In_attesa_di_approvazione + Separatore + My.Resources.Assegnato + Separatore + My.Resources.In_lavorazione
-            Case LanleRix.StoredProcedures.StatusChiamata.Approvato_e_In_lavorazione
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_APPROVATA_ASSEGNATA_IN_LAVORAZIONE
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Approvato + Separatore + My.Resources.Assegnato + Separatore + My.Resources.In_lavorazione
-            Case LanleRix.StoredProcedures.StatusChiamata.Sospeso
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Sospeso
-            Case LanleRix.StoredProcedures.StatusChiamata.Assegnato_e_Sospeso
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_SOSPESA
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Assegnato + Separatore + My.Resources.Sospeso
-            Case LanleRix.StoredProcedures.StatusChiamata.Sospensione_amministrativa
+            Case LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA_AMMINISTRATIVAMENTE
                 StatusChiamataDescrizione = My.Resources.Aperto + Separatore + My.Resources.Sospensione_amministrativa
-            Case LanleRix.StoredProcedures.StatusChiamata.Chiuso
+            Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA
                 StatusChiamataDescrizione = My.Resources.Chiuso
-            Case LanleRix.StoredProcedures.StatusChiamata.In_attesa_di_valutazione
+            Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE
                 StatusChiamataDescrizione = My.Resources.Chiuso + Separatore + My.Resources.In_attesa_di_valutazione
             ' Approvato_350 is shown under Chiuso, whereas Approvato is shown under Aperto.
-            Case LanleRix.StoredProcedures.StatusChiamata.Approvato_350
+            Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA_APPROVATA
                 StatusChiamataDescrizione = My.Resources.Chiuso + Separatore + My.Resources.Approvato
-            Case LanleRix.StoredProcedures.StatusChiamata.Approvato_e_In_attesa_di_valutazione
+            Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA_APPROVATA_IN_ATTESA_DI_VALUTAZIONE
                 StatusChiamataDescrizione = My.Resources.Chiuso + Separatore + My.Resources.Approvato + Separatore + My.Resources.In_attesa_di_valutazione
-            Case LanleRix.StoredProcedures.StatusChiamata.Non_approvato
+            Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA_NON_APPROVATA
                 StatusChiamataDescrizione = My.Resources.Chiuso + Separatore + My.Resources.Non_approvato
-            Case LanleRix.StoredProcedures.StatusChiamata.Annullato
+            Case LanleRix.StoredProcedures.StatusChiamata.ANNULLATA
                 StatusChiamataDescrizione = My.Resources.Annullato
             ' Any value outside the listed members is shown as Sconosciuto, which keeps it
             ' distinct from Indefinito.
@@ -696,7 +696,7 @@ Partial Public Class ModuliComuni
         Dim Errore As Boolean
         Dim Stringa As String
         Dim Tabella As String = ""
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
 
         Conn = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
 

@@ -24,7 +24,7 @@ Partial Public Class ModuliComuni
         ' Starting value only. Every path below assigns it, so an empty result can only come
         ' from a blank stored description.
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         ' Each call opens and closes its own connection, and nothing is kept between calls.
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
@@ -99,7 +99,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -156,7 +156,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -213,7 +213,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -269,7 +269,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -324,7 +324,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -380,7 +380,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -436,7 +436,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -493,7 +493,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -555,7 +555,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -628,7 +628,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -684,7 +684,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -738,7 +738,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -792,7 +792,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -847,7 +847,7 @@ Partial Public Class ModuliComuni
         Dim Risultato As String
 
         Risultato = ""
-        Dim SP As New ConnectionStringProvider(Me.ConnectionTimeOut_internal)
+        Dim SP As New SP(Me.ConnectionTimeOut_internal)
 
         Connessione_SC = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Try

@@ -72,7 +72,7 @@ Partial Public Class ModuliComuni
 
         ' The connection string is built with the caller's ConnectionTimeOut, not with
         ' ConnectionTimeOut_internal.
-        Dim SPLocal As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim SPLocal As New SP(ConnectionTimeOut)
         Dim ConnessioneDB As New SqlConnection(SPLocal.StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -291,7 +291,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiTipoOggettoTicket(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As LanleRix.StoredProcedures.TipoOggettoChiamata
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Comando As SqlCommand
         Dim Reader As SqlDataReader
@@ -366,7 +366,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiOggettoTicket(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As System.Guid
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -436,7 +436,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiOggettoTicketEsiste(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As Boolean
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -512,7 +512,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoProblema1(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoProblema1 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -586,7 +586,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoProblema2(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoProblema1 As System.Guid, ByVal SIDTipoProblema2 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -660,7 +660,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoProblema3(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoProblema1 As System.Guid, ByVal SIDTipoProblema2 As System.Guid, ByVal SIDTipoProblema3 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -741,7 +741,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoSoluzione1(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoSoluzione1 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -815,7 +815,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoSoluzione2(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoSoluzione1 As System.Guid, ByVal SIDTipoSoluzione2 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand
@@ -889,7 +889,7 @@ Partial Public Class ModuliComuni
     Public Function LeggiDescrizioneTipoSoluzione3(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoSoluzione1 As System.Guid, ByVal SIDTipoSoluzione2 As System.Guid, ByVal SIDTipoSoluzione3 As System.Guid) As String
 
         'Esegue la connessione al database
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim ConnessioneDB As New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
         Dim Istruzione As String
         Dim Comando As SqlCommand

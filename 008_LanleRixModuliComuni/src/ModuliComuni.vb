@@ -24,7 +24,7 @@ Partial Public Class ModuliComuni
     'Descrizione:   Permette di salvare su disco una struttura XML di una query SQL
     'Data:          25/08/2009
     '*************************************************************************************************************************
-    Public Sub SalvaQueryXML250(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, ByVal NomeFileDaSalvare As String, ByVal TitoloFinestra As String)
+    Public Sub SalvaQueryXML250(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, ByVal NomeFileDaSalvare As String, ByVal TitoloFinestra As String)
 
         ' Writes straight to NomeFileDaSalvare, with no dialog and no change to the name, then
         ' tells the user the query was saved. Any failure reaches the caller as an exception,
@@ -104,7 +104,7 @@ Partial Public Class ModuliComuni
     'Descrizione:   Permette di salvare su disco una struttura XML di una query SQL
     'Data:          12/12/2010
     '*************************************************************************************************************************
-    Public Sub SalvaQueryXML300(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, ByVal NomeFileDaSalvare As String, ByVal TitoloFinestra As String)
+    Public Sub SalvaQueryXML300(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, ByVal NomeFileDaSalvare As String, ByVal TitoloFinestra As String)
 
         ' Same layout, attribute order and behaviour as SalvaQueryXML250.
         Dim DocumentoXML As New XmlDocument()
@@ -168,7 +168,7 @@ Partial Public Class ModuliComuni
     'Data:          25/08/2009
     '*************************************************************************************************************************
     Public Sub SalvaQueryXMLConDialog250(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                            ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
+                                            ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
                                             ByVal StringaQuerySQLFallBack1 As String, ByVal StringaCountSQLFallBack1 As String, _
                                             ByVal StringaQuerySQLFallBack2 As String, ByVal StringaCountSQLFallBack2 As String, _
                                             ByVal StringaWhereSQLMostraElementi As String, ByVal SwIsHardware As Boolean, ByVal SwIncludiScarico As Boolean, ByVal SIDOrganizzazioneCorrente As Guid, ByVal SIDHardwareCorrente As Guid, _
@@ -312,7 +312,7 @@ Partial Public Class ModuliComuni
     'Data:          25/08/2009
     '*************************************************************************************************************************
     Public Sub SalvaQueryXMLConDialog300(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                            ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
+                                            ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
                                             ByVal StringaQuerySQLFallBack1 As String, ByVal StringaCountSQLFallBack1 As String, _
                                             ByVal StringaQuerySQLFallBack2 As String, ByVal StringaCountSQLFallBack2 As String, _
                                             ByVal StringaWhereSQLMostraElementi As String, ByVal SwIsHardware As Boolean, ByVal SwIncludiScarico As Boolean, ByVal SIDOrganizzazioneCorrente As Guid, ByVal SIDHardwareCorrente As Guid, _
@@ -437,7 +437,7 @@ Partial Public Class ModuliComuni
     'Data:          25/02/2014
     '*************************************************************************************************************************
     Public Sub SalvaQueryXMLConDialog350(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                            ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal SwSelectWithDistinct As Boolean, _
+                                            ByVal TipoQuery As TipoQuerySQL, ByVal SwSelectWithDistinct As Boolean, _
                                             ByVal StringaFromSQL As String, ByVal StringaJoinSQL As String, ByVal StringaWhereSQL As String, _
                                             ByVal StringaFromSQLFallBack1 As String, ByVal StringaJoinSQLFallBack1 As String, ByVal StringaWhereSQLFallBack1 As String, _
                                             ByVal StringaFromSQLFallBack2 As String, ByVal StringaJoinSQLFallBack2 As String, ByVal StringaWhereSQLFallBack2 As String, _
@@ -597,7 +597,7 @@ Partial Public Class ModuliComuni
     'Data:          25/08/2009
     '*************************************************************************************************************************
     Public Function SalvaQueryXMLPerAllegatoMail250(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                                    ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
+                                                    ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
                                                     ByVal StringaWhereSQLMostraElementi As String, ByVal SwIsHardware As Boolean, ByVal SwIncludiScarico As Boolean, _
                                                     ByVal SIDOrganizzazioneCorrente As Guid, ByVal SIDHardwareCorrente As Guid, _
                                                     ByVal TitoloFinestra As String, ByVal NomeFileAllegato As String) As String
@@ -712,7 +712,7 @@ Partial Public Class ModuliComuni
     'Data:          12/12/2010
     '*************************************************************************************************************************
     Public Function SalvaQueryXMLPerAllegatoMail300(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                                    ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
+                                                    ByVal TipoQuery As TipoQuerySQL, ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, _
                                                     ByVal StringaWhereSQLMostraElementi As String, ByVal SwIsHardware As Boolean, ByVal SwIncludiScarico As Boolean, _
                                                     ByVal SIDOrganizzazioneCorrente As Guid, ByVal SIDHardwareCorrente As Guid, _
                                                     ByVal TitoloFinestra As String, ByVal NomeFileAllegato As String) As String
@@ -816,7 +816,7 @@ Partial Public Class ModuliComuni
     'Data:          10/02/2014
     '*************************************************************************************************************************
     Public Function SalvaQueryXMLPerAllegatoMail350(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal VersioneDataBase As Version, _
-                                                    ByVal TipoQuery As ModuliComuni.TipoQuerySQL, ByVal SwSelectWithDistinct As Boolean, _
+                                                    ByVal TipoQuery As TipoQuerySQL, ByVal SwSelectWithDistinct As Boolean, _
                                                     ByVal StringaFromSQL As String, ByVal StringaJoinSQL As String, ByVal StringaWhereSQL As String, _
                                                     ByVal StringaFromSQLFallBack1 As String, ByVal StringaJoinSQLFallBack1 As String, ByVal StringaWhereSQLFallBack1 As String, _
                                                     ByVal StringaFromSQLFallBack2 As String, ByVal StringaJoinSQLFallBack2 As String, ByVal StringaWhereSQLFallBack2 As String, _

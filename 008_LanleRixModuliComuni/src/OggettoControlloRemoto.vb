@@ -453,7 +453,7 @@ Public Class OggettoControlloRemoto
     ''' schema version.
     ''' </summary>
     Private Sub CaricaDati(NomeServer As String, NomeDatabase As String, ConnectionTimeOut As Short, SIDOrganizzazione As Guid, SIDHardware As Guid, ByRef NomeNetBIOS As String, ByRef ListaIndirizziIP As SortedList(Of String, String))
-        Dim sp As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim sp As New SP(ConnectionTimeOut)
         Dim v As Version
         v = sp.VersioneRidottaDatabase(NomeServer, NomeDatabase)
         ' System.Version treats a missing part as lower than zero, so a four-part 3.0.3.x is
@@ -478,7 +478,7 @@ Public Class OggettoControlloRemoto
         Dim NomeErrore = ""
         Dim s As String
         Dim i As Integer
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim SP As New SP(ConnectionTimeOut)
         SqlConnection = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDatabase))
         Try
             ' If the connection can't be opened, no message is shown and NomeNetBIOS and the
@@ -537,7 +537,7 @@ Public Class OggettoControlloRemoto
         Dim NomeErrore = ""
         Dim s1, s2 As String
         Dim i As Integer
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim SP As New SP(ConnectionTimeOut)
         SqlConnection = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDatabase))
         Try
             SqlConnection.Open()
@@ -596,7 +596,7 @@ Public Class OggettoControlloRemoto
         Dim nStringaSql As String = ""
         Dim BError As Boolean = False
         Dim NomeErrore = ""
-        Dim SP As New ConnectionStringProvider(ConnectionTimeOut)
+        Dim SP As New SP(ConnectionTimeOut)
         SqlConnection = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDatabase))
         Try
             SqlConnection.Open()
