@@ -12,13 +12,13 @@ Public Class View_VWStoricoChiamateChiuse_ELIMINATA
 
         ' These are assigned after MyBase.New returns, so the base constructor runs before
         ' TipoOggetto, NomeOggetto and the versions hold these values.
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWStoricoChiamateChiuse"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWStoricoChiamateChiuse"
 
         ' Created in schema 2.5.6 and removed in 3.5.0; the 2.5.9 and 3.0.0 service-pack
         ' scripts below fall inside that range.
-        Me.VersioneDiCreazione = New Version(2, 5, 6)
-        Me.VersioneDiEliminazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(2, 5, 6)
+        Me.VersioneDiEliminazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -112,12 +112,12 @@ Public Class View_VWStoricoChiamateNonAssegnateEAssegnateAMe_ELIMINATA
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWStoricoChiamateNonAssegnateEAssegnateAMe"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWStoricoChiamateNonAssegnateEAssegnateAMe"
 
         ' Same creation and removal versions as VWStoricoChiamateChiuse.
-        Me.VersioneDiCreazione = New Version(2, 5, 6)
-        Me.VersioneDiEliminazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(2, 5, 6)
+        Me.VersioneDiEliminazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -224,11 +224,11 @@ Public Class View_VWStoricoChiamateAssegnateAMe_ELIMINATA
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWStoricoChiamateAssegnateAMe"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWStoricoChiamateAssegnateAMe"
 
-        Me.VersioneDiCreazione = New Version(2, 5, 6)
-        Me.VersioneDiEliminazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(2, 5, 6)
+        Me.VersioneDiEliminazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -310,11 +310,11 @@ Public Class View_VWListOfPublicTicketTypes
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfPublicTicketTypes"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfPublicTicketTypes"
 
         ' No VersioneDiEliminazione is set, unlike the views in the 2.5.6 region.
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -361,10 +361,10 @@ Public Class View_VWListOfEnterpriseServicesImConnectedWithDocuments
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfEnterpriseServicesImConnectedWithDocuments"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfEnterpriseServicesImConnectedWithDocuments"
 
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -415,10 +415,10 @@ Public Class View_VWListOfEnterpriseServicesImConnectedWith
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfEnterpriseServicesImConnectedWith"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfEnterpriseServicesImConnectedWith"
 
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -499,10 +499,10 @@ Public Class View_VWListOfEnterpriseServicesIOwnPublicDocuments
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfEnterpriseServicesIOwnPublicDocuments"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfEnterpriseServicesIOwnPublicDocuments"
 
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -551,10 +551,10 @@ Public Class View_VWListOfEnterpriseServicesIOwnDocuments
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfEnterpriseServicesIOwnDocuments"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfEnterpriseServicesIOwnDocuments"
 
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 
@@ -605,10 +605,10 @@ Public Class View_VWListOfEnterpriseServicesSharedToThePublicPublicDocuments
     Public Sub New(ByVal VersioneSchema As Version)
         MyBase.New(VersioneSchema)
 
-        Me.TipoOggetto = TipoOggetto.VIEW
-        Me.NomeOggetto = "VWListOfEnterpriseServicesSharedToThePublicPublicDocuments"
+        Me.TipoOggetto_inherited = TipoOggetto.VIEW
+        Me.NomeOggetto_inherited = "VWListOfEnterpriseServicesSharedToThePublicPublicDocuments"
 
-        Me.VersioneDiCreazione = New Version(3, 5, 0)
+        Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
     End Sub
 
 

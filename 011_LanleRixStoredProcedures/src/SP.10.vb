@@ -848,9 +848,9 @@ Partial Public Class SP
     ''' The cast does not validate, so a number with no matching member comes back unchanged as an
     ''' undefined value.
     ''' </summary>
-    Public ReadOnly Property CodiceErroreProcedura As CodiciErrore
+    Public ReadOnly Property CodiceErroreProcedura As CodiciErrore35
         Get
-            Return CType(NumeroErrore_internal, CodiciErrore)
+            Return CType(NumeroErrore_internal, CodiciErrore35)
         End Get
     End Property
 

@@ -10,7 +10,6 @@ Imports System.Xml.Linq
 Imports Almefen.Library.DatabaseClasses
 
 Partial Public Class SP
-    Inherits OldDC.DAL.StoredProcedure
 
 
 #Region "Internal routines"
@@ -31,7 +30,7 @@ Partial Public Class SP
         ' round trip. The server and database names of those later calls are not compared with the
         ' ones used for the first read.
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             ' The three-argument Version constructor throws ArgumentOutOfRangeException when Build
             ' is -1. That is the value carried by a version built from just major and minor.
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
@@ -42,7 +41,7 @@ Partial Public Class SP
         SP.SPAddAWorkinfoToATicketAssignedToMyGroups350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
         ' The error state is copied before anything else and whatever its value. This routine does
         ' not act on it, so the caller has to check it.
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         ' Year and number are read back from SP35 rather than echoed from the arguments. They are
         ' copied even when an error was just recorded.
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
@@ -54,12 +53,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketAssignedToMe(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketAssignedToMe350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -69,12 +68,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketCreatedByMe(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketCreatedByMe350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -84,12 +83,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketWhereWelteRiaTheContact(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketWhereWelteRiaTheContact350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -99,12 +98,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketSharedWithMe(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketSharedWithMe350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -115,12 +114,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnEnterpriseServiceImConnectedWith(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnEnterpriseServiceImConnectedWith350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -130,12 +129,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnEnterpriseServiceIOwn(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnEnterpriseServiceIOwn350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -145,12 +144,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAWorkstationIAssist(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAWorkstationIAssist350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -160,12 +159,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAWorkstationIOwn(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAWorkstationIOwn350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -175,12 +174,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnHardwareObjectIAssist(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnHardwareObjectIAssist350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -190,12 +189,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnHardwareObjectIOwn(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnHardwareObjectIOwn350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -205,12 +204,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIAssist(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIAssist350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -220,12 +219,12 @@ Partial Public Class SP
     ''' </summary>
     Friend Sub SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIOwn(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, TestoWorkInfo As String, SwPublic As Boolean)
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIOwn350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TestoWorkInfo, SwPublic)
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
     End Sub
 
@@ -258,7 +257,7 @@ Partial Public Class SP
         ' The version is read lazily here too, so the first call on an instance, whichever routine
         ' it is, pays for the query.
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
@@ -272,7 +271,7 @@ Partial Public Class SP
 
         ' Despite the _ASYNC suffix, this is a Sub that reads SP's results as soon as the call
         ' returns. Error state is copied first, exactly as in the work-note routines.
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         ' The Sub returns nothing, so these two values are the only way the caller learns the
         ' ticket year and number from this routine.
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
@@ -294,7 +293,7 @@ Partial Public Class SP
                            NoteFlag2 As String, SIDFlag3 As System.Guid, NoteFlag3 As String, XMLCondivisioni As XElement, XMLDocumenti As XElement)
 
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
@@ -306,7 +305,7 @@ Partial Public Class SP
             NoteProblema, SIDFornitoreSupporto, SIDContratto, SIDCopertura, SIDPriorità, CodiceChiamataEsterna, DataScadenzaAttività, SIDTipoGruppoSupporto1,
             SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, XMLCondivisioni, XMLDocumenti)
 
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -326,7 +325,7 @@ Partial Public Class SP
                            NoteFlag2 As String, SIDFlag3 As System.Guid, NoteFlag3 As String, XMLCondivisioni As XElement, XMLDocumenti As XElement)
 
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
@@ -336,7 +335,7 @@ Partial Public Class SP
             NoteProblema, SIDFornitoreSupporto, SIDContratto, SIDCopertura, SIDPriorità, CodiceChiamataEsterna, DataScadenzaAttività, SIDTipoGruppoSupporto1,
             SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, XMLCondivisioni, XMLDocumenti)
 
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub
@@ -356,7 +355,7 @@ Partial Public Class SP
                            NoteFlag2 As String, SIDFlag3 As System.Guid, NoteFlag3 As String, XMLCondivisioni As XElement, XMLDocumenti As XElement)
 
         If VersioneRidottaDataBase_internal Is Nothing Then
-            VersioneCompletaDataBase_internal = MyBase.VersioneCompletaDatabase(NomeServer, NomeDataBase)
+            VersioneCompletaDataBase_internal = Me.VersioneCompletaDatabase(NomeServer, NomeDataBase)
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
         Dim SP As New SP35(ConnectionTimeOut_internal)
@@ -368,7 +367,7 @@ Partial Public Class SP
 
         ' Copying errors before the ticket values keeps the same order as every other routine in
         ' this class.
-        MyBase.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
+        Me.ImpostaValoriDiErrore(SP.ErroreProcedura, SP.DescrizioneErrore, SP.NumeroErroreProcedura)
         Me.ImpostaValoriChiamata(SP.AnnoRiferimento, SP.NumeroChiamata)
 
     End Sub

@@ -30,7 +30,7 @@ Partial Public Class SP25
                                     ByVal TestoRiga As String, ByVal TipoOggetto As Byte, ByVal NomeOggetto As String)
 
         ' Imposta le variabili locali
-        NomeComando = Schema.OggettoDataBase(Dati25.CodiceOggetto25.SPBrariDexLogAggiungiLinea).NomeOggetto
+        NomeComando = Schema.OggettoDataBase(CodiceOggetto25.SPBrariDexLogAggiungiLinea).NomeOggetto
 
         ' Inizializza le variabili del modulo
         ErroreFunzione = False
@@ -285,7 +285,7 @@ Partial Public Class SP25
                                     ByVal TestoRiga As String, ByVal TipoOggetto As Byte, ByVal NomeOggetto As String)
 
         ' Imposta le variabili locali
-        NomeComando = Schema.OggettoDataBase(Dati25.CodiceOggetto25.SPDormeNixLogAggiungiLinea).NomeOggetto
+        NomeComando = Schema.OggettoDataBase(CodiceOggetto25.SPDormeNixLogAggiungiLinea).NomeOggetto
 
         ' Inizializza le variabili del modulo
         ErroreFunzione = False
@@ -506,7 +506,7 @@ Partial Public Class SP25
                                          ByVal Hardware As Guid, ByVal ComponenteHardware As Guid)
 
         ' Imposta le variabili locali
-        NomeComando = Schema.OggettoDataBase(Dati25.CodiceOggetto25.SPHardwareComponenteHardwareElimina).NomeOggetto
+        NomeComando = Schema.OggettoDataBase(CodiceOggetto25.SPHardwareComponenteHardwareElimina).NomeOggetto
 
         ' Inizializza le variabili del modulo
         ErroreFunzione = False
@@ -706,7 +706,7 @@ Partial Public Class SP25
                                               ByVal Hardware As Guid, ByVal DriverClass As String, ByVal Descrizione As String)
 
         ' Imposta le variabili locali
-        NomeComando = Schema.OggettoDataBase(Dati25.CodiceOggetto25.SPHardwareComponenteHardwareAggiuntaManuale).NomeOggetto
+        NomeComando = Schema.OggettoDataBase(CodiceOggetto25.SPHardwareComponenteHardwareAggiuntaManuale).NomeOggetto
 
         ' Inizializza le variabili del modulo
         ErroreFunzione = False

@@ -5,7 +5,7 @@ Partial Public Class SP30
     ''' Maps object codes to database object names. It must be assigned before any method here runs,
     ''' because each method reads it first to get NomeComando.
     ''' </summary>
-    Private Schema As Schema30
+    Private Schema As New Schema30
     ''' <summary>
     ''' These three fields hold the outcome of the last call for the caller to read. Each call
     ''' overwrites them, so two calls on one instance cannot run at the same time.

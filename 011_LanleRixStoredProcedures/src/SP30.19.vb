@@ -11,7 +11,7 @@ Partial Public Class SP30
     ''' using the fixed list below. Results are left in ErroreFunzione, NumeroErrore and
     ''' StringaErrore.
     ''' </summary>
-    Friend Sub SPLanleRixConComponenteSoftwareAggiungi300(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As Oggetti.OggettoHardwareComponenteSoftware)
+    Friend Sub SPLanleRixConComponenteSoftwareAggiungi300(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
 
         Dim ConnessioneSQL As SqlConnection
         Dim ComandoSQL As SqlCommand
@@ -192,7 +192,7 @@ Partial Public Class SP30
     ''' Same steps as the 300 variant, but the message for each return code comes from
     ''' FunzioniComuni30.StringaDescrizioneErrore30 instead of a fixed list.
     ''' </summary>
-    Friend Sub SPLanleRixConComponenteSoftwareAggiungi303(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As Oggetti.OggettoHardwareComponenteSoftware)
+    Friend Sub SPLanleRixConComponenteSoftwareAggiungi303(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
 
         Dim ConnessioneSQL As SqlConnection
         Dim ComandoSQL As SqlCommand
@@ -330,7 +330,7 @@ Partial Public Class SP30
     ''' call is started asynchronously and abandoned if it does not finish within AsyncQueryTimeOut;
     ''' messages come from the fixed list below.
     ''' </summary>
-    Friend Sub SPBrariDexComponenteSoftwareAggiungi300_ASYNC(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As Oggetti.OggettoHardwareComponenteSoftware)
+    Friend Sub SPBrariDexComponenteSoftwareAggiungi300_ASYNC(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
 
         Dim ConnessioneSQL As SqlConnection
         Dim ComandoSQL As SqlCommand
@@ -509,7 +509,7 @@ Partial Public Class SP30
     ''' Time-limited RALBETO variant that takes its messages from
     ''' FunzioniComuni30.StringaDescrizioneErrore30, as the 303 blocking variant does.
     ''' </summary>
-    Friend Sub SPBrariDexComponenteSoftwareAggiungi303_ASYNC(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As Oggetti.OggettoHardwareComponenteSoftware)
+    Friend Sub SPBrariDexComponenteSoftwareAggiungi303_ASYNC(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
 
         Dim ConnessioneSQL As SqlConnection
         Dim ComandoSQL As SqlCommand

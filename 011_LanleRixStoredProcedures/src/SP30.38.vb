@@ -704,7 +704,7 @@ Partial Public Class SP30
 
 							' The code is cast to CodiciErrore30, so the procedure's return values
 							' must match that enumeration's values.
-							StringaErrore = FunzioniComuni30.StringaDescrizioneErrore30(NomeComando, CType(NumeroErrore, LanleRix.Utility.CodiciErrore30))
+							StringaErrore = FunzioniComuni30.StringaDescrizioneErrore30(NomeComando, CType(NumeroErrore, CodiciErrore30))
 
 						End If
 						' *************************************************************************************************

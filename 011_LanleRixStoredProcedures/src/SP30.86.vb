@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports LanleRix.Utility
 
-Imports lx = LanleRix.Utility.Modulo_Comune
+Imports lx = LanleRix.StoredProcedures.Modulo_Comune
 
 Partial Public Class SP30
 

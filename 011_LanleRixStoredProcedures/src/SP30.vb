@@ -9,22 +9,9 @@ Imports System.Data.SqlClient
 Partial Public Class SP30
 
 
-    Dim Schema As New Schema30
 
-    ''' <summary>
-    ''' Each call overwrites these fields with its own result. Callers must read them right after
-    ''' the call, and one instance must not run two calls at once.
-    ''' </summary>
-    Private ErroreFunzione As Boolean
-    Private NumeroErrore As Integer
-    Private StringaErrore As String
 
-    Private ParametroSQL As SqlParameter
-    Private TipoParametroSQL As SqlDbType
-    Private NomeParametroSQL As String
-    Private TabellaSQL As SqlDataReader
 
-    Private NomeComando As String
 
     Private ConnectionTimeOut As Int16      'il Timeout della connessione al DB (Async o meno)
     Private AsyncQueryTimeOut As Integer = 0 'il timeout della query asincrona
@@ -40,7 +27,6 @@ Partial Public Class SP30
     Private DIVISOREERRATO As Integer = 2273
 
 
-    Dim StringaSQL As String
 
     Dim NomeUtenteSQL As String = ""
     Dim PasswordUtenteSQL As String = ""

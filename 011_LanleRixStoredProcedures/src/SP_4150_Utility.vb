@@ -687,13 +687,13 @@ Partial Public Class SP
 
             If Month(Data1) = Month(Data2) Then
 
-                If Day(Data1) = Day(Data2) Then
+                If DateAndTime.Day(Data1) = DateAndTime.Day(Data2) Then
 
                     Return 0
 
                 Else
 
-                    If Day(Data1) > Day(Data2) Then
+                    If DateAndTime.Day(Data1) > DateAndTime.Day(Data2) Then
                         Return 1
                     Else
                         Return -1

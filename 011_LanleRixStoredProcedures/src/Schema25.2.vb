@@ -3017,7 +3017,7 @@ Partial Public Class Schema25
                 ' editing the table cases in this file does not change what these codes return.
                 TipoOggettoDB = OggettiDatabaseSchema(CodiceEquivalente).TipoOggetto
                 NomeOggetto = OggettiDatabaseSchema(CodiceEquivalente).NomeOggetto
-                VersioneInstallazione = OggettiDatabaseSchema(CodiceEquivalente)(VersioneSchema_internal)
+                VersioneInstallazione = OggettiDatabaseSchema(CodiceEquivalente).VersioneDiCreazione
                 VersioneCreazione = OggettiDatabaseSchema(CodiceEquivalente).VersioneDiCreazione
 
                 For I = 0 To 9
@@ -3046,7 +3046,7 @@ Partial Public Class Schema25
 
                 TipoOggettoDB = OggettiDatabaseSchema(CodiceEquivalente).TipoOggetto
                 NomeOggetto = OggettiDatabaseSchema(CodiceEquivalente).NomeOggetto
-                VersioneInstallazione = OggettiDatabaseSchema(CodiceEquivalente)(VersioneSchema_internal)
+                VersioneInstallazione = OggettiDatabaseSchema(CodiceEquivalente).VersioneDiCreazione
                 VersioneCreazione = OggettiDatabaseSchema(CodiceEquivalente).VersioneDiCreazione
 
                 For I = 0 To 9

@@ -1174,7 +1174,7 @@ Public Class Schema30
                 ' Only the build number follows the schema version field. Major and minor are
                 ' fixed at 3.0 here, so changing VersioneSchema_internal to another major or minor
                 ' version would still ask each object for 3.0.x scripts.
-                matrScriptCreazione(i) = .ScriptCreazione(New Version(3, 0, i))
+                matrScriptCreazione(i) = .ScriptServicePack(New Version(3, 0, i))
             Next
         End With
 

@@ -1141,7 +1141,7 @@ Partial Public Class Schema35
                 ' -1, so Valore is asked for 3.5.i, which System.Version does not treat as equal
                 ' to 3.5.i.0. With Build = 4 the calls ask for 3.5.0 through 3.5.4 and fill
                 ' aValore(0) to aValore(4).
-                aValore(i) = .Valore(New System.Version(3, 5, i))
+                aValore(i) = .ScriptServicePack(New System.Version(3, 5, i))
 
             Next
 

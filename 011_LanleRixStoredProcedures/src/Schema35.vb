@@ -7,8 +7,8 @@ Partial Public Class Schema35
     ''' <summary>
     ''' Three-part form leaves Revision undefined, so it sorts below 3.5.1.0.
     ''' </summary>
-    Private VersioneSchema_internal As New Version(3, 5, 1)
-    Private OggettoCorrente_internal As ElementoDatabaseGenerico
+    Private mVersioneSchema As New Version(3, 5, 1)
+    Private OggettoCorrente As ElementoDatabaseGenerico
 
 
 End Class

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataElimina
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataElimina"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataElimina"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

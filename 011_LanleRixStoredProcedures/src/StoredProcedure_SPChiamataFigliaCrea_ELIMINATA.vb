@@ -10,12 +10,12 @@ Public Class StoredProcedure_SPChiamataFigliaCrea_ELIMINATA
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataFigliaCrea"
-    VersioneDiCreazione = New Version(3, 0, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataFigliaCrea"
+    VersioneDiCreazione_inherited = New Version(3, 0, 0)
     ' Both bounds are set: creation at 3.0.0 and VersioneDiEliminazione at 3.5.0. Only the 3.0.0
     ' scripts are overridden.
-    VersioneDiEliminazione = New Version(3, 5, 0)
+    VersioneDiEliminazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataInserisciMinutiLavorati
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataInserisciMinutiLavorati"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataInserisciMinutiLavorati"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataLavora
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataLavora"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataLavora"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataLogLavorazioneElimina
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataLogLavorazioneElimina"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataLogLavorazioneElimina"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataMiaInserisciMinutiLavorati
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataMiaInserisciMinutiLavorati"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataMiaInserisciMinutiLavorati"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPChiamataMiaLavora
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPChiamataMiaLavora"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPChiamataMiaLavora"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

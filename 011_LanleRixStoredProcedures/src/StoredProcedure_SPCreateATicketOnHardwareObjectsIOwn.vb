@@ -10,9 +10,9 @@ Public Class StoredProcedure_SPCreateATicketOnHardwareObjectsIOwn
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPCreateATicketOnHardwareObjectsIOwn"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPCreateATicketOnHardwareObjectsIOwn"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -10,9 +10,9 @@ Public Class StoredProcedure_SPCreateATicketOnHardwareObjectsInWorkstationsIAssi
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPCreateATicketOnHardwareObjectsInWorkstationsIAssist"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPCreateATicketOnHardwareObjectsInWorkstationsIAssist"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

@@ -12,9 +12,9 @@ Public Class StoredProcedure_SPCreateATicketOnHardwareObjectsInWorkstationsIOwn
     ' always run after it.
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPCreateATicketOnHardwareObjectsInWorkstationsIOwn"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPCreateATicketOnHardwareObjectsInWorkstationsIOwn"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

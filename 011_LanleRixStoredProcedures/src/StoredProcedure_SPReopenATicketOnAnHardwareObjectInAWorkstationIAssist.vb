@@ -6,9 +6,9 @@ Public Class StoredProcedure_SPReopenATicketOnAnHardwareObjectInAWorkstationIAss
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPReopenATicketOnAnHardwareObjectInAWorkstationIAssist"
-    VersioneDiCreazione = New Version(3, 5, 0)
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPReopenATicketOnAnHardwareObjectInAWorkstationIAssist"
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

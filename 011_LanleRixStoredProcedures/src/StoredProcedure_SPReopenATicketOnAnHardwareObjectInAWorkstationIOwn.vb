@@ -6,10 +6,10 @@ Public Class StoredProcedure_SPReopenATicketOnAnHardwareObjectInAWorkstationIOwn
 
     MyBase.New(VersioneSchema)
 
-    TipoOggetto = TipoOggetto.STOREDPROCEDURE
-    NomeOggetto = "SPReopenATicketOnAnHardwareObjectInAWorkstationIOwn"
+    TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+    NomeOggetto_inherited = "SPReopenATicketOnAnHardwareObjectInAWorkstationIOwn"
     ' Matches the _3_5_0 overrides below, the only version-specific scripts this class supplies.
-    VersioneDiCreazione = New Version(3, 5, 0)
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
   End Sub
 

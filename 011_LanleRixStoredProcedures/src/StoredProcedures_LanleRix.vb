@@ -13,9 +13,9 @@ Public Class StoredProcedure_SPOrganizzazioneAttivaDisattivaAssistenza
     ''' </summary>
     Public Sub New(ByVal VersioneSchema As System.Version)
         MyBase.New(VersioneSchema)
-        TipoOggetto = TipoOggetto.STOREDPROCEDURE
-        NomeOggetto = "SPOrganizzazioneAttivaDisattivaAssistenza"
-        VersioneDiCreazione = New System.Version(2, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPOrganizzazioneAttivaDisattivaAssistenza"
+        VersioneDiCreazione_inherited = New System.Version(2, 5, 0)
     End Sub
 
     ''' <summary>
@@ -161,9 +161,9 @@ Public Class StoredProcedure_SPOrganizzazioneConfiguraChiamateSenzaFornitoreECon
 
     Public Sub New(ByVal VersioneSchema As System.Version)
         MyBase.New(VersioneSchema)
-        TipoOggetto = TipoOggetto.STOREDPROCEDURE
-        NomeOggetto = "SPOrganizzazioneConfiguraChiamateSenzaFornitoreEContratto"
-        VersioneDiCreazione = New System.Version(3, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPOrganizzazioneConfiguraChiamateSenzaFornitoreEContratto"
+        VersioneDiCreazione_inherited = New System.Version(3, 5, 0)
     End Sub
 
     ''' <summary>
@@ -235,9 +235,9 @@ Public Class StoredProcedure_SPPostazioneLogModificheElimina
 
     Public Sub New(ByVal VersioneSchema As System.Version)
         MyBase.New(VersioneSchema)
-        TipoOggetto = TipoOggetto.STOREDPROCEDURE
-        NomeOggetto = "SPPostazioneLogModificheElimina"
-        VersioneDiCreazione = New System.Version(3, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPPostazioneLogModificheElimina"
+        VersioneDiCreazione_inherited = New System.Version(3, 5, 0)
     End Sub
 
     ''' <summary>
@@ -298,9 +298,9 @@ Public Class StoredProcedure_SPHardwareSposta
 
     Public Sub New(ByVal VersioneSchema As System.Version)
         MyBase.New(VersioneSchema)
-        TipoOggetto = TipoOggetto.STOREDPROCEDURE
-        NomeOggetto = "SPHardwareSposta"
-        VersioneDiCreazione = New System.Version(2, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPHardwareSposta"
+        VersioneDiCreazione_inherited = New System.Version(2, 5, 0)
     End Sub
 
 
@@ -483,9 +483,9 @@ Public Class StoredProcedure_SPHardwareElimina
 
     Public Sub New(ByVal VersioneSchema As System.Version)
         MyBase.New(VersioneSchema)
-        TipoOggetto = TipoOggetto.STOREDPROCEDURE
-        NomeOggetto = "SPHardwareElimina"
-        VersioneDiCreazione = New System.Version(2, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
+        NomeOggetto_inherited = "SPHardwareElimina"
+        VersioneDiCreazione_inherited = New System.Version(2, 5, 0)
     End Sub
 
 

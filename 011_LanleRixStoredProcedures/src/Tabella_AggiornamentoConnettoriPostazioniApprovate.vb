@@ -8,9 +8,9 @@ Public Class Tabella_AggiornamentoConnettoriPostazioniApprovate
 
         MyBase.New(VersioneSchema)
 
-        _TipoOggetto = TipoOggetto.TABELLA
-        _NomeOggetto = "AggiornamentoConnettoriPostazioniApprovate"
-        _VersioneDiCreazione = New Version(3, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.TABELLA
+        NomeOggetto_inherited = "AggiornamentoConnettoriPostazioniApprovate"
+        VersioneDiCreazione_inherited = New Version(3, 5, 0)
 
     End Sub
 
@@ -106,7 +106,7 @@ Public Class Tabella_AggiornamentoConnettoriPostazioniApprovate
         ScriptAggiungiConstraint = ScriptAggiuntaConstraint_3_5_0()
 
         sResult = "  BEGIN TRANSACTION"
-        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & _NomeOggetto.ToUpper & "')"
+        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto_inherited.ToUpper & "')"
         sResult &= "     " & "BEGIN"
         '1) Creo l oggetto (lo faccio solo se necessario, nella versione del ServicePack, altrimenti creo direttamente la versione più aggiornata, nelle prossime versioni)
         sResult &= "       " & "PRINT 'Versione " & vVersione.ToString & " - Creazione oggetto " & NomeOggetto & "'"

@@ -9,9 +9,9 @@ Public Class Tabella_AggiornamentoLog
 
         MyBase.New(VersioneSchema)
 
-        _TipoOggetto = TipoOggetto.TABELLA
-        _NomeOggetto = "AggiornamentoLog"
-        _VersioneDiCreazione = New Version(2, 5, 0)
+        TipoOggetto_inherited = TipoOggetto.TABELLA
+        NomeOggetto_inherited = "AggiornamentoLog"
+        VersioneDiCreazione_inherited = New Version(2, 5, 0)
 
     End Sub
 
@@ -103,7 +103,7 @@ Public Class Tabella_AggiornamentoLog
         ' The fragments are joined with no line breaks. The leading spaces on each piece are all
         ' that keep keywords apart, so keep them when editing.
         sResult = "  BEGIN TRANSACTION"
-        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & _NomeOggetto.ToUpper & "')"
+        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto_inherited.ToUpper & "')"
         sResult &= "     " & "BEGIN"
         '1) Creo l oggetto (lo faccio nella versione del ServicePack solo se necessario, altrimenti creo direttamente la versione più aggiornata, nelle prossime versioni)
         sResult &= "       " & "PRINT 'Versione " & vVersione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -182,7 +182,7 @@ Public Class Tabella_AggiornamentoLog
         ScriptAggiungiConstraint = ScriptAggiuntaConstraint_3_0_0()
 
         sResult = "  BEGIN TRANSACTION"
-        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & _NomeOggetto.ToUpper & "')"
+        sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto_inherited.ToUpper & "')"
         sResult &= "     " & "BEGIN"
         '1) Creo l oggetto (lo faccio nella versione del ServicePack solo se necessario, altrimenti creo direttamente la versione più aggiornata, nelle prossime versioni)
         sResult &= "       " & "PRINT 'Versione " & vVersione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
