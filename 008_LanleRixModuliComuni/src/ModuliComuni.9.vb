@@ -45,7 +45,7 @@ Partial Public Class ModuliComuni
         Dim objCmd As SqlClient.SqlCommand
         Dim drOggettiEsistenti As SqlClient.SqlDataReader
         Dim cnSQL As SqlClient.SqlConnection
-        Dim StoredProcedure As SP
+        Dim StoredProcedure As StoredProcedures.SP
         Dim bolErrore As Boolean
 
         ' The result starts as True, and only a duplicate that the user declines turns it to
@@ -55,7 +55,7 @@ Partial Public Class ModuliComuni
         OggettoHardwareUnico302 = True
 
 
-        StoredProcedure = New SP(ConnectionTimeOut)
+        StoredProcedure = New StoredProcedures.SP(ConnectionTimeOut)
 
         cnSQL = New SqlClient.SqlConnection(StoredProcedure.StringaConnessione(NomeServer, NomeDatabase))
 
@@ -470,7 +470,7 @@ Partial Public Class ModuliComuni
         Dim objCmd As SqlClient.SqlCommand
         Dim drOggettiEsistenti As SqlClient.SqlDataReader
         Dim cnSQL As SqlClient.SqlConnection
-        Dim StoredProcedure As SP
+        Dim StoredProcedure As StoredProcedures.SP
         Dim bolErrore As Boolean
 
         ' The flow matches OggettoHardwareUnico302, but only Matricola, SerialNumber, UUID and
@@ -480,7 +480,7 @@ Partial Public Class ModuliComuni
         OggettoHardwareUnico300 = True
 
 
-        StoredProcedure = New SP(ConnectionTimeOut)
+        StoredProcedure = New StoredProcedures.SP(ConnectionTimeOut)
 
         cnSQL = New SqlClient.SqlConnection(StoredProcedure.StringaConnessione(NomeServer, NomeDatabase))
 
