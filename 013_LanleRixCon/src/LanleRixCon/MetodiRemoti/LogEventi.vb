@@ -69,8 +69,8 @@ Public Class LogEventi
   ''' Returns True only when the SQL write was attempted and succeeded. A line sent only to the
   ''' event log returns False.
   ''' </summary>
-  Public Function ScriviRigaLog(ByVal Indent As Byte, ByVal TipoEvento As TipoRigaLog, StringaRiga As String, TipoOggetto As TipoOggettoRigaLog,
-                                ByVal NomeOggetto As String, ByVal SwScriviComunque As Boolean) As Boolean
+  Public Function ScriviRigaLog(ByVal Indent As Byte, ByVal TipoEvento As TipoRigaLog, StringaRiga As String, Optional TipoOggetto As TipoOggettoRigaLog = TipoOggettoRigaLog.NESSUN_OGGETTO,
+                                Optional ByVal NomeOggetto As String = "", Optional ByVal SwScriviComunque As Boolean = False) As Boolean
     ScriviRigaLog = False
 
     Dim MySP As New LanleRix.StoredProcedures.SP(NomeServerSQL, NomeDataBase, ConnectionTimeOut)

@@ -151,7 +151,7 @@ Partial Public Class Metodi
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO, , True)
                     'Prima di iniziare con l'aggiornamento è necessario controllare che la versione del connettore in esecuzione sia coerente con la versione minima del DB
                     CurrentMinLanleRixConVersion = RecuperaVersioneMinimaConnettore(ServerName, DbName, CommandTimeOut, "select dbo.FNVersioneMinimaLanleRixCon()")
-                    ConnectorVersion = VersioneConnettore()
+                    ConnectorVersion = LeggiVersioneTalleEldedexDaRegistry()
                     'Calcolo il numero di versione del connettore in base al fatto che sia compilato da Visual Studio in versione di debug (revisione = 0) oppure release (revisione <> 0)
                     If ConnectorVersion.Revision <> 0 Then
                         DatabaseConnectorMinVersion = New Version(ConnectorVersion.Major, ConnectorVersion.Minor, ConnectorVersion.Build + 1)
@@ -178,7 +178,7 @@ Partial Public Class Metodi
                         ' per file, only after a successful database write.
                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
                         'Imposto la lingua scelta
-                        If LeggiDefaultCulture(CultureParam) <> ReturnDefaultCulture.LETTURA_DEFAULT_CULTURE_ESEGUITA Then CultureParam = New CultureInfo("it-IT")
+                        If LeggiDefaultCulture(CultureParam) <> ReturnGestioneDefaultCulture.LETTURA_DEFAULT_CULTURE_ESEGUITA Then CultureParam = New CultureInfo("it-IT")
                         Thread.CurrentThread.CurrentUICulture = CultureParam
                         Thread.CurrentThread.CurrentCulture = CultureParam
                         RigaLogCorrente = My.Resources.La_lingua_del_log_eventi_è_impostata_su & " (" & CultureParam.ToString & ")."
@@ -188,7 +188,7 @@ Partial Public Class Metodi
                         NumeroFile = 0
                         SwTerminaEsecuzione = False
                         'Ciclo sulla lista delle DataShare
-                        While SwTerminaEsecuzione = False And Me.LeggiDataShare(IndiceDataShare, PathDataShareCorrente) = LanleRix.Registry.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA
+                        While SwTerminaEsecuzione = False And Me.LeggiDataShare(IndiceDataShare, PathDataShareCorrente) = ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA
                             Try
                                 ' Dir with a pattern starts a new enumeration, and Dir() with no
                                 ' argument continues it. The runtime keeps that state between
@@ -237,7 +237,7 @@ Partial Public Class Metodi
                                 NumeroFile = 0
                                 NumeroAggiornamentiFile = 0
                                 'Ciclo sulla lista delle DataShare
-                                While SwTerminaEsecuzione = False And Me.LeggiDataShare(IndiceDataShare, PathDataShareCorrente) = LanleRix.Registry.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA
+                                While SwTerminaEsecuzione = False And Me.LeggiDataShare(IndiceDataShare, PathDataShareCorrente) = ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA
                                     RigaLogCorrente = My.Resources.Lettura_cartella_condivisa & " " & PathDataShareCorrente
                                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, RigaLogCorrente, TipoOggettoRigaLog.OGGETTO_DIRECTORY, PathDataShareCorrente)
                                     'Definisco path e imposto a true la presenza della directory per i file che non verranno correttamente caricati e che andranno spostati nella cartella unreadable
@@ -491,7 +491,7 @@ Partial Public Class Metodi
                                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Il_file_contiene_un_amministratore_locale_di_tipo_imprevisto & ": (" & NomeAmministratore & ")"
                                                                                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
                                                                                 End Select
-                                                                                Dim Amministratore As New OggettoHardwareAmministratoreLocale(TipoAmministratoreLocale.TIPO_REAL, SIDOrganizzazioneLimite, ModuloFunzioni.GUID_NULLO, MacchinaDiDominio, UtenteDiDominio)
+                                                                                Dim Amministratore As New OggettoHardwareAmministratoreLocale(TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO, SIDOrganizzazioneLimite, ModuloFunzioni.GUID_NULLO, MacchinaDiDominio, UtenteDiDominio)
                                                                                 oggetto.AggiungiAmministratoreLocale(Amministratore)
                                                                             End If
                                                                         Next

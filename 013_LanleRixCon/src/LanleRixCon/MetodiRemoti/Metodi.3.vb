@@ -52,10 +52,10 @@ Partial Public Class Metodi
         ' Only these two values are translated to the stored-procedure enumeration. The remote and
         ' internal enumerations are separate types, so each value must be mapped explicitly.
         Select Case TipoAggiornamento
-            Case MetodiRemoti.TipoAggiornamento.AGGIORNA_NOME_NETBIOS
-                TipoAggiornamentoInterno = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_NOME_NETBIOS
+            Case MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                TipoAggiornamentoInterno = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_DOMINIOWORKGROUP_E_NOME_NET_BIOS
             Case MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
-                TipoAggiornamentoInterno = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+                TipoAggiornamentoInterno = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_MAC_ADDRESS
         End Select
         ' The stored procedure decides whether to create or update the record. It also applies the
         ' organisation limit, the new-machine quota, the domain limit and the licence. Its outcome
@@ -76,7 +76,7 @@ Partial Public Class Metodi
                 Case 1
                     'oggetto creato correttamente
                     AggiornaInformazioniNelDatabase303 = ReturnGestioneAggiornamento.OGGETTO_CREATO_CORRETTAMENTE
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         ' The record is named by domain\NetBIOS name or by MAC address, matching
                         ' the key used for the update.
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.creato_correttamente & "."
@@ -87,7 +87,7 @@ Partial Public Class Metodi
                 Case 2
                     'oggetto aggiornato correttamente
                     AggiornaInformazioniNelDatabase303 = ReturnGestioneAggiornamento.OGGETTO_AGGIORNATO_CORRETTAMENTE
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.aggiornato_correttamente & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.aggiornato_correttamente & "."
@@ -111,7 +111,7 @@ Partial Public Class Metodi
             ' The record is searched again with the same key and limits, because its organisation
             ' and record GUIDs are needed to replace its components.
             If Not SWErrore Then
-                If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                     ' This prefix is placed in front of every component log line, so the lines
                     ' identify the computer by the same key used in the search.
                     LabelOggetto = OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "->"
@@ -309,7 +309,7 @@ Partial Public Class Metodi
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                     'errore durante la creazione dell'oggetto
                     AggiornaInformazioniNelDatabase303 = ReturnGestioneAggiornamento.ERRORI_DURANTE_CREAZIONE_OGGETTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_durante_l_aggiornamento_dell_oggetto_con_MAC_address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore
@@ -353,7 +353,7 @@ Partial Public Class Metodi
                 Case -146
                     'oggetto privo dei valori chiave per l'aggiornamento
                     AggiornaInformazioniNelDatabase303 = ReturnGestioneAggiornamento.VALORI_INSUFFICIENTI_PER_AGGIORNAMENTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         ' And evaluates both sides here, which is harmless for these comparisons.
                         ' The last branch reports the domain or workgroup as the missing key
                         ' whenever the NetBIOS name is not empty.
@@ -380,7 +380,7 @@ Partial Public Class Metodi
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                     'errore sconosciuto
                     AggiornaInformazioniNelDatabase303 = ReturnGestioneAggiornamento.ERRORE_INASPETTATO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso & " (" & SP.NumeroErroreProcedura & ") " & My.Resources.durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso & " (" & SP.NumeroErroreProcedura & ") " & My.Resources.durante_l_aggiornamento_dell_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore & "."

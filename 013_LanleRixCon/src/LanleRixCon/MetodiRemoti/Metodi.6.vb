@@ -152,7 +152,7 @@ Namespace LanleRixCon.MetodiRemoti
                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
 
                         'Gestisco il vecchio e il nuovo tipo di aggiornamento
-                        If VersioneConnettore() <= New Version(3, 0, 7) Then
+                        If LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                             ' Connectors up to 3.0.7 use the older reader, and
                             ' NuovaGestioneScriptLocale stays False. For example, 3.0.7 takes this
                             ' branch and 3.0.8 takes the other one.

@@ -120,7 +120,7 @@ Namespace LanleRixCon.MetodiRemoti
                     VersioneMinimaConnettoreRichiesta = RecuperaVersioneMinimaConnettore(Server, Database, Autenticazione, "select dbo.FNVersioneMinimaLanleRixCon()")
 
                     'ottengo la versione corrente del connettore
-                    VersioneConnettoreConPatch = VersioneConnettore()
+                    VersioneConnettoreConPatch = LeggiVersioneTalleEldedexDaRegistry()
 
                     'nel connettore con patch aggiungo 1 al build
                     If VersioneConnettoreConPatch.Revision <> 0 Then

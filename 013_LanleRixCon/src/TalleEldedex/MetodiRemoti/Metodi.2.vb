@@ -4,17 +4,10 @@ Imports LanleRix.Registry
 Imports LanleRix.Registry.Registry
 Imports System.Data.SqlClient
 
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
 Partial Public Class Metodi
     Inherits MarshalByRefObject
 
-#Region "Variabili private"
-    ''' <summary>
-    ''' Shared by every instance. In this method it is only written into the log before the error
-    ''' cases -1, -100 and any unlisted code.
-    ''' </summary>
-    Private Shared VersioneDataBaseInterna As Version
-#End Region
 
 #Region "Metodi pubblici"
 
@@ -75,14 +68,14 @@ Partial Public Class Metodi
         ' This maps the remote enum onto the stored procedure's enum. Any other value leaves
         ' TipoAggiornamentoSP at its default value.
         Select Case TipoAggiornamento
-            Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS
-                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS
-            Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
-                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_DOMINIOWORKGROUP_E_NOME_NET_BIOS
+            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_MAC_ADDRESS
         End Select
         ' One call either creates or updates the record. Its outcome is read back from
         ' ErroreProcedura and NumeroErroreProcedura, not from a return value.
-        SP.SPTalleEldedexHardwareCreaOModifica(NomeServerSQL, NomeDataBase, False, GUID_NULLO, "", SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, TipoAggiornamentoSP, OggettoHardware.NomeNetBIOS, OraDellaRilevazioneCorretta, OggettoHardware.LoginUtente, OggettoHardware.NomeUtente, OggettoHardware.DominioWorkgroup, OggettoHardware.NomeSistemaOperativo, OggettoHardware.VersioneSistemaOperativo, OggettoHardware.ServicePackSistemaOperativo, OggettoHardware.LinguaSistemaOperativo, OggettoHardware.RAM, OggettoHardware.NumeroCPU, OggettoHardware.NumeroCore, OggettoHardware.NumeroVCPU, OggettoHardware.TipoCPU, OggettoHardware.VelocitàCPU, OggettoHardware.IndirizzoMAC, OggettoHardware.IndirizzoIPv4, OggettoHardware.IndirizzoIPv6, OggettoHardware.VersioneBIOS, OggettoHardware.DataBIOS, OggettoHardware.Matricola, OggettoHardware.SerialNumber, OggettoHardware.UUID, OggettoHardware.DescrizioneProduttore, OggettoHardware.DescrizioneModello, Nothing)
+        SP.SPLanleRixConHardwareCreaOModifica(NomeServerSQL, NomeDataBase, False, GUID_NULLO, "", SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, TipoAggiornamentoSP, OggettoHardware.NomeNetBIOS, OraDellaRilevazioneCorretta, OggettoHardware.LoginUtente, OggettoHardware.NomeUtente, OggettoHardware.DominioWorkgroup, OggettoHardware.NomeSistemaOperativo, OggettoHardware.VersioneSistemaOperativo, OggettoHardware.ServicePackSistemaOperativo, OggettoHardware.LinguaSistemaOperativo, OggettoHardware.RAM, OggettoHardware.NumeroCPU, OggettoHardware.NumeroCore, OggettoHardware.NumeroVCPU, OggettoHardware.TipoCPU, OggettoHardware.VelocitàCPU, OggettoHardware.IndirizzoMAC, OggettoHardware.IndirizzoIPv4, OggettoHardware.IndirizzoIPv6, OggettoHardware.VersioneBIOS, OggettoHardware.DataBIOS, OggettoHardware.Matricola, OggettoHardware.SerialNumber, OggettoHardware.UUID, OggettoHardware.DescrizioneProduttore, OggettoHardware.DescrizioneModello, Nothing)
         ' Each negative code maps to its own return status and a critical log line. The text names
         ' the machine by domain\NetBIOS or by MAC address, following the match mode.
         If SP.ErroreProcedura Then
@@ -90,7 +83,7 @@ Partial Public Class Metodi
                 Case -11
                     'La postazione di carico è piena. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.POSTAZIONE_DI_CARICO_OLTRE_I_LIMITI_SPECIFICATI
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_può_essere_creato_a_causa_del_raggiungimento_del_limite_della_postazione_di_carico & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_può_essere_creato_a_causa_del_raggiungimento_del_limite_della_postazione_di_carico & "."
@@ -99,7 +92,7 @@ Partial Public Class Metodi
                 Case -10
                     'L'oggetto è presente nel contesto ma non è abilitato all'aggiornamento. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_PRESENTE_NEL_CONTESTO_MA_NON_ABILITATO_PER_AGGIORNAMENTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto & "."
@@ -108,7 +101,7 @@ Partial Public Class Metodi
                 Case -9
                     'L'oggetto non è unico nel contesto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_NON_UNICO_NEL_CONTESTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_unico_nel_contesto_di_aggiornamento & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_è_unico_nel_contesto_di_aggiornamento & "."
@@ -117,7 +110,7 @@ Partial Public Class Metodi
                 Case -8
                     'L'oggetto non è presente nel contesto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_NON_PRESENTE_NEL_CONTESTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_presente_nel_contesto_di_aggiornamento & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_è_presente_nel_contesto_di_aggiornamento & "."
@@ -126,7 +119,7 @@ Partial Public Class Metodi
                 Case -7
                     'L'oggetto non rientra nei requisiti del contesto di aggiornamento. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_SENZA_REQUISITI_DEL_CONTESTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto & "."
@@ -135,7 +128,7 @@ Partial Public Class Metodi
                 Case -6
                     'L'organizzazione che contiene il dominio/Workgroup è specificata come Organizzazione di sola lettura. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.ORGANIZZAZIONE_SOLA_LETTURA
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_presente_in_una_organizzazione_di_sola_lettura & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.è_presente_in_una_organizzazione_di_sola_lettura & "."
@@ -144,7 +137,7 @@ Partial Public Class Metodi
                 Case -5
                     'L'organizzazione che contiene il dominio/Workgroup non esiste. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.ORGANIZZAZIONE_LIMITE_INESISTENTE
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_organizzazione_limite_specificata_non_esiste_Impossibile_aggiornare_l_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_organizzazione_limite_specificata_non_esiste_Impossibile_aggiornare_l_oggetto_con_MAC_address & " " & OggettoHardware.IndirizzoMAC & "."
@@ -153,7 +146,7 @@ Partial Public Class Metodi
                 Case -4
                     ' I dati inviati dal client non sono sufficienti a rilevare l'oggetto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.VALORI_INSUFFICIENTI_PER_AGGIORNAMENTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         ' Code -4 logs which key was missing. The Else branch is reached only when
                         ' the NetBIOS name is present, so the missing value there is the domain or
                         ' workgroup.
@@ -176,7 +169,7 @@ Partial Public Class Metodi
                 Case -2
                     'Errore durante l'aggiornamento dell'oggetto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.ERRORI_DURANTE_AGGIORNAMENTO_OGGETTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_2_durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_2_durante_l_aggiornamento_dell_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore & "."
@@ -189,7 +182,7 @@ Partial Public Class Metodi
                     StringaLog = My.Resources.Versione_database & " = " & VersioneDataBaseInterna.ToString
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.ERRORI_DURANTE_CREAZIONE_OGGETTO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_1_durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_1_durante_l_aggiornamento_dell_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore & "."
@@ -200,7 +193,7 @@ Partial Public Class Metodi
                     StringaLog = My.Resources.Versione_database & " = " & VersioneDataBaseInterna.ToString
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.DIRITTI_INSUFFICIENTI_ACCOUNT_SERVIZIO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_100_durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso_100_durante_l_aggiornamento_dell_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore & "."
@@ -210,7 +203,7 @@ Partial Public Class Metodi
                     StringaLog = My.Resources.Versione_database & " = " & VersioneDataBaseInterna.ToString
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.ERRORE_INASPETTATO
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso & " (" & SP.NumeroErroreProcedura & ") " & My.Resources.durante_l_aggiornamento_dell_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & ": " & SP.DescrizioneErrore & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Errore_inatteso & " (" & SP.NumeroErroreProcedura & ") " & My.Resources.durante_l_aggiornamento_dell_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & ": " & SP.DescrizioneErrore & "."
@@ -226,7 +219,7 @@ Partial Public Class Metodi
             Select Case SP.NumeroErroreProcedura
                 Case 1
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_CREATO_CORRETTAMENTE
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.creato_correttamente & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.creato_correttamente & "."
@@ -234,7 +227,7 @@ Partial Public Class Metodi
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case 2
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_AGGIORNATO_CORRETTAMENTE
-                    If TipoAggiornamento = TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS Then
+                    If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.aggiornato_correttamente & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.Oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.aggiornato_correttamente & "."
@@ -257,7 +250,7 @@ Partial Public Class Metodi
 
             If Not ErroreConnessione Then
                 Select Case TipoAggiornamento
-                    Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NETBIOS
+                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                         'Recuperare il GUID dell'oggetto appena creato e salvato.
                         'Ora si procede con le istruzioni SQL dirette. Dichiarazione dei comandi da eseguire.
                         'Definizione dell'indirizzo primario della macchina 
@@ -289,7 +282,7 @@ Partial Public Class Metodi
 
 
                     ' In MAC mode the address is compared as sent, with no case folding.
-                    Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
                         'Dichiarazione dei comandi da eseguire.
                         'Definizione dell'indirizzo primario della macchina 
 
@@ -349,7 +342,7 @@ Partial Public Class Metodi
                         Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                         ' The components are removed first so the lists sent here replace the
                         ' stored ones instead of adding to them.
-                        SP.SPTalleEldedexComponentiHardwareSoftwareElimina(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale)
+                        SP.SPLanleRixConComponentiHardwareSoftwareElimina(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale)
                         ' If removal fails, no component is added, so the new list is never mixed
                         ' with what remained.
                         If SP.ErroreProcedura Then
@@ -369,7 +362,7 @@ Partial Public Class Metodi
                                 ' Components whose description is blank or only spaces are
                                 ' skipped, not written.
                                 If Trim(ComponenteSoftware.Descrizione) <> "" Then
-                                    SP.SPTalleEldedexComponenteSoftwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale, ComponenteSoftware)
+                                    SP.SPLanleRixConComponenteSoftwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale, ComponenteSoftware)
                                     If SP.ErroreProcedura Then
                                         ' Code -8 from the software insert is not logged, but
                                         ' other codes are. In both cases the loop goes on with the
@@ -388,7 +381,7 @@ Partial Public Class Metodi
                                 ComponenteHardware.DriverClass = XML.Attribute("DriverClass").Value
                                 ComponenteHardware.Descrizione = XML.Attribute("Descrizione").Value
                                 If Trim(ComponenteHardware.Descrizione) <> "" Then
-                                    SP.SPTalleEldedexComponenteHardwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale, ComponenteHardware)
+                                    SP.SPLanleRixConComponenteHardwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazioneFinale, SIDHardwareFinale, ComponenteHardware)
                                     If SP.ErroreProcedura Then
                                         StringaLog = NomeFileTesto & "->" & ValoreComando & My.Resources.Errore_durante_il_processo_automatico_di_scrittura_del_componente_hardware_Il_sistema_ha_risposto_con_il_messaggio & ": " & SP.DescrizioneErrore & ". (" & ComponenteHardware.Descrizione & ")"
                                         Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)

@@ -1,26 +1,10 @@
 Imports System.Globalization
 Imports Microsoft.Win32
 
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
 Partial Public Class Metodi
     Inherits MarshalByRefObject
 
-    'La variabile REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex riproduce il percorso nel registry macchina locale 
-    'della chiave GarbeVo\Connettori\TalleEldedex
-    Private REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex As String
-
-    'Le variabili seguenti definiscono i valori contenuti nella chiave Registry GarbeVo\Connettori
-
-    Private REGISTRY_VALUE_TipoLogging As String
-    Private REGISTRY_VALUE_GiorniCancellazioneLog As String
-    Private REGISTRY_VALUE_ProductVersion As String
-    Private REGISTRY_VALUE_DefaultCulture As String
-    Private REGISTRY_VALUE_UltimaEsecuzioneProcessoGiorno As String
-    Private REGISTRY_VALUE_UltimaEsecuzioneProcessoMese As String
-    Private REGISTRY_VALUE_UltimaEsecuzioneProcessoAnno As String
-    Private REGISTRY_VALUE_UltimaEsecuzioneProcessoOra As String
-    Private REGISTRY_VALUE_UltimaEsecuzioneProcessoMinuti As String
-    Private DescrizioneErroreMetodo As String
 
     Public Function AggiornaInformazioniNelDatabase350(ByRef StringaLog As String, ByVal NomeServerSQL As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal NomeFileTesto As String, ByVal OggettoHardware As LanleRix.StoredProcedures.OggettoHardware, ByVal SIDOrganizzazioneLimite As Guid, ByVal SwCreaMacchineNuoveInCarico As Boolean, ByVal LimiteMacchineNuoveInCarico As Integer, ByVal DominioWorkGroupLimite As String) As ReturnGestioneAggiornamento
         Dim Esito As ReturnGestioneAggiornamento
@@ -29,7 +13,7 @@ Partial Public Class Metodi
         ' Runs the create-or-modify procedure for this machine's name with NESSUN_AGGIORNAMENTO
         ' and empty or dummy placeholders in the single fields. The hardware data travels only in
         ' OggettoHardware.MainXElement.
-        ProcedureSQL.SPTalleEldedexHardwareCreaOModifica(NomeServerSQL, NomeDataBase, False, ModuloFunzioni.INTERNAL_CONNECTOR_GUID, Environment.MachineName, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, LanleRix.StoredProcedures.TipoAggiornamento.NESSUN_AGGIORNAMENTO, "", ModuloFunzioni.DATA_DUMMY, "", "", "", "", "", "", "", 0, 0, 0, 0, "", 0, "", "", "", "", ModuloFunzioni.DATA_DUMMY, "", "", ModuloFunzioni.GUID_NULLO, "", "", OggettoHardware.MainXElement)
+        ProcedureSQL.SPLanleRixConHardwareCreaOModifica(NomeServerSQL, NomeDataBase, False, ModuloFunzioni.INTERNAL_CONNECTOR_GUID, Environment.MachineName, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, Nothing, "", ModuloFunzioni.DATA_DUMMY, "", "", "", "", "", "", "", 0, 0, 0, 0, "", 0, "", "", "", "", ModuloFunzioni.DATA_DUMMY, "", "", ModuloFunzioni.GUID_NULLO, "", "", OggettoHardware.MainXElement)
 
         ' With no procedure error, code 1 means created and code 2 means updated. Any other code
         ' on this branch leaves Esito at its default value and StringaLog as the caller passed it.
@@ -255,7 +239,7 @@ Partial Public Class Metodi
             ' If the key does not exist, OpenSubKey returns Nothing without throwing. The error
             ' then surfaces at SetValue and is reported as a failed write, not as a failed key
             ' read.
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
         Catch ex As Exception
             ErroreApertura = True
         End Try
@@ -296,7 +280,7 @@ Partial Public Class Metodi
         Dim VersioneRisultato As New Version(0, 0, 0)
 
         Try
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
         Catch ex As Exception
             Errore = True
             ' Only the error text from opening the key is kept in DescrizioneErroreMetodo. A bad
@@ -330,7 +314,7 @@ Partial Public Class Metodi
         Dim ValoreTipoLogging As Byte
 
         Try
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
         Catch ex As Exception
             Errore = True
         End Try
@@ -376,7 +360,7 @@ Partial Public Class Metodi
         Dim Esito As ReturnGestioneDefaultCulture
 
         Try
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
         Catch ex As Exception
             Errore = True
         End Try
@@ -410,7 +394,7 @@ Partial Public Class Metodi
         Dim GestoreRegistro As New LanleRix.Registry.ChiaviRegistro
 
         Try
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
         Catch ex As Exception
             ErroreApertura = True
         End Try
@@ -421,7 +405,7 @@ Partial Public Class Metodi
                 ' part-way leaves the values written so far next to the older ones.
                 Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoAnno, Year(DataOraEsecuzione), RegistryValueKind.DWord)
                 Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoMese, Month(DataOraEsecuzione), RegistryValueKind.DWord)
-                Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoGiorno, Day(DataOraEsecuzione), RegistryValueKind.DWord)
+                Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoGiorno, DateAndTime.Day(DataOraEsecuzione), RegistryValueKind.DWord)
                 Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoOra, Hour(DataOraEsecuzione), RegistryValueKind.DWord)
                 Chiave.SetValue(REGISTRY_VALUE_UltimaEsecuzioneProcessoMinuti, Minute(DataOraEsecuzione), RegistryValueKind.DWord)
             Catch ex As Exception

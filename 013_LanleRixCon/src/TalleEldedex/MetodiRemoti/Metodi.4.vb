@@ -11,26 +11,9 @@ Imports System.ServiceProcess
 Imports TalleEldedex.Types
 Imports TalleEldedex.Sottosistemi
 
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
 Partial Public Class Metodi
     Inherits MarshalByRefObject
-#Region "Costanti"
-
-    ' *******************************************
-    '   CHIAVI E VALORI DI CONFIGURAZIONE REGISTRY
-    '       PER LA GESTIONE DEL SERVER OPC
-    ' *******************************************
-
-    ''' <summary>
-    ''' These paths are opened directly from the 32-bit LocalMachine Software view, not relative to
-    ''' the root key.
-    ''' </summary>
-    Private REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares As String
-    Private REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_ScriptShares As String
-    Private REGISTRY_VALUE_DefaultDataShare As String
-
-#End Region
-
 #Region " Modifica Data Share 2.0 "
 
     ''' <summary>
@@ -64,7 +47,7 @@ Partial Public Class Metodi
 
         'APRE LA CHIAVE DI REGISTRO ROOT DEL SERVER OPC
         Try
-            RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+            RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -74,7 +57,7 @@ Partial Public Class Metodi
         'Apre la chiave DATA SHARES
         Try
             RegKey_TalleEldedex_DataShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -231,7 +214,7 @@ Partial Public Class Metodi
         Try
 
             RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
 
         Catch ex As Exception
             SwErrore = True
@@ -242,7 +225,7 @@ Partial Public Class Metodi
         'Apre la chiave DATA SHARES
         Try
             RegKey_TalleEldedex_DataShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -344,7 +327,7 @@ Partial Public Class Metodi
         Try
 
             RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
 
         Catch ex As Exception
             SwErrore = True
@@ -355,7 +338,7 @@ Partial Public Class Metodi
         'Apre la chiave DATA SHARES
         Try
             RegKey_TalleEldedex_DataShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -459,7 +442,7 @@ Partial Public Class Metodi
         'APRE LA CHIAVE DI REGISTRO ROOT DEL SERVER OPC
         Try
             RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey _
-                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -469,7 +452,7 @@ Partial Public Class Metodi
         'Apre la chiave DATA SHARES
         Try
             RegKey_TalleEldedex_DataShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, False)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, False)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -513,7 +496,7 @@ Partial Public Class Metodi
         'APRE LA CHIAVE DI REGISTRO ROOT DEL SERVER OPC
         Try
             RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey _
-                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -523,7 +506,7 @@ Partial Public Class Metodi
         'Apre la chiave DATA SHARES
         Try
             RegKey_TalleEldedex_DataShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, False)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, False)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -581,7 +564,7 @@ Partial Public Class Metodi
         'Apre la chiave SCRIPT SHARES
         Try
             RegKey_TalleEldedex_ScriptShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_ScriptShares, True)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_ScriptShares, True)
         Catch ex As Exception
             SwErrore = True
             Return ReturnGestioneScriptShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
@@ -630,7 +613,7 @@ Partial Public Class Metodi
         'APRE LA CHIAVE DI REGISTRO ROOT DEL SERVER OPC
         Try
             RegKey_TalleEldedex = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+                                              (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message
@@ -640,7 +623,7 @@ Partial Public Class Metodi
         'Apre la chiave SCRIPT SHARES
         Try
             RegKey_TalleEldedex_ScriptShares = oChiaveRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey _
-                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_ScriptShares, True)
+                                        (REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_ScriptShares, True)
         Catch ex As Exception
             SwErrore = True
             Dim Log As String = ex.Message

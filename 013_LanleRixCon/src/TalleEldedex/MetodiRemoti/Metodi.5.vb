@@ -7,7 +7,7 @@ Imports System.Security
 Imports System.Security.Cryptography
 Imports LanleRix.Drives
 
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
     Partial Public Class Metodi
         Inherits MarshalByRefObject
 
@@ -34,7 +34,7 @@ Namespace TalleEldedex.MetodiRemoti
             Dim AccessoRegistro As New LanleRix.Registry.ChiaviRegistro
 
             Try
-                ChiaveStrutturaConnettori = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, True)
+                ChiaveStrutturaConnettori = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
             Catch ex As Exception
                 ErroreGenerico = True
                 Dim DescrizioneErrore As String = ex.Message
@@ -43,7 +43,7 @@ Namespace TalleEldedex.MetodiRemoti
             If Not ErroreGenerico Then
 
                 Try
-                    ChiaveStrutturaScriptShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_ScriptShares, True)
+                    ChiaveStrutturaScriptShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_ScriptShares, True)
                 Catch ex As Exception
                     ErroreGenerico = True
                     Dim DescrizioneErrore As String = ex.Message
@@ -159,7 +159,7 @@ Namespace TalleEldedex.MetodiRemoti
 
             Try
 
-                ChiaveStrutturaConnettori = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex, False)
+                ChiaveStrutturaConnettori = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
 
             Catch ex As Exception
                 ErroreGenerico = True
@@ -170,7 +170,7 @@ Namespace TalleEldedex.MetodiRemoti
 
                 Try
 
-                    ChiaveStrutturaScriptShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_ScriptShares, False)
+                    ChiaveStrutturaScriptShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_ScriptShares, False)
 
                 Catch ex As Exception
                     ErroreGenerico = True
@@ -239,7 +239,7 @@ Namespace TalleEldedex.MetodiRemoti
 
             Try
 
-                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
 
             Catch ex As Exception
                 ErroreGenerico = True
@@ -334,7 +334,7 @@ Namespace TalleEldedex.MetodiRemoti
 
             Try
 
-                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, False)
+                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, False)
 
             Catch ex As Exception
                 ErroreGenerico = True
@@ -407,7 +407,7 @@ Namespace TalleEldedex.MetodiRemoti
 
             Try
 
-                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
 
             Catch ex As Exception
                 ErroreGenerico = True
@@ -549,7 +549,7 @@ Namespace TalleEldedex.MetodiRemoti
 
             Try
 
-                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_TalleEldedex_DataShares, True)
+                ChiaveStrutturaDataShare = AccessoRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_DataShares, True)
 
             Catch ex As Exception
                 ErroreGenerico = True

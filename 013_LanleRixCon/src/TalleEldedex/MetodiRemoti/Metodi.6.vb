@@ -14,7 +14,7 @@ Imports LanleRix.Registry
 Imports LanleRix.Utility
 Imports TalleEldedex.Costanti
 
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
     Partial Public Class Metodi
         Inherits MarshalByRefObject
 

@@ -3,14 +3,9 @@ Imports System.Data.SqlClient
 Imports LanleRix.StoredProcedures
 Imports System.Xml
 Imports System.Xml.Linq
-Namespace TalleEldedex.MetodiRemoti
+Namespace LanleRixCon.MetodiRemoti
 Partial Public Class Metodi
     Inherits MarshalByRefObject
-    ''' <summary>
-    ''' Every log line in this method goes through this field, so it must be assigned before the
-    ''' method is called.
-    ''' </summary>
-    Private LogEventi As LogEventi
     ''' <summary>
     ''' Creates or updates one machine through the stored procedure, keyed by domain and NetBIOS
     ''' name or by MAC address. It maps the procedure's result code to a ReturnGestioneAggiornamento
@@ -82,14 +77,14 @@ Partial Public Class Metodi
         ' The two enums share member names but belong to different namespaces, so each value is
         ' mapped by hand. Any other value leaves TipoAggiornamentoSP at the enum's zero value.
         Select Case TipoAggiornamento
-            Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS
-                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS
-            Case TalleEldedex.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
-                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_DOMINIOWORKGROUP_E_NOME_NET_BIOS
+            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
+                TipoAggiornamentoSP = LanleRix.StoredProcedures.TipoAggiornamento.AGGIORNA_PER_MAC_ADDRESS
         End Select
 
         ' The outcome is read from the object's error properties, not from a return value.
-        SPLanleRix.SPTalleEldedexHardwareCreaOModifica(NomeServerSQL, _
+        SPLanleRix.SPLanleRixConHardwareCreaOModifica(NomeServerSQL, _
                                                 NomeDataBase, _
                                                 False, _
                                                 GUID_NULLO, "", _
@@ -126,10 +121,10 @@ Partial Public Class Metodi
         If SPLanleRix.ErroreProcedura Then
             Select Case SPLanleRix.NumeroErroreProcedura
                 Case -11 'Limite di licenza per la gestione delle postazioni di carico raggiunto
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.POSTAZIONE_DI_CARICO_OLTRE_I_LIMITI_SPECIFICATI
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.POSTAZIONE_DI_CARICO_OLTRE_I_LIMITI_SPECIFICATI
                     ' In name mode the message names the machine as domain\NetBIOS name. Otherwise
                     ' it names the MAC address.
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + _
                                                             OggettoHardware.DominioWorkgroup + "\" + _
                                                             OggettoHardware.NomeNetBIOS + " " + _
@@ -146,8 +141,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -10 'Diritti insufficienti per aggiornare l'oggetto
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_PRESENTE_NEL_CONTESTO_MA_NON_ABILITATO_PER_AGGIORNAMENTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_PRESENTE_NEL_CONTESTO_MA_NON_ABILITATO_PER_AGGIORNAMENTO
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + _
                                                                               OggettoHardware.DominioWorkgroup + "\" + _
                                                                               OggettoHardware.NomeNetBIOS + " " + _
@@ -165,8 +160,8 @@ Partial Public Class Metodi
                                                   StringaLog, _
                                                   TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -9
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_UNICO_NEL_CONTESTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_UNICO_NEL_CONTESTO
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
                                     OggettoHardware.NomeNetBIOS + " " + _
                                     My.Resources.non_è_unico_nel_contesto_di_aggiornamento + _
@@ -181,8 +176,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -8
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_PRESENTE_NEL_CONTESTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_PRESENTE_NEL_CONTESTO
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
                                      OggettoHardware.NomeNetBIOS + " " + _
                                      My.Resources.non_è_presente_nel_contesto_di_aggiornamento + _
@@ -198,8 +193,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -7
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_SENZA_REQUISITI_DEL_CONTESTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_SENZA_REQUISITI_DEL_CONTESTO
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
                                 OggettoHardware.NomeNetBIOS + " " + _
                                 My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto + _
@@ -214,8 +209,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -6
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.ORGANIZZAZIONE_SOLA_LETTURA
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.ORGANIZZAZIONE_SOLA_LETTURA
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                        OggettoHardware.NomeNetBIOS + " " + _
                                        My.Resources.è_presente_in_una_organizzazione_di_sola_lettura + _
@@ -230,8 +225,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -5
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.ORGANIZZAZIONE_LIMITE_INESISTENTE
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.ORGANIZZAZIONE_LIMITE_INESISTENTE
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.L_organizzazione_limite_specificata_non_esiste_Impossibile_aggiornare_l_oggetto + " " + _
                                                                                OggettoHardware.DominioWorkgroup + "\" + _
                                                                                OggettoHardware.NomeNetBIOS + _
@@ -245,8 +240,8 @@ Partial Public Class Metodi
                                             StringaLog, _
                                             TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -4
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.VALORI_INSUFFICIENTI_PER_AGGIORNAMENTO
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.VALORI_INSUFFICIENTI_PER_AGGIORNAMENTO
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         ' Both-empty is tested first so that the NetBIOS-only message cannot hide
                         ' a missing domain as well. In Visual Basic a Nothing string compares
                         ' equal to "", so Nothing counts as empty here.
@@ -275,13 +270,13 @@ Partial Public Class Metodi
                 ' name the machine as NetBIOS name "/" MAC and append the procedure's own
                 ' description.
                 Case -3
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.DEMO_SCADUTA
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.DEMO_SCADUTA
                     StringaLog = NomeFileTesto + _
                         "->" + My.Resources.Operazione_fuori_dai_limiti_della_licenza_del_software_Impossibile_completare_l_aggiornamento + _
                         "."
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -2
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.ERRORI_DURANTE_AGGIORNAMENTO_OGGETTO
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.ERRORI_DURANTE_AGGIORNAMENTO_OGGETTO
                     StringaLog = NomeFileTesto + _
                         "->" + My.Resources.Errore_inatteso_2_durante_l_aggiornamento_dell_oggetto + " " + _
                         OggettoHardware.NomeNetBIOS + "/" + OggettoHardware.IndirizzoMAC + _
@@ -289,7 +284,7 @@ Partial Public Class Metodi
                         "."
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -1
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.ERRORI_DURANTE_CREAZIONE_OGGETTO
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.ERRORI_DURANTE_CREAZIONE_OGGETTO
                     StringaLog = NomeFileTesto + _
                         "->" + My.Resources.Errore_inatteso_1_durante_l_aggiornamento_dell_oggetto + " " + _
                         OggettoHardware.NomeNetBIOS + "/" + OggettoHardware.IndirizzoMAC + _
@@ -297,7 +292,7 @@ Partial Public Class Metodi
                         "."
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case -100 'Diritti insufficienti dell'account del servizio 
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.DIRITTI_INSUFFICIENTI_ACCOUNT_SERVIZIO
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.DIRITTI_INSUFFICIENTI_ACCOUNT_SERVIZIO
                     'All'utente di dominio che esegue il servizio sono stati rimossi i diritti su SQL e quindi lo stesso è impossibilitato a eseguire 
                     'operazioni sul database. E' necessario ripristinare i diritti o abilitare manualmente l'account 'userDB_CalsaRoadmin
                     StringaLog = NomeFileTesto + "->" + My.Resources.Errore_inatteso_100_durante_l_aggiornamento_dell_oggetto + " " + OggettoHardware.NomeNetBIOS + "/" + OggettoHardware.IndirizzoMAC + _
@@ -307,7 +302,7 @@ Partial Public Class Metodi
                 ' The raw code is put into the message so that unmapped codes can still be told
                 ' apart in the log.
                 Case Else
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.ERRORE_INASPETTATO
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.ERRORE_INASPETTATO
                     StringaLog = NomeFileTesto + "->" + My.Resources.Errore_inatteso + " (" + CStr(SPLanleRix.NumeroErroreProcedura) + ") " + My.Resources.durante_l_aggiornamento_dell_oggetto + " " + OggettoHardware.NomeNetBIOS + "/" + OggettoHardware.IndirizzoMAC + _
                                  ": " + SPLanleRix.DescrizioneErrore + _
                                  "."
@@ -319,8 +314,8 @@ Partial Public Class Metodi
             ' error writes none, and the component update below runs in every case.
             Select Case SPLanleRix.NumeroErroreProcedura
                 Case 1
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_CREATO_CORRETTAMENTE
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_CREATO_CORRETTAMENTE
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.Oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                       OggettoHardware.NomeNetBIOS + " " + _
                                       My.Resources.creato_correttamente + _
@@ -333,8 +328,8 @@ Partial Public Class Metodi
                     End If
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 Case 2
-                    AggiornaInformazioniNelDatabase250 = TalleEldedex.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_AGGIORNATO_CORRETTAMENTE
-                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                    AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_AGGIORNATO_CORRETTAMENTE
+                    If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                         StringaLog = NomeFileTesto + "->" + My.Resources.Oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                                               OggettoHardware.NomeNetBIOS + " " + _
                                                               My.Resources.aggiornato_correttamente + _
@@ -381,7 +376,7 @@ Partial Public Class Metodi
                     If DominioWorkGroupLimite <> "" Then
                         StringaSQL = StringaSQL + "   and upper(DominioWorkgroup) = @DominioWorkGroupLimite"
                     End If
-                ElseIf TipoAggiornamento = TipoAggiornamento.AGGIORNA_DOMINIO_NOME_NETBIOS Then
+                ElseIf TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                     PrefissoStringa = OggettoHardware.DominioWorkgroup + "\" + OggettoHardware.NomeNetBIOS + "->"
                     StringaSQL = "Select SIDOrganizzazione, SIDHardware"
                     StringaSQL = StringaSQL + " from Hardware"
@@ -442,7 +437,7 @@ Partial Public Class Metodi
                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_INFO, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                         ' The delete must succeed before anything is added. If it fails, the add
                         ' loops are skipped and the earlier component list stays as it was.
-                        SPLanleRix.SPTalleEldedexComponentiHardwareSoftwareElimina(NomeServerSQL, _
+                        SPLanleRix.SPLanleRixConComponentiHardwareSoftwareElimina(NomeServerSQL, _
                                                                             NomeDataBase, _
                                                                             SIDOrganizzazione, _
                                                                             SIDHardware)
@@ -472,7 +467,7 @@ Partial Public Class Metodi
                                 ' Blank or whitespace-only descriptions are skipped without a
                                 ' procedure call or a log line.
                                 If Trim(NuovoComponenteSoftware.Descrizione) <> "" Then
-                                    SPLanleRix.SPTalleEldedexComponenteSoftwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazione, _
+                                    SPLanleRix.SPLanleRixConComponenteSoftwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazione, _
                                                                                   SIDHardware, NuovoComponenteSoftware)
                                     ' A failing component is logged, and the loop moves on to the
                                     ' next one. One bad row does not stop the rest.
@@ -498,7 +493,7 @@ Partial Public Class Metodi
                                 ' Same rule as the software loop: rows with a blank description
                                 ' are skipped silently.
                                 If Trim(NuovoComponenteHardware.Descrizione) <> "" Then
-                                    SPLanleRix.SPTalleEldedexComponenteHardwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazione, SIDHardware, NuovoComponenteHardware)
+                                    SPLanleRix.SPLanleRixConComponenteHardwareAggiungi(NomeServerSQL, NomeDataBase, SIDOrganizzazione, SIDHardware, NuovoComponenteHardware)
                                     If SPLanleRix.ErroreProcedura Then
                                         ' Unlike the software loop, every error code is logged
                                         ' here, including -8. The message carries no numeric code.
