@@ -29,12 +29,6 @@ Partial Public Class Metadata
     Private ReadOnly DATA_DUMMY As Date = New Date(1800, 1, 1)
 
     ''' <summary>
-    ''' This default is replaced by the constructor argument. In the registry the version is
-    ''' kept as text.
-    ''' </summary>
-    Private MinimumDBVersion_internal As Version = New Version(3, 5, 0)
-
-    ''' <summary>
     ''' The explicit conversion of the integer 1 is needed because Option Strict On forbids an
     ''' implicit conversion from Integer to an enum.
     ''' </summary>

@@ -41,20 +41,6 @@ Partial Public Class Metadata
 #Region "Property connettore"
 
 
-    ''' <summary>
-    ''' Stored as a DWord. The property is WriteOnly, so from here the flag is only pushed into the
-    ''' cache and the registry, never read back.
-    ''' </summary>
-    WriteOnly Property TaskSwSun(TaskCode As Integer) As Boolean
-        Set(value As Boolean)
-            If IsMetadataWritable Then
-                ConnectorTasks_internal(TaskCode).TaskSwSun = value
-                EnsureTaskSubKeyExists(ConnectorTasks_internal(TaskCode).TASK_UNIQUE_KEY)
-                WriteMetadataElement(REGISTRY_VALUE_TaskSwSun, "Tasks\" & ConnectorTasks_internal(TaskCode).TASK_UNIQUE_KEY, value, RegistryValueKind.DWord)
-            End If
-        End Set
-    End Property
-
 
     ''' <summary>
     ''' TaskCode selects both the entry in ConnectorTasks_internal and the registry subkey

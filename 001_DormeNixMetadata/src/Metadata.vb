@@ -18,7 +18,6 @@ Imports LanleRix.StoredProcedures
     ''' </summary>
     Const DEFAULT_LOG_SOURCE = "LanleRix Metadata Engine"
     ' -- PROPRIETA' DELLA CLASSE
-    Private ReadOnly CLASS_VERSION_INTERNAL As New Version(3, 5, 1) ' Indica la versione del componente Metadata
     ''' <summary>
     ''' Read and write access are tracked by separate flags. Both start False, so an instance
     ''' counts as neither readable nor writable until something sets them.
@@ -26,9 +25,7 @@ Imports LanleRix.StoredProcedures
     Private IsMetadataWritable_internal As Boolean = False ' Indica se lo storage sottostante e' in scrittura
     Private IsMetadataReadable_internal As Boolean = False ' Indica se lo storage sottostante e' in lettura
     ' -- NULL GUID
-    Private ReadOnly GUID_NULLO As New Guid("00000000-0000-0000-0000-000000000000")
     ' -- DATA DUMMY
-    Private DATA_DUMMY As New Date(567709344000000000)
     ' DICHIARAZIONI DEL COSTRUTTORE
     ' -- PERCORSI E CHIAVI DEL REGISTRO DI SISTEMA
     Private Const REGISTRY_PATH_LM_OPEN_CONNECTORS_ROOT As String = "GarbeVo\Connettori\DormeNix"
@@ -87,7 +84,6 @@ Imports LanleRix.StoredProcedures
     ''' 3.5. Compare versions that were built with the same number of parts.
     ''' </summary>
     Private MinimumDBVersion_internal As New Version(3, 5, 0) ' Indica la versione minima del database con cui il connettore e' compatibile
-    Private MinimumDBConfiguration_internal As LanleRix.StoredProcedures.ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.Indeterminata ' Indica la configurazione minima richiesta al database perche' sia possibile sincronizzarlo con il connettore
     Private MinimumDBConfigurationIsMandatory_internal As Boolean = False ' Indica se la configurazione richiesta debba essere stata necessariamente caricata per procedere con la sincronizzazione
     Private GlobalizationIsGlobalized_internal As Boolean = False ' Indica se il connettore sia globalizzato
     ''' <summary>
@@ -277,7 +273,6 @@ Imports LanleRix.StoredProcedures
     Const MINIMUM_VALUE_APPROVAL_LIST_DELETION_MINUTES As Integer = 1 ' Indica dopo quanti minuti una modifica in attesa di approvazione viene cancellata
     Private REGISTRY_VALUE_LoggingType As String = "LoggingType" ' Indica il tipo di messaggi inviati al registro: Errore, errore e avviso, errore, avviso e informazione
     Private REGISTRY_VALUE_LogDeletionDays As String = "LogDeletionDays" ' Indica per quanti giorni i log verranno conservati prima di essere definitivamente eliminati
-    Private REGISTRY_VALUE_ApprovalListDeletionMinutes As Object = "ApprovalListDeletionMinutes" ' Indica per quanti minuti una determinata modifica, in attesa di preautorizzazione, deve restare sospesa prima di essere eliminata in modo definitivo dall'amministratore di DormeNix
     ''' <summary>
     ''' No initializer, so the value starts as Nothing, unlike the server and database names,
     ''' which start as "".
