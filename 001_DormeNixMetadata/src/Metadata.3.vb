@@ -179,6 +179,8 @@ Partial Public Class Metadata
             If Not RaiseAnException Then
                 If Not Chiave Is Nothing Then
                     Try
+                        ' .NET stores a String value through ToString (Guids included); Mono's SetValue takes only strings for String.
+                        If RegistryType = RegistryValueKind.String AndAlso Value IsNot Nothing Then Value = Value.ToString()
                         Chiave.SetValue(ValueName, Value, RegistryType)
                     Catch ex As Exception
                         RaiseAnException = True
