@@ -384,6 +384,26 @@ Partial Module Funzioni_XML
         Return SessoRitorno
     End Function
 
+    ''' <summary>
+    ''' The same rules for a date attribute; a missing or unreadable one gives DATA_DUMMY and False.
+    ''' </summary>
+    Public Function RicercaDataDaXMLObjectHeader(ByVal XMLObjectHeader As XmlNode, _
+                                                 ByVal NomeValore As String, _
+                                                 ByRef Valore As SqlDateTime) As Boolean
+
+        Dim SessoRitorno As Boolean = False
+
+        Try
+            Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Date)
+            SessoRitorno = True
+        Catch ex As Exception
+            Valore = AAA_Funzioni_Visual_Basic.DATA_DUMMY
+            SessoRitorno = False
+        End Try
+
+        Return SessoRitorno
+    End Function
+
 #End Region
 
 End Module

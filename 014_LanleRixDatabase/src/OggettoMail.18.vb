@@ -350,10 +350,10 @@ Partial Friend Class OggettoMail
             Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 HO_SIDHardware_internal = ST_SIDOggetto_internal
                 CaricaDatiOggettoHardware()
-            Case TipoOggettoChiamata.WORKGROUP_SERVER
+            Case TipoOggettoChiamata.POSTAZIONE
                 WS_SIDPostazione_internal = ST_SIDOggetto_internal
 
-            Case TipoOggettoChiamata.ENTERPRISE_SERVER
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 ES_SIDServizioEnterprise_internal = ST_SIDOggetto_internal
 
         End Select
@@ -363,10 +363,10 @@ Partial Friend Class OggettoMail
             Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 HO_VP_SIDHardware_internal = ST_VP_SIDOggetto_internal
                 CaricaDatiOggettoHardware_ValoriPrecedenti()
-            Case TipoOggettoChiamata.WORKGROUP_SERVER
+            Case TipoOggettoChiamata.POSTAZIONE
                 WS_VP_SIDPostazione_internal = ST_VP_SIDOggetto_internal
 
-            Case TipoOggettoChiamata.ENTERPRISE_SERVER
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 ES_VP_SIDServizioEnterprise_internal = ST_VP_SIDOggetto_internal
 
         End Select

@@ -137,10 +137,10 @@ Partial Friend Class OggettoMail
         Select Case ST_TipoOggetto_internal
             ' Only a hardware object has its details loaded here. For a workstation or enterprise
             ' service only the id is stored, and any other type stores nothing.
-            Case Database.TipoOggettoChiamata.HARDWARE
+            Case Database.TipoOggettoChiamata.OGGETTO_HARDWARE
                 HO_SIDHardware_internal = ST_SIDOggetto_internal
                 CaricaDatiOggettoHardware()
-            Case Database.TipoOggettoChiamata.WORKSTATION
+            Case Database.TipoOggettoChiamata.POSTAZIONE
                 WS_SIDPostazione_internal = ST_SIDOggetto_internal
             Case Database.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 ES_SIDServizioEnterprise_internal = ST_SIDOggetto_internal
@@ -148,10 +148,10 @@ Partial Friend Class OggettoMail
         'carica i dati precedenti per i vari tipi di oggetto
         Select Case ST_VP_TipoOggetto_internal
             ' Same split for the previous object type and id passed by the caller.
-            Case Database.TipoOggettoChiamata.HARDWARE
+            Case Database.TipoOggettoChiamata.OGGETTO_HARDWARE
                 HO_VP_SIDHardware_internal = ST_VP_SIDOggetto_internal
                 CaricaDatiOggettoHardware_ValoriPrecedenti()
-            Case Database.TipoOggettoChiamata.WORKSTATION
+            Case Database.TipoOggettoChiamata.POSTAZIONE
                 WS_VP_SIDPostazione_internal = ST_VP_SIDOggetto_internal
             Case Database.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 ES_VP_SIDServizioEnterprise_internal = ST_VP_SIDOggetto_internal

@@ -1,7 +1,5 @@
 Partial Friend Class OggettoMail
-	Private HO_SIDHardware_internal, HO_VP_SIDHardware_internal, _
-			WS_SIDPostazione_internal, WS_VP_SIDPostazione_internal, _
-			ES_SIDServizioEnterprise_internal, ES_VP_SIDServizioEnterprise_internal As System.Data.SqlTypes.SqlGuid
+	Private HO_SIDHardware_internal As System.Data.SqlTypes.SqlGuid
 	Private ST_VP_StatusChiamata_internal As StatusChiamata
 
 	Private ST_VP_LoginOperatoreAssegnazioneCorrente_internal, ST_VP_LoginOperatoreAssegnato_internal As System.Data.SqlTypes.SqlString
@@ -62,28 +60,28 @@ Partial Friend Class OggettoMail
 		'estraggo e assegno dati riguardanti solo il device corrente
 		Select Case ST_TipoOggetto_internal
 
-			Case TipoOggettoChiamata.HO_TOC_Hardware
+			Case TipoOggettoChiamata.OGGETTO_HARDWARE
 				HO_SIDHardware_internal = ST_SIDOggetto_internal
 				CaricaDatiOggettoHardware()
 
-			Case TipoOggettoChiamata.WS_TOC_Postazione
+			Case TipoOggettoChiamata.POSTAZIONE
 				WS_SIDPostazione_internal = ST_SIDOggetto_internal
 
-			Case TipoOggettoChiamata.ES_TOC_ServizioEnterprise
+			Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 				ES_SIDServizioEnterprise_internal = ST_SIDOggetto_internal
 
 		End Select
 
 		Select Case ST_VP_TipoOggetto_internal
 
-			Case TipoOggettoChiamata.HO_TOC_Hardware
+			Case TipoOggettoChiamata.OGGETTO_HARDWARE
 				HO_VP_SIDHardware_internal = ST_VP_SIDOggetto_internal
 				CaricaDatiOggettoHardware_ValoriPrecedenti()
 
-			Case TipoOggettoChiamata.WS_TOC_Postazione
+			Case TipoOggettoChiamata.POSTAZIONE
 				WS_VP_SIDPostazione_internal = ST_VP_SIDOggetto_internal
 
-			Case TipoOggettoChiamata.ES_TOC_ServizioEnterprise
+			Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 				ES_VP_SIDServizioEnterprise_internal = ST_VP_SIDOggetto_internal
 
 		End Select

@@ -159,7 +159,7 @@ Partial Friend Class OggettoMail
                 ' icon by the hardware item's own SID, not by its type SID. HO_SIDHardware makes
                 ' no load call, so the key is whatever that field already holds.
                 Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, _
-                                                TipoOggettoChiamata.WKS, _
+                                                TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                                 Me.HO_SIDHardware, _
                                                 Me.HO_IconaOggettoHardware_Immagine64_internal)
             End If
@@ -180,7 +180,7 @@ Partial Friend Class OggettoMail
                 ' The previous-value icon is keyed by HO_VP_SIDHardware. That field is read
                 ' straight, without a load, like its current-value counterpart.
                 Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, _
-                                                TipoOggettoChiamata.WKS, _
+                                                TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                                 Me.HO_VP_SIDHardware, _
                                                 Me.HO_VP_IconaOggettoHardware_Immagine64_internal)
             End If

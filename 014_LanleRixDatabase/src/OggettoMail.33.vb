@@ -34,7 +34,7 @@ Partial Friend Class OggettoMail
                 ' DateAdd adds calendar months and clamps to the last valid day of the target
                 ' month. For example, 31 January plus 1 month gives 28 or 29 February, and 15
                 ' March plus 24 months gives 15 March two years later.
-                HO_DataScadenzaGaranzia_internal = DateAdd(DateInterval.Month, HO_DurataGaranziaMesi, HO_DataDecorrenzaGaranzia)
+                HO_DataScadenzaGaranzia_internal = DateAdd(DateInterval.Month, HO_DurataGaranziaMesi.Value, HO_DataDecorrenzaGaranzia.Value)
             End If
             Return (HO_DataScadenzaGaranzia_internal)
         End Get
@@ -49,7 +49,7 @@ Partial Friend Class OggettoMail
             If HO_VP_SwDataScadenzaGaranziaCalcolata_internal = False Then
                 HO_VP_SwDataScadenzaGaranziaCalcolata_internal = True
                 CaricaDatiOggettoHardware()
-                HO_VP_DataScadenzaGaranzia_internal = DateAdd(DateInterval.Month, HO_VP_DurataGaranziaMesi, HO_VP_DataDecorrenzaGaranzia)
+                HO_VP_DataScadenzaGaranzia_internal = DateAdd(DateInterval.Month, HO_VP_DurataGaranziaMesi.Value, HO_VP_DataDecorrenzaGaranzia.Value)
             End If
             Return (HO_VP_DataScadenzaGaranzia_internal)
         End Get

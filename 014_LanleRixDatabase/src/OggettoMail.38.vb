@@ -424,7 +424,7 @@ Partial Class OggettoMail
                 ' properties, not the backing fields. Those properties run their own loaders,
                 ' which have already run here and return immediately. The result is a base64
                 ' string for the 64-pixel icon of object kind TOC_220_TipoPostazione.
-                CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.TOC_220_TipoPostazione, WSM_SIDPostazioneManager, WSM_IconaPostazione_Immagine64_internal)
+                CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE, WSM_SIDPostazioneManager, WSM_IconaPostazione_Immagine64_internal)
             End If
 
             '*******************************************
@@ -446,7 +446,7 @@ Partial Class OggettoMail
 
                 ' Previous-value icon, keyed by WSM_VP_SIDPostazioneManager, read through its
                 ' property.
-                CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.TOC_220_TipoPostazione, WSM_VP_SIDPostazioneManager, WSM_VP_IconaPostazione_Immagine64_internal)
+                CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE, WSM_VP_SIDPostazioneManager, WSM_VP_IconaPostazione_Immagine64_internal)
             End If
 
             '*******************************************

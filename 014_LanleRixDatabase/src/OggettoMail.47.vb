@@ -54,7 +54,7 @@ Partial Class OggettoMail
 
             ' Runs after the read even if it failed; the icon lookup only needs the service key,
             ' not the loaded row.
-            CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.GruppoDiServiziServizioEnterprise, ES_SIDServizioEnterprise, ES_IconaServizioEnterprise_Immagine64_internal)
+            CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.SERVIZIO_ENTERPRISE, ES_SIDServizioEnterprise, ES_IconaServizioEnterprise_Immagine64_internal)
 
         End If
     End Sub
@@ -101,7 +101,7 @@ Partial Class OggettoMail
                                           ES_LoginOperatoreCreazione_internal, _
                                           ES_DataCreazione_internal)
 
-            CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.GruppoDiServiziServizioEnterprise, ES_VP_SIDServizioEnterprise, ES_VP_IconaServizioEnterprise_Immagine64_internal)
+            CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.SERVIZIO_ENTERPRISE, ES_VP_SIDServizioEnterprise, ES_VP_IconaServizioEnterprise_Immagine64_internal)
 
         End If
     End Sub

@@ -179,7 +179,7 @@ ReadOnly Property STC_IconaPostazione_Immagine64() As String
             ' POSTAZIONE_CONTATTO, not by SIDTipoPostazione. If the SID is Null, CType to Guid
             ' throws SqlNullValueException. The flag is already True by then, so later reads
             ' return the field without trying again.
-            Call Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE_CONTATTO, CType(Me.STC_SIDPostazioneContatto, Guid), Me.STC_IconaPostazione_Immagine64_internal)
+            Call Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE, CType(Me.STC_SIDPostazioneContatto, Guid), Me.STC_IconaPostazione_Immagine64_internal)
         End If
         Return Me.STC_IconaPostazione_Immagine64_internal
 
@@ -196,7 +196,7 @@ ReadOnly Property STC_VP_IconaPostazione_Immagine64() As String
             Me.STC_VP_SwDatiTipoPostazioneCaricati_internal = True
             ' The previous icon is keyed on the previous workstation SID. It throws
             ' SqlNullValueException in the same way when that SID is Null.
-            Call Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE_CONTATTO, CType(Me.STC_VP_SIDPostazioneContatto, Guid), Me.STC_VP_IconaPostazione_Immagine64_internal)
+            Call Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE, CType(Me.STC_VP_SIDPostazioneContatto, Guid), Me.STC_VP_IconaPostazione_Immagine64_internal)
         End If
         Return Me.STC_VP_IconaPostazione_Immagine64_internal
 

@@ -41,7 +41,7 @@ Partial Public Class StoredProcedures
     )
         Const NomeSP As String = "SPChiamataModificaTipoProblema"
 
-        Dim TipoProcedura As TipoProcedura = StoredProcedures.TipoProcedura.SPChiamataModificaTipoProblema
+        Dim TipoProcedura As TipoProcedura = TipoProcedura.SPChiamataModificaTipoProblema
         Dim Connessione As SqlConnection
         Dim Transazione As SqlTransaction
 

@@ -654,7 +654,7 @@ Partial Public Class StoredProcedures
                                                                                                         AnnoRiferimento, _
                                                                                                         NumeroChiamata, _
                                                                                                         ProgressivoModifica, _
-                                                                                                        CodiceCampoModificatoInChiamata.CampoStatoChiamata, _
+                                                                                                        CodiceCampoModificatoInChiamata.CampoStatusChiamata, _
                                                                                                         CByte(StatoChiamata).ToString, _
                                                                                                         CByte(StatoChiamataCalcolato).ToString _
                                                                                                         )

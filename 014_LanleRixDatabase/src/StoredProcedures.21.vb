@@ -908,7 +908,7 @@ Partial Public Class StoredProcedures
                                                                                                                                         ' aggiungo log di modifiche sotto forma di SQL
                                                                                                                                         Stringa = StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, _
                                                                                                                                                                               AnnoRiferimento, NumeroChiamata, _
-                                                                                                                                                                              UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStatoChiamata, _
+                                                                                                                                                                              UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStatusChiamata, _
                                                                                                                                                                               CByte(StatoTicket).ToString(), CByte(StatoTicketAggiornato).ToString())
 
                                                                                                                                         Cmd = New SqlClient.SqlCommand(Stringa, MyConn)

@@ -612,7 +612,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                 AnnoRiferimento, _
                                                                                                                                                 NumeroChiamata, _
                                                                                                                                                 UltimoProgressivoModifica, _
-                                                                                                                                                CodiceCampoModificatoInChiamata.Status, _
+                                                                                                                                                CodiceCampoModificatoInChiamata.CampoStatusChiamata, _
                                                                                                                                                 CByte(StatusBeforeChange).ToString, _
                                                                                                                                                 CByte(NewStatus).ToString _
                                                                                                                                                 )
@@ -652,7 +652,7 @@ Partial Public Class StoredProcedures
                                                                                             If SwTest = False Then
                                                                                                 ' The approver is logged with Nothing as the
                                                                                                 ' previous SID and the caller's SID as the new one.
-                                                                                                CampoSelect = StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.SIDOperatoreApprovazione, Nothing, SqlSID)
+                                                                                                CampoSelect = StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoSIDOperatoreApprovazione, Nothing, SqlSID)
 
                                                                                                 ComandoSQL = New SqlCommand(CampoSelect, ConnessioneDB)
                                                                                                 ComandoSQL.Transaction = TransazioneSql

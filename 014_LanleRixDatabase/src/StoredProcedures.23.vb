@@ -767,7 +767,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
                                                                                                                                 ' strings of their byte values.
                                                                                                                                 Sql = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, _
                                                                                                                                                                                         UltimoProgressivoModificaInDatabase, _
-                                                                                                                                                                                        CodiceCampoModificatoInChiamata.Status, _
+                                                                                                                                                                                        CodiceCampoModificatoInChiamata.CampoStatusChiamata, _
                                                                                                                                                                                         CByte(StatusChiamataCorrente).ToString, CByte(StatoChiamataLetto).ToString)
                                                                                                                                 Cmd = New SqlCommand(Sql, Cn)
                                                                                                                                 Cmd.Transaction = Tran

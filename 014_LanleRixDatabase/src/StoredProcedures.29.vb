@@ -31,7 +31,7 @@ Partial Public Class StoredProcedures
                                                        ByVal SwPublic As SqlBoolean)
         Dim SIDOperatoreAssegnatoOrig() As Byte
         ' Its ToString prefixes every error message, and its value is sent to LX001 as @I_P03.
-        Dim TipoProcedura As TipoProcedura = StoredProcedures.TipoProcedura.SPChiamataRimuoviChiamataMiaDipendente
+        Dim TipoProcedura As TipoProcedura = TipoProcedura.SPChiamataRimuoviChiamataMiaDipendente
         Dim cm As SqlCommand
         Dim cn As SqlConnection
         Dim DataJob As Date

@@ -1212,7 +1212,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                                         AnnoRiferimento, _
                                                                                                                                                                         NumeroChiamata, _
                                                                                                                                                                         UltimoProgressivoMod, _
-                                                                                                                                                                        CodiceCampoModificatoInChiamata.CampoStatoChiamata, _
+                                                                                                                                                                        CodiceCampoModificatoInChiamata.CampoStatusChiamata, _
                                                                                                                                                                         CByte(StatoTemp).ToString(), _
                                                                                                                                                                         CByte(StatoChiusuraChiamata).ToString())
 

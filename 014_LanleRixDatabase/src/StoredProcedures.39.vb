@@ -798,7 +798,7 @@ Partial Public Class StoredProcedures
                                                                                                                     stringa = stringa & Funzioni_di_conversione.TimeToSQLString(DataChiusura) & ","
                                                                                                                     stringa = stringa & Funzioni_di_conversione.BinaryToSQLString(ValoreSidOperatore) & ")"
                                                                                                                 Else
-                                                                                                                    stringa = stringa & CByte(StatusChiamata.APERTA_ASSEGNATA_RIASSEGNATA_OPERATORE).ToString & ","
+                                                                                                                    stringa = stringa & CByte(StatusChiamata.APERTA_ASSEGNATA).ToString & ","
                                                                                                                     stringa = stringa & "'" & SIDTipoGruppoSupporto1.ToString & "',"
                                                                                                                     stringa = stringa & "'" & SIDTipoGruppoSupporto2.ToString & "',"
                                                                                                                     stringa = stringa & "'" & SIDGruppoSupporto.ToString & "',"
@@ -929,7 +929,7 @@ Partial Public Class StoredProcedures
                                                                                                                 ' their byte numbers.
                                                                                                                 If TracciatoGenerato = False AndAlso OldStatoChiamata <> StatoChiamata Then
                                                                                                                     'log modifica chiamata
-                                                                                                                    stringa = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStato, CByte(OldStatoChiamata).ToString, CByte(StatoChiamata).ToString)
+                                                                                                                    stringa = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStatusChiamata, CByte(OldStatoChiamata).ToString, CByte(StatoChiamata).ToString)
 
                                                                                                                     CDP = New SqlClient.SqlCommand(stringa, ConnessioneLocale)
                                                                                                                     CDP.Transaction = TransLocale
@@ -1031,7 +1031,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                 If TracciatoGenerato = False Then
                                                                                                                     'log modifcia chiamata
-                                                                                                                    stringa = FunzioniLogModifiche.StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, SIDCampo.OperatoreChiusura, SIDOperatoreChiusura, Nothing)
+                                                                                                                    stringa = FunzioniLogModifiche.StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoSIDOperatoreChiusura, SIDOperatoreChiusura, Nothing)
 
                                                                                                                     CDP = New SqlClient.SqlCommand(stringa, ConnessioneLocale)
                                                                                                                     CDP.Transaction = TransLocale
@@ -1091,7 +1091,7 @@ Partial Public Class StoredProcedures
                                                                                                                 If TracciatoGenerato = False Then
                                                                                                                     If DataValutazione <> DATA_DUMMY Then
                                                                                                                         'log modifcia chiamata
-                                                                                                                        stringa = FunzioniLogModifiche.StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, SIDCampo.OperatoreValutazione, SIDOperatoreValutazione, Nothing)
+                                                                                                                        stringa = FunzioniLogModifiche.StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoSIDOperatoreValutazione, SIDOperatoreValutazione, Nothing)
 
                                                                                                                         CDP = New SqlClient.SqlCommand(stringa, ConnessioneLocale)
                                                                                                                         CDP.Transaction = TransLocale

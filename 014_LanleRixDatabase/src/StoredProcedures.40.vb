@@ -919,7 +919,7 @@ Partial Public Class StoredProcedures
 																																																											AnnoRiferimento,
 																																																											NumeroChiamata,
 																																																											UltimoProgressivoModifica,
-																																																											CodiceCampoModificatoInChiamata.CampoStatoChiamata,
+																																																											CodiceCampoModificatoInChiamata.CampoStatusChiamata,
 																																																											CByte(StatusTicketPrecedente).ToString,
 																																																											CByte(StatusTicketCorrente).ToString)
 																																													CommandoSql = New SqlCommand(TestoQuery, LiveConnection)
@@ -1273,7 +1273,7 @@ Partial Public Class StoredProcedures
 																																																										AnnoRiferimento,
 																																																										NumeroChiamata,
 																																																										UltimoProgressivoModifica,
-																																																										CodiceCampoModificatoInChiamata.CampoStatoChiamata,
+																																																										CodiceCampoModificatoInChiamata.CampoStatusChiamata,
 																																																										CByte(StatusTicketPrecedente).ToString,
 																																																										CByte(StatusTicketCorrente).ToString)
 																																												CommandoSql = New SqlCommand(TestoQuery, LiveConnection)

@@ -438,11 +438,11 @@ Partial Public Class StoredProcedures
                                                                             ' example, closed at 10:00 with 60 minutes means
                                                                             ' before 11:00. With 0 minutes the window is already
                                                                             ' over.
-                                                                            If DateAdd(DateInterval.Minute, ChiamateSenzaFornitoreEContrattoMinutiPerValutazioneChiamataUtente, DataChiusura) > Now Then
+                                                                            If DateAdd(DateInterval.Minute, ChiamateSenzaFornitoreEContrattoMinutiPerValutazioneChiamataUtente, DataChiusura.Value) > Now Then
                                                                                 swInviaMail = True
                                                                             End If
                                                                         Else
-                                                                            If DateAdd(DateInterval.Minute, MinutiPerValutazioneChiamateUtente, DataChiusura) > Now Then
+                                                                            If DateAdd(DateInterval.Minute, MinutiPerValutazioneChiamateUtente, DataChiusura.Value) > Now Then
                                                                                 swInviaMail = True
                                                                             End If
                                                                         End If
@@ -595,7 +595,7 @@ Partial Public Class StoredProcedures
                                                                                                     ' byte numbers.
                                                                                                     If MyStatusChiamata <> MyNuovoStatus Then
                                                                                                         ' Inseriamo la modifica dello status della chiamata
-                                                                                                        strsql = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStatus, CType(MyStatusChiamata, Byte).ToString, CType(MyNuovoStatus, Byte).ToString)
+                                                                                                        strsql = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoStatusChiamata, CType(MyStatusChiamata, Byte).ToString, CType(MyNuovoStatus, Byte).ToString)
                                                                                                         myCmd = New SqlCommand(strsql, myConn)
                                                                                                         myCmd.Transaction = mytran
                                                                                                         i = 12

@@ -40,7 +40,7 @@ Partial Public Class StoredProcedures
         ' The time is read once so that day, month and year come from the same instant; reading it
         ' again could mix the day of one date with the year of the next around midnight or New
         ' Year.
-        _dataOraCreazione = DateTime.Now
+        _dataOraCreazione = System.DateTime.Now
 
         ' For example, on the 15th the value sent is (15 * MOLTIPLICATORE) Mod DIVISORE1, so the
         ' code changes every day.

@@ -101,7 +101,7 @@ Partial Public Class StoredProcedures
             ' before any connection, check or write, so none of the other arguments are looked at.
             If SwTestaDirittiEsecuzione = True Then
                 StringaErrore = ""
-                Ritorno = CodiciErrore.OK_EseguibilitaVerificata
+                Ritorno = CodiciErrore.CODICE_023_Diritti_esecuzione_verificati_correttamente
                 Exit Sub
             End If
             ' The time is captured once. It feeds the day, month and year keys for LX001 and the
@@ -981,10 +981,10 @@ Partial Public Class StoredProcedures
                                                                                 ' ERR_CreazioneDB.
                                                                                 If Errore = False Then
                                                                                     TransazioneSQLExec.Commit()
-                                                                                    Ritorno = CodiciErrore.OK_Creazione
+                                                                                    Ritorno = CodiciErrore.CODICE_005_Oggetto_aggiunto_correttamente
                                                                                 Else
                                                                                     TransazioneSQLExec.Rollback()
-                                                                                    Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                                                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                                                 End If
                                                                             ElseIf SIDTipoProblema2 <> GUID_SISTEMA Then
                                                                                 AppoggioSqlGuid = GUID_NULLO
@@ -1064,99 +1064,99 @@ Partial Public Class StoredProcedures
                                                                                             ' check at 822-847 runs in the same transaction with
                                                                                             ' the same three-key filter.
                                                                                             TransazioneSQLExec.Commit()
-                                                                                            Ritorno = CodiciErrore.OK_Aggiornamento
+                                                                                            Ritorno = CodiciErrore.CODICE_002_Oggetto_modificato_correttamente
                                                                                         Else
                                                                                             TransazioneSQLExec.Rollback()
-                                                                                            Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                                                            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                                                         End If
                                                                                     Else
                                                                                         TransazioneSQLExec.Rollback()
                                                                                         ' The category to update does not exist under this
                                                                                         ' organisation and parent.
-                                                                                        Ritorno = CodiciErrore.ERR_TipoProblema2NonCensito
+                                                                                        Ritorno = CodiciErrore.ERRORE_008_L_oggetto_non_è_stato_trovato
                                                                                     End If
                                                                                 Else
                                                                                     TransazioneSQLExec.Rollback()
-                                                                                    Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                                                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                                                 End If
                                                                             Else
                                                                                 TransazioneSQLExec.Rollback()
                                                                                 ' GUID_SISTEMA was passed as the category id. It
                                                                                 ' cannot be created or updated here.
-                                                                                Ritorno = CodiciErrore.ERR_DatiIn_ID_TipoProblema2
+                                                                                Ritorno = CodiciErrore.ERRORE_007_Impossibile_modificare_o_eliminare_un_oggetto_di_sistema
                                                                             End If
                                                                         Else
                                                                             TransazioneSQLExec.Rollback()
                                                                             ' The parent category is not registered for this
                                                                             ' organisation.
-                                                                            Ritorno = CodiciErrore.ERR_TipoProblema1NonCensito
+                                                                            Ritorno = CodiciErrore.ERRORE_010_L_oggetto_padre_non_esiste
                                                                         End If
                                                                     Else
                                                                         TransazioneSQLExec.Rollback()
-                                                                        Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                                     End If
                                                                 Else
                                                                     TransazioneSQLExec.Rollback()
-                                                                    Ritorno = CodiciErrore.ERR_DatiIn_ID_TipoProblema1
+                                                                    Ritorno = CodiciErrore.ERRORE_026_Impossibile_utilizzare_oggetti_di_sistema
                                                                 End If
                                                             Else
                                                                 TransazioneSQLExec.Rollback()
-                                                                Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                             End If
                                                         Else
                                                             TransazioneSQLExec.Rollback()
-                                                            Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                         End If
                                                     Else
                                                         TransazioneSQLExec.Rollback()
-                                                        Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                     End If
                                                 Else
                                                     TransazioneSQLExec.Rollback()
-                                                    Ritorno = CodiciErrore.ERR_CreazioneDB
+                                                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                 End If
                                             Else
                                                 TransazioneSQLExec.Rollback()
                                                 ' Returned when the organisation has a HomeServer
                                                 ' that differs from the server running this call.
-                                                Ritorno = CodiciErrore.ERR_ServerNonAutorizzato
+                                                Ritorno = CodiciErrore.ERRORE_006_Organizzazione_di_sola_lettura
                                             End If
                                         Else
                                             TransazioneSQLExec.Rollback()
                                             ' Returned both for an unknown organisation and for
                                             ' GUID_NULLO passed as the organisation.
-                                            Ritorno = CodiciErrore.ERR_OrganizzazioneNonCensita
+                                            Ritorno = CodiciErrore.ERRORE_005_Organizzazione_inesistente
                                         End If
                                     Else
                                         TransazioneSQLExec.Rollback()
-                                        Ritorno = CodiciErrore.ERR_CreazioneDB
+                                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                     End If
                                 Else
                                     TransazioneSQLExec.Rollback()
                                     ' The configuration is marked as being updated, or has no row
                                     ' at all. The call makes no change.
-                                    Ritorno = CodiciErrore.WRN_Configurazione_InAggiornamento
+                                    Ritorno = CodiciErrore.ERRORE_004_Database_in_fase_di_aggiornamento
                                 End If
                             Else
                                 TransazioneSQLExec.Rollback()
-                                Ritorno = CodiciErrore.ERR_CreazioneDB
+                                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                             End If
                         Else
                             TransazioneSQLExec.Rollback()
                             ' The LX001 check at 166 failed. Nothing after it has run.
-                            Ritorno = CodiciErrore.ERR_ImpossibileEseguireLaSP
+                            Ritorno = CodiciErrore.ERRORE_003_La_demo_è_scaduta
                         End If
                     Else
                         TransazioneSQLExec.Rollback()
-                        Ritorno = CodiciErrore.ERR_CreazioneDB
+                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                     End If
                 Else
                     TransazioneSQLExec.Rollback()
-                    Ritorno = CodiciErrore.ERR_CreazioneDB
+                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                 End If
             Else
                 TransazioneSQLExec.Rollback()
-                Ritorno = CodiciErrore.ERR_CreazioneDB
+                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
             End If
         Catch ex As Exception
             ' The "0000 - LP:" form tells an unexpected exception apart from the per-step
@@ -1167,7 +1167,7 @@ Partial Public Class StoredProcedures
             ' The transaction is Nothing when the failure happened before BeginTransaction, for
             ' example while opening the connection. In that case there is nothing to roll back.
             If Not IsNothing(TransazioneSQLExec) Then TransazioneSQLExec.Rollback()
-            Ritorno = CodiciErrore.ERR_CreazioneDB
+            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
         End Try
     End Sub
 

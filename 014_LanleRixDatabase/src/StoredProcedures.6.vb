@@ -77,7 +77,7 @@ Partial Public Class StoredProcedures
                 ' Returns before any connection or transaction exists, so there is nothing to roll
                 ' back. StringaErrore is blanked so the caller never sees a stale message.
                 StringaErrore = ""
-                Ritorno = eProcedureReturnValues.ChiamataSPNonAutorizzata
+                Ritorno = CodiciErrore.CODICE_023_Diritti_esecuzione_verificati_correttamente
                 Exit Sub
             End If
 
@@ -412,60 +412,60 @@ Partial Public Class StoredProcedures
                                                     ' Commits only after both the counter update and the
                                                     ' insert have succeeded.
                                                     Tr.Commit()
-                                                    Ritorno = eProcedureReturnValues.OperazioneCompletataSuccesso
+                                                    Ritorno = CodiciErrore.CODICE_021_Comando_eseguito_correttamente
                                                 Else
                                                     Tr.Rollback()
-                                                    Ritorno = eProcedureReturnValues.ErroreNumerico
+                                                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                 End If
 
                                             Else
                                                 Tr.Rollback()
-                                                Ritorno = eProcedureReturnValues.ErroreNumerico
+                                                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                             End If
 
                                         Else
 
                                             Tr.Rollback()
 
-                                            Ritorno = eProcedureReturnValues.ConnettoreNonConfigurato
+                                            Ritorno = CodiciErrore.ERRORE_143_Il_connettore_non_è_registrato_nel_database
 
                                         End If
 
                                     Else
                                         Tr.Rollback()
-                                        Ritorno = eProcedureReturnValues.ErroreNumerico
+                                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                     End If
 
                                 Else
                                     Tr.Rollback()
 
-                                    Ritorno = eProcedureReturnValues.ConfigurazioneInAggiornamento
+                                    Ritorno = CodiciErrore.ERRORE_004_Database_in_fase_di_aggiornamento
 
                                 End If
 
                             Else
                                 Tr.Rollback()
-                                Ritorno = eProcedureReturnValues.ErroreNumerico
+                                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                             End If
 
                         Else
                             Tr.Rollback()
-                            Ritorno = eProcedureReturnValues.ChiaveLicenzaCorrotta
+                            Ritorno = CodiciErrore.ERRORE_003_La_demo_è_scaduta
                         End If
 
                     Else
                         Tr.Rollback()
-                        Ritorno = eProcedureReturnValues.ErroreNumerico
+                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                     End If
 
                 Else
                     Tr.Rollback()
-                    Ritorno = eProcedureReturnValues.ErroreNumerico
+                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                 End If
 
             Else
                 Tr.Rollback()
-                Ritorno = eProcedureReturnValues.ErroreNumerico
+                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
             End If
 
 
@@ -482,7 +482,7 @@ Partial Public Class StoredProcedures
                 Tr.Rollback()
             End If
 
-            Ritorno = eProcedureReturnValues.ErroreNumerico
+            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
 
         End Try
 
@@ -554,7 +554,7 @@ Partial Public Class StoredProcedures
             ' ------------------------------
             If SwTestaDirittiEsecuzione = True Then
                 StringaErrore = ""
-                Ritorno = eProcedureReturnValues.ChiamataSPNonAutorizzata
+                Ritorno = CodiciErrore.CODICE_023_Diritti_esecuzione_verificati_correttamente
                 Exit Sub
             End If
 
@@ -828,61 +828,61 @@ Partial Public Class StoredProcedures
                                                     ' Commits only after the update has succeeded. Every
                                                     ' other branch rolls back.
                                                     Tr.Commit()
-                                                    Ritorno = eProcedureReturnValues.ModificaCompletataSuccesso
+                                                    Ritorno = CodiciErrore.CODICE_002_Oggetto_modificato_correttamente
                                                 Else
                                                     Tr.Rollback()
-                                                    Ritorno = eProcedureReturnValues.ErroreNumerico
+                                                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                                 End If
 
                                             Else
 
                                                 Tr.Rollback()
 
-                                                Ritorno = eProcedureReturnValues.ConnettoreNonConfigurato
+                                                Ritorno = CodiciErrore.ERRORE_143_Il_connettore_non_è_registrato_nel_database
 
                                             End If
 
                                         Else
                                             Tr.Rollback()
-                                            Ritorno = eProcedureReturnValues.ErroreNumerico
+                                            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                                         End If
 
                                     Else
                                         Tr.Rollback()
-                                        Ritorno = eProcedureReturnValues.ParametroInputScorretto
+                                        Ritorno = CodiciErrore.ERRORE_140_Valore_della_porta_TCP_errato
 
                                     End If
 
                                 Else
                                     Tr.Rollback()
 
-                                    Ritorno = eProcedureReturnValues.ConfigurazioneInAggiornamento
+                                    Ritorno = CodiciErrore.ERRORE_004_Database_in_fase_di_aggiornamento
 
                                 End If
 
                             Else
                                 Tr.Rollback()
-                                Ritorno = eProcedureReturnValues.ErroreNumerico
+                                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                             End If
 
                         Else
                             Tr.Rollback()
-                            Ritorno = eProcedureReturnValues.ChiaveLicenzaCorrotta
+                            Ritorno = CodiciErrore.ERRORE_003_La_demo_è_scaduta
                         End If
 
                     Else
                         Tr.Rollback()
-                        Ritorno = eProcedureReturnValues.ErroreNumerico
+                        Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                     End If
 
                 Else
                     Tr.Rollback()
-                    Ritorno = eProcedureReturnValues.ErroreNumerico
+                    Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
                 End If
 
             Else
                 Tr.Rollback()
-                Ritorno = eProcedureReturnValues.ErroreNumerico
+                Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
             End If
 
 
@@ -897,7 +897,7 @@ Partial Public Class StoredProcedures
                 Tr.Rollback()
             End If
 
-            Ritorno = eProcedureReturnValues.ErroreNumerico
+            Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
 
         End Try
 

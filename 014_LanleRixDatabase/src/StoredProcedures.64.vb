@@ -486,13 +486,13 @@ Partial Public Class StoredProcedures
                   ' as an empty string, so the delete then covers the whole table, just as Tutti
                   ' does.
                   Select Case CByte(TipoMessaggiDaEliminare)
-                    Case enTipoMessaggiDaEliminare.Tutti
+                    Case TipoMessaggioPostaInviata.TUTTI_I_MESSAGGI
                       ClausolaWhere = ""
-                    Case enTipoMessaggiDaEliminare.MessaggiInviati
+                    Case TipoMessaggioPostaInviata.MESSAGGI_INVIATI
                       ClausolaWhere = " where SwMessaggioInviato = 1"
-                    Case enTipoMessaggiDaEliminare.MessaggiNonInviati
+                    Case TipoMessaggioPostaInviata.MESSAGGI_NON_INVIATI
                       ClausolaWhere = " where SwMessaggioInviato = 0"
-                    Case enTipoMessaggiDaEliminare.MessaggiNonInviatiConErrori
+                    Case TipoMessaggioPostaInviata.MESSAGGI_NON_INVIATI_CON_ERRORE
                       ' Trimming makes a blank error string count as no error. A NULL
                       ' StringaErrore makes the comparison unknown, so those rows are kept.
                       ClausolaWhere = " where SwMessaggioInviato = 0 and ltrim(rtrim(StringaErrore)) <> ''"

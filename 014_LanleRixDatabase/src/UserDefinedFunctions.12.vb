@@ -246,7 +246,7 @@ Partial Public Class UserDefinedFunctions
                                             ' Anchors the walk in the week that is Settimana weeks
                                             ' after the opening time. Each period date below is
                                             ' rebuilt from this anchor.
-                                            NewTime = DateAdd(DateInterval.Day, (Settimana * 7), DataApertura)
+                                            NewTime = DateAdd(DateInterval.Day, (Settimana * 7), DataApertura.Value)
                                             Settimana_S = DatePart(DateInterval.WeekOfYear, NewTime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
 
                                             NewInizio_S = NoTime

@@ -389,7 +389,7 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                         ' moved on by Contatore weeks, keeping its time of
                                                         ' day.
                                                         DataOrarioDiCalcolo = DateAdd(DateInterval.Day, Contatore * 7, DataScadenzaEffettiva)
-                                                        NumeroSettimana = DatePart(DateInterval.WeekOfYear, DataOrarioDiCalcolo, vbSunday, vbJan1)
+                                                        NumeroSettimana = DatePart(DateInterval.WeekOfYear, DataOrarioDiCalcolo, vbSunday, vbFirstJan1)
 
                                                         ' An OraFine one day after SqlDateTime.MinValue
                                                         ' marks a window that ends at midnight. Its hour and
@@ -403,9 +403,9 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                         End If
 
                                                         '**** Data e ora inizio settimana
-                                                        appInteger1 = DatePart(DateInterval.Hour, OraInizio, vbSunday, vbJan1)
+                                                        appInteger1 = DatePart(DateInterval.Hour, OraInizio, vbSunday, vbFirstJan1)
                                                         ' ore
-                                                        Quantita = DatePart(DateInterval.Minute, OraInizio, vbSunday, vbJan1)
+                                                        Quantita = DatePart(DateInterval.Minute, OraInizio, vbSunday, vbFirstJan1)
                                                         ' minuti
                                                         OraInizio = CDate(DataOrarioDiCalcolo.Date)
                                                         OraInizio = DateAdd(DateInterval.Hour, appInteger1, OraInizio)
@@ -419,9 +419,9 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                         ' instant.
                                                         OraInizio = DateAdd(DateInterval.Day, GiornoDellaSettimana - Weekday(DataOrarioDiCalcolo, vbMonday), OraInizio)
                                                         '**** Data e ora fine settimana
-                                                        appInteger1 = DatePart(DateInterval.Hour, OraFine, vbSunday, vbJan1)
+                                                        appInteger1 = DatePart(DateInterval.Hour, OraFine, vbSunday, vbFirstJan1)
                                                         ' ore
-                                                        Quantita = DatePart(DateInterval.Minute, OraFine, vbSunday, vbJan1)
+                                                        Quantita = DatePart(DateInterval.Minute, OraFine, vbSunday, vbFirstJan1)
                                                         ' minuti
                                                         OraFine = CDate(DataOrarioDiCalcolo.Date)
                                                         OraFine = DateAdd(DateInterval.Hour, appInteger1, OraFine)
@@ -452,7 +452,7 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                         ' before the one below, so the window that sets the
                                                         ' flag is not spent twice in the same pass.
                                                         If FatteUnaVoltaLeModifichePerLaDataDiScadenza = True AndAlso WorkingDay(SIDOrganizzazione, SIDFornitore, SIDContratto, SIDCopertura, CType(OraInizio, SqlDateTime)) = True Then
-                                                            DurataPeriodo = DateDiff(DateInterval.Minute, OraInizio, OraFine, vbSunday, vbJan1)
+                                                            DurataPeriodo = DateDiff(DateInterval.Minute, OraInizio, OraFine, vbSunday, vbFirstJan1)
 
                                                             If Minuti > DurataPeriodo Then
                                                                 Minuti = Minuti - DurataPeriodo
@@ -490,7 +490,7 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                                     DataOrarioDiCalcolo = DataScadenzaEffettiva
                                                                 End If
                                                                 '**************
-                                                                DurataPeriodo = DateDiff(DateInterval.Minute, DataOrarioDiCalcolo, OraFine, vbSunday, vbJan1)
+                                                                DurataPeriodo = DateDiff(DateInterval.Minute, DataOrarioDiCalcolo, OraFine, vbSunday, vbFirstJan1)
 
                                                                 If Minuti > DurataPeriodo Then
                                                                     Minuti = Minuti - DurataPeriodo

@@ -429,7 +429,7 @@ Partial Public Class UserDefinedFunctions
                                                             ' 18:00 to that value gives Friday 18:00 to Saturday
                                                             ' 00:00, 360 minutes, instead of an end equal to the
                                                             ' start of the day.
-                                                            If (FineIntervallo = DateAdd(DateInterval.Day, 1, SqlDateTime.MinValue)) Then
+                                                            If (FineIntervallo = DateAdd(DateInterval.Day, 1, SqlDateTime.MinValue.Value)) Then
                                                                 nPrimoGiornoValido = 1
                                                             Else
                                                                 nPrimoGiornoValido = 0

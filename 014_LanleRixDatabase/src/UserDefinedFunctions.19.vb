@@ -609,7 +609,7 @@ Partial Public Class UserDefinedFunctions
                     SQLStr = SQLStr + "         '" + SIDTipoProblema3.ToString + "',"
                     SQLStr = SQLStr + "         '" + SIDOggetto.ToString + "')"
 
-                Case TipoOggettoChiamata.OGGETTO_POSTAZIONE_DI_LAVORO
+                Case TipoOggettoChiamata.POSTAZIONE
 
                     SQLStr = "select dbo.FNTipoProblemaPostazioneAutorizzata('" + SIDOrganizzazione.ToString + "',"
                     SQLStr = SQLStr + "         '" + SIDTipoProblema1.ToString + "',"
@@ -619,7 +619,7 @@ Partial Public Class UserDefinedFunctions
                     ' below works for every object type.
                     SQLStr = SQLStr + "         '" + SIDOggetto.ToString + "'), cast(0 as bit)"
 
-                Case TipoOggettoChiamata.OGGETTO_SERVIZIO_ENTERPRISE
+                Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                     SQLStr = "select dbo.FNTipoProblemaServizioEnterpriseAutorizzato('" + SIDOrganizzazione.ToString + "',"
                     SQLStr = SQLStr + "         '" + SIDTipoProblema1.ToString + "',"

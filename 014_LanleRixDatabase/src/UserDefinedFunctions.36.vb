@@ -476,7 +476,7 @@ Partial Public Class UserDefinedFunctions
             xStringaQuery = "select SwDisattivato, SwSovrascriviInferiori"
             xStringaQuery &= " from ConfigurazioneMailModelliMessaggio"
             xStringaQuery &= " where TipoEvento = " & TipoEvento.ToString()
-            xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.TUTTI
+            xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
             xStringaQuery &= "   and TipoInvio = " & TipoInvio.ToString()
             xStringaQuery &= "   and SIDOrganizzazione = '" & GUID_NULLO.ToString & "'"
             xStringaQuery &= "   and SIDFornitore = '" & GUID_NULLO.ToString & "'"
@@ -515,7 +515,7 @@ Partial Public Class UserDefinedFunctions
                 xStringaQuery = "select SwDisattivato, SwSovrascriviInferiori"
                 xStringaQuery &= " from ConfigurazioneMailModelliMessaggio"
                 xStringaQuery &= " where TipoEvento = " & TipoEvento.ToString()
-                xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.TUTTI
+                xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 xStringaQuery &= "   and TipoInvio = " & TipoInvio.ToString()
                 xStringaQuery &= "   and SIDOrganizzazione = '" & SIDOrganizzazione.ToString() & "'"
                 xStringaQuery &= "   and SIDFornitore = '" & GUID_NULLO.ToString & "'"
@@ -552,7 +552,7 @@ Partial Public Class UserDefinedFunctions
                     xStringaQuery = "select SwDisattivato, SwSovrascriviInferiori"
                     xStringaQuery &= " from ConfigurazioneMailModelliMessaggio"
                     xStringaQuery &= " where TipoEvento = " & TipoEvento.ToString()
-                    xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.TUTTI
+                    xStringaQuery &= "   and TipoOggetto = " & TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                     xStringaQuery &= "   and TipoInvio = " & TipoInvio.ToString()
                     xStringaQuery &= "   and SIDOrganizzazione = '" & SIDOrganizzazione.ToString() & "'"
                     xStringaQuery &= "   and SIDFornitore = '" & SIDFornitore.ToString() & "'"
