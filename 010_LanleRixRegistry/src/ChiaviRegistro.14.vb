@@ -137,7 +137,7 @@ Partial Public Class ChiaviRegistro
         Get
             ' An index outside the range gives Nothing instead of an exception, so callers must
             ' test the result before use.
-            If (i >= 0) And (i <= NUMERO_CONTROLLI_REMOTI) Then
+            If (i >= 0) And (i < NUMERO_CONTROLLI_REMOTI) Then
                 Return Me.ArrayControlliRemoti_internal(i)
             Else
                 Return Nothing
