@@ -42,7 +42,7 @@ Public Class ConnectorMethods
     Private Shared DatabaseVersion_internal As Version
     'UpdateServiceVariables
     Private Shared UpdateExecutionPercentage_internal As Byte
-    Private Shared UpdateServiceStatus_internal As UpdateServiceStatus = LanleRix.StoredProcedures.UpdateServiceStatus.Stopped
+    Private Shared UpdateServiceStatus_internal As UpdateServiceStatus = LanleRix.StoredProcedures.UpdateServiceStatus.UPDATE_COMPLETED_CORRECTLY
     ''' <summary>
     ''' Only ExecuteTwoWayUpdate sets and clears this flag, and only its check blocks concurrent
     ''' updates.
@@ -742,16 +742,16 @@ Public Class ConnectorMethods
                         ' built, or the rows mix languages.
                         Threading.Thread.CurrentThread.CurrentCulture = Metadata_internal.DefaultCulture
                         DateTimeFormatInformation = Metadata_internal.DefaultCulture.DateTimeFormat
-                        UpdateServiceStatus_internal = UpdateServiceStatus.Started
+                        UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_RUNNING
                         LogString = My.Resources.La_lingua_del_log_eventi_è_impostata_su + " (" + Metadata_internal.DefaultCulture.ToString + ")."
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                         ' ReadRemoteSystemVersion writes its text through a ByRef Object
                         ' parameter. VB copies the result back into LogString, replacing the
                         ' culture message that was just logged.
                         If ReadRemoteSystemVersion(LogString) Then
-                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
                         Else
-                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.AlwaysWrite)
+                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
                         End If
 
 
@@ -760,9 +760,9 @@ Public Class ConnectorMethods
                             ' A RequestedUpdateType other than Full or Incremental runs nothing.
                             ' Both counters then stay at 0, and the checks below log "0 of 0",
                             ' report completion without errors, and set the status to Stopped.
-                            Case UpdateType.Full
+                            Case UpdateType.FULL_UPDATE
                                 Call Me.RunFullUpdate(ObjectsToCopy, ObjectsCopied)
-                            Case UpdateType.Incremental
+                            Case UpdateType.INCREMENTAL_UPDATE
                                 Call Me.RunIncrementalUpdate(ObjectsToCopy, ObjectsCopied)
                         End Select
 
@@ -774,40 +774,40 @@ Public Class ConnectorMethods
                             ' trusted. It is the only path through the import that ends in
                             ' ErroredStop.
                             LogString = My.Resources.La_procedura_di_aggiornamento_è_terminata_con_un_errore_inatteso
-                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.AlwaysWrite)
-                            UpdateServiceStatus_internal = UpdateServiceStatus.ErroredStop
+                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
+                            UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_FINISHED_UNEXPECTEDLY
                         Else
                             ' The summary row is written before the warning or success row below,
                             ' so the event log shows the counts first. For example, with 3 and 4
                             ' it reads "... 3 ... 4.".
                             LogString = My.Resources.La_procedura_di_aggiornamento_ha_creato_o_aggiornato + " " + CStr(ObjectsCopied) + " " + My.Resources.oggetti_su + " " + CStr(ObjectsToCopy) + "."
-                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
 
                             'Aggiornamento con errori
                             If ObjectsCopied < ObjectsToCopy Then
-                                If RequestedUpdateType = UpdateType.Full Then
+                                If RequestedUpdateType = UpdateType.FULL_UPDATE Then
                                     LogString = My.Resources.La_procedura_di_aggiornamento_completo_è_terminata_con_alcuni_errori
                                 Else
                                     LogString = My.Resources.La_procedura_di_aggiornamento_incrementale_è_terminata_con_alcuni_errori
                                 End If
-                                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.AlwaysWrite)
-                                UpdateServiceStatus_internal = UpdateServiceStatus.WarnedStop
+                                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
+                                UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_COMPLETED_WITH_ERRORS
 
                                 'Aggiornamento senza errori
                             Else
-                                If RequestedUpdateType = UpdateType.Full Then
+                                If RequestedUpdateType = UpdateType.FULL_UPDATE Then
                                     LogString = My.Resources.La_procedura_di_aggiornamento_completo_è_terminata_senza_errori
                                 Else
                                     LogString = My.Resources.La_procedura_di_aggiornamento_incrementale_è_terminata_senza_errori
                                 End If
-                                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
-                                UpdateServiceStatus_internal = UpdateServiceStatus.Stopped
+                                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
+                                UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_COMPLETED_CORRECTLY
                             End If
                         End If
 
                         'Scrive su event log la prossima esecuzione
                         If NextUpdateTime <> DUMMY_DATE Then
-                            If RequestedUpdateType = UpdateType.Full Then
+                            If RequestedUpdateType = UpdateType.FULL_UPDATE Then
                                 ' The pattern joins the two culture patterns with " - ". For en-US
                                 ' this gives "dddd, MMMM d, yyyy - h:mm tt".
                                 ' DateTimeFormatInformation is set only on the installed-connector
@@ -816,14 +816,14 @@ Public Class ConnectorMethods
                             Else
                                 LogString = My.Resources.Il_prossimo_aggiornamento_incrementale_è_pianificato_per + " " + Format(NextUpdateTime, DateTimeFormatInformation.LongDatePattern + " - " + DateTimeFormatInformation.ShortTimePattern) + "."
                             End If
-                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+                            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
                         End If
                     Else
                         ' The connector is not installed. The status becomes ErroredStop, but the
                         ' running flag was never raised on this path.
                         LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
-                        UpdateServiceStatus_internal = UpdateServiceStatus.ErroredStop
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
+                        UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_FINISHED_UNEXPECTEDLY
                     End If
 
                     ' Progress drops back to 0 once the run is finished, so a client polling
@@ -838,12 +838,12 @@ Public Class ConnectorMethods
                     ' is not reset, so a polling client keeps seeing whatever the previous run
                     ' left.
                     LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-                    LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                    LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                 End If
             Else
                 ' A refused concurrent request reports Started even though it does nothing itself.
                 ' The running update later overwrites this with its own final status.
-                UpdateServiceStatus_internal = UpdateServiceStatus.Started
+                UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_RUNNING
             End If
         Catch ex As Exception
             ' The running flag must be cleared on failure too, or every later update would be
@@ -851,10 +851,10 @@ Public Class ConnectorMethods
             ' here, so it keeps the last step reached before the exception.
             SwUpdateServiceStatusIsRunning_internal = False
             LogString = My.Resources.Il_processo_di_aggiornamento_è_terminato_inaspettatamente_con_l_errore + ": " + ex.Message + "."
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
             ' The status is set last, after the log row, so a client polling the status sees
             ' ErroredStop only once the failure has been logged.
-            UpdateServiceStatus_internal = UpdateServiceStatus.ErroredStop
+            UpdateServiceStatus_internal = UpdateServiceStatus.UPDATE_FINISHED_UNEXPECTEDLY
         End Try
     End Sub
 
@@ -875,7 +875,7 @@ Public Class ConnectorMethods
         Dim LogString As String
         Try
             LogString = My.Resources.Inizio_del_processo_di_aggiornamento_automatico_incrementale
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
             Dim ReturnValue As UpdateResult
             ' A single OggettoHardware instance is reused for all four records. Any property not
             ' assigned before a call keeps the value set for the previous record.
@@ -895,7 +895,7 @@ Public Class ConnectorMethods
             ' Only OK_ObjectCreated and OK_ObjectUpdated count as copied. Warnings, errors and the
             ' default return value leave ObjectsCopied unchanged, which makes the caller report
             ' WarnedStop.
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             HardwareObject.NomeNetBIOS = "PC-001"
@@ -906,7 +906,7 @@ Public Class ConnectorMethods
             HardwareObject.Note = "Note2"
             ReturnValue = CreateOrUpdateHardwareObject(DUMMY_GUID, "", New Guid("0DA1A3AD-0FA7-44CF-838A-273BA106B1F5"), "", HardwareObject)
             UpdateExecutionPercentage_internal = 50
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             HardwareObject.NomeNetBIOS = "PC-002"
@@ -915,7 +915,7 @@ Public Class ConnectorMethods
             HardwareObject.DescrizioneProduttore = "Dell Inc."
             ReturnValue = CreateOrUpdateHardwareObject(DUMMY_GUID, "", New Guid("FE85C174-1DDA-497C-9E8D-C0A1E49694C9"), "", HardwareObject)
             UpdateExecutionPercentage_internal = 75
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             HardwareObject.NomeNetBIOS = "PC-003"
@@ -924,12 +924,12 @@ Public Class ConnectorMethods
             HardwareObject.DescrizioneProduttore = "Dell Inc."
             ReturnValue = CreateOrUpdateHardwareObject(DUMMY_GUID, "", New Guid("8F7070E7-1D9E-4E4D-8A5E-ABEC1B15D721"), "", HardwareObject)
             UpdateExecutionPercentage_internal = 100
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
         Catch ex As Exception
             LogString = My.Resources.Errore_riscontrato_durante_la_procedura_di_aggiornamento_incrementale + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + ex.Message
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.AlwaysWrite)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
         End Try
     End Sub
 
@@ -942,7 +942,7 @@ Public Class ConnectorMethods
         Dim LogString As String
         Try
             LogString = My.Resources.Inizio_del_processo_di_aggiornamento_automatico_completo
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
             Dim ReturnValue As UpdateResult
             ' A single UserObject instance is reused for every record, so each block must assign
             ' every field it needs.
@@ -961,7 +961,7 @@ Public Class ConnectorMethods
             UserObjectItem.NotePostazione = "Note10"
             ReturnValue = CreateOrUpdateUserObject(DUMMY_GUID, "", New Guid("50E1E5E3-F22F-4A70-9BEE-6E4BE2B9F5D2"), "", UserObjectItem)
             UpdateExecutionPercentage_internal = 25
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             UserObjectItem.MatricolaAziendale = "UO0002"
@@ -974,7 +974,7 @@ Public Class ConnectorMethods
             UserObjectItem.NotePostazione = "Note20"
             ReturnValue = CreateOrUpdateUserObject(DUMMY_GUID, "", New Guid("B1BD8A32-880D-4B41-A669-22D12ED9D92C"), "", UserObjectItem)
             UpdateExecutionPercentage_internal = 50
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             UserObjectItem.MatricolaAziendale = "UO0003"
@@ -987,7 +987,7 @@ Public Class ConnectorMethods
             UserObjectItem.NotePostazione = "Note30"
             ReturnValue = CreateOrUpdateUserObject(DUMMY_GUID, "", New Guid("CEF99EFD-4BA0-4615-B34C-1EA0C989E63E"), "", UserObjectItem)
             UpdateExecutionPercentage_internal = 75
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
             UserObjectItem.MatricolaAziendale = "UO0004"
@@ -1000,12 +1000,12 @@ Public Class ConnectorMethods
             UserObjectItem.NotePostazione = "Note40"
             ReturnValue = CreateOrUpdateUserObject(DUMMY_GUID, "", New Guid("FC19B9F5-1FBB-4F32-A208-CCAC275B9E03"), "", UserObjectItem)
             UpdateExecutionPercentage_internal = 100
-            If ReturnValue = UpdateResult.OK_ObjectCreated Or ReturnValue = UpdateResult.OK_ObjectUpdated Then
+            If ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED Or ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED Then
                 ObjectsCopied += 1
             End If
         Catch ex As Exception
             LogString = My.Resources.Errore_riscontrato_durante_la_procedura_di_aggiornamento_completo + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + ex.Message
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.AlwaysWrite)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
         End Try
     End Sub
 
@@ -1086,22 +1086,22 @@ Public Class ConnectorMethods
                 ' count the object as copied.
                 Select Case LogiXSP_internal.NumeroErroreProcedura
                     Case 1
-                        ReturnValue = UpdateResult.OK_ObjectCreated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED
                         LogString = My.Resources.Oggetto + " " + ObjectName + " " + My.Resources.creato_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case 2
-                        ReturnValue = UpdateResult.OK_ObjectUpdated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED
                         LogString = My.Resources.Oggetto + " " + ObjectName + " " + My.Resources.aggiornato_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' Code 19 still counts as a successful creation, so the caller adds it to
                     ' ObjectsCopied. The failed mail is written as a separate error row after the
                     ' success row.
                     Case 19
-                        ReturnValue = UpdateResult.OK_ObjectCreated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED
                         LogString = My.Resources.Oggetto + " " + ObjectName + " " + My.Resources.creato_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                         LogString = My.Resources.È_fallito_l_invio_della_mail_automatica_per_la_creazione_dell_oggetto + " " + ObjectName
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                 End Select
             Else
                 ' The failure message lists every non-blank identifier of the object, each in
@@ -1128,121 +1128,121 @@ Public Class ConnectorMethods
                 ' Case Else, which also logs the raw number and the database description.
                 Select Case LogiXSP_internal.NumeroErroreProcedura
                     Case -3
-                        ReturnValue = UpdateResult.Warning_LicenseLimit
+                        ReturnValue = UpdateResult.EXPIRED_DEMO
                         LogString = LogString + ": " + My.Resources.Operazione_fuori_dai_limiti_della_licenza_del_software
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -4
-                        ReturnValue = UpdateResult.Warning_DatabaseIsBeingUpdated
+                        ReturnValue = UpdateResult.DATABASE_BEING_UPDATED
                         LogString = LogString + ": " + My.Resources.Il_database_è_in_fase_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -5
-                        ReturnValue = UpdateResult.Warning_OrganizationNotFound
+                        ReturnValue = UpdateResult.ORGANIZATION_NOT_FOUND
                         LogString = LogString + ": " + My.Resources.L_organizzazione_specificata_non_esiste + " (" + Metadata_internal.FilterOrganization.ToString + ")"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -6
-                        ReturnValue = UpdateResult.Error_OrganizationIsReadOnly
+                        ReturnValue = UpdateResult.ORGANIZATION_IS_READ_ONLY_MODE
                         LogString = LogString + ": " + My.Resources.L_oggetto_è_presente_ma_l_organizzazione_è_in_modalità_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -8
-                        ReturnValue = UpdateResult.Error_ObjectNotFound
+                        ReturnValue = UpdateResult.OBJECT_NOT_FOUND
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_stato_trovato
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' -1 and 1001 share a result, and the database's own error text is appended in
                     ' parentheses.
                     Case -1, 1001
-                        ReturnValue = UpdateResult.Warning_UnexpectedError
+                        ReturnValue = UpdateResult.ERROR_ENCOUNTERED_DURING_OBJECT_CREATION_OR_UPDATE
                         LogString = LogString + ": " + My.Resources.Errore_inatteso_1_durante_l_aggiornamento_dell_oggetto + " (" + LogiXSP_internal.DescrizioneErrore + ")]"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -56
-                        ReturnValue = UpdateResult.Warning_ChangeLogServerIsDifferent
+                        ReturnValue = UpdateResult.LOG_IS_ACTIVATED_WITH_WRONG_UPDATE_SERVER
                         LogString = LogString + ": " + My.Resources.Il_log_delle_modifiche_è_attivo_ma_il_server_per_ottenere_l_ID_di_modifica_univoco_è_diverso
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -143
-                        ReturnValue = UpdateResult.Warning_ConnectorNotRegistered
+                        ReturnValue = UpdateResult.THE_CONNECTOR_IS_NOT_REGISTERED_IN_THE_DATABASE
                         LogString = LogString + ": " + My.Resources.Il_connettore_non_è_registrato_nel_database
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' -145 is the hardware code for an object that exists but is not enabled for
                     ' update in this context. The user mapping uses -162 for the same message.
                     Case -145
-                        ReturnValue = UpdateResult.Warning_ObjectNotAvailableInUpdateContext
+                        ReturnValue = UpdateResult.OBJECT_NOT_UPDATABLE_IN_UPDATE_CONTEXT
                         LogString = LogString + ": " + My.Resources.L_oggetto_è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -146
-                        ReturnValue = UpdateResult.Warning_HardwareObjectHasNoApprovationGUID
+                        ReturnValue = UpdateResult.NOT_ENOUGH_UNIQUE_DATA_TO_UPDATE_THE_OBJECT
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_aggiornabile_perché_è_sprovvisto_di_una_chiave_univoca
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -147
-                        ReturnValue = UpdateResult.Warning_OrganizationNotFoundInUpdateContext
+                        ReturnValue = UpdateResult.ORGANIZATION_FILTER_NOT_FOUND
                         LogString = LogString + ": " + My.Resources.L_organizzazione_filtro_specificata_nel_contesto_di_aggiornamento_non_esiste
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -148
-                        ReturnValue = UpdateResult.Warning_OrganizationIsReadOnlyInUpdateContext
+                        ReturnValue = UpdateResult.ORGANIZATION_FILTER_IS_READ_ONLY_MODE
                         LogString = LogString + ": " + My.Resources.L_organizzazione_filtro_specificata_nel_contesto_di_aggiornamento_è_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -149
-                        ReturnValue = UpdateResult.Warning_ObjectNotCompatibleInContext
+                        ReturnValue = UpdateResult.OBJECT_IS_NOT_AUTHORIZED_IN_UPDATE_CONTEXT
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_compatibile_con_il_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -150
-                        ReturnValue = UpdateResult.Warning_ObjectNotPresentInContext
+                        ReturnValue = UpdateResult.OBJECT_NOT_FOUND_IN_UPDATE_CONTEXT
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_presente_nel_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -151
-                        ReturnValue = UpdateResult.Warning_ObjectHasNotCustomPositionInContext
+                        ReturnValue = UpdateResult.ENTRY_UPDATE_LOCATION_EXCEEDED
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_può_essere_creato_perché_è_stato_raggiunto_il_limite_della_posizione_di_inserimento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -152
-                        ReturnValue = UpdateResult.Warning_ObjectNotUniqueInContext
+                        ReturnValue = UpdateResult.OBJECT_IS_NOT_UNIQUE_IN_UPDATE_CONTEXT
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_unico_nel_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' -171 and -172 are written as WarningEvent rows, while every other failure is
                     ' written as ErrorEvent.
                     Case -171
-                        ReturnValue = UpdateResult.Warning_ObjectNotApproved
+                        ReturnValue = UpdateResult.THE_OBJECT_IS_NOT_APPROVED
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_è_approvato
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -172
-                        ReturnValue = UpdateResult.Warning_ObjectWaitingForAdministratorApprovation
+                        ReturnValue = UpdateResult.THE_OBJECT_HAS_BEEN_ADDED_TO_THE_PENDING_APPROVAL_LIST
                         LogString = LogString + ": " + My.Resources.L_oggetto_è_stato_aggiunto_alla_lista_degli_oggetti_in_attesa_di_approvazione
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -175
-                        ReturnValue = UpdateResult.Warning_ObjectNotApprovableAdministratorApprovationRequiredButGUIDNotFound
+                        ReturnValue = UpdateResult.THE_CONNECTOR_REQUIRES_CLIENT_PRE_APPROVATION_BUT_THE_CLIENT_DID_NOT_SUPPLY_A_UNIQUE_GUID_FOR_THE_UPDATE_PROCESS
                         LogString = LogString + ": " + My.Resources.Il_connettore_richiede_l_approvazione_preventiva_degli_oggetti_ma_l_oggetto_non_ha_fornito_un_GUID_univoco_per_l_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -176
-                        ReturnValue = UpdateResult.Warning_UnsupportedObjectType
+                        ReturnValue = UpdateResult.THE_CONNECTOR_CANNOT_MANAGE_HARDWARE_OBJECTS
                         LogString = LogString + ": " + My.Resources.Il_connettore_non_può_gestire_oggetti_di_questo_tipo
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -294
-                        ReturnValue = UpdateResult.Warning_ObjectUniquenessCannotBeVerified
+                        ReturnValue = UpdateResult.THE_UNIQUENESS_OF_THE_OBJECT_CANNOT_BE_VERIFIED
                         LogString = LogString + ": " + My.Resources.L_unicità_dell_oggetto_nel_contesto_di_aggiornamento_non_può_essere_verificata
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -295, -296
-                        ReturnValue = UpdateResult.Warning_ObjectOrganizationIsReadOnly
+                        ReturnValue = UpdateResult.THE_ORGANIZATION_THAT_CONTAINS_THE_OBJECT_IS_READ_ONLY
                         LogString = LogString + ": " + My.Resources.L_organizzazione_dell_oggetto_è_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -297, -298
-                        ReturnValue = UpdateResult.Warning_FilterOrganizationNotSpecified
+                        ReturnValue = UpdateResult.THE_OBJECT_CANNOT_BE_CREATED_IN_THE_DATABASE_BECAUSE_THE_LIMIT_ORGANIZATION_HAS_NOT_BEEN_SPECIFIED
                         LogString = LogString + ": " + My.Resources.L_oggetto_non_può_essere_creato_nel_contesto_di_aggiornamento_perché_l_organizzazione_filtro_non_è_stata_specificata
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -299
-                        ReturnValue = UpdateResult.Warning_ConnectorNotAuthorizedToCreateObjects
+                        ReturnValue = UpdateResult.THE_CONNECTOR_IS_NOT_AUTHORIZED_TO_CREATE_NEW_OBJECTS
                         LogString = LogString + ": " + My.Resources.Il_connettore_non_è_autorizzato_a_creare_nuovi_oggetti
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' Unknown codes are logged with their number, so new database codes show up in
                     ' the event log before they get their own Case.
                     Case Else
-                        ReturnValue = UpdateResult.Warning_UnexpectedDatabaseError
+                        ReturnValue = UpdateResult.UNEXPECTED_ERROR
                         LogString = LogString + ": " + My.Resources.Errore_inatteso +
                                     " (" + CStr(LogiXSP_internal.NumeroErroreProcedura) +
                                     ") " + My.Resources.durante_l_aggiornamento_dell_oggetto +
                                     " (" + LogiXSP_internal.DescrizioneErrore + ")]"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                 End Select
             End If
         Else
             LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
         End If
         ' ReturnValue is assigned only inside the Select branches. When Metadata_internal is
         ' Nothing, or the success code is not 1, 2 or 19, the function returns the default
@@ -1285,21 +1285,21 @@ Public Class ConnectorMethods
             If Not LogiXSP_internal.ErroreProcedura Then
                 Select Case LogiXSP_internal.NumeroErroreProcedura
                     Case 1
-                        ReturnValue = UpdateResult.OK_ObjectCreated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED
                         LogString = My.Resources.Oggetto + " " + WorkstationDescription + " " + My.Resources.creato_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case 2
-                        ReturnValue = UpdateResult.OK_ObjectUpdated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_UPDATED
                         LogString = My.Resources.Oggetto + " " + WorkstationDescription + " " + My.Resources.aggiornato_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' As for hardware, 19 is treated as created and counted by the caller. Only
                     ' the notification mail is reported as failed.
                     Case 19
-                        ReturnValue = UpdateResult.OK_ObjectCreated
+                        ReturnValue = UpdateResult.OBJECT_CORRECTLY_CREATED
                         LogString = My.Resources.Postazione + " " + WorkstationDescription + " " + My.Resources.creata_correttamente
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                         LogString = My.Resources.È_fallito_l_invio_della_mail_automatica_per_la_creazione_della_postazione + " " + WorkstationDescription
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                 End Select
             Else
                 LogString = My.Resources.L_oggetto + " "
@@ -1317,132 +1317,132 @@ Public Class ConnectorMethods
                 ' once. -1 and 1001 are listed first here, unlike in the hardware mapping.
                 Select Case LogiXSP_internal.NumeroErroreProcedura
                     Case -1, 1001
-                        ReturnValue = UpdateResult.Warning_UnexpectedError
+                        ReturnValue = UpdateResult.ERROR_ENCOUNTERED_DURING_OBJECT_CREATION_OR_UPDATE
                         LogString += ": " + My.Resources.Errore_inatteso_1_durante_l_aggiornamento_dell_oggetto + " (" + LogiXSP_internal.DescrizioneErrore + ")]"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -3
-                        ReturnValue = UpdateResult.Warning_LicenseLimit
+                        ReturnValue = UpdateResult.EXPIRED_DEMO
                         LogString += ": " + My.Resources.Operazione_fuori_dai_limiti_della_licenza_del_software
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -4
-                        ReturnValue = UpdateResult.Warning_DatabaseIsBeingUpdated
+                        ReturnValue = UpdateResult.DATABASE_BEING_UPDATED
                         LogString += ": " + My.Resources.Il_database_è_in_fase_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -5
-                        ReturnValue = UpdateResult.Warning_OrganizationNotFound
+                        ReturnValue = UpdateResult.ORGANIZATION_NOT_FOUND
                         LogString += ": " + My.Resources.L_organizzazione_specificata_non_esiste + " (" + Metadata_internal.FilterOrganization.ToString + ")]"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -6
-                        ReturnValue = UpdateResult.Error_OrganizationIsReadOnly
+                        ReturnValue = UpdateResult.ORGANIZATION_IS_READ_ONLY_MODE
                         LogString += ": " + My.Resources.L_oggetto_è_presente_ma_l_organizzazione_è_in_modalità_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -8
-                        ReturnValue = UpdateResult.Error_ObjectNotFound
+                        ReturnValue = UpdateResult.OBJECT_NOT_FOUND
                         LogString += ": " + My.Resources.L_oggetto_non_è_stato_trovato
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -143
-                        ReturnValue = UpdateResult.Warning_ConnectorNotRegistered
+                        ReturnValue = UpdateResult.THE_CONNECTOR_IS_NOT_REGISTERED_IN_THE_DATABASE
                         LogString += ": " + My.Resources.Il_connettore_non_è_registrato_nel_database
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' Users receive the same UpdateResult value as hardware for -146.
                     Case -146
-                        ReturnValue = UpdateResult.Warning_HardwareObjectHasNoApprovationGUID
+                        ReturnValue = UpdateResult.NOT_ENOUGH_UNIQUE_DATA_TO_UPDATE_THE_OBJECT
                         LogString += ": " + My.Resources.L_oggetto_non_è_aggiornabile_perché_è_sprovvisto_di_una_chiave_univoca
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -147
-                        ReturnValue = UpdateResult.Warning_OrganizationNotFoundInUpdateContext
+                        ReturnValue = UpdateResult.ORGANIZATION_FILTER_NOT_FOUND
                         LogString += ": " + My.Resources.L_organizzazione_filtro_specificata_nel_contesto_di_aggiornamento_non_esiste
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -148
-                        ReturnValue = UpdateResult.Warning_OrganizationIsReadOnlyInUpdateContext
+                        ReturnValue = UpdateResult.ORGANIZATION_FILTER_IS_READ_ONLY_MODE
                         LogString += ": " + My.Resources.L_organizzazione_filtro_specificata_nel_contesto_di_aggiornamento_è_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -149
-                        ReturnValue = UpdateResult.Warning_ObjectNotCompatibleInContext
+                        ReturnValue = UpdateResult.OBJECT_IS_NOT_AUTHORIZED_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_non_è_compatibile_con_il_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -150
-                        ReturnValue = UpdateResult.Warning_ObjectNotPresentInContext
+                        ReturnValue = UpdateResult.OBJECT_NOT_FOUND_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_non_è_presente_nel_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' For user objects, the database uses its own codes for conditions that
                     ' hardware reports under different numbers: -162 here against -145 for
                     ' hardware, -163 against -152, -164 against -151, and -177 against -176. Keep
                     ' the two Select blocks separate when new codes are added.
                     Case -162
-                        ReturnValue = UpdateResult.Warning_ObjectNotAvailableInUpdateContext
+                        ReturnValue = UpdateResult.OBJECT_NOT_UPDATABLE_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -163
-                        ReturnValue = UpdateResult.Warning_ObjectNotUniqueInContext
+                        ReturnValue = UpdateResult.OBJECT_IS_NOT_UNIQUE_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_non_è_unico_nel_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -164
-                        ReturnValue = UpdateResult.Warning_ObjectHasNotCustomPositionInContext
+                        ReturnValue = UpdateResult.ENTRY_UPDATE_LOCATION_EXCEEDED
                         LogString += ": " + My.Resources.L_oggetto_non_può_essere_creato_perché_è_stato_raggiunto_il_limite_della_posizione_di_inserimento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' -165 and -150 both map to Warning_ObjectNotPresentInContext, and -166 and
                     ' -149 both map to Warning_ObjectNotCompatibleInContext, so callers cannot
                     ' tell the two database codes apart from the returned value.
                     Case -165
-                        ReturnValue = UpdateResult.Warning_ObjectNotPresentInContext
+                        ReturnValue = UpdateResult.OBJECT_NOT_FOUND_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_non_è_presente_nel_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -166
-                        ReturnValue = UpdateResult.Warning_ObjectNotCompatibleInContext
+                        ReturnValue = UpdateResult.OBJECT_IS_NOT_AUTHORIZED_IN_UPDATE_CONTEXT
                         LogString += ": " + My.Resources.L_oggetto_non_è_compatibile_con_il_contesto_di_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -171
-                        ReturnValue = UpdateResult.Warning_ObjectNotApproved
+                        ReturnValue = UpdateResult.THE_OBJECT_IS_NOT_APPROVED
                         LogString += ": " + My.Resources.L_oggetto_non_è_approvato
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -172
-                        ReturnValue = UpdateResult.Warning_ObjectWaitingForAdministratorApprovation
+                        ReturnValue = UpdateResult.THE_OBJECT_HAS_BEEN_ADDED_TO_THE_PENDING_APPROVAL_LIST
                         LogString += ": " + My.Resources.L_oggetto_è_stato_aggiunto_alla_lista_degli_oggetti_in_attesa_di_approvazione
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -175
-                        ReturnValue = UpdateResult.Warning_ObjectNotApprovableAdministratorApprovationRequiredButGUIDNotFound
+                        ReturnValue = UpdateResult.THE_CONNECTOR_REQUIRES_CLIENT_PRE_APPROVATION_BUT_THE_CLIENT_DID_NOT_SUPPLY_A_UNIQUE_GUID_FOR_THE_UPDATE_PROCESS
                         LogString += ": " + My.Resources.Il_connettore_richiede_l_approvazione_preventiva_degli_oggetti_ma_l_oggetto_non_ha_fornito_un_GUID_univoco_per_l_aggiornamento
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -177
-                        ReturnValue = UpdateResult.Warning_UnsupportedUserObjectType
+                        ReturnValue = UpdateResult.THE_CONNECTOR_CANNOT_MANAGE_WORKSTATIONS
                         LogString += ": " + My.Resources.Il_connettore_non_può_gestire_oggetti_di_questo_tipo
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' -196 exists only for user objects. The hardware mapping has no Case for it
                     ' and would report it through Case Else.
                     Case -196
-                        ReturnValue = UpdateResult.Warning_ManagerNotExists
+                        ReturnValue = UpdateResult.MANAGER_NOT_FOUND
                         LogString += ": " + My.Resources.Il_manager_specificato_non_esiste
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -294
-                        ReturnValue = UpdateResult.Warning_ObjectUniquenessCannotBeVerified
+                        ReturnValue = UpdateResult.THE_UNIQUENESS_OF_THE_OBJECT_CANNOT_BE_VERIFIED
                         LogString += ": " + My.Resources.L_unicità_dell_oggetto_nel_contesto_di_aggiornamento_non_può_essere_verificata
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -295, -296
-                        ReturnValue = UpdateResult.Warning_ObjectOrganizationIsReadOnly
+                        ReturnValue = UpdateResult.THE_ORGANIZATION_THAT_CONTAINS_THE_OBJECT_IS_READ_ONLY
                         LogString += ": " + My.Resources.L_organizzazione_dell_oggetto_è_di_sola_lettura
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -297, -298
-                        ReturnValue = UpdateResult.Warning_FilterOrganizationNotSpecified
+                        ReturnValue = UpdateResult.THE_OBJECT_CANNOT_BE_CREATED_IN_THE_DATABASE_BECAUSE_THE_LIMIT_ORGANIZATION_HAS_NOT_BEEN_SPECIFIED
                         LogString += ": " + My.Resources.L_oggetto_non_può_essere_creato_nel_contesto_di_aggiornamento_perché_l_organizzazione_filtro_non_è_stata_specificata
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     Case -299
-                        ReturnValue = UpdateResult.Warning_ConnectorNotAuthorizedToCreateObjects
+                        ReturnValue = UpdateResult.THE_CONNECTOR_IS_NOT_AUTHORIZED_TO_CREATE_NEW_OBJECTS
                         LogString += ": " + My.Resources.Il_connettore_non_è_autorizzato_a_creare_nuovi_oggetti
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                     ' As for hardware, the raw code and the database description are logged for
                     ' any number without its own Case.
                     Case Else
-                        ReturnValue = UpdateResult.Warning_UnexpectedDatabaseError
+                        ReturnValue = UpdateResult.UNEXPECTED_ERROR
                         LogString += ": " + My.Resources.Errore_inatteso +
                                     " (" + CStr(LogiXSP_internal.NumeroErroreProcedura) +
                                     ") " + My.Resources.durante_l_aggiornamento_dell_oggetto + " (" + LogiXSP_internal.DescrizioneErrore + ")]"
-                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
                 End Select
             End If
         Else
             LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
         End If
         ' The same default-value rule applies here: a missing Metadata_internal or an unhandled
         ' success code returns the default UpdateResult value. That value is neither
@@ -1491,7 +1491,7 @@ Public Class ConnectorMethods
         If Me.TASK_MUST_RUN_ALONE(TaskCodeInteger) And IsTaskRunningText <> "" Then
             LogString = My.Resources.Si_è_verificato_un_errore_durante_l_esecuzione_del_task + " " + Me.TASK_DESCRIPTION(TaskCode) +
                         ". " + My.Resources.Un_altro_task_è_in_esecuzione_al_momento + " " + IsTaskRunningText + "."
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
         Else
             ' The running flag is set before dispatch, so a run-alone task requested during this
             ' run is refused.
@@ -1536,7 +1536,7 @@ Public Class ConnectorMethods
     ''' </summary>
     Private Sub RunTask00(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Inizio_del_processo_di_esecuzione_del_task + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
 
         ' A ticket is created only when the task is configured to create one. Its title and
         ' description are read from the task's configuration at the moment the task runs.
@@ -1545,19 +1545,19 @@ Public Class ConnectorMethods
         End If
 
         LogString = My.Resources.Termine_del_processo_di_esecuzione_del_task + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask01(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Inizio_del_processo_di_esecuzione_del_task + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
 
         If Me.TASK_CREATES_A_TICKET(TaskCode) Then
             Call Me.CreateGenericTaskTicket(TaskCode, Me.TicketProblemTitle(TaskCode), Me.TicketProblemDescription(TaskCode))
         End If
 
         LogString = My.Resources.Termine_del_processo_di_esecuzione_del_task + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     ''' <summary>
@@ -1566,47 +1566,47 @@ Public Class ConnectorMethods
     ''' </summary>
     Private Sub RunTask02(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask03(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask04(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask05(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask06(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask07(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask08(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask09(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     Private Sub RunTask10(ByVal TaskCode As ReadOnlyConfiguration.Task_Code)
         Dim LogString As String = My.Resources.Il_task_non_è_configurato + " " + Me.TASK_DESCRIPTION(TaskCode)
-        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WarningEvent, LogString, EventLogWriteType.LogWriteAttempt)
+        LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.WARNING, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
     End Sub
 
     ''' <summary>
@@ -1637,16 +1637,16 @@ Public Class ConnectorMethods
                 LogString = My.Resources.Il_ticket_è_stato_creato_correttamente + ". " +
                             My.Resources.Nome_dell_attività + ": " + Me.TASK_DESCRIPTION(TaskCode) + ". " +
                             My.Resources.Codice_del_ticket + ": " + CStr(LogiXSP_internal.AnnoRiferimento) + "/" + CStr(LogiXSP_internal.NumeroChiamata)
-                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
             Else
                 LogString = My.Resources.Il_processo_di_creazione_del_ticket_ha_generato_un_errore + ". " +
                             My.Resources.Nome_dell_attività + ": " + Me.TASK_DESCRIPTION(TaskCode) + ". " +
                             My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + LogiXSP_internal.DescrizioneErrore + "."
-                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
             End If
         Else
             LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
         End If
 
         ' False unless the stored procedure reported success. The callers shown ignore the
@@ -1679,16 +1679,16 @@ Public Class ConnectorMethods
                 LogString = My.Resources.Il_ticket_è_stato_creato_correttamente + ". " +
                             My.Resources.Nome_dell_attività + ": " + Me.TASK_DESCRIPTION(TaskCode) + ". " +
                             My.Resources.Codice_del_ticket + ": " + CStr(LogiXSP_internal.AnnoRiferimento) + "/" + CStr(LogiXSP_internal.NumeroChiamata)
-                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.Information, LogString, EventLogWriteType.AlwaysWrite)
+                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.INFO, LogString, EventLogWriteType.WRITE_ALWAYS)
             Else
                 LogString = My.Resources.Il_processo_di_creazione_del_ticket_ha_generato_un_errore + ". " +
                             My.Resources.Nome_dell_attività + ": " + Me.TASK_DESCRIPTION(TaskCode) + ". " +
                             My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + LogiXSP_internal.DescrizioneErrore + "."
-                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+                LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
             End If
         Else
             LogString = My.Resources.I_metadati_del_connettore_non_sono_disponibili
-            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.ErrorEvent, LogString, EventLogWriteType.LogWriteAttempt)
+            LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_IF_REQUESTED)
         End If
 
         Return ReturnValue

@@ -121,11 +121,11 @@ Public Class LanleRixEventLog
 
         ' A RowType outside these three leaves the entry type at its default zero value.
         Select Case RowType
-            Case EventLogRowType.Errore
+            Case EventLogRowType.CRITICAL
                 ApplicationEventLogEntryType = EventLogEntryType.Error
-            Case EventLogRowType.Avviso
+            Case EventLogRowType.WARNING
                 ApplicationEventLogEntryType = EventLogEntryType.Warning
-            Case EventLogRowType.Informazione
+            Case EventLogRowType.INFO
                 ApplicationEventLogEntryType = EventLogEntryType.Information
         End Select
 
@@ -134,26 +134,26 @@ Public Class LanleRixEventLog
         ' keeps warnings, and Completo keeps every row. Other rows are kept only when WriteType is
         ' DaRegistrare. A mode not listed here leaves both flags False.
         Select Case LoggingType_internal
-            Case LoggingType.Diagnostico
+            Case LoggingType.CRITICAL_SQL
                 ScriviSuWindowsEventLog = False
-                If RowType = EventLogRowType.Errore Then
+                If RowType = EventLogRowType.CRITICAL Then
                     ' Errore. Scrive su DB.
                     ScriviSuDB = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive su DB.
                         ScriviSuDB = True
                     Else
                         ScriviSuDB = False
                     End If
                 End If
-            Case LoggingType.DiagnosticoAdEventi
-                If RowType = EventLogRowType.Errore Then
+            Case LoggingType.CRITICAL_SQL_SYSTEM
+                If RowType = EventLogRowType.CRITICAL Then
                     ' Errore. Scrive su DB e in WindowsEventLog.
                     ScriviSuWindowsEventLog = True
                     ScriviSuDB = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive su DB e in WindowsEventLog.
                         ScriviSuWindowsEventLog = True
                         ScriviSuDB = True
@@ -162,12 +162,12 @@ Public Class LanleRixEventLog
                         ScriviSuDB = False
                     End If
                 End If
-            Case LoggingType.Eventi
-                If RowType = EventLogRowType.Errore Then
+            Case LoggingType.CRITICAL_SYSTEM
+                If RowType = EventLogRowType.CRITICAL Then
                     ' Errore. Scrive in WindowsEventLog.
                     ScriviSuWindowsEventLog = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive in WindowsEventLog.
                         ScriviSuWindowsEventLog = True
                     Else
@@ -175,26 +175,26 @@ Public Class LanleRixEventLog
                     End If
                 End If
                 ScriviSuDB = False
-            Case LoggingType.DiagnosticoConAvvisi
+            Case LoggingType.WARNING_CRITICAL_SQL
                 ScriviSuWindowsEventLog = False
-                If RowType = EventLogRowType.Errore Or RowType = EventLogRowType.Avviso Then
+                If RowType = EventLogRowType.CRITICAL Or RowType = EventLogRowType.WARNING Then
                     ' Errore o Avviso. Scrive su DB.
                     ScriviSuDB = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive su DB.
                         ScriviSuDB = True
                     Else
                         ScriviSuDB = False
                     End If
                 End If
-            Case LoggingType.DiagnosticoAdEventiConAvvisi
-                If RowType = EventLogRowType.Errore Or RowType = EventLogRowType.Avviso Then
+            Case LoggingType.WARNING_CRITICAL_SQL_SYSTEM
+                If RowType = EventLogRowType.CRITICAL Or RowType = EventLogRowType.WARNING Then
                     ' Errore o Avviso. Scrive su DB e in WindowsEventLog.
                     ScriviSuWindowsEventLog = True
                     ScriviSuDB = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive su DB e in WindowsEventLog.
                         ScriviSuWindowsEventLog = True
                         ScriviSuDB = True
@@ -203,12 +203,12 @@ Public Class LanleRixEventLog
                         ScriviSuDB = False
                     End If
                 End If
-            Case LoggingType.EventiConAvvisi
-                If RowType = EventLogRowType.Errore Or RowType = EventLogRowType.Avviso Then
+            Case LoggingType.WARNING_CRITICAL_SYSTEM
+                If RowType = EventLogRowType.CRITICAL Or RowType = EventLogRowType.WARNING Then
                     ' Errore o Avviso. Scrive in WindowsEventLog.
                     ScriviSuWindowsEventLog = True
                 Else
-                    If WriteType = EventLogWriteType.DaRegistrare Then
+                    If WriteType = EventLogWriteType.WRITE_ALWAYS Then
                         ' DaRegistrare. Scrive in WindowsEventLog.
                         ScriviSuWindowsEventLog = True
                     Else
@@ -216,15 +216,15 @@ Public Class LanleRixEventLog
                     End If
                 End If
                 ScriviSuDB = False
-            Case LoggingType.DiagnosticoCompleto
+            Case LoggingType.INFO_WARNING_CRITICAL_SQL
                 ' Tutto su DB.
                 ScriviSuWindowsEventLog = False
                 ScriviSuDB = True
-            Case LoggingType.DiagnosticoAdEventiCompleto
+            Case LoggingType.INFO_WARNING_CRITICAL_SQL_SYSTEM
                 ' Tutto su DB e in WindowsEventLog.
                 ScriviSuWindowsEventLog = True
                 ScriviSuDB = True
-            Case LoggingType.EventiCompleto
+            Case LoggingType.INFO_WARNING_CRITICAL_SYSTEM
                 ' Tutto in WindowsEventLog.
                 ScriviSuWindowsEventLog = True
                 ScriviSuDB = False
@@ -259,7 +259,7 @@ Public Class LanleRixEventLog
 
         ' DaRegistrare rows reach the Windows event log in every mode, including the database-only
         ' ones. Exceptions from that write are swallowed and never change the return value.
-        If ScriviSuWindowsEventLog Or WriteType = EventLogWriteType.DaRegistrare Then
+        If ScriviSuWindowsEventLog Or WriteType = EventLogWriteType.WRITE_ALWAYS Then
             Try
                 ApplicationEventLog_internal.WriteEntry(Message, ApplicationEventLogEntryType)
             Catch ex As Exception
