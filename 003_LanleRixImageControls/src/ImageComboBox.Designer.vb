@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ImageComboBox
     Inherits System.Windows.Forms.UserControl
 

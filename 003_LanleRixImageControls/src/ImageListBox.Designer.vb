@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ImageListBox
     Inherits System.Windows.Forms.UserControl
 
