@@ -17,7 +17,7 @@ Public Class ReadOnlyConfiguration
     Public ReadOnly HAS_SPECIFIC_CUSTOMIZATION As Boolean
     Public ReadOnly MANUFACTURER_SITE As String
     Public ReadOnly MANUFACTURER_SITE_SHOW_AS As String
-    Public ReadOnly MINIMUM_DB_VERSION As Version
+    Public ReadOnly MINIMUM_DB_VERSION As Version = New Version(0, 0, 0)
     Public ReadOnly MINIMUM_DB_CONFIGURATION As ConfigurazioneLanleRix
     Public ReadOnly MINIMUM_DB_CONFIGURATION_IS_MANDATORY As Boolean
     Public ReadOnly IS_GLOBALIZED As Boolean
@@ -52,8 +52,8 @@ Public Class ReadOnlyConfiguration
     ''' <summary>
     ''' ReadOnly fixes only these array references, so their elements can still be replaced.
     ''' </summary>
-    Public ReadOnly HARDWARE_OBJECT_AVAILABLE_UNIQUENESS_TYPES() As HardwareObjectUniquenessType
-    Public ReadOnly WORKSTATION_OBJECT_AVAILABLE_UNIQUENESS_TYPES() As WorkstationObjectUniquenessType
+    Public ReadOnly HARDWARE_OBJECT_AVAILABLE_UNIQUENESS_TYPES() As HardwareObjectUniquenessType = {}
+    Public ReadOnly WORKSTATION_OBJECT_AVAILABLE_UNIQUENESS_TYPES() As WorkstationObjectUniquenessType = {}
 
     Public ReadOnly CAN_MANAGE_REQUIRE_CLIENTS_PREAPPROVATION As Boolean
     Public ReadOnly PREFERRED_VALUE_FOR_REQUIRES_CLIENTS_PREAPPROVATION As Boolean
@@ -186,7 +186,7 @@ Public Class ReadOnlyConfiguration
     ''' This holds the tasks as objects, apart from the numbered fields above. As with the other
     ''' arrays, ReadOnly fixes only the reference, not the elements.
     ''' </summary>
-    Public ReadOnly CONNECTOR_TASKS() As OpenConnectorTask
+    Public ReadOnly CONNECTOR_TASKS() As OpenConnectorTask = {}
 
 #Region "Enumerations"
     ''' <summary>
