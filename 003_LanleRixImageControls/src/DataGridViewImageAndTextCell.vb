@@ -100,7 +100,8 @@ Public Class DataGridViewImageAndTextCell
         ' the font is kept, so later changes to the column style are not picked up.
         If Font_internal Is Nothing Then
             Dim Colonna As DataGridViewImageAndTextColumn = CType(OwningColumn, DataGridViewImageAndTextColumn)
-            Font_internal = Colonna.InheritedStyle.Font
+            ' Under Mono the column's InheritedStyle lacks the grid's font; the cell style passed in has it.
+            Font_internal = If(Colonna.InheritedStyle.Font, cellStyle.Font)
         End If
 
         'AGGIORNA FONT CELLA
@@ -224,7 +225,7 @@ Public Class DataGridViewImageAndTextCellModuloStampa
         Dim f As System.Drawing.Font
 
         ' The cast requires the owning column to be a DataGridViewImageAndTextColumnModuloStampa.
-        f = CType(Me.OwningColumn, DataGridViewImageAndTextColumnModuloStampa).InheritedStyle.Font
+        f = If(CType(Me.OwningColumn, DataGridViewImageAndTextColumnModuloStampa).InheritedStyle.Font, cellStyle.Font)
 
         MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, _
                      elementState, value, "", errorText, cellStyle, _
