@@ -60,7 +60,7 @@ Public Class AssegnaChiamata350
     ''' Also supplies the connection string for every query in this class.
     ''' </summary>
     Private LogiXSP_internal As SP
-    Private ModuliComuni_internal As ModuliComuni
+    Private ModuliComuni_internal As ModuliComuni.ModuliComuni
     '
     ' Costanti descrizione delle colonne della Grid
     Private Const NOME_COLONNA_LOGIN_OPERATORE As String = "LoginOperatore"

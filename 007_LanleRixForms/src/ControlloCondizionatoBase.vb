@@ -89,7 +89,7 @@ Partial Public Class ControlloCondizionatoBase
 
     Friend ChiaviRegistro_inherited As ChiaviRegistro
 
-    Friend ModuliComuni_inherited As ModuliComuni
+    Friend ModuliComuni_inherited As ModuliComuni.ModuliComuni
 
 #End Region
 

@@ -32,6 +32,8 @@ Partial Public Class ControlloOggettoHardware302
     ''' RaiseEvent does nothing when no handler is attached, so a host that never subscribes gets no
     ''' notice of edits or saves.
     ''' </summary>
+    Public Delegate Sub ValoriModificatiEventHandler()
+    Public Delegate Sub ValoriSalvatiEventHandler()
     Public Event ValoriModificati As ValoriModificatiEventHandler
     Public Event ValoriSalvati As ValoriSalvatiEventHandler
 

@@ -104,7 +104,7 @@ Partial Public Class FormLogModifiche
                     ' result is just the header.
                     If .HasRows = True Then
 
-                        Dim p_as_LogiXSP_CodiceCampoModificatoInPostazione351 As LogiXSP.CodiceCampoModificatoInPostazione351
+                        Dim p_as_LogiXSP_CodiceCampoModificatoInPostazione351 As CodiceCampoModificatoInPostazione351
 
                         Dim p_as_Byte_Array_ValoreVarbinaryVecchio As System.Byte()
                         Dim p_as_Byte_Array_ValoreVarbinaryNuovo As System.Byte()
@@ -212,7 +212,7 @@ Partial Public Class FormLogModifiche
     ''' value in bold maroon". Field codes not listed in the Select return an empty string, which
     ''' makes an empty list item.
     ''' </summary>
-    Public Function NomeCampoPostazioneModificato350(ByVal CodiceCampoModificato As LogiXSP.CodiceCampoModificatoInPostazione350,
+    Public Function NomeCampoPostazioneModificato350(ByVal CodiceCampoModificato As CodiceCampoModificatoInPostazione350,
                                                      ByVal VarbinaryVecchio As Byte(),
                                                      ByVal VarbinaryNuovo As Byte(),
                                                      ByVal StringaVecchia As String,
@@ -233,154 +233,154 @@ Partial Public Class FormLogModifiche
         ' new strings through the same Recupera lookup, using the form's
         ' SIDOrganizzazione_internal rather than a parameter.
         Select Case CodiceCampoModificato
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TipoPostazione
+            Case CodiceCampoModificatoInPostazione350.TipoPostazione
                 p_as_String_Ritorno = My.Resources.Tipo_postazione & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneTipoPostazione(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneTipoPostazione(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.MatricolaAziendale
+            Case CodiceCampoModificatoInPostazione350.MatricolaAziendale
                 p_as_String_Ritorno = My.Resources.Matricola_aziendale & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Descrizione
+            Case CodiceCampoModificatoInPostazione350.Descrizione
                 p_as_String_Ritorno = My.Resources.Descrizione_postazione & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.UtenteAssociato
+            Case CodiceCampoModificatoInPostazione350.UtenteAssociato
                 p_as_String_Ritorno = My.Resources.Utente_associato & " " & My.Resources.Da & " " & p_as_String_Inizio
                 ' Only the associated-user field reads the varbinary values. Every other case here
                 ' ignores VarbinaryVecchio and VarbinaryNuovo.
                 p_as_String_Ritorno &= RecuperaUtenteNT(SIDOrganizzazione_internal, VarbinaryVecchio) & p_as_String_Ponte & RecuperaUtenteNT(SIDOrganizzazione_internal, VarbinaryNuovo) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Telefono
+            Case CodiceCampoModificatoInPostazione350.Telefono
                 p_as_String_Ritorno = My.Resources.Telefono & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Telefono2
+            Case CodiceCampoModificatoInPostazione350.Telefono2
                 p_as_String_Ritorno = My.Resources.Telefono2 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TelefonoMobile
+            Case CodiceCampoModificatoInPostazione350.TelefonoMobile
                 p_as_String_Ritorno = My.Resources.Telefono_mobile & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Fax
+            Case CodiceCampoModificatoInPostazione350.Fax
                 p_as_String_Ritorno = My.Resources.Fax & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TelefonoAbitazione
+            Case CodiceCampoModificatoInPostazione350.TelefonoAbitazione
                 p_as_String_Ritorno = My.Resources.Telefono_abitazione & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TelefonoAbitazione2
+            Case CodiceCampoModificatoInPostazione350.TelefonoAbitazione2
                 p_as_String_Ritorno = My.Resources.Telefono_abitazione2 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.eMail
+            Case CodiceCampoModificatoInPostazione350.eMail
                 p_as_String_Ritorno = My.Resources.eMail & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Dipartimento
+            Case CodiceCampoModificatoInPostazione350.Dipartimento
                 p_as_String_Ritorno = My.Resources.Dipartimento & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.CentroCostoPrimoLivello
+            Case CodiceCampoModificatoInPostazione350.CentroCostoPrimoLivello
                 ' The three cost-center levels each resolve through a different lookup:
                 ' CentroCosto, CentroSubCosto and CentroSubSubCosto. The code is not
                 ' interchangeable across levels.
                 p_as_String_Ritorno = My.Resources.Centro_di_costo & " (" & My.Resources.Primo_livello & ") " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneCentroCosto(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneCentroCosto(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.CentroCostoSecondoLivello
+            Case CodiceCampoModificatoInPostazione350.CentroCostoSecondoLivello
                 p_as_String_Ritorno = My.Resources.Centro_di_costo & " (" & My.Resources.Secondo_livello & ") " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneCentroSubCosto(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneCentroSubCosto(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.CentroCostoTerzoLivello
+            Case CodiceCampoModificatoInPostazione350.CentroCostoTerzoLivello
                 p_as_String_Ritorno = My.Resources.Centro_di_costo & " (" & My.Resources.Terzo_livello & ") " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneCentroSubSubCosto(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneCentroSubSubCosto(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Assistenza
+            Case CodiceCampoModificatoInPostazione350.Assistenza
                 p_as_String_Ritorno = My.Resources.Attiva_assistenza & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.RilevazioneAutomatica
+            Case CodiceCampoModificatoInPostazione350.RilevazioneAutomatica
                 p_as_String_Ritorno = My.Resources.Abilita_rilevazione_automatica & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Manager
+            Case CodiceCampoModificatoInPostazione350.Manager
                 p_as_String_Ritorno = My.Resources.Manager & " " & My.Resources.Da & " " & p_as_String_Inizio
                 ' The manager value is resolved with the workstation description lookup, so the
                 ' stored string is looked up as a workstation.
                 p_as_String_Ritorno &= RecuperaDescrizionePostazione(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizionePostazione(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.FornitoreSupporto
+            Case CodiceCampoModificatoInPostazione350.FornitoreSupporto
                 p_as_String_Ritorno = My.Resources.Fornitore_supporto & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Contratto
+            Case CodiceCampoModificatoInPostazione350.Contratto
                 p_as_String_Ritorno = My.Resources.Contratto & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneContratto(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneContratto(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TipoPriorita
+            Case CodiceCampoModificatoInPostazione350.TipoPriorita
                 p_as_String_Ritorno = My.Resources.Tipo_priorità & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizionePriorità(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizionePriorità(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TipoCopertura
+            Case CodiceCampoModificatoInPostazione350.TipoCopertura
                 p_as_String_Ritorno = My.Resources.Tipo_copertura & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TipoGruppoSupportoPrimoLivello
+            Case CodiceCampoModificatoInPostazione350.TipoGruppoSupportoPrimoLivello
                 ' The two support-group type levels use separate lookups, numbered 1 and 2,
                 ' matching the level shown in the label.
                 p_as_String_Ritorno = My.Resources.Tipo_di_gruppo_di_supporto & " (" & My.Resources.Primo_livello & ") " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneTipoGruppoSupporto1(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneTipoGruppoSupporto1(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.TipoGruppoSupportoSecondoLivello
+            Case CodiceCampoModificatoInPostazione350.TipoGruppoSupportoSecondoLivello
                 p_as_String_Ritorno = My.Resources.Tipo_di_gruppo_di_supporto & " (" & My.Resources.Secondo_livello & ") " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneTipoGruppoSupporto2(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneTipoGruppoSupporto2(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.GruppoSupportoEstesa
+            Case CodiceCampoModificatoInPostazione350.GruppoSupportoEstesa
                 p_as_String_Ritorno = My.Resources.Gruppo_di_supporto & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Flag1
+            Case CodiceCampoModificatoInPostazione350.Flag1
                 p_as_String_Ritorno = My.Resources.Flag1 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 ' Each of the three flags has its own description lookup. The matching NoteFlag
                 ' fields are shown as plain text.
                 p_as_String_Ritorno &= RecuperaDescrizioneFlag1Postazione(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneFlag1Postazione(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.NoteFlag1
+            Case CodiceCampoModificatoInPostazione350.NoteFlag1
                 p_as_String_Ritorno = My.Resources.Note_Flag1 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Flag2
+            Case CodiceCampoModificatoInPostazione350.Flag2
                 p_as_String_Ritorno = My.Resources.Flag2 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneFlag2Postazione(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneFlag2Postazione(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.NoteFlag2
+            Case CodiceCampoModificatoInPostazione350.NoteFlag2
                 p_as_String_Ritorno = My.Resources.Note_Flag2 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Flag3
+            Case CodiceCampoModificatoInPostazione350.Flag3
                 p_as_String_Ritorno = My.Resources.Flag3 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= RecuperaDescrizioneFlag3Postazione(SIDOrganizzazione_internal, StringaVecchia) & p_as_String_Ponte & RecuperaDescrizioneFlag3Postazione(SIDOrganizzazione_internal, StringaNuova) & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.NoteFlag3
+            Case CodiceCampoModificatoInPostazione350.NoteFlag3
                 p_as_String_Ritorno = My.Resources.Note_Flag3 & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Note
+            Case CodiceCampoModificatoInPostazione350.Note
                 p_as_String_Ritorno = My.Resources.Note & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Rubrica
+            Case CodiceCampoModificatoInPostazione350.Rubrica
                 p_as_String_Ritorno = My.Resources.Mostra_in_rubrica & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Prefisso
+            Case CodiceCampoModificatoInPostazione350.Prefisso
                 p_as_String_Ritorno = My.Resources.Prefisso & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 
-            Case LogiXSP.CodiceCampoModificatoInPostazione350.Ruolo
+            Case CodiceCampoModificatoInPostazione350.Ruolo
                 p_as_String_Ritorno = My.Resources.Ruolo & " " & My.Resources.Da & " " & p_as_String_Inizio
                 p_as_String_Ritorno &= StringaVecchia & p_as_String_Ponte & StringaNuova & p_as_String_Fine
 

@@ -323,7 +323,7 @@ Public Class FormSchedaPostazione301
 
         Dim Classe As Help30 = New Help30
 
-        Dim ModuliComuni As ModuliComuni = New ModuliComuni(30)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(30)
 
         ModuliComuni.ShowHelp(Me, Classe.HelpFile, HelpNavigator.Topic, Classe.TPAssetSchedePostazioneProprietà)
 
@@ -338,7 +338,7 @@ Public Class FormSchedaPostazione301
         '''''
         ''''' salvataggio della pagina ed invio dello stesso
         '''''
-        Dim ModuliComuni As ModuliComuni = New ModuliComuni(ConnectionTimeOut_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ModuliComuni.SalvaOggettoPostazioneXML(NomeServer_internal, NomeDataBase_internal, _
                                             OggettoProprietàPostazione301.SIDOrganizzazione, _
                                             OggettoProprietàPostazione301.SIDPostazione)
@@ -349,7 +349,7 @@ Public Class FormSchedaPostazione301
     Private Sub ButtonInviaA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonInviaA.Click
 
 
-        Dim ModuliComuni As ModuliComuni = New ModuliComuni(ConnectionTimeOut_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim NomeAllegato As String = ""
 
         ' The XML file is written before Outlook is started, so it exists even if the mail cannot

@@ -17,7 +17,7 @@ Partial Public Class FormSelezionaOggettoAutorizzatoInChiamata350
     ''' modally. Returns the Guid set by the last selection handler, or GUID_NULLO after a cancel or
     ''' if no handler ran.
     ''' </summary>
-    Public Function ShowDialogConDati(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal TipoRicerca As LanleRix.Registry.TipoRicerca, ByVal SIDOrganizzazione As Guid, _
+    Public Function ShowDialogConDati(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal TipoRicerca As LanleRix.Forms.TipoRicerca, ByVal SIDOrganizzazione As Guid, _
                                    ByVal SIDTipoProblema1 As Guid, ByVal SIDTipoProblema2 As Guid, ByVal SIDTipoProblema3 As Guid) As Guid
         Dim LarghezzaFinestra As Int32 = 0
         Dim AltezzaFinestra As Int32 = 0

@@ -18,41 +18,6 @@ Imports System.Environment
 
 Partial Public Class ModificaChiamata250
     Inherits System.Windows.Forms.UserControl
-    ''' <summary>
-    ''' Raised after a suspension or closing dialog confirms a change, before this control reloads
-    ''' its own data.
-    ''' </summary>
-    Public Event ValoriGiàModificati As ValoriGiàModificatiEventHandler
-
-    Private FormatoDataOraLunga_internal As String
-    Private NomeServer_internal As String
-    Private NomeDataBase_internal As String
-    Private ConnectionTimeOut_internal As Short
-    Private VersioneDataBase_internal As Version
-    Private LogiXSP_internal As LanleRix.StoredProcedures.SP
-    Private Icone_internal As LanleRix.IconeHardware.Icone
-    Private SIDOrganizzazione As Guid
-    Private AnnoRiferimento As Integer
-    Private NumeroChiamata As Long
-    ''' <summary>
-    ''' These public fields are filled by CaricaDatiOperatoreAssegnato. DataAssegnazione equals
-    ''' DATA_DUMMY when the call has no assignment date, and the two logins are then empty.
-    ''' </summary>
-    Public DataAssegnazione As Date
-    Public LoginOperatoreAssegnazione As String
-    Public LoginOperatoreAssegnato As String
-    Public DescrizioneOperatoreAssegnato As String
-    Public SIDGruppoSupporto As Guid
-    Private DescrizioneGruppoSupporto As String
-
-#Region "Properties"
-    Friend WithEvents ImageComboGruppiSupporto As LanleRix.ImageControls.ImageComboBox
-    Friend WithEvents LabelOperatoreAssegnato2 As System.Windows.Forms.Label
-    Friend WithEvents LabelOperatoreAssegnazione2 As System.Windows.Forms.Label
-    Friend WithEvents LabelDataAssegnazione2 As System.Windows.Forms.Label
-    Friend WithEvents ButtonAssegnaChiamata As System.Windows.Forms.Button
-    Friend WithEvents LabelDescrizioneOperatoreAssegnato As System.Windows.Forms.Label
-#End Region
 
 #Region "Routine caricamento campi pagina "
 

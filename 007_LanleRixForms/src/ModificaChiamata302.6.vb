@@ -18,7 +18,6 @@ Imports DormeNix.Metadata
 Partial Public Class ModificaChiamata302
     Inherits System.Windows.Forms.UserControl
 
-    Public ReadOnly Property SIDHardware As Guid
 
     ''' <summary>
     ''' Fills the grid with the call's accessory services, one row each, in description order. If

@@ -614,14 +614,8 @@ Partial Public Class OLD_WizardApriChiamata350
 
 #Region "DICHIARAZIONE EVENTI"
 
-    Public Delegate Sub AttivaBottoneAnnullaEventHandler()
     Public Delegate Sub AttivaBottoneAvantiEventHandler()
-    Public Delegate Sub AttivaBottoneEseguiEventHandler()
-    Public Delegate Sub AttivaBottoneIndietroEventHandler()
-    Public Delegate Sub DisattivaBottoneAnnullaEventHandler()
     Public Delegate Sub DisattivaBottoneAvantiEventHandler()
-    Public Delegate Sub DisattivaBottoneEseguiEventHandler()
-    Public Delegate Sub DisattivaBottoneIndietroEventHandler()
     Public Delegate Sub ValoriModificatiEventHandler()
 
 #End Region

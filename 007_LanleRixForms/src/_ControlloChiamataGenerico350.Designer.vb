@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Public Class _ControlloChiamataGenerico350
+Partial Public Class _ControlloChiamataGenerico350
     Inherits System.Windows.Forms.UserControl
 
     'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.

@@ -3,7 +3,7 @@ Imports LanleRix.ModuliComuni
 Imports LanleRix.Registry
 Imports LanleRix.StoredProcedures
 
-Public Class _ControlloChiamataGenerico350
+Partial Public Class _ControlloChiamataGenerico350
 
     Friend SwControlloInizializzato As Boolean = False
     Friend _SwControlloVisibile As Boolean = False
