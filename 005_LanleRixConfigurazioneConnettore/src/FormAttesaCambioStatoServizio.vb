@@ -30,7 +30,7 @@ Public Class FormAttesaCambioStatoServizio
         ' paint before the label text is set.
         System.Windows.Forms.Application.DoEvents()
         Select Case TipoAttesaInterno
-            Case TipoAttesaCambioStatoServizio.ATTENDI_ARRESTO
+            Case TipoAttesaCambioStatoServizio.ATTENDI_ARRESTA
                 ' The status in the message is read once here and is not refreshed while waiting.
                 LabelMessaggio.Text = My.Resources.Attendere_l_arresto_del_servizio & _
                     " (" & My.Resources.stato_corrente & ": " & ServizioInterno.Status.ToString & ")"
