@@ -16,6 +16,7 @@ Public Enum TipoPanel As Byte
     BACKUP
     RIEPILOGO_FINALE
     PROGRESSO_OPERAZIONI
+    NOMI_FILE_DI_BACKUP
 End Enum
 
 Public Enum TipoAzioneServizio As Byte

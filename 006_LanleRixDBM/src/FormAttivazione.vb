@@ -252,9 +252,9 @@ Public Class FormAttivazione
                         ' Any value other than "64bit", including an empty one, is taken as
                         ' 32-bit.
                         If PiattaformaServerSQLRemoto = "64bit" Then
-                            TipoArchitetturaServerSQL = TipoArchitetturaSQLServer.SQL_SERVER_64_BIT
+                            TipoArchitetturaServerSQL = TipoArchitetturaSQLServer.X64
                         Else
-                            TipoArchitetturaServerSQL = TipoArchitetturaSQLServer.SQL_SERVER_32_BIT
+                            TipoArchitetturaServerSQL = TipoArchitetturaSQLServer.X86
                         End If
 
                         'Caso server standalone
@@ -429,7 +429,7 @@ Public Class FormAttivazione
         Dim Percorso As String = ""
 
         'NB ha senso usare lo shortcuttext solo per valori HelpContext preceduti dal simbolo &, quindi negativi
-        If LeggiChiaveLogiXticaCartellaProgrammi(Percorso) Then
+        If LeggiChiaveGarbeVoCartellaProgrammi(Percorso) Then
             ModuliComuni.ShowHelp(Me, Percorso & HelpFramework.HelpFile, CStr(HelpNavigator.Topic), HelpFramework.TPConsoleDatabaseAttivazioneDataBase)
         Else
             MsgBox(My.Resources.La_guida_in_linea_non_è_stata_trovata, MsgBoxStyle.Exclamation, My.Resources.Attenzione)

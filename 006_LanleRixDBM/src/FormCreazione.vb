@@ -275,7 +275,7 @@ Public Class FormCreazione
                         ArchitetturaIstanzaCorrente = "x64"
                     Case TipoArchitetturaSQLServer.X86
                         ArchitetturaIstanzaCorrente = "x86"
-                    Case TipoArchitetturaSQLServer.Wow64
+                    Case TipoArchitetturaSQLServer.x86_su_x64
                         ArchitetturaIstanzaCorrente = "x86 on x64"
                 End Select
 
