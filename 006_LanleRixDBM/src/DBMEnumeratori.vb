@@ -6,6 +6,12 @@ Public Enum RitornoFinestra
     AGGIORNA 'update
     CREA 'create
     ATTIVA 'activate
+    FINESTRA_ANCORA_ATTIVA 'not closed yet: the callers' starting value
+    CANCELLATA 'closed without completing (cancelled, or the procedure failed or could not start)
+    CREAZIONE_COMPLETATA_CON_SUCCESSO = OK 'FormCreazione closed after creating the database
+    Cancel = CANCELLATA 'the same results under the names 004 ModuloChiaviRegistro tests
+    RiavviaViaStandard = OK 'FormUpgrade/FormAttivazione closed after running: the caller reloads the tree
+    RiavviaViaRidotta = CANCELLATA 'FormUpgrade/FormAttivazione closed without running
 End Enum
 
 Public Enum TipoPanel As Byte

@@ -67,10 +67,10 @@ Public Class FormAttivazione
     ''' Shows the wizard modally for one server instance and database, and returns ValoreRitorno.
     ''' </summary>
     Public Function ShowDialogConDati(NomeServerIstanza As String, NomeDataBase As String, VersioneDataBase As System.Version, VersioneLanleRixConsole As System.Version, FormatoData As String) As RitornoFinestra
-        ' Set before the beta check, so the path that never shows the dialog also returns CHIUDI.
-        ValoreRitorno = RitornoFinestra.CHIUDI
+        ' Set before the beta check, so the path that never shows the dialog also returns RiavviaViaRidotta.
+        ValoreRitorno = RitornoFinestra.RiavviaViaRidotta
         FormatoDataInterno = FormatoData
-        ' A non-zero Revision marks a beta console. The dialog is not shown and the CHIUDI set
+        ' A non-zero Revision marks a beta console. The dialog is not shown and the value set
         ' above is returned.
         If VersioneLanleRixConsole.Revision > 0 Then
             'Console beta non azzerata come revision
@@ -539,6 +539,7 @@ Public Class FormAttivazione
             ButtonOK.Text = My.Resources.Chiudi
             ButtonOK.Select()
         Else
+            ValoreRitorno = RitornoFinestra.RiavviaViaStandard
             Me.Close()
         End If
     End Sub

@@ -94,7 +94,7 @@ Public Class FormCreazione
     ''' </summary>
     Public Function ShowDialogConDati(ByRef NomeServerConnesso As String, ByRef NomeDataBaseCreato As String) As RitornoFinestra
 
-        ValoreRitorno = RitornoFinestra.CHIUDI
+        ValoreRitorno = RitornoFinestra.CANCELLATA
 
         ' Impostare il nome della macchina: per il computer locale, il nome della macchina è ".", mentre per il computer remoto, occorre specificare il nome del computer
         ServiceControllerSQLService.MachineName = "."
@@ -760,6 +760,7 @@ Public Class FormCreazione
             ' way, ShowDialogConDati hands back empty strings.
             NomeServerConnessoInterno = IstanzaCorrente.NomeServerCompleto
             NomeDataBaseCreatoInterno = NomeDataBaseDaCreare
+            If NomeDataBaseDaCreare <> "" Then ValoreRitorno = RitornoFinestra.CREAZIONE_COMPLETATA_CON_SUCCESSO
             Me.Close()
         End If
 

@@ -81,10 +81,10 @@ Public Class FormUpgrade
     ''' <summary>
     ''' Entry point of the wizard. It refuses to run when the console version has a positive
     ''' Revision. Version.Revision is -1 when not given, so a three-part console version is
-    ''' accepted. It returns ValoreRitorno, which is set to CHIUDI at the start.
+    ''' accepted. It returns ValoreRitorno, which is set to RiavviaViaRidotta at the start.
     ''' </summary>
     Public Function ShowDialogConDati(ByVal NomeServerIstanza As String, ByVal NomeDataBase As String, ByVal VersioneLanleRixConsole As System.Version, ByVal FormatoData As String) As RitornoFinestra
-        ValoreRitorno = RitornoFinestra.CHIUDI 'Inizializza il valore di ritorno della maschera
+        ValoreRitorno = RitornoFinestra.RiavviaViaRidotta 'Inizializza il valore di ritorno della maschera
         FormatoDataInterno = FormatoData
         If VersioneLanleRixConsole.Revision > 0 Then
             MsgBox(My.Resources.L_aggiornamento_del_database_di_LanleRix_è_disattivato_nelle_versioni_beta_di_LanleRix_Console, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -1042,6 +1042,7 @@ Public Class FormUpgrade
                     ' relabelled Chiudi, and SwEsecuzioneTaskLanciata is already True, so the form
                     ' closes instead of upgrading again. Answering No to the confirmation above
                     ' leaves the wizard on the summary panel.
+                    ValoreRitorno = RitornoFinestra.RiavviaViaStandard
                     Me.Close()
                 End If
             End If
