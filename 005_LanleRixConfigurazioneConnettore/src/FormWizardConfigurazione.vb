@@ -11,6 +11,7 @@ Public Class FormWizardConfigurazione
     Private TipoComponenteInterno As TipoComponente
     Private GroupBoxCorrente As GroupBoxVisualizzato = GroupBoxVisualizzato.GroupBoxConnessioneLanleRixAttuale
     Private VersioneConnettoreInterna As New Version(0, 0, 0)
+    Private ConnectionTimeOutAttuale As Integer
     ''' <summary>
     ''' Stays False unless the new connection was written to the connector's key.
     ''' </summary>
@@ -76,7 +77,6 @@ Public Class FormWizardConfigurazione
         Dim Server As String = "", DataBase As String = "", ServerRALBETO As String = "", DataBaseRALBETO As String = ""
         Dim ConnectionTimeOut, AsyncQueryTimeOut, SleepThreadTimeOut As Integer
         Dim Letta As Boolean
-        Dim Descrizione As String
 
         TipoComponenteInterno = Tipo
         Select Case Tipo
@@ -103,20 +103,29 @@ Public Class FormWizardConfigurazione
         If ConnectionTimeOut >= UpDownConnectionTimeOut.Minimum And ConnectionTimeOut <= UpDownConnectionTimeOut.Maximum Then
             UpDownConnectionTimeOut.Value = ConnectionTimeOut
         End If
-
-        If Trim(Server) = "" And Trim(DataBase) = "" Then
-            Descrizione = My.Resources.Il_connettore_non_è_ancora_collegato_a_un_database_di_LanleRix & "."
-        Else
-            Descrizione = My.Resources.Connesso_a & " [" & UCase(Server) & "\" & DataBase & "]" & vbCrLf & _
-                My.Resources.Connection_TimeOut & ": " & CStr(ConnectionTimeOut)
-            If Tipo = TipoComponente.RALBETO_CONNECTOR Then
-                Descrizione = Descrizione & vbCrLf & My.Resources.Database_RALBETO & ": [" & UCase(ServerRALBETO) & "\" & DataBaseRALBETO & "]"
-            End If
-        End If
-        LabelConnessioneAttuale.Text = Descrizione
+        ConnectionTimeOutAttuale = ConnectionTimeOut
         Me.Text = NomeProdotto(Tipo) & " " & VersioneConnettoreInterna.ToString
         Return True
     End Function
+
+    ''' <summary>
+    ''' Describes the current connection on the first page, from the values CaricaConfigurazioneAttuale put
+    ''' in the other pages. Runs on Load, before the user can edit them.
+    ''' </summary>
+    Public Sub DescriviConnessioneAttuale()
+        Dim Descrizione As String
+
+        If Trim(TextBoxNomeServerLanleRix.Text) = "" And Trim(TextBoxNomeDataBaseLanleRix.Text) = "" Then
+            Descrizione = My.Resources.Il_connettore_non_è_ancora_collegato_a_un_database_di_LanleRix & "."
+        Else
+            Descrizione = My.Resources.Connesso_a & " [" & UCase(TextBoxNomeServerLanleRix.Text) & "\" & TextBoxNomeDataBaseLanleRix.Text & "]" & vbCrLf & _
+                My.Resources.Connection_TimeOut & ": " & CStr(ConnectionTimeOutAttuale)
+            If TipoComponenteInterno = TipoComponente.RALBETO_CONNECTOR Then
+                Descrizione = Descrizione & vbCrLf & My.Resources.Database_RALBETO & ": [" & UCase(TextBoxNomeServerRALBETO.Text) & "\" & TextBoxNomeDataBaseRALBETO.Text & "]"
+            End If
+        End If
+        LabelConnessioneAttuale.Text = Descrizione
+    End Sub
 
     Private Function NomeProdotto(ByVal Tipo As TipoComponente) As String
         Select Case Tipo
@@ -252,6 +261,7 @@ Public Class FormWizardConfigurazione
 
     Private Sub FormWizardConfigurazione_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GlobalizzaControlli()
+        DescriviConnessioneAttuale()
         MostraGroupBox(GroupBoxVisualizzato.GroupBoxConnessioneLanleRixAttuale)
     End Sub
 
