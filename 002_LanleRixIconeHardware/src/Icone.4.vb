@@ -595,39 +595,39 @@ Partial Public Class Icone
                         ' hit, so the first image stored under a key stays in place.
                         If _FlagErrore = False Then
 
-                            ' Every ConnectorStatus except MASK_NONE is mapped one-to-one to an
+                            ' Every ConnectorStatus except CONNECTOR_WEB is mapped one-to-one to an
                             ' overlay type.
                             Select Case Stato
 
-                                Case StoredProcedures.ConnectorStatus.MASK_PAUSED
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_PAUSED
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_PAUSED)
 
-                                Case StoredProcedures.ConnectorStatus.MASK_RUNNING
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_RUNNING)
 
-                                Case StoredProcedures.ConnectorStatus.MASK_STOPPED
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_STOPPED
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_STOPPED)
 
-                                ' This state is named Warning, unlike the other members, and it
+                                ' The service warning state
                                 ' maps to the MASK_WARNING overlay.
-                                Case StoredProcedures.ConnectorStatus.Warning
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_WARNING
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_WARNING)
 
-                                Case StoredProcedures.ConnectorStatus.MASK_ERROR
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_ERROR
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_ERROR)
 
-                                Case StoredProcedures.ConnectorStatus.MASK_FORBIDDEN
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_FORBIDDEN
                                     SovrapponiImmagini(_Immagine, TipoMascheraGrafica.MASK_FORBIDDEN)
 
-                                ' MASK_NONE leaves the decoded icon unchanged, with no overlay.
-                                Case StoredProcedures.ConnectorStatus.MASK_NONE
+                                ' CONNECTOR_WEB (no service state) leaves the decoded icon unchanged, with no overlay.
+                                Case StoredProcedures.ConnectorStatus.CONNECTOR_WEB
 
                             End Select
 
                             ' The state name is part of the key, so one connector gets a separate
                             ' cached image per status. For example, a connector GUID in state
-                            ' MASK_RUNNING is stored under that GUID text followed by
-                            ' "MASK_RUNNING".
+                            ' CONNECTOR_NTSERVICE_RUNNING is stored under that GUID text followed by
+                            ' "CONNECTOR_NTSERVICE_RUNNING".
                             _DictionaryKey = GUIDConnettore.ToString & Stato.ToString
 
                             If ImageListDinamica.Images(_DictionaryKey) Is Nothing Then
