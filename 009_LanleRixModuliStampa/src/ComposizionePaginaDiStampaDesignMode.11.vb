@@ -217,15 +217,15 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
 
     Private Sub AnteprimaDiStampa_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
-        Dim H30 As LanleRix.StoredProcedures.Help30 = New LanleRix.StoredProcedures.Help30
+        Dim H30 As LanleRix.StoredProcedures.Help35 = New LanleRix.StoredProcedures.Help35
         Dim ML As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(30)
         ' Only the two ticket and hardware module types open help. Any other TipoModulo does
         ' nothing.
         Select Case Me.TipoModulo_internal
             Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
-                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaChiamate)
+                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaTicket)
             Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
-                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaHardware)
+                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaOggettiHardware)
         End Select
     End Sub
 

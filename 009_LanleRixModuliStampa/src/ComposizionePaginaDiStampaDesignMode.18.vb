@@ -150,7 +150,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
     ''' </summary>
     Private Sub MenuElementoChiamataSupportoEsternoCoperturaGraficoPeriodi_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuElementoChiamataSupportoEsternoCoperturaGraficoPeriodi.Click
 
-        Dim Oggetto As New OggettoImmagineTicketPeriodiCopertura
+        Dim Oggetto As New OLD_OggettoImmagineTicketPeriodiCopertura
 
         Oggetto.InizializzaOggetto(VersioneDataBase_internal, TipoModulo_internal, "")
 

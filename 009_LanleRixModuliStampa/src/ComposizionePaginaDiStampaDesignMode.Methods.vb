@@ -257,7 +257,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 								End Select
 								' Incompatible elements are only listed here; they are still added
 								' to the canvas below.
-								If ElementoStampa.CompatibilitàConModulo <> LanleRix.ModuliStampa.CompatibilitàConModulo.Compatibile Then
+								If ElementoStampa.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
 									SonoPresentiElementiElementoNonCompatibili = True
 									Try
 										' SortedList.Add throws on a repeated key, and the throw

@@ -360,7 +360,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                         ' In this layout the linked object is always hardware, so the type is
                         ' set without being read.
-                        ST_TipoOggetto_internal = TipoOggettoChiamata.OggettoHardware
+                        ST_TipoOggetto_internal = TipoOggettoChiamata.OGGETTO_HARDWARE
                         HO_SIDHardware_internal = .GetGuid(0)
 
                     End If
@@ -458,13 +458,13 @@ Partial Public Class FormAnteprimaDiStampa
         ' Only the field for the linked object's type receives the id; the fields for the
         ' other types are left as they were.
         Select Case ST_TipoOggetto_internal
-            Case TipoOggettoChiamata.Utente
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 ES_SIDServizioEnterprise_internal = IDStorico
 
             Case TipoOggettoChiamata.Postazione
                 WS_SIDPostazione_internal = IDStorico
 
-            Case TipoOggettoChiamata.OggettoHardware
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 HO_SIDHardware_internal = IDStorico
 
         End Select

@@ -128,7 +128,7 @@ Partial Public Class FormAnteprimaDiStampa
             Indice = 0
 
             ' Calls loaded here are always treated as hardware calls.
-            ST_TipoOggetto_internal = TipoOggettoChiamata.Hardware
+            ST_TipoOggetto_internal = TipoOggettoChiamata.OGGETTO_HARDWARE
 
             ' Columns up to NoteGuasto have no fallback, so a NULL in any of them throws out of
             ' this method.

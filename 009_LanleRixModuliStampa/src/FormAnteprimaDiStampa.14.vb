@@ -158,11 +158,11 @@ Partial Public Class FormAnteprimaDiStampa
                         ST_TipoOggetto_internal = CType(.GetByte(i), TipoOggettoChiamata)
                         i += 1
                         Select Case ST_TipoOggetto_internal
-                            Case TipoOggettoChiamata.Hardware
+                            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                                 HO_SIDHardware_internal = .GetGuid(i)
                             Case TipoOggettoChiamata.Postazione
                                 WS_SIDPostazione_internal = .GetGuid(i)
-                            Case TipoOggettoChiamata.ServizioEnterprise
+                            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                                 ES_SIDServizioEnterprise_internal = .GetGuid(i)
                         End Select
                         i += 1

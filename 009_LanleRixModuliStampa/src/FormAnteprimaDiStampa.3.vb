@@ -171,11 +171,11 @@ Partial Public Class FormAnteprimaDiStampa
         RecuperaDatiInizialiModuloDiTipoChiamata()
 
         Select Case TipoOggettoChiamata
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
             Case LanleRix.StoredProcedures.TipoOggettoChiamata.Postazione
                 RecuperaDatiInizialiModuloDiTipoPostazione()
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoHardware
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                 RecuperaDatiInizialiModuloDiTipoPostazione()
         End Select

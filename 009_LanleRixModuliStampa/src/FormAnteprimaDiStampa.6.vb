@@ -80,7 +80,7 @@ Partial Public Class FormAnteprimaDiStampa
 
         ' The connection string is built from the form's NomeServer and NomeDatabase; each call
         ' opens its own connection.
-        Dim MyConnection As SqlConnection = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
+        Dim MyConnection As SqlConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDatabase_internal))
 
         Try
             MyConnection.Open()
@@ -109,7 +109,7 @@ Partial Public Class FormAnteprimaDiStampa
             Dim cmd As New SqlCommand(StringaSql, MyConnection)
             ' SIDModuloStampa is a field of the form, not a parameter of this method. AddWithValue
             ' with a Guid sends it as uniqueidentifier.
-            cmd.Parameters.AddWithValue("@SIDModuloStampa", SIDModuloStampa)
+            cmd.Parameters.AddWithValue("@SIDModuloStampa", SIDModuloStampa_internal)
             cmd.Parameters.AddWithValue("@SIDPagina", SIDPagina)
             Dim Reader As SqlDataReader
 
@@ -218,8 +218,8 @@ Partial Public Class FormAnteprimaDiStampa
                                 ' InizializzaOggetto gives it TipoModulo and FontFormatString
                                 ' before anything else is read from it, including the
                                 ' compatibility check below.
-                                OggettoGrafico = FunzioniDiStampa.CreaElementoStampa(VersioneDatabase, CodiceElemento)
-                                OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                OggettoGrafico = FunzioniDiStampa.CreaElementoStampa(VersioneDatabase_internal, CodiceElemento)
+                                OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                 ' Assigned once here. Objects that replace this one later in the
                                 ' Select do not receive it.
                                 OggettoGrafico.RigheElemento = RigheElemento
@@ -227,7 +227,7 @@ Partial Public Class FormAnteprimaDiStampa
                                 ' Incompatible elements are not filled with data. They still reach
                                 ' the drawing Select after this If, carrying only what
                                 ' InizializzaOggetto and RigheElemento gave them.
-                                If OggettoGrafico.CompatibilitàConModulo <> TipoCompatibilitàConModulo.COMPATIBILE Then
+                                If OggettoGrafico.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
 
                                     SwElementiNonCompatibili = True
                                     Try
@@ -321,274 +321,274 @@ Partial Public Class FormAnteprimaDiStampa
                                             ' GeneraValoreAutomatico. The loads take no arguments
                                             ' and work on form fields. They are called again for
                                             ' every element that needs them, in the order written.
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NomeContattoAlternativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NomeContattoAlternativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_CONTATTO_ALTERNATIVO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_TelefonoContattoAlternativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_TelefonoContattoAlternativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_CONTATTO_ALTERNATIVO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_eMailContattoAlternativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_eMailContattoAlternativo_internal)
                                             End If
 
                                         ' Uses only RecuperaDatiIniziali_GB_Organizzazioni; no
                                         ' ticket, workstation, hardware or service load runs
                                         ' first.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ORGANIZZAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiIniziali_GB_Organizzazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(GB_DescrizioneOrganizzazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(GB_DescrizioneOrganizzazione_internal)
                                             End If
 
                                         ' Workstation location cases call
                                         ' RecuperaDatiInizialiModuloDiTipoPostazione first, then
                                         ' the lookup for their own level.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_Aree()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneArea)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneArea_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SITO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_Siti()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneSito)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneSito_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_Building()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneBuilding)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneBuilding_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PIANO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_Piani()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePiano)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePiano_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ROOM_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_Rooms()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneRoom)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneRoom_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePostazione_internal)
                                             End If
 
                                         ' Flag description cases add the lookup for the flag type
                                         ' after the ticket load. The matching NOTE cases read the
                                         ' note directly after the ticket load.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiFlag1()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiFlag2()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiFlag3()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TIPO_PROBLEMA1_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiProblema1()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteProblema)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteProblema_internal)
                                             End If
 
                                         ' The suspension description needs
                                         ' RecuperaDatiIniziali_ST_TipiSospensione, while the
                                         ' suspension notes come from the ticket load alone.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOSPENSIONE_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiSospensione()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneSospensione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneSospensione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_SOSPENSIONE_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteSospensione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteSospensione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.TIPO_SOLUZIONE1_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiSoluzione1()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_SOLUZIONE_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteSoluzione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteSoluzione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_APERTURA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreApertura)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreApertura_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_ASSEGNAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreAssegnazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreAssegnazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_ASSEGNATO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreAssegnato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreAssegnato_internal)
                                             End If
 
                                         ' The assigned operator's description has its own lookup
                                         ' after the ticket load. The login cases around it read
                                         ' from the ticket load only.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_OPERATORE_ASSEGNATO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DescrizioneOperatoreAssegnato()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneOperatoreAssegnato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneOperatoreAssegnato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_SOSPENSIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DescrizioneOperatoreAssegnato()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreSospensione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreSospensione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_CHIUSURA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreChiusura)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreChiusura_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_GRUPPO_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_GruppiSupporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneGruppoSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneGruppoSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_APERTURA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataApertura)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataApertura_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_PRIMA_ASSEGNAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataPrimaAssegnazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataPrimaAssegnazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_SOSPENSIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataSospensione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataSospensione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_CHIUSURA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataChiusura)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataChiusura_internal)
                                             End If
 
                                         ' The maximum response date and its state share
                                         ' RecuperaDatiIniziali_ST_DataMaxResponse, and each case
                                         ' calls it.
                                         Case TipoElementoModuloStampa.DATA_MAX_RESPONSE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxResponse()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxResponse)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxResponse_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_MAX_RESPONSE_STATO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxResponse()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxResponseStato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxResponseStato_internal)
                                             End If
 
                                         ' Same arrangement for the fix deadline: both cases call
                                         ' RecuperaDatiIniziali_ST_DataMaxFix.
                                         Case TipoElementoModuloStampa.DATA_MAX_FIX
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxFix()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxFix)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxFix_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_MAX_FIX_STATO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxFix()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxFixStato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxFixStato_internal)
                                             End If
 
                                         ' Contract fields call RecuperaDatiIniziali_ST_Contratti
                                         ' after the ticket load; the later contract cases do the
                                         ' same.
                                         Case TipoElementoModuloStampa.DATA_SCADENZA_CONTRATTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Contratti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataScadenzaContratto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataScadenzaContratto_internal)
                                             End If
 
                                         ' Builds a list object rather than a single value. It
@@ -597,101 +597,101 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' the current repeated-page number from
                                         ' OggettoNumeroPagina.
                                         Case TipoElementoModuloStampa.ELENCO_SERVIZI_ACCESSORI_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoElencoServiziAccessori
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDTipoChiamata = ST_SIDTipoChiamata
-                                                OggettoLocale.AnnoRiferimento = ST_AnnoRiferimento
-                                                OggettoLocale.NumeroChiamata = ST_NumeroChiamata
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDTipoChiamata = ST_SIDTipoChiamata_internal
+                                                OggettoLocale.AnnoRiferimento = ST_AnnoRiferimento_internal
+                                                OggettoLocale.NumeroChiamata = ST_NumeroChiamata_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.NUMERO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NumeroChiamata)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NumeroChiamata_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.ANNO_RIFERIMENTO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_AnnoRiferimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_AnnoRiferimento_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.STATO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_StatoChiamata)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_StatoChiamata_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_CONTRATTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Contratti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneContratto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneContratto_internal)
                                             End If
 
                                         ' The priority description and the priority minute values
                                         ' share RecuperaDatiIniziali_ST_ContrattiTipiPriorità.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PRIORITA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_ContrattiTipiPriorità()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizionePriorità)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizionePriorità_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_COPERTURA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_ContrattiTipiCopertura()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneCopertura)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneCopertura_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_CONTRATTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Contratti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_ContrattoDescrizioneTipo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_ContrattoDescrizioneTipo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TICKET_RESIDUI_CONTRATTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Contratti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_ContrattoTicketResidui)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_ContrattoTicketResidui_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PRIORITA_MIN_RESPONSE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_ContrattiTipiPriorità()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiResponse)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiResponse_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PRIORITA_MIN_FIX
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_ContrattiTipiPriorità()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiFix)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiFix_internal)
                                             End If
 
                                         ' The only load here is the hardware one. WS_SIDPostazione
                                         ' is passed as it stands after that call.
                                         Case TipoElementoModuloStampa.HARDWARE_POSTAZIONE_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 Dim OggettoLocale As New OggettoHardware
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WS_SIDPostazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -699,15 +699,15 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' codes differ only in the object CreaElementoStampa
                                         ' built.
                                         Case TipoElementoModuloStampa.HARDWARE_OGGETTO_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoHardware
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WS_SIDPostazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -715,16 +715,16 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' ST_SIDFornitoreSupporto, ST_SIDContratto and
                                         ' ST_SIDCopertura.
                                         Case TipoElementoModuloStampa.COPERTURA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoCopertura
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDFornitoreSupporto = ST_SIDFornitoreSupporto
-                                                OggettoLocale.SIDContratto = ST_SIDContratto
-                                                OggettoLocale.SIDCopertura = ST_SIDCopertura
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDFornitoreSupporto = ST_SIDFornitoreSupporto_internal
+                                                OggettoLocale.SIDContratto = ST_SIDContratto_internal
+                                                OggettoLocale.SIDCopertura = ST_SIDCopertura_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -732,14 +732,14 @@ Partial Public Class FormAnteprimaDiStampa
                                             ' Created before the preview test, so in preview it is
                                             ' built and left unused.
                                             Dim OggettoLocale As New OggettoElencoComponentiSoftware
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -747,14 +747,14 @@ Partial Public Class FormAnteprimaDiStampa
                                             ' Created before the preview test, as in the software
                                             ' list case.
                                             Dim OggettoLocale As New OggettoElencoComponentiHardware
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -762,48 +762,48 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' RecuperaDatiInizialiModuloDiTipoOggettoHardware, with no
                                         ' lookup.
                                         Case TipoElementoModuloStampa.NOME_NETBIOS_OGGETTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NomeNetBIOS)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NomeNetBIOS_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SERIAL_NUMBER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_SerialNumber)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_SerialNumber_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_Matricola)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_Matricola_internal)
                                             End If
 
                                         ' Type, producer and model each need their own lookup
                                         ' after the hardware load.
                                         Case TipoElementoModuloStampa.TIPO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_TipiHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneTipoHardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneTipoHardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PRODUTTORE_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_ProduttoriHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneProduttoreHardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneProduttoreHardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MODELLO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_ModelliHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneModelloHardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneModelloHardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.CENTRO_COSTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 ' When HO_EreditaCentriCostoDaProprietario is True,
                                                 ' the cost centre key is taken from the owner
@@ -815,191 +815,191 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' These are form fields, so the copied keys remain
                                                 ' in place for every later element on the page that
                                                 ' reads them.
-                                                If HO_EreditaCentriCostoDaProprietario = True Then
-                                                    If HO_EreditaProprietarioDaPostazione = True Then
-                                                        HOO_SIDPostazioneProprietario = WS_SIDPostazione
+                                                If HO_EreditaCentriCostoDaProprietario_internal = True Then
+                                                    If HO_EreditaProprietarioDaPostazione_internal = True Then
+                                                        HOO_SIDPostazioneProprietario_internal = WS_SIDPostazione_internal
                                                     End If
                                                     RecuperaDatiIniziali_HOO_Postazioni()
-                                                    HO_SIDCentroCosto = HOO_SIDCentroCosto
+                                                    HO_SIDCentroCosto_internal = HOO_SIDCentroCosto_internal
                                                 End If
                                                 RecuperaDatiIniziali_HO_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_CENTRO_COSTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 ' Same inheritance rule as the cost centre above,
                                                 ' but this copies only the sub-level key,
                                                 ' HOO_SIDCentroSubCosto, into HO_SIDCentroSubCosto.
-                                                If HO_EreditaCentriCostoDaProprietario = True Then
-                                                    If HO_EreditaProprietarioDaPostazione = True Then
-                                                        HOO_SIDPostazioneProprietario = WS_SIDPostazione
+                                                If HO_EreditaCentriCostoDaProprietario_internal = True Then
+                                                    If HO_EreditaProprietarioDaPostazione_internal = True Then
+                                                        HOO_SIDPostazioneProprietario_internal = WS_SIDPostazione_internal
                                                     End If
                                                     RecuperaDatiIniziali_HOO_Postazioni()
-                                                    HO_SIDCentroSubCosto = HOO_SIDCentroSubCosto
+                                                    HO_SIDCentroSubCosto_internal = HOO_SIDCentroSubCosto_internal
                                                 End If
                                                 RecuperaDatiIniziali_HO_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_SOTTO_CENTRO_COSTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 ' Same inheritance rule again, copying only the
                                                 ' sub-sub-level key.
-                                                If HO_EreditaCentriCostoDaProprietario = True Then
-                                                    If HO_EreditaProprietarioDaPostazione = True Then
-                                                        HOO_SIDPostazioneProprietario = WS_SIDPostazione
+                                                If HO_EreditaCentriCostoDaProprietario_internal = True Then
+                                                    If HO_EreditaProprietarioDaPostazione_internal = True Then
+                                                        HOO_SIDPostazioneProprietario_internal = WS_SIDPostazione_internal
                                                     End If
                                                     RecuperaDatiIniziali_HOO_Postazioni()
-                                                    HO_SIDCentroSubSubCosto = HOO_SIDCentroSubSubCosto
+                                                    HO_SIDCentroSubSubCosto_internal = HOO_SIDCentroSubSubCosto_internal
                                                 End If
                                                 RecuperaDatiIniziali_HO_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_Fornitori_Acquisto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_DECORRENZA_GARANZIA_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataDecorrenzaGaranzia)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataDecorrenzaGaranzia_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DURATA_GARANZIA_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DurataGaranziaMesi)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DurataGaranziaMesi_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_BOLLA_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataBolla)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataBolla_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NUMERO_BOLLA_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroBolla)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroBolla_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.NOTE_OGGETTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_Note)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_Note_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SISTEMA_OPERATIVO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NomeSistemaOperativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NomeSistemaOperativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.VERSIONE_SISTEMA_OPERATIVO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_VersioneSistemaOperativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_VersioneSistemaOperativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SERVICE_PACK_SISTEMA_OPERATIVO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_ServicePackSistemaOperativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_ServicePackSistemaOperativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LINGUA_SISTEMA_OPERATIVO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_LinguaSistemaOperativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_LinguaSistemaOperativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.VERSIONE_BIOS_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_VersioneBIOS)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_VersioneBIOS_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_BIOS_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataBIOS)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataBIOS_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RAM_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_RAM)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_RAM_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NUMERO_CPU_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroCPU)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroCPU_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TIPO_CPU_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_TipoCPU)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_TipoCPU_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.VELOCITA_CPU_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_VelocitàCPU)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_VelocitàCPU_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DOMINIO_WORKGROUP_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DominioWorkgroup)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DominioWorkgroup_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_MAC_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoMAC)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoMAC_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_IP_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoIPv4)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoIPv4_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.ELENCO_COMPONENTI_SOFTWARE_OGGETTO_HARDWARE
                                             ' Created before the preview test, so in preview it is
                                             ' built and left unused.
                                             Dim OggettoLocale As New OggettoElencoComponentiSoftware
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.ELENCO_COMPONENTI_HARDWARE_OGGETTO_HARDWARE
                                             Dim OggettoLocale As New OggettoElencoComponentiHardware
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDHardware = HO_SIDHardware
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -1008,14 +1008,14 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' differ by the time spent on the elements drawn between
                                         ' them.
                                         Case TipoElementoModuloStampa.DATA_GENERAZIONE_MODULO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 OggettoGrafico.GeneraValoreAutomatico(DateTime.Now)
                                             End If
 
                                         Case TipoElementoModuloStampa.UUID_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_UUID)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_UUID_internal)
                                             End If
 
 
@@ -1023,443 +1023,443 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' RecuperaDatiIniziali_HO_ModelliHardware with
                                         ' MODELLO_HARDWARE.
                                         Case TipoElementoModuloStampa.PART_NUMBER_MODELLO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_ModelliHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_PartNumber)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_PartNumber_internal)
 
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_MODELLO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_ModelliHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteModello)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteModello_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_IPV6_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoIPv6)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoIPv6_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_OGGETTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneHardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneHardware_internal)
                                             End If
 
                                         ' No load call here. WS_SIDPostazione must already hold
                                         ' the workstation key when this element is reached.
                                         Case TipoElementoModuloStampa.POSTAZIONE_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WS_SIDPostazione
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.PROFILO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_UtenteDominioAssociato)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_UtenteDominioAssociato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_Telefono)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_Telefono_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO2_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_Telefono2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_Telefono2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_MOBILE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoMobile)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoMobile_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FAX_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoFax)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoFax_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoAbitazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoAbitazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE2_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoAbitazione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_TelefonoAbitazione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_eMail)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_eMail_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_NotePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_NotePostazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.IMEI_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IMEI)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IMEI_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PUK_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_PUK)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_PUK_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MSISDN_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_MSISDN)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_MSISDN_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_TipiFlag1Hardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag1Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag1Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag1Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag1Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_TipiFlag2Hardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag2Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag2Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag2Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag2Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_TipiFlag3Hardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag3Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DescrizioneFlag3Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag3Hardware)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFlag3Hardware_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_TipiFlag1Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag1Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag1Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_TipiFlag2Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag2Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag2Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_TipiFlag3Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag3Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_NoteFlag3Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.CENTRO_COSTO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_CENTRO_COSTO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_SOTTO_CENTRO_COSTO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NUMERO_CORE_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroCore)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroCore_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NUMERO_VCPU_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroVCPU)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NumeroVCPU_internal)
                                             End If
 
                                         ' For the hardware owner's workstation, the hardware load
                                         ' runs first, then RecuperaDatiIniziali_HOO_Postazioni,
                                         ' then any lookup for the field.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizionePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizionePostazione_internal)
                                             End If
 
                                         ' Only the hardware load runs.
                                         ' HOO_SIDPostazioneProprietario is passed as it stands
                                         ' after it.
                                         Case TipoElementoModuloStampa.POSTAZIONE_PROPRIETARIO_HARDWARE_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = HOO_SIDPostazioneProprietario
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = HOO_SIDPostazioneProprietario_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.PROFILO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_UtenteDominioAssociato)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_UtenteDominioAssociato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Telefono)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Telefono_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO2_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Telefono2)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Telefono2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_MOBILE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoMobile)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoMobile_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FAX_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoFax)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoFax_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoAbitazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoAbitazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE2_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoAbitazione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_TelefonoAbitazione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_eMail)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_eMail_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NotePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NotePostazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_TipiFlag1Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag1Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag1Postazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_TipiFlag2Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag2Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag2Postazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_TipiFlag3Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag3Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_NoteFlag3Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroCosto_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.SOTTO_CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_SOTTO_CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_Aree()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneArea)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneArea_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SITO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_Siti()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneSito)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneSito_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_Buildings()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneBuilding)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneBuilding_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PIANO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_Piani()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizionePiano)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizionePiano_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ROOM_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_Rooms()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneRoom)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneRoom_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DIPARTIMENTO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_Dipartimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_Dipartimento_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DIPARTIMENTO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Dipartimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Dipartimento_internal)
                                             End If
 
                                         ' For QR codes the stored bytes hold text. It is decoded
@@ -1478,15 +1478,15 @@ Partial Public Class FormAnteprimaDiStampa
                                                 End If
                                             Next
                                             Dim OggettoLocale As New OggettoQRCodeOggettoHardware
-                                            OggettoLocale.OggettoHardware.NomeServer = NomeServer
-                                            OggettoLocale.OggettoHardware.NomeDataBase = NomeDatabase
-                                            OggettoLocale.OggettoHardware.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.OggettoHardware.SIDOrganizzazione = SIDOrganizzazione
+                                            OggettoLocale.OggettoHardware.NomeServer = NomeServer_internal
+                                            OggettoLocale.OggettoHardware.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.OggettoHardware.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.OggettoHardware.SIDOrganizzazione = SIDOrganizzazione_internal
                                             ' In preview the key is FunzioniDiStampa.GUID_NULLO,
                                             ' so drawing the code does not rely on HO_SIDHardware
                                             ' having been loaded.
-                                            If SwStampaAnteprima = False Then
-                                                OggettoLocale.OggettoHardware.SIDHardware = HO_SIDHardware
+                                            If SwStampaAnteprima_internal = False Then
+                                                OggettoLocale.OggettoHardware.SIDHardware = HO_SIDHardware_internal
                                             Else
                                                 OggettoLocale.OggettoHardware.SIDHardware = FunzioniDiStampa.GUID_NULLO
                                             End If
@@ -1510,17 +1510,17 @@ Partial Public Class FormAnteprimaDiStampa
                                                 End If
                                             Next
                                             Dim OggettoLocale As New OggettoQRCodeChiamata
-                                            OggettoLocale.OggettoChiamata.NomeServer = NomeServer
-                                            OggettoLocale.OggettoChiamata.NomeDataBase = NomeDatabase
-                                            OggettoLocale.OggettoChiamata.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.OggettoChiamata.SIDOrganizzazione = SIDOrganizzazione
+                                            OggettoLocale.OggettoChiamata.NomeServer = NomeServer_internal
+                                            OggettoLocale.OggettoChiamata.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.OggettoChiamata.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.OggettoChiamata.SIDOrganizzazione = SIDOrganizzazione_internal
                                             ' Same rule for the ticket QR code: outside preview
                                             ' the three ticket keys are used, and in preview the
                                             ' key is GUID_NULLO with year and number 0.
-                                            If SwStampaAnteprima = False Then
-                                                OggettoLocale.OggettoChiamata.SIDTipoChiamata = ST_SIDTipoChiamata
-                                                OggettoLocale.OggettoChiamata.AnnoRiferimento = ST_AnnoRiferimento
-                                                OggettoLocale.OggettoChiamata.NumeroChiamata = ST_NumeroChiamata
+                                            If SwStampaAnteprima_internal = False Then
+                                                OggettoLocale.OggettoChiamata.SIDTipoChiamata = ST_SIDTipoChiamata_internal
+                                                OggettoLocale.OggettoChiamata.AnnoRiferimento = ST_AnnoRiferimento_internal
+                                                OggettoLocale.OggettoChiamata.NumeroChiamata = ST_NumeroChiamata_internal
                                             Else
                                                 OggettoLocale.OggettoChiamata.SIDTipoChiamata = FunzioniDiStampa.GUID_NULLO
                                                 OggettoLocale.OggettoChiamata.AnnoRiferimento = 0
@@ -1537,311 +1537,311 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' RecuperaDatiInizialiModuloDiTipoServizioEnterprise runs
                                         ' first, then the group or field lookup.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_GRUPPO_SERVIZI
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_SEGruppiDiServizi()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneGruppoDiServizi)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneGruppoDiServizi_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_Descrizione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_Descrizione_internal)
                                             End If
 
                                         ' No load call here. ES_SIDGruppoDiServizi and
                                         ' ES_SIDServizioEnterprise are passed as they stand.
                                         Case TipoElementoModuloStampa.SERVIZIO_ENTERPRISE_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoServizioEnterprise
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDGruppoDiServizi = ES_SIDGruppoDiServizi
-                                                OggettoLocale.SIDServizioEnterprise = ES_SIDServizioEnterprise
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDGruppoDiServizi = ES_SIDGruppoDiServizi_internal
+                                                OggettoLocale.SIDServizioEnterprise = ES_SIDServizioEnterprise_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_CENTRO_COSTO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_CENTRO_COSTO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_SOTTO_CENTRO_COSTO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_TipiFlag1ServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag1ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag1ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag1ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag1ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_TipiFlag2ServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag2ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag2ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag2ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag2ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ES_TipiFlag3ServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag3ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_DescrizioneFlag3ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag3ServizioEnterprise)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_NoteFlag3ServizioEnterprise_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoGrafico.GeneraValoreAutomatico(ES_Note)
+                                                OggettoGrafico.GeneraValoreAutomatico(ES_Note_internal)
                                             End If
 
                                         ' For the service owner's workstation, the service load
                                         ' runs first, then RecuperaDatiIniziali_ESO_Postazioni,
                                         ' then any lookup for the field.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizionePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizionePostazione_internal)
                                             End If
 
                                         ' Only the service load runs.
                                         ' ESO_SIDPostazioneProprietario is passed as it stands
                                         ' after it.
                                         Case TipoElementoModuloStampa.POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DIPARTIMENTO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Dipartimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Dipartimento_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PROFILO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_UtenteDominioAssociato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_UtenteDominioAssociato_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.TELEFONO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Telefono)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Telefono_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO2_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Telefono2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Telefono2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_MOBILE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoMobile)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoMobile_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FAX_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoFax)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoFax_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoAbitazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoAbitazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE2_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoAbitazione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_TelefonoAbitazione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_eMail)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_eMail_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NotePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NotePostazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_TipiFlag1Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag1Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag1Postazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_TipiFlag2Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag2Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag2Postazione_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_TipiFlag3Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag3Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_NoteFlag3Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroCosto_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.SOTTO_CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SOTTO_SOTTO_CENTRO_COSTO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_Aree()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneArea)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneArea_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SITO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_Siti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneSito)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneSito_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_Buildings()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneBuilding)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneBuilding_internal)
                                             End If
 
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PIANO_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_Piani()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizionePiano)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizionePiano_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ROOM_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_Rooms()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneRoom)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneRoom_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.ICONA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 ' ST_TipoOggetto chooses the object. The one from
                                                 ' CreaElementoStampa is replaced by one of three
@@ -1851,41 +1851,41 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' here is not disposed by this method. A value of
                                                 ' ST_TipoOggetto that matches none of the three
                                                 ' keeps the original object, unfilled.
-                                                Select Case ST_TipoOggetto
+                                                Select Case ST_TipoOggetto_internal
                                                     Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                                                         RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                         Dim OggettoLocale As New OggettoServizioEnterprise
                                                         OggettoGrafico = New OggettoImmagineServizioEnterpriseIconaServizioEnterprise()
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
-                                                        OggettoLocale.NomeServer = NomeServer
-                                                        OggettoLocale.NomeDataBase = NomeDatabase
-                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                        OggettoLocale.SIDGruppoDiServizi = ES_SIDGruppoDiServizi
-                                                        OggettoLocale.SIDServizioEnterprise = ES_SIDServizioEnterprise
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
+                                                        OggettoLocale.NomeServer = NomeServer_internal
+                                                        OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                        OggettoLocale.SIDGruppoDiServizi = ES_SIDGruppoDiServizi_internal
+                                                        OggettoLocale.SIDServizioEnterprise = ES_SIDServizioEnterprise_internal
                                                         OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                                     Case TipoOggettoChiamata.POSTAZIONE
                                                         RecuperaDatiInizialiModuloDiTipoPostazione()
                                                         Dim OggettoLocale As New OggettoPostazione
                                                         OggettoGrafico = New OggettoImmaginePostazioneIconaPostazione()
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
-                                                        OggettoLocale.NomeServer = NomeServer
-                                                        OggettoLocale.NomeDataBase = NomeDatabase
-                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
+                                                        OggettoLocale.NomeServer = NomeServer_internal
+                                                        OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
                                                         OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                                     Case TipoOggettoChiamata.OGGETTO_HARDWARE
                                                         RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                         Dim OggettoLocale As New OggettoHardware
                                                         OggettoGrafico = New OggettoImmagineOggettoHardwareIconaOggettoHardware()
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
-                                                        OggettoLocale.NomeServer = NomeServer
-                                                        OggettoLocale.NomeDataBase = NomeDatabase
-                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione
-                                                        OggettoLocale.SIDHardware = HO_SIDHardware
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
+                                                        OggettoLocale.NomeServer = NomeServer_internal
+                                                        OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
+                                                        OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                         OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                                 End Select
                                             Else
@@ -1893,18 +1893,18 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' OggettoImmagineIconaTicketOggetto, initialised but
                                                 ' given no value.
                                                 OggettoGrafico = New OggettoImmagineIconaTicketOggetto
-                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_OGGETTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 ' The text object is replaced before the ticket is
                                                 ' loaded. The three labels come from resources, and
                                                 ' UCase upper-cases them using the current culture.
                                                 OggettoGrafico = New OggettoTextBox
-                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                Select Case ST_TipoOggetto
+                                                Select Case ST_TipoOggetto_internal
                                                     Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                                                         OggettoGrafico.ImpostaTestoManuale(UCase(My.Resources.Servizio_Enterprise))
                                                     Case TipoOggettoChiamata.POSTAZIONE
@@ -1917,7 +1917,7 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' OggettoTextBoxTicketTipoOggetto, initialised but
                                                 ' given no text.
                                                 OggettoGrafico = New OggettoTextBoxTicketTipoOggetto
-                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_OGGETTO
@@ -1926,30 +1926,30 @@ Partial Public Class FormAnteprimaDiStampa
                                             ' happens inside each branch. The branches then load
                                             ' the service, the workstation or the hardware before
                                             ' filling.
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                Select Case ST_TipoOggetto
+                                                Select Case ST_TipoOggetto_internal
                                                     Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                                                         OggettoGrafico = New OggettoTextBoxServizioEnterpriseDescrizione
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                                         RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                        OggettoGrafico.GeneraValoreAutomatico(ES_Descrizione)
+                                                        OggettoGrafico.GeneraValoreAutomatico(ES_Descrizione_internal)
                                                     Case TipoOggettoChiamata.POSTAZIONE
                                                         OggettoGrafico = New OggettoTextBoxPostazioneDescrizionePostazione
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                                         RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                        OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePostazione)
+                                                        OggettoGrafico.GeneraValoreAutomatico(WS_DescrizionePostazione_internal)
                                                     Case TipoOggettoChiamata.OGGETTO_HARDWARE
                                                         OggettoGrafico = New OggettoTextBoxOggettoHardwareDescrizioneEstesa
-                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                        OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                                         RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                         Dim OggettoLocale As New OggettoHardware()
-                                                        OggettoLocale.NomeServer = NomeServer
-                                                        OggettoLocale.NomeDataBase = NomeDatabase
-                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione
-                                                        OggettoLocale.SIDHardware = HO_SIDHardware
+                                                        OggettoLocale.NomeServer = NomeServer_internal
+                                                        OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                        OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                        OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                        OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
+                                                        OggettoLocale.SIDHardware = HO_SIDHardware_internal
                                                         OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                                 End Select
                                             Else
@@ -1957,33 +1957,33 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' OggettoTextBoxTicketDescrizioneOggetto,
                                                 ' initialised but given no value.
                                                 OggettoGrafico = New OggettoTextBoxTicketDescrizioneOggetto
-                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase, TipoModulo, FontFormatString)
+                                                OggettoGrafico.InizializzaOggetto(VersioneDatabase_internal, TipoModulo_internal, FontFormatString)
                                             End If
 
 
                                         ' Workstation type descriptions need their own type lookup
                                         ' after the record loads.
                                         Case TipoElementoModuloStampa.TIPO_POSTAZIONE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WS_TipiPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneTipoPostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_DescrizioneTipoPostazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TIPO_POSTAZIONE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
                                                 RecuperaDatiIniziali_ESO_TipiPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneTipoPostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_DescrizioneTipoPostazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TIPO_POSTAZIONE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
                                                 RecuperaDatiIniziali_HOO_TipiPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneTipoPostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_DescrizioneTipoPostazione_internal)
                                             End If
 
                                         ' Unlike most cases, the workstation load and the list
@@ -1993,12 +1993,12 @@ Partial Public Class FormAnteprimaDiStampa
                                             Dim OggettoLocale As New OggettoElencoOggettiInPostazione
                                             RecuperaDatiInizialiModuloDiTipoPostazione()
                                             OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                            OggettoLocale.NomeServer = NomeServer
-                                            OggettoLocale.NomeDataBase = NomeDatabase
-                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                            OggettoLocale.SIDPostazione = WS_SIDPostazione
-                                            If SwStampaAnteprima = False Then
+                                            OggettoLocale.NomeServer = NomeServer_internal
+                                            OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                            OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
+                                            If SwStampaAnteprima_internal = False Then
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -2009,12 +2009,12 @@ Partial Public Class FormAnteprimaDiStampa
                                             Dim OggettoLocale As New OggettoElencoOggettiInPostazione
                                             RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                             OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                            OggettoLocale.NomeServer = NomeServer
-                                            OggettoLocale.NomeDataBase = NomeDatabase
-                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                            OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario
-                                            If SwStampaAnteprima = False Then
+                                            OggettoLocale.NomeServer = NomeServer_internal
+                                            OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                            OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario_internal
+                                            If SwStampaAnteprima_internal = False Then
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -2024,84 +2024,84 @@ Partial Public Class FormAnteprimaDiStampa
                                             Dim OggettoLocale As New OggettoElencoOggettiInPostazione
                                             RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                             OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                            OggettoLocale.NomeServer = NomeServer
-                                            OggettoLocale.NomeDataBase = NomeDatabase
-                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                            OggettoLocale.SIDPostazione = HOO_SIDPostazioneProprietario
-                                            If SwStampaAnteprima = False Then
+                                            OggettoLocale.NomeServer = NomeServer_internal
+                                            OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                            OggettoLocale.SIDPostazione = HOO_SIDPostazioneProprietario_internal
+                                            If SwStampaAnteprima_internal = False Then
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_PROBLEMA2_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiProblema2()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_PROBLEMA3_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiProblema3()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema3)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoProblema3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiGruppoSupporto1()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoGruppoSupporto1)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoGruppoSupporto1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiGruppoSupporto2()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoGruppoSupporto2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoGruppoSupporto2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_SOLUZIONE2_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiSoluzione2()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_SOLUZIONE3_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiSoluzione3()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione3)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoSoluzione3_internal)
                                             End If
 
                                         ' The start-processing deadline and its state share
                                         ' RecuperaDatiIniziali_ST_DataMaxStartProcessing.
                                         Case TipoElementoModuloStampa.DATA_MAX_INIZIO_LAVORAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxStartProcessing()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxInizioLavorazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxInizioLavorazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_MAX_INIZIO_LAVORAZIONE_STATO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_DataMaxStartProcessing()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxInizioLavorazioneStato)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataMaxInizioLavorazioneStato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PRIORITA_MINUTI_INIZIO_LAVORAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_ContrattiTipiPriorità()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiInizioLavorazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_PrioritàMinutiInizioLavorazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_ASSEGNAZIONE_CORRENTE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataAssegnazioneCorrente)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataAssegnazioneCorrente_internal)
                                             End If
 
                                         ' For the contact workstation, most fields use the ticket
@@ -2110,405 +2110,405 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' instead call their own lookup right after the ticket
                                         ' load.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizionePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizionePostazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
                                                 RecuperaDatiIniziali_STC_TipiPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneTipoPostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneTipoPostazione_internal)
                                             End If
 
                                         ' No load call here. STC_SIDPostazioneContatto must
                                         ' already hold the key when this element is reached.
                                         Case TipoElementoModuloStampa.POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DIPARTIMENTO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Dipartimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Dipartimento_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PROFILO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_UtenteDominioAssociato)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_UtenteDominioAssociato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Telefono)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Telefono_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO2_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Telefono2)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Telefono2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_MOBILE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoMobile)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoMobile_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FAX_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoFax)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoFax_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoAbitazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoAbitazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE2_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoAbitazione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_TelefonoAbitazione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Email)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Email_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_NotePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_NotePostazione_internal)
                                             End If
 
                                         ' Only the ticket load runs before
                                         ' STC_SIDPostazioneContatto is read.
                                         Case TipoElementoModuloStampa.ELENCO_OGGETTI_HARDWARE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoElencoOggettiInPostazione
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_TipiFlag1Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag1Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag1Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_TipiFlag2Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag2Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag2Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_TipiFlag3Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag3Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_NoteFlag3Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_CENTRO_COSTO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_CENTRO_COSTO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_SOTTO_CENTRO_COSTO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Aree()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneArea)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneArea_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SITO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Siti()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneSito)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneSito_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Buildings()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneBuilding)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneBuilding_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PIANO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Piani()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizionePiano)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizionePiano_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ROOM_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Rooms()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneRoom)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_DescrizioneRoom_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA_AZIENDALE_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_MatricolaAziendale)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_MatricolaAziendale_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA_AZIENDALE_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_MatricolaAziendale)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_MatricolaAziendale_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA_AZIENDALE_POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_MatricolaAziendale)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_MatricolaAziendale_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SERIAL_NUMBER_2
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_SerialNumber2)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_SerialNumber2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.IMEI2_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IMEI2)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IMEI2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PIN_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_PIN)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_PIN_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA_AZIENDALE_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_MatricolaAziendale)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_MatricolaAziendale_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_CONTATTO_ALTERNATIVO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_IndirizzoContattoAlternativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_IndirizzoContattoAlternativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_CONTATTO_ALTERNATIVO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteContattoAlternativo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteContattoAlternativo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_LAVORAZIONE_CORRENTE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataLavorazioneCorrente)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataLavorazioneCorrente_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_PRIMA_LAVORAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataPrimaLavorazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataPrimaLavorazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TITOLO_PROBLEMA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_TitoloProblema)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_TitoloProblema_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_IndirizzoFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_IndirizzoFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_TelefonoFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_TelefonoFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_EmailFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_EmailFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SITO_WEB_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_SitoWebFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_SitoWebFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FORNITORE_SUPPORTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Fornitori_Supporto()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFornitoreSupporto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteFornitoreSupporto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.VALUTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_VALUTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreValutazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreValutazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_VALUTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataValutazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataValutazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_VALUTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteValutazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteValutazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.INDIRIZZO_FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_IndirizzoFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_TelefonoFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_TelefonoFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_EmailFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_EmailFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.SITO_WEB_FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_SitoWebFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_SitoWebFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FORNITORE_ACQUISTO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFornitoreAcquisto)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_NoteFornitoreAcquisto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_CONTRATTO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_Contratti()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteContratto)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_NoteContratto_internal)
                                             End If
 
                                         ' Loads the workstation record, not the ticket, before
                                         ' passing WS_SIDPostazione.
                                         Case TipoElementoModuloStampa.POSTAZIONE_APERTURA_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WS_SIDPostazione
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -2516,18 +2516,18 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' group key and the assigned operator key as a string, all
                                         ' taken after the ticket load.
                                         Case TipoElementoModuloStampa.ASSEGNATO350
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoOperatoreAssegnato350
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
 
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDTipoGruppoSupporto1 = ST_SIDTipoGruppoSupporto1
-                                                OggettoLocale.SIDTipoGruppoSupporto2 = ST_SIDTipoGruppoSupporto2
-                                                OggettoLocale.SIDGruppoSupporto = ST_SIDGruppoSupporto
-                                                OggettoLocale.SIDOperatoreAssegnatoStringa = ST_SIDOperatoreAssegnatoStringa
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDTipoGruppoSupporto1 = ST_SIDTipoGruppoSupporto1_internal
+                                                OggettoLocale.SIDTipoGruppoSupporto2 = ST_SIDTipoGruppoSupporto2_internal
+                                                OggettoLocale.SIDGruppoSupporto = ST_SIDGruppoSupporto_internal
+                                                OggettoLocale.SIDOperatoreAssegnatoStringa = ST_SIDOperatoreAssegnatoStringa_internal
 
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
@@ -2536,132 +2536,132 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' difference lies in the object CreaElementoStampa built
                                         ' for this code.
                                         Case TipoElementoModuloStampa.VALUTAZIONE2
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione_internal)
                                             End If
 
                                         ' For the manager workstation, the workstation load runs
                                         ' first, then RecuperaDatiIniziali_WSM_Postazioni, then
                                         ' any lookup for the field.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizionePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizionePostazione_internal)
                                             End If
 
                                         ' Only the workstation load runs. WSM_SIDPostazioneManager
                                         ' is passed as it stands after it.
                                         Case TipoElementoModuloStampa.POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_TipiPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneTipoPostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneTipoPostazione_internal)
                                             End If
 
                                         ' Same object and key as POSTAZIONE_MANAGER; any
                                         ' difference lies in the object CreaElementoStampa built.
                                         Case TipoElementoModuloStampa.TIPO_POSTAZIONE_MANAGER_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.UTENTE_DOMINIO_PROFILO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_UtenteDominioAssociato)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_UtenteDominioAssociato_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Telefono)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Telefono_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO2_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Telefono2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Telefono2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_MOBILE_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoMobile)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoMobile_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_FAX_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoFax)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoFax_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoAbitazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoAbitazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.TELEFONO_ABITAZIONE2_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoAbitazione2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_TelefonoAbitazione2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.EMAIL_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_eMail)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_eMail_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DIPARTIMENTO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Dipartimento)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Dipartimento_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.MATRICOLA_AZIENDALE_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_MatricolaAziendale)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_MatricolaAziendale_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NotePostazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NotePostazione_internal)
                                             End If
 
                                         ' Same layout as ELENCO_OGGETTI_IN_POSTAZIONE, with
@@ -2671,122 +2671,122 @@ Partial Public Class FormAnteprimaDiStampa
                                             Dim OggettoLocale As New OggettoElencoOggettiInPostazione
                                             RecuperaDatiInizialiModuloDiTipoPostazione()
                                             OggettoLocale.NumeroPagina = OggettoNumeroPagina.NumeroPaginaRipetutaCorrente
-                                            OggettoLocale.NomeServer = NomeServer
-                                            OggettoLocale.NomeDataBase = NomeDatabase
-                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                            OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager
-                                            If SwStampaAnteprima = False Then
+                                            OggettoLocale.NomeServer = NomeServer_internal
+                                            OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                            OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                            OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                            OggettoLocale.SIDPostazione = WSM_SIDPostazioneManager_internal
+                                            If SwStampaAnteprima_internal = False Then
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG1_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_TipiFlag1Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag1)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag1_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG1_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag1Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag1Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG2_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_TipiFlag2Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag2)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag2_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG2_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag2Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag2Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_FLAG3_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_TipiFlag3Postazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag3)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneFlag3_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.NOTE_FLAG3_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag3Postazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_NoteFlag3Postazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_CENTRO_COSTO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_CentriCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_CENTRO_COSTO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_CentriSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SOTTO_SOTTO_CENTRO_COSTO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_CentriSubSubCosto()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroSubSubCosto)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneCentroSubSubCosto_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_Aree()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneArea)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneArea_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_SITO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_Siti()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneSito)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneSito_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_Buildings()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneBuilding)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneBuilding_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_PIANO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_Piani()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizionePiano)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizionePiano_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DESCRIZIONE_ROOM_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
                                                 RecuperaDatiIniziali_WSM_Rooms()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneRoom)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_DescrizioneRoom_internal)
                                             End If
 
                                         ' Unlike
@@ -2794,14 +2794,14 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' this case runs the ticket load before reading
                                         ' STC_SIDPostazioneContatto.
                                         Case TipoElementoModuloStampa.POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ESTESO
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = STC_SIDPostazioneContatto_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
@@ -2810,38 +2810,38 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE_ESTESO, for
                                         ' a different element code.
                                         Case TipoElementoModuloStampa.POSTAZIONE_PROPRIETARIO_SERVIZIO_ENTERPRISE_ESTESO_2
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = ESO_SIDPostazioneProprietario_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         ' Same key as POSTAZIONE_ESTESO, but here the workstation
                                         ' load runs first.
                                         Case TipoElementoModuloStampa.POSTAZIONE_ESTESO_2
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDPostazione = WS_SIDPostazione
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDPostazione = WS_SIDPostazione_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         ' The warranty expiry has its own lookup after the
                                         ' hardware load.
                                         Case TipoElementoModuloStampa.DATA_SCADENZA_GARANZIA_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HO_DataScadenzaGaranzia()
-                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataScadenzaGaranzia)
+                                                OggettoGrafico.GeneraValoreAutomatico(HO_DataScadenzaGaranzia_internal)
                                             End If
 
                                         ' Decoded exactly as the TESTO case; the two codes differ
@@ -2862,125 +2862,125 @@ Partial Public Class FormAnteprimaDiStampa
                                         ' The description and the code of the ticket type share
                                         ' RecuperaDatiIniziali_ST_TipiChiamata.
                                         Case TipoElementoModuloStampa.DESCRIZIONE_TIPO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoChiamata)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DescrizioneTipoChiamata_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.CODICE_TIPO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_TipiChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_CodiceTipoChiamata)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_CodiceTipoChiamata_internal)
                                             End If
 
                                         ' No load call here. ST_SIDTipoChiamata,
                                         ' ST_AnnoRiferimento and ST_NumeroChiamata are passed as
                                         ' they stand.
                                         Case TipoElementoModuloStampa.CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoChiamata
-                                                OggettoLocale.NomeServer = NomeServer
-                                                OggettoLocale.NomeDataBase = NomeDatabase
-                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut
-                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione
-                                                OggettoLocale.SIDTipoChiamata = ST_SIDTipoChiamata
-                                                OggettoLocale.AnnoRiferimento = ST_AnnoRiferimento
-                                                OggettoLocale.NumeroChiamata = ST_NumeroChiamata
+                                                OggettoLocale.NomeServer = NomeServer_internal
+                                                OggettoLocale.NomeDataBase = NomeDatabase_internal
+                                                OggettoLocale.ConnectionTimeOut = ConnectionTimeOut_internal
+                                                OggettoLocale.SIDOrganizzazione = SIDOrganizzazione_internal
+                                                OggettoLocale.SIDTipoChiamata = ST_SIDTipoChiamata_internal
+                                                OggettoLocale.AnnoRiferimento = ST_AnnoRiferimento_internal
+                                                OggettoLocale.NumeroChiamata = ST_NumeroChiamata_internal
                                                 OggettoGrafico.GeneraValoreAutomatico(OggettoLocale)
                                             End If
 
                                         ' The full ticket code needs its own lookup after the
                                         ' ticket load.
                                         Case TipoElementoModuloStampa.CODICE_COMPLETO_CHIAMATA
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_ST_CodiceCompletoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_CodiceCompletoChiamata)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_CodiceCompletoChiamata_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.DATA_APPROVAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataApprovazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_DataApprovazione_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_APPROVAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreApprovazione)
+                                                OggettoGrafico.GeneraValoreAutomatico(ST_LoginOperatoreApprovazione_internal)
                                             End If
 
                                         ' Prefix and role of the service owner's workstation come
                                         ' from RecuperaDatiIniziali_ESO_Postazioni, with no
                                         ' further lookup.
                                         Case TipoElementoModuloStampa.PREFISSO_SERVIZIO_ENTERPRISE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Prefisso)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Prefisso_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RUOLO_SERVIZIO_ENTERPRISE_PROPRIETARIO_SERVIZIO_ENTERPRISE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoServizioEnterprise()
                                                 RecuperaDatiIniziali_ESO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Ruolo)
+                                                OggettoGrafico.GeneraValoreAutomatico(ESO_Ruolo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PREFISSO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_Prefisso)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_Prefisso_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RUOLO_POSTAZIONE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
-                                                OggettoGrafico.GeneraValoreAutomatico(WS_Ruolo)
+                                                OggettoGrafico.GeneraValoreAutomatico(WS_Ruolo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PREFISSO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Prefisso)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Prefisso_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RUOLO_POSTAZIONE_MANAGER
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoPostazione()
                                                 RecuperaDatiIniziali_WSM_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Ruolo)
+                                                OggettoGrafico.GeneraValoreAutomatico(WSM_Ruolo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PREFISSO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Prefisso)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Prefisso_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RUOLO_POSTAZIONE_PROPRIETARIO_HARDWARE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
                                                 RecuperaDatiIniziali_HOO_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Ruolo)
+                                                OggettoGrafico.GeneraValoreAutomatico(HOO_Ruolo_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.PREFISSO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Prefisso)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Prefisso_internal)
                                             End If
 
                                         Case TipoElementoModuloStampa.RUOLO_POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-                                            If SwStampaAnteprima = False Then
+                                            If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
                                                 RecuperaDatiIniziali_STC_Postazioni()
-                                                OggettoGrafico.GeneraValoreAutomatico(STC_Ruolo)
+                                                OggettoGrafico.GeneraValoreAutomatico(STC_Ruolo_internal)
                                             End If
 
                                     End Select

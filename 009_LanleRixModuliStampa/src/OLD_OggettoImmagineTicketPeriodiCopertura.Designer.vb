@@ -13,7 +13,7 @@ Partial Class OLD_OggettoImmagineTicketPeriodiCopertura
     Private components As System.ComponentModel.IContainer
 
     <Global.System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OggettoImmagineTicketPeriodiCopertura))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OLD_OggettoImmagineTicketPeriodiCopertura))
         Me.PictureBoxDefaultVietato = New System.Windows.Forms.PictureBox()
         Me.PictureBoxDefault = New System.Windows.Forms.PictureBox()
         Me.PictureBoxVietatoGER = New System.Windows.Forms.PictureBox()

@@ -180,7 +180,7 @@ Public Class OggettoGrafico
     ''' The base class does nothing here, so VersioneDatabase_internal and
     ''' TipoModuloCorrente_internal stay unset unless a subclass assigns them.
     ''' </summary>
-    Public Overridable Sub InizializzaOggetto(ByVal VersioneDatabase As System.Version, ByVal TipoModuloCorrente As LanleRix.ModuliStampa.TipoModulo, Optional ByVal FontStringaFormato As String = "")
+    Public Overridable Sub InizializzaOggetto(ByVal VersioneDatabase As System.Version, ByVal TipoModuloCorrente As LanleRix.ModuliStampa.TipoModulo, ByVal FontStringaFormato As String)
     End Sub
     Public Overridable ReadOnly Property CompatibilitàConModulo() As LanleRix.ModuliStampa.TipoCompatibilitàElementoConModuloDiStampa
         Get

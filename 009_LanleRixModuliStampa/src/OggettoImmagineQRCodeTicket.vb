@@ -181,8 +181,8 @@ Public Class OggettoImmagineQRCodeTicket
         Dim TestoQRCode As String
         ' Removes a single trailing slash so the path does not start with "//". "root/" becomes
         ' "root/qr.aspx", but "root//" still leaves one slash.
-        If Right(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb, 1) = "/" Then
-            TestoQRCode = Left(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb, Len(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb) - 1)
+        If Strings.Right(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb, 1) = "/" Then
+            TestoQRCode = Strings.Left(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb, Len(DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb) - 1)
         Else
             TestoQRCode = DirectCast(Oggetto, OggettoQRCodeChiamata).RadiceSitoWeb
         End If

@@ -21,7 +21,7 @@ Public Class OggettoImmagineQRCodeTicketProprietà
         Me.LabelDescrizioneNomeControllo.Text = OggettoImmagineBitmapQRCodeCorrente_internal.NomeElemento
         Me.LabelDescrizioneCompatibilità.Text = OggettoImmagineBitmapQRCodeCorrente_internal.DescrizioneCompatibilitàEstesa
 
-        If OggettoImmagineBitmapQRCodeCorrente_internal.CompatibilitàConModulo <> ModuliStampa.ENCModuloDiStampa.TUTTI Then
+        If OggettoImmagineBitmapQRCodeCorrente_internal.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
             ' Bold red marks an element not compatible with every module type.
             Me.LabelDescrizioneCompatibilità.Font = New Drawing.Font(Me.LabelDescrizioneCompatibilità.Font, Me.LabelDescrizioneCompatibilità.Font.Style Or Drawing.FontStyle.Bold)
             Me.LabelDescrizioneCompatibilità.ForeColor = Drawing.Color.Red

@@ -48,29 +48,29 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
     Public Overrides Sub InizializzaOggetto(ByVal VersioneDatabase As Version, ByVal ModuloCorrente As TipoModulo, _
                                             ByVal FontFormatString As String)
 
-        If Not Me.SwControlloInizializzato Then
+        If Not Me.SwControlloInizializzato_internal Then
 
-            Me.SwControlloInizializzato = True
+            Me.SwControlloInizializzato_internal = True
 
-            Me.VersioneDatabase = VersioneDatabase
+            Me.VersioneDatabase_internal = VersioneDatabase
 
-            Me.FontStringaFormato = FontFormatString
-            Me.TipoModuloCorrente = ModuloCorrente
-            Me.NomeElemento = NOME_ELEMENTO
-            Me.TipoElementoVirtuale = TIPO_ELEMENTO_VIRTUALE
+            Me.FontStringaFormato_internal = FontFormatString
+            Me.TipoModuloCorrente_internal = ModuloCorrente
+            Me.NomeElemento_internal = NOME_ELEMENTO
+            Me.TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
 
-            Me.TipoElemento = TIPO_ELEMENTO
-            Me.ElementoPerModulo = TIPO_ELEMENTO_PER_MODULO
-            Me.ControlloAutomatico = CONTROLLO_AUTOMATICO
-            Me.FontHasFormat = HAS_FORMAT
+            Me.TipoElemento_internal = TIPO_ELEMENTO
+            Me.ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+            Me.ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+            Me.FontHasFormat_internal = HAS_FORMAT
 
-            Me.SwResizableNS = RESIZABLE_NS_DEFAULT
-            Me.SwResizableNSDefault = RESIZABLE_NS_DEFAULT
-            Me.SwResizableNSLock = RESIZABLE_NS_LOCK
+            Me.SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSLock_internal = RESIZABLE_NS_LOCK
 
-            Me.SwResizableWE = RESIZABLE_WE_DEFAULT
-            Me.SwResizableWEDefault = RESIZABLE_WE_DEFAULT
-            Me.SwResizableWELock = RESIZABLE_WE_LOCK
+            Me.SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWELock_internal = RESIZABLE_WE_LOCK
 
             Me.RigheElemento = 1
 
@@ -89,8 +89,8 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
 
             CompatibilitàCorrente = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_NON_COMPATIBILE
 
-            If Me.TipoModuloCorrente = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE Or _
-               Me.TipoModuloCorrente = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE Then
+            If Me.TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE Or _
+               Me.TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE Then
 
                 CompatibilitàCorrente = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
 
@@ -119,17 +119,17 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             GrigliaDati.Columns.Add(Colonna)
         Next W
 
-        For W = 1 To Me.RigheElementoInterno
+        For W = 1 To Me.RigheElementoInterno_internal
             GrigliaDati.Rows.Add()
         Next W
 
         ' When rows exist, the first cell shows the element name with the unknown icon as a
         ' placeholder until data is generated.
-        If Me.RigheElementoInterno > 0 Then
+        If Me.RigheElementoInterno_internal > 0 Then
             Me.CellaImmagineTabella = DirectCast(GrigliaDati.Rows(0).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = Me.ValorizzaCella(Me.NomeElemento, Me.CompatibilitàConModulo)
 
-            Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO)
+            Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO)
         End If
 
         GrigliaDati.Left = 0
@@ -139,7 +139,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
 
         ' The 2 extra pixels leave room for the border. Without a border the height is exactly row
         ' height times row count.
-        If Me.SwBorder Then
+        If Me.SwBorder_internal Then
             Me.Height = CInt((GrigliaDati.RowTemplate.Height * GrigliaDati.Rows.Count)) + 2
         Else
             Me.Height = CInt((GrigliaDati.RowTemplate.Height * GrigliaDati.Rows.Count))
@@ -147,7 +147,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
 
         ' This must be cleared before ImpostaAmpiezzaColonne, which does nothing while the flag is
         ' True.
-        SwControlloDaInizializzare = False
+        SwControlloDaInizializzare_internal = False
 
         ImpostaAmpiezzaColonne()
 
@@ -258,7 +258,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
         If Me.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
             SwErrore = GeneraValoreAutomaticoNonCompatibile()
         Else
-            Select Me.VersioneDatabase
+            Select Me.VersioneDatabase_internal
 
                 Case Else
                     SwErrore = GeneraValoreAutomatico250(Oggetto)
@@ -276,7 +276,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
 
         Me.GrigliaDati.Rows.Clear()
 
-        For W = 0 To Me.RigheElementoInterno - 1
+        For W = 0 To Me.RigheElementoInterno_internal - 1
             Me.GrigliaDati.Rows.Add()
 
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(W).Cells(0), DataGridViewImageAndTextCellModuloStampa)
@@ -340,7 +340,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             ' and lets the error cell at Rows(0) exist whenever RigheElementoInterno is at least
             ' 1.
             Me.GrigliaDati.Rows.Clear()
-            For C = 1 To Me.RigheElementoInterno
+            For C = 1 To Me.RigheElementoInterno_internal
                 Me.GrigliaDati.Rows.Add()
             Next C
             C = 0
@@ -361,7 +361,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
                                 CodiceDescrizione = Trim(pReader.GetString(1))
 
                                 Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C - ((MyComponentHW.NumeroPagina - 1) * Me.RigheElemento)).Cells(0), DataGridViewImageAndTextCellModuloStampa)
-                                Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.CodiceIconaDinamicaDriverClass(MyComponentHW.NomeServer, MyComponentHW.NomeDataBase, CodiceDriverClass))
+                                Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.CodiceIconaDinamicaDriverClass(MyComponentHW.NomeServer, MyComponentHW.NomeDataBase, CodiceDriverClass))
                                 Me.CellaImmagineTabella.Testo = CodiceDescrizione
 
                             End If
@@ -376,7 +376,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
                 Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
                 Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
 
-                Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             DBConnection.Close()
 
@@ -386,7 +386,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
 
-            Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+            Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
         End If
 
         Return False
@@ -399,7 +399,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
     Friend Overrides Sub ImpostaAmpiezzaColonne()
         ' While the control is still being initialised the width is not applied. The single column
         ' takes the full control width.
-        If Not Me.SwControlloDaInizializzare Then
+        If Not Me.SwControlloDaInizializzare_internal Then
             Me.GrigliaDati.Columns(0).Width = Me.Width
         End If
     End Sub

@@ -45,29 +45,29 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
 
         ' Runs only on the first call. Later calls are ignored because SwControlloInizializzato is
         ' already True.
-        If Not Me.SwControlloInizializzato Then
+        If Not Me.SwControlloInizializzato_internal Then
 
-            Me.SwControlloInizializzato = True
+            Me.SwControlloInizializzato_internal = True
 
-            Me.VersioneDatabase = VersioneDatabase
+            Me.VersioneDatabase_internal = VersioneDatabase
 
-            Me.FontStringaFormato = FontFormatString
-            Me.TipoModuloCorrente = ModuloCorrente
-            Me.NomeElemento = NOME_ELEMENTO
-            Me.TipoElementoVirtuale = TIPO_ELEMENTO_VIRTUALE
+            Me.FontStringaFormato_internal = FontFormatString
+            Me.TipoModuloCorrente_internal = ModuloCorrente
+            Me.NomeElemento_internal = NOME_ELEMENTO
+            Me.TipoElementoVirtuale_internal = TIPO_ELEMENTO_VIRTUALE
 
-            Me.TipoElemento = TIPO_ELEMENTO
-            Me.ElementoPerModulo = TIPO_ELEMENTO_PER_MODULO
-            Me.ControlloAutomatico = CONTROLLO_AUTOMATICO
-            Me.FontHasFormat = HAS_FORMAT
+            Me.TipoElemento_internal = TIPO_ELEMENTO
+            Me.ElementoPerModulo_internal = TIPO_ELEMENTO_PER_MODULO
+            Me.ControlloAutomatico_internal = CONTROLLO_AUTOMATICO
+            Me.FontHasFormat_internal = HAS_FORMAT
 
-            Me.SwResizableNS = RESIZABLE_NS_DEFAULT
-            Me.SwResizableNSDefault = RESIZABLE_NS_DEFAULT
-            Me.SwResizableNSLock = RESIZABLE_NS_LOCK
+            Me.SwResizableNS_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSDefault_internal = RESIZABLE_NS_DEFAULT
+            Me.SwResizableNSLock_internal = RESIZABLE_NS_LOCK
 
-            Me.SwResizableWE = RESIZABLE_WE_DEFAULT
-            Me.SwResizableWEDefault = RESIZABLE_WE_DEFAULT
-            Me.SwResizableWELock = RESIZABLE_WE_LOCK
+            Me.SwResizableWE_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWEDefault_internal = RESIZABLE_WE_DEFAULT
+            Me.SwResizableWELock_internal = RESIZABLE_WE_LOCK
 
             Me.RigheElemento = 1
 
@@ -84,8 +84,8 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
 
             ' Only the two hardware-item module types are compatible. Any other module gives 1
             ' page of not-compatible cells.
-            If Me.TipoModuloCorrente = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE Or _
-               Me.TipoModuloCorrente = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE Then
+            If Me.TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE Or _
+               Me.TipoModuloCorrente_internal = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE Then
 
                 CompatibilitàCorrente = TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE
 
@@ -113,15 +113,15 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             GrigliaDati.Columns.Add(Colonna)
         Next W
 
-        For W = 1 To Me.RigheElementoInterno
+        For W = 1 To Me.RigheElementoInterno_internal
             GrigliaDati.Rows.Add()
         Next W
 
-        If Me.RigheElementoInterno > 0 Then
+        If Me.RigheElementoInterno_internal > 0 Then
             Me.CellaImmagineTabella = DirectCast(GrigliaDati.Rows(0).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = Me.ValorizzaCella(Me.NomeElemento, Me.CompatibilitàConModulo)
 
-            Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO)
+            Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO)
         End If
 
         GrigliaDati.Left = 0
@@ -130,7 +130,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
         Me.Width = GrigliaDati.Width
 
         ' The 2 extra pixels leave room for the border.
-        If Me.SwBorder Then
+        If Me.SwBorder_internal Then
             Me.Height = CInt((GrigliaDati.RowTemplate.Height * GrigliaDati.Rows.Count)) + 2
         Else
             Me.Height = CInt((GrigliaDati.RowTemplate.Height * GrigliaDati.Rows.Count))
@@ -138,7 +138,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
 
         ' This must be cleared before ImpostaAmpiezzaColonne, which does nothing while the flag is
         ' True.
-        SwControlloDaInizializzare = False
+        SwControlloDaInizializzare_internal = False
 
         ImpostaAmpiezzaColonne()
 
@@ -254,7 +254,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
         If Me.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
             SwErrore = GeneraValoreAutomaticoNonCompatibile()
         Else
-            Select Me.VersioneDatabase
+            Select Me.VersioneDatabase_internal
 
                 Case Else
                     SwErrore = GeneraValoreAutomatico250(Oggetto)
@@ -272,7 +272,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
 
         Me.GrigliaDati.Rows.Clear()
 
-        For W = 0 To Me.RigheElementoInterno - 1
+        For W = 0 To Me.RigheElementoInterno_internal - 1
             Me.GrigliaDati.Rows.Add()
 
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(W).Cells(0), DataGridViewImageAndTextCellModuloStampa)
@@ -341,7 +341,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             ' makes sure Rows(0) exists for the error cell whenever RigheElementoInterno is at
             ' least 1.
             Me.GrigliaDati.Rows.Clear()
-            For W As Short = 1 To Me.RigheElementoInterno
+            For W As Short = 1 To Me.RigheElementoInterno_internal
                 Me.GrigliaDati.Rows.Add()
             Next W
             C = 0
@@ -368,7 +368,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
 
                                     Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C - ((NumeroPagina - 1) * 2 * (Me.RigheElemento))).Cells(0), DataGridViewImageAndTextCellModuloStampa)
 
-                                    Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.CodiceIconaDinamicaDriverClass( _
+                                    Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.CodiceIconaDinamicaDriverClass( _
                                                                        MyComponentHW.NomeServer, MyComponentHW.NomeDataBase, CodiceDriverClass))
 
                                     Me.CellaImmagineTabella.Testo = CodiceDescrizione
@@ -377,7 +377,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
                                     ' colonna 2
                                     Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C + Me.RigheElemento - ((NumeroPagina) * 2 * (Me.RigheElemento))).Cells(1), DataGridViewImageAndTextCellModuloStampa)
 
-                                    Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.CodiceIconaDinamicaDriverClass( _
+                                    Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.CodiceIconaDinamicaDriverClass( _
                                                                        MyComponentHW.NomeServer, MyComponentHW.NomeDataBase, CodiceDriverClass))
 
                                     Me.CellaImmagineTabella.Testo = CodiceDescrizione
@@ -393,7 +393,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
                 ' On query failure the message goes into column 1 of row 0, since C is still 0.
                 Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
                 Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
-                Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             DBConnection.Close()
 
@@ -402,7 +402,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             ' DisegnaTabella or a previous page.
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
-            Me.CellaImmagineTabella.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+            Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
         End If
 
         ' Always returns False. Errors appear in the cell, not in the return value.
@@ -414,7 +414,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
     ''' Le due colonne vengono dimensionate con ugual peso
     ''' </summary>
     Friend Overrides Sub ImpostaAmpiezzaColonne()
-        If Not Me.SwControlloDaInizializzare Then
+        If Not Me.SwControlloDaInizializzare_internal Then
             ' Each column gets CInt(Width / 2), and CInt rounds halves to even. Width 301 gives
             ' 150 + 150 = 300, and Width 303 gives 152 + 152 = 304. The two columns can therefore
             ' be one pixel off the control width.

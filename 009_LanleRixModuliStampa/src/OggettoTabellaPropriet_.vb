@@ -59,7 +59,7 @@ Public Class OggettoTabellaProprietà
 
         LabelDescrizioneNomeControllo.Text = OggettoTabellaCorrente_internal.NomeElemento
         LabelDescrizioneCompatibilità.Text = OggettoTabellaCorrente_internal.DescrizioneCompatibilitàEstesa
-        If OggettoTabellaCorrente_internal.CompatibilitàConModulo <> eCompatibilitàElemento.NonDefinita Then
+        If OggettoTabellaCorrente_internal.CompatibilitàConModulo <> TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
             ' A defined compatibility is shown in bold red, and an undefined one in black.
             LabelDescrizioneCompatibilità.Font = New Drawing.Font(LabelDescrizioneCompatibilità.Font, LabelDescrizioneCompatibilità.Font.Style Or FontStyle.Bold)
             LabelDescrizioneCompatibilità.ForeColor = Color.Red

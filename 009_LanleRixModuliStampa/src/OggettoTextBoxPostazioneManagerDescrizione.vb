@@ -14,7 +14,7 @@ Public Class OggettoTextBoxPostazioneManagerDescrizione
     ''' </summary>
     Private NOME_ELEMENTO As String = "[" & FunzioniDiStampa.PREFISSO_WSM & ": " & My.Resources.Descrizione.ToUpper & "]"
     Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
-    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.Descrizione_postazione
+    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.DESCRIZIONE_POSTAZIONE_MANAGER
     Private CONTROLLO_AUTOMATICO As Boolean = True
     Private HAS_FORMAT As Boolean = False
 

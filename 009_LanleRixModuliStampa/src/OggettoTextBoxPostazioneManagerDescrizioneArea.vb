@@ -14,7 +14,7 @@ Public Class OggettoTextBoxPostazioneManagerDescrizioneArea
     ''' </summary>
     Private NOME_ELEMENTO As String = "[" & FunzioniDiStampa.PREFISSO_WSM & ": " & My.Resources.Descrizione_area.ToUpper & "]"
     Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
-    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.Descrizione_Area
+    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.DESCRIZIONE_AREA_POSTAZIONE_MANAGER
     Private CONTROLLO_AUTOMATICO As Boolean = True
     Private HAS_FORMAT As Boolean = False
 

@@ -14,7 +14,7 @@ Public Class OggettoTextBoxPostazioneManagerDescrizioneBuilding
     ''' </summary>
     Private NOME_ELEMENTO As String = "[" & FunzioniDiStampa.PREFISSO_WSM & ": " & My.Resources.Descrizione_building.ToUpper & "]"
     Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
-    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.Descrizione_Building
+    Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = LanleRix.StoredProcedures.TipoElementoModuloStampa.DESCRIZIONE_BUILDING_POSTAZIONE_MANAGER
     Private CONTROLLO_AUTOMATICO As Boolean = True
     Private HAS_FORMAT As Boolean = False
 
