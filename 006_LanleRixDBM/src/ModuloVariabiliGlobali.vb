@@ -53,7 +53,7 @@ Public Module ModuloVariabiliGlobali
         Dim Versione As New System.Version(0, 0)
         For Each File As String In ElencoAssemblyDatabase(Cartella)
             Dim VersioneFile As System.Version = System.Reflection.AssemblyName.GetAssemblyName(File).Version
-            If VersioneFile > Versione Then
+            If Percorso = "" OrElse VersioneFile > Versione Then
                 Versione = VersioneFile
                 Percorso = File
             End If
