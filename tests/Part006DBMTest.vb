@@ -107,8 +107,8 @@ Public Class Part006DBMTest
     End Sub
 
     ' Rules of the connection page: with no SQL Server listening the version reads 0.0.0 (the
-    ' wizard's "no valid connection"), no platform, no database and no creation folder; a local
-    ' instance whose service cannot be started is refused.
+    ' wizard's "no valid connection"), no platform, no database and no creation folder; the local
+    ' instance listed from the registry is refused, since its service cannot be started.
     <Fact>
     Public Sub SenzaSQLServerLaConnessioneERifiutata()
         Assert.Equal(New Version(0, 0, 0), ServerSQLLeggiVersioneServerSQL("127.0.0.1,1", "", True, "", ""))
@@ -117,8 +117,16 @@ Public Class Part006DBMTest
         Dim Locale = "", Rete = "", Messaggio = ""
         Assert.False(TrovaDirectoryDiCreazione("127.0.0.1,1", "", Locale, Rete, Messaggio, True, "", ""))
         Assert.NotEqual("", Messaggio)
-        Dim Istanza As New OggettoIstanzaSQL(True, False, "localhost", "", "", "", "", "", "", "", "", "", "", "", New Version(10, 50, 1600), TipoArchitetturaSQLServer.x64, True, "", "")
-        Assert.False(ConfermaAvvioServizioSQLServer(Istanza))
+        RegistraIstanzaEConsole(IO.Path.GetTempPath())
+        Try
+            Dim Istanze As New ArrayList
+            Assert.True(New LanleRix.Registry.ChiaviRegistro().LeggiIstanzeLocaliSQL(Istanze))
+            Dim Istanza = CType(Assert.Single(Istanze), OggettoIstanzaSQL)
+            Assert.True(Istanza.SwIstanzaPredefinita)
+            Assert.False(ConfermaAvvioServizioSQLServer(Istanza))
+        Finally
+            CancellaRegistro()
+        End Try
     End Sub
 
     ' Rules of the connection and database pages: "SERVER\ISTANZA" splits into server and
