@@ -129,6 +129,29 @@ Public Class Part006DBMTest
         End Try
     End Sub
 
+    ' Rules of backup/restore (FormUpgrade's safety copy) and activation: every step reports its
+    ' error and sets the error flag that stops the following steps; an activation key file that
+    ' is not there loads nothing.
+    <Fact>
+    Public Sub PassiDiBackupRestoreEAttivazioneRiportanoLErrore()
+        Dim Istanza As New OggettoIstanzaSQL(True, False, "127.0.0.1,1", "", "", "", "", "", "", "", "", "", "", "", New Version(10, 50, 1600), TipoArchitetturaSQLServer.x64, True, "", "")
+        Dim Griglia As New DataGridView
+        Griglia.Columns.Add("Passo", "Passo") : Griglia.Columns.Add("Esito", "Esito")
+        Dim Cella As DataGridViewCell = Griglia.Rows(Griglia.Rows.Add("Backup", "")).Cells(1)
+        Dim SwErrore As Boolean
+        Assert.NotEqual("", BackupDataBaseAsincrono(SwErrore, "/tmp/LanleRix.bak", Istanza, "LanleRix", Griglia, Cella))
+        Assert.True(SwErrore)
+        SwErrore = False
+        Assert.NotEqual("", DropConnections(SwErrore, "/tmp/LanleRix.bak", "LanleRix", Istanza))
+        Assert.True(SwErrore)
+        SwErrore = False
+        Assert.NotEqual("", RestoreDataBaseAsincrono(SwErrore, "/tmp/LanleRix.bak", Istanza, "LanleRix", Griglia, Cella))
+        Assert.True(SwErrore)
+        SwErrore = False
+        Assert.NotEqual("", CaricaAssemblyAsincronoPerAttivazione(SwErrore, Istanza, "LanleRix", IO.Path.Combine(IO.Path.GetTempPath(), "manca.lxk"), Griglia, Cella))
+        Assert.True(SwErrore)
+    End Sub
+
     ' Rules of the connection and database pages: "SERVER\ISTANZA" splits into server and
     ' instance; the owner must be a Windows account DOMINIO\Utente.
     <Fact>
