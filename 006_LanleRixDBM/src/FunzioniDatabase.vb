@@ -231,7 +231,7 @@ Public Module FunzioniDatabase
         Dim File As String = (Percorso.TrimEnd("\"c) & "\" & NomeDataBase).Replace("'", "''")
         Return Esegui(SwErrore, StringaConnessione(Istanza, "master"),
                       "create database " & Q(NomeDataBase) &
-                      " on primary (name = N'" & NomeDataBase.Replace("'", "''") & "', filename = N'" & File & ".mdf', size = " & Math.Max(DimensioneInByte \ 1024, 1024) & "KB)" &
+                      " on primary (name = N'" & NomeDataBase.Replace("'", "''") & "', filename = N'" & File & ".mdf', size = " & (DimensioneInByte \ 1024) & "KB)" &
                       " log on (name = N'" & NomeDataBase.Replace("'", "''") & "_log', filename = N'" & File & "_log.ldf')", Nothing)
     End Function
 
