@@ -133,10 +133,15 @@ Public Module FunzioniDiStampa
             For Each Tipo As Type In GetType(OggettoGrafico).Assembly.GetTypes()
                 If Tipo.IsSubclassOf(GetType(OggettoGrafico)) AndAlso Not Tipo.IsAbstract _
                 AndAlso Tipo.GetConstructor(Type.EmptyTypes) IsNot Nothing Then
-                    Using Campione As OggettoGrafico = CType(Activator.CreateInstance(Tipo), OggettoGrafico)
-                        Campione.InizializzaOggetto(VersioneDatabase, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE, "")
-                        If Not Elenco.ContainsKey(Campione.TipoElemento) Then Elenco.Add(Campione.TipoElemento, Tipo)
-                    End Using
+                    ' A class that cannot be built here (a picture it reads is missing) is left
+                    ' out; the others still get their code.
+                    Try
+                        Using Campione As OggettoGrafico = CType(Activator.CreateInstance(Tipo), OggettoGrafico)
+                            Campione.InizializzaOggetto(VersioneDatabase, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE, "")
+                            If Not Elenco.ContainsKey(Campione.TipoElemento) Then Elenco.Add(Campione.TipoElemento, Tipo)
+                        End Using
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
             ElementiPerCodice_internal = Elenco

@@ -399,7 +399,8 @@ Namespace Global.LanleRix.StoredProcedures
         HO_NOTE_FLAG1 = NOTE_FLAG1_POSTAZIONE_PROPRIETARIO_HARDWARE
         HO_NOTE_FLAG2 = NOTE_FLAG2_POSTAZIONE_PROPRIETARIO_HARDWARE
         ICONA_CONTATTO_TICKET_POSTAZIONE = POSTAZIONE_CONTATTO_EVENTO_CHIAMATA_ASSEGNATO_OPERATORE
-        IMMAGINE_BITMAP = IMMAGINE
+        IMMAGINE_BITMAP = QRCODE_OGGETTO_HARDWARE
+        IMMAGINE_BITMAP_BARCODE = QRCODE_CHIAMATA
         IMMAGINE_OPERATORE_ASSEGNATO350 = ASSEGNATO350
         IMP_ES_SERVICE_ICON = SERVIZIO_ENTERPRISE_ESTESO
         IMP_HOO_OWNER_BUSINESS_NUMBER = MATRICOLA_AZIENDALE_POSTAZIONE_PROPRIETARIO_HARDWARE
@@ -590,13 +591,11 @@ Namespace Global.LanleRix.StoredProcedures
         note_flag3_servizio = NOTE_FLAG3_SERVIZIO_ENTERPRISE
         note_servizio = NOTE_SERVIZIO_ENTERPRISE
 
-        IMMAGINE_BITMAP_BARCODE = 1001
-        OggettoTicketValutazioneMonocoloreImmagine = 1002
-        Oggetto_Hardware_Proprietario_Immagine_utente = 1003
-        ST_TABELLA_SERVIZI_ACCESSORI_INTESTAZIONE = 1004
-        TESTO_NOTE_PROBLEMA = 1005
-        Tabella = 1006
-        TabellaAuto = 1007
+        OggettoTicketValutazioneMonocoloreImmagine = 1001
+        Oggetto_Hardware_Proprietario_Immagine_utente = 1002
+        ST_TABELLA_SERVIZI_ACCESSORI_INTESTAZIONE = 1003
+        Tabella = 1004
+        TabellaAuto = 1005
     End Enum
 
 End Namespace
