@@ -68,30 +68,31 @@ Public Class OggettoBloccoDiagrammaChiamateDipendenti
             Select Case Status_internal
                 Case StatusChiamata.Aperta
                     Return Drawing.Color.White
-                Case StatusChiamata.AssegnataAzienda
+                ' Statuses of another version that StatusChiamata lacks stay as comments:
+                'Case StatusChiamata.AssegnataAzienda
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InAssistenza
+                '    Return Drawing.Color.Blue
+                'Case StatusChiamata.InAttesaSviluppi
+                '    Return Drawing.Color.Blue
+                'Case StatusChiamata.InLavorazioneSviluppi
+                '    Return Drawing.Color.Blue
+                Case StatusChiamata.APERTA_ASSEGNATA
                     Return Drawing.Color.White
-                Case StatusChiamata.InAssistenza
-                    Return Drawing.Color.Blue
-                Case StatusChiamata.InAttesaSviluppi
-                    Return Drawing.Color.Blue
-                Case StatusChiamata.InLavorazioneSviluppi
-                    Return Drawing.Color.Blue
-                Case StatusChiamata.Assegnata
-                    Return Drawing.Color.White
-                Case StatusChiamata.Schedulata
-                    Return Drawing.Color.White
-                Case StatusChiamata.InAttesaEsecuzione
-                    Return Drawing.Color.Gray
-                Case StatusChiamata.InCollaudo
-                    Return Drawing.Color.Black
-                Case StatusChiamata.RilascioSviluppi
-                    Return Drawing.Color.Black
-                Case StatusChiamata.SIL_PARAM
-                    Return Drawing.Color.Black
-                Case StatusChiamata.SilCli
-                    Return Drawing.Color.Black
-                Case StatusChiamata.SilAzi
-                    Return Drawing.Color.Black
+                'Case StatusChiamata.Schedulata
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InAttesaEsecuzione
+                '    Return Drawing.Color.Gray
+                'Case StatusChiamata.InCollaudo
+                '    Return Drawing.Color.Black
+                'Case StatusChiamata.RilascioSviluppi
+                '    Return Drawing.Color.Black
+                'Case StatusChiamata.SIL_PARAM
+                '    Return Drawing.Color.Black
+                'Case StatusChiamata.SilCli
+                '    Return Drawing.Color.Black
+                'Case StatusChiamata.SilAzi
+                '    Return Drawing.Color.Black
             End Select
         End Get
     End Property
@@ -102,30 +103,31 @@ Public Class OggettoBloccoDiagrammaChiamateDipendenti
             Select Case Status_internal
                 Case StatusChiamata.Aperta
                     Return Drawing.Color.Red
-                Case StatusChiamata.AssegnataAzienda
+                ' Statuses of another version that StatusChiamata lacks stay as comments:
+                'Case StatusChiamata.AssegnataAzienda
+                '    Return Drawing.Color.Red
+                'Case StatusChiamata.InAssistenza
+                '    Return Drawing.Color.Azure
+                'Case StatusChiamata.InAttesaSviluppi
+                '    Return Drawing.Color.Azure
+                'Case StatusChiamata.InLavorazioneSviluppi
+                '    Return Drawing.Color.Azure
+                Case StatusChiamata.APERTA_ASSEGNATA
                     Return Drawing.Color.Red
-                Case StatusChiamata.InAssistenza
-                    Return Drawing.Color.Azure
-                Case StatusChiamata.InAttesaSviluppi
-                    Return Drawing.Color.Azure
-                Case StatusChiamata.InLavorazioneSviluppi
-                    Return Drawing.Color.Azure
-                Case StatusChiamata.Assegnata
-                    Return Drawing.Color.Red
-                Case StatusChiamata.Schedulata
-                    Return Drawing.Color.Red
-                Case StatusChiamata.InAttesaEsecuzione
-                    Return Drawing.Color.LightGray
-                Case StatusChiamata.InCollaudo
-                    Return Drawing.Color.Gray
-                Case StatusChiamata.RilascioSviluppi
-                    Return Drawing.Color.Gray
-                Case StatusChiamata.SIL_PARAM
-                    Return Drawing.Color.Gray
-                Case StatusChiamata.SilCli
-                    Return Drawing.Color.Gray
-                Case StatusChiamata.SilAzi
-                    Return Drawing.Color.Gray
+                'Case StatusChiamata.Schedulata
+                '    Return Drawing.Color.Red
+                'Case StatusChiamata.InAttesaEsecuzione
+                '    Return Drawing.Color.LightGray
+                'Case StatusChiamata.InCollaudo
+                '    Return Drawing.Color.Gray
+                'Case StatusChiamata.RilascioSviluppi
+                '    Return Drawing.Color.Gray
+                'Case StatusChiamata.SIL_PARAM
+                '    Return Drawing.Color.Gray
+                'Case StatusChiamata.SilCli
+                '    Return Drawing.Color.Gray
+                'Case StatusChiamata.SilAzi
+                '    Return Drawing.Color.Gray
             End Select
         End Get
     End Property
@@ -135,30 +137,31 @@ Public Class OggettoBloccoDiagrammaChiamateDipendenti
             Select Case Status_internal
                 Case StatusChiamata.Aperta
                     Return Drawing.Color.Red
-                Case StatusChiamata.AssegnataAzienda
+                ' Statuses of another version that StatusChiamata lacks stay as comments:
+                'Case StatusChiamata.AssegnataAzienda
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InAssistenza
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InAttesaSviluppi
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InLavorazioneSviluppi
+                '    Return Drawing.Color.White
+                Case StatusChiamata.APERTA_ASSEGNATA
                     Return Drawing.Color.White
-                Case StatusChiamata.InAssistenza
-                    Return Drawing.Color.White
-                Case StatusChiamata.InAttesaSviluppi
-                    Return Drawing.Color.White
-                Case StatusChiamata.InLavorazioneSviluppi
-                    Return Drawing.Color.White
-                Case StatusChiamata.Assegnata
-                    Return Drawing.Color.White
-                Case StatusChiamata.Schedulata
-                    Return Drawing.Color.White
-                Case StatusChiamata.InAttesaEsecuzione
-                    Return Drawing.Color.LightGray
-                Case StatusChiamata.InCollaudo
-                    Return Drawing.Color.White
-                Case StatusChiamata.RilascioSviluppi
-                    Return Drawing.Color.White
-                Case StatusChiamata.SIL_PARAM
-                    Return Drawing.Color.White
-                Case StatusChiamata.SilCli
-                    Return Drawing.Color.White
-                Case StatusChiamata.SilAzi
-                    Return Drawing.Color.White
+                'Case StatusChiamata.Schedulata
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.InAttesaEsecuzione
+                '    Return Drawing.Color.LightGray
+                'Case StatusChiamata.InCollaudo
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.RilascioSviluppi
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.SIL_PARAM
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.SilCli
+                '    Return Drawing.Color.White
+                'Case StatusChiamata.SilAzi
+                '    Return Drawing.Color.White
             End Select
         End Get
     End Property
