@@ -376,7 +376,7 @@ Partial Public Class CreaHardwareMultiplo302
     ''' Removes every occurrence of any character listed in CaratteriDaTogliere, for example
     ''' "1,234.5" with ",." gives "12345". An empty list returns the text unchanged.
     ''' </summary>
-    Function TogliCaratteriDaStringa(ByVal Stringa As String, ByVal CaratteriDaTogliere As String) As String
+    Shared Function TogliCaratteriDaStringa(ByVal Stringa As String, ByVal CaratteriDaTogliere As String) As String
 
         Dim CarattereCorrente As String
         Dim CarattereTrovato As Boolean

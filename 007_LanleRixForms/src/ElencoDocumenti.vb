@@ -2597,7 +2597,7 @@ Public Class ElencoDocumenti
     ' ******************************************************************************
     ' Metodo: RecuperaEstensione
     ' ******************************************************************************
-    Private Function RecuperaEstensione(ByVal NomeFile As String) As String
+    Friend Shared Function RecuperaEstensione(ByVal NomeFile As String) As String
 
         ' DICHIARO
         Dim Indice As Integer

@@ -30,6 +30,143 @@ Public Class _ControlloOggettoGenerico350
   Friend ModuliComuni As LanleRix.ModuliComuni.ModuliComuni
   Friend ChiaviRegistro As LanleRix.Registry.ChiaviRegistro
   Friend SwDebug As Boolean = False
+  ' The pieces of the derived controls read these fields also under the name with _inherited.
+  Friend Property Icone_inherited As LanleRix.IconeHardware.Icone
+    Get
+      Return Icone
+    End Get
+    Set(value As LanleRix.IconeHardware.Icone)
+      Icone = value
+    End Set
+  End Property
+  Friend Property SwControlloInCaricamento_inherited As Boolean
+    Get
+      Return SwControlloInCaricamento
+    End Get
+    Set(value As Boolean)
+      SwControlloInCaricamento = value
+    End Set
+  End Property
+  Friend Property SIDOrganizzazione_inherited As Guid
+    Get
+      Return SIDOrganizzazione
+    End Get
+    Set(value As Guid)
+      SIDOrganizzazione = value
+    End Set
+  End Property
+  Friend Property SwControlloRenderizzato_inherited As Boolean
+    Get
+      Return SwControlloRenderizzato
+    End Get
+    Set(value As Boolean)
+      SwControlloRenderizzato = value
+    End Set
+  End Property
+  Friend Property NomeServer_inherited As String
+    Get
+      Return NomeServer
+    End Get
+    Set(value As String)
+      NomeServer = value
+    End Set
+  End Property
+  Friend Property NomeDatabase_inherited As String
+    Get
+      Return NomeDatabase
+    End Get
+    Set(value As String)
+      NomeDatabase = value
+    End Set
+  End Property
+  Friend Property LogiXSP_inherited As LanleRix.StoredProcedures.SP
+    Get
+      Return LogiXSP
+    End Get
+    Set(value As LanleRix.StoredProcedures.SP)
+      LogiXSP = value
+    End Set
+  End Property
+  Friend Property SwDatiCaricati_inherited As Boolean
+    Get
+      Return SwDatiCaricati
+    End Get
+    Set(value As Boolean)
+      SwDatiCaricati = value
+    End Set
+  End Property
+  Friend Property SwControlloDaRenderizzare_inherited As Boolean
+    Get
+      Return SwControlloDaRenderizzare
+    End Get
+    Set(value As Boolean)
+      SwControlloDaRenderizzare = value
+    End Set
+  End Property
+  Friend Property ConnectionTimeOut_inherited As Short
+    Get
+      Return ConnectionTimeOut
+    End Get
+    Set(value As Short)
+      ConnectionTimeOut = value
+    End Set
+  End Property
+  Friend Property SwControlloAbilitato_inherited As Boolean
+    Get
+      Return SwControlloAbilitato
+    End Get
+    Set(value As Boolean)
+      SwControlloAbilitato = value
+    End Set
+  End Property
+  Friend Property SwControlloMultioggetto_inherited As Boolean
+    Get
+      Return SwControlloMultioggetto
+    End Get
+    Set(value As Boolean)
+      SwControlloMultioggetto = value
+    End Set
+  End Property
+  Friend Property FormatoDataOraLunga_inherited As String
+    Get
+      Return FormatoDataOraLunga
+    End Get
+    Set(value As String)
+      FormatoDataOraLunga = value
+    End Set
+  End Property
+  Friend Property FormatoDataBreve_inherited As String
+    Get
+      Return FormatoDataBreve
+    End Get
+    Set(value As String)
+      FormatoDataBreve = value
+    End Set
+  End Property
+  Friend Property SwControlloReadonly_inherited As Boolean
+    Get
+      Return SwControlloReadonly
+    End Get
+    Set(value As Boolean)
+      SwControlloReadonly = value
+    End Set
+  End Property
+  Friend Property FormatoDataLunga_inherited As String
+    Get
+      Return FormatoDataLunga
+    End Get
+    Set(value As String)
+      FormatoDataLunga = value
+    End Set
+  End Property
+  Friend Property ChiaviRegistro_inherited As LanleRix.Registry.ChiaviRegistro
+    Get
+      Return ChiaviRegistro
+    End Get
+    Set(value As LanleRix.Registry.ChiaviRegistro)
+      ChiaviRegistro = value
+    End Set
+  End Property
 
   Private Sub _ControlloChiamataGenerico_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     GlobalizzaControlliMaster()

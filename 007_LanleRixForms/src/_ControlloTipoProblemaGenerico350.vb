@@ -25,6 +25,119 @@ Partial Public Class _ControlloTipoProblemaGenerico350
     Friend ModuliComuni As LanleRix.ModuliComuni.ModuliComuni
     Friend ChiaviRegistro As LanleRix.Registry.ChiaviRegistro
     Friend Shadows SwDebug As Boolean = False
+    ' The pieces of the derived controls read these fields also under the name with _inherited.
+    Friend Property Icone_inherited As LanleRix.IconeHardware.Icone
+        Get
+            Return Icone
+        End Get
+        Set(value As LanleRix.IconeHardware.Icone)
+            Icone = value
+        End Set
+    End Property
+    Friend Property SIDTipoProblema1_inherited As Guid
+        Get
+            Return SIDTipoProblema1
+        End Get
+        Set(value As Guid)
+            SIDTipoProblema1 = value
+        End Set
+    End Property
+    Friend Property SIDOrganizzazione_inherited As Guid
+        Get
+            Return SIDOrganizzazione
+        End Get
+        Set(value As Guid)
+            SIDOrganizzazione = value
+        End Set
+    End Property
+    Friend Property SIDTipoProblema2_inherited As Guid
+        Get
+            Return SIDTipoProblema2
+        End Get
+        Set(value As Guid)
+            SIDTipoProblema2 = value
+        End Set
+    End Property
+    Friend Property NomeServer_inherited As String
+        Get
+            Return NomeServer
+        End Get
+        Set(value As String)
+            NomeServer = value
+        End Set
+    End Property
+    Friend Property NomeDatabase_inherited As String
+        Get
+            Return NomeDatabase
+        End Get
+        Set(value As String)
+            NomeDatabase = value
+        End Set
+    End Property
+    Friend Property LogiXSP_inherited As LanleRix.StoredProcedures.SP
+        Get
+            Return LogiXSP
+        End Get
+        Set(value As LanleRix.StoredProcedures.SP)
+            LogiXSP = value
+        End Set
+    End Property
+    Friend Property SIDTipoProblema3_inherited As Guid
+        Get
+            Return SIDTipoProblema3
+        End Get
+        Set(value As Guid)
+            SIDTipoProblema3 = value
+        End Set
+    End Property
+    Friend Property ConnectionTimeOut_inherited As Int16
+        Get
+            Return ConnectionTimeOut
+        End Get
+        Set(value As Int16)
+            ConnectionTimeOut = value
+        End Set
+    End Property
+    Friend Property TipoAzioneControllo_inherited As TipoAzioneControllo
+        Get
+            Return TipoAzioneControllo
+        End Get
+        Set(value As TipoAzioneControllo)
+            TipoAzioneControllo = value
+        End Set
+    End Property
+    Friend Property SwControlloRenderizzato_inherited As Boolean
+        Get
+            Return SwControlloRenderizzato
+        End Get
+        Set(value As Boolean)
+            SwControlloRenderizzato = value
+        End Set
+    End Property
+    Friend Property SwDatiCaricati_inherited As Boolean
+        Get
+            Return SwDatiCaricati
+        End Get
+        Set(value As Boolean)
+            SwDatiCaricati = value
+        End Set
+    End Property
+    Friend Property SwControlloDaRenderizzare_inherited As Boolean
+        Get
+            Return SwControlloDaRenderizzare
+        End Get
+        Set(value As Boolean)
+            SwControlloDaRenderizzare = value
+        End Set
+    End Property
+    Friend Property ConfigurazioneLanleRix_inherited As StoredProcedures.ConfigurazioneLanleRix
+        Get
+            Return ConfigurazioneLanleRix
+        End Get
+        Set(value As StoredProcedures.ConfigurazioneLanleRix)
+            ConfigurazioneLanleRix = value
+        End Set
+    End Property
     ''' <summary>
     ''' Resource text is applied on Load, so the label follows the UI culture that is current when
     ''' the control loads.
