@@ -797,17 +797,17 @@ Public Class AssegnaChiamata350
                     Select Case StatusChiamata_internal
                         ' The wording is chosen from the status read when the panel was loaded,
                         ' which is the status before this assignment.
-                        Case StatusChiamata.APERTA, StatusChiamata.ASSEGNATA_APERTA, StatusChiamata.ASSEGNATA_APERTA_RESPONSE_IN_RITARDO, StatusChiamata.APERTA_RESPONSE_IN_RITARDO, StatusChiamata.APERTA_RESOLUTION_IN_RITARDO
+                        Case StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA, StatusChiamata.APERTA
                             Messaggio = My.Resources.La_chiamata_è_stata_assegnata_correttamente
                         ' Tickets that are already in progress or held by an operator are reported
                         ' as reassigned.
-                        Case StatusChiamata.ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.VARIA_OPERATORE_APERTA, StatusChiamata.ASSEGNATA_IN_LAVORAZIONE_OLTRE_IL_TEMPO, StatusChiamata.ASSEGNATA_IN_LAVORAZIONE_RESOLUTION_IN_RITARDO
+                        Case StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE
                             Messaggio = My.Resources.La_chiamata_è_stata_riassegnata_correttamente
                         ' For a suspended ticket the message also says that work on it was
                         ' interrupted.
-                        Case StatusChiamata.SOSPESO, StatusChiamata.SOSPESO_OLTRE_IL_TEMPO, StatusChiamata.SOSPESO_RESOLUTION_IN_RITARDO
+                        Case StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA
                             Messaggio = My.Resources.La_chiamata_è_stata_riassegnata_correttamente & ". " & My.Resources.Lo_stato_di_lavorazione_del_ticket_è_stato_interrotto & "."
-                        Case StatusChiamata.NESSUNO, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_OLTRE_IL_TEMPO, StatusChiamata.ANNULLATA, StatusChiamata.RISOLTA, StatusChiamata.RISOLTA_OLTRE_IL_TEMPO, StatusChiamata.ERRORE
+                        Case StatusChiamata.INDEFINITO, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.ANNULLATA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.INDEFINITO
                             Messaggio = My.Resources.La_chiamata_è_stata_assegnata_correttamente
                     End Select
                     '

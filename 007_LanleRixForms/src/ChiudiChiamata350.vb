@@ -68,7 +68,7 @@ Public Class ChiudiChiamata350
   ''' <summary>
   ''' Remains NULL until CaricaStatoChiamata has run.
   ''' </summary>
-  Private StatusChiamata_internal As StatusChiamata = StatusChiamata.NULL
+  Private StatusChiamata_internal As StatusChiamata = StatusChiamata.INDEFINITO
 
 #End Region
 

@@ -127,7 +127,7 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
                     ' change alone, without SwControlloDaAggiornare_inherited set, leaves the
                     ' buttons as they were.
                     Select Case StatusChiamata_inherited
-                        Case StatusChiamata.APERTA, StatusChiamata.ELABORATA, StatusChiamata.SOSPESA, StatusChiamata.CONCLUSA, StatusChiamata.RIFIUTATA, StatusChiamata.ACCETTATA
+                        Case StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.APERTA_APPROVATA
                             'Se aperta, lavorata, sospesa, accettata, conclusa o rifiutata:
                             'Abilito tutti i bottoni
 

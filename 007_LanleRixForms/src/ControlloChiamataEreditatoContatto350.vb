@@ -126,12 +126,12 @@ Public Class ControlloChiamataEreditatoContatto350
     Private Sub CaricaOggettoDaDatabase()
 
         Select Case TipoContattoSelezionato_internal
-            Case TipoContattoChiamata.CONTATTO_SCONOSCIUTO
+            Case TipoContattoChiamata.NESSUNO
                 ' The hidden picture box is the template for the default icon. A clone is shown so
                 ' the displayed image is never the template's own instance.
                 PictureBoxIconaContattoSelezionato.Image = PictureBoxPostazioneSconosciutaPredefinita.Image.Clone()
                 LabelContattoSelezionato.Text = My.Resources.Selezionare_un_contatto
-            Case TipoContattoChiamata.POSTAZIONE_INTERNA
+            Case TipoContattoChiamata.POSTAZIONE
                 ' The icon index is a code resolved from the workstation SID into the shared
                 ' dynamic image list.
                 PictureBoxIconaContattoSelezionato.Image = Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.CodiceIconaDinamicaPerSIDPostazione(NomeServer_inherited, NomeDatabase_inherited, VersioneDatabase_inherited, SIDOrganizzazione_inherited, SIDPostazioneContattoSelezionato_internal))
@@ -151,7 +151,7 @@ Public Class ControlloChiamataEreditatoContatto350
             ' These statuses mean the call is under special observation or has been handed over,
             ' so changing the contact is disabled. Any other status enables it, including enum
             ' values added later.
-            Case StatusChiamata.CHIAMATA_OSSERVATA_SPECIALE, StatusChiamata.CHIAMATA_DEMANDATA_PASSATA, StatusChiamata.CHIAMATA_PASSATA_AD_ALTRO_OPERATORE, StatusChiamata.CHIAMATA_PASSATA_AL_BACK_OFFICE, StatusChiamata.CHIAMATA_PASSATA_AL_NOC, StatusChiamata.CHIAMATA_PASSATA_AL_PRONTO_INTERVENTO_TECNICO, StatusChiamata.CHIAMATA_PASSATA_AL_CALL_CENTER, StatusChiamata.CHIAMATA_PASSATA_AL_CLIENTE_STESSO
+            Case StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO
                 ButtonSfogliaContatto.Enabled = False
             Case Else
                 ButtonSfogliaContatto.Enabled = True
@@ -224,7 +224,7 @@ Public Class ControlloChiamataEreditatoContatto350
         Select Case TipoContattoSelezionatoInFormScelta
 
 
-            Case TipoContattoChiamata.POSTAZIONE_INTERNA
+            Case TipoContattoChiamata.POSTAZIONE
                 Dim FormSelezionaPostazione As New FormSelezionaOggettoInChiamata250
                 Dim SIDPostazioneSelezionata As Guid = FormSelezionaPostazione.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
 
@@ -232,7 +232,7 @@ Public Class ControlloChiamataEreditatoContatto350
                     'NOP
                 Else
 
-                    TipoContattoSelezionato_internal = TipoContattoChiamata.POSTAZIONE_INTERNA
+                    TipoContattoSelezionato_internal = TipoContattoChiamata.POSTAZIONE
                     ' Raised only when a workstation is picked. A cancelled pick, or one that
                     ' returns GUID_NULLO, changes nothing and raises nothing.
                     EseguiEventoClasseBaseValoriModificati()
@@ -272,7 +272,7 @@ Public Class ControlloChiamataEreditatoContatto350
 
             ' Picking "unknown" in the chooser leaves the current contact unchanged. It does not
             ' reset it.
-            Case TipoContattoChiamata.CONTATTO_SCONOSCIUTO
+            Case TipoContattoChiamata.NESSUNO
                 'NOP
         End Select
 
@@ -291,9 +291,9 @@ Public Class ControlloChiamataEreditatoContatto350
 
         Select Case TipoContattoSelezionato_internal
 
-            Case TipoContattoChiamata.POSTAZIONE_INTERNA
+            Case TipoContattoChiamata.POSTAZIONE
 
-                Dim FormSchedaPostazione350 As New FormSchedaPostazione350
+                Dim FormSchedaPostazione350 As New FormSchedaPostazione351
 
                 ' The workstation card needs the full location, so it is read first. On failure
                 ' the returned message is shown and the card is not opened.
@@ -324,7 +324,7 @@ Public Class ControlloChiamataEreditatoContatto350
                                                      EMailContattoAlternativo_internal, _
                                                      IndirizzoContattoAlternativo_internal, _
                                                      NoteContattoAlternativo_internal)
-            Case TipoContattoChiamata.CONTATTO_SCONOSCIUTO
+            Case TipoContattoChiamata.NESSUNO
                 'NOP
 
         End Select

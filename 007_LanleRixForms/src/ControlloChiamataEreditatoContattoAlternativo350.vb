@@ -133,14 +133,14 @@ Public Class ControlloChiamataEreditatoContattoAlternativo350
                     Select Case StatusChiamata_inherited
 
                         ' Every status in this group makes all five fields read-only.
-                        Case LanleRix.StoredProcedures.StatusChiamata.PresaInCarico, _
-                             LanleRix.StoredProcedures.StatusChiamata.ChiamataInArrivo, _
-                             LanleRix.StoredProcedures.StatusChiamata.ChiamataAterminare, _
-                             LanleRix.StoredProcedures.StatusChiamata.ChiamataTerminataDalCentralino, _
-                             LanleRix.StoredProcedures.StatusChiamata.ChiamataTerminataDalChiamante, _
-                             LanleRix.StoredProcedures.StatusChiamata.Riaggancio, _
-                             LanleRix.StoredProcedures.StatusChiamata.Occupato, _
-                             LanleRix.StoredProcedures.StatusChiamata.NonInteressato
+                        Case LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.CHIUSA, _
+                             LanleRix.StoredProcedures.StatusChiamata.CHIUSA, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO
 
                             TextBoxNomeContattoAlternativo.ReadOnly = True
 
@@ -153,9 +153,9 @@ Public Class ControlloChiamataEreditatoContattoAlternativo350
                             TextBoxNoteContattoAlternativo.ReadOnly = True
 
                         ' Only these three statuses make the fields editable.
-                        Case LanleRix.StoredProcedures.StatusChiamata.ChiamataInPausa, _
-                             LanleRix.StoredProcedures.StatusChiamata.ChiamataInAttesaDiRitorno, _
-                             LanleRix.StoredProcedures.StatusChiamata.LinkAttivo
+                        Case LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA, _
+                             LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO
 
                             TextBoxNomeContattoAlternativo.ReadOnly = False
                             TextBoxTelefonoContattoAlternativo.ReadOnly = False

@@ -126,7 +126,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
         Dim SIDStanzaDaAprire As Guid
         Dim MessaggioErrore As String = ""
 
-        Dim FormSchedaPostazione As New FormSchedaPostazione350
+        Dim FormSchedaPostazione As New FormSchedaPostazione351
 
         ' Ritrovo GruppoPostazione, SedePostazione, PianoPostazione e StanzaPostazione (GUID_NULLO se una o più di esse non sono definite)
         If ModuliComuni_inherited.LeggiPosizionePostazione(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, _
@@ -197,7 +197,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
                     ' buttons off. Open, in-progress and reopened tickets enable browsing. Any
                     ' other status disables everything.
                     Select Case StatusChiamata_inherited
-                    Case StatusChiamata.LAVORAZIONE_SOSPESA, StatusChiamata.RISOLTA, StatusChiamata.RISOLTA_CON_SUCCESSO, StatusChiamata.RISOLTA_SENZA_SUCCESSO, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_E_CONSUNTIVATA, StatusChiamata.CHIUSA_E_FATTURATA
+                    Case StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA
 
                         ' CHIAMATA RISOLTA. NON POSSO PIU' FARE VARIAZIONI
                         ControlloPostazioneContatto.CaricaDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SwAttivaAggiornamentoAutomatico_internal, Me.SwPublic_internal, Me.SIDTipoPostazione_internal, Me.Prefisso_internal, Me.DescrizionePostazione_internal, Me.Ruolo_internal, Me.MatricolaAziendale_internal, Me.LoginUtenteDominioAssociato_internal, Me.ArrayImmagineUtente_internal, Me.eMail_internal, Me.Telefono_internal, Me.Telefono2_internal, Me.TelefonoMobile_internal, Me.TelefonoFax_internal, Me.TelefonoAbitazione_internal, Me.TelefonoAbitazione2_internal, Me.Dipartimento_internal)
@@ -210,7 +210,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
                         Me.ButtonMostraPostazioneContatto.Enabled = False
                         Me.ButtonRimuoviPostazioneContatto.Enabled = False
 
-                    Case StatusChiamata.APERTA, StatusChiamata.IN_LAVORAZIONE, StatusChiamata.RIAPERTA
+                    Case StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA
                         ' CHIAMATA APERTA. POSSO MODIFICARE IL CONTROLLO
                         ControlloPostazioneContatto.CaricaDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SwAttivaAggiornamentoAutomatico_internal, Me.SwPublic_internal, Me.SIDTipoPostazione_internal, Me.Prefisso_internal, Me.DescrizionePostazione_internal, Me.Ruolo_internal, Me.MatricolaAziendale_internal, Me.LoginUtenteDominioAssociato_internal, Me.ArrayImmagineUtente_internal, Me.eMail_internal, Me.Telefono_internal, Me.Telefono2_internal, Me.TelefonoMobile_internal, Me.TelefonoFax_internal, Me.TelefonoAbitazione_internal, Me.TelefonoAbitazione2_internal, Me.Dipartimento_internal)
                         ControlloPostazioneContatto.RenderizzaControllo()

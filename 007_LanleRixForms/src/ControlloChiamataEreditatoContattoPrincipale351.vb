@@ -256,7 +256,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
                 '*******************************************
                 Select Case StatusChiamata_inherited
                     ' States in which the ticket is read-only: all three buttons are disabled.
-                    Case StatusChiamata.IN_ISTRUTTORIA_DEL_TEAM, StatusChiamata.IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.DA_PAGARE, StatusChiamata.IN_PAGAMENTO, StatusChiamata.PAGATO, StatusChiamata.SOSPESO, StatusChiamata.TICKET_AGGREGATO_AD_ALTRI
+                    Case StatusChiamata.INDEFINITO, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.APERTA_SOSPESA, StatusChiamata.INDEFINITO
                         'chiamata in sola lettura
 
                         Me.ControlloPostazioneContatto.CaricaDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SwAttivaAggiornamentoAutomatico_internal, Me.SwPublic_internal, Me.SIDTipoPostazione_internal, Me.Prefisso_internal, Me.DescrizionePostazione_internal, Me.Ruolo_internal, Me.MatricolaAziendale_internal, Me.SwPostazionePredefinita_internal, Me.LoginUtenteDominioAssociato_internal, Me.DataScadenzaElemento_internal, Me.ArrayImmagineUtente_internal, Me.eMail_internal, Me.SIP_internal, Me.Telefono_internal, Me.Telefono2_internal, Me.TelefonoMobile_internal, Me.TelefonoFax_internal, Me.TelefonoAbitazione_internal, Me.TelefonoAbitazione2_internal, Me.Dipartimento_internal)
@@ -267,7 +267,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
                         Me.ButtonRimuoviPostazioneContatto.Enabled = False
 
                     ' The only states in which the contact can be changed.
-                    Case StatusChiamata.APERTO, StatusChiamata.IN_ATTESA_DI_DOCUMENTI, StatusChiamata.INFORMAZIONI
+                    Case StatusChiamata.APERTA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.INDEFINITO
                         'chiamata editabile
 
                         Me.ControlloPostazioneContatto.CaricaDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SwAttivaAggiornamentoAutomatico_internal, Me.SwPublic_internal, Me.SIDTipoPostazione_internal, Me.Prefisso_internal, Me.DescrizionePostazione_internal, Me.Ruolo_internal, Me.MatricolaAziendale_internal, Me.SwPostazionePredefinita_internal, Me.LoginUtenteDominioAssociato_internal, Me.DataScadenzaElemento_internal, Me.ArrayImmagineUtente_internal, Me.eMail_internal, Me.SIP_internal, Me.Telefono_internal, Me.Telefono2_internal, Me.TelefonoMobile_internal, Me.TelefonoFax_internal, Me.TelefonoAbitazione_internal, Me.TelefonoAbitazione2_internal, Me.Dipartimento_internal)

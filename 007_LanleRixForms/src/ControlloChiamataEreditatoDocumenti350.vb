@@ -87,14 +87,14 @@ Public Class ControlloChiamataEreditatoDocumenti350
                         ' including enum values added later, disables adding, viewing and
                         ' removing.
                         Case LanleRix.StoredProcedures.StatusChiamata.Aperta, _
-                             LanleRix.StoredProcedures.StatusChiamata.AperturaSospesa, _
-                             LanleRix.StoredProcedures.StatusChiamata.ProblemaRisolto, _
-                             LanleRix.StoredProcedures.StatusChiamata.RispostaCliente, _
-                             LanleRix.StoredProcedures.StatusChiamata.RispostaFornitore, _
-                             LanleRix.StoredProcedures.StatusChiamata.RispostaOperatore, _
-                             LanleRix.StoredProcedures.StatusChiamata.TrasferimentoAlFornitore, _
-                             LanleRix.StoredProcedures.StatusChiamata.TrasferimentoDelCliente, _
-                             LanleRix.StoredProcedures.StatusChiamata.TrasferimentoDelFornitore
+                             LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA, _
+                             LanleRix.StoredProcedures.StatusChiamata.CHIUSA, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO, _
+                             LanleRix.StoredProcedures.StatusChiamata.INDEFINITO
                             ButtonAggiungiDocumentoAChiamata.Enabled = True
                             ButtonProprietàDocumentoSelezionato.Enabled = True
                             ButtonEliminaDocumentoDaChiamata.Enabled = True

@@ -53,7 +53,7 @@ Public Class ControlloChiamataEreditatoIntestazioneChiamata350
                 ' A cancelled ticket shows the restore caption; every other status shows the
                 ' cancel caption.
                 Select Case StatusChiamata_inherited
-                    Case StatusChiamata.Annullato
+                    Case StatusChiamata.ANNULLATA
                         ButtonAnnullaORipristina.Text = My.Resources.Ripristina_ticket
                     Case Else
                         ButtonAnnullaORipristina.Text = My.Resources.Annulla_ticket
@@ -101,9 +101,9 @@ Public Class ControlloChiamataEreditatoIntestazioneChiamata350
         Select Case StatusChiamata_inherited
             ' Open and waiting states are red, closed or resolved states blue; any other status,
             ' including Annullato, is black.
-            Case StatusChiamata.Nuovo_ticket, StatusChiamata.Aperto, StatusChiamata.Assegnato, StatusChiamata.In_visione_al_cliente, StatusChiamata.In_attesa_di_informazioni, StatusChiamata.Atteso_superamento_limite_di_durata, StatusChiamata.Atteso_supero_tempo_massimo, StatusChiamata.In_lavorazione
+            Case StatusChiamata.APERTA, StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.INDEFINITO, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE
                 LabelStatoChiamata.ForeColor = Color.Red
-            Case StatusChiamata.Chiuso, StatusChiamata.Risolto, StatusChiamata.Risolto_parzialmente
+            Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA
                 LabelStatoChiamata.ForeColor = Color.Blue
             Case Else
                 LabelStatoChiamata.ForeColor = Color.Black
@@ -121,7 +121,7 @@ Public Class ControlloChiamataEreditatoIntestazioneChiamata350
 #Region " *** Funzioni e procedure *** "
 
     Private Sub ButtonAnnullaORipristina_Click(sender As Object, e As EventArgs) Handles ButtonAnnullaORipristina.Click
-        If StatusChiamata_inherited = StatusChiamata.Annullato Then
+        If StatusChiamata_inherited = StatusChiamata.ANNULLATA Then
             If MsgBox(My.Resources.Confermi_la_tua_scelta, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 RipristinaTicket()
             End If

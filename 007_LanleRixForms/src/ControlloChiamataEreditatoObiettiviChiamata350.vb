@@ -376,37 +376,37 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
         LabelStatoObiettivoChiusura.ForeColor = COLORE_NORMALE
         '
         Select Case StatusChiamata_inherited
-            Case StoredProcedures.StatusChiamata.CHIAMATA_NUOVA,
-                 StoredProcedures.StatusChiamata.CHIAMATA_ASSEGNATA,
-                 StoredProcedures.StatusChiamata.CHIAMATA_IN_MANO_FORNITORE,
-                 StoredProcedures.StatusChiamata.CHIAMATA_PROCESSATA,
-                 StoredProcedures.StatusChiamata.CHIAMATA_RIAPERTA,
-                 StoredProcedures.StatusChiamata.CHIAMATA_VARIATA,
-                 StoredProcedures.StatusChiamata.RISPOSTA_EROGATA,
-                 StoredProcedures.StatusChiamata.RISPOSTA_RIFIUTATA,
-                 StoredProcedures.StatusChiamata.RISPOSTA_ACCETTATA,
-                 StoredProcedures.StatusChiamata.RISPOSTA_ACCETTATA_FORNITORE,
-                 StoredProcedures.StatusChiamata.CHIAMATA_IN_LAVORAZIONE,
-                 StoredProcedures.StatusChiamata.CHIAMATA_CHIUSA,
-                 StoredProcedures.StatusChiamata.DOCUMENTO_SCARICATO,
-                 StoredProcedures.StatusChiamata.DOCUMENTO_CARICATO
+            Case StoredProcedures.StatusChiamata.APERTA,
+                 StoredProcedures.StatusChiamata.APERTA_ASSEGNATA,
+                 StoredProcedures.StatusChiamata.INDEFINITO,
+                 StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE,
+                 StoredProcedures.StatusChiamata.APERTA,
+                 StoredProcedures.StatusChiamata.INDEFINITO,
+                 StoredProcedures.StatusChiamata.INDEFINITO,
+                 StoredProcedures.StatusChiamata.CHIUSA_NON_APPROVATA,
+                 StoredProcedures.StatusChiamata.APERTA_APPROVATA,
+                 StoredProcedures.StatusChiamata.APERTA_APPROVATA,
+                 StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE,
+                 StoredProcedures.StatusChiamata.CHIUSA,
+                 StoredProcedures.StatusChiamata.INDEFINITO,
+                 StoredProcedures.StatusChiamata.INDEFINITO
                 ChiamataNonSospesa_ControllaPrimaAssegnazione(DataPrimaAssegnazione, DataResponseLimiteNoSuspension)
                 ChiamataNonSospesa_ControllaPrimaLavorazione(DataPrimaLavorazione, DataStartProcessingLimiteNoSuspension)
                 ChiamataNonSospesa_ControllaChiusura(DataChiusura, DataFixLimiteNoSuspension)
-            Case StoredProcedures.StatusChiamata.CHIAMATA_SOSPESA,
-                 StoredProcedures.StatusChiamata.CHIAMATA_SOSPESA_FORNITORE,
-                 StoredProcedures.StatusChiamata.CHIAMATA_SOSPESA_SOGGETTO_PAGANTE
+            Case StoredProcedures.StatusChiamata.APERTA_SOSPESA,
+                 StoredProcedures.StatusChiamata.APERTA_SOSPESA,
+                 StoredProcedures.StatusChiamata.APERTA_SOSPESA
                 ' While the call is suspended, a row with no actual date shows the suspended text
                 ' in all three cells with the pause icon, and no limit is shown. A row already
                 ' reached is still judged against the limit computed without suspension.
                 ChiamataSospesa_ControllaPrimaAssegnazione(DataPrimaAssegnazione, DataResponseLimiteNoSuspension)
                 ChiamataSospesa_ControllaPrimaLavorazione(DataPrimaLavorazione, DataStartProcessingLimiteNoSuspension)
                 ChiamataSospesa_ControllaChiusura(DataChiusura, DataFixLimiteNoSuspension)
-            Case StoredProcedures.StatusChiamata.CHIAMATA_ANNULLATA
+            Case StoredProcedures.StatusChiamata.ANNULLATA
                 ChiamataAnnullata_ControllaPrimaAssegnazione(DataPrimaAssegnazione, DataResponseLimiteNoSuspension)
                 ChiamataAnnullata_ControllaPrimaLavorazione(DataPrimaLavorazione, DataStartProcessingLimiteNoSuspension)
                 ChiamataAnnullata_ControllaChiusura(DataChiusura, DataFixLimiteNoSuspension)
-            Case StoredProcedures.StatusChiamata.RISPOSTA_NON_APPROVATA
+            Case StoredProcedures.StatusChiamata.CHIUSA_NON_APPROVATA
                 ChiamataNonApprovata_ControllaPrimaAssegnazione(DataPrimaAssegnazione, DataResponseLimiteNoSuspension)
                 ChiamataNonApprovata_ControllaPrimaLavorazione(DataPrimaLavorazione, DataStartProcessingLimiteNoSuspension)
                 ChiamataNonApprovata_ControllaChiusura(DataChiusura, DataFixLimiteNoSuspension)

@@ -189,7 +189,7 @@ Public Class ControlloChiamataEreditatoOggetto350
         Select Case Me.TipoOggettoSelezionato_internal
 
             'E' uno strumento sconosciuto
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SCONOSCIUTO
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
 
                 'Imposto l'icona dell'oggetto selezionato
                 Me.PictureBoxIconaOggettoSelezionato.Image = Me.PictureBoxOggettoSconosciutoPredefinito.Image.Clone
@@ -197,7 +197,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                 Me.LabelOggettoSelezionato.Text = My.Resources.Selezionare_un_oggetto
 
             ' The icon is an index into the shared dynamic image list, chosen per hardware SID.
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_HARDWARE
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
 
                 'Imposto l'icona dell'oggetto selezionato
                 Me.PictureBoxIconaOggettoSelezionato.Image = Me.Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.CodiceIconaDinamicaPerSIDHardware(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato_internal))
@@ -205,7 +205,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                 Me.LabelOggettoSelezionato.Text = Me.ModuliComuni_inherited.StringaDescrizioneHardwareEstesa(NomeServer_inherited, Me.NomeDatabase_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato_internal)
 
             ' Unlike the other types, the workstation icon lookup also takes the database version.
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_POSTAZIONE
+            Case TipoOggettoChiamata.POSTAZIONE
 
                 'Imposto l'icona dell'oggetto selezionato
                 Me.PictureBoxIconaOggettoSelezionato.Image = Me.Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.CodiceIconaDinamicaPerSIDPostazione(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.VersioneDatabase_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato_internal))
@@ -213,7 +213,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                 Me.LabelOggettoSelezionato.Text = Me.ModuliComuni_inherited.LeggiDescrizionePostazione(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato_internal)
 
             ' SIDOggettoSelezionato returns the same field as SIDOggettoSelezionato_internal.
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SERVIZIO_ENTERPRISE
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                 'Imposto l'icona dell'oggetto selezionato
                 Me.PictureBoxIconaOggettoSelezionato.Image = Me.Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.CodiceIconaDinamicaPerSIDServizioEnterprise(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato))
@@ -232,7 +232,7 @@ Public Class ControlloChiamataEreditatoOggetto350
 
         Select Case Me.StatusChiamata_inherited
 
-            Case StoredProcedures.StatusChiamata.SOSPESO_VS_CLIENTE, StoredProcedures.StatusChiamata.SOSPESO_VS_TECNICO, StoredProcedures.StatusChiamata.RISOLTO, StoredProcedures.StatusChiamata.CONSEGNATO_A_CLIENTE, StoredProcedures.StatusChiamata.CONSEGNATO_TERMINATO, StoredProcedures.StatusChiamata.PARTE_TECNICO_IN_MAGAZZINO, StoredProcedures.StatusChiamata.PARTE_TECNICO_DA_ORDINARE, StoredProcedures.StatusChiamata.PARTE_TECNICO_ORDINATO, StoredProcedures.StatusChiamata.PARTE_TECNICO_PRONTA_PER_SPEDIZIONE_INVIO_SERVIZIO, StoredProcedures.StatusChiamata.PARTE_TECNICO_PRONTA_PER_SPEDIZIONE_INVIO_IN_APPOGGIO, StoredProcedures.StatusChiamata.PARTE_SOSPESA_CLIENTE, StoredProcedures.StatusChiamata.ESPORTAZIONE_VERSO_REMEDY, StoredProcedures.StatusChiamata.SOSPESO_VS_CLIENTE_PRESA_IN_CARICO_RESPONSABILE_TECNICO
+            Case StoredProcedures.StatusChiamata.APERTA_SOSPESA, StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.APERTA_SOSPESA, StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_SOSPESA
 
                 'Bottoni principali
                 Me.ButtonSfogliaOggetto.Enabled = False
@@ -254,7 +254,7 @@ Public Class ControlloChiamataEreditatoOggetto350
 
         Select Case Me.TipoOggettoSelezionato_internal
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_HARDWARE
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
 
                 If Me.ModuliComuni_inherited.OggettoHardwareAutorizzatoPerTipoProblema(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal, Me.SIDOggettoSelezionato_internal) = False Then
                     MsgBox(My.Resources.L_oggetto_precedentemente_assegnato_al_ticket_non_è_autorizzato_per_il_nuovo_tipo_di_problema & ". " & My.Resources.È_necessario_selezionare_un_nuovo_oggetto_per_il_ticket, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -262,7 +262,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     Me.PictureBoxIconaOggettoSelezionato.Image = Me.Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.IMMAGINE_VUOTA)
                 End If
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_POSTAZIONE
+            Case TipoOggettoChiamata.POSTAZIONE
 
                 If Me.ModuliComuni_inherited.PostazioneAutorizzataPerTipoProblema(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal, Me.SIDOggettoSelezionato_internal) = False Then
                     MsgBox(My.Resources.L_oggetto_precedentemente_assegnato_al_ticket_non_è_autorizzato_per_il_nuovo_tipo_di_problema & ". " & My.Resources.È_necessario_selezionare_un_nuovo_oggetto_per_il_ticket, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -270,7 +270,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     Me.PictureBoxIconaOggettoSelezionato.Image = Me.Icone_inherited.ImageListIconeDinamiche_internal.Images(Icone_inherited.IMMAGINE_VUOTA)
                 End If
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SERVIZIO_ENTERPRISE
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                 If Me.ModuliComuni_inherited.ServizioEnterpriseAutorizzatoPerTipoProblema(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal, Me.SIDOggettoSelezionato_internal) = False Then
                     MsgBox(My.Resources.L_oggetto_precedentemente_assegnato_al_ticket_non_è_autorizzato_per_il_nuovo_tipo_di_problema & ". " & My.Resources.È_necessario_selezionare_un_nuovo_oggetto_per_il_ticket, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -326,10 +326,10 @@ Public Class ControlloChiamataEreditatoOggetto350
 
         Select Case TipoOggettoSelezionatoFormSceltaTipoOggettoDaSelezionare
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_HARDWARE
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
 
                 'Ricerca un oggetto di tipo hardware
-                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_HARDWARE
+                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.OGGETTO_HARDWARE
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_HARDWARE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
@@ -352,10 +352,10 @@ Public Class ControlloChiamataEreditatoOggetto350
                     MsgBox(My.Resources.L_oggetto_hardware_selezionato_non_è_autorizzato_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                 End If
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_POSTAZIONE
+            Case TipoOggettoChiamata.POSTAZIONE
 
                 'Ricerca un oggetto di tipo postazione
-                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_POSTAZIONE
+                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.POSTAZIONE
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_POSTAZIONE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
@@ -373,10 +373,10 @@ Public Class ControlloChiamataEreditatoOggetto350
                     MsgBox(My.Resources.La_postazione_selezionata_non_è_autorizzata_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                 End If
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SERVIZIO_ENTERPRISE
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                 'Ricerca un oggetto di tipo servizio enterprise
-                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SERVIZIO_ENTERPRISE
+                Me.TipoOggettoSelezionato_internal = TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_SERVIZIO_ENTERPRISE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
@@ -412,14 +412,14 @@ Public Class ControlloChiamataEreditatoOggetto350
 
         Select Case Me.TipoOggettoSelezionato_internal
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_HARDWARE
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
 
                 Dim FormSchedaHardware As New FormSchedaHardware350
                 FormSchedaHardware.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDOggettoSelezionato_internal)
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_POSTAZIONE
+            Case TipoOggettoChiamata.POSTAZIONE
 
-                Dim FormSchedaPostazione As New FormSchedaPostazione350
+                Dim FormSchedaPostazione As New FormSchedaPostazione351
                 Dim SIDSedeFisica As Guid
                 Dim SIDUtenteFinale As Guid
                 Dim SIDCommessa As Guid
@@ -432,7 +432,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     MsgBox(DescrizioneErroreInserimentoPosizionePostazione, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
 
-            Case TipoOggettoChiamata.TIPO_OGGETTO_CHIAMATA_SERVIZIO_ENTERPRISE
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
                 Dim FormProprietàServizioEnterprise As New FormProprietàServizioEnterprise350
                 Dim SIDSedeServizioEnterprise As Guid

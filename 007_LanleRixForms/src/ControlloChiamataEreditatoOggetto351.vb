@@ -172,14 +172,14 @@ Public Class ControlloChiamataEreditatoOggetto351
         Select Case Me.TipoOggettoSelezionato_internal
             ' With no object type, the hidden default picture and the prompt text are shown
             ' instead of a database lookup.
-            Case StoredProcedures.TipoOggettoChiamata.NESSUNO
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 '####################
                 ' Imposto immagine ed etichetta predefinite
                 '####################
                 Me.PictureBoxIconaOggettoSelezionato.Image = CType(Me.PictureBoxOggettoSconosciutoPredefinito.Image.Clone(), Image)
                 Me.LabelOggettoSelezionato.Text = My.Resources.Selezionare_un_oggetto
 
-            Case StoredProcedures.TipoOggettoChiamata.HARDWARE
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 '####################
                 ' Aggiorno immagine dell'oggetto
                 '####################
@@ -224,19 +224,19 @@ Public Class ControlloChiamataEreditatoOggetto351
     ''' </summary>
     Private Sub ConfiguraBottoniOggetto()
         Select Case Me.StatusChiamata_inherited
-            Case StoredProcedures.StatusChiamata.NESSUNO, _
+            Case StoredProcedures.StatusChiamata.INDEFINITO, _
             StoredProcedures.StatusChiamata.ANNULLATA, _
             StoredProcedures.StatusChiamata.CHIUSA, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_ANNULLATO, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_CHIUSO, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_ESCALATO, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_FORNITORE, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_NUOVO, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_RISOLTO, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_SOSPESO, _
-            StoredProcedures.StatusChiamata.CHIUSA_ESTERNAMENTE, _
-            StoredProcedures.StatusChiamata.INCIDENTE_MAGGIORE_CHIUSO_ESTERNAMENTE, _
-            StoredProcedures.StatusChiamata.ANNULLATA_ESTERNAMENTE
+            StoredProcedures.StatusChiamata.ANNULLATA, _
+            StoredProcedures.StatusChiamata.CHIUSA, _
+            StoredProcedures.StatusChiamata.INDEFINITO, _
+            StoredProcedures.StatusChiamata.INDEFINITO, _
+            StoredProcedures.StatusChiamata.APERTA, _
+            StoredProcedures.StatusChiamata.CHIUSA, _
+            StoredProcedures.StatusChiamata.APERTA_SOSPESA, _
+            StoredProcedures.StatusChiamata.CHIUSA, _
+            StoredProcedures.StatusChiamata.CHIUSA, _
+            StoredProcedures.StatusChiamata.ANNULLATA
                 Me.ButtonSfogliaOggetto.Enabled = False
 
             Case Else
@@ -255,9 +255,9 @@ Public Class ControlloChiamataEreditatoOggetto351
         ' Controllo presenza SIDOggetto nella lista degli oggetti autorizzati per il tipo di problema
         '####################
         Select Case Me.TipoOggettoSelezionato_internal
-            Case StoredProcedures.TipoOggettoChiamata.NESSUNO
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 ' Nulla da controllare
-            Case StoredProcedures.TipoOggettoChiamata.HARDWARE
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 ' The stored SID is tested, not the SIDOggetto argument.
                 If Not ModuliComuni_inherited.OggettoHardwareAutorizzatoPerTipoProblema(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal, Me.SIDOggettoSelezionato_internal) Then
                     '####################
@@ -338,8 +338,8 @@ Public Class ControlloChiamataEreditatoOggetto351
         Dim FormSelezionaOggetto As New FormSelezionaOggettoAutorizzatoInChiamata350
         CategoriaScelta = FormSceltaCategoria.ShowDialogConDati(Me.ConfigurazioneLanleRix_inherited)
         Select Case CategoriaScelta
-            Case StoredProcedures.TipoOggettoChiamata.HARDWARE
-                Me.TipoOggettoSelezionato_internal = StoredProcedures.TipoOggettoChiamata.HARDWARE
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
+                Me.TipoOggettoSelezionato_internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 Dim SIDHardwareScelto As Guid = FormSelezionaOggetto.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_HARDWARE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
                 ' A GUID_NULLO result means the dialog closed without a choice, so nothing else is
                 ' changed.
@@ -434,7 +434,7 @@ Public Class ControlloChiamataEreditatoOggetto351
         Me.Cursor = Cursors.WaitCursor
 
         Select Case Me.TipoOggettoSelezionato_internal
-            Case StoredProcedures.TipoOggettoChiamata.HARDWARE
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 '####################
                 ' Creo la scheda hardware e la visualizzo all'utente
                 '####################
@@ -473,7 +473,7 @@ Public Class ControlloChiamataEreditatoOggetto351
                     MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
 
-            Case StoredProcedures.TipoOggettoChiamata.NESSUNO
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 ' Nulla da eseguire
 
         End Select

@@ -49,11 +49,11 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
         ' These four values form the ticket key. They go into the grid query's WHERE clause and
         ' are passed to both stored procedures, so all four must be set before the render below.
-        Me.SIDOrganizzazione = SIDOrganizzazione
-        Me.SIDTipoChiamata = SIDTipoChiamata
-        Me.AnnoRiferimento = AnnoRiferimento
-        Me.NumeroChiamata = NumeroChiamata
-        Me.StatusChiamata = StatusChiamata
+        Me.SIDOrganizzazione_inherited = SIDOrganizzazione
+        Me.SIDTipoChiamata_inherited = SIDTipoChiamata
+        Me.AnnoRiferimento_inherited = AnnoRiferimento
+        Me.NumeroChiamata_inherited = NumeroChiamata
+        Me.StatusChiamata_inherited = StatusChiamata
 
         '// 20090916 - Genera una chiamata interna per inizializzare la griglia dei servizi accessori
         '// se e solo se la griglia non è già stata inizializzata
@@ -121,16 +121,16 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
         If Not Me.SwControlloVisibile Then Exit Sub
 
         ' Set for the duration of the render and cleared at the end of this method.
-        Me.SwControlloInCaricamento = True
+        Me.SwControlloInCaricamento_inherited = True
 
-        If Not Me.SwControlloInizializzato Then
+        If Not Me.SwControlloInizializzato_inherited Then
             LabelControlloNonInizializzato.Visible = True
         Else
             Me.LabelControlloNonInizializzato.Visible = False
             ' Data is queried only once per CaricaDati. Later renders, for example after a resize,
             ' skip the queries.
             If Me.SwControlloDaAggiornare Then
-                If Me.SwDebug Then MsgBox("Render! " & Me.Name)
+                If Me.SwDebug_inherited Then MsgBox("Render! " & Me.Name)
 
                 '// Render Variabili modificate
                 '// Render Dati caricati da DB
@@ -143,12 +143,12 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                 Me.SwControlloDaAggiornare = False
 
                 '// Render Abilitazioni
-                Select Case Me.StatusChiamata
+                Select Case Me.StatusChiamata_inherited
                     ' Editing is allowed only in these three ticket states. In every other state
                     ' the combo, the button and the grid are all disabled.
-                    Case StatusChiamata.InAssegnazione, _
-                         StatusChiamata.ConNota, _
-                         StatusChiamata.InviatoASistemaEsterno
+                    Case StatusChiamata.INDEFINITO, _
+                         StatusChiamata.INDEFINITO, _
+                         StatusChiamata.INDEFINITO
 
                         Me.ImageComboServiziAccessori.Enabled = True
                         Me.ButtonAggiungiServizio.Enabled = True
@@ -166,7 +166,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
         End If
 
-        Me.SwControlloInCaricamento = False
+        Me.SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -188,12 +188,12 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                 SIDServizioAccessorio = CType(Me.ImageComboServiziAccessori.SelectedItem.Tag, System.Guid)
                 Me.EseguiEventoClasseBaseMostraClessidra()
 
-                Me.LogiXSP.EseguiProcessoAScalare_SPChiamataAggiungiServizioAccessorio_ASYNC(Me.NomeServer, _
-                                                                                             Me.NomeDatabase, _
-                                                                                             Me.SIDOrganizzazione, _
-                                                                                             Me.SIDTipoChiamata, _
-                                                                                             Me.AnnoRiferimento, _
-                                                                                             Me.NumeroChiamata, _
+                Me.LogiXSP_inherited.EseguiProcessoAScalare_SPChiamataAggiungiServizioAccessorio_ASYNC(Me.NomeServer_inherited, _
+                                                                                             Me.NomeDatabase_inherited, _
+                                                                                             Me.SIDOrganizzazione_inherited, _
+                                                                                             Me.SIDTipoChiamata_inherited, _
+                                                                                             Me.AnnoRiferimento_inherited, _
+                                                                                             Me.NumeroChiamata_inherited, _
                                                                                              SIDServizioAccessorio, _
                                                                                              DescrizioneTestoLibero, _
                                                                                              SwDescrizioneTestoLibero)
@@ -202,11 +202,11 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
                 ' On success the grid is reloaded from the database rather than edited locally,
                 ' and the base class is told that the note list changed.
-                If Not Me.LogiXSP.ErroreProcedura Then
+                If Not Me.LogiXSP_inherited.ErroreProcedura Then
                     Me.CaricaTabellaServiziAccessori()
                     Me.EseguiEventoClasseBaseListaNoteModificata()
                 Else
-                    MsgBox(Me.LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    MsgBox(Me.LogiXSP_inherited.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End If
 
             Else
@@ -235,7 +235,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
         '// Cancella tutti gli elementi precaricati
         Me.ImageComboServiziAccessori.Clear()
 
-        Connessione = New SqlConnection(Me.LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        Connessione = New SqlConnection(Me.LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
 
         Try
             Connessione.Open()
@@ -256,7 +256,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
             Comando = New SqlCommand(SQLString, Connessione)
             ' Parameterized, so the organization Guid is never concatenated into the SQL text.
-            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Me.SIDOrganizzazione)
+            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Me.SIDOrganizzazione_inherited)
             Try
                 Reader = Comando.ExecuteReader()
             Catch ex As Exception
@@ -285,7 +285,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                             DescrizioneServizioAccessorio = Trim(.GetString(1))
 
                             NuovoElementoImageCombo = New ImageControls.ImageControlItem
-                            NuovoElementoImageCombo.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SERVIZIOACCESSORIO)
+                            NuovoElementoImageCombo.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_SERVIZIOACCESSORIO)
                             NuovoElementoImageCombo.Text = DescrizioneServizioAccessorio
                             ' Read back by ButtonAggiungiServizio_Click as the service to add.
                             NuovoElementoImageCombo.Tag = SIDServizioAccessorio
@@ -305,7 +305,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
                 Dim NuovoElementoImageCombo As ImageControls.ImageControlItem
                 NuovoElementoImageCombo = New ImageControls.ImageControlItem
-                NuovoElementoImageCombo.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SERVIZIOACCESSORIO_VIETATO)
+                NuovoElementoImageCombo.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_SERVIZIOACCESSORIO_VIETATO)
                 NuovoElementoImageCombo.Text = DescrizioneDatiNonDisponibili
                 NuovoElementoImageCombo.Tag = GUID_NULLO
                 Me.ImageComboServiziAccessori.AddItem(NuovoElementoImageCombo)
@@ -373,7 +373,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
         Dim SQLString As String = ""
         Dim NumeroRiga As Integer = 0
 
-        Connessione = New SqlConnection(Me.LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        Connessione = New SqlConnection(Me.LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
 
         Try
             Connessione.Open()
@@ -406,10 +406,10 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
             SQLString &= " order by DescrizioneServizioAccessorio"
 
             Comando = New SqlCommand(SQLString, Connessione)
-            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Me.SIDOrganizzazione)
-            Comando.Parameters.AddWithValue("@SIDTipoChiamata", Me.SIDTipoChiamata)
-            Comando.Parameters.AddWithValue("@AnnoRiferimento", Me.AnnoRiferimento)
-            Comando.Parameters.AddWithValue("@NumeroChiamata", Me.NumeroChiamata)
+            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Me.SIDOrganizzazione_inherited)
+            Comando.Parameters.AddWithValue("@SIDTipoChiamata", Me.SIDTipoChiamata_inherited)
+            Comando.Parameters.AddWithValue("@AnnoRiferimento", Me.AnnoRiferimento_inherited)
+            Comando.Parameters.AddWithValue("@NumeroChiamata", Me.NumeroChiamata_inherited)
             Try
                 Reader = Comando.ExecuteReader()
             Catch ex As Exception
@@ -521,12 +521,12 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
             Me.EseguiEventoClasseBaseMostraClessidra()
 
-            Me.LogiXSP.EseguiProcessoAScalare_SPChiamataRimuoviServizioAccessorio_ASYNC(Me.NomeServer, _
-                                                                                        Me.NomeDatabase, _
-                                                                                        Me.SIDOrganizzazione, _
-                                                                                        Me.SIDTipoChiamata, _
-                                                                                        Me.AnnoRiferimento, _
-                                                                                        Me.NumeroChiamata, _
+            Me.LogiXSP_inherited.EseguiProcessoAScalare_SPChiamataRimuoviServizioAccessorio_ASYNC(Me.NomeServer_inherited, _
+                                                                                        Me.NomeDatabase_inherited, _
+                                                                                        Me.SIDOrganizzazione_inherited, _
+                                                                                        Me.SIDTipoChiamata_inherited, _
+                                                                                        Me.AnnoRiferimento_inherited, _
+                                                                                        Me.NumeroChiamata_inherited, _
                                                                                         SIDServizioAccessorio, _
                                                                                         DescrizioneTestoLibero, _
                                                                                         SwDescrizioneTestoLibero)
@@ -534,11 +534,11 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
             Me.EseguiEventoClasseBaseNascondiClessidra()
 
             ' Success and failure are handled exactly as in ButtonAggiungiServizio_Click.
-            If Not Me.LogiXSP.ErroreProcedura Then
+            If Not Me.LogiXSP_inherited.ErroreProcedura Then
                 Me.CaricaTabellaServiziAccessori()
                 Me.EseguiEventoClasseBaseListaNoteModificata()
             Else
-                MsgBox(Me.LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                MsgBox(Me.LogiXSP_inherited.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End If
 
         End If

@@ -57,12 +57,12 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
         'Utilizzati per le statistiche
 
-        MyBase.SIDOrganizzazione = SIDOrganizzazione
-        MyBase.SIDTipoChiamata = SIDTipoChiamata
-        MyBase.AnnoRiferimento = AnnoRiferimento
-        MyBase.NumeroChiamata = NumeroChiamata
+        MyBase.SIDOrganizzazione_inherited = SIDOrganizzazione
+        MyBase.SIDTipoChiamata_inherited = SIDTipoChiamata
+        MyBase.AnnoRiferimento_inherited = AnnoRiferimento
+        MyBase.NumeroChiamata_inherited = NumeroChiamata
 
-        MyBase.StatusChiamata = StatusChiamata
+        MyBase.StatusChiamata_inherited = StatusChiamata
 
         Me.TipoOggetto = TipoOggetto
         Me.SIDOggetto = SIDOggetto
@@ -71,11 +71,11 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
         Me.SIDTipoProblema2 = SIDTipoProblema2
         Me.SIDTipoProblema3 = SIDTipoProblema3
 
-        Me.ControlloCalendarioDataScadenzaAttività.SetValue(DateTimePickerFormat.Custom, Me.FormatoDataBreve, String.Empty, DataScadenzaAttività)
+        Me.ControlloCalendarioDataScadenzaAttività.SetValue(DateTimePickerFormat.Custom, Me.FormatoDataBreve_inherited, String.Empty, DataScadenzaAttività)
 
         Me.TextBoxCodiceChiamataEsterna.Text = CodiceChiamataEstena
 
-        MyBase.ModuliComuni.LeggiAutorizzazioniFornitoreEContrattoTipoProblema350(MyBase.NomeServer, MyBase.NomeDatabase, MyBase.ConnectionTimeOut, MyBase.SIDOrganizzazione, Me.SIDTipoProblema1, Me.SIDTipoProblema2, Me.SIDTipoProblema3,
+        MyBase.ModuliComuni_inherited.LeggiAutorizzazioniFornitoreEContrattoTipoProblema350(MyBase.NomeServer_inherited, MyBase.NomeDatabase_inherited, MyBase.ConnectionTimeOut_inherited, MyBase.SIDOrganizzazione_inherited, Me.SIDTipoProblema1, Me.SIDTipoProblema2, Me.SIDTipoProblema3,
                                                                                   Me.SwAutorizzazionePerUtilizzoSenzaFornitoreEContratto, Me.SwAutorizzazionePerUtilizzoConFornitoreEContratto, Me.SwAutorizzazionePerFornitoreEContrattoPredefinitiSuOggetto)
 
         ' The selector is always loaded as ENABLED. Its real state is set by status in
@@ -107,7 +107,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
         MyBase.CaricaDatiTipoProblemaModificato(SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3)
 
-        If MyBase.SwControlloInizializzato = False Then
+        If MyBase.SwControlloInizializzato_inherited = False Then
 
             Me.LabelControlloNonInizializzato.Visible = True
 
@@ -121,7 +121,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
             MyBase.SwControlloDaAggiornare = True
 
-            MyBase.ModuliComuni.LeggiAutorizzazioniFornitoreEContrattoTipoProblema350(MyBase.NomeServer, MyBase.NomeDatabase, MyBase.ConnectionTimeOut, MyBase.SIDOrganizzazione, Me.SIDTipoProblema1, Me.SIDTipoProblema2, Me.SIDTipoProblema3,
+            MyBase.ModuliComuni_inherited.LeggiAutorizzazioniFornitoreEContrattoTipoProblema350(MyBase.NomeServer_inherited, MyBase.NomeDatabase_inherited, MyBase.ConnectionTimeOut_inherited, MyBase.SIDOrganizzazione_inherited, Me.SIDTipoProblema1, Me.SIDTipoProblema2, Me.SIDTipoProblema3,
                                                                                           Me.SwAutorizzazionePerUtilizzoSenzaFornitoreEContratto, Me.SwAutorizzazionePerUtilizzoConFornitoreEContratto, Me.SwAutorizzazionePerFornitoreEContrattoPredefinitiSuOggetto)
 
         End If
@@ -180,9 +180,9 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
             ' This keeps the change handlers from raising ValoriModificati while rendering toggles
             ' the radio buttons.
-            MyBase.SwControlloInCaricamento = True
+            MyBase.SwControlloInCaricamento_inherited = True
 
-            If MyBase.SwControlloInizializzato = False Then
+            If MyBase.SwControlloInizializzato_inherited = False Then
 
                 Me.LabelControlloNonInizializzato.Visible = True
 
@@ -192,7 +192,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
                 If MyBase.SwControlloDaAggiornare Then
 
-                    If MyBase.SwDebug Then
+                    If MyBase.SwDebug_inherited Then
                         MsgBox("Render! " & Me.Name)
                     End If
 
@@ -214,7 +214,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
             End If
 
-            MyBase.SwControlloInCaricamento = False
+            MyBase.SwControlloInCaricamento_inherited = False
 
         End If
 
@@ -228,13 +228,13 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
     ''' </summary>
     Private Sub ConfiguraRadioButton()
 
-        Select Case Me.StatusChiamata
+        Select Case Me.StatusChiamata_inherited
 
-            Case StatusChiamata.CHIAMATA_NON_INSERITA_IN_SKILLS_TABLE
-            Case StatusChiamata.CHIAMATA_CON_PIANO_DEFINITO
-            Case StatusChiamata.SOLUZIONE_ACCETTABILE
+            Case StatusChiamata.APERTA
+            Case StatusChiamata.INDEFINITO
+            Case StatusChiamata.INDEFINITO
 
-            Case StatusChiamata.CHIAMATA_CHIUSA_NONINVIATA To StatusChiamata.RINVIO_DELLA_CHIAMATA_IN_MANCATO_RECAPITO
+            Case StatusChiamata.CHIUSA To StatusChiamata.INDEFINITO
 
             Case Else
                 Exit Sub
@@ -248,13 +248,13 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
     Private Sub ConfiguraTextBox()
 
-        Select Case Me.StatusChiamata
+        Select Case Me.StatusChiamata_inherited
 
-            Case StatusChiamata.CHIAMATA_NON_INSERITA_IN_SKILLS_TABLE
-            Case StatusChiamata.CHIAMATA_CON_PIANO_DEFINITO
-            Case StatusChiamata.SOLUZIONE_ACCETTABILE
+            Case StatusChiamata.APERTA
+            Case StatusChiamata.INDEFINITO
+            Case StatusChiamata.INDEFINITO
 
-            Case StatusChiamata.CHIAMATA_CHIUSA_NONINVIATA To StatusChiamata.RINVIO_DELLA_CHIAMATA_IN_MANCATO_RECAPITO
+            Case StatusChiamata.CHIUSA To StatusChiamata.INDEFINITO
 
             Case Else
                 Exit Sub
@@ -273,10 +273,10 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
     ''' </summary>
     Private Sub ConfiguraControlloSelezioneSupportoEsterno()
 
-        Select Case MyBase.StatusChiamata
+        Select Case MyBase.StatusChiamata_inherited
 
-            Case StatusChiamata.CHIAMATA_NON_INSERITA_IN_SKILLS_TABLE _
-                 , StatusChiamata.CHIAMATA_CHIUSA_INVIATA To StatusChiamata.RINVIO_DELLA_CHIAMATA_IN_MANCATO_RECAPITO
+            Case StatusChiamata.APERTA _
+                 , StatusChiamata.CHIUSA To StatusChiamata.INDEFINITO
                 Me.ControlloSelezioneSupportoEsterno.TipoConfigurazione = TipoConfigurazioneControllo.DISABLED
 
             Case Else
@@ -295,33 +295,33 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
     ''' </summary>
     Private Sub RadioButtonNonUsareUnFornitoreDiSupporto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonNonUsareUnFornitoreDiSupporto.CheckedChanged
 
-        If Me.SwControlloInCaricamento Then
+        If Me.SwControlloInCaricamento_inherited Then
             Exit Sub
         End If
 
-        Me.SwControlloInCaricamento = True
+        Me.SwControlloInCaricamento_inherited = True
 
         CheckVisualizzazioneControllo()
 
         MyBase.EseguiEventoClasseBaseValoriModificati()
 
-        Me.SwControlloInCaricamento = False
+        Me.SwControlloInCaricamento_inherited = False
 
     End Sub
 
     Private Sub RadioButtonUsaUnFornitoreDiSupporto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonUsaUnFornitoreDiSupporto.CheckedChanged
 
-        If MyBase.SwControlloInCaricamento Then
+        If MyBase.SwControlloInCaricamento_inherited Then
             Exit Sub
         End If
 
-        MyBase.SwControlloInCaricamento = True
+        MyBase.SwControlloInCaricamento_inherited = True
 
         CheckVisualizzazioneControllo()
 
         MyBase.EseguiEventoClasseBaseValoriModificati()
 
-        MyBase.SwControlloInCaricamento = False
+        MyBase.SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -331,7 +331,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
     Private Sub ControlloCalendarioDataScadenzaAttività_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ControlloCalendarioDataScadenzaAttività.ValueChanged
 
-        If Me.SwControlloInCaricamento Then Exit Sub
+        If Me.SwControlloInCaricamento_inherited Then Exit Sub
 
         MyBase.EseguiEventoClasseBaseValoriModificati()
 
@@ -339,7 +339,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
 
     Private Sub TextBoxCodiceChiamataEsterna_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxCodiceChiamataEsterna.TextChanged
 
-        If MyBase.SwControlloInCaricamento Then
+        If MyBase.SwControlloInCaricamento_inherited Then
             Exit Sub
         End If
 
@@ -410,7 +410,7 @@ Public Class ControlloChiamataEreditatoSupportoEsterno350
     ''' </summary>
     Public ReadOnly Property DataScadenzaAttività As Date
         Get
-            If MyBase.SwControlloInizializzato = False Then
+            If MyBase.SwControlloInizializzato_inherited = False Then
                 Return DATA_DUMMY
             Else
                 If Me.RadioButtonNonUsareUnFornitoreDiSupporto.Enabled And Me.RadioButtonNonUsareUnFornitoreDiSupporto.Checked Then

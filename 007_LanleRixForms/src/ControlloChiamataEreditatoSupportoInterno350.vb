@@ -204,7 +204,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         'Tab approvazione
         TabPageApprovazione.Text = My.Resources.Approvazione
         ButtonApprovaODisapprova.Text = My.Resources.Approva_o_disapprova
-        If StatusChiamata_inherited = StatusChiamata.DisapprovataInDecadenzaAutomatica Then
+        If StatusChiamata_inherited = StatusChiamata.CHIUSA_NON_APPROVATA Then
             LabelDescrizioneDataApprovazione.Text = My.Resources.Data_disapprovazione
             ButtonRimuoviApprovazioneODisapprovazione.Text = My.Resources.Rimuovi_disapprovazione
         Else
@@ -266,7 +266,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
                         ' Repeated here because GlobalizzaControlli runs on Load, which can come
                         ' before CaricaDati sets the status. The approval caption and button text
                         ' must follow the current status.
-                        If StatusChiamata_inherited = StatusChiamata.DisapprovataInDecadenzaAutomatica Then
+                        If StatusChiamata_inherited = StatusChiamata.CHIUSA_NON_APPROVATA Then
                             LabelDescrizioneDataApprovazione.Text = My.Resources.Data_disapprovazione
                             ButtonRimuoviApprovazioneODisapprovazione.Text = My.Resources.Rimuovi_disapprovazione
                         Else
@@ -283,7 +283,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         Select Case StatusChiamata_inherited
             ' Same status list as ConfiguraBottoniAssegnazione. The group can be changed only in
             ' the statuses not listed here.
-            Case StatusChiamata.ChiusaCorrettamente, StatusChiamata.ChiusaSenzaSeguito, StatusChiamata.LavoratoInDecadenzaAutomatica, StatusChiamata.SospesaInDecadenzaAutomatica, StatusChiamata.SospesaInLavorazioneAutomatica, StatusChiamata.DisapprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.DisapprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataGestitaDaGruppiSuperiori, StatusChiamata.DisapprovataInDecadenzaAutomatica, StatusChiamata.SospesaInAttesaDiLavorazione
+            Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA
                 ControlloSelezioneGruppoSupporto.TipoConfigurazione = TipoConfigurazioneControllo.DISABLED
             Case Else
                 ControlloSelezioneGruppoSupporto.TipoConfigurazione = TipoConfigurazioneControllo.ENABLED
@@ -854,7 +854,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         Select Case StatusChiamata_inherited
             ' Same status list as ConfiguraControlloSelezioneGruppiSupporto: in these statuses
             ' neither the group nor the assignee can change. Keep the two lists in step.
-            Case StatusChiamata.ChiusaCorrettamente, StatusChiamata.ChiusaSenzaSeguito, StatusChiamata.LavoratoInDecadenzaAutomatica, StatusChiamata.SospesaInDecadenzaAutomatica, StatusChiamata.SospesaInLavorazioneAutomatica, StatusChiamata.DisapprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.DisapprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataGestitaDaGruppiSuperiori, StatusChiamata.DisapprovataInDecadenzaAutomatica, StatusChiamata.SospesaInAttesaDiLavorazione
+            Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA
                 ButtonAssegnaChiamata.Enabled = False
                 ButtonAssegnaChiamataAMeStesso.Enabled = False
             Case Else
@@ -868,7 +868,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         Select Case StatusChiamata_inherited
             ' The approval filter is offered only in these approval-related statuses. Every other
             ' status gets two items.
-            Case StatusChiamata.ChiusaInAttesaDiApprovazione, StatusChiamata.ApprovataInDecadenzaAutomatica, StatusChiamata.ApprovaInAttesa, StatusChiamata.ApprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.LavoratoInAttesaDiApprovazione, StatusChiamata.ApprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataInDecadenzaAutomatica
+            Case StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.APERTA_APPROVATA, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_APPROVATA, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA
                 ImageComboBoxFiltroGruppiSupporto.AddItem(FiltroAutorizzatiAssegnazione_internal)
                 ImageComboBoxFiltroGruppiSupporto.AddItem(FiltroAutorizzatiChiusura_internal)
                 ImageComboBoxFiltroGruppiSupporto.AddItem(FiltroAutorizzatiApprovazione_internal)
@@ -884,16 +884,16 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
     Private Sub ConfiguraBottoniApprovazione()
         ' There is no Case Else, so a status not listed leaves both buttons as they were.
         Select Case StatusChiamata_inherited
-            Case StatusChiamata.ChiusaCorrettamente, StatusChiamata.DaRiassegnare, StatusChiamata.DaLavorare, StatusChiamata.InLavorazione, StatusChiamata.ChiusaSenzaSeguito, StatusChiamata.LavoratoInDecadenzaAutomatica, StatusChiamata.SospesaInDecadenzaAutomatica, StatusChiamata.SospesaInLavorazioneAutomatica, StatusChiamata.DisapprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.DisapprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataGestitaDaGruppiSuperiori, StatusChiamata.SospesaInAttesaDiLavorazione
+            Case StatusChiamata.CHIUSA, StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.CHIUSA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA
                 ButtonApprovaODisapprova.Enabled = False
                 ButtonRimuoviApprovazioneODisapprovazione.Enabled = False
-            Case StatusChiamata.ChiusaInAttesaDiApprovazione, StatusChiamata.ApprovaInAttesa, StatusChiamata.LavoratoInAttesaDiApprovazione
+            Case StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE
                 ButtonApprovaODisapprova.Enabled = True
                 ButtonRimuoviApprovazioneODisapprovazione.Enabled = False
             ' Removal is offered for the approved statuses and for
             ' DisapprovataInDecadenzaAutomatica. These match the two branches of
             ' ButtonRimuoviApprovazioneODisapprovazione_Click.
-            Case StatusChiamata.ApprovataInDecadenzaAutomatica, StatusChiamata.ApprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.ApprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataInDecadenzaAutomatica
+            Case StatusChiamata.APERTA_APPROVATA, StatusChiamata.APERTA_APPROVATA, StatusChiamata.APERTA_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA
                 ButtonApprovaODisapprova.Enabled = False
                 ButtonRimuoviApprovazioneODisapprovazione.Enabled = True
         End Select
@@ -902,13 +902,13 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         ' There is no Case Else, so a status not listed keeps the states set by
         ' CaricaStatoLavorazioneChiamataDaDatabase.
         Select Case StatusChiamata_inherited
-            Case StatusChiamata.ChiusaCorrettamente, StatusChiamata.DaRiassegnare, StatusChiamata.ChiusaInAttesaDiApprovazione, StatusChiamata.ApprovataInDecadenzaAutomatica, StatusChiamata.ChiusaSenzaSeguito, StatusChiamata.LavoratoInDecadenzaAutomatica, StatusChiamata.SospesaInDecadenzaAutomatica, StatusChiamata.SospesaInLavorazioneAutomatica, StatusChiamata.DisapprovataInDecadenzaSuRimaniAssegnato, StatusChiamata.DisapprovataInDecadenzaSuRiassegnaCompetenza, StatusChiamata.DisapprovataGestitaDaGruppiSuperiori, StatusChiamata.DisapprovataInDecadenzaAutomatica, StatusChiamata.SospesaInAttesaDiLavorazione
+            Case StatusChiamata.CHIUSA, StatusChiamata.APERTA, StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.APERTA_APPROVATA, StatusChiamata.CHIUSA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA
                 ButtonAvviaLavorazione.Enabled = False
                 ButtonArrestaLavorazione.Enabled = False
-            Case StatusChiamata.DaLavorare, StatusChiamata.ApprovaInAttesa, StatusChiamata.ApprovataInDecadenzaSuRimaniAssegnato
+            Case StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_APPROVATA
                 ButtonAvviaLavorazione.Enabled = True
                 ButtonArrestaLavorazione.Enabled = False
-            Case StatusChiamata.InLavorazione, StatusChiamata.LavoratoInAttesaDiApprovazione, StatusChiamata.ApprovataInDecadenzaSuRiassegnaCompetenza
+            Case StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_APPROVATA
                 ButtonAvviaLavorazione.Enabled = False
                 ButtonArrestaLavorazione.Enabled = True
         End Select
@@ -1012,7 +1012,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         Dim UserResponse As DialogResult = DialogResult.Yes
         ' Only this status asks for confirmation, because the ticket is not yet approved. The
         ' answer defaults to Yes, so other statuses start work directly.
-        If StatusChiamata_inherited = StatusChiamata.ApprovaInAttesa Then
+        If StatusChiamata_inherited = StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE Then
             UserResponse = MsgBox(My.Resources.Il_ticket_non_è_ancora_stato_approvato & ". " & My.Resources.Confermi_la_richiesta, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
         End If
         If UserResponse = DialogResult.Yes Then
@@ -1077,7 +1077,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         ' Approved statuses remove the approval and DisapprovataInDecadenzaAutomatica removes the
         ' disapproval. Any other status only shows a message. Both removals update the screen only
         ' on a True result.
-        If StatusChiamata_inherited = StatusChiamata.ApprovataInDecadenzaAutomatica Or StatusChiamata_inherited = StatusChiamata.ApprovataInDecadenzaSuRimaniAssegnato Or StatusChiamata_inherited = StatusChiamata.ApprovataInDecadenzaSuRiassegnaCompetenza Then
+        If StatusChiamata_inherited = StatusChiamata.APERTA_APPROVATA Or StatusChiamata_inherited = StatusChiamata.APERTA_APPROVATA Or StatusChiamata_inherited = StatusChiamata.APERTA_APPROVATA Then
             If SPChiamataRimuoviApprovazione() = True Then
                 MsgBox(My.Resources.L_approvazione_del_ticket_è_stata_rimossa, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 EseguiEventoClasseBaseCambiaStatoChiamata()
@@ -1085,7 +1085,7 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
                 SwControlloDaAggiornare_inherited = True
                 RenderizzaControllo()
             End If
-        ElseIf StatusChiamata_inherited = StatusChiamata.DisapprovataInDecadenzaAutomatica Then
+        ElseIf StatusChiamata_inherited = StatusChiamata.CHIUSA_NON_APPROVATA Then
             If SPChiamataRimuoviDisapprovazione() = True Then
                 MsgBox(My.Resources.La_disapprovazione_del_ticket_è_stata_rimossa_e_il_ticket_è_stato_riaperto, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 ' This branch also raises ValoriModificati, because removing the disapproval

@@ -145,7 +145,7 @@ Public Class ControlloChiamataEreditatoTipiFlag350
                     ' the combos and makes the notes read-only.
                     Select Case StatusChiamata_inherited
 
-                        Case StoredProcedures.StatusChiamata.Prenotata, StoredProcedures.StatusChiamata.InAttesaDiChiusura, StoredProcedures.StatusChiamata.CongelataInAttesaDiRegistrazione
+                        Case StoredProcedures.StatusChiamata.INDEFINITO, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.APERTA_SOSPESA
                             ImageComboBoxTipiFlag1.Enabled = True
                             TextBoxNoteFlag1.ReadOnly = False
                             ImageComboBoxTipiFlag2.Enabled = True

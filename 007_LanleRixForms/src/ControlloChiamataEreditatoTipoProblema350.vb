@@ -198,18 +198,18 @@ Public Class ControlloChiamataEreditatoTipoProblema350
         Select Case Me.StatusChiamata_inherited
 
             Case StatusChiamata.Aperta, _
-                 StatusChiamata.AttesaPreventivo, _
-                 StatusChiamata.AttesaRicambi, _
-                 StatusChiamata.InLavorazione, _
-                 StatusChiamata.Sospesa, _
-                 StatusChiamata.Assegnata, _
-                 StatusChiamata.AssegnatoTecnico1, _
-                 StatusChiamata.AssegnatoTecnico2, _
-                 StatusChiamata.AssegnatoTecnico3, _
-                 StatusChiamata.PassaggioMagazzino, _
-                 StatusChiamata.AttesaVPlus, _
-                 StatusChiamata.AttesaCliente, _
-                 StatusChiamata.AttesaFornitore
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.INDEFINITO, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA
 
                 ControlloSelezioneTipoProblema.TipoConfigurazione = TipoConfigurazioneControllo.READ_ONLY
 
@@ -230,18 +230,18 @@ Public Class ControlloChiamataEreditatoTipoProblema350
         Select Case Me.StatusChiamata_inherited
 
             Case StatusChiamata.Aperta, _
-                 StatusChiamata.AttesaPreventivo, _
-                 StatusChiamata.AttesaRicambi, _
-                 StatusChiamata.InLavorazione, _
-                 StatusChiamata.Sospesa, _
-                 StatusChiamata.Assegnata, _
-                 StatusChiamata.AssegnatoTecnico1, _
-                 StatusChiamata.AssegnatoTecnico2, _
-                 StatusChiamata.AssegnatoTecnico3, _
-                 StatusChiamata.PassaggioMagazzino, _
-                 StatusChiamata.AttesaVPlus, _
-                 StatusChiamata.AttesaCliente, _
-                 StatusChiamata.AttesaFornitore
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.INDEFINITO, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA
 
                 TextBoxTitoloProblema.ReadOnly = True
                 TextBoxNoteProblema.ReadOnly = True

@@ -22,18 +22,18 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
         ' Set before any field is filled, so the TextChanged and ValoriModificati handlers do not
         ' report the loaded values to the host as user edits.
-        Me.SwControlloInCaricamento = True
+        Me.SwControlloInCaricamento_inherited = True
 
         'Inizializzazione controllo
         Call Me.InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
         ' The setter also passes the flag to ControlloOggettoChiamata. Both controls therefore
         ' redo their render on the next RenderizzaControllo.
         Me.SwControlloDaAggiornare = True
-        Me.SIDOrganizzazione = SIDOrganizzazione
-        Me.SIDTipoChiamata = SIDTipoChiamata
-        Me.AnnoRiferimento = AnnoRiferimento
-        Me.NumeroChiamata = NumeroChiamata
-        Me.StatusChiamata = StatusChiamata
+        Me.SIDOrganizzazione_inherited = SIDOrganizzazione
+        Me.SIDTipoChiamata_inherited = SIDTipoChiamata
+        Me.AnnoRiferimento_inherited = AnnoRiferimento
+        Me.NumeroChiamata_inherited = NumeroChiamata
+        Me.StatusChiamata_inherited = StatusChiamata
 
         'Impostazione parametri indipendenti
         Call Me.ControlloOggettoChiamata.CaricaDati(NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, StatusChiamata, SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3, TipoOggettoChiamata, SIDOggetto)
@@ -44,7 +44,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
         ' Uses the long date-time format defined by the base class. The label is not rewritten on
         ' later renders.
-        Me.LabelDataApertura.Text = Format(DataApertura, MyBase.FormatoDataOraLunga)
+        Me.LabelDataApertura.Text = Format(DataApertura, MyBase.FormatoDataOraLunga_inherited)
         Me.LabelLoginOperatoreApertura.Text = LoginOperatoreApertura
         Me.TextBoxTitoloProblema.Text = TitoloProblema
         Me.TextBoxNoteProblema.Text = NoteProblema
@@ -54,7 +54,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
         ' Set again here because RenderizzaControllo may already have cleared it. If the control
         ' is hidden, this line is what clears it.
-        Me.SwControlloInCaricamento = False
+        Me.SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -72,11 +72,11 @@ Public Class ControlloChiamataEreditatoTipoProblema351
             ' The loading flag is not restored to its previous value: it is always cleared at the
             ' end of a visible render. A caller that set it before calling this, as CaricaDati
             ' does, is no longer shielded from change events after this call returns.
-            Me.SwControlloInCaricamento = True
+            Me.SwControlloInCaricamento_inherited = True
 
             ' The warning label stays visible until InizializzaControllo has marked the control as
             ' initialised. No child control is rendered in that state.
-            If Me.SwControlloInizializzato = False Then
+            If Me.SwControlloInizializzato_inherited = False Then
 
                 Me.LabelControlloNonInizializzato.Visible = True
 
@@ -87,7 +87,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
                 'Operazioni solo se i dati sono stati aggiornati
                 If Me.SwControlloDaAggiornare = True Then
 
-                    If Me.SwDebug Then MsgBox("Render! " & Me.Name)
+                    If Me.SwDebug_inherited Then MsgBox("Render! " & Me.Name)
 
                     Me.ControlloSelezioneTipoProblema.Renderizza()
                     Me.ControlloOggettoChiamata.RenderizzaControllo()
@@ -108,7 +108,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
             ' Reached only when the control is visible. A hidden control leaves the flag exactly
             ' as it found it.
-            Me.SwControlloInCaricamento = False
+            Me.SwControlloInCaricamento_inherited = False
 
         End If
 
@@ -154,18 +154,18 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
     Private Sub ConfiguraControlloSelezioneTipoProblema()
 
-        Select Case Me.StatusChiamata
+        Select Case Me.StatusChiamata_inherited
 
             ' Every status listed in these three branches gives the same READ_ONLY result. Only a
             ' status not named here reaches Case Else and becomes editable, so a newly added
             ' status is editable by default.
-            Case Is = StatusChiamata.CHIAMATA_APERTA, StatusChiamata.PRESA_IN_CARICO, StatusChiamata.INFO_CERCATA, StatusChiamata.DEVIATA, StatusChiamata.DEVIATA_VERSO_ORGANIZZAZIONE
+            Case Is = StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO
                 Me.ControlloSelezioneTipoProblema.TipoConfigurazione = TipoConfigurazioneControllo.[READ_ONLY]
 
-            Case Is = StatusChiamata.CHIAMATA_CHIUSA, StatusChiamata.CHIAMATA_ANNULLATA, StatusChiamata.SOSPESA
+            Case Is = StatusChiamata.CHIUSA, StatusChiamata.ANNULLATA, StatusChiamata.APERTA_SOSPESA
                 Me.ControlloSelezioneTipoProblema.TipoConfigurazione = TipoConfigurazioneControllo.[READ_ONLY]
 
-            Case Is = StatusChiamata.ERRORE_COMUNICAZIONE_SERVER, StatusChiamata.CHIAMATA_DUPLICATA, StatusChiamata.CHIAMATA_IN_USCITA, StatusChiamata.RICHIAMA_RISULTATO_SCONOSCIUTO, StatusChiamata.RICHIAMA_NESSUNA_RISPOSTA
+            Case Is = StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO
                 Me.ControlloSelezioneTipoProblema.TipoConfigurazione = TipoConfigurazioneControllo.[READ_ONLY]
 
             Case Else
@@ -177,20 +177,20 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
     Private Sub ConfiguraTextBox()
 
-        Select Case Me.StatusChiamata
+        Select Case Me.StatusChiamata_inherited
 
             ' The status lists and outcomes must stay in step with
             ' ConfiguraControlloSelezioneTipoProblema. Otherwise the problem type and the title
             ' and notes would differ in editability for the same call.
-            Case Is = StatusChiamata.CHIAMATA_APERTA, StatusChiamata.PRESA_IN_CARICO, StatusChiamata.INFO_CERCATA, StatusChiamata.DEVIATA, StatusChiamata.DEVIATA_VERSO_ORGANIZZAZIONE
+            Case Is = StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO
                 Me.TextBoxTitoloProblema.ReadOnly = True
                 Me.TextBoxNoteProblema.ReadOnly = True
 
-            Case Is = StatusChiamata.CHIAMATA_CHIUSA, StatusChiamata.CHIAMATA_ANNULLATA, StatusChiamata.SOSPESA
+            Case Is = StatusChiamata.CHIUSA, StatusChiamata.ANNULLATA, StatusChiamata.APERTA_SOSPESA
                 Me.TextBoxTitoloProblema.ReadOnly = True
                 Me.TextBoxNoteProblema.ReadOnly = True
 
-            Case Is = StatusChiamata.ERRORE_COMUNICAZIONE_SERVER, StatusChiamata.CHIAMATA_DUPLICATA, StatusChiamata.CHIAMATA_IN_USCITA, StatusChiamata.RICHIAMA_RISULTATO_SCONOSCIUTO, StatusChiamata.RICHIAMA_NESSUNA_RISPOSTA
+            Case Is = StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO
                 Me.TextBoxTitoloProblema.ReadOnly = True
                 Me.TextBoxNoteProblema.ReadOnly = True
 
@@ -334,7 +334,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
     ''' </summary>
     Private Sub ControlloSelezioneTipoProblema_ValoriModificati() Handles ControlloSelezioneTipoProblema.ValoriModificati
 
-        If Me.SwControlloInCaricamento = False Then
+        If Me.SwControlloInCaricamento_inherited = False Then
 
             'Lancia il render del controllo che contiene l'oggetto della chiamata
             MyBase.EseguiEventoClasseBaseCambiaTipoProblema(Me.ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato)
@@ -350,7 +350,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
     End Sub
 
     Private Sub TextBoxTitoloProblema_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxTitoloProblema.TextChanged
-        If Me.SwControlloInCaricamento = False Then
+        If Me.SwControlloInCaricamento_inherited = False Then
 
             'Propaga l'evento che indica che i valori sul controllo sono stati modificati.
             MyBase.EseguiEventoClasseBaseValoriModificati()
@@ -359,7 +359,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
     End Sub
 
     Private Sub TextBoxNoteProblema_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxNoteProblema.TextChanged
-        If Me.SwControlloInCaricamento = False Then
+        If Me.SwControlloInCaricamento_inherited = False Then
 
             'Propaga l'evento che indica che i valori sul controllo sono stati modificati.
             MyBase.EseguiEventoClasseBaseValoriModificati()
@@ -373,7 +373,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
     Private Sub ControlloOggettoChiamata_ValoriModificati()
 
-        If Me.SwControlloInCaricamento = False Then
+        If Me.SwControlloInCaricamento_inherited = False Then
             'Propaga l'evento che indica che i valori sul controllo sono stati modificati.
             MyBase.EseguiEventoClasseBaseValoriModificati()
         End If

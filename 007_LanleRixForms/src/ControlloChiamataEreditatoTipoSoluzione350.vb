@@ -132,7 +132,7 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
                     Select Case StatusChiamata_inherited
                         ' A disapproved ticket loads the solution types with DISAPPROVAZIONE
                         ' authorization. Every other status uses CHIUSURA.
-                        Case StatusChiamata.DISAPPROVATO
+                        Case StatusChiamata.CHIUSA_NON_APPROVATA
                             'la chiamata è stata disapprovata per il motivo specificato nella soluzione; adesso il tecnico
                             'dovrà correggere il problema e modificare la soluzione
                             ControlloSelezioneTipoSoluzione.CaricaDatiConChiamata(TipoConfigurazioneControllo.DISABLED, True, True, TipoAutorizzazioneTipoSoluzione.DISAPPROVAZIONE, True, True, NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited,
@@ -160,9 +160,9 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
         Select Case StatusChiamata_inherited
             ' The percentage is editable only in open or waiting states. Closed, cancelled,
             ' stand-by, disapproved and any unlisted status lock it.
-            Case StatusChiamata.APERTO_NON_ASSEGNATO, StatusChiamata.APERTO_ASSEGNATO, StatusChiamata.ESEGUITO_PIANIFICATO, StatusChiamata.IN_ATTESA_APPROVAZIONE, StatusChiamata.IN_ATTESA_CONTATTO_CON_CLIENTE, StatusChiamata.IN_ATTESA_MATERIALE, StatusChiamata.IN_DIAGNISI, StatusChiamata.IN_ESECUZIONE_PIANIFICATO, StatusChiamata.OSSERVAZIONE
+            Case StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.INDEFINITO, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.INDEFINITO
                 TrackBarPercentualeCompletamento.Enabled = True
-            Case StatusChiamata.NULLO, StatusChiamata.ANNULLATO, StatusChiamata.CHIUSO_AMMINISTRATIVO, StatusChiamata.CHIUSO_ECONOMICO, StatusChiamata.CHIUSO_TECNICO, StatusChiamata.CHIUSO_TECNICO_SOLUZIONE_NON_APPLICABILE, StatusChiamata.STAND_BY_ORDINE, StatusChiamata.STAND_BY_SINISTRO, StatusChiamata.DISAPPROVATO, StatusChiamata.STORICIZZATO
+            Case StatusChiamata.INDEFINITO, StatusChiamata.ANNULLATA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.CHIUSA_NON_APPROVATA, StatusChiamata.CHIUSA
                 TrackBarPercentualeCompletamento.Enabled = False
             Case Else
                 TrackBarPercentualeCompletamento.Enabled = False
@@ -359,19 +359,19 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
     ''' </summary>
     Private Sub ConfiguraBottoniChiusura()
         Select Case StatusChiamata_inherited
-            Case StatusChiamata.NULLO, StatusChiamata.ANNULLATO, StatusChiamata.STORICIZZATO
+            Case StatusChiamata.INDEFINITO, StatusChiamata.ANNULLATA, StatusChiamata.CHIUSA
                 ButtonChiudiChiamata.Enabled = False
                 Riapri.Enabled = False
-            Case StatusChiamata.APERTO_NON_ASSEGNATO, StatusChiamata.APERTO_ASSEGNATO, StatusChiamata.IN_DIAGNISI, StatusChiamata.IN_ESECUZIONE_PIANIFICATO, StatusChiamata.ESEGUITO_PIANIFICATO, StatusChiamata.OSSERVAZIONE, StatusChiamata.STAND_BY_ORDINE, StatusChiamata.STAND_BY_SINISTRO
+            Case StatusChiamata.APERTA, StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA
                 ButtonChiudiChiamata.Enabled = True
                 Riapri.Enabled = False
-            Case StatusChiamata.IN_ATTESA_APPROVAZIONE, StatusChiamata.IN_ATTESA_MATERIALE, StatusChiamata.IN_ATTESA_CONTATTO_CON_CLIENTE
+            Case StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_SOSPESA
                 ButtonChiudiChiamata.Enabled = False
                 Riapri.Enabled = False
-            Case StatusChiamata.CHIUSO_ECONOMICO, StatusChiamata.CHIUSO_AMMINISTRATIVO, StatusChiamata.CHIUSO_TECNICO, StatusChiamata.CHIUSO_TECNICO_SOLUZIONE_NON_APPLICABILE
+            Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA, StatusChiamata.CHIUSA
                 ButtonChiudiChiamata.Enabled = True
                 Riapri.Enabled = True
-            Case StatusChiamata.DISAPPROVATO
+            Case StatusChiamata.CHIUSA_NON_APPROVATA
                 ButtonChiudiChiamata.Enabled = False
                 Riapri.Enabled = True
             Case Else
@@ -422,7 +422,7 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
     Private Sub ButtonRiapriChiamata_Click(sender As Object, e As EventArgs) Handles Riapri.Click
         ' These four closed states are the ones for which ConfiguraBottoniChiusura enables Riapri.
         ' DISAPPROVATO takes a different stored procedure below.
-        If StatusChiamata_inherited = StatusChiamata.CHIUSO_TECNICO_SOLUZIONE_NON_APPLICABILE Or StatusChiamata_inherited = StatusChiamata.CHIUSO_ECONOMICO Or StatusChiamata_inherited = StatusChiamata.CHIUSO_AMMINISTRATIVO Or StatusChiamata_inherited = StatusChiamata.CHIUSO_TECNICO Then
+        If StatusChiamata_inherited = StatusChiamata.CHIUSA Or StatusChiamata_inherited = StatusChiamata.CHIUSA Or StatusChiamata_inherited = StatusChiamata.CHIUSA Or StatusChiamata_inherited = StatusChiamata.CHIUSA Then
             If SPChiamataRiapri() Then
                 ' The control is flagged for refresh before the events are raised, so a re-render
                 ' triggered by them reloads the data from the database.
@@ -436,7 +436,7 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
                 MsgBox(My.Resources.Il_ticket_è_stato_riaperto_correttamente, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
             End If
         Else
-            If StatusChiamata_inherited = StatusChiamata.DISAPPROVATO Then
+            If StatusChiamata_inherited = StatusChiamata.CHIUSA_NON_APPROVATA Then
                 If SPChiamataRimuoviDisapprovazione() Then
                     SwControlloDaAggiornare_inherited = True
                     TrackBarPercentualeCompletamento.Value = 95

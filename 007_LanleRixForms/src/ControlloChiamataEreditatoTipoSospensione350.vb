@@ -169,21 +169,21 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
             ' Statuses 1 to 9, including the suspended ones, allow a new suspension but not
             ' reactivation. Statuses 10 and 11 allow reactivation only. Any other status disables
             ' both buttons.
-            Case StatusChiamata.PropostaAccettata1, _
-                 StatusChiamata.PresaInCarico2, _
-                 StatusChiamata.Assegnato3, _
-                 StatusChiamata.InLavorazioneNelTempo4, _
-                 StatusChiamata.SospesoInAttesaDiParti5, _
-                 StatusChiamata.SospesoInAttesaDiRicambi6, _
-                 StatusChiamata.SospesoInAttesaDiFornitori7, _
-                 StatusChiamata.SospesoInAttesaDiParti8, _
-                 StatusChiamata.SospesoInAttesaDi9
+            Case StatusChiamata.APERTA_APPROVATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_SOSPESA
 
                 ButtonSospendiChiamata.Enabled = True
                 ButtonRiattivaChiamata.Enabled = False
 
-            Case StatusChiamata.Risolto10, _
-                 StatusChiamata.Chiuso11
+            Case StatusChiamata.CHIUSA, _
+                 StatusChiamata.CHIUSA
 
                 ButtonSospendiChiamata.Enabled = False
                 ButtonRiattivaChiamata.Enabled = True

@@ -1672,7 +1672,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
                         ' On a ticket that is closed resolved, closed unresolved or cancelled, the
                         ' supplier and contract are locked. Priority and coverage below stay
                         ' editable whatever the status.
-                        Case StoredProcedures.StatusChiamata.CHIUSO_RISOLTO, StoredProcedures.StatusChiamata.CHIUSO_NON_RISOLTO, StoredProcedures.StatusChiamata.ANNULLATO
+                        Case StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.ANNULLATA
                             ImageComboBoxFornitoriSupporto.Enabled = False
                         Case Else
                             ImageComboBoxFornitoriSupporto.Enabled = True
@@ -1685,7 +1685,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
 
                 If ImageComboBoxContratti.SelectedItem IsNot Nothing Then
                     Select Case StatusChiamata_inherited
-                        Case StoredProcedures.StatusChiamata.CHIUSO_RISOLTO, StoredProcedures.StatusChiamata.CHIUSO_NON_RISOLTO, StoredProcedures.StatusChiamata.ANNULLATO
+                        Case StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.CHIUSA, StoredProcedures.StatusChiamata.ANNULLATA
                             ImageComboBoxContratti.Enabled = False
                         Case Else
                             ImageComboBoxContratti.Enabled = True

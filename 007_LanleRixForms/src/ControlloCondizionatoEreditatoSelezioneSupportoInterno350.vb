@@ -66,14 +66,14 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ' Makes the Selezionato properties return the initial SIDs below until Renderizza, which
         ' selects them.
-        SwControlloMaiRenderizzato = True
+        SwControlloMaiRenderizzato_inherited = True
 
-        Me.SIDOrganizzazione = SIDOrganizzazione
+        Me.SIDOrganizzazione_inherited = SIDOrganizzazione
         Me.SIDTipoGruppoSupporto1SelezionatoIniziale = SIDTipoGruppoSupporto1SelezionatoIniziale
         Me.SIDTipoGruppoSupporto2SelezionatoIniziale = SIDTipoGruppoSupporto2SelezionatoIniziale
         Me.SIDGruppoSupportoSelezionatoIniziale = SIDGruppoSupportoSelezionatoIniziale
 
-        Me.SwConsentiComboBoxVuoti = SwConsentiComboBoxVuoti
+        Me.SwConsentiComboBoxVuoti_inherited = SwConsentiComboBoxVuoti
 
         ' The combos are emptied under the loading flag. Only Renderizza fills them, so each
         ' CaricaDati overload must be followed by a Renderizza call.
@@ -104,28 +104,28 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         InizializzaControllo(TipoconfigurazioneControllo, SwMostraMessaggiErrore, NomeServer, NomeDatabase, ConnectionTimeOut)
 
-        SwControlloMaiRenderizzato = True
+        SwControlloMaiRenderizzato_inherited = True
 
-        Me.SIDOrganizzazione = SIDOrganizzazione
-        Me.SIDTipoProblema1 = SIDTipoProblema1
-        Me.SIDTipoProblema2 = SIDTipoProblema2
-        Me.SIDTipoProblema3 = SIDTipoProblema3
+        Me.SIDOrganizzazione_inherited = SIDOrganizzazione
+        Me.SIDTipoProblema1_inherited = SIDTipoProblema1
+        Me.SIDTipoProblema2_inherited = SIDTipoProblema2
+        Me.SIDTipoProblema3_inherited = SIDTipoProblema3
         Me.SIDTipoGruppoSupporto1SelezionatoIniziale = SIDTipoGruppoSupporto1SelezionatoIniziale
         Me.SIDTipoGruppoSupporto2SelezionatoIniziale = SIDTipoGruppoSupporto2SelezionatoIniziale
         Me.SIDGruppoSupportoSelezionatoIniziale = SIDGruppoSupportoSelezionatoIniziale
 
         Me.TipoSelezioneControllo = TipoSelezioneControllo
 
-        Me.SwMostraElementiNonAutorizzati = SwMostraElementiNonAutorizzati
+        Me.SwMostraElementiNonAutorizzati_inherited = SwMostraElementiNonAutorizzati
         ' "Only necessary" narrows which unauthorized entries are shown, so it has no meaning when
         ' they are hidden, and it is forced False.
-        If Me.SwMostraElementiNonAutorizzati Then
-            Me.SwMostraSoloElementiNonAutorizzatiNecessari = SwMostraSoloElementiNonAutorizzatiNecessari
+        If Me.SwMostraElementiNonAutorizzati_inherited Then
+            Me.SwMostraSoloElementiNonAutorizzatiNecessari_inherited = SwMostraSoloElementiNonAutorizzatiNecessari
         Else
-            Me.SwMostraSoloElementiNonAutorizzatiNecessari = False
+            Me.SwMostraSoloElementiNonAutorizzatiNecessari_inherited = False
         End If
 
-        Me.SwConsentiComboBoxVuoti = SwConsentiComboBoxVuoti
+        Me.SwConsentiComboBoxVuoti_inherited = SwConsentiComboBoxVuoti
 
         ResettaImageComboBox()
 
@@ -147,12 +147,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         InizializzaControllo(TipoconfigurazioneControllo, SwMostraMessaggiErrore, NomeServer, NomeDatabase, ConnectionTimeOut)
 
-        SwControlloMaiRenderizzato = True
+        SwControlloMaiRenderizzato_inherited = True
 
-        Me.SIDOrganizzazione = SIDOrganizzazione
-        Me.SIDTipoChiamata = SIDTipoChiamata
-        Me.AnnoRiferimento = AnnoRiferimento
-        Me.NumeroChiamata = NumeroChiamata
+        Me.SIDOrganizzazione_inherited = SIDOrganizzazione
+        Me.SIDTipoChiamata_inherited = SIDTipoChiamata
+        Me.AnnoRiferimento_inherited = AnnoRiferimento
+        Me.NumeroChiamata_inherited = NumeroChiamata
 
         ' Must run after the organization, call type, year and call number are set, because its
         ' queries filter on them. It supplies the problem types and the initial selection that the
@@ -161,14 +161,14 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         Me.TipoSelezioneControllo = TipoSelezioneControllo
 
-        Me.SwMostraElementiNonAutorizzati = SwMostraElementiNonAutorizzati
-        If Me.SwMostraElementiNonAutorizzati Then
-            Me.SwMostraSoloElementiNonAutorizzatiNecessari = SwMostraSoloElementiNonAutorizzatiNecessari
+        Me.SwMostraElementiNonAutorizzati_inherited = SwMostraElementiNonAutorizzati
+        If Me.SwMostraElementiNonAutorizzati_inherited Then
+            Me.SwMostraSoloElementiNonAutorizzatiNecessari_inherited = SwMostraSoloElementiNonAutorizzatiNecessari
         Else
-            Me.SwMostraSoloElementiNonAutorizzatiNecessari = False
+            Me.SwMostraSoloElementiNonAutorizzatiNecessari_inherited = False
         End If
 
-        Me.SwConsentiComboBoxVuoti = SwConsentiComboBoxVuoti
+        Me.SwConsentiComboBoxVuoti_inherited = SwConsentiComboBoxVuoti
 
         ResettaImageComboBox()
 
@@ -190,11 +190,11 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         SIDTipoGruppoSupport2SelezionatoIniziale = Me.SIDTipoGruppoSupporto2Selezionato
         SIDGruppoSupporto = Me.SIDGruppoSupportoSelezionato
 
-        SwControlloMaiRenderizzato = True
+        SwControlloMaiRenderizzato_inherited = True
 
-        If Not SwControlloInCaricamento Then
+        If Not SwControlloInCaricamento_inherited Then
 
-            MyBase.SwControlloModificatoMaNonSalvato = True
+            MyBase.SwControlloModificatoMaNonSalvato_inherited = True
 
             ' No SID is requested at any level, so each level falls back to its first listed entry
             ' or to no selection, depending on SwConsentiComboBoxVuoti.
@@ -217,24 +217,24 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                       ByVal SIDTipoProblema2 As Guid, _
                                                       ByVal SIDTipoProblema3 As Guid)
 
-        Me.SIDTipoProblema1 = SIDTipoProblema1
-        Me.SIDTipoProblema2 = SIDTipoProblema2
-        Me.SIDTipoProblema3 = SIDTipoProblema3
+        Me.SIDTipoProblema1_inherited = SIDTipoProblema1
+        Me.SIDTipoProblema2_inherited = SIDTipoProblema2
+        Me.SIDTipoProblema3_inherited = SIDTipoProblema3
 
         ' With the flag set, the Selezionato properties return the stored initial SIDs. The checks
         ' below compare against those values and may overwrite them with the first authorized
         ' entry. The next Renderizza loads the combos from the overwritten values.
-        SwControlloMaiRenderizzato = True
+        SwControlloMaiRenderizzato_inherited = True
 
         ' Rereads, for the new problem types, the per-mode flags. These let the object's default
         ' support group count as authorized even when the authorization function denies it.
-        ModuliComuni.LeggiAutorizzazioniGruppoSupportoTipoProblema350(Me.NomeServer, _
-                                                                      Me.NomeDatabase, _
-                                                                      Me.ConnectionTimeOut, _
-                                                                      Me.SIDOrganizzazione, _
-                                                                      Me.SIDTipoProblema1, _
-                                                                      Me.SIDTipoProblema2, _
-                                                                      Me.SIDTipoProblema3, _
+        ModuliComuni_inherited.LeggiAutorizzazioniGruppoSupportoTipoProblema350(Me.NomeServer_inherited, _
+                                                                      Me.NomeDatabase_inherited, _
+                                                                      Me.ConnectionTimeOut_inherited, _
+                                                                      Me.SIDOrganizzazione_inherited, _
+                                                                      Me.SIDTipoProblema1_inherited, _
+                                                                      Me.SIDTipoProblema2_inherited, _
+                                                                      Me.SIDTipoProblema3_inherited, _
                                                                       Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione, _
                                                                       Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura, _
                                                                       Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione)
@@ -242,10 +242,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         ' TipoOggetto and SIDOggetto are the values read by CaricaDatiChiamata. Only the object's
         ' default support-group SIDs are reread here. After the other CaricaDati overloads, these
         ' two fields hold their current values.
-        ModuliComuni.LeggiValoriGruppiSupportoPredefinitiPerOggetto350(Me.NomeServer, _
-                                                                       Me.NomeDatabase, _
-                                                                       Me.ConnectionTimeOut, _
-                                                                       Me.SIDOrganizzazione, _
+        ModuliComuni_inherited.LeggiValoriGruppiSupportoPredefinitiPerOggetto350(Me.NomeServer_inherited, _
+                                                                       Me.NomeDatabase_inherited, _
+                                                                       Me.ConnectionTimeOut_inherited, _
+                                                                       Me.SIDOrganizzazione_inherited, _
                                                                        Me.TipoOggetto, _
                                                                        Me.SIDOggetto, _
                                                                        Me.SIDTipoGruppoSupporto1PredefinitoSuOggetto, _
@@ -259,15 +259,15 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         If ControllaSIDTipoGruppoSupporto1AutorizzatoPerNuovoTipoProblema(True) Then
             If ControllaSIDTipoGruppoSupporto2AutorizzatoPerNuovoTipoProblema(True) Then
                 If Not ControllaSIDGruppoSupportoAutorizzatoPerNuovoTipoProblema(True) Then
-                    MyBase.SwControlloModificatoMaNonSalvato = True
+                    MyBase.SwControlloModificatoMaNonSalvato_inherited = True
                     ResettaImageComboBox()
                 End If
             Else
-                MyBase.SwControlloModificatoMaNonSalvato = True
+                MyBase.SwControlloModificatoMaNonSalvato_inherited = True
                 ResettaImageComboBox()
             End If
         Else
-            MyBase.SwControlloModificatoMaNonSalvato = True
+            MyBase.SwControlloModificatoMaNonSalvato_inherited = True
             ResettaImageComboBox()
         End If
 
@@ -311,9 +311,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ' Selection changes made while loading come from code, not the user. They must not mark
         ' the control modified or cascade again.
-        If Not SwControlloInCaricamento Then
+        If Not SwControlloInCaricamento_inherited Then
 
-            MyBase.SwControlloModificatoMaNonSalvato = True
+            MyBase.SwControlloModificatoMaNonSalvato_inherited = True
 
             ' Level 2 is reloaded with no requested SID. The old level-2 choice belonged to
             ' another parent and is not carried over.
@@ -332,9 +332,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
     Private Sub ImageComboTipiGruppoSupporto2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ImageComboBoxTipiGruppoSupporto2.SelectedIndexChanged
 
-        If Not SwControlloInCaricamento Then
+        If Not SwControlloInCaricamento_inherited Then
 
-            MyBase.SwControlloModificatoMaNonSalvato = True
+            MyBase.SwControlloModificatoMaNonSalvato_inherited = True
 
             CaricaControlli_Livello3(Me.SIDTipoGruppoSupporto1Selezionato, Me.SIDTipoGruppoSupporto2Selezionato, GUID_NULLO)
 
@@ -353,9 +353,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
     ''' </summary>
     Private Sub ImageComboGruppiSupporto_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ImageComboBoxGruppiSupporto.SelectedIndexChanged
 
-        If Not SwControlloInCaricamento Then
+        If Not SwControlloInCaricamento_inherited Then
 
-            MyBase.SwControlloModificatoMaNonSalvato = True
+            MyBase.SwControlloModificatoMaNonSalvato_inherited = True
 
             ControllaValorizzazioneControllo()
 
@@ -380,13 +380,13 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ' Any SelectedIndexChanged raised while clearing is ignored by the handlers, so clearing
         ' neither marks the control modified nor triggers a cascade.
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_inherited = True
 
         ImageComboBoxTipiGruppoSupporto1.Items.Clear()
         ImageComboBoxTipiGruppoSupporto2.Items.Clear()
         ImageComboBoxGruppiSupporto.Items.Clear()
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -397,7 +397,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         ' The flag covers the whole cascade. Every SelectedIndex set by the loaders would
         ' otherwise re-enter the handlers and reload lower levels twice. It must be cleared on
         ' every exit, or the handlers stop reacting to the user.
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_inherited = True
 
         CaricaImageComboBoxTipiGruppoSupporto1(SIDTipoGruppoSupporto1Iniziale)
 
@@ -423,7 +423,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ControllaVisualizzazioneControllo()
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -434,7 +434,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                      ByVal SIDTipoGruppoSupporto2Iniziale As Guid, _
                                                      ByVal SIDGruppoSupportoIniziale As Guid)
 
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_inherited = True
 
         CaricaImageComboBoxTipiGruppoSupporto2(SIDTipoGruppoSupporto1Iniziale, SIDTipoGruppoSupporto2Iniziale)
 
@@ -448,7 +448,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ControllaVisualizzazioneControllo()
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -459,7 +459,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                      ByVal SIDTipoGruppoSupporto2Iniziale As Guid, _
                                                      ByVal SIDGruppoSupportoIniziale As Guid)
 
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_inherited = True
 
         CaricaImageComboBoxGruppiSupporto(SIDTipoGruppoSupporto1Iniziale, SIDTipoGruppoSupporto2Iniziale, SIDGruppoSupportoIniziale)
 
@@ -467,7 +467,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
         ControllaVisualizzazioneControllo()
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_inherited = False
 
     End Sub
 
@@ -489,7 +489,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim SwDatiTrovati As Boolean = False
         Dim SwAutorizzazionePredefinita As Boolean = False
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -517,23 +517,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             ' constant 1, so every row is authorized and nothing is marked. Otherwise the function
             ' chosen by TipoSelezioneControllo decides, and SwAutorizzazionePredefinita takes the
             ' flag for the same mode.
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                 Select Case TipoSelezioneControllo
                     Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                     Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                     Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                 End Select
 
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 ' At level 1 the row's own level-1 SID is passed, with GUID_NULLO for level 2 and
                 ' the group, so the function is asked about the type alone.
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
@@ -545,7 +545,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from TipiGruppoSupporto1"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & GUID_SISTEMA.ToString & "'"
 
             SwErrore = False
@@ -589,7 +589,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                               "", _
                                                                               "")
                             ImageControlItem = New ImageControlItem
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1))
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1))
                             ImageControlItem.Text = DescrizioneTipoGruppoSupporto1
                             ImageControlItem.Tag = OggettoGruppoSupporto
                             ImageComboBoxTipiGruppoSupporto1.AddItem(ImageControlItem)
@@ -601,9 +601,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                             ' added (0), "Hardware" is skipped, "Rete" is added (1). If "Rete" is
                             ' the SID to select, IndiceConSelezione becomes 1.
                             IndiceCorrente += 1
-                        ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                               (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                               (SwMostraSoloElementiNonAutorizzatiNecessari And SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1DaSelezionare)) Then
+                        ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                               (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                               (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1DaSelezionare)) Then
                             ' This branch handles unauthorized rows. A row is listed here only
                             ' when SwMostraElementiNonAutorizzati is on and either all such rows
                             ' are wanted or this is the row to select. The condition reduces to
@@ -620,7 +620,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                               "", _
                                                                               "")
                             ImageControlItem = New ImageControlItem
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
                             ' The text is the description followed by the NON_AUTORIZZATO resource
                             ' in lower case, in parentheses. The Tag carries the same data as an
                             ' authorized entry, so the selection properties cannot tell the two
@@ -642,23 +642,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1, NoteTipoGruppoSupporto1,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                     Select Case TipoSelezioneControllo
                         Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                         Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                         Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                     End Select
 
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "',"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -668,7 +668,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from TipiGruppoSupporto1"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 <> '" & GUID_SISTEMA.ToString & "'"
                 DBL43SQL &= " order by DescrizioneTipoGruppoSupporto1"
 
@@ -707,7 +707,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       "", _
                                                                                       "")
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1))
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1))
                                     ImageControlItem.Text = DescrizioneTipoGruppoSupporto1
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxTipiGruppoSupporto1.AddItem(ImageControlItem)
@@ -715,9 +715,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                         IndiceConSelezione = IndiceCorrente
                                     End If
                                     IndiceCorrente += 1
-                                ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                                       (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                                       (SwMostraSoloElementiNonAutorizzatiNecessari And SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1DaSelezionare)) Then
+                                ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                                       (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                                       (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1DaSelezionare)) Then
                                     SwDatiTrovati = True
                                     OggettoGruppoSupporto = New OggettoGruppoSupporto(SIDTipoGruppoSupporto1, _
                                                                                       GUID_NULLO, _
@@ -729,7 +729,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       "", _
                                                                                       "")
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
                                     ImageControlItem.Text = DescrizioneTipoGruppoSupporto1 & " (" & My.Resources.NON_AUTORIZZATO.ToLower & ")"
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxTipiGruppoSupporto1.AddItem(ImageControlItem)
@@ -753,7 +753,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                     ' selected so the combo shows the failure. SwErrore stays True, so no
                     ' selection rule runs below and the error text is shown if
                     ' SwMostraMessaggiErrore is set.
-                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
+                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageComboBoxTipiGruppoSupporto1.AddItem(ImageControlItem)
                     ImageComboBoxTipiGruppoSupporto1.SelectedIndex = 0
@@ -763,7 +763,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 'In questo caso si ha accesso negato ai dati dal backend o un errore di altro tipo
                 ImageControlItem = New ImageControlItem
-                ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
+                ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO))
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageComboBoxTipiGruppoSupporto1.AddItem(ImageControlItem)
                 ImageComboBoxTipiGruppoSupporto1.SelectedIndex = 0
@@ -776,7 +776,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         ' row is listed.
         If SwErrore Then
 
-            If Me.SwMostraMessaggiErrore Then
+            If Me.SwMostraMessaggiErrore_inherited Then
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
         Else
@@ -784,18 +784,18 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 If IndiceConSelezione > -1 Then
                     'In questo caso esiste il valore da selezionare
                     ImageComboBoxTipiGruppoSupporto1.SelectedIndex = IndiceConSelezione
-                ElseIf Me.SwConsentiComboBoxVuoti Then
+                ElseIf Me.SwConsentiComboBoxVuoti_inherited Then
                     ImageComboBoxTipiGruppoSupporto1.SelectedIndex = -1
                 Else
                     ImageComboBoxTipiGruppoSupporto1.SelectedIndex = 0
                 End If
-            ElseIf Me.SIDTipoProblema1 <> GUID_NULLO Then
+            ElseIf Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
                 ' An empty list warns only when a problem type is set, and only while
                 ' SwAvvisoNessunElementoUtilizzabileGiàVisualizzato is False. The three loaders
                 ' share this flag, so one warning silences the others.
-                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato Then
-                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato = True
-                    If Me.SwMostraMessaggiErrore Then
+                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited Then
+                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited = True
+                    If Me.SwMostraMessaggiErrore_inherited Then
                         MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_tipi_di_gruppo_di_supporto_di_primo_livello_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End If
@@ -823,7 +823,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim IndiceConSelezione As Int32 = -1
         Dim IndiceCorrente As Int32 = 0
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -839,23 +839,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             DBL43SQL = "Select SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2, NoteTipoGruppoSupporto2,"
 
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                 Select Case TipoSelezioneControllo
                     Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                     Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                     Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                 End Select
 
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 ' At level 2 the row's level-1 and level-2 SIDs are passed, with GUID_NULLO for
                 ' the group.
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
@@ -867,7 +867,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from TipiGruppoSupporto2"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             ' Only children of SIDTipoGruppoSupporto1DaSelezionare are listed.
             DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1DaSelezionare.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto2 = '" & GUID_SISTEMA.ToString & "'"
@@ -912,7 +912,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                             ImageControlItem = New ImageControlItem
                             ' Here the image list is indexed by key; the level-1 loader passes
                             ' IndexOfKey instead. Both look up the same ImageList entry.
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                             ImageControlItem.Text = DescrizioneTipoGruppoSupporto2
                             ImageControlItem.Tag = OggettoGruppoSupporto
                             ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
@@ -920,9 +920,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                 IndiceConSelezione = IndiceCorrente
                             End If
                             IndiceCorrente += 1
-                        ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                               (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                               (SwMostraSoloElementiNonAutorizzatiNecessari And SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2DaSelezionare)) Then
+                        ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                               (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                               (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2DaSelezionare)) Then
 
                             SwDatiTrovati = True
                             OggettoGruppoSupporto = New OggettoGruppoSupporto(SIDTipoGruppoSupporto1DaSelezionare, _
@@ -935,7 +935,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                               NoteTipoGruppoSupporto2, _
                                                                               "")
                             ImageControlItem = New ImageControlItem
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
                             ImageControlItem.Text = DescrizioneTipoGruppoSupporto2 & " (" & My.Resources.NON_AUTORIZZATO.ToLower & ")"
                             ImageControlItem.Tag = OggettoGruppoSupporto
                             ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
@@ -951,23 +951,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2, NoteTipoGruppoSupporto2,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                     Select Case TipoSelezioneControllo
                         Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                         Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                         Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                     End Select
 
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -977,7 +977,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from TipiGruppoSupporto2"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1DaSelezionare.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto2 <> '" & GUID_SISTEMA.ToString & "'"
                 DBL43SQL &= "  order by DescrizioneTipoGruppoSupporto2"
@@ -1017,7 +1017,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       NoteTipoGruppoSupporto2, _
                                                                                       "")
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                                     ImageControlItem.Text = DescrizioneTipoGruppoSupporto2
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
@@ -1025,9 +1025,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                         IndiceConSelezione = IndiceCorrente
                                     End If
                                     IndiceCorrente += 1
-                                ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                                       (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                                       (SwMostraSoloElementiNonAutorizzatiNecessari And SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2DaSelezionare)) Then
+                                ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                                       (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                                       (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2DaSelezionare)) Then
                                     SwDatiTrovati = True
                                     OggettoGruppoSupporto = New OggettoGruppoSupporto(SIDTipoGruppoSupporto1DaSelezionare, _
                                                                                       SIDTipoGruppoSupporto2, _
@@ -1039,7 +1039,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       NoteTipoGruppoSupporto2, _
                                                                                       "")
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
                                     ImageControlItem.Text = DescrizioneTipoGruppoSupporto2 & " (" & My.Resources.NON_AUTORIZZATO.ToLower & ")"
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
@@ -1059,7 +1059,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                     'In questo caso si ha accesso negato ai dati dal backend o un errore di altro tipo
                     ImageControlItem = New ImageControlItem
-                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO))
+                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO))
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
                     ImageComboBoxTipiGruppoSupporto2.SelectedIndex = 0
@@ -1069,7 +1069,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 'In questo caso si ha accesso negato ai dati dal backend o un errore di altro tipo
                 ImageControlItem = New ImageControlItem
-                ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO))
+                ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO))
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageComboBoxTipiGruppoSupporto2.AddItem(ImageControlItem)
                 ImageComboBoxTipiGruppoSupporto2.SelectedIndex = 0
@@ -1078,7 +1078,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         End If
 
         If SwErrore Then
-            If Me.SwMostraMessaggiErrore Then
+            If Me.SwMostraMessaggiErrore_inherited Then
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
         Else
@@ -1086,15 +1086,15 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 If IndiceConSelezione > -1 Then
                     'In questo caso esiste il valore da selezionare
                     ImageComboBoxTipiGruppoSupporto2.SelectedIndex = IndiceConSelezione
-                ElseIf Me.SwConsentiComboBoxVuoti Then
+                ElseIf Me.SwConsentiComboBoxVuoti_inherited Then
                     ImageComboBoxTipiGruppoSupporto2.SelectedIndex = -1
                 Else
                     ImageComboBoxTipiGruppoSupporto2.SelectedIndex = 0
                 End If
-            ElseIf Me.SIDTipoProblema1 <> GUID_NULLO Then
-                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato Then
-                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato = True
-                    If Me.SwMostraMessaggiErrore Then
+            ElseIf Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
+                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited Then
+                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited = True
+                    If Me.SwMostraMessaggiErrore_inherited Then
                         MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_tipi_di_gruppo_di_supporto_di_secondo_livello_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End If
@@ -1123,7 +1123,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim IndiceConSelezione As Int32 = -1
         Dim IndiceCorrente As Int32 = 0
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -1139,23 +1139,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             DBL43SQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto, NoteGruppoSupporto,"
 
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                 Select Case TipoSelezioneControllo
                     Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                     Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                     Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                        DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                         SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                 End Select
 
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                 DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                 ' All three SIDs of the row go to the function, so authorization is decided for
@@ -1167,7 +1167,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from GruppiSupporto"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1DaSelezionare.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto2 = '" & SIDTipoGruppoSupporto2DaSelezionare.ToString & "'"
             DBL43SQL &= "   and SIDGruppoSupporto = '" & GUID_SISTEMA.ToString & "'"
@@ -1210,7 +1210,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                               "", _
                                                                               NoteGruppoSupporto)
                             ImageControlItem = New ImageControlItem
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO)
                             ImageControlItem.Text = DescrizioneGruppoSupporto
                             ImageControlItem.Tag = OggettoGruppoSupporto
                             ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
@@ -1218,9 +1218,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                 IndiceConSelezione = IndiceCorrente
                             End If
                             IndiceCorrente += 1
-                        ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                               (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                               (SwMostraSoloElementiNonAutorizzatiNecessari And SIDGruppoSupporto = SIDGruppoSupportoDaSelezionare)) Then
+                        ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                               (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                               (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDGruppoSupporto = SIDGruppoSupportoDaSelezionare)) Then
                             SwDatiTrovati = True
                             OggettoGruppoSupporto = New OggettoGruppoSupporto(SIDTipoGruppoSupporto1DaSelezionare, _
                                                                               SIDTipoGruppoSupporto2DaSelezionare, _
@@ -1232,7 +1232,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                               "", _
                                                                               NoteGruppoSupporto)
                             ImageControlItem = New ImageControlItem
-                            ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                            ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                             ImageControlItem.Text = DescrizioneGruppoSupporto & " (" & My.Resources.NON_AUTORIZZATO.ToLower & ")"
                             ImageControlItem.Tag = OggettoGruppoSupporto
                             ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
@@ -1248,23 +1248,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto, NoteGruppoSupporto,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
                     Select Case TipoSelezioneControllo
                         Case TipoAutorizzazioneGruppoSupporto.ASSEGNAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione
                         Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura
                         Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
-                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione.ToString & "',"
+                            DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
                             SwAutorizzazionePredefinita = Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione
                     End Select
 
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                     DBL43SQL &= "         SIDGruppoSupporto)"
@@ -1274,7 +1274,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from GruppiSupporto"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1DaSelezionare.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto2 = '" & SIDTipoGruppoSupporto2DaSelezionare.ToString & "'"
                 DBL43SQL &= "   and SIDGruppoSupporto <> '" & GUID_SISTEMA.ToString & "'"
@@ -1315,7 +1315,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       "", _
                                                                                       NoteGruppoSupporto)
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO)
                                     ImageControlItem.Text = DescrizioneGruppoSupporto
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
@@ -1323,9 +1323,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                         IndiceConSelezione = IndiceCorrente
                                     End If
                                     IndiceCorrente += 1
-                                ElseIf SwMostraElementiNonAutorizzati AndAlso _
-                                        (Not SwMostraSoloElementiNonAutorizzatiNecessari Or _
-                                        (SwMostraSoloElementiNonAutorizzatiNecessari And SIDGruppoSupporto = SIDGruppoSupportoDaSelezionare)) Then
+                                ElseIf SwMostraElementiNonAutorizzati_inherited AndAlso _
+                                        (Not SwMostraSoloElementiNonAutorizzatiNecessari_inherited Or _
+                                        (SwMostraSoloElementiNonAutorizzatiNecessari_inherited And SIDGruppoSupporto = SIDGruppoSupportoDaSelezionare)) Then
                                     SwDatiTrovati = True
                                     OggettoGruppoSupporto = New OggettoGruppoSupporto(SIDTipoGruppoSupporto1DaSelezionare, _
                                                                                       SIDTipoGruppoSupporto2DaSelezionare, _
@@ -1337,7 +1337,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                       "", _
                                                                                       NoteGruppoSupporto)
                                     ImageControlItem = New ImageControlItem
-                                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                                     ImageControlItem.Text = DescrizioneGruppoSupporto & " (" & My.Resources.NON_AUTORIZZATO.ToLower & ")"
                                     ImageControlItem.Tag = OggettoGruppoSupporto
                                     ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
@@ -1356,7 +1356,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 Else
                     'In questo caso si ha accesso negato ai dati dal backend o un errore di altro tipo
                     ImageControlItem = New ImageControlItem
-                    ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO))
+                    ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO_VIETATO))
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
                     ImageComboBoxGruppiSupporto.SelectedIndex = 0
@@ -1366,7 +1366,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 'In questo caso si ha accesso negato ai dati dal backend o un errore di altro tipo
                 ImageControlItem = New ImageControlItem
-                ImageControlItem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO))
+                ImageControlItem.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_GRUPPOSUPPORTO_VIETATO))
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageComboBoxGruppiSupporto.AddItem(ImageControlItem)
                 ImageComboBoxGruppiSupporto.SelectedIndex = 0
@@ -1375,7 +1375,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         End If
 
         If SwErrore Then
-            If Me.SwMostraMessaggiErrore Then
+            If Me.SwMostraMessaggiErrore_inherited Then
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
         Else
@@ -1383,15 +1383,15 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 If IndiceConSelezione > -1 Then
                     'In questo caso esiste il valore da selezionare
                     ImageComboBoxGruppiSupporto.SelectedIndex = IndiceConSelezione
-                ElseIf Me.SwConsentiComboBoxVuoti Then
+                ElseIf Me.SwConsentiComboBoxVuoti_inherited Then
                     ImageComboBoxGruppiSupporto.SelectedIndex = -1
                 Else
                     ImageComboBoxGruppiSupporto.SelectedIndex = 0
                 End If
-            ElseIf Me.SIDTipoProblema1 <> GUID_NULLO Then
-                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato Then
-                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato = True
-                    If Me.SwMostraMessaggiErrore Then
+            ElseIf Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
+                If Not SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited Then
+                    SwAvvisoNessunElementoUtilizzabileGiàVisualizzato_inherited = True
+                    If Me.SwMostraMessaggiErrore_inherited Then
                         MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_gruppi_di_supporto_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End If
@@ -1409,7 +1409,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim SwErrore As Boolean = False
         Dim MessaggioErrore As String = ""
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -1423,10 +1423,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             DBL43SQL &= "   SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto,"
             DBL43SQL &= "   TipoOggetto, SIDOggetto"
             DBL43SQL &= " from StoricoChiamate"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
-            DBL43SQL &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata.ToString & "'"
-            DBL43SQL &= "   and AnnoRiferimento = " & Me.AnnoRiferimento.ToString
-            DBL43SQL &= "   and NumeroChiamata = " & Me.NumeroChiamata.ToString
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
+            DBL43SQL &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata_inherited.ToString & "'"
+            DBL43SQL &= "   and AnnoRiferimento = " & Me.AnnoRiferimento_inherited.ToString
+            DBL43SQL &= "   and NumeroChiamata = " & Me.NumeroChiamata_inherited.ToString
 
             ' The fallback queries keep the same column list, so the ordinal reads below fit
             ' whichever query succeeded.
@@ -1434,19 +1434,19 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             DBL43SQL1 &= "   SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto,"
             DBL43SQL1 &= "   TipoOggetto, SIDOggetto"
             DBL43SQL1 &= " from VWListOfTicketsAssignedToMyGroups"
-            DBL43SQL1 &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
-            DBL43SQL1 &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata.ToString & "'"
-            DBL43SQL1 &= "   and AnnoRiferimento = " & Me.AnnoRiferimento.ToString
-            DBL43SQL1 &= "   and NumeroChiamata = " & Me.NumeroChiamata.ToString
+            DBL43SQL1 &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
+            DBL43SQL1 &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata_inherited.ToString & "'"
+            DBL43SQL1 &= "   and AnnoRiferimento = " & Me.AnnoRiferimento_inherited.ToString
+            DBL43SQL1 &= "   and NumeroChiamata = " & Me.NumeroChiamata_inherited.ToString
 
             Dim DBL43SQL2 As String = "Select SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3,"
             DBL43SQL2 &= "   SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto,"
             DBL43SQL2 &= "   TipoOggetto, SIDOggetto"
             DBL43SQL2 &= " from VWListOfTicketsAssignedToMe"
-            DBL43SQL2 &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
-            DBL43SQL2 &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata.ToString & "'"
-            DBL43SQL2 &= "   and AnnoRiferimento = " & Me.AnnoRiferimento.ToString
-            DBL43SQL2 &= "   and NumeroChiamata = " & Me.NumeroChiamata.ToString
+            DBL43SQL2 &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
+            DBL43SQL2 &= "   and SIDTipoChiamata = '" & Me.SIDTipoChiamata_inherited.ToString & "'"
+            DBL43SQL2 &= "   and AnnoRiferimento = " & Me.AnnoRiferimento_inherited.ToString
+            DBL43SQL2 &= "   and NumeroChiamata = " & Me.NumeroChiamata_inherited.ToString
 
             ' The call is read from StoricoChiamate. Only if that query throws is
             ' VWListOfTicketsAssignedToMyGroups tried, and then VWListOfTicketsAssignedToMe. A
@@ -1500,9 +1500,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                         ' selection, 6 TipoOggetto, 7 SIDOggetto.
                         Dim i As Int32 = 0
 
-                        Me.SIDTipoProblema1 = .GetGuid(i) : i += 1
-                        Me.SIDTipoProblema2 = .GetGuid(i) : i += 1
-                        Me.SIDTipoProblema3 = .GetGuid(i) : i += 1
+                        Me.SIDTipoProblema1_inherited = .GetGuid(i) : i += 1
+                        Me.SIDTipoProblema2_inherited = .GetGuid(i) : i += 1
+                        Me.SIDTipoProblema3_inherited = .GetGuid(i) : i += 1
                         Me.SIDTipoGruppoSupporto1SelezionatoIniziale = .GetGuid(i) : i += 1
                         Me.SIDTipoGruppoSupporto2SelezionatoIniziale = .GetGuid(i) : i += 1
                         Me.SIDGruppoSupportoSelezionatoIniziale = .GetGuid(i) : i += 1
@@ -1522,23 +1522,23 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End With
 
                 'Leggo le autorizzazioni del tipo di gruppo di supporto sul tipo di problema
-                ModuliComuni.LeggiAutorizzazioniGruppoSupportoTipoProblema350(Me.NomeServer, _
-                                                                              Me.NomeDatabase, _
-                                                                              Me.ConnectionTimeOut, _
-                                                                              Me.SIDOrganizzazione, _
-                                                                              Me.SIDTipoProblema1, _
-                                                                              Me.SIDTipoProblema2, _
-                                                                              Me.SIDTipoProblema3, _
+                ModuliComuni_inherited.LeggiAutorizzazioniGruppoSupportoTipoProblema350(Me.NomeServer_inherited, _
+                                                                              Me.NomeDatabase_inherited, _
+                                                                              Me.ConnectionTimeOut_inherited, _
+                                                                              Me.SIDOrganizzazione_inherited, _
+                                                                              Me.SIDTipoProblema1_inherited, _
+                                                                              Me.SIDTipoProblema2_inherited, _
+                                                                              Me.SIDTipoProblema3_inherited, _
                                                                               Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione, _
                                                                               Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura, _
                                                                               Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione)
 
                 ' Object defaults are read only after TipoOggetto and SIDOggetto are known. The
                 ' loaders compare each row against the SIDs read here.
-                ModuliComuni.LeggiValoriGruppiSupportoPredefinitiPerOggetto350(Me.NomeServer, _
-                                                                               Me.NomeDatabase, _
-                                                                               Me.ConnectionTimeOut, _
-                                                                               Me.SIDOrganizzazione, _
+                ModuliComuni_inherited.LeggiValoriGruppiSupportoPredefinitiPerOggetto350(Me.NomeServer_inherited, _
+                                                                               Me.NomeDatabase_inherited, _
+                                                                               Me.ConnectionTimeOut_inherited, _
+                                                                               Me.SIDOrganizzazione_inherited, _
                                                                                Me.TipoOggetto, _
                                                                                Me.SIDOggetto, _
                                                                                Me.SIDTipoGruppoSupporto1PredefinitoSuOggetto, _
@@ -1564,7 +1564,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
     Friend Overrides Sub ControllaVisualizzazioneControllo()
 
-        Select Case TipoConfigurazioneControlloCorrente
+        Select Case TipoConfigurazioneControlloCorrente_inherited
 
             ' In ENABLED, a combo with no selection is disabled, so an empty level cannot be
             ' opened. The notes stay read-only in every mode.
@@ -1685,7 +1685,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim DescrizioneTipoGruppoSupporto1DefaultDaSelezionare As String = ""
         Dim Valore As Boolean = True
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -1699,12 +1699,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             ' With no problem type, every row counts as authorized, and the check fails only if
             ' the stored SID is not a row of this organization.
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                 DBL43SQL &= "         '" & GUID_NULLO.ToString & "',"
                 DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -1714,7 +1714,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from TipiGruppoSupporto1"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & GUID_SISTEMA.ToString & "'"
 
             SwErrore = False
@@ -1759,12 +1759,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "',"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -1774,7 +1774,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from TipiGruppoSupporto1"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 <> '" & GUID_SISTEMA.ToString & "'"
                 DBL43SQL &= " order by DescrizioneTipoGruppoSupporto1"
 
@@ -1892,7 +1892,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim DescrizioneTipoGruppoSupporto2DefaultDaSelezionare As String = ""
         Dim Valore As Boolean = True
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -1904,12 +1904,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             DBL43SQL = "Select SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2,"
 
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                 DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                 DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -1919,7 +1919,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from TipiGruppoSupporto2"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             ' SIDTipoGruppoSupporto1Selezionato is read through the property. While
             ' SwControlloMaiRenderizzato is True, that is the stored initial level-1 SID, possibly
             ' the replacement the level-1 check just chose.
@@ -1966,12 +1966,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                     DBL43SQL &= "         '" & GUID_NULLO.ToString & "')"
@@ -1981,7 +1981,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from TipiGruppoSupporto2"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1Selezionato.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto2 <> '" & GUID_SISTEMA.ToString & "'"
                 DBL43SQL &= " order by DescrizioneTipoGruppoSupporto2"
@@ -2089,7 +2089,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Dim DescrizioneGruppoSupportoDefaultDaSelezionare As String = ""
         Dim Valore As Boolean = True
 
-        DBConnection = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDatabase))
+        DBConnection = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(Me.NomeServer_inherited, Me.NomeDatabase_inherited))
         Try
             DBConnection.Open()
         Catch myException As Exception
@@ -2101,12 +2101,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             DBL43SQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto,"
 
-            If Me.SIDTipoProblema1 <> GUID_NULLO Then
+            If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                 DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                 DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                 DBL43SQL &= "         SIDGruppoSupporto)"
@@ -2116,7 +2116,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             End If
 
             DBL43SQL &= " from GruppiSupporto"
-            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+            DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1Selezionato.ToString & "'"
             DBL43SQL &= "   and SIDTipoGruppoSupporto2 = '" & SIDTipoGruppoSupporto2Selezionato.ToString & "'"
             DBL43SQL &= "   and SIDGruppoSupporto = '" & GUID_SISTEMA.ToString & "'"
@@ -2155,12 +2155,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
                 DBL43SQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto,"
 
-                If Me.SIDTipoProblema1 <> GUID_NULLO Then
+                If Me.SIDTipoProblema1_inherited <> GUID_NULLO Then
 
-                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema1.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema2.ToString & "',"
-                    DBL43SQL &= "         '" & Me.SIDTipoProblema3.ToString & "',"
+                    DBL43SQL &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & Me.SIDOrganizzazione_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema1_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema2_inherited.ToString & "',"
+                    DBL43SQL &= "         '" & Me.SIDTipoProblema3_inherited.ToString & "',"
                     DBL43SQL &= "         SIDTipoGruppoSupporto1,"
                     DBL43SQL &= "         SIDTipoGruppoSupporto2,"
                     DBL43SQL &= "         SIDGruppoSupporto)"
@@ -2170,7 +2170,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 End If
 
                 DBL43SQL &= " from GruppiSupporto"
-                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
+                DBL43SQL &= " where SIDOrganizzazione = '" & Me.SIDOrganizzazione_inherited.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1Selezionato.ToString & "'"
                 DBL43SQL &= "   and SIDTipoGruppoSupporto2 = '" & SIDTipoGruppoSupporto2Selezionato.ToString & "'"
                 DBL43SQL &= "   and SIDGruppoSupporto <> '" & GUID_SISTEMA.ToString & "'"
@@ -2264,8 +2264,8 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
     ''' </summary>
     Public Sub Renderizza()
 
-        If SwControlloMaiRenderizzato Then
-            SwControlloMaiRenderizzato = False
+        If SwControlloMaiRenderizzato_inherited Then
+            SwControlloMaiRenderizzato_inherited = False
             CaricaControlli_Livello1(Me.SIDTipoGruppoSupporto1SelezionatoIniziale, Me.SIDTipoGruppoSupporto2SelezionatoIniziale, Me.SIDGruppoSupportoSelezionatoIniziale)
         Else
             ' The three arguments are read from the combos before CaricaControlli_Livello1 empties
@@ -2307,7 +2307,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
             ' SID they passed, or the one a check just put in its place, even while the combo is
             ' empty or stale. The Try above still runs, but its result is only used on the
             ' rendered path.
-            If SwControlloMaiRenderizzato Then
+            If SwControlloMaiRenderizzato_inherited Then
                 Return SIDTipoGruppoSupporto1SelezionatoIniziale
             Else
                 Return OggettoGruppoSupporto.SIDTipoGruppoSupporto1
@@ -2327,7 +2327,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 OggettoGruppoSupporto = New OggettoGruppoSupporto(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
 
-            If SwControlloMaiRenderizzato Then
+            If SwControlloMaiRenderizzato_inherited Then
                 Return SIDTipoGruppoSupporto2SelezionatoIniziale
             Else
                 Return OggettoGruppoSupporto.SIDTipoGruppoSupporto2
@@ -2347,7 +2347,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                 OggettoGruppoSupporto = New OggettoGruppoSupporto(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
 
-            If SwControlloMaiRenderizzato Then
+            If SwControlloMaiRenderizzato_inherited Then
                 Return SIDGruppoSupportoSelezionatoIniziale
             Else
                 Return OggettoGruppoSupporto.SIDGruppoSupporto
@@ -2358,7 +2358,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
     Public ReadOnly Property SwControlloModificatoMaNonSalvato As Boolean
         Get
-            Return MyBase.SwControlloModificatoMaNonSalvato
+            Return MyBase.SwControlloModificatoMaNonSalvato_inherited
         End Get
     End Property
 

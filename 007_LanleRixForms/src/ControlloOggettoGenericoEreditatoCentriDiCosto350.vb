@@ -85,7 +85,7 @@ Public Class ControlloOggettoGenericoEreditatoCentriDiCosto350
 
             If Me.SwControlloRenderizzato_inherited = False Then
                 Me.SwControlloRenderizzato_inherited = True
-                If Me.SwDebug_internal Then
+                If Me.SwDebug Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

@@ -113,7 +113,7 @@ Public Class ControlloOggettoGenericoEreditatoSceltaPostazione350
                 ' Imposto la variabile di stato
                 SwControlloRenderizzato_inherited = True
                 ' Modalità di debug del controllo
-                If SwDebug_internal = True Then
+                If SwDebug = True Then
                     ' Shown once per actual render, since a second call finds the control already
                     ' rendered.
                     MsgBox("Render! " & Me.Name)

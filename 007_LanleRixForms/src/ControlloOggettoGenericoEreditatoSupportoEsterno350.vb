@@ -171,7 +171,7 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
             If Not SwControlloRenderizzato_inherited Then
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then
+                If SwDebug Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

@@ -129,7 +129,7 @@ Public Class ControlloOggettoGenericoEreditatoSupportoInterno350
 
                 ' The message box appears only when SwDebug_internal is set, and it blocks until
                 ' dismissed.
-                If SwDebug_internal Then MsgBox("Render! " & Me.Name)
+                If SwDebug Then MsgBox("Render! " & Me.Name)
 
                 ' ----------------------------------------------------
                 ' Istruzioni che eseguono il render del modulo

@@ -1064,7 +1064,7 @@ Partial Public Class ControlloOggettoHardware250
 
         ' This block runs on every refresh, including when the checks above or the connection
         ' failed. Under LogiXMSP the SLA tab and the support-group controls are hidden.
-        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.LogiXMSP Then
+        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
             ' The Try swallows anything Dispose raises, so a later refresh of the same control
             ' still reaches the lines after it.
             Try

@@ -1093,7 +1093,7 @@ Partial Public Class ControlloOggettoHardware300
         End If
 
         '--------------------------------------------------------------------------------------------------------
-        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix_internal.Base_Hardware Then
+        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix_internal.SMALLBUSINESS Then
             Try
                 TabSLA.Dispose()
             Catch ex As Exception

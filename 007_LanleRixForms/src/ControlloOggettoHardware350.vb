@@ -186,7 +186,7 @@ Public Class ControlloOggettoHardware350
 
             'Se è attiva la configurazione light, elimina la tabpage di supporto interno ed esterno
 
-            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.LIGHT Then
+            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
                 ' In the LIGHT configuration both support pages are disposed, which also takes
                 ' them out of the tab control. The Selected handler therefore never receives their
                 ' names.

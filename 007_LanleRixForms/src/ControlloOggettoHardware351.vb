@@ -151,7 +151,7 @@ Public Class ControlloOggettoHardware351
             ModuliComuni_internal = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
             ' In the LiteMaster configuration both support tabs are disposed. This removes them,
             ' together with the panels they contain, from the tab control.
-            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.LiteMaster Then
+            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
                 TabPageSupportoInterno.Dispose()
                 TabPageSupportoEsterno.Dispose()
             End If

@@ -121,7 +121,7 @@ Public Class ControlloOggettoHardwareEreditatoDatiEconomici350
             If Not SwControlloRenderizzato_inherited Then
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then MsgBox("Render! " & Me.Name)
+                If SwDebug Then MsgBox("Render! " & Me.Name)
 
                 ' False suppresses the future start date warning on first display. It is shown
                 ' only after user edits.

@@ -129,7 +129,7 @@ Public Class ControlloOggettoHardwareEreditatoDatiRentador351
             Exit Sub
         End If
 
-        If SwDebug_internal Then MsgBox("Render! " & Name)
+        If SwDebug Then MsgBox("Render! " & Name)
 
         SwControlloInCaricamento_inherited = False
     End Sub

@@ -94,7 +94,7 @@ Public Class ControlloOggettoHardwareEreditatoDatiTecnici350
             LabelControlloNonInizializzato.Visible = False
             If Not SwControlloRenderizzato_inherited Then
                 SwControlloRenderizzato_inherited = True
-                If SwDebug_internal = True Then MsgBox("Render! " & Me.Name)
+                If SwDebug = True Then MsgBox("Render! " & Me.Name)
             End If
         End If
 

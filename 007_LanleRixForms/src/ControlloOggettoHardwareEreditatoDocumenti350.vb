@@ -77,7 +77,7 @@ Public Class ControlloOggettoHardwareEreditatoDocumenti350
                 Me.SwControlloRenderizzato_inherited = True
 
                 ' Debug
-                If Me.SwDebug_internal Then
+                If Me.SwDebug Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

@@ -113,7 +113,7 @@ Public Class ControlloOggettoHardwareEreditatoFlag350
                 SwControlloRenderizzato_inherited = True
 
                 ' Shown only when SwDebug_internal is set; it blocks until dismissed.
-                If SwDebug_internal = True Then MsgBox("Render! " & Me.Name)
+                If SwDebug = True Then MsgBox("Render! " & Me.Name)
 
                 'Carica i dati del controllo Postazione IT
                 CaricaComboBoxFlag1Hardware()

@@ -117,7 +117,7 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
             Me.LabelControlloNonInizializzato.Visible = False
             If SwControlloRenderizzato_inherited = False Then
                 SwControlloRenderizzato_inherited = True
-                If SwDebug_internal = True Then MsgBox("Render! " & Me.Name)
+                If SwDebug = True Then MsgBox("Render! " & Me.Name)
 
                 'CARICAMENTO COMBOBOX TIPI HARDWARE
                 Call CaricaComboBoxTipiHardware(SIDTipoHardware_internal)

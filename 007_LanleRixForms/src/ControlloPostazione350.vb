@@ -110,7 +110,7 @@ Public Class ControlloPostazione350
         ' In the Commerciale configuration the two support tab pages are disposed. Disposing a
         ' control also removes it from its parent, so those tabs no longer appear in the
         ' TabControl.
-        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.Commerciale Then
+        If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
             TabPageSupportoInterno.Dispose()
             TabPageSupportoEsterno.Dispose()
         End If

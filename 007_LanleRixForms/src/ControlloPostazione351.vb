@@ -117,7 +117,7 @@ Public Class ControlloPostazione351
             ' In the ClientEndUser configuration, the two support pages are disposed, which
             ' removes them from the tab control so the user can never select them. This happens
             ' only during the first initialization.
-            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.ClientEndUser Then
+            If ConfigurazioneLanleRix_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
                 TabPageSupportoInterno.Dispose()
                 TabPageSupportoEsterno.Dispose()
             End If

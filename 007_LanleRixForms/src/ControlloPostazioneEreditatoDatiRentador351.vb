@@ -117,7 +117,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
             ' CaricaDati clears the flag again.
             If SwControlloRenderizzato_inherited = False Then
                 SwControlloRenderizzato_inherited = True
-                If SwDebug_internal = True Then MsgBox("Render! " & Me.Name)
+                If SwDebug = True Then MsgBox("Render! " & Me.Name)
                 CaricaComboBoxTipiPostazione()
             End If
         End If

@@ -40,7 +40,7 @@ Public Class ControlloPostazioneEreditatoDocumenti350
             If SwControlloRenderizzato_inherited = False Then
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then MsgBox("Render! " & Name)
+                If SwDebug Then MsgBox("Render! " & Name)
 
                 ElencoDocumenti.CaricaDocumentiPostazione(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDPostazione_internal)
             End If

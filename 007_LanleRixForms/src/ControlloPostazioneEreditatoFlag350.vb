@@ -75,7 +75,7 @@ Public Class ControlloPostazioneEreditatoFlag350
             If Me.SwControlloRenderizzato_inherited = False Then
                 Me.SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then
+                If SwDebug Then
                     MsgBox("Render! " + Name)
                 End If
 

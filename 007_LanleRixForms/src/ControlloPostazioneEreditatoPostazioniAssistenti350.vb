@@ -75,7 +75,7 @@ Public Class ControlloPostazioneEreditatoPostazioniAssistenti350
             ' once per CaricaDati.
             If SwControlloRenderizzato_inherited = False Then
                 SwControlloRenderizzato_inherited = True
-                If SwDebug_internal = True Then MsgBox("Render! " & Me.Name)
+                If SwDebug = True Then MsgBox("Render! " & Me.Name)
 
                 CaricaTabellaPostazioniAssistenti()
             End If

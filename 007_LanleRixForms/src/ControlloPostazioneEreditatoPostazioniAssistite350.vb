@@ -65,7 +65,7 @@ Public Class ControlloPostazioneEreditatoPostazioniAssistite350
                 ' does not query a second time.
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then
+                If SwDebug Then
                     MsgBox("Render! " + Me.Name)
                 End If
 

@@ -159,7 +159,7 @@ Public Class ControlloSelezioneEventoMail350
         ' why the selection is matched through Tag.
         For MailTipoEvento As MailTipoEvento = 0 To 33
             Select Case MailTipoEvento
-                Case LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato
+                Case LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
                     Dim currentImageControlItem As New ImageControlItem
 
                     ' IndexOfKey returns -1 for a missing key, and the ImageCollection indexer
@@ -172,7 +172,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata
+                Case LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
                     Dim currentImageControlItem As New ImageControlItem
 
                     currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
@@ -183,10 +183,10 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Apertura
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_APERTURA
                     ' When the emulated configuration is Asset, every ticket event is skipped.
                     ' Only the two creation events (hardware object and workstation) remain.
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -198,8 +198,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Cambiamento
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_MODIFICA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -211,8 +211,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.CambiamentoTipoProblema
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_MODIFICA_TIPO_PROBLEMA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -224,8 +224,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.CambiamentoOggetto
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_MODIFICA_OGGETTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -237,8 +237,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.CambiamentoFornitoreContratto
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_MODIFICA_FORNITORE_O_CONTRATTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -250,8 +250,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Approvazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_APPROVAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -263,8 +263,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.DisapprovazioneChiusura
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_DISAPPROVAZIONE_E_CHIUSURA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -276,8 +276,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RimozioneApprovazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIMOZIONE_APPROVAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -289,8 +289,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RimozioneDisapprovazioneChiusuraRiapertura
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIMOZIONE_DISAPPROVAZIONE_E_RIAPERTURA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -302,8 +302,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RiassegnazioneGruppoSupporto
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIASSEGNAZIONE_A_GRUPPO_SUPPORTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -315,8 +315,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.AssegnazioneOperatore
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_ASSEGNAZIONE_A_OPERATORE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -330,8 +330,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.AvvioLavorazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_AVVIO_LAVORAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -343,8 +343,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.ArrestoLavorazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_ARRESTO_LAVORAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -356,8 +356,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.InserimentoManualePeriodoLavorazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_INSERIMENTO_MANUALE_PERIODO_LAVORAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -369,8 +369,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Sospensione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_SOSPENSIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -382,8 +382,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Riattivazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIATTIVAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -395,8 +395,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Chiusura
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_CHIUSURA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -408,8 +408,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Valutazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_VALUTAZIONE_CHIUSURA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -421,8 +421,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Riapertura
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIAPERTURA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -434,8 +434,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.AggiuntaNotaLavorazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_INSERIMENTO_NOTA
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -447,8 +447,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.AggiuntaDocumento
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_INSERIMENTO_DOCUMENTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -460,8 +460,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RimozioneDocumento
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIMOZIONE_DOCUMENTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -473,8 +473,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.AggiuntaCondivisione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_INSERIMENTO_CONDIVISIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -486,8 +486,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RimozioneCondivisione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIMOZIONE_CONDIVISIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -499,8 +499,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.InserimentoServizioAccessorio
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_INSERIMENTO_SERVIZIO_ACCESSORIO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -512,8 +512,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RimozioneServizioAccessorio
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIMOZIONE_SERVIZIO_ACCESSORIO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -525,8 +525,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Annullamento
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_ANNULLAMENTO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -538,8 +538,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Ripristino
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIPRISTINO
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -551,8 +551,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoEventoSelezionato_internal = MailTipoEvento Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Eliminazione
-                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Asset Then Continue For
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_ELIMINAZIONE
+                    If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then Continue For
 
                     Dim currentImageControlItem As New ImageControlItem
 
@@ -595,8 +595,8 @@ Public Class ControlloSelezioneEventoMail350
             currentMailTipoEvento = CType(ImageComboBoxTipoEvento.SelectedItem.Tag, MailTipoEvento)
 
             Select Case currentMailTipoEvento
-                Case LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato, LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.SoloParametrico
+                Case LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE, LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -608,8 +608,8 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.Apertura
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.SoloParametrico
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_APERTURA
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -621,7 +621,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToUser
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_UTENTE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -633,7 +633,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSupportGroup
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -645,7 +645,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSharedWithPeople
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -657,9 +657,9 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                Case LanleRix.StoredProcedures.MailTipoEvento.RiassegnazioneGruppoSupporto
+                Case LanleRix.StoredProcedures.MailTipoEvento.TICKET_RIASSEGNAZIONE_A_GRUPPO_SUPPORTO
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.SoloParametrico
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -671,7 +671,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToUser
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_UTENTE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -683,7 +683,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToPreviousOperator
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_OPERATORE_PRECEDENTE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -695,7 +695,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSupportGroup
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -707,7 +707,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToPreviousSupportGroup
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO_PRECEDENTE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -719,7 +719,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSharedWithPeople
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -732,7 +732,7 @@ Public Class ControlloSelezioneEventoMail350
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
                 Case Else
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.SoloParametrico
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -744,7 +744,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToUser
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_UTENTE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -756,7 +756,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToOperator
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_OPERATORE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -768,7 +768,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSupportGroup
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
 
                     currentImageControlItem = New ImageControlItem
 
@@ -780,7 +780,7 @@ Public Class ControlloSelezioneEventoMail350
 
                     If TipoInvioSelezionato_internal = currentMailTipoInvio Then IndiceSelezione = Indice
 
-                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.ToSharedWithPeople
+                    currentMailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
 
                     currentImageControlItem = New ImageControlItem
 
@@ -823,9 +823,9 @@ Public Class ControlloSelezioneEventoMail350
             ' ((event = OggettoHardwareCreato) = False) And ((event = PostazioneCreata) = False).
             ' It is true only when the event is neither creation event. And does not
             ' short-circuit, so both sides are always evaluated.
-            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato = False And currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata = False Then
+            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE = False And currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE = False Then
                 currentImageControlItem = New ImageControlItem
-                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.Ignoto
+                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO))
                 currentImageControlItem.Tag = currentTipoOggettoChiamata
                 currentImageControlItem.Text = My.Resources.Tutti_i_tipi_di_oggetto_messaggio_generico
@@ -837,7 +837,7 @@ Public Class ControlloSelezioneEventoMail350
                 ' 0, the generic Ignoto entry.
                 If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.Enterprise Then
                     currentImageControlItem = New ImageControlItem
-                    currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.Servizio
+                    currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE))
                     currentImageControlItem.Tag = currentTipoOggettoChiamata
                     currentImageControlItem.Text = My.Resources.Messaggio_per_servizio_enterprise
@@ -854,13 +854,13 @@ Public Class ControlloSelezioneEventoMail350
                 If TipoOggettoSelezionato_internal = currentTipoOggettoChiamata Then IndiceSelezione = Indice
 
                 currentImageControlItem = New ImageControlItem
-                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoHardware
+                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OGGETTO_HARDWARE))
                 currentImageControlItem.Tag = currentTipoOggettoChiamata
                 currentImageControlItem.Text = My.Resources.Messaggio_per_oggetto_hardware
                 Indice = ImageComboBoxTipoOggetto.Items.Add(currentImageControlItem)
                 If TipoOggettoSelezionato_internal = currentTipoOggettoChiamata Then IndiceSelezione = Indice
-            ElseIf currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata Then
+            ElseIf currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE Then
                 currentImageControlItem = New ImageControlItem
                 currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.Postazione
                 currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE))
@@ -870,7 +870,7 @@ Public Class ControlloSelezioneEventoMail350
                 If TipoOggettoSelezionato_internal = currentTipoOggettoChiamata Then IndiceSelezione = Indice
             Else
                 currentImageControlItem = New ImageControlItem
-                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoHardware
+                currentTipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 currentImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OGGETTO_HARDWARE))
                 currentImageControlItem.Tag = currentTipoOggettoChiamata
                 currentImageControlItem.Text = My.Resources.Messaggio_per_oggetto_hardware
@@ -1037,7 +1037,7 @@ Public Class ControlloSelezioneEventoMail350
         If ImageComboBoxTipoEvento.SelectedItem IsNot Nothing Then
             currentMailTipoEvento = CType(ImageComboBoxTipoEvento.SelectedItem.Tag, MailTipoEvento)
 
-            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato Or currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata Then
+            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE Or currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE Then
                 ImageComboBoxAmbitoFornitore.Enabled = False
             Else
                 If ImageComboBoxAmbitoOrganizzazione.SelectedItem IsNot Nothing Then
@@ -1217,7 +1217,7 @@ Public Class ControlloSelezioneEventoMail350
         If ImageComboBoxTipoEvento.SelectedItem IsNot Nothing Then
             currentMailTipoEvento = CType(ImageComboBoxTipoEvento.SelectedItem.Tag, MailTipoEvento)
 
-            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato Or currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata Then
+            If currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE Or currentMailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE Then
                 ImageComboBoxAmbitoContratto.Enabled = False
             Else
                 If ImageComboBoxAmbitoOrganizzazione.SelectedItem IsNot Nothing Then
@@ -1328,7 +1328,7 @@ Public Class ControlloSelezioneEventoMail350
         Select Case TipoEventoSelezionato_internal
             ' Creation events take no supplier or contract scope, so both combos are disabled and
             ' not reloaded. The organization list is left as it is.
-            Case LanleRix.StoredProcedures.MailTipoEvento.OggettoHardwareCreato, LanleRix.StoredProcedures.MailTipoEvento.PostazioneCreata
+            Case LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE, LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
                 ImageComboBoxAmbitoFornitore.Enabled = False
                 ImageComboBoxAmbitoContratto.Enabled = False
 

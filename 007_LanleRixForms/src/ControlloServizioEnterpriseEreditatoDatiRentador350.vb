@@ -72,7 +72,7 @@ Public Class ControlloServizioEnterpriseEreditatoDatiRentador350
             LabelControlloNonInizializzato.Visible = False
             If Not SwControlloRenderizzato_inherited Then
                 SwControlloRenderizzato_inherited = True
-                If SwDebug_internal Then MsgBox("Render! " & Me.Name)
+                If SwDebug Then MsgBox("Render! " & Me.Name)
             End If
         End If
 

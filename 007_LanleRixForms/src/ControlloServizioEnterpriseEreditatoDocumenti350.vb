@@ -61,7 +61,7 @@ Public Class ControlloServizioEnterpriseEreditatoDocumenti350
 
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal = True Then
+                If SwDebug = True Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

@@ -76,7 +76,7 @@ Public Class ControlloServizioEnterpriseEreditatoDocumentiPubblici350
                 ' again.
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal = True Then
+                If SwDebug = True Then
 
                     MsgBox("Render! " & Name)
 

@@ -82,7 +82,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
             If (SwControlloRenderizzato_inherited = False) Then
                 SwControlloRenderizzato_inherited = True
 
-                If (SwDebug_internal = True) Then
+                If (SwDebug = True) Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

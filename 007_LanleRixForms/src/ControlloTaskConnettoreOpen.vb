@@ -19,7 +19,7 @@ Public Class ControlloTaskConnettoreOpen
     Private ConnettoreRemoto_internal As DormeNix.RemoteMethods.ConnectorMethods
 
     Private LogiXSP_internal As LanleRix.StoredProcedures.SP
-    Private ConfigurazioneLanleRix_internal As LanleRix.StoredProcedures.ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DBNonLeggibile 'aggiornamento #T110809A03# del 13/11/12
+    Private ConfigurazioneLanleRix_internal As LanleRix.StoredProcedures.ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO 'aggiornamento #T110809A03# del 13/11/12
 
     ''' <summary>
     ''' Runs its body only once, because the flag guards it. The database configuration is read here
@@ -116,10 +116,10 @@ Public Class ControlloTaskConnettoreOpen
         Me.GroupBoxDescrizioneTask.Text = ConnettoreRemoto_internal.TASK_DESCRIPTION(ProgressivoControllo)
 
         'verifica versione del database usata dalla configurazione
-        If ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DBVersione5 And ConnettoreRemoto_internal.TASK_CREATES_A_TICKET(ProgressivoControllo) = False Then
+        If ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS And ConnettoreRemoto_internal.TASK_CREATES_A_TICKET(ProgressivoControllo) = False Then
             SwVisualizzaConfigurazione = True
-        ElseIf (ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DBVersione6) Or _
-        (ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.ASPDBVersione6) Then
+        ElseIf (ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.STANDARD) Or _
+        (ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE) Then
             SwVisualizzaConfigurazione = True
         Else
             LabelDescrizioneConfigurazione.Text = My.Resources.L_attività_non_è_compatibile_con_la_versione_del_database

@@ -81,7 +81,7 @@ Public Class ControlloTipoProblemaDocumenti350
                 'setto lo stato
                 SwControlloRenderizzato_inherited = True
 
-                If SwDebug_internal Then
+                If SwDebug Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

@@ -89,7 +89,7 @@ Public Class ControlloTipoProblemaGenerale350
             Case TipoAzioneControllo.CREA_LIVELLO_1, TipoAzioneControllo.CREA_LIVELLO_2, TipoAzioneControllo.CREA_LIVELLO_3
                 ' Outside this configuration the enterprise boxes stay unticked, and
                 ' ControllaStatoCheckbox disables their whole group.
-                If (Me.ConfigurazioneLanleRix_inherited = ConfigurazioneLanleRix.SistemaInformativoAziendale) Then
+                If (Me.ConfigurazioneLanleRix_inherited = ConfigurazioneLanleRix.ENTERPRISE) Then
                     Me.CheckBoxAutorizzatoPerServiziEnterprise.Checked = True
                     Me.CheckBoxAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService.Checked = True
                     Me.CheckBoxAutorizzatoPerServiziEnterpriseConsentiAperturaAllUsers.Checked = True
@@ -192,7 +192,7 @@ Public Class ControlloTipoProblemaGenerale350
                 Me.SwControlloRenderizzato_inherited = True
 
                 '************************************************
-                If (SwDebug_internal = True) Then
+                If (SwDebug = True) Then
                     ' This block runs only on the first render after loading, because
                     ' SwControlloRenderizzato_inherited is set just above. The message box shows
                     ' only when SwDebug_internal is True, and it blocks until dismissed.
@@ -248,7 +248,7 @@ Public Class ControlloTipoProblemaGenerale350
         '################################################################################################
         '################################################################################################
         '################################################################################################
-        If (Me.ConfigurazioneLanleRix_inherited = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SistemaInformativoAziendale) Then
+        If (Me.ConfigurazioneLanleRix_inherited = LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE) Then
             '================================================================
             Me.GroupBoxServiziEnterprise.Enabled = True
 
@@ -426,7 +426,7 @@ Public Class ControlloTipoProblemaGenerale350
             '---------------------------------------------------------------------
         Else
             '---------------------------------------------------------------------
-            If (Me.ConfigurazioneLanleRix_inherited = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SistemaInformativoAziendale) Then
+            If (Me.ConfigurazioneLanleRix_inherited = LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE) Then
                 ' Outside the SistemaInformativoAziendale configuration the enterprise button's
                 ' own Enabled is not touched. The disabled group box around it keeps it from being
                 ' clicked.

@@ -138,7 +138,7 @@ Inherits _ControlloTipoProblemaGenerico350
                 'Setto la variabile che indica il rendering del controllo
                 SwControlloRenderizzato_inherited = True
                 'Messaggio di debug
-                If SwDebug_internal = True Then MsgBox("Render! " + Me.Name, MsgBoxStyle.OkOnly)
+                If SwDebug = True Then MsgBox("Render! " + Me.Name, MsgBoxStyle.OkOnly)
 
                 'Effettuo il caricameno dei dati, a seconda del tipo di problema
                 Select Case TipoAzioneControllo_inherited

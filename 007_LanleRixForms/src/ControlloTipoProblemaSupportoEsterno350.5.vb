@@ -89,8 +89,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                         ' those assignments go through late binding on Tag and fail while Tag is
                         ' still Nothing.
                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoPrioritàAutorizzata)
-                        NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
-                        NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
+                        NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
+                        NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
                         NodoFiglio.Tag.SIDFornitore = SIDFornitore
                         NodoFiglio.Tag.SIDContratto = SIDContratto
                         ' The generic node is told apart from real priority nodes by its
@@ -151,8 +151,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                             DescrizionePriorità = .GetString(Indice).Trim & " (" & My.Resources.Predefinita & ")"
                             NodoFiglio = NodoPadre.Nodes.Add(DescrizionePriorità)
                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoPrioritàAutorizzata)
-                            NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
-                            NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
+                            NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
+                            NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
                             NodoFiglio.Tag.SIDFornitore = SIDFornitore
                             NodoFiglio.Tag.SIDContratto = SIDContratto
                             NodoFiglio.Tag.SIDPriorità = SIDPriorità
@@ -201,8 +201,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                                     DescrizionePriorità = .GetString(Indice).Trim
                                     NodoFiglio = NodoPadre.Nodes.Add(DescrizionePriorità)
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoPrioritàAutorizzata)
-                                    NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
-                                    NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_PRIORITA)
+                                    NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
+                                    NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_PRIORITA)
                                     NodoFiglio.Tag.SIDFornitore = SIDFornitore
                                     NodoFiglio.Tag.SIDContratto = SIDContratto
                                     NodoFiglio.Tag.SIDPriorità = SIDPriorità
@@ -298,8 +298,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                         ' Tag must be created here, before the late-bound SID assignments that
                         ' follow.
                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoCopertura)
-                        NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
-                        NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
+                        NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
+                        NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
                         NodoFiglio.Tag.SIDFornitore = SIDFornitore
                         NodoFiglio.Tag.SIDContratto = SIDContratto
                         ' The generic coverage node is recognised by SIDCopertura being
@@ -352,8 +352,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                             DescrizioneCopertura = .GetString(Indice).Trim & " (" & My.Resources.Predefinita & ")"
                             NodoFiglio = NodoPadre.Nodes.Add(DescrizioneCopertura)
                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoCopertura)
-                            NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
-                            NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
+                            NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
+                            NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
                             NodoFiglio.Tag.SIDFornitore = SIDFornitore
                             NodoFiglio.Tag.SIDContratto = SIDContratto
                             NodoFiglio.Tag.SIDCopertura = SIDCopertura
@@ -400,8 +400,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                                     DescrizioneCopertura = .GetString(Indice).Trim
                                     NodoFiglio = NodoPadre.Nodes.Add(DescrizioneCopertura)
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoContrattoTipoCopertura)
-                                    NodoFiglio.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
-                                    NodoFiglio.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_COPERTURA)
+                                    NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
+                                    NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_COPERTURA)
                                     NodoFiglio.Tag.SIDFornitore = SIDFornitore
                                     NodoFiglio.Tag.SIDContratto = SIDContratto
                                     NodoFiglio.Tag.SIDCopertura = SIDCopertura
@@ -436,8 +436,8 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         NodoRadice = TreeViewFornitoriContrattiAutorizzati.Nodes.Add(My.Resources.Radice)
         ' This Tag type marks the node as the root of the second-level problem-type tree.
         NodoRadice.Tag = New TipoNodo(TipoNodoAlberoStruttura.RadiceFornitoriAutorizzatiTipiProblema2)
-        NodoRadice.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_TIPO_PROBLEMA2)
-        NodoRadice.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_TIPO_PROBLEMA2)
+        NodoRadice.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_PROBLEMA2)
+        NodoRadice.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_PROBLEMA2)
 
         'Richiamo la routine di popolazione dell'albero
         CaricaTipiProblema2FornitoriAutorizzati(NodoRadice)

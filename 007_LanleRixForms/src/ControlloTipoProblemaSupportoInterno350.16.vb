@@ -83,8 +83,8 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                         ' The "all" node has the same node type as a real group. Only its
                         ' SIDGruppoSupporto, set to GUID_NULLO below, tells it apart.
                         MyNode.Tag = New TipoNodo(TipoNodoAlberoStruttura.GruppoSupporto)
-                        MyNode.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
-                        MyNode.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
+                        MyNode.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                        MyNode.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
 
                         'Memorizzo i tipi gruppo di supporto 1 e 2
                         MyNode.Tag.SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1
@@ -173,11 +173,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                                 ' This builds a new font from the tree's font with Strikeout added
                                 ' to its existing style, so bold or italic settings are kept.
                                 MyNode.NodeFont = New System.Drawing.Font(TreeViewGruppiSupportoAutorizzatiApprovazione.Font, TreeViewGruppiSupportoAutorizzatiApprovazione.Font.Style Or FontStyle.Strikeout)
-                                MyNode.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO_VIETATO)
-                                MyNode.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                                MyNode.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                                MyNode.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                             Else
-                                MyNode.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
-                                MyNode.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
+                                MyNode.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                                MyNode.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
                             End If
                         End If
 
@@ -251,11 +251,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                                     If Not (Predefinito) Then
                                         MyNode.ForeColor = Drawing.Color.Gray
                                         MyNode.NodeFont = New System.Drawing.Font(TreeViewGruppiSupportoAutorizzatiApprovazione.Font, TreeViewGruppiSupportoAutorizzatiApprovazione.Font.Style Or FontStyle.Strikeout)
-                                        MyNode.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO_VIETATO)
-                                        MyNode.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                                        MyNode.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                                        MyNode.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                                     Else
-                                        MyNode.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
-                                        MyNode.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRUPPOSUPPORTO)
+                                        MyNode.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                                        MyNode.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRUPPOSUPPORTO)
                                     End If
                                 End While
                             End If
@@ -282,8 +282,8 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' The root's node type tells it apart from the group-type and group nodes added beneath
         ' it.
         NodoRadice.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoGruppiSupportoAutorizzatiAssegnazione)
-        NodoRadice.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_TIPO_PROBLEMA3)
-        NodoRadice.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_TIPO_PROBLEMA3)
+        NodoRadice.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_PROBLEMA3)
+        NodoRadice.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_PROBLEMA3)
 
         ' The children are loaded before Expand, so the root opens showing them.
         CaricaTipiProblema3GruppiSupportoAutorizzatiAssegnazioneTipiGruppoSupporto1(NodoRadice)

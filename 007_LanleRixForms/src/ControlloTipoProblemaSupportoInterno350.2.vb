@@ -28,10 +28,10 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         ' The inherited flags must be stored before either branch below, because
         ' ControllaStatoCheckbox reads them to decide which check boxes stay enabled. Moving these
         ' assignments after the Select would evaluate the rules against the previous values.
-        Me.SwIlTicketRichiedeApprovazioneEsplicitaEreditato = SwIlTicketRichiedeApprovazioneEsplicitaEreditato
-        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato
-        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato
-        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato
+        Me.SwIlTicketRichiedeApprovazioneEsplicitaEreditato_internal = SwIlTicketRichiedeApprovazioneEsplicitaEreditato
+        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato_internal = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato
+        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato_internal = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato
+        Me.SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato_internal = SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato
 
         ' Distinguo la modalità:
         ' - crea nuovo
@@ -176,7 +176,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
 
         ' SwControlloInCaricamento is raised for the whole method. Every Exit Sub below lowers it
         ' first, and any new exit path must do the same.
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_internal = True
 
         ' Controllo che siano caricati
         If SwDatiCaricati = False Then
@@ -185,7 +185,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
 
             LabelControlloNonInizializzato.Visible = True
 
-            SwControlloInCaricamento = False
+            SwControlloInCaricamento_internal = False
 
             Exit Sub
 
@@ -197,7 +197,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         ' Se è già visualizzato, esco
         If SwControlloRenderizzato = True Then
 
-            SwControlloInCaricamento = False
+            SwControlloInCaricamento_internal = False
 
             Exit Sub
 
@@ -240,7 +240,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
 
         End Select
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_internal = False
 
     End Sub
 
@@ -252,10 +252,10 @@ Partial Class ControlloTipoProblemaSupportoInterno350
     Private Sub ControllaStatoCheckbox()
 
         ' Raised for the whole method and lowered at the end. There is no early exit here.
-        SwControlloInCaricamento = True
+        SwControlloInCaricamento_internal = True
 
         ' Controllo lo stato del checkbox che controlla se il ticket richiede l'approvazione
-        If SwIlTicketRichiedeApprovazioneEsplicitaEreditato = False Then
+        If SwIlTicketRichiedeApprovazioneEsplicitaEreditato_internal = False Then
 
             ' Non è ereditato
 
@@ -275,7 +275,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         End If
 
         ' Controllo lo stato del checkbox che controlla se il gruppo di supporto può assegnarsi il ticket
-        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato = False Then
+        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazioneEreditato_internal = False Then
 
             ' Non è ereditato
 
@@ -293,7 +293,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         End If
 
         ' Controllo lo stato del checkbox che controlla se il gruppo di supporto può chiudere il ticket
-        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato = False Then
+        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusuraEreditato_internal = False Then
 
             ' Non è ereditato
 
@@ -322,7 +322,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         End If
 
         ' Controllo lo stato del checkbox che controlla se il gruppo di supporto può approvare il ticket
-        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato = False Then
+        If SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazioneEreditato_internal = False Then
 
             ' Non è ereditato
 
@@ -487,7 +487,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
 
         End Select
 
-        SwControlloInCaricamento = False
+        SwControlloInCaricamento_internal = False
 
     End Sub
 

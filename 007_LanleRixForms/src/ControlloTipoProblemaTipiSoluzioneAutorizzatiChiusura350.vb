@@ -135,7 +135,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiChiusura350
             'Il controllo può essere renderizzato solo UNA volta
             SwControlloRenderizzato_inherited = True
 
-            If SwDebug_internal Then MsgBox("Render! " & Me.Name)
+            If SwDebug Then MsgBox("Render! " & Me.Name)
 
             ' Create modes have no case here: their root was already added by CaricaDati and no
             ' stored rows are read for them.

@@ -105,7 +105,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
                 Me.SwControlloRenderizzato_inherited = True
 
                 ' Debug aid: shows the panel name each time a real render happens.
-                If Me.SwDebug_internal = True Then
+                If Me.SwDebug = True Then
                     MsgBox("Render! " & Me.Name)
                 End If
 

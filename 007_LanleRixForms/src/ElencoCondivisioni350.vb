@@ -332,7 +332,7 @@ Public Class ElencoCondivisioni350
     Public Sub VisualizzaAutorizzazioneSelezionata()
 
         Dim Condivisione As OggettoCondivisione
-        Dim FormSchedaPostazione As New FormSchedaPostazione350
+        Dim FormSchedaPostazione As New FormSchedaPostazione351
         Dim SIDOrganizzazione As Guid
         Dim SIDDominio As Guid
         Dim SIDUfficio As Guid

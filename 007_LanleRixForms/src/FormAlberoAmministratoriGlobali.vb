@@ -169,10 +169,10 @@ Public Class FormAlberoAmministratoriGlobali
                             ' an expiry stored as day D at 00:00 is authorized all through D and
                             ' expired from D+1.
                             If DataEsclusione >= Date.Today Then
-                                TipoOggettoHW = TipoAmministratoreLocale.TipoIDAmministratoreGlobale_NonRilevato_Autorizzato
+                                TipoOggettoHW = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                                 OggettoHardwareAmministratoreLocale = New OggettoHardwareAmministratoreLocale(TipoOggettoHW, SIDOrganizzazione, GUID_NULLO, NomeDominio, NomeUtente)
                             Else
-                                TipoOggettoHW = TipoAmministratoreLocale.TipoIDAmministratoreGlobale_NonRilevato_NonAutorizzato
+                                TipoOggettoHW = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                                 OggettoHardwareAmministratoreLocale = New OggettoHardwareAmministratoreLocale(TipoOggettoHW, SIDOrganizzazione, GUID_NULLO, NomeDominio, NomeUtente)
                             End If
                             Dim ContainerAmministratore As TreeNode = ContainerPadre.Nodes().Add(DescrizioneChiave)
@@ -181,10 +181,10 @@ Public Class FormAlberoAmministratoriGlobali
                             ContainerAmministratore.Tag = OggettoHardwareAmministratoreLocale
                             ContainerPadre.Expand()
                             Select Case TipoOggettoHW
-                                Case TipoAmministratoreLocale.TipoIDAmministratoreGlobale_NonRilevato_Autorizzato
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                                     ContainerAmministratore.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO)
                                     ContainerAmministratore.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO)
-                                Case TipoAmministratoreLocale.TipoIDAmministratoreGlobale_NonRilevato_NonAutorizzato
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                                     ContainerAmministratore.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO)
                                     ContainerAmministratore.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO)
                             End Select

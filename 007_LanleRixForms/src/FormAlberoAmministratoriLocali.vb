@@ -300,15 +300,15 @@ Public Class FormAlberoAmministratoriLocali
                                 StringaNonAutorizzato = My.Resources.NON_AUTORIZZATO
                                 If IsGlobalAdmin Then
                                     If Eliminato Then
-                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_NONAUTO
+                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_RILEVATO
                                     Else
-                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_NONAUTO
+                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                                     End If
                                 Else
                                     If Eliminato Then
-                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_NONAUTO
+                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO
                                     Else
-                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_NONAUTO
+                                        TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_NON_RILEVATO
                                     End If
                                 End If
 
@@ -325,9 +325,9 @@ Public Class FormAlberoAmministratoriLocali
                                     '
                                     If IsAuthorizedGlobalAdmin Then
                                         If Eliminato Then
-                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO
+                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_RILEVATO
                                         Else
-                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_AUTORIZZATO
+                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                                         End If
 
                                     Else
@@ -346,26 +346,26 @@ Public Class FormAlberoAmministratoriLocali
                                             If LogiXSP.ComparazioneEsattaDate(DataScadenzaApprovazione, Today) > 0 Then
 
                                                 If Eliminato Then
-                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO
+                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_RILEVATO
                                                 Else
-                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTORIZZATO
+                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_NON_RILEVATO
                                                 End If
 
                                             Else
                                                 StringaNonAutorizzato = My.Resources.NON_AUTORIZZATO
                                                 If Eliminato Then
-                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_SCADUTO
+                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                                                 Else
-                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_SCADUTO
+                                                    TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                                                 End If
                                             End If
 
                                         Else
                                             StringaNonAutorizzato = My.Resources.NON_AUTORIZZATO
                                             If Eliminato Then
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_SCADUTO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                                             Else
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_SCADUTO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                                             End If
 
                                         End If
@@ -382,26 +382,26 @@ Public Class FormAlberoAmministratoriLocali
                                         If LogiXSP.ComparazioneEsattaDate(DataScadenzaApprovazione, Today) > 0 Then
 
                                             If Eliminato Then
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_RILEVATO
                                             Else
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTORIZZATO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_NON_RILEVATO
                                             End If
 
                                         Else
                                             StringaNonAutorizzato = My.Resources.NON_AUTORIZZATO
                                             If Eliminato Then
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_SCADUTO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_RILEVATO
                                             Else
-                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_SCADUTO
+                                                TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_NON_RILEVATO
                                             End If
                                         End If
 
                                     Else
                                         StringaNonAutorizzato = My.Resources.NON_AUTORIZZATO
                                         If Eliminato Then
-                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_SCADUTO
+                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_RILEVATO
                                         Else
-                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_SCADUTO
+                                            TipoAmministratore = TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_NON_RILEVATO
                                         End If
 
                                     End If
@@ -428,67 +428,67 @@ Public Class FormAlberoAmministratoriLocali
                             ' Icona per il gruppo
                             '
                             Select Case TipoAmministratore
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_NONAUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_NONAUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_AUTORIZZATO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_AUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_SCADUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_SCADUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_NONAUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_NONAUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTORIZZATO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_SCADUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO)
 
-                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_SCADUTO
+                                Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_NON_RILEVATO
                                     NodoTreeViewScleroLog.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO)
                                     NodoTreeViewScleroLog.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO)
                             End Select
@@ -565,7 +565,7 @@ Public Class FormAlberoAmministratoriLocali
                     ' Disapprova, and GLOBALE_NONRILEVATO_SCADUTO, which offers no approval items.
                     Select Case OggettoHardware.TipoAmministratore
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_NONAUTO     'Grigio scuro - non autorizzato
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_RILEVATO     'Grigio scuro - non autorizzato
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -580,7 +580,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_NONAUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = False
@@ -595,7 +595,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_AUTORIZZATO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = True
@@ -610,7 +610,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = True
@@ -625,7 +625,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_AUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = True
@@ -640,7 +640,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NONRILEVATO_SCADUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                             MenuStripApprovazione.Visible = False
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = False
@@ -655,7 +655,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -670,7 +670,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_SCADUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -685,7 +685,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTORIZZATO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = True
@@ -700,7 +700,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -715,7 +715,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_AUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -730,7 +730,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_SCADUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -745,7 +745,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NONRILEVATO_NONAUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_NON_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -760,7 +760,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = False
                             MenuStripRimuoviApprovazione.Visible = True
@@ -775,7 +775,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_SCADUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False
@@ -790,7 +790,7 @@ Public Class FormAlberoAmministratoriLocali
                             MenuStripElimina.Enabled = True
                             MenuStripProprietà.Enabled = True
 
-                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_NONAUTO
+                        Case TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO
                             MenuStripApprovazione.Visible = True
                             MenuStripApprovaLocalmente.Visible = True
                             MenuStripRimuoviApprovazione.Visible = False

@@ -67,7 +67,7 @@ Partial Public Class FormApriChiamataFiglia
 
               ' Aggiunge l'immagine all'item e la priorità al tag
               Immagine = New ImageControlItem
-              Immagine.Image = ImageListDinamica.Images(IMMAGINE_PRIORITA)
+              Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
               Immagine.Text = DescrizionePriorità
               Immagine.Tag = GuidTemp1
               ImageComboTipiPriorità.AddItem(Immagine)
@@ -87,7 +87,7 @@ Partial Public Class FormApriChiamataFiglia
         ' holds a selected item.
         ImageComboTipiPriorità.Clear()
         Immagine = New ImageControlItem
-        Immagine.Image = ImageListDinamica.Images(IMMAGINE_PRIORITA_VIETATA)
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
         Immagine.Text = My.Resources.ACCESSO_NEGATO
         Immagine.Tag = GuidTemp1
         ImageComboTipiPriorità.AddItem(Immagine)
@@ -123,7 +123,7 @@ Partial Public Class FormApriChiamataFiglia
 
               ' Aggiunge l'immagine all'item e la priorità al tag
               Immagine = New ImageControlItem
-              Immagine.Image = ImageListDinamica.Images(IMMAGINE_PRIORITA)
+              Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
               Immagine.Text = DescrizionePriorità
               Immagine.Tag = GuidTemp1
               ImageComboTipiPriorità.AddItem(Immagine)
@@ -143,7 +143,7 @@ Partial Public Class FormApriChiamataFiglia
       Else
         ImageComboTipiPriorità.Clear()
         Immagine = New ImageControlItem
-        Immagine.Image = ImageListDinamica.Images(IMMAGINE_PRIORITA_VIETATA)
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
         Immagine.Text = My.Resources.ACCESSO_NEGATO
         Immagine.Tag = SIDPriorità
         ImageComboTipiPriorità.AddItem(Immagine)
@@ -207,7 +207,7 @@ Partial Public Class FormApriChiamataFiglia
 
               ' Aggiunge l'immagine all'item e la copertura al tag
               Immagine = New ImageControlItem
-              Immagine.Image = ImageListDinamica.Images(IMMAGINE_COPERTURA)
+              Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
               Immagine.Text = DescrizioneCopertura
               Immagine.Tag = GuidTemp1
               ImageComboTipiCopertura.AddItem(Immagine)
@@ -224,7 +224,7 @@ Partial Public Class FormApriChiamataFiglia
       Else
         ImageComboTipiCopertura.Clear()
         Immagine = New ImageControlItem
-        Immagine.Image = ImageListDinamica.Images(IMMAGINE_COPERTURA_VIETATA)
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
         Immagine.Text = My.Resources.ACCESSO_NEGATO
         Immagine.Tag = GuidTemp1
         ImageComboTipiCopertura.AddItem(Immagine)
@@ -255,7 +255,7 @@ Partial Public Class FormApriChiamataFiglia
 
               ' Aggiunge l'immagine all'item e la copertura al tag
               Immagine = New ImageControlItem
-              Immagine.Image = ImageListDinamica.Images(IMMAGINE_COPERTURA)
+              Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
               Immagine.Text = DescrizioneCopertura
               Immagine.Tag = GuidTemp1
               ImageComboTipiCopertura.AddItem(Immagine)
@@ -274,7 +274,7 @@ Partial Public Class FormApriChiamataFiglia
       Else
         ImageComboTipiCopertura.Clear()
         Immagine = New ImageControlItem
-        Immagine.Image = ImageListDinamica.Images(IMMAGINE_COPERTURA_VIETATA)
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
         Immagine.Text = My.Resources.ACCESSO_NEGATO
         Immagine.Tag = SIDCopertura
         ImageComboTipiCopertura.AddItem(Immagine)

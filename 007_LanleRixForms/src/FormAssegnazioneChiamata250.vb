@@ -119,10 +119,10 @@ Partial Public Class FormAssegnazioneChiamata250
     End Sub
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
-        Dim MiaStoredProcedures As New LanleRix.StoredProcedures.Help30
+        Dim MiaStoredProcedures As New LanleRix.StoredProcedures.Help35
 
         Dim MiaLibreria As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(CShort(30))
-        MiaLibreria.ShowHelp(Me, MiaStoredProcedures.HelpFile, HelpNavigator.Topic, MiaStoredProcedures.TPHelpDeskChiamateAssegnazioneChiamata)
+        MiaLibreria.ShowHelp(Me, MiaStoredProcedures.HelpFile, HelpNavigator.Topic, MiaStoredProcedures.TPHelpDeskTicketAssegnazione)
 
     End Sub
 

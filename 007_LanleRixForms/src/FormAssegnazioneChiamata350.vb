@@ -72,13 +72,13 @@ Public Class FormAssegnazioneChiamata350
     ' Must follow CaricaDati, since the status comes from the loaded call. Statuses not listed
     ' leave the caption unchanged.
     Select Case ControlloAssegnazione.StatusChiamata
-      Case StatusChiamata.Aperta, StatusChiamata.NonRisolta, StatusChiamata.inStand_By, StatusChiamata.ClientePensaSia_Sua_pensa_di_poter_risolvere, StatusChiamata.ClienteRisponde                      'Assegnazione chiamata sotto gestione utenze o gruppi
+      Case StatusChiamata.Aperta, StatusChiamata.CHIUSA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO                      'Assegnazione chiamata sotto gestione utenze o gruppi
         ButtonAssegna.Text = My.Resources.Assegna
 
-      Case StatusChiamata.DuplicataAperta, StatusChiamata.RiaperturaProgrammata
+      Case StatusChiamata.APERTA, StatusChiamata.APERTA
         ButtonAssegna.Text = My.Resources.Riassegna
 
-      Case StatusChiamata.Desinibita, StatusChiamata.RelativaPassoSchedulatoAperta, StatusChiamata.RelativaPassoSchedulatoAlmenoUnoAperta, StatusChiamata.RelativaPassoSchedulatoTutteChiuse, StatusChiamata.ProcessoScaduto, StatusChiamata.TimeoutAzioneAutomatica       'Assegnazione chiamata sotto gestione processi scaduti
+      Case StatusChiamata.INDEFINITO, StatusChiamata.APERTA, StatusChiamata.APERTA, StatusChiamata.CHIUSA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO       'Assegnazione chiamata sotto gestione processi scaduti
         ButtonAssegna.Text = My.Resources.Assegna
     End Select
 

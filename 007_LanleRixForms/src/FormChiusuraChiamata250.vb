@@ -123,7 +123,7 @@ Public Class FormChiusuraChiamata250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim SPHelp As New LanleRix.StoredProcedures.Help30
+        Dim SPHelp As New LanleRix.StoredProcedures.Help35
         Dim obj As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         'Visualizza l'help

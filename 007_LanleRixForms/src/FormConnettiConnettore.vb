@@ -259,7 +259,7 @@ Public Class FormConnettiConnettore
 
         Dim VersioneDB As Version
 
-        Dim ConfigurazioneDB As ConfigurazioneLanleRix = ConfigurazioneLanleRix.Enterprise_and_Unlimited_Edition_Full_Version
+        Dim ConfigurazioneDB As ConfigurazioneLanleRix = ConfigurazioneLanleRix.ENTERPRISE
 
         Dim DescrizioneConfigurazioneDB As String
         Dim DescrizioneConfigurazioneConsigliataDB As String
@@ -285,9 +285,9 @@ Public Class FormConnettiConnettore
 
         ' Determinazione della configurazione del database
         Select Case ConfigurazioneDB
-            Case ConfigurazioneLanleRix.Small_Business_Reduced_version
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
                 DescrizioneConfigurazioneDB = "Small Business"
-            Case ConfigurazioneLanleRix.Standard_edition
+            Case ConfigurazioneLanleRix.STANDARD
                 DescrizioneConfigurazioneDB = "Standard"
             ' Every value not listed, including the default assigned above, is described as
             ' Enterprise.
@@ -296,9 +296,9 @@ Public Class FormConnettiConnettore
         End Select
 
         Select Case LocalMetadata_internal.MinimumDBConfiguration
-            Case ConfigurazioneLanleRix.Small_Business_Reduced_version
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
                 DescrizioneConfigurazioneConsigliataDB = "Small Business"
-            Case ConfigurazioneLanleRix.Standard_edition
+            Case ConfigurazioneLanleRix.STANDARD
                 DescrizioneConfigurazioneConsigliataDB = "Standard"
             Case Else
                 DescrizioneConfigurazioneConsigliataDB = "Enterprise"

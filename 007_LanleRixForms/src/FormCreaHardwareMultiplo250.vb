@@ -333,7 +333,7 @@ Public Class FormCreaHardwareMultiplo250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonHelp.Click
-        Dim Help As New Help30
+        Dim Help As New Help35
         Dim CMN As New ModuliComuni.ModuliComuni(30)
 
         CMN.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPAssetSchedeHardwareCreazione)

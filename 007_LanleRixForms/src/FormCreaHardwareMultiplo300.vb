@@ -279,7 +279,7 @@ Public Class FormCreaHardwareMultiplo300
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim LogiXHE As New StoredProcedures.Help30
+        Dim LogiXHE As New StoredProcedures.Help35
         Dim LogiXML As New ModuliComuni.ModuliComuni(30)
 
         LogiXML.ShowHelp(Me, LogiXHE.HelpFile, -2147483647, LogiXHE.TPAssetSchedeHardwareCreazione)

@@ -34,9 +34,9 @@ Public Class FormInfoConnettore
 
         ' SBE gets no mandatory/recommended suffix. An unlisted value leaves the text empty.
         Select Case ConnettoreOpen_internal.MinimumDBConfiguration
-            Case ConfigurazioneLanleRix.SBE
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
                 testoConfigurazione = "LanleRix Small Business Edition"
-            Case ConfigurazioneLanleRix.SE
+            Case ConfigurazioneLanleRix.STANDARD
                 testoConfigurazione = "LanleRix Standard Edition"
 
                 If ConnettoreOpen_internal.MinimumDBConfigurationIsMandatory Then
@@ -44,7 +44,7 @@ Public Class FormInfoConnettore
                 Else
                     testoConfigurazione &= " (" & My.Resources.Consigliata.ToLower & ")"
                 End If
-            Case ConfigurazioneLanleRix.EE
+            Case ConfigurazioneLanleRix.ENTERPRISE
                 testoConfigurazione = "LanleRix Enterprise Edition"
 
                 If ConnettoreOpen_internal.MinimumDBConfigurationIsMandatory Then

@@ -653,19 +653,19 @@ Partial Public Class FormLogModifiche
         Catch ex As Exception
             ' Only a failed conversion lands here. Text that is not a number does not throw,
             ' because Val returns 0 for it.
-            TipoOggetto = TipoOggettoChiamata.NonDefinito
+            TipoOggetto = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         End Try
 
         ' A number that converts but matches none of these cases returns the empty string, not the
         ' undefined-type text.
         Select Case TipoOggetto
-            Case TipoOggettoChiamata.NonDefinito
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 Descrizione = My.Resources.Tipo_di_oggetto_non_definito
-            Case TipoOggettoChiamata.OggettoHardware
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 Descrizione = My.Resources.Oggetto_hardware
             Case TipoOggettoChiamata.Postazione
                 Descrizione = My.Resources.Postazione
-            Case TipoOggettoChiamata.ServizioEnterprise
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 Descrizione = My.Resources.Servizio_enterprise
         End Select
 

@@ -27,7 +27,7 @@ Public Class FormPostazioneContattoAlternativo
                        ) As Boolean
         ' Loaded before ShowDialog so the dialog opens showing the caller's values.
         ControlloChiamataContattoAlternativo.CaricaDati(NomeServer, NomeDatabase, ConnectionTimeOut _
-                     , StoredProcedures.StatusChiamata.IsValido _
+                     , StoredProcedures.StatusChiamata.INDEFINITO _
                      , NomeContattoAlternativo _
                      , TelefonoContattoAlternativo _
                      , EMailContattoAlternativo _

@@ -96,9 +96,9 @@ Partial Public Class FormProprietàContrattoAvvisiAutomatici300
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim ArgomentoCorrente As String
-        Dim GestoreHelp As New Help30
+        Dim GestoreHelp As New Help35
 
-        ArgomentoCorrente = GestoreHelp.TPStrumentiGestioneEMailAvvisiChiamate
+        ArgomentoCorrente = GestoreHelp.TPStrumentiGestioneEMailAvvisiPerTicket
 
         Call New ModuliComuni.ModuliComuni(30).ShowHelp(Me, GestoreHelp.HelpFile, CStr(HelpNavigator.TopicId), ArgomentoCorrente)
 

@@ -337,9 +337,9 @@ Public Class FormSceltaModuloStampa250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim h As Help30 = New Help30
+        Dim h As Help35 = New Help35
         Dim oModuliComuni30 As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(30S)
-        oModuliComuni30.ShowHelp(Me, h.HelpFile, HelpNavigator.Topic, h.TPHelpDeskAmministrazioneModificaModuloStampaPredefinito)
+        oModuliComuni30.ShowHelp(Me, h.HelpFile, HelpNavigator.Topic, h.TPStrumentiModuliDiStampa)
     End Sub
 
 #End Region

@@ -7,7 +7,7 @@ Public Class FormSceltaTipoContattoDaSelezionare
 
         ' Reset on every call so that Esc, the close box or a reused instance give Annullamento
         ' rather than an earlier choice.
-        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.Annullamento
+        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.NESSUNO
         Me.ShowDialog()
         Return ValoreRitorno_internal
 
@@ -42,14 +42,14 @@ Public Class FormSceltaTipoContattoDaSelezionare
 
 
     Private Sub ButtonSelezionaContattoAlternativo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelezionaContattoAlternativo.Click
-        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.ContattoAlternativo
+        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.CONTATTO_ALTERNATIVO
         Me.Close()
     End Sub
 
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
         ' Same value as the reset in ShowDialogConDati, so this button and Esc give the same
         ' outcome.
-        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.Annullamento
+        ValoreRitorno_internal = StoredProcedures.TipoContattoChiamata.NESSUNO
         Me.Close()
 
     End Sub

@@ -3,9 +3,9 @@ Public Class FormSceltaTipoOggettoDaSelezionare
     Public Function ShowDialogConDati(ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix) As StoredProcedures.TipoOggettoChiamata
         ' Reset on every call so a reused form never returns the previous choice; closing with the
         ' title-bar box or Escape leaves Sconosciuto.
-        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.Sconosciuto
+        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         ' Set on each call rather than at load, so the button follows the configuration passed in.
-        If ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.LanleRixEnterprise Then
+        If ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then
             ButtonSelezionaServizioEnterprise.Enabled = True
         Else
             ButtonSelezionaServizioEnterprise.Enabled = False
@@ -43,7 +43,7 @@ Public Class FormSceltaTipoOggettoDaSelezionare
     End Sub
 
     Private Sub ButtonSelezionaOggettoHardware_Click(sender As System.Object, e As System.EventArgs) Handles ButtonSelezionaOggettoHardware.Click
-        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.OggettoHardware
+        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
         Me.Close()
     End Sub
 
@@ -53,12 +53,12 @@ Public Class FormSceltaTipoOggettoDaSelezionare
     End Sub
 
     Private Sub ButtonSelezionaServizioEnterprise_Click(sender As System.Object, e As System.EventArgs) Handles ButtonSelezionaServizioEnterprise.Click
-        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+        ValoreRitorno_Internal = StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
         Me.Close()
     End Sub
 
     Private Sub ButtonAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles ButtonAnnulla.Click
-        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.Sconosciuto
+        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         Me.Close()
     End Sub
 End Class

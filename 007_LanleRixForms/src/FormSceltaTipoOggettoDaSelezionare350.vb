@@ -12,11 +12,11 @@ Public Class FormSceltaTipoOggettoDaSelezionare350
     Public Function ShowDialogConDati(ByVal ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix) As LanleRix.StoredProcedures.TipoOggettoChiamata
 
         ' Azzera il valore di ritorno.
-        Me.ValoreRitorno_internal = TipoOggettoChiamata.NonValido
+        Me.ValoreRitorno_internal = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
 
         ' Esegue il settaggio in funzione dal fatto che lanleRix
         ' sia in versione enterprise o meno.
-        If ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.IT_EnterPrise Then
+        If ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then
             ButtonSelezionaServizioEnterprise.Enabled = True
         Else
             ' The service kind can only be picked when the configuration is IT_EnterPrise, so
@@ -91,7 +91,7 @@ Public Class FormSceltaTipoOggettoDaSelezionare350
 
     Private Sub ButtonSelezionaOggettoHardware_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSelezionaOggettoHardware.Click
 
-        Me.ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OggettoHardware
+        Me.ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
         ' Closing the modal form lets ShowDialog return, and ShowDialogConDati then reads the
         ' value set here.
         Me.Close()
@@ -107,7 +107,7 @@ Public Class FormSceltaTipoOggettoDaSelezionare350
 
     Private Sub ButtonSelezionaServizioEnterprise_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSelezionaServizioEnterprise.Click
 
-        Me.ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+        Me.ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
         Me.Close()
 
     End Sub
@@ -116,7 +116,7 @@ Public Class FormSceltaTipoOggettoDaSelezionare350
 
         ' ButtonAnnulla also carries DialogResult.Cancel, so the form would close anyway. Setting
         ' NonValido here keeps the cancel result explicit.
-        Me.ValoreRitorno_internal = TipoOggettoChiamata.NonValido
+        Me.ValoreRitorno_internal = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         Me.Close()
 
     End Sub

@@ -7,10 +7,10 @@ Public Class FormSceltaTipoOggettoDaSelezionare351
     Public Function ShowDialogConDati(ByVal ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix) As TipoOggettoChiamata
         ' Reset on every call, so closing with the title-bar X returns Nessuno rather than the
         ' choice from an earlier use of the same form.
-        ValoreRitorno_internal = TipoOggettoChiamata.Nessuno
+        ValoreRitorno_internal = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         ' Servizio enterprise is offered only in the LanleRix configuration. A disabled button raises
         ' no Click, so ServizioEnterprise cannot be returned otherwise.
-        If ConfigurazioneLanleRix = ConfigurazioneLanleRix.LanleRix Then
+        If ConfigurazioneLanleRix = ConfigurazioneLanleRix.ENTERPRISE Then
             ButtonSelezionaServizioEnterprise.Enabled = True
         Else
             ButtonSelezionaServizioEnterprise.Enabled = False
@@ -61,7 +61,7 @@ Public Class FormSceltaTipoOggettoDaSelezionare351
     End Sub
 
     Private Sub ButtonSelezionaOggettoHardware_Click(sender As System.Object, e As System.EventArgs) Handles ButtonSelezionaOggettoHardware.Click
-        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OggettoHardware
+        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
         Close()
     End Sub
 
@@ -71,13 +71,13 @@ Public Class FormSceltaTipoOggettoDaSelezionare351
     End Sub
 
     Private Sub ButtonSelezionaServizioEnterprise_Click(sender As System.Object, e As System.EventArgs) Handles ButtonSelezionaServizioEnterprise.Click
-        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.ServizioEnterprise
+        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
         Close()
     End Sub
 
     Private Sub ButtonAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles ButtonAnnulla.Click
         ' Esc also ends up here, because the form's CancelButton is ButtonAnnulla.
-        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.Nessuno
+        ValoreRitorno_internal = StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         Close()
     End Sub
 

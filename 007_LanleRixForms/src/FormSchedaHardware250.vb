@@ -655,7 +655,7 @@ Public Class FormSchedaHardware250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim LanleRixHelp As New LanleRix.StoredProcedures.Help30
+        Dim LanleRixHelp As New LanleRix.StoredProcedures.Help35
         Dim Modulo As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         'Visualizza l'help dedicato a questa pagina

@@ -790,7 +790,7 @@ Public Class FormSchedaHardware300
                                  ByVal e As System.EventArgs) _
                                                 Handles ButtonHelp.Click
 
-        Dim Help As Help30 = New Help30
+        Dim Help As Help35 = New Help35
         Dim MioMetodo As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
 
         MioMetodo.ShowHelp(Me,

@@ -270,7 +270,7 @@ Public Class FormSchedaHardware302
         ValoriModificati_internal = False
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim LH As New StoredProcedures.Help30
+        Dim LH As New StoredProcedures.Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
         MC.ShowHelp(Me, LH.HelpFile, -2147483647, LH.TPAssetSchedeHardwareProprietà)
     End Sub

@@ -233,7 +233,7 @@ Public Class FormSchedaPostazione250
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim Help30 As New Help30
+        Dim Help30 As New Help35
 
         Dim ModuliComuni As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni.ShowHelp(Me, Help30.HelpFile, HelpNavigator.Topic, Help30.TPAssetSchedePostazioneProprietà)

@@ -321,7 +321,7 @@ Public Class FormSchedaPostazione301
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim Classe As Help30 = New Help30
+        Dim Classe As Help35 = New Help35
 
         Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(30)
 

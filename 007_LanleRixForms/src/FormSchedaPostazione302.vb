@@ -274,10 +274,10 @@ Public Class FormSchedaPostazione302
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         'Mostra l'help contestuale
-        Dim oGestioneHelp As Help30
+        Dim oGestioneHelp As Help35
         Dim mLanleRixModuliComuni As LanleRix.ModuliComuni.ModuliComuni
         '3.5.16
-        oGestioneHelp = New Help30
+        oGestioneHelp = New Help35
 
         mLanleRixModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
         mLanleRixModuliComuni.ShowHelp(Me, oGestioneHelp.HelpFile, HelpNavigator.Topic, oGestioneHelp.TPAssetSchedePostazioneProprietà)

@@ -91,10 +91,10 @@ Public Class FormSospensioneChiamata250
     End Sub
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
-        Dim HP30 As New Help30
+        Dim HP30 As New Help35
         Dim ModComWin As New Global.LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ModComWin.ShowHelp(Me, HP30.HelpFile, CStr(-2147483647), HP30.TPHelpDeskChiamateSospensioneChiamata)
+        ModComWin.ShowHelp(Me, HP30.HelpFile, CStr(-2147483647), HP30.TPHelpDeskTicketSospensione)
     End Sub
 
     Private Sub FormSospensioneChiamata_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -99,7 +99,7 @@ Public Class TipoNodo
         NomeDataBase = ""
         ' Replaces the Nothing from the field initializer, so a new node always has a
         ' configuration.
-        ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.Config_01
+        ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO
         'RECUPERO NODI
         DescrizioneNodoBackup = ""
         'RECUPERO NODI

@@ -454,14 +454,14 @@ ByVal CodiceOperazioneGoTo As Integer)
    ''' </summary>
    Public ReadOnly Property TipoUtilizzoContratto() As ChiamataTipoUtilizzoContratto
       Get
-         Dim TipoUtilizzoContratto1 As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.No_contratto
+         Dim TipoUtilizzoContratto1 As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
          If SwContrattoNessunContratto_internal Then
-            TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.No_contratto
+            TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
          Else
             If SwContrattoUsaContrattoPredefinitoOggetto_internal Then
-               TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.Contratto_predefinito_Oggetto
+               TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.CONTRATTO_PREDEFINITO
             Else
-               TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.Specifica_Contratto
+               TipoUtilizzoContratto1 = ChiamataTipoUtilizzoContratto.CONTRATTO_SPECIFICATO
             End If
          End If
          Return TipoUtilizzoContratto1
@@ -485,11 +485,11 @@ ByVal CodiceOperazioneGoTo As Integer)
    ''' </summary>
    Public ReadOnly Property TipoUtilizzoGruppoSupporto() As ChiamataTipoUtilizzoGruppoSupporto
       Get
-         Dim TipoUtilizzoGruppoSupporto1 As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.Gruppo_supporto_predefinito_oggetto
+         Dim TipoUtilizzoGruppoSupporto1 As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
          If Me.SwGruppoSupportoUsaGruppoSupportoPredefinitoOggetto_internal Then
-            TipoUtilizzoGruppoSupporto1 = ChiamataTipoUtilizzoGruppoSupporto.Gruppo_supporto_predefinito_oggetto
+            TipoUtilizzoGruppoSupporto1 = ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
          Else
-            TipoUtilizzoGruppoSupporto1 = ChiamataTipoUtilizzoGruppoSupporto.Specifica_Gruppo_supporto
+            TipoUtilizzoGruppoSupporto1 = ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_SPECIFICATO
          End If
          Return TipoUtilizzoGruppoSupporto1
       End Get

@@ -81,14 +81,14 @@ Partial Public Class MailForm350CorpoMail
         Select Case TipoEventoCorrente_internal
             ' No event type: every submenu stays hidden and only the organisation token can be
             ' inserted.
-            Case MailTipoEvento.Nessuno
+            Case MailTipoEvento.ZZZ_PRIMO_VALORE
             ' The two system events show only the submenu of their own object, hardware or
             ' workstation, and never the ticket submenu.
-            Case MailTipoEvento.SistemaOggettoHardware
+            Case MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
 
                 MenuElementoOggettoHardware.Visible = True
 
-            Case MailTipoEvento.SistemaPostazione
+            Case MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
 
                 MenuElementoPostazione.Visible = True
 
@@ -100,13 +100,13 @@ Partial Public Class MailForm350CorpoMail
                 MenuElementoTicket.Visible = True
 
                 Select Case TipoOggettoCorrente_internal
-                    Case TipoOggettoChiamata.ServizioEnterprise
+                    Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                         MenuElementoServizioEnterprise.Visible = True
                     Case TipoOggettoChiamata.Postazione
                         MenuElementoPostazione.Visible = True
                     ' A hardware object shows both the workstation and the hardware submenus.
                     ' Object types not listed here add nothing beyond the ticket submenu.
-                    Case TipoOggettoChiamata.OggettoHardware
+                    Case TipoOggettoChiamata.OGGETTO_HARDWARE
                         MenuElementoPostazione.Visible = True
                         MenuElementoOggettoHardware.Visible = True
                 End Select
@@ -120,21 +120,21 @@ Partial Public Class MailForm350CorpoMail
         TextBoxHalfReadIndirizzoTO.SetWritableText(IndirizzoTO)
 
         Select Case TipoInvioCorrente_internal
-            Case MailTipoInvio.InvioAGenerico
+            Case MailTipoInvio.INVIO_PERSONALIZZATO
                 ' The prefix is set to an empty string explicitly rather than left alone, so a
                 ' label from an earlier send type does not remain in front of the addresses.
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("")
-            Case MailTipoInvio.InvioAlContatto
+            Case MailTipoInvio.INVIO_A_UTENTE
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Indirizzo_dell_utente & "]; ")
-            Case MailTipoInvio.InvioAlValidatore
+            Case MailTipoInvio.INVIO_A_OPERATORE
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Indirizzo_dell_operatore & "]; ")
-            Case MailTipoInvio.InvioAlValidatorePrecedente
+            Case MailTipoInvio.INVIO_A_OPERATORE_PRECEDENTE
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Indirizzo_dell_operatore_precedente & "]; ")
-            Case MailTipoInvio.InvioALivello2
+            Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Indirizzo_del_gruppo_di_supporto & "]; ")
-            Case MailTipoInvio.InvioALivello2Precedente
+            Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO_PRECEDENTE
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Indirizzo_del_gruppo_di_supporto_precedente & "]; ")
-            Case MailTipoInvio.InvioUtentiCoinvolti
+            Case MailTipoInvio.INVIO_A_UTENTE
                 TextBoxHalfReadIndirizzoTO.SetReadonlyText("[" & My.Resources.Lista_degli_utenti_in_condivisione & "]; ")
             ' Any send type not listed here also gets no prefix, the same as InvioAGenerico.
             Case Else

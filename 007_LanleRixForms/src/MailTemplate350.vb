@@ -36,13 +36,13 @@ Public Class MailTemplate350
 
     'DATI RELATIVI AL TEMPLATE IN MODIFICA
     '   tipo dell'evento in codifica
-    Private TipoEventoCorrente_internal As MailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.NuovoOggettoHW
+    Private TipoEventoCorrente_internal As MailTipoEvento = LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
 
     '   tipo dell'invio in codfica
-    Private TipoInvioCorrente_internal As MailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.InvioPersonalizzato
+    Private TipoInvioCorrente_internal As MailTipoInvio = LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
 
     '   tipo dell'oggetto da codificare
-    Private TipoOggettoCorrente_internal As TipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoGenerico_Nessuno
+    Private TipoOggettoCorrente_internal As TipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
 
     '   organizzazione in cui sarà inviato il messaggio
     Private SIDOrganizzazioneCorrente_internal As System.Guid = ModuloFunzioni.GUID_NULLO
@@ -342,7 +342,7 @@ Public Class MailTemplate350
             CheckBoxOpzioniSwNonInviare.Enabled = False
 
             'il template non esiste e non può essere modificato: il corpo del messaggio viene svuotato e disattivato
-            ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.NuovoOggettoHW, LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoGenerico_Nessuno, LanleRix.StoredProcedures.MailTipoInvio.InvioPersonalizzato, "", "", "", "", "", False, False)
+            ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO, LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO, "", "", "", "", "", False, False)
             ' The body is cleared with the same default event, object and send types that the
             ' fields start with. It is then disabled so no text can be entered for a template that
             ' is missing at this level.
@@ -374,70 +374,70 @@ Public Class MailTemplate350
         ' There is no Case Else. An event type not listed leaves the label unchanged, showing
         ' either the previous template's text or the designer placeholder.
         Select Case TipoEventoCorrente_internal
-            Case MailTipoEvento.NuovoOggettoHW
+            Case MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
                 ' The label is the group name followed by the lowercased event name in brackets.
                 ' For example, resources "Ticket di supporto" and "Apertura" give "Ticket di
                 ' supporto (apertura)". ToLower uses the current culture.
                 LabelTipoEvento.Text = My.Resources.Gestione_asset & " (" & My.Resources.Nuovo_oggetto_hardware.ToLower & ")"    'Gestione asset (Nuovo oggetto hardware)
-            Case MailTipoEvento.NuovaPostazione
+            Case MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
                 LabelTipoEvento.Text = My.Resources.Gestione_asset & " (" & My.Resources.Nuova_postazione.ToLower & ")"   'Gestione asset (Nuova postazione)
-            Case MailTipoEvento.AperturaTicket
+            Case MailTipoEvento.TICKET_APERTURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Apertura.ToLower & ")"    'Ticket di supporto (Apertura)
-            Case MailTipoEvento.ModificaTicket
+            Case MailTipoEvento.TICKET_MODIFICA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Modifica.ToLower & ")"     'Ticket di supporto (Modifica)
-            Case MailTipoEvento.ModificaTicketTipoProblema
+            Case MailTipoEvento.TICKET_MODIFICA_TIPO_PROBLEMA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Modifica_del_tipo_di_problema.ToLower & ")"   'Ticket di supporto (Modifica del tipo di problema)
-            Case MailTipoEvento.ModificaTicketOggetto
+            Case MailTipoEvento.TICKET_MODIFICA_OGGETTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Modifica_dell_oggetto.ToLower & ")"   'Ticket di supporto (Modifica dell'oggetto)
-            Case MailTipoEvento.ModificaTicketFornitoreContratto
+            Case MailTipoEvento.TICKET_MODIFICA_FORNITORE_O_CONTRATTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Modifica_del_fornitore_o_del_contratto.ToLower & ")"   'Ticket di supporto (Modifica del fornitore o del contratto)
-            Case MailTipoEvento.Approvazione
+            Case MailTipoEvento.TICKET_APPROVAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Approvazione.ToLower & ")"    'Ticket di supporto (Approvazione)
-            Case MailTipoEvento.Disapprovazione
+            Case MailTipoEvento.TICKET_DISAPPROVAZIONE_E_CHIUSURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Disapprovazione_e_chiusura.ToLower & ")"    'Ticket di supporto (Disapprovazione e chiusura)
-            Case MailTipoEvento.RimozioneApprovazione
+            Case MailTipoEvento.TICKET_RIMOZIONE_APPROVAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Rimozione_approvazione.ToLower & ")"    'Ticket di supporto (Rimozione approvazione)
-            Case MailTipoEvento.RimozioneDisapprovazione
+            Case MailTipoEvento.TICKET_RIMOZIONE_DISAPPROVAZIONE_E_RIAPERTURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Rimozione_della_disapprovazione_e_riapertura.ToLower & ")"    'Ticket di supporto (Rimozione della disapprovazione e riapertura)
-            Case MailTipoEvento.AssegnazioneAGruppo
+            Case MailTipoEvento.TICKET_RIASSEGNAZIONE_A_GRUPPO_SUPPORTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Riassegnazione_a_gruppo_di_supporto.ToLower & ")"    'Ticket di supporto (Riassegnazione a gruppo di supporto)
-            Case MailTipoEvento.Assegnazione
+            Case MailTipoEvento.TICKET_ASSEGNAZIONE_A_OPERATORE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Assegnazione_a_operatore.ToLower & ")"    'Ticket di supporto (Assegnazione a operatore)
-            Case MailTipoEvento.AvvioLavorazione
+            Case MailTipoEvento.TICKET_AVVIO_LAVORAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Avvio_della_lavorazione.ToLower & ")"    'Ticket di supporto (Avvio della lavorazione)
-            Case MailTipoEvento.ArrestoLavorazione
+            Case MailTipoEvento.TICKET_ARRESTO_LAVORAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Arresto_della_lavorazione.ToLower & ")"    'Ticket di supporto (Arresto della lavorazione)
-            Case MailTipoEvento.InserimentoManualeAttivita
+            Case MailTipoEvento.TICKET_INSERIMENTO_MANUALE_PERIODO_LAVORAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Inserimento_manuale_di_un_periodo_di_lavorazione.ToLower & ")"    'Ticket di supporto (Inserimento manuale di un periodo di lavorazione)
-            Case MailTipoEvento.Sospensione
+            Case MailTipoEvento.TICKET_SOSPENSIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Sospensione.ToLower & ")"    'Ticket di supporto (Sospensione)
-            Case MailTipoEvento.Riattivazione
+            Case MailTipoEvento.TICKET_RIATTIVAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Riattivazione.ToLower & ")"    'Ticket di supporto (Riattivazione)
-            Case MailTipoEvento.Chiusura
+            Case MailTipoEvento.TICKET_CHIUSURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Chiusura.ToLower & ")"   'Ticket di supporto (Chiusura)
-            Case MailTipoEvento.Valutazione
+            Case MailTipoEvento.TICKET_VALUTAZIONE_CHIUSURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Valutazione.ToLower & ")"   'Ticket di supporto (Valutazione)
-            Case MailTipoEvento.Riapertura
+            Case MailTipoEvento.TICKET_RIAPERTURA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Riapertura.ToLower & ")"   'Ticket di supporto (Riapertura)
-            Case MailTipoEvento.AggiuntaNotaLavorazione
+            Case MailTipoEvento.TICKET_INSERIMENTO_NOTA
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Aggiunta_di_una_nota_di_lavorazione.ToLower & ")"  'Ticket di supporto (Aggiunta di una nota di lavorazione)
-            Case MailTipoEvento.AggiuntaDocumento
+            Case MailTipoEvento.TICKET_INSERIMENTO_DOCUMENTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Aggiunta_di_un_documento.ToLower & ")"    'Ticket di supporto (Aggiunta di un documento)
-            Case MailTipoEvento.RimozioneDocumento
+            Case MailTipoEvento.TICKET_RIMOZIONE_DOCUMENTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Rimozione_di_un_documento.ToLower & ")"    'Ticket di supporto (Rimozione di un documento)
-            Case MailTipoEvento.AggiuntaCondivisione
+            Case MailTipoEvento.TICKET_INSERIMENTO_CONDIVISIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Aggiunta_di_una_condivisione.ToLower & ")"  'Ticket di supporto (Aggiunta di una condivisione)
-            Case MailTipoEvento.RimozioneCondivisione
+            Case MailTipoEvento.TICKET_RIMOZIONE_CONDIVISIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Rimozione_di_una_condivisione.ToLower & ")"  'Ticket di supporto (Rimozione di una condivisione)
-            Case MailTipoEvento.InserimentoServizioAccessorio
+            Case MailTipoEvento.TICKET_INSERIMENTO_SERVIZIO_ACCESSORIO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Inserimento_di_un_servizio_accessorio.ToLower & ")"    'Ticket di supporto (Inserimento di un servizio accessorio)
-            Case MailTipoEvento.RimozioneServizioAccessorio
+            Case MailTipoEvento.TICKET_RIMOZIONE_SERVIZIO_ACCESSORIO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Rimozione_di_un_servizio_accessorio.ToLower & ")"    'Ticket di supporto (Rimozione di un servizio accessorio)
-            Case MailTipoEvento.AnnullamentoTicket
+            Case MailTipoEvento.TICKET_ANNULLAMENTO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Annullamento.ToLower & ")"    'Ticket di supporto (Annullamento)
-            Case MailTipoEvento.RipristinoTicket
+            Case MailTipoEvento.TICKET_RIPRISTINO
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Ripristino.ToLower & ")"  'Ticket di supporto (Ripristino)
-            Case MailTipoEvento.EliminazioneTicket
+            Case MailTipoEvento.TICKET_ELIMINAZIONE
                 LabelTipoEvento.Text = My.Resources.Ticket_di_supporto & " (" & My.Resources.Eliminazione.ToLower & ")"  'Ticket di supporto (Eliminazione)
         End Select
 
@@ -450,19 +450,19 @@ Public Class MailTemplate350
     Private Sub CaricaTipoInvio()
         ' There is no Case Else. A send type not listed keeps whatever text the label already had.
         Select Case TipoInvioCorrente_internal
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioPersonalizzato
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_PERSONALIZZATO
                 LabelTipoInvio.Text = My.Resources.Invio_personalizzato  'Invio personalizzato
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioAlContatto
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_UTENTE
                 LabelTipoInvio.Text = My.Resources.Invio_all_utente  'Invio all'utente
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioAOperatore
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_OPERATORE
                 LabelTipoInvio.Text = My.Resources.Invio_all_operatore   'Invio all'operatore
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioAOperatorePrecedente
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_OPERATORE_PRECEDENTE
                 LabelTipoInvio.Text = My.Resources.Invio_all_operatore_precedente  'Invio all'operatore precedente
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioAGruppo
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
                 LabelTipoInvio.Text = My.Resources.Invio_al_gruppo_di_supporto   'Invio al gruppo di supporto
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioAGruppoPrecedente
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO_PRECEDENTE
                 LabelTipoInvio.Text = My.Resources.Invio_al_gruppo_di_supporto_precedente   'Invio al gruppo di supporto precedente
-            Case LanleRix.StoredProcedures.MailTipoInvio.InvioACondivisi
+            Case LanleRix.StoredProcedures.MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
                 LabelTipoInvio.Text = My.Resources.Invio_alle_persone_in_condivisione
         End Select
     End Sub
@@ -474,13 +474,13 @@ Public Class MailTemplate350
     Private Sub CaricaTipoOggetto()
         ' Only four object types are mapped. Any other value leaves the label text unchanged.
         Select Case TipoOggettoCorrente_internal
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoGenerico_Nessuno
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 LabelTipoOggetto.Text = My.Resources.Tutti_i_tipi_di_oggetto_messaggio_generico   'Tutti i tipi di oggetto (messaggio generico)
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.Servizio
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 LabelTipoOggetto.Text = My.Resources.Servizio_enterprise    'Servizio enterprise
             Case LanleRix.StoredProcedures.TipoOggettoChiamata.Postazione
                 LabelTipoOggetto.Text = My.Resources.Postazione  '"Postazione"
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OggettoHardware
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 LabelTipoOggetto.Text = My.Resources.Oggetto_hardware  '"Oggetto hardware"
 
         End Select

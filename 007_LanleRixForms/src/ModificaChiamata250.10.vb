@@ -385,7 +385,7 @@ Partial Public Class ModificaChiamata250
         'Attenzione che ora passa come UserInteraction=False non come nella Form DormeNix (che quindi dava messaggio di conferma...
         LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, _
                                                  SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, _
-                                                 TipoOggettoChiamata.Oggetto, NuovoSIDOggetto, _
+                                                 TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO, NuovoSIDOggetto, _
                                                  GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, _
                                                  "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, _
                                                  SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, _
@@ -505,7 +505,7 @@ Partial Public Class ModificaChiamata250
 
         'FA DA SÉ La procedura aspetta direttamente il completed del Worker.
         'Visualizza anche se stessa quando è aggiornata...
-        FormPrintAnteprima.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, NomeModulo, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.Oggetto)
+        FormPrintAnteprima.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, NomeModulo, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO)
 
     End Sub
 

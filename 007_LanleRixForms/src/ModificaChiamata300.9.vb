@@ -306,7 +306,7 @@ Partial Public Class ModificaChiamata300
 				' Saves the call with the new hardware together with the contact, fault, contract,
 				' priority, coverage, group and flag values currently held in this panel. Edits
 				' not yet saved go through with it.
-				LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, LanleRix.StoredProcedures.TipoOggettoChiamata.Hardware, SIDHardwareSelezionato, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
+				LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardwareSelezionato, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
 
 				' SIDHardware changes only after the procedure succeeds, so on failure the map and
 				' the call keep the old object.
@@ -411,7 +411,7 @@ Partial Public Class ModificaChiamata300
 					' Set before every preview, so each one is treated as a first run and loads
 					' the print module.
 					SwPrimaEsecuzioneStampa_internal = True
-					FormAnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, NomeFileExcel, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, LanleRix.StoredProcedures.TipoOggettoChiamata.Hardware)
+					FormAnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, NomeFileExcel, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE)
 				Else
 					MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_Il_modulo_selezionato_non_ha_pagine_associate, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 				End If

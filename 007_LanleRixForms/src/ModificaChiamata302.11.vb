@@ -396,7 +396,7 @@ Partial Public Class ModificaChiamata302
             End Select
 
             If RispostaSostituzione = DialogResult.Yes Then
-                LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.HARDWARE, AppoggioSID, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0D, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
+                LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.OGGETTO_HARDWARE, AppoggioSID, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0D, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
 
                 If Not LogiXSP_internal.ErroreProcedura Then
                     MsgBox(My.Resources.L_oggetto_della_chiamata_è_stato_sostituito_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
@@ -547,7 +547,7 @@ Partial Public Class ModificaChiamata302
                     ' This flag is set before every preview opens.
                     SwPrimaEsecuzioneStampa_internal = True
 
-                    objANT.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, CodModSta, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.HARDWARE)
+                    objANT.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampaChiamateSelezionato, CodModSta, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.OGGETTO_HARDWARE)
                 Else
                     MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_Il_modulo_selezionato_non_ha_pagine_associate, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 End If

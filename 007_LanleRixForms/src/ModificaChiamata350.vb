@@ -328,7 +328,7 @@ Public Class ModificaChiamata350
         Select Case Me.TipoOggetto_internal
             Case TipoOggettoChiamata.Postazione
                 TipoModulo = TipoModulo.Ticket_postazione
-            Case TipoOggettoChiamata.Configurazione
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 TipoModulo = TipoModulo.Ticket_configurazione
             Case TipoOggettoChiamata.Contratto
                 TipoModulo = TipoModulo.Ticket_contratto

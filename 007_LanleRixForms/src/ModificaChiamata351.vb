@@ -371,11 +371,11 @@ Public Class ModificaChiamata351
         ' The template type follows the ticket's object type. Any other value falls back to
         ' ChiamateVarie, which is a different type from scheda_lavorazione_chiamate_varie.
         Select Case Me.TipoOggetto_internal
-            Case TipoOggettoChiamata.ServiziAssistenza
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_servizi_assistenza
-            Case TipoOggettoChiamata.Riparazioni
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_riparazioni
-            Case TipoOggettoChiamata.ChiamateVarie
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_chiamate_varie
             Case Else
                 TipoModuloAScegliere = ModuliStampa.TipoModulo.ChiamateVarie

@@ -84,12 +84,12 @@ Partial Public Class ModificaPostazione302
                 If risposta = MsgBoxResult.Yes Then
                     ' The argument order is the assisted workstation first and the assistant
                     ' second. Here the current workstation is the assisted one.
-                    LogiXSP.SPPostazioneAssistenteRimuovi(NomeServer, NomeDataBase, False, SIDOrganizzazione, SIDPostazione, postazioneassistente.SIDAssistenteAssistito)
-                    If LogiXSP.ErroreProcedura = False Then
+                    LogiXSP_internal.SPPostazioneAssistenteRimuovi(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, SIDPostazione, postazioneassistente.SIDAssistenteAssistito)
+                    If LogiXSP_internal.ErroreProcedura = False Then
                         MsgBox(My.Resources.Resources.La_postazione_assistente_è_stata_rimossa_correttamente, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
                         GrigliaElencoAssistenti.Rows.Remove(GrigliaElencoAssistenti.CurrentRow)
                     Else
-                        MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                        MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                     End If
                     Exit Sub
                 End If
@@ -119,12 +119,12 @@ Partial Public Class ModificaPostazione302
                 If risposta = MsgBoxResult.Yes Then
                     ' The arguments are swapped compared with the assistant removal, because the
                     ' selected row is the assisted workstation.
-                    LogiXSP.SPPostazioneAssistenteRimuovi(NomeServer, NomeDataBase, False, SIDOrganizzazione, postazioneassistito.SIDAssistenteAssistito, SIDPostazione)
-                    If LogiXSP.ErroreProcedura = False Then
+                    LogiXSP_internal.SPPostazioneAssistenteRimuovi(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, postazioneassistito.SIDAssistenteAssistito, SIDPostazione)
+                    If LogiXSP_internal.ErroreProcedura = False Then
                         MsgBox(My.Resources.Resources.La_postazione_assistita_è_stata_rimossa_correttamente, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
                         GrigliaElencoAssistiti.Rows.Remove(GrigliaElencoAssistiti.CurrentRow)
                     Else
-                        MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                        MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                     End If
                     Exit Sub
                 End If
@@ -146,19 +146,19 @@ Partial Public Class ModificaPostazione302
         Dim formricercapostazione As FormRicercaPostazione
 
         formricercapostazione = New FormRicercaPostazione
-        sidpostazione = formricercapostazione.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione)
+        sidpostazione = formricercapostazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione)
         ' GUID_NULLO from the search dialog is taken as no choice, and nothing is written.
         If sidpostazione <> GUID_NULLO Then
             ' Same order as removal: the picked workstation is assisted and the current one is its
             ' assistant.
-            LogiXSP.SPPostazioneAssistenteAggiungi(NomeServer, NomeDataBase, False, SIDOrganizzazione, sidpostazione, SIDPostazione)
-            If LogiXSP.ErroreProcedura = False Then
+            LogiXSP_internal.SPPostazioneAssistenteAggiungi(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, sidpostazione, SIDPostazione)
+            If LogiXSP_internal.ErroreProcedura = False Then
                 ' The grid gets the new row only after the procedure reports success.
                 AggiungiPostazioneATabellaAssistiti(sidpostazione)
 
                 MsgBox(My.Resources.Resources.La_postazione_assistita_è_stata_aggiunta_correttamente, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
             Else
-                MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End If
         End If
         Exit Sub
@@ -169,17 +169,17 @@ Partial Public Class ModificaPostazione302
         Dim formricercapostazione As FormRicercaPostazione
 
         formricercapostazione = New FormRicercaPostazione
-        sidpostazione = formricercapostazione.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione)
+        sidpostazione = formricercapostazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione)
         If sidpostazione <> GUID_NULLO Then
             ' The current workstation is the assisted one and the picked workstation is its
             ' assistant.
-            LogiXSP.SPPostazioneAssistenteAggiungi(NomeServer, NomeDataBase, False, SIDOrganizzazione, SIDPostazione, sidpostazione)
-            If LogiXSP.ErroreProcedura = False Then
+            LogiXSP_internal.SPPostazioneAssistenteAggiungi(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, SIDPostazione, sidpostazione)
+            If LogiXSP_internal.ErroreProcedura = False Then
                 AggiungiPostazioneATabellaAssistenti(sidpostazione)
 
                 MsgBox(My.Resources.Resources.L_assistente_è_stato_aggiunto_correttamente_alla_postazione_corrente, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
             Else
-                MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End If
         End If
         Exit Sub
@@ -364,7 +364,7 @@ Partial Public Class ModificaPostazione302
             ImageComboCentriSubSubCosto.Enabled = True
             ' If the connection cannot be opened, the lower lists stay cleared and enabled with no
             ' items, and the handler goes straight on to ModificaValori.
-            sqlconnessione = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+            sqlconnessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Try
                 sqlconnessione.Open()
             Catch objException As Exception
@@ -486,7 +486,7 @@ Partial Public Class ModificaPostazione302
             SIDCentroSubCosto = CType(ImageComboCentriSubCosto.SelectedItem.Tag, Guid)
             ImageComboCentriSubSubCosto.Clear()
             ImageComboCentriSubSubCosto.Enabled = True
-            sqlconnessione = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+            sqlconnessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Try
                 sqlconnessione.Open()
             Catch objException As Exception

@@ -164,7 +164,7 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
 
 #Region "Variabili"
 
-        Dim PostazioneForm As New FormSchedaPostazione350
+        Dim PostazioneForm As New FormSchedaPostazione351
 
 #End Region
 
@@ -287,12 +287,12 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
                     Select Case Me.StatusChiamata_inherited
 
                         Case StatusChiamata.Chiusa,
-                             StatusChiamata.AttesaRispostaOperatoreEsterno,
-                             StatusChiamata.AttesaRispostaUtente,
-                             StatusChiamata.AttesaTerminazioneInterventoSulPosto,
-                             StatusChiamata.ChiusaAutomaticamente,
-                             StatusChiamata.StatoAltroPacchetto,
-                             StatusChiamata.ChiusaRestard
+                             StatusChiamata.APERTA_SOSPESA,
+                             StatusChiamata.APERTA_SOSPESA,
+                             StatusChiamata.APERTA_SOSPESA,
+                             StatusChiamata.CHIUSA,
+                             StatusChiamata.INDEFINITO,
+                             StatusChiamata.CHIUSA
 
                             'Carica le Combo dei valori nel controllo
                             ControlloPostazioneContatto.CaricaDatiIniziali(False, _
@@ -309,9 +309,9 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
 
                         ' Passing True to CaricaDatiIniziali loads the child control as editable.
                         ' The read-only branches pass False.
-                        Case StatusChiamata.Inserita,
-                             StatusChiamata.InCorso,
-                             StatusChiamata.Organizzata
+                        Case StatusChiamata.APERTA,
+                             StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE,
+                             StatusChiamata.INDEFINITO
 
                             'Carica le Combo dei valori nel controllo
                             ControlloPostazioneContatto.CaricaDatiIniziali(True, _

@@ -548,11 +548,11 @@ Partial Public Class OLD_WizardApriChiamata350
             ' For an object type not listed here, no list is loaded, yet the loaded flag stays
             ' set.
             Select Case TipoOggetti_internal
-                Case TipoOggettoChiamata.TipoOggettoHardware
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Panel02_CaricaListaOggettiHardwareCompleta()
-                Case TipoOggettoChiamata.TipoOggettoPostazione
+                Case TipoOggettoChiamata.POSTAZIONE
                     Panel02_CaricaListaPostazioniCompleta()
-                Case TipoOggettoChiamata.TipoOggettoServizioEnterprise
+                Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     Panel02_CaricaListaServiziEnterpriseCompleta()
             End Select
         End If
@@ -624,11 +624,11 @@ Partial Public Class OLD_WizardApriChiamata350
             ' Same as panel 02: for an unlisted object type, nothing is loaded but the flag stays
             ' set.
             Select Case TipoOggetti_internal
-                Case TipoOggettoChiamata.TipoOggettoHardware
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Panel05_CaricaListaOggettiHardwareCompatibiliConTipoProblemaSelezionato()
-                Case TipoOggettoChiamata.TipoOggettoPostazione
+                Case TipoOggettoChiamata.POSTAZIONE
                     Panel05_CaricaListaPostazioniCompatibiliConTipoProblemaSelezionato()
-                Case TipoOggettoChiamata.TipoOggettoServizioEnterprise
+                Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     Panel05_CaricaListaServiziEnterpriseCompatibiliConTipoProblemaSelezionato()
             End Select
         End If

@@ -470,7 +470,7 @@ Partial Public Class OLD_WizardApriChiamata350
         Dim CellaCompatibilità As DataGridViewImageAndTextCell = GrigliaOggettiCompatibiliConTipoProblemaSelezionato.Item(ColonnaErroreCompatibilità_internal.Index, IndiceRigaNuovaTabella)
 
         ' Same check as for hardware, with the object kind OGGETTO_POSTAZIONE.
-        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.OGGETTO_POSTAZIONE, SIDPostazione) Then
+        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.POSTAZIONE, SIDPostazione) Then
 
             NumeroOggettiCompatibiliConTipoProblema_internal = NumeroOggettiCompatibiliConTipoProblema_internal + 1
 
@@ -513,7 +513,7 @@ Partial Public Class OLD_WizardApriChiamata350
         Dim CellaCompatibilità As DataGridViewImageAndTextCell = GrigliaOggettiCompatibiliConTipoProblemaSelezionato.Item(ColonnaErroreCompatibilità_internal.Index, IndiceRigaNuovaTabella)
 
         ' Same check as for hardware, with the object kind OGGETTO_SERVIZIO_ENTERPRISE.
-        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.OGGETTO_SERVIZIO_ENTERPRISE, SIDServizioEnterprise) Then
+        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.SERVIZIO_ENTERPRISE, SIDServizioEnterprise) Then
 
             NumeroOggettiCompatibiliConTipoProblema_internal = NumeroOggettiCompatibiliConTipoProblema_internal + 1
 

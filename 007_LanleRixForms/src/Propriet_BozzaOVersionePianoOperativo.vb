@@ -470,14 +470,14 @@ Public Class ProprietàBozzaOVersionePianoOperativo
         Dim SIDTipoProblema3 As Guid = GUID_NULLO
         Dim TipoOggetto As TipoOggettoOperazionePianoOperativo = TipoOggettoOperazionePianoOperativo.OGGETTO_PREDEFINITO_O_NESSUN_OGGETTO
         Dim SIDOggetto As Guid = GUID_NULLO
-        Dim TipoUtilizzoContratto As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.NON_INDICATO
+        Dim TipoUtilizzoContratto As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
         Dim SwUtilizzaContratto98 As Boolean = False
         Dim SwUtilizzaContratto99 As Boolean = False
         Dim SwUtilizzaContrattoSpecifico As Boolean = False
         Dim SIDContratto As Guid = GUID_NULLO
         Dim SIDPriorità As Guid = GUID_NULLO
         Dim SIDCopertura As Guid = GUID_NULLO
-        Dim TipoUtilizzoGruppoSupporto As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.NON_INDICATO
+        Dim TipoUtilizzoGruppoSupporto As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
         Dim SwUtilizzaGruppoSupportoChiamante As Boolean = False
         Dim SwUtilizzaGruppoSupportoSpecificoSuHardware As Boolean = False
         Dim SIDTipoGruppoSupporto1 As Guid = GUID_NULLO
@@ -593,25 +593,25 @@ Public Class ProprietàBozzaOVersionePianoOperativo
                     ' For each of the three listed contract modes exactly one of the three
                     ' contract flags is True.
                     Select Case TipoUtilizzoContratto
-                        Case ChiamataTipoUtilizzoContratto.NON_INDICATO_SLA_CONTRATTO_PRINCIPALE_MASCHERA
+                        Case ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
                             SwUtilizzaContratto98 = True
                             SwUtilizzaContratto99 = False
                             SwUtilizzaContrattoSpecifico = False
-                        Case ChiamataTipoUtilizzoContratto.NON_INDICATO_SLA_CONTRATTO_PRINCIPALE_CLIENTE
+                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_PREDEFINITO
                             SwUtilizzaContratto98 = False
                             SwUtilizzaContratto99 = True
                             SwUtilizzaContrattoSpecifico = False
-                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_SPECIFICO_MASCHERA
+                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_SPECIFICATO
                             SwUtilizzaContratto98 = False
                             SwUtilizzaContratto99 = False
                             SwUtilizzaContrattoSpecifico = True
                     End Select
 
                     Select Case TipoUtilizzoGruppoSupporto
-                        Case ChiamataTipoUtilizzoGruppoSupporto.NON_INDICATO
+                        Case ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
                             SwUtilizzaGruppoSupportoChiamante = True
                             SwUtilizzaGruppoSupportoSpecificoSuHardware = False
-                        Case ChiamataTipoUtilizzoGruppoSupporto.CONFIGURAZIONE_LOGICA_GRUPPO_SUPPORTO
+                        Case ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_SPECIFICATO
                             SwUtilizzaGruppoSupportoChiamante = False
                             SwUtilizzaGruppoSupportoSpecificoSuHardware = True
                     End Select
@@ -660,14 +660,14 @@ Public Class ProprietàBozzaOVersionePianoOperativo
         Dim SIDTipoProblema3 As Guid = GUID_NULLO
         Dim TipoOggetto As TipoOggettoOperazionePianoOperativo = TipoOggettoOperazionePianoOperativo.OGGETTO_PREDEFINITO_O_NESSUN_OGGETTO
         Dim SIDOggetto As Guid = GUID_NULLO
-        Dim TipoUtilizzoContratto As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.NON_INDICATO
+        Dim TipoUtilizzoContratto As ChiamataTipoUtilizzoContratto = ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
         Dim SwUtilizzaContratto98 As Boolean = False
         Dim SwUtilizzaContratto99 As Boolean = False
         Dim SwUtilizzaContrattoSpecifico As Boolean = False
         Dim SIDContratto As Guid = GUID_NULLO
         Dim SIDPriorità As Guid = GUID_NULLO
         Dim SIDCopertura As Guid = GUID_NULLO
-        Dim TipoUtilizzoGruppoSupporto As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.NON_INDICATO
+        Dim TipoUtilizzoGruppoSupporto As ChiamataTipoUtilizzoGruppoSupporto = ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
         Dim SwUtilizzaGruppoSupportoChiamante As Boolean = False
         Dim SwUtilizzaGruppoSupportoSpecificoSuHardware As Boolean = False
         Dim SIDTipoGruppoSupporto1 As Guid = GUID_NULLO
@@ -776,25 +776,25 @@ Public Class ProprietàBozzaOVersionePianoOperativo
                     SwCompatibileConOggettiHardware = .GetBoolean(Posizione)
 
                     Select Case TipoUtilizzoContratto
-                        Case ChiamataTipoUtilizzoContratto.NON_INDICATO_SLA_CONTRATTO_PRINCIPALE_MASCHERA
+                        Case ChiamataTipoUtilizzoContratto.NESSUN_CONTRATTO
                             SwUtilizzaContratto98 = True
                             SwUtilizzaContratto99 = False
                             SwUtilizzaContrattoSpecifico = False
-                        Case ChiamataTipoUtilizzoContratto.NON_INDICATO_SLA_CONTRATTO_PRINCIPALE_CLIENTE
+                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_PREDEFINITO
                             SwUtilizzaContratto98 = False
                             SwUtilizzaContratto99 = True
                             SwUtilizzaContrattoSpecifico = False
-                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_SPECIFICO_MASCHERA
+                        Case ChiamataTipoUtilizzoContratto.CONTRATTO_SPECIFICATO
                             SwUtilizzaContratto98 = False
                             SwUtilizzaContratto99 = False
                             SwUtilizzaContrattoSpecifico = True
                     End Select
 
                     Select Case TipoUtilizzoGruppoSupporto
-                        Case ChiamataTipoUtilizzoGruppoSupporto.NON_INDICATO
+                        Case ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_PREDEFINITO
                             SwUtilizzaGruppoSupportoChiamante = True
                             SwUtilizzaGruppoSupportoSpecificoSuHardware = False
-                        Case ChiamataTipoUtilizzoGruppoSupporto.CONFIGURAZIONE_LOGICA_GRUPPO_SUPPORTO
+                        Case ChiamataTipoUtilizzoGruppoSupporto.GRUPPO_SUPPORTO_SPECIFICATO
                             SwUtilizzaGruppoSupportoChiamante = False
                             SwUtilizzaGruppoSupportoSpecificoSuHardware = True
                     End Select

@@ -37,7 +37,7 @@ Public Class ProprietàContratto350
     ''' </summary>
     Private SwAvvisoAzzeramentoTicketVisualizzato_internal As Boolean = False
     Private SwAvvisoAzzeramentoDataScadenzaVisualizzato_internal As Boolean = False
-    Private TipoContratto_internal As StoredProcedures.TipoContrattoAssistenza = StoredProcedures.TipoContrattoAssistenza.ContrattoSenzaScadenza
+    Private TipoContratto_internal As StoredProcedures.TipoContrattoAssistenza = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
 
     ''' <summary>
     ''' ValoriModificati reports a user edit. ValoriSalvati reports that the shown values match the
@@ -445,7 +445,7 @@ Public Class ProprietàContratto350
     Private Sub ResettaControllo()
         'azzera tutti i controlli
         TextBoxDescrizioneContratto.Text = ""
-        TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.ContrattoSenzaScadenza
+        TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
         LabelNumeroTicketUsati.Text = CStr(0)
         ControllaTipoContratto()
         CheckBoxConsentiSospensioneChiamate.Checked = True
@@ -597,7 +597,7 @@ Public Class ProprietàContratto350
     ''' </summary>
     Private Sub ControllaTipoContratto()
         Select Case TipoContratto_internal
-            Case StoredProcedures.TipoContrattoAssistenza.ContrattoSenzaScadenza
+            Case StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                 RadioButtonContrattoIndeterminato.Checked = True
 
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
@@ -606,7 +606,7 @@ Public Class ProprietàContratto350
                 LabelNumeroTicketUsati.Enabled = False
                 MostraAvvisoAzzeramentoScadenzaContratto()
                 MostraAvvisoAzzeramentoTicket()
-            Case StoredProcedures.TipoContrattoAssistenza.ContrattoAScadenza
+            Case StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                 RadioButtonContrattoAScadenza.Checked = True
 
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
@@ -614,7 +614,7 @@ Public Class ProprietàContratto350
                 LabelDescrizioneNumeroTicketUsati.Enabled = False
                 LabelNumeroTicketUsati.Enabled = False
                 MostraAvvisoAzzeramentoTicket()
-            Case StoredProcedures.TipoContrattoAssistenza.ContrattoPerTicket
+            Case StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                 RadioButtonContrattoPerTicket.Checked = True
 
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
@@ -670,7 +670,7 @@ Public Class ProprietàContratto350
     Private Sub RadioButtonContrattoIndeterminato_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoIndeterminato.CheckedChanged
         If SwControlloInCaricamento_internal = False Then
             If RadioButtonContrattoIndeterminato.Checked Then
-                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.ContrattoSenzaScadenza
+                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                 ControllaTipoContratto()
             End If
 
@@ -681,7 +681,7 @@ Public Class ProprietàContratto350
     Private Sub RadioButtonContrattoAScadenza_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoAScadenza.CheckedChanged
         If SwControlloInCaricamento_internal = False Then
             If RadioButtonContrattoAScadenza.Checked Then
-                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.ContrattoAScadenza
+                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                 ControllaTipoContratto()
             End If
 
@@ -692,7 +692,7 @@ Public Class ProprietàContratto350
     Private Sub RadioButtonContrattoPerTicket_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoPerTicket.CheckedChanged
         If SwControlloInCaricamento_internal = False Then
             If RadioButtonContrattoPerTicket.Checked Then
-                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.ContrattoPerTicket
+                TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                 ControllaTipoContratto()
             End If
 

@@ -283,15 +283,15 @@ Public Class ProprietàContratto250
       ' A type that matches none of the three cases leaves the radio buttons and the enabled
       ' states as they were.
       Select Case TipoContratto_internal
-         Case TipoContrattoAssistenza.Indeterminato
+         Case TipoContrattoAssistenza.SENZA_SCADENZA
             RadioButtonContrattoIndeterminato.Checked = True
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             TextBoxNumeroTicketMax.Enabled = False
-         Case TipoContrattoAssistenza.TempoDeterminato
+         Case TipoContrattoAssistenza.A_SCADENZA
             RadioButtonContrattoAScadenza.Checked = True
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
             TextBoxNumeroTicketMax.Enabled = False
-         Case TipoContrattoAssistenza.PerTicket
+         Case TipoContrattoAssistenza.A_CONSUMO
             RadioButtonContrattoPerTicket.Checked = True
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             TextBoxNumeroTicketMax.Enabled = True
@@ -318,7 +318,7 @@ Public Class ProprietàContratto250
       ' CheckedChanged fires both for the button being cleared and for the one being checked. Only
       ' the checked one changes the type, but each of them raises ValoriModificati.
       If RadioButtonContrattoIndeterminato.Checked Then
-         TipoContratto_internal = TipoContrattoAssistenza.Indeterminato
+         TipoContratto_internal = TipoContrattoAssistenza.SENZA_SCADENZA
          CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
          TextBoxNumeroTicketMax.Enabled = False
       End If
@@ -332,7 +332,7 @@ Public Class ProprietàContratto250
    Private Sub RadioButtonContrattoAScadenza_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoAScadenza.CheckedChanged
 
       If RadioButtonContrattoAScadenza.Checked Then
-         TipoContratto_internal = TipoContrattoAssistenza.TempoDeterminato
+         TipoContratto_internal = TipoContrattoAssistenza.A_SCADENZA
          CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
          TextBoxNumeroTicketMax.Enabled = False
       End If
@@ -346,7 +346,7 @@ Public Class ProprietàContratto250
    Private Sub RadioButtonContrattoPerTicket_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoPerTicket.CheckedChanged
 
       If RadioButtonContrattoPerTicket.Checked Then
-         TipoContratto_internal = TipoContrattoAssistenza.PerTicket
+         TipoContratto_internal = TipoContrattoAssistenza.A_CONSUMO
          CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
          TextBoxNumeroTicketMax.Enabled = True
       End If
@@ -440,17 +440,17 @@ Public Class ProprietàContratto250
       ' counts as no date and is rejected. For a ticket contract, the maximum must be at least the
       ' used count: with 7 used, a maximum of 5 fails and 7 passes.
       Select Case TipoContratto_internal
-         Case TipoContrattoAssistenza.Indeterminato
+         Case TipoContrattoAssistenza.SENZA_SCADENZA
             DataScadenzaContratto_internal = DATA_DUMMY
             NumeroTicketUsati_internal = 0
-         Case TipoContrattoAssistenza.TempoDeterminato
+         Case TipoContrattoAssistenza.A_SCADENZA
             If DataScadenzaContratto_internal = DATA_DUMMY Then
                SwErrore = True
                MsgBox(My.Resources.Inserire_una_data_per_la_scadenza_del_contratto, MsgBoxStyle.Critical, My.Resources.Attenzione)
             Else
                NumeroTicketUsati_internal = 0
             End If
-         Case TipoContrattoAssistenza.PerTicket
+         Case TipoContrattoAssistenza.A_CONSUMO
             If NumeroTicketMax_internal < NumeroTicketUsati_internal Then
                SwErrore = True
                MsgBox(My.Resources.Il_numero_di_ticket_massimo_non_può_essere_inferiore_al_numero_di_ticket_già_utilizzati, MsgBoxStyle.Critical, My.Resources.Attenzione)

@@ -571,15 +571,15 @@ Public Class ProprietàContratto300
         ' A type outside the three handled values leaves the radio buttons, and the enabled state
         ' of the date and ticket boxes, as they were.
         Select Case TipoContratto_internal
-            Case TipoContrattoAssistenza.Indeterminato
+            Case TipoContrattoAssistenza.SENZA_SCADENZA
                 RadioButtonContrattoIndeterminato.Checked = True
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
                 TextBoxNumeroTicketMax.Enabled = False
-            Case TipoContrattoAssistenza.AScadenza
+            Case TipoContrattoAssistenza.A_SCADENZA
                 RadioButtonContrattoAScadenza.Checked = True
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
                 TextBoxNumeroTicketMax.Enabled = False
-            Case TipoContrattoAssistenza.PerTicket
+            Case TipoContrattoAssistenza.A_CONSUMO
                 RadioButtonContrattoPerTicket.Checked = True
                 CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
                 TextBoxNumeroTicketMax.Enabled = True
@@ -654,7 +654,7 @@ Public Class ProprietàContratto300
         ' so switching type calls ModificaValori twice. Only the checked button writes the type
         ' and the enabled states.
         If RadioButtonContrattoIndeterminato.Checked Then
-            TipoContratto_internal = TipoContrattoAssistenza.Indeterminato
+            TipoContratto_internal = TipoContrattoAssistenza.SENZA_SCADENZA
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             TextBoxNumeroTicketMax.Enabled = False
         End If
@@ -663,7 +663,7 @@ Public Class ProprietàContratto300
 
     Private Sub RadioButtonContrattoAScadenza_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoAScadenza.CheckedChanged
         If RadioButtonContrattoAScadenza.Checked Then
-            TipoContratto_internal = TipoContrattoAssistenza.AScadenza
+            TipoContratto_internal = TipoContrattoAssistenza.A_SCADENZA
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
             TextBoxNumeroTicketMax.Enabled = False
         End If
@@ -672,7 +672,7 @@ Public Class ProprietàContratto300
 
     Private Sub RadioButtonContrattoPerTicket_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoPerTicket.CheckedChanged
         If RadioButtonContrattoPerTicket.Checked Then
-            TipoContratto_internal = TipoContrattoAssistenza.PerTicket
+            TipoContratto_internal = TipoContrattoAssistenza.A_CONSUMO
             CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             TextBoxNumeroTicketMax.Enabled = True
         End If
@@ -1171,12 +1171,12 @@ Public Class ProprietàContratto300
         ' only the fields; the controls keep showing the old values. Indeterminato clears the
         ' expiry date and used tickets but keeps NumeroTicketMax.
         Select Case TipoContratto_internal
-            Case TipoContrattoAssistenza.Indeterminato
+            Case TipoContrattoAssistenza.SENZA_SCADENZA
                 ' rimuove eventuali valori non significativi per questo tipo di contratto
                 DataScadenzaContratto_internal = DATA_DUMMY
                 NumeroTicketUsati_internal = 0
 
-            Case TipoContrattoAssistenza.AScadenza
+            Case TipoContrattoAssistenza.A_SCADENZA
                 ' DATA_DUMMY is the value set by the field initializer and by ResettaControllo, so
                 ' an expiring contract must carry a different date.
                 If DataScadenzaContratto_internal = DATA_DUMMY Then
@@ -1187,7 +1187,7 @@ Public Class ProprietàContratto300
                     NumeroTicketUsati_internal = 0
                 End If
 
-            Case TipoContrattoAssistenza.PerTicket
+            Case TipoContrattoAssistenza.A_CONSUMO
                 ' Example: with 7 tickets already used, a maximum of 5 is rejected and a maximum
                 ' of 7 or more is accepted.
                 If NumeroTicketMax_internal < NumeroTicketUsati_internal Then

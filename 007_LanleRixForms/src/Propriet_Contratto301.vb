@@ -56,7 +56,7 @@ Public Class ProprietàContratto301
     ''' </summary>
     Private NumeroTicketUsati_internal As Integer = 0
     Private TipoContratto_internal As LanleRix.StoredProcedures.TipoContrattoAssistenza = _
-                                                    LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaIndeterminato
+                                                    LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
     Private ConsentiRiattivazioneChiamate_internal As Boolean = False
     ''' <summary>
     ''' The user interface allows this to be True only while reactivation is allowed, because
@@ -774,7 +774,7 @@ Public Class ProprietàContratto301
 
         DescrizioneContratto_internal = ""
 
-        TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaIndeterminato
+        TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
         DataScadenzaContratto_internal = DATA_DUMMY
         NumeroTicketMax_internal = 0
         NumeroTicketUsati_internal = 0
@@ -866,7 +866,7 @@ Public Class ProprietàContratto301
         ' as they were.
         Select Case Me.TipoContratto_internal
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaIndeterminato
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                 Me.RadioButtonContrattoIndeterminato.Checked = True
 
                 'Disabilito i controlli di gestione dei tipi di ticket che possono essere aperti
@@ -874,7 +874,7 @@ Public Class ProprietàContratto301
                 Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
                 Me.TextBoxNumeroTicketMax.Enabled = False
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaAScadenza
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                 Me.RadioButtonContrattoAScadenza.Checked = True
 
                 'Abilito i controlli di gestione dei tipi di ticket che possono essere aperti
@@ -883,7 +883,7 @@ Public Class ProprietàContratto301
                 Me.TextBoxNumeroTicketMax.Enabled = False
 
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaPerTicket
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                 Me.RadioButtonContrattoPerTicket.Checked = True
 
                 'Abilito i controlli di gestione dei tipi di ticket che possono essere aperti
@@ -972,7 +972,7 @@ Public Class ProprietàContratto301
     Private Sub RadioButtonContrattoIndeterminato_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoIndeterminato.CheckedChanged
         If RadioButtonContrattoIndeterminato.Checked Then
 
-            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaIndeterminato
+            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
 
             'Disabilito i controlli di gestione dei tipi di ticket che possono essere aperti
             'con questo contratto
@@ -987,7 +987,7 @@ Public Class ProprietàContratto301
     Private Sub RadioButtonContrattoAScadenza_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoAScadenza.CheckedChanged
         If RadioButtonContrattoAScadenza.Checked Then
 
-            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaAScadenza
+            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
 
             'Abilito i controlli di gestione dei tipi di ticket che possono essere aperti
             'con questo contratto
@@ -1002,7 +1002,7 @@ Public Class ProprietàContratto301
     Private Sub RadioButtonContrattoPerTicket_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoPerTicket.CheckedChanged
         If RadioButtonContrattoPerTicket.Checked Then
 
-            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaPerTicket
+            TipoContratto_internal = LanleRix.StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
 
             'Abilito i controlli di gestione dei tipi di ticket che possono essere aperti
             'con questo contratto
@@ -1489,7 +1489,7 @@ Public Class ProprietàContratto301
         'constraint. Es. date valide, numeri nel range, etc.
         Select Case TipoContratto_internal
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaIndeterminato
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
 
                 'Imposto a valori dummy previsti dal modulo di 
                 'validazione alla base dati i valori non validi poiché
@@ -1499,7 +1499,7 @@ Public Class ProprietàContratto301
                 ' saved even when its box is disabled.
                 NumeroTicketUsati_internal = 0
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaAScadenza
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
 
                 ' DATA_DUMMY stands for "no expiry date", so an expiring contract must have a
                 ' different date.
@@ -1517,7 +1517,7 @@ Public Class ProprietàContratto301
                     NumeroTicketUsati_internal = 0
                 End If
 
-            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.ContrattoAssistenzaPerTicket
+            Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                 ' For example, 12 tickets used with a maximum of 10 fails, and a maximum of 12
                 ' with 12 used passes. This is the only type that keeps NumeroTicketUsati_internal
                 ' as read from the database.

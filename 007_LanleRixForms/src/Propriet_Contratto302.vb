@@ -59,7 +59,7 @@ Public Class ProprietàContratto302
     ''' <summary>
     ''' A new or reset contract starts as open-ended.
     ''' </summary>
-    Dim TipoContratto_internal As StoredProcedures.TipoContrattoAssistenza = StoredProcedures.TipoContrattoAssistenza.SenzaScadenza
+    Dim TipoContratto_internal As StoredProcedures.TipoContrattoAssistenza = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
     Dim ConsentiRiattivazioneChiamate_internal As Boolean = False
     Dim ConsentiChiamateFiglie_internal As Boolean = False
 
@@ -638,7 +638,7 @@ Public Class ProprietàContratto302
         'Reimposta tutte le variabili interne del controllo con i valori di default
         'Dati rentador
         Me.DescrizioneContratto_internal = ""
-        Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SenzaScadenza
+        Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
         Me.DataScadenzaContratto_internal = DATA_DUMMY
         Me.NumeroTicketMax_internal = 0
         Me.NumeroTicketUsati_internal = 0
@@ -721,17 +721,17 @@ Public Class ProprietàContratto302
         Select Case Me.TipoContratto_internal
             ' The enabled states set here must stay in step with the three radio button handlers,
             ' which set the same pairs.
-            Case StoredProcedures.TipoContrattoAssistenza.SenzaScadenza
+            Case StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                 Me.RadioButtonContrattoIndeterminato.Checked = True
                 Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
                 Me.TextBoxNumeroTicketMax.Enabled = False
 
-            Case StoredProcedures.TipoContrattoAssistenza.ConScadenza
+            Case StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                 Me.RadioButtonContrattoAScadenza.Checked = True
                 Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
                 Me.TextBoxNumeroTicketMax.Enabled = False
 
-            Case StoredProcedures.TipoContrattoAssistenza.PerTicket
+            Case StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                 Me.RadioButtonContrattoPerTicket.Checked = True
                 Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
                 Me.TextBoxNumeroTicketMax.Enabled = True
@@ -817,7 +817,7 @@ Public Class ProprietàContratto302
     ''' </summary>
     Private Sub RadioButtonContrattoIndeterminato_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoIndeterminato.CheckedChanged
         If Me.RadioButtonContrattoIndeterminato.Checked Then
-            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SenzaScadenza
+            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
             Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             Me.TextBoxNumeroTicketMax.Enabled = False
         End If
@@ -828,7 +828,7 @@ Public Class ProprietàContratto302
 
     Private Sub RadioButtonContrattoAScadenza_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoAScadenza.CheckedChanged
         If Me.RadioButtonContrattoAScadenza.Checked Then
-            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.ConScadenza
+            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
             Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = True
             Me.TextBoxNumeroTicketMax.Enabled = False
         End If
@@ -839,7 +839,7 @@ Public Class ProprietàContratto302
 
     Private Sub RadioButtonContrattoPerTicket_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonContrattoPerTicket.CheckedChanged
         If Me.RadioButtonContrattoPerTicket.Checked Then
-            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.PerTicket
+            Me.TipoContratto_internal = StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
             Me.CalendarioPersonalizzatoDataScadenzaContratto.Enabled = False
             Me.TextBoxNumeroTicketMax.Enabled = True
         End If
@@ -1382,17 +1382,17 @@ Public Class ProprietàContratto302
             Select Case Me.TipoContratto_internal
                 ' There is no Case Else, so an unknown contract type passes unchecked with its
                 ' fields unchanged.
-                Case StoredProcedures.TipoContrattoAssistenza.SenzaScadenza
+                Case StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                     Me.DataScadenzaContratto_internal = DATA_DUMMY
                     Me.NumeroTicketUsati_internal = 0
-                Case StoredProcedures.TipoContrattoAssistenza.ConScadenza
+                Case StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                     If Me.DataScadenzaContratto_internal = DATA_DUMMY Then
                         CampiErrati = True
                         MsgBox(My.Resources.Inserire_una_data_per_la_scadenza_del_contratto, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Else
                         Me.NumeroTicketUsati_internal = 0
                     End If
-                Case StoredProcedures.TipoContrattoAssistenza.PerTicket
+                Case StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
 
                     ' Example: with 12 tickets used, a maximum of 10 is rejected and 12 or more
                     ' passes. The date is cleared only when the check passes, and

@@ -374,7 +374,7 @@ Partial Public Class SfogliaStruttura
                                 Exit Sub
                             End If
                         Case New Version(3, 5, 0)
-                            Dim NuovaPostazione As New FormSchedaPostazione350
+                            Dim NuovaPostazione As New FormSchedaPostazione351
                             If NuovaPostazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, GUIDNullo) = True Then
                                 DataPerBulkCopy = Nothing
                                 CaricaPostazioni(Nodo, DataPerBulkCopy)    'Dati del treeview

@@ -170,7 +170,7 @@ Partial Public Class SfogliaStruttura
 
                     Case New Version(3, 5, 0)
 
-                        Dim FormSchedaDiPostazione350 As New FormSchedaPostazione350
+                        Dim FormSchedaDiPostazione350 As New FormSchedaPostazione351
 
                         If FormSchedaDiPostazione350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione) Then
 

@@ -233,7 +233,7 @@ Partial Public Class WizardApriChiamata350
         ' Compatibility is checked against the selection currently held by
         ' ControlloSelezioneTipoProblema. The stored SIDTipoProblema fields, which the
         ' authorisation loaders use, are not read here.
-        If LeggiOggettoCompatibileConTipoProblema(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, Me.SIDOrganizzazione_internal, Me.ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, LanleRix.StoredProcedures.TipoOggettoChiamata.Hardware, SIDHardware) = True Then
+        If LeggiOggettoCompatibileConTipoProblema(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, Me.SIDOrganizzazione_internal, Me.ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardware) = True Then
             ' Every object gets a row whatever the outcome. Only compatible ones raise the
             ' counter, so the counter can be lower than the grid's row count.
             Me.NumeroOggettiCompatibiliConTipoProblema_internal += 1
@@ -301,7 +301,7 @@ Partial Public Class WizardApriChiamata350
 
         CellaErroreCompatibilità = Me.GrigliaOggettiCompatibiliConTipoProblemaSelezionato.Item(Me.ColonnaErroreCompatibilità_internal.Index, NuovoIndice)
 
-        If LeggiOggettoCompatibileConTipoProblema(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, Me.SIDOrganizzazione_internal, Me.ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, LanleRix.StoredProcedures.TipoOggettoChiamata.ServizioEnterprise, SIDServizioEnterprise) = True Then
+        If LeggiOggettoCompatibileConTipoProblema(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, Me.SIDOrganizzazione_internal, Me.ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, Me.ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE, SIDServizioEnterprise) = True Then
             Me.NumeroOggettiCompatibiliConTipoProblema_internal += 1
             CellaErroreCompatibilità.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TIPO_PROBLEMA3)
             CellaErroreCompatibilità.Testo = My.Resources.Resources.OK

@@ -606,7 +606,7 @@ Partial Public Class WizardApriChiamata351
             ' A type outside these three cases loads nothing, yet the panel is still marked
             ' loaded.
             Select Case TipoOggetti_internal
-                Case TipoOggettoChiamata.HARDWARE
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Panel02_CaricaListaOggettiHardwareCompleta()
 
                 Case TipoOggettoChiamata.POSTAZIONE
@@ -705,7 +705,7 @@ Partial Public Class WizardApriChiamata351
             ' The grid is filled only on the first visit. If the problem type is changed on panel
             ' 03 afterwards, this grid is not rebuilt.
             Select Case TipoOggetti_internal
-                Case TipoOggettoChiamata.HARDWARE
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     Panel05_CaricaListaOggettiHardwareCompatibiliConTipoProblemaSelezionato()
 
                 Case TipoOggettoChiamata.POSTAZIONE

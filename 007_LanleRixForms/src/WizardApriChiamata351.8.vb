@@ -283,7 +283,7 @@ Partial Public Class WizardApriChiamata351
         cell = GrigliaOggettiCompatibiliConTipoProblemaSelezionato(ColonnaErroreCompatibilità_internal.Index, rowIndex)
         ' CShort turns the timeout text into a Short on every call. Non-numeric text throws
         ' InvalidCastException, and a value above 32767 throws OverflowException.
-        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, CShort(ConnectionTimeOut_internal), SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.Hardware, SIDHardware) Then
+        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, CShort(ConnectionTimeOut_internal), SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardware) Then
             ' Only compatible objects are counted. Incompatible ones still get a row so the user
             ' sees why they are excluded.
             NumeroOggettiCompatibiliConTipoProblema_internal = NumeroOggettiCompatibiliConTipoProblema_internal + 1
@@ -351,7 +351,7 @@ Partial Public Class WizardApriChiamata351
         cell3.Immagine = Icona.ImageListDinamica.Images(Icona.CodiceIconaDinamicaPerSIDServizioEnterprise(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDServizioEnterprise))
         cell3.Testo = ModuliComuni_internal.LeggiDescrizioneServizioEnterprise(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDServizioEnterprise)
         cell = GrigliaOggettiCompatibiliConTipoProblemaSelezionato(ColonnaErroreCompatibilità_internal.Index, rowIndex)
-        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, CShort(ConnectionTimeOut_internal), SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.ServizioEnterprise, SIDServizioEnterprise) Then
+        If LeggiOggettoCompatibileConTipoProblema(NomeServer_internal, NomeDatabase_internal, CShort(ConnectionTimeOut_internal), SIDOrganizzazione_internal, ControlloSelezioneTipoProblema.SIDTipoProblema1Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema2Selezionato, ControlloSelezioneTipoProblema.SIDTipoProblema3Selezionato, TipoOggettoChiamata.SERVIZIO_ENTERPRISE, SIDServizioEnterprise) Then
             NumeroOggettiCompatibiliConTipoProblema_internal = NumeroOggettiCompatibiliConTipoProblema_internal + 1
             cell.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_TIPO_PROBLEMA3)
             cell.Testo = My.Resources.OK

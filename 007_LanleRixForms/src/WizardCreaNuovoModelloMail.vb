@@ -60,7 +60,7 @@ Public Class WizardCreaNuovoModelloMail
             Icone_internal = New LanleRix.IconeHardware.Icone()
             ' The body control is loaded once here with the Eventi object type. CaricaDati reloads
             ' it straight after with TipoOggettoNull.
-            ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.MailEventoSistema, LanleRix.StoredProcedures.TipoOggettoChiamata.Eventi, LanleRix.StoredProcedures.MailTipoInvio.MailTypeNull, "", "", "", "", "", False, False)
+            ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.INVIO_DI_TEST, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO, LanleRix.StoredProcedures.MailTipoInvio.ZZZ_PRIMO_VALORE, "", "", "", "", "", False, False)
 
             ' resetto le textbox
             TextBoxFormatoData.Text = ""
@@ -81,8 +81,8 @@ Public Class WizardCreaNuovoModelloMail
 
         ' The same system GUID is passed for organization, supplier and contract, so the selector
         ' starts at system scope.
-        ControlloSelezioneEventoMail.CaricaDatiIniziali(NomeServer_internal, NomeDataBase, ConnectionTimeOut, LanleRix.StoredProcedures.MailTipoEvento.MailEventoSistema, LanleRix.StoredProcedures.MailTipoInvio.MailTypeNull, LanleRix.StoredProcedures.TipoOggettoChiamata.TipoOggettoNull, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA)
-        ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.MailEventoSistema, LanleRix.StoredProcedures.TipoOggettoChiamata.TipoOggettoNull, LanleRix.StoredProcedures.MailTipoInvio.MailTypeNull, "", "", "", "", "", False, False)
+        ControlloSelezioneEventoMail.CaricaDatiIniziali(NomeServer_internal, NomeDataBase, ConnectionTimeOut, LanleRix.StoredProcedures.MailTipoEvento.INVIO_DI_TEST, LanleRix.StoredProcedures.MailTipoInvio.ZZZ_PRIMO_VALORE, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA)
+        ControlloCorpoMail.CaricaDatiIniziali(LanleRix.StoredProcedures.MailTipoEvento.INVIO_DI_TEST, LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO, LanleRix.StoredProcedures.MailTipoInvio.ZZZ_PRIMO_VALORE, "", "", "", "", "", False, False)
 
         VisualizzaPanel(WizardCreaNuovoModelloMail_PanelVisualizzato.PANEL1_FILTRO)
         ' Raised after VisualizzaPanel because ImpostaBottoni may have just enabled Esegui. This
