@@ -60,7 +60,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            TimeOutDatabase = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             LogiXSP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
             Icone = New LanleRix.IconeHardware.Icone
             ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
@@ -94,8 +94,8 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             TipoQueryCorrente = TipoQuery
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            TimeOutDatabase = ConnTimeOut
-            Dim LogiXSP As LanleRix.StoredProcedures.SP = New SP(TimeOutDatabase)
+            ConnectionTimeOut_internal = ConnTimeOut
+            Dim LogiXSP As LanleRix.StoredProcedures.SP = New SP(ConnectionTimeOut_internal)
             VersioneDataBase_internal = LogiXSP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             Me.SwSelectWithDistinct = SwSelectWithDistinct
             StringaFromSQL = StringaFrom
@@ -147,8 +147,8 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             TipoQueryCorrente = TipoQuery
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            TimeOutDatabase = ConnTimeOut
-            LogiXSP = New LanleRix.StoredProcedures.SP(TimeOutDatabase)
+            ConnectionTimeOut_internal = ConnTimeOut
+            LogiXSP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
             VersioneDataBase_internal = LogiXSP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             StringaCountSQL = StringaCount
             StringaQuerySQL = StringaQuery
@@ -315,7 +315,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         Dim IsAuthorizedAdmin As Boolean
         Dim Indice As Integer
         Dim IndiceCampo As Integer
-        Dim LogiXSP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(TimeOutDatabase)
+        Dim LogiXSP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim RisultatoAsincrono As System.IAsyncResult
         Dim Cronometro As New Stopwatch
         Dim TempoTrascorso As String = ""
@@ -646,7 +646,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         Dim WhereString As String = ""
         Dim TitoloFormElenco As String = ""
         Dim OggettoAmministratoreLocaleGriglia As LanleRix.StoredProcedures.OggettoHardwareAmministratoreLocale
-        Dim LogiXSP As SP = New SP(TimeOutDatabase)
+        Dim LogiXSP As SP = New SP(ConnectionTimeOut_internal)
         Dim ElencoStandardFinestraCorrente As FormElencoHardwareEreditato350
 
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -688,7 +688,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                         ElencoStandardFinestraCorrente = New FormElencoHardwareEreditato350
                         ElencoStandardFinestraCorrente.MdiParent = ModuloInizio.FinestraMDIMain_global
                         TitoloFormElenco = My.Resources.Elenco_sistemi_per_amministratore_locale + " " + OggettoAmministratoreLocaleGriglia.NomeAmministratoreCompleto
-                        If ElencoStandardFinestraCorrente.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, TimeOutDatabase, VersioneDataBase_internal, SwIsHardware, FromString, JoinString, WhereString, ProgressBarCaricamentoDati, TitoloFormElenco, ModuloInizio.FinestraMDIMain_global.Asset1, False) Then
+                        If ElencoStandardFinestraCorrente.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, FromString, JoinString, WhereString, ProgressBarCaricamentoDati, TitoloFormElenco, ModuloInizio.FinestraMDIMain_global.Asset1, False) Then
                             Windows.Forms.Application.DoEvents()
                             ElencoStandardFinestraCorrente.Focus()
                             ElencoStandardFinestraCorrente.CaricaTabellaHardwareAsincrona()
@@ -733,7 +733,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                         ElencoStandardFinestraCorrente = New FormElencoHardwareEreditato350
                         ElencoStandardFinestraCorrente.MdiParent = ModuloInizio.FinestraMDIMain_global
                         TitoloFormElenco = My.Resources.Elenco_sistemi_per_amministratore_locale + " " + OggettoAmministratoreLocaleGriglia.NomeAmministratoreCompleto
-                        If ElencoStandardFinestraCorrente.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, TimeOutDatabase, VersioneDataBase_internal, SwIsHardware, FromString, JoinString, WhereString, ProgressBarCaricamentoDati, TitoloFormElenco, ModuloInizio.FinestraMDIMain_global.Asset1, False) Then
+                        If ElencoStandardFinestraCorrente.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, FromString, JoinString, WhereString, ProgressBarCaricamentoDati, TitoloFormElenco, ModuloInizio.FinestraMDIMain_global.Asset1, False) Then
                             Windows.Forms.Application.DoEvents()
                             ElencoStandardFinestraCorrente.Focus()
                             ElencoStandardFinestraCorrente.CaricaTabellaHardwareAsincrona()
@@ -749,7 +749,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
     End Sub
 
     Private Sub MenuStripSalvaQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripSalvaQuery.Click
-        Dim ModuliComuni As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(TimeOutDatabase)
+        Dim ModuliComuni As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim VersioneAttualeDatabase As System.Version
 
         VersioneAttualeDatabase = VersioneDataBase_internal
@@ -762,7 +762,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
     End Sub
 
     Private Sub MenuStripInviaQueryA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripInviaQueryA.Click
-        Dim ModuloHardware As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(TimeOutDatabase)
+        Dim ModuloHardware As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim OggettoOutlook As Object
         Dim OggettoMessaggio As Object
         Dim NomeFileAllegato As String = ""

@@ -12,7 +12,7 @@ Imports System.Xml.Serialization
 Imports LanleRix.StoredProcedures
 
 Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
-    Inherits Forms.FormMDIChildGenerico
+    Inherits FormMDIChildGenerico
 
 
     ''' <summary>
@@ -94,7 +94,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         ' contiene I custom fields in formato XML
         Dim xmlListaCustomFields As XElement = New XElement("CustomValues")
 
-        Dim sPLocale As SP = New SP(NomeServer_internal, NomeDataBase_internal, Connessione)
+        Dim sPLocale As SP = New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim linea As Long
         Dim swErroreFatale As Boolean
@@ -694,7 +694,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                         ' workstation, similar match elsewhere. The first hit decides
                         ' statoRicercaHardware, so changing the order changes which existing
                         ' object gets updated.
-                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione, poszIdArea,
+                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione, poszIdArea,
                                                 poszIdSito, poszIdBuilding, poszIdPiano, poszIdLocale, idPostazione,
                                                 idHardwareEsatto,
                                                 tagAssetHardware, nomeNetBiosHardware, nomeSistemaHardware,
@@ -713,7 +713,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                             pS_NumeroSeriale = numeroSerialeHardware
                             pS_indirizzoMAC = indirizzoMacAddress
 
-                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione,
+                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione,
                                                                    pD_idArea, pD_idSito, pD_idBuilding, pD_idPiano, pD_idLocale, pD_idPostazione, pD_idHardware,
                                                                    tagAssetHardware, nomeNetBiosHardware, nomeSistemaHardware,
                                                                    numeroSerialeHardware, indirizzoMacAddress) Then
@@ -725,13 +725,13 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                             pH_NumeroSeriale = numeroSerialeHardware
                             pH_indirizzoMAC = indirizzoMacAddress
 
-                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione, poszIdArea,
+                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione, poszIdArea,
                                                     poszIdSito, poszIdBuilding, poszIdPiano, poszIdLocale, idPostazione, pH_idHardware,
                                                     pH_tagAsset, pH_nomeNB, pH_nomeSistema, pH_NumeroSeriale, pH_indirizzoMAC) Then
 
                                 statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
 
-                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione,
+                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione,
                                                            pD_idArea, pD_idSito, pD_idBuilding, pD_idPiano, pD_idLocale, pD_idPostazione, pD_idHardware,
                                                                pH_tagAsset, pH_nomeNB, pH_nomeSistema, pH_NumeroSeriale, pH_indirizzoMAC) Then
                                 statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
@@ -896,8 +896,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                             ' and dialog text. The destination uses the file's
                                             ' organization, and the current position uses
                                             ' idOrganizzazioneSistema.
-                                            posFinaleInStringa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione, idPostazione)
-                                            posInizialeInStringa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazioneSistema, pS_idPostazione)
+                                            posFinaleInStringa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione, idPostazione)
+                                            posInizialeInStringa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazioneSistema, pS_idPostazione)
 
                                             ' Once "apply to all" is ticked in the transfer
                                             ' dialog, it is not shown again. bottoneTrasferimento
@@ -913,7 +913,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
                                                 GrigliaDatiVB.AutoResizeColumns() ' 23/11/2018
                                                 ' mostra la form di dialogo per il trasferimento dell'oggetto
-                                                bottoneTrasferimento = formDialogTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, Connessione, idOrganizzazione,
+                                                bottoneTrasferimento = formDialogTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione,
                                                                           pD_idArea, pD_idSito, pD_idBuilding, pD_idPiano, pD_idLocale, pD_idPostazione,
                                                                           pS_idArea, pS_idSito, pS_idBuilding, pS_idPiano, pS_idLocale, idPostazione, pS_idHardware,
                                                                           messaggio, nomeAreaScaricoTrasferimento, applicaTutto)

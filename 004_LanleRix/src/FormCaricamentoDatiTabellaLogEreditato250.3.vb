@@ -163,7 +163,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim TestoQuery As String = ""
         Dim Stringa As String = ""
 
-        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, VersioneDB)
+        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' An area named like the download area (ignoring case) or left blank maps to GUID_SISTEMA
         ' without any database access and counts as found. The site, building and floor functions
@@ -298,7 +298,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim TestoQuery As String = ""
         Dim Stringa As String = ""
 
-        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, VersioneDB)
+        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Decided by Area alone: NomeSito is ignored when the area resolved to GUID_SISTEMA.
         If Area = LanleRix.ModuloInizio.GUID_SISTEMA Then
@@ -415,7 +415,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim TestoQuery As String = ""
         Dim Stringa As String = ""
 
-        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, VersioneDB)
+        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Same rule as for the site: neither Sito nor NomeBuilding is checked, only Area.
         If Area = LanleRix.ModuloInizio.GUID_SISTEMA Then
@@ -531,7 +531,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim TestoQuery As String = ""
         Dim Stringa As String = ""
 
-        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, VersioneDB)
+        Dim NuovoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Same rule: only Area decides, not Sito, Building or NomePiano.
         If Area = LanleRix.ModuloInizio.GUID_SISTEMA Then

@@ -26,7 +26,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         ' A new SP instance per call, so the ErroreProcedura and DescrizioneErrore read after the
         ' stored procedure belong to this call alone.
-        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, StringaConnessioneSP)
+        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' An area equal to GUID_SISTEMA short-circuits with no database access: the room becomes
         ' GUID_SISTEMA and the call counts as found.
@@ -176,7 +176,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim TrovatoRecord As Boolean = False
         Dim StreamIcona As New System.IO.MemoryStream
 
-        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, StringaConnessioneSP)
+        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The icon is encoded as BMP before the empty-name check, so it runs even when no type is
         ' created.
@@ -311,7 +311,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim Messaggio As String = ""
         Dim TrovatoRecord As Boolean = False
 
-        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, StringaConnessioneSP)
+        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A type of GUID_SISTEMA (an empty type name) gives a producer of GUID_SISTEMA whatever
         ' NomeProduttoreHW holds.
@@ -444,7 +444,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim Messaggio As String = ""
         Dim TrovatoRecord As Boolean = False
 
-        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, StringaConnessioneSP)
+        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The short-circuit tests TipoHW only. A GUID_SISTEMA producer with a real type still
         ' reaches the lookup.
@@ -574,7 +574,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim Messaggio As String = ""
         Dim TrovatoRecord As Boolean = False
 
-        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, StringaConnessioneSP)
+        Dim sp As New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Trim makes a name of spaces only, such as "   ", count as no cost centre.
         If Trim(NomeCosto) = "" Then

@@ -37,7 +37,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim DescrizioneErrore As String = ""
 
-        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, m_Handle)
+        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A cost centre of GUID_SISTEMA yields GUID_SISTEMA as the sub-cost centre with no
         ' database access, so nothing is ever looked up or created under it.
@@ -237,7 +237,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim DescrizioneErrore As String = ""
 
-        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, m_Handle)
+        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The shortcut tests the cost centre, not SubCosto. With any other cost centre, the lookup
         ' runs with whatever SubCosto holds.
@@ -413,7 +413,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim DescrizioneErrore As String = ""
 
-        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, m_Handle)
+        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Because of Trim, a name made only of spaces counts as empty. It maps to GUID_SISTEMA
         ' with no database access.
@@ -599,7 +599,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim DescrizioneErrore As String = ""
 
-        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, m_Handle)
+        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
 
         If Trim(NomePriorità) = "" Then
@@ -769,7 +769,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim DescrizioneErrore As String = ""
 
-        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, m_Handle)
+        Dim oSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
 
         ' A blank coverage name gives GUID_SISTEMA and True without touching the database.

@@ -23,7 +23,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim DescrizioneErrore As String = ""
         Dim sqlC As String = ""
         Dim ro As String = ""
-        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema)
+        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank or whitespace-only name maps to GUID_SISTEMA and returns True without touching
         ' the database.
@@ -144,7 +144,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim DescrizioneErrore As String = ""
         Dim sqlC As String = ""
         Dim ro As String = ""
-        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema)
+        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         If Trim(NomeGruppoSupporto) = "" Then
             GruppoSupporto = GUID_SISTEMA
@@ -272,7 +272,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim DescrizioneErrore As String = ""
         Dim sqlC As String = ""
         Dim ro As String = ""
-        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema)
+        Dim FRM As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Working copies of the input position. The ByRef parameters are rewritten in several
         ' branches, while these keep the input values for the create path.
@@ -316,7 +316,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Else
             ' Exact match by description at the input position. SIDPostazione is read from it
             ' afterwards as the found workstation.
-            SwPostazioneEsattaByDescrizione = PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema, SIDOrganizzazioneSulFileDiInput, Area, Sito, Building, Piano, Room, SIDPostazione, DescrizionePostazioneSulFileDiInput)
+            SwPostazioneEsattaByDescrizione = PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, Area, Sito, Building, Piano, Room, SIDPostazione, DescrizionePostazioneSulFileDiInput)
             If SwPostazioneEsattaByDescrizione = True Then
                 StatoTrovatoRicerca = StatoRicercaPostazione.POSTAZIONE_TROVATA_ESATTA
                 SIDAreaPostazioneSulDatabase = Area
@@ -332,7 +332,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 ' With a blank description there is no similar search. The room must exist, and a
                 ' new workstation is then created in it.
                 If Trim(DescrizionePostazioneSulFileDiInput) = "" Then
-                    SwPostazioneEsatta = RoomEsattaPresenteNelDatabase(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema, SIDOrganizzazioneSulFileDiInput, Area, Sito, Building, Piano, Room)
+                    SwPostazioneEsatta = RoomEsattaPresenteNelDatabase(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, Area, Sito, Building, Piano, Room)
                     If SwPostazioneEsatta = True Then
                         ' The state stays POSTAZIONE_NON_TROVATA, and GUID_NULLO below makes the
                         ' procedure create rather than modify.
@@ -351,7 +351,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 Else
                     ' Searches the whole organization by description only, ignoring position, and
                     ' fills the *Simile variables with the workstation found.
-                    If PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSimile, SIDSitoPostazioneSimile, SIDBuildingPostazioneSimile, SIDPianoPostazioneSimile, SIDRoomPostazioneSimile, SIDPostazioneSimile, DescrizionePostazioneSulFileDiInput) = True Then
+                    If PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSimile, SIDSitoPostazioneSimile, SIDBuildingPostazioneSimile, SIDPianoPostazioneSimile, SIDRoomPostazioneSimile, SIDPostazioneSimile, DescrizionePostazioneSulFileDiInput) = True Then
                         StatoTrovatoRicerca = StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE
                     Else
                         StatoTrovatoRicerca = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
@@ -371,7 +371,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                         ' Chr(34) wraps the description in double quotes. Positions are joined
                         ' with "\", as Organization\Area\Site\Building\Floor\Room.
                         ro = My.Resources.La_postazione & " " & Chr(34) & DescrizionePostazioneSulFileDiInput & Chr(34) & " "
-                        ro = ro & My.Resources.è_già_presente_nel_database_in_questa_posizione & ": " & StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, _ProgressivoLinguaSistema, SIDOrganizzazioneSulFileDiInput, SIDPostazioneSimile) & " "
+                        ro = ro & My.Resources.è_già_presente_nel_database_in_questa_posizione & ": " & StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDPostazioneSimile) & " "
                         ro = ro & My.Resources.mentre_per_il_file_di_input_si_trova_qui & ": " & DescrizioneOrganizzazioneSulFileDiInput & "\" & DescrizioneAreaSulFileDiInput & "\" & DescrizioneSitoSulFileDiInput & "\" & DescrizioneBuildingSulFileDiInput & "\" & DescrizionePianoSulFileDiInput & "\" & DescrizioneRoomSulFileDiInput & ". "
                         ro = ro & My.Resources.Vuoi_aggiornare_la_postazione_già_presente_o_crearne_una_nuova
                         TipoAzionePostazioneSimileMemorizzata = Dialog.ShowDialogConDati(My.Resources.Trovata_postazione_simile, ro, IconeDialogPostazioneSimileSelezione.ICONA_QUESTION, SwNonMostrarePiùDialogPostazioneSimile)

@@ -68,7 +68,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         SwNonMostrarePiùDialogPostazioneSimile = False
         NomeServer_internal = Server
         NomeDataBase_internal = DataBase
-        ConnectionTimeOut = ConnTimeOut
+        ConnectionTimeOut_internal = ConnTimeOut
         NomeFileBinarioCompleto = NomeFileBinCompleto
         NomeFileBinario = NomeFileBin
         FileBinario = FileBin

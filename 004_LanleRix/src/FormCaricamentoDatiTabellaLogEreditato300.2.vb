@@ -100,7 +100,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
         ' Every call on this wrapper is followed by a check of ErroreProcedura, with
         ' DescrizioneErrore used for the message and log.
-        Dim SpStoredProcedure As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, latinCodePage)
+        Dim SpStoredProcedure As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' During the counting pass this holds the line count. Afterwards it holds the file line
         ' number of the current row, used in every log entry and message.
@@ -742,7 +742,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                         ' workstation, exact match elsewhere, similar match here, then similar
                         ' match elsewhere. The Scarico set is passed to the two lookups for other
                         ' workstations and later serves as the object's recorded location.
-                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDAreaCarico, SiDSitoCarico, SiDBuildingCarico, SiDPianoCarico, SiDRoomCarico, SiDPostazioneCarico, SiDOggettoPostazioneEsatta, SerialTemp, SystemSerialNumberTemp, AssetTagTemp, NetBiosNameTemp, MACAddressTemp, IdentificativoOggettoTemp) Then
+                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaCarico, SiDSitoCarico, SiDBuildingCarico, SiDPianoCarico, SiDRoomCarico, SiDPostazioneCarico, SiDOggettoPostazioneEsatta, SerialTemp, SystemSerialNumberTemp, AssetTagTemp, NetBiosNameTemp, MACAddressTemp, IdentificativoOggettoTemp) Then
                             StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_ESATTA
 
                             SiDAreaFinale = SiDAreaCarico
@@ -762,7 +762,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                         Else
                             ' Verifica se l'oggetto è ESATTO e POSTAZIONE DIVERSA
-                            If OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialTemp, SystemSerialNumberTemp, AssetTagTemp, NetBiosNameTemp, MACAddressTemp, IdentificativoOggettoTemp) Then
+                            If OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialTemp, SystemSerialNumberTemp, AssetTagTemp, NetBiosNameTemp, MACAddressTemp, IdentificativoOggettoTemp) Then
                                 StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
 
                             Else
@@ -777,11 +777,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                 NetBIOSNameHardwareAltroOggetto = NetBiosNameTemp
                                 MACAddressHardwareAltroOggetto = MACAddressTemp
 
-                                If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDAreaCarico, SiDSitoCarico, SiDBuildingCarico, SiDPianoCarico, SiDRoomCarico, SiDPostazioneCarico, SiDOggettoSimilePostazioneEsatta, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
+                                If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaCarico, SiDSitoCarico, SiDBuildingCarico, SiDPianoCarico, SiDRoomCarico, SiDPostazioneCarico, SiDOggettoSimilePostazioneEsatta, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
                                     StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
                                 Else
                                     ' Verifica se l'oggetto è SIMILE e POSTAZIONE DIVERSA
-                                    If OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
+                                    If OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
                                         StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
                                     Else
                                         StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
@@ -916,8 +916,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                             ' DaFile is the workstation named in the file, and
                                             ' Identificativa is the workstation where the database
                                             ' records the object.
-                                            StringaPosizioneDaFile = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDPostazioneCarico)
-                                            StringaPosizioneIdentificativa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneCaricoCorrente, SiDPostazioneFinale)
+                                            StringaPosizioneDaFile = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDPostazioneCarico)
+                                            StringaPosizioneIdentificativa = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneCaricoCorrente, SiDPostazioneFinale)
 
 
                                             ' When the user has asked to reuse the transfer
@@ -933,7 +933,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                                 Stringa = Stringa & " " + My.Resources.in_base_al_file_di_input_corrente_Vuoi_effettuare_un_trasferimento
 
                                                 GrigliaDatiVB.AutoResizeColumns()
-                                                AzioneSelezionataDialogTrasferimentoOggetto = FormSpostamentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, latinCodePage, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDAreaFinale, SiDSitoFinale, SiDBuildingFinale, SiDPianoFinale, SiDRoomFinale, SiDPostazioneCarico, SiDOggettoHardware, Stringa, GruppoStessaPosizioneDaControllare, StessaAzioneDaEseguireSeTrasferimento)
+                                                AzioneSelezionataDialogTrasferimentoOggetto = FormSpostamentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDAreaFinale, SiDSitoFinale, SiDBuildingFinale, SiDPianoFinale, SiDRoomFinale, SiDPostazioneCarico, SiDOggettoHardware, Stringa, GruppoStessaPosizioneDaControllare, StessaAzioneDaEseguireSeTrasferimento)
 
                                                 If AzioneSelezionataDialogTrasferimentoOggetto = BottoniDialogTrasferimentoOggetto.BUTTON_TRASFERISCI Then
                                                     Stringa = My.Resources.Trasferimento_oggetto_con + " " & StringaOggettoHardwareEstesa(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware, NetBiosNameTemp, SerialTemp, SystemSerialNumberTemp, MACAddressTemp, IdentificativoOggettoTemp)
@@ -1062,7 +1062,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
             With ModuloInizio.FinestraMDIMain_global
 
-                ModuloChiaviRegistro.LeggiChiaveCurrentUserLogiXticaConnessioniECaricaAlberoStruttura(.Asset1, False, False)
+                ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(.Asset1, False, False)
 
                 If SwInterruzioneUtente = False Then
                     If SwErroreNelCaricamentoDeldato = False Then

@@ -297,7 +297,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
         Dim Risultato As Boolean = False
 
-        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, GUID_POSTAZIONE_SCARICO)
+        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand
@@ -423,7 +423,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
         Dim Risultato As Boolean = False
 
-        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, GUID_POSTAZIONE_SCARICO)
+        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand
@@ -541,7 +541,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
         Dim Risultato As Boolean = False
 
-        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, GUID_POSTAZIONE_SCARICO)
+        Dim SP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand

@@ -21,7 +21,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         'ritorna TRUE: valore esistente o creato
         '        FALSE: errore
         CreaAggiornaPiano = False
-        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnessioneEsterna_internal)
+        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' For the system area the system id is returned at once, without opening a connection
         ' or writing to the log.
@@ -178,7 +178,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         'ritorna TRUE: valore esistente o creato
         '        FALSE: errore
         CreaAggiornaRoom = False
-        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnessioneEsterna_internal)
+        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The check is on Area rather than Piano, matching CreaAggiornaPiano, which returns
         ' the system floor only for the system area.
@@ -311,7 +311,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         '        FALSE: errore
         CreaAggiornaTipoHardware = False
         Dim ImmagineIcona As New MemoryStream
-        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnessioneEsterna_internal)
+        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         ' The first image of ImageListHardwareIgnoto is encoded as BMP on every call, even
         ' when the type already exists or the name is empty. The list must hold at least one
         ' image, or Images(0) throws.
@@ -445,7 +445,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         'ritorna TRUE: valore esistente o creato
         '        FALSE: errore
         CreaAggiornaProduttoreHardware = False
-        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnessioneEsterna_internal)
+        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A hardware type of GUID_SISTEMA, which CreaAggiornaTipoHardware returns for an empty
         ' type name, makes the manufacturer the system id as well, with no lookup.
@@ -575,7 +575,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         'ritorna TRUE: valore esistente o creato
         '        FALSE: errore
         CreaAggiornaModelloHardware = False
-        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnessioneEsterna_internal)
+        Dim SPeSQL As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The check is on TipoHW, not ProduttoreHW. With the system hardware type, both the
         ' manufacturer and the model fall back to the system id.

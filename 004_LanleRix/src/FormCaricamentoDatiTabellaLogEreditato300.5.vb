@@ -32,7 +32,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         ' another call.
         Dim myStoredProcedures As New SP(Me.NomeServer_internal, _
                                          Me.NomeDataBase_internal, _
-                                         Me.Lingua_internal)
+                                         ConnectionTimeOut_internal)
 
         If Trim(NomeCosto) = "" Then
             Costo = ModuloInizio.GUID_SISTEMA
@@ -216,7 +216,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim MessLog As String = ""
         Dim myStoredProcedures As New SP(Me.NomeServer_internal, _
                                          Me.NomeDataBase_internal, _
-                                         Me.Lingua_internal)
+                                         ConnectionTimeOut_internal)
 
         ' When the parent centre is GUID_SISTEMA, the sub-centre is GUID_SISTEMA too, whatever
         ' NomeSubcosto holds. A blank NomeSubcosto under a real centre is not short-circuited: it
@@ -379,7 +379,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim MessLog As String = ""
         Dim myStoredProcedures As New SP(Me.NomeServer_internal, _
                                          Me.NomeDataBase_internal, _
-                                         Me.Lingua_internal)
+                                         ConnectionTimeOut_internal)
 
         ' Only Costo is compared with GUID_SISTEMA, not SubCosto. With a real Costo the lookup
         ' runs even when SubCosto is GUID_SISTEMA.
@@ -540,7 +540,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim MessLog As String = ""
         Dim myStoredProcedures As New SP(Me.NomeServer_internal, _
                                          Me.NomeDataBase_internal, _
-                                         Me.Lingua_internal)
+                                         ConnectionTimeOut_internal)
 
         ' Trim also turns Nothing into "", so a missing description takes this branch.
         If Trim(DescrizioneContrattoSulFileDiInput) = "" Then
@@ -756,7 +756,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim MessLog As String = ""
         Dim myStoredProcedures As New SP(Me.NomeServer_internal, _
                                          Me.NomeDataBase_internal, _
-                                         Me.Lingua_internal)
+                                         ConnectionTimeOut_internal)
 
         ' Contratto is not compared with GUID_SISTEMA. A non-blank priority name under a blank
         ' contract still runs the lookup with that id.

@@ -29,7 +29,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
 
         Dim SP As LanleRix.StoredProcedures.SP
-        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, AmbienteDiEsecuzione_locale)
+        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank or whitespace-only name, including Nothing, gets GUID_SISTEMA without
         ' touching the database and counts as success.
@@ -191,7 +191,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
 
         Dim SP As LanleRix.StoredProcedures.SP
-        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, AmbienteDiEsecuzione_locale)
+        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank name gives GUID_SISTEMA and True without any database access.
         If Trim(NomeFornitore) = "" Then
@@ -326,7 +326,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
 
         Dim SP As LanleRix.StoredProcedures.SP
-        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, AmbienteDiEsecuzione_locale)
+        SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank name gives GUID_SISTEMA and True without any database access.
         If Trim(NomeGruppoSupporto) = "" Then

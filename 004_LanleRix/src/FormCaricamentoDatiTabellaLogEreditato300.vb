@@ -73,7 +73,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
         NomeServer_internal = Server
         NomeDataBase_internal = DataBase
-        ConnectionTimeOut = ConnTimeOut
+        ConnectionTimeOut_internal = ConnTimeOut
         NomeFileBinarioCompleto = NomeFileBinCompleto
         NomeFileBinario = NomeFileBin
         FileBinario = FileBin

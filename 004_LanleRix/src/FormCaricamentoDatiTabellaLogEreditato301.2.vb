@@ -56,7 +56,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim ElencoCustomValue As New XElement("CustomValues")
         ' All procedure calls share this instance, so ErroreProcedura and DescrizioneErrore
         ' describe the most recent call only and must be read right after it.
-        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB)
+        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim CounterRigaCorrentePerGriglia As Long
         Dim SwErrore As Boolean
@@ -766,7 +766,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
                         StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
                         ' Controlla la presenza dell'oggetto hardware nelle condizioni ESATTE.  --------------
-                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, _
+                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                               SIDArea_InPostazione, SIDSito_InInfrastruttura_InPostazione, SIDBuilding_InPostazione, _
                                                                               SIDPiano_InPostazione, SIDRoom_InPostazione, SIDPostazione, SIDOggettoHardwareTrovato, _
                                                                               StringaOggettoComputerEsatto, StringaCodice, StringaTagAssetAttuale, _
@@ -791,7 +791,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                             StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
                             SIDCustomValue1_Originale = SIDCustomValue1
 
-                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, _
+                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                                    SIDArea_InPostazione_Precedente, SIDSito_InInfrastruttura_InPostazione_Precedente, SIDBuilding_InPostazione_Precedente, _
                                                                                    SIDPiano_InPostazione_Precedente, SIDRoom_InPostazione_Precedente, SIDPostazione_Precedente, SIDOggettoHardwarePrecedente, _
                                                                                    StringaOggettoComputerEsatto, StringaCodice, StringaTagAssetAttuale, _
@@ -812,14 +812,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                             StringaSerialNumberSIMILE = StringaSerialNumber
                             StringaNomeNetBIOSSIMILE = StringaNomeNetBIOS
 
-                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, _
+                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                                   SIDArea_InPostazione, SIDSito_InInfrastruttura_InPostazione, SIDBuilding_InPostazione, _
                                                                                   SIDPiano_InPostazione, SIDRoom_InPostazione, SIDPostazione, SIDOggettoHardwareSimileTrovato, _
                                                                                   StringaOggettoComputerEsattoSIMILE, StringaCodiceSIMILE, StringaTagAssetAttualeSIMILE, _
                                                                                   StringaSerialNumberSIMILE, StringaNomeNetBIOSSIMILE, SIDCustomValue1SIMILE) Then
 
                                 StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
-                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, _
+                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                                        SIDArea_InPostazione_Precedente, SIDSito_InInfrastruttura_InPostazione_Precedente, SIDBuilding_InPostazione_Precedente, _
                                                                                        SIDPiano_InPostazione_Precedente, SIDRoom_InPostazione_Precedente, SIDPostazione_Precedente, SIDOggettoHardwarePrecedente, _
                                                                                        StringaOggettoComputerEsattoSIMILE, StringaCodiceSIMILE, StringaTagAssetAttualeSIMILE, _
@@ -964,8 +964,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                             ' SIDOrganizzazionePrecedentementeInserito and
                                             ' SIDPostazione_Originale. The new position is built
                                             ' from the row's organisation and workstation.
-                                            StringaPosizioneNuovaPostazione = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, SIDPostazione)
-                                            StringaVecchiaPosizionePostazione = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazionePrecedentementeInserito, SIDPostazione_Originale)
+                                            StringaPosizioneNuovaPostazione = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDPostazione)
+                                            StringaVecchiaPosizionePostazione = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazionePrecedentementeInserito, SIDPostazione_Originale)
                                             ' As with the similar-object prompt, ticking the
                                             ' default stops the dialog from appearing.
                                             ' BottoneSceltaTrasferimentoOggetto then keeps its
@@ -980,7 +980,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                                 RigaLogStorico &= " " & My.Resources.ma_risulta_spostato_nella_postazione & " " & StringaPosizioneNuovaPostazione
                                                 RigaLogStorico &= " " & My.Resources.in_base_al_file_di_input_corrente_Vuoi_effettuare_un_trasferimento
                                                 GrigliaDatiVB.AutoResizeColumns()
-                                                BottoneSceltaTrasferimentoOggetto = FormCaricamentoDatiDialogTrasferimentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDB, SIDOrganizzazione, _
+                                                BottoneSceltaTrasferimentoOggetto = FormCaricamentoDatiDialogTrasferimentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                                                                                                      SIDArea_InPostazione_Precedente, SIDSito_InInfrastruttura_InPostazione_Precedente, SIDBuilding_InPostazione_Precedente, _
                                                                                                                                                      SIDPiano_InPostazione_Precedente, SIDRoom_InPostazione_Precedente, SIDPostazione_Precedente, _
                                                                                                                                                      SIDArea_InPostazione_Originale, SIDSito_InInfrastruttura_InPostazione_Originale, SIDBuilding_InPostazione_Originale, _
@@ -1142,7 +1142,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             ' created by this import appear.
             ModuloInizio.FinestraMDIMain_global.Asset1.Albero.Nodes.Clear()
             With ModuloInizio.FinestraMDIMain_global
-                ModuloChiaviRegistro.LeggiChiaveCurrentUserLogiXticaConnessioniECaricaAlberoStruttura(.Asset1, False, False)
+                ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(.Asset1, False, False)
 
                 If SwInterruzioneUtente = False Then
                     If SwErrore = False Then

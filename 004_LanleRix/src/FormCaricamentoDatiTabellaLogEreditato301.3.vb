@@ -280,7 +280,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaComandoSQL As String = ""
         Dim StringaDiErrore As String = ""
 
-        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, CodiceStoredProcedure)
+        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank area name, or the unloading area's name in any letter case, resolves to
         ' GUID_SISTEMA without touching the database. CreaAggiornaSito and CreaAggiornaBuilding
@@ -405,7 +405,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaComandoSQL As String = ""
         Dim StringaDiErrore As String = ""
 
-        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, CodiceStoredProcedure)
+        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A GUID_SISTEMA area carries down: the site becomes GUID_SISTEMA without any lookup.
         If Area = ModuloInizio.GUID_SISTEMA Then
@@ -522,7 +522,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaComandoSQL As String = ""
         Dim StringaDiErrore As String = ""
 
-        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, CodiceStoredProcedure)
+        Dim OggettoSP As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The test is on Area. A GUID_SISTEMA area makes the building GUID_SISTEMA whatever Sito
         ' holds.

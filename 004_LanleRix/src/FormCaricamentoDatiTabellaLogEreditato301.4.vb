@@ -16,7 +16,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim ErroreQueryDescrizione As String = ""
         Dim StringaQuery As String = ""
         Dim Messaggio As String = ""
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, USR)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         'Verifico se l'area sia Sistema. Accade quando inserisco piani e budilding orfani, il cui sid e' stato
         'notato da Log24
@@ -153,7 +153,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim ErroreQueryDescrizione As String = ""
         Dim StringaQuery As String = ""
         Dim Messaggio As String = ""
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, USR)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         'Verifico se l'area sia Sistema. Accade quando inserisco piani e budilding orfani, il cui sid e' stato
         'notato da Log24
@@ -272,7 +272,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaQuery As String = ""
         Dim Messaggio As String = ""
         Dim IconaHardware As New IO.MemoryStream
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, USR)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' This runs before the empty-name check, so ImageListHardwareIgnoto must hold at least one
         ' image even when no type will be created. Images(0) is saved as BMP bytes and used only
@@ -390,7 +390,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim ErroreQueryDescrizione As String = ""
         Dim StringaQuery As String = ""
         Dim Messaggio As String = ""
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, USR)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A type of GUID_SISTEMA means the type name was empty. The producer then becomes
         ' GUID_SISTEMA too, whatever its own name.
@@ -501,7 +501,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim ErroreQueryDescrizione As String = ""
         Dim StringaQuery As String = ""
         Dim Messaggio As String = ""
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, USR)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Only the type is tested, so a model under a normal type is still looked up even if
         ' ProduttoreHW is GUID_SISTEMA.

@@ -29,7 +29,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaSQL As String = ""
         Dim StringaErrore As String = ""
 
-        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ImpostazioniConnessione)
+        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Se la descrizione del centro di costo è vuota allora associo al contratto il centro 
         '  SUBCOSTO di sistema 
@@ -203,7 +203,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaSQL As String = ""
         Dim StringaErrore As String = ""
 
-        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ImpostazioniConnessione)
+        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' Only a system Costo short-circuits here. A blank NomeSubcosto is not treated as the
         ' system sub-centre: it is looked up and, if absent, created with that blank
@@ -366,7 +366,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaSQL As String = ""
         Dim StringaErrore As String = ""
 
-        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ImpostazioniConnessione)
+        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' The test is on Costo, not on SubCosto. A system cost centre also yields the system
         ' sub-sub-centre, whatever SubCosto holds. A blank NomeSubSubCosto with a real Costo
@@ -538,7 +538,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaSQL As String = ""
         Dim StringaErrore As String = ""
 
-        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ImpostazioniConnessione)
+        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
 
         ' Se la descrizione del contratto è vuota allora associo al fornitore il contratto 
@@ -674,7 +674,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim StringaSQL As String = ""
         Dim StringaErrore As String = ""
 
-        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ImpostazioniConnessione)
+        Dim SPTabella As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
 
         ' Se la descrizione della priorità è vuota allora associo al contratto la priorità 

@@ -30,7 +30,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim SQL As String = ""
         Dim query As String = ""
         Dim Messaggio As String = ""
-        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, utenteGenerico)
+        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank or whitespace-only name means no coverage. Trim also turns Nothing into "". The
         ' row gets GUID_SISTEMA, True is returned, and the database is not touched.
@@ -174,7 +174,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim SQL As String = ""
         Dim query As String = ""
         Dim Messaggio As String = ""
-        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, utenteGenerico)
+        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank, whitespace-only or Nothing name maps to GUID_SISTEMA without any database
         ' access.
@@ -309,7 +309,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim SQL As String = ""
         Dim query As String = ""
         Dim Messaggio As String = ""
-        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, utenteGenerico)
+        Dim SPRecord As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' A blank, whitespace-only or Nothing name maps to GUID_SISTEMA, and no query is run.
         If Trim(NomeGruppoSupporto) = "" Then

@@ -71,7 +71,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim MessaggioErrore As String = ""
 
         ' The same instance is read after the save through ErroreProcedura and DescrizioneErrore.
-        Dim StoredProcedures As New SP(NomeServer_internal, NomeDataBase_internal, m_TimeOut)
+        Dim StoredProcedures As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         ' These copies, not the caller's ByRef values, go to the lookups. The caller's values
         ' change only in the branches below that copy them back.
@@ -121,7 +121,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Else
             If PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, _
                                                                  NomeDataBase_internal, _
-                                                                 m_TimeOut, _
+                                                                 ConnectionTimeOut_internal, _
                                                                  SIDOrganizzazioneSulFileDiInput, _
                                                                  SIDAreaPostazioneSulDatabaseTemp, _
                                                                  SIDSitoPostazioneSulDatabaseTemp, _
@@ -148,7 +148,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 If Trim(DescrizionePostazioneSulFileDiInput) = "" Then
                     If RoomEsattaPresenteNelDatabase(NomeServer_internal, _
                                                          NomeDataBase_internal, _
-                                                         m_TimeOut, _
+                                                         ConnectionTimeOut_internal, _
                                                          SIDOrganizzazioneSulFileDiInput, _
                                                          SIDAreaPostazioneSulDatabaseTemp, _
                                                          SIDSitoPostazioneSulDatabaseTemp, _
@@ -174,7 +174,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                     End If
                 ElseIf PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, _
                                                                 NomeDataBase_internal, _
-                                                                m_TimeOut, _
+                                                                ConnectionTimeOut_internal, _
                                                                 SIDOrganizzazioneSulFileDiInput, _
                                                                 SIDAreaPostazioneSulDatabaseSimile, _
                                                                 SIDSitoPostazioneSulDatabaseSimile, _
@@ -210,7 +210,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                         StringaSql = StringaSql & My.Resources.è_già_presente_nel_database_in_questa_posizione _
                                             & ": " & StringaPosizionePostazione(NomeServer_internal, _
                                                                               NomeDataBase_internal, _
-                                                                              m_TimeOut, _
+                                                                              ConnectionTimeOut_internal, _
                                                                               SIDOrganizzazioneSulFileDiInput, _
                                                                               SIDPostazioneSulDatabaseSimile) & " "
                         StringaSql = StringaSql & My.Resources.mentre_per_il_file_di_input_si_trova_qui _
@@ -486,7 +486,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim SwErrore As Boolean = False
         ' This instance is used here only to build the connection string, from the form's server
         ' and database names.
-        Dim StoredProcedures As New SP(m_TimeOut)
+        Dim StoredProcedures As New SP(ConnectionTimeOut_internal)
 
         Dim Sql As String = ""
 
@@ -592,7 +592,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim Comando As SqlCommand
         Dim MyReader As SqlDataReader = Nothing
         Dim SwErrore As Boolean = False
-        Dim StoredProcedures As New SP(m_TimeOut)
+        Dim StoredProcedures As New SP(ConnectionTimeOut_internal)
         Dim Indice As Integer
         Dim Sql2 As String = ""
 

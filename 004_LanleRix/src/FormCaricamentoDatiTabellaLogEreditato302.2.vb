@@ -1595,7 +1595,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             ' The structure tree is cleared and reloaded so that created or moved objects appear
             ' in it.
             FinestraMDIMain_global.Asset1.Albero.Nodes.Clear()
-            LeggiChiaveCurrentUserLogiXticaConnessioniECaricaAlberoStruttura(FinestraMDIMain_global.Asset1, False, False)
+            LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(FinestraMDIMain_global.Asset1, False, False)
 
             If Not SwInterruzioneUtente Then
                 If Not SwErroreInterrompente Then

@@ -118,7 +118,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         Else
             ' Exact lookup: same organization, same area, site, building, floor and room, and same
             ' description.
-            If PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, TimeOutQuery_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSelezionata, SIDSitoPostazioneSelezionata, SIDBuildingPostazioneSelezionato, SIDPianoPostazioneSelezionato, SIDRoomPostazioneSelezionata,
+            If PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSelezionata, SIDSitoPostazioneSelezionata, SIDBuildingPostazioneSelezionato, SIDPianoPostazioneSelezionato, SIDRoomPostazioneSelezionata,
                                                             SIDPostazioneEsattaTrovata, DescrizionePostazioneSulFileDiInput, VisibilePostazioneEsattaTrovata, ReferenteDefaultPresentePostazioneEsattaTrovata, SIDArchivioReferenteDefaultPostazioneEsattaTrovata, SIDPostazioneReferenteDefaultPostazioneEsattaTrovata, SIDHardwareReferenteDefaultPostazioneEsattaTrovata, SIDPersonaReferenteDefaultPostazioneEsattaTrovata) Then
                 StatoRicercaPostazione = StatoRicercaPostazione.POSTAZIONE_TROVATA_ESATTA
                 SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSelezionata
@@ -142,7 +142,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 ' a default referent flagged present, with every referent SID set to GUID_SISTEMA.
                 ' Visibility stays at its default of False.
                 If Trim(DescrizionePostazioneSulFileDiInput) = "" Then
-                    If RoomEsattaPresenteNelDatabase(NomeServer_internal, NomeDataBase_internal, TimeOutQuery_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSelezionata, SIDSitoPostazioneSelezionata, SIDBuildingPostazioneSelezionato, SIDPianoPostazioneSelezionato, SIDRoomPostazioneSelezionata) Then
+                    If RoomEsattaPresenteNelDatabase(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSelezionata, SIDSitoPostazioneSelezionata, SIDBuildingPostazioneSelezionato, SIDPianoPostazioneSelezionato, SIDRoomPostazioneSelezionata) Then
                         StatoRicercaPostazione = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
                         SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSelezionata
                         SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSelezionata
@@ -164,7 +164,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                     ' The Simile variables start at GUID_NULLO. The AGGIORNA branch reads them
                     ' back as the similar workstation's location, visibility and referents, so
                     ' nothing else may reuse them before then.
-                    If PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, TimeOutQuery_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSimileTrovata, SIDSitoPostazioneSimileTrovata, SIDBuildingPostazioneSimileTrovata, SIDPianoPostazioneSimileTrovata, SIDRoomPostazioneSimileTrovata, SIDPostazioneSimile, DescrizionePostazioneSulFileDiInput, VisibilePostazioneSimileTrovata, ReferenteDefaultPresentePostazioneSimileTrovata, SIDArchivioReferenteDefaultPostazioneSimileTrovata, SIDPostazioneReferenteDefaultPostazioneSimileTrovata, SIDHardwareReferenteDefaultPostazioneSimileTrovata, SIDPersonaReferenteDefaultPostazioneSimileTrovata) Then
+                    If PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDAreaPostazioneSimileTrovata, SIDSitoPostazioneSimileTrovata, SIDBuildingPostazioneSimileTrovata, SIDPianoPostazioneSimileTrovata, SIDRoomPostazioneSimileTrovata, SIDPostazioneSimile, DescrizionePostazioneSulFileDiInput, VisibilePostazioneSimileTrovata, ReferenteDefaultPresentePostazioneSimileTrovata, SIDArchivioReferenteDefaultPostazioneSimileTrovata, SIDPostazioneReferenteDefaultPostazioneSimileTrovata, SIDHardwareReferenteDefaultPostazioneSimileTrovata, SIDPersonaReferenteDefaultPostazioneSimileTrovata) Then
                         StatoRicercaPostazione = StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE
                     Else
                         ' No workstation with this description was found anywhere. A new one will
@@ -191,7 +191,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             If StatoRicercaPostazione = StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE Then
                 If Not SwNonMostrarePiùDialogPostazioneSimile Then
                     MessaggioPostazioneSimile = My.Resources.Resources.La_postazione + " """ + DescrizionePostazioneSulFileDiInput + """ "
-                    MessaggioPostazioneSimile += My.Resources.Resources.è_già_presente_nel_database_in_questa_posizione + ": " + StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, TimeOutQuery_internal, SIDOrganizzazioneSulFileDiInput, SIDPostazioneSimile) + " "
+                    MessaggioPostazioneSimile += My.Resources.Resources.è_già_presente_nel_database_in_questa_posizione + ": " + StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, SIDPostazioneSimile) + " "
                     MessaggioPostazioneSimile += My.Resources.Resources.mentre_per_il_file_di_input_si_trova_qui + ": " + DescrizioneOrganizzazioneSulFileDiInput + "\" + DescrizioneAreaSulFileDiInput + "\" + DescrizioneSitoSulFileDiInput + "\" + DescrizioneBuildingSulFileDiInput + "\" + DescrizionePianoSulFileDiInput + "\" + DescrizioneRoomSulFileDiInput + ". "
                     MessaggioPostazioneSimile += My.Resources.Resources.Vuoi_aggiornare_la_postazione_già_presente_o_crearne_una_nuova
                     TipoAzionePostazioneSimileMemorizzata = DialogPostazioneSimile.ShowDialogConDati(My.Resources.Resources.Trovata_postazione_simile, MessaggioPostazioneSimile, IconeDialogPostazioneSimileSelezione.ICONA_QUESTION, SwNonMostrarePiùDialogPostazioneSimile)

@@ -260,13 +260,13 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         ' SwInterruzioneUtente belongs to the form and keeps its value between calls, so it is
         ' cleared before each import.
-        SwInterruzioneUtente = False
+        SwInterruzioneUtente_internal = False
         ' Starting from GUID_NULLO guarantees that the first existing organization differs from
         ' it, so the user is always asked before anything in that organization is changed.
         IdOrganizzazioneDestinazione = GUID_NULLO 'Inizializzo a un valore vuoto e non corretto
 
         'Conteggio delle righe del file di input
-        FRead = New StreamReader(FileBinario)
+        FRead = New StreamReader(FileBinario_internal)
         Application.DoEvents()
         i = 0
         ' This first pass only counts lines to size the progress bar. i ends equal to the number
@@ -277,11 +277,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Riga = FRead.ReadLine
             i += 1
         Loop
-        ProgressBarCaricamentoDati.Maximum = CInt(i)
+        ProgressBarCaricamentoDati_internal.Maximum = CInt(i)
         FRead.Close()
 
         'Connessione al database
-        CnLocale = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+        CnLocale = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
         Try
             CnLocale.Open()
         Catch exc As Exception
@@ -289,7 +289,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             MessaggioErrore = exc.Message
         End Try
 
-        CnNuova = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+        CnNuova = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
         Try
             CnNuova.Open()
         Catch exc As Exception
@@ -300,11 +300,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         If Not SwErrore Then
 
             'Visualizzazione della progress bar
-            ProgressBarCaricamentoDati.Value = 0
-            ProgressBarCaricamentoDati.Visible = True
+            ProgressBarCaricamentoDati_internal.Value = 0
+            ProgressBarCaricamentoDati_internal.Visible = True
 
             'Apertura dell'AreaDiScarico
-            SwAggiornamentoInEsecuzione = True
+            SwAggiornamentoInEsecuzione_internal = True
 
             ' The name entered here for the Scarico area is passed to every location step and to
             ' the workstation step.
@@ -313,7 +313,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' The second pass reads NomeFileBinarioCompleto. Text without a byte order mark is
             ' decoded with the system ANSI code page from Encoding.Default, and a byte order mark
             ' overrides it.
-            FRead = New StreamReader(NomeFileBinarioCompleto, System.Text.Encoding.Default, True)
+            FRead = New StreamReader(NomeFileBinarioCompleto_internal, System.Text.Encoding.Default, True)
             i = 1
 
             Riga = FRead.ReadLine
@@ -330,7 +330,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             ' The steps below run in a fixed order for each row. Each step runs only while no
             ' earlier step of the row has failed and the user has not stopped the import.
-            Do While Riga IsNot Nothing And Not SwErroreDurantePassata And Not SwInterruzioneUtente
+            Do While Riga IsNot Nothing And Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal
                 FinestraMDIMain.Cursor = Cursors.WaitCursor
                 'Lettura dei campi della riga corrente
                 NomeOrganizzazione = PrimoCampo(Riga)
@@ -737,7 +737,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                     ' also decides the final message.
                                     If MsgBoxRisposta = MsgBoxResult.No Then
                                         SwErroreDurantePassata = True
-                                        SwInterruzioneUtente = True
+                                        SwInterruzioneUtente_internal = True
                                     Else
                                         ' The import type chosen here governs every later row
                                         ' until another existing organization is confirmed.
@@ -748,7 +748,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                             ' Cancelling the import type also counts as a user
                                             ' interruption.
                                             SwErroreDurantePassata = True
-                                            SwInterruzioneUtente = True
+                                            SwInterruzioneUtente_internal = True
                                         End If
                                     End If
                                 End If
@@ -761,18 +761,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                 ' The new organization gets the default names from the resources
                                 ' for its cost center, problem type, support group types and
                                 ' group, supplier, contract, priority, coverage and flag type.
-                                LogiXSP.SPOrganizzazioneCreaOModifica(NomeServer, NomeDataBase, False, GUID_NULLO, NomeOrganizzazione, My.Resources.Centro_di_costo_non_definito,
+                                LogiXSP_internal.SPOrganizzazioneCreaOModifica(NomeServer, NomeDataBase, False, GUID_NULLO, NomeOrganizzazione, My.Resources.Centro_di_costo_non_definito,
                                                       My.Resources.Tipo_di_problema_non_definito,
                                                       My.Resources.Tipo_di_gruppo_di_supporto_predefinito, My.Resources.Tipo_di_gruppo_di_supporto_predefinito,
                                                       My.Resources.Gruppo_di_supporto_predefinito, My.Resources.Fornitore_predefinito, My.Resources.Contratto_predefinito,
                                                       My.Resources.Priorità_predefinita, My.Resources.Copertura_predefinita,
                                                       "ST", My.Resources.Ticket_di_supporto, My.Resources.Sospensione_amministrativa,
                                                       My.Resources.Sospensione_per_riapertura_ticket, My.Resources.Tipo_di_flag_non_definito)
-                                If LogiXSP.ErroreProcedura Then
+                                If LogiXSP_internal.ErroreProcedura Then
                                     GrigliaDatiVB.AutoResizeColumns()
-                                    MsgBox(LogiXSP.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
+                                    MsgBox(LogiXSP_internal.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
                                     Application.DoEvents()
-                                    ScriviRigaLog(i, TipoRigaLog.RIGA_ERRORE, LogiXSP.DescrizioneErrore)
+                                    ScriviRigaLog(i, TipoRigaLog.RIGA_ERRORE, LogiXSP_internal.DescrizioneErrore)
                                     SwErroreDurantePassata = True
                                 End If
                                 If Not SwErroreDurantePassata Then
@@ -807,7 +807,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                         SwErroreDurantePassata = True
                                     End If
                                 Else
-                                    Messaggio = My.Resources.Errori_durante_la_creazione_dell_organizzazione & " " & NomeOrganizzazione & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & LogiXSP.DescrizioneErrore & "."
+                                    Messaggio = My.Resources.Errori_durante_la_creazione_dell_organizzazione & " " & NomeOrganizzazione & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & LogiXSP_internal.DescrizioneErrore & "."
 
                                     GrigliaDatiVB.AutoResizeColumns()
                                     MsgBox(Messaggio, vbCritical, My.Resources.Attenzione)
@@ -826,7 +826,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 End If
 
                 'Elaborazione dell'AreaDiCarico
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     ' Location levels are resolved top-down: area, site, building, floor, room.
                     ' Each step takes the names and ids of the levels above it, so the order
                     ' cannot change. Each helper returns True on success, hence the Not.
@@ -834,20 +834,20 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 End If
 
                 'Elaborazione del Sito
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaSito(CInt(i), NomeAreaScarico, OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                   IdAreaCaricoCorrente, NomeAreaCarico, IdSitoCaricoCorrente, NomeSito1)
                 End If
 
                 'Elaborazione del Building
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaBuilding(CInt(i), NomeAreaScarico, OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                   IdAreaCaricoCorrente, NomeAreaCarico, IdSitoCaricoCorrente, NomeSito1,
                                                                   IdBuildingCaricoCorrente, NomeBuilding1)
                 End If
 
                 'Elaborazione del Piano
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaPiano(CInt(i), NomeAreaScarico, OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                   IdAreaCaricoCorrente, NomeAreaCarico, IdSitoCaricoCorrente, NomeSito1,
                                                                   IdBuildingCaricoCorrente, NomeBuilding1,
@@ -855,7 +855,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 End If
 
                 'Elaborazione della Room
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaRoom(CInt(i), NomeAreaScarico, OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                   IdAreaCaricoCorrente, NomeAreaCarico, IdSitoCaricoCorrente, NomeSito1,
                                                                   IdBuildingCaricoCorrente, NomeBuilding1,
@@ -865,7 +865,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' This cost center set goes to the workstation. The set read from the Lavorazione
                 ' columns, resolved further down, goes to the hardware item.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifico l'esistenza del centro di costo all'interno del database, se non esiste lo creo
                     SwErroreDurantePassata = Not CreaAggiornaCentroCosto(CInt(i),
                                                                          OrganizzazioneDestinazione, NomeOrganizzazione,
@@ -873,7 +873,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifico l'esistenza del centro subcosto all'interno del database, se non esiste lo creo
                     SwErroreDurantePassata = Not CreaAggiornaCentroSubCosto(CInt(i),
                                                                          OrganizzazioneDestinazione, NomeOrganizzazione,
@@ -882,7 +882,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifico l'esistenza del centro subsubcosto all'interno del database, se non esiste lo creo
                     SwErroreDurantePassata = Not CreaAggiornaCentroSubSubCosto(CInt(i),
                                                                          OrganizzazioneDestinazione, NomeOrganizzazione,
@@ -895,26 +895,26 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' This is the warranty chain for the workstation: supplier, then contract under
                 ' that supplier, then priority and coverage under that contract. Each link needs
                 ' the id from the one before.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Elaborazione del Fornitore
                     SwErroreDurantePassata = Not CreaAggiornaFornitore(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreGaranzia, NomeFornitore)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Elaborazione del Contratto
                     SwErroreDurantePassata = Not CreaAggiornaContratto(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreGaranzia, IdContrattoGaranzia, NomeContratto)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Elaborazione della Priorità
                     SwErroreDurantePassata = Not CreaAggiornaPriorità(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreGaranzia, IdContrattoGaranzia, NomeContratto,
                                                                    IdPrioritàGaranzia, NomePriorità)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Elaborazione della Copertura
                     SwErroreDurantePassata = Not CreaAggiornaCopertura(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreGaranzia, IdContrattoGaranzia, NomeContratto,
@@ -924,20 +924,20 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' These support group types and group go to the workstation, and the group step
                 ' needs both type ids.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaTipoGruppoSupporto1(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoLavorazione1, NomeTipoGruppoSupportoLavorazione1)
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaTipoGruppoSupporto2(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoLavorazione1, NomeTipoGruppoSupportoLavorazione1,
                                                                    IdTipoGruppoSupportoLavorazione2, NomeTipoGruppoSupportoLavorazione2)
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaGruppoSupporto(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoLavorazione1, NomeTipoGruppoSupportoLavorazione1,
                                                                    IdTipoGruppoSupportoLavorazione2, NomeTipoGruppoSupportoLavorazione2,
@@ -947,36 +947,36 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' Only the flag names are resolved here; their notes travel with the workstation
                 ' call.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag1Postazione(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                        IdFlag1Postazione, NomeFlag1Postazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag2Postazione(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                        IdFlag2Postazione, NomeFlag2Postazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag3Postazione(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                        IdFlag3Postazione, NomeFlag3Postazione)
                 End If
 
                 ' Hardware type, producer and model form a chain, and the model step needs both
                 ' the type and the producer ids.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaTipoHardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                            IdTipoHardware, NomeTipoHardware)
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaProduttoreHardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                                 IdTipoHardware, NomeTipoHardware,
                                                                                 IdProduttoreHardware, NomeProduttoreHardware)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaModelloHardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                                 IdTipoHardware, NomeTipoHardware,
                                                                                 IdProduttoreHardware, NomeProduttoreHardware, IdModelloHardware, NomeModelloHardware,
@@ -985,14 +985,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' This second cost center set, read from the Lavorazione columns, belongs to the
                 ' hardware item and is compared with the workstation set further down.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifica dell'esistenza di un centro di costo sullo scarico
                     SwErroreDurantePassata = Not CreaAggiornaCentroCosto(CInt(i),
                                                                     OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                     IdCentroSupportoScarico, NomeCentroCostoLavorazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifica dell'esistenza di un centro subcosto sullo scarico
                     SwErroreDurantePassata = Not CreaAggiornaCentroSubCosto(CInt(i),
                                                                     OrganizzazioneDestinazione, NomeOrganizzazione,
@@ -1000,7 +1000,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                                     IdContoSupportoScarico, NomeContoCostoLavorazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     'Verifica dell'esistenza di un centro subsubcosto sullo scarico
                     SwErroreDurantePassata = Not CreaAggiornaCentroSubSubCosto(CInt(i),
                                                                     OrganizzazioneDestinazione, NomeOrganizzazione,
@@ -1009,32 +1009,32 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                                     IdSubContoSupportoScarico, NomeSubContoCostoLavorazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFornitore(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                        IdFornitoreLavorazione, NomeFornitoreLavorazione)
                 End If
 
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFornitore(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                        IdFornitoreLavorazione, NomeFornitoreLavorazione)
                 End If
 
                 ' The contract, priority and coverage below hang on the Lavorazione supplier and
                 ' go to the hardware item.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaContratto(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreLavorazione, IdContrattoLavorazione, NomeContrattoLavorazione)
                 End If
 
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaPriorità(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreLavorazione, IdContrattoLavorazione, NomeContrattoLavorazione,
                                                                    IdPrioritàLavorazione, NomePrioritàLavorazione)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaCopertura(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdFornitoreLavorazione, IdContrattoLavorazione, NomeContrattoLavorazione,
                                                                    IdCoperturaLavorazione, NomeCoperturaLavorazione)
@@ -1042,20 +1042,20 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' These support group types and group, read from the Corrente columns, go to the
                 ' hardware item.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaTipoGruppoSupporto1(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoCorrente1, NomeTipoGruppoSupportoCorrente1)
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaTipoGruppoSupporto2(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoCorrente1, NomeTipoGruppoSupportoCorrente1,
                                                                    IdTipoGruppoSupportoCorrente2, NomeTipoGruppoSupportoCorrente2)
 
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaGruppoSupporto(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                    IdTipoGruppoSupportoCorrente1, NomeTipoGruppoSupportoCorrente1,
                                                                    IdTipoGruppoSupportoCorrente2, NomeTipoGruppoSupportoCorrente2,
@@ -1065,24 +1065,24 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ' These flags belong to the hardware item, and their notes go with the hardware
                 ' call.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag1Hardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                    IdFlag1OggettoHw, NomeFlag1Oggettohw)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag2Hardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                    IdFlag2OggettoHw, NomeFlag2Oggettohw)
                 End If
 
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFlag3Hardware(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                    IdFlag3OggettoHw, NomeFlag3Oggettohw)
                 End If
 
                 ' This is the supplier of the hardware itself, kept apart from the Lavorazione
                 ' supplier above.
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     SwErroreDurantePassata = Not CreaAggiornaFornitore(CInt(i), OrganizzazioneDestinazione, NomeOrganizzazione,
                                                                        IdFornitoreHardware, NomeFornitoreHardware)
                 End If
@@ -1090,7 +1090,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 ''Fase di creazione o aggiornamento della postazione
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
                     ' The workstation step and the hardware search get copies of the location ids,
                     ' so the Corrente values stay as the hierarchy steps left them.
                     IdAreaCarico = IdAreaCaricoCorrente
@@ -1140,7 +1140,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
 
                 'Verifica dell'esistenza dell'oggetto hardware
-                If Not SwErroreDurantePassata And Not SwInterruzioneUtente Then
+                If Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal Then
 
                     ' The item is looked up only if at least one identifier is present: serial
                     ' number, matricola, code field, name, a document id other than GUID_NULLO,
@@ -1430,19 +1430,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                     ' below. A failed move is logged as an error but
                                                     ' does not set SwErroreDurantePassata, so the update
                                                     ' still runs.
-                                                    LogiXSP.SPHardwareSposta(NomeServer, NomeDataBase, False,
+                                                    LogiXSP_internal.SPHardwareSposta(NomeServer, NomeDataBase, False,
                                         OrganizzazioneDestinazione, IdAreaOriginale, IdSitoOriginale, IdBuildingOriginale, IdPianoOriginale, IdStanzaOriginale,
                                         IdPostazioneOriginale, IdAreaOggetto, IdSitoOggetto, IdBuildingOggetto, IdPianoOggetto, IdStanzaOggetto,
                                         IdPostazioneCarico, IdOggettoHardware, PercorsoSpostamento, False)
 
-                                                    If LogiXSP.ErroreProcedura Then
-                                                        MsgBox(LogiXSP.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
+                                                    If LogiXSP_internal.ErroreProcedura Then
+                                                        MsgBox(LogiXSP_internal.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
                                                         Messaggio = My.Resources.L_oggetto_hardware_con & " " &
                             StringaOggettoHardwareEstesa350(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware,
                              NomeOggettoHardware, SerialNumber, Matricola, CampoCodiceIdentificativo,
                              IdDocumentoInventarioIn, NetBIOSName, MediaAddressingControl)
                                                         Messaggio = Messaggio & " " & My.Resources.non_è_stato_trasferito_dalla_postazione & " " & StringaPosizioneOriginale
-                                                        Messaggio = Messaggio & " " & My.Resources.alla_postazione & " " & StringaPosizioneNuova & " " & My.Resources.a_causa_del_seguente_errore & ": " & LogiXSP.DescrizioneErrore
+                                                        Messaggio = Messaggio & " " & My.Resources.alla_postazione & " " & StringaPosizioneNuova & " " & My.Resources.a_causa_del_seguente_errore & ": " & LogiXSP_internal.DescrizioneErrore
                                                         ScriviRigaLog(i, TipoRigaLog.RIGA_ERRORE, Messaggio)
                                                     Else
                                                         Messaggio = My.Resources.Trasferimento_oggetto_con & " " & StringaOggettoHardwareEstesa350(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware,
@@ -1477,7 +1477,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                 ' Corrente copies, which equal the file values for a not-found
                                 ' item. OggetteristicheCustom gets no children in this method, so
                                 ' every call receives the same empty CustomValues element.
-                                LogiXSP.SPHardwareCreaOModifica_ASYNC(NomeServer, NomeDataBase, False,
+                                LogiXSP_internal.SPHardwareCreaOModifica_ASYNC(NomeServer, NomeDataBase, False,
                                         OrganizzazioneDestinazione,
                                         IdAreaOggetto, IdSitoOggetto, IdBuildingOggetto, IdPianoOggetto, IdStanzaOggetto,
                                         IdPostazioneOggetto, IdOggettoHardware,
@@ -1506,11 +1506,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                                 ' An error from the hardware call ends the row, and the question
                                 ' after the next read decides whether the pass goes on.
-                                If LogiXSP.ErroreProcedura Then
+                                If LogiXSP_internal.ErroreProcedura Then
                                     GrigliaDatiVB.AutoResizeColumns()
-                                    MsgBox(LogiXSP.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
+                                    MsgBox(LogiXSP_internal.DescrizioneErrore, vbCritical, My.Resources.Attenzione)
                                     Application.DoEvents()
-                                    ScriviRigaLog(i, TipoRigaLog.RIGA_ERRORE, LogiXSP.DescrizioneErrore)
+                                    ScriviRigaLog(i, TipoRigaLog.RIGA_ERRORE, LogiXSP_internal.DescrizioneErrore)
                                     SwErroreDurantePassata = True
                                 End If
                             End If
@@ -1529,8 +1529,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' rows are at i = 2, 3 and 4, and after the last one i is 5, past Maximum 4. That
                 ' is why Value is set only while i <= Maximum.
                 i += 1
-                If i <= ProgressBarCaricamentoDati.Maximum Then
-                    ProgressBarCaricamentoDati.Value = CInt(i)
+                If i <= ProgressBarCaricamentoDati_internal.Maximum Then
+                    ProgressBarCaricamentoDati_internal.Value = CInt(i)
                 End If
                 Riga = FRead.ReadLine
 
@@ -1546,13 +1546,13 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             Loop
 
-            If SwInterruzioneUtente Then
+            If SwInterruzioneUtente_internal Then
                 ScriviRigaLog(0, TipoRigaLog.RIGA_ERRORE, My.Resources.Interruzione_del_caricamento_dati_da_parte_dell_utente)
             End If
 
             GrigliaDatiVB.AutoResizeColumns()
-            SwAggiornamentoInEsecuzione = False
-            ProgressBarCaricamentoDati.Visible = False
+            SwAggiornamentoInEsecuzione_internal = False
+            ProgressBarCaricamentoDati_internal.Visible = False
             FinestraMDIMain.Cursor = Cursors.Default
 
             CnLocale.Close()
@@ -1562,10 +1562,10 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' import appear in it.
             FinestraMDIMain.Asset1.Albero.Nodes.Clear()
             With FinestraMDIMain
-                Call LeggiChiaveCurrentUserLogiXticaConnessioniECaricaAlberoStruttura(.Asset1, False, False)
+                Call LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(.Asset1, False, False)
 
                 ' The interruption message takes precedence over the error message.
-                If Not SwInterruzioneUtente Then
+                If Not SwInterruzioneUtente_internal Then
                     If Not SwErroreDurantePassata Then
                         MsgBox(My.Resources.Il_caricamento_dei_dati_è_terminato_Numero_di_oggetti_creati_o_aggiornati & ": " & i, vbInformation, My.Resources.Attenzione)
                     Else

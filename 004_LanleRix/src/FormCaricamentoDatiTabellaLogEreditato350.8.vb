@@ -302,7 +302,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' database.
             If PostazioneEsattaPresenteNelDatabasePerDescrizione( _
                                                                     NomeServer_internal, NomeDataBase_internal, _
-                                                                    ConnessioneTimeOutDefault, SIDOrganizzazioneSulFileDiInput, _
+                                                                    ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, _
                                                                     SIDAreaPostazioneSulFileDiInput, _
                                                                     SIDSitoPostazioneSulFileDiInput, _
                                                                     SIDBuildingPostazioneSulFileDiInput, _
@@ -327,7 +327,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 If Trim(DescrizionePostazioneSulFileDiInput) = "" Then
                     If RoomEsattaPresenteNelDatabase( _
                                                         NomeServer_internal, NomeDataBase_internal, _
-                                                        ConnessioneTimeOutDefault, SIDOrganizzazioneSulFileDiInput, _
+                                                        ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, _
                                                         SIDAreaPostazioneSulFileDiInput, _
                                                         SIDSitoPostazioneSulFileDiInput, _
                                                         SIDBuildingPostazioneSulFileDiInput, _
@@ -359,7 +359,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                     ' BUTTON_AGGIORNA copies into the location to save.
                     If PostazioneSimilePresenteNelDatabasePerDescrizione( _
                                                                             NomeServer_internal, NomeDataBase_internal, _
-                                                                            ConnessioneTimeOutDefault, SIDOrganizzazioneSulFileDiInput, _
+                                                                            ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, _
                                                                             SIDAreaPostazioneSimileSulDatabase, _
                                                                             SIDSitoPostazioneSimileSulDatabase, _
                                                                             SIDBuildingPostazioneSimileSulDatabase, _
@@ -398,7 +398,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                             & My.Resources.è_già_presente_nel_database_in_questa_posizione & ": " _
                                             & StringaPosizionePostazione( _
                                              NomeServer_internal, NomeDataBase_internal, _
-                                             ConnessioneTimeOutDefault, SIDOrganizzazioneSulFileDiInput, _
+                                             ConnectionTimeOut_internal, SIDOrganizzazioneSulFileDiInput, _
                                              SIDPostazioneSimileSulDatabase _
                                                                         ) _
                                             & " "

@@ -71,9 +71,9 @@ Partial Public Class FormElencoChiamateEreditato250
 
         Select Case TipoElencoCorrente_internal
             Case TipoElencoChiamate.CHIAMATE_APERTE
-                ChiaveTabella = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateAperte\Layouts", True)
+                ChiaveTabella = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateAperte\Layouts", True)
             Case TipoElencoChiamate.CHIAMATE_CHIUSE
-                ChiaveTabella = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateChiuse\Layouts", True)
+                ChiaveTabella = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateChiuse\Layouts", True)
         End Select
 
         If Not ChiaveTabella Is Nothing Then
@@ -145,9 +145,9 @@ Partial Public Class FormElencoChiamateEreditato250
 
             Select Case TipoElencoCorrente_internal
                 Case TipoElencoChiamate.CHIAMATE_APERTE
-                    ChiaveTabella = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateAperte\Layouts", True)
+                    ChiaveTabella = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateAperte\Layouts", True)
                 Case TipoElencoChiamate.CHIAMATE_CHIUSE
-                    ChiaveTabella = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateChiuse\Layouts", True)
+                    ChiaveTabella = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateChiuse\Layouts", True)
             End Select
 
 

@@ -24,7 +24,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index, RigaGriglia), DataGridViewImageAndTextCell)
-            If LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione) Then
+            If LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_ORGANIZZAZIONE)
             Else
@@ -53,7 +53,7 @@ Partial Public Class FormElencoChiamateEreditato250
             Else
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
             End If
-            CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListIconeDinamiche_internal.Images(New_Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, CnOspite, SIDOrganizzazione, SIDHardware)))
+            CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListIconeDinamiche_internal.Images(New_Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware)))
             CellaGrigliaTestoImmagine.Testo = New_Icone.StringaHardwareCorrente
         End If
 
@@ -176,7 +176,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDGruppoSupporto) Then
+            If LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDGruppoSupporto) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_GRUPPOSUPPORTO)
             Else
@@ -191,7 +191,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneGuasto(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDGuasto) Then
+            If LeggiDescrizioneGuasto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDGuasto) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_GUASTO)
             Else
@@ -241,7 +241,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna AndAlso DataAssegnazione <> DATA_DUMMY Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneOperatoreAssegnato(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
+            If LeggiDescrizioneOperatoreAssegnato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_OPERATORE)
             Else
@@ -271,7 +271,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna AndAlso DataSospensione <> DATA_DUMMY Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneSospensione(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDSospensione) Then
+            If LeggiDescrizioneSospensione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDSospensione) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_SOSPENSIONE)
             Else
@@ -311,7 +311,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).SwMostraColonna AndAlso DataChiusura <> DATA_DUMMY Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneRiparazione(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDRiparazione) Then
+            If LeggiDescrizioneRiparazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDRiparazione) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_RIPARAZIONE)
             Else
@@ -337,7 +337,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDContratto) Then
+            If LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDContratto) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_CONTRATTO)
             Else
@@ -352,7 +352,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDContratto, SIDPriorità) Then
+            If LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDContratto, SIDPriorità) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_PRIORITA)
             Else
@@ -367,7 +367,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
             CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
             StringaNome = ""
-            If LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDContratto, SIDCopertura) Then
+            If LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDContratto, SIDCopertura) Then
                 CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                 CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_COPERTURA)
             Else
@@ -383,7 +383,7 @@ Partial Public Class FormElencoChiamateEreditato250
             If SIDFlag1 <> GUID_SISTEMA Then
                 CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
                 StringaNome = ""
-                If LeggiDescrizioneFlag1(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDFlag1) Then
+                If LeggiDescrizioneFlag1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDFlag1) Then
                     CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                     CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_FLAG)
                 Else
@@ -410,7 +410,7 @@ Partial Public Class FormElencoChiamateEreditato250
             If SIDFlag2 <> GUID_SISTEMA Then
                 CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
                 StringaNome = ""
-                If LeggiDescrizioneFlag2(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDFlag2) Then
+                If LeggiDescrizioneFlag2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDFlag2) Then
                     CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                     CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_FLAG)
                 Else
@@ -438,7 +438,7 @@ Partial Public Class FormElencoChiamateEreditato250
             If SIDFlag3 <> GUID_SISTEMA Then
                 CellaGrigliaTestoImmagine = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index, RigaGriglia), DataGridViewImageAndTextCell)
                 StringaNome = ""
-                If LeggiDescrizioneFlag3(NomeServer_internal, NomeDataBase_internal, CnOspite, StringaNome, SIDOrganizzazione, SIDFlag3) Then
+                If LeggiDescrizioneFlag3(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNome, SIDOrganizzazione, SIDFlag3) Then
                     CellaGrigliaTestoImmagine.Style.ForeColor = System.Drawing.Color.Black
                     CellaGrigliaTestoImmagine.Immagine = New_Icone.ImageListDinamica.Images(New_Icone.IMMAGINE_FLAG)
                 Else

@@ -512,7 +512,7 @@ Partial Public Class FormElencoChiamateEreditato250
                         AnnoRiferimento = PuntatoreOggettoTicketModello.AnnoRiferimento
                         NumeroChiamata = PuntatoreOggettoTicketModello.NumeroChiamata
 
-                        FormModificaChiamata250.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, LivelloAccessoSoftware, _
+                        FormModificaChiamata250.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                         SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, _
                                                         GrigliaDatiVB, _
                                                         Me, ProgressBarCaricamentoDati)

@@ -20,7 +20,7 @@ Partial Public Class FormElencoChiamateEreditato250
             SIDOrganizzazione = PuntatoreChiamata.SIDOrganizzazione
             AnnoRiferimento = PuntatoreChiamata.AnnoRiferimento
             NumeroChiamata = PuntatoreChiamata.NumeroChiamata
-            FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, GrigliaDatiVB, Me, ProgressBarCaricamentoDati)
+            FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, GrigliaDatiVB, Me, ProgressBarCaricamentoDati)
         End If
     End Sub
 
@@ -129,7 +129,7 @@ Partial Public Class FormElencoChiamateEreditato250
         SIDOrganizzazione = PuntatoreChiamata.SIDOrganizzazione
         AnnoRiferimento = PuntatoreChiamata.AnnoRiferimento
         NumeroChiamata = PuntatoreChiamata.NumeroChiamata
-        FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, GrigliaDatiVB, Me, ProgressBarCaricamentoDati)
+        FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, GrigliaDatiVB, Me, ProgressBarCaricamentoDati)
     End Sub
 
     Private Sub MenuStripChiamateSalvaChiamata_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaChiamataSalva.Click
@@ -251,17 +251,17 @@ Partial Public Class FormElencoChiamateEreditato250
         NumeroChiamata = PuntatoreChiamata.NumeroChiamata
 
         ' "Selezione modulo stampa"
-        SIDModuloStampa = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, SIDOrganizzazione, TipoModulo, TitoloStampa, CodiceOrganizzazione, CodiceModulo)
+        SIDModuloStampa = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, TipoModulo, TitoloStampa, CodiceOrganizzazione, CodiceModulo)
         ' A null GUID from the chooser ends the print with no message.
         If SIDModuloStampa <> GUID_NULLO Then
             ' When this read returns False, nothing is shown. Otherwise NumeroPagine is tested
             ' next, so the call is expected to fill it.
-            If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDModuloStampa, TitoloStampa, TipoModulo, CodiceOrganizzazione, CodiceModulo, NumeroPagine) Then
+            If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDModuloStampa, TitoloStampa, TipoModulo, CodiceOrganizzazione, CodiceModulo, NumeroPagine) Then
                 ' A module with zero pages gets a warning instead of an empty preview.
                 If NumeroPagine > 0 Then
                     Dim FormAnteprimaStampa As FormAnteprimaDiStampa = New FormAnteprimaDiStampa
 
-                    FormAnteprimaStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, TitoloStampa, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.STORICO_CHIAMATA)
+                    FormAnteprimaStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, TitoloStampa, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.STORICO_CHIAMATA)
                 Else
                     MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_di_stampa & ". " & My.Resources.Il_modulo_selezionato_non_contiene_pagine, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 End If
@@ -287,7 +287,7 @@ Partial Public Class FormElencoChiamateEreditato250
         End If
         ' The row is refreshed again only when the dialog reports success. Cancelling leaves the
         ' row as it was read before.
-        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
+        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index)
             End If
@@ -306,7 +306,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
         ' The long date-time format from the registry settings is handed to the dialog for its
         ' date fields.
-        If FormSospensioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
+        If FormSospensioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
             ' A closed list is not reread after suspending; only the open list shows the new state
             ' at once.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
@@ -325,7 +325,7 @@ Partial Public Class FormElencoChiamateEreditato250
         AnnoRiferimento = PuntatoreChiamata.AnnoRiferimento
         NumeroChiamata = PuntatoreChiamata.NumeroChiamata
 
-        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
+        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
             ' After closing, an open-ticket list rereads the selected row in place rather than
             ' reloading the whole list.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then

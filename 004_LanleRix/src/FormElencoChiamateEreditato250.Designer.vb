@@ -14,8 +14,8 @@ Partial Public Class FormElencoChiamateEreditato250
             IndiceRiga = GrigliaDatiVB.Rows.Add
             GrigliaDatiVB.Rows.Item(IndiceRiga).Tag = New StoredProcedures.PuntatoreOggettoTicket(SIDOrganizzazione, ModuloInizio.GUID_NULLO, CShort(AnnoRiferimento), NumeroChiamata)
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
 
                 If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, h, StringaTestoCella, SIDOrganizzazione) Then
@@ -29,20 +29,20 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Testo = StringaTestoCella
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = AnnoRiferimento
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = NumeroChiamata
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_HARDWARE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_HARDWARE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_HARDWARE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_HARDWARE).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
 
                 If Not Icone.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDHardware) Then
@@ -54,26 +54,26 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Testo = Icone.StringaHardwareCorrente
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOME_CONTATTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOME_CONTATTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOME_CONTATTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOME_CONTATTO).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = NomeContatto
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_TELEFONO_CONTATTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_TELEFONO_CONTATTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_TELEFONO_CONTATTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_TELEFONO_CONTATTO).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = TelefonoContatto
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_EMAIL_CONTATTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_EMAIL_CONTATTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_EMAIL_CONTATTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_EMAIL_CONTATTO).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = EMailContatto
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataApertura <> ModuloInizio.DATA_DUMMY Then
@@ -83,15 +83,15 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 CellaDigitale.Testo = LoginOperatoreApertura
                 If Trim(LoginOperatoreApertura) <> "" Then CellaDigitale.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataChiusura = ModuloInizio.DATA_DUMMY Then
@@ -136,8 +136,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataChiusura = ModuloInizio.DATA_DUMMY Then
@@ -192,8 +192,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 StringaTestoCella = ""
 
@@ -209,8 +209,8 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 StringaTestoCella = ""
 
@@ -226,15 +226,15 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteGuasto)
                 If Cella.Value <> NoteGuasto Then Cella.ToolTipText = NoteGuasto Else Cella.ToolTipText = ""
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
@@ -244,24 +244,24 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 CellaDigitale.Testo = LoginOperatoreAssegnazione
                 If Trim(LoginOperatoreAssegnazione) <> "" Then CellaDigitale.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 CellaDigitale.Testo = LoginOperatoreAssegnato
                 If Trim(LoginOperatoreAssegnato) <> "" Then CellaDigitale.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna Then
 
                 If DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -279,8 +279,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataSospensione <> ModuloInizio.DATA_DUMMY Then
@@ -289,17 +289,17 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 CellaDigitale.Testo = LoginOperatoreSospensione
                 If Trim(LoginOperatoreSospensione) <> "" Then CellaDigitale.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna Then
 
                 If DataSospensione <> ModuloInizio.DATA_DUMMY Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -317,15 +317,15 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteSospensione)
                 If Cella.Value <> NoteSospensione Then Cella.ToolTipText = NoteSospensione Else Cella.ToolTipText = ""
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
 
                 If DataChiusura <> ModuloInizio.DATA_DUMMY Then
@@ -334,17 +334,17 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 CellaDigitale.Testo = LoginOperatoreChiusura
                 If Trim(LoginOperatoreChiusura) <> "" Then CellaDigitale.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).SwMostraColonna Then
 
                 If DataChiusura <> ModuloInizio.DATA_DUMMY Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -362,15 +362,15 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteRiparazione)
                 If Cella.Value <> NoteRiparazione Then Cella.ToolTipText = NoteRiparazione Else Cella.ToolTipText = ""
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 StringaTestoCella = ""
 
@@ -386,8 +386,8 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 StringaTestoCella = ""
 
@@ -403,8 +403,8 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index
                 CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                 StringaTestoCella = ""
 
@@ -420,10 +420,10 @@ Partial Public Class FormElencoChiamateEreditato250
                 CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna Then
 
                 If SIDFlag1 <> ModuloInizio.GUID_SISTEMA Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -440,17 +440,17 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteFlag1)
                 If Cella.Value <> NoteFlag1 Then Cella.ToolTipText = NoteFlag1 Else Cella.ToolTipText = ""
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna Then
 
                 If SIDFlag2 <> ModuloInizio.GUID_SISTEMA Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -467,17 +467,17 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteFlag2)
                 If Cella.Value <> NoteFlag2 Then Cella.ToolTipText = NoteFlag2 Else Cella.ToolTipText = ""
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna Then
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna Then
 
                 If SIDFlag3 <> ModuloInizio.GUID_SISTEMA Then
-                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index
+                    IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index
                     CellaDigitale = CType(GrigliaDatiVB(IndiceColonna, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
                     StringaTestoCella = ""
 
@@ -494,8 +494,8 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
             End If
 
-            If TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna Then
-                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index
+            If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna Then
+                IndiceColonna = GrigliaDatiVB.Columns.Item(UCase(TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index
                 Cella = GrigliaDatiVB(IndiceColonna, IndiceRiga)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(NoteFlag3)
                 If Cella.Value <> NoteFlag3 Then Cella.ToolTipText = NoteFlag3 Else Cella.ToolTipText = ""

@@ -170,10 +170,10 @@ Partial Public Class FormElencoChiamateEreditato300
         FinestraMDIMain_global.Cursor = Cursors.WaitCursor
         If VersioneDataBase_internal <= New Version(3, 0, 1) Then
             Dim FormModificaChiamata As New FormModificaChiamata300
-            SwFinestraInMemoria = FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, GrigliaDatiVB, CType(Me, FormElencoChiamateEreditato300), ProgressBarCaricamentoDati_internal)
+            SwFinestraInMemoria = FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, GrigliaDatiVB, CType(Me, FormElencoChiamateEreditato300), ProgressBarCaricamentoDati_internal)
         Else
             Dim FormModificaChiamata As New FormModificaChiamata302
-            SwFinestraInMemoria = FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, GrigliaDatiVB, CType(Me, FormElencoChiamateEreditato300), ProgressBarCaricamentoDati_internal)
+            SwFinestraInMemoria = FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, GrigliaDatiVB, CType(Me, FormElencoChiamateEreditato300), ProgressBarCaricamentoDati_internal)
         End If
         FinestraMDIMain_global.Cursor = Cursors.Default
     End Sub
@@ -246,16 +246,16 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim TipoModuloStampa As TipoModulo
 
         Dim PuntatoreOggettoTicket As PuntatoreOggettoTicket = CType(Me.GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoTicket)
-        SIDModuloStampa = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, PuntatoreOggettoTicket.SIDOrganizzazione, TipoModuloStampa, NomeModuloStampa, LarghezzaModuloStampa, AltezzaModuloStampa)
+        SIDModuloStampa = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoTicket.SIDOrganizzazione, TipoModuloStampa, NomeModuloStampa, LarghezzaModuloStampa, AltezzaModuloStampa)
 
         ' A GUID_NULLO result from the chooser means no form was picked, so nothing is shown. If
         ' LeggiDatiModuloStampa returns False, nothing is shown either and no message appears.
         If SIDModuloStampa <> GUID_NULLO Then
-            If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoTicket.SIDOrganizzazione, SIDModuloStampa, NomeModuloStampa, TipoModuloStampa, LarghezzaModuloStampa, AltezzaModuloStampa, NumeroPagineModuloStampa) Then
+            If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoTicket.SIDOrganizzazione, SIDModuloStampa, NomeModuloStampa, TipoModuloStampa, LarghezzaModuloStampa, AltezzaModuloStampa, NumeroPagineModuloStampa) Then
                 ' A form with zero pages cannot be previewed, so the user gets a message instead.
                 If NumeroPagineModuloStampa > 0 Then
                     Dim AnteprimaDiStampa As New FormAnteprimaDiStampa
-                    AnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, NomeModuloStampa, PuntatoreOggettoTicket.SIDOrganizzazione, GUID_NULLO, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, TipoOggettoChiamata.CHIAMATA_PRINCIPALE)
+                    AnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, NomeModuloStampa, PuntatoreOggettoTicket.SIDOrganizzazione, GUID_NULLO, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, TipoOggettoChiamata.CHIAMATA_PRINCIPALE)
                 Else
                     MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_di_stampa & ". " & My.Resources.Il_modulo_selezionato_non_contiene_pagine, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 End If
@@ -309,7 +309,7 @@ Partial Public Class FormElencoChiamateEreditato300
         If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
             LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
         End If
-        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
+        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
             End If
@@ -322,7 +322,7 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim PuntatoreOggettoChiamata As PuntatoreOggettoTicket = CType(GrigliaDatiVB.Rows(GrigliaDatiVB.SelectedRows(0).Index).Tag, PuntatoreOggettoTicket)
 
         ' The dialog receives the long date-time format from the registry settings.
-        If FormSospensioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
+        If FormSospensioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
             ' The row is reread only when the dialog confirms and the list shows open tickets.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
@@ -335,7 +335,7 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim VersioneMinimaRicerca As New Version(3, 0, 0)
         Dim PuntatoreOggettoChiamata As PuntatoreOggettoTicket = CType(GrigliaDatiVB.Rows(GrigliaDatiVB.SelectedRows(0).Index).Tag, PuntatoreOggettoTicket)
 
-        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, idConnessioneAlDb_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
+        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
             ' As with suspend, only a confirmed close on the open list rereads the row.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)

@@ -46,7 +46,7 @@ Partial Public Class FormElencoChiamateEreditato350
     Private LogiXSP_internal As SP
 
     Private Icone_internal As Icone
-    Private ModuliComuni_internal As ModuliComuni
+    Private ModuliComuni_internal As ModuliComuni.ModuliComuni
 
     ''' <summary>
     ''' This field starts at the enum's zero value until a real configuration is assigned.

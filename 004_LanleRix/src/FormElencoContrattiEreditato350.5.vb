@@ -355,7 +355,7 @@ Partial Public Class FormElencoContrattiEreditato350
             ' A False result gives red text and the forbidden-supplier icon. True with blank text
             ' gives the empty icon and leaves the text color as it was. Otherwise the text is
             ' black with the supplier icon.
-            If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, StringaConnessione_internal, Testo, OggettoContrattoCorrente.SIDOrganizzazione, OggettoContrattoCorrente.SIDFornitore) Then
+            If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Testo, OggettoContrattoCorrente.SIDOrganizzazione, OggettoContrattoCorrente.SIDFornitore) Then
                 If Testo.Trim <> "" Then
                     CType(MyCellaImageAndText, DataGridViewCell).Style.ForeColor = Color.Black
                     MyCellaImageAndText.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
@@ -685,7 +685,7 @@ Partial Public Class FormElencoContrattiEreditato350
         Dim ComponenteNomeSubKey As String
 
         ' Opened with write access.
-        MyRegistry = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaContratti\Layouts", True)
+        MyRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaContratti\Layouts", True)
         If MyRegistry IsNot Nothing Then
             Dim subkeyNames() As String
             subkeyNames = MyRegistry.GetSubKeyNames()

@@ -384,78 +384,78 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
 
 
                                             'Legge la descrizione del fornitore della postazione
-                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, Postazione_DescrizioneFornitoreSupporto_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Postazione_DescrizioneFornitoreSupporto_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal)
 
                                             'Legge la descrizione del contratto associato alla postazione
-                                            FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, Postazione_DescrizioneContratto_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal)
+                                            FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Postazione_DescrizioneContratto_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal)
 
                                             'Legge la descrizione della priorità associata alla postazione
-                                            FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, Postazione_DescrizionePriorità_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal, Postazione_SIDPriorità_internal)
+                                            FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Postazione_DescrizionePriorità_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal, Postazione_SIDPriorità_internal)
 
                                             'Legge la descrizione della copertura associata alla postazione
-                                            FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, Postazione_DescrizioneCopertura_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal, Postazione_SIDCopertura_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Postazione_DescrizioneCopertura_internal, SIDOrganizzazione_internal, Postazione_SIDFornitoreSupporto_internal, Postazione_SIDContratto_internal, Postazione_SIDCopertura_internal)
 
                                             'Legge le descrizioni dei centri costo
-                                            FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneCentroCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneCentroCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal)
                                             ' Nothing in this loop clears the description fields
                                             ' before the lookups run. Each record makes 27 lookup
                                             ' calls, each given a form-level field: 13 for the
                                             ' workstation, 13 for the hardware and one for the
                                             ' purchase supplier. For example, 1,000 records make
                                             ' 27,000 lookup calls.
-                                            FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneCentroSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal, SIDCentroSubCostoPostazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneCentroSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal, SIDCentroSubCostoPostazione_internal)
                                             ' Like the contract, priority, coverage and support
                                             ' group lookups, the lower cost-centre levels are
                                             ' keyed by the whole chain of parent SIDs. The parent
                                             ' and child SIDs passed here must therefore come from
                                             ' the same record.
-                                            FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneCentroSubSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal, SIDCentroSubCostoPostazione_internal, SIDCentroSubSubCostoPostazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneCentroSubSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoPostazione_internal, SIDCentroSubCostoPostazione_internal, SIDCentroSubSubCostoPostazione_internal)
 
-                                            FunzioniTabelle.LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag1Postazione_internal, SIDOrganizzazione_internal, SIDFlag1Postazione_internal)
-                                            FunzioniTabelle.LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag2Postazione_internal, SIDOrganizzazione_internal, SIDFlag2Postazione_internal)
-                                            FunzioniTabelle.LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag3Postazione_internal, SIDOrganizzazione_internal, SIDFlag3Postazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag1Postazione_internal, SIDOrganizzazione_internal, SIDFlag1Postazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag2Postazione_internal, SIDOrganizzazione_internal, SIDFlag2Postazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag3Postazione_internal, SIDOrganizzazione_internal, SIDFlag3Postazione_internal)
 
                                             'Legge la descrizione del tipo gruppo supporto di primo livello associato alla postazione
-                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneTipoGruppoSupporto1_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Postazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneTipoGruppoSupporto1_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Postazione_internal)
 
                                             'Legge la descrizione del tipo gruppo supporto di secondo livello associato alla postazione
-                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneTipoGruppoSupporto2_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto2Postazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneTipoGruppoSupporto2_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto2Postazione_internal)
 
                                             'Legge la descrizione del gruppo supporto associato alla postazione
-                                            FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, PostazioneDescrizioneGruppoSupporto_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Postazione_internal, SIDTipoGruppoSupporto2Postazione_internal, SIDGruppoSupportoPostazione_internal)
+                                            FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PostazioneDescrizioneGruppoSupporto_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Postazione_internal, SIDTipoGruppoSupporto2Postazione_internal, SIDGruppoSupportoPostazione_internal)
 
                                             'Legge la descrizione del fornitore dell'hardware
-                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, OggettoHardware_DescrizioneFornitoreSupporto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoHardware_DescrizioneFornitoreSupporto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal)
 
                                             'Legge la descrizione del contratto associato all'hardware
-                                            FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, OggettoHardware_DescrizioneContratto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal)
+                                            FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoHardware_DescrizioneContratto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal)
 
                                             'Legge la descrizione della priorità associata all'hardware
-                                            FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, OggettoHardware_DescrizionePriorità_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal, OggettoHardware_SIDPriorità_internal)
+                                            FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoHardware_DescrizionePriorità_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal, OggettoHardware_SIDPriorità_internal)
 
                                             'Legge la descrizione della copertura associata all'hardware
-                                            FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, OggettoHardware_DescrizioneCopertura_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal, OggettoHardware_SIDCopertura_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoHardware_DescrizioneCopertura_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreSupporto_internal, OggettoHardware_SIDContratto_internal, OggettoHardware_SIDCopertura_internal)
 
                                             'Legge le descrizioni dei centri costo
-                                            FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneCentroCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal)
-                                            FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneCentroSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal, SIDCentroSubCostoHardware_internal)
-                                            FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneCentroSubSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal, SIDCentroSubCostoHardware_internal, SIDCentroSubSubCostoHardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneCentroCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneCentroSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal, SIDCentroSubCostoHardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneCentroSubSubCosto_internal, SIDOrganizzazione_internal, SIDCentroCostoHardware_internal, SIDCentroSubCostoHardware_internal, SIDCentroSubSubCostoHardware_internal)
 
-                                            FunzioniTabelle.LeggiDescrizioneFlag1Hardware(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag1Hardware_internal, SIDOrganizzazione_internal, SIDFlag1Hardware_internal)
-                                            FunzioniTabelle.LeggiDescrizioneFlag2Hardware(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag2Hardware_internal, SIDOrganizzazione_internal, SIDFlag2Hardware_internal)
-                                            FunzioniTabelle.LeggiDescrizioneFlag3Hardware(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, DescrizioneFlag3Hardware_internal, SIDOrganizzazione_internal, SIDFlag3Hardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag1Hardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag1Hardware_internal, SIDOrganizzazione_internal, SIDFlag1Hardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag2Hardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag2Hardware_internal, SIDOrganizzazione_internal, SIDFlag2Hardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFlag3Hardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneFlag3Hardware_internal, SIDOrganizzazione_internal, SIDFlag3Hardware_internal)
 
                                             'Legge la descrizione del tipo gruppo supporto di primo livello associato all'hardware
-                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneTipoGruppoSupporto1_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Hardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneTipoGruppoSupporto1_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Hardware_internal)
 
                                             'Legge la descrizione del tipo gruppo supporto di secondo livello associato all'hardware
-                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneTipoGruppoSupporto2_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto2Hardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneTipoGruppoSupporto2_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto2Hardware_internal)
 
                                             'Legge la descrizione del gruppo supporto associato all'hardware
-                                            FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, HardwareDescrizioneGruppoSupporto_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Hardware_internal, SIDTipoGruppoSupporto2Hardware_internal, SIDGruppoSupportoHardware_internal)
+                                            FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDescrizioneGruppoSupporto_internal, SIDOrganizzazione_internal, SIDTipoGruppoSupporto1Hardware_internal, SIDTipoGruppoSupporto2Hardware_internal, SIDGruppoSupportoHardware_internal)
 
                                             'Legge la descrizione del fornitore di acquisto dell'hardware
-                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, Connessione_DataBaseMaster, OggettoHardware_DescrizioneFornitoreAcquisto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreAcquisto_internal)
+                                            FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoHardware_DescrizioneFornitoreAcquisto_internal, SIDOrganizzazione_internal, OggettoHardware_SIDFornitoreAcquisto_internal)
 
                                             ' Takes no arguments and works from the form-level
                                             ' fields. Every read and lookup above must have run

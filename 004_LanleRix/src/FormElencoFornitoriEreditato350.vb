@@ -1310,7 +1310,7 @@ Public Class FormElencoFornitoriEreditato350
         Dim RegistryKeyLayoutTabellaFornitoriSubKeyName As String
         Dim MenuItem As ToolStripMenuItem
         '
-        RegistryKeyLayoutTabellaFornitori = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaFornitori\Layouts", True)
+        RegistryKeyLayoutTabellaFornitori = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaFornitori\Layouts", True)
         '
         If RegistryKeyLayoutTabellaFornitori IsNot Nothing Then
             RegistryKeyLayoutTabellaFornitoriSubKeyNames = RegistryKeyLayoutTabellaFornitori.GetSubKeyNames()
@@ -1391,7 +1391,7 @@ Public Class FormElencoFornitoriEreditato350
         Dim swErrore As Boolean = False
 
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_layout, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-            RegistryKeyLayoutTabellaFornitori = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaFornitori\Layouts", True)
+            RegistryKeyLayoutTabellaFornitori = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaFornitori\Layouts", True)
             If RegistryKeyLayoutTabellaFornitori IsNot Nothing Then
                 Try
                     RegistryKeyLayoutTabellaFornitori.DeleteSubKeyTree(NomeLayout)

@@ -374,7 +374,7 @@ Partial Public Class FormElencoHardwareEreditato250
                         ' sheet opens and is not restored in this method.
                         FinestraMDIMain_global.Cursor = Cursors.WaitCursor
 
-                        FormModificaHardware.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneServer_internal, Me.VersioneDataBase_internal, Me.SIDHardware, Me.GrigliaDatiVB, Me)
+                        FormModificaHardware.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, Me.VersioneDataBase_internal, Me.SIDHardware, Me.GrigliaDatiVB, Me)
                     Else
                         ' The form is closed before the message box appears, so the message is
                         ' shown with this list already gone.

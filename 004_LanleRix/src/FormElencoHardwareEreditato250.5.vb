@@ -269,7 +269,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' A True return paints black text with the normal icon, and False paints
                     ' red text with the denied icon. The description text is written in both
                     ' cases.
-                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea) Then
+                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_AREA)
                     Else
@@ -307,7 +307,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' Each location level is looked up with the full chain of parent keys. The
                     ' site lookup takes organisation and area, and the room lookup takes all
                     ' six keys down to SIDRoom.
-                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito) Then
+                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_SITO)
                     Else
@@ -336,7 +336,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
                 If Me.SIDArea.ToString <> GUID_SISTEMA.ToString Then
                     StringaDesc = ""
-                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding) Then
+                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_BUILDING)
                     Else
@@ -365,7 +365,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
                 If Me.SIDArea.ToString <> GUID_SISTEMA.ToString Then
                     StringaDesc = ""
-                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano) Then
+                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PIANO)
                     Else
@@ -394,7 +394,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
                 If Me.SIDArea.ToString <> GUID_SISTEMA.ToString Then
                     StringaDesc = ""
-                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano, Me.SIDRoom) Then
+                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano, Me.SIDRoom) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ROOM)
                     Else
@@ -425,7 +425,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     StringaDesc = ""
                     ' The station lookup takes only organisation and station, not the
                     ' area-to-room chain used by the levels above.
-                    If FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDPostazione) Then
+                    If FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDPostazione) Then
                         CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                         ' The container icon is used only when
                         ' SwHardwareMicrosoftVirtualizzato is True. The flag is set to False
@@ -473,7 +473,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware) Then
+                If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     ' Type, producer and model all show the hardware type's dynamic icon when
                     ' their lookup succeeds. On failure all three fall back to
@@ -492,7 +492,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 StringaDesc = ""
                 ' The producer is looked up within the hardware type. The model, further down,
                 ' is looked up within both type and producer.
-                If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware) Then
+                If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 Else
@@ -506,7 +506,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware, Me.SIDModelloHardware) Then
+                If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware, Me.SIDModelloHardware) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 Else
@@ -520,7 +520,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto) Then
+                If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROCOSTO)
                 Else
@@ -536,7 +536,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 StringaDesc = ""
                 ' The cost centre levels nest. The sub-cost centre is looked up within the
                 ' cost centre, and the sub-sub one within both.
-                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto, Me.SIDCentroSubCosto) Then
+                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto, Me.SIDCentroSubCosto) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                 Else
@@ -550,7 +550,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto, Me.SIDCentroSubCosto, Me.SIDCentroSubSubCosto) Then
+                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDCentroCosto, Me.SIDCentroSubCosto, Me.SIDCentroSubSubCosto) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
                 Else
@@ -564,7 +564,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto) Then
+                If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CONTRATTO)
                 Else
@@ -580,7 +580,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 StringaDesc = ""
                 ' Priority, and coverage below, are looked up within SIDContratto. Their
                 ' descriptions therefore depend on the contract read for this same hardware.
-                If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto, Me.SIDPriorità) Then
+                If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto, Me.SIDPriorità) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PRIORITA)
                 Else
@@ -594,7 +594,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto, Me.SIDCopertura) Then
+                If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDContratto, Me.SIDCopertura) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_COPERTURA)
                 Else
@@ -608,7 +608,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDFornitore) Then
+                If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDFornitore) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FORNITORE)
                 Else
@@ -622,7 +622,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna Then
                 CellaRigaCorrenteIcona = CType(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga), LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 StringaDesc = ""
-                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, Me.Seriale, StringaDesc, Me.SIDOrganizzazione, Me.SIDGruppoSupporto) Then
+                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDGruppoSupporto) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
                 Else

@@ -113,7 +113,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' whatever DescrizioneArea holds after the call. It starts as an empty string, so
                 ' a call that leaves it untouched produces a cell with only the icon.
                 If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneArea, _
+                                                ConnectionTimeOut_internal, DescrizioneArea, _
                                                 SIDOrganizzazione, SIDArea) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_AREA)
@@ -186,7 +186,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' own identifier to the same chain: building takes four keys, floor five, room
                 ' six.
                 If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneSito, _
+                                                ConnectionTimeOut_internal, DescrizioneSito, _
                                                 SIDOrganizzazione, SIDArea, SIDSito) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SITO)
@@ -244,7 +244,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' read from the form at this moment, so they must already hold the values of the
                 ' item this row is for.
                 If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneBuilding, _
+                                                ConnectionTimeOut_internal, DescrizioneBuilding, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_BUILDING)
@@ -298,7 +298,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' independent of the results for the levels above, so a floor can be red while its
                 ' building is black.
                 If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizionePiano, _
+                                                ConnectionTimeOut_internal, DescrizionePiano, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_PIANO)
@@ -352,7 +352,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' The room is the deepest location level and the only lookup with six keys, from
                 ' SIDOrganizzazione to SIDRoom.
                 If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneRoom, _
+                                                ConnectionTimeOut_internal, DescrizioneRoom, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_ROOM)
@@ -410,7 +410,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' independently of the location columns. The same SIDPostazione also chooses
                 ' between the load and unload markers in the Else branch.
                 If FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizionePostazione, _
+                                                ConnectionTimeOut_internal, DescrizionePostazione, _
                                                 SIDOrganizzazione, SIDPostazione) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     If Not SwMostraIconaContenitore Then
@@ -459,7 +459,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' IDEM -- Colonna 'Hardware ESTESa' (solo per apparati non contenitori).
             '-----------------------------------------------------------------------------------------------------------
             GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                              Connessione, _
+                                              ConnectionTimeOut_internal, _
                                               SIDOrganizzazione, _
                                               SIDHardware)
             ' This column has no access check and never turns red. It identifies the item by the
@@ -474,7 +474,7 @@ Partial Public Class FormElencoHardwareEreditato250
             '-----------------------------------------------------------------------------------------------------------
             CellaCorrenteTestoImmagine.Immagine = _
                 Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                               Connessione, _
+                                                               ConnectionTimeOut_internal, _
                                                                SIDOrganizzazione, SIDTipoHardware))
             ' The text is read from StringaHardwareCorrente, after the
             ' GeneraStringaEstesaDescrizioneOggettoHardware call above has run for SIDHardware.
@@ -503,13 +503,13 @@ Partial Public Class FormElencoHardwareEreditato250
             ' fixed ICONA_ICONA_IGNOTO_VIETATO from ImageListDinamica instead, and on that path no
             ' icon-code call is made. The two branches draw from different image lists.
             If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneTipoHardware, _
+                                                ConnectionTimeOut_internal, DescrizioneTipoHardware, _
                                                 SIDOrganizzazione, SIDTipoHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
                     Icone_internal.ImageListIconeDinamiche_internal.Images( _
                              CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                   Connessione, _
+                                                   ConnectionTimeOut_internal, _
                                                    SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
@@ -549,13 +549,13 @@ Partial Public Class FormElencoHardwareEreditato250
             ' as in the type and extended columns; each visible column of this group makes its own
             ' call.
             If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneProduttoreHardware, _
+                                                ConnectionTimeOut_internal, DescrizioneProduttoreHardware, _
                                                 SIDOrganizzazione, SIDTipoHardware, _
                                                 SIDProduttoreHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
                     Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                           Connessione, SIDOrganizzazione, SIDTipoHardware))
+                           ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
@@ -591,13 +591,13 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The model key is organisation, type, maker and model. A refused model falls back to
             ' ICONA_ICONA_IGNOTO_VIETATO, as the type and maker cells do.
             If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneModelloHardware, _
+                                                ConnectionTimeOut_internal, DescrizioneModelloHardware, _
                                                 SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, _
                                                 SIDModelloHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
                     Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                   Connessione, SIDOrganizzazione, SIDTipoHardware))
+                   ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
@@ -633,7 +633,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The cost centre is looked up by organisation and SIDCentroCosto only. The sub-centre
             ' and sub-sub-centre below extend this key one level at a time.
             If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneCentroCosto, _
+                                                ConnectionTimeOut_internal, DescrizioneCentroCosto, _
                                                 SIDOrganizzazione, SIDCentroCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CENTROCOSTO)
@@ -672,7 +672,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The sub cost centre is resolved within SIDCentroCosto. Its own lookup result decides
             ' its colour, so it can be red while the cost centre cell is black.
             If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneCentroSubCosto, _
+                                                ConnectionTimeOut_internal, DescrizioneCentroSubCosto, _
                                                 SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CENTROSUBCOSTO)
@@ -711,7 +711,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The third cost level takes the full chain of centre, sub-centre and sub-sub-centre
             ' under the organisation.
             If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, _
-                                                 Connessione, DescrizioneCentroSubSubCosto, _
+                                                 ConnectionTimeOut_internal, DescrizioneCentroSubSubCosto, _
                                                  SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, _
                                                SIDCentroSubSubCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
@@ -751,7 +751,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The contract is looked up by organisation and SIDContratto. Priority and coverage
             ' below are resolved within this same contract identifier.
             If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, _
-                                                   Connessione, DescrizioneContratto, _
+                                                   ConnectionTimeOut_internal, DescrizioneContratto, _
                                                     SIDOrganizzazione, SIDContratto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CONTRATTO)
@@ -790,7 +790,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' within that contract. Each of the contract, priority and coverage cells gets its own
             ' lookup result, and any of them can be red on its own.
             If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizionePriorità, _
+                                                ConnectionTimeOut_internal, DescrizionePriorità, _
                                                 SIDOrganizzazione, SIDContratto, SIDPriorità) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_PRIORITA)
@@ -828,7 +828,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' Coverage uses the same contract-scoped key as priority, with SIDCopertura in place
             ' of SIDPriorità.
             If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, _
-                                                 Connessione, DescrizioneCopertura, _
+                                                 ConnectionTimeOut_internal, DescrizioneCopertura, _
                                                  SIDOrganizzazione, SIDContratto, SIDCopertura) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_COPERTURA)
@@ -866,7 +866,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The supplier is a single-level lookup by organisation and SIDFornitore. It takes no
             ' part in the location or contract chains.
             If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, _
-                                                Connessione, DescrizioneFornitore, _
+                                                ConnectionTimeOut_internal, DescrizioneFornitore, _
                                                 SIDOrganizzazione, SIDFornitore) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_FORNITORE)
@@ -904,7 +904,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The support group is likewise a single-level lookup by organisation and
             ' SIDGruppoSupporto.
             If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, _
-                                          Connessione, DescrizioneGruppoSupporto, _
+                                          ConnectionTimeOut_internal, DescrizioneGruppoSupporto, _
                                           SIDOrganizzazione, SIDGruppoSupporto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_GRUPPOSUPPORTO)

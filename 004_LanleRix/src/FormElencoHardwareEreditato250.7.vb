@@ -23,7 +23,7 @@ Partial Public Class FormElencoHardwareEreditato250
             SIDOrganizzazione = Puntatore250.SIDOrganizzazione
             ' The grid and this form are passed to the dialog together with the connection
             ' settings.
-            FormProprietà.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ModelloDataBase_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB, Me)
+            FormProprietà.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB, Me)
         End If
     End Sub
 
@@ -270,7 +270,7 @@ Partial Public Class FormElencoHardwareEreditato250
         'Conto se ci sono dispositivi configurati
         Dim NumeroControlliRemotiAttivati As Int16 = 0
         'Eseguo la query
-        Dim SPRemota As New SP(NomeServer_internal, NomeDataBase_internal, ModelloDataBase_internal)
+        Dim SPRemota As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         ' Reads the application configuration from the database each time the menu opens, so a
         ' change made elsewhere takes effect on the next right-click.
         Dim ConfigurazioneLanleRix As ConfigurazioneLanleRix = SPRemota.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
@@ -317,7 +317,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
         ' The lookup uses the SIDHardware and SIDOrganizzazione of the last clicked row. When it
         ' returns False, the whole remote-control submenu is hidden.
-        If FunzioniTabelle.CaricaValoriPerControlloRemoto250(NomeServer_internal, NomeDataBase_internal, ModelloDataBase_internal, SIDOrganizzazione, SIDHardware, IndirizzoIPv4, NomeNetBIOS) = True Then
+        If FunzioniTabelle.CaricaValoriPerControlloRemoto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware, IndirizzoIPv4, NomeNetBIOS) = True Then
             MenuStripHardwareControlloRemoto.Visible = True
             'Verifico quali connessioni sono impostate
             If Trim(ArrayControlliRemoti_public(0).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(0).OggettoEliminato = False Then

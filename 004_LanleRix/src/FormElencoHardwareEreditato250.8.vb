@@ -81,7 +81,7 @@ Partial Public Class FormElencoHardwareEreditato250
         System.Windows.Forms.Application.DoEvents()
 
         ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.WaitCursor
-        FinestraMostraProprietàOggettoHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, Versione_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB, Me)
+        FinestraMostraProprietàOggettoHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB, Me)
         ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
 
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 MsgBox(My.Resources.Non_è_possibile_eseguire_trasferimenti_multipli_per_oggetti_di_più_organizzazioni_contemporaneamente_Selezionare_oggetti_di_un_unica_organizzazione_e_ripetere_l_operazione, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Exit Sub
             End If
-            DialogSfogliaStruttura.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, Versione_internal, SIDOrganizzazioneBis, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza)
+            DialogSfogliaStruttura.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneBis, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza)
             ' If the browse dialog leaves the post at GUID_NULLO, the transfer stops before asking
             ' for a reason.
             If SIDPostazionePartenza = GUID_NULLO Then
@@ -312,7 +312,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' Cancelling the reason dialog leaves every item where it was.
             RichiestaUtente = (FinestraCausaleTrasferimento.ShowDialogConDati(CausaleTrasferimento) = Windows.Forms.DialogResult.OK)
             If RichiestaUtente Then
-                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, Versione_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza, CausaleTrasferimento, ProgressBarCaricamentoDati)
+                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza, CausaleTrasferimento, ProgressBarCaricamentoDati)
                 ' Many rows may have moved, so the whole table is reloaded rather than single
                 ' rows.
                 CaricaTabellaHardwareAsincrona()
@@ -373,7 +373,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' Disposal reuses the multiple-transfer window. Every level above the post is
                 ' GUID_SISTEMA and the destination post is GUID_POSTAZIONE_SCARICO_250, so no
                 ' structure browse is needed here.
-                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, Versione_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_POSTAZIONE_SCARICO_250, CausaleTrasferimento, ProgressBarCaricamentoDati)
+                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_POSTAZIONE_SCARICO_250, CausaleTrasferimento, ProgressBarCaricamentoDati)
                 ' Disposed items change location, so the whole table is reloaded.
                 CaricaTabellaHardwareAsincrona()
             End If
@@ -425,7 +425,7 @@ Partial Public Class FormElencoHardwareEreditato250
         ' a form that is not one.
         PuntatoreFinestraElencoTrasferimentiHardwareEreditato.MdiParent = Me.Parent.Parent
         ' Rows are loaded only when ShowNoDialogConDati returns True.
-        If PuntatoreFinestraElencoTrasferimentiHardwareEreditato.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, Versione_internal, StringaCountSQLTotale, StringaQuerySQLTotale, ProgressBarCaricamentoDati, PuntatoreAsset, TitoloFinestraListaTrasferimentiHardware) Then  ' a questo punto visualizza elenco object (function)
+        If PuntatoreFinestraElencoTrasferimentiHardwareEreditato.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaCountSQLTotale, StringaQuerySQLTotale, ProgressBarCaricamentoDati, PuntatoreAsset, TitoloFinestraListaTrasferimentiHardware) Then  ' a questo punto visualizza elenco object (function)
             PuntatoreFinestraElencoTrasferimentiHardwareEreditato.CaricaTabellaTrasferimentiHardwareAsincrona()
             PuntatoreFinestraElencoTrasferimentiHardwareEreditato.Focus()
         End If

@@ -101,12 +101,12 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' the ticket only when the dialog has left a value above 0.
                 SIDChiamataNew = 0
                 PrimoNumeroChiamataLibero = 0
-                FormNuovaChiamataNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, SIDChiamataNew, PrimoNumeroChiamataLibero)
+                FormNuovaChiamataNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, SIDChiamataNew, PrimoNumeroChiamataLibero)
                 If (PrimoNumeroChiamataLibero > 0) Then
                     RispostaUtente = MsgBox(My.Resources.Vuoi_completare_la_chiamata, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Apertura_ticket)
                     ' RispostaUtente is reused here, so the earlier answer about open tickets no
                     ' longer applies at this point.
-                    If (RispostaUtente = Windows.Forms.DialogResult.Yes) Then FormModificaChiamataNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, SIDOrganizzazione, SIDChiamataNew, PrimoNumeroChiamataLibero, Nothing, Nothing, ProgressBarCaricamentoDati)
+                    If (RispostaUtente = Windows.Forms.DialogResult.Yes) Then FormModificaChiamataNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDChiamataNew, PrimoNumeroChiamataLibero, Nothing, Nothing, ProgressBarCaricamentoDati)
                 End If
 
             End If
@@ -155,7 +155,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 If (RispostaUtente = Windows.Forms.DialogResult.Yes) Then
                     ' ListaSIDHardware is passed as filled above, keyed "0", "1", and so on by
                     ' selection position.
-                    FormNuovaChiamataMultiplaNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, VersioneDataBase_internal, ListaSIDHardware, ProgressBarCaricamentoDati)
+                    FormNuovaChiamataMultiplaNew.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, ProgressBarCaricamentoDati)
                 End If
             End If
 
@@ -229,7 +229,7 @@ Partial Public Class FormElencoHardwareEreditato250
         ' Remote actions always target the first selected row only.
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
 
-        OggettoControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        OggettoControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoHTTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoHTTP.Click
@@ -238,7 +238,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
 
-        OggettoControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        OggettoControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoHTTPS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoHTTPS.Click
@@ -247,7 +247,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
 
-        OggettoControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        OggettoControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoFTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoFTP.Click
@@ -256,7 +256,7 @@ Partial Public Class FormElencoHardwareEreditato250
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
 
-        OggettoControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        OggettoControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoPING_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoPING.Click
@@ -264,7 +264,7 @@ Partial Public Class FormElencoHardwareEreditato250
         Dim OggettoControlloRemoto As New OggettoControlloRemoto
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        OggettoControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        OggettoControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     ''' <summary>
@@ -277,84 +277,84 @@ Partial Public Class FormElencoHardwareEreditato250
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
         ' These entries are shared from ModuloInizio, while the Telnet, HTTP, HTTPS, FTP and ping
         ' handlers create a new OggettoControlloRemoto on every click.
-        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione02.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione03.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione04.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione05_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione05.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione06.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione07.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione08_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione08.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione09_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione09.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione10.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione11.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione12.Click
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
 
         PuntatoreOggetto = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceVersioneDataBase_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione, PuntatoreOggetto.SIDHardware)
     End Sub
 #End Region
 #End Region

@@ -218,7 +218,7 @@ Partial Public Class FormElencoHardwareEreditato300
                             ' reports success.
                             If .ShowNoDialogConDati(NomeServer_internal,
                                                     NomeDataBase_internal,
-                                                    VersioneStoredProcedures_internal,
+                                                    ConnectionTimeOut_internal,
                                                     VersioneDataBase_internal,
                                                     StringaSqlSelect1, StringaSqlSelect2,
                                                     ProgressBarCaricamentoDati, Titolo,

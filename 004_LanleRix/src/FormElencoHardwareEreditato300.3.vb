@@ -368,7 +368,7 @@ Partial Public Class FormElencoHardwareEreditato300
 
                             ' The wait cursor is not reset in this method.
                             FinestraMDIMain_global.Cursor = Cursors.WaitCursor
-                            frmModificaHardware300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDataBase_internal, VersioneDataBase_internal, SIDHardware, ArrayControlliRemoti_public, GrigliaDatiVB, Me)
+                            frmModificaHardware300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, ArrayControlliRemoti_public, GrigliaDatiVB, Me)
                         End With
 
                     Else

@@ -434,7 +434,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' SwMostraColonna. In every other configuration SwMostraColonna decides.
                         ' The column is added in both cases, so its Name and Tag exist in every
                         ' configuration.
-                        If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
                             ColonnaDescrizioneContratto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ' Hiding the column here is not written back to the configuration. The
@@ -460,7 +460,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDescrizionePriorità.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO: forced hidden in
                         ' ClientWeb, otherwise configured visibility. The column is still added.
-                        If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
                             ColonnaDescrizionePriorità.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizionePriorità.Visible = False
@@ -484,7 +484,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDescrizioneCopertura.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO. Both branches still leave
                         ' the column in the grid.
-                        If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
                             ColonnaDescrizioneCopertura.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizioneCopertura.Visible = False
@@ -529,7 +529,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO. This is the last of the
                         ' four description columns hidden in ClientWeb. ATTIVA_ASSISTENZA is the
                         ' fifth hidden column.
-                        If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
                             ColonnaDescrizioneGruppoSupporto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizioneGruppoSupporto.Visible = False
@@ -718,7 +718,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaAttivaAssistenzaHardware.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO: forced hidden in
                         ' ClientWeb, configured visibility otherwise, and always added.
-                        If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
                             ColonnaAttivaAssistenzaHardware.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaAttivaAssistenzaHardware.Visible = False

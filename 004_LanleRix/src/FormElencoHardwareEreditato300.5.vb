@@ -282,7 +282,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' True from the lookup gives black text and the normal icon. False gives
                         ' red text and the forbidden icon. Either way the cell shows whatever text
                         ' the helper left in Sorgente.
-                        If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDArea) = True Then
+                        If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDArea) = True Then
                             CellaImmaginerTesto.Style.ForeColor = Color.Black
                             CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
                         Else
@@ -318,7 +318,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' a building within the site, a floor within the building and a room
                         ' within the floor. A record moved under another parent shows as
                         ' forbidden.
-                        If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDArea, SIDSito) = True Then
+                        If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDArea, SIDSito) = True Then
                             CellaImmaginerTesto.Style.ForeColor = Color.Black
                             CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
                         Else
@@ -346,7 +346,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         End If
                     Case Else
                         Sorgente = ""
-                        If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) = True Then
+                        If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) = True Then
                             CellaImmaginerTesto.Style.ForeColor = Color.Black
                             CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
                         Else
@@ -374,7 +374,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         End If
                     Case Else
                         Sorgente = ""
-                        If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) = True Then
+                        If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) = True Then
                             CellaImmaginerTesto.Style.ForeColor = Color.Black
                             CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
                         Else
@@ -402,7 +402,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         End If
                     Case Else
                         Sorgente = ""
-                        If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) = True Then
+                        If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) = True Then
                             CellaImmaginerTesto.Style.ForeColor = Color.Black
                             CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
                         Else
@@ -435,7 +435,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' second.
                         Select Case VersioneDataBase_internal >= New System.Version(3, 0, 0)
                             Case True
-                                If LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDPostazione) = True Then
+                                If LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDPostazione) = True Then
                                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                                     If FlagCentroServizio = False Then
                                         CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
@@ -451,7 +451,7 @@ Partial Public Class FormElencoHardwareEreditato300
                                 ' FlagCentroServizio is passed to this call. The icon choice right
                                 ' after reads it to pick the container icon over the plain
                                 ' workstation icon.
-                                If LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, FlagCentroServizio, Sorgente, SIDOrganizzazione, SIDPostazione) = True Then
+                                If LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, FlagCentroServizio, Sorgente, SIDOrganizzazione, SIDPostazione) = True Then
                                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                                     If FlagCentroServizio = False Then
                                         CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
@@ -483,7 +483,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Sorgente = ""
                 ' A found type gets its dynamic per-type icon. A type that cannot be read falls
                 ' back to the static unknown/forbidden icon and red text.
-                If LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDTipoHardware) = True Then
+                If LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
@@ -499,7 +499,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' The producer is looked up within its hardware type, and below the model within
                 ' type and producer. A device whose type changed without its producer or model
                 ' shows red here.
-                If LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware) = True Then
+                If LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
@@ -512,7 +512,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
+                If LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
@@ -527,7 +527,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Sorgente = ""
                 ' The cost centre lookups chain the same way: sub-centre within centre, and
                 ' sub-sub-centre within both.
-                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDCentroCosto) = True Then
+                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDCentroCosto) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
                 Else
@@ -540,7 +540,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto) = True Then
+                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                 Else
@@ -553,7 +553,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto) = True Then
+                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
                 Else
@@ -566,7 +566,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDContratto) = True Then
+                If LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDContratto) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                 Else
@@ -581,7 +581,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Sorgente = ""
                 ' Priority and coverage are looked up within the device's contract. Changing
                 ' SIDContratto alone can turn both of these cells red.
-                If LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDContratto, SIDPriorità) = True Then
+                If LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDContratto, SIDPriorità) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
                 Else
@@ -594,7 +594,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDContratto, SIDCopertura) = True Then
+                If LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDContratto, SIDCopertura) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
                 Else
@@ -607,7 +607,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDFornitore) = True Then
+                If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDFornitore) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
                 Else
@@ -620,7 +620,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna = True Then
                 CellaImmaginerTesto = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga), ImageControls.DataGridViewImageAndTextCell)
                 Sorgente = ""
-                If LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, Sorgente, SIDOrganizzazione, SIDGruppoSupporto) = True Then
+                If LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDGruppoSupporto) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
                 Else
@@ -869,7 +869,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Cella = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.PART_NUMBER).NomeColonna)).Index, NumeroRiga), DataGridViewCell)
                 ' The part number belongs to the model and is looked up by type, producer and
                 ' model. The cell is blanked when no part number is found.
-                If FunzioniTabelle.LeggiPartNumber(NomeServer_internal, NomeDataBase_internal, Stringa_Connessione_SQL_Server, PartNumber, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
+                If FunzioniTabelle.LeggiPartNumber(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PartNumber, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
                     Cella.Value = PartNumber
                 Else
                     Cella.Value = ""

@@ -47,22 +47,22 @@ Partial Public Class FormElencoHardwareEreditato300
             Dim StringaDescrizione As String = ""
 
             'DESCRIZIONE ORGANIZZAZIONE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna = True, True, False) Then
                 ' The column is found by the upper-cased NomeColonna. The cell is taken as a
                 ' DataGridViewImageAndTextCell, so every description column with an icon must
                 ' use that cell type. The plain value columns further down accept any
                 ' DataGridViewCell.
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, Indice)
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, Indice)
                 ' The organisation text comes straight from DescrizioneOrganizzazione with no
                 ' lookup, so this cell never gets the red or forbidden state.
-                CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
 
                 CellaImmagine.Testo = DescrizioneOrganizzazione
             End If
 
             'DESCRIZIONE AREA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_AREA).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_AREA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_AREA).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_AREA).NomeColonna)).Index, Indice)
                 ' The system area is a special case. No location lookup is made, and the cell
                 ' shows the Carico or Scarico label instead. The same test repeats for the
                 ' site, building, floor, room and workstation columns, so all of them switch
@@ -73,7 +73,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' empty text rather than the previous column's text.
                     StringaDescrizione = ""
                     If FunzioniTabelle.LeggiDescrizioneArea( _
-                        Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                        Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                         StringaDescrizione, SIDOrganizzazione, SIDArea) = True Then
 
                         ' A successful lookup gives black text and the normal icon. A failed
@@ -81,11 +81,11 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' both cases the cell text is whatever StringaDescrizione holds after
                         ' the call.
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_AREA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
 
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_AREA_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
 
                     End If
                     ' The font set next uses FontStyle.Regular, which is 0, so the Or leaves
@@ -100,7 +100,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' Only GUID_POSTAZIONE_CARICO gives the green Carico label. Any other
                     ' workstation under the system area is shown as red Scarico.
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         ' FontStyle.Bold is 1, so the Or adds bold to whatever style the grid
@@ -108,7 +108,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -119,9 +119,9 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE SITO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_SITO).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_SITO).SwMostraColonna = True, True, False) Then
 
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_SITO).NomeColonna)).Index, Indice)
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_SITO).NomeColonna)).Index, Indice)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
                     StringaDescrizione = ""
@@ -129,14 +129,14 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' site needs the area, the building needs the site, and so on down to the
                     ' room, so all of these fields must belong to the same asset.
                     If FunzioniTabelle.LeggiDescrizioneSito( _
-                        Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                        Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                         StringaDescrizione, SIDOrganizzazione, SIDArea, SIDSito) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SITO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
 
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SITO_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO_VIETATO)
 
                     End If
                     CellaImmagine.Testo = StringaDescrizione
@@ -146,13 +146,13 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 Else
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -163,20 +163,20 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE BUILDING
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING).NomeColonna)).Index, Indice)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
                     StringaDescrizione = ""
                     If FunzioniTabelle.LeggiDescrizioneBuilding( _
-                        Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                        Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                         StringaDescrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_BUILDING)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
 
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_BUILDING_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING_VIETATO)
 
                     End If
 
@@ -187,13 +187,13 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 Else
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -204,21 +204,21 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE PIANO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO).NomeColonna)).Index, Indice)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
                     StringaDescrizione = ""
                     If FunzioniTabelle.LeggiDescrizionePiano( _
-                        Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                        Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                         StringaDescrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_PIANO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
 
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_PIANO_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO_VIETATO)
 
                     End If
                     CellaImmagine.Testo = StringaDescrizione
@@ -228,13 +228,13 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 Else
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -245,19 +245,19 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE ROOM
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM).NomeColonna)).Index, Indice)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
                     StringaDescrizione = ""
                     If FunzioniTabelle.LeggiDescrizioneRoom( _
-                        Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                        Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                         StringaDescrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ROOM)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ROOM_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM_VIETATA)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
 
@@ -266,13 +266,13 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 Else
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -283,8 +283,8 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE POSTAZIONE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, Indice)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -295,20 +295,20 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' SwPostazioneContenitore, and that flag chooses between the plain and the
                     ' container icon.
                     If Me.VersioneDataBase_internal >= New Version(3, 0, 0) Then
-                        If FunzioniTabelle.LeggiDescrizionePostazione250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, StringaDescrizione, SIDOrganizzazione, SIDPostazione) = True Then
+                        If FunzioniTabelle.LeggiDescrizionePostazione250(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, SIDOrganizzazione, SIDPostazione) = True Then
 
                             CellaImmagine.Style.ForeColor = Color.Black
 
 
                             If SwPostazioneContenitore = False Then
-                                CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE)
+                                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
                             Else
-                                CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
+                                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                             End If
 
                         Else
                             CellaImmagine.Style.ForeColor = Color.Red
-                            CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 
                         End If
 
@@ -318,7 +318,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         If FunzioniTabelle.LeggiDescrizionePostazione301 _
                             (Me.NomeServer_internal, _
                             Me.NomeDataBase_internal, _
-                            Me.SqlConnection_internal, _
+                            ConnectionTimeOut_internal, _
                             SwPostazioneContenitore, _
                             StringaDescrizione, _
                             SIDOrganizzazione, _
@@ -327,14 +327,14 @@ Partial Public Class FormElencoHardwareEreditato300
 
 
                             If SwPostazioneContenitore = False Then
-                                CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE)
+                                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
                             Else
-                                CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
+                                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                             End If
 
                         Else
                             CellaImmagine.Style.ForeColor = Color.Red
-                            CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 
                         End If
 
@@ -346,13 +346,13 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 Else
                     If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
-                        CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -363,50 +363,50 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE HARDWARE ESTESA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).SwMostraColonna = True, True, False) Then
                 ' This must run before StringaHardwareCorrente is read below. The extended
                 ' text is left in shared state on Icone_internal rather than returned, so
                 ' anything called between the two could change what the cell shows.
-                LanleRix.Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware( _
+                Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware( _
                         Me.NomeServer_internal, Me.NomeDataBase_internal, _
                         SIDOrganizzazione, _
                         SIDHardware)
 
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).NomeColonna)).Index, Indice)
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).NomeColonna)).Index, Indice)
 
                 ' The icon comes from the dynamic image list and is chosen by hardware type.
                 ' It is looked up with Me.SIDOrganizzazione, while the text uses the
                 ' organisation passed to the generator.
                 CellaImmagine.Immagine = _
-                    LanleRix.Icone_internal.ImageListIconeDinamiche_internal.Images( _
-                        LanleRix.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
+                    Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                        Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                             Me.NomeServer_internal, Me.NomeDataBase_internal, _
                             Me.SIDOrganizzazione, SIDTipoHardware))
 
                 ' The text is read after the icon has been set. Only the generator call above
                 ' decides its content.
-                CellaImmagine.Testo = LanleRix.Icone_internal.StringaHardwareCorrente
+                CellaImmagine.Testo = Icone_internal.StringaHardwareCorrente
 
 
             End If
 
             'DESCRIZIONE TIPO HARDWARE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 ' The type, producer and model lookups take an ever longer key. Type alone,
                 ' then type plus producer, then type plus producer plus model. On success all
                 ' three show the same type-based icon.
                 If FunzioniTabelle.LeggiDescrizioneTipoHardware( _
-                    Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                    Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDTipoHardware) = True Then
 
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        LanleRix.Icone_internal.ImageListIconeDinamiche_internal.Images( _
-                            LanleRix.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
+                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                            Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))
                 Else
@@ -414,7 +414,7 @@ Partial Public Class FormElencoHardwareEreditato300
 
                     ' On failure the generic IMMAGINE_ICONA_IGNOTO_VIETATO icon is used, not a
                     ' type icon. The text is still written from the cleared buffer.
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
                 CellaImmagine.Testo = StringaDescrizione
 
@@ -424,25 +424,25 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE PRODUTTORE HARDWARE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 If FunzioniTabelle.LeggiDescrizioneProduttoreHardware( _
-                    Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                    Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        LanleRix.Icone_internal.ImageListIconeDinamiche_internal.Images( _
-                            LanleRix.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
+                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                            Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -453,24 +453,24 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE MODELLO HARDWARE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
-                If FunzioniTabelle.LeggiDescrizioneModelloHardware(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneModelloHardware(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        LanleRix.Icone_internal.ImageListIconeDinamiche_internal.Images( _
-                            LanleRix.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
+                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                            Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -481,22 +481,22 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE CENTRO DI COSTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 ' Cost centres form a three-level chain. The sub level needs SIDCentroCosto,
                 ' and the sub-sub level needs both higher identifiers.
                 If FunzioniTabelle.LeggiDescrizioneCentroCosto( _
-                    Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                    Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDCentroCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
                 End If
                 CellaImmagine.Testo = StringaDescrizione
 
@@ -506,19 +506,19 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE CENTRO SUB COSTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROSUBCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -529,19 +529,19 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE CENTRO SUB SUB COSTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -552,22 +552,22 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE CONTRATTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 ' The contract, priority and coverage columns all depend on SIDContratto.
                 ' Priority and coverage are looked up under it, so a wrong contract identifier
                 ' turns all three red.
-                If FunzioniTabelle.LeggiDescrizioneContratto250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneContratto250(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDContratto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CONTRATTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                 End If
                 CellaImmagine.Testo = StringaDescrizione
 
@@ -577,20 +577,20 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE PRIORITA'
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 If FunzioniTabelle.LeggiDescrizionePriorità250 _
-                    (Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                    (Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDContratto, SIDPriorità) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_PRIORITA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                 End If
                 CellaImmagine.Testo = StringaDescrizione
 
@@ -600,20 +600,20 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE COPERTURA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 If FunzioniTabelle.LeggiDescrizioneCopertura250 _
-                    (Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                    (Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDContratto, SIDCopertura) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_COPERTURA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -624,21 +624,21 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE FORNITORE DI ACQUISTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
                 ' The supplier lookup needs only the organisation and SIDFornitore. It does
                 ' not depend on the contract or the hardware type.
-                If FunzioniTabelle.LeggiDescrizioneFornitore(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneFornitore(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDFornitore) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_FORNITORE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
 
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_FORNITORE_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -649,18 +649,18 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE GRUPPO DI SUPPORTO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna = True, True, False) Then
-                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna = True, True, False) Then
+                CellaImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, Indice)
 
                 StringaDescrizione = ""
-                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     StringaDescrizione, SIDOrganizzazione, SIDGruppoSupporto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
 
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = LanleRix.Icone_internal.ImageListDinamica.Images(LanleRix.Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
 
                 End If
                 CellaImmagine.Testo = StringaDescrizione
@@ -671,8 +671,8 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'NUMERO BOLLA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NUMERO_BOLLA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NUMERO_BOLLA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NUMERO_BOLLA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NUMERO_BOLLA).NomeColonna)).Index, Indice)
 
                 ' Plain values from here on are written as they stand, with no "missing"
                 ' check. Empty strings, zeros and False are shown as such.
@@ -681,29 +681,29 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DATA BOLLA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_BOLLA).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_BOLLA).SwMostraColonna = True, True, False) Then
                 ' DATA_DUMMY marks a missing date. The cell is then left empty instead of
                 ' showing the marker. The same test guards the warranty start, last automatic
                 ' update, last login, BIOS and modification dates.
                 If DataBolla <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_BOLLA).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_BOLLA).NomeColonna)).Index, Indice)
                     Cella.Value = DataBolla
 
                 End If
             End If
 
             'DATA DECORRENZA GARANZIA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA).SwMostraColonna = True, True, False) Then
                 If DataDecorrenzaGaranzia <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA).NomeColonna)).Index, Indice)
                     Cella.Value = DataDecorrenzaGaranzia
 
                 End If
             End If
 
             'DURATA GARANZIA MESI
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI).NomeColonna)).Index, Indice)
                 ' The warranty length in months has no missing-value marker. Zero is
                 ' displayed, not left empty.
                 Cella.Value = DurataGaranziaMesi
@@ -711,13 +711,13 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DATA SCADENZA GARANZIA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA).SwMostraColonna = True, True, False) Then
                 ' The expiry cell is filled only when a start date exists. The test is on
                 ' DataDecorrenzaGaranzia, not on DataScadenzaGaranzia, so an expiry date with
                 ' no start date stays hidden.
                 If DataDecorrenzaGaranzia <> ModuloInizio.DATA_DUMMY Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA).NomeColonna)).Index, Indice)
                     Cella.Value = DataScadenzaGaranzia
 
                     ' The comparison with today's date is strict. A warranty ending today
@@ -736,199 +736,199 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE HARDWARE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE).NomeColonna)).Index, Indice)
                 Cella.Value = DescrizioneHardware
 
             End If
 
             'DATA ULTIMO AGGIORNAMENTO AUTOMATICO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO).SwMostraColonna = True, True, False) Then
                 If DataUltimoAggiornamentoAutomatico <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO).NomeColonna)).Index, Indice)
                     Cella.Value = DataUltimoAggiornamentoAutomatico
 
                 End If
             End If
 
             'ATTIVA AGGIORNAMENTO AUTOMATICO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO).NomeColonna)).Index, Indice)
                 Cella.Value = AttivaAggiornamentoAutomatico
 
             End If
 
             'ATTIVA ASSISTENZA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA).NomeColonna)).Index, Indice)
                 Cella.Value = AttivaAssistenzaHardware
 
             End If
 
             'NOME NETBIOS
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_NETBIOS).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_NETBIOS).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_NETBIOS).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_NETBIOS).NomeColonna)).Index, Indice)
                 Cella.Value = NomeNetBIOS
 
             End If
 
             'DATA ULTIMA LOGIN
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN).SwMostraColonna = True, True, False) Then
                 If DataUltimaLogin <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN).NomeColonna)).Index, Indice)
                     Cella.Value = DataUltimaLogin
 
                 End If
             End If
 
             'LOGIN UTENTE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_UTENTE).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_UTENTE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_UTENTE).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_UTENTE).NomeColonna)).Index, Indice)
                 Cella.Value = LoginUtente
 
             End If
 
             'NOME UTENTE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_UTENTE).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_UTENTE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_UTENTE).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_UTENTE).NomeColonna)).Index, Indice)
                 Cella.Value = NomeUtente
 
             End If
 
             'DOMINIO WORKGROUP
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP).NomeColonna)).Index, Indice)
                 Cella.Value = DominioWorkgroup
 
             End If
 
             'NOME SISTEMA OPERATIVO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
                 Cella.Value = NomeSistemaOperativo
 
             End If
 
             'VERSIONE SISTEMA OPERATIVO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
                 Cella.Value = VersioneSistemaOperativo
 
             End If
 
             'SERVICE PACK SISTEMA OPERATIVO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
                 Cella.Value = ServicePackSistemaOperativo
 
             End If
 
             'LINGUA SISTEMA OPERATIVO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO).NomeColonna)).Index, Indice)
                 Cella.Value = LinguaSistemaOperativo
 
             End If
 
             'RAM
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.RAM).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.RAM).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.RAM).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.RAM).NomeColonna)).Index, Indice)
                 Cella.Value = RAM
 
             End If
 
             'TIPO CPU
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.TIPO_CPU).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.TIPO_CPU).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.TIPO_CPU).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.TIPO_CPU).NomeColonna)).Index, Indice)
                 Cella.Value = TipoCPU
 
             End If
 
             'NUMERO CPU
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NUMERO_CPU).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NUMERO_CPU).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NUMERO_CPU).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NUMERO_CPU).NomeColonna)).Index, Indice)
                 Cella.Value = NumeroCPU
 
             End If
 
             'VELOCITA CPU
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VELOCITA_CPU).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VELOCITA_CPU).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VELOCITA_CPU).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VELOCITA_CPU).NomeColonna)).Index, Indice)
                 Cella.Value = VelocitàCPU
 
             End If
 
             'DEPRECATO INDIRIZZO MAC
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_MAC).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_MAC).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_MAC).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_MAC).NomeColonna)).Index, Indice)
                 Cella.Value = IndirizzoMAC
 
             End If
 
             'DEPRECATO INDIRIZZO IP V4
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV4).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV4).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV4).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV4).NomeColonna)).Index, Indice)
                 Cella.Value = IndirizzoIPv4
 
             End If
 
             'MATRICOLA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.MATRICOLA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.MATRICOLA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.MATRICOLA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.MATRICOLA).NomeColonna)).Index, Indice)
                 Cella.Value = Matricola
 
             End If
 
             'SERIAL NUMBER
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERIAL_NUMBER).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERIAL_NUMBER).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERIAL_NUMBER).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERIAL_NUMBER).NomeColonna)).Index, Indice)
                 Cella.Value = SerialNumber
 
             End If
 
             'VERSIONE BIOS
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VERSIONE_BIOS).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.VERSIONE_BIOS).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VERSIONE_BIOS).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.VERSIONE_BIOS).NomeColonna)).Index, Indice)
                 Cella.Value = VersioneBIOS
 
             End If
 
             'DATA BIOS
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_BIOS).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_BIOS).SwMostraColonna = True, True, False) Then
                 If DataBIOS <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_BIOS).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_BIOS).NomeColonna)).Index, Indice)
                     Cella.Value = DataBIOS
 
                 End If
             End If
 
             'PASSWORD BIOS
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.PASSWORD_BIOS).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.PASSWORD_BIOS).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.PASSWORD_BIOS).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.PASSWORD_BIOS).NomeColonna)).Index, Indice)
                 Cella.Value = PasswordBIOS
 
             End If
 
             'LOGIN OPERATORE MODIFICA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, Indice)
                 Cella.Value = LoginOperatoreModifica
 
             End If
 
             'DATA MODIFICA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_MODIFICA).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_MODIFICA).SwMostraColonna = True, True, False) Then
                 If DataModifica <> ModuloInizio.DATA_DUMMY Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_MODIFICA).NomeColonna)).Index, Indice)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_MODIFICA).NomeColonna)).Index, Indice)
                     Cella.Value = DataModifica
 
                 End If
             End If
 
             'NOTE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOTE).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOTE).SwMostraColonna = True, True, False) Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, Indice)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, Indice)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
 
                 If Cella.Value <> Note Then
@@ -941,15 +941,15 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DEPRECATO INDIRIZZO IPv6
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).NomeColonna)).Index, Indice)
                 Cella.Value = IndirizzoIPv6
 
             End If
 
             'MATRICOLA RILEVATA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA).NomeColonna)).Index, Indice)
 
                 ' This cell turns yellow only when a detected value exists and differs from
                 ' the stored Matricola after trimming both and ignoring case. Example: stored
@@ -967,8 +967,8 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'SERIAL NUMBER RILEVATO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO).NomeColonna)).Index, Indice)
 
                 ' Same rule as the detected Matricola, applied to SerialNumber. Only a
                 ' non-blank detected value that differs after trimming and upper-casing turns
@@ -985,11 +985,11 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'UUID
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.UUID).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.UUID).SwMostraColonna = True, True, False) Then
                 ' The stored UUID cell turns yellow when a detected UUID exists and differs
                 ' from it. A stored GUID_NULLO next to a detected UUID counts as different and
                 ' is highlighted.
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.UUID).NomeColonna)).Index, Indice)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.UUID).NomeColonna)).Index, Indice)
                 ' GUID_NULLO is shown as an empty cell, not as text.
                 If UUID <> ModuloInizio.GUID_NULLO Then
                     Cella.Value = UUID.ToString
@@ -1006,8 +1006,8 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'UUID RILEVATO
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.UUID_RILEVATO).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.UUID_RILEVATO).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.UUID_RILEVATO).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.UUID_RILEVATO).NomeColonna)).Index, Indice)
 
                 ' GUID_NULLO means no detected UUID.
                 If UUIDRilevato <> ModuloInizio.GUID_NULLO Then
@@ -1028,15 +1028,15 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'LOGIN OPERATORE CREAZIONE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).NomeColonna)).Index, Indice)
                 Cella.Value = LoginOperatoreCreazione
 
             End If
 
             'DATA CREAZIONE
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_CREAZIONE).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DATA_CREAZIONE).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_CREAZIONE).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DATA_CREAZIONE).NomeColonna)).Index, Indice)
                 ' The creation date uses SqlDateTime.MinValue (1 January 1753) as its "not
                 ' set" marker instead of DATA_DUMMY, which the other dates use. Such a value
                 ' leaves the cell empty.
@@ -1044,15 +1044,15 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'PART NUMBER
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.PART_NUMBER).SwMostraColonna = True, True, False) Then
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.PART_NUMBER).SwMostraColonna = True, True, False) Then
 
                 ' The cell shows PartNumber only when LeggiPartNumber returns True. Otherwise
                 ' it is cleared. The lookup uses the same type, producer and model chain as
                 ' the model column.
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.PART_NUMBER).NomeColonna)).Index, Indice)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.PART_NUMBER).NomeColonna)).Index, Indice)
 
                 'PART NUMBER
-                If FunzioniTabelle.LeggiPartNumber(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SqlConnection_internal, _
+                If FunzioniTabelle.LeggiPartNumber(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, _
                     PartNumber, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
                     Cella.Value = PartNumber
                 Else
@@ -1062,15 +1062,15 @@ Partial Public Class FormElencoHardwareEreditato300
             End If
 
             'DESCRIZIONE PRODUTTORE RILEVATA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA).NomeColonna)).Index, Indice)
                 Cella.Value = DescrizioneProduttoreRilevata
 
             End If
 
             'DESCRIZIONE MODELLO RILEVATA
-            If IIf(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA).SwMostraColonna = True, True, False) Then
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.Colonna(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA).NomeColonna)).Index, Indice)
+            If IIf(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA).SwMostraColonna = True, True, False) Then
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA).NomeColonna)).Index, Indice)
                 Cella.Value = DescrizioneModelloRilevata
 
             End If

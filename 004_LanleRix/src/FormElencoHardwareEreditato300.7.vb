@@ -30,7 +30,7 @@ Partial Public Class FormElencoHardwareEreditato300
 
         ' The edit window is modal and receives the grid and this form, along with the connection
         ' values and the remote-control entries.
-        FormModifica300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDataBaseA, VersioneDataBase_internal, SIDHardware, ModuloInizio.ArrayControlliRemoti_public, GrigliaDatiVB, Me)
+        FormModifica300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, ModuloInizio.ArrayControlliRemoti_public, GrigliaDatiVB, Me)
 
     End Sub
     Public Overrides Sub EseguiGrigliaDatiVBMouseDown(sender As Object, e As MouseEventArgs)
@@ -286,7 +286,7 @@ Partial Public Class FormElencoHardwareEreditato300
     Private Sub ContextMenuStripHardware_Opening(sender As Object, e As CancelEventArgs) Handles ContextMenuStripHardware.Opening
         ' leggo se le chiamate sono gestite
         Dim NumeroVociControlloRemoto As Int16 = 0
-        Dim SP_LetturaConfigurazione As New SP(NomeServer_internal, NomeDataBase_internal, VersioneDataBaseA)
+        Dim SP_LetturaConfigurazione As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         Dim ConfigurazioneChiamateGestite As ConfigurazioneLanleRix = SP_LetturaConfigurazione.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         ' In the simple configuration, tickets are not managed, so the ticket entry and the
         ' separator next to it are hidden rather than disabled.
@@ -334,7 +334,7 @@ Partial Public Class FormElencoHardwareEreditato300
 
         ' 1.4.5.1 determino se esiste un indirizzo ipv4 o ipv6
         ' cerco gli indirizzi
-        If FunzioniTabelle.CaricaValoriPerControlloRemoto300(NomeServer_internal, NomeDataBase_internal, VersioneDataBaseA, SIDOrganizzazione, SIDHardware, IndirizzoIPv4, IndirizzoIPv6, NomeNetBIOS) = True Then
+        If FunzioniTabelle.CaricaValoriPerControlloRemoto300(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware, IndirizzoIPv4, IndirizzoIPv6, NomeNetBIOS) = True Then
 
             'Attivazione Voce di Controllo Remoto
             MenuStripHardwareControlloRemoto.Visible = True

@@ -167,7 +167,7 @@ Partial Public Class FormElencoHardwareEreditato300
         'con form di tipo RICERCA e SCHEDA
         FrmModificaHardware300.ShowDialogConDati(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 TipoSistemaInformativo_internal,
+                                                 ConnectionTimeOut_internal,
                                                  VersioneDataBase_internal,
                                                  SIDHardware, ModuloInizio.ArrayControlliRemoti_public,
                                                  Me.GrigliaDatiVB, Me)
@@ -523,7 +523,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' the reason dialog then returns OK.
                 Call FinestraTrasferimentoStruttura.ShowDialogConDati(Me.NomeServer_internal,
                                                                       Me.NomeDataBase_internal,
-                                                                      Me.TipoSistemaInformativo_internal,
+                                                                      ConnectionTimeOut_internal,
                                                                       SIDOrganizzazioneSorgente,
                                                                       SIDAreaDestinazione,
                                                                       SIDSitoDestinazione,
@@ -548,7 +548,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         'iniziare un aggiornamento della tabella
                         Call FinestraInserimentoLog.ShowDialogConDati(Me.NomeServer_internal,
                                                                       Me.NomeDataBase_internal,
-                                                                      Me.TipoSistemaInformativo_internal,
+                                                                      ConnectionTimeOut_internal,
                                                                       Me.VersioneDataBase_internal,
                                                                       Me.ListaSIDHardware,
                                                                       Me.SIDOrganizzazione,
@@ -681,7 +681,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     'iniziare un aggiornamento della tabella
                     Call FinestraInserimentoLog.ShowDialogConDati(Me.NomeServer_internal,
                                                                   Me.NomeDataBase_internal,
-                                                                  Me.TipoSistemaInformativo_internal,
+                                                                  ConnectionTimeOut_internal,
                                                                   Me.VersioneDataBase_internal,
                                                                   Me.ListaSIDHardware,
                                                                   Me.SIDOrganizzazione,
@@ -777,7 +777,7 @@ Partial Public Class FormElencoHardwareEreditato300
         'Lancia finestra
         If FinestraListaTrasferimenti.ShowNoDialogConDati(Me.NomeServer_internal,
                                                           Me.NomeDataBase_internal,
-                                                          Me.TipoSistemaInformativo_internal,
+                                                          ConnectionTimeOut_internal,
                                                           Me.StringaCountSQL_internal,
                                                           StringaSQL,
                                                           Me.ProgressBarCaricamentoDati,

@@ -82,14 +82,14 @@ Partial Public Class FormElencoHardwareEreditato300
                 CodiceChiamata = 0
                 NumeroChiamata = 0
                 If VersioneDataBase_internal <= New Version(3, 0, 0) Then
-                    FinestraNuovaChiamata250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
+                    FinestraNuovaChiamata250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
                 Else
-                    FinestraNuovaChiamata301.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
+                    FinestraNuovaChiamata301.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
                 End If
                 If NumeroChiamata > 0 Then
                     Risposta = MsgBox(My.Resources.Resources.Vuoi_completare_la_chiamata, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Apertura_ticket)
                     If Risposta = DialogResult.Yes Then
-                        FinestraModificaChiamata300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, VersioneDataBase_internal, SIDOrganizzazione, CodiceChiamata, NumeroChiamata, Nothing, Nothing, ProgressBarCaricamentoDati)
+                        FinestraModificaChiamata300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, CodiceChiamata, NumeroChiamata, Nothing, Nothing, ProgressBarCaricamentoDati)
                     End If
                 End If
             End If
@@ -127,7 +127,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 If Risposta = DialogResult.Yes Then
                     ' The whole list is passed as built above, keyed "0" to "n-1", with each
                     ' value being a row Tag.
-                    FinestraNuovaChiamataMultipla300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, VersioneDataBase_internal, ListaSIDHardware, ProgressBarCaricamentoDati)
+                    FinestraNuovaChiamataMultipla300.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, ProgressBarCaricamentoDati)
                 End If
             End If
         End If
@@ -207,7 +207,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -217,7 +217,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -237,7 +237,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -247,7 +247,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -260,7 +260,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -269,7 +269,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -278,7 +278,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -296,7 +296,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -305,7 +305,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -314,7 +314,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -323,7 +323,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -332,7 +332,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -341,7 +341,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -350,7 +350,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
+        ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
 
     End Sub
 
@@ -542,7 +542,7 @@ Partial Public Class FormElencoHardwareEreditato300
                             FinestraFigliaHardware.MdiParent = FinestraMDIMain_global
 
                             'Passo il puntatore all'oggetto Asset della MDIParent
-                            If FinestraFigliaHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaveCrittografia_internal, VersioneDataBase_internal, ZonaSQLSELECT, ZonaSQLFROM, ProgressBarCaricamentoDati, TitoloReport, FinestraMDIMain_global.Asset1, False) Then
+                            If FinestraFigliaHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ZonaSQLSELECT, ZonaSQLFROM, ProgressBarCaricamentoDati, TitoloReport, FinestraMDIMain_global.Asset1, False) Then
                                 Call FinestraFigliaHardware.CaricaTabellaHardwareAsincrona()
                             End If
                         End If

@@ -121,12 +121,9 @@ Partial Public Class FormElencoHardwareEreditato300
     Private DataBIOS As Date
     Private PasswordBIOS As String
     Private DataModifica As Date
-    Private LoginOperatoreCreazione As String
     Private DataCreazione As Date
     '--- Campi Estesi
     Private PartNumber As String
-    Private DescrizioneProduttoreRilevata As String
-    Private DescrizioneModelloRilevata As String
 
     'colonne
     Private ColonnaDescrizioneOrganizzazione As LanleRix.ImageControls.DataGridViewImageAndTextColumn

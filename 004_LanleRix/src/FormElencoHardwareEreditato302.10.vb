@@ -17,7 +17,7 @@ Partial Public Class FormElencoHardwareEreditato302
         ' holds in every handler below.
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
 
-        RC.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        RC.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     ''' <summary>
@@ -29,7 +29,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
 
-        RC.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        RC.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     ''' <summary>
@@ -41,7 +41,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
 
-        RC.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        RC.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
     ''' <summary>
     ''' Custom connections use one shared array in ModuloInizio. Menu item NN uses index NN-1, so
@@ -52,35 +52,35 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione02.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione03.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione04.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione05_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione05.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
 
@@ -88,70 +88,70 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione07.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione08_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione08.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione09_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione09.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione10.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione11.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione12.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione13.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione14.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     Private Sub MenuStripHardwareControlloRemotoConnessione15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione15.Click
         Dim DittaSelezionata As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         DittaSelezionata = GrigliaDatiVB.SelectedRows(0).Tag
-        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DittaSelezionata.SIDOrganizzazione, DittaSelezionata.SIDHardware)
     End Sub
 
     ''' <summary>
@@ -337,7 +337,7 @@ Partial Public Class FormElencoHardwareEreditato302
                         With FormElencoDitte
                             ' ShowNoDialogConDati gets both query strings and the title. The
                             ' asynchronous load starts only when it returns True.
-                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, VersioneDataBase_internal, NumeroRecord, RecordCount, ProgressBarCaricamentoDati, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
+                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, NumeroRecord, RecordCount, ProgressBarCaricamentoDati, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
                                 FormElencoDitte.CaricaTabellaHardwareAsincrona()
                             End If
                         End With
@@ -509,7 +509,7 @@ Partial Public Class FormElencoHardwareEreditato302
                             FormElencoDitte.MdiParent = FinestraMDIMain_global
 
                             With FormElencoDitte
-                                If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDBCorrente, VersioneDataBase_internal, NumeroRecord, RecordCount, ProgressBarCaricamentoDati, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
+                                If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, NumeroRecord, RecordCount, ProgressBarCaricamentoDati, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
                                     FormElencoDitte.CaricaTabellaHardwareAsincrona()
                                 End If
                             End With

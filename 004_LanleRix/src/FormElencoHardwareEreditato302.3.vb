@@ -379,7 +379,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            ConnTimeOut = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
 
             LogiXSP_internal = New StoredProcedures.SP(ConnectionTimeOut)
             Icone_internal = New IconeHardware.Icone
@@ -399,7 +399,7 @@ Partial Public Class FormElencoHardwareEreditato302
             ' first.
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            Me.ConnTimeOut = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
             VersioneDataBase_internal = VersioneDB
             ' A fresh table per call, so rows from an earlier query are not kept.
             TabellaHardwareInterno = New TabellaHardware

@@ -61,7 +61,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, IndiceRiga)
                 ' The organisation column does no lookup: it always shows the organisation icon
                 ' and the description already held by the object.
-                CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ORGANIZZAZIONE)
+                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
                 CellaImmagine.Testo = OggettoHardwareCorrente.DescrizioneOrganizzazione
             End If
 
@@ -83,13 +83,13 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' black text and the normal icon. A failed one gives red text and the
                     ' "vietato" icon, but the cell still shows whatever text Stringa holds after
                     ' the call.
-                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                             OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDArea) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_AREA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_AREA_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
                     End If
                     CellaImmagine.Testo = Stringa
                     ' FontStyle.Regular is 0, so OR-ing it keeps the grid font's own style
@@ -103,14 +103,14 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' in bold red.
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -128,27 +128,27 @@ Partial Public Class FormElencoHardwareEreditato302
                     Stringa = ""
                     ' The site lookup is keyed by organisation and area as well as the site SID,
                     ' so a site outside the device's area fails and shows red.
-                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                             OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SITO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SITO_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO_VIETATO)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                 Else
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -166,27 +166,27 @@ Partial Public Class FormElencoHardwareEreditato302
                     Stringa = ""
                     ' The building lookup needs the full chain of organisation, area, site and
                     ' building. A break anywhere in the chain shows the building in red.
-                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                 OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito, OggettoHardwareCorrente.SIDBuilding) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_BUILDING)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_BUILDING_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING_VIETATO)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                 Else
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -203,28 +203,28 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' Carica l'istanza indicata
                     Stringa = ""
                     ' The floor lookup adds the building to the chain.
-                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                              OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito,
                                                              OggettoHardwareCorrente.SIDBuilding, OggettoHardwareCorrente.SIDPiano) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PIANO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PIANO_VIETATO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO_VIETATO)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                 Else
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -242,28 +242,28 @@ Partial Public Class FormElencoHardwareEreditato302
                     Stringa = ""
                     ' The room lookup uses the longest chain of all, from organisation down to
                     ' floor and room.
-                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                             OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito,
                                                             OggettoHardwareCorrente.SIDBuilding, OggettoHardwareCorrente.SIDPiano, OggettoHardwareCorrente.SIDRoom) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ROOM)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ROOM_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM_VIETATA)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                 Else
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -283,36 +283,36 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' and it picks the container or plain postazione icon. It is examined only
                     ' when the call returns True; on False the forbidden icon is used regardless
                     ' of its value.
-                    If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer, NomeDataBase, ConnessioneADatiDesktop, SwPostazioneContenitore, Stringa,
+                    If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer, NomeDataBase, ConnectionTimeOut_internal, SwPostazioneContenitore, Stringa,
                                                                      OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDPostazione) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
 
                         ' The container icon is used only after a successful lookup that reports
                         ' the postazione as a container.
                         If SwPostazioneContenitore = False Then
-                            CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
                         Else
-                            CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_CONTENITORE)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                         End If
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
                         ' A postazione that cannot be read shows red with the forbidden postazione
                         ' icon, with the same red-text rule as the other descriptive columns.
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                 Else
                     If OggettoHardwareCorrente.SIDPostazione = GUID_POSTAZIONE_CARICO Then
                         ' Carico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                         CellaImmagine.Testo = My.Resources.Carico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         CellaImmagine.Style.ForeColor = Color.Green
                     Else
                         ' Scarico
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SCARICO)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                         CellaImmagine.Testo = My.Resources.Scarico
 
                         CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
@@ -328,16 +328,16 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' Icone.StringaHardwareCorrente, which this call produces for the current
                 ' organisation and hardware SID. Moving it later, or skipping it, would show the
                 ' string left over from the previous row.
-                Icone.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware)
+                Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware)
 
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).NomeColonna)).Index, IndiceRiga)
                 ' The icon for the extended description comes from the dynamic icon list, indexed
                 ' by the code returned for the hardware type. The same icon is used in the type,
                 ' maker and model columns when their lookups succeed.
-                CellaImmagine.Immagine = Icone.ImageListIconeDinamiche.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                            OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                            OggettoHardwareCorrente.SIDTipoHardware))
-                CellaImmagine.Testo = Icone.StringaHardwareCorrente
+                CellaImmagine.Testo = Icone_internal.StringaHardwareCorrente
 
             End If
 
@@ -348,17 +348,17 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' The type lookup uses only the organisation and the type SID. The maker and model
                 ' lookups below add the parent SIDs in order, type then maker, so a mismatched
                 ' parent makes them fail and turn red.
-                If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                            OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListIconeDinamiche.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                               OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                               OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
                     ' An unreadable type, maker or model uses the generic forbidden icon from
                     ' ImageListDinamica, not the per-type dynamic list.
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -368,15 +368,15 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                       OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListIconeDinamiche.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                                OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                                OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -386,16 +386,16 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                    OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware,
                                                                    OggettoHardwareCorrente.SIDModelloHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListIconeDinamiche.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                                OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                                OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -405,13 +405,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDCentroCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -424,13 +424,13 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' Sub cost centre and sub-sub cost centre are looked up under their parent cost
                 ' centre SIDs. A parent SID that does not match makes the lookup fail even when
                 ' the child exists.
-                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                   OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDCentroCosto, OggettoHardwareCorrente.SIDCentroSubCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROSUBCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROSUBCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -440,14 +440,14 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                      OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDCentroCosto,
                                                                      OggettoHardwareCorrente.SIDCentroSubCosto, OggettoHardwareCorrente.SIDCentroSubSubCosto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROSUBSUBCOSTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -459,13 +459,13 @@ Partial Public Class FormElencoHardwareEreditato302
                 Stringa = ""
                 ' Contract, support group and supplier are looked up only by organisation and
                 ' their own SID.
-                If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                              OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDContratto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CONTRATTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CONTRATTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -477,13 +477,13 @@ Partial Public Class FormElencoHardwareEreditato302
                 Stringa = ""
                 ' Priorità and Copertura are resolved within the device's contract SID, not on
                 ' their own.
-                If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                             OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDContratto, OggettoHardwareCorrente.SIDPriorità) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PRIORITA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PRIORITA_VIETATA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -493,13 +493,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                              OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDContratto, OggettoHardwareCorrente.SIDCopertura) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_COPERTURA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_COPERTURA_VIETATA)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -509,13 +509,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                           OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDFornitore) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FORNITORE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FORNITORE_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -525,13 +525,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDGruppoSupporto) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -871,7 +871,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' The cell shows a part number only when the lookup for this type, maker and model
                 ' succeeds. On failure the cell is set to empty, whatever the object's PartNumber
                 ' holds.
-                If FunzioniTabelle.LeggiPartNumber(NomeServer, NomeDataBase, ConnessioneADatiDesktop, OggettoHardwareCorrente.PartNumber,
+                If FunzioniTabelle.LeggiPartNumber(NomeServer, NomeDataBase, ConnectionTimeOut_internal, OggettoHardwareCorrente.PartNumber,
                                                    OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware, OggettoHardwareCorrente.SIDModelloHardware) = True Then
                     CellaTabella.Value = OggettoHardwareCorrente.PartNumber
                 Else
@@ -915,13 +915,13 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' looked up, so they cannot be told apart by icon.
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG1_HARDWARE).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneFlag1Hardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneFlag1Hardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                 OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDFlag1Hardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -941,13 +941,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneFlag2Hardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneFlag2Hardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                 OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDFlag2Hardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -967,13 +967,13 @@ Partial Public Class FormElencoHardwareEreditato302
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE).SwMostraColonna = True Then
                 CellaImmagine = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase$(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE).NomeColonna)).Index, IndiceRiga)
                 Stringa = ""
-                If FunzioniTabelle.LeggiDescrizioneFlag3Hardware(NomeServer, NomeDataBase, ConnessioneADatiDesktop, Stringa,
+                If FunzioniTabelle.LeggiDescrizioneFlag3Hardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                 OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDFlag3Hardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE)
                 Else
                     CellaImmagine.Style.ForeColor = Color.Red
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_FLAG_HARDWARE_VIETATO)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 End If
                 CellaImmagine.Testo = Stringa
                 CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -1016,18 +1016,18 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' The same flag variable is reused for the owner's postazione. Its value here
                     ' comes from this call, not from the Postazione column above, which may not
                     ' even have run if that column is hidden.
-                    If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer, NomeDataBase, ConnessioneADatiDesktop, SwPostazioneContenitore, Stringa,
+                    If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer, NomeDataBase, ConnectionTimeOut_internal, SwPostazioneContenitore, Stringa,
                                                               OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDPostazioneProprietario) = True Then
                         CellaImmagine.Style.ForeColor = Color.Black
 
                         If SwPostazioneContenitore = False Then
-                            CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
                         Else
-                            CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_CONTENITORE)
+                            CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                         End If
                     Else
                         CellaImmagine.Style.ForeColor = Color.Red
-                        CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_VIETATA)
+                        CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
                     CellaImmagine.Testo = Stringa
                     CellaImmagine.Style.Font = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -1036,7 +1036,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                     ' The "no image" icon and empty text are set explicitly. This means a load or
                     ' unload owner shows a blank cell rather than a stale or default image.
-                    CellaImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_NESSUNA_IMMAGINE)
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_NESSUNA_IMMAGINE)
                     CellaImmagine.Testo = ""
 
                 End If

@@ -51,7 +51,7 @@ Partial Public Class FormElencoHardwareEreditato302
     ' modal dialog returns.
     ModuloInizio.FinestraMDIMain.Cursor = Cursors.WaitCursor
     Dim NuovoFormModificaHardware302 As New FormModificaHardware302
-    NuovoFormModificaHardware302.ShowDialogConDati(Me.NomeServer, Me.NomeDataBase, Me.IDConnessione, Me.VersioneDataBase, SIDHardware, Me.GrigliaDatiVB, Me)
+    NuovoFormModificaHardware302.ShowDialogConDati(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, Me.VersioneDataBase_internal, SIDHardware, Me.GrigliaDatiVB, Me)
     ModuloInizio.FinestraMDIMain.Cursor = Cursors.Default
   End Sub
 

@@ -25,7 +25,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim IPServerGestioneRemota As String, PortaServerGestioneRemota As String, MetodoServerGestioneRemota As String
 
         I = 0
-        SP01 = New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, NomeUtente_internal)
+        SP01 = New StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         IPServerGestioneRemota = ""
         PortaServerGestioneRemota = ""
@@ -85,7 +85,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 End If
 
                 'SETTO LE OPZIONI PER IL CONTROLLO REMOTO
-                If FunzioniTabelle.CaricaValoriPerControlloRemoto300(NomeServer_internal, NomeDataBase_internal, NomeUtente_internal, PuntatoreOggettoHardwareDaModificare.SIDOrganizzazione, PuntatoreOggettoHardwareDaModificare.SIDHardware, IPServerGestioneRemota, PortaServerGestioneRemota, MetodoServerGestioneRemota) Then
+                If FunzioniTabelle.CaricaValoriPerControlloRemoto300(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardwareDaModificare.SIDOrganizzazione, PuntatoreOggettoHardwareDaModificare.SIDHardware, IPServerGestioneRemota, PortaServerGestioneRemota, MetodoServerGestioneRemota) Then
                     'SE ESISTE ALMENO UN CONTROLLO REMOTO APPLICABILE ALL'HARDWARE
                     MenuStripHardwareControlloRemoto.Visible = True
 
@@ -293,7 +293,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim Valori() As String
         Dim Valore As String
 
-        WriteRK = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts", True)
+        WriteRK = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts", True)
         ' If the Layouts key does not exist, no layout has been saved yet. Both submenus are
         ' disabled instead of being left with stale entries.
         If WriteRK Is Nothing = False Then
@@ -385,7 +385,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Errore = False
         ClickedItem = sender.text
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_layout, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-            SubKeyLayout = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts", True)
+            SubKeyLayout = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts", True)
             If SubKeyLayout Is Nothing = False Then
 
                 Try
@@ -466,7 +466,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
             ' MostraHardware runs only when the position lookup returns True. If it returns False,
             ' nothing is shown and no message is given.
-            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, NomeUtente_internal, PuntatoreOggettoHardware1.SIDOrganizzazione, PuntatoreOggettoHardware1.SIDHardware, SIDOrganizzazioneGenitore, SIDTipologiaGenitore, SIDOggettoGenitore, SIDOrganizzazione, SIDTipologia, SIDOggetto, ErrStr) = True Then
+            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware1.SIDOrganizzazione, PuntatoreOggettoHardware1.SIDHardware, SIDOrganizzazioneGenitore, SIDTipologiaGenitore, SIDOggettoGenitore, SIDOrganizzazione, SIDTipologia, SIDOggetto, ErrStr) = True Then
                 PuntatoreAsset_internal.MostraHardware(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoHardware1.SIDOrganizzazione, SIDOrganizzazioneGenitore, SIDTipologiaGenitore, SIDOggettoGenitore, SIDOrganizzazione, SIDTipologia, SIDOggetto, PuntatoreOggettoHardware1.SIDHardware)
             End If
 

@@ -203,7 +203,7 @@ Partial Public Class FormElencoHardwareEreditato302
             FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'Ottiene la posizione dell'oggetto Hardware nella struttura
-            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset1, SIDFloor1, SIDRoom1, SIDCluster1, SIDRack1, SIDPostazioneApertura, UNRackInizio) Then
+            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset1, SIDFloor1, SIDRoom1, SIDCluster1, SIDRack1, SIDPostazioneApertura, UNRackInizio) Then
 
                 ' A single item is handed to the asset window, and afterwards only its grid row is
                 ' refreshed. Batches reload the whole list instead.
@@ -246,7 +246,7 @@ Partial Public Class FormElencoHardwareEreditato302
             ' The dialog's return value is not read. The destination workstation written into
             ' SIDPostazioneApertura decides, and a value equal to GUID_NULLO stops the transfer at
             ' the next test.
-            FormSfogliaStruttura.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, OID_OrganizzazioneGuid, SIDAsset2, SIDFloor2, SIDRoom2, SIDCluster2, SIDRack2, SIDPostazioneApertura)
+            FormSfogliaStruttura.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OID_OrganizzazioneGuid, SIDAsset2, SIDFloor2, SIDRoom2, SIDCluster2, SIDRack2, SIDPostazioneApertura)
 
             If SIDPostazioneApertura <> ModuloInizio.GUID_NULLO Then
 
@@ -254,7 +254,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' SlotHardware is the last row read by the check loop. Its organization equals
                     ' every other row's, because a mixed batch has already left at the check
                     ' above.
-                    FormTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, VersioneDataBase_internal, GestoreListaTrasferimenti, SlotHardware.SIDOrganizzazione, SIDAsset2, SIDFloor2, SIDRoom2, SIDCluster2, SIDRack2, SIDPostazioneApertura, StringaCausale, ProgressBarCaricamentoDati)
+                    FormTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GestoreListaTrasferimenti, SlotHardware.SIDOrganizzazione, SIDAsset2, SIDFloor2, SIDRoom2, SIDCluster2, SIDRack2, SIDPostazioneApertura, StringaCausale, ProgressBarCaricamentoDati)
 
                     'Ricarica l'elenco per aggiornarlo
                     CaricaTabellaHardwareAsincrona()
@@ -311,7 +311,7 @@ Partial Public Class FormElencoHardwareEreditato302
             FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'Ottiene la posizione dell'oggetto Hardware nella struttura
-            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, HardwareDaTrasferire.SIDOrganizzazione, HardwareDaTrasferire.SIDHardware, SIDAsset1, SIDFloor1, SIDRoom1, SIDCluster1, SIDRack1, SIDPostazioneChiusura, UNRackInizio) Then
+            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, HardwareDaTrasferire.SIDOrganizzazione, HardwareDaTrasferire.SIDHardware, SIDAsset1, SIDFloor1, SIDRoom1, SIDCluster1, SIDRack1, SIDPostazioneChiusura, UNRackInizio) Then
 
                 ' A single item is unloaded through the asset window, and afterwards only its grid
                 ' row is refreshed.
@@ -354,7 +354,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' Unloading sets every structure level to GUID_SISTEMA and the workstation to
                 ' GUID_POSTAZIONE_SCARICO_250. The organization comes from the last row checked,
                 ' which equals all the others.
-                FormTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, VersioneDataBase_internal, GestoreListaTrasferimenti, HardwareDaTrasferire.SIDOrganizzazione, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_POSTAZIONE_SCARICO_250, StringaCausale, ProgressBarCaricamentoDati)
+                FormTrasferimento.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GestoreListaTrasferimenti, HardwareDaTrasferire.SIDOrganizzazione, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_SISTEMA, ModuloInizio.GUID_POSTAZIONE_SCARICO_250, StringaCausale, ProgressBarCaricamentoDati)
 
                 'Ricarica l'elenco per aggiornarlo
                 CaricaTabellaHardwareAsincrona()
@@ -419,7 +419,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
         ' The list is loaded only when the non-modal window has been set up; otherwise nothing
         ' more happens.
-        If FormElencoTrasferimentiHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, PuntatoreAsset_internal, TitoloFinestra) Then
+        If FormElencoTrasferimentiHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, PuntatoreAsset_internal, TitoloFinestra) Then
             FormElencoTrasferimentiHardware.CaricaTabellaTrasferimentiHardwareAsincrona()
             FormElencoTrasferimentiHardware.Focus()
         End If
@@ -470,7 +470,7 @@ Partial Public Class FormElencoHardwareEreditato302
             SlotHardware = CType(Me.GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
 
             'Ottiene la posizione dell'oggetto Hardware nella struttura
-            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset, SIDFloor, SIDRoom, SIDCluster, SIDRack, SIDPostazioneInstallazione, UNRackInizio) Then
+            If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset, SIDFloor, SIDRoom, SIDCluster, SIDRack, SIDPostazioneInstallazione, UNRackInizio) Then
 
                 'Se l'organizzazione è bloccata la nuova chiamata non è permessa...
                 If Not SP.InfoOrganizzazioneBloccata(NomeServer_internal, NomeDataBase_internal, SlotHardware.SIDOrganizzazione) Then
@@ -529,7 +529,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' Both keys are reset to 0 so that only a ticket key written back by the
                     ' dialog can pass the greater-than-zero test below.
                     AutoIncrementKeyLong = 0
-                    FormNuovaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, VersioneDataBase_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SelectedKeyIntero, AutoIncrementKeyLong)
+                    FormNuovaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SelectedKeyIntero, AutoIncrementKeyLong)
 
                     '***Parte per la modifica diretta della chiamata dopo averla creata attraverso la finestra di inserimento
                     If AutoIncrementKeyLong > 0 Then
@@ -538,7 +538,7 @@ Partial Public Class FormElencoHardwareEreditato302
                         Risposta = CType(MsgBox(My.Resources.Vuoi_completare_la_chiamata, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Apertura_ticket), DialogResult)
 
                         If Risposta = Windows.Forms.DialogResult.Yes Then
-                            FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, VersioneDataBase_internal, SlotHardware.SIDOrganizzazione, SelectedKeyIntero, AutoIncrementKeyLong, Nothing, Nothing, ProgressBarCaricamentoDati)
+                            FormModificaChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SlotHardware.SIDOrganizzazione, SelectedKeyIntero, AutoIncrementKeyLong, Nothing, Nothing, ProgressBarCaricamentoDati)
                         End If
                     End If
 
@@ -597,7 +597,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If Risposta = Windows.Forms.DialogResult.Yes Then
                     'esegue lo script alla fine solo se ha passato tutti i controlli e l'utente ha ancora confermato
                     'l'inserimento di più chiamate...
-                    FormNuovaChiamataMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, VersioneDataBase_internal, GestoreListaHardware, ProgressBarCaricamentoDati)
+                    FormNuovaChiamataMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GestoreListaHardware, ProgressBarCaricamentoDati)
                 End If
             End If
 
@@ -623,7 +623,7 @@ Partial Public Class FormElencoHardwareEreditato302
         FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
         'Ottiene la posizione dell'oggetto Hardware nella struttura
-        If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset, SIDFloor, SIDRoom, SIDCluster, SIDRack, SIDPostazioneChiusura, UNRackInizio) Then
+        If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware, SIDAsset, SIDFloor, SIDRoom, SIDCluster, SIDRack, SIDPostazioneChiusura, UNRackInizio) Then
             'Rivista questa parte per togliere il MsgBox e agire direttamente con FinestraMDIMain_global.ToolStripButtonStruttura.Checked qualora fosse True
             'Rev.2931
             If Not FinestraMDIMain_global.ToolStripButtonStruttura.Checked Then
@@ -692,7 +692,7 @@ Partial Public Class FormElencoHardwareEreditato302
         ' Only the first selected row is connected; the rest of the selection is ignored.
         SlotHardware = CType(Me.GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
 
-        OC.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware)
+        OC.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware)
 
     End Sub
 
@@ -709,7 +709,7 @@ Partial Public Class FormElencoHardwareEreditato302
         ' Only the first selected row is connected; the rest of the selection is ignored.
         SlotHardware = CType(Me.GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
 
-        OC.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, TipoDB_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware)
+        OC.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SlotHardware.SIDOrganizzazione, SlotHardware.SIDHardware)
 
     End Sub
 

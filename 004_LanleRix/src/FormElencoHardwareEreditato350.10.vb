@@ -82,7 +82,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' Verifica che l'oggetto sia impostato in Canale IT e trova SIDOrganizzazione
             OggettoImpostatoInCanaleIT = _
                 ModuliComuni_internal.LeggiPosizioneOggettoHardware( _
-                        NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+                        NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                             PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware, _
                                 SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware, _
                                     SIDTipoHost, SIDSistemaOperativo, SIDVersioneSistemaOperativo, _
@@ -159,13 +159,13 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' Legge il SID dell'operatore proprietario dell'oggetto hardware
                         SIDOrganizzazioneCorrente = _
                             ModuliComuni_internal.LeggiProprietarioOggetto( _
-                                    NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                                    NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                     PuntatoreOggettoHardware.SIDOrganizzazione, _
                                     TipoOggettoChiamata.Hardware, PuntatoreOggettoHardware.SIDHardware)
 
                         '   richiama quindi il form wizard contestualizzato per l'oggetto hardware
                         FormDettaglioOggettoHardware.ShowDialogConDati( _
-                                NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                                NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                 PuntatoreOggettoHardware.SIDOrganizzazione, SIDOrganizzazioneCorrente, _
                                     ElencoSIDHardware, TipoOggettoChiamataApertura, ProgressBarCaricamentoDati_internal, ListaRecordChiamateAperte)
 
@@ -173,7 +173,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         '   se si, stampa il ticket e aggiorna la tabella delle chiamate aperte
                         If ListaRecordChiamateAperte.Count > 0 Then
                             ElencaChiamateAperte350( _
-                                NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                                NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                     ListaRecordChiamateAperte, ProgressBarCaricamentoDati_internal, _
                                         PuntatoreAsset_internal)
                         End If
@@ -260,7 +260,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     If MessaggioAvviso = System.Windows.Forms.DialogResult.Yes Then
                         '   richiama quindi il form wizard contestualizzato per l'oggetto hardware
                         FormDettaglioOggettoHardware.ShowDialogConDati( _
-                                NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                                NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                 PuntatoreOggettoHardware.SIDOrganizzazione, LanleRix.ModuloInizio.GUID_NULLO, _
                                     ElencoSIDHardware, _
                                         TipoOggettoChiamataApertura, _
@@ -271,7 +271,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         '   se si, stampa il ticket e aggiorna la tabella delle chiamate aperte
                         If ListaRecordChiamateAperte.Count > 0 Then
                             ElencaChiamateAperte350( _
-                                NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                                NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                         ListaRecordChiamateAperte, ProgressBarCaricamentoDati_internal, _
                                             PuntatoreAsset_internal)
                         End If
@@ -333,7 +333,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
         ' Any answer other than Yes leaves both the items and the grid untouched.
         If MessaggioAvviso = System.Windows.Forms.DialogResult.Yes Then
-            ElencaOggettiHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+            ElencaOggettiHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                     TipoLogElaborazioneMultiplaOggettiHardware.LOG_ELIMINAZIONE, _
                                                         ElencoOggettiHardwareSelezionati)
 
@@ -391,7 +391,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' SelectedRows(0) throws on an empty selection; the same rule holds for every
         ' remote-connection handler below.
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ControlloRemoto.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                            PuntatoreOggettoHardware.SIDOrganizzazione, _
                                            PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -401,7 +401,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ControlloRemoto.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                          PuntatoreOggettoHardware.SIDOrganizzazione, _
                                          PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -411,7 +411,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ControlloRemoto.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                           PuntatoreOggettoHardware.SIDOrganizzazione, _
                                           PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -421,7 +421,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ControlloRemoto.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                         PuntatoreOggettoHardware.SIDOrganizzazione, _
                                         PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -431,7 +431,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ControlloRemoto.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                          PuntatoreOggettoHardware.SIDOrganizzazione, _
                                          PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -444,7 +444,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -453,7 +453,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -471,7 +471,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -480,7 +480,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -489,7 +489,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -498,7 +498,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -507,7 +507,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -516,7 +516,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -525,7 +525,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -534,7 +534,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -543,7 +543,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -552,7 +552,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -561,7 +561,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -570,7 +570,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
         PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
-        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, _
+        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                                              PuntatoreOggettoHardware.SIDOrganizzazione, _
                                                                              PuntatoreOggettoHardware.SIDHardware)
     End Sub
@@ -745,7 +745,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         With ElencaOggettiHardware
                             ' The three query pieces go in separately as the from, join and where
                             ' parts. Loading starts only when ShowNoDialogConDati returns True.
-                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceDataBase_internal, VersioneDataBase_internal, _
+                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                                     GeneraAnteprima, _
                                                     QueryBuilderE, QueryBuilderI, QueryBuilderW, _
                                                     ProgressBarCaricamentoDati_internal, NomeElencoDatiCorrente, _

@@ -87,7 +87,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
             ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal,
                                                      NomeDataBase_internal,
-                                                     StringaConnessione_internal,
+                                                     ConnectionTimeOut_internal,
                                                      OggettoHardwareCorrente.SIDOrganizzazione,
                                                      OggettoHardwareCorrente.SIDHardware,
                                                      OggettoHardwareCorrente.SIDArea,
@@ -113,7 +113,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' the read leaves the argument unchanged.
                 If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDArea) = True Then
@@ -185,7 +185,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' the building needs the site, and so on down to the room.
                 If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDArea,
@@ -242,7 +242,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 CodiceOggetto = ""
                 If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDArea,
@@ -299,7 +299,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 CodiceOggetto = ""
                 If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDArea,
@@ -354,7 +354,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 CodiceOggetto = ""
                 If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDArea,
@@ -416,7 +416,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' SIDPostazione variable passed alongside it is what the icon lookup below uses.
                 If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 StringaConnessione_internal,
+                                                 ConnectionTimeOut_internal,
                                                  SIDPostazione,
                                                  CodiceOggetto,
                                                  OggettoHardwareCorrente.SIDOrganizzazione,
@@ -458,7 +458,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     CodiceOggetto = ""
                     If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal,
                                                      NomeDataBase_internal,
-                                                     StringaConnessione_internal,
+                                                     ConnectionTimeOut_internal,
                                                      SIDPostazione,
                                                      CodiceOggetto,
                                                      OggettoHardwareCorrente.SIDOrganizzazione,
@@ -514,7 +514,7 @@ Partial Public Class FormElencoHardwareEreditato350
             CodiceOggetto = ""
             If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer_internal,
                                          NomeDataBase_internal,
-                                         StringaConnessione_internal,
+                                         ConnectionTimeOut_internal,
                                          CodiceOggetto,
                                          OggettoHardwareCorrente.SIDOrganizzazione,
                                          OggettoHardwareCorrente.SIDTipoHardware) = True Then
@@ -543,7 +543,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The vendor is read under its hardware type.
             If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer_internal,
                                          NomeDataBase_internal,
-                                         StringaConnessione_internal,
+                                         ConnectionTimeOut_internal,
                                          CodiceOggetto,
                                          OggettoHardwareCorrente.SIDOrganizzazione,
                                          OggettoHardwareCorrente.SIDTipoHardware,
@@ -571,7 +571,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The model is read under both its type and its vendor.
             If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer_internal,
                                          NomeDataBase_internal,
-                                         StringaConnessione_internal,
+                                         ConnectionTimeOut_internal,
                                          CodiceOggetto,
                                          OggettoHardwareCorrente.SIDOrganizzazione,
                                          OggettoHardwareCorrente.SIDTipoHardware,
@@ -597,7 +597,7 @@ Partial Public Class FormElencoHardwareEreditato350
             CodiceOggetto = ""
             If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal,
                                          NomeDataBase_internal,
-                                         StringaConnessione_internal,
+                                         ConnectionTimeOut_internal,
                                          CodiceOggetto,
                                          OggettoHardwareCorrente.SIDOrganizzazione,
                                          OggettoHardwareCorrente.SIDCentroCosto) = True Then
@@ -622,7 +622,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The sub centre is read under its cost centre.
             If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal,
                                                 NomeDataBase_internal,
-                                                StringaConnessione_internal,
+                                                ConnectionTimeOut_internal,
                                                 CodiceOggetto,
                                                 OggettoHardwareCorrente.SIDOrganizzazione,
                                                 OggettoHardwareCorrente.SIDCentroCosto,
@@ -648,7 +648,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The sub-sub centre is read under both the centre and the sub centre.
             If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal,
                                                    NomeDataBase_internal,
-                                                   StringaConnessione_internal,
+                                                   ConnectionTimeOut_internal,
                                                    CodiceOggetto,
                                                    OggettoHardwareCorrente.SIDOrganizzazione,
                                                    OggettoHardwareCorrente.SIDCentroCosto,
@@ -676,7 +676,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The contract is read under the support supplier, not the purchase supplier.
             If FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDFornitoreSupporto,
@@ -704,7 +704,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' column.
             If FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDFornitoreSupporto,
@@ -733,7 +733,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' column.
             If FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             StringaConnessione_internal,
+                                             ConnectionTimeOut_internal,
                                              CodiceOggetto,
                                              OggettoHardwareCorrente.SIDOrganizzazione,
                                              OggettoHardwareCorrente.SIDFornitoreSupporto,
@@ -763,7 +763,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' passed differs.
             If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal,
                                           NomeDataBase_internal,
-                                          StringaConnessione_internal,
+                                          ConnectionTimeOut_internal,
                                           CodiceOggetto,
                                           OggettoHardwareCorrente.SIDOrganizzazione,
                                           OggettoHardwareCorrente.SIDFornitoreAcquisto) = True Then
@@ -789,7 +789,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The support group is read under both support group type levels.
             If FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal,
                                                 NomeDataBase_internal,
-                                                StringaConnessione_internal,
+                                                ConnectionTimeOut_internal,
                                                 CodiceOggetto,
                                                 OggettoHardwareCorrente.SIDOrganizzazione,
                                                 OggettoHardwareCorrente.SIDTipoGruppoSupporto1,
@@ -1200,7 +1200,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ColonnaTabellaHardware).NomeColonna)).Index, NumeroRiga)
 
             'la ricerca è sugli altri parametri, non il PN
-            If FunzioniTabelle.LeggiPartNumber(NomeServer_internal, NomeDataBase_internal, StringaConnessione_internal,
+            If FunzioniTabelle.LeggiPartNumber(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                     OggettoHardwareCorrente.PartNumber, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware,
                     OggettoHardwareCorrente.SIDProduttoreHardware, OggettoHardwareCorrente.SIDModelloHardware) = True Then
                 ' The cell shows the object's PartNumber only when the read succeeds. Because
@@ -1267,7 +1267,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' All three flag columns share IMMAGINE_FLAG_HARDWARE and its forbidden variant. Each
             ' is read by its own flag id under the organisation.
             If FunzioniTabelle.LeggiDescrizioneFlag1Hardware(NomeServer_internal, NomeDataBase_internal,
-                                                 StringaConnessione_internal, CodiceOggetto,
+                                                 ConnectionTimeOut_internal, CodiceOggetto,
                                                  OggettoHardwareCorrente.SIDOrganizzazione,
                                                  OggettoHardwareCorrente.SIDFlag1Hardware) = True Then
 
@@ -1306,7 +1306,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
             If FunzioniTabelle.LeggiDescrizioneFlag2Hardware(NomeServer_internal,
                                            NomeDataBase_internal,
-                                           StringaConnessione_internal,
+                                           ConnectionTimeOut_internal,
                                            CodiceOggetto,
                                            OggettoHardwareCorrente.SIDOrganizzazione,
                                            OggettoHardwareCorrente.SIDFlag2Hardware) = True Then
@@ -1345,7 +1345,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
             If FunzioniTabelle.LeggiDescrizioneFlag3Hardware(NomeServer_internal,
                                            NomeDataBase_internal,
-                                           StringaConnessione_internal,
+                                           ConnectionTimeOut_internal,
                                            CodiceOggetto,
                                            OggettoHardwareCorrente.SIDOrganizzazione,
                                            OggettoHardwareCorrente.SIDFlag3Hardware) = True Then
@@ -1407,7 +1407,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' the value this read leaves in the shared SIDPostazione variable.
                 If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal,
                                                NomeDataBase_internal,
-                                               StringaConnessione_internal,
+                                               ConnectionTimeOut_internal,
                                                SIDPostazione,
                                                CodiceOggetto,
                                                OggettoHardwareCorrente.SIDOrganizzazione,
@@ -1458,7 +1458,7 @@ Partial Public Class FormElencoHardwareEreditato350
             CodiceOggetto = ""
             If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal,
                                   NomeDataBase_internal,
-                                  StringaConnessione_internal,
+                                  ConnectionTimeOut_internal,
                                   CodiceOggetto,
                                   OggettoHardwareCorrente.SIDOrganizzazione,
                                   OggettoHardwareCorrente.SIDFornitoreSupporto) = True Then
@@ -1485,7 +1485,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' needs both levels.
             If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 StringaConnessione_internal,
+                                                 ConnectionTimeOut_internal,
                                                  CodiceOggetto,
                                                  OggettoHardwareCorrente.SIDOrganizzazione,
                                                  OggettoHardwareCorrente.SIDTipoGruppoSupporto1) = True Then
@@ -1510,7 +1510,7 @@ Partial Public Class FormElencoHardwareEreditato350
             CodiceOggetto = ""
             If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 StringaConnessione_internal,
+                                                 ConnectionTimeOut_internal,
                                                  CodiceOggetto,
                                                  OggettoHardwareCorrente.SIDOrganizzazione,
                                                  OggettoHardwareCorrente.SIDTipoGruppoSupporto2) = True Then

@@ -68,7 +68,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' When this call returns False, the whole remote-control submenu is hidden and the
                 ' individual connection items are left as they were.
                 If FunzioniTabelle.CaricaValoriPerControlloRemoto350(
-                        NomeServer_internal, NomeDataBase_internal, TipoApplicazioneLanleRix_internal, ph.SIDOrganizzazione, ph.SIDHardware, MessaggioErrore) Then
+                        NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, ph.SIDOrganizzazione, ph.SIDHardware, MessaggioErrore) Then
                     MenuStripHardwareControlloRemoto.Visible = True
                     ' Array slots 0 to 14 map in order to items Connessione01 to Connessione15, so
                     ' the array must hold at least 15 entries or this block throws. A slot is
@@ -387,7 +387,7 @@ Partial Public Class FormElencoHardwareEreditato350
         FinestraMDIMain_global.Cursor = Cursors.WaitCursor
         Dim wndForm As New FormModificaHardware350
         wndForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal,
-                                    TipoApplicazioneLanleRix_internal, SIDOrganizzazione, SIDHardware, GrigliaDatiVB, Me)
+                                    ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware, GrigliaDatiVB, Me)
         FinestraMDIMain_global.Cursor = Cursors.Default
     End Sub
 

@@ -75,7 +75,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 MdiParent.Cursor = Cursors.WaitCursor
                 ' The position IDs are passed on to MostraHardware only when the lookup returns
                 ' True; on False, Messaggio holds the text shown to the user.
-                If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, m_IDProtocolloComunicazione, _
+                If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                          PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware, PadreID, PadreTipoNodo, _
                          GruppoID, GruppoTipoNodo, HardwareID, HardwareTipoNodo, Messaggio) Then
                     'Trovato. Apre il nodo selezionato nell'albero e lo visualizza nel browser.
@@ -324,7 +324,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' Any answer other than Yes leaves the data untouched.
         If Scelta = MsgBoxResult.Yes Then
             'Richiama il form di esecuzione
-            NewForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, m_IDProtocolloComunicazione, TipoLogElaborazioneMultiplaOggettiHardware.LOG_TRASFERIMENTO, PuntatoriOggettiHardware)
+            NewForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaOggettiHardware.LOG_TRASFERIMENTO, PuntatoriOggettiHardware)
             'Ricarica la riga aggiornata
             For Indice = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 ' Each selected row is reread by its grid index, so the grid shows the state after
@@ -366,7 +366,7 @@ Partial Public Class FormElencoHardwareEreditato350
         End If
         If Scelta = MsgBoxResult.Yes Then
             'Richiama il form di esecuzione
-            NewForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, m_IDProtocolloComunicazione, TipoLogElaborazioneMultiplaOggettiHardware.LOG_SCARICO, PuntatoriOggettiHardware)
+            NewForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaOggettiHardware.LOG_SCARICO, PuntatoriOggettiHardware)
             'Ricarica la riga aggiornata
             For Indice = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 ' Each selected row is reread by its grid index, so the grid shows the state after
@@ -414,7 +414,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' For an MDI child, Parent is the MdiClient control and its Parent is the MDI main form,
         ' so the history window opens in the same MDI container.
         NuovoForm.MdiParent = Parent.Parent
-        If NuovoForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, m_IDProtocolloComunicazione, StringaNumeroRecord, StringaTrasferimenti, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, StringaTitolo) Then
+        If NuovoForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaNumeroRecord, StringaTrasferimenti, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, StringaTitolo) Then
             NuovoForm.CaricaTabellaTrasferimentiHardwareAsincrona()
             NuovoForm.Focus()
         End If

@@ -52,7 +52,7 @@ Partial Public Class FormElencoHardwareEreditato351
             PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
             ' When the position cannot be read, the function returns False and
             ' StringaDescrizioneOggetto carries the text shown to the user.
-            If (ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware, SIDUbicazioneSupporto, SIDOggettoFisico, SIDSubOggetto, SIDOggettoLogico, SIDStradale, Ubicazione, StringaDescrizioneOggetto) = True) Then
+            If (ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware, SIDUbicazioneSupporto, SIDOggettoFisico, SIDSubOggetto, SIDOggettoLogico, SIDStradale, Ubicazione, StringaDescrizioneOggetto) = True) Then
                 ' Only a blocked organization stops the ticket. The suspended check is called, but
                 ' its result does not change the flow.
                 If LogiXSP_internal.InfoOrganizzazioneBloccata(NomeServer_internal, NomeDataBase_internal, PH.SIDOrganizzazione) = True Then Exit Sub
@@ -84,12 +84,12 @@ Partial Public Class FormElencoHardwareEreditato351
                     PuntatoreAsset_internal.Focus()
                     ' Only the single path reads an owner for the object and hands it to the
                     ' wizard. The multiple path passes GUID_NULLO instead.
-                    SIDProprietario = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, StoredProcedures.TipoOggettoChiamata.OggettoHardware, PH.SIDHardware)
-                    WFC.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, SIDProprietario, ElencoOggettiSelezionati, TipoOggetto, ProgressBarCaricamentoDati_internal, ElencoChiamate)
+                    SIDProprietario = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, StoredProcedures.TipoOggettoChiamata.OggettoHardware, PH.SIDHardware)
+                    WFC.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, SIDProprietario, ElencoOggettiSelezionati, TipoOggetto, ProgressBarCaricamentoDati_internal, ElencoChiamate)
                     ' The call list is shown only when the wizard added at least one call to
                     ' ElencoChiamate.
                     If (ElencoChiamate.Count > 0) Then
-                        FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, ElencoChiamate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
+                        FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ElencoChiamate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
                     End If
                 End If
             Else
@@ -131,9 +131,9 @@ Partial Public Class FormElencoHardwareEreditato351
                 ' PH here is the last selected row, but the organization check above guarantees
                 ' that every selected row shares SIDOrganizzazionePrecedente. The owner is
                 ' GUID_NULLO because no owner is read for the objects of a multiple ticket.
-                WFC.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, ModuloInizio.GUID_NULLO, ElencoOggettiSelezionati, TipoOggetto, ProgressBarCaricamentoDati_internal, ElencoChiamate)
+                WFC.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, ModuloInizio.GUID_NULLO, ElencoOggettiSelezionati, TipoOggetto, ProgressBarCaricamentoDati_internal, ElencoChiamate)
                 If (ElencoChiamate.Count > 0) Then
-                    FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, ElencoChiamate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
+                    FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ElencoChiamate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
                 End If
             End If
         End If
@@ -172,7 +172,7 @@ Partial Public Class FormElencoHardwareEreditato351
             RispostaMessageBox = CInt(MsgBox(My.Resources.Tutti_gli_oggetti_selezionati_saranno_eliminati + ". " + My.Resources.L_eliminazione_di_un_oggetto_hardware_è_un_azione_irreversibile + ". " + My.Resources.Confermi_l_esecuzione, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione))
         End If
         If (RispostaMessageBox = Windows.Forms.DialogResult.Yes) Then
-            FOHELM.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, TipoLogElaborazioneMultiplaOggettiHardware.LOG_ELIMINAZIONE, ElencoOggettiSelezionati)
+            FOHELM.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaOggettiHardware.LOG_ELIMINAZIONE, ElencoOggettiSelezionati)
             ' The list is reloaded after the log dialog closes, so deleted objects leave the grid.
             Me.CaricaTabellaHardwareAsincrona()
         End If
@@ -209,7 +209,7 @@ Partial Public Class FormElencoHardwareEreditato351
         ' below.
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        OCR.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        OCR.ConnettiHostTelnet(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoHTTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoHTTP.Click
         Dim OCR As New ModuliComuni.OggettoControlloRemoto
@@ -217,7 +217,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        OCR.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        OCR.ConnettiHostHTTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoHTTPS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoHTTPS.Click
         Dim OCR As New ModuliComuni.OggettoControlloRemoto
@@ -225,7 +225,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        OCR.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        OCR.ConnettiHostHTTPS(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoFTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoFTP.Click
         Dim OCR As New ModuliComuni.OggettoControlloRemoto
@@ -233,7 +233,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        OCR.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        OCR.ConnettiHostFTP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoPING_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoPING.Click
         Dim OCR As New ModuliComuni.OggettoControlloRemoto
@@ -241,7 +241,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        OCR.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        OCR.ConnettiHostPING(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione01.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
@@ -250,105 +250,105 @@ Partial Public Class FormElencoHardwareEreditato351
 
         ' Connessione01 to Connessione15 use indexes 0 to 14 of ArrayControlliRemoti_public, so
         ' the array must hold at least 15 entries and none of them may be Nothing.
-        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(0).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione02.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(1).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione03.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(2).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione04.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(3).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione05_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione05.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(4).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione06.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(5).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione07.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(6).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione08_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione08.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(7).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione09_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione09.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(8).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione10.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(9).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione11.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(10).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione12.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(11).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione13.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(12).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione14.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(13).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareControlloRemotoConnessione15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareControlloRemotoConnessione15.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
 
         PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
 
-        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, PH.SIDOrganizzazione, PH.SIDHardware)
+        ModuloInizio.ArrayControlliRemoti_public(14).ConnettiHostPersonalizzato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PH.SIDOrganizzazione, PH.SIDHardware)
     End Sub
     Private Sub MenuStripHardwareTrovaAccessoriOvunque_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareTrovaAccessoriOvunque.Click
         Dim PH As StoredProcedures.PuntatoreOggettoHardware
@@ -458,7 +458,7 @@ Partial Public Class FormElencoHardwareEreditato351
                         OrdinamentoQuery = OrdinamentoQuery + "   and ModelliHardwareAccessori.SIDProduttoreHardware = '" + SIDProduttoreHardware.ToString + "'"
                         OrdinamentoQuery = OrdinamentoQuery + "   and ModelliHardwareAccessori.SIDModelloHardware = '" + SIDModelloHardware.ToString + "'"
                         ' The rows are loaded only when ShowNoDialogConDati returns True.
-                        If FEH.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, CodiceApplicazioneCorrente_internal, VersioneDataBase_internal, SelezioneModalità, InizioQuery, FiltroQuery, OrdinamentoQuery, ProgressBarCaricamentoDati_internal, TitoloNodo, ModuloInizio.FinestraMDIMain_global.Asset1, False) = True Then
+                        If FEH.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SelezioneModalità, InizioQuery, FiltroQuery, OrdinamentoQuery, ProgressBarCaricamentoDati_internal, TitoloNodo, ModuloInizio.FinestraMDIMain_global.Asset1, False) = True Then
                             FEH.CaricaTabellaHardwareAsincrona()
                         End If
                     End If

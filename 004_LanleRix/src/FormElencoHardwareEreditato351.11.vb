@@ -86,7 +86,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 If Not Errore Then
                     Dim FormScegliTipoPostazione_temp As FormScegliTipoPostazione350
                     FormScegliTipoPostazione_temp = New FormScegliTipoPostazione350
-                    SIDTipoPostazione_temp = FormScegliTipoPostazione_temp.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDatabaseCorrenteGuid_internal, PuntatoreOggettoHardware_temp.SIDOrganizzazione)
+                    SIDTipoPostazione_temp = FormScegliTipoPostazione_temp.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware_temp.SIDOrganizzazione)
                     ' GUID_NULLO from the dialog means no workstation type was chosen, so the
                     ' command ends without opening a list.
                     If SIDTipoPostazione_temp = GUID_NULLO Then
@@ -129,7 +129,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                         ' The data is loaded in the background, and only when the form accepts the
                         ' query parts.
-                        If FormElencoHardwareEreditato_temp.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDatabaseCorrenteGuid_internal, VersioneDataBase_internal, Debug,
+                        If FormElencoHardwareEreditato_temp.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, Debug,
                                                                                 PrimoZoneSQL, SecondoZoneSQL, TerzoZoneSQL, ProgressBarCaricamentoDati_internal, TestoQuestionDialog, FinestraMDIMain_global.Asset1, False) Then
                             FormElencoHardwareEreditato_temp.CaricaTabellaHardwareAsincrona()
                         End If

@@ -107,7 +107,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     If SwErrore = False Then
                         Dim EH As New FormScegliTipoPostazione350
-                        SIDTipoPostazione = EH.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneLanleRix_internal, PuntatoreOggetto.SIDOrganizzazione)
+                        SIDTipoPostazione = EH.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione)
                         ' A GUID_NULLO result is treated as cancel and no list is opened.
                         If SIDTipoPostazione = GUID_NULLO Then
                             SwAnnullaOperazione = True
@@ -158,7 +158,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
                             If EHFiglia.ShowNoDialogConDati(NomeServer_internal, _
                                                             NomeDataBase_internal, _
-                                                            VersioneLanleRix_internal, _
+                                                            ConnectionTimeOut_internal, _
                                                             VersioneDataBase_internal, _
                                                             SwAggiorna, _
                                                             StringaTop, _

@@ -60,12 +60,12 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
         ' A second call while a load is running is refused, because the fields below are shared by
         ' the running load.
-        If Not Me.SwCaricamentoGrigliaDatiInEsecuzione Then
+        If Not Me.SwCaricamentoGrigliaDatiInEsecuzione_internal Then
 
             Me.NomeServer = ServerSQL
             Me.NomeDataBase = DataBase
-            Me.Timeout = ConnTimeOut
-            Me.VersioneDataBase = Sp.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDataBase)
+            Me.ConnectionTimeOut_internal = ConnTimeOut
+            Me.VersioneDataBase_internal = Sp.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDataBase)
             Me.NomeServerConnettore = ServerConnettore
             Me.NomeServizioNT = ServizioNT
             Me.StringaCountSQL = StringaCount
@@ -170,7 +170,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
     'Resetta, inizializza e calcola il numero di record
     Private Function CalcolaNumeroRecord() As Long
 
-        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.Timeout)
+        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
         ' The connection string comes from StringaConnessioneAsincrona because the command below
         ' runs with BeginExecuteReader.
         Dim ConnessioneSQL As New SqlConnection(SPStoredProcedure.StringaConnessioneAsincrona(Me.NomeServer, Me.NomeDataBase))
@@ -289,15 +289,15 @@ Public Class FormElencoLogConnettoreLanleRixCon250
         Dim SwErroreConnessione As Boolean, SwErroreRecord As Boolean
         Dim DescrizioneErrore As String = ""
         Dim NumeroRecLetto As Long
-        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.Timeout)
+        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
         Dim Cronometro As New System.Diagnostics.Stopwatch()
         Dim RichiestaAsincrona As IAsyncResult
         Dim DescrizioneTempoTrascorso As String = ""
 
-        If Not Me.SwCaricamentoGrigliaDatiInEsecuzione Then
+        If Not Me.SwCaricamentoGrigliaDatiInEsecuzione_internal Then
             'Setto il semaforo che sto caricando la griglia
             'dati, cosi non posso ricercare le operazioni
-            Me.SwCaricamentoGrigliaDatiInEsecuzione = True
+            Me.SwCaricamentoGrigliaDatiInEsecuzione_internal = True
 
             ' Old rows are removed before the header rebuild, which clears the columns.
             Me.GrigliaDatiVB.Rows.Clear()
@@ -527,7 +527,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
             ' The flag is cleared even after a connection or query failure, so a later refresh can
             ' start.
-            Me.SwCaricamentoGrigliaDatiInEsecuzione = False
+            Me.SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
         Else
             MsgBox(My.Resources.Il_form_corrente_già_impegnato_nel_caricamento_di_una_query_Se_si_desidera_caricare_un_altra_query_occorre_prima_interrompere_il_caricamento_corrente_chiudendo_il_form, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -933,7 +933,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
     Private Sub MenuStripLanleRixConCancellaLog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripLanleRixConCancellaLog.Click
 
-        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.NomeServer, Me.NomeDataBase, Me.Timeout)
+        Dim SPStoredProcedure As New LanleRix.StoredProcedures.SP(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut_internal)
 
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_tutte_le_righe_del_log, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             ' The wait cursor is set on the main MDI window, not on this form.

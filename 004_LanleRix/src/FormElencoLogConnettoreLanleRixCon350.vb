@@ -694,7 +694,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
     End Sub
 
     Private Sub MenuStripLanleRixConCancellaLog_Click(sender As System.Object, e As System.EventArgs) Handles MenuStripLanleRixConCancellaLog.Click
-        Dim SPlocale As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnTimeout_internal)
+        Dim SPlocale As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         ' Cancella tutti i log
 
         If MsgBox(My.Resources.Resources.Confermi_l_eliminazione_di_tutte_le_righe_del_log, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione) = MsgBoxResult.Yes Then

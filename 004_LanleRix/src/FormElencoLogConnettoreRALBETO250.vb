@@ -669,7 +669,7 @@ Public Class FormElencoLogConnettoreRALBETO250
     ''' reloaded whether the deletion succeeded or not.
     ''' </summary>
     Private Sub MenuStripBrariDexCancellaLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripBrariDexCancellaLog.Click
-        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, TimeOutConnessioniSQL)
+        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         Dim R As Integer
 
         R = MsgBox(My.Resources.Confermi_l_eliminazione_di_tutte_le_righe_del_log, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione)

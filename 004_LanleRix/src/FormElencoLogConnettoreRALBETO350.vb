@@ -734,7 +734,7 @@ Public Class FormElencoLogConnettoreRALBETO350
     Private Sub MenuStripBrariDexCancellaLog_Click(ByVal sender As System.Object, _
                                                    ByVal e As System.EventArgs) Handles MenuStripBrariDexCancellaLog.Click
         '
-        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, TimeOutComandi_internal)
+        Dim SP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         '
         ' CONFERMO L CANCELLAZIONE DEL LOG
         ' *******************************************************

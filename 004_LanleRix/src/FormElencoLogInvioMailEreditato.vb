@@ -36,7 +36,7 @@ Public Class FormElencoLogInvioMailEreditato
       NomeServer_internal = ServerSQL
       NomeDataBase_internal = DataBase
       ' Me is required because the parameter of the same name shadows the property.
-      Me.ConnTimeOut = ConnTimeOut
+      Me.ConnectionTimeOut_internal = ConnTimeOut
       StringaCountSQL_internal = StringaCount
       StringaQuerySQL_internal = StringaQuery
       ProgressBarCaricamentoDati = ProgressBarCaricamento
@@ -101,7 +101,7 @@ Public Class FormElencoLogInvioMailEreditato
     Dim ErroreSuDB As Boolean
     Dim ErroreSuLetturaSQL As Boolean
     Dim MsgErrore As String
-    Dim SPN As New LanleRix.StoredProcedures.SP(ConnTimeOut)
+    Dim SPN As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
     Dim Connessione As New System.Data.SqlClient.SqlConnection(SPN.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
     Dim NumRecord As Long
 
@@ -176,7 +176,7 @@ Public Class FormElencoLogInvioMailEreditato
     Dim ErroreSuLetturaSQL As Boolean
     Dim MsgErrore As String = ""
     Dim IndiceRecord As Long
-    Dim SPN As New LanleRix.StoredProcedures.SP(ConnTimeOut)
+    Dim SPN As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
     Dim Cronometro As New Stopwatch()
     Dim TestoCronometro As String = ""
 

@@ -943,13 +943,13 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         With TabellaPostazioniInterno
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
 
                 ' Valore is cleared for every cell, so a failed lookup never shows the text of the
                 ' previous column.
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, NumeroRiga)
 
                 ' A failed lookup paints the cell red with the VIETATA icon, and the cell keeps
                 ' whatever text the lookup left in Valore.
@@ -970,11 +970,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).NomeColonna)).Index, NumeroRiga)
 
                 ' Rows whose area is GUID_SISTEMA have no real place in the hierarchy. Every
                 ' hierarchy column then shows a bold marker instead of a description: green Carico
@@ -1014,11 +1014,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).NomeColonna)).Index, NumeroRiga)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1055,11 +1055,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, NumeroRiga)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1096,11 +1096,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1137,11 +1137,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, NumeroRiga)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1178,11 +1178,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
 
                 Valore = ""
 
-                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
+                CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
 
                 If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1209,20 +1209,20 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).SwMostraColonna Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
 
                 Cella.Value = LoginOperatoreModifica
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).SwMostraColonna Then
 
                 ' A DATA_DUMMY date leaves the cell empty instead of showing that date.
                 If DataModifica <> ModuloInizio.DATA_DUMMY Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
 
                     Cella.Value = DataModifica
 
@@ -1230,33 +1230,33 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.TELEFONO).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO).SwMostraColonna Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.TELEFONO).NomeColonna)).Index, NumeroRiga)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO).NomeColonna)).Index, NumeroRiga)
 
                 Cella.Value = Telefono
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.EMAIL).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.EMAIL).SwMostraColonna Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(.Colonna(IndiceColonnaTabellaPostazioni.EMAIL).NomeColonna).Index, NumeroRiga)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.EMAIL).NomeColonna).Index, NumeroRiga)
 
                 Cella.Value = EMail
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).SwMostraColonna Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).NomeColonna)).Index, NumeroRiga)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).NomeColonna)).Index, NumeroRiga)
 
                 Cella.Value = UtenteDominioAssociato
 
             End If
 
-            If .Colonna(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).SwMostraColonna Then
+            If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).SwMostraColonna Then
 
-                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
+                Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
 
                 Cella.Value = NormalizzaCampoFreeText(NotePostazione)
 
@@ -1404,11 +1404,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             With TabellaPostazioniInterno
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, NumeroRiga)
 
                     If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, Me.h, Valore, SIDOrganizzazione) Then
 
@@ -1427,11 +1427,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1468,11 +1468,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1509,11 +1509,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1550,11 +1550,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1591,11 +1591,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1632,11 +1632,11 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
 
                     Valore = ""
 
-                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
+                    CellaImageText = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
 
                     If SIDArea.ToString <> ModuloInizio.GUID_SISTEMA.ToString Then
 
@@ -1663,19 +1663,19 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).SwMostraColonna Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
 
                     Cella.Value = LoginOperatoreModifica
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).SwMostraColonna Then
 
                     If DataModifica <> ModuloInizio.DATA_DUMMY Then
 
-                        Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
+                        Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
 
                         Cella.Value = DataModifica
 
@@ -1683,33 +1683,33 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.TELEFONO).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO).SwMostraColonna Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.TELEFONO).NomeColonna)).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO).NomeColonna)).Index, NumeroRiga)
 
                     Cella.Value = Telefono
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.EMAIL).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.EMAIL).SwMostraColonna Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(.Colonna(IndiceColonnaTabellaPostazioni.EMAIL).NomeColonna).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.EMAIL).NomeColonna).Index, NumeroRiga)
 
                     Cella.Value = EMail
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).SwMostraColonna Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).NomeColonna)).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO).NomeColonna)).Index, NumeroRiga)
 
                     Cella.Value = UtenteDominioAssociato
 
                 End If
 
-                If .Colonna(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).SwMostraColonna Then
+                If .ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).SwMostraColonna Then
 
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.Colonna(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
 
                     Cella.Value = NormalizzaCampoFreeText(NotePostazione)
 
@@ -1950,7 +1950,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         ' Caricamento layout esistenti
 
-        Dim CurrentUserKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
+        Dim CurrentUserKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
 
         If Not CurrentUserKey Is Nothing Then
 
@@ -2061,7 +2061,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_layout, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            LayoutChiave = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
+            LayoutChiave = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
 
             If Not LayoutChiave Is Nothing Then
 

@@ -116,11 +116,11 @@ Public Class FormElencoPostazioniEreditato301
 
             SwControlloInizializzato = True
 
-            TipoQuerySQL = LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni
 
             Me.NomeServer = NomeServer
             Me.NomeDatabase = NomeDatabase
-            Me.ConnectionTimeOut = ConnectionTimeOut
+            Me.ConnectionTimeOut_internal = ConnectionTimeOut
 
             Me.LogiXSP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
             Me.Icone = New LanleRix.IconeHardware.Icone
@@ -164,15 +164,15 @@ Public Class FormElencoPostazioniEreditato301
 
         ' Refuses while a row load is running, because it overwrites the queries and the stored
         ' bar that the running load uses.
-        If SwCaricamentoGrigliaDatiInEsecuzione = False Then
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
 
             Me.NomeServer = Server
             Me.NomeDatabase = DataBase
-            Me.ConnectionTimeOut = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
 
             Me.SwMostraSchedaAutomatica = SwMostraSchedaAutomaticamenteSeUnicaRiga
 
-            Dim LSP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut)
+            Dim LSP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
             Me.VersioneDatabase = LSP.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDatabase)
 
@@ -183,7 +183,7 @@ Public Class FormElencoPostazioniEreditato301
             Me.StringaCountSQL = StringaCount
             Me.StringaQuerySQL = StringaQuery
 
-            Me.SwQuerySQLCollegata = True
+            Me.SwQuerySQLCollegata_internal = True
 
             Me.ProgressBarCaricamentoDati = ProgressBarCaricamento
 
@@ -368,7 +368,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim FormModificaPostazione As New FormModificaPostazione301
         Dim ListaPuntatoriOggettoPostazione As LanleRix.StoredProcedures.PuntatoreOggettoPostazione
 
-        Dim LSP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut)
+        Dim LSP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
         Dim Cronometro As New System.Diagnostics.Stopwatch
         Dim StringaDurataTimer As String = ""
         Dim Asyn As IAsyncResult
@@ -376,9 +376,9 @@ Public Class FormElencoPostazioniEreditato301
         ' Application.DoEvents runs inside this method, so menu clicks and layout changes can call
         ' back in while a load is in progress. The busy flag makes such a second call show a
         ' message and return without touching the grid.
-        If SwCaricamentoGrigliaDatiInEsecuzione = False Then
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
 
-            SwCaricamentoGrigliaDatiInEsecuzione = True
+            SwCaricamentoGrigliaDatiInEsecuzione_internal = True
 
             Icone = New LanleRix.IconeHardware.Icone
 
@@ -735,7 +735,7 @@ Public Class FormElencoPostazioniEreditato301
 
                         FormModificaPostazione.ShowDialogConDati(Me.NomeServer, _
                                                               Me.NomeDatabase, _
-                                                              Me.ConnectionTimeOut, _
+                                                              Me.ConnectionTimeOut_internal, _
                                                               ListaPuntatoriOggettoPostazione.SIDOrganizzazione, _
                                                               ListaPuntatoriOggettoPostazione.SIDPostazione, _
                                                               GrigliaDatiVB, _
@@ -759,7 +759,7 @@ Public Class FormElencoPostazioniEreditato301
 
             ' The busy flag is cleared on every path inside the guard, including a failed open.
             ' This lets a later load or ShowNoDialogConDati run again.
-            Me.SwCaricamentoGrigliaDatiInEsecuzione = False
+            Me.SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
         Else
 
@@ -1106,7 +1106,7 @@ Public Class FormElencoPostazioniEreditato301
             ' The organization column has no system-area case. A lookup that returns False marks
             ' the cell red with the forbidden icon, and the cell text is whatever Descrizione
             ' holds after the call.
-            If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione) Then
+            If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione) Then
 
                 ImageAndTextCell.Style.ForeColor = Color.Black
                 ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ORGANIZZAZIONE)
@@ -1138,7 +1138,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 ' The description lookups run once per row for each shown hierarchy column, so up
                 ' to six per row with all of them visible.
-                If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea) Then
+                If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_AREA)
@@ -1178,7 +1178,7 @@ Public Class FormElencoPostazioniEreditato301
 
             If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito) Then
+                If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SITO)
@@ -1218,7 +1218,7 @@ Public Class FormElencoPostazioniEreditato301
 
             If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
+                If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_BUILDING)
@@ -1258,7 +1258,7 @@ Public Class FormElencoPostazioniEreditato301
 
             If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
+                If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PIANO)
@@ -1298,7 +1298,7 @@ Public Class FormElencoPostazioniEreditato301
 
             If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
+                If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ROOM)
@@ -1496,7 +1496,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim ImageAndTextCell As ImageControls.DataGridViewImageAndTextCell
         Dim NuovaCella As DataGridViewCell
         Dim StringaSQL As String
-        Dim LSP As New StoredProcedures.SP(Me.ConnectionTimeOut)
+        Dim LSP As New StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
         If NumeroRiga >= 0 Then
 
@@ -1635,7 +1635,7 @@ Public Class FormElencoPostazioniEreditato301
                 Descrizione = ""
                 ImageAndTextCell = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, NumeroRiga)
 
-                If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione) Then
+                If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione) Then
 
                     ImageAndTextCell.Style.ForeColor = Color.Black
                     ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ORGANIZZAZIONE)
@@ -1659,7 +1659,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea) Then
+                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea) Then
 
                         ImageAndTextCell.Style.ForeColor = Color.Black
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_AREA)
@@ -1699,7 +1699,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito) Then
+                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito) Then
 
                         ImageAndTextCell.Style.ForeColor = Color.Black
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_SITO)
@@ -1739,7 +1739,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
+                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
 
                         ImageAndTextCell.Style.ForeColor = Color.Black
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_BUILDING)
@@ -1779,7 +1779,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
+                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
 
                         ImageAndTextCell.Style.ForeColor = Color.Black
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PIANO)
@@ -1819,7 +1819,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 If SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString = False Then
 
-                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDatabase, ConnectionTimeOut, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
+                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Descrizione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
 
                         ImageAndTextCell.Style.ForeColor = Color.Black
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ROOM)
@@ -2008,7 +2008,7 @@ Public Class FormElencoPostazioniEreditato301
 
             FormModificaPostazione.ShowDialogConDati(Me.NomeServer, _
                                                          Me.NomeDatabase, _
-                                                         Me.ConnectionTimeOut, _
+                                                         Me.ConnectionTimeOut_internal, _
                                                          ListaPuntatoriOggettoPostazione.SIDOrganizzazione, _
                                                          ListaPuntatoriOggettoPostazione.SIDPostazione, _
                                                          GrigliaDatiVB, _
@@ -2379,7 +2379,7 @@ Public Class FormElencoPostazioniEreditato301
 
         FormModificaPostazione.ShowDialogConDati(Me.NomeServer, _
                                                  Me.NomeDatabase, _
-                                                 Me.ConnectionTimeOut, _
+                                                 Me.ConnectionTimeOut_internal, _
                                                  ListaPuntatoriOggettoPostazione.SIDOrganizzazione, _
                                                  ListaPuntatoriOggettoPostazione.SIDPostazione, _
                                                  GrigliaDatiVB, _
@@ -2529,7 +2529,7 @@ Public Class FormElencoPostazioniEreditato301
 
         Me.ModuliComuni.SalvaQueryXMLConDialog300(Me.NomeServer, _
                                                   Me.NomeDatabase, _
-                                                  VersioneDatabase, _
+                                                  ConnectionTimeOut_internal, _
                                                   LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni, _
                                                   Me.StringaQuerySQL, _
                                                   Me.StringaCountSQL, _
@@ -2563,7 +2563,7 @@ Public Class FormElencoPostazioniEreditato301
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
 
         Fileallegato = Me.ModuliComuni.SalvaQueryXMLPerAllegatoMail300(Me.NomeServer, Me.NomeDatabase, _
-                                                         VersioneDatabase, LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
+                                                         ConnectionTimeOut_internal, LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
                                                          ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, _
                                                          Me.TitoloFinestra, Me.TitoloFinestra)
 
@@ -2670,7 +2670,7 @@ Public Class FormElencoPostazioniEreditato301
 
                 'mostra schermata tipo esplora risorse per individuare il nodo di destinazione
 
-                FormTrasferimentiPostazioniMultipleSfogliaStruttura.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut, SIDOrganizzazioneSorgente, SIDOrganizzazioneDest, SIDAreaDest, _
+                FormTrasferimentiPostazioniMultipleSfogliaStruttura.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut_internal, SIDOrganizzazioneSorgente, SIDOrganizzazioneDest, SIDAreaDest, _
                                                                                       SIDSitoDest, SIDBuildingDest, SIDPianoDest)
 
                 ' A floor SID still equal to GUID_NULLO after the browser dialog means no
@@ -2679,7 +2679,7 @@ Public Class FormElencoPostazioniEreditato301
 
                     If MsgBox(My.Resources.Confermi_il_trasferimento_delle_postazioni, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-                        FormTrasferimentiPostazioniMultipleLog250.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut, Me.VersioneDatabase, ListaPostazioni, _
+                        FormTrasferimentiPostazioniMultipleLog250.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut_internal, Me.VersioneDatabase, ListaPostazioni, _
                                                                               Me.SIDOrganizzazione, SIDOrganizzazioneDest, SIDAreaDest, SIDSitoDest, SIDBuildingDest, SIDPianoDest, Me.ProgressBarCaricamentoDati)
 
                         Me.CaricaTabellaPostazioniAsincrona()
@@ -2745,7 +2745,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim NuoviParametriVisualizzazione As Boolean
         Dim IndiceColonna As Integer
 
-        NuoviParametriVisualizzazione = FormElencoGestioneColonne.ShowDialogConDati(Me.ConfigurazioneLanleRix, Me.TipoQuerySQL, Me.GrigliaDatiVB)
+        NuoviParametriVisualizzazione = FormElencoGestioneColonne.ShowDialogConDati(Me.ConfigurazioneLanleRix, Me.TipoQuerySQL_internal, Me.GrigliaDatiVB)
 
         If NuoviParametriVisualizzazione Then
 
@@ -2769,7 +2769,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim NuoviParametriVisualizzazione As Boolean
         Dim IndiceColonna As Integer
 
-        NuoviParametriVisualizzazione = FormElencoGestioneColonne.ShowDialogConDati(Me.ConfigurazioneLanleRix, Me.TipoQuerySQL, Me.GrigliaDatiVB)
+        NuoviParametriVisualizzazione = FormElencoGestioneColonne.ShowDialogConDati(Me.ConfigurazioneLanleRix, Me.TipoQuerySQL_internal, Me.GrigliaDatiVB)
 
         If NuoviParametriVisualizzazione Then
 

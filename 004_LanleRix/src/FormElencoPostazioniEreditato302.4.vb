@@ -47,7 +47,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 ' reset to an empty string just above, so a description from an earlier column
                 ' cannot carry over into this one. When the call returns False, the cell gets red
                 ' text and the forbidden icon, but its text is still set.
-                If LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione) = True Then
+                If LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione) = True Then
                     ' Black here is Color.Black, reached through the Imports of
                     ' System.Drawing.Color.
                     CellaTesto.Style.ForeColor = Black
@@ -73,7 +73,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 ' unloading marker. The same test is repeated in every location column and in the
                 ' station description column, so a change to it must be made in all of them.
                 If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                    If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea) = True Then
+                    If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea) = True Then
                         CellaTesto.Style.ForeColor = Black
                         CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
                     Else
@@ -111,7 +111,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 ' own SID. Each lookup receives the whole chain of parent SIDs from the
                 ' organisation down to its own level.
                 If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                    If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito) = True Then
+                    If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito) = True Then
                         CellaTesto.Style.ForeColor = Black
                         CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
                     Else
@@ -141,7 +141,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, RiferimentoRiga)
                 If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                    If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding) = True Then
+                    If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding) = True Then
                         CellaTesto.Style.ForeColor = Black
                         CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
                     Else
@@ -171,7 +171,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, RiferimentoRiga)
                 If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                    If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano) = True Then
+                    If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano) = True Then
                         CellaTesto.Style.ForeColor = Black
                         CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
                     Else
@@ -201,7 +201,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, RiferimentoRiga)
                 If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                    If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom) = True Then
+                    If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom) = True Then
                         CellaTesto.Style.ForeColor = Black
                         CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
                     Else
@@ -355,7 +355,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, RiferimentoRiga)
                 ' The sub-cost and sub-sub-cost lookups below receive the SIDs of every parent
                 ' level, so each description is read within its parent cost centre.
-                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto) = True Then
+                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto) = True Then
                     CellaTesto.Style.ForeColor = Black
                     CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
                 Else
@@ -369,7 +369,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             If TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO).SwMostraColonna = True Then
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO).NomeColonna)).Index, RiferimentoRiga)
-                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto) = True Then
+                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto) = True Then
                     CellaTesto.Style.ForeColor = Black
                     CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                 Else
@@ -383,7 +383,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             If TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna = True Then
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, RiferimentoRiga)
-                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto, OggettoPostazioneCorrente.SIDCentroSubSubCosto) = True Then
+                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto, OggettoPostazioneCorrente.SIDCentroSubSubCosto) = True Then
                     CellaTesto.Style.ForeColor = Black
                     CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
                 Else
@@ -397,7 +397,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             If TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE).SwMostraColonna = True Then
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE).NomeColonna)).Index, RiferimentoRiga)
-                If LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione) = True Then
+                If LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione) = True Then
                     CellaTesto.Style.ForeColor = Black
                     CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                 Else
@@ -423,7 +423,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             If TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).SwMostraColonna = True Then
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).NomeColonna)).Index, RiferimentoRiga)
-                If LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione) = True Then
+                If LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione) = True Then
                     CellaTesto.Style.ForeColor = Black
                     ' All three flag columns share the same pair of icons, so only the column
                     ' tells flag 1, 2 and 3 apart.
@@ -451,7 +451,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             If TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).SwMostraColonna = True Then
                 NomeColonnaCorrente = ""
                 CellaTesto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).NomeColonna)).Index, RiferimentoRiga)
-                If LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, GestoreProprieta, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione) = True Then
+                If LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, NomeColonnaCorrente, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione) = True Then
                     CellaTesto.Style.ForeColor = Black
                     CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                 Else

@@ -195,7 +195,7 @@ Partial Class FormElencoPostazioniEreditato302
         ' A True return gives black text and the normal icon. False gives red text and the VIETATA
         ' icon. In both cases the text is whatever the lookup left in DescrizioneOggetto, which
         ' stays empty if the lookup did not change it.
-        If FunzioniTabelle.LeggiDescrizioneOrganizzazione(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione) Then
+        If FunzioniTabelle.LeggiDescrizioneOrganizzazione(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
         Else
@@ -221,7 +221,7 @@ Partial Class FormElencoPostazioniEreditato302
         ' column shows the Carico label in bold green when SIDPostazione is
         ' GUID_POSTAZIONE_CARICO, and the Scarico label in bold red for any other SIDPostazione.
         If OggettoPostazione.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-          If FunzioniTabelle.LeggiDescrizioneArea(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea) Then
+          If FunzioniTabelle.LeggiDescrizioneArea(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea) Then
             CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
             CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_AREA)
           Else
@@ -256,7 +256,7 @@ Partial Class FormElencoPostazioniEreditato302
         ' GUID_SISTEMA therefore skips all these lookups together.
         If OggettoPostazione.SIDArea <> ModuloInizio.GUID_SISTEMA Then
           ' Each level's lookup receives the keys of every level above it as well as its own.
-          If FunzioniTabelle.LeggiDescrizioneSito(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito) Then
+          If FunzioniTabelle.LeggiDescrizioneSito(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito) Then
             CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
             CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_SITO)
           Else
@@ -288,7 +288,7 @@ Partial Class FormElencoPostazioniEreditato302
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
         If OggettoPostazione.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-          If FunzioniTabelle.LeggiDescrizioneBuilding(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding) Then
+          If FunzioniTabelle.LeggiDescrizioneBuilding(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding) Then
             CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
             CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_BUILDING)
           Else
@@ -320,7 +320,7 @@ Partial Class FormElencoPostazioniEreditato302
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
         If OggettoPostazione.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-          If FunzioniTabelle.LeggiDescrizionePiano(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding, OggettoPostazione.SIDPiano) Then
+          If FunzioniTabelle.LeggiDescrizionePiano(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding, OggettoPostazione.SIDPiano) Then
             CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
             CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PIANO)
           Else
@@ -352,7 +352,7 @@ Partial Class FormElencoPostazioniEreditato302
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
         If OggettoPostazione.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-          If FunzioniTabelle.LeggiDescrizioneRoom(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding, OggettoPostazione.SIDPiano, OggettoPostazione.SIDRoom) Then
+          If FunzioniTabelle.LeggiDescrizioneRoom(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDArea, OggettoPostazione.SIDSito, OggettoPostazione.SIDBuilding, OggettoPostazione.SIDPiano, OggettoPostazione.SIDRoom) Then
             CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
             CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ROOM)
           Else
@@ -532,7 +532,7 @@ Partial Class FormElencoPostazioniEreditato302
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
         ' Cost centre lookups run for every row, including rows with SIDArea equal to
         ' GUID_SISTEMA. The sub levels also receive the keys of their parent cost centres.
-        If FunzioniTabelle.LeggiDescrizioneCentroCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto) Then
+        If FunzioniTabelle.LeggiDescrizioneCentroCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROCOSTO)
         Else
@@ -550,7 +550,7 @@ Partial Class FormElencoPostazioniEreditato302
       If Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO).SwMostraColonna Then
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
-        If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto, OggettoPostazione.SIDCentroSubCosto) Then
+        If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto, OggettoPostazione.SIDCentroSubCosto) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBCOSTO)
         Else
@@ -568,7 +568,7 @@ Partial Class FormElencoPostazioniEreditato302
       If Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).SwMostraColonna Then
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
-        If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto, OggettoPostazione.SIDCentroSubCosto, OggettoPostazione.SIDCentroSubSubCosto) Then
+        If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDCentroCosto, OggettoPostazione.SIDCentroSubCosto, OggettoPostazione.SIDCentroSubSubCosto) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
         Else
@@ -586,7 +586,7 @@ Partial Class FormElencoPostazioniEreditato302
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
         ' All three flag columns share one icon pair; only the lookup function and the key differ.
-        If FunzioniTabelle.LeggiDescrizioneFlag1Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag1Postazione) Then
+        If FunzioniTabelle.LeggiDescrizioneFlag1Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag1Postazione) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
         Else
@@ -614,7 +614,7 @@ Partial Class FormElencoPostazioniEreditato302
       If Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).SwMostraColonna Then
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
-        If FunzioniTabelle.LeggiDescrizioneFlag2Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag2Postazione) Then
+        If FunzioniTabelle.LeggiDescrizioneFlag2Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag2Postazione) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
         Else
@@ -640,7 +640,7 @@ Partial Class FormElencoPostazioniEreditato302
       If Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).SwMostraColonna Then
         DescrizioneOggetto = ""
         CellaGrigliaDatiImageText = DirectCast(Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaPostazioniInterno(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).NomeColonna)).Index, NumeroRiga), DataGridViewImageAndTextCell)
-        If FunzioniTabelle.LeggiDescrizioneFlag3Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, Connessione_sp, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag3Postazione) Then
+        If FunzioniTabelle.LeggiDescrizioneFlag3Postazione(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, DescrizioneOggetto, OggettoPostazione.SIDOrganizzazione, OggettoPostazione.SIDFlag3Postazione) Then
           CellaGrigliaDatiImageText.Style.ForeColor = Color.Black
           CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
         Else

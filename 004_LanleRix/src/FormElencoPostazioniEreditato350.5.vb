@@ -53,7 +53,7 @@ Partial Public Class FormElencoPostazioniEreditato350
             ' query for the row.
             If TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Or TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna Or TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna Or
             TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna Or TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna Or TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
-                ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom, StringaPosizionamento)
+                ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom, StringaPosizionamento)
             End If
             If TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna Then
                 ' Cleared before each lookup so that, if the lookup leaves the text unchanged, the
@@ -68,7 +68,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                     ' A True result gives black text and the normal icon. False gives red text and
                     ' the forbidden-variant icon, and the text is still whatever the lookup left
                     ' in StringaDescrizione.
-                    If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea) Then
+                    If LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea) Then
                         CellaImmagineECorrente.Style.ForeColor = Color.Black
                         CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
                     Else
@@ -108,7 +108,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                     ' each add the SID of the level above. Each lookup therefore needs the whole
                     ' parent chain of the same row, and a mismatched parent SID makes the lower
                     ' level read fail and turn red.
-                    If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito) Then
+                    If LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito) Then
                         CellaImmagineECorrente.Style.ForeColor = Color.Black
                         CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
                     Else
@@ -137,7 +137,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 If OggettoPostazioneCorrente.SIDArea <> GUID_SISTEMA Then
                     ' The building lookup needs organization, area and site together; a building
                     ' is not found by its own SID alone.
-                    If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding) Then
+                    If LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding) Then
                         CellaImmagineECorrente.Style.ForeColor = Color.Black
                         CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
                     Else
@@ -165,7 +165,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).NomeColonna)).Index, NumeroRiga)
                 If OggettoPostazioneCorrente.SIDArea <> GUID_SISTEMA Then
                     ' The floor lookup adds the building SID to the chain used for the building.
-                    If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano) Then
+                    If LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano) Then
                         CellaImmagineECorrente.Style.ForeColor = Color.Black
                         CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
                     Else
@@ -194,7 +194,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 If OggettoPostazioneCorrente.SIDArea <> GUID_SISTEMA Then
                     ' The room lookup takes the complete chain, from organization down to floor,
                     ' plus the room SID.
-                    If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione,
+                    If LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione,
                     OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom) Then
                         CellaImmagineECorrente.Style.ForeColor = Color.Black
                         CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
@@ -300,7 +300,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO).NomeColonna)).Index, NumeroRiga)
                 ' Cost centres have no system-area exception; the lookup always runs, and a failed
                 ' read is shown in red with the forbidden icon.
-                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto) Then
+                If LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
                 Else
@@ -316,7 +316,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 ' The sub cost centre is read under its cost centre, and the sub-sub one below is
                 ' read under both. These SIDs must belong to the same chain, or the lower lookup
                 ' fails.
-                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto) Then
+                If LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                 Else
@@ -331,7 +331,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO).NomeColonna)).Index, NumeroRiga)
                 ' Needs the cost centre and sub cost centre SIDs of the same row as well as its
                 ' own SID.
-                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto,
+                If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto,
                 OggettoPostazioneCorrente.SIDCentroSubCosto, OggettoPostazioneCorrente.SIDCentroSubSubCosto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
@@ -348,7 +348,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
                 ' All three flags share the same pair of icons; only the lookup function and the
                 ' flag SID differ.
-                If LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione) Then
+                If LeggiDescrizioneFlag1Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                 Else
@@ -368,7 +368,7 @@ Partial Public Class FormElencoPostazioniEreditato350
             If TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).SwMostraColonna Then
                 StringaDescrizione = ""
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
-                If LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione) Then
+                If LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                 Else
@@ -387,7 +387,7 @@ Partial Public Class FormElencoPostazioniEreditato350
             If TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).SwMostraColonna Then
                 StringaDescrizione = ""
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE).NomeColonna)).Index, NumeroRiga)
-                If LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione) Then
+                If LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                 Else
@@ -410,7 +410,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 ' On success the icon comes from the workstation type, in the same way as for the
                 ' description column. On failure the generic forbidden workstation icon is used
                 ' instead.
-                If LeggiDescrizioneTipoPostazione(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione) Then
+                If LeggiDescrizioneTipoPostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer_internal, NomeDataBase_internal, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione))
                 Else
@@ -427,7 +427,7 @@ Partial Public Class FormElencoPostazioniEreditato350
             If TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FORNITORE_SUPPORTO).SwMostraColonna Then
                 StringaDescrizione = ""
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FORNITORE_SUPPORTO).NomeColonna)).Index, NumeroRiga)
-                If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto) Then
+                If LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
                 Else
@@ -443,7 +443,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 ' The contract is keyed by the support supplier. Priority and coverage below are
                 ' keyed by both supplier and contract, so a change of supplier on a row changes
                 ' which contracts, priorities and coverages can be read for it.
-                If LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto) Then
+                If LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                 Else
@@ -458,7 +458,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PRIORITA).NomeColonna)).Index, NumeroRiga)
                 ' The priority lookup needs the supplier and contract SIDs of the same row as well
                 ' as its own SID.
-                If LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDPriorità) Then
+                If LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDPriorità) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
                 Else
@@ -474,7 +474,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga)
                 ' The coverage lookup follows the same supplier and contract chain as the
                 ' priority.
-                If LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDCopertura) Then
+                If LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDCopertura) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
                 Else
@@ -488,7 +488,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 StringaDescrizione = ""
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO).NomeColonna)).Index, NumeroRiga)
                 ' The first-level support group type is keyed by organization alone.
-                If LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1) Then
+                If LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
                 Else
@@ -503,7 +503,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO).NomeColonna)).Index, NumeroRiga)
                 ' The second-level type is also keyed by organization alone, not by the
                 ' first-level type.
-                If LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2) Then
+                If LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                 Else
@@ -518,7 +518,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 CellaImmagineECorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaPostazioni_internal(IndiceColonnaTabellaPostazioni.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga)
                 ' The support group is keyed by both support group types, the same SIDs that are
                 ' shown in the two columns above.
-                If LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1,
+                If LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1,
                 OggettoPostazioneCorrente.SIDTipoGruppoSupporto2, OggettoPostazioneCorrente.SIDGruppoSupporto) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     CellaImmagineECorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
@@ -551,7 +551,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                 ' This lookup receives the object's own manager description and manager type
                 ' fields rather than a local buffer. The text shown below is read back from that
                 ' same field, so it shows whatever the lookup leaves there.
-                If LeggiDescrizionePostazioneManager(NomeServer_internal, NomeDataBase_internal, DBNet.Connessione, OggettoPostazioneCorrente.DescrizionePostazioneManager, OggettoPostazioneCorrente.SIDTipoPostazioneManager, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazioneManager) Then
+                If LeggiDescrizionePostazioneManager(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoPostazioneCorrente.DescrizionePostazioneManager, OggettoPostazioneCorrente.SIDTipoPostazioneManager, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazioneManager) Then
                     CellaImmagineECorrente.Style.ForeColor = Color.Black
                     ' GUID_NULLO means there is no manager. The text stays black and the icon is
                     ' removed, instead of showing a type icon.

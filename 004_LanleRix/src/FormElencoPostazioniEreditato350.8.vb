@@ -70,7 +70,7 @@ Partial Public Class FormElencoPostazioniEreditato350
 
             ' On False only MessaggioErrore is shown. The SID variables passed here are the same
             ' ones handed to MostraPostazione below.
-            If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, SQL_LEGGI_POSIZIONE_POSTAZIONE, PuntatoreOggettoPostazioneRiga.SIDOrganizzazione, PuntatoreOggettoPostazioneRiga.SIDPostazione, SIDOrganizzazione, SIDPostazione, SIDComputer, SIDPrinter, SIDLavoro, MessaggioErrore) = True Then
+            If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoPostazioneRiga.SIDOrganizzazione, PuntatoreOggettoPostazioneRiga.SIDPostazione, SIDOrganizzazione, SIDPostazione, SIDComputer, SIDPrinter, SIDLavoro, MessaggioErrore) = True Then
 
                 ' If the organization is blocked nothing is opened and no message is shown.
                 If LogiXSP_internal.InfoOrganizzazioneBloccata(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoPostazioneRiga.SIDOrganizzazione) = False Then
@@ -114,7 +114,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                         PuntatoreAsset_internal.Focus()
 
                         'Importante: ora va ricostruita la lista delle chiamate dopo la proprietà!
-                        FormWizardApriTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, SQL_INSERT_CHIAMATA_350,
+                        FormWizardApriTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                                                             VersioneDataBase_internal,
                                                             PuntatoreOggettoPostazioneRiga.SIDOrganizzazione, PuntatoreOggettoPostazioneRiga.SIDPostazione, ListaDegliSIDOggettiSelezionati,
                                                             TipoDiOggettoSelezionato, ProgressBarCaricamentoDati_internal, ListaChiamateCreate)
@@ -122,7 +122,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                         ' redrawn when the wizard returned at least one ticket.
                         If ListaChiamateCreate.Count > 0 Then
 
-                            FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, SQL_ELENCA_CHIAMATE_APERTE_350,
+                            FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                                                     VersioneDataBase_internal,
                                                     ListaChiamateCreate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
 
@@ -201,14 +201,14 @@ Partial Public Class FormElencoPostazioniEreditato350
                 ' With several workstations there is no single one to attach, so GUID_NULLO goes
                 ' in its place. The organization comes from the first row, and the check above has
                 ' already shown it is shared by all rows.
-                FormWizardApriTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, SQL_INSERT_CHIAMATA_350,
+                FormWizardApriTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                                                             VersioneDataBase_internal,
                                                             SIDOrganizzazioneSel, GUID_NULLO, ListaDegliSIDOggettiSelezionati,
                                                             TipoDiOggettoSelezionato, ProgressBarCaricamentoDati_internal, ListaChiamateCreate)
 
                 If ListaChiamateCreate.Count > 0 Then
 
-                    FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, SQL_ELENCA_CHIAMATE_APERTE_350,
+                    FunzioniTabelle.ElencaChiamateAperte350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                                             VersioneDataBase_internal,
                                             ListaChiamateCreate, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
 
@@ -270,7 +270,7 @@ Partial Public Class FormElencoPostazioniEreditato350
 
         If RispostaUtente = DialogResult.Yes Then
 
-            FormPostazioniElaborazioneMultiplaLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, SQL_POSTAZIONI_ELABORAZIONE_MULTIPLA_,
+            FormPostazioniElaborazioneMultiplaLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal,
                                                                     TipoLogElaborazioneMultiplaPostazioni.LOG_ELIMINAZIONE,
                                                                     ListaPostazioniDaLavorare)
 

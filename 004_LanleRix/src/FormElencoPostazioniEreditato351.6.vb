@@ -19,7 +19,7 @@ Partial Public Class FormElencoPostazioniEreditato351
         Messaggio = ""
 
         ' While the form is closing, no cell is written.
-        If SwRichiestaChiusuraForm = False Then
+        If SwRichiestaChiusuraForm_internal = False Then
 
             ' A row number of -1 asks for a new row appended at the end; any other value updates
             ' that row in place. Only a new row gets its Tag, which holds the organisation and
@@ -32,14 +32,14 @@ Partial Public Class FormElencoPostazioniEreditato351
 
             ' The organisation column has no lookup and no forbidden state; its text comes
             ' straight from the object.
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE)
                 If .SwMostraColonna = True Then
                     ' The grid column is found by the upper-case form of NomeColonna, so the
                     ' grid's column names must match that form. The cell is assigned to an
                     ' image-and-text cell variable, so the column must hold that cell type or the
                     ' conversion fails at run time.
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
-                    CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_ORGANIZZAZIONE)
+                    CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
                     CellaCorrenteConTesto.Testo = OggettoPostazioneCorrente.DescrizioneOrganizzazione
                 End If
             End With
@@ -48,12 +48,12 @@ Partial Public Class FormElencoPostazioniEreditato351
             ' database call per row. It runs before the area to room blocks because they test
             ' SIDArea and SIDRoom, the same fields handed to this call. When none of these columns
             ' is shown, the object's location IDs are not passed anywhere here.
-            If Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna = True Or Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna = True Or Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna = True Or Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna = True Or Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna = True Or Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna = True Then
+            If Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA).SwMostraColonna = True Or Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO).SwMostraColonna = True Or Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING).SwMostraColonna = True Or Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO).SwMostraColonna = True Or Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM).SwMostraColonna = True Or Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE).SwMostraColonna = True Then
                 'Leggo gli ID area, sito, building e room correnti
-                ModuliComuni.LeggiPosizionePostazione(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom, Messaggio)
+                ModuliComuni.LeggiPosizionePostazione(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom, Messaggio)
             End If
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_AREA)
                 If .SwMostraColonna = True Then
                     ' Cleared before each lookup so that, if the lookup does not write it, this
                     ' column shows empty text and not the text left by the previous column.
@@ -69,17 +69,17 @@ Partial Public Class FormElencoPostazioniEreditato351
                     ' any other room. The same three-way rule is repeated for site, building,
                     ' floor and room, so keep the copies in step.
                     If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneArea(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea)
+                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneArea(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea)
 
                         ' A False result means the user may not see this item: the text turns red
                         ' and the forbidden icon replaces the normal one. The text is still
                         ' written, so it shows whatever the lookup left in NomePostazione.
                         If SwVisualizzato = True Then
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_AREA)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_AREA)
                         Else
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_AREA_VIETATA)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_AREA_VIETATA)
                         End If
 
                         CellaCorrenteConTesto.Testo = NomePostazione
@@ -89,12 +89,12 @@ Partial Public Class FormElencoPostazioniEreditato351
                         ' style, which is not necessarily plain text.
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
                     ElseIf OggettoPostazioneCorrente.SIDRoom = ModuloInizio.GUID_ROOM_INGRESSO Then
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_INGRESSO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_INGRESSO)
                         CellaCorrenteConTesto.Testo = My.Resources.Ingresso
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Green
                     Else
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_USCITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_USCITA)
                         CellaCorrenteConTesto.Testo = My.Resources.Uscita
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
@@ -102,32 +102,32 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_SITO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneSito(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito)
+                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneSito(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito)
 
                         If SwVisualizzato = True Then
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_SITO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_SITO)
                         Else
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_SITO_VIETATO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_SITO_VIETATO)
                         End If
 
                         CellaCorrenteConTesto.Testo = NomePostazione
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
                     ElseIf OggettoPostazioneCorrente.SIDRoom = ModuloInizio.GUID_ROOM_INGRESSO Then
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_INGRESSO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_INGRESSO)
                         CellaCorrenteConTesto.Testo = My.Resources.Ingresso
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Green
                     Else
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_USCITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_USCITA)
                         CellaCorrenteConTesto.Testo = My.Resources.Uscita
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
@@ -135,32 +135,32 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_BUILDING)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneBuilding(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding)
+                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneBuilding(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding)
 
                         If SwVisualizzato = True Then
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_BUILDING)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_BUILDING)
                         Else
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_BUILDING_VIETATO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_BUILDING_VIETATO)
                         End If
 
                         CellaCorrenteConTesto.Testo = NomePostazione
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
                     ElseIf OggettoPostazioneCorrente.SIDRoom = ModuloInizio.GUID_ROOM_INGRESSO Then
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_INGRESSO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_INGRESSO)
                         CellaCorrenteConTesto.Testo = My.Resources.Ingresso
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Green
                     Else
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_USCITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_USCITA)
                         CellaCorrenteConTesto.Testo = My.Resources.Uscita
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
@@ -168,32 +168,32 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PIANO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                        SwVisualizzato = FunzioniTabelle.LeggiDescrizionePiano(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano)
+                        SwVisualizzato = FunzioniTabelle.LeggiDescrizionePiano(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano)
 
                         If SwVisualizzato = True Then
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_PIANO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PIANO)
                         Else
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_PIANO_VIETATO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PIANO_VIETATO)
                         End If
 
                         CellaCorrenteConTesto.Testo = NomePostazione
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
                     ElseIf OggettoPostazioneCorrente.SIDRoom = ModuloInizio.GUID_ROOM_INGRESSO Then
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_INGRESSO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_INGRESSO)
                         CellaCorrenteConTesto.Testo = My.Resources.Ingresso
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Green
                     Else
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_USCITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_USCITA)
                         CellaCorrenteConTesto.Testo = My.Resources.Uscita
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
@@ -201,32 +201,32 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     If OggettoPostazioneCorrente.SIDArea <> ModuloInizio.GUID_SISTEMA Then
-                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneRoom(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom)
+                        SwVisualizzato = FunzioniTabelle.LeggiDescrizioneRoom(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDArea, OggettoPostazioneCorrente.SIDSito, OggettoPostazioneCorrente.SIDBuilding, OggettoPostazioneCorrente.SIDPiano, OggettoPostazioneCorrente.SIDRoom)
 
                         If SwVisualizzato = True Then
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_ROOM)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ROOM)
                         Else
                             CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_ROOM_VIETATA)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ROOM_VIETATA)
                         End If
 
                         CellaCorrenteConTesto.Testo = NomePostazione
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
                     ElseIf OggettoPostazioneCorrente.SIDRoom = ModuloInizio.GUID_ROOM_INGRESSO Then
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_INGRESSO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_INGRESSO)
                         CellaCorrenteConTesto.Testo = My.Resources.Ingresso
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Green
                     Else
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_USCITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_USCITA)
                         CellaCorrenteConTesto.Testo = My.Resources.Uscita
                         CellaCorrenteConTesto.Style.Font = New Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
@@ -235,7 +235,7 @@ Partial Public Class FormElencoPostazioniEreditato351
             End With
 
             'Imposto il campo Descrizione postazione.
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
@@ -248,17 +248,17 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                         Case ModuloInizio.GUID_POSTAZIONE_CARICO
                             NomePostazione = My.Resources.Carico
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CARICO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CARICO)
 
                         Case ModuloInizio.GUID_POSTAZIONE_SCARICO_250
                             NomePostazione = My.Resources.Scarico
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_SCARICO)
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_SCARICO)
 
                         Case Else
                             NomePostazione = OggettoPostazioneCorrente.DescrizionePostazione
                             ' Any other workstation shows its stored description with the icon for
                             ' its workstation type.
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione))
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione))
 
                     End Select
 
@@ -272,14 +272,14 @@ Partial Public Class FormElencoPostazioniEreditato351
 
             ' Plain value columns are copied from the object with no lookup and no formatting. A
             ' shown column is always overwritten, so an updated row gets the current value.
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.LoginOperatoreModifica
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DATA_MODIFICA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_MODIFICA)
                 If .SwMostraColonna = True Then
                     ' DATA_DUMMY stands for no date. The cell is then not written at all, so on a
                     ' new row it stays empty.
@@ -290,28 +290,28 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.Telefono
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.EMAIL)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.EMAIL)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.EMail
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.UtenteDominioAssociato
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     ' NormalizzaCampoFreeText decides what the cell shows. When its result differs
@@ -328,42 +328,42 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO_2)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO_2)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.Telefono2
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.TelefonoAbitazione
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE_2)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE_2)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.TelefonoAbitazione2
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO_MOBILE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO_MOBILE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.TelefonoMobile
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TELEFONO_FAX)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TELEFONO_FAX)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.TelefonoFax
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
@@ -371,14 +371,14 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                     ' Cost centre lookups have no system-area exception, so they always run for a
                     ' shown column.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroCosto(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroCosto(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROCOSTO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROCOSTO)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROCOSTO_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -386,21 +386,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' The sub cost centre is looked up together with its parent cost centre.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroSubCosto(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROSUBCOSTO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBCOSTO)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROSUBCOSTO_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -408,7 +408,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
@@ -416,14 +416,14 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                     ' The sub-sub cost centre is looked up with both the cost centre and the sub
                     ' cost centre above it.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto, OggettoPostazioneCorrente.SIDCentroSubSubCosto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDCentroCosto, OggettoPostazioneCorrente.SIDCentroSubCosto, OggettoPostazioneCorrente.SIDCentroSubSubCosto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROSUBSUBCOSTO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -431,7 +431,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
@@ -439,14 +439,14 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                     ' The three flag columns share one pair of icons; only the text and the ID
                     ' passed tell them apart.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag1Postazione(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag1Postazione(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag1Postazione)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -454,7 +454,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.NOTE_FLAG1_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_FLAG1_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoPostazioneCorrente.NoteFlag1Postazione)
@@ -467,20 +467,20 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag2Postazione(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag2Postazione(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag2Postazione)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -488,7 +488,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.NOTE_FLAG2_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_FLAG2_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoPostazioneCorrente.NoteFlag2Postazione)
@@ -501,20 +501,20 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag3Postazione(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFlag3Postazione(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFlag3Postazione)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -522,7 +522,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.NOTE_FLAG3_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.NOTE_FLAG3_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoPostazioneCorrente.NoteFlag3Postazione)
@@ -535,23 +535,23 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.TIPO_POSTAZIONE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.TIPO_POSTAZIONE)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoPostazione(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoPostazione(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
                         ' The icon comes from the workstation type through the same call used for
                         ' the description column. A forbidden type gets
                         ' IMMAGINE_POSTAZIONE_VIETATA instead.
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione))
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazione))
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_POSTAZIONE_VIETATA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -559,27 +559,27 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.ATTIVA_ASSISTENZA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.ATTIVA_ASSISTENZA)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.AttivaAssistenza
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FORNITORE_SUPPORTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_FORNITORE_SUPPORTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFornitore(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneFornitore(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FORNITORE)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FORNITORE)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_FORNITORE_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_FORNITORE_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -587,21 +587,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CONTRATTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_CONTRATTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' The contract is looked up together with its support supplier.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneContratto350(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneContratto350(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CONTRATTO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CONTRATTO)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CONTRATTO_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -609,21 +609,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PRIORITA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_PRIORITA)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' Priority is looked up with the supplier and the contract it belongs to.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizionePriorità350(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDPriorità)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizionePriorità350(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDPriorità)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_PRIORITA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PRIORITA)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_PRIORITA_VIETATA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -631,21 +631,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_COPERTURA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_COPERTURA)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
 
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' Coverage is looked up with the supplier and the contract it belongs to.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCopertura350(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDCopertura)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneCopertura350(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDFornitoreSupporto, OggettoPostazioneCorrente.SIDContratto, OggettoPostazioneCorrente.SIDCopertura)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_COPERTURA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_COPERTURA)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_COPERTURA_VIETATA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_COPERTURA_VIETATA)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -653,21 +653,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' Each support group type level is looked up by organisation and its own ID
                     ' only.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -675,19 +675,19 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -695,20 +695,20 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_GRUPPO_SUPPORTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_GRUPPO_SUPPORTO)
                 If .SwMostraColonna = True Then
                     NomePostazione = ""
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' The support group is looked up with both support group type levels above it.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2, OggettoPostazioneCorrente.SIDGruppoSupporto)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, NomePostazione, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoGruppoSupporto1, OggettoPostazioneCorrente.SIDTipoGruppoSupporto2, OggettoPostazioneCorrente.SIDGruppoSupporto)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_GRUPPOSUPPORTO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                     End If
 
                     CellaCorrenteConTesto.Testo = NomePostazione
@@ -716,14 +716,14 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.ATTIVA_AGGIORNAMENTO_AUTOMATICO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.ATTIVA_AGGIORNAMENTO_AUTOMATICO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.AttivaAggiornamentoAutomatico
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO)
                 If .SwMostraColonna = True Then
                     ' Same rule as the change date: DATA_DUMMY leaves the cell unwritten.
                     If OggettoPostazioneCorrente.DataUltimoAggiornamentoAutomatico <> ModuloInizio.DATA_DUMMY Then
@@ -733,21 +733,21 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DIPARTIMENTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DIPARTIMENTO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.Dipartimento
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE_MANAGER)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE_MANAGER)
                 If .SwMostraColonna = True Then
                     CellaCorrenteConTesto = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
 
                     ' Unlike the other lookups, the manager's text and type travel in the object's
                     ' own fields rather than in NomePostazione. The icon and the text below read
                     ' those fields after the call.
-                    SwVisualizzato = FunzioniTabelle.LeggiDescrizionePostazioneManager(Me.NomeServer, Me.NomeDataBase, Me.FileXMLSettaggi, OggettoPostazioneCorrente.DescrizionePostazioneManager, OggettoPostazioneCorrente.SIDTipoPostazioneManager, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazioneManager)
+                    SwVisualizzato = FunzioniTabelle.LeggiDescrizionePostazioneManager(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, OggettoPostazioneCorrente.DescrizionePostazioneManager, OggettoPostazioneCorrente.SIDTipoPostazioneManager, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDPostazioneManager)
 
                     If SwVisualizzato = True Then
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Black
@@ -755,13 +755,13 @@ Partial Public Class FormElencoPostazioniEreditato351
                         ' GUID_NULLO means no manager is set. The cell then has no icon but keeps
                         ' black text.
                         If OggettoPostazioneCorrente.SIDPostazioneManager <> ModuloInizio.GUID_NULLO Then
-                            CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazioneManager))
+                            CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(Me.NomeServer, Me.NomeDataBase, OggettoPostazioneCorrente.SIDOrganizzazione, OggettoPostazioneCorrente.SIDTipoPostazioneManager))
                         Else
                             CellaCorrenteConTesto.Immagine = Nothing
                         End If
                     Else
                         CellaCorrenteConTesto.Style.ForeColor = System.Drawing.Color.Red
-                        CellaCorrenteConTesto.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_POSTAZIONE_VIETATA)
+                        CellaCorrenteConTesto.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
 
                     CellaCorrenteConTesto.Testo = OggettoPostazioneCorrente.DescrizionePostazioneManager
@@ -769,35 +769,35 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.MATRICOLA_AZIENDALE)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.MATRICOLA_AZIENDALE)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.MatricolaAziendale
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.SWPUBLIC)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.SWPUBLIC)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.SwPublic
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.PREFISSO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.PREFISSO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.Prefisso
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.RUOLO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.RUOLO)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.Ruolo
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.DATA_SCADENZA_ELEMENTO)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DATA_SCADENZA_ELEMENTO)
                 If .SwMostraColonna = True Then
                     ' Same rule as the change date: DATA_DUMMY leaves the cell unwritten.
                     If OggettoPostazioneCorrente.DataScadenzaElemento <> ModuloInizio.DATA_DUMMY Then
@@ -807,14 +807,14 @@ Partial Public Class FormElencoPostazioniEreditato351
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.SW_POSTAZIONE_PREDEFINITA)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.SW_POSTAZIONE_PREDEFINITA)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.SwPostazionePredefinita
                 End If
             End With
 
-            With Me.TabellaPostazioni.Item(IndiceColonnaTabellaPostazioni.SIP)
+            With Me.TabellaPostazioni_internal.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.SIP)
                 If .SwMostraColonna = True Then
                     CellaCorrente = Me.GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns(.NomeColonna.ToUpper).Index, NumeroRiga)
                     CellaCorrente.Value = OggettoPostazioneCorrente.SIP

@@ -71,7 +71,7 @@ Partial Public Class FormElencoPostazioniEreditato351
             ' The key is opened writable because DeleteSubKeyTree needs write access. If the
             ' Layouts key does not exist, nothing is deleted, the flag stays False, and the
             ' confirmation and submenu reload still run.
-            ChiaveLayouts = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
+            ChiaveLayouts = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts", True)
             If ChiaveLayouts IsNot Nothing Then
 
                 Try
@@ -124,7 +124,7 @@ Partial Public Class FormElencoPostazioniEreditato351
         ' was opened from.
         ElencoPostazioni.ShowDialogConDati(NomeServer_internal,
                                            NomeDataBase_internal,
-                                           TimeOutConnessione_internal,
+                                           ConnectionTimeOut_internal,
                                            PuntatorePostazione.SIDOrganizzazione,
                                            PuntatorePostazione.SIDPostazione,
                                            GrigliaDatiVB,
@@ -197,7 +197,7 @@ Partial Public Class FormElencoPostazioniEreditato351
 
             If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal,
                                                               NomeDataBase_internal,
-                                                              TimeOutConnessione_internal,
+                                                              ConnectionTimeOut_internal,
                                                               PuntatoreOggettoPostazione.SIDOrganizzazione,
                                                               PuntatoreOggettoPostazione.SIDPostazione,
                                                               NomeConnessioneComputer,
@@ -621,7 +621,7 @@ Partial Public Class FormElencoPostazioniEreditato351
 
             FinestraPostazioniElaborazioneMultipla.ShowDialogConDati(NomeServer_internal,
                                                                      NomeDataBase_internal,
-                                                                     TimeOutConnessione_internal,
+                                                                     ConnectionTimeOut_internal,
                                                                      TipoLogElaborazioneMultiplaPostazioni.LOG_TRASFERIMENTO,
                                                                      ListaOggettiSelezionatiSortedList)
             ' After the modal log window closes, each row still selected in the grid is read
@@ -686,7 +686,7 @@ Partial Public Class FormElencoPostazioniEreditato351
             ' the move to the exit position.
             FinestraPostazioniElaborazioneMultipla.ShowDialogConDati(NomeServer_internal,
                                                                      NomeDataBase_internal,
-                                                                     TimeOutConnessione_internal,
+                                                                     ConnectionTimeOut_internal,
                                                                      TipoLogElaborazioneMultiplaPostazioni.LOG_SCARICO,
                                                                      ListaOggettiSelezionatiSortedList)
 

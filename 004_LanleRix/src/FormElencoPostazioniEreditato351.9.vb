@@ -55,7 +55,7 @@ Partial Public Class FormElencoPostazioniEreditato351
             '
             'Controllo la posizione dell'oggetto selezionato per fare in modo che almeno sia legato in modo biunivoco ad un piano
             '
-            If ModuliComuni_internal.LeggiPosizionePostazione(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.UserIDConnessoAlDB_internal, PuntatoreOggettoPostazione.SIDOrganizzazione, PuntatoreOggettoPostazione.SIDPostazione, SIDSelezionateEdificio, SIDSelezionatePiano, SIDSelezionateStanza, SIDSelezionateArmadio, SidOggettoUnivoco, TestoErrore) Then
+            If ModuliComuni_internal.LeggiPosizionePostazione(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoPostazione.SIDOrganizzazione, PuntatoreOggettoPostazione.SIDPostazione, SIDSelezionateEdificio, SIDSelezionatePiano, SIDSelezionateStanza, SIDSelezionateArmadio, SidOggettoUnivoco, TestoErrore) Then
                 ' ''
                 ' '' Controllo se l'oggetto è bloccato
                 ' ''
@@ -107,7 +107,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                     '
                     FormNuovaChiamata.ShowDialogConDati(Me.NomeServer_internal, _
                                                 Me.NomeDataBase_internal, _
-                                                Me.UserIDConnessoAlDB_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 Me.VersioneDataBase_internal, _
                                                 PuntatoreOggettoPostazione.SIDOrganizzazione, _
                                                 PuntatoreOggettoPostazione.SIDPostazione, _
@@ -120,7 +120,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                     If ListaOEPBefore350.Count > 0 Then
                         FunzioniTabelle.ElencaChiamateAperte350(Me.NomeServer_internal, _
                                                 Me.NomeDataBase_internal, _
-                                                Me.UserIDConnessoAlDB_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 Me.VersioneDataBase_internal, _
                               ListaOEPBefore350, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
                     End If
@@ -196,7 +196,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                     '
                     FormNuovaChiamata.ShowDialogConDati(Me.NomeServer_internal, _
                                             Me.NomeDataBase_internal, _
-                                            Me.UserIDConnessoAlDB_internal, _
+                                            ConnectionTimeOut_internal, _
                                             Me.VersioneDataBase_internal, _
                                             SIDSelezionateOrganizzazione, _
                                             GUID_NULLO, _
@@ -207,7 +207,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                     If ListaOEPBefore350.Count > 0 Then
                         FunzioniTabelle.ElencaChiamateAperte350(Me.NomeServer_internal, _
                                                 Me.NomeDataBase_internal, _
-                                                Me.UserIDConnessoAlDB_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 Me.VersioneDataBase_internal, _
                               ListaOEPBefore350, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal)
                     End If
@@ -262,7 +262,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 '
                 FormElabMultipla.ShowDialogConDati(Me.NomeServer_internal, _
                                                 Me.NomeDataBase_internal, _
-                                                Me.UserIDConnessoAlDB_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 TipoLogElaborazioneMultiplaPostazioni.LOG_ELIMINAZIONE, _
                                                 ListaPostazioni)
 

@@ -214,7 +214,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
             If ModuliComuni_internal.LeggiPosizioneServizioEnterprise(
                         NomeServer_internal,
                         NomeDataBase_internal,
-                        VersioneDataBaseCorrente_internal,
+                        ConnectionTimeOut_internal,
                         PuntatoreOggettoServizioEnterprise.SIDOrganizzazione,
                         PuntatoreOggettoServizioEnterprise.SIDServizioEnterprise,
                         PosizioneServizioEnterprise,
@@ -303,7 +303,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                         NuovaChiamata.ShowDialogConDati(
                         NomeServer_internal,
                         NomeDataBase_internal,
-                        VersioneDataBaseCorrente_internal,
+                        ConnectionTimeOut_internal,
                         VersioneDataBase_internal,
                         PuntatoreOggettoServizioEnterprise.SIDOrganizzazione,
                         PuntatoreOggettoServizioEnterprise.SIDServizioEnterprise,
@@ -320,7 +320,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                             FunzioniTabelle.ElencaChiamateAperte350(
                                 NomeServer_internal,
                                 NomeDataBase_internal,
-                                VersioneDataBaseCorrente_internal,
+                                ConnectionTimeOut_internal,
                                 VersioneDataBase_internal,
                                 ListaChiamateAperte,
                                 ProgressBarCaricamentoDati_internal,
@@ -436,7 +436,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                         NuovaChiamata.ShowDialogConDati(
                         NomeServer_internal,
                         NomeDataBase_internal,
-                        VersioneDataBaseCorrente_internal,
+                        ConnectionTimeOut_internal,
                         VersioneDataBase_internal,
                         SIDOrganizzazione,
                         ModuloInizio.GUID_NULLO,
@@ -453,7 +453,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                             FunzioniTabelle.ElencaChiamateAperte350(
                                 NomeServer_internal,
                                 NomeDataBase_internal,
-                                VersioneDataBaseCorrente_internal,
+                                ConnectionTimeOut_internal,
                                 VersioneDataBase_internal,
                                 ListaChiamateAperte,
                                 ProgressBarCaricamentoDati_internal,
@@ -528,7 +528,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
             FinestraElaborazioneMultiplaServiziEnterprise.ShowDialogConDati(
                 NomeServer_internal,
                 NomeDataBase_internal,
-                VersioneDataBaseCorrente_internal,
+                ConnectionTimeOut_internal,
                 TipoLogElaborazioneMultiplaServiziEnterprise.LOG_ELIMINAZIONE,
                 ListaPuntatoriOggettoServizioEnterprise)
 

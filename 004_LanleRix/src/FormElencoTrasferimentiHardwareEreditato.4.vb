@@ -47,7 +47,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
             descPostazione = ""
             ' Unlike the other levels, the organisation is always looked up when its column is
             ' shown. It has no GUID_SISTEMA check.
-            swDatoValido = FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, _
+            swDatoValido = FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, _
                                                                           SIDOrganizzazione_internal)
 
             ' A valid entry gets the normal icon in black; an invalid one gets the forbidden icon
@@ -82,7 +82,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' Each shown location column costs one database read per row added.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, _
                                                                     SIDAreaDa_internal)
 
                 If swDatoValido Then
@@ -142,7 +142,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The site read is given the organisation and source area above it.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
                                                                     SIDSitoDa_internal)
 
                 If swDatoValido Then
@@ -198,7 +198,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The building read gets the full parent chain: organisation, area and site.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
                                                                         SIDSitoDa_internal, SIDBuildingDa_internal)
 
                 If swDatoValido Then
@@ -252,7 +252,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The floor read gets organisation, area, site and building above it.
-                swDatoValido = FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
                                                                      SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal)
 
                 If swDatoValido Then
@@ -306,7 +306,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The room read gets the whole chain from organisation down to floor.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaDa_internal, _
                                                                     SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal)
 
                 If swDatoValido Then
@@ -367,7 +367,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' The 250 reader receives only the organisation and the postazione SID,
                         ' not the area-to-room chain.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, _
                                                                                      SIDPostazioneDa_internal)
 
                         '3.0.1, 3.0.2, 3.0.3
@@ -375,7 +375,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' The 301 reader also reports through swContenitore whether the postazione
                         ' is a container.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, swContenitore, descPostazione, SIDOrganizzazione_internal, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, swContenitore, descPostazione, SIDOrganizzazione_internal, _
                                                                                      SIDPostazioneDa_internal)
 
                         '3.0.5
@@ -383,7 +383,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' The 350 reader fills GUIDPostazione. The source column keeps its fixed
                         ' icon, while the destination column uses that value to pick one.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, GUIDPostazione, descPostazione, SIDOrganizzazione_internal, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, GUIDPostazione, descPostazione, SIDOrganizzazione_internal, _
                                                                                      SIDPostazioneDa_internal)
 
                 End Select
@@ -454,7 +454,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
             If SIDAreaA_internal <> ModuloInizio.GUID_SISTEMA Then
 
                 descPostazione = ""
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, _
                                                                     SIDAreaA_internal)
 
                 If swDatoValido Then
@@ -509,7 +509,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The site read is given the organisation and destination area.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
                                                                     SIDSitoA_internal)
 
                 If swDatoValido Then
@@ -563,7 +563,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The building read gets organisation, destination area and site.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
                                                                         SIDSitoA_internal, SIDBuildingA_internal)
 
                 If swDatoValido Then
@@ -617,7 +617,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The floor read gets the destination chain down to the building.
-                swDatoValido = FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
                                                                      SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal)
 
                 If swDatoValido Then
@@ -671,7 +671,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 descPostazione = ""
                 ' The room read gets the destination chain down to the floor.
-                swDatoValido = FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
+                swDatoValido = FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, SIDAreaA_internal, _
                                                                     SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal)
 
                 If swDatoValido Then
@@ -735,7 +735,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' The 250 reader cannot tell containers apart, so only the plain
                         ' destination icon is used.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, descPostazione, SIDOrganizzazione_internal, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, descPostazione, SIDOrganizzazione_internal, _
                                                                                      SIDPostazioneA_internal)
 
                         If swDatoValido Then
@@ -755,7 +755,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' The 301 reader reports whether the destination postazione is a
                         ' container.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, swContenitore, descPostazione, SIDOrganizzazione_internal, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, swContenitore, descPostazione, SIDOrganizzazione_internal, _
                                                                                      SIDPostazioneA_internal)
 
 
@@ -787,7 +787,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                         ' This read also returns GUIDPostazione, used just below to choose the
                         ' icon.
-                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, _IDSistemaDaGestire, GUIDPostazione, descPostazione, _
+                        swDatoValido = FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, GUIDPostazione, descPostazione, _
                                                                                      SIDOrganizzazione_internal, SIDPostazioneA_internal)
 
 

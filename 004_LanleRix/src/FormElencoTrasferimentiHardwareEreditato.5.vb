@@ -61,7 +61,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
             ' text from appearing if the call leaves the value unchanged.
             If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, _
                                                                       NomeDataBase_internal, _
-                                                                      ConnessioneDB_internal, _
+                                                                      ConnectionTimeOut_internal, _
                                                                       DescrizioneTemp, _
                                                                       SIDOrganizzazione_internal) Then
                 CellaImmaginiEtesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
@@ -121,7 +121,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             ' origin chain feeds every origin column.
                             If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaDa_internal) Then
@@ -177,7 +177,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaDa_internal, _
@@ -228,7 +228,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaDa_internal, _
@@ -280,7 +280,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaDa_internal, _
@@ -333,7 +333,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaDa_internal, _
@@ -378,7 +378,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                         Case Is <= New Version(3, 0, 0)
                             If FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, _
                                                                                 NomeDataBase_internal, _
-                                                                                ConnessioneDB_internal, _
+                                                                                ConnectionTimeOut_internal, _
                                                                                 DescrizioneTemp, _
                                                                                 SIDOrganizzazione_internal, _
                                                                                 SIDPostazioneDa_internal) Then
@@ -394,7 +394,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             ' selects an icon; the text is the description in both cases.
                             If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, _
                                                                                 NomeDataBase_internal, _
-                                                                                ConnessioneDB_internal, _
+                                                                                ConnectionTimeOut_internal, _
                                                                                 SwPostazioneConContenitore, _
                                                                                 DescrizioneTemp, _
                                                                                 SIDOrganizzazione_internal, _
@@ -416,7 +416,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             ' returned True. A failed read uses the forbidden-workstation icon.
                             If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, _
                                                                              NomeDataBase_internal, _
-                                                                             ConnessioneDB_internal, _
+                                                                             ConnectionTimeOut_internal, _
                                                                              SIDTipoPostazione, _
                                                                              DescrizioneTemp, _
                                                                              SIDOrganizzazione_internal, _
@@ -475,7 +475,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaA_internal) Then
@@ -523,7 +523,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaA_internal, _
@@ -573,7 +573,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaA_internal, _
@@ -624,7 +624,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaA_internal, _
@@ -677,7 +677,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             DescrizioneTemp = ""
                             If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, _
                                                                        NomeDataBase_internal, _
-                                                                       ConnessioneDB_internal, _
+                                                                       ConnectionTimeOut_internal, _
                                                                        DescrizioneTemp, _
                                                                        SIDOrganizzazione_internal, _
                                                                        SIDAreaA_internal, _
@@ -722,7 +722,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                         Case Is <= New Version(3, 0, 0)
                             If FunzioniTabelle.LeggiDescrizionePostazione250(NomeServer_internal, _
                                                                                 NomeDataBase_internal, _
-                                                                                ConnessioneDB_internal, _
+                                                                                ConnectionTimeOut_internal, _
                                                                                 DescrizioneTemp, _
                                                                                 SIDOrganizzazione_internal, _
                                                                                 SIDPostazioneA_internal) Then
@@ -738,7 +738,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                             ' in red.
                             If FunzioniTabelle.LeggiDescrizionePostazione301(NomeServer_internal, _
                                                                                 NomeDataBase_internal, _
-                                                                                ConnessioneDB_internal, _
+                                                                                ConnectionTimeOut_internal, _
                                                                                 SwPostazioneConContenitore, _
                                                                                 DescrizioneTemp, _
                                                                                 SIDOrganizzazione_internal, _
@@ -756,7 +756,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                         Case Else
                             If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, _
                                                                             NomeDataBase_internal, _
-                                                                            ConnessioneDB_internal, _
+                                                                            ConnectionTimeOut_internal, _
                                                                             SIDTipoPostazione, _
                                                                             DescrizioneTemp, _
                                                                             SIDOrganizzazione_internal, _

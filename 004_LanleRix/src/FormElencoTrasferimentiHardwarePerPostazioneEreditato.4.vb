@@ -29,308 +29,308 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
     ' The loop variable walks layout positions from PRIMA_COLONNA to ULTIMA_COLONNA. It is
     ' passed to ColonnaPerOrdine as a position, while the column's identity comes from that
     ' entry's own IndiceColonna.
-    For IndiceColonna As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione = TabellaTrasferimentiHardwarePerPostazioneInterno.PRIMA_COLONNA To TabellaTrasferimentiHardwarePerPostazioneInterno.ULTIMA_COLONNA
+    For IndiceColonna As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.PRIMA_COLONNA To TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ULTIMA_COLONNA
       ' A position with no configured column is skipped, so gaps in the layout leave no empty
       ' grid column and shift later columns left.
-      If TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
+      If TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
         ' Branches on the identity stored at this position. An identity with no matching Case
         ' adds nothing and raises no error. If the layout lists the same identity at two
         ' positions, two columns are added and the field keeps the second.
-        Select Case TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+        Select Case TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_ORGANIZZAZIONE
             ' A Colonna field is only reassigned when its identity appears in the layout. After
             ' a rebuild without it, the field still holds whatever it held before: a column
             ' already removed by Clear, or Nothing if it was never built.
-            ColonnaDescrizioneOrganizzazione = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneOrganizzazione_internal = New DataGridViewImageAndTextColumn()
             ' Tag carries the column's layout identity, independent of the header text and of
             ' the Name set below.
-            ColonnaDescrizioneOrganizzazione.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneOrganizzazione_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
             ' The declared cell value type is String for every column built here.
-            ColonnaDescrizioneOrganizzazione.ValueType = New String("").GetType()
+            ColonnaDescrizioneOrganizzazione_internal.ValueType = New String("").GetType()
             ' FontStyle.Regular is zero, so the Or leaves the grid font's style unchanged. The
             ' cell font is a new Font with the grid's family, size and style.
-            ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             ' An empty format string leaves cell values shown through their default text
             ' conversion.
-            ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             ' Header text comes from the layout, so headings change with configuration and not
             ' with code.
-            ColonnaDescrizioneOrganizzazione.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneOrganizzazione_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
             ' Name is stored upper-cased, so any ordinal comparison against a column Name must
             ' use the upper-case form of the layout name.
-            ColonnaDescrizioneOrganizzazione.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneOrganizzazione_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
             ' Hidden columns are still created and added, so they keep their place in Columns
             ' and can be shown later without a rebuild.
-            ColonnaDescrizioneOrganizzazione.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneOrganizzazione_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
             ' NotSet makes the column follow the grid's own AutoSizeColumnsMode.
-            ColonnaDescrizioneOrganizzazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneOrganizzazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
             ' Automatic lets a header click sort the column. When the grid is bound, the sort
             ' goes through the data source.
-            ColonnaDescrizioneOrganizzazione.SortMode = DataGridViewColumnSortMode.Automatic
+            ColonnaDescrizioneOrganizzazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
             ' Add order sets the initial display order, which is why the layout's position order
             ' decides where the column appears.
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOrganizzazione)
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOrganizzazione_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_HARDWARE
             ' The device description uses the same image-and-text column type and settings as
             ' the organisation column.
-            ColonnaDescrizioneHardware = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneHardware.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizioneHardware.ValueType = New String("").GetType()
-            ColonnaDescrizioneHardware.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneHardware.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneHardware.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneHardware.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneHardware.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneHardware.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardware)
+            ColonnaDescrizioneHardware_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneHardware_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneHardware_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneHardware_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneHardware_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneHardware_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneHardware_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneHardware_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneHardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneHardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardware_internal)
             'Carico
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_AREA_CARICAMENTO
             ' Load-side place columns (area, site, building, floor, room, workstation) share the
             ' image-and-text column type and the settings used above. Only the field they are
             ' stored in differs.
-            ColonnaDescrizioneAreaCaricamento = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneAreaCaricamento_internal = New DataGridViewImageAndTextColumn()
             ' Tag holds the layout identity here too, as for the organisation and device
             ' columns.
-            ColonnaDescrizioneAreaCaricamento.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizioneAreaCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneAreaCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneAreaCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneAreaCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneAreaCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneAreaCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneAreaCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneAreaCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneAreaCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneAreaCaricamento)
+            ColonnaDescrizioneAreaCaricamento_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneAreaCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneAreaCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneAreaCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneAreaCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneAreaCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneAreaCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneAreaCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneAreaCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneAreaCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneAreaCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_SITO_CARICAMENTO
-            ColonnaDescrizioneSitoCaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneSitoCaricamento.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizioneSitoCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneSitoCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneSitoCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneSitoCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneSitoCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneSitoCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneSitoCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneSitoCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneSitoCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSitoCaricamento)
+            ColonnaDescrizioneSitoCaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneSitoCaricamento_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneSitoCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneSitoCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneSitoCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneSitoCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneSitoCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneSitoCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneSitoCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneSitoCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneSitoCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSitoCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_BUILDING_CARICAMENTO
-            ColonnaDescrizioneBuildingCaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneBuildingCaricamento.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizioneBuildingCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneBuildingCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneBuildingCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneBuildingCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneBuildingCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneBuildingCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneBuildingCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneBuildingCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneBuildingCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuildingCaricamento)
+            ColonnaDescrizioneBuildingCaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneBuildingCaricamento_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneBuildingCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneBuildingCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneBuildingCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneBuildingCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneBuildingCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneBuildingCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneBuildingCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneBuildingCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneBuildingCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuildingCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_PIANO_CARICAMENTO
-            ColonnaDescrizionePianoCaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizionePianoCaricamento.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizionePianoCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizionePianoCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizionePianoCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizionePianoCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizionePianoCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizionePianoCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizionePianoCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizionePianoCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizionePianoCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePianoCaricamento)
+            ColonnaDescrizionePianoCaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizionePianoCaricamento_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizionePianoCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizionePianoCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizionePianoCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizionePianoCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizionePianoCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizionePianoCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizionePianoCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizionePianoCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizionePianoCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePianoCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_ROOM_CARICAMENTO
-            ColonnaDescrizioneRoomCaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneRoomCaricamento.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IndiceColonna
-            ColonnaDescrizioneRoomCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneRoomCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneRoomCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneRoomCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneRoomCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneRoomCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneRoomCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneRoomCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneRoomCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoomCaricamento)
+            ColonnaDescrizioneRoomCaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneRoomCaricamento_internal.Tag = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+            ColonnaDescrizioneRoomCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneRoomCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneRoomCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneRoomCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneRoomCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneRoomCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneRoomCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneRoomCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneRoomCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoomCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_POSTAZIONE_CARICAMENTO
             ' Unlike the load-side place columns above it, this column gets no Tag. Code that
             ' reads Tag gets Nothing for it.
-            ColonnaDescrizionePostazioneCaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizionePostazioneCaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizionePostazioneCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizionePostazioneCaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizionePostazioneCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizionePostazioneCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizionePostazioneCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizionePostazioneCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizionePostazioneCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizionePostazioneCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneCaricamento)
+            ColonnaDescrizionePostazioneCaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizionePostazioneCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizionePostazioneCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizionePostazioneCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizionePostazioneCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizionePostazioneCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizionePostazioneCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizionePostazioneCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizionePostazioneCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizionePostazioneCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneCaricamento_internal)
             'Scarico
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_AREA_SCARICAMENTO
             ' Unload-side place columns mirror the load-side ones, each in its own field. None
             ' of them sets Tag, so they carry Nothing there.
-            ColonnaDescrizioneAreaScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneAreaScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneAreaScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneAreaScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneAreaScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneAreaScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneAreaScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneAreaScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneAreaScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneAreaScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneAreaScaricamento)
+            ColonnaDescrizioneAreaScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneAreaScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneAreaScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneAreaScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneAreaScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneAreaScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneAreaScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneAreaScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneAreaScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneAreaScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneAreaScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_SITO_SCARICAMENTO
-            ColonnaDescrizioneSitoScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneSitoScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneSitoScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneSitoScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneSitoScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneSitoScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneSitoScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneSitoScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneSitoScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneSitoScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSitoScaricamento)
+            ColonnaDescrizioneSitoScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneSitoScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneSitoScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneSitoScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneSitoScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneSitoScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneSitoScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneSitoScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneSitoScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneSitoScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSitoScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_BUILDING_SCARICAMENTO
-            ColonnaDescrizioneBuildingScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneBuildingScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneBuildingScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneBuildingScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneBuildingScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneBuildingScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneBuildingScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneBuildingScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneBuildingScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneBuildingScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuildingScaricamento)
+            ColonnaDescrizioneBuildingScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneBuildingScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneBuildingScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneBuildingScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneBuildingScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneBuildingScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneBuildingScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneBuildingScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneBuildingScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneBuildingScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuildingScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_PIANO_SCARICAMENTO
-            ColonnaDescrizionePianoScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizionePianoScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizionePianoScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizionePianoScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizionePianoScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizionePianoScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizionePianoScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizionePianoScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizionePianoScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizionePianoScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePianoScaricamento)
+            ColonnaDescrizionePianoScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizionePianoScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizionePianoScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizionePianoScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizionePianoScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizionePianoScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizionePianoScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizionePianoScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizionePianoScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizionePianoScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePianoScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_ROOM_SCARICAMENTO
-            ColonnaDescrizioneRoomScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizioneRoomScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizioneRoomScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizioneRoomScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizioneRoomScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizioneRoomScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizioneRoomScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizioneRoomScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizioneRoomScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizioneRoomScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoomScaricamento)
+            ColonnaDescrizioneRoomScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizioneRoomScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizioneRoomScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizioneRoomScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizioneRoomScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizioneRoomScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizioneRoomScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizioneRoomScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizioneRoomScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizioneRoomScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoomScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_POSTAZIONE_SCARICAMENTO
-            ColonnaDescrizionePostazioneScaricamento = New DataGridViewImageAndTextColumn()
-            ColonnaDescrizionePostazioneScaricamento.ValueType = New String("").GetType()
-            ColonnaDescrizionePostazioneScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDescrizionePostazioneScaricamento.DefaultCellStyle.Format = ""
-            ColonnaDescrizionePostazioneScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDescrizionePostazioneScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDescrizionePostazioneScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDescrizionePostazioneScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDescrizionePostazioneScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDescrizionePostazioneScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneScaricamento)
+            ColonnaDescrizionePostazioneScaricamento_internal = New DataGridViewImageAndTextColumn()
+            ColonnaDescrizionePostazioneScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDescrizionePostazioneScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDescrizionePostazioneScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaDescrizionePostazioneScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDescrizionePostazioneScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDescrizionePostazioneScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDescrizionePostazioneScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDescrizionePostazioneScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDescrizionePostazioneScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.CAUSALE_CARICAMENTO
             ' Reasons use a plain text column, so no image is drawn beside the text as it is in
             ' the place columns.
-            ColonnaCausaleCaricamento = New DataGridViewTextBoxColumn()
-            ColonnaCausaleCaricamento.ValueType = New String("").GetType()
-            ColonnaCausaleCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaCausaleCaricamento.DefaultCellStyle.Format = ""
-            ColonnaCausaleCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaCausaleCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaCausaleCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaCausaleCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaCausaleCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaCausaleCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaCausaleCaricamento)
+            ColonnaCausaleCaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaCausaleCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaCausaleCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaCausaleCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaCausaleCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaCausaleCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaCausaleCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaCausaleCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaCausaleCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaCausaleCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaCausaleCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.CAUSALE_SCARICAMENTO
             ' Same plain text settings as the load reason, stored in its own field.
-            ColonnaCausaleScaricamento = New DataGridViewTextBoxColumn()
-            ColonnaCausaleScaricamento.ValueType = New String("").GetType()
-            ColonnaCausaleScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaCausaleScaricamento.DefaultCellStyle.Format = ""
-            ColonnaCausaleScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaCausaleScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaCausaleScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaCausaleScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaCausaleScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaCausaleScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaCausaleScaricamento)
+            ColonnaCausaleScaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaCausaleScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaCausaleScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaCausaleScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaCausaleScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaCausaleScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaCausaleScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaCausaleScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaCausaleScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaCausaleScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaCausaleScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.LOGIN_OPERATORE_CARICAMENTO
             ' The operator login is shown as plain text with no format string.
-            ColonnaLoginOperatoreCaricamento = New DataGridViewTextBoxColumn()
-            ColonnaLoginOperatoreCaricamento.ValueType = New String("").GetType()
-            ColonnaLoginOperatoreCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaLoginOperatoreCaricamento.DefaultCellStyle.Format = ""
-            ColonnaLoginOperatoreCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaLoginOperatoreCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaLoginOperatoreCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaLoginOperatoreCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaLoginOperatoreCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaLoginOperatoreCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreCaricamento)
+            ColonnaLoginOperatoreCaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaLoginOperatoreCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaLoginOperatoreCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaLoginOperatoreCaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaLoginOperatoreCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaLoginOperatoreCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaLoginOperatoreCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaLoginOperatoreCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaLoginOperatoreCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaLoginOperatoreCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DATA_CARICAMENTO
             ' The date columns are plain text columns. They differ from the others only in the
             ' format string assigned below.
-            ColonnaDataCaricamento = New DataGridViewTextBoxColumn()
-            ColonnaDataCaricamento.ValueType = New String("").GetType()
-            ColonnaDataCaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDataCaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaDataCaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDataCaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             ' The format comes from ChiaviRegistro.FormatoDataOraBreve. A format string applies
             ' only to cell values that are formattable, such as DateTime; a value that is
             ' already a String is shown unchanged.
-            ColonnaDataCaricamento.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-            ColonnaDataCaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDataCaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDataCaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDataCaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDataCaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDataCaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDataCaricamento)
+            ColonnaDataCaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDataCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDataCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDataCaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDataCaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDataCaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDataCaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.LOGIN_OPERATORE_SCARICAMENTO
             ' Same settings as the load operator login, kept in a separate field for the unload
             ' side.
-            ColonnaLoginOperatoreScaricamento = New DataGridViewTextBoxColumn()
-            ColonnaLoginOperatoreScaricamento.ValueType = New String("").GetType()
-            ColonnaLoginOperatoreScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaLoginOperatoreScaricamento.DefaultCellStyle.Format = ""
-            ColonnaLoginOperatoreScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaLoginOperatoreScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaLoginOperatoreScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaLoginOperatoreScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaLoginOperatoreScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaLoginOperatoreScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreScaricamento)
+            ColonnaLoginOperatoreScaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaLoginOperatoreScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaLoginOperatoreScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaLoginOperatoreScaricamento_internal.DefaultCellStyle.Format = ""
+            ColonnaLoginOperatoreScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaLoginOperatoreScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaLoginOperatoreScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaLoginOperatoreScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaLoginOperatoreScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaLoginOperatoreScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreScaricamento_internal)
           Case IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DATA_SCARICAMENTO
             ' Mirrors the load date column: plain text column with the short date-time format.
-            ColonnaDataScaricamento = New DataGridViewTextBoxColumn()
-            ColonnaDataScaricamento.ValueType = New String("").GetType()
-            ColonnaDataScaricamento.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+            ColonnaDataScaricamento_internal = New DataGridViewTextBoxColumn()
+            ColonnaDataScaricamento_internal.ValueType = New String("").GetType()
+            ColonnaDataScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             ' Uses the same format source as the load date, so both dates always display alike.
-            ColonnaDataScaricamento.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-            ColonnaDataScaricamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ColonnaDataScaricamento.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
-            ColonnaDataScaricamento.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).NomeColonna)
-            ColonnaDataScaricamento.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
-            ColonnaDataScaricamento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-            ColonnaDataScaricamento.SortMode = DataGridViewColumnSortMode.Automatic
-            GrigliaDatiVB.Columns.Add(ColonnaDataScaricamento)
+            ColonnaDataScaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            ColonnaDataScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
+            ColonnaDataScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
+            ColonnaDataScaricamento_internal.Visible = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna
+            ColonnaDataScaricamento_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            ColonnaDataScaricamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
+            GrigliaDatiVB.Columns.Add(ColonnaDataScaricamento_internal)
         End Select
       End If
     Next

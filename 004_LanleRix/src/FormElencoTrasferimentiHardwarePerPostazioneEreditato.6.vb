@@ -92,7 +92,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                 StrTemp1 = ""
                 ' A failed read marks the cell with the forbidden icon and red text, and whatever
                 ' StrTemp1 holds is still shown as its text.
-                BoolTemp = LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal)
+                BoolTemp = LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal)
                 If BoolTemp = True Then
                     DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
                     DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -129,7 +129,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' behave as value comparisons.
                     If SIDAreaDa_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal)
+                        BoolTemp = LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_AREA_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -164,7 +164,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' or the Carico/Scarico label together.
                     If SIDAreaDa_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal)
+                        BoolTemp = LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_SITO_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -193,7 +193,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_BUILDING_CARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaDa_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal)
+                        BoolTemp = LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_BUILDING_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -222,7 +222,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_PIANO_CARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaDa_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal)
+                        BoolTemp = LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_PIANO_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -251,7 +251,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_ROOM_CARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaDa_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal)
+                        BoolTemp = LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_ROOM_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -284,13 +284,13 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                         Select Case VersioneDataBase_internal
 
                             Case Is <= New Version(3, 0, 0)
-                                BoolTemp = LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
+                                BoolTemp = LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
 
                             Case New Version(3, 0, 1) To New Version(3, 0, 3)
-                                BoolTemp = LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, NomeForm, SwTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
+                                BoolTemp = LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SwTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
 
                             Case Else
-                                BoolTemp = LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, NomeForm, SIDTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
+                                BoolTemp = LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneDa_internal)
 
                         End Select
 
@@ -362,7 +362,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' is GUID_POSTAZIONE_CARICO, otherwise Scarico.
                     If SIDAreaA_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal)
+                        BoolTemp = LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_AREA_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -393,7 +393,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' column, not just the area one.
                     If SIDAreaA_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal)
+                        BoolTemp = LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_SITO_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -422,7 +422,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_BUILDING_SCARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaA_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal)
+                        BoolTemp = LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_BUILDING_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -451,7 +451,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_PIANO_SCARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaA_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal)
+                        BoolTemp = LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_PIANO_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -479,7 +479,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_ROOM_SCARICAMENTO).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
                     If SIDAreaA_internal.ToString <> GUID_SISTEMA.ToString Then
                         StrTemp1 = ""
-                        BoolTemp = LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal)
+                        BoolTemp = LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal)
                         If BoolTemp = True Then
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_ROOM_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
@@ -512,7 +512,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                         ' icon and colour before the shared text and font below.
                         Select Case VersioneDataBase_internal
                             Case Is <= New Version(3, 0, 0)
-                                BoolTemp = LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, NomeForm, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
+                                BoolTemp = LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
                                 If BoolTemp = True Then
                                     DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
                                     DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_POSTAZIONE_A)
@@ -521,7 +521,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                                     DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                                 End If
                             Case New Version(3, 0, 1) To New Version(3, 0, 3)
-                                BoolTemp = LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, NomeForm, SwTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
+                                BoolTemp = LeggiDescrizionePostazione301(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SwTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
                                 If BoolTemp = True Then
                                     DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
                                     If SwTemp1 = False Then
@@ -534,7 +534,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                                     DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                                 End If
                             Case Else
-                                BoolTemp = LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, NomeForm, SIDTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
+                                BoolTemp = LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDTemp1, StrTemp1, SIDOrganizzazione_internal, SIDPostazioneA_internal)
                                 If BoolTemp = True Then
                                     DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
                                     ' Only the 350 reader returns a workstation type in SIDTemp1,

@@ -23,16 +23,16 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             ' grid. A new version range must be added before the final Else.
             If VersioneDataBase_internal < New Version(3, 0, 0) Then
                 Dim FormHardware As New FormModificaHardware250
-                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, IDLinguaapplicazione_internal, SIDHardware, GrigliaDatiVB)
+                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDHardware, GrigliaDatiVB)
             ElseIf VersioneDataBase_internal >= New Version(3, 0, 0) AndAlso VersioneDataBase_internal <= New Version(3, 0, 1) Then
                 Dim FormHardware As New FormModificaHardware300
-                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, IDLinguaapplicazione_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB)
+                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB)
             ElseIf VersioneDataBase_internal >= New Version(3, 0, 2) AndAlso VersioneDataBase_internal <= New Version(3, 0, 3) Then
                 Dim FormHardware As New FormModificaHardware302
-                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, IDLinguaapplicazione_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB)
+                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDHardware, GrigliaDatiVB)
             Else
                 Dim FormHardware As New FormModificaHardware350
-                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, IDLinguaapplicazione_internal, SIDOrganizzazione_internal, SIDHardware)
+                FormHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDHardware)
             End If
         End If
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
 
         ' This key path must stay identical to the one in the delete handler. When the key does
         ' not exist, Apply and Delete are disabled.
-        ChiaveLayouts = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardwarePerPostazione\Layouts", True)
+        ChiaveLayouts = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardwarePerPostazione\Layouts", True)
         If ChiaveLayouts IsNot Nothing Then
             Dim LayoutsDisponibili() As String
             LayoutsDisponibili = ChiaveLayouts.GetSubKeyNames
@@ -263,7 +263,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
 
         NomeLayoutDaEliminare = sender.text
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_layout, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-            ChiaveLayouts = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardwarePerPostazione\Layouts", True)
+            ChiaveLayouts = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardwarePerPostazione\Layouts", True)
             If ChiaveLayouts IsNot Nothing Then
                 Try
                     ' DeleteSubKeyTree removes the layout with all its values and subkeys. It

@@ -57,17 +57,17 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
 
         If Versione < New Version(3, 0, 0) Then
             Dim FormElencoOggettiHardwareValor As New FormModificaHardware250()
-            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ClientID, SIDOggettoHardware, GrigliaDatiVB)
+            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOggettoHardware, GrigliaDatiVB)
         ElseIf (Versione >= New Version(3, 0, 0)) AndAlso (Versione <= New Version(3, 0, 1)) Then
             Dim FormElencoOggettiHardwareValor As New FormModificaHardware300()
-            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ClientID, VersioneDataBase_internal, SIDOggettoHardware, GrigliaDatiVB)
+            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOggettoHardware, GrigliaDatiVB)
         ElseIf (Versione >= New Version(3, 0, 2)) AndAlso (Versione <= New Version(3, 0, 3)) Then
             Dim FormElencoOggettiHardwareValor As New FormModificaHardware302()
-            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ClientID, VersioneDataBase_internal, SIDOggettoHardware, GrigliaDatiVB)
+            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOggettoHardware, GrigliaDatiVB)
         Else
             Dim FormElencoOggettiHardwareValor As New FormModificaHardware350()
             ' The 350 editor takes the organization SID instead of the version and the grid.
-            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ClientID, SIDOrganizzazione_internal, SIDOggettoHardware)
+            FormElencoOggettiHardwareValor.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDOggettoHardware)
         End If
 
         ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
@@ -122,7 +122,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
         ' the history window as a sibling child of the same main window.
         FormElencoTrasferimentiHardwareValor.MdiParent = Me.Parent.Parent
         ' The asynchronous load and focus happen only when the window accepts its data.
-        If FormElencoTrasferimentiHardwareValor.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ClientID, QueryConteggio, QuerySelect, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, TitoloFormElencoTrasferimenti) Then
+        If FormElencoTrasferimentiHardwareValor.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, QueryConteggio, QuerySelect, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, TitoloFormElencoTrasferimenti) Then
             FormElencoTrasferimentiHardwareValor.CaricaTabellaTrasferimentiHardwareAsincrona()
             FormElencoTrasferimentiHardwareValor.Focus()
         End If

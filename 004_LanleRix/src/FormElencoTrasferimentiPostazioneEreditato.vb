@@ -99,7 +99,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
             TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.TRASFERIMENTI_POSTAZIONE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            ConnTimeOut = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
 
             LogiXSP = New SP(ConnectionTimeOut)
 
@@ -134,7 +134,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
         If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            Me.ConnTimeOut = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
             PuntatoreAsset = PuntaAsset
 
             Dim LanleRixServer As New SP(ConnTimeOut)
@@ -266,7 +266,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
         Dim MessaggioErrore As String = ""
 
         Dim Indice As Long
-        Dim LanleRixClient As New SP(ConnTimeOut)
+        Dim LanleRixClient As New SP(ConnectionTimeOut_internal)
         Dim Stopwatch As New Stopwatch
         Dim MinutiSecondiCaricamento As String = ""
 
@@ -775,7 +775,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 Stringa = ""
                 ' A False return means the description could not be read. The cell then gets the
                 ' forbidden icon and red text, and shows whatever Stringa holds.
-                If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione) Then
+                If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione) Then
                     CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_ORGANIZZAZIONE)
                     CellaTestoEImmagine.Style.ForeColor = Color.Black
                 Else
@@ -792,7 +792,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 ' destination column.
                 If SIDAreaDa <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaDa) Then
+                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaDa) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_AREA_DA)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -824,7 +824,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_SITO_DA).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaDa <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa) Then
+                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_SITO_DA)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -852,7 +852,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_BUILDING_DA).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaDa <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa) Then
+                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_BUILDING_DA)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -880,7 +880,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_PIANO_DA).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaDa <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa, SIDPianoDa) Then
+                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa, SIDPianoDa) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_PIANO_DA)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -908,7 +908,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_ROOM_DA).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaDa <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa, SIDPianoDa, SIDRoomDa) Then
+                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaDa, SIDSitoDa, SIDBuildingDa, SIDPianoDa, SIDRoomDa) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_ROOM_DA)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -938,7 +938,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_AREA_A).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaA <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaA) Then
+                    If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaA) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_AREA_A)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -967,7 +967,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_SITO_A).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaA <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA) Then
+                    If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_SITO_A)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -995,7 +995,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_BUILDING_A).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaA <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA) Then
+                    If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_BUILDING_A)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -1023,7 +1023,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_PIANO_A).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaA <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA, SIDPianoA) Then
+                    If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA, SIDPianoA) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_PIANO_A)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else
@@ -1052,7 +1052,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 CellaTestoEImmagine = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiPostazione.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazione.DESCRIZIONE_ROOM_A).NomeColonna)).Index, IndiceRiga)
                 If SIDAreaA <> GUID_SISTEMA Then
                     Stringa = ""
-                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA, SIDPianoA, SIDRoomA) Then
+                    If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDAreaA, SIDSitoA, SIDBuildingA, SIDPianoA, SIDRoomA) Then
                         CellaTestoEImmagine.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_TRASFERIMENTI_ROOM_A)
                         CellaTestoEImmagine.Style.ForeColor = Color.Black
                     Else

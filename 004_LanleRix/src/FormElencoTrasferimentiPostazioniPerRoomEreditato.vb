@@ -88,7 +88,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_POSTAZIONI_PER_ROOM
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            ConnTimeOut_internal = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             LogiXSP_internal = New SP(ConnectionTimeOut)
             Icone_internal = New Icone
             ' This configuration is what ColonneGestisci passes to the column dialog.
@@ -123,14 +123,14 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
             VersioneDataBase_internal = Versione
-            ConnTimeOut_internal = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
             SIDRoomCorrente_internal = RoomCorrente
             PuntatoreAsset_internal = PuntaAsset
             ' A new column table is created on every call. Column headers depend on it, so it must
             ' exist before any load.
             TabellaTrasferimentiPostazioniPerRoom_internal = New TabellaTrasferimentiPostazioniPerRoom(VersioneDataBase_internal)
 
-            LogiXSP = New SP(ConnTimeOut_internal)
+            LogiXSP = New SP(ConnectionTimeOut_internal)
 
             StringaCountSQL_internal = StringaCount
             StringaQuerySQL_internal = StringaQuery
@@ -274,7 +274,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
         Dim MessaggioErroreQuery As String
         Dim ParamSQL As String = ""
         Dim NumeroRecord As Long
-        Dim LogiXSP As New SP(ConnTimeOut_internal)
+        Dim LogiXSP As New SP(ConnectionTimeOut_internal)
         Dim Cronometro As New Stopwatch
         Dim TempoTrascorso As String = ""
         Dim IndiceAsincrono As IAsyncResult
@@ -908,7 +908,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
         Dim MessaggioErrore As String = ""
         Dim LogiXSP As SP
 
-        LogiXSP = New SP(ConnTimeOut_internal)
+        LogiXSP = New SP(ConnectionTimeOut_internal)
 
         ' Uses the plain connection string and a blocking ExecuteReader, because this runs for one
         ' row on a user command and not inside the load.
@@ -1023,7 +1023,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                 StringaTesto = ""
                 ' When the organization is not found, its cell still gets whatever text the lookup
                 ' left, drawn in red with the forbidden icon.
-                SwTrovatoOrganizzazione = FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal)
+                SwTrovatoOrganizzazione = FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal)
                 If SwTrovatoOrganizzazione = True Then
                     ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_ORGANIZZAZIONE)
                     ColonnaDescrizione.Style.ForeColor = Color.Black
@@ -1056,7 +1056,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ' then shows a bold Ingresso or Uscita marker instead of a location name.
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_AREA_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1086,7 +1086,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_SITO_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1114,7 +1114,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_BUILDING_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1142,7 +1142,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal) Then
+                        If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_PIANO_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1170,7 +1170,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_ROOM_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1216,7 +1216,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_AREA_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1244,7 +1244,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_SITO_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1272,7 +1272,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_BUILDING_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1300,7 +1300,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal) Then
+                        If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_PIANO_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1328,7 +1328,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
-                        If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal) Then
+                        If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_ROOM_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
@@ -1393,7 +1393,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             VersioneDataBaseNow = VersioneDataBase_internal
             FinestraModificaPostazione = New FormModificaPostazione350
 
-            FinestraModificaPostazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, SIDOrganizzazione_internal, SIDPostazioneNow, GrigliaDatiVB, FinestraMDIMain_global.Asset1, Nothing)
+            FinestraModificaPostazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDPostazioneNow, GrigliaDatiVB, FinestraMDIMain_global.Asset1, Nothing)
         End If
     End Sub
 
@@ -1821,7 +1821,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
         VersioneDataBaseNow = VersioneDataBase_internal
 
         With New FormModificaPostazione350
-            .ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, SIDOrganizzazione_internal, SIDPostazioneNow, GrigliaDatiVB, FinestraMDIMain_global.Asset1, Nothing)
+            .ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDPostazioneNow, GrigliaDatiVB, FinestraMDIMain_global.Asset1, Nothing)
         End With
 
         FinestraMDIMain_global.Cursor = Cursors.Default
@@ -1874,7 +1874,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
         ' new form joins the same MDI parent.
         Form.MdiParent = Me.Parent.Parent
         ' The load starts only if the count succeeded and the form was shown, as with this form.
-        If CBool(Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, StringaCountCorrente, StringaSQLCorrente, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, TitoloStringa)) = True Then
+        If CBool(Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaCountCorrente, StringaSQLCorrente, ProgressBarCaricamentoDati_internal, PuntatoreAsset_internal, TitoloStringa)) = True Then
             Form.CaricaTabellaTrasferimentiPostazioneAsincrona()
             Form.Focus()
         End If

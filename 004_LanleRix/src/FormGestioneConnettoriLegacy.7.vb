@@ -23,7 +23,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                                        ByVal DominioPredefinito As String,
                                             ByVal CustomPath As String) As Boolean
         Dim Risultato As Boolean = False
-        Dim ChiaveModelloGarbeVo As RegistryKey = Registry.LocalMachine
+        Dim ChiaveModelloGarbeVo As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim SwErrore As Boolean = False
 
         Try
@@ -99,7 +99,7 @@ Partial Public Class FormGestioneConnettoriLegacy
 
 
         Dim Risultato As Boolean = True
-        Dim ChiaveModelloGarbeVo As RegistryKey = Registry.LocalMachine
+        Dim ChiaveModelloGarbeVo As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim SwErrore As Boolean = False
         Dim intAnonymousAuthentication As Integer = 0
         Dim intSwAbilitaCambioPassword, intSwMobileAbilitaSchedaUtente As Integer
@@ -293,7 +293,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                                                                                         ByVal SwMobileAbilitaSchedaNavigazioneStruttura As Boolean) As Boolean
 
         Dim Risultato As Boolean = False
-        Dim ChiaveModelloGarbeVo As RegistryKey = Registry.LocalMachine
+        Dim ChiaveModelloGarbeVo As RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim SwErrore As Boolean = False
 
         Try

@@ -93,7 +93,7 @@ Public Class FormHardwareElencoComponentiEreditato350
             'Memorizza le variabili di accesso al database
             MyBase.NomeServer_internal = NomeServer
             MyBase.NomeDataBase_internal = NomeDatabase
-            MyBase.ConnectionTimeOut = ConnectionTimeOut
+            MyBase.ConnectionTimeOut_internal = ConnectionTimeOut
 
             'Inizializza l'oggetto per la gestione delle stored procedures
             LogiXSP = New SP(ConnectionTimeOut)
@@ -136,8 +136,8 @@ Public Class FormHardwareElencoComponentiEreditato350
             'Memorizza le variabili di accesso al database
             MyBase.NomeServer_internal = Server
             MyBase.NomeDataBase_internal = DataBase
-            MyBase.ConnectionTimeOut = ConnTimeOut
-            Dim MySP As New SP(ConnectionTimeOut)
+            MyBase.ConnectionTimeOut_internal = ConnTimeOut
+            Dim MySP As New SP(ConnectionTimeOut_internal)
             MyBase.VersioneDataBase_internal = MySP.VersioneRidottaDatabase(MyBase.NomeServer_internal, MyBase.NomeDataBase_internal)
 
             'Memorizza le variabili della query da caricare
@@ -194,8 +194,8 @@ Public Class FormHardwareElencoComponentiEreditato350
             'Memorizza le variabili di accesso al database
             MyBase.NomeServer_internal = Server
             MyBase.NomeDataBase_internal = DataBase
-            MyBase.ConnectionTimeOut = ConnTimeOut
-            Dim MySP As New SP(ConnectionTimeOut)
+            MyBase.ConnectionTimeOut_internal = ConnTimeOut
+            Dim MySP As New SP(ConnectionTimeOut_internal)
             MyBase.VersioneDataBase_internal = MySP.VersioneRidottaDatabase(MyBase.NomeServer_internal, MyBase.NomeDataBase_internal)
             'Memorizza le variabili della query da caricare
             StringaCountSQL = StringaCount
@@ -386,7 +386,7 @@ Public Class FormHardwareElencoComponentiEreditato350
         Dim i As Integer
 
         'Utilizza la classe per la gestione delle stored procedures
-        Dim MySP As New SP(ConnectionTimeOut)
+        Dim MySP As New SP(ConnectionTimeOut_internal)
         Dim MyWatch As New Stopwatch
 
         'Chiama la procedura di esecuzione della query
@@ -799,7 +799,7 @@ Public Class FormHardwareElencoComponentiEreditato350
         Dim MyOggettoComponente As OggettoComponenteHardware
 
         'Utilizza la classe per la gestione delle stored procedures
-        Dim MySP As New SP(ConnectionTimeOut)
+        Dim MySP As New SP(ConnectionTimeOut_internal)
 
         If (GrigliaDatiVB.SelectedRows(0).Index >= 0) Then
 
@@ -838,7 +838,7 @@ Public Class FormHardwareElencoComponentiEreditato350
                         MySearchString = My.Resources.Elenco_sistemi_per_componente_hardware & " " & MyOggettoComponente.DescrizioneComponenteHardware
 
                         'Visualizza il form
-                        If (MyForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut, VersioneDataBase_internal, _
+                        If (MyForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                                        SwQuerySQLCollegata, _
                                                        MyStringaFromSQL, _
                                                        MyStringaJoinSQL, MyStringaWhereSQL, _
@@ -882,7 +882,7 @@ Public Class FormHardwareElencoComponentiEreditato350
                         MySearchString = My.Resources.Elenco_sistemi_per_componente_hardware & " " & MyOggettoComponente.DescrizioneComponenteHardware
 
                         'Visualizza il form
-                        If (MyForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut, VersioneDataBase_internal, _
+                        If (MyForm.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                                        SwQuerySQLCollegata, _
                                                        MyStringaFromSQL, _
                                                        MyStringaJoinSQL, MyStringaWhereSQL, _
@@ -923,7 +923,7 @@ Public Class FormHardwareElencoComponentiEreditato350
         Dim MyForm As New FormHardwareAggiungiComponente
 
         'Visualizza il form e se richiesto aggiorna la tabella della form sottostante
-        If (MyForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut, SIDOrganizzazioneCorrente, SIDHardwareCorrente)) Then
+        If (MyForm.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente)) Then
             Me.CaricaTabellaComponentiHardwareAsincrona()
         End If
     End Sub
@@ -937,7 +937,7 @@ Public Class FormHardwareElencoComponentiEreditato350
 
     Private Sub MenuStripComponentiEliminaComponente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripComponentiEliminaComponente.Click
         'Legge l'identificatore del componente selezionato
-        Dim MyStoredProcedures As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut)
+        Dim MyStoredProcedures As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim ConnectionSQL As System.Data.SqlClient.SqlConnection
         Dim CommandSQL As SqlClient.SqlCommand
@@ -1039,7 +1039,7 @@ Public Class FormHardwareElencoComponentiEreditato350
     ' ***********************************************************************************
 
     Private Sub MenuStripSalvaQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripSalvaQuery.Click
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         Select Case TipoQueryCorrente
             Case TipoQueryHardwareSoftwareServizi.QueryElenco
@@ -1058,7 +1058,7 @@ Public Class FormHardwareElencoComponentiEreditato350
 
     Private Sub MenuStripInviaQueryA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripInviaQueryA.Click
 
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         Dim olApp, NewMail
         Dim NomeFileAllegato As String = ""

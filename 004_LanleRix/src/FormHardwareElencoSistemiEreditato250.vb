@@ -87,10 +87,10 @@ Public Class FormHardwareElencoSistemiEreditato250
             'salvataggio dei parametri localmente al form
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            ConnessioneTimeOut_internal = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
 
             'SQLMIGRATION
-            Stored = New StoredProcedures.SP(ConnessioneTimeOut_internal)
+            Stored = New StoredProcedures.SP(ConnectionTimeOut_internal)
             'SQLMIGRATION
             VersioneDataBase_internal = Stored.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             'SQLMIGRATION
@@ -254,7 +254,7 @@ Public Class FormHardwareElencoSistemiEreditato250
         Dim SwErrore As Boolean
         Dim SwErroreConteggio As Boolean
         Dim CounterElementi As Long
-        Dim Stored As New StoredProcedures.SP(ConnessioneTimeOut_internal)
+        Dim Stored As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         Dim Cronometro As New Stopwatch
 
@@ -591,7 +591,7 @@ Public Class FormHardwareElencoSistemiEreditato250
         Dim TitoloElenco As String = ""
         Dim SottoListaSelezionata As OggettoSistemaHardware
 
-        Dim Stored As New StoredProcedures.SP(ConnessioneTimeOut_internal)
+        Dim Stored As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'cattura del gruppo selezionato
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -683,7 +683,7 @@ Public Class FormHardwareElencoSistemiEreditato250
 
                     ' This form's progress bar is passed on, so the child reports its progress on
                     ' the same control. The child's load only starts if it was shown.
-                    If ElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnessioneTimeOut_internal, VersioneDataBase_internal, StringaCOUNT, StringaSELECT, Me.ProgressBarCaricamentoDati, TitoloElenco, FinestraMDIMain_global.Asset1, False) = True Then
+                    If ElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, StringaCOUNT, StringaSELECT, Me.ProgressBarCaricamentoDati, TitoloElenco, FinestraMDIMain_global.Asset1, False) = True Then
                         'lancia il caricamento effettivo dei dati
                         'attivazione clessidra
                         Application.DoEvents()
@@ -775,7 +775,7 @@ Public Class FormHardwareElencoSistemiEreditato250
                     'caricamento dati in modalità asincrona NON blocca l'avvio della procedura Load del form, lasciando gestire la modalità asincrona tramile eventi
                     TitoloElenco = My.Resources.Elenco_sistemi_per_processore + " " + SottoListaSelezionata.TipoCPU + " (" + CStr(SottoListaSelezionata.VelocitàCPU) + " mhz)"
 
-                    If ElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnessioneTimeOut_internal, VersioneDataBase_internal, StringaCOUNT, StringaSELECT, Me.ProgressBarCaricamentoDati, TitoloElenco, FinestraMDIMain_global.Asset1, False) = True Then
+                    If ElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, StringaCOUNT, StringaSELECT, Me.ProgressBarCaricamentoDati, TitoloElenco, FinestraMDIMain_global.Asset1, False) = True Then
                         'lancia il caricamento effettivo dei dati
                         'attivazione clessidra
                         Application.DoEvents()

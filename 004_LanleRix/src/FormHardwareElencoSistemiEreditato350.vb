@@ -81,8 +81,8 @@ Public Class FormHardwareElencoSistemiEreditato350
             TipoQueryCorrente_internal = TipoQuery
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            ConnTimeOut_internal = ConnTimeOut
-            Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnTimeOut_internal)
+            ConnectionTimeOut_internal = ConnTimeOut
+            Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
             VersioneDataBase_internal = SP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             SIDOrganizzazione_internal = Organizzazione
             SwSelectWithDistinct_internal = SwSelectWithDistinct
@@ -189,7 +189,7 @@ Public Class FormHardwareElencoSistemiEreditato350
         Dim RAM As Int64 = 0
         Dim ProgressBarCounter As Integer
         Dim ContatoreColonne As Integer
-        Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnTimeOut_internal)
+        Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Dichiarazioni per cronometrare il tempo impiegato
         Dim Cronometro As New Stopwatch
@@ -628,7 +628,7 @@ Public Class FormHardwareElencoSistemiEreditato350
         Dim StringaWhere As String = ""
         Dim OggettoSistemaHardwareSelezionato As OggettoSistemaHardware
         Dim TitoloNuovoForm As String = ""
-        Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnTimeOut_internal)
+        Dim SP As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Verifica che alla base ci sia almeno una riga selezionata (ma dovrebbe essere sempre così)
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -678,7 +678,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                         ' The shared progress bar is passed on, so the new list drives the same
                         ' bar. The new list loads only if it accepted the parameters, and the
                         ' cursor is restored either way.
-                        If Tabella.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, VersioneDataBase_internal, DisassociaOrganizzazione, StringaFrom, StringaJoin, StringaWhere, ProgressBarCaricamentoDati_internal, TitoloNuovoForm, FinestraMDIMain_global.Asset1, False) = True Then
+                        If Tabella.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, DisassociaOrganizzazione, StringaFrom, StringaJoin, StringaWhere, ProgressBarCaricamentoDati_internal, TitoloNuovoForm, FinestraMDIMain_global.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             Tabella.Focus()
                             Tabella.CaricaTabellaHardwareAsincrona()
@@ -724,7 +724,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                         Tabella.MdiParent = FinestraMDIMain_global
                         TitoloNuovoForm = My.Resources.Elenco_sistemi_per_processore & " " & OggettoSistemaHardwareSelezionato.TipoCPU & " (" & OggettoSistemaHardwareSelezionato.VelocitàCPU & " mhz)"
 
-                        If Tabella.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, VersioneDataBase_internal, DisassociaOrganizzazione, StringaFrom, StringaJoin, StringaWhere, ProgressBarCaricamentoDati_internal, TitoloNuovoForm, FinestraMDIMain_global.Asset1, False) = True Then
+                        If Tabella.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, DisassociaOrganizzazione, StringaFrom, StringaJoin, StringaWhere, ProgressBarCaricamentoDati_internal, TitoloNuovoForm, FinestraMDIMain_global.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             Tabella.Focus()
                             Tabella.CaricaTabellaHardwareAsincrona()

@@ -21,6 +21,10 @@ Public Class FormMDIChildGenerico
     Protected NomeServer_internal As String = ""
     Protected NomeDataBase_internal As String = ""
     ''' <summary>
+    ''' Connection timeout the window was opened with; the list windows pass it to their database calls.
+    ''' </summary>
+    Protected ConnectionTimeOut_internal As Short
+    ''' <summary>
     ''' Callers can only read the server and database names; subclasses set the Protected backing
     ''' fields.
     ''' </summary>

@@ -288,7 +288,7 @@ Partial Public Class FormMDIMain
 
         If mdiChild IsNot Nothing Then
 
-            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.Sopra
+            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.ALTO
         End If
     End Sub
 
@@ -303,7 +303,7 @@ Partial Public Class FormMDIMain
 
         If mdiChild IsNot Nothing Then
 
-            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.Mezzo
+            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.MEDIO
         End If
     End Sub
 
@@ -318,7 +318,7 @@ Partial Public Class FormMDIMain
 
         If mdiChild IsNot Nothing Then
 
-            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.Sotto
+            mdiChild.ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale = TipoAllineamentoVerticale.BASSO
         End If
     End Sub
 

@@ -549,7 +549,7 @@ Partial Public Class FormMDIMain
     If OpzioniVisualizzazioneCambiate Then
       'Svuoto l'albero della struttura
       Asset1.Albero.Nodes.Clear()
-      ModuloChiaviRegistro.LeggiChiaveCurrentUserLogiXticaConnessioniECaricaAlberoStruttura(Asset1, False, False)
+      ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(Asset1, False, False)
     End If
 
   End Sub

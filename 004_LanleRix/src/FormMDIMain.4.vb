@@ -69,7 +69,7 @@ Partial Public Class FormMDIMain
 														utente, _
 														hardware, _
 														postazione, _
-														contratto, TipoElencoChiamate.Normale, _
+														contratto, TipoElencoChiamate.CHIAMATE_APERTE, _
 														ProgressBarCaricamentoDati, _
 														My.Resources.Elenco_ticket, _
 														False) = True Then
@@ -177,7 +177,7 @@ Partial Public Class FormMDIMain
 														utente, _
 														hardware, _
 														postazione, _
-														contratto, TipoElencoChiamate.Normale, _
+														contratto, TipoElencoChiamate.CHIAMATE_APERTE, _
 														ProgressBarCaricamentoDati, _
 														My.Resources.Elenco_ticket, _
 														False) = True Then
@@ -280,7 +280,7 @@ Partial Public Class FormMDIMain
 														utente, _
 														hardware, _
 														postazione, _
-														contratto, TipoElencoChiamate.Normale, _
+														contratto, TipoElencoChiamate.CHIAMATE_APERTE, _
 														ProgressBarCaricamentoDati, _
 														My.Resources.Elenco_ticket, _
 														False) = True Then
@@ -384,7 +384,7 @@ Partial Public Class FormMDIMain
 														utente, _
 														hardware, _
 														postazione, _
-														contratto, TipoElencoChiamate.Normale, _
+														contratto, TipoElencoChiamate.CHIAMATE_APERTE, _
 														ProgressBarCaricamentoDati, _
 														My.Resources.Elenco_ticket, _
 														False) = True Then
@@ -509,7 +509,7 @@ Partial Public Class FormMDIMain
 				MIOFORMRisultati.MdiParent = FinestraMDIMain_global
 
 				' Only the ticket form receives every filter the dialog can set, plus
-				' TipoElencoChiamate.Normale. Keep these arguments in the order
+				' TipoElencoChiamate.CHIAMATE_APERTE. Keep these arguments in the order
 				' ShowNoDialogConDati of FormElencoChiamateEreditato350 declares them.
 				If MIOFORMRisultati.ShowNoDialogConDati(NomeServer, _
 														NomeDatabase, _
@@ -525,7 +525,7 @@ Partial Public Class FormMDIMain
 														servizio, _
 														fornitore, _
 														legenda_ricerca, _
-														TipoElencoChiamate.Normale, _
+														TipoElencoChiamate.CHIAMATE_APERTE, _
 														ProgressBarCaricamentoDati, _
 														My.Resources.Elenco_ticket, _
 														Asset1, _

@@ -106,7 +106,7 @@ Partial Public Class FormMDIMain
                 ' A ticket search always opens the list as open tickets (ChiamateAperte). The two
                 ' fallback sets are passed in the same order as for the open-ticket query handlers
                 ' below.
-                If Form.ShowNoDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut, VersioneDatabase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.ChiamateAperte, ProgressBarCaricamentoDati, My.Resources.Elenco_ticket, Asset1, False) = True Then
+                If Form.ShowNoDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut, VersioneDatabase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_APERTE, ProgressBarCaricamentoDati, My.Resources.Elenco_ticket, Asset1, False) = True Then
 
                     Application.DoEvents()
 
@@ -201,7 +201,7 @@ Partial Public Class FormMDIMain
     ''' current-user registry key, so they are saved each time an activation completes.
     ''' </summary>
     Private Sub Asset1_AttivazioneDatabaseCompletata() Handles Asset1.AttivazioneDatabaseCompletata
-        ModuloChiaviRegistro.ScriviChiaveCurrentUserLogiXticaConnessioni(Asset1.Albero)
+        ModuloChiaviRegistro.ScriviChiaveCurrentUserGarbeVoConnessioni(Asset1.Albero)
     End Sub
 
     ''' <summary>
@@ -314,7 +314,7 @@ Partial Public Class FormMDIMain
 
                 ' The pre-3.5 forms take whole count and query strings, not From/Join/Where
                 ' fragments, and receive no Asset1.
-                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackApertePiùMie, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackApertePiùMie, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.ChiamateAperte, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
+                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackApertePiùMie, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackApertePiùMie, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_APERTE, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
 
                     Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -328,7 +328,7 @@ Partial Public Class FormMDIMain
 
                 Form.MdiParent = FinestraMDIMain_global
 
-                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackApertePiùMie, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackApertePiùMie, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.ChiamateAperte, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
+                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackApertePiùMie, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackApertePiùMie, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_APERTE, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
 
                     Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -350,7 +350,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.ChiamateAperte, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
+        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_APERTE, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -370,7 +370,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.ChiamateAperte, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
+        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackApertePiùMie, StringaJoinSQLFallBackApertePiùMie, StringaWhereSQLFallBackApertePiùMie, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_APERTE, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -394,7 +394,7 @@ Partial Public Class FormMDIMain
 
                 Form.MdiParent = FinestraMDIMain_global
 
-                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackChiuse, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackChiuse, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.ChiamateChiuse, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
+                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackChiuse, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackChiuse, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_CHIUSE, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
 
                     Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -408,7 +408,7 @@ Partial Public Class FormMDIMain
 
                 Form.MdiParent = FinestraMDIMain_global
 
-                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackChiuse, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackChiuse, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.ChiamateChiuse, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
+                If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, StringaCountSQL, StringaCountSQLFallBackChiuse, StringaCountSQLFallBackSoloMie, StringaQuerySQL, StringaQuerySQLFallBackChiuse, StringaQuerySQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_CHIUSE, ProgressBarCaricamentoDati, TitoloFinestra, False) = True Then
 
                     Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -430,7 +430,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.ChiamateChiuse, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
+        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_CHIUSE, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Form.CaricaTabellaStoricoChiamateAsincrona()
 
@@ -449,7 +449,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.ChiamateChiuse, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
+        If Form.ShowNoDialogConDati(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TipoElencoChiamate.CHIAMATE_CHIUSE, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Form.CaricaTabellaStoricoChiamateAsincrona()
 

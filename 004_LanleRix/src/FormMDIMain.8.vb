@@ -192,7 +192,7 @@ Partial Public Class FormMDIMain
                 Asset1.AAA_Connetti(ServerCreato, DataBaseCreato, ConnectionTimeOut_internal, DATA_DUMMY, True, True)
                 ' The connection list is written after AAA_Connetti so that the saved tree already
                 ' includes the new database.
-                ScriviChiaveCurrentUserLogiXticaConnessioni(Asset1.Albero)
+                ScriviChiaveCurrentUserGarbeVoConnessioni(Asset1.Albero)
             End If
         End If
     End Sub
@@ -211,11 +211,11 @@ Partial Public Class FormMDIMain
                 ' Shell starts the installer without waiting for it. The update phase is recorded
                 ' before Application.Exit so the next start can read it.
                 Shell(PathAssolutoInstallerDaLanciare, AppWinStyle.NormalFocus)
-                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.CHIUSO_PER_UPDATE
+                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_CON_UPDATE
                 Application.Exit()
             Else
                 MsgBox(My.Resources.L_aggiornamento_di_LanleRix_Console_è_stato_annullato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
-                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.ANNULLATO_PER_SCELTA
+                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
             End If
         End If
         ' This also runs after Application.Exit, because Exit does not stop the current method.
@@ -281,7 +281,7 @@ Partial Public Class FormMDIMain
 
         Select Case MdiChildCorrente
 
-            Case TipoMDIChild.GRAFICO_A_BARRE, TipoMDIChild.GRAFICO_A_TORTA, TipoMDIChild.GRAFICO_A_AREE, TipoMDIChild.GRAFICO_A_LINEE
+            Case TipoMDIChild.GRAFICO_BARRE_SLA, TipoMDIChild.GRAFICO_BARRE_VALUTAZIONE, TipoMDIChild.GRAFICO_TORTA, TipoMDIChild.GRAFICO_TREND
                 Dim FormAnteprimaDiStampaGrafici As New FormAnteprimaDiStampaGrafici
                 Dim RettangoloScreen As New Rectangle
                 Dim MdiChildCorrente_grafico As FormMDIChildGraficoEreditato = Me.ActiveMdiChild

@@ -105,7 +105,7 @@ Partial Public Class FormMDIMain
                                                  TestoHardware,
                                                  TestoClientePostazione,
                                                  TestoDescrizione,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  False) = True Then
@@ -225,7 +225,7 @@ Partial Public Class FormMDIMain
                                                  TestoHardware,
                                                  TestoClientePostazione,
                                                  TestoDescrizione,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  False) = True Then
@@ -335,7 +335,7 @@ Partial Public Class FormMDIMain
                                                  TestoHardware,
                                                  TestoClientePostazione,
                                                  TestoDescrizione,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  False) = True Then
@@ -445,7 +445,7 @@ Partial Public Class FormMDIMain
                                                  TestoHardware,
                                                  TestoClientePostazione,
                                                  TestoDescrizione,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  False) = True Then
@@ -596,7 +596,7 @@ Partial Public Class FormMDIMain
                                                  TestoModello,
                                                  TestoDescrizione,
                                                  TestoContratto,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  Asset1, False) = True Then
@@ -789,7 +789,7 @@ Partial Public Class FormMDIMain
                                                  TestoModello,
                                                  TestoDescrizione,
                                                  TestoContratto,
-                                                 TipoElencoChiamate.ELENCO_TICKET,
+                                                 TipoElencoChiamate.CHIAMATE_APERTE,
                                                  Me.ProgressBarCaricamentoDati,
                                                  My.Resources.Elenco_ticket,
                                                  Asset1, False) = True Then

@@ -87,4 +87,92 @@ Partial Public Class FormMDIMain
         ' window handle and child controls are still released.
         MyBase.Dispose(disposing)
     End Sub
+    ''' <summary>
+    ''' Sets up what the rest of the program reads from the main window and the globals: the shared
+    ''' registry settings and timeout, the language, the saved geometry, the tree's configuration, the
+    ''' query menu and the saved connections (with their licence check).
+    ''' </summary>
+    Private Sub FormMDIMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ModuloInizio.FinestraMDIMain_global = Me
+        ModuloInizio.ChiaviRegistro_public = New ChiaviRegistro
+        ConnectionTimeOut_internal = ChiaviRegistro_public.ConnectionTimeOut
+        TipoConnessione_public.Lanrotro = ConnectionTimeOut_internal
+        System.Threading.Thread.CurrentThread.CurrentUICulture = ChiaviRegistro_public.DefaultCulture
+        GlobalizzaControlli()
+
+        With ChiaviRegistro_public
+            SetBounds(.FinestraMDIMain_Left, .FinestraMDIMain_Top, .FinestraMDIMain_Width, .FinestraMDIMain_Height)
+            If .FinestraMDIMain_Maximized Then WindowState = FormWindowState.Maximized
+            Asset1.Width = .FinestraMDIMain_Asset_Width
+            ToolStripButtonStruttura.Checked = .FinestraMDIMain_Asset_Visible
+            PremutoBottoneStruttura()
+
+            .LeggiChiaveCurrentUserGarbeVoControlloRemoto()
+            ArrayControlliRemoti_public = .ControlliRemoti
+            PercorsoAggiornamentiAutomatici_global = ModuloChiaviRegistro.LeggiChiaveLocalMachineSoftwareGarbeVoPercorsoAggiornamentiAutomatici()
+            VersioneLanlerixConsole_public = My.Application.Info.Version
+            Dim AssemblyDatabase As String = LanleRix.DBM.RecuperaAssemblyPiùRecente(Application.StartupPath)
+            If AssemblyDatabase <> "" Then VersioneLanleRixDatabaseDLLAllegatoPiùRecente_public = System.Reflection.AssemblyName.GetAssemblyName(AssemblyDatabase).Version
+            Asset1.VersioneAssemblyAllegatoPiùRecente = VersioneLanleRixDatabaseDLLAllegatoPiùRecente_public
+
+            Asset1.AggiornaFormatiDataEOra(.FormatoDataOraLunga, .FormatoDataOraBreve, .FormatoDataLunga, .FormatoDataBreve)
+            Asset1.ConfiguraAssetAccessoRemoto(ArrayControlliRemoti_public)
+            Asset1.ConfiguraAssetTipoOrdinamento(.OrdinaOggettiHardwarePerTipoProduttoreModello)
+            Asset1.ConfiguraAssetVersioneConsole(VersioneLanlerixConsole_public)
+        End With
+
+        DisattivaBottoneGrafico()
+        DisattivaBottoneFloppy()
+        DisattivaBottoneAnteprimaDiStampa()
+        DisattivaControlliFormattazione()
+        CaricaMenuQuery()
+
+        ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(Asset1, False, True)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the shared loading bar over the right half of the status bar.
+    ''' </summary>
+    Private Sub FormMDIMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ProgressBarCaricamentoDati.SetBounds(StatusBarPrincipale.Left + StatusBarPrincipale.Width \ 2, StatusBarPrincipale.Top + 2, StatusBarPrincipale.Width \ 2 - 20, StatusBarPrincipale.Height - 4)
+        ProgressBarCaricamentoDati.BringToFront()
+    End Sub
+
+    Private Sub FormMDIMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        AAA_EseguiFineApplicazione()
+    End Sub
+
+    ''' <summary>
+    ''' Work done on every way out (menu Exit, window closing): the window's geometry and the tree's
+    ''' width and visibility are written back for the next start.
+    ''' </summary>
+    Private Sub AAA_EseguiFineApplicazione()
+        Dim Posizione As Rectangle = If(WindowState = FormWindowState.Normal, Bounds, RestoreBounds)
+        With ChiaviRegistro_public
+            .FinestraMDIMain_Maximized = (WindowState = FormWindowState.Maximized)
+            .FinestraMDIMain_Left = Posizione.Left
+            .FinestraMDIMain_Top = Posizione.Top
+            .FinestraMDIMain_Width = Posizione.Width
+            .FinestraMDIMain_Height = Posizione.Height
+            .FinestraMDIMain_Asset_Width = Asset1.Width
+            .FinestraMDIMain_Asset_Visible = ToolStripButtonStruttura.Checked
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Fills the Query menu with the saved query files (.lxq, .lxq2) of the folder set in the
+    ''' options, at most the number set there; choosing one opens it as File > Open does.
+    ''' </summary>
+    Private Sub CaricaMenuQuery()
+        MainMenuStripQuery.DropDownItems.Clear()
+        ContaQueryCaricate_internal = 0
+        Dim Cartella As String = ChiaviRegistro_public.PercorsoQueryPersonalizzate
+        If Cartella.Trim = "" OrElse Not System.IO.Directory.Exists(Cartella) Then Return
+        For Each File As String In System.IO.Directory.GetFiles(Cartella, "*.lxq*")
+            If ContaQueryCaricate_internal >= ChiaviRegistro_public.NumeroMassimoQueryPersonalizzate Then Exit For
+            Dim FileQuery As String = File
+            MainMenuStripQuery.DropDownItems.Add(System.IO.Path.GetFileNameWithoutExtension(File), Nothing, Sub() CaricaFileOggettoXML(FileQuery, ProgressBarCaricamentoDati, Me, Asset1))
+            ContaQueryCaricate_internal += 1
+        Next
+    End Sub
 End Class

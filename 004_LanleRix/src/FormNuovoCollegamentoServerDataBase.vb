@@ -65,7 +65,7 @@ Public Class FormNuovoCollegamentoServerDataBase
             ' The dialog closes and the connection list is written to the user's settings only
             ' when the connection succeeds; otherwise it stays open for correction.
             If WindowAsset.AAA_Connetti(NomeServer, NomeDataBase, ConnTimeOut, ModuloInizio.DATA_DUMMY, True, True) Then
-                ModuloChiaviRegistro.ScriviChiaveCurrentUserLogiXticaConnessioni(WindowAsset.Albero)
+                ModuloChiaviRegistro.ScriviChiaveCurrentUserGarbeVoConnessioni(WindowAsset.Albero)
                 Me.Close()
             End If
         Else

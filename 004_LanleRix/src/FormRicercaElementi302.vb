@@ -84,7 +84,7 @@ Partial Public Class FormRicercaElementi302
     ''' where and scope strings are Nothing until something assigns them, so code that reads them
     ''' must not assume an empty string.
     ''' </summary>
-    Private SwFinestraInizializzata_internal As Boolean = False, StringaQuerySQLRitorno As String, StringaCountSQLRitorno As String, StringaWhereSQL As String, StringaAmbitoRicercaSQL As String
+    Private SwFinestraInizializzata_internal As Boolean = False, StringaWhereSQL As String, StringaAmbitoRicercaSQL As String
     Private TipoQueryRicerca As TipoRicerca, NodoStruttura_internal As TreeNode, TipoNodo_internal As TipoNodoAlberoStruttura
     ''' <summary>
     ''' Each fallback group keeps a query string, a count string and a where string side by side. A

@@ -61,35 +61,8 @@ Partial Public Class FormRicercaElementi350
     ''' </summary>
     Private SIDFornitoreAmbito_internal As Guid
 
-    Private SerialNumber2_internal As String
-    Private Matricola_internal As String
-    Private NumeroBolla_internal As String
-    Private Note_internal As String
-    Private PartNumber_internal As String
-    Private IMEI2_internal As String
-    Private PUK_internal As String
-    Private MSISDN_internal As String
-    Private IPAddress_internal As String
-    Private UtenteDominioAssociato_internal As String
-    Private Telefono2_internal As String
-    Private TelefonoMobile_internal As String
-    Private TelefonoFax_internal As String
-    Private TelefonoAbitazione2_internal As String
-    Private eMail_internal As String
-    Private Dipartimento_internal As String
-    Private NotePostazione_internal As String
     ''' <summary>
     ''' The reference year is a Short, so it cannot go above 32767.
     ''' </summary>
-    Private AnnoRiferimento_internal As Short
-    Private TitoloProblema_internal As String
-    Private NoteProblema_internal As String
-    Private NoteServizioEnterprise_internal As String
-    Private IndirizzoFornitore_internal As String
-    Private TelefonoFornitore_internal As String
-    Private eMailFornitore_internal As String
-    Private SitoWebFornitore_internal As String
-    Private NoteFornitore_internal As String
-    Private NoteContratto_internal As String
 
 End Class

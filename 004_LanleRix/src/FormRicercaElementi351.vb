@@ -112,7 +112,6 @@ Partial Public Class FormRicercaElementi351
 
     Private ModuliComuni_internal As LanleRix.ModuliComuni.ModuliComuni
 
-    Private NomeDataBase_internal As String
 
     ''' <summary>
     ''' Version is a reference type, so this stays Nothing until it is assigned.
@@ -139,42 +138,19 @@ Partial Public Class FormRicercaElementi351
     ''' </summary>
     Private SIDFornitoreAmbito_internal As Guid
 
-    Private DominioWorkgroup_internal As String
-    Private SerialNumber2_internal As String
-    Private NumeroBolla_internal As String
     ''' <summary>
     ''' This is held as a Guid rather than a String, so unlike the other hardware criteria it is
     ''' never Nothing; until it is assigned it holds Guid.Empty. Text from TextBoxUUID has to be
     ''' converted before it can be stored here.
     ''' </summary>
-    Private UUID_internal As Guid
-    Private IMEI2_internal As String
-    Private PUK_internal As String
-    Private MSISDN_internal As String
-    Private IPAddress_internal As String
 
-    Private UtenteDominioAssociato_internal As String
-    Private Telefono2_internal As String
-    Private TelefonoMobile_internal As String
-    Private TelefonoAbitazione_internal As String
-    Private TelefonoAbitazione2_internal As String
-    Private Dipartimento_internal As String
-    Private NotePostazione_internal As String
 
     ''' <summary>
     ''' A Short holds values up to 32767, which is enough for any four-digit year. Like
     ''' NumeroChiamata_internal, it starts at 0 until it is assigned.
     ''' </summary>
-    Private AnnoRiferimento_internal As Short
-    Private NoteProblema_internal As String
 
-    Private NoteServizioEnterprise_internal As String
 
-    Private IndirizzoFornitore_internal As String
-    Private TelefonoFornitore_internal As String
-    Private SitoWebFornitore_internal As String
-    Private NoteFornitore_internal As String
 
-    Private NoteContratto_internal As String
 
 End Class

@@ -168,7 +168,7 @@ Public Class FormServiziElencoServiziEreditato350
             NomeDataBase_internal = NomeDatabase
 
             'MEMORIZZO IL TIMEOUT DI CONNESSIONE
-            ConnTimeOut = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
 
             'APRO LO STRUMENTO PER LO STORED PROCEDURES
             LogiXSP_internal = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
@@ -206,10 +206,10 @@ Public Class FormServiziElencoServiziEreditato350
             ' Overwrites the values from InizializzaControllo so later loads point at the server
             ' and database given now.
             NomeDataBase_internal = DataBase
-            Me.ConnTimeOut = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
 
             'LEGGO LA VERSIONE DEL DATABASE PER LANCIARE TALE ELENCO
-            Dim LogiXPMLeggiVersione As New LanleRix.StoredProcedures.SP(Me.ConnTimeOut)
+            Dim LogiXPMLeggiVersione As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
             'MEMORIZZO LA VERSIONE LANLERIX DEL DATABASE DA CONTROLLARE
             VersioneDataBase_internal = LogiXPMLeggiVersione.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
@@ -392,7 +392,7 @@ Public Class FormServiziElencoServiziEreditato350
         Dim Index As Integer
 
         'STUMENTO DI SUPPORTO PER LE STORED PROCEDURES
-        Dim LogiXPMFiltri As New StoredProcedures.SP(ConnTimeOut)
+        Dim LogiXPMFiltri As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' si crea una variabile temporale
         Dim sw As New Stopwatch
@@ -1040,7 +1040,7 @@ Public Class FormServiziElencoServiziEreditato350
 
         ' Used to pass each grouping value through FormattaStringaPerQuerySQL before it is placed
         ' between quotes in the WHERE.
-        Dim logixpmfiltri As New LanleRix.StoredProcedures.SP(ConnTimeOut)
+        Dim logixpmfiltri As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'ESEGUO L'APERTURA SOLO SE QUALCOSA è GIA SELEZIONATO E NON CI SONO QUERY IN ESECUZIONE
         If GrigliaDatiVB.SelectedRows.Count > 0 AndAlso GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -1124,7 +1124,7 @@ Public Class FormServiziElencoServiziEreditato350
 
                         'CARICO LA GRIGLIA CON I DATI SULL'ELENCO DEI COMPONENTI COLLEGATI
                         'NEL CASO DI ESECUZIONE DELL'INSERIMENTO SULLA BARRA DELLE QUERY AVVIO LA QUERY IN MODO ASINCRONO
-                        If FormElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, VersioneDataBase_internal, SwIsHardware, _
+                        If FormElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, _
                             StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, Titolo, FinestraMDIMain_global.Asset1, False) Then
 
                             'COMINCIO IL CARICAMENTO DEI DATI
@@ -1203,7 +1203,7 @@ Public Class FormServiziElencoServiziEreditato350
 
                         'CARICO LA GRIGLIA CON I DATI SULL'ELENCO DEI COMPONENTI COLLEGATI
                         'NEL CASO DI ESECUZIONE DELL'INSERIMENTO SULLA BARRA DELLE QUERY AVVIO LA QUERY IN MODO ASINCRONO
-                        If NuovoFormElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut, VersioneDataBase_internal, SwIsHardware, _
+                        If NuovoFormElencoHardware.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, _
                             StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, Titolo, FinestraMDIMain_global.Asset1, False) Then
 
                             'COMINCIO IL CARICAMENTO DEI DATI
@@ -1237,7 +1237,7 @@ Public Class FormServiziElencoServiziEreditato350
     Private Sub MenuStripSalvaQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripSalvaQuery.Click
 
         'OGGETTO SP GENERICO
-        Dim LogiXMC As New LanleRix.ModuliComuni.ModuliComuni(ConnTimeOut)
+        Dim LogiXMC As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         'LEGGO LA VERSIONE DEL DATABASE
         Dim VersioneDataBase As Version = VersioneDataBase_internal
@@ -1268,7 +1268,7 @@ Public Class FormServiziElencoServiziEreditato350
     Private Sub MenuStripInviaQueryA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripInviaQueryA.Click
 
         'OGGETTO SP
-        Dim LogiXPMComuniModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(ConnTimeOut)
+        Dim LogiXPMComuniModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         ' Late-bound objects, so no Outlook interop reference is needed. createitem(0) is a mail
         ' item, Attachments.Add with 1 attaches the file by value, and Display opens the message

@@ -81,7 +81,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
             TipoQuerySQL_internal = TipoQuerySQL.ListaComponentiSoftware
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            ConnTimeOut_internal = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             ' Stored Procedures
             LogiXSP_internal = New SP(ConnectionTimeOut)
             Icone_internal = New Icone
@@ -103,9 +103,9 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
             ' Restituisce True e mostra Il proprio form
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            ConnTimeOut_internal = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
             ' Calcola la versione semplificata del database
-            Dim LogiXSP As New SP(ConnTimeOut_internal)
+            Dim LogiXSP As New SP(ConnectionTimeOut_internal)
             ' Recomputed on each call and passed along when the query is saved or sent.
             VersioneDataBase_internal = LogiXSP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
 
@@ -241,7 +241,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         Dim IndiceSQL As Integer
 
         ' Stored Procedures
-        Dim LogiXSP_internal As New SP(ConnTimeOut_internal)
+        Dim LogiXSP_internal As New SP(ConnectionTimeOut_internal)
 
         ' Timer di esecuzione query
         Dim Timer As Stopwatch = New Stopwatch()
@@ -670,7 +670,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         Dim StringaWhereSQL As String = ""
         Dim TitoloForm As String = ""
         Dim OggettoRiga As OggettoHardwareComponenteSoftware
-        Dim SPLanleRix As New SP(ConnTimeOut_internal)
+        Dim SPLanleRix As New SP(ConnectionTimeOut_internal)
 
         ' Richiede l'elemento corrente
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -722,7 +722,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                             TitoloForm = My.Resources.Resources.Elenco_sistemi_per_applicazione & " " & OggettoRiga.Descrizione
 
                             ' Se il RecordSet è stato aperto imposta i valori nel form e lo mostra
-                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, VersioneDataBase_internal, SwIsHardware, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
+                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
                                 ' Attende il completamento della procedura
                                 Application.DoEvents()
                                 FinestraHardware.Focus()
@@ -771,7 +771,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                             TitoloForm = My.Resources.Resources.Elenco_sistemi_per_applicazione & " " & OggettoRiga.Descrizione
 
                             ' Se il RecordSet è stato aperto imposta i valori nel form e lo mostra
-                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, VersioneDataBase_internal, SwIsHardware, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
+                            If .ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SwIsHardware, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati_internal, TitoloForm, FinestraMDIMain_global.Asset1, False) Then
                                 ' Attende il completamento della procedura
                                 Application.DoEvents()
                                 FinestraHardware.Focus()
@@ -799,7 +799,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         ' Mostra il form come modale
         With FinestraAggiungiApplicazione
             ' The table is reloaded only when the dialog reports True.
-            If .ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal) Then
+            If .ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal) Then
                 ' Rilegge i dati della tabella
                 CaricaTabellaSoftwareAsincrona()
             End If
@@ -808,7 +808,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
     End Sub
 
     Private Sub MenuStripApplicazioniEliminaApplicazione_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripApplicazioniEliminaApplicazione.Click
-        Dim LogiXSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnTimeOut_internal)
+        Dim LogiXSP As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
         Dim OggettoRiga As OggettoHardwareComponenteSoftware
 
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -834,7 +834,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
     Private Sub MenuStripSalvaQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripSalvaQuery.Click
 
         ' Stored Procedures
-        Dim ModuliComuniQuery As New ModuliComuni.ModuliComuni(ConnTimeOut_internal)
+        Dim ModuliComuniQuery As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         ' Per prima cosa carica tutte le stringhe da inviare al metodo che salva il file
         Select Case TipoQueryCorrente_internal
@@ -854,7 +854,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         ' ----------------------------------------------------------------------------------
 
         ' Stored Procedures
-        Dim ModuliComuniQuery As New ModuliComuni.ModuliComuni(ConnTimeOut_internal)
+        Dim ModuliComuniQuery As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         ' Outlook
         Dim OutLookVersion As Short

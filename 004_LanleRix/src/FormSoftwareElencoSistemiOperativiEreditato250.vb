@@ -57,8 +57,8 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
             TipoQueryCorrente = TipoQuery
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            ConnectionTimeOutSecondi_internal = ConnTimeOut
-            Dim OggettoSP As SP = New SP(ConnectionTimeOutSecondi_internal)
+            ConnectionTimeOut_internal = ConnTimeOut
+            Dim OggettoSP As SP = New SP(ConnectionTimeOut_internal)
 
             ' The reduced database version chosen here later decides, in Mostra elementi, which
             ' column list and which hardware list form are used.
@@ -199,7 +199,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
     ''' abandon the wait. The reader itself is read synchronously.
     ''' </summary>
     Public Sub CaricaTabellaSistemiOperativiAsincrona()
-        Dim OggettoSP As SP = New SP(ConnectionTimeOutSecondi_internal)
+        Dim OggettoSP As SP = New SP(ConnectionTimeOut_internal)
 
         Dim CerrSQL As Boolean = False
         Dim MessErrSQL As String = ""
@@ -507,7 +507,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
         Dim Titolo As String = ""
 
         Dim OggettoS As OggettoSistemaOperativo
-        Dim OggettoSP As SP = New SP(ConnectionTimeOutSecondi_internal)
+        Dim OggettoSP As SP = New SP(ConnectionTimeOut_internal)
 
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
             OggettoS = GrigliaDatiVB.SelectedRows(0).Tag
@@ -600,7 +600,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                             ' The new window receives the same shared progress bar and this form's
                             ' connection data and database version. The hardware load starts only
                             ' when the child accepted the query.
-                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOutSecondi_internal, VersioneDataBase_internal,
+                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal,
                                                                     StringaCount, StringaQuery, ProgressBarCaricamentoDati, Titolo,
                                                                     FinestraMDIMain_global.Asset1, False) = True Then
                                 Application.DoEvents()
@@ -677,7 +677,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                                     Titolo = Titolo & " (" & OggettoS.LinguaSistemaOperativo & ")"
                                 End If
                             End If
-                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOutSecondi_internal, VersioneDataBase_internal,
+                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal,
                                                                     StringaCount, StringaQuery, ProgressBarCaricamentoDati, Titolo,
                                                                     FinestraMDIMain_global.Asset1, False) = True Then
                                 Application.DoEvents()
@@ -761,7 +761,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                                     Titolo = Titolo & " (" & OggettoS.LinguaSistemaOperativo & ")"
                                 End If
                             End If
-                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOutSecondi_internal, VersioneDataBase_internal,
+                            If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal,
                                                                     StringaCount, StringaQuery, ProgressBarCaricamentoDati, Titolo,
                                                                     FinestraMDIMain_global.Asset1, False) = True Then
                                 Application.DoEvents()
@@ -853,7 +853,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                                 Titolo = Titolo & " (" & OggettoS.LinguaSistemaOperativo & ")"
                             End If
                         End If
-                        If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOutSecondi_internal, VersioneDataBase_internal,
+                        If NuovaFinestra.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal,
                                                                 StringaCount, StringaQuery, ProgressBarCaricamentoDati, Titolo,
                                                                 FinestraMDIMain_global.Asset1, False) = True Then
                             Application.DoEvents()
@@ -884,7 +884,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
     ''' connection uses the plain StringaConnessione. Nothing in this file calls it.
     ''' </summary>
     Public Sub OLDCaricaTabellaSistemiOperativi()
-        Dim OggettoSP As SP = New SP(ConnectionTimeOutSecondi_internal)
+        Dim OggettoSP As SP = New SP(ConnectionTimeOut_internal)
 
         Dim CerrSQL As Boolean = False
         Dim MessErrSQL As String = ""

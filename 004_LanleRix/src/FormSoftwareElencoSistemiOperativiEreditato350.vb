@@ -69,17 +69,17 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
         ' Refuses and returns False while this form is loading, so the fields a running query
         ' reads are not swapped under it. On success it only stores the settings and shows the
         ' form. The caller starts the load by calling CaricaTabellaSistemiOperativiAsincrona.
-        If SwCaricamentoGrigliaDatiInEsecuzione = False Then
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
             TipoQueryCorrente = TipoQuery
 
             NomeServer = Server
             NomeDataBase = DataBase
-            ConnectionTimeOut = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
 
-            Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut)
+            Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
             ' Read once here and passed on to the machine list opened by the Mostra elementi
             ' handler.
-            VersioneDataBase = OggettoSP.VersioneRidottaDatabase(NomeServer, NomeDataBase)
+            VersioneDataBase_internal = OggettoSP.VersioneRidottaDatabase(NomeServer, NomeDataBase)
 
             SIDOrganizzazione = Organizzazione
 
@@ -178,15 +178,15 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
 
     Public Sub CaricaTabellaSistemiOperativiAsincrona()
 
-        Dim SP As New StoredProcedures.SP(ConnectionTimeOut)
+        Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim NumeroElementi As Integer
         Dim OrologioDaUsare As New System.Diagnostics.Stopwatch
 
-        If SwCaricamentoGrigliaDatiInEsecuzione = False Then
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
             ' The flag is raised before any DoEvents call. A refresh or a second
             ' ShowNoDialogConDati triggered while this load yields to the message loop then gets
             ' the busy message instead of starting another query on the same fields.
-            SwCaricamentoGrigliaDatiInEsecuzione = True
+            SwCaricamentoGrigliaDatiInEsecuzione_internal = True
             GrigliaDatiVB.Rows.Clear()
 
             ' Both fragments are reloaded before StringaCountSQL and StringaQuerySQL are
@@ -441,7 +441,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
 
             End If
 
-            SwCaricamentoGrigliaDatiInEsecuzione = False
+            SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
         Else
             MsgBox(My.Resources.Il_form_corrente_già_impegnato_nel_caricamento_di_una_query_Se_si_desidera_caricare_un_altra_query_occorre_prima_interrompere_il_caricamento_corrente_chiudendo_il_form, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -584,7 +584,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
 
         Dim OggSistemaOperativo As OggettoSistemaOperativo
 
-        Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut)
+        Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' Relies on the row selection made in EseguiGrigliaDatiVBMouseDown.
         If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
@@ -645,7 +645,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
 
                         ' The shared progress bar is passed on here, which is why this form
                         ' restores its own Maximum before each row update.
-                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, VersioneDataBase, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
+                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             FormElencoHardware.Focus()
                             FormElencoHardware.CaricaTabellaHardwareAsincrona()
@@ -697,7 +697,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                             TitoloFinestra = TitoloFinestra + " (" + OggSistemaOperativo.LinguaSistemaOperativo + ")"
                         End If
 
-                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, VersioneDataBase, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
+                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             FormElencoHardware.Focus()
                             FormElencoHardware.CaricaTabellaHardwareAsincrona()

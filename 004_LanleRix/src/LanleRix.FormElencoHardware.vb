@@ -497,7 +497,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' StringaLocazione.
                     If LeggiDescrizioneArea(NomeServer_internal, _
                                             NomeDataBase_internal, _
-                                            SP_internal, _
+                                            ConnectionTimeOut_internal, _
                                             StringaLocazione, _
                                             OggettoHardware.SIDOrganizzazione, _
                                             OggettoHardware.SIDArea) = True Then
@@ -578,7 +578,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' of them are the SIDs read from Postazioni.
                     If LeggiDescrizioneSito(NomeServer_internal, _
                                             NomeDataBase_internal, _
-                                            SP_internal, _
+                                            ConnectionTimeOut_internal, _
                                             StringaLocazione, _
                                             OggettoHardware.SIDOrganizzazione, _
                                             OggettoHardware.SIDArea, _
@@ -651,7 +651,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                     If LeggiDescrizioneBuilding(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDArea, _
@@ -725,7 +725,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                     If LeggiDescrizionePiano(NomeServer_internal, _
                                              NomeDataBase_internal, _
-                                             SP_internal, _
+                                             ConnectionTimeOut_internal, _
                                              StringaLocazione, _
                                              OggettoHardware.SIDOrganizzazione, _
                                              OggettoHardware.SIDArea, _
@@ -800,7 +800,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                     If LeggiDescrizioneRoom(NomeServer_internal, _
                                             NomeDataBase_internal, _
-                                            SP_internal, _
+                                            ConnectionTimeOut_internal, _
                                             StringaLocazione, _
                                             OggettoHardware.SIDOrganizzazione, _
                                             OggettoHardware.SIDArea, _
@@ -889,7 +889,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' same variable is used again for the owner postazione further down.
                     If LeggiDescrizionePostazione301(NomeServer_internal, _
                                                    NomeDataBase_internal, _
-                                                   SP_internal, _
+                                                   ConnectionTimeOut_internal, _
                                                    SwPostazioneContenitore, _
                                                    StringaLocazione, _
                                                    OggettoHardware.SIDOrganizzazione, _
@@ -1008,7 +1008,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneTipoHardware(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDTipoHardware) = True Then
@@ -1056,7 +1056,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' type and producer, so all three SIDs must come from the same row.
                 If LeggiDescrizioneProduttoreHardware(NomeServer_internal, _
                                                       NomeDataBase_internal, _
-                                                      SP_internal, _
+                                                      ConnectionTimeOut_internal, _
                                                       StringaLocazione, _
                                                       OggettoHardware.SIDOrganizzazione, _
                                                       OggettoHardware.SIDTipoHardware, _
@@ -1103,7 +1103,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' cell turn red.
                 If LeggiDescrizioneModelloHardware(NomeServer_internal, _
                                                    NomeDataBase_internal, _
-                                                   SP_internal, _
+                                                   ConnectionTimeOut_internal, _
                                                    StringaLocazione, _
                                                    OggettoHardware.SIDOrganizzazione, _
                                                    OggettoHardware.SIDTipoHardware, _
@@ -1149,7 +1149,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneCentroCosto(NomeServer_internal, _
                                                NomeDataBase_internal, _
-                                               SP_internal, _
+                                               ConnectionTimeOut_internal, _
                                                StringaLocazione, _
                                                OggettoHardware.SIDOrganizzazione, _
                                                OggettoHardware.SIDCentroCosto) = True Then
@@ -1191,7 +1191,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' below needs both parents, so the three SIDs go in hierarchy order.
                 If LeggiDescrizioneCentroSubCosto(NomeServer_internal, _
                                                   NomeDataBase_internal, _
-                                                  SP_internal, _
+                                                  ConnectionTimeOut_internal, _
                                                   StringaLocazione, _
                                                   OggettoHardware.SIDOrganizzazione, _
                                                   OggettoHardware.SIDCentroCosto, _
@@ -1231,7 +1231,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, _
                                                      NomeDataBase_internal, _
-                                                     SP_internal, _
+                                                     ConnectionTimeOut_internal, _
                                                      StringaLocazione, _
                                                      OggettoHardware.SIDOrganizzazione, _
                                                      OggettoHardware.SIDCentroCosto, _
@@ -1272,7 +1272,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneContratto250(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDContratto) = True Then
@@ -1312,7 +1312,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' A priority or coverage taken from another contract shows up red.
                 If LeggiDescrizionePriorità250(NomeServer_internal, _
                                                NomeDataBase_internal, _
-                                               SP_internal, _
+                                               ConnectionTimeOut_internal, _
                                                StringaLocazione, _
                                                OggettoHardware.SIDOrganizzazione, _
                                                OggettoHardware.SIDContratto, _
@@ -1353,7 +1353,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' Coverage, like priority, depends on SIDContratto as well as its own SID.
                 If LeggiDescrizioneCopertura250(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDContratto, _
@@ -1392,7 +1392,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneFornitore(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDFornitore) = True Then
@@ -1430,7 +1430,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneGruppoSupporto250(NomeServer_internal, _
                                                      NomeDataBase_internal, _
-                                                     SP_internal, _
+                                                     ConnectionTimeOut_internal, _
                                                      StringaLocazione, _
                                                      OggettoHardware.SIDOrganizzazione, _
                                                      OggettoHardware.SIDGruppoSupporto) = True Then
@@ -1982,7 +1982,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 'Puntatore *cancellato* almeno per ora!!!!
                 If LeggiPartNumber(NomeServer_internal, _
                                    NomeDataBase_internal, _
-                                   SP_internal, _
+                                   ConnectionTimeOut_internal, _
                                    OggettoHardware.PartNumber, _
                                    OggettoHardware.SIDOrganizzazione, _
                                    OggettoHardware.SIDTipoHardware, _
@@ -2060,7 +2060,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' icons, and only the flag SID changes between them.
                 If LeggiDescrizioneFlag1Hardware(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDFlag1Hardware) = True Then
@@ -2113,7 +2113,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneFlag2Hardware(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDFlag2Hardware) = True Then
@@ -2166,7 +2166,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
                 If LeggiDescrizioneFlag3Hardware(NomeServer_internal, _
                                                 NomeDataBase_internal, _
-                                                SP_internal, _
+                                                ConnectionTimeOut_internal, _
                                                 StringaLocazione, _
                                                 OggettoHardware.SIDOrganizzazione, _
                                                 OggettoHardware.SIDFlag3Hardware) = True Then
@@ -2250,7 +2250,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' column is not available afterwards.
                     If LeggiDescrizionePostazione301(NomeServer_internal, _
                                                      NomeDataBase_internal, _
-                                                     SP_internal, _
+                                                     ConnectionTimeOut_internal, _
                                                      SwPostazioneContenitore, _
                                                      StringaLocazione, _
                                                      OggettoHardware.SIDOrganizzazione, _

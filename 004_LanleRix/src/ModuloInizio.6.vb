@@ -23,7 +23,7 @@ Partial Module ModuloInizio
     ''' <summary>
     ''' Used as the call type when an exported call object has no usable SIDTipoChiamata.
     ''' </summary>
-    Public ReadOnly GUID_SISTEMA As System.Guid
+    Public ReadOnly GUID_SISTEMA As System.Guid = New SP(0).GUID_SISTEMA
 
     ''' <summary>
     ''' Opens the hardware-components list as an MDI child for a hardware-object query. The rows
@@ -419,7 +419,7 @@ Partial Module ModuloInizio
                             ' holds the type code.
                             Select Case RestituisciOggettoLXO_local
 
-                                Case TipiOggettoXML.DettaglioChiamata
+                                Case TipiOggettoXML.CHIAMATA
                                     Try
                                         ' A missing attribute makes Item return Nothing and .Value
                                         ' throw, which lands in the Catch below. A value that is
@@ -446,7 +446,7 @@ Partial Module ModuloInizio
                                         SwMinVersionOK = False
                                     End Try
 
-                                Case TipiOggettoXML.DettaglioPostazione
+                                Case TipiOggettoXML.POSTAZIONE
                                     Try
                                         NomeServer = oNode.Attributes.Item("NomeServer").Value
                                         NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
@@ -457,7 +457,7 @@ Partial Module ModuloInizio
                                         SwMinVersionOK = False
                                     End Try
 
-                                Case TipiOggettoXML.DettaglioHardware
+                                Case TipiOggettoXML.HARDWARE
                                     Try
                                         NomeServer = oNode.Attributes.Item("NomeServer").Value
                                         NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
@@ -468,7 +468,7 @@ Partial Module ModuloInizio
                                         SwMinVersionOK = False
                                     End Try
 
-                                Case TipiOggettoXML.DettaglioServizioEnterprise
+                                Case TipiOggettoXML.SERVIZIO_ENTERPRISE
                                     Try
                                         NomeServer = oNode.Attributes.Item("NomeServer").Value
                                         NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
@@ -479,7 +479,7 @@ Partial Module ModuloInizio
                                         SwMinVersionOK = False
                                     End Try
 
-                                Case TipiOggettoXML.DettaglioFornitore
+                                Case TipiOggettoXML.FORNITORE
                                     Try
                                         NomeServer = oNode.Attributes.Item("NomeServer").Value
                                         NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
@@ -490,7 +490,7 @@ Partial Module ModuloInizio
                                         SwMinVersionOK = False
                                     End Try
 
-                                Case TipiOggettoXML.DettaglioContratto
+                                Case TipiOggettoXML.CONTRATTO
                                     Try
                                         NomeServer = oNode.Attributes.Item("NomeServer").Value
                                         NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value

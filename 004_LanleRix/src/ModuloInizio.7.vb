@@ -12,6 +12,16 @@ Partial Module ModuloInizio
     Public ReadOnly GUID_NULLO As System.Guid
 
     ''' <summary>
+    ''' The fixed values of the database library (011 SP; 009 for the default workstation type).
+    ''' </summary>
+    Public ReadOnly DATA_DUMMY As Date = New SP(0).DATA_DUMMY
+    Public ReadOnly GUID_POSTAZIONE_CARICO As Guid = New SP(0).GUID_POSTAZIONE_CARICO
+    Public ReadOnly GUID_POSTAZIONE_SCARICO_250 As Guid = New SP(0).GUID_POSTAZIONE_SCARICO_250
+    Public ReadOnly GUID_ROOM_INGRESSO As Guid = New SP(0).GUID_ROOM_INGRESSO
+    Public ReadOnly GUID_ROOM_USCITA As Guid = New SP(0).GUID_ROOM_USCITA
+    Public ReadOnly GUID_POSTAZIONE_PREDEFINITA As Guid = LanleRix.ModuliStampa.FunzioniDiStampa.GUID_POSTAZIONE_PREDEFINITA
+
+    ''' <summary>
     ''' Elements named OGGETTO are matched in any letter case, and each one processed overwrites the
     ''' outputs set by an earlier one. Outputs are written only as far as the checks get; the rest
     ''' keep the caller's values. Returns QUERY_ORIGINAL when the file is missing, the version

@@ -20,6 +20,30 @@ Partial Module ModuloInizio
     ''' </summary>
     Public ChiaviRegistro_public As LanleRix.Registry.ChiaviRegistro
 
+    ''' <summary>
+    ''' The 15 remote-control entries of HKCU\Software\GarbeVo\RemoteControl, as ChiaviRegistro_public
+    ''' holds them after the main window's Load has read them.
+    ''' </summary>
+    Public ArrayControlliRemoti_public As LanleRix.ModuliComuni.OggettoControlloRemoto()
+
+    ''' <summary>
+    ''' Update address from HKLM GarbeVo\LanleRixNet (PercorsoAggiornamenti), read at start.
+    ''' </summary>
+    Public PercorsoAggiornamentiAutomatici_global As String = ""
+
+    ''' <summary>
+    ''' Version of the newest LanleRixDatabase assembly shipped beside the program; 0.0.0.0 when none.
+    ''' </summary>
+    Public VersioneLanleRixDatabaseDLLAllegatoPiùRecente_public As New System.Version(0, 0, 0, 0)
+
+    ''' <summary>
+    ''' Connection values the help commands hand to ModuliComuni: Lanrotro is the connection timeout.
+    ''' </summary>
+    Public Structure TipoConnessione
+        Public Lanrotro As Short
+    End Structure
+    Public TipoConnessione_public As TipoConnessione
+
 #Region "CHIAMATE"
 
 #Region "Mostra Oggetto Chiamata"

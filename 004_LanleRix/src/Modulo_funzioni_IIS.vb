@@ -22,7 +22,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -83,7 +83,7 @@ Module Modulo_funzioni_IIS
 
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -133,7 +133,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -192,7 +192,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -248,7 +248,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -306,7 +306,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 
@@ -363,7 +363,7 @@ Module Modulo_funzioni_IIS
         Dim ErroreIncontrato As Boolean = False
 
         'Apro il registro'
-        Chiave_registro = Registry.LocalMachine
+        Chiave_registro = Microsoft.Win32.Registry.LocalMachine
 
         'Cerco la sotto chiave del registro da analizzare'
 

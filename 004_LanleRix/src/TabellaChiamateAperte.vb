@@ -39,7 +39,7 @@ Public Class TabellaChiamateAperte
         Dim RitornoFunzione As Boolean = False
         Dim RegistryKey1 As RegistryKey = Nothing
 
-        RegistryKey1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\" & _
+        RegistryKey1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\" & _
                                 "TabellaChiamateAperte\Layouts\" & NomeLayout, False)
         If RegistryKey1 IsNot Nothing Then
             RitornoFunzione = True
@@ -56,7 +56,7 @@ Public Class TabellaChiamateAperte
 
         ' Software\GarbeVo is opened but never created. If it is missing, OpenSubKey returns
         ' Nothing and the next line throws.
-        RegistryKey1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        RegistryKey1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         RegistryKey2 = RegistryKey1.OpenSubKey("Tabelle", True)
         If RegistryKey2 Is Nothing Then
             RegistryKey2 = RegistryKey1.CreateSubKey("Tabelle")
@@ -87,8 +87,8 @@ Public Class TabellaChiamateAperte
             End If
 
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                RegistryKey4.SetValue(ListaColonne_internal.ToArray(i).
-                                      ChiaveRegistroMostra, ListaColonne_internal.ToArray(i).SwMostraColonna)
+                RegistryKey4.SetValue(ListaColonne_internal.ToArray()(i).
+                                      ChiaveRegistroMostra, ListaColonne_internal.ToArray()(i).SwMostraColonna)
             Next
 
             RegistryKey4.Close()
@@ -108,7 +108,7 @@ Public Class TabellaChiamateAperte
         SortedListOrdiniColonna_internal.Clear()
         NomeLayout = Trim(NomeLayout)
 
-        RegistryKey1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        RegistryKey1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         RegistryKey2 = RegistryKey1.OpenSubKey("Tabelle", True)
         If RegistryKey2 Is Nothing Then
             RegistryKey2 = RegistryKey1.CreateSubKey("Tabelle")
@@ -138,8 +138,8 @@ Public Class TabellaChiamateAperte
                     ' Order 7 gives "Colonna07" and order 42 gives "Colonna42". An order of
                     ' 100 or more keeps only its last two digits. Two columns with the same
                     ' order write the same value name, and the later one wins.
-                    NomeChiaveOrdine = "Colonna" & Right("00" & ListaColonne_internal.ToArray(i).OrdineColonna, 2)
-                    RegistryKey4.SetValue(NomeChiaveOrdine, ListaColonne_internal.ToArray(i).NomeColonna)
+                    NomeChiaveOrdine = "Colonna" & Right("00" & ListaColonne_internal.ToArray()(i).OrdineColonna, 2)
+                    RegistryKey4.SetValue(NomeChiaveOrdine, ListaColonne_internal.ToArray()(i).NomeColonna)
                 Catch ex As Exception
                 End Try
             Next
@@ -157,7 +157,7 @@ Public Class TabellaChiamateAperte
         Dim RegistryKey4 As RegistryKey = Nothing
         Dim bMostraColonna As Boolean
 
-        RegistryKey1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        RegistryKey1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         RegistryKey2 = RegistryKey1.OpenSubKey("Tabelle", True)
         If RegistryKey2 Is Nothing Then
             RegistryKey2 = RegistryKey1.CreateSubKey("Tabelle")
@@ -186,7 +186,7 @@ Public Class TabellaChiamateAperte
                     Or i = 12 _
                     Or i = 49 _
                     Or i = 8 Then
-                    ListaColonne_internal.ToArray(i).SwMostraColonna = True
+                    ListaColonne_internal.ToArray()(i).SwMostraColonna = True
                 End If
             Next
             ' Saving the defaults creates the key, so the next read takes the other branch.
@@ -195,9 +195,9 @@ Public Class TabellaChiamateAperte
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' SetValue stores the flags as the strings "True" and "False", which convert
                 ' back on assignment. A missing value reads as Nothing and becomes False.
-                bMostraColonna = RegistryKey4.GetValue(ListaColonne_internal.ToArray(i).
+                bMostraColonna = RegistryKey4.GetValue(ListaColonne_internal.ToArray()(i).
                                                        ChiaveRegistroMostra)
-                ListaColonne_internal.ToArray(i).SwMostraColonna = bMostraColonna
+                ListaColonne_internal.ToArray()(i).SwMostraColonna = bMostraColonna
             Next
             RegistryKey4.Close()
             RegistryKey3.Close()
@@ -222,7 +222,7 @@ Public Class TabellaChiamateAperte
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
 
-        RegistryKey1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        RegistryKey1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         RegistryKey2 = RegistryKey1.OpenSubKey("Tabelle", True)
         ' These two keys are opened, not created. This relies on LeggiChiaveMostraColonne
         ' having run first, as the constructor does.
@@ -237,7 +237,7 @@ Public Class TabellaChiamateAperte
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' With no saved order, each column's order equals its enum value. This branch
                 ' saves to the unnamed key and returns, so the copy at the end is skipped.
-                ListaColonne_internal.ToArray(i).ForzaOrdineColonna(i)
+                ListaColonne_internal.ToArray()(i).ForzaOrdineColonna(i)
             Next
             ScriviChiaveOrdineColonne("")
             Exit Sub
@@ -350,8 +350,8 @@ Public Class TabellaChiamateAperte
             Dim RitornoFunzione As ColonnaTabellaChiamate = Nothing
 
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonne_internal.ToArray(i).NomeColonna) = UCase(NomeColonna) Then
-                    RitornoFunzione = ListaColonne_internal.ToArray(i)
+                If UCase(ListaColonne_internal.ToArray()(i).NomeColonna) = UCase(NomeColonna) Then
+                    RitornoFunzione = ListaColonne_internal.ToArray()(i)
                     Exit For
                 End If
             Next
@@ -366,8 +366,8 @@ Public Class TabellaChiamateAperte
             Dim RitornoFunzione As ColonnaTabellaChiamate = Nothing
 
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(i).OrdineColonna = OrdineColonna Then
-                    RitornoFunzione = ListaColonne_internal.ToArray(i)
+                If ListaColonne_internal.ToArray()(i).OrdineColonna = OrdineColonna Then
+                    RitornoFunzione = ListaColonne_internal.ToArray()(i)
                     Exit For
                 End If
             Next
@@ -380,14 +380,14 @@ Public Class TabellaChiamateAperte
     ''' </summary>
     Public Sub ImpostaOrdineInizialeColonnaPerNome(NomeColonna As String, Ordine As Integer)
         For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonne_internal.ToArray(i).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonne_internal.ToArray(i).ForzaOrdineColonna(Ordine)
+            If UCase(ListaColonne_internal.ToArray()(i).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonne_internal.ToArray()(i).ForzaOrdineColonna(Ordine)
                 Exit For
             End If
         Next
     End Sub
     Public Sub ImpostaOrdineInizialeColonnaPerIndice(IndiceColonna As Integer, Ordine As Integer)
-        ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+        ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
     End Sub
     Public Sub ImpostaOrdineColonnaPerNome(NomeColonna As String, NuovoOrdine As Integer)
         ' This swaps orders. The column that held NuovoOrdine takes this column's old order,
@@ -396,14 +396,14 @@ Public Class TabellaChiamateAperte
         Dim OrdineAttualeColonna As Integer = ColonnaPerNome(NomeColonna).OrdineColonna
         If OrdineAttualeColonna <> NuovoOrdine Then
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(i).OrdineColonna = NuovoOrdine Then
-                    ListaColonne_internal.ToArray(i).ForzaOrdineColonna(OrdineAttualeColonna)
+                If ListaColonne_internal.ToArray()(i).OrdineColonna = NuovoOrdine Then
+                    ListaColonne_internal.ToArray()(i).ForzaOrdineColonna(OrdineAttualeColonna)
                     Exit For
                 End If
             Next
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonne_internal.ToArray(i).NomeColonna) = UCase(NomeColonna) Then
-                    ListaColonne_internal.ToArray(i).ForzaOrdineColonna(NuovoOrdine)
+                If UCase(ListaColonne_internal.ToArray()(i).NomeColonna) = UCase(NomeColonna) Then
+                    ListaColonne_internal.ToArray()(i).ForzaOrdineColonna(NuovoOrdine)
                     Exit For
                 End If
             Next
@@ -416,12 +416,12 @@ Public Class TabellaChiamateAperte
 
         If OrdineAttualeColonna <> NuovoOrdine Then
             For i As IndiceColonnaTabellaChiamate = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(i).OrdineColonna = NuovoOrdine Then
-                    ListaColonne_internal.ToArray(i).ForzaOrdineColonna(OrdineAttualeColonna)
+                If ListaColonne_internal.ToArray()(i).OrdineColonna = NuovoOrdine Then
+                    ListaColonne_internal.ToArray()(i).ForzaOrdineColonna(OrdineAttualeColonna)
                     Exit For
                 End If
             Next
-            ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+            ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
         End If
     End Sub
 End Class

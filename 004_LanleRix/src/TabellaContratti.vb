@@ -42,14 +42,14 @@ Public Class TabellaContratti
     ''' </summary>
     Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
         LayoutGiàPresente = False
-        If (Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaContratti\Layouts\" & NomeLayout, False) IsNot Nothing) Then LayoutGiàPresente = True
+        If (Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaContratti\Layouts\" & NomeLayout, False) IsNot Nothing) Then LayoutGiàPresente = True
     End Function
     Sub ScriviChiaveMostraColonne(ByVal NomeLayout As String)
 
         NomeLayout = Trim(NomeLayout)
         ' Software\GarbeVo must already exist; only Tabelle and TabellaContratti are created
         ' below it.
-        Dim Chiave As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim Chiave As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim ChiaveTabelle As RegistryKey = Chiave.OpenSubKey("Tabelle", True)
         If (ChiaveTabelle Is Nothing) Then ChiaveTabelle = Chiave.CreateSubKey("Tabelle")
         Dim ChiaveTabella As RegistryKey = ChiaveTabelle.OpenSubKey("TabellaContratti", True)
@@ -77,7 +77,7 @@ Public Class TabellaContratti
             For ScorriIndiceColonna As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' The Boolean is stored as the text True or False, e.g. MostraDataScadenza =
                 ' "True"; the read converts it back with CBool.
-                chiaveMostraColonne.SetValue(ListaColonne_internal.ToArray(ScorriIndiceColonna).ChiaveRegistroMostra, ListaColonne_internal.ToArray(ScorriIndiceColonna).SwMostraColonna)
+                chiaveMostraColonne.SetValue(ListaColonne_internal.ToArray()(ScorriIndiceColonna).ChiaveRegistroMostra, ListaColonne_internal.ToArray()(ScorriIndiceColonna).SwMostraColonna)
             Next
             chiaveMostraColonne.Close()
             ChiaveTabella.Close()
@@ -95,7 +95,7 @@ Public Class TabellaContratti
         SortedListOrdiniColonna_internal.Clear() 'Pulisce la variabile di ordine
 
         NomeLayout = Trim(NomeLayout)
-        Dim Chiave As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim Chiave As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim ChiaveTabelle As RegistryKey = Chiave.OpenSubKey("Tabelle", True)
         If (ChiaveTabelle Is Nothing) Then ChiaveTabelle = Chiave.CreateSubKey("Tabelle")
         Dim ChiaveTabella As RegistryKey = ChiaveTabelle.OpenSubKey("TabellaContratti", True)
@@ -123,8 +123,8 @@ Public Class TabellaContratti
                 Try
                     ' Order 3 gives the value Colonna03 holding that column's name. Only orders 0
                     ' to 99 give distinct names, since Right keeps two characters.
-                    NomeChiave = "Colonna" & Microsoft.VisualBasic.Right("00" & ListaColonne_internal.ToArray(scorriIndiceColonna).OrdineColonna, 2)
-                    chiaveOrdineColonne.SetValue(NomeChiave, ListaColonne_internal.ToArray(scorriIndiceColonna).NomeColonna)
+                    NomeChiave = "Colonna" & Microsoft.VisualBasic.Right("00" & ListaColonne_internal.ToArray()(scorriIndiceColonna).OrdineColonna, 2)
+                    chiaveOrdineColonne.SetValue(NomeChiave, ListaColonne_internal.ToArray()(scorriIndiceColonna).NomeColonna)
                 Catch ex As Exception
 
                 End Try
@@ -138,7 +138,7 @@ Public Class TabellaContratti
     End Sub 'Scrive la chiave di ordinamento delle colonne
     Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
 
-        Dim Chiave As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim Chiave As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim ChiaveTabelle As RegistryKey = Chiave.OpenSubKey("Tabelle", True)
         If (ChiaveTabelle Is Nothing) Then ChiaveTabelle = Chiave.CreateSubKey("Tabelle")
         Dim ChiaveTabella As RegistryKey = ChiaveTabelle.OpenSubKey("TabellaContratti", True)
@@ -159,7 +159,7 @@ Public Class TabellaContratti
             For ScorriIndiceColonna As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
 
                 If (ScorriIndiceColonna = 1 Or ScorriIndiceColonna = 2 Or ScorriIndiceColonna = 5) Then
-                    ListaColonne_internal.ToArray(ScorriIndiceColonna).SwMostraColonna = True
+                    ListaColonne_internal.ToArray()(ScorriIndiceColonna).SwMostraColonna = True
                 End If
 
             Next
@@ -172,8 +172,8 @@ Public Class TabellaContratti
             For ScorriIndiceColonna As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' A missing value gives CBool(Nothing) = False, so the column is hidden. Text that
                 ' is not a Boolean throws InvalidCastException.
-                SwMostraColonna = CBool(ChiaveMostraColonne.GetValue(ListaColonne_internal.ToArray(ScorriIndiceColonna).ChiaveRegistroMostra))
-                ListaColonne_internal.ToArray(ScorriIndiceColonna).SwMostraColonna = SwMostraColonna
+                SwMostraColonna = CBool(ChiaveMostraColonne.GetValue(ListaColonne_internal.ToArray()(ScorriIndiceColonna).ChiaveRegistroMostra))
+                ListaColonne_internal.ToArray()(ScorriIndiceColonna).SwMostraColonna = SwMostraColonna
             Next
             ChiaveMostraColonne.Close()
             ChiaveTabella.Close()
@@ -199,7 +199,7 @@ Public Class TabellaContratti
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
 
-        Chiave = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Chiave = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         ' Tabelle must exist here; the constructor ensures it by reading visibility first.
         ChiaveTabella = Chiave.OpenSubKey("Tabelle", True).OpenSubKey("TabellaContratti", True)
         If (ChiaveTabella Is Nothing) Then ChiaveTabella = Chiave.CreateSubKey("TabellaContratti")
@@ -215,7 +215,7 @@ Public Class TabellaContratti
         If (ChiaveOrdinamento Is Nothing) Then 'Se non c'è la sottochiave di ordine
 
             For ScorriIndiceColonna As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-                ListaColonne_internal.ToArray(ScorriIndiceColonna).ForzaOrdineColonna(ScorriIndiceColonna) 'Forza un ordine iniziale
+                ListaColonne_internal.ToArray()(ScorriIndiceColonna).ForzaOrdineColonna(ScorriIndiceColonna) 'Forza un ordine iniziale
             Next
 
             ScriviChiaveOrdineColonne(NomeLayout) 'Scrive il registro
@@ -313,7 +313,7 @@ Public Class TabellaContratti
     End Function
     Default Public ReadOnly Property ColonnaPerIndice(ByVal IndiceColonna As IndiceColonnaTabellaContratti) As ColonnaTabellaContratti
         Get
-            Return ListaColonne_internal.ToArray(IndiceColonna)
+            Return ListaColonne_internal.ToArray()(IndiceColonna)
         End Get
     End Property
 
@@ -321,8 +321,8 @@ Public Class TabellaContratti
         Get
             ColonnaPerNome = Nothing
             For ScorriIndice As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-                If (UCase(ListaColonne_internal.ToArray(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
-                    ColonnaPerNome = ListaColonne_internal.ToArray(ScorriIndice)
+                If (UCase(ListaColonne_internal.ToArray()(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
+                    ColonnaPerNome = ListaColonne_internal.ToArray()(ScorriIndice)
                     Exit For
                 End If
             Next
@@ -332,8 +332,8 @@ Public Class TabellaContratti
         Get
             ColonnaPerOrdine = Nothing
             For ScorriIndice As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-                If (ListaColonne_internal.ToArray(ScorriIndice).OrdineColonna = OrdineColonna) Then
-                    ColonnaPerOrdine = ListaColonne_internal.ToArray(ScorriIndice)
+                If (ListaColonne_internal.ToArray()(ScorriIndice).OrdineColonna = OrdineColonna) Then
+                    ColonnaPerOrdine = ListaColonne_internal.ToArray()(ScorriIndice)
                     Exit For
                 End If
             Next
@@ -343,8 +343,8 @@ Public Class TabellaContratti
         'Forza l'ordine iniziale della colonna identificata dal nome
 
         For ScorriIndice As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-            If (UCase(ListaColonne_internal.ToArray(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
-                ListaColonne_internal.ToArray(ScorriIndice).ForzaOrdineColonna(Ordine)
+            If (UCase(ListaColonne_internal.ToArray()(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
+                ListaColonne_internal.ToArray()(ScorriIndice).ForzaOrdineColonna(Ordine)
                 Exit Sub
             End If
         Next
@@ -353,7 +353,7 @@ Public Class TabellaContratti
     Sub ImpostaOrdineInizialeColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal Ordine As Integer)
         'Forza l'ordine iniziale della colonna identificata dall'indice
 
-        ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+        ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
 
     End Sub 'Forza l'ordine iniziale della colonna identificata dall'indice
     ''' <summary>
@@ -369,15 +369,15 @@ Public Class TabellaContratti
         If (VecchioOrdine <> NuovoOrdine) Then 'Se bisogna fare uno scambio
 
             For ScorriIndice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If (ListaColonne_internal.ToArray(ScorriIndice).OrdineColonna = NuovoOrdine) Then
-                    ListaColonne_internal.ToArray(ScorriIndice).ForzaOrdineColonna(VecchioOrdine)
+                If (ListaColonne_internal.ToArray()(ScorriIndice).OrdineColonna = NuovoOrdine) Then
+                    ListaColonne_internal.ToArray()(ScorriIndice).ForzaOrdineColonna(VecchioOrdine)
                     Exit For
                 End If
             Next
 
             For ScorriIndice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If (UCase(ListaColonne_internal.ToArray(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
-                    ListaColonne_internal.ToArray(ScorriIndice).ForzaOrdineColonna(NuovoOrdine)
+                If (UCase(ListaColonne_internal.ToArray()(ScorriIndice).NomeColonna) = UCase(NomeColonna)) Then
+                    ListaColonne_internal.ToArray()(ScorriIndice).ForzaOrdineColonna(NuovoOrdine)
                     Exit For
                 End If
             Next
@@ -395,13 +395,13 @@ Public Class TabellaContratti
         If (VecchioOrdine <> NuovoOrdine) Then 'Se bisogna fare uno scambio
 
             For ScorriIndice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If (ListaColonne_internal.ToArray(ScorriIndice).OrdineColonna = NuovoOrdine) Then
-                    ListaColonne_internal.ToArray(ScorriIndice).ForzaOrdineColonna(VecchioOrdine)
+                If (ListaColonne_internal.ToArray()(ScorriIndice).OrdineColonna = NuovoOrdine) Then
+                    ListaColonne_internal.ToArray()(ScorriIndice).ForzaOrdineColonna(VecchioOrdine)
                     Exit For
                 End If
             Next
 
-            ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+            ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
 
         End If
 

@@ -49,7 +49,7 @@ Public Class TabellaHardware
         Dim ChiaveLayout1 As RegistryKey
         Dim SwGiaPresente As Boolean = False
 
-        ChiaveLayout1 = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts\" & NomeLayout, False)
+        ChiaveLayout1 = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaHardware\Layouts\" & NomeLayout, False)
 
         If ChiaveLayout1 Is Nothing Then
             SwGiaPresente = False
@@ -72,7 +72,7 @@ Public Class TabellaHardware
         Dim Index As Integer
 
         NomeLayout = Trim(NomeLayout)
-        ChiaveGarbeVo = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveGarbeVo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         ChiaveTabelle = ChiaveGarbeVo.OpenSubKey("Tabelle", True)
         If ChiaveTabelle Is Nothing Then
             ChiaveTabelle = ChiaveGarbeVo.CreateSubKey("Tabelle")
@@ -132,7 +132,7 @@ Public Class TabellaHardware
         SortedListOrdiniColonna_internal.Clear()
 
         NomeLayout = Trim(NomeLayout)
-        ChiaveGarbeVo = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveGarbeVo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         ChiaveTabelle = ChiaveGarbeVo.OpenSubKey("Tabelle", True)
         If ChiaveTabelle Is Nothing Then
             ChiaveTabelle = ChiaveGarbeVo.CreateSubKey("Tabelle")
@@ -189,7 +189,7 @@ Public Class TabellaHardware
         Dim Index As Integer
         Dim SwMostraColonna As Boolean
 
-        ChiaveGarbeVo = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveGarbeVo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 
         ChiaveTabelle = ChiaveGarbeVo.OpenSubKey("Tabelle", True)
         If ChiaveTabelle Is Nothing Then
@@ -246,7 +246,7 @@ Public Class TabellaHardware
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
 
-        ChiaveGarbeVo = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveGarbeVo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         ' Tabelle must already exist here, which the constructor's earlier visibility read
         ' ensures.
         ChiaveTabellaHardware = ChiaveGarbeVo.OpenSubKey("Tabelle", True).OpenSubKey("TabellaHardware", True)

@@ -53,7 +53,7 @@ Public Class TabellaPostazioni
     End Property
     Public Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
         LayoutGiàPresente = False
-        Dim appKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts\" & NomeLayout, False)
+        Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts\" & NomeLayout, False)
         If Not appKey Is Nothing Then LayoutGiàPresente = True
     End Function
 
@@ -62,7 +62,7 @@ Public Class TabellaPostazioni
         ' Software\GarbeVo under HKEY_CURRENT_USER must already exist. OpenSubKey returns
         ' Nothing for a missing key, and the next line would then throw. Tabelle and
         ' TabellaPostazioni are created on demand.
-        Dim appKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim TabelleKey As RegistryKey = appKey.OpenSubKey("Tabelle", True)
         If TabelleKey Is Nothing Then TabelleKey = appKey.CreateSubKey("Tabelle")
         Dim tabellaPostazioniKey As RegistryKey = TabelleKey.OpenSubKey("TabellaPostazioni", True)
@@ -90,7 +90,7 @@ Public Class TabellaPostazioni
             End If
             Dim iCount2 As Integer
             For iCount2 = PRIMA_COLONNA To ULTIMA_COLONNA
-                objStoredKey.SetValue(ListaColonne_internal.ToArray(iCount2).ChiaveRegistroMostra, ListaColonne_internal.ToArray(iCount2).SwMostraColonna)
+                objStoredKey.SetValue(ListaColonne_internal.ToArray()(iCount2).ChiaveRegistroMostra, ListaColonne_internal.ToArray()(iCount2).SwMostraColonna)
             Next
             objStoredKey.Close()
             tabellaPostazioniKey.Close()
@@ -102,7 +102,7 @@ Public Class TabellaPostazioni
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
         NomeLayout = Trim(NomeLayout)
-        Dim appKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim TabelleKey As RegistryKey = appKey.OpenSubKey("Tabelle", True)
         If TabelleKey Is Nothing Then TabelleKey = appKey.CreateSubKey("Tabelle")
         Dim tabellaPostazioniKey As RegistryKey = TabelleKey.OpenSubKey("TabellaPostazioni", True)
@@ -135,8 +135,8 @@ Public Class TabellaPostazioni
                     ' "Colonna07" and 12 gives "Colonna12". Orders of 100 or more lose their
                     ' leading digits. Two columns with the same order write the same name and
                     ' the later one wins, and reading then appends the lost column at the end.
-                    strValueName = "Colonna" & Right("00" & ListaColonne_internal.ToArray(iCount2).OrdineColonna, 2)
-                    objStoredKey.SetValue(strValueName, ListaColonne_internal.ToArray(iCount2).NomeColonna)
+                    strValueName = "Colonna" & Right("00" & ListaColonne_internal.ToArray()(iCount2).OrdineColonna, 2)
+                    objStoredKey.SetValue(strValueName, ListaColonne_internal.ToArray()(iCount2).NomeColonna)
                 Catch ex As Exception
 
                 End Try
@@ -148,7 +148,7 @@ Public Class TabellaPostazioni
         End If
     End Sub
     Public Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
-        Dim appKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim TabelleKey As RegistryKey = appKey.OpenSubKey("Tabelle", True)
         If TabelleKey Is Nothing Then TabelleKey = appKey.CreateSubKey("Tabelle")
         Dim TabellaPostazioniKey As RegistryKey = TabelleKey.OpenSubKey("TabellaPostazioni", True)
@@ -171,7 +171,7 @@ Public Class TabellaPostazioni
             '    delle colonne che nella parte soppressa. Eventualmente sarà l'utente a compiere l'opportuna scelta.
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
                 If Indice = 6 Or Indice = 9 Or Indice = 10 Then
-                    ListaColonne_internal.ToArray(Indice).SwMostraColonna = True
+                    ListaColonne_internal.ToArray()(Indice).SwMostraColonna = True
                 End If
             Next
             ' Scrive queste informazioni sul registro
@@ -181,8 +181,8 @@ Public Class TabellaPostazioni
                 ' CBool of a missing value (Nothing) is False, so a column absent from the key
                 ' is hidden. SetValue stores a Boolean as the string "True" or "False", which
                 ' CBool reads back.
-                ValoreChiave = CBool(MostraColonneKey.GetValue(ListaColonne_internal.ToArray(Indice).ChiaveRegistroMostra))
-                ListaColonne_internal.ToArray(Indice).SwMostraColonna = ValoreChiave
+                ValoreChiave = CBool(MostraColonneKey.GetValue(ListaColonne_internal.ToArray()(Indice).ChiaveRegistroMostra))
+                ListaColonne_internal.ToArray()(Indice).SwMostraColonna = ValoreChiave
             Next
             MostraColonneKey.Close()
             TabellaPostazioniKey.Close()
@@ -201,7 +201,7 @@ Public Class TabellaPostazioni
         Dim ordineColonneKey As RegistryKey
         ' Unlike the other methods, this one does not create Tabelle or TabellaPostazioni and
         ' relies on their being there already.
-        Dim appKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         Dim TabelleKey As RegistryKey = appKey.OpenSubKey("Tabelle", True)
         Dim tabellaPostazioniKey As RegistryKey = TabelleKey.OpenSubKey("TabellaPostazioni", True)
         SortedListNomiColonna_internal.Clear()
@@ -220,7 +220,7 @@ Public Class TabellaPostazioni
             ' Il Registro non sa ancora nulla,inizializza l'ordine delle colonne 
             ' secondo l'ordine in cui sono elencate
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                ListaColonne_internal.ToArray(Indice).ForzaOrdineColonna(Indice)
+                ListaColonne_internal.ToArray()(Indice).ForzaOrdineColonna(Indice)
             Next
             ScriviChiaveOrdineColonne("")
             Exit Sub
@@ -316,7 +316,7 @@ Public Class TabellaPostazioni
     End Function
     Default Public ReadOnly Property ColonnaPerIndice(ByVal IndiceColonna As IndiceColonnaTabellaPostazioni) As ColonnaTabellaPostazioni
         Get
-            Return ListaColonne_internal.ToArray(IndiceColonna)
+            Return ListaColonne_internal.ToArray()(IndiceColonna)
         End Get
     End Property
     Public ReadOnly Property ColonnaPerNome(ByVal NomeColonna As String) As ColonnaTabellaPostazioni
@@ -324,8 +324,8 @@ Public Class TabellaPostazioni
             ColonnaPerNome = Nothing
             Dim Indice As Integer
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonne_internal.ToArray(Indice).NomeColonna) = UCase(NomeColonna) Then
-                    ColonnaPerNome = ListaColonne_internal.ToArray(Indice)
+                If UCase(ListaColonne_internal.ToArray()(Indice).NomeColonna) = UCase(NomeColonna) Then
+                    ColonnaPerNome = ListaColonne_internal.ToArray()(Indice)
                     Exit For
                 End If
             Next
@@ -336,8 +336,8 @@ Public Class TabellaPostazioni
             ColonnaPerOrdine = Nothing
             Dim Indice As Integer
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(Indice).OrdineColonna = OrdineColonna Then
-                    ColonnaPerOrdine = ListaColonne_internal.ToArray(Indice)
+                If ListaColonne_internal.ToArray()(Indice).OrdineColonna = OrdineColonna Then
+                    ColonnaPerOrdine = ListaColonne_internal.ToArray()(Indice)
                     Exit For
                 End If
             Next
@@ -349,14 +349,14 @@ Public Class TabellaPostazioni
     Public Sub ImpostaOrdineInizialeColonnaPerNome(ByVal NomeColonna As String, ByVal Ordine As Integer)
         Dim Indice As Integer
         For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonne_internal.ToArray(Indice).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonne_internal.ToArray(Indice).ForzaOrdineColonna(Ordine)
+            If UCase(ListaColonne_internal.ToArray()(Indice).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonne_internal.ToArray()(Indice).ForzaOrdineColonna(Ordine)
                 Exit For
             End If
         Next
     End Sub
     Public Sub ImpostaOrdineInizialeColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal Ordine As Integer)
-        ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+        ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
     End Sub
     Public Sub ImpostaOrdineColonnaPerNome(ByVal NomeColonna As String, ByVal NuovoOrdine As Integer)
         Dim iCount2 As Integer
@@ -369,15 +369,15 @@ Public Class TabellaPostazioni
         ' moved column itself. Example: with A at 2 and B at 5, setting A to 5 gives B 2 and A
         ' 5.
         For iCount2 = PRIMA_COLONNA To ULTIMA_COLONNA
-            If ListaColonne_internal.ToArray(iCount2).OrdineColonna = NuovoOrdine Then
-                ListaColonne_internal.ToArray(iCount2).ForzaOrdineColonna(OrdineColonnaNomeColonna)
+            If ListaColonne_internal.ToArray()(iCount2).OrdineColonna = NuovoOrdine Then
+                ListaColonne_internal.ToArray()(iCount2).ForzaOrdineColonna(OrdineColonnaNomeColonna)
                 Exit For
             End If
         Next
 
         For iCount2 = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonne_internal.ToArray(iCount2).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonne_internal.ToArray(iCount2).ForzaOrdineColonna(NuovoOrdine)
+            If UCase(ListaColonne_internal.ToArray()(iCount2).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonne_internal.ToArray()(iCount2).ForzaOrdineColonna(NuovoOrdine)
                 Exit For
             End If
         Next
@@ -388,12 +388,12 @@ Public Class TabellaPostazioni
         If OrdineColonnaIndiceColonna = NuovoOrdine Then Exit Sub
         ' Same swap as in ImpostaOrdineColonnaPerNome, done before the assignment.
         For iCount2 = PRIMA_COLONNA To ULTIMA_COLONNA
-            If ListaColonne_internal.ToArray(iCount2).OrdineColonna = NuovoOrdine Then
-                ListaColonne_internal.ToArray(iCount2).ForzaOrdineColonna(OrdineColonnaIndiceColonna)
+            If ListaColonne_internal.ToArray()(iCount2).OrdineColonna = NuovoOrdine Then
+                ListaColonne_internal.ToArray()(iCount2).ForzaOrdineColonna(OrdineColonnaIndiceColonna)
                 Exit For
             End If
         Next
-        ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+        ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
     End Sub
 
 #End Region

@@ -95,7 +95,7 @@ Public Class TabellaServiziEnterprise
             End If
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                MostraColonneRegKey.SetValue(ListaColonne_internal.ToArray(I).ChiaveRegistroMostra, ListaColonne_internal.ToArray(I).SwMostraColonna)
+                MostraColonneRegKey.SetValue(ListaColonne_internal.ToArray()(I).ChiaveRegistroMostra, ListaColonne_internal.ToArray()(I).SwMostraColonna)
             Next
 
             ' Keys are closed from child to parent.
@@ -159,8 +159,8 @@ Public Class TabellaServiziEnterprise
                     ' so order 103 would also write "Colonna03". Columns that share an order
                     ' write the same value name, and the later column overwrites the earlier
                     ' one.
-                    KeyName = "Colonna" & Right("00" & ListaColonne_internal.ToArray(I).OrdineColonna, 2)
-                    OrdineColonneRegKey.SetValue(KeyName, ListaColonne_internal.ToArray(I).NomeColonna)
+                    KeyName = "Colonna" & Right("00" & ListaColonne_internal.ToArray()(I).OrdineColonna, 2)
+                    OrdineColonneRegKey.SetValue(KeyName, ListaColonne_internal.ToArray()(I).NomeColonna)
                 Catch ex As Exception
                 End Try
             Next
@@ -202,7 +202,7 @@ Public Class TabellaServiziEnterprise
                 ' switched on, and the others keep their current flag. These defaults are
                 ' saved as the current settings, even when a named layout was asked for.
                 If I = 1 Or I = 2 Or I = 3 Then
-                    ListaColonne_internal.ToArray(I).SwMostraColonna = True
+                    ListaColonne_internal.ToArray()(I).SwMostraColonna = True
                 End If
             Next
 
@@ -214,8 +214,8 @@ Public Class TabellaServiziEnterprise
                 ' SetValue stores the Boolean as the text "True" or "False", which is
                 ' converted back here. A missing value reads as Nothing and becomes False, so
                 ' that column is hidden.
-                SwMostraColonna = MostraColonneRegKey.GetValue(ListaColonne_internal.ToArray(I).ChiaveRegistroMostra)
-                ListaColonne_internal.ToArray(I).SwMostraColonna = SwMostraColonna
+                SwMostraColonna = MostraColonneRegKey.GetValue(ListaColonne_internal.ToArray()(I).ChiaveRegistroMostra)
+                ListaColonne_internal.ToArray()(I).SwMostraColonna = SwMostraColonna
             Next
 
             MostraColonneRegKey.Close()
@@ -265,7 +265,7 @@ Public Class TabellaServiziEnterprise
 
             'crea un' ordinamento per colonne iniziale
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                ListaColonne_internal.ToArray(I).ForzaOrdineColonna(I)
+                ListaColonne_internal.ToArray()(I).ForzaOrdineColonna(I)
             Next
 
             ScriviChiaveOrdineColonne()
@@ -394,7 +394,7 @@ Public Class TabellaServiziEnterprise
 
     Default Public ReadOnly Property ColonnaPerIndice(ByVal IndiceColonna As IndiceColonnaTabellaServiziEnterprise) As ColonnaTabellaServiziEnterprise
         Get
-            Return ListaColonne_internal.ToArray(IndiceColonna)
+            Return ListaColonne_internal.ToArray()(IndiceColonna)
         End Get
     End Property
 
@@ -408,8 +408,8 @@ Public Class TabellaServiziEnterprise
             Dim ItemColonna As ColonnaTabellaServiziEnterprise = Nothing
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonne_internal.ToArray(I).NomeColonna) = UCase(NomeColonna) Then
-                    ItemColonna = ListaColonne_internal.ToArray(I)
+                If UCase(ListaColonne_internal.ToArray()(I).NomeColonna) = UCase(NomeColonna) Then
+                    ItemColonna = ListaColonne_internal.ToArray()(I)
                     Exit For
                 End If
             Next
@@ -429,8 +429,8 @@ Public Class TabellaServiziEnterprise
             Dim ItemColonna As ColonnaTabellaServiziEnterprise = Nothing
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(I).OrdineColonna = OrdineColonna Then
-                    ItemColonna = ListaColonne_internal.ToArray(I)
+                If ListaColonne_internal.ToArray()(I).OrdineColonna = OrdineColonna Then
+                    ItemColonna = ListaColonne_internal.ToArray()(I)
                     Exit For
                 End If
             Next
@@ -449,8 +449,8 @@ Public Class TabellaServiziEnterprise
         Dim I As Integer
 
         For I = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonne_internal.ToArray(I).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonne_internal.ToArray(I).ForzaOrdineColonna(Ordine)
+            If UCase(ListaColonne_internal.ToArray()(I).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonne_internal.ToArray()(I).ForzaOrdineColonna(Ordine)
                 Exit For
             End If
         Next
@@ -458,7 +458,7 @@ Public Class TabellaServiziEnterprise
     End Sub
 
     Public Sub ImpostaOrdineInizialeColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal Ordine As Integer)
-        ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+        ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
     End Sub
 
     ''' <summary>
@@ -477,15 +477,15 @@ Public Class TabellaServiziEnterprise
         If OrdineColonnaSelezionata <> NuovoOrdine Then
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(I).OrdineColonna = NuovoOrdine Then
-                    ListaColonne_internal.ToArray(I).ForzaOrdineColonna(OrdineColonnaSelezionata)
+                If ListaColonne_internal.ToArray()(I).OrdineColonna = NuovoOrdine Then
+                    ListaColonne_internal.ToArray()(I).ForzaOrdineColonna(OrdineColonnaSelezionata)
                     Exit For
                 End If
             Next
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonne_internal.ToArray(I).NomeColonna) = UCase(NomeColonna) Then
-                    ListaColonne_internal.ToArray(I).ForzaOrdineColonna(NuovoOrdine)
+                If UCase(ListaColonne_internal.ToArray()(I).NomeColonna) = UCase(NomeColonna) Then
+                    ListaColonne_internal.ToArray()(I).ForzaOrdineColonna(NuovoOrdine)
                     Exit For
                 End If
             Next
@@ -507,13 +507,13 @@ Public Class TabellaServiziEnterprise
         If OrdineColonnaSelezionata <> NuovoOrdine Then
 
             For I = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonne_internal.ToArray(I).OrdineColonna = NuovoOrdine Then
-                    ListaColonne_internal.ToArray(I).ForzaOrdineColonna(OrdineColonnaSelezionata)
+                If ListaColonne_internal.ToArray()(I).OrdineColonna = NuovoOrdine Then
+                    ListaColonne_internal.ToArray()(I).ForzaOrdineColonna(OrdineColonnaSelezionata)
                     Exit For
                 End If
             Next
 
-            ListaColonne_internal.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+            ListaColonne_internal.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
 
         End If
 

@@ -49,7 +49,7 @@ Public Class TabellaTrasferimentiHardware
 		Dim Esito As Boolean = False
 		' The name is not trimmed here, while the save methods trim it. An empty name tests
 		' for the Layouts key itself.
-		Dim ChiaveLayout As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardware\Layouts\" & NomeLayout, False)
+		Dim ChiaveLayout As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardware\Layouts\" & NomeLayout, False)
 		If ChiaveLayout IsNot Nothing Then Esito = True
 		Return Esito
 	End Function
@@ -61,7 +61,7 @@ Public Class TabellaTrasferimentiHardware
 		NomeLayout = Trim(NomeLayout)
 		' The application branch under HKEY_CURRENT_USER must already exist; it is opened, not
 		' created, so a missing branch fails on the next line.
-		Dim RegSoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+		Dim RegSoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 		Dim RegTabelle As RegistryKey = RegSoftware.OpenSubKey("Tabelle", True)
 		If RegTabelle Is Nothing Then RegTabelle = RegSoftware.CreateSubKey("Tabelle")
 		Dim RegTabella As RegistryKey = RegTabelle.OpenSubKey("TabellaTrasferimentiHardware", True)
@@ -109,7 +109,7 @@ Public Class TabellaTrasferimentiHardware
 		SortedListOrdiniColonna.Clear()
 		'Scrive nella cartella del registro fornita lo stato corrente dell'ordine colonne
 		NomeLayout = Trim(NomeLayout)
-		Dim RegSoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+		Dim RegSoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 		Dim RegTabelle As RegistryKey = RegSoftware.OpenSubKey("Tabelle", True)
 		If RegTabelle Is Nothing Then RegTabelle = RegSoftware.CreateSubKey("Tabelle")
 		Dim RegTabella As RegistryKey = RegTabelle.OpenSubKey("TabellaTrasferimentiHardware", True)
@@ -151,7 +151,7 @@ Public Class TabellaTrasferimentiHardware
 	''' Imposta la proprietà di visibilità della colonna usando le informazioni memorizzate nel registro del computer
 	''' </summary>
 	Public Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
-		Dim RegSoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+		Dim RegSoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 		Dim RegTabelle As RegistryKey = RegSoftware.OpenSubKey("Tabelle", True)
 		If RegTabelle Is Nothing Then RegTabelle = RegSoftware.CreateSubKey("Tabelle")
 		Dim RegTabella As RegistryKey = RegTabelle.OpenSubKey("TabellaTrasferimentiHardware", True)
@@ -204,7 +204,7 @@ Public Class TabellaTrasferimentiHardware
 		SortedListOrdiniColonna.Clear()
 
 		'Apro le cartelle del registro dove si trova l'elenco di ordine colonne
-		Dim RegSoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+		Dim RegSoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 		Dim RegTabelle As RegistryKey = RegSoftware.OpenSubKey("Tabelle", True)
 		' No CreateSubKey here; these keys must already exist, as the constructor's visibility
 		' read ensures.

@@ -81,7 +81,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                 KEY_MostraColonne = KEY_Tab_Tab.CreateSubKey("MostraColonne")
             End If
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                KEY_MostraColonne.SetValue(ListaColonneInterno.ToArray(Indice).ChiaveRegistroMostra, ListaColonneInterno.ToArray(Indice).SwMostraColonna)
+                KEY_MostraColonne.SetValue(ListaColonneInterno.ToArray()(Indice).ChiaveRegistroMostra, ListaColonneInterno.ToArray()(Indice).SwMostraColonna)
             Next
             KEY_MostraColonne.Close()
             KEY_Tab_Tab.Close()
@@ -128,8 +128,8 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                     ' The value name carries the order as two digits, so order 7 gives Colonna07.
                     ' Only the last two digits are kept, and two columns with the same order write
                     ' the same name, with the later one winning.
-                    NomeChiave = "Colonna" & Right("00" & CStr(ListaColonneInterno.ToArray(Indice).OrdineColonna), 2)
-                    KEY_OrdineColonne.SetValue(NomeChiave, ListaColonneInterno.ToArray(Indice).NomeColonna)
+                    NomeChiave = "Colonna" & Right("00" & CStr(ListaColonneInterno.ToArray()(Indice).OrdineColonna), 2)
+                    KEY_OrdineColonne.SetValue(NomeChiave, ListaColonneInterno.ToArray()(Indice).NomeColonna)
                 Catch ex As Exception
                 End Try
             Next
@@ -171,7 +171,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                 Or Indice = 13 _
                 Or Indice = 19 _
                 Or Indice = 1 Then
-                    ListaColonneInterno.ToArray(Indice).SwMostraColonna = True
+                    ListaColonneInterno.ToArray()(Indice).SwMostraColonna = True
                 End If
             Next
             ScriviChiaveMostraColonne("")
@@ -180,8 +180,8 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                 ' SetValue stores a Boolean as the text True or False, which is converted back on
                 ' assignment. A missing value reads as Nothing and becomes False, so a column
                 ' absent from the saved set is hidden.
-                SwMostra = KEY_MostraColonne.GetValue(ListaColonneInterno.ToArray(Indice).ChiaveRegistroMostra)
-                ListaColonneInterno.ToArray(Indice).SwMostraColonna = SwMostra
+                SwMostra = KEY_MostraColonne.GetValue(ListaColonneInterno.ToArray()(Indice).ChiaveRegistroMostra)
+                ListaColonneInterno.ToArray()(Indice).SwMostraColonna = SwMostra
             Next
             KEY_MostraColonne.Close()
             KEY_Tab_Tab.Close()
@@ -237,7 +237,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         ' Exit Sub skips the copy below, since the save already did it.
         If KEY_OrdineColonna Is Nothing Then
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                ListaColonneInterno.ToArray(Indice).ForzaOrdineColonna(Indice)
+                ListaColonneInterno.ToArray()(Indice).ForzaOrdineColonna(Indice)
             Next
             ScriviChiaveOrdineColonne("")
             Exit Sub
@@ -347,7 +347,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
     ''' </summary>
     Default Public ReadOnly Property ColonnaPerIndice(ByVal IndiceColonna As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione) As ColonnaTabellaTrasferimentiHardwarePerPostazione
         Get
-            Return ListaColonneInterno.ToArray(IndiceColonna)
+            Return ListaColonneInterno.ToArray()(IndiceColonna)
         End Get
     End Property
 
@@ -355,8 +355,8 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         Get
             ColonnaPerNome = Nothing
             For Indice As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonneInterno.ToArray(Indice).NomeColonna) = UCase(NomeColonna) Then
-                    ColonnaPerNome = ListaColonneInterno.ToArray(Indice)
+                If UCase(ListaColonneInterno.ToArray()(Indice).NomeColonna) = UCase(NomeColonna) Then
+                    ColonnaPerNome = ListaColonneInterno.ToArray()(Indice)
                     Exit For
                 End If
             Next
@@ -369,8 +369,8 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
             ' do.
             ColonnaPerOrdine = Nothing
             For Indice As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonneInterno.ToArray(Indice).OrdineColonna = OrdineColonna Then
-                    ColonnaPerOrdine = ListaColonneInterno.ToArray(Indice)
+                If ListaColonneInterno.ToArray()(Indice).OrdineColonna = OrdineColonna Then
+                    ColonnaPerOrdine = ListaColonneInterno.ToArray()(Indice)
                     Exit For
                 End If
             Next
@@ -381,15 +381,15 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         ' Sets the order without swapping, so duplicates can arise; the rebuild renumbers every
         ' column in turn. An unknown name changes nothing.
         For Indice As IndiceColonnaTabellaTrasferimentiHardwarePerPostazione = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonneInterno.ToArray(Indice).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonneInterno.ToArray(Indice).ForzaOrdineColonna(Ordine)
+            If UCase(ListaColonneInterno.ToArray()(Indice).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonneInterno.ToArray()(Indice).ForzaOrdineColonna(Ordine)
                 Exit For
             End If
         Next
     End Sub
 
     Public Sub ImpostaOrdineInizialeColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal Ordine As Integer)
-        ListaColonneInterno.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+        ListaColonneInterno.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
     End Sub
 
     Public Sub ImpostaOrdineColonnaPerNome(ByVal NomeColonna As String, ByVal NuovoOrdine As Integer)
@@ -405,15 +405,15 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                 ' Swap: the column holding NuovoOrdine takes the old order, keeping orders unique.
                 ' Moving A from 2 to 5 while B is at 5 leaves A at 5 and B at 2. If no column
                 ' holds NuovoOrdine, only the target moves.
-                If ListaColonneInterno.ToArray(Indice).OrdineColonna = NuovoOrdine Then
-                    ListaColonneInterno.ToArray(Indice).ForzaOrdineColonna(VecchioOrdine)
+                If ListaColonneInterno.ToArray()(Indice).OrdineColonna = NuovoOrdine Then
+                    ListaColonneInterno.ToArray()(Indice).ForzaOrdineColonna(VecchioOrdine)
                     Exit For
                 End If
             Next
 
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If UCase(ListaColonneInterno.ToArray(Indice).NomeColonna) = UCase(NomeColonna) Then
-                    ListaColonneInterno.ToArray(Indice).ForzaOrdineColonna(NuovoOrdine)
+                If UCase(ListaColonneInterno.ToArray()(Indice).NomeColonna) = UCase(NomeColonna) Then
+                    ListaColonneInterno.ToArray()(Indice).ForzaOrdineColonna(NuovoOrdine)
                     Exit For
                 End If
             Next
@@ -430,12 +430,12 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         If VecchioOrdine <> NuovoOrdine Then
             ' Same swap as ImpostaOrdineColonnaPerNome, addressed by index.
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
-                If ListaColonneInterno.ToArray(Indice).OrdineColonna = NuovoOrdine Then
-                    ListaColonneInterno.ToArray(Indice).ForzaOrdineColonna(VecchioOrdine)
+                If ListaColonneInterno.ToArray()(Indice).OrdineColonna = NuovoOrdine Then
+                    ListaColonneInterno.ToArray()(Indice).ForzaOrdineColonna(VecchioOrdine)
                     Exit For
                 End If
             Next
-            ListaColonneInterno.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+            ListaColonneInterno.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
         End If
 
     End Sub

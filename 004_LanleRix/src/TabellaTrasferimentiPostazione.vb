@@ -50,7 +50,7 @@ Public Class TabellaTrasferimentiPostazione
   Public Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
 
     Dim SwRitorno As Boolean = False
-    If Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazione\Layouts\" + NomeLayout, False) IsNot Nothing Then SwRitorno = True
+    If Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazione\Layouts\" + NomeLayout, False) IsNot Nothing Then SwRitorno = True
     Return SwRitorno
 
   End Function
@@ -65,7 +65,7 @@ Public Class TabellaTrasferimentiPostazione
     NomeLayout = Trim(NomeLayout)
 
     ' Legge il registro dell'utente corrente
-    RegistroUtenteCorrente = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    RegistroUtenteCorrente = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 
     ' Cerca la chiave tabelle
     RegistroTabelle = RegistroUtenteCorrente.OpenSubKey("Tabelle", True)
@@ -150,7 +150,7 @@ Public Class TabellaTrasferimentiPostazione
     NomeLayout = Trim(NomeLayout)
 
     ' Legge il registro dell'utente corrente
-    RegistroUtenteCorrente = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    RegistroUtenteCorrente = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 
     ' Cerca la chiave tabelle
     RegistroTabelle = RegistroUtenteCorrente.OpenSubKey("Tabelle", True)
@@ -230,7 +230,7 @@ Public Class TabellaTrasferimentiPostazione
     Dim SwMostraLetto As Boolean
 
     ' Legge il registro dell'utente corrente
-    RegistroUtenteCorrente = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    RegistroUtenteCorrente = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 
     ' Cerca la chiave tabelle
     RegistroTabelle = RegistroUtenteCorrente.OpenSubKey("Tabelle", True)
@@ -322,7 +322,7 @@ Public Class TabellaTrasferimentiPostazione
     SortedListOrdiniColonna.Clear()
 
     ' Legge il registro dell'utente corrente
-    RegistroUtenteCorrente = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    RegistroUtenteCorrente = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
 
     ' Cerca la chiave tabelle
     RegistroTabelle = RegistroUtenteCorrente.OpenSubKey("Tabelle", True)

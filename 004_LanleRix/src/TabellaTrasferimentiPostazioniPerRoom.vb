@@ -23,7 +23,7 @@ End Sub
 Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
     LayoutGiàPresente = False
     ' True when the layout key exists, whatever values it holds.
-    Dim tKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazioniPerRoom\Layouts\" & NomeLayout, False)
+    Dim tKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazioniPerRoom\Layouts\" & NomeLayout, False)
     If Not tKey Is Nothing Then
         LayoutGiàPresente = True
     End If
@@ -31,7 +31,7 @@ End Function
 Sub ScriviChiaveMostraColonne(ByVal NomeLayout As String)
     NomeLayout = Trim(NomeLayout)
     ' Software\GarbeVo must already exist; only the keys beneath it are created here.
-    Dim mRegistro As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    Dim mRegistro As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
     Dim mKeyTabelle As RegistryKey = mRegistro.OpenSubKey("Tabelle", True)
     If mKeyTabelle Is Nothing Then
         mKeyTabelle = mRegistro.CreateSubKey("Tabelle")
@@ -60,7 +60,7 @@ Sub ScriviChiaveMostraColonne(ByVal NomeLayout As String)
         ' A Boolean passed to SetValue is stored as the string "True" or "False", which CBool
         ' reads back.
         For i As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-            mKey.SetValue(ListaColonneInterno.ToArray(i).ChiaveRegistroMostra, ListaColonneInterno.ToArray(i).SwMostraColonna)
+            mKey.SetValue(ListaColonneInterno.ToArray()(i).ChiaveRegistroMostra, ListaColonneInterno.ToArray()(i).SwMostraColonna)
         Next
         mKey.Close()
         mKeyTabellaTrasferimentiPostazioniPerRoom.Close()
@@ -72,7 +72,7 @@ Friend Sub ScriviChiaveOrdineColonne(ByVal NomeLayout As String)
     SortedListNomiColonna.Clear()
     SortedListOrdiniColonna.Clear()
     NomeLayout = Trim(NomeLayout)
-    Dim mRegistro As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    Dim mRegistro As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
     Dim mKeyTabelle As RegistryKey = mRegistro.OpenSubKey("Tabelle", True)
     If mKeyTabelle Is Nothing Then
         mKeyTabelle = mRegistro.CreateSubKey("Tabelle")
@@ -101,8 +101,8 @@ Friend Sub ScriviChiaveOrdineColonne(ByVal NomeLayout As String)
                 ' The value name is the two-digit order, e.g. order 3 gives "Colonna03", and the
                 ' data is the column name. Two columns with the same order write the same value
                 ' name, so only the later one survives.
-                Dim mChiave As String = "Colonna" & Right("00" & CStr(ListaColonneInterno.ToArray(i).OrdineColonna), 2)
-                mKey.SetValue(mChiave, ListaColonneInterno.ToArray(i).NomeColonna)
+                Dim mChiave As String = "Colonna" & Right("00" & CStr(ListaColonneInterno.ToArray()(i).OrdineColonna), 2)
+                mKey.SetValue(mChiave, ListaColonneInterno.ToArray()(i).NomeColonna)
             Catch ex As Exception
             End Try
         Next
@@ -113,7 +113,7 @@ Friend Sub ScriviChiaveOrdineColonne(ByVal NomeLayout As String)
     End If
 End Sub
 Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
-    Dim mRegistro As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    Dim mRegistro As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
     Dim mKeyTabelle As RegistryKey = mRegistro.OpenSubKey("Tabelle", True)
     If mKeyTabelle Is Nothing Then
         mKeyTabelle = mRegistro.CreateSubKey("Tabelle")
@@ -135,7 +135,7 @@ Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
     If mKey Is Nothing Then
         For i As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
             If i = IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO Or i = IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_INGRESSO Or i = IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA Or i = IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_USCITA Or i = IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_POSTAZIONE Then
-                ListaColonneInterno.ToArray(i).SwMostraColonna = True
+                ListaColonneInterno.ToArray()(i).SwMostraColonna = True
             End If
         Next
         ScriviChiaveMostraColonne("")
@@ -144,8 +144,8 @@ Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
         For i As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
             ' A missing value reads as Nothing, which CBool turns into False, so a column absent
             ' from the stored layout is hidden.
-            ValoreLetto = CBool(mKey.GetValue(ListaColonneInterno.ToArray(i).ChiaveRegistroMostra))
-            ListaColonneInterno.ToArray(i).SwMostraColonna = ValoreLetto
+            ValoreLetto = CBool(mKey.GetValue(ListaColonneInterno.ToArray()(i).ChiaveRegistroMostra))
+            ListaColonneInterno.ToArray()(i).SwMostraColonna = ValoreLetto
         Next
         mKey.Close()
         mKeyTabellaTrasferimentiPostazioniPerRoom.Close()
@@ -162,7 +162,7 @@ Sub LeggiChiaveOrdineColonne(ByVal NomeLayout As String)
     Dim SwErrore As Boolean = False
     Me.SortedListNomiColonna.Clear()
     Me.SortedListOrdiniColonna.Clear()
-    Dim mRegistro As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+    Dim mRegistro As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
     Dim mKeyTabelle As RegistryKey = mRegistro.OpenSubKey("Tabelle", True)
     ' These keys are opened, not created. The constructor's earlier call to
     ' LeggiChiaveMostraColonne makes them exist.
@@ -177,7 +177,7 @@ Sub LeggiChiaveOrdineColonne(ByVal NomeLayout As String)
     If mKey Is Nothing Then
         ' With no stored order, each column's order equals its index.
         For i As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
-            ListaColonneInterno.ToArray(i).ForzaOrdineColonna(i)
+            ListaColonneInterno.ToArray()(i).ForzaOrdineColonna(i)
         Next
         ScriviChiaveOrdineColonne("")
     Else
@@ -267,7 +267,7 @@ Public Function NomeColonnaValido(ByVal NomeChiave As String) As Boolean
 End Function
 Default Public ReadOnly Property ColonnaPerIndice(ByVal IndiceColonna As IndiceColonnaTabellaTrasferimentiPostazioniPerRoom) As ColonnaTabellaTrasferimentiPostazioniPerRoom
     Get
-        Return ListaColonneInterno.ToArray(IndiceColonna)
+        Return ListaColonneInterno.ToArray()(IndiceColonna)
     End Get
 End Property
 ''' <summary>
@@ -278,8 +278,8 @@ Public ReadOnly Property ColonnaPerNome(ByVal NomeColonna As String) As ColonnaT
         Dim mCol As ColonnaTabellaTrasferimentiPostazioniPerRoom = Nothing
         Dim RiCtrl As Integer
         For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonneInterno.ToArray(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
-                mCol = ListaColonneInterno.ToArray(RiCtrl)
+            If UCase(ListaColonneInterno.ToArray()(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
+                mCol = ListaColonneInterno.ToArray()(RiCtrl)
                 Exit For
             End If
         Next
@@ -294,8 +294,8 @@ Public ReadOnly Property ColonnaPerOrdine(ByVal OrdineColonna As Integer) As Col
         Dim mCol As ColonnaTabellaTrasferimentiPostazioniPerRoom = Nothing
         Dim RiCtrl As Integer
         For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-            If ListaColonneInterno.ToArray(RiCtrl).OrdineColonna = OrdineColonna Then
-                mCol = ListaColonneInterno.ToArray(RiCtrl)
+            If ListaColonneInterno.ToArray()(RiCtrl).OrdineColonna = OrdineColonna Then
+                mCol = ListaColonneInterno.ToArray()(RiCtrl)
                 Exit For
             End If
         Next
@@ -309,14 +309,14 @@ End Property
 Public Sub ImpostaOrdineInizialeColonnaPerNome(ByVal NomeColonna As String, ByVal Ordine As Integer)
     Dim RiCtrl As Integer
     For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-        If UCase(ListaColonneInterno.ToArray(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
-            ListaColonneInterno.ToArray(RiCtrl).ForzaOrdineColonna(Ordine)
+        If UCase(ListaColonneInterno.ToArray()(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
+            ListaColonneInterno.ToArray()(RiCtrl).ForzaOrdineColonna(Ordine)
             Exit For
         End If
     Next
 End Sub
 Public Sub ImpostaOrdineInizialeColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal Ordine As Integer)
-    ListaColonneInterno.ToArray(IndiceColonna).ForzaOrdineColonna(Ordine)
+    ListaColonneInterno.ToArray()(IndiceColonna).ForzaOrdineColonna(Ordine)
 End Sub
 ''' <summary>
 ''' NomeColonna must match a column, or the lookup below throws. The column already at NuovoOrdine
@@ -327,14 +327,14 @@ Public Sub ImpostaOrdineColonnaPerNome(ByVal NomeColonna As String, ByVal NuovoO
     Dim OrdineColonnaOrigine As Integer = ColonnaPerNome(NomeColonna).OrdineColonna
     If OrdineColonnaOrigine <> NuovoOrdine Then
         For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-            If ListaColonneInterno.ToArray(RiCtrl).OrdineColonna = NuovoOrdine Then
-                ListaColonneInterno.ToArray(RiCtrl).ForzaOrdineColonna(OrdineColonnaOrigine)
+            If ListaColonneInterno.ToArray()(RiCtrl).OrdineColonna = NuovoOrdine Then
+                ListaColonneInterno.ToArray()(RiCtrl).ForzaOrdineColonna(OrdineColonnaOrigine)
                 Exit For
             End If
         Next
         For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-            If UCase(ListaColonneInterno.ToArray(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
-                ListaColonneInterno.ToArray(RiCtrl).ForzaOrdineColonna(NuovoOrdine)
+            If UCase(ListaColonneInterno.ToArray()(RiCtrl).NomeColonna) = UCase(NomeColonna) Then
+                ListaColonneInterno.ToArray()(RiCtrl).ForzaOrdineColonna(NuovoOrdine)
                 Exit For
             End If
         Next
@@ -348,12 +348,12 @@ Public Sub ImpostaOrdineColonnaPerIndice(ByVal IndiceColonna As Integer, ByVal N
     Dim OrdineColonnaOrigine As Integer = ColonnaPerIndice(IndiceColonna).OrdineColonna
     If OrdineColonnaOrigine <> NuovoOrdine Then
         For RiCtrl = PRIMA_COLONNA To ULTIMA_COLONNA
-            If ListaColonneInterno.ToArray(RiCtrl).OrdineColonna = NuovoOrdine Then
-                ListaColonneInterno.ToArray(RiCtrl).ForzaOrdineColonna(OrdineColonnaOrigine)
+            If ListaColonneInterno.ToArray()(RiCtrl).OrdineColonna = NuovoOrdine Then
+                ListaColonneInterno.ToArray()(RiCtrl).ForzaOrdineColonna(OrdineColonnaOrigine)
                 Exit For
             End If
         Next
-        ListaColonneInterno.ToArray(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
+        ListaColonneInterno.ToArray()(IndiceColonna).ForzaOrdineColonna(NuovoOrdine)
     End If
 End Sub
 
