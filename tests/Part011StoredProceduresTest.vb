@@ -71,4 +71,23 @@ Public Class Part011StoredProceduresTest
         Assert.Equal(New Byte() {&H1, &HAB, &HFF}, Letto.ImmagineUtente)
     End Sub
 
+    <Fact>
+    Public Sub TokenAssolutiSonoINomiCheIl014EspandeFraISeparatori()
+        Dim Token As New MailToken35_Assoluti
+        For Each Campo In GetType(MailToken35_Assoluti).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+            Assert.Equal("[[" & Campo.Name.Substring(6) & "]]", CStr(Campo.GetValue(Token)))
+        Next
+        ' The localised names are not there, so a stored template keeps its absolute tokens.
+        Assert.Equal("Da [[GB_DescrizioneOrganizzazione]].", New MailToken35_Globalizzati().TestoAssoluto("Da [[GB_DescrizioneOrganizzazione]]."))
+    End Sub
+
+    <Fact>
+    Public Sub LicenzaEDemoRiportanoLErroreDellaProceduraDiVersione()
+        Dim Procedure As New SP(1)
+        Procedure.LX008_ImpostaEmulazioneDemo("", "", ConfigurazioneLanleRix.STANDARD)
+        Assert.True(Procedure.ErroreProcedura)
+        Assert.False(Procedure.LX002_LicenzaLanleRix("", ""))
+        Assert.True(Procedure.ErroreProcedura)
+    End Sub
+
 End Class

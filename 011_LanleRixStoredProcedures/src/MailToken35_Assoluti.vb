@@ -1849,4 +1849,16 @@ Partial Public Class MailToken35_Assoluti
     Public ReadOnly TOKEN_STS_LoginOperatoreCreazione_Immagine64 As String
     Public ReadOnly TOKEN_STS_LoginOperatoreCreazione_Descrizione As String
     Public ReadOnly TOKEN_STS_DataCreazione As String
+    ''' <summary>
+    ''' Sets the separators and every TOKEN_ field to its absolute token: the field name without
+    ''' TOKEN_ between the separators, e.g. "[[GB_SIDOrganizzazione]]". Part 014's OggettoMail reads
+    ''' the same names between the same separators when it expands a stored template.
+    ''' </summary>
+    Public Sub New()
+        SEPARATORE_INIZIALE = "[["
+        SEPARATORE_FINALE = "]]"
+        For Each Campo As System.Reflection.FieldInfo In GetType(MailToken35_Assoluti).GetFields(System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance)
+            If Campo.Name.StartsWith("TOKEN_") Then Campo.SetValue(Me, SEPARATORE_INIZIALE & Campo.Name.Substring(6) & SEPARATORE_FINALE)
+        Next
+    End Sub
 End Class

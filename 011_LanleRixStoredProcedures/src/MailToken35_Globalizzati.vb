@@ -13,15 +13,15 @@ Partial Public Class MailToken35_Globalizzati
 
     ''' <summary>
     ''' Neither separator is Const or ReadOnly, so any member of the class can reassign it at
-    ''' any time. Both are Nothing until assigned.
+    ''' any time. They are the separators of MailToken35_Assoluti and of part 014's OggettoMail.
     ''' </summary>
-    Private SEPARATORE_INIZIALE As String
+    Private SEPARATORE_INIZIALE As String = "[["
 
     ''' <summary>
     ''' Kept as a separate field from SEPARATORE_INIZIALE, so the opening and closing separators
     ''' can hold different values.
     ''' </summary>
-    Private SEPARATORE_FINALE As String
+    Private SEPARATORE_FINALE As String = "]]"
     ''' <summary>
     ''' Fields whose names carry VP_ after the group prefix pair with the field of the same name
     ''' without it, for example TOKEN_ES_Note and TOKEN_ES_VP_Note. Not every field has such a

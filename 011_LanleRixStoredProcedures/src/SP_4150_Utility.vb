@@ -484,7 +484,7 @@ Partial Public Class SP
 
     End Function
     ''' <summary>
-    ''' Reads the permission_set tinyint of the assembly named logixdatabase, matched
+    ''' Reads the permission_set tinyint of the assembly named LanleRixDatabase, matched
     ''' case-insensitively after trimming. Like IsUserAD, it connects with Windows authentication. A
     ''' failed open, a failed query or a missing assembly all give ERRORE, with the reason in
     ''' StringaErrore.
@@ -517,7 +517,7 @@ Partial Public Class SP
 
             StringaSQL = "select permission_set, permission_set_desc"
             StringaSQL = StringaSQL & "  from sys.assemblies"
-            StringaSQL = StringaSQL & "  where lower(ltrim(rtrim(name))) = N'logixdatabase'"
+            StringaSQL = StringaSQL & "  where lower(ltrim(rtrim(name))) = N'lanlerixdatabase'"
 
             ComandoSQL = New SqlClient.SqlCommand(StringaSQL, ConnessioneSQL)
             Try
@@ -603,7 +603,7 @@ Partial Public Class SP
 
             StringaSQL = "select permission_set_desc"
             StringaSQL = StringaSQL & "  from sys.assemblies"
-            StringaSQL = StringaSQL & "  where lower(ltrim(rtrim(name))) = N'logixdatabase'"
+            StringaSQL = StringaSQL & "  where lower(ltrim(rtrim(name))) = N'lanlerixdatabase'"
 
             ComandoSQL = New SqlClient.SqlCommand(StringaSQL, ConnessioneSQL)
             Try
