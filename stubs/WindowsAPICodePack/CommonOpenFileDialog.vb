@@ -1,4 +1,6 @@
-Namespace Global.Microsoft.WindowsAPICodePack.Dialogs
+' Stand-in for the Windows API Code Pack (Microsoft.WindowsAPICodePack.Dialogs), a Windows-only library that no
+' registry here serves: only the folder/file picker members that 006 FormUpgrade calls.
+Namespace Microsoft.WindowsAPICodePack.Dialogs
 
     ''' <summary>
     ''' Stands in for the Windows API Code Pack's common file dialog (not to be had here), with the
