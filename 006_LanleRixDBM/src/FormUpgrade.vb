@@ -464,7 +464,7 @@ Public Class FormUpgrade
                                 Select Case SP.LX002_DatabaseLeggiConfigurazioneApplicazioneReale(IstanzaCorrente.NomeServerCompleto, TextBoxNomeDataBase.Text)
                                     Case ConfigurazioneLanleRix.ENTERPRISE
                                         LabelVersioneLicenzaAttuale.Text = "ENTERPRISE"
-                                    Case ConfigurazioneLanleRix.SMALL_BUSINESS
+                                    Case ConfigurazioneLanleRix.SMALLBUSINESS
                                         LabelVersioneLicenzaAttuale.Text = "SMALL BUSINESS"
                                     Case ConfigurazioneLanleRix.STANDARD
                                         LabelVersioneLicenzaAttuale.Text = "STANDARD"
