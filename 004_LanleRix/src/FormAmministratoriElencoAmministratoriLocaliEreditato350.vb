@@ -16,7 +16,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
     Private Icone As LanleRix.IconeHardware.Icone
     Private ModuliComuni As LanleRix.ModuliComuni.ModuliComuni
 
-    Private ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.Minimale
+    Private ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO
 
     Private TitoloFinestra As String = ""
 
@@ -255,7 +255,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         ' Carica le stringhe SQL per le query per riempire
         ' la tabella principale dei dati
         Select Case TipoQueryCorrente
-            Case TipoQueryHardwareSoftwareServizi.QUERY_A_TABELLA
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
                 StringaCountSQL = "select count(distinct HardwareAmministratoriLocali.NomeDominio + HardwareAmministratoriLocali.NomeUtente) as QuantitàAmministratori"
 
                 StringaQuerySQL = "select count(*) as QuantitàAmministratoreLocale,"
@@ -282,7 +282,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                 StringaOrderSQL = " order by HardwareAmministratoriLocali.NomeDominio,"
                 StringaOrderSQL += "   HardwareAmministratoriLocali.NomeUtente"
 
-            Case TipoQueryHardwareSoftwareServizi.QUERY_A_MATRICE
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 StringaCountSQL = "select count(*) as QuantitàAmministratori"
 
                 StringaQuerySQL = "select count(*), NomeDominio, NomeUtente, AggiornamentoAutomatico, IsGlobalAdmin, IsLocalAdmin, IsAuthorizedGlobalAdmin,"
@@ -653,7 +653,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             OggettoAmministratoreLocaleGriglia = GrigliaDatiVB.SelectedRows(0).Tag
             If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 Select Case TipoQueryCorrente
-                    Case TipoQueryHardwareSoftwareServizi.QUERY_A_TABELLA
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         SwIsHardware = True
 
                         FromString = " from Hardware"
@@ -695,7 +695,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                         End If
                         ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
 
-                    Case TipoQueryHardwareSoftwareServizi.QUERY_A_MATRICE
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         SwIsHardware = True
 
                         FromString = " from Hardware"
@@ -754,9 +754,9 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
 
         VersioneAttualeDatabase = VersioneDataBase_internal
         Select Case TipoQueryCorrente
-            Case TipoQueryHardwareSoftwareServizi.QUERY_A_TABELLA
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
                 ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
-            Case TipoQueryHardwareSoftwareServizi.QUERY_A_MATRICE
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_A_MATRICE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
         End Select
     End Sub
@@ -774,9 +774,9 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         Else
             VersioneAttualeDatabase = VersioneDataBase_internal
             Select Case TipoQueryCorrente
-                Case TipoQueryHardwareSoftwareServizi.QUERY_A_TABELLA
+                Case TipoQueryHardwareSoftwareServizi.QueryStandard
                     NomeFileAllegato = ModuloHardware.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, StringaQuerySQL, StringaCountSQL, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
-                Case TipoQueryHardwareSoftwareServizi.QUERY_A_MATRICE
+                Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     NomeFileAllegato = ModuloHardware.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_A_MATRICE, StringaQuerySQL, StringaCountSQL, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
             End Select
 

@@ -43,7 +43,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             ' Only the first tab is consumed, so two tabs in a row leave an empty field for
             ' PrimoCampo rather than being skipped. Quotes are kept here; PrimoCampo drops them
             ' when that field is read.
-            TuttoIlResto = Right(Stringa, Len(Stringa) - Indice)
+            TuttoIlResto = Strings.Right(Stringa, Len(Stringa) - Indice)
         Else
             TuttoIlResto = ""
         End If

@@ -17,7 +17,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim EventualeErrore As Boolean = False
         Dim Query As String = ""
 
-        Dim LibSP As New StoredProcedures.SP(IdSessioneCorrente)
+        Dim LibSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ConnessioneAlDB = New SqlConnection(LibSP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
@@ -113,7 +113,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim Conta As Integer
 
-        Dim LibSP As New StoredProcedures.SP(IdSessioneCorrente)
+        Dim LibSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ConnessioneAlDB = New SqlConnection(LibSP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
@@ -220,7 +220,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim Conta As Integer
 
-        Dim LibSP As New StoredProcedures.SP(IdSessioneCorrente)
+        Dim LibSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' Only these four fields can start a search. A domain or workgroup on its own is not
         ' enough, because it is only used together with the NetBIOS name. Trim treats Nothing as
@@ -376,7 +376,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim Conta As Integer
 
-        Dim LibSP As New StoredProcedures.SP(IdSessioneCorrente)
+        Dim LibSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         If Trim(NomeNetBIOSSulDatabase) <> "" Or Trim(SerialNumberSulDatabase) <> "" Or Trim(MatricolaSulDatabase) <> "" Or Trim(IndirizzoMACSulDatabase) <> "" Then
 
@@ -525,7 +525,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         Dim Conta As Integer
 
-        Dim LibSP As New StoredProcedures.SP(IdSessioneCorrente)
+        Dim LibSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' This test comes before the connection is opened, so no database access happens for
         ' GUID_SISTEMA.

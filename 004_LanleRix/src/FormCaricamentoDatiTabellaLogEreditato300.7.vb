@@ -27,7 +27,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim strQuery As String = ""
         Dim condizioneWhere As String = ""
         ' Used only to build the connection string below.
-        Dim objSP As New StoredProcedures.SP(oDB)
+        Dim objSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Facciamo prima la valutazione del dato: Se tutti i dati sono vuoti allora non ha senso
         'verificare alcunchè
@@ -227,7 +227,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
         Dim strQuery As String = ""
         Dim condizioneWhere As String = ""
-        Dim objSP As New StoredProcedures.SP(oDB)
+        Dim objSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Facciamo prima la valutazione del dato: Se tutti i dati sono vuoti allora non ha senso
         'verificare alcunchè
@@ -412,7 +412,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim ErroreAperturaTabella As Boolean = False
 
         Dim strQuery As String = ""
-        Dim objSP As New StoredProcedures.SP(oDB)
+        Dim objSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Verifichiamo se siamo ad una postazione con SID-AREA = SID-SISTEMA: In questo caso la postazione
         'di consegna deve essere per forza inserita in database
@@ -508,7 +508,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim ErroreAperturaTabella As Boolean = False
 
         Dim strQuery As String = ""
-        Dim objSP As New StoredProcedures.SP(oDB)
+        Dim objSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Costruisce la stringa di connessione
         ConnessioneDB = New SqlClient.SqlConnection(objSP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
@@ -607,7 +607,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim ErroreAperturaTabella As Boolean = False
 
         Dim strQuery As String = ""
-        Dim objSP As New StoredProcedures.SP(oDB)
+        Dim objSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' The system area always reports the room as present without querying.
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then

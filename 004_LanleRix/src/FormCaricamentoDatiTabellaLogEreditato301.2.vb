@@ -382,7 +382,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 ' Serial number, NetBIOS name, exact computer name and code are cut to 15, 20, 50
                 ' and 50 characters. Shorter values pass unchanged, and the searches use the cut
                 ' values.
-                StringaSerialNumber = Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 15)
+                StringaSerialNumber = Strings.Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 15)
 
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
                 ' These two columns are read to stay aligned with the file layout. Dropping either
@@ -415,15 +415,15 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
                 FreqCPU = Val(Trim(PrimoCampo(RigaLetturaFileInputDati)))
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
-                StringaNomeNetBIOS = Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 20)
+                StringaNomeNetBIOS = Strings.Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 20)
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
                 StringaMACAddress = Trim(PrimoCampo(RigaLetturaFileInputDati))
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
                 SpessoreCPU = Trim(PrimoCampo(RigaLetturaFileInputDati))
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
-                StringaOggettoComputerEsatto = Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 50)
+                StringaOggettoComputerEsatto = Strings.Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 50)
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
-                StringaCodice = Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 50)
+                StringaCodice = Strings.Left(Trim(PrimoCampo(RigaLetturaFileInputDati)), 50)
                 RigaLetturaFileInputDati = TuttoIlResto(RigaLetturaFileInputDati)
                 Try
                     ' An empty or malformed GUID field gives the null GUID, which counts as no

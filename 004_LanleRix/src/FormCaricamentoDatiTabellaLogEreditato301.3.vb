@@ -47,7 +47,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Next I
 
         If Len(Stringa) > 0 Then
-            TuttoIlResto = Right$(Stringa, Len(Stringa) - I)
+            TuttoIlResto = Strings.Right$(Stringa, Len(Stringa) - I)
         Else
             TuttoIlResto = ""
         End If

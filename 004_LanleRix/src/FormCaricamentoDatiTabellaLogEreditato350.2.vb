@@ -331,7 +331,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' The steps below run in a fixed order for each row. Each step runs only while no
             ' earlier step of the row has failed and the user has not stopped the import.
             Do While Riga IsNot Nothing And Not SwErroreDurantePassata And Not SwInterruzioneUtente_internal
-                FinestraMDIMain.Cursor = Cursors.WaitCursor
+                FinestraMDIMain_global.Cursor = Cursors.WaitCursor
                 'Lettura dei campi della riga corrente
                 NomeOrganizzazione = PrimoCampo(Riga)
                 Riga = TuttoIlResto(Riga)
@@ -1553,15 +1553,15 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             GrigliaDatiVB.AutoResizeColumns()
             SwAggiornamentoInEsecuzione_internal = False
             ProgressBarCaricamentoDati_internal.Visible = False
-            FinestraMDIMain.Cursor = Cursors.Default
+            FinestraMDIMain_global.Cursor = Cursors.Default
 
             CnLocale.Close()
             CnNuova.Close()
 
             ' The tree is cleared and then reloaded, so organizations and locations created by the
             ' import appear in it.
-            FinestraMDIMain.Asset1.Albero.Nodes.Clear()
-            With FinestraMDIMain
+            FinestraMDIMain_global.Asset1.Albero.Nodes.Clear()
+            With FinestraMDIMain_global
                 Call LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(.Asset1, False, False)
 
                 ' The interruption message takes precedence over the error message.
@@ -1586,7 +1586,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Catch Exp As Exception
         End Try
 
-        FinestraMDIMain.Cursor = Cursors.Default
+        FinestraMDIMain_global.Cursor = Cursors.Default
 
     End Sub
 #End Region

@@ -73,7 +73,7 @@ Partial Public Class FormElencoBacklogEreditato
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            TimeOut_internal = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
 
             LogiXSP_internal = New SP(ConnectionTimeOut)
 
@@ -542,8 +542,8 @@ Partial Public Class FormElencoBacklogEreditato
                             ' Right pads to two digits, so 75 seconds shows as "01:15" and 5
                             ' seconds as "00:05". Only the Minutes component is shown, not total
                             ' minutes.
-                            TempoCaricamento = Right("00" & sw.Elapsed.Minutes, 2)
-                            TempoCaricamento = TempoCaricamento & ":" & Right("00" & sw.Elapsed.Seconds, 2)
+                            TempoCaricamento = Strings.Right("00" & sw.Elapsed.Minutes, 2)
+                            TempoCaricamento = TempoCaricamento & ":" & Strings.Right("00" & sw.Elapsed.Seconds, 2)
 
                             Me.Text = My.Resources.Backlog & " - " & My.Resources.Caricamento_in_corso & " (" & TempoCaricamento & ")"
                             Application.DoEvents()
@@ -627,8 +627,8 @@ Partial Public Class FormElencoBacklogEreditato
                                                     If (NumeroRecordEffettivo <= ProgressBarCaricamentoDati_internal.Maximum) Then
                                                         ProgressBarCaricamentoDati_internal.Value = NumeroRecordEffettivo
 
-                                                        TempoCaricamento = Right("00" & sw.Elapsed.Minutes, 2)
-                                                        TempoCaricamento = TempoCaricamento & ":" & Right("00" & sw.Elapsed.Seconds, 2)
+                                                        TempoCaricamento = Strings.Right("00" & sw.Elapsed.Minutes, 2)
+                                                        TempoCaricamento = TempoCaricamento & ":" & Strings.Right("00" & sw.Elapsed.Seconds, 2)
                                                         Me.Text = My.Resources.Backlog & " - " & My.Resources.Caricamento_in_corso & " (" & TempoCaricamento & ")"
 
 

@@ -183,7 +183,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
             SwControlloInizializzato_internal = True
 
-            TipoQuerySQL_internal = TipoQuerySQL.STRINGA_SQL
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_CHIAMATE
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase

@@ -85,7 +85,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
                 ' The icon comes from the hardware type, which is read again from the database for
                 ' SIDHardware on every refresh of this column.
-                C.Immagine = Icone.ImageListIconeDinamiche.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDatabase, SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer, NomeDatabase, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware)))
+                C.Immagine = Icone.ImageListDinamica.Images(Icone.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDatabase, SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer, NomeDatabase, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware)))
                 C.Testo = Icone.StringaHardwareCorrente
             End If
 
@@ -144,7 +144,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     If Not DataAssegnazione = DATA_DUMMY Then
                         Cella.Value = DataFixLimite
                         If DataFixLimite >= Now() Then
-                            If DataFixLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro.AllarmeChiamate, Now()) Then
+                            If DataFixLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Now()) Then
                                 ' FontStyle.Regular is zero, so Or-ing it keeps the grid font's
                                 ' own style unchanged, while Bold is added on top of that style. A
                                 ' new Font object is built every time a cell is styled this way.
@@ -161,7 +161,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     Else
                         Cella.Value = DataResponseLimite
                         If DataResponseLimite >= Now() Then
-                            If DataResponseLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro.AllarmeChiamate, Now()) Then
+                            If DataResponseLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Now()) Then
                                 Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 Cella.Style.ForeColor = Color.Black
                             Else

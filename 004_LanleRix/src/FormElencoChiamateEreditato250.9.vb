@@ -193,7 +193,7 @@ Partial Public Class FormElencoChiamateEreditato250
         LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index)
         ' The empty string, the two False flags and the two null GUIDs are fixed here and in the
         ' mail export; both pass the window title twice.
-        ModuliComuni.SalvaQueryXMLConDialog250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.QUERY_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni.SalvaQueryXMLConDialog250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
     End Sub
 
     Private Sub MenuStripChiamateInviaQueryA_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaQueryInviaA.Click
@@ -210,7 +210,7 @@ Partial Public Class FormElencoChiamateEreditato250
         LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index)
         ' Only the main query and count strings go into the mailed file; the fallback levels are
         ' left out.
-        PathFileTemp = ModuliComuni.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.QUERY_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        PathFileTemp = ModuliComuni.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
         Try
             Dim Outlook As Object
@@ -261,7 +261,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 If NumeroPagine > 0 Then
                     Dim FormAnteprimaStampa As FormAnteprimaDiStampa = New FormAnteprimaDiStampa
 
-                    FormAnteprimaStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, TitoloStampa, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.STORICO_CHIAMATA)
+                    FormAnteprimaStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, TitoloStampa, SIDOrganizzazione, GUID_NULLO, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO)
                 Else
                     MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_di_stampa & ". " & My.Resources.Il_modulo_selezionato_non_contiene_pagine, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 End If

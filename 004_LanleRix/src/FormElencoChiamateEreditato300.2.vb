@@ -185,7 +185,7 @@ Partial Public Class FormElencoChiamateEreditato300
             SwControlloInizializzato_internal = True
 
             'imposto il tipo di query sql in modo da visualizzare le chiamate con varianti
-            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.QueryConSoloVarianti
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_CHIAMATE
 
             'salvo il nome del server e del database e il tempo di connessione
             NomeServer_internal = NomeServer

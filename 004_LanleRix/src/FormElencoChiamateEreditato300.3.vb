@@ -101,9 +101,9 @@ Partial Public Class FormElencoChiamateEreditato300
                             ' Right("00" & n, 2) pads to two digits, so 5 minutes 7 seconds shows
                             ' as 05:07. Elapsed.Minutes is the minutes part of the TimeSpan, so 1
                             ' h 2 min shows as 02:xx.
-                            ValoreTimer = Right("00" & Timer.Elapsed.Minutes, 2)
+                            ValoreTimer = Strings.Right("00" & Timer.Elapsed.Minutes, 2)
 
-                            ValoreTimer &= ":" & Right("00" & Timer.Elapsed.Seconds, 2)
+                            ValoreTimer &= ":" & Strings.Right("00" & Timer.Elapsed.Seconds, 2)
 
                             Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso & " (" & ValoreTimer & ")"
 
@@ -143,9 +143,9 @@ Partial Public Class FormElencoChiamateEreditato300
 
                             While AsyncCR.IsCompleted = False And SwRichiestaChiusuraForm_internal = False
                                 If Timer.ElapsedMilliseconds Mod 500 = 0 Then
-                                    ValoreTimer = Right("00" & Timer.Elapsed.Minutes, 2)
+                                    ValoreTimer = Strings.Right("00" & Timer.Elapsed.Minutes, 2)
 
-                                    ValoreTimer &= ":" & Right("00" & Timer.Elapsed.Seconds, 2)
+                                    ValoreTimer &= ":" & Strings.Right("00" & Timer.Elapsed.Seconds, 2)
 
                                     Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso & " (" & ValoreTimer & ")"
 
@@ -181,9 +181,9 @@ Partial Public Class FormElencoChiamateEreditato300
 
                                     While AsyncCR.IsCompleted = False And SwRichiestaChiusuraForm_internal = False
                                         If Timer.ElapsedMilliseconds Mod 500 = 0 Then
-                                            ValoreTimer = Right("00" & Timer.Elapsed.Minutes, 2)
+                                            ValoreTimer = Strings.Right("00" & Timer.Elapsed.Minutes, 2)
 
-                                            ValoreTimer &= ":" & Right("00" & Timer.Elapsed.Seconds, 2)
+                                            ValoreTimer &= ":" & Strings.Right("00" & Timer.Elapsed.Seconds, 2)
 
                                             Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso & " (" & ValoreTimer & ")"
 
@@ -539,9 +539,9 @@ Partial Public Class FormElencoChiamateEreditato300
                                                 If NumeroChiamateLette <= ProgressBarCaricamentoDati_internal.Maximum Then
                                                     ProgressBarCaricamentoDati_internal.Value = NumeroChiamateLette
 
-                                                    ValoreTimer = Right("00" & Timer.Elapsed.Minutes, 2)
+                                                    ValoreTimer = Strings.Right("00" & Timer.Elapsed.Minutes, 2)
 
-                                                    ValoreTimer &= ":" & Right("00" & Timer.Elapsed.Seconds, 2)
+                                                    ValoreTimer &= ":" & Strings.Right("00" & Timer.Elapsed.Seconds, 2)
 
                                                     Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso & " (" & ValoreTimer & ")"
 

@@ -179,14 +179,14 @@ Partial Public Class FormElencoChiamateEreditato300
     End Sub
 
     Private Sub MenuStripChiamateSalvaChiamata_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripChiamateEsportaChiamataSalva.Click
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(idConnessioneAlDb_internal)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim PuntatoreOggettoTicket As PuntatoreOggettoTicket = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoTicket)
 
         ModuliComuni.SalvaOggettoChiamataXML250(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoTicket.SIDOrganizzazione, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata)
     End Sub
 
     Private Sub MenuStripChiamateInviaChiamataA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripChiamateEsportaChiamataInviaA.Click
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(idConnessioneAlDb_internal)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim ApplicazioneOutlook As Object
         Dim MessaggioOutlook As Object
         Dim NomeFileAllegato As String = ""
@@ -228,12 +228,12 @@ Partial Public Class FormElencoChiamateEreditato300
     ''' The current row is reread before the export reads the query and count fields.
     ''' </summary>
     Private Sub MenuStripChiamateSalvaQuery_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripChiamateEsportaQuerySalva.Click
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(idConnessioneAlDb_internal)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
 
         ' The file export carries the main query and count together with both fallback levels.
-        ModuliComuni.SalvaQueryXMLConDialog300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.GENERICA, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni.SalvaQueryXMLConDialog300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
     End Sub
 
     Private Sub MenuStripChiamateStampa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripChiamateStampa.Click
@@ -255,7 +255,7 @@ Partial Public Class FormElencoChiamateEreditato300
                 ' A form with zero pages cannot be previewed, so the user gets a message instead.
                 If NumeroPagineModuloStampa > 0 Then
                     Dim AnteprimaDiStampa As New FormAnteprimaDiStampa
-                    AnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, NomeModuloStampa, PuntatoreOggettoTicket.SIDOrganizzazione, GUID_NULLO, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, TipoOggettoChiamata.CHIAMATA_PRINCIPALE)
+                    AnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, GUID_NULLO, SIDModuloStampa, NomeModuloStampa, PuntatoreOggettoTicket.SIDOrganizzazione, GUID_NULLO, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO)
                 Else
                     MsgBox(My.Resources.Impossibile_visualizzare_l_anteprima_di_stampa & ". " & My.Resources.Il_modulo_selezionato_non_contiene_pagine, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 End If
@@ -264,7 +264,7 @@ Partial Public Class FormElencoChiamateEreditato300
     End Sub
 
     Private Sub MenuStripChiamateInviaQueryA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripChiamateEsportaQueryInviaA.Click
-        Dim ModuliComuni As New ModuliComuni.ModuliComuni(idConnessioneAlDb_internal)
+        Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         Dim ApplicazioneOutlook As Object
         Dim MessaggioOutlook As Object
         Dim NomeFileAllegato As String = ""
@@ -280,7 +280,7 @@ Partial Public Class FormElencoChiamateEreditato300
 
         ' Only the main query and count go into the attachment. Unlike the file export, the
         ' fallback levels are not included.
-        NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.GENERICA, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
         Try
             ApplicazioneOutlook = CreateObject("Outlook.application")

@@ -794,7 +794,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' the code from CodiceIconaDinamicaPerSIDTipoChiamata. The failure
 							' icon comes from ImageListDinamica instead. Each index must be used
 							' with the list it was made for.
-							CellaConTesto.Immagine = Icone.ImageListIconeDinamiche.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
+							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
@@ -826,7 +826,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							CellaConTesto.Style.ForeColor = Color.Black
 							' This is the same icon source as the type code column. Both columns
 							' show the dynamic icon for the ticket type.
-							CellaConTesto.Immagine = Icone.ImageListIconeDinamiche.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
+							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
@@ -906,7 +906,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							Else
 								CellaConTesto.Style.ForeColor = Color.Black
 							End If
-							CellaConTesto.Immagine = Icone.ImageListIconeDinamiche.Images.Item(Icone.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
+							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 							' This text is taken from state held on Icone and not from a value
 							' returned here. It must be read after
 							' GeneraStringaEstesaDescrizioneOggettoHardware has run for this
@@ -927,7 +927,7 @@ Partial Public Class FormElencoChiamateEreditato350
 								' treated as empty. Its image is then disposed and no icon is set.
 								If DescrizioneTabellare1.Trim <> "" Then
 									CellaConTesto.Style.ForeColor = Color.Black
-									CellaConTesto.Immagine = Icone.ImageListIconeDinamiche.Images.Item(Icone.CodiceIconaDinamicaPerSIDPostazione(NomeServer, NomeDataBase, VersioneDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
+									CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDPostazione(NomeServer, NomeDataBase, VersioneDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 								Else
 									If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 								End If
@@ -980,7 +980,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' The icon depends on the workstation type, not on the workstation
 							' itself. A different type gives a different icon even for the same
 							' SIDPostazioneContatto.
-							CellaConTesto.Immagine = Icone.ImageListIconeDinamiche.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, SIDTIPOPOSTAZIONE350))
+							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, SIDTIPOPOSTAZIONE350))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If

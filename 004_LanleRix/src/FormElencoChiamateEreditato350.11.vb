@@ -193,7 +193,7 @@ Partial Public Class FormElencoChiamateEreditato350
         'Faccio il dialog di salvataggio
 
         LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index, ModuloInizio.GUID_NULLO, 0, 0)
-        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.PERSONALIZZATA, _
+        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, _
                                            SwSelectWithDistinct_internal, _
                                            StringaFromSQL_internal, StringaJoinSQL_internal, _
                                            StringaWhereSQL_internal, StringaFromSQLFallBackPrimoLivello_internal, _
@@ -231,7 +231,7 @@ Partial Public Class FormElencoChiamateEreditato350
         ' written.
         LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index, ModuloInizio.GUID_NULLO, 0, 0)
         NomeFileCompletoQuery = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, _
-                                                                                    VersioneDataBase_internal, TipoQuerySQL.PERSONALIZZATA, _
+                                                                                    VersioneDataBase_internal, TipoQuerySQL.ELENCO_CHIAMATE, _
                                                                                     SwSelectWithDistinct_internal, _
                                                                                     StringaFromSQL_internal, StringaJoinSQL_internal, _
                                                                                     StringaWhereSQL_internal, StringaFromSQLFallBackPrimoLivello_internal, _

@@ -359,7 +359,7 @@ Partial Public Class FormElencoChiamateEreditato350
             SwControlloInizializzato_internal = True
 
             ' This form always builds ticket queries, whatever the caller passes.
-            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.Chiamate
+            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.ELENCO_CHIAMATE
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase

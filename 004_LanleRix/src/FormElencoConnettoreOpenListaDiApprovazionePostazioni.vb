@@ -365,8 +365,8 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
                             ' Elapsed.Minutes and Elapsed.Seconds are components limited to 0 to
                             ' 59. For example 7 gives "007", and Right keeps "07"; 65 minutes
                             ' shows as "05".
-                            StringaTempo = Right("00" & TimerCaricamento.Elapsed.Minutes, 2)
-                            StringaTempo = StringaTempo & ":" & Right("00" & TimerCaricamento.Elapsed.Seconds, 2)
+                            StringaTempo = Strings.Right("00" & TimerCaricamento.Elapsed.Minutes, 2)
+                            StringaTempo = StringaTempo & ":" & Strings.Right("00" & TimerCaricamento.Elapsed.Seconds, 2)
 
                             Text = TitoloFinestra_internal & " - " & My.Resources.Caricamento_in_corso & " (" & StringaTempo & ")"
                             Application.DoEvents()
@@ -458,8 +458,8 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
                                                     ' of throwing.
                                                     If Conta <= ProgressBarCaricamentoDati.Maximum Then
                                                         ProgressBarCaricamentoDati.Value = Conta
-                                                        StringaTempo = Right("00" & TimerCaricamento.Elapsed.Minutes, 2)
-                                                        StringaTempo = StringaTempo & ":" & Right("00" & TimerCaricamento.Elapsed.Seconds, 2)
+                                                        StringaTempo = Strings.Right("00" & TimerCaricamento.Elapsed.Minutes, 2)
+                                                        StringaTempo = StringaTempo & ":" & Strings.Right("00" & TimerCaricamento.Elapsed.Seconds, 2)
                                                         Text = TitoloFinestra_internal & " - " & My.Resources.Caricamento_in_corso & " (" & StringaTempo & ")"
                                                     End If
                                                 End If

@@ -217,7 +217,7 @@ Partial Public Class FormElencoContrattiEreditato350
 			Me.SwControlloInizializzato_internal = True
 
 			'globalizzazione lanlerix
-			Me.TipoQuerySQL_internal = TipoQuerySQL.ContrattiPerOrganizzazione
+			Me.TipoQuerySQL_internal = TipoQuerySQL.ELENCO_CONTRATTI
 
 			'impostazione variabili 
 			Me.NomeServer_internal = NomeServer

@@ -3,6 +3,10 @@
 ' events come from FormMDIChildGenerico.
 Public Class FormElencoChiamateEreditatoGenerico
     Inherits FormMDIChildGenerico
+    ''' <summary>
+    ''' Which list the window shows (open or closed tickets), as its ShowNoDialogConDati was told.
+    ''' </summary>
+    Protected TipoElencoCorrente_internal As TipoElencoChiamate
     Public Overridable Sub AggiungiTestataTabellaChiamateAperte()
     End Sub
     Public Overridable Sub AggiungiTestataTabellaChiamateChiuse()

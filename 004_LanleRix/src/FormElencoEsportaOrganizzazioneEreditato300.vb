@@ -198,8 +198,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             ' CaricaTabellaEsportazioneAsincrona.
             NomeServer_internal = Server
             NomeDataBase_internal = DataBase
-            TimeOut_internal = ConnTimeOut
-            SP = New LanleRix.StoredProcedures.SP(TimeOut_internal)
+            ConnectionTimeOut_internal = ConnTimeOut
+            SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
             '-------------------------------------------------------------------------------------------
             StringaCountSQL_internal = StringaCount
             StringaQuerySQL_internal = StringaQuery
@@ -350,7 +350,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
     Public Sub CaricaTabellaEsportazioneAsincrona()
         ' TimeOut_internal, NomeServer_internal and NomeDataBase_internal are the values stored by
         ' ShowNoDialogConDati.
-        Dim SP As New LanleRix.StoredProcedures.SP(TimeOut_internal)
+        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim ConnessioneSQL As SqlConnection
         Dim ComandoSQL As SqlCommand
         Dim LetturaSQL As SqlDataReader

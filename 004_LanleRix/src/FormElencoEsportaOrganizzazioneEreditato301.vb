@@ -203,8 +203,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
 
       NomeServer_internal = Server
       NomeDataBase_internal = DataBase
-      CONNECTION_TIMEOUT_internal = ConnTimeOut
-      Dim SP As New SP(CONNECTION_TIMEOUT_internal)
+      ConnectionTimeOut_internal = ConnTimeOut
+      Dim SP As New SP(ConnectionTimeOut_internal)
       StringaCountSQL_internal = StringaCount
       StringaQuerySQL_internal = StringaQuery
       ' The bar is the caller's control, passed in rather than created here. This form writes its
@@ -370,7 +370,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
     Dim ErraoreRiscontrato2 As Boolean
     Dim NumeroRigheLette As Long
     Dim IndiceColonnaLetta As Int32
-    Dim SP As New SP(CONNECTION_TIMEOUT_internal)
+    Dim SP As New SP(ConnectionTimeOut_internal)
     Dim StpWch As New Stopwatch
     Dim DurataTempo As String = ""
 

@@ -93,8 +93,8 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                         ' Elapsed.Minutes is only the minutes part, 0 to 59, so after an hour the
                         ' display starts over: 1 h 5 min 7 s shows "05:07". Right("00" & n, 2)
                         ' pads to two digits, for example 7 becomes "007" and then "07".
-                        Minuti = Right("00" & CType(Cronometro.Elapsed.Minutes, String), 2)
-                        Secondi = Right("00" & CType(Cronometro.Elapsed.Seconds, String), 2)
+                        Minuti = Strings.Right("00" & CType(Cronometro.Elapsed.Minutes, String), 2)
+                        Secondi = Strings.Right("00" & CType(Cronometro.Elapsed.Seconds, String), 2)
                         Durata = Minuti + ":" + Secondi
                         Me.Text = My.Resources.Elenco_hardware_per_esportazione + " - " + My.Resources.Caricamento_in_corso + " (" + Durata + ")"
                         Application.DoEvents()
@@ -476,8 +476,8 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                                                     ' Unlike the waiting loop, the title here is
                                                     ' refreshed after every record rather than on 500 ms
                                                     ' marks.
-                                                    Minuti = Right("00" & CType(Cronometro.Elapsed.Minutes, String), 2)
-                                                    Secondi = Right("00" & CType(Cronometro.Elapsed.Seconds, String), 2)
+                                                    Minuti = Strings.Right("00" & CType(Cronometro.Elapsed.Minutes, String), 2)
+                                                    Secondi = Strings.Right("00" & CType(Cronometro.Elapsed.Seconds, String), 2)
                                                     Durata = Minuti + ":" + Secondi
                                                     Me.Text = My.Resources.Elenco_hardware_per_esportazione + " - " + My.Resources.Caricamento_in_corso + " (" + Durata + ")"
                                                 End If

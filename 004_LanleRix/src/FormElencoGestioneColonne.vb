@@ -139,9 +139,9 @@ Public Class FormElencoGestioneColonne
 
         For IndiceColonna = 0 To GrigliaDati_internal.Columns.Count - 1
             ' For any other configuration every column of the grid is listed.
-            If ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.USA_LANLERIX Then
+            If ConfigurazioneLanleRix_internal = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                 Select Case TipoQuerySQL_internal
-                    Case TipoQuerySQL.LISTA_HARDWARE
+                    Case TipoQuerySQL.ELENCO_HARDWARE
 
                         Dim TagColonnaHardware As IndiceColonnaTabellaHardware = CType(GrigliaDati_internal.Columns(IndiceColonna).Tag, IndiceColonnaTabellaHardware)
 
@@ -166,7 +166,7 @@ Public Class FormElencoGestioneColonne
                         DataGridViewColonneTabella.Item(ColonnaNomeColonna_internal.Index, NumeroRighe).Value = GrigliaDati_internal.Columns(IndiceColonna).HeaderText
                         CType(DataGridViewColonneTabella.Item(ColonnaStato_internal.Index, NumeroRighe), DataGridViewCheckBoxCell).Value = GrigliaDati_internal.Columns(IndiceColonna).Visible
                         SwMostraForm_internal = True
-                    Case TipoQuerySQL.LISTA_POSTAZIONI
+                    Case TipoQuerySQL.ELENCO_POSTAZIONI
                         Dim TagColonnaPostazione As IndiceColonnaTabellaPostazioni = CType(GrigliaDati_internal.Columns(IndiceColonna).Tag, IndiceColonnaTabellaPostazioni)
 
                         ' These columns are never listed, so Chiudi never changes their Visible
@@ -190,7 +190,7 @@ Public Class FormElencoGestioneColonne
                         SwMostraForm_internal = True
                     ' With LISTA_MODELLI no row is added, so the dialog is not shown and the
                     ' no-columns message appears instead.
-                    Case TipoQuerySQL.LISTA_MODELLI
+                    Case TipoQuerySQL.NON_RICONOSCIUTO
                     Case Else
                         NumeroRighe = DataGridViewColonneTabella.Rows.Add()
                         Dim RigaCorrente As DataGridViewRow = DataGridViewColonneTabella.Rows(NumeroRighe)

@@ -339,7 +339,7 @@ Partial Public Class FormElencoHardwareEreditato250
         ' reads the configuration. Later calls with another server or database keep those objects.
         If SwControlloInizializzato_internal = False Then
             SwControlloInizializzato_internal = True
-            TipoQuerySQL_internal = TipoQuerySQL.HARDWARE
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_HARDWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut

@@ -80,8 +80,8 @@ Partial Public Class FormElencoHardwareEreditato250
                             ' Right("00" & n, 2) pads to two digits, so 5 becomes "05". After 75
                             ' s, Minutes=1 and Seconds=15 give "01:15". Minutes is the TimeSpan
                             ' component, so 61 minutes shows as "01".
-                            StringaTempo = Right("00" & Cronometro.Elapsed.Minutes, 2)
-                            StringaTempo += ":" & Right("00" & Cronometro.Elapsed.Seconds, 2)
+                            StringaTempo = Strings.Right("00" & Cronometro.Elapsed.Minutes, 2)
+                            StringaTempo += ":" & Strings.Right("00" & Cronometro.Elapsed.Seconds, 2)
                             Me.Text = My.Resources.Elenco_hardware & " - " & My.Resources.Resources.Caricamento_in_corso & " (" & StringaTempo & ")"
                             Application.DoEvents()
                         End If
@@ -315,8 +315,8 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ' updating while rows keep loading.
                                                 If iRiga <= Me.ProgressBarCaricamentoDati.Maximum Then
                                                     Me.ProgressBarCaricamentoDati.Value = iRiga
-                                                    StringaTempo = Right("00" & Cronometro.Elapsed.Minutes, 2)
-                                                    StringaTempo += ":" & Right("00" & Cronometro.Elapsed.Seconds, 2)
+                                                    StringaTempo = Strings.Right("00" & Cronometro.Elapsed.Minutes, 2)
+                                                    StringaTempo += ":" & Strings.Right("00" & Cronometro.Elapsed.Seconds, 2)
                                                     Me.Text = My.Resources.Resources.Elenco_hardware & " - " & My.Resources.Resources.Caricamento_in_corso & " (" & StringaTempo & ")"
                                                 End If
                                             End If

@@ -454,7 +454,7 @@ Partial Public Class FormElencoHardwareEreditato250
                             ' grid, so code that reads it by name or Tag keeps working. Priority,
                             ' coverage, support group and assistance follow the same rule, but the
                             ' supplier column does not.
-                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.EasyTicket Then
+                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                                 .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
@@ -483,7 +483,7 @@ Partial Public Class FormElencoHardwareEreditato250
                             ' Outside EasyTicket, the user's SwMostraColonna setting decides
                             ' visibility. Under EasyTicket the column is forced hidden but still
                             ' added.
-                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.EasyTicket Then
+                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                                 .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
@@ -511,7 +511,7 @@ Partial Public Class FormElencoHardwareEreditato250
                             .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' The same EasyTicket rule applies here: the column is forced hidden,
                             ' not left out.
-                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.EasyTicket Then
+                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                                 .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
@@ -560,7 +560,7 @@ Partial Public Class FormElencoHardwareEreditato250
                             .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' The same EasyTicket rule applies here: the column is forced hidden
                             ' but remains in the grid.
-                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.EasyTicket Then
+                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                                 .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
@@ -786,7 +786,7 @@ Partial Public Class FormElencoHardwareEreditato250
                             .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' Under EasyTicket the assistance flag is forced hidden but stays in
                             ' the grid for code that reads it.
-                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.EasyTicket Then
+                            If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                                 .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False

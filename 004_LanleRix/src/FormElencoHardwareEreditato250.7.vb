@@ -276,7 +276,7 @@ Partial Public Class FormElencoHardwareEreditato250
         Dim ConfigurazioneLanleRix As ConfigurazioneLanleRix = SPRemota.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         ' In the SoloApertoASistema configuration the ticket item and the separator above it are
         ' both hidden, which leaves no stray separator.
-        If ConfigurazioneLanleRix = ConfigurazioneLanleRix.SoloApertoASistema Then
+        If ConfigurazioneLanleRix = ConfigurazioneLanleRix.SMALLBUSINESS Then
             MenuStripHardwareApriChiamata.Visible = False
             MenuStripHardwareFiller3.Visible = False
         Else

@@ -196,7 +196,7 @@ Partial Public Class FormElencoHardwareEreditato250
         RigaSelezionata = GrigliaDatiVB.SelectedRows.Item(0).Index()
         AggiornaRigaTabellaHardware(RigaSelezionata)
 
-        ModuliComuni_internal.SalvaQueryXMLConDialog250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.QueryHardware, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni_internal.SalvaQueryXMLConDialog250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_HARDWARE, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
     End Sub
     Private Sub MenuStripHardwareInviaQueryA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripHardwareEsportaQueryInviaA.Click
@@ -216,7 +216,7 @@ Partial Public Class FormElencoHardwareEreditato250
         AggiornaRigaTabellaHardware(RigaSelezionata)
 
         ' Only the main query and count are attached. The fallback levels are not passed.
-        StringaPercorsoFile = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.QueryHardware, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        StringaPercorsoFile = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_HARDWARE, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
         Try
             Outlook = CreateObject("Outlook.application")

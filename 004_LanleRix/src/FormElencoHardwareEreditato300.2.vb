@@ -364,7 +364,7 @@ Partial Public Class FormElencoHardwareEreditato300
             SwControlloInizializzato_internal = True
 
 
-            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.HARDWARE
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
 

@@ -434,7 +434,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' SwMostraColonna. In every other configuration SwMostraColonna decides.
                         ' The column is added in both cases, so its Name and Tag exist in every
                         ' configuration.
-                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ColonnaDescrizioneContratto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ' Hiding the column here is not written back to the configuration. The
@@ -460,7 +460,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDescrizionePriorità.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO: forced hidden in
                         ' ClientWeb, otherwise configured visibility. The column is still added.
-                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ColonnaDescrizionePriorità.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizionePriorità.Visible = False
@@ -484,7 +484,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDescrizioneCopertura.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO. Both branches still leave
                         ' the column in the grid.
-                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ColonnaDescrizioneCopertura.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizioneCopertura.Visible = False
@@ -529,7 +529,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO. This is the last of the
                         ' four description columns hidden in ClientWeb. ATTIVA_ASSISTENZA is the
                         ' fifth hidden column.
-                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ColonnaDescrizioneGruppoSupporto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaDescrizioneGruppoSupporto.Visible = False
@@ -573,7 +573,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' the cell value is a DateTime. A value of any other type, such as a
                         ' string, is shown unformatted. All date columns share this one format, so
                         ' changing it changes them all.
-                        ColonnaDataBolla.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBolla.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ' Dates are right-aligned, like the numeric columns.
                         ColonnaDataBolla.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataBolla.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
@@ -592,7 +592,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataDecorrenzaGaranzia.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataDecorrenzaGaranzia.ValueType = Date.Now.GetType
                         ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataDecorrenzaGaranzia.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataDecorrenzaGaranzia.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -635,7 +635,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataScadenzaGaranzia.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataScadenzaGaranzia.ValueType = Date.Now.GetType
                         ColonnaDataScadenzaGaranzia.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataScadenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataScadenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataScadenzaGaranzia.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataScadenzaGaranzia.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataScadenzaGaranzia.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -672,7 +672,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataUltimoAggiornamentoAutomatico.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataUltimoAggiornamentoAutomatico.ValueType = Date.Now.GetType
                         ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataUltimoAggiornamentoAutomatico.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataUltimoAggiornamentoAutomatico.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -718,7 +718,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaAttivaAssistenzaHardware.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
                         ' Same ClientWeb rule as DESCRIZIONE_CONTRATTO: forced hidden in
                         ' ClientWeb, configured visibility otherwise, and always added.
-                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ClientWeb Then
+                        If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ColonnaAttivaAssistenzaHardware.Visible = TabellaHardwareInterno.ColonnaPerOrdine(Indice).SwMostraColonna
                         Else
                             ColonnaAttivaAssistenzaHardware.Visible = False
@@ -754,7 +754,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataUltimaLogin.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataUltimaLogin.ValueType = Date.Now.GetType
                         ColonnaDataUltimaLogin.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimaLogin.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimaLogin.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataUltimaLogin.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataUltimaLogin.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataUltimaLogin.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -1075,7 +1075,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataBIOS.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataBIOS.ValueType = Date.Now.GetType
                         ColonnaDataBIOS.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataBIOS.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBIOS.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataBIOS.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataBIOS.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataBIOS.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -1130,7 +1130,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataModifica.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataModifica.ValueType = Date.Now.GetType
                         ColonnaDataModifica.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataModifica.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataModifica.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataModifica.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataModifica.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataModifica.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)
@@ -1279,7 +1279,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ColonnaDataCreazione.Tag = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IndiceColonna
                         ColonnaDataCreazione.ValueType = Date.Now.GetType
                         ColonnaDataCreazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataCreazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataCreazione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataCreazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataCreazione.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(Indice).IntestazioneColonna
                         ColonnaDataCreazione.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(Indice).NomeColonna)

@@ -290,7 +290,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim ConfigurazioneChiamateGestite As ConfigurazioneLanleRix = SP_LetturaConfigurazione.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         ' In the simple configuration, tickets are not managed, so the ticket entry and the
         ' separator next to it are hidden rather than disabled.
-        If (ConfigurazioneChiamateGestite = ConfigurazioneLanleRix.LanleRixSemplice) Then
+        If (ConfigurazioneChiamateGestite = ConfigurazioneLanleRix.SMALLBUSINESS) Then
             ' disabilito apri ticket
             MenuStripHardwareApriChiamata.Visible = False
             MenuStripHardwareFiller3.Visible = False

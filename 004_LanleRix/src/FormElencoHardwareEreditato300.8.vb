@@ -327,7 +327,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Call Me.AggiornaRigaTabellaHardware(Me.GrigliaDatiVB.SelectedRows(0).Index)
         'Salvataggio query in formato XML
         'Preventivamente compila i campi
-        Call Me.ModuliComuni_internal.SalvaQueryXMLConDialog300(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.Principale,
+        Call Me.ModuliComuni_internal.SalvaQueryXMLConDialog300(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE,
                                                                 Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, Me.StringaQuerySQLFallBackPrimoLivello_internal, Me.StringaCountSQLFallBackPrimoLivello_internal,
                                                                 Me.StringaQuerySQLFallBackSecondoLivello_internal, Me.StringaCountSQLFallBackSecondoLivello_internal, "",
                                                                 False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
@@ -357,7 +357,7 @@ Partial Public Class FormElencoHardwareEreditato300
             Call Me.AggiornaRigaTabellaHardware(Me.GrigliaDatiVB.SelectedRows(0).Index)
             'Salvataggio query in formato XML
             'Preventivamente compila i campi
-            PercorsoAllegato = Me.ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.Principale,
+            PercorsoAllegato = Me.ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE,
                                                                             Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
             Try
                 '

@@ -375,7 +375,7 @@ Partial Public Class FormElencoHardwareEreditato302
         If (Not SwControlloInizializzato_internal) Then
             SwControlloInizializzato_internal = True
 
-            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.QUERY_COLLEGATA
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase

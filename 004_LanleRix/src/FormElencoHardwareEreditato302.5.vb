@@ -506,13 +506,13 @@ Partial Public Class FormElencoHardwareEreditato302
                         ColonnaDescrizioneContratto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                         ColonnaDescrizioneContratto.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).IntestazioneColonna
                         ColonnaDescrizioneContratto.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).NomeColonna)
-                        ' Under ConfigurazioneLanleRix.Wind this column is hidden no matter what
+                        ' Under ConfigurazioneLanleRix.SMALLBUSINESS this column is hidden no matter what
                         ' SwMostraColonna says. Every other configuration follows the user's
                         ' setting. The column is still added, so it keeps its slot, its Name and
                         ' its Tag, and a lookup by either still finds it. The same rule covers
                         ' priority, coverage, support group and assistance. The supplier column is
                         ' not in that set.
-                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.Wind) Then
+                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS) Then
                             ColonnaDescrizioneContratto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).SwMostraColonna
                         Else
                             ColonnaDescrizioneContratto.Visible = False
@@ -543,10 +543,10 @@ Partial Public Class FormElencoHardwareEreditato302
                         ColonnaDescrizionePriorità.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).IntestazioneColonna
                         ColonnaDescrizionePriorità.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).NomeColonna)
                         ' Same configuration rule as the contract column: forced hidden under
-                        ' ConfigurazioneLanleRix.Wind, user-controlled everywhere else. It is added
+                        ' ConfigurazioneLanleRix.SMALLBUSINESS, user-controlled everywhere else. It is added
                         ' in both cases, so positions of later columns do not depend on the
                         ' configuration.
-                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.Wind) Then
+                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS) Then
                             ColonnaDescrizionePriorità.Visible = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).SwMostraColonna
                         Else
                             ColonnaDescrizionePriorità.Visible = False
@@ -575,10 +575,10 @@ Partial Public Class FormElencoHardwareEreditato302
                         ColonnaDescrizioneCopertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                         ColonnaDescrizioneCopertura.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).IntestazioneColonna
                         ColonnaDescrizioneCopertura.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).NomeColonna)
-                        ' Coverage follows the same rule: hidden under ConfigurazioneLanleRix.Wind,
+                        ' Coverage follows the same rule: hidden under ConfigurazioneLanleRix.SMALLBUSINESS,
                         ' otherwise taken from SwMostraColonna. Because it is still added, hiding
                         ' it does not shift the columns after it.
-                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.Wind) Then
+                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS) Then
                             ColonnaDescrizioneCopertura.Visible = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).SwMostraColonna
                         Else
                             ColonnaDescrizioneCopertura.Visible = False
@@ -632,10 +632,10 @@ Partial Public Class FormElencoHardwareEreditato302
                         ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                         ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).IntestazioneColonna
                         ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).NomeColonna)
-                        ' Support group is forced hidden under ConfigurazioneLanleRix.Wind.
+                        ' Support group is forced hidden under ConfigurazioneLanleRix.SMALLBUSINESS.
                         ' DESCRIZIONE_FORNITORE_ACQUISTO just above has no such check and follows
                         ' SwMostraColonna in every configuration.
-                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.Wind) Then
+                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS) Then
                             ColonnaDescrizioneGruppoSupporto.Visible = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).SwMostraColonna
                         Else
                             ColonnaDescrizioneGruppoSupporto.Visible = False
@@ -876,9 +876,9 @@ Partial Public Class FormElencoHardwareEreditato302
                         ColonnaAttivaAssistenzaHardware.HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).IntestazioneColonna
                         ColonnaAttivaAssistenzaHardware.Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).NomeColonna)
                         ' The assistance flag is the only Boolean column with the configuration
-                        ' rule. Under ConfigurazioneLanleRix.Wind it is hidden whatever the user
+                        ' rule. Under ConfigurazioneLanleRix.SMALLBUSINESS it is hidden whatever the user
                         ' chose; under any other configuration SwMostraColonna decides.
-                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.Wind) Then
+                        If ConfigurazioneLanleRix_internal <> (LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS) Then
                             ColonnaAttivaAssistenzaHardware.Visible = TabellaHardwareInterno.ColonnaPerOrdine(NumeroColonna).SwMostraColonna
                         Else
                             ColonnaAttivaAssistenzaHardware.Visible = False

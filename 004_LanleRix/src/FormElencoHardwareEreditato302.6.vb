@@ -334,7 +334,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' The icon for the extended description comes from the dynamic icon list, indexed
                 ' by the code returned for the hardware type. The same icon is used in the type,
                 ' maker and model columns when their lookups succeed.
-                CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                            OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                            OggettoHardwareCorrente.SIDTipoHardware))
                 CellaImmagine.Testo = Icone_internal.StringaHardwareCorrente
@@ -351,7 +351,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If FunzioniTabelle.LeggiDescrizioneTipoHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                            OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                               OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                               OggettoHardwareCorrente.SIDTipoHardware))
                 Else
@@ -371,7 +371,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Stringa,
                                                                       OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                                OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                                OggettoHardwareCorrente.SIDTipoHardware))
                 Else
@@ -390,7 +390,7 @@ Partial Public Class FormElencoHardwareEreditato302
                                                                    OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware,
                                                                    OggettoHardwareCorrente.SIDModelloHardware) = True Then
                     CellaImmagine.Style.ForeColor = Color.Black
-                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase,
                                                                                                                                OggettoHardwareCorrente.SIDOrganizzazione,
                                                                                                                                OggettoHardwareCorrente.SIDTipoHardware))
                 Else

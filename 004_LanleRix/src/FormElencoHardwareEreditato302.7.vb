@@ -49,10 +49,10 @@ Partial Public Class FormElencoHardwareEreditato302
   Private Sub MostraOggettoHardware(ByVal SIDHardware As Guid)
     ' The wait cursor is set on the MDI main window, not on this form. It is reset only after the
     ' modal dialog returns.
-    ModuloInizio.FinestraMDIMain.Cursor = Cursors.WaitCursor
+    ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.WaitCursor
     Dim NuovoFormModificaHardware302 As New FormModificaHardware302
     NuovoFormModificaHardware302.ShowDialogConDati(Me.NomeServer, Me.NomeDataBase, ConnectionTimeOut_internal, Me.VersioneDataBase_internal, SIDHardware, Me.GrigliaDatiVB, Me)
-    ModuloInizio.FinestraMDIMain.Cursor = Cursors.Default
+    ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
   End Sub
 
   ''' <summary>

@@ -36,7 +36,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
         ' This check runs before the row checks, so the open-ticket item and its separator are set
         ' even when the grid is empty. They are hidden together under the HD configuration.
-        If ConfigurazioneApplicazioneVirtuale = StoredProcedures.ConfigurazioneLanleRix.HD Then
+        If ConfigurazioneApplicazioneVirtuale = StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
             MenuStripHardwareApriChiamata.Visible = False
             MenuStripHardwareFiller3.Visible = False
 

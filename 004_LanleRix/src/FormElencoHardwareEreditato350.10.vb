@@ -47,7 +47,7 @@ Partial Public Class FormElencoHardwareEreditato350
             New Generic.List(Of System.Guid)
 
         ' Tickets opened from this list are always of kind Hardware.
-        Dim TipoOggettoChiamataApertura As TipoOggettoChiamata = TipoOggettoChiamata.Hardware
+        Dim TipoOggettoChiamataApertura As TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_HARDWARE
 
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
 
@@ -161,7 +161,7 @@ Partial Public Class FormElencoHardwareEreditato350
                             ModuliComuni_internal.LeggiProprietarioOggetto( _
                                     NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                     PuntatoreOggettoHardware.SIDOrganizzazione, _
-                                    TipoOggettoChiamata.Hardware, PuntatoreOggettoHardware.SIDHardware)
+                                    TipoOggettoChiamata.OGGETTO_HARDWARE, PuntatoreOggettoHardware.SIDHardware)
 
                         '   richiama quindi il form wizard contestualizzato per l'oggetto hardware
                         FormDettaglioOggettoHardware.ShowDialogConDati( _

@@ -403,7 +403,7 @@ Partial Public Class FormElencoHardwareEreditato350
             SwControlloInizializzato_internal = True
 
             'reinizializzo la variabile
-            TipoQuerySQL_internal = TipoQuerySQL.OggettiInConnessioneIntraBit
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_HARDWARE
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase

@@ -15,7 +15,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' The configuration is read from the database on every opening, so a change made while
         ' this window is open takes effect the next time the menu opens. Personal installs hide
         ' the ticket item together with its separator.
-        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.Personal Then
+        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             MenuStripHardwareApriChiamata.Visible = False
             MenuStripHardwareFiller3.Visible = False
         Else

@@ -138,7 +138,7 @@ Partial Public Class FormElencoHardwareEreditato350
     Private Sub MenuStripHardwareSalvaQuery_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripHardwareEsportaQuerySalva.Click
         ' The query is saved with the DISTINCT flag of this list and the window title as its name.
         LeggiRigaTabellaHardware(GrigliaDatiVB.SelectedRows.Item(0).Index)
-        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.SELECT_SQL, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
     End Sub
 
     Private Sub MenuStripHardwareInviaQueryA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripHardwareEsportaQueryInviaA.Click
@@ -156,7 +156,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' rows on screen.
         LeggiRigaTabellaHardware(GrigliaDatiVB.SelectedRows.Item(0).Index)
 
-        Filename = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.SELECT_SQL, True, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        Filename = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE, True, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
         Try
             ApplicazioneOutlook = CreateObject("Outlook.application")

@@ -28,7 +28,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
         Dim ElencoOggettiSelezionati As New List(Of Guid)
 
-        Dim TipoOggetto As StoredProcedures.TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.OggettoHardware
+        Dim TipoOggetto As StoredProcedures.TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
 
         Dim ElencoChiamate As New List(Of StoredProcedures.OggettoChiamata350)
 
@@ -84,7 +84,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     PuntatoreAsset_internal.Focus()
                     ' Only the single path reads an owner for the object and hands it to the
                     ' wizard. The multiple path passes GUID_NULLO instead.
-                    SIDProprietario = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, StoredProcedures.TipoOggettoChiamata.OggettoHardware, PH.SIDHardware)
+                    SIDProprietario = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, PH.SIDHardware)
                     WFC.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PH.SIDOrganizzazione, SIDProprietario, ElencoOggettiSelezionati, TipoOggetto, ProgressBarCaricamentoDati_internal, ElencoChiamate)
                     ' The call list is shown only when the wizard added at least one call to
                     ' ElencoChiamate.

@@ -395,7 +395,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
             ' INIZIALIZZAZIONE VARIABILI PRIVATE
 
-            Me.TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.HARDWARE
+            Me.TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE
 
             Me.NomeServer_internal = NomeServer
 

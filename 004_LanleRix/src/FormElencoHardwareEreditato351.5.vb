@@ -351,7 +351,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' whatever SwMostraColonna says. In every other configuration the column table
             ' decides. The column is still created and added, so code that finds it by Tag or Name
             ' still finds it; it is only invisible.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneContratto.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneContratto.Visible = False
@@ -377,7 +377,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizionePriorità.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' Same rule as the contract column: IxnolinCorretto always hides the priority column,
             ' but it is still added to the grid.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizionePriorità.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizionePriorità.Visible = False
@@ -403,7 +403,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizioneCopertura.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto always hides the coverage column. Other configurations follow
             ' SwMostraColonna.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneCopertura.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneCopertura.Visible = False
@@ -449,7 +449,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto always hides the support group column. It is added anyway, only
             ' with Visible False.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneGruppoSupporto.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneGruppoSupporto.Visible = False
@@ -636,7 +636,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaAttivaAssistenza.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto always hides this switch column. Other configurations follow
             ' SwMostraColonna.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaAttivaAssistenza.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaAttivaAssistenza.Visible = False
@@ -1521,7 +1521,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizioneFornitoreSupporto.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto always hides the support supplier column, like the other support
             ' columns above.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneFornitoreSupporto.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneFornitoreSupporto.Visible = False
@@ -1546,7 +1546,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizioneTipoGruppoSupporto1.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto hides the first-level support group type column regardless of the
             ' column table.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneTipoGruppoSupporto1.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneTipoGruppoSupporto1.Visible = False
@@ -1571,7 +1571,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDescrizioneTipoGruppoSupporto2.Name = UCase(TabellaHardware.ColonnaPerOrdine(Indice).NomeColonna)
             ' IxnolinCorretto hides the second-level support group type column regardless of the
             ' column table.
-            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.IxnolinCorretto Then
+            If ConfigurazioneLanleRix <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
               ColonnaDescrizioneTipoGruppoSupporto2.Visible = TabellaHardware.ColonnaPerOrdine(Indice).SwMostraColonna
             Else
               ColonnaDescrizioneTipoGruppoSupporto2.Visible = False

@@ -411,7 +411,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 CellIconaTestoCorrente = Me.GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA).NomeColonna)).Index, NumeroRiga)
                 ' The icon comes from ImageListIconeDinamiche, not ImageListDinamica. The code
                 ' returned for the hardware SID indexes that list.
-                CellIconaTestoCorrente.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware))
+                CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware))
                 ' The text is the string built by the
                 ' GeneraStringaEstesaDescrizioneOggettoHardware call above.
                 CellIconaTestoCorrente.Testo = Icone_internal.StringaHardwareCorrente
@@ -425,7 +425,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     CellIconaTestoCorrente.Style.ForeColor = Color.Black
                     ' On success the icon is chosen by hardware type. Maker and model below
                     ' reuse the same type icon rather than an icon of their own.
-                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
+                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellIconaTestoCorrente.Style.ForeColor = Color.Red
                     ' A failed type lookup shows the unknown-forbidden icon. Maker and model
@@ -444,7 +444,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 ' resolve differently for different types.
                 If LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, stringa, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware) = True Then
                     CellIconaTestoCorrente.Style.ForeColor = Color.Black
-                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
+                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellIconaTestoCorrente.Style.ForeColor = Color.Red
                     CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -460,7 +460,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 ' The model lookup is keyed by type, maker and model together.
                 If LeggiDescrizioneModelloHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, stringa, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware, OggettoHardwareCorrente.SIDProduttoreHardware, OggettoHardwareCorrente.SIDModelloHardware) = True Then
                     CellIconaTestoCorrente.Style.ForeColor = Color.Black
-                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListIconeDinamiche.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
+                    CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer, NomeDataBase, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
                 Else
                     CellIconaTestoCorrente.Style.ForeColor = Color.Red
                     CellIconaTestoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)

@@ -26,7 +26,7 @@ Partial Public Class FormElencoHardwareEreditato351
         ' Ticket opening is hidden for a virtual client configuration, and its separator goes with
         ' it so no stray divider is left. The configuration is read again on every opening, so a
         ' change applies without reopening the window.
-        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.ClienteVirtuale Then
+        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             MenuStripHardwareApriChiamata.Visible = False
             MenuStripHardwareFiller3.Visible = False
         Else

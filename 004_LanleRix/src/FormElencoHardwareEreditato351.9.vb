@@ -122,7 +122,7 @@ Partial Class FormElencoHardwareEreditato351
         ' Re-reads the first selected row before the query is saved, so a selected row is
         ' required.
         LeggiRigaTabellaHardware(Me.GrigliaDatiVB.SelectedRows(0).Index)
-        ModuliComuni_internal.SalvaQueryXMLConDialog350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.QUERY_HARDWARE, Me.SwSelectWithDistinct_internal, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
+        ModuliComuni_internal.SalvaQueryXMLConDialog350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE, Me.SwSelectWithDistinct_internal, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
     End Sub
 
     Private Sub MenuStripHardwareInviaQueryA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripHardwareEsportaQueryInviaA.Click
@@ -135,7 +135,7 @@ Partial Class FormElencoHardwareEreditato351
         End If
 
         LeggiRigaTabellaHardware(Me.GrigliaDatiVB.SelectedRows(0).Index)
-        FileName = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.QUERY_HARDWARE, True, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
+        FileName = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_HARDWARE, True, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
 
         Try
             Dim OutLook As Object

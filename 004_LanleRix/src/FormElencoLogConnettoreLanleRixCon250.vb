@@ -80,17 +80,17 @@ Public Class FormElencoLogConnettoreLanleRixCon250
             Me.ValoreRitornoLetturaTipoLogging = Me.LeggiTipoLoggingConnettoreLanleRix(Me.TipoLogging, Me.NomeServer, Me.NomeDataBase, Me.NomeServerConnettore, Me.NomeServizioNT)
 
             ' TipoLogging values not listed in the Select show no message.
-            If Me.ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.OK Then
+            If Me.ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
                 'Il tipo di logging è stato letto correttamente
                 Select Case Me.TipoLogging
 
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.SOLO_LOG_SISTEMA
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                         MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.USA_ENTRAMBI
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                         MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.NESSUNO
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
 
                         MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
@@ -663,15 +663,15 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
             ' A CodiceRiga value outside these three cases leaves the cell without image or text.
             Select Case Me.CodiceRiga
-                Case LanleRixCon.MetodiRemoti.TipoRigaLog.INFORMAZIONE
+                Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_INFO
                     ImmagineAndTextTipoMessaggio.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_LOG_INFO)
                     ImmagineAndTextTipoMessaggio.Testo = My.Resources.Info
 
-                Case LanleRixCon.MetodiRemoti.TipoRigaLog.WARNING
+                Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_WARNING
                     ImmagineAndTextTipoMessaggio.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_LOG_WARNING)
                     ImmagineAndTextTipoMessaggio.Testo = My.Resources.Avviso
 
-                Case LanleRixCon.MetodiRemoti.TipoRigaLog.ERRORE
+                Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_CRITICAL
                     ImmagineAndTextTipoMessaggio.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_LOG_ERRORE)
                     ImmagineAndTextTipoMessaggio.Testo = My.Resources.Critico
 
@@ -686,12 +686,12 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
             Select Case Me.TipoOggetto
                 ' Rows with no related object show the name only, without an icon.
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.NESSUNO
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.NESSUN_OGGETTO
 
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.CARTELLA_CONDIVISIONE_FTP
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                     ImmagineAndTextTipoMessaggio.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CARTELLA_CONDIVISA_CHIUSA)
 
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.FILE_DI_TRANSAZIONE
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                     ImmagineAndTextTipoMessaggio.Immagine = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CONTRATTO)
 
             End Select
@@ -727,7 +727,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
             Dim OggettoRiga As LanleRix.OggettoRigaLogLanleRixCon = Me.GrigliaDatiVB.SelectedRows(0).Tag
 
             Select Case OggettoRiga.TipoOggetto
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.CARTELLA_CONDIVISIONE_FTP
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                     Try
                         ' Process.Start opens a folder path in the shell's file browser. A file
                         ' path opens in the program associated with its type.
@@ -738,7 +738,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
                     End Try
 
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.FILE_DI_TRANSAZIONE
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                     Try
                         Process.Start(OggettoRiga.NomeOggetto)
 
@@ -772,7 +772,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
             ' Apri oggetto stays visible but is disabled when the row has no folder or file to
             ' open.
-            If OggettoRiga.TipoOggetto = LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.NESSUNO Then
+            If OggettoRiga.TipoOggetto = LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.NESSUN_OGGETTO Then
                 Me.MenuStripLanleRixConApriOggetto.Enabled = False
 
             Else
@@ -844,7 +844,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
             If ElencoOggettiRemoto Is Nothing Then
                 'Questo caso si verifica solo se non riesco
                 'a fare il remoting
-                Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.ERRORE_DURANTE_L_ACCESSO_AL_REMOTING
+                Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_CHIAVE_CONNETTORE_FALLITA
 
             End If
 
@@ -854,11 +854,11 @@ Public Class FormElencoLogConnettoreLanleRixCon250
                 RitornoLeggiTipoLogging = ElencoOggettiRemoto.LeggiTipoLogging(TipoLogging, Me.GiorniCancellazioneLog)
 
             Catch ex As Exception
-                RitornoLeggiTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.ERRORE_SCONOSCIUTO
+                RitornoLeggiTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
             End Try
 
         Else
-            RitornoLeggiTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.ERRORE_SCONOSCIUTO
+            RitornoLeggiTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
 
         End If
 
@@ -873,7 +873,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
         Dim OggettoRiga As LanleRix.OggettoRigaLogLanleRixCon = Me.GrigliaDatiVB.SelectedRows(0).Tag
 
         Select Case OggettoRiga.TipoOggetto
-            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.CARTELLA_CONDIVISIONE_FTP
+            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                 Try
                     Process.Start(OggettoRiga.NomeOggetto)
 
@@ -882,7 +882,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
                 End Try
 
-            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.FILE_DI_TRANSAZIONE
+            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                 Try
                     Process.Start(OggettoRiga.NomeOggetto)
 
@@ -899,17 +899,17 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
         Me.ValoreRitornoLetturaTipoLogging = Me.LeggiTipoLoggingConnettoreLanleRix(Me.TipoLogging, Me.NomeServer, Me.NomeDataBase, Me.NomeServerConnettore, Me.NomeServizioNT)
 
-        If Me.ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.OK Then
+        If Me.ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
             'Il tipo di logging è stato letto correttamente
             Select Case Me.TipoLogging
 
-                Case LanleRixCon.MetodiRemoti.TipoLogging.SOLO_LOG_SISTEMA
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                     MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
-                Case LanleRixCon.MetodiRemoti.TipoLogging.USA_ENTRAMBI
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                     MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
-                Case LanleRixCon.MetodiRemoti.TipoLogging.NESSUNO
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                     MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
             End Select

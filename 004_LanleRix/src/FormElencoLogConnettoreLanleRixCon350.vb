@@ -70,7 +70,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             GUIDConnettoreInterno = GUIDConnettore
             NomeServer_internal = ServerSQL
             NomeDataBase_internal = DataBase
-            ConnTimeout_internal = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
             VersioneDataBase_internal = SPlocale.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             NomeServerConnettore = ServerConnettore
             StringaCountSQL_internal = StringaCount
@@ -82,15 +82,15 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             ' Carica variabili globali
             ValoreRitornoLetturaTipoLogging = LeggiTipoLoggingConnettoreLanleRix(TipoLogging, GUIDConnettoreInterno, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore)
 
-            If ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.Riuscito Then
+            If ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
                 ' Only Solo_SQL_Server is silent. The other three modes show the same warning.
                 Select Case TipoLogging
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.Solo_SQL_Server
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.Solo_Log_Sistema
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                         MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.Sql_Server_e_Log_Sistema
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                         MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
-                    Case LanleRixCon.MetodiRemoti.TipoLogging.Nessuno
+                    Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                         MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
                 End Select
             Else
@@ -152,7 +152,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
     ''' column.
     ''' </summary>
     Private Function CalcolaNumeroRecord() As Long
-        Dim SPlocale As New LanleRix.StoredProcedures.SP(ConnTimeout_internal)
+        Dim SPlocale As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim Connessione As SqlConnection
         Dim ComandoSQL As SqlCommand
         Dim Reader As SqlDataReader = Nothing
@@ -219,7 +219,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
     End Function
 
     Public Sub CaricaTabellaLogAsincrona()
-        Dim SPlocale As New LanleRix.StoredProcedures.SP(ConnTimeout_internal)
+        Dim SPlocale As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim IAsyncResultComando As IAsyncResult
         Dim Connessione As SqlConnection
         Dim ComandoSQL As SqlCommand
@@ -510,13 +510,13 @@ Public Class FormElencoLogConnettoreLanleRixCon350
                 Cella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("TipoMessaggio").Index, IndiceRiga)
                 Dim CellaTipo As LanleRix.ImageControls.DataGridViewImageAndTextCell = CType(Cella, LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 Select Case CodiceRiga
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.i_Info
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_INFO
                         CellaTipo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                         CellaTipo.Testo = My.Resources.Resources.Info
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.w_Warning
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_WARNING
                         CellaTipo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                         CellaTipo.Testo = My.Resources.Resources.Avviso
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.e_Errore
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_CRITICAL
                         CellaTipo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                         CellaTipo.Testo = My.Resources.Resources.Critico
                 End Select
@@ -529,9 +529,9 @@ Public Class FormElencoLogConnettoreLanleRixCon350
                 Dim CellaOggetto As LanleRix.ImageControls.DataGridViewImageAndTextCell = CType(Cella, LanleRix.ImageControls.DataGridViewImageAndTextCell)
                 CellaOggetto.Testo = NomeOggetto
                 Select Case TipoOggetto
-                    Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.Cartella
+                    Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                         CellaOggetto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARTELLA_CONDIVISA_CHIUSA)
-                    Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.File
+                    Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                         CellaOggetto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                 End Select
 
@@ -557,7 +557,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             ' selected the clicked row.
             Dim Oggetto As OggettoRigaLogLanleRixCon = CType(GrigliaDatiVB.SelectedRows(0).Tag, OggettoRigaLogLanleRixCon)
             Select Case Oggetto.TipoOggetto
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.Cartella
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                     Try
                         ' The path is handed to the shell, which opens a folder in Explorer and a
                         ' file with its associated program.
@@ -565,7 +565,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
                     Catch Exc As Exception
                         MsgBox(My.Resources.Resources.Errori_durante_l_apertura_della_cartella_La_cartella_potrebbe_essere_stata_rimossa_o_non_essere_più_accessibile, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                     End Try
-                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.File
+                Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                     Try
                         Process.Start(Oggetto.NomeOggetto)
                     Catch Exc As Exception
@@ -585,7 +585,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             Dim Oggetto As OggettoRigaLogLanleRixCon = CType(GrigliaDatiVB.Rows(e.RowIndex).Tag, OggettoRigaLogLanleRixCon)
             MenuStripLanleRixConApriOggetto.Visible = True
             ' Rows whose object type is Nessuno have nothing to open.
-            If Oggetto.TipoOggetto = LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.Nessuno Then
+            If Oggetto.TipoOggetto = LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.NESSUN_OGGETTO Then
                 MenuStripLanleRixConApriOggetto.Enabled = False
             Else
                 MenuStripLanleRixConApriOggetto.Enabled = True
@@ -635,29 +635,29 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             ' surfaces only at the call below.
             LanleRixConMetodiRemoti = DirectCast(Activator.GetObject(LanleRixConMetodiRemoti.GetType(), UrlTerzaStringa), LanleRixCon.MetodiRemoti.Metodi)
             If LanleRixConMetodiRemoti Is Nothing Then
-                Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.CollegamentoConConnettoreInterrotto
+                Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_CHIAVE_CONNETTORE_FALLITA
             Else
                 Try
                     Return LanleRixConMetodiRemoti.LeggiTipoLogging(TipoLogging, GiorniCancellazioneLog)
                 Catch e As Exception
-                    Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.ErroreSconosciuto
+                    Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
                 End Try
             End If
         Else
-            Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.ErroreSconosciuto
+            Return LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
         End If
     End Function
 
     Private Sub MenuStripLanleRixConApriOggetto_Click(sender As System.Object, e As System.EventArgs) Handles MenuStripLanleRixConApriOggetto.Click
         Dim Oggetto As OggettoRigaLogLanleRixCon = CType(GrigliaDatiVB.SelectedRows(0).Tag, OggettoRigaLogLanleRixCon)
         Select Case Oggetto.TipoOggetto
-            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.Cartella
+            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_DIRECTORY
                 Try
                     Process.Start(Oggetto.NomeOggetto)
                 Catch Exc As Exception
                     MsgBox(My.Resources.Resources.Errori_durante_l_apertura_della_cartella_La_cartella_potrebbe_essere_stata_rimossa_o_non_essere_più_accessibile, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End Try
-            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.File
+            Case LanleRixCon.MetodiRemoti.TipoOggettoRigaLog.OGGETTO_FILE
                 Try
                     Process.Start(Oggetto.NomeOggetto)
                 Catch Exc As Exception
@@ -671,14 +671,14 @@ Public Class FormElencoLogConnettoreLanleRixCon350
         ' ProgressBarMaximumSalvato when the form was shown.
         ValoreRitornoLetturaTipoLogging = LeggiTipoLoggingConnettoreLanleRix(TipoLogging, GUIDConnettoreInterno, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore)
 
-        If ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.Riuscito Then
+        If ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
             Select Case TipoLogging
-                Case LanleRixCon.MetodiRemoti.TipoLogging.Solo_SQL_Server
-                Case LanleRixCon.MetodiRemoti.TipoLogging.Solo_Log_Sistema
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                     MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
-                Case LanleRixCon.MetodiRemoti.TipoLogging.Sql_Server_e_Log_Sistema
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                     MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
-                Case LanleRixCon.MetodiRemoti.TipoLogging.Nessuno
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                     MsgBox(My.Resources.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
             End Select
         Else

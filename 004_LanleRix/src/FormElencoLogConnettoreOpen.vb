@@ -477,13 +477,13 @@ Public Class FormElencoLogConnettoreOpen
                 CellaTipoMessaggio = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("TipoMessaggio").Index, RigaCorrente)
                 'Determino l'icona e il testo in base al tipo di messaggio
                 Select Case CodiceRiga_internal
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.INFO
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_INFO
                         CellaTipoMessaggio.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                         CellaTipoMessaggio.Testo = My.Resources.Info
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.WARNING
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_WARNING
                         CellaTipoMessaggio.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                         CellaTipoMessaggio.Testo = My.Resources.Avviso
-                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.ERRORE
+                    Case LanleRixCon.MetodiRemoti.TipoRigaLog.TIPO_CRITICAL
                         CellaTipoMessaggio.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                         CellaTipoMessaggio.Testo = My.Resources.Critico
                 End Select

@@ -83,7 +83,7 @@ Public Class FormElencoLogConnettoreRALBETO250
         If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
             NomeServer_internal = ServerSQL
             NomeDataBase_internal = DataBase
-            TimeOutConnessioniSQL = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
             VersioneDataBase_internal = SP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             NomeServerConnettore = ServerConnettore
             NomeServizioNT = ServizioNT
@@ -99,7 +99,7 @@ Public Class FormElencoLogConnettoreRALBETO250
             ' Only values 0, 3 and 6 produce the system-log-only warning; any other value shows
             ' nothing. In every case, including an unresolved type, the count and the load still
             ' go ahead.
-            If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.Risolto Then
+            If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
                 Select Case TipoLogging
                     Case 0 'Salva solo nel log di sistema
                         MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -177,7 +177,7 @@ Public Class FormElencoLogConnettoreRALBETO250
         Dim DescrizioneErrore As String
         Dim Risultato As Long
 
-        Dim SP As New SP(TimeOutConnessioniSQL)
+        Dim SP As New SP(ConnectionTimeOut_internal)
 
         Conn = New SqlConnection(SP.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
 
@@ -258,7 +258,7 @@ Public Class FormElencoLogConnettoreRALBETO250
         Dim DescrizioneErrore As String = ""
         Dim NumeroElementi As Long
 
-        Dim SP As New SP(TimeOutConnessioniSQL)
+        Dim SP As New SP(ConnectionTimeOut_internal)
 
         Dim T As New Stopwatch
 
@@ -311,8 +311,8 @@ Public Class FormElencoLogConnettoreRALBETO250
                         If T.ElapsedMilliseconds Mod 500 = 0 Then
                             ' TimeSpan.Minutes wraps at 60. For example, 3 min 7 s shows "03:07",
                             ' while 1 h 2 min 5 s shows "02:05".
-                            TempoTrascorso = Right("00" & T.Elapsed.Minutes, 2)
-                            TempoTrascorso = TempoTrascorso & ":" & Right("00" & T.Elapsed.Seconds, 2)
+                            TempoTrascorso = Strings.Right("00" & T.Elapsed.Minutes, 2)
+                            TempoTrascorso = TempoTrascorso & ":" & Strings.Right("00" & T.Elapsed.Seconds, 2)
 
                             Me.Text = TitoloFinestra_internal & " - " & My.Resources.Caricamento_in_corso & " (" & TempoTrascorso & ")"
                             System.Windows.Forms.Application.DoEvents()
@@ -397,8 +397,8 @@ Public Class FormElencoLogConnettoreRALBETO250
                                                     ' bar and the title just stop advancing.
                                                     If NumeroElementi <= ProgressBarCaricamentoDati.Maximum Then
                                                         ProgressBarCaricamentoDati.Value = NumeroElementi
-                                                        TempoTrascorso = Right("00" & T.Elapsed.Minutes, 2)
-                                                        TempoTrascorso = TempoTrascorso & ":" & Right("00" & T.Elapsed.Seconds, 2)
+                                                        TempoTrascorso = Strings.Right("00" & T.Elapsed.Minutes, 2)
+                                                        TempoTrascorso = TempoTrascorso & ":" & Strings.Right("00" & T.Elapsed.Seconds, 2)
                                                         Me.Text = TitoloFinestra_internal & " - " & My.Resources.Caricamento_in_corso & " (" & TempoTrascorso & ")"
                                                     End If
                                                 End If
@@ -519,13 +519,13 @@ Public Class FormElencoLogConnettoreRALBETO250
             'Colonna Tipo
             C = CType(GrigliaDatiVB(GrigliaDatiVB.Columns("TipoMessaggio").Index, NI), DataGridViewImageAndTextCell)
             Select Case CodiceRiga
-                Case TipoRigaLog.Info
+                Case TipoRigaLog.TIPO_INFO
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                     C.Testo = "Info"
-                Case TipoRigaLog.Warning
+                Case TipoRigaLog.TIPO_WARNING
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                     C.Testo = "Warning"
-                Case TipoRigaLog.Critical
+                Case TipoRigaLog.TIPO_CRITICAL
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                     C.Testo = "Critical"
             End Select
@@ -621,16 +621,16 @@ Public Class FormElencoLogConnettoreRALBETO250
 
             If M Is Nothing Then
                 'Errore nel recupero dell'application object
-                LeggiTipoLogging = ReturnGestioneTipoLogging.Errore
+                LeggiTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
             Else
                 Try
                     LeggiTipoLogging = M.LeggiTipoLogging(TipoLogging, GiorniCancellazioneLog)
                 Catch ex As Exception
-                    LeggiTipoLogging = ReturnGestioneTipoLogging.NonImpostato
+                    LeggiTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
                 End Try
             End If
         Else
-            LeggiTipoLogging = ReturnGestioneTipoLogging.NonImpostato
+            LeggiTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
         End If
 
     End Function
@@ -643,7 +643,7 @@ Public Class FormElencoLogConnettoreRALBETO250
 
         ValoreRitornoLetturaTipoLogging = LeggiTipoLogging(TipoLogging, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore, NomeServizioNT)
 
-        If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.Risolto Then
+        If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
             Select Case TipoLogging
                 Case 0 'Salva solo nel log di sistema
                     MsgBox(My.Resources.Il_tipo_di_controllo_è_impostato_per_non_usare_il_server_SQL_ma_solo_il_log_di_sistema_del_server_che_gestisce_il_connettore_Il_log_potrebbe_non_contenere_le_informazioni_richieste_Per_leggere_le_informazioni_del_log_utilizzare_la_console_Gestione_computer_del_server_che_gestisce_il_connettore, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.Attenzione)

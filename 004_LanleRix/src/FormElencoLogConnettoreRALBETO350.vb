@@ -80,7 +80,7 @@ Public Class FormElencoLogConnettoreRALBETO350
             NomeServer_internal = ServerSQL
             NomeDataBase_internal = DataBase
             '
-            TimeOutComandi_internal = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
             '
             VersioneDataBase_internal = SP.VersioneRidottaDatabase(NomeServer_internal, NomeDataBase_internal)
             '
@@ -100,7 +100,7 @@ Public Class FormElencoLogConnettoreRALBETO350
             ' *************************************************************************
             ValoreRitornoLetturaTipoLogging = Me.LeggiTipoLogging(TipoLogging, GUIDConnettoreInterno, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore)
             '
-            If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LetturaValoreRiuscita Then
+            If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
                 '
                 Select Case TipoLogging
                     ' Only the values 0, 6 and 3 show the system-log warning. Any other value that
@@ -185,7 +185,7 @@ Public Class FormElencoLogConnettoreRALBETO350
     '
     Private Function CalcolaNumeroRecord() As Long
         '
-        Dim SP As New SP(TimeOutComandi_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim connessione As New SqlConnection(SP.StringaConnessioneAsincrona(NomeServer_internal, _
                                                                             NomeDataBase_internal))
         '
@@ -267,7 +267,7 @@ Public Class FormElencoLogConnettoreRALBETO350
     '
     Public Sub CaricaTabellaLogAsincrona()
         '
-        Dim SP As New SP(TimeOutComandi_internal)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim connessione As SqlConnection
         Dim Com As SqlCommand
         '
@@ -583,13 +583,13 @@ Public Class FormElencoLogConnettoreRALBETO350
             Cella = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns("TipoMessaggio").Index, RigaNuova), DataGridViewImageAndTextCell)
             '
             Select Case CodiceRiga
-                Case TipoRigaLog.Info
+                Case TipoRigaLog.TIPO_INFO
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                     Cella.Testo = "Info"
-                Case TipoRigaLog.Warning
+                Case TipoRigaLog.TIPO_WARNING
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                     Cella.Testo = "Warning"
-                Case TipoRigaLog.Errore
+                Case TipoRigaLog.TIPO_CRITICAL
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                     Cella.Testo = "Critical"
             End Select
@@ -671,7 +671,7 @@ Public Class FormElencoLogConnettoreRALBETO350
         Porta = ModuloInizio.LeggiConfigurazionePorta350(GUIDConnettore, ServerSQL, DataBase, ServerConnettore)
         '
         If Porta = -1 Then
-            Return ReturnGestioneTipoLogging.Fallito
+            Return ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
             '
         Else
             '
@@ -680,7 +680,7 @@ Public Class FormElencoLogConnettoreRALBETO350
             Metodi = Activator.GetObject(Metodi.GetType, strUrl)
             '
             If Metodi Is Nothing Then
-                Return ReturnGestioneTipoLogging.LetturaValoreFallita
+                Return ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
             Else
                 '
                 Try
@@ -688,7 +688,7 @@ Public Class FormElencoLogConnettoreRALBETO350
                     ' it after a LetturaValoreRiuscita result.
                     Return Metodi.LeggiTipoLogging(TipoLogging, GiorniCancellazioneLog)
                 Catch ex As Exception
-                    Return ReturnGestioneTipoLogging.Fallito
+                    Return ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA
                 End Try
                 '
             End If
@@ -704,7 +704,7 @@ Public Class FormElencoLogConnettoreRALBETO350
         ' *********************************************************
         ValoreRitornoLetturaTipoLogging = Me.LeggiTipoLogging(TipoLogging, GUIDConnettoreInterno, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore)
         '
-        If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LetturaValoreRiuscita Then
+        If ValoreRitornoLetturaTipoLogging = ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
             '
             Select Case TipoLogging
                 Case 0

@@ -20,7 +20,7 @@ Public Class FormElencoPostazioniEreditato250
     Private Icone_internal As Icone
     Private ModuliComuni_internal As LanleRix.ModuliComuni.ModuliComuni
 
-    Private ConfigurazioneLanleRix_internal As ConfigurazioneLanleRix = ConfigurazioneLanleRix.NO_ACCESS_MODE
+    Private ConfigurazioneLanleRix_internal As ConfigurazioneLanleRix = ConfigurazioneLanleRix.DEMO
 
     Private TitoloFinestra_internal As String = ""
 
@@ -121,7 +121,7 @@ Public Class FormElencoPostazioniEreditato250
 
             SwControlloInizializzato_internal = True
 
-            TipoQuerySQL_internal = TipoQuerySQL.QUERY_CARATTERISTICHE_DINAMICHE
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_POSTAZIONI
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
@@ -1939,7 +1939,7 @@ Public Class FormElencoPostazioniEreditato250
 
         ' In this form the fallback query and count strings stay empty. Only the primary pair is
         ' set, in ShowNoDialogConDati.
-        Me.ModuliComuni_internal.SalvaQueryXMLConDialog250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.QUERY_CARATTERISTICHE_DINAMICHE, Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, Me.StringaQuerySQLFallBackPrimoLivello_internal, Me.StringaCountSQLFallBackPrimoLivello_internal, Me.StringaQuerySQLFallBackSecondoLivello_internal, Me.StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
+        Me.ModuliComuni_internal.SalvaQueryXMLConDialog250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.ELENCO_POSTAZIONI, Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, Me.StringaQuerySQLFallBackPrimoLivello_internal, Me.StringaCountSQLFallBackPrimoLivello_internal, Me.StringaQuerySQLFallBackSecondoLivello_internal, Me.StringaCountSQLFallBackSecondoLivello_internal, "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
 
     End Sub
 
@@ -1959,7 +1959,7 @@ Public Class FormElencoPostazioniEreditato250
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
 
         ' Only the primary query and count strings go into the mail attachment.
-        PercorsoFile = Me.ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.QUERY_CARATTERISTICHE_DINAMICHE, Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
+        PercorsoFile = Me.ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail250(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.ELENCO_POSTAZIONI, Me.StringaQuerySQL_internal, Me.StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
 
         Try
 

@@ -158,7 +158,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             ' This list always uses the PostazioniLike query type. The column dialog and the query
             ' export receive it.
-            TipoQuerySQL_internal = TipoQuerySQL.PostazioniLike
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_POSTAZIONI
 
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
@@ -2224,7 +2224,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         ' The query, the count and both fallback pairs are exported with the window title. The two
         ' GUID arguments are GUID_NULLO.
-        ModuliComuni_internal.SalvaQueryXMLConDialog300(NomeServer_internal, NomeDataBase_internal, VersioneDatabase_internal, TipoQuerySQL.PostazioniLike, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni_internal.SalvaQueryXMLConDialog300(NomeServer_internal, NomeDataBase_internal, VersioneDatabase_internal, TipoQuerySQL.ELENCO_POSTAZIONI, StringaQuerySQL_internal, StringaCountSQL_internal, StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
     End Sub
 
@@ -2245,7 +2245,7 @@ Partial Public Class FormElencoPostazioniEreditato300
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
 
         ' Only the main query and count strings go into the mailed file.
-        NomeFileAllegato = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDatabase_internal, TipoQuerySQL.PostazioniLike, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        NomeFileAllegato = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDatabase_internal, TipoQuerySQL.ELENCO_POSTAZIONI, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
 
         Try
             ' Apre la sessione di outlook in memoria

@@ -14,7 +14,7 @@ Public Class FormElencoPostazioniEreditato301
     Private Icone As IconeHardware.Icone
     Private ModuliComuni As ModuliComuni.ModuliComuni
 
-    Private ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.Nessuna
+    Private ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.DEMO
 
     Private TitoloFinestra As String = ""
 
@@ -116,7 +116,7 @@ Public Class FormElencoPostazioniEreditato301
 
             SwControlloInizializzato = True
 
-            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI
 
             Me.NomeServer = NomeServer
             Me.NomeDatabase = NomeDatabase
@@ -546,7 +546,7 @@ Public Class FormElencoPostazioniEreditato301
 
                                                 Me.DescrizionePostazione = Trim(.GetString(IndiceColonna))
                                                 Me.SwContenitore = False
-                                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.Fisica
+                                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.POSTAZIONE
 
                                             Catch ex As Exception
 
@@ -565,11 +565,11 @@ Public Class FormElencoPostazioniEreditato301
 
                                                 If Me.SwContenitore = False Then
 
-                                                    Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.Fisica
+                                                    Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.POSTAZIONE
 
                                                 Else
 
-                                                    Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.Contenitore
+                                                    Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
 
                                                 End If
 
@@ -1342,10 +1342,10 @@ Public Class FormElencoPostazioniEreditato301
                 ' the cell's previous image.
                 Select Case TipoPostazione
 
-                    Case Forms.TipoPostazioneLegacy.Fisica
+                    Case Forms.TipoPostazioneLegacy.POSTAZIONE
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE)
 
-                    Case Forms.TipoPostazioneLegacy.Contenitore
+                    Case Forms.TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                         ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_CONTENITORE)
 
                 End Select
@@ -1574,11 +1574,11 @@ Public Class FormElencoPostazioniEreditato301
 
                             If Me.SwContenitore = False Then
 
-                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.Fisica
+                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.POSTAZIONE
 
                             Else
 
-                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.Contenitore
+                                Me.TipoPostazione = LanleRix.Forms.TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
 
                             End If
 
@@ -1861,10 +1861,10 @@ Public Class FormElencoPostazioniEreditato301
 
                     Select Case TipoPostazione
 
-                        Case Forms.TipoPostazioneLegacy.Fisica
+                        Case Forms.TipoPostazioneLegacy.POSTAZIONE
                             ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE)
 
-                        Case Forms.TipoPostazioneLegacy.Contenitore
+                        Case Forms.TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                             ImageAndTextCell.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_POSTAZIONE_CONTENITORE)
 
                     End Select
@@ -2530,7 +2530,7 @@ Public Class FormElencoPostazioniEreditato301
         Me.ModuliComuni.SalvaQueryXMLConDialog300(Me.NomeServer, _
                                                   Me.NomeDatabase, _
                                                   ConnectionTimeOut_internal, _
-                                                  LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni, _
+                                                  LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, _
                                                   Me.StringaQuerySQL, _
                                                   Me.StringaCountSQL, _
                                                   Me.StringaQuerySQLFallBackPrimoLivello, _
@@ -2563,7 +2563,7 @@ Public Class FormElencoPostazioniEreditato301
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
 
         Fileallegato = Me.ModuliComuni.SalvaQueryXMLPerAllegatoMail300(Me.NomeServer, Me.NomeDatabase, _
-                                                         ConnectionTimeOut_internal, LanleRix.ModuliComuni.TipoQuerySQL.TabellaPostazioni, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
+                                                         ConnectionTimeOut_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
                                                          ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, _
                                                          Me.TitoloFinestra, Me.TitoloFinestra)
 

@@ -211,7 +211,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             SwControlloInizializzato_internal = True
 
             'Inizializzo gli oggetti condivisi
-            TipoQuerySQL_internal = TipoQuerySQL.tpqPostazioni
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_POSTAZIONI
             Me.NomeServer_internal = NomeServer
             Me.NomeDataBase_internal = NomeDatabase
             Me.ConnectionTimeOut_internal = ConnectionTimeOut
@@ -608,7 +608,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                                             If Postazione.SwContenitore = False Then
                                                 Postazione.TipoPostazione = TipoPostazioneLegacy.Postazione
                                             Else
-                                                Postazione.TipoPostazione = TipoPostazioneLegacy.Contenitore
+                                                Postazione.TipoPostazione = TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                                             End If
                                             Ordinale += 1
                                             Postazione.DescrizionePostazione = Trim(.GetString(Ordinale))

@@ -234,9 +234,9 @@ Partial Public Class FormElencoPostazioniEreditato302
                         ' Only Generica and Contenitore set an icon. Any other TipoPostazione
                         ' leaves the cell with no image assigned here, while its text, font and
                         ' colour are still set.
-                        Case Forms.TipoPostazioneLegacy.Generica
+                        Case Forms.TipoPostazioneLegacy.POSTAZIONE
                             CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
-                        Case Forms.TipoPostazioneLegacy.Contenitore
+                        Case Forms.TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                             CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                     End Select
                     ' The station description comes straight from the object with no database

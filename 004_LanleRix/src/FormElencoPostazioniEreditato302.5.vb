@@ -113,7 +113,7 @@ Partial Class FormElencoPostazioniEreditato302
               If OggettoPostazione.SwContenitore = False Then
                 OggettoPostazione.TipoPostazione = TipoPostazioneLegacy.POSTAZIONE
               Else
-                OggettoPostazione.TipoPostazione = TipoPostazioneLegacy.CONTENITORE
+                OggettoPostazione.TipoPostazione = TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
               End If
               n += 1
               ' Trim removes leading and trailing spaces from each text column before it is stored
@@ -390,7 +390,7 @@ Partial Class FormElencoPostazioniEreditato302
           Select Case OggettoPostazione.TipoPostazione
             Case TipoPostazioneLegacy.POSTAZIONE
               CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_POSTAZIONE)
-            Case TipoPostazioneLegacy.CONTENITORE
+            Case TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
               CellaGrigliaDatiImageText.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
           End Select
           CellaGrigliaDatiImageText.Testo = OggettoPostazione.DescrizionePostazione

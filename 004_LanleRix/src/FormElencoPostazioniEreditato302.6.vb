@@ -477,7 +477,7 @@ Partial Public Class FormElencoPostazioniEreditato302
         ' the fields as they stand after this call.
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
         ModuliComuni_internal.SalvaQueryXMLConDialog300(NomeServer_internal, NomeDataBase_internal, _
-                                                        VersioneDataBase_internal, TipoQuerySQL.PrimoLivello, _
+                                                        VersioneDataBase_internal, TipoQuerySQL.ELENCO_POSTAZIONI, _
                                                         StringaQuerySQL_internal, StringaCountSQL_internal, _
                                                         StringaQuerySQLFallBackPrimoLivello_internal, StringaCountSQLFallBackPrimoLivello_internal, _
                                                         StringaQuerySQLFallBackSecondoLivello_internal, StringaCountSQLFallBackSecondoLivello_internal, _
@@ -511,7 +511,7 @@ Partial Public Class FormElencoPostazioniEreditato302
         NomeFileAllegatoMail = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, _
                                                                                      NomeDataBase_internal, _
                                                                                      VersioneDataBase_internal, _
-                                                                                     TipoQuerySQL.PrimoLivello, _
+                                                                                     TipoQuerySQL.ELENCO_POSTAZIONI, _
                                                                                      StringaQuerySQL_internal, _
                                                                                      StringaCountSQL_internal, _
                                                                                      "", False, False, _

@@ -591,7 +591,7 @@ Partial Public Class FormElencoPostazioniEreditato350
     Private Sub ContextMenuStripPostazioni_Opening(sender As Object, e As CancelEventArgs) Handles ContextMenuStripPostazioni.Opening
 
         'aggiorna la visibilità del pulsante di apertura della chiamata
-        If (LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.MODULI_LOGIXWEB) Then
+        If (LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS) Then
             MenuStripPostazioniApriChiamata.Visible = False
             MenuStripPostazioniFiller3.Visible = False
         Else

@@ -263,7 +263,7 @@ Partial Public Class FormElencoPostazioniEreditato350
     Private Sub MenuStripPostazioniSalvaQuery_Click(sender As Object, e As EventArgs) Handles MenuStripPostazioniEsportaQuerySalva.Click
         ' Needs a selected row. Its index is read before exporting the query.
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
-        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.QuerySQLRich, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        ModuliComuni_internal.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
     End Sub
 
     Private Sub MenuStripPostazioneInviaQueryA_Click(sender As Object, e As EventArgs) Handles MenuStripPostazioniEsportaQueryInviaA.Click
@@ -278,7 +278,7 @@ Partial Public Class FormElencoPostazioniEreditato350
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
         ' The exported query uses the full query and count strings, not the FROM, JOIN and WHERE
         ' parts that the save variant uses.
-        NomeFileXML = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.QuerySQLRich, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
+        NomeFileXML = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, StringaQuerySQL_internal, StringaCountSQL_internal, "", False, False, GUID_NULLO, GUID_NULLO, TitoloFinestra_internal, TitoloFinestra_internal)
         Try
             OutlookX = CreateObject("Outlook.application")
             Dim VersioneOutlook As Short

@@ -41,7 +41,7 @@ Partial Public Class FormElencoPostazioniEreditato350
         Dim SIDOrganizzazioneIniziale As Guid
 
         Dim i2 As Integer
-        Dim TipoDiOggettoSelezionato As TipoOggettoChiamata = TipoOggettoChiamata.TipoOggettoChiamataPostazione
+        Dim TipoDiOggettoSelezionato As TipoOggettoChiamata = TipoOggettoChiamata.POSTAZIONE
         Dim ListaDegliSIDOggettiSelezionati As List(Of Guid)
 
         Dim ListaChiamateCreate As List(Of OggettoChiamata350)

@@ -257,7 +257,7 @@ Partial Public Class FormElencoPostazioniEreditato350
     Private Sub InizializzaControllo(NomeServer As String, NomeDatabase As String, ConnectionTimeOut As Short)
         If Not SwControlloInizializzato_internal Then
             SwControlloInizializzato_internal = True
-            TipoQuerySQL_internal = TipoQuerySQL.SELECT_POSTAZIONE
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_POSTAZIONI
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut

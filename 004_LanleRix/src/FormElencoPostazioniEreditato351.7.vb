@@ -453,7 +453,7 @@ Partial Public Class FormElencoPostazioniEreditato351
 
         ' This reads the configuration from the database each time the menu opens. The
         ' open-ticket item and its separator are hidden together.
-        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.USATO_COME_CONNETTOREXVIRTUALE Then
+        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             MenuStripPostazioniApriChiamata.Visible = False
             MenuStripPostazioniFiller3.Visible = False
         Else

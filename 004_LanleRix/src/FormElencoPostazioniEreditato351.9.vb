@@ -28,7 +28,7 @@ Partial Public Class FormElencoPostazioniEreditato351
         ' receive it, whichever path runs.
         Dim ListaOEPAfter350 As List(Of Guid) = New List(Of Guid)
         ' Both paths open tickets with the workstation object type.
-        Dim tipo As LanleRix.StoredProcedures.TipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.O_POSTAZIONE
+        Dim tipo As LanleRix.StoredProcedures.TipoOggettoChiamata = LanleRix.StoredProcedures.TipoOggettoChiamata.POSTAZIONE
 
         Dim ListaOEPBefore350 As List(Of LanleRix.StoredProcedures.OggettoChiamata350) = New List(Of LanleRix.StoredProcedures.OggettoChiamata350)
         Dim SidOggettoUnivoco As Guid

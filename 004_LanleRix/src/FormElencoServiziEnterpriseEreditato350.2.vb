@@ -201,7 +201,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
         ' first call, even if different values are passed.
         If (Not SwControlloInizializzato_internal) Then
             SwControlloInizializzato_internal = True
-            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.SERVIZI_ENTERPRISE
+            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_ENTERPRISE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut

@@ -70,7 +70,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 			If TabellaServiziEnterprise_internal(IndiceColonnaTabellaServiziEnterprise.DESCRIZIONE_GRUPPO_DI_SERVIZI).SwMostraColonna Then
 				' ********** ... IMMAGINE + TESTO **********
 				'qui faccio la ricerca della posizione dell'oggetto servizio enterprise in questione
-				LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, LogMessage, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDServizioEnterprise, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi, StringaMareriale)
+				LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDServizioEnterprise, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi, StringaMareriale)
 
 				CellaServizioEnterpriseCorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaServiziEnterprise_internal(IndiceColonnaTabellaServiziEnterprise.DESCRIZIONE_GRUPPO_DI_SERVIZI).NomeColonna.ToUpper).Index, NumeroRiga)
 
@@ -82,7 +82,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 				' group icon. A successful read with blank text gives the empty icon but leaves
 				' the colour unchanged. A failed read gives red and the forbidden icon. In every
 				' case the text is written at 77.
-				If FunzioniTabelle.LeggiDescrizioneGruppoDiServizi302(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi) = True Then
+				If FunzioniTabelle.LeggiDescrizioneGruppoDiServizi302(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi) = True Then
 					If StringaDescrizione.Trim <> "" Then
 						CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 						CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
@@ -162,7 +162,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 					' SIDTipoPostazione is a local that no shown line assigns, so it starts as
 					' Guid.Empty. The icon choice at 137 uses it as it stands after this call.
-					If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, LogMessage, SIDTipoPostazione, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDPostazioneProprietario) = True Then
+					If FunzioniTabelle.LeggiDescrizionePostazione350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDTipoPostazione, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDPostazioneProprietario) = True Then
 						If StringaDescrizione.Trim <> "" Then
 							CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 							' The icon depends on the workstation type, so different types show
@@ -202,7 +202,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 				' Unlike the group and workstation columns, a successful read here is not checked
 				' for blank text. It always sets black and the normal icon, even when the
 				' description is empty.
-				If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
 				Else
@@ -228,7 +228,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 				' The sub cost centre lookup takes the whole chain of keys: organization, cost
 				' centre and sub cost centre. The sub-sub lookup at 205 adds one more level.
 				' Changing a parent key in the object changes which child is looked up.
-				If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubCosto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubCosto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
 				Else
@@ -249,7 +249,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubSubCosto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDCentroCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubCosto, OggettoServizioEnterpriseCorrente.SIDCentroSubSubCosto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
 				Else
@@ -270,7 +270,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto1) = True Then
+				If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto1) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
 				Else
@@ -291,7 +291,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto2) = True Then
+				If FunzioniTabelle.LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto2) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
 				Else
@@ -314,7 +314,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				' The support group lookup is keyed by both support group type levels as well as
 				' the group itself. This matches the chain used by the columns at 226 and 247.
-				If FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto1, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto2, OggettoServizioEnterpriseCorrente.SIDGruppoSupporto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneGruppoSupporto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto1, OggettoServizioEnterpriseCorrente.SIDTipoGruppoSupporto2, OggettoServizioEnterpriseCorrente.SIDGruppoSupporto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
 				Else
@@ -335,7 +335,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
 				Else
@@ -358,7 +358,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				' Contract, priority (331) and coverage (352) are all read under the support
 				' supplier key. Priority and coverage are also read under the contract key.
-				If FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto) = True Then
+				If FunzioniTabelle.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
 				Else
@@ -379,7 +379,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto, OggettoServizioEnterpriseCorrente.SIDPriorità) = True Then
+				If FunzioniTabelle.LeggiDescrizionePriorità350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto, OggettoServizioEnterpriseCorrente.SIDPriorità) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
 				Else
@@ -400,7 +400,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto, OggettoServizioEnterpriseCorrente.SIDCopertura) = True Then
+				If FunzioniTabelle.LeggiDescrizioneCopertura350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFornitoreSupporto, OggettoServizioEnterpriseCorrente.SIDContratto, OggettoServizioEnterpriseCorrente.SIDCopertura) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
 				Else
@@ -423,7 +423,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneFlag1ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag1ServizioEnterprise) = True Then
+				If FunzioniTabelle.LeggiDescrizioneFlag1ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag1ServizioEnterprise) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_SERVIZIO_ENTERPRISE)
 				Else
@@ -456,7 +456,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneFlag2ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag2ServizioEnterprise) = True Then
+				If FunzioniTabelle.LeggiDescrizioneFlag2ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag2ServizioEnterprise) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					' All three flag columns share the same normal and forbidden icons. Only the
 					' lookup function and the flag key differ.
@@ -490,7 +490,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 				StringaDescrizione = ""
 
-				If FunzioniTabelle.LeggiDescrizioneFlag3ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, LogMessage, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag3ServizioEnterprise) = True Then
+				If FunzioniTabelle.LeggiDescrizioneFlag3ServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDFlag3ServizioEnterprise) = True Then
 					CellaServizioEnterpriseCorrente.Style.ForeColor = Color.Black
 					CellaServizioEnterpriseCorrente.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_SERVIZIO_ENTERPRISE)
 				Else

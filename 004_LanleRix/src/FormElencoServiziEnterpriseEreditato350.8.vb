@@ -30,7 +30,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
     ''' </summary>
     Private Sub ContextMenuStripServiziEnterprise_Opening(ByVal sender As Object, ByVal e As CancelEventArgs) Handles ContextMenuStripServiziEnterprise.Opening
         '   appare solo se lancharx e' non in modalita' app virtuali
-        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(Me.NomeServer_internal, Me.NomeDataBase_internal) = ConfigurazioneLanleRix.LanleRixMonitorX_LanleRixLaunchX Then
+        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(Me.NomeServer_internal, Me.NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             Me.MenuStripServiziEnterpriseApriChiamata.Visible = False
             Me.MenuStripServiziEnterpriseFiller3.Visible = False
         Else
@@ -299,7 +299,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
     Private Sub MenuStripServiziEnterpriseSalvaQuery_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripServiziEnterpriseEsportaQuerySalva.Click
         ' The first selected row is read before the query fields are exported.
         LeggiRigaTabellaServiziEnterprise(GrigliaDatiVB.SelectedRows(0).Index)
-        ModuliComuni_internal.SalvaQueryXMLConDialog350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.QueryPersonalizzata, Me.SwSelectWithDistinct_internal, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)       '   False = pagina proprieta'
+        ModuliComuni_internal.SalvaQueryXMLConDialog350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.ELENCO_SERVIZI_ENTERPRISE, Me.SwSelectWithDistinct_internal, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)       '   False = pagina proprieta'
     End Sub
 
 
@@ -315,7 +315,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
         Else
             ' The first selected row is read before the query file is written.
             LeggiRigaTabellaServiziEnterprise(GrigliaDatiVB.SelectedRows(0).Index)
-            NomeFileXMLPercorsoCompleto = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.QueryPersonalizzata, True, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
+            NomeFileXMLPercorsoCompleto = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.VersioneDataBase_internal, TipoQuerySQL.ELENCO_SERVIZI_ENTERPRISE, True, Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, Me.StringaWhereSQL_internal, "", "", "", "", "", "", "", "", "", False, False, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, Me.TitoloFinestra_internal, Me.TitoloFinestra_internal)
             Try
                 Dim OutlookApplication As Object = CreateObject("Outlook.application")
                 Dim MapiItem As Object

@@ -177,7 +177,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
         ' Metodo di creazione della chiamata
         Dim MetodoCreazioneChiamata As TipoOggettoChiamata
         ' Every ticket opened from this window is created as a ticket on an enterprise service.
-        MetodoCreazioneChiamata = TipoOggettoChiamata.TIPO_SERVIZIO_ENTERPRISE
+        MetodoCreazioneChiamata = TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
         ' Contiene i ticket aperti, se non ne viene aperto neanche uno
         ' ritorna una lista vuota

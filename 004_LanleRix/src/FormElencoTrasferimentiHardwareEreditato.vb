@@ -13,7 +13,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
     ''' <summary>
     ''' Stays SENZA_TIPOLOGIA until InizializzaControllo has run.
     ''' </summary>
-    Private ConfigurazioneLanleRix_internal As ConfigurazioneLanleRix = ConfigurazioneLanleRix.SENZA_TIPOLOGIA
+    Private ConfigurazioneLanleRix_internal As ConfigurazioneLanleRix = ConfigurazioneLanleRix.DEMO
 
     Private TitoloFinestra_internal As String = ""
 
@@ -231,7 +231,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
         If SwControlloInizializzato_internal Then Exit Sub
         SwControlloInizializzato_internal = True
         ' The form is always set up as a list, whatever query type the base form held before.
-        Me.TipoQuerySQL_internal = TipoQuerySQL.ELENCO
+        Me.TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_OGGETTO_HARDWARE
 
         Me.NomeServer_internal = NomeServer
         Me.NomeDataBase_internal = NomeDatabase

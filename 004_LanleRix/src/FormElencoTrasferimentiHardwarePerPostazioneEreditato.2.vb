@@ -173,7 +173,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             SwControlloInizializzato_internal = True 'Abilita l'utilizzo del Controllo.
 
             'Assegnazione del tipo di query gestita dal Controllo.
-            Me.TipoQuerySQL_internal = TipoQuerySQL.HARDWARE_TRASFERIMENTI_HARDWARE_PER_POSTAZIONE
+            Me.TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_OGGETTO_HARDWARE_PER_POSTAZIONE
 
             'Trasferimento dei dati sul connettore.
             Me.NomeServer_internal = NomeServer

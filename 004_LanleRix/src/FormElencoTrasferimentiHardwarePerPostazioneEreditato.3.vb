@@ -100,8 +100,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                 If TimeGetTrasferimenti.ElapsedMilliseconds Mod 500 = 0 Then
                     ' Pads to two digits, so "00" & "7" gives "007", then "07". Elapsed.Minutes is
                     ' only the minutes part, so 65 minutes shows as "05".
-                    TempoStr = Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Minutes), 2)
-                    TempoStr &= ":" & Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Seconds), 2)
+                    TempoStr = Strings.Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Minutes), 2)
+                    TempoStr &= ":" & Strings.Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Seconds), 2)
 
                     'ID 5349
                     Text = My.Resources.Elenco_di_trasferimenti_di_oggetti_per_postazione_di_lavoro & " - " & My.Resources.Caricamento_in_corso & " (" & TempoStr & ")"
@@ -256,8 +256,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                                                     If i <= ProgressBarCaricamentoDati_internal.Maximum Then
                                                         ProgressBarCaricamentoDati_internal.Value = i
 
-                                                        TempoStr = Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Minutes), 2)
-                                                        TempoStr &= ":" & Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Seconds), 2)
+                                                        TempoStr = Strings.Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Minutes), 2)
+                                                        TempoStr &= ":" & Strings.Right("00" & CStr(TimeGetTrasferimenti.Elapsed.Seconds), 2)
                                                         Text = My.Resources.Elenco_di_trasferimenti_di_oggetti_per_postazione_di_lavoro & " - " & My.Resources.Caricamento_in_corso & " (" & TempoStr & ")"
                                                     End If
                                                 End If

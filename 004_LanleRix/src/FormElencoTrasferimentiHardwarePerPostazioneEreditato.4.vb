@@ -295,7 +295,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             ' The format comes from ChiaviRegistro.FormatoDataOraBreve. A format string applies
             ' only to cell values that are formattable, such as DateTime; a value that is
             ' already a String is shown unchanged.
-            ColonnaDataCaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataCaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataCaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             ColonnaDataCaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
             ColonnaDataCaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)
@@ -323,7 +323,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             ColonnaDataScaricamento_internal.ValueType = New String("").GetType()
             ColonnaDataScaricamento_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             ' Uses the same format source as the load date, so both dates always display alike.
-            ColonnaDataScaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataScaricamento_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataScaricamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             ColonnaDataScaricamento_internal.HeaderText = TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).IntestazioneColonna
             ColonnaDataScaricamento_internal.Name = UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal.ColonnaPerOrdine(IndiceColonna).NomeColonna)

@@ -96,7 +96,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
     Private Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         If Not SwControlloInizializzato Then
             SwControlloInizializzato = True
-            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.TRASFERIMENTI_POSTAZIONE
+            TipoQuerySQL_internal = ModuliComuni.TipoQuerySQL.ELENCO_TRASFERIMENTI_POSTAZIONE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut

@@ -27,7 +27,7 @@ Partial Public Class FormGestioneConnettoriLegacy
         Dim SwErrore As Boolean = False
 
         Try
-            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey("GarbeVo\Connettori\LanleRixPortal", True)
+            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey("GarbeVo\Connettori\LanleRixPortal", True)
         Catch ex As Exception
             SwErrore = True
         End Try
@@ -107,7 +107,7 @@ Partial Public Class FormGestioneConnettoriLegacy
         Dim intSwMobileAbilitaSchedaServiziEnterprise, intSwMobileAbilitaSchedaNavigazioneStruttura As Integer
 
         Try
-            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("GarbeVo\Connettori\LanleRixWeb", False)
+            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("GarbeVo\Connettori\LanleRixWeb", False)
         Catch ex As Exception
             SwErrore = True
         End Try
@@ -297,7 +297,7 @@ Partial Public Class FormGestioneConnettoriLegacy
         Dim SwErrore As Boolean = False
 
         Try
-            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey("GarbeVo\Connettori\LanleRixWeb", True)
+            ChiaveModelloGarbeVo = ModuloInizio.ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey("GarbeVo\Connettori\LanleRixWeb", True)
         Catch ex As Exception
             SwErrore = True
         End Try

@@ -80,7 +80,7 @@ Inherits FormMDIChildGenerico
         If Not SwControlloInizializzato_internal Then
             SwControlloInizializzato_internal = True 'Indica che il controllo è stato inizializzato
 
-            TipoQuerySQL_internal = TipoQuerySQL.COMPONENTI_HARDWARE
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut
@@ -368,8 +368,8 @@ Inherits FormMDIChildGenerico
                             ' The elapsed time is shown as mm:ss from the Minutes and Seconds
                             ' parts only. For example, 75 seconds shows "01:15", and 1 hour 2
                             ' minutes 5 seconds shows "02:05".
-                            TempStringaElapsed = Right("00" & TempStopWatch.Elapsed.Minutes, 2)
-                            TempStringaElapsed &= ":" & Right("00" & TempStopWatch.Elapsed.Seconds, 2)
+                            TempStringaElapsed = Strings.Right("00" & TempStopWatch.Elapsed.Minutes, 2)
+                            TempStringaElapsed &= ":" & Strings.Right("00" & TempStopWatch.Elapsed.Seconds, 2)
                             Text = My.Resources.Elenco_componenti_hardware & " - " & My.Resources.Caricamento_in_corso & " (" & TempStringaElapsed & ")"
                             Application.DoEvents()
                         End If
@@ -431,8 +431,8 @@ Inherits FormMDIChildGenerico
                                                     ' stays at 120 from row 121 onward.
                                                     If TempContatoreElementi <= ProgressBarCaricamentoDati.Maximum Then
                                                         ProgressBarCaricamentoDati.Value = TempContatoreElementi
-                                                        TempStringaElapsed = Right("00" & TempStopWatch.Elapsed.Minutes, 2)
-                                                        TempStringaElapsed &= ":" & Right("00" & TempStopWatch.Elapsed.Seconds, 2)
+                                                        TempStringaElapsed = Strings.Right("00" & TempStopWatch.Elapsed.Minutes, 2)
+                                                        TempStringaElapsed &= ":" & Strings.Right("00" & TempStopWatch.Elapsed.Seconds, 2)
                                                         Text = My.Resources.Elenco_componenti_hardware & " - " & My.Resources.Caricamento_in_corso & " (" & TempStringaElapsed & ")"
                                                     End If
                                                 End If
@@ -676,7 +676,7 @@ Inherits FormMDIChildGenerico
 
                 Select Case TipoQueryCorrente
 
-                    Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE_SERVIVI
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         ' The database version picks both the column list and the form class that
                         ' receives it. Below 3.0.0 uses the 250 form. From 3.0.0 through 3.0.1
                         ' inclusive uses the 300 form, with IPv4/IPv6 and the detected-value
@@ -997,7 +997,7 @@ Inherits FormMDIChildGenerico
                     ' This branch has no version switch. It always builds the full column list for
                     ' the 302 form and adds an inner join on the services table, so only systems
                     ' present in that table are listed.
-                    Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                         'Stringa di query
                         'Stringa Select
@@ -1237,7 +1237,7 @@ Inherits FormMDIChildGenerico
             TempModuliComuni.SalvaQueryXMLConDialog250(NomeServer_internal, _
               NomeDataBase_internal, _
               VersioneDataBase_internal, _
-              ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE, _
+              ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, _
               StringaQuerySQL_internal, _
               StringaCountSQL_internal, _
               StringaQuerySQLFallBackPrimoLivello_internal, _
@@ -1257,11 +1257,11 @@ Inherits FormMDIChildGenerico
             ' 3.x database writes nothing.
             Select Case TipoQueryCorrente
 
-                Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE_SERVIVI
+                Case TipoQueryHardwareSoftwareServizi.QueryStandard
                     TempModuliComuni.SalvaQueryXMLConDialog300(NomeServer_internal, _
                       NomeDataBase_internal, _
                       VersioneDataBase_internal, _
-                      ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE, _
+                      ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, _
                       StringaQuerySQL_internal, _
                       StringaCountSQL_internal, _
                       StringaQuerySQLFallBackPrimoLivello_internal, _
@@ -1276,11 +1276,11 @@ Inherits FormMDIChildGenerico
                       TitoloFinestra_internal, _
                       TitoloFinestra_internal _
                   )
-                Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE
+                Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     TempModuliComuni.SalvaQueryXMLConDialog300(NomeServer_internal, _
                       NomeDataBase_internal, _
                       VersioneDataBase_internal, _
-                      ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE_CON_SOFTWARE, _
+                      ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE, _
                       StringaQuerySQL_internal, _
                       StringaCountSQL_internal, _
                       StringaQuerySQLFallBackPrimoLivello_internal, _
@@ -1319,7 +1319,7 @@ Inherits FormMDIChildGenerico
             TempFilePDF = TempModuliComuni.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal, _
               NomeDataBase_internal, _
               VersioneDataBase_internal, _
-              ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE, _
+              ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, _
               StringaQuerySQL_internal, _
               StringaCountSQL_internal, _
               StringaWhereSQLMostraElementiCorrente, _
@@ -1335,11 +1335,11 @@ Inherits FormMDIChildGenerico
             ' attachment path stays as initialised.
             Select Case TipoQueryCorrente
 
-                Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE_SERVIVI
+                Case TipoQueryHardwareSoftwareServizi.QueryStandard
                     TempFilePDF = TempModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, _
                       NomeDataBase_internal, _
                       VersioneDataBase_internal, _
-                      ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE, _
+                      ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, _
                       StringaQuerySQL_internal, _
                       StringaCountSQL_internal, _
                       StringaWhereSQLMostraElementiCorrente, _
@@ -1351,11 +1351,11 @@ Inherits FormMDIChildGenerico
                       TitoloFinestra_internal _
                   )
 
-                Case TipoQueryHardwareSoftwareServizi.HARDWARE_SOFTWARE
+                Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     TempFilePDF = TempModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, _
                       NomeDataBase_internal, _
                       VersioneDataBase_internal, _
-                      ModuliComuni.TipoQuerySQL.COMPONENTI_HARDWARE_CON_SOFTWARE, _
+                      ModuliComuni.TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE, _
                       StringaQuerySQL_internal, _
                       StringaCountSQL_internal, _
                       StringaWhereSQLMostraElementiCorrente, _

@@ -24,7 +24,7 @@ Public Class FormHardwareElencoComponentiEreditato350
     Private ModuliComuni As ModuliComuni.ModuliComuni
 
     'Variabili per memorizzare la configurazione del database
-    Private ConfigurazioneLanleRix As ConfigurazioneLanleRix = ConfigurazioneLanleRix.NessunConnettore
+    Private ConfigurazioneLanleRix As ConfigurazioneLanleRix = ConfigurazioneLanleRix.DEMO
     Private TitoloFinestra As String = ""
 
 
@@ -89,7 +89,7 @@ Public Class FormHardwareElencoComponentiEreditato350
             SwControlloInizializzato = True
             'Imposta il tipo delle query per il controllo di compatibilità con il database
             'Anche nella finestra MDI
-            TipoQuerySQL_internal = TipoQuerySQL.ComponenteHardware
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE
             'Memorizza le variabili di accesso al database
             MyBase.NomeServer_internal = NomeServer
             MyBase.NomeDataBase_internal = NomeDatabase
@@ -356,7 +356,7 @@ Public Class FormHardwareElencoComponentiEreditato350
 
     Public Sub CaricaStringaSQLTabellaComponentiHardware()
         Select Case TipoQueryCorrente
-            Case TipoQueryHardwareSoftwareServizi.QueryElenco
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
                 'Costruisce le variabili di query per le query report
                 StringaCountSQL = "select count(distinct HardwareComponentiHardware.DescrizioneComponenteHardware) as QuantitàComponenteHardware"
                 StringaQuerySQL = "select count(*) as QuantitàComponenteHardware,"
@@ -368,7 +368,7 @@ Public Class FormHardwareElencoComponentiEreditato350
                 StringaGroupBySQL += "   HardwareComponentiHardware.AggiornamentoAutomatico"
                 StringaOrderSQL = " order by HardwareComponentiHardware.DriverClass,"
                 StringaOrderSQL += "   HardwareComponentiHardware.DescrizioneComponenteHardware"
-            Case TipoQueryHardwareSoftwareServizi.QueryMediana
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 'Costruisce le variabili di query per le query report
                 StringaCountSQL = "select count(*) as QuantitàComponenteHardware"
                 StringaQuerySQL = "select count(*), DriverClass, DescrizioneComponenteHardware, AggiornamentoAutomatico"
@@ -811,7 +811,7 @@ Public Class FormHardwareElencoComponentiEreditato350
 
                 'Costruisce la condizione di query sulla hardware di selezione
                 Select Case TipoQueryCorrente
-                    Case TipoQueryHardwareSoftwareServizi.QueryElenco
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         SwQuerySQLCollegata = True
                         'Costruisce le stringhe From e Where
                         MyStringaFromSQL = " from Hardware"
@@ -851,7 +851,7 @@ Public Class FormHardwareElencoComponentiEreditato350
                         End If
                         FinestraMDIMain_global.Cursor = Cursors.Default
 
-                    Case TipoQueryHardwareSoftwareServizi.QueryMediana
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         'Costruisce le stringhe From e Where
                         SwQuerySQLCollegata = True
                         'Costruisce le stringhe From e Where
@@ -1042,10 +1042,10 @@ Public Class FormHardwareElencoComponentiEreditato350
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         Select Case TipoQueryCorrente
-            Case TipoQueryHardwareSoftwareServizi.QueryElenco
-                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ComponenteHardware, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
-            Case TipoQueryHardwareSoftwareServizi.QueryMediana
-                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ComponenteHardwareReport, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
+                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
+                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
         End Select
     End Sub
 
@@ -1071,10 +1071,10 @@ Public Class FormHardwareElencoComponentiEreditato350
 
         'Salva il file dell'allegato
         Select Case TipoQueryCorrente
-            Case TipoQueryHardwareSoftwareServizi.QueryElenco
-                NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ComponenteHardware, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
-            Case TipoQueryHardwareSoftwareServizi.QueryMediana
-                NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ComponenteHardwareReport, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
+                NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
+                NomeFileAllegato = ModuliComuni.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
         End Select
 
         'Aggiunge il file di allegato in Outlook

@@ -674,7 +674,7 @@ Public Class FormHardwareElencoSistemiEreditato302
                 ' change to one must be repeated in the other.
                 Select Case TipoQueryCorrente
 
-                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryHardware
+                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                         If VersioneDataBase_internal >= New Version(3, 0, 2) Then
 
@@ -787,7 +787,7 @@ Public Class FormHardwareElencoSistemiEreditato302
 
                     ' Count(*) counts joined rows without distinct, so it can exceed what select
                     ' distinct returns, and the bar may stop short of its maximum.
-                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QuerySistemiHardware
+                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                         If VersioneDataBase_internal >= New Version(3, 0, 2) Then
 

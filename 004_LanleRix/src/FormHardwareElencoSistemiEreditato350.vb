@@ -135,7 +135,7 @@ Public Class FormHardwareElencoSistemiEreditato350
         'corrente
         Select Case TipoQueryCorrente_internal
             'Analitica
-            Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.TipoQueryAnaliticaVecchioSchema
+            Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' The grouped query is wrapped as a derived table, so the count is the number of
                 ' configurations, not of machines. For example, 120 machines sharing 3
                 ' configurations give 3, which becomes the progress bar maximum.
@@ -151,7 +151,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                 ' what the previous load left.
                 StringaGroupBySQL_internal = " group by NumeroCPU, NumeroCore, NumeroVCPU, TipoCPU, VelocitàCPU, RAM"
                 StringaOrderSQL_internal = " order by NumeroCPU, NumeroCore, NumeroVCPU, TipoCPU, VelocitàCPU, RAM"
-            Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.TipoQueryAnalitica
+            Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 StringaCountSQL_internal = "Select count(*) as Quantità from("
                 StringaQuerySQL_internal = "select count(*) as Quantità, " & _
                                                 "NumeroCPU, " & _
@@ -641,7 +641,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                 'corrente
                 Select Case TipoQueryCorrente_internal
                     'Analitica
-                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.TipoQueryAnaliticaVecchioSchema
+                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                         DisassociaOrganizzazione = True
                         'Scrive la stringa from corrente
                         StringaFrom &= " from Hardware"
@@ -685,7 +685,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                         End If
                         FinestraMDIMain_global.Cursor = Cursors.Default
                         'Analitica
-                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.TipoQueryAnalitica
+                    Case LanleRix.StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         DisassociaOrganizzazione = True
                         'Scrive la stringa from corrente
                         StringaFrom &= " from Hardware"

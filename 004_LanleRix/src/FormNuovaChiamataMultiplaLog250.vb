@@ -268,7 +268,7 @@ Public Class FormNuovaChiamataMultiplaLog250
                                              OggettoHardwareAperto.SIDOrganizzazione, _
                                              0, _
                                              0, _
-                                             TipoOggettoChiamata.StazioneDiLavoro, _
+                                             TipoOggettoChiamata.POSTAZIONE, _
                                              OggettoHardwareAperto.SIDHardware, _
                                              GUID_NULLO, _
                                              DescrizioneContattoPerControllo, _

@@ -191,7 +191,7 @@ Public Class FormNuovaChiamataMultiplaLog300
                                               OggettoHardware.SIDOrganizzazione, _
                                               0, _
                                               0, _
-                                              LanleRix.StoredProcedures.TipoOggettoChiamata.HD, _
+                                              LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                               OggettoHardware.SIDHardware, _
                                               ModuloInizio.GUID_NULLO, _
                                               DescrizioneContatto, _

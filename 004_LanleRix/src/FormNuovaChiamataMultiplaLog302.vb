@@ -199,7 +199,7 @@ Public Class FormNuovaChiamataMultiplaLog302
             ' ticket in the batch.
             SP.SPChiamataCreaOModifica(NomeServer, NomeDataBase, _
                                        False, OggettoHardware.SIDOrganizzazione, 0, 0, _
-                                       StoredProcedures.TipoOggettoChiamata.HARDWARE, OggettoHardware.SIDHardware, ModuloInizio.GUID_NULLO, _
+                                       StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, OggettoHardware.SIDHardware, ModuloInizio.GUID_NULLO, _
                                        DescrizioneContatto, TelefonoContatto, EMailContatto, "", "", _
                                        SIDGuasto, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, NoteGuasto, _
                                        SIDContratto, SIDCopertura, SIDPriorità, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, _

@@ -146,7 +146,7 @@ Partial Public Class FormOpzioni
         '*************************************************************************************
         'caricamento delle opzioni
         '*************************************************************************************
-        ComboBoxGraficiSerieBacklogColoreLinea.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiBacklogColor)
+        ComboBoxGraficiSerieBacklogColoreLinea.SelectedItem = ChiaviRegistro_internal.GraficiBacklogColor.Name
         UpDownGraficiSerieBacklogColoreLineaTrasparenza.Minimum = ChiaviRegistro_internal.GraficiBacklogColorTransparency_MinValue
         UpDownGraficiSerieBacklogColoreLineaTrasparenza.Maximum = ChiaviRegistro_internal.GraficiBacklogColorTransparency_MaxValue
         ' This transparency assignment has no fallback. The stored value must already lie within
@@ -160,7 +160,7 @@ Partial Public Class FormOpzioni
             UpDownGraficiSerieBacklogSpessoreLinea.Value = ChiaviRegistro_internal.GraficiBacklogBorderWidth_MinValue
         End Try
 
-        ComboBoxGraficiSerieBacklogColoreOmbra.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiBacklogShadowColor)
+        ComboBoxGraficiSerieBacklogColoreOmbra.SelectedItem = ChiaviRegistro_internal.GraficiBacklogShadowColor.Name
         UpDownGraficiSerieBacklogTrasparenzaOmbra.Minimum = ChiaviRegistro_internal.GraficiBacklogShadowColorTransparency_MinValue
         UpDownGraficiSerieBacklogTrasparenzaOmbra.Maximum = ChiaviRegistro_internal.GraficiBacklogShadowColorTransparency_MaxValue
         UpDownGraficiSerieBacklogTrasparenzaOmbra.Value = ChiaviRegistro_internal.GraficiBacklogShadowColorTransparency
@@ -226,33 +226,33 @@ Partial Public Class FormOpzioni
         ' SwGraficiDatiInCaricamento_internal stays set from here to the end of the method. Every
         ' assignment in this block counts as loading for handlers that check it, unlike the Y-axis
         ' tab where only the font is covered.
-        ComboBoxGraficiSerieSLATicketTuttiColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLATicketTuttiColor)
+        ComboBoxGraficiSerieSLATicketTuttiColore.SelectedItem = ChiaviRegistro_internal.GraficiSLATicketTuttiColor.Name
         UpDownGraficiSerieSLATicketTuttiTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLATicketTuttiColorTransparency_MinValue
         UpDownGraficiSerieSLATicketTuttiTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLATicketTuttiColorTransparency_MaxValue
         UpDownGraficiSerieSLATicketTuttiTrasparenza.Value = ChiaviRegistro_internal.GraficiSLATicketTuttiColorTransparency
 
-        ComboBoxGraficiSerieSLATicketElaboratiInTempoColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLATicketInTempoColor)
+        ComboBoxGraficiSerieSLATicketElaboratiInTempoColore.SelectedItem = ChiaviRegistro_internal.GraficiSLATicketInTempoColor.Name
         UpDownGraficiSerieSLATicketElaboratiInTempoTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLATicketInTempoColorTransparency_MinValue
         UpDownGraficiSerieSLATicketElaboratiInTempoTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLATicketInTempoColorTransparency_MaxValue
         UpDownGraficiSerieSLATicketElaboratiInTempoTrasparenza.Value = ChiaviRegistro_internal.GraficiSLATicketInTempoColorTransparency
 
-        ComboBoxGraficiSerieSLATicketElaboratiFuoriTempoColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLATicketFuoriTempoColor)
+        ComboBoxGraficiSerieSLATicketElaboratiFuoriTempoColore.SelectedItem = ChiaviRegistro_internal.GraficiSLATicketFuoriTempoColor.Name
         UpDownGraficiSerieSLATicketElaboratiFuoriTempoTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLATicketFuoriTempoColorTransparency_MinValue
         UpDownGraficiSerieSLATicketElaboratiFuoriTempoTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLATicketFuoriTempoColorTransparency_MaxValue
         UpDownGraficiSerieSLATicketElaboratiFuoriTempoTrasparenza.Value = ChiaviRegistro_internal.GraficiSLATicketFuoriTempoColorTransparency
 
-        ComboBoxGraficiSerieSLATicketSospesiColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLATicketSospesiColor)
+        ComboBoxGraficiSerieSLATicketSospesiColore.SelectedItem = ChiaviRegistro_internal.GraficiSLATicketSospesiColor.Name
         UpDownGraficiSerieSLATicketSospesiTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLATicketSospesiColorTransparency_MinValue
         UpDownGraficiSerieSLATicketSospesiTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLATicketSospesiColorTransparency_MaxValue
         UpDownGraficiSerieSLATicketSospesiTrasparenza.Value = ChiaviRegistro_internal.GraficiSLATicketSospesiColorTransparency
 
-        ComboBoxGraficiSerieSLATicketSLAMinimoColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLATicketValoreMinimoColor)
+        ComboBoxGraficiSerieSLATicketSLAMinimoColore.SelectedItem = ChiaviRegistro_internal.GraficiSLATicketValoreMinimoColor.Name
         UpDownGraficiSerieSLATicketSLAMinimoTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLATicketValoreMinimoColorTransparency_MinValue
         UpDownGraficiSerieSLATicketSLAMinimoTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLATicketValoreMinimoColorTransparency_MaxValue
         UpDownGraficiSerieSLATicketSLAMinimoTrasparenza.Value = ChiaviRegistro_internal.GraficiSLATicketValoreMinimoColorTransparency
         CheckBoxGraficiSerieSLATicketSLAMinimoMostraComeLineaSolo2D.Checked = ChiaviRegistro_internal.GraficiSLAMostraMinimoComeLinea
 
-        ComboBoxGraficiSerieSLAOmbraColore.SelectedItem = ColoreConosciuto(ChiaviRegistro_internal.GraficiSLAShadowColor)
+        ComboBoxGraficiSerieSLAOmbraColore.SelectedItem = ChiaviRegistro_internal.GraficiSLAShadowColor.Name
         UpDownGraficiSerieSLAOmbraTrasparenza.Minimum = ChiaviRegistro_internal.GraficiSLAShadowColorTransparency_MinValue
         UpDownGraficiSerieSLAOmbraTrasparenza.Maximum = ChiaviRegistro_internal.GraficiSLAShadowColorTransparency_MaxValue
         UpDownGraficiSerieSLAOmbraTrasparenza.Value = ChiaviRegistro_internal.GraficiSLAShadowColorTransparency

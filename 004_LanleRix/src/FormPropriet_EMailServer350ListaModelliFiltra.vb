@@ -46,7 +46,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' In the base edition the supplier and contract filters are hidden, and their loaders
         ' leave those lists empty and disabled. Outside the base edition the loaders set the same
         ' controls visible again once an organisation is selected.
-        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.ConfigurazioneBase Then
+        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
             Me.CheckBoxFiltraPerFornitore.Visible = False
             Me.ImageComboBoxFornitore.Visible = False
             Me.CheckBoxFiltraPerContratto.Visible = False
@@ -289,7 +289,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Apertura
                         ' Apertura
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -302,7 +302,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Modifica
                         ' Modifica
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -315,7 +315,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.CambiamentoTipoProblema
                         ' Cambiamento del tipo di problema
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -328,7 +328,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.CambiamentoOggetto
                         ' Cambiamento dell'oggetto
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -341,7 +341,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.CambiamentoFornitoreAnchePerContratto
                         ' CambiamentoFornitoreAnchePerContratto 
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -354,7 +354,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Approvazione
                         ' Approvazione'
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -367,7 +367,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Disapprovazione
                         ' Disapprovazione e chiusura
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -380,7 +380,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.RimozioneApprovazione
                         ' Rimozione approvazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -393,7 +393,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.RimozioneDisapprovazioneERiapertura
                         ' Rimozione della disapprovazione e riapertura
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -406,7 +406,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Riassegnazione
                         ' Riassegnazione a Gruppo di supporto'
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -419,7 +419,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Assegnazione
                         ' Assegnazione a operatore
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -432,7 +432,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.AvvioLavorazione
                         ' Avvio della lavorazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -445,7 +445,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.StopLavorazione
                         ' Arresto della lavorazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -458,7 +458,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.InserimentoManualeDiUnPeriodoDiLavorazione
                         ' Inserimento manuale di un periodo di lavorazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -471,7 +471,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Sospensione
                         ' Sospensione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -484,7 +484,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Riattivazione
                         ' Riattivazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -497,7 +497,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Chiusura
                         ' Chiusura
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -510,7 +510,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Valutazione
                         ' Valutazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -523,7 +523,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Riapertura
                         ' Riapertura
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -536,7 +536,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.InserimentoDiUnaNota
                         ' Inserimento di una nota
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -549,7 +549,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.InserimentoDiUnDocumento
                         ' Inserimento di un documento
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -562,7 +562,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.RimozioneDiUnDocumento
                         ' Rimozione di un documento
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -575,7 +575,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.AggiuntaDiUnaCondivisione
                         ' Aggiunta di una condivisione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -588,7 +588,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.RimozioneDiUnaCondivisione
                         ' Rimozione di una condivisione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -601,7 +601,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.InserimentoDiUnServizioAccessorio
                         ' Inserimento di un servizio accessorio
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -614,7 +614,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.RimozioneDiUnServizioAccessorio
                         ' Rimozione di un servizio accessorio
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -627,7 +627,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Annullamento
                         ' Annullamento
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -640,7 +640,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Ripristino
                         ' Ripristino
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -653,7 +653,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                     Case MailTipoEvento.Eliminazione
                         ' Eliminazione
-                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                        If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
                             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
                             ImageControlItem.Tag = TipoEvento
@@ -701,7 +701,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InvioAdUtente
                     ' Invio all'utente
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -714,7 +714,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InvioAOperatore
                     ' Invio all'operatore
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -727,7 +727,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InvioAOperatorePrecedente
                     ' Invio all'operatore precedente
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -740,7 +740,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InvioAlGruppoDiSupporto
                     ' Invio al Gruppo di supporto
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -753,7 +753,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InvioAlGruppoDiSupportoPrecedente
                     ' Invio al Gruppo di supporto precedente
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -766,7 +766,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
                 Case MailTipoInvio.InviaAllePersoneInCondivisione
                     ' Invia alle persone in condivisione
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
                         ImageControlItem.Tag = TipoInvio
@@ -802,14 +802,14 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' absent, so index 0 is the first item the base edition keeps.
         For TipoOggetto = 0 To 3
             Select Case TipoOggetto
-                Case TipoOggettoChiamata.GenericoIgnoto
+                Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                     ' Messaggio generico
-                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.ConfigurazioneBase Then
+                    If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
                         ' The loop variable is reassigned to the value the Case just matched, so
                         ' iteration is unaffected. Assigning any other value here would skip or
                         ' repeat steps of the For.
-                        TipoOggetto = TipoOggettoChiamata.GenericoIgnoto
+                        TipoOggetto = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO))
                         ImageControlItem.Tag = TipoOggetto
                         ImageControlItem.Text = My.Resources.Messaggio_generico
@@ -819,10 +819,10 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case TipoOggettoChiamata.OggettoHardware
+                Case TipoOggettoChiamata.OGGETTO_HARDWARE
                     ' Messaggio per oggetto hardware
                     ImageControlItem = New ImageControlItem
-                    TipoOggetto = TipoOggettoChiamata.OggettoHardware
+                    TipoOggetto = TipoOggettoChiamata.OGGETTO_HARDWARE
                     ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OGGETTO_HARDWARE))
                     ImageControlItem.Tag = TipoOggetto
                     ImageControlItem.Text = My.Resources.Messaggio_per_oggetto_hardware
@@ -843,11 +843,11 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         Indice1 = Indice
                     End If
 
-                Case TipoOggettoChiamata.ServizioEnterprise
+                Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                     ' Messaggio per servizio enterprise
-                    If Me.TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.ConfigurazioneEnterprise3 Then
+                    If Me.TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.ENTERPRISE Then
                         ImageControlItem = New ImageControlItem
-                        TipoOggetto = TipoOggettoChiamata.ServizioEnterprise
+                        TipoOggetto = TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE))
                         ImageControlItem.Tag = TipoOggetto
                         ImageControlItem.Text = My.Resources.Messaggio_per_servizio_enterprise
@@ -996,7 +996,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
         ' Base edition: the list is left empty and disabled, so SelectedItem is Nothing and
         ' ShowDialogConDati returns the caller's SIDFornitore unchanged.
-        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.ConfigurazioneBase Then
+        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
             Me.ImageComboBoxFornitore.Enabled = False
             Exit Sub
         End If
@@ -1178,7 +1178,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
         ' Base edition: the list is left empty and disabled, so ShowDialogConDati returns the
         ' caller's SIDContratto unchanged.
-        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.ConfigurazioneBase Then
+        If TipoConfigurazioneEmulata_internal = ConfigurazioneLanleRix.SMALLBUSINESS Then
             Me.ImageComboBoxContratto.Enabled = False
             Exit Sub
         End If
@@ -1362,7 +1362,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' user's choices in them. The arguments are only preselections, and a value that is not in
         ' a list falls back to its first item.
         Call Me.CaricaComboBoxTipiInvio(MailTipoEvento.NuovoOggetto)
-        Call Me.CaricaComboBoxTipiOggetto(TipoOggettoChiamata.GenericoIgnoto)
+        Call Me.CaricaComboBoxTipiOggetto(TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO)
 
     End Sub
 

@@ -333,7 +333,7 @@ Public Class FormRicercaElementi250
         ' When the database's real configuration is Flottante, the tickets page is removed and
         ' only hardware and workstation searches remain. SwTabPageChiamateEliminato records that
         ' removal. This runs after GlobalizzaControlli has already set the page text.
-        If SP.LX002_DatabaseLeggiConfigurazioneApplicazioneReale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.Flottante Then
+        If SP.LX002_DatabaseLeggiConfigurazioneApplicazioneReale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             SwTabPageChiamateEliminato = True
             TabPageChiamate.Dispose()
         End If

@@ -217,7 +217,7 @@ Partial Public Class FormRicercaElementi300
         LX002ConfigurazioneLanleRix = SPLocale.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         ' Under the HelpDesk configuration the tickets tab is removed before the form first
         ' paints, so its fields, which were reset above, are never shown.
-        If LX002ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.HelpDesk Then TabPageChiamate.Dispose()
+        If LX002ConfigurazioneLanleRix = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then TabPageChiamate.Dispose()
 
     End Sub
     Public Sub GlobalizzaControlli()

@@ -171,7 +171,7 @@ Partial Public Class FormRicercaElementi301
       LabelConnessioneCorrente2.Text = NomeServer_internal & "\" & NomeDataBase_internal
       '
       ' disabilita la pagina delle chiamate in base alla configurazione dell'applicazione
-      If sp.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.ApplicazioneCentralizzata Then
+      If sp.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
          TabPageChiamate.Dispose()   ' disabilita la pagina "chiamate"
       End If
    End Sub

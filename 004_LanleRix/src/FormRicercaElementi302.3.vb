@@ -278,7 +278,7 @@ Partial Public Class FormRicercaElementi302
         ConfigurazioneAttualeLanleRix = SP1.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         ' Only the PatrimonioSOftwareChiamate configuration hides the ticket tab; every other
         ' value keeps it.
-        If ConfigurazioneAttualeLanleRix = ConfigurazioneLanleRix.PatrimonioSOftwareChiamate Then
+        If ConfigurazioneAttualeLanleRix = ConfigurazioneLanleRix.SMALLBUSINESS Then
             ' Disposing the page also removes it from TabControlRicerca and disposes the ticket
             ' controls on it. It must stay after every step that touches those controls (labels,
             ' text, TabIndex, combo selection); any later access to them would reach disposed

@@ -101,9 +101,9 @@ Partial Public Class FormRicercaElementi302
                             If IsDate(TextBoxDataDocumento.Text) Then
                                 'Formatta la stringa data relativamente alla data bolla
                                 DataBollaDate = CType(TextBoxDataDocumento.Text, Date)
-                                AnnoDataBolla = Right("0000" & CType(DataBollaDate.Year, String), 4)
-                                MeseDataBolla = Right("00" & CType(DataBollaDate.Month, String), 2)
-                                GiornoDataBolla = Right("00" & CType(DataBollaDate.Day, String), 2)
+                                AnnoDataBolla = Strings.Right("0000" & CType(DataBollaDate.Year, String), 4)
+                                MeseDataBolla = Strings.Right("00" & CType(DataBollaDate.Month, String), 2)
+                                GiornoDataBolla = Strings.Right("00" & CType(DataBollaDate.Day, String), 2)
                                 If StringaWhereSQL <> "" Then
                                     StringaWhereSQL &= ComboBoxTipoRicercaDataDocumento.SelectedItem & " DataBolla = { d '" & AnnoDataBolla & "-" & MeseDataBolla & "-" & GiornoDataBolla & "' }"
                                 Else

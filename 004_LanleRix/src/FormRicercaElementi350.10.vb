@@ -52,7 +52,7 @@ Partial Public Class FormRicercaElementi350
       'Compilo la stringa di WHERE per i campi stringa relativi al fornitore.
       If DescrizioneFornitore_internal.Trim <> "" Then
         StringaWhereDaAnalizzare &= " Fornitori.DescrizioneFornitore like '%" &
-            FormattaStringaPerQuerySQL(DescrizioneFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(DescrizioneFornitore_internal) & "%'"
       End If
       If IndirizzoFornitore_internal.Trim <> "" Then
         ' The first filled field opens the clause with no connective. Each later field is joined
@@ -61,50 +61,50 @@ Partial Public Class FormRicercaElementi350
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaIndirizzoFornitore.SelectedItem &
             " Fornitori.Indirizzo like '%" &
-            FormattaStringaPerQuerySQL(IndirizzoFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(IndirizzoFornitore_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " Fornitori.Indirizzo like '%" &
-              FormattaStringaPerQuerySQL(IndirizzoFornitore_internal) & "%'"
+              LogiXSP_internal.FormattaStringaPerQuerySQL(IndirizzoFornitore_internal) & "%'"
         End If
       End If
       If TelefonoFornitore_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaTelefonoFornitore.SelectedItem &
             " Fornitori.Telefono like '%" &
-            FormattaStringaPerQuerySQL(TelefonoFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(TelefonoFornitore_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " Fornitori.Telefono like '%" &
-            FormattaStringaPerQuerySQL(TelefonoFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(TelefonoFornitore_internal) & "%'"
         End If
       End If
       If eMailFornitore_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaEmailFornitore.SelectedItem &
             " Fornitori.eMail like '%" &
-            FormattaStringaPerQuerySQL(eMailFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(eMailFornitore_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " Fornitori.eMail like '%" &
-            FormattaStringaPerQuerySQL(eMailFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(eMailFornitore_internal) & "%'"
         End If
       End If
       If SitoWebFornitore_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaEmailFornitore.SelectedItem &
             " Fornitori.SitoWeb like '%" &
-            FormattaStringaPerQuerySQL(SitoWebFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(SitoWebFornitore_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " Fornitori.SitoWeb like '%" &
-            FormattaStringaPerQuerySQL(SitoWebFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(SitoWebFornitore_internal) & "%'"
         End If
       End If
       If NoteFornitore_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaNoteFornitore.SelectedItem &
             " Fornitori.NoteFornitore like '%" &
-            FormattaStringaPerQuerySQL(NoteFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(NoteFornitore_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " Fornitori.NoteFornitore like '%" &
-            FormattaStringaPerQuerySQL(NoteFornitore_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(NoteFornitore_internal) & "%'"
         End If
       End If
 
@@ -153,16 +153,16 @@ Partial Public Class FormRicercaElementi350
       'Compilo la stringa di WHERE per i campi stringa relativi al contratto.
       If DescrizioneContratto_internal.Trim <> "" Then
         StringaWhereDaAnalizzare &= " DescrizioneContratto like '%" &
-            FormattaStringaPerQuerySQL(DescrizioneContratto_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(DescrizioneContratto_internal) & "%'"
       End If
       If NoteContratto_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
           StringaWhereDaAnalizzare &= ComboBoxTipoRicercaNoteContratto.SelectedItem &
             " NoteContratto like '%" &
-            FormattaStringaPerQuerySQL(NoteContratto_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(NoteContratto_internal) & "%'"
         Else
           StringaWhereDaAnalizzare &= " NoteContratto like '%" &
-            FormattaStringaPerQuerySQL(NoteContratto_internal) & "%'"
+            LogiXSP_internal.FormattaStringaPerQuerySQL(NoteContratto_internal) & "%'"
         End If
       End If
 

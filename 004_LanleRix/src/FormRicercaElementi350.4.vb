@@ -39,7 +39,7 @@ Partial Public Class FormRicercaElementi350
         ' this point. Any value other than the three editions cancels the search.
         Select Case ConfigurazioneLanleRix_internal
 
-            Case ConfigurazioneLanleRix.Ticket
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
 
                 ' The Ticket edition keeps Hardware, Postazioni and Fornitori among these pages.
                 ' Cases below can only remove more.
@@ -74,7 +74,7 @@ Partial Public Class FormRicercaElementi350
 
                 End Select
 
-            Case ConfigurazioneLanleRix.Enterprise
+            Case ConfigurazioneLanleRix.STANDARD
 
                 ' Enterprise keeps everything except ServiziEnterprise until the node type prunes
                 ' further.
@@ -111,7 +111,7 @@ Partial Public Class FormRicercaElementi350
 
             ' Globale removes nothing up front, so each node case lists every page it drops,
             ' ServiziEnterprise included.
-            Case ConfigurazioneLanleRix.Globale
+            Case ConfigurazioneLanleRix.ENTERPRISE
 
                 Select Case TipoNodo_internal
 

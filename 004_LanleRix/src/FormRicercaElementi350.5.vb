@@ -383,7 +383,7 @@ Partial Public Class FormRicercaElementi350
         '
         'mostra Tab page tickets solo se licenza e versione database supportano questa funzionalità
         '
-        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.LanleRix_SoloPersonalStock Then
+        If LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal) = ConfigurazioneLanleRix.SMALLBUSINESS Then
             ' Disposing the page removes it from TabControlRicerca, so it can never become
             ' SelectedTab and the ticket case in ButtonOK_Click cannot be reached. This runs last
             ' in Load so that all the earlier steps touching ticket controls act on a live page.

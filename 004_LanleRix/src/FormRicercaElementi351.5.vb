@@ -45,7 +45,7 @@ Partial Public Class FormRicercaElementi351
         ' matching Case keeps every tab left after the outer Case and leaves the scope text
         ' unchanged.
         Select Case ConfigurazioneLanleRix_internal
-            Case ConfigurazioneLanleRix.HardwareDBEsteso
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
                 ' In this configuration these three tabs are removed for every node type, before
                 ' the removals for each node type.
                 TabPageTicket.Dispose()
@@ -85,7 +85,7 @@ Partial Public Class FormRicercaElementi351
 
                 End Select
 
-            Case ConfigurazioneLanleRix.EnterpriseDB
+            Case ConfigurazioneLanleRix.STANDARD
                 ' In this configuration only the enterprise services tab is removed for every node
                 ' type.
                 TabPageServiziEnterprise.Dispose()
@@ -131,7 +131,7 @@ Partial Public Class FormRicercaElementi351
 
                 End Select
 
-            Case ConfigurazioneLanleRix.TicketDB
+            Case ConfigurazioneLanleRix.ENTERPRISE
                 ' Nothing is removed up front here. Each node type removes its own tabs.
                 Select Case TipoNodo_internal
 

@@ -295,7 +295,7 @@ Partial Public Class FormRicercaElementi351
     ' In ticket mode the ticket page is disposed, which removes it from TabControlRicerca, so a
     ' ticket search cannot be chosen. Its texts were already set by GlobalizzaControlli; they are
     ' simply discarded with the page.
-    If configurazione = LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRixTicket Then
+    If configurazione = LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
       'PAGINE DA NON VISUALIZZARE SE LANLERIX E' IN MODALITA TICKET
       TabPageTicket.Dispose()
     End If

@@ -159,7 +159,7 @@ Public Class FormServiziElencoServiziEreditato350
             SwControlloInizializzato_internal = True
 
             'MEMORIZZO IL NOME DEL TIPO DI QUERY
-            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.SOFTWARE_SERVIZI_DEMONI
+            TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI
 
             'MEMORIZZO IL NOME DEL SERVER E DEL DATABASE
             NomeServer_internal = NomeServer
@@ -328,7 +328,7 @@ Public Class FormServiziElencoServiziEreditato350
         Select Case TipoQueryCorrente_internal
 
             'CASO DEL TIPO NORMALE
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.NORMALE
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                 'QUERY DI CONTEGGIO SERVIZI
                 StringaCountSQL_internal = "select count(distinct HardwareServizi.ServiceName) as QuantitàServizio"
@@ -347,7 +347,7 @@ Public Class FormServiziElencoServiziEreditato350
                 StringaOrderSQL_internal = " order by HardwareServizi.ServiceName, HardwareServizi.DisplayName"
 
                 'OPERAZIONI IN CASO DI QUERY MEDIAN
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.MEDIAN
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                 'QUERY DI CONTEGGIO
                 StringaCountSQL_internal = "select count(*) as QuantitàServizio"
@@ -1055,7 +1055,7 @@ Public Class FormServiziElencoServiziEreditato350
                 Select Case TipoQueryCorrente_internal
 
                     'CASO DI QUERY NORMALE
-                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.NORMALE
+                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                         ' Both branches open the list as systems, whatever SwIsHardware_internal
                         ' this form received.
@@ -1140,7 +1140,7 @@ Public Class FormServiziElencoServiziEreditato350
                         FinestraMDIMain_global.Cursor = Cursors.Default
 
                         'OPERAZIONI IN CASO DI QUERY MEDIAN
-                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.MEDIAN
+                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                         SwIsHardware = True
 
@@ -1246,18 +1246,18 @@ Public Class FormServiziElencoServiziEreditato350
         Select Case TipoQueryCorrente_internal
 
             'CASO NORMALE
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.NORMALE
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                 ' Saving passes the caller fragments, not the composed query, plus six empty
                 ' strings. The type is SOFTWARE_SERVIZI_DEMONI here and the _MEDIAN variant below.
                 ' Any other query type saves nothing.
-                LogiXMC.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.SOFTWARE_SERVIZI_DEMONI, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", _
+                LogiXMC.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", _
                     StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
                 'QUERY DI GESTIONE DELLA QUERY MEDIAN
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.MEDIAN
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
-                LogiXMC.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.SOFTWARE_SERVIZI_DEMONI_MEDIAN, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", _
+                LogiXMC.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", _
                     StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
         End Select
@@ -1294,17 +1294,17 @@ Public Class FormServiziElencoServiziEreditato350
         Select Case TipoQueryCorrente_internal
 
             'CASO NORMALE
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.NORMALE
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                 ' Mailing passes the composed query and count strings, which
                 ' CaricaTabellaServiziDemoniAsincrona fills; before the first load they are still
                 ' empty. For a type that is neither NORMALE nor MEDIAN, AllegatoMail stays empty.
-                AllegatoMail = LogiXPMComuniModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.SOFTWARE_SERVIZI_DEMONI, StringaQuerySQL_internal, StringaCountSQL_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                AllegatoMail = LogiXPMComuniModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI, StringaQuerySQL_internal, StringaCountSQL_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
                 'QUERY DI GESTIONE DELLA QUERY MEDIAN
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.MEDIAN
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
-                AllegatoMail = LogiXPMComuniModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.SOFTWARE_SERVIZI_DEMONI_MEDIAN, StringaQuerySQL_internal, StringaCountSQL_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                AllegatoMail = LogiXPMComuniModuliComuni.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI_PER_SERVIZI_ENTERPRISE, StringaQuerySQL_internal, StringaCountSQL_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
         End Select
 

@@ -80,7 +80,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
 
         If SwControlloInizializzato_internal = False Then
             SwControlloInizializzato_internal = True
-            TipoQuerySQL_internal = TipoQuerySQL.TUTTE_LE_ALTRE_QUERY
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut
@@ -328,8 +328,8 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                             ' Pads the number to two digits: 7 becomes "007", and Right keeps
                             ' "07". Elapsed.Minutes is only the minutes part of the time span, so
                             ' after 1 h 05 min 07 s the title shows "05:07".
-                            StringaTempoQuery = Right("00" + CType(StopWatchQuery.Elapsed.Minutes, String), 2)
-                            StringaTempoQuery += ":" + Right("00" + CType(StopWatchQuery.Elapsed.Seconds, String), 2)
+                            StringaTempoQuery = Strings.Right("00" + CType(StopWatchQuery.Elapsed.Minutes, String), 2)
+                            StringaTempoQuery += ":" + Strings.Right("00" + CType(StopWatchQuery.Elapsed.Seconds, String), 2)
                             Me.Text = My.Resources.Elenco_applicazioni + " - " + My.Resources.Caricamento_in_corso + " (" + StringaTempoQuery + ")"
                             Application.DoEvents()
                         End If
@@ -397,8 +397,8 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                                                     ' keep loading.
                                                     If IndiceRecord <= ProgressBarCaricamentoDati.Maximum Then
                                                         ProgressBarCaricamentoDati.Value = IndiceRecord
-                                                        StringaTempoQuery = Right("00" + CType(StopWatchQuery.Elapsed.Minutes, String), 2)
-                                                        StringaTempoQuery += ":" + Right("00" + CType(StopWatchQuery.Elapsed.Seconds, String), 2)
+                                                        StringaTempoQuery = Strings.Right("00" + CType(StopWatchQuery.Elapsed.Minutes, String), 2)
+                                                        StringaTempoQuery += ":" + Strings.Right("00" + CType(StopWatchQuery.Elapsed.Seconds, String), 2)
                                                         Me.Text = My.Resources.Elenco_applicazioni + " - " + My.Resources.Caricamento_in_corso + " (" + StringaTempoQuery + ")"
                                                     End If
                                                 End If
@@ -605,7 +605,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                 ' does nothing.
                 Select Case TipoQueryCorrente
 
-                    Case TipoQueryHardwareSoftwareServizi.CMPOCLite
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         ' The database version picks both the column list and the list form class.
                         ' Below 3.0.0 the 250 form is used with a single IndirizzoIP column. From
                         ' 3.0.0 through 3.0.1 the 300 form adds IPv4, IPv6 and the detected
@@ -885,7 +885,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                     ' SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware, so only
                     ' machines present in that table are listed. Each extra match there also adds
                     ' to the count.
-                    Case TipoQueryHardwareSoftwareServizi.CMPOCSH
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         'Stringa di selezione (get)
                         StringaSelect = "Select distinct Hardware.SIDOrganizzazione, Organizzazioni.DescrizioneOrganizzazione,"
                         StringaSelect += " Postazioni.SIDArea, Postazioni.SIDSito,"
@@ -1066,7 +1066,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
             ModuliComuniModuloCorrente.SalvaQueryXMLConDialog250(NomeServer_internal,
                                                    NomeDataBase_internal,
                                                    VersioneDataBase_internal,
-                                                   TipoQuerySQL.TUTTE_LE_ALTRE_QUERY,
+                                                   TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE,
                                                    StringaQuerySQL_internal,
                                                    StringaCountSQL_internal,
                                                    StringaQuerySQLFallBackPrimoLivello_internal,
@@ -1084,11 +1084,11 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
         Else
             Select Case TipoQueryCorrente
 
-                Case TipoQueryHardwareSoftwareServizi.CMPOCLite
+                Case TipoQueryHardwareSoftwareServizi.QueryStandard
                     ModuliComuniModuloCorrente.SalvaQueryXMLConDialog300(NomeServer_internal,
                                                            NomeDataBase_internal,
                                                            VersioneDataBase_internal,
-                                                           TipoQuerySQL.TUTTE_LE_ALTRE_QUERY,
+                                                           TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE,
                                                            StringaQuerySQL_internal,
                                                            StringaCountSQL_internal,
                                                            StringaQuerySQLFallBackPrimoLivello_internal,
@@ -1105,11 +1105,11 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                     Exit Sub
 
 
-                Case TipoQueryHardwareSoftwareServizi.CMPOCSH
+                Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     ModuliComuniModuloCorrente.SalvaQueryXMLConDialog300(NomeServer_internal,
                                                            NomeDataBase_internal,
                                                            VersioneDataBase_internal,
-                                                           TipoQuerySQL.HARDWARE_COMP_OC_SH_RILEVATI_DAL_SISTEMA,
+                                                           TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE_PER_SERVIZI_ENTERPRISE,
                                                            StringaQuerySQL_internal,
                                                            StringaCountSQL_internal,
                                                            StringaQuerySQLFallBackPrimoLivello_internal,
@@ -1146,7 +1146,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                 StringaComandoInterrogazioneSQL = ModuliComuniModuloCorrente.SalvaQueryXMLPerAllegatoMail250(NomeServer_internal,
                                                        NomeDataBase_internal,
                                                        VersioneDataBase_internal,
-                                                       TipoQuerySQL.TUTTE_LE_ALTRE_QUERY,
+                                                       TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE,
                                                        StringaQuerySQL_internal,
                                                        StringaCountSQL_internal,
                                                        StringaWhereSQLMostraElementiCorrente,
@@ -1159,11 +1159,11 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
             Else
                 Select Case TipoQueryCorrente
 
-                    Case TipoQueryHardwareSoftwareServizi.CMPOCLite
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         StringaComandoInterrogazioneSQL = ModuliComuniModuloCorrente.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal,
                                                        NomeDataBase_internal,
                                                        VersioneDataBase_internal,
-                                                       TipoQuerySQL.TUTTE_LE_ALTRE_QUERY,
+                                                       TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE,
                                                        StringaQuerySQL_internal,
                                                        StringaCountSQL_internal,
                                                        StringaWhereSQLMostraElementiCorrente,
@@ -1175,11 +1175,11 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                                                        TitoloFinestra_internal)
                         Exit Select
 
-                    Case TipoQueryHardwareSoftwareServizi.CMPOCSH
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         StringaComandoInterrogazioneSQL = ModuliComuniModuloCorrente.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal,
                                                        NomeDataBase_internal,
                                                        VersioneDataBase_internal,
-                                                       TipoQuerySQL.HARDWARE_COMP_OC_SH_RILEVATI_DAL_SISTEMA,
+                                                       TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE_PER_SERVIZI_ENTERPRISE,
                                                        StringaQuerySQL_internal,
                                                        StringaCountSQL_internal,
                                                        StringaWhereSQLMostraElementiCorrente,

@@ -78,7 +78,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         If SwControlloInizializzato_internal = False Then
             SwControlloInizializzato_internal = True
             ' Variabili di connessione
-            TipoQuerySQL_internal = TipoQuerySQL.ListaComponentiSoftware
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut
@@ -179,7 +179,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
 
         Select Case TipoQueryCorrente_internal
 
-            Case TipoQueryHardwareSoftwareServizi.Software
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
 
                 ' This count only sizes the progress bar. It counts distinct descriptions, not the
                 ' groups of the main query, so it can be lower than the number of rows read. The
@@ -198,7 +198,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                 StringaOrderSQL_internal = " order by HardwareComponentiSoftware.SoftwareProvider,"
                 StringaOrderSQL_internal &= "   HardwareComponentiSoftware.DescrizioneComponenteSoftware"
 
-            Case TipoQueryHardwareSoftwareServizi.SoftwareWithAnomalies
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 ' Here the count has no group by, so it counts every matching row before grouping,
                 ' and the bar usually ends short of full. The group by and order by name the alias
                 ' QueryMediana, so the From clause passed in must define a derived table with that
@@ -681,7 +681,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                 ' Ricava la stringa sql in base al tipo di query
                 Select Case TipoQueryCorrente_internal
 
-                    Case TipoQueryHardwareSoftwareServizi.Software
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         SwIsHardware = True
                         StringaFromSQL = " from Hardware"
                         StringaJoinSQL = " inner join Organizzazioni"
@@ -733,7 +733,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                         ' Ritorna il cursore del mouse alla normalità
                         FinestraMDIMain_global.Cursor = Cursors.Default
 
-                    Case TipoQueryHardwareSoftwareServizi.SoftwareWithAnomalies
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                         SwIsHardware = True
                         StringaFromSQL = " from Hardware"
                         StringaJoinSQL = " inner join Organizzazioni"
@@ -839,13 +839,13 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
         ' Per prima cosa carica tutte le stringhe da inviare al metodo che salva il file
         Select Case TipoQueryCorrente_internal
 
-            Case TipoQueryHardwareSoftwareServizi.Software
+            Case TipoQueryHardwareSoftwareServizi.QueryStandard
 
-                ModuliComuniQuery.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ListaComponentiSoftware, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                ModuliComuniQuery.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
-            Case TipoQueryHardwareSoftwareServizi.SoftwareWithAnomalies
+            Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
-                ModuliComuniQuery.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ListaApplicazioniWithAnomalies, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                ModuliComuniQuery.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
         End Select
     End Sub
 
@@ -869,13 +869,13 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
             ' Per prima cosa carica tutte le stringhe da inviare al metodo che salva il file
             Select Case TipoQueryCorrente_internal
 
-                Case TipoQueryHardwareSoftwareServizi.Software
+                Case TipoQueryHardwareSoftwareServizi.QueryStandard
 
-                    MailGenerica = ModuliComuniQuery.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ListaComponentiSoftware, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                    MailGenerica = ModuliComuniQuery.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
 
-                Case TipoQueryHardwareSoftwareServizi.SoftwareWithAnomalies
+                Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
-                    MailGenerica = ModuliComuniQuery.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ListaApplicazioniWithAnomalies, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
+                    MailGenerica = ModuliComuniQuery.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_APPLICAZIONI_SOFTWARE_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct_internal, StringaFromSQL_internal, StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", "", "", "", StringaFromSQLMostraElementi_internal, StringaJoinSQLMostraElementi_internal, StringaWhereSQLMostraElementi_internal, SwIsHardware_internal, SwIncludiScarico_internal, SIDOrganizzazioneCorrente_internal, SIDHardwareCorrente_internal, TitoloFinestra_internal, TitoloFinestra_internal)
             End Select
 
             Try

@@ -514,7 +514,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
             ' The list can be long; answering No leaves without building any query.
             If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 Select Case TipoQueryCorrente
-                    Case TipoQueryHardwareSoftwareServizi.QuerySoftwareSistemiOperativiIllimitata
+                    Case TipoQueryHardwareSoftwareServizi.QueryStandard
                         ' Version ranges: below 3.0.0 use FormElencoHardwareEreditato250, 3.0.0 to
                         ' 3.0.1 use FormElencoHardwareEreditato300, and 3.0.2 or later use
                         ' FormElencoHardwareEreditato302. Each column list matches the form it
@@ -778,7 +778,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                     ' same organization, and distinct collapses hardware listed there more than
                     ' once. No version check is made in this branch: it always uses the 3.0.2
                     ' column list and FormElencoHardwareEreditato302.
-                    Case TipoQueryHardwareSoftwareServizi.QuerySoftwareSistemiOperativiPerOrganizzazioneGruppoAssetServiziAssociati
+                    Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                         StringaQuery = "select distinct Hardware.SIDOrganizzazione, Organizzazioni.DescrizioneOrganizzazione,"
                         StringaQuery = StringaQuery + " Postazioni.SIDArea, Postazioni.SIDSito,"

@@ -133,7 +133,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
     Public Sub CaricaStringaSQLTabellaSistemiOperativi()
 
         Select Case TipoQueryCorrente
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.HARDWARE
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                 StringaCountSQL = _
                     "Select count(*) as Quantità from("
@@ -150,7 +150,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                                     " order by NomeSistemaOperativo, " & _
                                               "VersioneSistemaOperativo, ServicePackSistemaOperativo, LinguaSistemaOperativo"
 
-            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.SOFTWARE
+            Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                 StringaCountSQL = _
                     "Select count(*) as Quantità from("
@@ -595,7 +595,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
             If SwEsecuzioneConfermataDalClientELunga = MsgBoxResult.Yes Then
 
                 Select Case TipoQueryCorrente
-                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.HARDWARE
+                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 
                         SwDistinct = False
 
@@ -623,10 +623,10 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                         StringaWhereSQL = StringaWhereSQL & StringaWhereSQLMostraElementi
 
                         Windows.Forms.Application.DoEvents()
-                        FinestraMDIMain.Cursor = Cursors.WaitCursor
+                        FinestraMDIMain_global.Cursor = Cursors.WaitCursor
 
                         Dim FormElencoHardware As New FormElencoHardwareEreditato350
-                        FormElencoHardware.MdiParent = FinestraMDIMain
+                        FormElencoHardware.MdiParent = FinestraMDIMain_global
 
                         ' For example, name "N", version "V", service pack "SP1" and an empty
                         ' language end in "N V (SP1)". An empty service pack with language "L"
@@ -645,13 +645,13 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
 
                         ' The shared progress bar is passed on here, which is why this form
                         ' restores its own Maximum before each row update.
-                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
+                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain_global.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             FormElencoHardware.Focus()
                             FormElencoHardware.CaricaTabellaHardwareAsincrona()
                         End If
-                        FinestraMDIMain.Cursor = Cursors.Default
-                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.SOFTWARE
+                        FinestraMDIMain_global.Cursor = Cursors.Default
+                    Case StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                         ' The extra inner join can yield one row for each matching row of the same
                         ' hardware, so the machine list is asked for DISTINCT.
@@ -680,10 +680,10 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                         StringaWhereSQL = StringaWhereSQL & StringaWhereSQLMostraElementi
 
                         Windows.Forms.Application.DoEvents()
-                        FinestraMDIMain.Cursor = Cursors.WaitCursor
+                        FinestraMDIMain_global.Cursor = Cursors.WaitCursor
 
                         Dim FormElencoHardware As New FormElencoHardwareEreditato350
-                        FormElencoHardware.MdiParent = FinestraMDIMain
+                        FormElencoHardware.MdiParent = FinestraMDIMain_global
 
                         TitoloFinestra = My.Resources.Elenco_sistemi_per_sistema_operativo + " " + OggSistemaOperativo.NomeSistemaOperativo + " " + OggSistemaOperativo.VersioneSistemaOperativo
                         If OggSistemaOperativo.ServicePackSistemaOperativo <> "" Then
@@ -697,12 +697,12 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                             TitoloFinestra = TitoloFinestra + " (" + OggSistemaOperativo.LinguaSistemaOperativo + ")"
                         End If
 
-                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain.Asset1, False) = True Then
+                        If FormElencoHardware.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase_internal, SwDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, Me.ProgressBarCaricamentoDati, TitoloFinestra, FinestraMDIMain_global.Asset1, False) = True Then
                             System.Windows.Forms.Application.DoEvents()
                             FormElencoHardware.Focus()
                             FormElencoHardware.CaricaTabellaHardwareAsincrona()
                         End If
-                        FinestraMDIMain.Cursor = Cursors.Default
+                        FinestraMDIMain_global.Cursor = Cursors.Default
 
                     Case Else
 

@@ -92,17 +92,17 @@ Public Class FormUpdateDownload
             '--- 1) Verifica interruzione inaspettata del programma in una fase autoupdate
             '---
             Dim UltimaFaseUpdateEseguita = ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita
-            If UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.FASE_NON_SPECIFICATA And
-                    UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.ABORTO_AUTO_UPDATE_PER_UTENTE And
-                    UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA Then
+            If UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.NESSUNA_AZIONE And
+                    UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE And
+                    UltimaFaseUpdateEseguita <> UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE Then
 
                 If MsgBox(My.Resources.LanleRix_Console_si_è_interrotto_inaspettatamente_durante_la_fase_precedente_di_aggiornamento_automatico_Questo_potrebbe_essere_stato_causato_ad_esempio_da_un_programma_antivirus_Vuoi_disattivare_l_aggiornamento_automatico_per_i_successivi_avvi_del_programma & " [ERROR = " & UltimaFaseUpdateEseguita & "]", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     DisattivaAggiornamentoAutomatico()
                     AperturaIstruzioneEffettuata = True
-                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                     Call EseguiChiusura(False)
                 Else
-                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FASE_NON_SPECIFICATA
+                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.NESSUNA_AZIONE
                 End If
             End If
 
@@ -110,17 +110,17 @@ Public Class FormUpdateDownload
             '--- 2) Verifica nuovi aggiornamenti disponibili su rete
             '---
             If Not AperturaIstruzioneEffettuata Then
-                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.RICERCA_AGGIORNAMENTI
+                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.INIZIO_CONTROLLO_VERSIONE_NUOVA
                 LabelFaseAggiornamento.Text = My.Resources.Ricerca_di_nuove_versioni
                 If CercaVersioniNuoveConnettoriLegacyInRete(PathAggiornamentiAutomaticiSulWeb_internal, VersioneLanleRixConsoleInRete_internal, PosizioneLanleRixConsoleInRete_internal, NomeFileLanleRixConsoleInRete_internal, VersioneFrameworkLanleRixConsole_internal, VersioneLanleRixConnectorInRete_internal, PosizioneLanleRixConnectorInRete_internal, NomeFileLanleRixConnectorInRete_internal, VersioneFrameworkLanleRixConnector_internal, VersioneLanleRixWebConnectorInRete_internal, PosizioneLanleRixWebConnectorInRete_internal, NomeFileLanleRixWebConnectorInRete_internal, VersioneFrameworkLanleRixWebConnector_internal, VersioneLogiXSCCMConnectorInRete_internal, PosizioneLogiXSCCMConnectorInRete_internal, NomeFileLogiXSCCMConnectorInRete_internal, VersioneFrameworkLogiXSCCMConnector_internal) = True Then
                     'La funzione ha individuato una nuova versione della Console su rete:
-                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.CONTATTATO_SERVER_AGGIORNAMENTI
+                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINE_CONTROLLO_VERSIONE_NUOVA
                     If Not VersioneLanleRixConsoleInRete_internal = New Version(0, 0, 0) Then
                         If VersioneLanleRixConsoleInRete_internal > VersioneLanlerixConsole_public Then
                             'È disponibile una versione della console più aggiornata:
                             If MsgBox(My.Resources.Una_nuova_versione_di_LanleRix_Console_è_disponibile & " (" & TraduciVersioneInStringa(VersioneLanleRixConsoleInRete_internal) & "). " & My.Resources.Vuoi_scaricarla, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                                 'Scarico della Console:
-                                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.SCARICAMENTO_IN_CORSO
+                                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.INIZIO_SCARICA_VERSIONE_NUOVA
                                 PathCompletoFileDaScaricare_internal = PosizioneLanleRixConsoleInRete_internal & "/" & NomeFileLanleRixConsoleInRete_internal & ".txt"
                                 If SalvaFileLocale(NomeFileLanleRixConsoleInRete_internal & ".msi") = Windows.Forms.DialogResult.OK Then
                                     ProgressBarScaricamento.Maximum = 100
@@ -131,13 +131,13 @@ Public Class FormUpdateDownload
                                 Else
                                     MsgBox(My.Resources.L_aggiornamento_di_LanleRix_Console_è_stato_annullato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                                     EseguiControlloAggiornamentoConnettori()
-                                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                                     EseguiChiusura(False)
                                 End If
                             Else
                                 MsgBox(My.Resources.L_aggiornamento_di_LanleRix_Console_è_stato_annullato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                                 EseguiControlloAggiornamentoConnettori()
-                                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                                ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                                 EseguiChiusura(False)
                             End If
                         Else
@@ -146,7 +146,7 @@ Public Class FormUpdateDownload
                                 MsgBox(My.Resources.Nessun_aggiornamento_è_stato_trovato_La_versione_corrente_di_LanleRix_Console_è_la_più_recente_disponibile, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                             End If
                             EseguiControlloAggiornamentoConnettori()
-                            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                             EseguiChiusura(False)
                         End If
                     Else
@@ -154,12 +154,12 @@ Public Class FormUpdateDownload
                         If TipoEsecuzioneForm_internal = TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_MANUALE_SENZA_BETA Then
                             MsgBox(My.Resources.Nessun_aggiornamento_è_stato_trovato_La_versione_corrente_di_LanleRix_Console_è_la_più_recente_disponibile, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
-                        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                         EseguiChiusura(False)
                     End If
                 Else
                     'La versione trovata su rete non è una versione "più recente ripetto alla Console corrente"
-                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+                    ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
                     EseguiChiusura(False)
                 End If
             End If
@@ -222,7 +222,7 @@ Public Class FormUpdateDownload
     Sub DisattivaAggiornamentoAutomatico()
         ChiaviRegistro_public.EseguiAutoUpdateInAvvio = False
         ChiaviRegistro_public.SaltaAutoUpdateInAvvio = True
-        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FASE_NON_SPECIFICATA
+        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.NESSUNA_AZIONE
 
     End Sub
 
@@ -250,9 +250,9 @@ Public Class FormUpdateDownload
         Dim WebTargetAsUri As New Uri(WebAddress)
         AddHandler IstanzaClientWeb_internal.DownloadFileCompleted, AddressOf DownloadTerminato
         AddHandler IstanzaClientWeb_internal.DownloadProgressChanged, AddressOf DownloadInCorso
-        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.INIZIO_SCARICAMENTO
+        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.PRIMA_DI_DOWNLOAD_ASYNC
         IstanzaClientWeb_internal.DownloadFileAsync(WebTargetAsUri, LocalAddress)
-        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.DOWNLOAD_CONNESSIONE_STABILITA
+        ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.DOPO_DI_DOWNLOAD_ASYNC
 
 
     End Sub
@@ -272,7 +272,7 @@ Public Class FormUpdateDownload
             'AVVIO DEL PROGRAMMA NELLA FASE DI POST GET:
             PercorsoFileLocaleScaricato_internal = CarVirgoletta & PercorsoFileLocaleScaricato_internal & CarVirgoletta
             ComandoInstallazioneFinale_internal = "msiexec /i " & PercorsoFileLocaleScaricato_internal
-            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.USCITA_DA_APPLICAZIONE
+            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINE_SCARICA_VERSIONE_NUOVA
             Call EseguiChiusura(True)
         Else
             MsgBox(My.Resources.L_aggiornamento_di_LanleRix_Console_è_stato_annullato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
@@ -281,7 +281,7 @@ Public Class FormUpdateDownload
             Catch ex As Exception
                 MsgBox(My.Resources.Errori_riscontrati_durante_la_cancellazione_del_file_scaricato_parzialmente_Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
-            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.AUTO_UPDATE_ANNULLATO_DAL_SISTEMA
+            ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE
             Call EseguiChiusura(False)
         End If
     End Sub

@@ -485,7 +485,7 @@ Partial Module ModuloInizio
         ' The trailing arguments are SwIncludiScarico, SwIsHardware, the WHERE string for
         ' MostraElementi, then the organization and hardware Guids. The two Guids share a type, so
         ' swapping them compiles without error.
-        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.SOFTWARE_PER_HARDWARE, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
+        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
 
             Application.DoEvents()
 
@@ -516,7 +516,7 @@ Partial Module ModuloInizio
         ' The main From/Join/Where strings come before ProgressBar and title. The MostraElementi
         ' From/Join/Where strings come after the two switches. Both sets are in the same From,
         ' Join, Where order.
-        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.SOFTWARE_PER_HARDWARE, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
+        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
 
             Application.DoEvents()
 
@@ -544,7 +544,7 @@ Partial Module ModuloInizio
 
         FinestraQuerySoftware.MdiParent = FinestraMDIMain_global
 
-        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.SOFTWARE_PER_SERVIZI_ENTERPRISE, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
+        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
 
             Application.DoEvents()
 
@@ -572,7 +572,7 @@ Partial Module ModuloInizio
 
         FinestraQuerySoftware.MdiParent = FinestraMDIMain_global
 
-        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.SOFTWARE_PER_SERVIZI_ENTERPRISE, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
+        If FinestraQuerySoftware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
 
             Application.DoEvents()
 
@@ -602,7 +602,7 @@ Partial Module ModuloInizio
 
         ' The form takes the TipoQueryHardwareSoftwareServizi value first, followed by the same
         ' arguments in the same order as the software list forms.
-        If FinestraQueryHardware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.SOFTWARE_PER_HARDWARE, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
+        If FinestraQueryHardware.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, NomeServer, NomeDatabase, ChiaviRegistro_public.ConnectionTimeOut, StringaCountSQL, StringaQuerySQL, ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaWhereSQLMostraElementi, SIDOrganizzazioneCorrente, SIDHardwareCorrente) = True Then
 
             Application.DoEvents()
 

@@ -50,7 +50,7 @@ Partial Module ModuloInizio
         Dim NuovaMaschera As Boolean
         ' The table is loaded only when this returns True. On False the load, focus and cursor
         ' steps are all skipped.
-        NuovaMaschera = FormHardwareElencoComponentiEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryHardware, _
+        NuovaMaschera = FormHardwareElencoComponentiEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, _
                                                                                            NomeServer, _
                                                                                            NomeDatabase, _
                                                                                            ChiaviRegistro_public.ConnectionTimeOut, _
@@ -176,7 +176,7 @@ Partial Module ModuloInizio
         FormAmministratoriElencoAmministratoriLocaliEreditato350_local.MdiParent = FinestraMDIMain_global
 
         Dim NuovaMaschera As Boolean
-        NuovaMaschera = FormAmministratoriElencoAmministratoriLocaliEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryHardware, _
+        NuovaMaschera = FormAmministratoriElencoAmministratoriLocaliEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, _
                                                                                                            NomeServer, _
                                                                                                            NomeDatabase, _
                                                                                                            ChiaviRegistro_public.ConnectionTimeOut, _
@@ -265,7 +265,7 @@ Partial Module ModuloInizio
         FormServiziElencoServiziEreditato350_local.MdiParent = FinestraMDIMain_global
 
         Dim NuovaMaschera As Boolean
-        NuovaMaschera = FormServiziElencoServiziEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryHardware, _
+        NuovaMaschera = FormServiziElencoServiziEreditato350_local.ShowNoDialogConDati(TipoQueryHardwareSoftwareServizi.QueryStandard, _
                                                                                        NomeServer, _
                                                                                        NomeDatabase, _
                                                                                        ChiaviRegistro_public.ConnectionTimeOut, _

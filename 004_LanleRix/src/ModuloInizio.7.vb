@@ -33,7 +33,7 @@ Partial Module ModuloInizio
         Dim TipoQuery As LanleRix.ModuliComuni.TipoQuerySQL
         Dim SwCurrentVersion As Boolean = True
 
-        TipoQuery = LanleRix.ModuliComuni.TipoQuerySQL.QUERY_ORIGINAL
+        TipoQuery = LanleRix.ModuliComuni.TipoQuerySQL.NON_RICONOSCIUTO
 
         Dim SP1 As SP
 
@@ -176,7 +176,7 @@ Partial Module ModuloInizio
                             Else
                                 ' The message shows the file version and then the database
                                 ' version, for example "(5.1.0 - 5.2.0)".
-                                TipoQuery = LanleRix.ModuliComuni.TipoQuerySQL.QUERY_ORIGINAL
+                                TipoQuery = LanleRix.ModuliComuni.TipoQuerySQL.NON_RICONOSCIUTO
                                 MsgBox(My.Resources.L_oggetto_query_non_può_essere_visualizzato_perché_la_versione_della_query_e_la_versione_del_database_non_coincidono & " (" & VersioneDataBaseOriginaria.ToString & " - " & VersioneDataBaseAttuale.ToString & ") ", MsgBoxStyle.Critical, My.Resources.Attenzione)
                             End If
                             'Controllazione swCurrentVersion dopo verificareNomeServer
