@@ -248,7 +248,7 @@ Partial Public Class Asset : Inherits UserControl
                                     SIDOrganizzazione,
                                     SIDPostazione)
 
-        NodoCorrente.Text = LeggiDescrizionePostazione250(
+        NodoCorrente.Text = ModuliComuni_internal.LeggiDescrizionePostazione(
                                     NomeServer,
                                     NomeDataBase,
                                     SIDOrganizzazione,
@@ -284,7 +284,7 @@ Partial Public Class Asset : Inherits UserControl
                                     SIDOrganizzazione,
                                     SIDPostazione)
 
-        NodoCorrente.Text = LeggiDescrizionePostazione300(
+        NodoCorrente.Text = ModuliComuni_internal.LeggiDescrizionePostazione(
                                     NomeServer,
                                     NomeDataBase,
                                     SIDOrganizzazione,

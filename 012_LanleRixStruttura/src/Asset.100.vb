@@ -94,7 +94,7 @@ Partial Public Class Asset
 
                 ' This tag carries only the node type, with no server, database or
                 ' organisation, so handlers must not read those members from it.
-                nd.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.NonAutorizzato)
+                nd.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.NonAutorizzato)
 
                 nd.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                 nd.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
@@ -129,7 +129,7 @@ Partial Public Class Asset
                             ' Each node copies server, database, configuration, version,
                             ' organisation and contract into its own tag, so later handlers
                             ' can work from that node alone without walking up the tree.
-                            nd.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Contratto)
+                            nd.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Contratto)
                             nd.Tag.NomeServer = nome_server
                             nd.Tag.NomeDataBase = NomeDatabase
                             nd.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -141,7 +141,7 @@ Partial Public Class Asset
                             nd.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONTRATTO)
 
                             nd1 = nd.Nodes.Add(My.Resources.Resources.Grafici)
-                            nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Grafici)
+                            nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Grafici)
                             nd1.Tag.NomeServer = nome_server
                             nd1.Tag.NomeDataBase = NomeDatabase
                             nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -157,7 +157,7 @@ Partial Public Class Asset
                             'Qui ci vada il primo figlio.
 
                             nd2 = nd1.Nodes.Add(My.Resources.Resources.Backlog)
-                            nd2.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Backlog)
+                            nd2.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Backlog)
                             nd2.Tag.NomeServer = nome_server
                             nd2.Tag.NomeDataBase = NomeDatabase
                             nd2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -169,7 +169,7 @@ Partial Public Class Asset
                             nd2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_BACKLOG)
 
                             nd2 = nd1.Nodes.Add(My.Resources.Resources.Livello_del_servizio & " (SLA)")
-                            nd2.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.SLA)
+                            nd2.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.SLA)
                             nd2.Tag.NomeServer = nome_server
                             nd2.Tag.NomeDataBase = NomeDatabase
                             nd2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -183,7 +183,7 @@ Partial Public Class Asset
                             'Qui ci vada il secondo figlio
 
                             nd1 = nd.Nodes.Add(My.Resources.Resources.Coperture)
-                            nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.CategorieCoperture)
+                            nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.CategorieCoperture)
                             nd1.Tag.NomeServer = nome_server
                             nd1.Tag.NomeDataBase = NomeDatabase
                             nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -208,7 +208,7 @@ Partial Public Class Asset
 
                             'Qui ci va il terzo figlio.
                             nd1 = nd.Nodes.Add(My.Resources.Resources.Priorità)
-                            nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.CategoriePriorita)
+                            nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.CategoriePriorita)
                             nd1.Tag.NomeServer = nome_server
                             nd1.Tag.NomeDataBase = NomeDatabase
                             nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -260,7 +260,7 @@ Partial Public Class Asset
                                 ' Priorità). Any change to the node layout must be made in
                                 ' both places.
                                 nd = NodoPadre.Nodes.Add(DescrizioneContratto)
-                                nd.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Contratto)
+                                nd.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Contratto)
                                 nd.Tag.NomeServer = nome_server
                                 nd.Tag.NomeDataBase = NomeDatabase
                                 nd.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -272,7 +272,7 @@ Partial Public Class Asset
                                 nd.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONTRATTO)
 
                                 nd1 = nd.Nodes.Add(My.Resources.Resources.Grafici)
-                                nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Grafici)
+                                nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Grafici)
                                 nd1.Tag.NomeServer = nome_server
                                 nd1.Tag.NomeDataBase = NomeDatabase
                                 nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -286,7 +286,7 @@ Partial Public Class Asset
                                 'Qui ci vada il primo figlio.
 
                                 nd2 = nd1.Nodes.Add(My.Resources.Resources.Backlog)
-                                nd2.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Backlog)
+                                nd2.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Backlog)
                                 nd2.Tag.NomeServer = nome_server
                                 nd2.Tag.NomeDataBase = NomeDatabase
                                 nd2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -298,7 +298,7 @@ Partial Public Class Asset
                                 nd2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_BACKLOG)
 
                                 nd2 = nd1.Nodes.Add(My.Resources.Resources.Livello_del_servizio & " (SLA)")
-                                nd2.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.SLA)
+                                nd2.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.SLA)
                                 nd2.Tag.NomeServer = nome_server
                                 nd2.Tag.NomeDataBase = NomeDatabase
                                 nd2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -312,7 +312,7 @@ Partial Public Class Asset
                                 'Qui ci vada il secondo figlio
 
                                 nd1 = nd.Nodes.Add(My.Resources.Resources.Coperture)
-                                nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.CategorieCoperture)
+                                nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.CategorieCoperture)
                                 nd1.Tag.NomeServer = nome_server
                                 nd1.Tag.NomeDataBase = NomeDatabase
                                 nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -333,7 +333,7 @@ Partial Public Class Asset
 
                                 'Qui ci va il terzo figlio.
                                 nd1 = nd.Nodes.Add(My.Resources.Resources.Priorità)
-                                nd1.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.CategoriePriorita)
+                                nd1.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.CategoriePriorita)
                                 nd1.Tag.NomeServer = nome_server
                                 nd1.Tag.NomeDataBase = NomeDatabase
                                 nd1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix

@@ -39,7 +39,7 @@ Partial Public Class Asset
     Dim ExitFlag As Boolean
     Dim mySP As SP
 
-    mySP = New SP(ConnectionTimeOut)
+    mySP = New SP(ConnectionTimeOut_internal)
 
     ' Set before any connection attempt, so it stays True even when loading fails.
     NodoPadre.Tag.NodoAperto = True
@@ -86,9 +86,9 @@ Partial Public Class Asset
     If Not ErroreSQL Then
       ' Without a progress bar, ExitFlag stays False, the count query is skipped and every
       ' progress update below is bypassed.
-      If Not ProgressBarCaricamentoDati Is Nothing Then
+      If Not ProgressBarCaricamentoDati_internal Is Nothing Then
         ExitFlag = True
-        ProgressBarCaricamentoDati.Visible = True
+        ProgressBarCaricamentoDati_internal.Visible = True
         ' Assegna il valore massimo alla ProgressBarCaricamentoDati
         SQL = "Select count(*) as NumeroRecord"
         SQL = SQL & " from TipiGruppoSupporto2"
@@ -110,9 +110,9 @@ Partial Public Class Asset
               ' COUNT(*) comes back as an int, so GetInt32 matches its type; GetInt64 on that
               ' column would throw InvalidCastException.
               NumeroRecord = .GetInt32(0)
-              ProgressBarCaricamentoDati.Maximum = NumeroRecord
+              ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
             Else
-              ProgressBarCaricamentoDati.Maximum = 0
+              ProgressBarCaricamentoDati_internal.Maximum = 0
             End If
             ' A SqlConnection allows only one open reader at a time unless MARS is enabled. Each
             ' reader is therefore closed before the next command runs on the same connection.
@@ -136,7 +136,7 @@ Partial Public Class Asset
         If ExitFlag Then
           ' Progress restarts at 0 on every expansion.
           i = 0
-          ProgressBarCaricamentoDati.Value = i
+          ProgressBarCaricamentoDati_internal.Value = i
         End If
         ' The row keyed by FunzioniRentador.GUID_SISTEMA is read on its own and first, so it is
         ' placed before the other rows and gets the default label suffix. Only the first row of
@@ -166,8 +166,8 @@ Partial Public Class Asset
                 ' A Value above Maximum would throw ArgumentOutOfRangeException. This check
                 ' keeps it in range if more rows are read than were counted, for example when
                 ' rows are added between the count and the reads.
-                If i <= ProgressBarCaricamentoDati.Maximum Then
-                  ProgressBarCaricamentoDati.Value = i
+                If i <= ProgressBarCaricamentoDati_internal.Maximum Then
+                  ProgressBarCaricamentoDati_internal.Value = i
                 End If
               End If
               SIDTipoGruppoSupporto2 = .GetGuid(0)
@@ -342,8 +342,8 @@ Partial Public Class Asset
                 Do While .Read
                   If ExitFlag Then
                     i = i + 1
-                    If i <= ProgressBarCaricamentoDati.Maximum Then
-                      ProgressBarCaricamentoDati.Value = i
+                    If i <= ProgressBarCaricamentoDati_internal.Maximum Then
+                      ProgressBarCaricamentoDati_internal.Value = i
                     End If
                   End If
                   SIDTipoGruppoSupporto2 = .GetGuid(0)
@@ -507,7 +507,7 @@ Partial Public Class Asset
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & TestoMsg, MsgBoxStyle.OkOnly, My.Resources.Attenzione) ' 2016.05.14
     End If
     ' The bar is hidden only if it was shown; ExitFlag is True exactly when it was made visible.
-    If ExitFlag Then ProgressBarCaricamentoDati.Visible = False
+    If ExitFlag Then ProgressBarCaricamentoDati_internal.Visible = False
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
   End Sub

@@ -68,36 +68,36 @@ Partial Public Class Asset
                     ' Global print templates come in pairs for each TipoModulo: one case lists
                     ' the templates and the matching ViewPagine case lists their pages. A new
                     ' module type needs both.
-                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MailRicevuta)
+                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.SistemaModuliStampaViewPagine
-                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MailRicevuta)
+                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.SistemaModuliStampaPDA
-                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.RicevutaPDA)
+                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.SistemaModuliStampaPDAViewPagine
-                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.RicevutaPDA)
+                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaPianoOperativo
                     ' Operational plan and file templates are the only global template nodes
                     ' with a loader for databases below 3.5.0. The other module types always
                     ' use the 350 loaders.
-                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobali250(e.Node, TipoModulo.PianoOperativo) Else CaricaModuliStampaGlobali350(e.Node, TipoModulo.PianoOperativo)
+                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobali250(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO) Else CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaPianoOperativoViewPagine
-                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobaliPagine250(e.Node, TipoModulo.PianoOperativo) Else CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.PianoOperativo)
+                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobaliPagine250(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO) Else CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXModuliStampa
-                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MailPianoOperativo)
+                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXModuliStampaViewPagine
-                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MailPianoOperativo)
+                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXRicevutaPianoOperativo
-                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.RicevutaPianoOperativo)
+                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXRicevutaPianoOperativoPagine
-                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.RicevutaPianoOperativo)
+                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXModuliStampaPDA
-                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MailModuloPDA)
+                    CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.AccountXModuliStampaPDAViewPagine
-                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MailModuloPDA)
+                    CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.FileSystem
-                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobali250(e.Node, TipoModulo.FileFTP) Else CaricaModuliStampaGlobali350(e.Node, TipoModulo.FileFTP)
+                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobali250(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO) Else CaricaModuliStampaGlobali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.FileSystemViewPagine
-                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobaliPagine250(e.Node, TipoModulo.FileFTP) Else CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.FileFTP)
+                    If Versione < New Version(3, 5, 0) Then CaricaModuliStampaGlobaliPagine250(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO) Else CaricaModuliStampaGlobaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.QGeneral
                     ' QGeneral relies on six existing children in a fixed order:
                     ' macro-organisations, regions, technicians, then flag 1, 2 and 3. Each
@@ -161,33 +161,33 @@ Partial Public Class Asset
                 Case TipoNodoAlberoStruttura.StrutturaModuliPdA
                     ' Local templates follow the same list-and-pages pairing as the global
                     ' ones, but always through the 350 loaders.
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MailRicevuta)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaModuliPdAViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MailRicevuta)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaRicevutePDA
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.RicevutaPDA)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaRicevutePDAViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.RicevutaPDA)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaPianoOperativoLocali
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.PianoOperativo)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaPianoOperativoLocaliViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.PianoOperativo)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliPDA
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MailPianoOperativo)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliPDAviewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MailPianoOperativo)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaRicevutePianoOperativo
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.RicevutaPianoOperativo)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaRicevutePianoOperativoViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.RicevutaPianoOperativo)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaModuliPDALocali
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MailModuloPDA)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaModuliPDALocaliViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MailModuloPDA)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliLocali
-                    CaricaModuliStampaLocali350(e.Node, TipoModulo.FileFTP)
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliLocaliViewPagine
-                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.FileFTP)
+                    CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.ServiziEnterpriseXAccountGruppiDiServizi
                     CaricaGruppiDiServiziEnterprise(e.Node, Nothing)
                 Case TipoNodoAlberoStruttura.GruppiDiServizio

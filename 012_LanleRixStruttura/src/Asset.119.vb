@@ -16,19 +16,6 @@ Imports LanleRix.ModuliStampa.ModuliStampa
 Partial Public Class Asset
     Inherits System.Windows.Forms.UserControl
 
-    Private ConnectionTimeOut_internal As Short
-    Private Icone_internal As LanleRix.IconeHardware.Icone
-    ''' <summary>
-    ''' May be Nothing. The count query and the bar updates are then skipped entirely.
-    ''' </summary>
-    Private ProgressBarCaricamentoDati_internal As System.Windows.Forms.ProgressBar
-    Public WithEvents Albero As System.Windows.Forms.TreeView
-
-    ''' <summary>
-    ''' Raised at the start of a full reload, always paired with MostraCursoreDefault at its end.
-    ''' </summary>
-    Public Event MostraCursoreClessidra As MostraCursoreClessidraEventHandler
-    Public Event MostraCursoreDefault As MostraCursoreDefaultEventHandler
 
 #Region " Alberatura dell'organizzazione "
 

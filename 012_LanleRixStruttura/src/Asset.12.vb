@@ -168,7 +168,7 @@ Partial Public Class Asset
                                                                                               Porta)
                     ' Only Connettore_LanleRixCon_Modificato_Ok reloads the branch and offers
                     ' script regeneration. Every other return value leaves the tree untouched.
-                    If RitornoFunzione = ReturnGestioneDataShare.Connettore_LanleRixCon_Modificato_Ok Then
+                    If RitornoFunzione = ReturnGestioneDataShare.CREAZIONE_VALORE_DATASHARE_ESEGUITA Then
                         ConnettoreLanleRixConCaricaDataShares(NodoPadre)
                         NodoPadre.Expand()
 
@@ -212,7 +212,7 @@ Partial Public Class Asset
                                                                                          Porta, StringaShareConnettoreLanleRix,
                                                                                          SitoDaAggiornare)
 
-                    If RitornoFunzione = ReturnGestioneSiti.Connettore_LanleRixCon_Modificato_Ok Then
+                    If RitornoFunzione = ReturnGestioneSiti.CREAZIONE_SITO_ESEGUITA Then
                         ConnettoreLanleRixConCaricaSiti(NodoPadre)
                         NodoPadre.Expand()
 
@@ -245,7 +245,7 @@ Partial Public Class Asset
                                                                              NomeDataBase,
                                                                              ConnectionTimeOut, NomeServerConnettore,
                                                                              Porta)
-                    If Ritorno = ReturnGestioneScriptShare.Connettore_LanleRixCon_Modificato_Ok Then
+                    If Ritorno = ReturnGestioneScriptShare.CREAZIONE_VALORE_SCRIPTSHARE_ESEGUITO Then
                         ConnettoreLanleRixConCaricaScriptShares(NodoPadre)
                         NodoPadre.Expand()
 
@@ -294,19 +294,19 @@ Partial Public Class Asset
                     Dim TipoModuloStampa As TipoModulo
                     Select Case Tipo
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobali
-                            TipoModuloStampa = TipoModulo.Ticket
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliPostazioni
-                            TipoModuloStampa = TipoModulo.Postazione
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_POSTAZIONE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliServiziAccessori
-                            TipoModuloStampa = TipoModulo.ServizioAccessorio
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliHardware
-                            TipoModuloStampa = TipoModulo.OggettoHardwareEDeviceHardware
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliContratti
-                            TipoModuloStampa = TipoModulo.Contratto
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliServiziEnterprise
-                            TipoModuloStampa = TipoModulo.ServizioEnterprise
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaGlobaliOperatori
-                            TipoModuloStampa = TipoModulo.Operatore
+                            TipoModuloStampa = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                     End Select
                     ' Yes imports from a template and No opens the blank-module dialog. Cancel
                     ' matches no Case and does nothing.
@@ -376,19 +376,19 @@ Partial Public Class Asset
 
                     Select Case Tipo
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleTicket
-                            TipoModuloStampaLocale = TipoModulo.Ticket
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobalePostazione
-                            TipoModuloStampaLocale = TipoModulo.Postazione
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_POSTAZIONE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleServizioAccessorio
-                            TipoModuloStampaLocale = TipoModulo.ServizioAccessorio
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleHardware
-                            TipoModuloStampaLocale = TipoModulo.OggettoHardwareEDeviceHardware
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleContratto
-                            TipoModuloStampaLocale = TipoModulo.Contratto
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleServizioEnterprise
-                            TipoModuloStampaLocale = TipoModulo.ServizioEnterprise
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaGlobaleOperatore
-                            TipoModuloStampaLocale = TipoModulo.Operatore
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                     End Select
                     ' Same 3.5.0 split as the template folders: below it the 250 page loader runs,
                     ' otherwise the 350 one.
@@ -428,7 +428,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.MACRO_ORGANIZZAZIONI,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         CaricaMacroOrganizzazioniOrganizzazioni(NodoPadre)
                         NodoPadre.Expand()
                     End If
@@ -439,7 +439,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.REGIONI,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         CaricaRegioniOrganizzazioni(NodoPadre)
                         NodoPadre.Expand()
                     End If
@@ -451,7 +451,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.TECNICI,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         ' Technicians are the only general-query children that switch loader at
                         ' 3.5.0.
                         If VersioneDataBase < New Version(3, 5, 0) Then
@@ -468,7 +468,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.QG_FLAG1,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         CaricaQGFlag1Organizzazioni(NodoPadre)
                         NodoPadre.Expand()
                     End If
@@ -479,7 +479,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.QG_FLAG2,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         CaricaQGFlag2Organizzazioni(NodoPadre)
                         NodoPadre.Expand()
                     End If
@@ -490,7 +490,7 @@ Partial Public Class Asset
                                                                            ConnectionTimeOut,
                                                                            TipoAlbero.QG_FLAG3,
                                                                            NodoPadre,
-                                                                           ProgressBarCaricamentoDati) = True Then
+                                                                           ProgressBarCaricamentoDati_internal) = True Then
                         CaricaQGFlag3Organizzazioni(NodoPadre)
                         NodoPadre.Expand()
                     End If
@@ -532,19 +532,19 @@ Partial Public Class Asset
 
                     Select Case Tipo
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocali
-                            TipoModuloStampaLocale = TipoModulo.Ticket
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliPostazioni
-                            TipoModuloStampaLocale = TipoModulo.Postazione
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_POSTAZIONE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliServiziAccessori
-                            TipoModuloStampaLocale = TipoModulo.ServizioAccessorio
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliHardware
-                            TipoModuloStampaLocale = TipoModulo.OggettoHardwareEDeviceHardware
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliContratti
-                            TipoModuloStampaLocale = TipoModulo.Contratto
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliServiziEnterprise
-                            TipoModuloStampaLocale = TipoModulo.ServizioEnterprise
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                         Case TipoNodoAlberoStruttura.CartellaModuliStampaLocaliOperatori
-                            TipoModuloStampaLocale = TipoModulo.Operatore
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                     End Select
 
                     RisultatoMessageBox = MsgBox(My.Resources.Vuoi_caricare_il_modulo_da_un_modello, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, My.Resources.Caricamento_modello)
@@ -586,19 +586,19 @@ Partial Public Class Asset
                     Dim TipoModuloStampaLocale As TipoModulo
                     Select Case Tipo
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleTicket
-                            TipoModuloStampaLocale = TipoModulo.Ticket
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocalePostazione
-                            TipoModuloStampaLocale = TipoModulo.Postazione
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_POSTAZIONE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleServizioAccessorio
-                            TipoModuloStampaLocale = TipoModulo.ServizioAccessorio
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleHardware
-                            TipoModuloStampaLocale = TipoModulo.OggettoHardwareEDeviceHardware
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleContratto
-                            TipoModuloStampaLocale = TipoModulo.Contratto
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleServizioEnterprise
-                            TipoModuloStampaLocale = TipoModulo.ServizioEnterprise
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                         Case TipoNodoAlberoStruttura.RamoModuloStampaLocaleOperatore
-                            TipoModuloStampaLocale = TipoModulo.Operatore
+                            TipoModuloStampaLocale = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                     End Select
                     ' Pages are loaded first, and after the insert the same loader runs again so
                     ' the new page is LastNode.
@@ -918,27 +918,27 @@ Partial Public Class Asset
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo250
                             ' The dialog's return value is not read. The hardware folder is
                             ' reloaded and expanded whatever the user did in the dialog.
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 0) To New Version(3, 0, 1)
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo300
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 2) To New Version(3, 0, 3)
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo302
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 5, 0)
                             Dim NuovaPostazione As New FormCreaOggettoHardware350
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case Else
                             Dim NuovaPostazione As New FormCreaOggettoHardware351
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                     End Select
@@ -1229,7 +1229,7 @@ Partial Public Class Asset
                     ' the IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO index means no reload.
                     If VersioneDataBase < New Version(3, 5, 0) Then
                         Dim NuovoServizioEnterprise = New FormProprietàServizioEnterprise302
-                        If NuovoServizioEnterprise.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, VersioneDataBase, SIDOrganizzazione, SIDGruppoServizi, GUID_NULLO, NomeProcedura, FormatoDataLunga) = False Then
+                        If NuovoServizioEnterprise.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, VersioneDataBase, SIDOrganizzazione, SIDGruppoServizi, GUID_NULLO, NomeProcedura, FormatoDataLunga_internal) = False Then
                             Exit Sub
                         Else
                             CaricaServiziEnterprise302(NodoPadre)
@@ -1304,17 +1304,17 @@ Partial Public Class Asset
                     SIDServizioEnterprise = NodoPadre.Tag.SIDServizioEnterprise
                     SIDGruppoOggetti = NodoPadre.Tag.SIDGruppoDiOggetti
 
-                    SIDPostazione = OggettoHardwareDaAggiungere.ShowDialogConDati(TipoRicerca.TUTTE_LE_POSTAZIONI,
+                    SIDPostazione = OggettoHardwareDaAggiungere.ShowDialogConDati(TipoRicerca.CERCA_POSTAZIONE,
                                                                                   NomeServerNodoPadre,
                                                                                   NomeDataBase,
                                                                                   ConnectionTimeOut,
                                                                                   SIDOrganizzazione,
                                                                                   SwOrdinaHardwarePerTipoProduttoreModello,
-                                                                                  ArrayControlliRemoti,
-                                                                                  FormatoDataOraLunga,
-                                                                                  FormatoDataOraBreve,
-                                                                                  FormatoDataLunga,
-                                                                                  FormatoDataBreve,
+                                                                                  ArrayControlliRemoti_internal,
+                                                                                  FormatoDataOraLunga_internal,
+                                                                                  FormatoDataOraBreve_internal,
+                                                                                  FormatoDataLunga_internal,
+                                                                                  FormatoDataBreve_internal,
                                                                                   My.Resources.Selezionare_una_postazione)
 
                     If SIDPostazione = GUID_NULLO Then 'Se clicca su Annulla torno fuori
@@ -1375,17 +1375,17 @@ Partial Public Class Asset
                     SIDRuoloTecnico = NodoPadre.Tag.SIDRuoloTecnico
 
                     'Le prossime due istruzioni non sono riutilizzabili e associabili senza rischi perchè se l'utente clicca su Annulla il SIDPostazione è lo stesso di prima e quindi aggiungendo un nuovo ogetto al RuoloTecnico andrebbe in errore
-                    SIDPostazione = PostazioneDaAggiungere.ShowDialogConDati(TipoRicerca.WSS_VincoliServiziEnterprise,
+                    SIDPostazione = PostazioneDaAggiungere.ShowDialogConDati(TipoRicerca.CERCA_POSTAZIONE,
                                                                              NomeServerNodoPadre,
                                                                              NomeDataBase,
                                                                              ConnectionTimeOut,
                                                                              SIDOrganizzazione,
                                                                              SwOrdinaHardwarePerTipoProduttoreModello,
-                                                                             ArrayControlliRemoti,
-                                                                             FormatoDataOraLunga,
-                                                                             FormatoDataOraBreve,
-                                                                             FormatoDataLunga,
-                                                                             FormatoDataBreve,
+                                                                             ArrayControlliRemoti_internal,
+                                                                             FormatoDataOraLunga_internal,
+                                                                             FormatoDataOraBreve_internal,
+                                                                             FormatoDataLunga_internal,
+                                                                             FormatoDataBreve_internal,
                                                                              My.Resources.Selezionare_una_postazione)
 
                     If SIDPostazione = GUID_NULLO Then 'Se clicca su Annulla torno fuori
@@ -1725,7 +1725,7 @@ Partial Public Class Asset
                     ' The three workflow levels use the same form with Crea_Modifica,
                     ' Crea_Modifica_Livello2 or Crea_Modifica_Livello3. Parent SIDs are filled in
                     ' up to the level being created, and the remaining slots get GUID_NULLO.
-                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica,
+                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_1,
                                                 NomeServerNodoPadre,
                                                 NomeDataBase,
                                                 ConnectionTimeOut,
@@ -1734,7 +1734,7 @@ Partial Public Class Asset
                                                 GUID_NULLO,
                                                 GUID_NULLO,
                                                 String.Empty,
-                                                FormatoDataOraLunga,
+                                                FormatoDataOraLunga_internal,
                                                 SwEliminaDati,
                                                 DescrizioneTipoPianoOperativo1) = True Then
                         CaricaTipiPianoOperativo1_350(NodoPadre)
@@ -1757,7 +1757,7 @@ Partial Public Class Asset
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
                     SIDTipoPianoOperativo1 = NodoPadre.Tag.SIDTipoPianoOperativo1
 
-                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello2,
+                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_2,
                                                 NomeServerNodoPadre,
                                                 NomeDataBase,
                                                 ConnectionTimeOut,
@@ -1766,7 +1766,7 @@ Partial Public Class Asset
                                                 GUID_NULLO,
                                                 GUID_NULLO,
                                                 String.Empty,
-                                                FormatoDataOraLunga,
+                                                FormatoDataOraLunga_internal,
                                                 SwEliminaDati,
                                                 DescrizioneTipoPianoOperativo1) = True Then
                         CaricaTipiPianoOperativo2_350(NodoPadre)
@@ -1788,7 +1788,7 @@ Partial Public Class Asset
                     SIDTipoPianoOperativo1 = NodoPadre.Tag.SIDTipoPianoOperativo1
                     SIDTipoPianoOperativo2 = NodoPadre.Tag.SIDTipoPianoOperativo2
 
-                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello3,
+                    If NuovoTipoWorkFlow.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_3,
                                                 NomeServerNodoPadre,
                                                 NomeDataBase,
                                                 ConnectionTimeOut,
@@ -1797,7 +1797,7 @@ Partial Public Class Asset
                                                 SIDTipoPianoOperativo2,
                                                 GUID_NULLO,
                                                 String.Empty,
-                                                FormatoDataOraLunga,
+                                                FormatoDataOraLunga_internal,
                                                 SwEliminaDati,
                                                 DescrizioneTipoPianoOperativo1) = True Then
                         CaricaTipiPianoOperativo3_350(NodoPadre)
@@ -1825,7 +1825,7 @@ Partial Public Class Asset
                     ' change it before the test below.
                     VersioneTipoWorkFlowVersione = NodoPadre.Tag.Versione
                     If TipoWorkFlowVersione.ShowDialogConDati(NodoPadre,
-                                                    LanleRix.Forms.TipoAzioneControllo.Crea_Modifica,
+                                                    LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_1,
                                                     NomeServerNodoPadre,
                                                     NomeDataBase,
                                                     ConnectionTimeOut,
@@ -1835,7 +1835,7 @@ Partial Public Class Asset
                                                     SIDTipoPianoOperativo3,
                                                     VersioneTipoWorkFlowVersione,
                                                     My.Resources.Nuova_bozza_di_Piano_Operativo,
-                                                    FormatoDataOraLunga,
+                                                    FormatoDataOraLunga_internal,
                                                     SwEliminaDati,
                                                     DescrizioneTipoWorkFlowVersione) = True Then
                         ' After the dialog a version of 0.0.0 is treated as a draft and anything
@@ -1868,7 +1868,7 @@ Partial Public Class Asset
                     SIDTipoPianoOperativo3 = NodoPadre.Tag.SIDTipoPianoOperativo3
 
                     If TipoWorkFlowVersione.ShowDialogConDati(NodoPadre,
-                                                    LanleRix.Forms.TipoAzioneControllo.Crea_Modifica,
+                                                    LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_1,
                                                     NomeServerNodoPadre,
                                                     NomeDataBase,
                                                     ConnectionTimeOut,
@@ -1878,7 +1878,7 @@ Partial Public Class Asset
                                                     SIDTipoPianoOperativo3,
                                                     VersioneTipoWorkFlowBozza,
                                                     My.Resources.Nuova_bozza_di_Piano_Operativo,
-                                                    FormatoDataOraLunga,
+                                                    FormatoDataOraLunga_internal,
                                                     SwEliminaDati,
                                                     DescrizioneTipoWorkFlowVersione) = True Then
                         ' Reloaded only while the result is still 0.0.0, the same draft marker the
@@ -2182,22 +2182,22 @@ Partial Public Class Asset
                     Select Case VersioneDataBase
                         Case < New Version(3, 0, 0)
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo250
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 0) To New Version(3, 0, 1)
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo300
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 2) To New Version(3, 0, 3)
                             Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo302
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case Else
                             Dim NuovaPostazione As New FormCreaOggettoHardware350
-                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati)
+                            NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                     End Select
@@ -2278,7 +2278,7 @@ Partial Public Class Asset
                     ' Only this first problem level raises the hourglass. There is no early exit,
                     ' so both outcomes reach MostraCursoreDefault after the If.
                     RaiseEvent MostraCursoreClessidra()
-                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica,
+                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_1,
                                                            NomeServerNodoPadre,
                                                            NomeDataBase,
                                                            ConnectionTimeOut,
@@ -2305,7 +2305,7 @@ Partial Public Class Asset
                     Dim SIDTipoProblema1 As Guid
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
                     SIDTipoProblema1 = NodoPadre.Tag.SIDTipoProblema1
-                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello2,
+                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_2,
                                                            NomeServerNodoPadre,
                                                            NomeDataBase,
                                                            ConnectionTimeOut,
@@ -2333,7 +2333,7 @@ Partial Public Class Asset
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
                     SIDTipoProblema1 = NodoPadre.Tag.SIDTipoProblema1
                     SIDTipoProblema2 = NodoPadre.Tag.SIDTipoProblema2
-                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello3,
+                    If NuovoTipoProblema.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_3,
                                                            NomeServerNodoPadre,
                                                            NomeDataBase,
                                                            ConnectionTimeOut,
@@ -2401,7 +2401,7 @@ Partial Public Class Asset
                     Dim DescrizioneTipoSoluzione As String = String.Empty
                     Dim SIDOrganizzazione As Guid
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
-                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica,
+                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_1,
                                                             NomeServerNodoPadre,
                                                             NomeDataBase,
                                                             ConnectionTimeOut,
@@ -2410,7 +2410,7 @@ Partial Public Class Asset
                                                             GUID_NULLO,
                                                             GUID_NULLO,
                                                             String.Empty,
-                                                            FormatoDataOraLunga,
+                                                            FormatoDataOraLunga_internal,
                                                             SwEliminaDati,
                                                             DescrizioneTipoSoluzione) = True Then
                         CaricaTipiSoluzione1_350(NodoPadre)
@@ -2428,7 +2428,7 @@ Partial Public Class Asset
                     Dim SIDTipoSoluzione1 As Guid
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
                     SIDTipoSoluzione1 = NodoPadre.Tag.SIDTipoSoluzione1
-                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello2,
+                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_2,
                                                             NomeServerNodoPadre,
                                                             NomeDataBase,
                                                             ConnectionTimeOut,
@@ -2437,7 +2437,7 @@ Partial Public Class Asset
                                                             GUID_NULLO,
                                                             GUID_NULLO,
                                                             String.Empty,
-                                                            FormatoDataOraLunga,
+                                                            FormatoDataOraLunga_internal,
                                                             SwEliminaDati,
                                                             DescrizioneTipoSoluzione) = True Then
                         CaricaTipiSoluzione2_350(NodoPadre)
@@ -2457,7 +2457,7 @@ Partial Public Class Asset
                     SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
                     SIDTipoSoluzione1 = NodoPadre.Tag.SIDTipoSoluzione1
                     SIDTipoSoluzione2 = NodoPadre.Tag.SIDTipoSoluzione2
-                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.Crea_Modifica_Livello3,
+                    If NuovoTipoSoluzione.ShowDialogConDati(LanleRix.Forms.TipoAzioneControllo.CREA_LIVELLO_3,
                                                             NomeServerNodoPadre,
                                                             NomeDataBase,
                                                             ConnectionTimeOut,
@@ -2466,7 +2466,7 @@ Partial Public Class Asset
                                                             SIDTipoSoluzione2,
                                                             GUID_NULLO,
                                                             String.Empty,
-                                                            FormatoDataOraLunga,
+                                                            FormatoDataOraLunga_internal,
                                                             SwEliminaDati,
                                                             DescrizioneTipoSoluzione) = True Then
                         CaricaTipiSoluzione3_350(NodoPadre)

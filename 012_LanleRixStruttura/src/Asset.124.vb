@@ -48,7 +48,7 @@ Partial Public Class Asset
 
 		If ControlloConnesso_internal = True Then
 
-			If NodoPadre.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix.ConfigurazioneMultiTecnico Then
+			If NodoPadre.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix.STANDARD Then
 				' Every child copies server, database, configuration and version from its
 				' parent, so later loaders can work from any node without walking up the tree.
 				NodoQD = NodoPadre.Nodes.Add(My.Resources.Query_globali)

@@ -14,7 +14,7 @@ Imports LanleRix.Struttura.Eventi
 Imports LanleRix.Forms.FormRicerca
 Imports LanleRix.Registry.Chiavi
 Imports LanleRix.StoredProcedures
-Imports LanleRix.Struttura.TipoNodo.Lista
+Imports LanleRix.Forms.TipoNodo.Lista
 Imports LanleRix.ModuliStampa.InterfacceComuniStampa.LVPO
 
 Imports LanleRix.Struttura.PannelloRicerca.TipoContenutoIDRiferimento

@@ -155,7 +155,7 @@ Partial Public Class Asset
                     ' remove this placeholder the next time the node is opened.
                     NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoFiglio.ForeColor = Color.Red
-                    NodoFiglio.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.ControlloAccessoOggettoNegato)
+                    NodoFiglio.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.ControlloAccessoOggettoNegato)
                     NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                 End If
@@ -281,7 +281,7 @@ Partial Public Class Asset
                 Else
                     NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoFiglio.ForeColor = Color.Red
-                    NodoFiglio.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.ControlloAccessoOggettoNegato)
+                    NodoFiglio.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.ControlloAccessoOggettoNegato)
                     NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                 End If

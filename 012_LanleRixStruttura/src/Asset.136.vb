@@ -177,7 +177,7 @@ Partial Public Class Asset
                'Se l'utente non ha accesso al nodo figlio allora creo solo un nodo con scritto "Accesso Negato"
                NodoCorrente = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                NodoCorrente.ForeColor = Color.Red
-               NodoCorrente.Tag = New LanleRix.StoredProcedures.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+               NodoCorrente.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
                NodoCorrente.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
             End If
@@ -287,7 +287,7 @@ Partial Public Class Asset
                         If (NodoPadre.FirstNode Is Nothing) Then
 
                            NodoCorrente = NodoPadre.Nodes.Add(DescrizioneOperatore)
-                           NodoCorrente.Tag = New LanleRix.StoredProcedures.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.DirectoryOperatoriLanleRix)
+                           NodoCorrente.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.DirectoryOperatoriLanleRix)
                                  NodoCorrente.Tag.NomeServer = NomeServer
                                  NodoCorrente.Tag.NomeDataBase = NomeDataBase
                            NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -332,7 +332,7 @@ Partial Public Class Asset
                            If Not (NodoTrovato) Then
 
                               NodoCorrente = NodoPadre.Nodes.Add(DescrizioneOperatore)
-                              NodoCorrente.Tag = New LanleRix.StoredProcedures.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.DirectoryOperatoriLanleRix)
+                              NodoCorrente.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.DirectoryOperatoriLanleRix)
                                     NodoCorrente.Tag.NomeServer = NomeServer
                                     NodoCorrente.Tag.NomeDataBase = NomeDataBase
                               NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -363,7 +363,7 @@ Partial Public Class Asset
                'Se l'utente non ha accesso al nodo figlio allora creo solo un nodo con scritto "Accesso Negato"
                NodoCorrente = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                NodoCorrente.ForeColor = Color.Red
-               NodoCorrente.Tag = New LanleRix.StoredProcedures.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+               NodoCorrente.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
                NodoCorrente.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
             End If

@@ -125,7 +125,7 @@ Partial Public Class Asset
                     ' query is skipped too. The next call removes this node at the top.
                     Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Drawing.Color.Red
-                    Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
+                    Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
@@ -203,7 +203,7 @@ Partial Public Class Asset
                                 ' search.
                                 If NodoPadre.FirstNode Is Nothing Then		'ancora nessuno
                                     Nodo = NodoPadre.Nodes.Add(DescrizioneFlag1)
-                                    Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag1_OrganizzazioniFlag)
+                                    Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag1_OrganizzazioniFlag)
                                     Nodo.Tag.NomeServer = NomeServer
                                     Nodo.Tag.NomeDataBase = NomeDB
                                     Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -228,7 +228,7 @@ Partial Public Class Asset
                                     Next j
                                     If TrovatoNodo = False Then 	'quindi non è presente
                                         Nodo = NodoPadre.Nodes.Add(DescrizioneFlag1)
-                                        Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag1_OrganizzazioniFlag)
+                                        Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag1_OrganizzazioniFlag)
                                         Nodo.Tag.NomeServer = NomeServer
                                         Nodo.Tag.NomeDataBase = NomeDB
                                         Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -249,7 +249,7 @@ Partial Public Class Asset
                 Else  'ho acceso vietato ai dati
                     Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Drawing.Color.Red
-                    Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
+                    Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
@@ -336,7 +336,7 @@ Partial Public Class Asset
                         TrovatoNodo = False
                         If NodoPadre.FirstNode Is Nothing Then      'ancora nessuno
                             Nodo = NodoPadre.Nodes.Add(DescrizioneQGFlag2)
-                            Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag2_PrimoValore)
+                            Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag2_PrimoValore)
                             Nodo.Tag.NomeServer = NomeServer
                             Nodo.Tag.NomeDataBase = NomeDB
                             Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -357,7 +357,7 @@ Partial Public Class Asset
                             Next i
                             If TrovatoNodo = False Then     'quindi non è presente
                                 Nodo = NodoPadre.Nodes.Add(DescrizioneQGFlag2)
-                                Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag2_PrimoValore)
+                                Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.QGFlag2_PrimoValore)
                                 Nodo.Tag.NomeServer = NomeServer
                                 Nodo.Tag.NomeDataBase = NomeDB
                                 Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -375,7 +375,7 @@ Partial Public Class Asset
             Else  'ho acceso vietato ai dati
                 Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 Nodo.ForeColor = Drawing.Color.Red
-                Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
+                Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ACCESSO_VIETATO)
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
             End If

@@ -77,7 +77,7 @@ Partial Public Class Asset
                                                    NomeDataBase, _
                                                    ConnectionTimeOut_internal, _
                                                    SID_Org, _
-                                                   TipoRicerca.Postazione, _
+                                                   TipoRicerca.TRASFERISCI_POSTAZIONE, _
                                                    SID_Are, _
                                                    SID_Sit, _
                                                    SID_Bui, _
@@ -101,7 +101,7 @@ Partial Public Class Asset
                                                    NomeDataBase, _
                                                    ConnectionTimeOut_internal, _
                                                    SID_Org, _
-                                                   TipoRicerca.Hardware, _
+                                                   TipoRicerca.TRASFERISCI_HARDWARE, _
                                                    SID_Are, _
                                                    SID_Sit, _
                                                    SID_Bui, _

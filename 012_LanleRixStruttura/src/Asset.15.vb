@@ -33,7 +33,7 @@ Partial Public Class Asset
         Dim SIDOrganizzazione As Guid
         Dim SIDOggetto As Guid
         Dim VersioneDatabase As Version
-        Dim TipoOggettoChiamata As TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.Hardware
+        Dim TipoOggettoChiamata As TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
         Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ThisNodo = Albero.SelectedNode
@@ -60,19 +60,19 @@ Partial Public Class Asset
 
             Case StoredProcedures.TipoNodoAlberoStruttura.WebVirtualDirectory
 
-                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.Applicazione
+                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.POSTAZIONE
                 ' A web virtual directory is filed as an application and identified by its
                 ' SIDPostazione.
                 SIDOggetto = ThisNodo.Tag.SIDPostazione
 
             Case StoredProcedures.TipoNodoAlberoStruttura.Printer
 
-                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.Hardware
+                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
                 SIDOggetto = ThisNodo.Tag.SIDHardware
 
             Case StoredProcedures.TipoNodoAlberoStruttura.ServerDirectory
 
-                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.ServerDirectory
+                TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 SIDOggetto = ThisNodo.Tag.SIDServizioEnterprise
 
         End Select
@@ -363,13 +363,13 @@ Partial Public Class Asset
         ' owner as Guid.Empty.
         Select Case TipoOggettoChiamata
 
-            Case StoredProcedures.TipoOggettoChiamata.Hardware
-                TipoOggettoChiamata = TipoOggettoChiamata.Hardware
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
+                TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_HARDWARE
                 SIDOrganizzazioneProprietaria = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, TipoOggettoChiamata, SIDOggetto)
 
-            Case StoredProcedures.TipoOggettoChiamata.Applicazione
+            Case StoredProcedures.TipoOggettoChiamata.POSTAZIONE
                 SIDOrganizzazioneProprietaria = SIDOggetto
-            Case StoredProcedures.TipoOggettoChiamata.ServerDirectory
+            Case StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 SIDOrganizzazioneProprietaria = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, TipoOggettoChiamata, SIDOggetto)
 
 
@@ -420,13 +420,13 @@ Partial Public Class Asset
 
         Select Case TipoOggettoChiamata
 
-            Case StoredProcedures.TipoOggettoChiamata.Hardware
-                TipoOggettoChiamata = TipoOggettoChiamata.Hardware
+            Case StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
+                TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_HARDWARE
                 SIDOrganizzazioneProprietaria = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, TipoOggettoChiamata, SIDOggetto)
 
-            Case StoredProcedures.TipoOggettoChiamata.Applicazione
+            Case StoredProcedures.TipoOggettoChiamata.POSTAZIONE
                 SIDOrganizzazioneProprietaria = SIDOggetto
-            Case StoredProcedures.TipoOggettoChiamata.ServerDirectory
+            Case StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 SIDOrganizzazioneProprietaria = ModuliComuni_internal.LeggiProprietarioOggetto(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, TipoOggettoChiamata, SIDOggetto)
 
 

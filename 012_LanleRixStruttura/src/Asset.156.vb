@@ -167,7 +167,7 @@ Partial Public Class Asset
 					' query, because ErroreLettura stays True.
 					NodoInAttesa = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 					NodoInAttesa.ForeColor = Color.Red
-					NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
+					NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
 					NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
 					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
 				End If
@@ -229,7 +229,7 @@ Partial Public Class Asset
 								NodoAggiunto = False
 								If NodoPadre.FirstNode Is Nothing Then
 									NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneArea)
-									NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.Area)
+									NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
 									NodoInAttesa.Tag.NomeServer = NomeServer
 									NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 									NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -254,7 +254,7 @@ Partial Public Class Asset
 									Next
 									If Not NodoAggiunto Then
 										NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneArea)
-										NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.Area)
+										NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
 										NodoInAttesa.Tag.NomeServer = NomeServer
 										NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 										NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -286,7 +286,7 @@ Partial Public Class Asset
 				Else
 					NodoInAttesa = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 					NodoInAttesa.ForeColor = Color.Red
-					NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
+					NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
 					NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
 					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
 				End If
@@ -396,7 +396,7 @@ Partial Public Class Asset
 						NodoAggiunto = False
 						If NodoPadre.FirstNode Is Nothing Then
 							NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneSito)
-							NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.Sito)
+							NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Sito)
 							NodoInAttesa.Tag.NomeServer = NomeServer
 							NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 							NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -417,7 +417,7 @@ Partial Public Class Asset
 							Next
 							If Not NodoAggiunto Then
 								NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneSito)
-								NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.Sito)
+								NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Sito)
 								NodoInAttesa.Tag.NomeServer = NomeServer
 								NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 								NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -435,7 +435,7 @@ Partial Public Class Asset
 			Else
 				NodoInAttesa = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 				NodoInAttesa.ForeColor = Color.Red
-				NodoInAttesa.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
+				NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
 				NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
 				NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
 			End If

@@ -142,9 +142,9 @@ Partial Public Class Asset
                         ' Contenitore False means a physical workstation and True means a virtual
                         ' one, and this choice picks the icon below.
                         If .GetBoolean(1) = False Then
-                            TipoPostazione = TipoPostazioneLegacy.Fisico
+                            TipoPostazione = TipoPostazioneLegacy.POSTAZIONE
                         Else
-                            TipoPostazione = TipoPostazioneLegacy.Virtuale
+                            TipoPostazione = TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                         End If
 
                         NomePostazione = .GetString(2).Trim
@@ -173,10 +173,10 @@ Partial Public Class Asset
                             nodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Postazione)
 
                             Select Case TipoPostazione
-                                Case TipoPostazioneLegacy.Fisico
+                                Case TipoPostazioneLegacy.POSTAZIONE
                                     nodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE)
                                     nodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE)
-                                Case TipoPostazioneLegacy.Virtuale
+                                Case TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                                     nodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                     nodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                             End Select
@@ -221,10 +221,10 @@ Partial Public Class Asset
                                 nodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Postazione)
 
                                 Select Case TipoPostazione
-                                    Case TipoPostazioneLegacy.Fisico
+                                    Case TipoPostazioneLegacy.POSTAZIONE
                                         nodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE)
                                         nodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE)
-                                    Case TipoPostazioneLegacy.Virtuale
+                                    Case TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                                         nodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                         nodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                 End Select

@@ -213,9 +213,9 @@ Partial Public Class Asset
                                 ' The Contenitore bit only chooses the icon. False gives a single
                                 ' workstation, True gives a container.
                                 If .GetBoolean(1) = False Then
-                                    TipoPostazione = TipoPostazioneLegacy.PostazioneSingola
+                                    TipoPostazione = TipoPostazioneLegacy.POSTAZIONE
                                 Else
-                                    TipoPostazione = TipoPostazioneLegacy.PostazioneContenitore
+                                    TipoPostazione = TipoPostazioneLegacy.POSTAZIONE_CONTENITORE
                                 End If
 
                                 DescrizionePostazione = .GetString(2).Trim
@@ -239,10 +239,10 @@ Partial Public Class Asset
                                     NodoFiglio = NodoPadre.Nodes.Add(DescrizionePostazione)
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Postazione)
                                     Select Case TipoPostazione
-                                        Case TipoPostazioneLegacy.PostazioneSingola '(FA RIFERIMENTO A TBGROUPS, CAMPO GROUPSNAME) - 08/04/2013
+                                        Case TipoPostazioneLegacy.POSTAZIONE '(FA RIFERIMENTO A TBGROUPS, CAMPO GROUPSNAME) - 08/04/2013
                                             NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE)
                                             NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE)
-                                        Case TipoPostazioneLegacy.PostazioneContenitore '(FA RIFERIMENTO A TBGROUPS, CAMPO GRCONTAINER) - 08/04/2013
+                                        Case TipoPostazioneLegacy.POSTAZIONE_CONTENITORE '(FA RIFERIMENTO A TBGROUPS, CAMPO GRCONTAINER) - 08/04/2013
                                             NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                             NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                     End Select
@@ -281,10 +281,10 @@ Partial Public Class Asset
                                         NodoFiglio = NodoPadre.Nodes.Add(DescrizionePostazione)
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Postazione)
                                         Select Case TipoPostazione
-                                            Case TipoPostazioneLegacy.PostazioneSingola '(FA RIFERIMENTO A TBGROUPS, CAMPO GROUPSNAME) - 08/04/2013
+                                            Case TipoPostazioneLegacy.POSTAZIONE '(FA RIFERIMENTO A TBGROUPS, CAMPO GROUPSNAME) - 08/04/2013
                                                 NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE)
                                                 NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE)
-                                            Case TipoPostazioneLegacy.PostazioneContenitore '(FA RIFERIMENTO A TBGROUPS, CAMPO GRCONTAINER) - 08/04/2013
+                                            Case TipoPostazioneLegacy.POSTAZIONE_CONTENITORE '(FA RIFERIMENTO A TBGROUPS, CAMPO GRCONTAINER) - 08/04/2013
                                                 NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                                 NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                                         End Select

@@ -208,7 +208,7 @@ Partial Public Class Asset
                 End If
                 ' The module for this pair is ServiziEnterprise, used by both the folder load and
                 ' the page load.
-                CaricaModuliStampaGlobali350(myNode, TipoModulo.ServiziEnterprise)
+                CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
 
             Case TipoNodoAlberoStruttura.CartellePaginaStampaGlobale_350
                 If ExistFirst Then
@@ -220,7 +220,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.ServiziEnterprise)
+                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
 
             ' The global sub-report pair with the _350 suffix loads the Licenze module, both for
             ' the folder and for its pages.
@@ -234,7 +234,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobali350(myNode, TipoModulo.Licenze)
+                CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellePaginaSubReportGlobale_350
                 If ExistFirst Then
@@ -246,7 +246,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.Licenze)
+                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             ' Both the folder and the page case of this _302 pair split at schema 3.5.0. Below it
             ' the 250 loaders run; from 3.5.0 on the 350 loaders run, always with Registrazioni as
@@ -262,9 +262,9 @@ Partial Public Class Asset
                     Next
                 End If
                 If VersioneDB < New Version(3, 5, 0) Then
-                    CaricaModuliStampaGlobali250(myNode, TipoModulo.Registrazioni)
+                    CaricaModuliStampaGlobali250(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Else
-                    CaricaModuliStampaGlobali350(myNode, TipoModulo.Registrazioni)
+                    CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 End If
 
             Case TipoNodoAlberoStruttura.CartellePaginaStampaGlobale_302
@@ -278,9 +278,9 @@ Partial Public Class Asset
                     Next
                 End If
                 If VersioneDB < New Version(3, 5, 0) Then
-                    CaricaModuliStampaGlobaliPagine250(myNode, TipoModulo.Registrazioni)
+                    CaricaModuliStampaGlobaliPagine250(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Else
-                    CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.Registrazioni)
+                    CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 End If
 
             ' This pair passes TicketPerfomances both for the folder and for its pages, and uses
@@ -295,7 +295,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobali350(myNode, TipoModulo.TicketPerfomances)
+                CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellePaginaSubReportGlobale_302
                 If ExistFirst Then
@@ -307,7 +307,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.TicketPerfomances)
+                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             ' The _303 pair loads the Market module for the folder and for its pages.
             Case TipoNodoAlberoStruttura.CartelleTemplateStampa_303
@@ -320,7 +320,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobali350(myNode, TipoModulo.Market)
+                CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellePaginaStampaGlobale_303
                 If ExistFirst Then
@@ -332,7 +332,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.Market)
+                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             ' For the _304 pair, the folder's children are TemplateStampa_304 nodes, and those
             ' nodes in turn hold PaginaStampaGlobale_304 pages. Both levels load the Contatti
@@ -347,7 +347,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobali350(myNode, TipoModulo.Contatti)
+                CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.TemplateStampa_304
                 If ExistFirst Then
@@ -359,7 +359,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.Contatti)
+                CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             ' The _305 pair removes SubReportGlobale_305 and PaginaSubReportGlobale_305 children.
             ' Like the _302 pair, it picks the 250 or 350 loader at schema 3.5.0, here with
@@ -375,9 +375,9 @@ Partial Public Class Asset
                     Next
                 End If
                 If VersioneDB < New Version(3, 5, 0) Then
-                    CaricaModuliStampaGlobali250(myNode, TipoModulo.SchedeRicerca)
+                    CaricaModuliStampaGlobali250(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Else
-                    CaricaModuliStampaGlobali350(myNode, TipoModulo.SchedeRicerca)
+                    CaricaModuliStampaGlobali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 End If
 
             Case TipoNodoAlberoStruttura.SubReportGlobale_305
@@ -391,9 +391,9 @@ Partial Public Class Asset
                     Next
                 End If
                 If VersioneDB < New Version(3, 5, 0) Then
-                    CaricaModuliStampaGlobaliPagine250(myNode, TipoModulo.SchedeRicerca)
+                    CaricaModuliStampaGlobaliPagine250(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Else
-                    CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.SchedeRicerca)
+                    CaricaModuliStampaGlobaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 End If
 
             ' Refreshing a level of the macro-organisation chain reloads only the level directly
@@ -688,7 +688,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.ServiziEnterprise)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_304
                 If ExistFirst Then
@@ -700,7 +700,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.ServiziEnterprise)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_303
                 If ExistFirst Then
@@ -713,7 +713,7 @@ Partial Public Class Asset
                     Next
                 End If
 
-                CaricaModuliStampaLocali350(myNode, TipoModulo.Licenze)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_303
                 If ExistFirst Then
@@ -725,7 +725,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.Licenze)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_302
                 If ExistFirst Then
@@ -737,7 +737,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.Registrazioni)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_302
                 If ExistFirst Then
@@ -749,7 +749,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.Registrazioni)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_350
                 If ExistFirst Then
@@ -761,7 +761,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.TicketPerfomances)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_350
                 If ExistFirst Then
@@ -773,7 +773,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.TicketPerfomances)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_305
                 If ExistFirst Then
@@ -785,7 +785,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.Market)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_305
                 If ExistFirst Then
@@ -797,7 +797,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.Market)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_306
                 If ExistFirst Then
@@ -809,7 +809,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.Contatti)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_306
                 If ExistFirst Then
@@ -821,7 +821,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.Contatti)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaStampaLocale_307
                 If ExistFirst Then
@@ -833,7 +833,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocali350(myNode, TipoModulo.SchedeRicerca)
+                CaricaModuliStampaLocali350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             Case TipoNodoAlberoStruttura.CartellaPaginaStampaLocale_307
                 If ExistFirst Then
@@ -845,7 +845,7 @@ Partial Public Class Asset
                         TN = TNPostazioni
                     Next
                 End If
-                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.SchedeRicerca)
+                CaricaModuliStampaLocaliPagine350(myNode, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
             ' The site chain is Sito_Filtro1, then Stabile_Filtro1, Piano_Filtro1, Room_Filtro1,
             ' Postazione_Filtro1 and Postazione_Filtro2, ending in Hardware nodes. Each refresh

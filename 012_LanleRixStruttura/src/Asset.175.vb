@@ -52,7 +52,7 @@ Inherits System.Windows.Forms.UserControl
 
         ' ConnectionTimeOut goes into the SP helper, which builds the connection string for this
         ' node's own server and database.
-        Dim ClsSP As New SP(ConnectionTimeOut)
+        Dim ClsSP As New SP(ConnectionTimeOut_internal)
         ' Creo la connessione
         SqlConnessione = New SqlConnection(ClsSP.StringaConnessione(NomeServer, NomeDatabase))
 

@@ -60,7 +60,7 @@ Partial Public Class Asset
 		Dim NumeroRecord As Int64
 		Dim ImpostaProgressBar As Boolean
 
-		Dim SP As New SP(ConnectionTimeOut)
+		Dim SP As New SP(ConnectionTimeOut_internal)
 
 		' Inizio gestione
 
@@ -116,10 +116,10 @@ Partial Public Class Asset
 
 			' The count query runs only when a progress bar is attached. It sets Maximum so the
 			' bar tracks the rows read by the main query.
-			If Not ProgressBarCaricamentoDati Is Nothing Then
+			If Not ProgressBarCaricamentoDati_internal Is Nothing Then
 
 				ImpostaProgressBar = True
-				ProgressBarCaricamentoDati.Visible = True
+				ProgressBarCaricamentoDati_internal.Visible = True
 				SQLStringa = "Select count(*) as NumeroRecord"
 				SQLStringa = SQLStringa & " from ModelliHardware"
 				SQLStringa = SQLStringa & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -150,10 +150,10 @@ Partial Public Class Asset
 							' type.
 							NumeroRecord = .GetInt32(0)
 
-							ProgressBarCaricamentoDati.Maximum = NumeroRecord
+							ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
 
 						Else
-							ProgressBarCaricamentoDati.Maximum = 0
+							ProgressBarCaricamentoDati_internal.Maximum = 0
 
 						End If
 
@@ -188,7 +188,7 @@ Partial Public Class Asset
 
 					i = 0
 					' The bar restarts at zero on every opening of the node.
-					ProgressBarCaricamentoDati.Value = i
+					ProgressBarCaricamentoDati_internal.Value = i
 
 				End If
 
@@ -232,7 +232,7 @@ Partial Public Class Asset
 									' More rows may arrive than were counted, for example if rows
 									' are inserted between the two queries. Setting Value above
 									' Maximum would throw, so the bar stops at full instead.
-									If i <= ProgressBarCaricamentoDati.Maximum Then ProgressBarCaricamentoDati.Value = i
+									If i <= ProgressBarCaricamentoDati_internal.Maximum Then ProgressBarCaricamentoDati_internal.Value = i
 
 								End If
 
@@ -511,7 +511,7 @@ Partial Public Class Asset
 		' Fine gestione
 
 
-		If ImpostaProgressBar Then ProgressBarCaricamentoDati.Visible = False
+		If ImpostaProgressBar Then ProgressBarCaricamentoDati_internal.Visible = False
 
 		' This pairs with BeginUpdate above, so the tree repaints once with all added nodes.
 		Albero.EndUpdate()

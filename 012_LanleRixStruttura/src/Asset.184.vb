@@ -132,7 +132,7 @@ Partial Public Class Asset
                     ' repair-type query below is skipped.
                     NodoTmp = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                     NodoTmp.ForeColor = Drawing.Color.Red
-                    NodoTmp.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
+                    NodoTmp.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
                     NodoTmp.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                     NodoTmp.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                 End If
@@ -249,7 +249,7 @@ Partial Public Class Asset
                     ' tree instead of a message box.
                     NodoTmp = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                     NodoTmp.ForeColor = Drawing.Color.Red
-                    NodoTmp.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
+                    NodoTmp.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
                     NodoTmp.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                     NodoTmp.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                 End If
@@ -398,7 +398,7 @@ Partial Public Class Asset
                 ' If the query fails, a red access-denied node is added under the parent.
                 NodoTmp = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                 NodoTmp.ForeColor = Drawing.Color.Red
-                NodoTmp.Tag = New LanleRix.Struttura.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
+                NodoTmp.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Messaggio)
                 NodoTmp.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                 NodoTmp.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
             End If

@@ -126,7 +126,7 @@ Partial Public Class Asset
                         NodoTrovato = False
                         If NodoPadre.FirstNode Is Nothing Then
                             Nodo = NodoPadre.Nodes.Add(DescrizioneTipoSoluzione1)
-                            Nodo.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
+                            Nodo.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
                             Nodo.Tag.NomeServer = NomeServer
                             Nodo.Tag.NomeDataBase = NomeDataBase
                             Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -152,7 +152,7 @@ Partial Public Class Asset
 
                             If Not NodoTrovato Then
                                 Nodo = NodoPadre.Nodes.Add(DescrizioneTipoSoluzione1)
-                                Nodo.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
+                                Nodo.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
                                 Nodo.Tag.NomeServer = NomeServer
                                 Nodo.Tag.NomeDataBase = NomeDataBase
                                 Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -173,7 +173,7 @@ Partial Public Class Asset
                 ' a message box and adds no node.
                 Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 Nodo.ForeColor = Color.Red
-                Nodo.Tag = New Struttura.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
+                Nodo.Tag = New LanleRix.Forms.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
 
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
@@ -313,7 +313,7 @@ Partial Public Class Asset
                     ' main query below is skipped.
                     Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Color.Red
-                    Nodo.Tag = New Struttura.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
+                    Nodo.Tag = New LanleRix.Forms.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
 
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
@@ -374,7 +374,7 @@ Partial Public Class Asset
                                 NodoTrovato = False
                                 If NodoPadre.FirstNode Is Nothing Then
                                     Nodo = NodoPadre.Nodes.Add(DescrizioneTipoSoluzione1)
-                                    Nodo.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
+                                    Nodo.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
                                     Nodo.Tag.NomeServer = NomeServer
                                     Nodo.Tag.NomeDataBase = NomeDataBase
                                     Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -403,7 +403,7 @@ Partial Public Class Asset
 
                                     If Not NodoTrovato Then
                                         Nodo = NodoPadre.Nodes.Add(DescrizioneTipoSoluzione1)
-                                        Nodo.Tag = New Struttura.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
+                                        Nodo.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.TipoSoluzione1)
                                         Nodo.Tag.NomeServer = NomeServer
                                         Nodo.Tag.NomeDataBase = NomeDataBase
                                         Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -427,7 +427,7 @@ Partial Public Class Asset
                 Else
                     Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Color.Red
-                    Nodo.Tag = New Struttura.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
+                    Nodo.Tag = New LanleRix.Forms.TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Vietato)
 
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)

@@ -175,4 +175,26 @@ Partial Public Class Asset
     Private Sub Albero_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles Albero.AfterSelect
 
     End Sub
+
+    ''' <summary>
+    ''' A right-click selects the node under the mouse, so the context menu acts on it, and enables
+    ''' the items its kind allows: a server root that cannot be browsed (inaccessible, not
+    ''' supported, legacy) offers only Aggiorna and Proprietà; the database activities belong to the
+    ''' server roots that can be upgraded or are up to date; every other node offers the rest.
+    ''' </summary>
+    Private Sub Albero_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Albero.MouseDown
+        If e.Button <> MouseButtons.Right Then Exit Sub
+        Dim Nodo As TreeNode = Albero.GetNodeAt(e.X, e.Y)
+        If Nodo Is Nothing Then Exit Sub
+        Albero.Focus()
+        Albero.SelectedNode = Nodo
+        Dim TipoNodo As TipoNodoAlberoStruttura = DirectCast(Nodo.Tag, Object).TipoNodo
+        Dim RadiceChiusa As Boolean = (TipoNodo = TipoNodoAlberoStruttura.ServerInaccessibile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerNonSupportato OrElse TipoNodo = TipoNodoAlberoStruttura.ServerLegacy)
+        For Each Voce As ToolStripItem In CTMenuStripAsset.Items
+            Voce.Enabled = Not RadiceChiusa
+        Next
+        CTMenuStripAssetAggiorna.Enabled = True
+        CTMenuStripAssetProprietà.Enabled = True
+        CTMenuStripAssetAttività.Enabled = (TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato)
+    End Sub
 End Class

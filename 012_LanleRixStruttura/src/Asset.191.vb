@@ -54,7 +54,7 @@ Partial Public Class Asset
         Dim cmd As SqlCommand
 
 
-        spDatabase = New SP(ConnectionTimeOut)
+        spDatabase = New SP(ConnectionTimeOut_internal)
 
         ' Marked as opened before loading starts, so it stays marked even when the connection or a
         ' query fails.
@@ -125,12 +125,12 @@ Partial Public Class Asset
 
             'verifica presenza progressBar
             '*******************************************************
-            If Not (ProgressBarCaricamentoDati Is Nothing) Then
+            If Not (ProgressBarCaricamentoDati_internal Is Nothing) Then
 
                 BloccaProgressBar = True
 
                 'Visualizza la progressBar
-                ProgressBarCaricamentoDati.Visible = True
+                ProgressBarCaricamentoDati_internal.Visible = True
 
                 ' The count only sizes the progress bar. A count(*) without grouping returns
                 ' exactly one row, so HasRows is true whenever the query succeeds.
@@ -155,11 +155,11 @@ Partial Public Class Asset
 
                             numeroRecord = .GetInt32(0)
 
-                            ProgressBarCaricamentoDati.Maximum = numeroRecord
+                            ProgressBarCaricamentoDati_internal.Maximum = numeroRecord
 
                         Else
 
-                            ProgressBarCaricamentoDati.Maximum = 0
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
 
                         End If
 
@@ -197,7 +197,7 @@ Partial Public Class Asset
                     ' contatore was used by the removal loop above and is reset here to count the
                     ' rows read.
                     contatore = 0
-                    ProgressBarCaricamentoDati.Value = contatore
+                    ProgressBarCaricamentoDati_internal.Value = contatore
                 End If
 
 
@@ -235,8 +235,8 @@ Partial Public Class Asset
                                     ' added in between can outnumber Maximum, and setting Value
                                     ' above Maximum throws. With a count of 5 and six rows read,
                                     ' the sixth leaves Value at 5.
-                                    If contatore <= ProgressBarCaricamentoDati.Maximum Then
-                                        ProgressBarCaricamentoDati.Value = contatore
+                                    If contatore <= ProgressBarCaricamentoDati_internal.Maximum Then
+                                        ProgressBarCaricamentoDati_internal.Value = contatore
                                     End If
                                 End If
 
@@ -616,7 +616,7 @@ Partial Public Class Asset
         'Nasconde la progressBar
         If BloccaProgressBar = True Then
             ' Hidden only when it was shown above.
-            ProgressBarCaricamentoDati.Visible = False
+            ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()

@@ -49,7 +49,7 @@ Partial Public Class Asset
         Dim TestoNodo As String
         Dim NumeroRecord As Long
         Dim PBAttivata As Boolean
-        Dim SP As New SP(ConnectionTimeOut)
+        Dim SP As New SP(ConnectionTimeOut_internal)
 
         ' The node is marked as opened before anything is loaded, so it stays marked even when the
         ' connection below fails.
@@ -106,9 +106,9 @@ Partial Public Class Asset
         If ErroreConnessione = False Then
             ' The count query runs only when a progress bar is present. Without one, loading goes
             ' straight to the main query.
-            If ProgressBarCaricamentoDati IsNot Nothing Then
+            If ProgressBarCaricamentoDati_internal IsNot Nothing Then
                 PBAttivata = True
-                ProgressBarCaricamentoDati.Visible = True
+                ProgressBarCaricamentoDati_internal.Visible = True
                 'conto il numero delle righe
                 Sql = "Select count(*) as NumeroRecord"
                 Sql = Sql & " from AggiornamentoConnettori"
@@ -133,9 +133,9 @@ Partial Public Class Asset
                             'La prima colonna è un intero
                             NumeroRecord = .GetInt32(0)
                             'Resetto e imposto le possibilità del controllo
-                            ProgressBarCaricamentoDati.Maximum = NumeroRecord
+                            ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
                         Else
-                            ProgressBarCaricamentoDati.Maximum = 0
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
                         End If
                         'Chiudo il reader
                         .Close()
@@ -163,7 +163,7 @@ Partial Public Class Asset
                     x = 0
                     ' From here on, x counts the rows read so far and is used to drive the
                     ' progress bar.
-                    ProgressBarCaricamentoDati.Value = x
+                    ProgressBarCaricamentoDati_internal.Value = x
                 End If
 
                 'effettuo la query vera per leggere i connettori di aggiornamento
@@ -198,7 +198,7 @@ Partial Public Class Asset
                                     ' If the count returned 3 and a fourth row arrives, x becomes
                                     ' 4 and the bar stays at 3, so Value is never set above
                                     ' Maximum.
-                                    If x <= ProgressBarCaricamentoDati.Maximum Then ProgressBarCaricamentoDati.Value = x
+                                    If x <= ProgressBarCaricamentoDati_internal.Maximum Then ProgressBarCaricamentoDati_internal.Value = x
                                 End If
 
                                 'Memorizzo i valori letti nel DataReader
@@ -260,7 +260,7 @@ Partial Public Class Asset
                                             ' This connector type gets its share and log branches
                                             ' only when its status is Attivo. In any other status,
                                             ' only the bare connector node is shown.
-                                            If STATO_CONNETTORE = ConnectorStatus.Attivo Then
+                                            If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                 NuovoNodoConnettoreAggingomantoFiglio = NuovoNodoConnettoreAggingomanto.Nodes.Add(My.Resources.Condivisioni_dati)
                                                 ' Folder nodes use the closed folder icon as their
                                                 ' image and the open folder icon when selected.
@@ -378,7 +378,7 @@ Partial Public Class Asset
 
                                             ' The log branch is added only when the status is
                                             ' Attivo.
-                                            If STATO_CONNETTORE = ConnectorStatus.Attivo Then
+                                            If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                 NuovoNodoConnettoreAggingomantoFiglio = NuovoNodoConnettoreAggingomanto.Nodes.Add(My.Resources.Log_aggiornamento)
                                                 NuovoNodoConnettoreAggingomantoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.ConnectorRALBETOLogAggiornamento)
                                                 NuovoNodoConnettoreAggingomantoFiglio.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_MICROSOFT_RALBETO
@@ -419,7 +419,7 @@ Partial Public Class Asset
                                             ' Open connectors show their branches when the status
                                             ' is Attivo or AttesaApprovazione, while the other
                                             ' connector types require Attivo.
-                                            If STATO_CONNETTORE = ConnectorStatus.Attivo Or STATO_CONNETTORE = ConnectorStatus.AttesaApprovazione Then
+                                            If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                                 ' The approval lists are added only when the
                                                 ' connector requires client approval. The log node
                                                 ' further down is added whether or not the flag is
@@ -642,7 +642,7 @@ Partial Public Class Asset
                                                 ' Same rule as the first-row branch: the share and
                                                 ' log children are added only when the status is
                                                 ' Attivo.
-                                                If STATO_CONNETTORE = ConnectorStatus.Attivo Then
+                                                If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                     NuovoNodoConnettoreAggingomantoFiglio = NuovoNodoConnettoreAggingomanto.Nodes.Add(My.Resources.Condivisioni_dati)
                                                     NuovoNodoConnettoreAggingomantoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Connector350ConDataShares)
                                                     NuovoNodoConnettoreAggingomantoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CARTELLA_CHIUSA)
@@ -754,7 +754,7 @@ Partial Public Class Asset
 
                                                 ' The RALBETO log branch is added only when the status
                                                 ' is Attivo.
-                                                If STATO_CONNETTORE = ConnectorStatus.Attivo Then
+                                                If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                     NuovoNodoConnettoreAggingomantoFiglio = NuovoNodoConnettoreAggingomanto.Nodes.Add(My.Resources.Log_aggiornamento)
                                                     NuovoNodoConnettoreAggingomantoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.ConnectorRALBETOLogAggiornamento)
                                                     NuovoNodoConnettoreAggingomantoFiglio.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_MICROSOFT_RALBETO
@@ -793,7 +793,7 @@ Partial Public Class Asset
                                                 ' The branches are shown for Attivo or
                                                 ' AttesaApprovazione; the approval lists
                                                 ' additionally depend on the flag.
-                                                If STATO_CONNETTORE = ConnectorStatus.Attivo Or STATO_CONNETTORE = ConnectorStatus.AttesaApprovazione Then
+                                                If STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or STATO_CONNETTORE = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                                     If ApprovazioneClientRichiesta Then
 
                                                         NuovoNodoConnettoreAggingomantoFiglio = NuovoNodoConnettoreAggingomanto.Nodes.Add(My.Resources.Liste_di_approvazione)
@@ -972,7 +972,7 @@ Partial Public Class Asset
         End If
 
         ' The bar is hidden only if this call made it visible.
-        If PBAttivata = True Then ProgressBarCaricamentoDati.Visible = False
+        If PBAttivata = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
         ' This ends the redraw suspension started at BeginUpdate, so the tree repaints once with
         ' the rebuilt branch.

@@ -59,7 +59,7 @@ Partial Public Class Asset
 
 
         ' In this method StoredProc is used only to build the connection string.
-        Dim StoredProc As New SP(ConnectionTimeOut)
+        Dim StoredProc As New SP(ConnectionTimeOut_internal)
 
 
         ' inizializzazione del tag
@@ -125,11 +125,11 @@ Partial Public Class Asset
             ' lettura dei dati e caricamento della struttura
 
             ' determino il numero di records
-            If ProgressBarCaricamentoDati IsNot Nothing Then
+            If ProgressBarCaricamentoDati_internal IsNot Nothing Then
                 FirstNode = True
                 ' The bar is shown only when the control has one, and FirstNode records that for
                 ' the rest of the method.
-                ProgressBarCaricamentoDati.Visible = True
+                ProgressBarCaricamentoDati_internal.Visible = True
 
                 ' The count reads the same table with no filter, so it equals the number of rows
                 ' the second query returns unless the table changes between the two.
@@ -155,11 +155,11 @@ Partial Public Class Asset
                             ' it still returns one row holding 0, so Maximum becomes 0 and the row
                             ' loop does not run.
                             NumeroRecord = .GetInt32(0)
-                            ProgressBarCaricamentoDati.Maximum = NumeroRecord
+                            ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
                         Else
                             ' count(*) always returns a row, so this branch covers only a reader
                             ' that unexpectedly has none.
-                            ProgressBarCaricamentoDati.Maximum = 0
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
                         End If
                         ' chiude il data reader
                         .Close()
@@ -191,7 +191,7 @@ Partial Public Class Asset
                     n = 0
                     ' Value is reset to 0 before any row is read, and it must stay within 0 and
                     ' Maximum.
-                    ProgressBarCaricamentoDati.Value = n
+                    ProgressBarCaricamentoDati_internal.Value = n
                 End If
 
 
@@ -232,8 +232,8 @@ Partial Public Class Asset
                                     ' Maximum throws ArgumentOutOfRangeException, and this cap
                                     ' prevents that. With Maximum 5 and six rows read, the bar
                                     ' stays at 5 for the sixth row.
-                                    If n <= ProgressBarCaricamentoDati.Maximum Then
-                                        ProgressBarCaricamentoDati.Value = n
+                                    If n <= ProgressBarCaricamentoDati_internal.Maximum Then
+                                        ProgressBarCaricamentoDati_internal.Value = n
                                     End If
                                 End If
 
@@ -315,7 +315,7 @@ Partial Public Class Asset
                                             ' Only an enabled LanleRixCon connector gets data
                                             ' share, script share and log folders. In any other
                                             ' state it is shown without children.
-                                            If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Then
+                                            If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                 ' carica le condivisioni dati
                                                 NodoFiglio_livello1 = Nodo.Nodes.Add(My.Resources.Condivisioni_dati)
                                                 ' Each folder gets its own full copy of the
@@ -449,7 +449,7 @@ Partial Public Class Asset
 
                                             ' An RALBETO connector gets only a log folder, and only
                                             ' when it is enabled.
-                                            If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Then
+                                            If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                 ' carica il log di aggiornameto BrariDex
                                                 NodoFiglio_livello1 = Nodo.Nodes.Add(My.Resources.Log_aggiornamento)
                                                 NodoFiglio_livello1.Tag = New TipoNodo(TipoNodoAlberoStruttura.Nodo_cartella_Log_Microsot_RALBETO_350)
@@ -494,7 +494,7 @@ Partial Public Class Asset
                                             ' Open connectors get children when they are enabled
                                             ' or disabled. In any other state the connector node
                                             ' stays bare. Both operands of Or are evaluated.
-                                            If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Or StatoConnettore = ConnectorStatus.CONNETTORE_DISABILITATO Then
+                                            If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                                 ' Approval folders are added only when the row asks
                                                 ' for client approval. The log folder after this
                                                 ' block is added either way.
@@ -712,7 +712,7 @@ Partial Public Class Asset
 
                                                 ' As in the first-load branch, only an enabled
                                                 ' LanleRixCon connector gets folders.
-                                                If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Then
+                                                If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                     ' carica le condivisioni dati
                                                     NodoFiglio_livello1 = Nodo.Nodes.Add(My.Resources.Condivisioni_dati)
                                                     NodoFiglio_livello1.Tag = New TipoNodo(TipoNodoAlberoStruttura.Nodo_cartella_condivisioni_dati_350)
@@ -827,7 +827,7 @@ Partial Public Class Asset
 
                                                 ' As in the first-load branch, the RALBETO log folder is
                                                 ' added only when the connector is enabled.
-                                                If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Then
+                                                If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                                     ' carica il log di aggiornameto BrariDex
                                                     NodoFiglio_livello1 = Nodo.Nodes.Add(My.Resources.Log_aggiornamento)
                                                     NodoFiglio_livello1.Tag = New TipoNodo(TipoNodoAlberoStruttura.Nodo_cartella_Log_Microsot_RALBETO_350)
@@ -867,7 +867,7 @@ Partial Public Class Asset
                                                 ' This is the same state rule as in the first-load
                                                 ' branch: children are added for enabled or disabled
                                                 ' connectors only.
-                                                If StatoConnettore = ConnectorStatus.CONNETTORE_ABILITATO Or StatoConnettore = ConnectorStatus.CONNETTORE_DISABILITATO Then
+                                                If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                                     If ConnectorApprovedByServerRequest Then
                                                         ' crea il nodo di approvazione se implementato 
                                                         NodoFiglio_livello1 = Nodo.Nodes.Add(My.Resources.Liste_di_approvazione)
@@ -1051,7 +1051,7 @@ Partial Public Class Asset
 
         ' The bar is hidden only if it was shown above, which FirstNode records.
         If FirstNode Then
-            ProgressBarCaricamentoDati.Visible = False
+            ProgressBarCaricamentoDati_internal.Visible = False
 
         End If
 

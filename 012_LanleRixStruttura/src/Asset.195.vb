@@ -173,7 +173,7 @@ Partial Public Class Asset
                                     NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                                     NodoCorrente.Tag.VersioneDataBase = VersioneDataBase
                                     '- Aggiunge i sottonodi se il connettore è attivo
-                                    If StatoConnettore = ConnectorStatus.ATTIVO Then
+                                    If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                         '-- Nodo : Condivisioni dati
                                         NodoFiglio = NodoCorrente.Nodes.Add(My.Resources.Condivisioni_dati)
                                         ' Only an ATTIVO connector gets the data-share,
@@ -306,7 +306,7 @@ Partial Public Class Asset
                                     NodoCorrente.Tag.VersioneDataBase = VersioneDataBase
                                     ' An RALBETO connector gets only the log branch, and only when
                                     ' ATTIVO. Unlike OpenNet, CONTROLLO adds nothing here.
-                                    If StatoConnettore = ConnectorStatus.ATTIVO Then
+                                    If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                         '-- Nodo : Lista del log di aggiornamento
                                         NodoFiglio = NodoCorrente.Nodes.Add(My.Resources.Log_aggiornamento)
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.ConnettoreAggiornamentoRALBETOLogAGGIORNAMENTO)
@@ -347,7 +347,7 @@ Partial Public Class Asset
                                     NodoCorrente.Tag.ApprovazioneClientRichiesta = ApprovazioneClientRichiesta
                                     ' OpenNet adds children in both the ATTIVO and CONTROLLO
                                     ' states. Any other state leaves the node bare.
-                                    If StatoConnettore = ConnectorStatus.ATTIVO Or StatoConnettore = ConnectorStatus.CONTROLLO Then
+                                    If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                         ' The approval lists appear only when client approval is
                                         ' required. The log node after this block is added in
                                         ' either case.
@@ -563,7 +563,7 @@ Partial Public Class Asset
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                                         NodoCorrente.Tag.VersioneDataBase = VersioneDataBase
                                         '- Aggiunge i sottonodi se il connettore è attivo
-                                        If StatoConnettore = ConnectorStatus.ATTIVO Then
+                                        If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                             '-- Nodo cartella - Lista condivisioni dati
                                             NodoFiglio = NodoCorrente.Nodes.Add(My.Resources.Condivisioni_dati)
                                             ' The first of three branches for an ATTIVO LanleRix
@@ -684,7 +684,7 @@ Partial Public Class Asset
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                                         NodoCorrente.Tag.VersioneDataBase = VersioneDataBase
                                         '- Aggiunge i sottonodi se il connettore è attivo
-                                        If StatoConnettore = ConnectorStatus.ATTIVO Then
+                                        If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
                                             '-- Nodo cartella - Log
                                             NodoFiglio = NodoCorrente.Nodes.Add(My.Resources.Log_aggiornamento)
                                             ' The log node kind is specific to RALBETO, so it is told
@@ -727,7 +727,7 @@ Partial Public Class Asset
                                         ' it without the row.
                                         NodoCorrente.Tag.ApprovazioneClientRichiesta = ApprovazioneClientRichiesta
                                         '- Aggiunge i sottonodi se attivo
-                                        If StatoConnettore = ConnectorStatus.ATTIVO Or StatoConnettore = ConnectorStatus.CONTROLLO Then
+                                        If StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Or StatoConnettore = ConnectorStatus.CONNECTOR_NTSERVICE_WARNING Then
                                             ' The approval lists are added only when client
                                             ' approval is required, and the log node follows in
                                             ' either case.

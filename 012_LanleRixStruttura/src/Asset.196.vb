@@ -240,12 +240,12 @@ Partial Public Class Asset
             NodoStampeHardware.Tag.VersioneDataBase = VersioneDataBase
             NodoStampeHardware.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
             NodoStampeHardware.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-            CaricaModuliStampaGlobaliPrimoValore250(NodoStampeHardware, TipoModulo.HardwareGenerico)
+            CaricaModuliStampaGlobaliPrimoValore250(NodoStampeHardware, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE)
 
             ' The Trial edition gets no ticket templates. The edition comes from the database
             ' through LX002, not from the ConfigurazioneLanleRix value in the tag.
-            ' ConfigurazioneLanleRix.Trial names the member, whatever the local holds.
-            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) <> ConfigurazioneLanleRix.Trial Then
+            ' ConfigurazioneLanleRix.DEMO names the member, whatever the local holds.
+            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) <> ConfigurazioneLanleRix.DEMO Then
                 Dim NodoStampeTickets As TreeNode = NodoStampeCartella.Nodes.Add(My.Resources.Moduli_per_ticket_di_supporto_su_oggetti_hardware)
                 NodoStampeTickets.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaTicketHardware)
                 NodoStampeTickets.Tag.NomeServer = NomeServer
@@ -254,7 +254,7 @@ Partial Public Class Asset
                 NodoStampeTickets.Tag.VersioneDataBase = VersioneDataBase
                 NodoStampeTickets.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 NodoStampeTickets.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                CaricaModuliStampaGlobaliPrimoValore250(NodoStampeTickets, TipoModulo.TicketHardwareGenerico)
+                CaricaModuliStampaGlobaliPrimoValore250(NodoStampeTickets, TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE)
             End If
         Else
             ' The newer top folder has a different caption but the same node type,
@@ -280,7 +280,7 @@ Partial Public Class Asset
             ' Enterprise service templates exist only for the Concentratore_LanleRix_OEM
             ' edition. They are added before workstations and hardware, so they are listed
             ' first under Asset.
-            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) = ConfigurazioneLanleRix.Concentratore_LanleRix_OEM Then
+            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) = ConfigurazioneLanleRix.ENTERPRISE Then
                 Dim NodoStampeServizi As TreeNode = NodoAsset.Nodes.Add(My.Resources.Moduli_per_servizi_enterprise)
                 NodoStampeServizi.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaServizi)
                 NodoStampeServizi.Tag.NomeServer = NomeServer
@@ -289,7 +289,7 @@ Partial Public Class Asset
                 NodoStampeServizi.Tag.VersioneDataBase = VersioneDataBase
                 NodoStampeServizi.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 NodoStampeServizi.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeServizi, TipoModulo.Servizio)
+                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeServizi, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
             End If
 
             ' Workstation and hardware templates are added for every edition, Trial included.
@@ -301,7 +301,7 @@ Partial Public Class Asset
             NodoPostazioni.Tag.VersioneDataBase = VersioneDataBase
             NodoPostazioni.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
             NodoPostazioni.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-            CaricaModuliStampaGlobaliPrimoValore350(NodoPostazioni, TipoModulo.Postazione)
+            CaricaModuliStampaGlobaliPrimoValore350(NodoPostazioni, TipoModulo.MODULO_STAMPA_POSTAZIONE)
 
             Dim NodoStampeHardware As TreeNode = NodoAsset.Nodes.Add(My.Resources.Moduli_per_oggetti_hardware)
             NodoStampeHardware.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGlobaliHardware)
@@ -311,11 +311,11 @@ Partial Public Class Asset
             NodoStampeHardware.Tag.VersioneDataBase = VersioneDataBase
             NodoStampeHardware.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
             NodoStampeHardware.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-            CaricaModuliStampaGlobaliPrimoValore350(NodoStampeHardware, TipoModulo.HardwareGenerico)
+            CaricaModuliStampaGlobaliPrimoValore350(NodoStampeHardware, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE)
 
             ' The Tickets folder hangs from the global templates folder beside Asset, not
             ' inside Asset.
-            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) <> ConfigurazioneLanleRix.Trial Then
+            If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) <> ConfigurazioneLanleRix.DEMO Then
                 Dim NodoStampeTickets As TreeNode = NodoStampeCartella.Nodes.Add(My.Resources.Ticket_di_supporto)
                 NodoStampeTickets.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaTicket)
                 NodoStampeTickets.Tag.NomeServer = NomeServer
@@ -333,11 +333,11 @@ Partial Public Class Asset
                 NodoStampeTicketsGenerici.Tag.VersioneDataBase = VersioneDataBase
                 NodoStampeTicketsGenerici.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 NodoStampeTicketsGenerici.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsGenerici, TipoModulo.TicketGenerico)
+                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsGenerici, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
 
                 ' This is reached only for editions other than Trial. Service ticket templates
                 ' also need the OEM edition.
-                If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) = ConfigurazioneLanleRix.Concentratore_LanleRix_OEM Then
+                If StoredProc.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase) = ConfigurazioneLanleRix.ENTERPRISE Then
                     Dim NodoStampeTicketsServizi As TreeNode = NodoStampeTickets.Nodes.Add(My.Resources.Moduli_per_ticket_di_supporto_su_servizi_enterprise)
                     NodoStampeTicketsServizi.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaTicketServizio)
                     NodoStampeTicketsServizi.Tag.NomeServer = NomeServer
@@ -346,7 +346,7 @@ Partial Public Class Asset
                     NodoStampeTicketsServizi.Tag.VersioneDataBase = VersioneDataBase
                     NodoStampeTicketsServizi.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                     NodoStampeTicketsServizi.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                    CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsServizi, TipoModulo.TicketServizio)
+                    CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsServizi, TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE)
                 End If
 
                 Dim NodoStampeTicketsPostazioni As TreeNode = NodoStampeTickets.Nodes.Add(My.Resources.Moduli_per_ticket_di_supporto_su_postazioni)
@@ -357,7 +357,7 @@ Partial Public Class Asset
                 NodoStampeTicketsPostazioni.Tag.VersioneDataBase = VersioneDataBase
                 NodoStampeTicketsPostazioni.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 NodoStampeTicketsPostazioni.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsPostazioni, TipoModulo.TicketPostazione)
+                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsPostazioni, TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE)
 
                 Dim NodoStampeTicketsHardware As TreeNode = NodoStampeTickets.Nodes.Add(My.Resources.Moduli_per_ticket_di_supporto_su_oggetti_hardware)
                 ' This is the same node type as the hardware ticket folder of the older
@@ -369,7 +369,7 @@ Partial Public Class Asset
                 NodoStampeTicketsHardware.Tag.VersioneDataBase = VersioneDataBase
                 NodoStampeTicketsHardware.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 NodoStampeTicketsHardware.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
-                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsHardware, TipoModulo.TicketHardwareGenerico)
+                CaricaModuliStampaGlobaliPrimoValore350(NodoStampeTicketsHardware, TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE)
             End If
         End If
     End Sub

@@ -110,19 +110,19 @@ Partial Public Class Asset
                             ' TipoModulo must be one of the listed cases. Otherwise Tag stays
                             ' Nothing and the late-bound assignments below throw.
                             Select Case TipoModulo
-                                Case TipoModulo.FatturaAcquisto
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                Case TipoModulo.FatturaCortesia
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                Case TipoModulo.DDT
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                Case TipoModulo.FatturaPA
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                Case TipoModulo.Etichetta
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                Case TipoModulo.Moduli_Generici
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                Case TipoModulo.Sconosciuto
+                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                             End Select
                             Nodo.Tag.NomeServer = NomeServer
@@ -152,19 +152,19 @@ Partial Public Class Asset
                             If Not CreaNodo Then
                                 Nodo = NodoPadre.Nodes.Add(DescrizioneModuloStampa)
                                 Select Case TipoModulo
-                                    Case TipoModulo.FatturaAcquisto
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                    Case TipoModulo.FatturaCortesia
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                    Case TipoModulo.DDT
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                    Case TipoModulo.FatturaPA
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                    Case TipoModulo.Etichetta
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                    Case TipoModulo.Moduli_Generici
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                    Case TipoModulo.Sconosciuto
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                 End Select
                                 Nodo.Tag.NomeServer = NomeServer
@@ -361,19 +361,19 @@ Partial Public Class Asset
                                     ' TipoModulo must be one of the listed cases. Otherwise Tag
                                     ' stays Nothing and the late-bound assignments below throw.
                                     Select Case TipoModulo
-                                        Case TipoModulo.FatturaAcquisto
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                        Case TipoModulo.FatturaCortesia
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                        Case TipoModulo.DDT
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                        Case TipoModulo.FatturaPA
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                        Case TipoModulo.Etichetta
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                        Case TipoModulo.Moduli_Generici
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                        Case TipoModulo.Sconosciuto
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                     End Select
                                     Nodo.Tag.NomeServer = NomeServer
@@ -399,19 +399,19 @@ Partial Public Class Asset
                                     If Not CreaNodo Then
                                         Nodo = NodoPadre.Nodes.Add(DescrizioneModuloStampa)
                                         Select Case TipoModulo
-                                            Case TipoModulo.FatturaAcquisto
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                            Case TipoModulo.FatturaCortesia
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                            Case TipoModulo.DDT
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                            Case TipoModulo.FatturaPA
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                            Case TipoModulo.Etichetta
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                            Case TipoModulo.Moduli_Generici
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                            Case TipoModulo.Sconosciuto
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                         End Select
                                         Nodo.Tag.NomeServer = NomeServer

@@ -226,25 +226,25 @@ Partial Public Class Asset
                                     ' the lines after write into the Tag set here.
                                     Select Case TipoModulo
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.BollaEntrataMerce
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.BollaUscitaMerce
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.DocumentiEntrataMerce
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.DocumentiUscitaMerce
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.ListeDiCarico
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.PrimaNota
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.SottoConti
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                     End Select
@@ -289,25 +289,25 @@ Partial Public Class Asset
                                         NodoAttuale = NodoPadre.Nodes.Add(DescrizioneModuloStampa)
                                         Select Case TipoModulo
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.BollaEntrataMerce
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.BollaUscitaMerce
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.DocumentiEntrataMerce
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.DocumentiUscitaMerce
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.ListeDiCarico
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.PrimaNota
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.SottoConti
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                         End Select
@@ -484,25 +484,25 @@ Partial Public Class Asset
                             ' assignments that follow need a Tag.
                             Select Case TipoModulo
 
-                                Case LanleRix.ModuliStampa.TipoModulo.BollaEntrataMerce
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.BollaUscitaMerce
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.DocumentiEntrataMerce
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.DocumentiUscitaMerce
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.ListeDiCarico
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.PrimaNota
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.SottoConti
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                             End Select
@@ -539,25 +539,25 @@ Partial Public Class Asset
                                 NodoAttuale = NodoPadre.Nodes.Add(DescrizioneModuloStampa)
                                 Select Case TipoModulo
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.BollaEntrataMerce
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.BollaUscitaMerce
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.DocumentiEntrataMerce
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.DocumentiUscitaMerce
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.ListeDiCarico
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.PrimaNota
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.SottoConti
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                 End Select

@@ -154,31 +154,31 @@ Partial Public Class Asset
                             ' need one, so TipoModulo must be one of them.
                             Select Case TipoModulo
 
-                                Case ModuliStampa.TipoModulo.Bolle
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                Case ModuliStampa.TipoModulo.Fatture
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                Case ModuliStampa.TipoModulo.Offerte
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                Case ModuliStampa.TipoModulo.OrdiniCliente
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                Case ModuliStampa.TipoModulo.OrdiniFornitore
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                Case ModuliStampa.TipoModulo.Preventivi
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                Case ModuliStampa.TipoModulo.Report
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -228,31 +228,31 @@ Partial Public Class Asset
 
                                 Select Case TipoModulo
 
-                                    Case ModuliStampa.TipoModulo.Bolle
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                    Case ModuliStampa.TipoModulo.Fatture
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                    Case ModuliStampa.TipoModulo.Offerte
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                    Case ModuliStampa.TipoModulo.OrdiniCliente
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                    Case ModuliStampa.TipoModulo.OrdiniFornitore
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                    Case ModuliStampa.TipoModulo.Preventivi
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                    Case ModuliStampa.TipoModulo.Report
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -561,31 +561,31 @@ Partial Public Class Asset
                                     ' follow need one, so TipoModulo must be one of them.
                                     Select Case TipoModulo
 
-                                        Case ModuliStampa.TipoModulo.Bolle
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                        Case ModuliStampa.TipoModulo.Fatture
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                        Case ModuliStampa.TipoModulo.Offerte
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                        Case ModuliStampa.TipoModulo.OrdiniCliente
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                        Case ModuliStampa.TipoModulo.OrdiniFornitore
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                        Case ModuliStampa.TipoModulo.Preventivi
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                        Case ModuliStampa.TipoModulo.Report
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -632,31 +632,31 @@ Partial Public Class Asset
 
                                         Select Case TipoModulo
 
-                                            Case ModuliStampa.TipoModulo.Bolle
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                            Case ModuliStampa.TipoModulo.Fatture
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                            Case ModuliStampa.TipoModulo.Offerte
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                            Case ModuliStampa.TipoModulo.OrdiniCliente
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                            Case ModuliStampa.TipoModulo.OrdiniFornitore
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                            Case ModuliStampa.TipoModulo.Preventivi
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                            Case ModuliStampa.TipoModulo.Report
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 

@@ -239,11 +239,11 @@ Partial Public Class Asset
 
                                                 If TipoModuloDelTemplate = TipoModuloDelNodoDellaStruttura Then
                                                     CompatibilitàDelModello = True
-                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.Etichetta And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.UDT Then
+                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO Then
                                                     CompatibilitàDelModello = True
-                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.Postazioni And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.ElencoPostazioni Then
+                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE Then
                                                     CompatibilitàDelModello = True
-                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.ToDo And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.ModuloGenerico Then
+                                                ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO Then
                                                     CompatibilitàDelModello = True
                                                 End If
 

@@ -4,7 +4,6 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Text.Encoding
 Imports System.IO.Stream
-Imports System.ComponentModel.ISupportInitialize
 Imports System.Drawing
 Imports System.Drawing.Image
 Imports System.Windows.Forms

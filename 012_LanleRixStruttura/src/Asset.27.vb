@@ -164,7 +164,7 @@ Partial Public Class Asset
           i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 
           i_Nodo.ForeColor = Color.Red
-          i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+          i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
           i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
           i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
 
@@ -258,7 +258,7 @@ Partial Public Class Asset
                   '*** Se non ci sono nodi aggiunge il primo senz'altro
 
                   i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubCosto)
-                  i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
+                  i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
                   i_Nodo.Tag.NomeServer = s_NomeServer
                   i_Nodo.Tag.NomeDataBase = s_NomeDatabase
                   i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
@@ -292,7 +292,7 @@ Partial Public Class Asset
                   If Not b_NodoTrovato Then
 
                     i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubCosto)
-                    i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
+                    i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
                     i_Nodo.Tag.NomeServer = s_NomeServer
                     i_Nodo.Tag.NomeDataBase = s_NomeDatabase
                     i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
@@ -321,7 +321,7 @@ Partial Public Class Asset
           i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 
           i_Nodo.ForeColor = Color.Red
-          i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+          i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
           i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
           i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
 
@@ -450,7 +450,7 @@ Partial Public Class Asset
               '*** Se non ci sono nodi aggiunge il primo senz'altro
 
               i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubCosto)
-              i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
+              i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
               i_Nodo.Tag.NomeServer = s_NomeServer
               i_Nodo.Tag.NomeDataBase = s_NomeDatabase
               i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
@@ -484,7 +484,7 @@ Partial Public Class Asset
               If Not b_NodoTrovato Then
 
                 i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubCosto)
-                i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
+                i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubCosto)
                 i_Nodo.Tag.NomeServer = s_NomeServer
                 i_Nodo.Tag.NomeDataBase = s_NomeDatabase
                 i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
@@ -512,7 +512,7 @@ Partial Public Class Asset
         i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 
         i_Nodo.ForeColor = Color.Red
-        i_Nodo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+        i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
         i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
         i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
 

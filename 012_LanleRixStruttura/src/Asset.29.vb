@@ -12,8 +12,8 @@ Imports LanleRix.ModuliStampa
 Imports LanleRix.FunzioniComuni
 Imports LanleRix.ModuliComuni
 
-Imports LanleRixCon = LanleRixCon.MetodiRemoti
-Imports BrariDex = BrariDex.MetodiRemoti
+Imports LanleRixCon.MetodiRemoti
+Imports BrariDex.MetodiRemoti
 
 Partial Public Class Asset
     Inherits System.Windows.Forms.UserControl
@@ -155,7 +155,7 @@ Partial Public Class Asset
                             Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE)
                             ' The Asset3 configuration gets only the supplier node, without charts
                             ' or contracts.
-                            If DataConfigurazioneLanlerix <> ConfigurazioneLanleRix.Asset3 Then
+                            If DataConfigurazioneLanlerix <> ConfigurazioneLanleRix.STANDARD Then
                                 NodoGrafici = Nodo.Nodes.Add(My.Resources.Grafici)
                                 NodoGrafici.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoGrafici)
                                 NodoGrafici.Tag.NomeServer = NomeServer
@@ -244,7 +244,7 @@ Partial Public Class Asset
                                 Nodo.Tag.SIDFornitore = SIDFornitore
                                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE)
                                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE)
-                                If DataConfigurazioneLanlerix <> ConfigurazioneLanleRix.Asset3 Then
+                                If DataConfigurazioneLanlerix <> ConfigurazioneLanleRix.STANDARD Then
                                     NodoGrafici = Nodo.Nodes.Add(My.Resources.Grafici)
                                     NodoGrafici.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoGrafici)
                                     NodoGrafici.Tag.NomeServer = NomeServer

@@ -99,9 +99,9 @@ Partial Public Class Asset
         If Not Errore Then
             ' The progress bar is optional. Without it, the count query is skipped and progress is
             ' not tracked.
-            If ProgressBarCaricamentoDati IsNot Nothing Then
+            If ProgressBarCaricamentoDati_internal IsNot Nothing Then
                 VisualizzaBarraCaricamento = True
-                ProgressBarCaricamentoDati.Visible = True
+                ProgressBarCaricamentoDati_internal.Visible = True
                 'Calcolo il numero di Fornitori...
                 SQL = "Select count(*) as NumeroRecord"
                 SQL = SQL & " from Fornitori"
@@ -124,9 +124,9 @@ Partial Public Class Asset
                             .Read()
                             ' count(*) returns an SQL int, so GetInt32 matches the column type.
                             Totale = .GetInt32(0)
-                            ProgressBarCaricamentoDati.Maximum = Totale
+                            ProgressBarCaricamentoDati_internal.Maximum = Totale
                         Else
-                            ProgressBarCaricamentoDati.Maximum = 0
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
                         End If
                         .Close()
                     End With
@@ -146,7 +146,7 @@ Partial Public Class Asset
             If Not Errore Then
                 If VisualizzaBarraCaricamento Then
                     i = 0
-                    ProgressBarCaricamentoDati.Value = i
+                    ProgressBarCaricamentoDati_internal.Value = i
                 End If
                 ' The filter on GUID_SISTEMA matches at most the default supplier. Only the first
                 ' row is read.
@@ -172,8 +172,8 @@ Partial Public Class Asset
                                 i += 1
                                 ' ProgressBar.Value throws when set above Maximum. The guard
                                 ' covers rows added between the count and this read.
-                                If i <= ProgressBarCaricamentoDati.Maximum Then
-                                    ProgressBarCaricamentoDati.Value = i
+                                If i <= ProgressBarCaricamentoDati_internal.Maximum Then
+                                    ProgressBarCaricamentoDati_internal.Value = i
                                 End If
                             End If
                             SIDFornitore = .GetGuid(0)
@@ -367,7 +367,7 @@ Partial Public Class Asset
                                     ' already attached to a TreeView. It is Nothing for a detached
                                     ' parent.
                                     NodoFornitore.TreeView.SelectedNode = NodoFornitore
-                                    If ConfigurazioneLanleRix <> ConfigurazioneLanleRix.Basic Then
+                                    If ConfigurazioneLanleRix <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                                         ' When the node to restore is a contract, it is passed on
                                         ' so CaricaContratti350 can reach it inside the contracts
                                         ' folder. Any other kind goes through
@@ -414,8 +414,8 @@ Partial Public Class Asset
                                 Do While .Read()
                                     If VisualizzaBarraCaricamento Then
                                         i += 1
-                                        If i <= ProgressBarCaricamentoDati.Maximum Then
-                                            ProgressBarCaricamentoDati.Value = i
+                                        If i <= ProgressBarCaricamentoDati_internal.Maximum Then
+                                            ProgressBarCaricamentoDati_internal.Value = i
                                         End If
                                     End If
                                     SIDFornitore = .GetGuid(0)
@@ -586,7 +586,7 @@ Partial Public Class Asset
                                     If Not NodoEspandi Is Nothing Then
                                         If SIDFornitore = NodoEspandi.Tag.SIDFornitore Then
                                             NodoFornitore.TreeView.SelectedNode = NodoFornitore
-                                            If ConfigurazioneLanleRix <> ConfigurazioneLanleRix.Basic Then
+                                            If ConfigurazioneLanleRix <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                                                 If NodoEspandi.Tag.TipoNodo = TipoNodoAlberoStruttura.DescrizioneContrattoFornitore Then
                                                     CaricaContratti350(NodoContratti, NodoEspandi)
                                                 Else
@@ -633,7 +633,7 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
         ' The bar is hidden only when this method showed it.
-        If VisualizzaBarraCaricamento Then ProgressBarCaricamentoDati.Visible = False
+        If VisualizzaBarraCaricamento Then ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
         'Visualizza il cursore di default...
         RaiseEvent MostraCursoreDefault()

@@ -152,7 +152,7 @@ Partial Public Class Asset
 
                     ' DescrizioneOrganizzazione feeds only the general title. It plays no part in
                     ' either query.
-                    Dim DescrizioneOrganizzazione As String = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                    Dim DescrizioneOrganizzazione As String = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -232,7 +232,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, System.Guid)
                     Dim SIDArea As Guid = CType(NodoSelezionato.Tag.SIDArea, System.Guid)
 
-                    Dim DescrizioneArea As String = ModuliComuni_internal.LeggiDescrizioneArea(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea)
+                    Dim DescrizioneArea As String = LeggiDescrizioneArea(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -295,7 +295,7 @@ Partial Public Class Asset
                     Dim SIDArea As Guid = CType(NodoSelezionato.Tag.SIDArea, System.Guid)
                     Dim SIDSito As Guid = CType(NodoSelezionato.Tag.SIDSito, System.Guid)
 
-                    Dim DescrizioneSito As String = ModuliComuni_internal.LeggiDescrizioneSito(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito)
+                    Dim DescrizioneSito As String = LeggiDescrizioneSito(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -359,7 +359,7 @@ Partial Public Class Asset
                     Dim SIDSito As Guid = CType(NodoSelezionato.Tag.SIDSito, System.Guid)
                     Dim SIDBuilding As Guid = CType(NodoSelezionato.Tag.SIDBuilding, System.Guid)
 
-                    Dim DescrizioneBuilding As String = ModuliComuni_internal.LeggiDescrizioneBuilding(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
+                    Dim DescrizioneBuilding As String = LeggiDescrizioneBuilding(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -423,7 +423,7 @@ Partial Public Class Asset
                     Dim SIDBuilding As Guid = CType(NodoSelezionato.Tag.SIDBuilding, System.Guid)
                     Dim SIDPiano As Guid = CType(NodoSelezionato.Tag.SIDPiano, System.Guid)
 
-                    Dim DescrizionePiano As String = ModuliComuni_internal.LeggiDescrizionePiano(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
+                    Dim DescrizionePiano As String = LeggiDescrizionePiano(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -491,7 +491,7 @@ Partial Public Class Asset
                     ' The room node must carry all six SIDs of its path in its Tag.
                     Dim SIDRoom As Guid = CType(NodoSelezionato.Tag.SIDRoom, System.Guid)
 
-                    Dim DescrizioneRoom As String = ModuliComuni_internal.LeggiDescrizioneRoom(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
+                    Dim DescrizioneRoom As String = LeggiDescrizioneRoom(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
 
                     ' A room node shows no chooser. It always counts hardware per workstation, and
                     ' IndietroDiUnLivello stays False.
@@ -596,7 +596,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, System.Guid)
                     Dim SIDCentroCosto As Guid = CType(NodoSelezionato.Tag.SIDCentroCosto, System.Guid)
 
-                    Dim DescrizioneCentroCosto As String = ModuliComuni_internal.LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto)
+                    Dim DescrizioneCentroCosto As String = LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -662,7 +662,7 @@ Partial Public Class Asset
                     Dim SIDCentroCosto As Guid = CType(NodoSelezionato.Tag.SIDCentroCosto, System.Guid)
                     Dim SIDCentroSubCosto As Guid = CType(NodoSelezionato.Tag.SIDCentroSubCosto, System.Guid)
 
-                    Dim DescrizioneCentroSubCosto As String = ModuliComuni_internal.LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
+                    Dim DescrizioneCentroSubCosto As String = LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
@@ -898,7 +898,7 @@ Partial Public Class Asset
                     ' The contract SID must be present in the Tag of a priority node.
                     Dim SIDContratto As Guid = CType(NodoSelezionato.Tag.SIDContratto, System.Guid)
 
-                    Dim DescrizioneContratto As String = ModuliComuni_internal.LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
+                    Dim DescrizioneContratto As String = LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
 
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
                     If Selezione = TipoOggettoComposizione.NESSUNO Then

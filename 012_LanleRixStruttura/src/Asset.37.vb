@@ -205,7 +205,7 @@ Partial Public Class Asset
                 ' Tag values are late-bound and converted to Guid here. A Tag without a
                 ' SIDOrganizzazione member, or one whose value cannot convert, fails at this line.
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -300,7 +300,7 @@ Partial Public Class Asset
                 Dim formSceltaTipoOggetto As New FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidArea = CType(nodoSelezionato.Tag.SIDArea, Guid)
-                descrizioneArea = ModuliComuni.FunzioniComuni.LeggiDescrizioneArea(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea)
+                descrizioneArea = LeggiDescrizioneArea(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -368,7 +368,7 @@ Partial Public Class Asset
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidArea = CType(nodoSelezionato.Tag.SIDArea, Guid)
                 sidSito = CType(nodoSelezionato.Tag.SIDSito, Guid)
-                descrizioneSito = ModuliComuni.FunzioniComuni.LeggiDescrizioneSito(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito)
+                descrizioneSito = LeggiDescrizioneSito(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -437,7 +437,7 @@ Partial Public Class Asset
                 sidArea = CType(nodoSelezionato.Tag.SIDArea, Guid)
                 sidSito = CType(nodoSelezionato.Tag.SIDSito, Guid)
                 sidBuilding = CType(nodoSelezionato.Tag.SIDBuilding, Guid)
-                descrizioneBuilding = ModuliComuni.FunzioniComuni.LeggiDescrizioneBuilding(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding)
+                descrizioneBuilding = LeggiDescrizioneBuilding(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -505,7 +505,7 @@ Partial Public Class Asset
                 sidSito = CType(nodoSelezionato.Tag.SIDSito, Guid)
                 sidBuilding = CType(nodoSelezionato.Tag.SIDBuilding, Guid)
                 sidPiano = CType(nodoSelezionato.Tag.SIDPiano, Guid)
-                descrizionePiano = ModuliComuni.FunzioniComuni.LeggiDescrizionePiano(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding, sidPiano)
+                descrizionePiano = LeggiDescrizionePiano(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding, sidPiano)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -575,7 +575,7 @@ Partial Public Class Asset
                 sidBuilding = CType(nodoSelezionato.Tag.SIDBuilding, Guid)
                 sidPiano = CType(nodoSelezionato.Tag.SIDPiano, Guid)
                 sidRoom = CType(nodoSelezionato.Tag.SIDRoom, Guid)
-                descrizioneRoom = ModuliComuni.FunzioniComuni.LeggiDescrizioneRoom(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding, sidPiano, sidRoom)
+                descrizioneRoom = LeggiDescrizioneRoom(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding, sidPiano, sidRoom)
 
                 selectQuery = "Select Postazioni.DescrizionePostazione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -613,7 +613,7 @@ Partial Public Class Asset
 
                 Dim formSceltaTipoOggetto As New FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -699,7 +699,7 @@ Partial Public Class Asset
                 Dim formSceltaTipoOggetto As New FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidCentroCosto = CType(nodoSelezionato.Tag.SIDCentroCosto, Guid)
-                descrizioneCentroCosto = ModuliComuni.FunzioniComuni.LeggiDescrizioneCentroCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto)
+                descrizioneCentroCosto = LeggiDescrizioneCentroCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -785,7 +785,7 @@ Partial Public Class Asset
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidCentroCosto = CType(nodoSelezionato.Tag.SIDCentroCosto, Guid)
                 sidCentroSubCosto = CType(nodoSelezionato.Tag.SIDCentroSubCosto, Guid)
-                descrizioneCentroSubCosto = ModuliComuni.FunzioniComuni.LeggiDescrizioneCentroSubCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto, sidCentroSubCosto)
+                descrizioneCentroSubCosto = LeggiDescrizioneCentroSubCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto, sidCentroSubCosto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -870,7 +870,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.Fornitori
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select Fornitori.DescrizioneFornitore as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -903,7 +903,7 @@ Partial Public Class Asset
 
                 Dim formSceltaTipoOggetto As New FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -1035,7 +1035,7 @@ Partial Public Class Asset
                 Dim formSceltaTipoOggetto As New FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidContratto = CType(nodoSelezionato.Tag.SIDContratto, Guid)
-                descrizioneContratto = ModuliComuni.FunzioniComuni.LeggiDescrizioneContratto250(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidContratto)
+                descrizioneContratto = LeggiDescrizioneContratto250(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidContratto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -1242,7 +1242,7 @@ Partial Public Class Asset
 
                 Dim formSceltaTipoOggetto As New FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
@@ -1339,7 +1339,7 @@ Partial Public Class Asset
             ' The discharged question is still asked.
             Case TipoNodoAlberoStruttura.TipiHardware
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiHardware.DescrizioneTipoHardware as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1375,7 +1375,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.ProduttoriHardware
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidTipoHardware = CType(nodoSelezionato.Tag.SIDTipoHardware, Guid)
-                descrizioneTipoHardware = ModuliComuni.FunzioniComuni.LeggiDescrizioneTipoHardware(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidTipoHardware)
+                descrizioneTipoHardware = ModuliComuni_internal.LeggiDescrizioneTipoHardware(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidTipoHardware)
 
                 selectQuery = "Select ProduttoriHardware.DescrizioneProduttore as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1414,7 +1414,7 @@ Partial Public Class Asset
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 sidTipoHardware = CType(nodoSelezionato.Tag.SIDTipoHardware, Guid)
                 sidProduttoreHardware = CType(nodoSelezionato.Tag.SIDProduttoreHardware, Guid)
-                descrizioneProduttoreHardware = ModuliComuni.FunzioniComuni.LeggiDescrizioneProduttoreHardware(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidTipoHardware, sidProduttoreHardware)
+                descrizioneProduttoreHardware = ModuliComuni_internal.LeggiDescrizioneProduttoreHardware(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidTipoHardware, sidProduttoreHardware)
 
                 selectQuery = "Select ModelliHardware.DescrizioneModello as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1452,7 +1452,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag1ServizioEnterprise
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag1ServizioEnterprise.DescrizioneFlag1ServizioEnterprise as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1483,7 +1483,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag2ServizioEnterprise
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag2ServizioEnterprise.DescrizioneFlag2ServizioEnterprise as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1512,7 +1512,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag3ServizioEnterprise
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag3ServizioEnterprise.DescrizioneFlag3ServizioEnterprise as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1542,7 +1542,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag1Postazione
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag1Postazione.DescrizioneFlag1Postazione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1577,7 +1577,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag2Postazione
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag2Postazione.DescrizioneFlag2Postazione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1610,7 +1610,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag3Postazione
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag3Postazione.DescrizioneFlag3Postazione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1643,7 +1643,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag1Hardware
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag1Hardware.DescrizioneFlag1Hardware as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1677,7 +1677,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag2Hardware
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag2Hardware.DescrizioneFlag2Hardware as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1711,7 +1711,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiFlag3Hardware
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag3Hardware.DescrizioneFlag3Hardware as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1745,7 +1745,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiGuasto
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiGuasto.DescrizioneGuasto as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1822,7 +1822,7 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.TipiSospensione
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiSospensione.DescrizioneSospensione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1899,7 +1899,7 @@ Partial Public Class Asset
                 Dim formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiRiparazione.DescrizioneRiparazione as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -1972,7 +1972,7 @@ Partial Public Class Asset
                 Dim formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag1.DescrizioneFlag1 as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -2045,7 +2045,7 @@ Partial Public Class Asset
                 Dim formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag2.DescrizioneFlag2 as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"
@@ -2118,7 +2118,7 @@ Partial Public Class Asset
                 Dim formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                descrizioneOrganizzazione = ModuliComuni.FunzioniComuni.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
+                descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 selectQuery = "Select TipiFlag3.DescrizioneFlag3 as Descrizione,"
                 selectQuery &= " count(*) as Quantità,"

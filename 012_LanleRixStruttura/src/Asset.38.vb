@@ -274,7 +274,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 ' The organization description is read before the object dialog, so this database
                 ' read happens even when the user then cancels.
-                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                 ' Only workstations and hardware are offered at this level; enterprise services
                 ' are not grouped by area.
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
@@ -1125,7 +1125,7 @@ Partial Public Class Asset
                 SIDFornitore = NodoSelezionato.Tag.SIDFornitore
                 ' Both the organization and the supplier key from the Tag are needed for the
                 ' title.
-                DescrizioneFornitore = LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
+                DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
@@ -1402,7 +1402,7 @@ Partial Public Class Asset
                 SIDFornitore = NodoSelezionato.Tag.SIDFornitore
                 SIDContratto = NodoSelezionato.Tag.SIDContratto
                 ' As at the contract node, the supplier key serves only the description lookup.
-                DescrizioneContratto = LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
+                DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
@@ -1663,7 +1663,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoGruppoSupporto1 = NodoSelezionato.Tag.SIDTipoGruppoSupporto1
                 ' The description lookup needs the organization and the first-level key.
-                DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
@@ -1797,7 +1797,7 @@ Partial Public Class Asset
                 SIDTipoGruppoSupporto1 = NodoSelezionato.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoSelezionato.Tag.SIDTipoGruppoSupporto2
                 ' The description lookup needs both parent keys, like the filters below.
-                DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
@@ -2002,7 +2002,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoHardware = NodoSelezionato.Tag.SIDTipoHardware
                 ' The hardware type description goes into the title.
-                DescrizioneTipoHardware = LeggiDescrizioneTipoHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoHardware)
+                DescrizioneTipoHardware = ModuliComuni_internal.LeggiDescrizioneTipoHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoHardware)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select ProduttoriHardware.DescrizioneProduttore as Descrizione,"
@@ -2035,7 +2035,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoHardware = NodoSelezionato.Tag.SIDTipoHardware
                 SIDProduttoreHardware = NodoSelezionato.Tag.SIDProduttoreHardware
-                DescrizioneProduttoreHardware = LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware)
+                DescrizioneProduttoreHardware = ModuliComuni_internal.LeggiDescrizioneProduttoreHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select ModelliHardware.DescrizioneModello as Descrizione,"
@@ -2422,7 +2422,7 @@ Partial Public Class Asset
 
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoProblema1 = NodoSelezionato.Tag.SIDTipoProblema1
-                DescrizioneTipoProblema1 = LeggiDescrizioneTipoProblema1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoProblema1)
+                DescrizioneTipoProblema1 = ModuliComuni_internal.LeggiDescrizioneTipoProblema1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoProblema1)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select TipiProblema2.DescrizioneTipoProblema2 as Descrizione,"
@@ -2497,7 +2497,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoProblema1 = NodoSelezionato.Tag.SIDTipoProblema1
                 SIDTipoProblema2 = NodoSelezionato.Tag.SIDTipoProblema2
-                DescrizioneTipoProblema2 = LeggiDescrizioneTipoProblema2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2)
+                DescrizioneTipoProblema2 = ModuliComuni_internal.LeggiDescrizioneTipoProblema2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select TipiProblema3.DescrizioneTipoProblema3 as Descrizione,"
@@ -2642,7 +2642,7 @@ Partial Public Class Asset
 
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoSoluzione1 = NodoSelezionato.Tag.SIDTipoSoluzione1
-                DescrizioneTipoSoluzione1 = LeggiDescrizioneTipoSoluzione1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoSoluzione1)
+                DescrizioneTipoSoluzione1 = ModuliComuni_internal.LeggiDescrizioneTipoSoluzione1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoSoluzione1)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select TipiSoluzione2.DescrizioneTipoSoluzione2 as Descrizione,"
@@ -2717,7 +2717,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 SIDTipoSoluzione1 = NodoSelezionato.Tag.SIDTipoSoluzione1
                 SIDTipoSoluzione2 = NodoSelezionato.Tag.SIDTipoSoluzione2
-                DescrizioneTipoSoluzione2 = LeggiDescrizioneTipoSoluzione2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoSoluzione1, SIDTipoSoluzione2)
+                DescrizioneTipoSoluzione2 = ModuliComuni_internal.LeggiDescrizioneTipoSoluzione2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoSoluzione1, SIDTipoSoluzione2)
 
                 MyQuerySelezione = ""
                 MyQuerySelezione = MyQuerySelezione & "Select TipiSoluzione3.DescrizioneTipoSoluzione3 as Descrizione,"

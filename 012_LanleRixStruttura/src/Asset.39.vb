@@ -166,7 +166,7 @@ Partial Public Class Asset
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
                             SIDContratto = CType(TreeNodeInst.Tag.SIDContratto, System.Guid)
                             DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                            DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
+                            DescrizioneContratto = LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
                             FromClause = " from (select SIDOrganizzazione, SIDContratto, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                             FromClause = FromClause & " from (select SIDOrganizzazione, SIDContratto, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
                             FromClause = FromClause & "        from StoricoChiamate"

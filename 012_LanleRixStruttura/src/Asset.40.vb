@@ -60,7 +60,7 @@ Partial Public Class Asset
         ' earlier totals.
         DDiniziale = DATA_DUMMY
         ' If this dialog is cancelled, nothing is built and the event is not raised.
-        If F.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataBreve, "", DDiniziale) Then
+        If F.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataBreve_internal, "", DDiniziale) Then
             If DDiniziale <> DATA_DUMMY Then
                 ' The date is padded into an ODBC date escape. Example: 5 March 2024 gives "2024",
                 ' "03", "05", which become { d '2024-03-05' }.
@@ -75,7 +75,7 @@ Partial Public Class Asset
             DDFinale = DATA_DUMMY
             ' Cancelling the end-date dialog also ends the method without raising the event. A
             ' start bound already built is then discarded.
-            If F.ShowDialogConDati(My.Resources.Data_finale, DateTimePickerFormat.Custom, FormatoDataBreve, "", DDFinale) Then
+            If F.ShowDialogConDati(My.Resources.Data_finale, DateTimePickerFormat.Custom, FormatoDataBreve_internal, "", DDFinale) Then
                 If DDFinale <> DATA_DUMMY Then
                     SDDfinale = Strings.Right("0000" & DDFinale.Year, 4)
                     MMDfinale = Strings.Right("00" & DDFinale.Month, 2)
@@ -96,7 +96,7 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.OrganizzazioneScheda
 
                         SIDOrganizzazione = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
 
                         ' AP is the shared from clause for the totals, count and list queries.
                         ' Calls are grouped by day: openings on the DataApertura day, closings on
@@ -178,8 +178,8 @@ Partial Public Class Asset
                         ' SIDFornitoreSupporto.
                         SIDFornitoreSupporto = CType(NodoSelezionato.Tag.SIDFornitore, Guid)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneFornitoreSupporto = LeggiDescrizioneFornitore(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneFornitoreSupporto = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto)
 
                         AP = " from (select SIDOrganizzazione, SIDFornitoreSupporto, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         AP &= " from (select SIDOrganizzazione, SIDFornitoreSupporto, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
@@ -228,9 +228,9 @@ Partial Public Class Asset
                         SIDFornitoreSupporto = CType(NodoSelezionato.Tag.SIDFornitore, Guid)
                         SIDContratto = CType(NodoSelezionato.Tag.SIDContratto, Guid)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneFornitoreSupporto = LeggiDescrizioneFornitore(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto)
-                        DescrizioneContratto = LeggiDescrizioneContratto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto, SIDContratto)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneFornitoreSupporto = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto)
+                        DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDFornitoreSupporto, SIDContratto)
 
                         AP = " from (select SIDOrganizzazione, SIDFornitoreSupporto, SIDContratto, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         AP &= " from (select SIDOrganizzazione, SIDFornitoreSupporto, SIDContratto, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
@@ -281,8 +281,8 @@ Partial Public Class Asset
                         SIDOrganizzazione = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
                         SIDTipoGruppoSupporto1 = CType(NodoSelezionato.Tag.SIDTipoGruppoSupporto1, Guid)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
 
                         AP = " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         AP &= " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
@@ -331,9 +331,9 @@ Partial Public Class Asset
                         SIDTipoGruppoSupporto1 = CType(NodoSelezionato.Tag.SIDTipoGruppoSupporto1, Guid)
                         SIDTipoGruppoSupporto2 = CType(NodoSelezionato.Tag.SIDTipoGruppoSupporto2, Guid)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                        DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                        DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
 
                         AP = " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         AP &= " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
@@ -384,10 +384,10 @@ Partial Public Class Asset
                         SIDTipoGruppoSupporto2 = CType(NodoSelezionato.Tag.SIDTipoGruppoSupporto2, Guid)
                         SIDGruppoSupporto = CType(NodoSelezionato.Tag.SIDGruppoSupporto, Guid)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                        DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
-                        DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                        DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                        DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
 
                         AP = " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         AP &= " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
@@ -442,11 +442,11 @@ Partial Public Class Asset
                         SIDGruppoSupporto = CType(NodoSelezionato.Tag.SIDGruppoSupporto, Guid)
                         StringaSIDOperatore = CType(NodoSelezionato.Tag.StringaSIDOperatoreNT, String)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
-                        DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                        DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
-                        DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
-                        DescrizioneOperatore = LeggiDescrizioneOperatore350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatore)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                        DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                        DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
+                        DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatore)
 
                         AP = " from (select SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDOperatoreNT, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                         ' SIDOperatoreAssegnato is renamed SIDOperatoreNT so that the join below
@@ -518,10 +518,10 @@ Partial Public Class Asset
                         SIDOrganizzazione = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
                         StringaSIDOperatore = CType(NodoSelezionato.Tag.StringaSIDOperatoreNT, String)
 
-                        DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
+                        DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDatabase, SIDOrganizzazione)
                         ' This node carries only the organization and operator, so GUID_NULLO is
                         ' passed for the three group levels.
-                        DescrizioneOperatore = LeggiDescrizioneOperatore350(NomeServer, NomeDatabase, SIDOrganizzazione, GUID_NULLO, GUID_NULLO, GUID_NULLO, StringaSIDOperatore)
+                        DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(NomeServer, NomeDatabase, SIDOrganizzazione, GUID_NULLO, GUID_NULLO, GUID_NULLO, StringaSIDOperatore)
 
                         ' Unlike the group-operator case, grouping here ignores support groups, so
                         ' each row is the operator's daily total across the organization.
@@ -595,7 +595,7 @@ Partial Public Class Asset
 
                 ' Query, QueryConteggio and QueryPerElenco are sent together. Without a start
                 ' date, Query is the constant zero row.
-                RaiseEvent RichiestaQueryGraficoBacklogTicket(NomeServer, NomeDatabase, ConnectionTimeOut, Query, QueryConteggio, QueryPerElenco, Titolo, Note)
+                RaiseEvent RichiestaQueryGraficoBacklogTicket(NomeServer, NomeDatabase, ConnectionTimeOut_internal, Query, QueryConteggio, QueryPerElenco, Titolo, Note)
 
             End If
         End If

@@ -91,7 +91,7 @@ Partial Public Class Asset
 
                                 ' The description is read from the database before the query
                                 ' text is built, and it only feeds the caption texts.
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
 
                                 TestoFiltroSLA = My.Resources.Livello_del_servizio_per & " " & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione
 
@@ -99,7 +99,7 @@ Partial Public Class Asset
                                 ' QuerySomma and QueryInterna. The where clause appended after
                                 ' End Select assumes that one of them ran.
                                 Select Case TipoOggettoSLAScelto
-                                    Case TipoOggettoSLA.TempoGestione
+                                    Case TipoOggettoSLA.RESPONSE
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Organizzazione & " " & DescrizioneOrganizzazione
                                         ' With no GROUP BY, this outer select always returns
                                         ' exactly one row. When no day survives the filters,
@@ -232,12 +232,12 @@ Partial Public Class Asset
                                             ' "0007"; hour 9 gives "009" and then "09".
                                             ' Milliseconds are not written, so the bound is
                                             ' truncated to the whole second.
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The ODBC { ts '...' } escape is read by SQL Server
                                             ' as a datetime literal. It is compared with the day
                                             ' key from cast(... as date), which is midnight, not
@@ -248,12 +248,12 @@ Partial Public Class Asset
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             ' For the same reason, an end bound keeps its whole
                                             ' day whatever its time. An end at 00:01 still
                                             ' includes tickets assigned at 23:00 that day,
@@ -265,8 +265,8 @@ Partial Public Class Asset
                                     ' dbo.FNDateFixLimit. The result columns are therefore the
                                     ' ChiamateChiuse columns instead of the ChiamateAssegnate
                                     ' ones.
-                                    Case TipoOggettoSLA.TempoRisoluzionePrimoLivello
-                                        TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Organizzazione & " " & LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                    Case TipoOggettoSLA.FIX
+                                        TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Organizzazione & " " & ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
                                         QuerySomma = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         QuerySomma = QuerySomma & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"
                                         QuerySomma = QuerySomma & " sum(ChiamateChiuseNonSospeseFuoriTempoTotali) as ChiamateChiuseNonSospeseFuoriTempoTotali,"
@@ -339,24 +339,24 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, DataChiusura) as QueryEsterna"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' Compared against the day key, so a start time
                                             ' after 00:00:00 drops the tickets closed on that
                                             ' day entirely.
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             ' An end bound with any time part keeps every ticket
                                             ' closed on its own day.
                                             Filtro = Filtro & " and DataChiusura <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
@@ -388,7 +388,7 @@ Partial Public Class Asset
                                 GID = Nodo.Tag.SIDOrganizzazione
                                 GIDContratto = Nodo.Tag.SIDContratto
 
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
                                 ' The contract description is looked up by organisation and
                                 ' contract together.
                                 DescrizioneContratto = LeggiDescrizioneContratto250(NomeServer, NomeDB, GID, GIDContratto)
@@ -398,7 +398,7 @@ Partial Public Class Asset
                                 TestoFiltroSLA = My.Resources.Livello_del_servizio_per & " " & My.Resources.Contratto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneContratto
 
                                 Select Case TipoOggettoSLAScelto
-                                    Case TipoOggettoSLA.TempoGestione
+                                    Case TipoOggettoSLA.RESPONSE
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Contratto & " " & DescrizioneOrganizzazione & "/" & DescrizioneContratto
 
                                         QuerySomma = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
@@ -475,28 +475,28 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDContratto, DataAssegnazione) as QueryEsterna"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' Same day-key rule as the organisation case: a
                                             ' start time after midnight excludes its own day.
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             ' An end bound keeps its entire day, whatever its
                                             ' time part.
                                             Filtro = Filtro & " and DataAssegnazione <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
-                                    Case TipoOggettoSLA.TempoRisoluzionePrimoLivello
+                                    Case TipoOggettoSLA.FIX
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Contratto & " " & DescrizioneOrganizzazione & "/" & DescrizioneContratto
 
                                         QuerySomma = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
@@ -565,23 +565,23 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDContratto, DataChiusura) as QueryEsterna"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares with the closing day key,
                                             ' so only a start at 00:00:00 includes its own day.
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataChiusura <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                 End Select
@@ -606,13 +606,13 @@ Partial Public Class Asset
                                 GID = Nodo.Tag.SIDOrganizzazione
                                 GIDGruppoSupporto = Nodo.Tag.SIDGruppoSupporto
 
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
-                                DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDB, GID, GIDGruppoSupporto)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDB, GID, GIDGruppoSupporto)
 
                                 TestoFiltroSLA = My.Resources.Livello_del_servizio_per & " " & My.Resources.Gruppo_di_supporto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto
 
                                 Select Case TipoOggettoSLAScelto
-                                    Case TipoOggettoSLA.TempoGestione
+                                    Case TipoOggettoSLA.RESPONSE
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Gruppo_di_supporto & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto
 
                                         QuerySomma = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
@@ -683,26 +683,26 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, DataAssegnazione) as QueryEsterna"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares against the day key, so a
                                             ' start time after midnight drops its own day.
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataAssegnazione <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
-                                    Case TipoOggettoSLA.TempoRisoluzionePrimoLivello
+                                    Case TipoOggettoSLA.FIX
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Gruppo_di_supporto & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto
 
                                         QuerySomma = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
@@ -771,21 +771,21 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, DataChiusura) as QueryEsterna"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataChiusura <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                 End Select
@@ -813,17 +813,17 @@ Partial Public Class Asset
                                 GIDGruppoSupporto = Nodo.Tag.SIDGruppoSupporto
                                 GIDOperatore = Nodo.Tag.SIDOperatore
 
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
 
-                                DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDB, GID, GIDGruppoSupporto)
+                                DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDB, GID, GIDGruppoSupporto)
                                 ' The operator description is read in the context of its
                                 ' support group.
-                                DescrizioneOperatore = LeggiDescrizioneOperatore250(NomeServer, NomeDB, GID, GIDGruppoSupporto, GIDOperatore)
+                                DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore250(NomeServer, NomeDB, GID, GIDGruppoSupporto, GIDOperatore)
 
                                 TestoFiltroSLA = My.Resources.Livello_del_servizio_per & " " & My.Resources.Operatore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto & "/" & DescrizioneOperatore
 
                                 Select Case TipoOggettoSLAScelto
-                                    Case TipoOggettoSLA.TempoGestione
+                                    Case TipoOggettoSLA.RESPONSE
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Operatore & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto & "/" & DescrizioneOperatore
 
                                         QuerySomma = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
@@ -912,27 +912,27 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares against the day key of
                                             ' QueryEsterna, so the start-of-day rule of the
                                             ' other cases applies here too.
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataAssegnazione <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
-                                    Case TipoOggettoSLA.TempoRisoluzionePrimoLivello
+                                    Case TipoOggettoSLA.FIX
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Operatore & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto & "/" & DescrizioneOperatore
 
                                         QuerySomma = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
@@ -1010,21 +1010,21 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataChiusura <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                 End Select
@@ -1061,15 +1061,15 @@ Partial Public Class Asset
                                 GIDGruppoSupporto = Nodo.Tag.SIDGruppoSupporto
                                 GIDOperatore = Nodo.Tag.SIDOperatore
 
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
-                                DescrizioneOperatore = LeggiDescrizioneOperatore250(NomeServer, NomeDB, GID, GIDGruppoSupporto, GIDOperatore)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDB, GID)
+                                DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore250(NomeServer, NomeDB, GID, GIDGruppoSupporto, GIDOperatore)
 
                                 ' Uses the Operatore wording and leaves the group out of the
                                 ' text, matching a query that spans all groups.
                                 TestoFiltroSLA = My.Resources.Livello_del_servizio_per & " " & My.Resources.Operatore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneOperatore
 
                                 Select Case TipoOggettoSLAScelto
-                                    Case TipoOggettoSLA.TempoGestione
+                                    Case TipoOggettoSLA.RESPONSE
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Operatore & " " & DescrizioneOrganizzazione & "/" & DescrizioneOperatore
 
                                         QuerySomma = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
@@ -1144,24 +1144,24 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataAssegnazione <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
-                                    Case TipoOggettoSLA.TempoRisoluzionePrimoLivello
+                                    Case TipoOggettoSLA.FIX
                                         TestoFiltroServers = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Operatore & " " & DescrizioneOrganizzazione & "/" & DescrizioneOperatore
 
                                         QuerySomma = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
@@ -1236,21 +1236,21 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataInizio.Year, 4)
-                                            ParteMeseComune = Right("00" & DataInizio.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataInizio.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
-                                            ParteAnnoComune = Right("0000" & DataFine.Year, 4)
-                                            ParteMeseComune = Right("00" & DataFine.Month, 2)
-                                            ParteGiornoComune = Right("00" & DataFine.Day, 2)
-                                            ParteOraComune = Right("00" & DataFine.Hour, 2)
-                                            ParteMinutiComune = Right("00" & DataFine.Minute, 2)
-                                            ParteSecondiComune = Right("00" & DataFine.Second, 2)
+                                            ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
+                                            ParteMeseComune = Strings.Right("00" & DataFine.Month, 2)
+                                            ParteGiornoComune = Strings.Right("00" & DataFine.Day, 2)
+                                            ParteOraComune = Strings.Right("00" & DataFine.Hour, 2)
+                                            ParteMinutiComune = Strings.Right("00" & DataFine.Minute, 2)
+                                            ParteSecondiComune = Strings.Right("00" & DataFine.Second, 2)
                                             Filtro = Filtro & " and DataChiusura <= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
                                         End If
                                 End Select

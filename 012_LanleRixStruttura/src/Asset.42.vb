@@ -85,14 +85,14 @@ Partial Public Class Asset
                                 Organizzazione1 = UltimoNodoSelezionato.Tag.SIDOrganizzazione
                                 ' The name is used only for the captions. The query itself filters
                                 ' on Organizzazione1.
-                                NomeOrganizzazione = LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
+                                NomeOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
                                 ' Descrizione is the chart title. It names the level and the
                                 ' organisation but not the measure, which goes into NonDisponibile
                                 ' instead.
                                 Descrizione = My.Resources.Livello_del_servizio_per & " " & My.Resources.Organizzazione.ToLower & " " & NomeOrganizzazione
 
                                 Select Case Ritorno2
-                                    Case TipoOggettoSLA.Chiamata
+                                    Case TipoOggettoSLA.RESPONSE
                                         ' NonDisponibile starts as the measure name plus the node.
                                         ' The date range text is added to it after the query has
                                         ' been built.
@@ -241,7 +241,7 @@ Partial Public Class Asset
                                     ' The closure branch mirrors the assignment branch. It uses
                                     ' DataChiusura for the date and FNDateFixLimit for the limit.
                                     ' The same UNION, NULL and suspended-ticket rules apply.
-                                    Case TipoOggettoSLA.FineTicket
+                                    Case TipoOggettoSLA.FIX
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Organizzazione & " " & NomeOrganizzazione
                                         Query = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         Query = Query & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"
@@ -355,14 +355,14 @@ Partial Public Class Asset
 
                                 Organizzazione1 = UltimoNodoSelezionato.Tag.SIDOrganizzazione
                                 Contratto1 = UltimoNodoSelezionato.Tag.SIDContratto
-                                NomeOrganizzazione = LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
+                                NomeOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
                                 ' The contract name lookup needs both the organisation and the
                                 ' contract. A contract is identified within its organisation here.
                                 NomeContratto = LeggiDescrizioneContratto250(ServerNT, DataBaseNT, Organizzazione1, Contratto1)
                                 Descrizione = My.Resources.Livello_del_servizio_per & " " & My.Resources.Contratto.ToLower & " " & NomeOrganizzazione & "/" & NomeContratto
 
                                 Select Case Ritorno2
-                                    Case TipoOggettoSLA.Chiamata
+                                    Case TipoOggettoSLA.RESPONSE
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Contratto & " " & NomeOrganizzazione & "/" & NomeContratto
                                         Query = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
                                         Query = Query & " sum(ChiamateAssegnateNonSospeseInTempoTotali) as ChiamateAssegnateNonSospeseInTempoTotali,"
@@ -457,7 +457,7 @@ Partial Public Class Asset
                                             WhereData = WhereData & " and DataAssegnazione <= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
                                         End If
-                                    Case TipoOggettoSLA.FineTicket
+                                    Case TipoOggettoSLA.FIX
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Contratto & " " & NomeOrganizzazione & "/" & NomeContratto
                                         Query = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         Query = Query & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"
@@ -559,14 +559,14 @@ Partial Public Class Asset
 
                                 Organizzazione1 = UltimoNodoSelezionato.Tag.SIDOrganizzazione
                                 GruppoSupporto1 = UltimoNodoSelezionato.Tag.SIDGruppoSupporto
-                                NomeOrganizzazione = LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
+                                NomeOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
                                 ' The support group name lookup is scoped to the organisation,
                                 ' like the contract.
-                                NomeGruppoSupporto = LeggiDescrizioneGruppoSupporto250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1)
+                                NomeGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1)
                                 Descrizione = My.Resources.Livello_del_servizio_per & " " & My.Resources.Gruppo_di_supporto.ToLower & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto
 
                                 Select Case Ritorno2
-                                    Case TipoOggettoSLA.Chiamata
+                                    Case TipoOggettoSLA.RESPONSE
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Gruppo_di_supporto & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto
                                         Query = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
                                         Query = Query & " sum(ChiamateAssegnateNonSospeseInTempoTotali) as ChiamateAssegnateNonSospeseInTempoTotali,"
@@ -658,7 +658,7 @@ Partial Public Class Asset
                                             WhereData = WhereData & " and DataAssegnazione <= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
                                         End If
-                                    Case TipoOggettoSLA.FineTicket
+                                    Case TipoOggettoSLA.FIX
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Gruppo_di_supporto & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto
                                         Query = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         Query = Query & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"
@@ -762,15 +762,15 @@ Partial Public Class Asset
                                 Organizzazione1 = UltimoNodoSelezionato.Tag.SIDOrganizzazione
                                 GruppoSupporto1 = UltimoNodoSelezionato.Tag.SIDGruppoSupporto
                                 Operatore1 = UltimoNodoSelezionato.Tag.SIDOperatore
-                                NomeOrganizzazione = LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
-                                NomeGruppoSupporto = LeggiDescrizioneGruppoSupporto250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1)
+                                NomeOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
+                                NomeGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1)
                                 ' For an operator under a group, the name lookup takes the
                                 ' organisation, the group and the operator together.
-                                NomeOperatore = LeggiDescrizioneOperatore250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1, Operatore1)
+                                NomeOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1, Operatore1)
                                 Descrizione = My.Resources.Livello_del_servizio_per & " " & My.Resources.Operatore.ToLower & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto & "/" & NomeOperatore
 
                                 Select Case Ritorno2
-                                    Case TipoOggettoSLA.Chiamata
+                                    Case TipoOggettoSLA.RESPONSE
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Operatore & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto & "/" & NomeOperatore
                                         Query = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
                                         Query = Query & " sum(ChiamateAssegnateNonSospeseInTempoTotali) as ChiamateAssegnateNonSospeseInTempoTotali,"
@@ -884,7 +884,7 @@ Partial Public Class Asset
                                             WhereData = WhereData & " and DataAssegnazione <= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
                                         End If
-                                    Case TipoOggettoSLA.FineTicket
+                                    Case TipoOggettoSLA.FIX
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Operatore & " " & NomeOrganizzazione & "/" & NomeGruppoSupporto & "/" & NomeOperatore
                                         ' This is the closure measure for one operator. The
                                         ' grouping, join and filters are the same as in the
@@ -1011,14 +1011,14 @@ Partial Public Class Asset
                                 Organizzazione1 = UltimoNodoSelezionato.Tag.SIDOrganizzazione
                                 GruppoSupporto1 = UltimoNodoSelezionato.Tag.SIDGruppoSupporto
                                 Operatore1 = UltimoNodoSelezionato.Tag.SIDOperatore
-                                NomeOrganizzazione = LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
+                                NomeOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(ServerNT, DataBaseNT, Organizzazione1)
                                 ' GruppoSupporto1 is used here only to look up the operator's
                                 ' name. The query built below never filters on it.
-                                NomeOperatore = LeggiDescrizioneOperatore250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1, Operatore1)
+                                NomeOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore250(ServerNT, DataBaseNT, Organizzazione1, GruppoSupporto1, Operatore1)
                                 Descrizione = My.Resources.Livello_del_servizio_per & " " & My.Resources.Operatore.ToLower & " " & NomeOrganizzazione & "/" & NomeOperatore
 
                                 Select Case Ritorno2
-                                    Case TipoOggettoSLA.Chiamata
+                                    Case TipoOggettoSLA.RESPONSE
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket & ". " & My.Resources.Operatore & " " & NomeOrganizzazione & "/" & NomeOperatore
                                         Query = "Select sum(ChiamateAssegnateTotali) as ChiamateAssegnateTotali,"
                                         Query = Query & " sum(ChiamateAssegnateNonSospeseInTempoTotali) as ChiamateAssegnateNonSospeseInTempoTotali,"
@@ -1114,7 +1114,7 @@ Partial Public Class Asset
                                             WhereData = WhereData & " and DataAssegnazione <= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
                                         End If
-                                    Case TipoOggettoSLA.FineTicket
+                                    Case TipoOggettoSLA.FIX
                                         NonDisponibile = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket & ". " & My.Resources.Operatore & " " & NomeOrganizzazione & "/" & NomeOperatore
                                         Query = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         Query = Query & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"

@@ -112,7 +112,7 @@ Partial Public Class Asset
                     Select Case TipoNodo
                         Case TipoNodoAlberoStruttura.Organizzazione
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione
                             ' Outer level: sums the per-day rows of QueryEsterna into one row
@@ -413,8 +413,8 @@ Partial Public Class Asset
                             SIDFornitore = NodoCorrente.Tag.SIDFornitore
                             ' Both descriptions come from the node's own server and database.
                             ' The titles join them as organisation/supplier.
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneFornitore = LeggiDescrizioneFornitore(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Fornitore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Fornitore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -676,11 +676,11 @@ Partial Public Class Asset
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             SIDFornitore = NodoCorrente.Tag.SIDFornitore
                             SIDContratto = NodoCorrente.Tag.SIDContratto
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneFornitore = LeggiDescrizioneFornitore(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore)
                             ' The contract description is looked up with the full chain of
                             ' ids: organisation, supplier and contract.
-                            DescrizioneContratto = LeggiDescrizioneContratto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore, SIDContratto)
+                            DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDFornitore, SIDContratto)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Contratto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Contratto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -952,8 +952,8 @@ Partial Public Class Asset
 
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -1213,9 +1213,9 @@ Partial Public Class Asset
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
                             SIDTipoGruppoSupporto2 = NodoCorrente.Tag.SIDTipoGruppoSupporto2
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                            DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                            DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -1489,10 +1489,10 @@ Partial Public Class Asset
                             SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
                             SIDTipoGruppoSupporto2 = NodoCorrente.Tag.SIDTipoGruppoSupporto2
                             SIDGruppoSupporto = NodoCorrente.Tag.SIDGruppoSupporto
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                            DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
-                            DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                            DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                            DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Gruppo_di_supporto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2 & "/" & DescrizioneGruppoSupporto
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Gruppo_di_supporto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2 & "/" & DescrizioneGruppoSupporto
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -1784,11 +1784,11 @@ Partial Public Class Asset
                             ' string, not as a Guid.
                             Dim StringaSIDOperatoreNT As String = NodoCorrente.Tag.StringaSIDOperatoreNT
 
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneTipoGruppoSupporto1 = LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
-                            DescrizioneTipoGruppoSupporto2 = LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
-                            DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
-                            DescrizioneOperatore = LeggiDescrizioneOperatore350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatoreNT)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1)
+                            DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
+                            DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto)
+                            DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatoreNT)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Operatore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2 & "/" & DescrizioneGruppoSupporto & "/" & DescrizioneOperatore
                             TitoloListaOrizzontale = My.Resources.Valutazione_per & " " & My.Resources.Operatore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupporto1 & "/" & DescrizioneTipoGruppoSupporto2 & "/" & DescrizioneGruppoSupporto & "/" & DescrizioneOperatore
                             StrSQL = "select sum(ChiamateVoto00Totali) as ChiamateVoto00Totali,"
@@ -2117,8 +2117,8 @@ Partial Public Class Asset
                             ' LeggiDescrizioneOperatore350. The query below does not use them.
                             Dim StringaSIDOperatoreNT As String = NodoCorrente.Tag.StringaSIDOperatoreNT
 
-                            DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
-                            DescrizioneOperatore = LeggiDescrizioneOperatore350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatoreNT)
+                            DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
+                            DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(StrServerConnessione, StrDBConnessione, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, StringaSIDOperatoreNT)
                             ' This title shows only organisation/operator, with no group path,
                             ' unlike the operator node inside a group.
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Operatore.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneOperatore

@@ -52,6 +52,9 @@ Partial Public Class Asset
         VersioneLanleRixConsole_internal = VersioneLanleRixCorrente
     End Sub
 
+    ''' <summary>
+    ''' Supported databases older than this version get the updatable icon.
+    ''' </summary>
     Property VersioneAssemblyAllegatoPiùRecente() As Version
         Get
             Return VersioneAssemblyAllegatoPiùRecente_internal

@@ -483,7 +483,7 @@ Partial Public Class Asset
                 Dim SIDOrganizzazione As Guid = Nodo.Tag.SIDOrganizzazione
                 Dim SIDFornitore As Guid = Nodo.Tag.SIDFornitore
                 Dim AttributoSTYPEFornitore As ConfigurazioneLanleRix = Nodo.Tag.ConfigurazioneLanleRix
-                Dim TipoFornitore As TipoFornitore = Asset.TipoFornitore.NESSUNO
+                Dim TipoFornitore As TipoFornitore = TipoFornitore.NESSUNO
                 Dim FormScelta As New FormSceltaFraFornitoreAcquistoEFornitoreSupporto()
 
                 OptionSelect = False
@@ -499,8 +499,8 @@ Partial Public Class Asset
 
                 ' With this configuration value no dialog is shown and FORNITORE_ACQUISTO is used.
                 ' Any other value opens the choice form, and its result selects the column below.
-                If AttributoSTYPEFornitore = ConfigurazioneLanleRix.OrganizationIssuerOrganizationConsumerPostazioniSoloTipiSupportoFornitore Then
-                    TipoFornitore = Asset.TipoFornitore.FORNITORE_ACQUISTO
+                If AttributoSTYPEFornitore = ConfigurazioneLanleRix.ENTERPRISE Then
+                    TipoFornitore = TipoFornitore.FORNITORE_ACQUISTO
                 Else
                     ' The configuration value read from the Tag is passed to the dialog; the
                     ' returned TipoFornitore alone decides the branch below.
@@ -511,15 +511,15 @@ Partial Public Class Asset
                 ' the list runs filtered by organization alone.
                 Select Case TipoFornitore
 
-                    Case Asset.TipoFornitore.FORNITORE_ACQUISTO
+                    Case TipoFornitore.FORNITORE_ACQUISTO
                         Where &= "   and Hardware.SIDFornitoreAcquisto = '" & SIDFornitore.ToString & "'"
 
-                    Case Asset.TipoFornitore.FORNITORE_SUPPORTO
+                    Case TipoFornitore.FORNITORE_SUPPORTO
                         Where &= "   and Hardware.SIDFornitoreSupporto = '" & SIDFornitore.ToString & "'"
 
                     ' NESSUNO leaves before the include prompt and before the event; the Where
                     ' built so far is discarded.
-                    Case Asset.TipoFornitore.NESSUNO
+                    Case TipoFornitore.NESSUNO
                         Exit Sub
 
                 End Select

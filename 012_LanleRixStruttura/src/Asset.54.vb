@@ -798,7 +798,7 @@ TuttiGliOggettiHardware_Fornitori:
 
         ' With SoloFornitoreAcquistoSuHardware only the purchase supplier applies, so no dialog is
         ' shown.
-        If configurazione = ConfigurazioneLanleRix.SoloFornitoreAcquistoSuHardware Then
+        If configurazione = ConfigurazioneLanleRix.SMALLBUSINESS Then
             tipoFornitoreScelto = TipoFornitore.FORNITORE_ACQUISTO
         Else
             tipoFornitoreScelto = fSceltaTipoFornitore.ShowDialogConDati(configurazione)

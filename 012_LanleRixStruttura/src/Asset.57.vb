@@ -260,7 +260,7 @@ Partial Public Class Asset
 				' With SoloFornitoriAcquisto the choice dialog is skipped and the node always
 				' filters on the purchase supplier. Any other configuration lets the user pick
 				' between purchase and support supplier.
-				If ConfigurazioneLanleRix_ = ConfigurazioneLanleRix.SoloFornitoriAcquisto Then
+				If ConfigurazioneLanleRix_ = ConfigurazioneLanleRix.SMALLBUSINESS Then
 
 					TipoFornitore_ = TipoFornitore.FORNITORE_ACQUISTO
 

@@ -30,7 +30,7 @@ Partial Public Class Asset
         Dim NomeServer As String
         Dim NomeDatabase As String
 
-        Dim k As TipoQueryHardwareSoftwareServizi = TipoQueryHardwareSoftwareServizi.Elenco
+        Dim k As TipoQueryHardwareSoftwareServizi = TipoQueryHardwareSoftwareServizi.QueryStandard
         Dim TipoNodo As TipoNodoAlberoStruttura = 0
 
         Dim NodoSel As New TreeNode

@@ -22,10 +22,6 @@ Partial Public Class Asset
 
 #Region "Icone"
 
-    ''' <summary>
-    ''' Supported databases older than this version get the updatable icon.
-    ''' </summary>
-    Public Property VersioneAssemblyAllegatoPiùRecente As Version
 
 #End Region
 

@@ -110,7 +110,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti dell'organizzazione
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' count(*) counts HardwareComponentiHardware rows that share the same DriverClass,
                 ' description and TipoAggiornamento. Example: three machines that each have one
                 ' "USB Root Hub" row of the same class and update type give one line with count 3.
@@ -201,7 +201,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti dell'area
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' The join to Postazioni repeats every ancestor key. A workstation matches only
                 ' when its whole path from the organisation down equals the area's path. The
                 ' branches below extend this one key per level.
@@ -266,7 +266,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del sito
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' Site level: organisation, area and site must all match the workstation's own
                 ' columns.
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
@@ -332,7 +332,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del building
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -401,7 +401,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del piano
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -476,7 +476,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della room
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -557,7 +557,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della postazione
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -627,7 +627,7 @@ Partial Public Class Asset
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Componenti hardware del sistema
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' The flag is replaced here, whatever the dialog returned. It becomes True exactly
                 ' when the item's tag places it at GUID_POSTAZIONE_SCARICO_250. Both sides are
                 ' formatted by the same ToString, so this string test matches Guid equality.
@@ -706,7 +706,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del gruppo di servizi
-                TipoQuery = TipoQueryHardwareSoftwareServizi.GruppiServiziEnterprise
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 ' Three nested levels. The innermost select joins and filters, QueryInterna keeps
                 ' SIDHardware beside the component columns, and QueryMediana is grouped. Nothing
                 ' removes repeated rows. A machine linked to the group through two link rows
@@ -806,7 +806,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del servizio enterprise
-                TipoQuery = TipoQueryHardwareSoftwareServizi.GruppiServiziEnterprise
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 QueryString = "select count(*), DriverClass, DescrizioneComponenteHardware, TipoAggiornamento"
                 QueryString &= "  from (select DriverClass, DescrizioneComponenteHardware, TipoAggiornamento, SIDHardware"
                 QueryString &= "    from (select HardwareComponentiHardware.DriverClass as DriverClass,"
@@ -888,7 +888,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del gruppo di oggetti
-                TipoQuery = TipoQueryHardwareSoftwareServizi.GruppiServiziEnterprise
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 QueryString = "select count(*), DriverClass, DescrizioneComponenteHardware, TipoAggiornamento"
                 QueryString &= "  from (select DriverClass, DescrizioneComponenteHardware, TipoAggiornamento, SIDHardware"
                 QueryString &= "    from (select HardwareComponentiHardware.DriverClass as DriverClass,"
@@ -971,7 +971,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del tipo hardware
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1040,7 +1040,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del produttore
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1113,7 +1113,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del modello
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàHardwareComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1192,7 +1192,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del fornitore
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1260,7 +1260,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti dei centri di costo
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàHardwareComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1328,7 +1328,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti dei centri di costo
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1400,7 +1400,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti dei centri di costo
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -1478,7 +1478,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del flag 1
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàHardwareComponenteHardware,"
                 ' Without "as", SQL Server names these columns after their source columns:
                 ' DriverClass, DescrizioneComponenteHardware and TipoAggiornamento. These are the
@@ -1551,7 +1551,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del flag 2
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàHardwareComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware,"
@@ -1618,7 +1618,7 @@ Partial Public Class Asset
                     WhereExtString = ""
                 End If
                 ' Hardware installati su componenti del flag 3
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonDefinita
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryString = "select count(*) as QuantitàHardwareComponenteHardware,"
                 QueryString &= " HardwareComponentiHardware.DriverClass,"
                 QueryString &= " HardwareComponentiHardware.DescrizioneComponenteHardware,"

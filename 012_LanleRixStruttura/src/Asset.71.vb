@@ -729,7 +729,7 @@ Partial Public Class Asset
                 ' Mediana is True for service group and enterprise service. Every location and
                 ' classification branch sends Mediana False and Nothing as the query type.
                 Mediana = True
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonImportaSoftwareInvio
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' Only DriverClass, DescrizioneComponenteHardware, AggiornamentoAutomatico and
                 ' SIDHardware are visible outside the nested selects. A column wanted
                 ' downstream has to be added to the inner select list and to this outer one.
@@ -838,7 +838,7 @@ Partial Public Class Asset
                 End If
 
                 Mediana = True
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonImportaSoftwareInvio
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryInterna = "  from (select DriverClass, DescrizioneComponenteHardware, AggiornamentoAutomatico, SIDHardware"
                 QueryInterna = QueryInterna & "    from (select HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryInterna = QueryInterna & "            HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"
@@ -933,7 +933,7 @@ Partial Public Class Asset
                 End If
 
                 Mediana = False
-                TipoQuery = TipoQueryHardwareSoftwareServizi.NonImportaSoftwareInvio
+                TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                 QueryInterna = "  from (select DriverClass, DescrizioneComponenteHardware, AggiornamentoAutomatico, SIDHardware"
                 QueryInterna = QueryInterna & "    from (select HardwareComponentiHardware.DriverClass as DriverClass,"
                 QueryInterna = QueryInterna & "            HardwareComponentiHardware.DescrizioneComponenteHardware as DescrizioneComponenteHardware,"

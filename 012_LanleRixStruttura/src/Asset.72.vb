@@ -103,7 +103,7 @@ Partial Public Class Asset
             ' default value.
             Select Case unNodo
                 Case TipoNodoAlberoStruttura.OrganizzazioneServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -156,7 +156,7 @@ Partial Public Class Asset
                 ' branches down to the workstation. Decommissioned hardware is therefore
                 ' included whenever its workstation matches.
                 Case TipoNodoAlberoStruttura.AreaServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -175,7 +175,7 @@ Partial Public Class Asset
                 ' Postazioni row. The Tag must carry ancestor GUIDs that agree with that row,
                 ' or the result is empty.
                 Case TipoNodoAlberoStruttura.SitoServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -193,7 +193,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_sito + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.BuildingServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -213,7 +213,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_building + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.PianoServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -235,7 +235,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_piano + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.RoomServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -261,7 +261,7 @@ Partial Public Class Asset
                 ' When the selected workstation is the decommission one itself, the branch
                 ' still lists its hardware, because no FiltroScarico is applied here.
                 Case TipoNodoAlberoStruttura.PostazioneServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     SelectCount = "Select count(*) as Quantità"
                     SelectCount = SelectCount + " from ("
                     Join = " inner join Postazioni"
@@ -290,7 +290,7 @@ Partial Public Class Asset
                 ' and NumeroVCPU, and they reach hardware through the SEGruppiDiServizi… link
                 ' table instead of through Postazioni.
                 Case TipoNodoAlberoStruttura.GruppoDiServiziServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardwareInDatiGruppoDiServizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -358,7 +358,7 @@ Partial Public Class Asset
                 ' An enterprise service is matched together with its service group. The link
                 ' table row must carry both GUIDs from the Tag.
                 Case TipoNodoAlberoStruttura.SEServizioEnterpriseServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardwareInDatiGruppoDiServizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -412,7 +412,7 @@ Partial Public Class Asset
                 ' An object group is matched together with its service group and enterprise
                 ' service. All three link-table columns must match the Tag.
                 Case TipoNodoAlberoStruttura.GruppoDiOggettiServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardwareInDatiGruppoDiServizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -468,7 +468,7 @@ Partial Public Class Asset
                 ' join. Hardware without a workstation row is therefore also counted, unlike
                 ' in the location branches.
                 Case TipoNodoAlberoStruttura.FornitoreServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -498,7 +498,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_fornitore + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.TipoHardwareServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -525,7 +525,7 @@ Partial Public Class Asset
                 ' The producer is matched together with the hardware type, so a producer only
                 ' lists machines of the type the node sits under.
                 Case TipoNodoAlberoStruttura.ProduttoreServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -555,7 +555,7 @@ Partial Public Class Asset
                 ' The model predicate narrows by organization, type, producer and model. All
                 ' four GUIDs must come from the Tag.
                 Case TipoNodoAlberoStruttura.ModelloServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -585,7 +585,7 @@ Partial Public Class Asset
                 ' Cost centres nest in three levels. Each deeper level repeats the parent
                 ' level conditions on Hardware.
                 Case TipoNodoAlberoStruttura.CentroCostoPrimoLivelloServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -612,7 +612,7 @@ Partial Public Class Asset
                 ' Both the first- and second-level cost-centre columns must match, so a
                 ' second-level GUID under a different parent yields no rows.
                 Case TipoNodoAlberoStruttura.CentroCostoSecondoLivelloServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -640,7 +640,7 @@ Partial Public Class Asset
 
                 ' All three cost-centre levels must match on the same Hardware row.
                 Case TipoNodoAlberoStruttura.CentroCostoTerzoLivelloServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -671,7 +671,7 @@ Partial Public Class Asset
                 ' Each flag branch filters only on its own flag column. The other two flags
                 ' are not constrained.
                 Case TipoNodoAlberoStruttura.Flag1HardwareServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -696,7 +696,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_Flag1 + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.Flag2HardwareServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -721,7 +721,7 @@ Partial Public Class Asset
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_Flag2 + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.Flag3HardwareServerDB250
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.SistemiHardware
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                                      MsgBoxStyle.Question + MsgBoxStyle.YesNo, _
                                      My.Resources.Attenzione) = MsgBoxResult.No Then

@@ -124,7 +124,7 @@ Partial Public Class Asset
 			Case TipoNodoAlberoStruttura.Organizzazione
 				' Location, supplier, type, model, cost-centre and flag nodes pass Hardware. The
 				' three service nodes pass Servizi.
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				' Answering No adds a filter that drops discarded items. Answering Yes leaves the
 				' filter empty.
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
@@ -166,7 +166,7 @@ Partial Public Class Asset
 			' FiltroScaricati. The location columns exist only on Postazioni, which is why the
 			' join is needed.
 			Case TipoNodoAlberoStruttura.Area
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -185,7 +185,7 @@ Partial Public Class Asset
 			' Each deeper level repeats every ancestor's filter. The node's Tag must therefore
 			' carry the SIDs of all its ancestors, not only its own.
 			Case TipoNodoAlberoStruttura.Sito
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -202,7 +202,7 @@ Partial Public Class Asset
 				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_sito + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Building
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -221,7 +221,7 @@ Partial Public Class Asset
 				WhereFinale = " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_building + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Piano
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -242,7 +242,7 @@ Partial Public Class Asset
 				WhereFinale = " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_piano + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Room
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -265,7 +265,7 @@ Partial Public Class Asset
 				WhereFinale = " and Postazioni.SIDRoom = '" + SIDRoom.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_room + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Postazione
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				SelectTabellaFinta = "Select count(*) as Quantità"
 				SelectTabellaFinta &= " from ("
 				InnerJoin = " inner join Postazioni"
@@ -293,7 +293,7 @@ Partial Public Class Asset
 			' SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware rather than through
 			' Postazioni.
 			Case TipoNodoAlberoStruttura.GruppoDiServizi
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Servizi
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
@@ -352,7 +352,7 @@ Partial Public Class Asset
 			' The enterprise service filter is added on top of the service group filter, not in
 			' place of it.
 			Case TipoNodoAlberoStruttura.ServizioEnterprise
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Servizi
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
@@ -402,7 +402,7 @@ Partial Public Class Asset
 			' The object group filter is added on top of the service group and enterprise service
 			' filters.
 			Case TipoNodoAlberoStruttura.GruppoDiOggetti
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Servizi
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
@@ -456,7 +456,7 @@ Partial Public Class Asset
 			' Hardware directly, with no join. In these cases FiltroScaricati is part of both
 			' WhereIniziale and WhereFinale.
 			Case TipoNodoAlberoStruttura.Fornitore
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -479,7 +479,7 @@ Partial Public Class Asset
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_fornitore + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.TipoHardware
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -501,7 +501,7 @@ Partial Public Class Asset
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_tipo_hardware + " " + NodoInteressato.Text
 			' A producer node also filters on the hardware type. The Tag must carry both SIDs.
 			Case TipoNodoAlberoStruttura.ProduttoreHardware
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -525,7 +525,7 @@ Partial Public Class Asset
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_produttore + " " + NodoInteressato.Text
 			' A model node filters type, producer and model together in WhereIniziale.
 			Case TipoNodoAlberoStruttura.ModelloHardware
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -551,7 +551,7 @@ Partial Public Class Asset
 			' Each lower cost-centre level repeats the filters of the levels above it, so its Tag
 			' must carry those SIDs too.
 			Case TipoNodoAlberoStruttura.CentroCostoPrimoLivello
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -572,7 +572,7 @@ Partial Public Class Asset
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_centro_di_costo_di_primo_livello + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.CentroCostoSecondoLivello
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -595,7 +595,7 @@ Partial Public Class Asset
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_centro_di_costo_di_secondo_livello + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.CentroCostoTerzoLivello
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -621,7 +621,7 @@ Partial Public Class Asset
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_centro_di_costo_di_terzo_livello + " " + NodoInteressato.Text
 			' Each flag case filters one flag column on its own, together with the organisation.
 			Case TipoNodoAlberoStruttura.Flag1
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -642,7 +642,7 @@ Partial Public Class Asset
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_Flag1 + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Flag2
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False
@@ -663,7 +663,7 @@ Partial Public Class Asset
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_Flag2 + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Flag3
-				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.Hardware
+				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
 				If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
 					FiltroScaricati = "   and Hardware.SIDPostazione <> '" + FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
 					OutputSoloAssetVivi = False

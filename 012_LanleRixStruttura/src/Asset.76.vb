@@ -24,7 +24,7 @@ Partial Public Class Asset
         Dim DBQuery As String = ""
 
         ' TipoQuery starts at Nessuna. Only the group branches change it.
-        Dim TipoQuery As TipoQueryHardwareSoftwareServizi = TipoQueryHardwareSoftwareServizi.Nessuna
+        Dim TipoQuery As TipoQueryHardwareSoftwareServizi = TipoQueryHardwareSoftwareServizi.QueryStandard
 
         'dichiarazione delle variabili per contenere i dati relativi al nodo selezionato
         Dim TipoOggetto As TipoNodoAlberoStruttura = Nothing
@@ -113,7 +113,7 @@ Partial Public Class Asset
                     ' node type needs, from the organisation down to the selected level.
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ' This is the second prompt, shown only in the branches that offer it. The
                     ' dialog is YesNo, so there is no cancel: No excludes decommissioned hardware
@@ -186,7 +186,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDArea As Guid = CType(Nodo.Tag.SIDArea, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ToReturnQuery = " from Hardware"
                     ' The location levels are stored on the workstation and not on the hardware,
@@ -222,7 +222,7 @@ Partial Public Class Asset
                     Dim SIDArea As Guid = CType(Nodo.Tag.SIDArea, Guid)
                     Dim SIDSito As Guid = CType(Nodo.Tag.SIDSito, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ' The site level adds SIDSito to the organisation and area keys already
                     ' matched.
@@ -257,7 +257,7 @@ Partial Public Class Asset
                     Dim SIDSito As Guid = CType(Nodo.Tag.SIDSito, Guid)
                     Dim SIDBuilding As Guid = CType(Nodo.Tag.SIDBuilding, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ToReturnQuery = " from Hardware"
                     FromQuery = " inner join Postazioni"
@@ -293,7 +293,7 @@ Partial Public Class Asset
                     Dim SIDBuilding As Guid = CType(Nodo.Tag.SIDBuilding, Guid)
                     Dim SIDPiano As Guid = CType(Nodo.Tag.SIDPiano, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ToReturnQuery = " from Hardware"
                     FromQuery = " inner join Postazioni"
@@ -332,7 +332,7 @@ Partial Public Class Asset
                     Dim SIDPiano As Guid = CType(Nodo.Tag.SIDPiano, Guid)
                     Dim SIDRoom As Guid = CType(Nodo.Tag.SIDRoom, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ToReturnQuery = " from Hardware"
                     FromQuery = " inner join Postazioni"
@@ -376,7 +376,7 @@ Partial Public Class Asset
                     Dim SIDRoom As Guid = CType(Nodo.Tag.SIDRoom, Guid)
                     Dim SIDPostazione As Guid = CType(Nodo.Tag.SIDPostazione, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     ToReturnQuery = " from Hardware"
                     FromQuery = " inner join Postazioni"
@@ -423,7 +423,7 @@ Partial Public Class Asset
 
                     ' The group branches pass TipoQuery as Servizi. Every other branch passes
                     ' Nessuna.
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Servizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -499,7 +499,7 @@ Partial Public Class Asset
                     Dim SIDGruppoDiServizi As Guid = CType(Nodo.Tag.SIDGruppoDiServizi, Guid)
                     Dim SIDServizioEnterprise As Guid = CType(Nodo.Tag.SIDServizioEnterprise, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Servizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -558,7 +558,7 @@ Partial Public Class Asset
                     Dim SIDServizioEnterprise As Guid = CType(Nodo.Tag.SIDServizioEnterprise, Guid)
                     Dim SIDGruppoDiOggetti As Guid = CType(Nodo.Tag.SIDGruppoDiOggetti, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Servizi
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -619,7 +619,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDTipoHardware As Guid = CType(Nodo.Tag.SIDTipoHardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -667,7 +667,7 @@ Partial Public Class Asset
                     Dim SIDTipoHardware As Guid = CType(Nodo.Tag.SIDTipoHardware, Guid)
                     Dim SIDProduttoreHardware As Guid = CType(Nodo.Tag.SIDProduttoreHardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -716,7 +716,7 @@ Partial Public Class Asset
                     Dim SIDProduttoreHardware As Guid = CType(Nodo.Tag.SIDProduttoreHardware, Guid)
                     Dim SIDModelloHardware As Guid = CType(Nodo.Tag.SIDModelloHardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -764,7 +764,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDFornitore As Guid = CType(Nodo.Tag.SIDFornitore, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -809,7 +809,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDCentroCosto As Guid = CType(Nodo.Tag.SIDCentroCosto, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -855,7 +855,7 @@ Partial Public Class Asset
                     Dim SIDCentroCosto As Guid = CType(Nodo.Tag.SIDCentroCosto, Guid)
                     Dim SIDCentroSubCosto As Guid = CType(Nodo.Tag.SIDCentroSubCosto, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -902,7 +902,7 @@ Partial Public Class Asset
                     Dim SIDCentroSubCosto As Guid = CType(Nodo.Tag.SIDCentroSubCosto, Guid)
                     Dim SIDCentroSubSubCosto As Guid = CType(Nodo.Tag.SIDCentroSubSubCosto, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -951,7 +951,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDFlag1Hardware As Guid = CType(Nodo.Tag.SIDFlag1Hardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -994,7 +994,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDFlag2Hardware As Guid = CType(Nodo.Tag.SIDFlag2Hardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 
@@ -1037,7 +1037,7 @@ Partial Public Class Asset
                     Dim SIDOrganizzazione As Guid = CType(Nodo.Tag.SIDOrganizzazione, Guid)
                     Dim SIDFlag3Hardware As Guid = CType(Nodo.Tag.SIDFlag3Hardware, Guid)
 
-                    TipoQuery = TipoQueryHardwareSoftwareServizi.Nessuna
+                    TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
 
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
 

@@ -96,7 +96,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 ' SwEscludiPostazioneDiScarico is False in every branch. Exclusion of retired
                 ' hardware travels only as SQL text in the WHERE fragments.
                 SwEscludiPostazioneDiScarico = False
@@ -154,7 +154,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' Location lists start from the location table and walk down through Postazioni
                 ' and Hardware to HardwareServizi. Because all joins are inner joins, a location
@@ -198,7 +198,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' A site is identified by organization, area and site together. All three come
                 ' from the Tag and appear in both the join and the WHERE.
@@ -243,7 +243,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' A building needs four keys, from organization down to building, in the join to
                 ' Postazioni as well as in the filter.
@@ -293,7 +293,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' A floor adds SIDPiano to the building keys. Postazioni must match all five for a
                 ' workstation to count.
@@ -347,7 +347,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' A room adds SIDRoom as the sixth key, and the join to Postazioni compares all
                 ' six.
@@ -405,7 +405,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' For a workstation node the chain starts at Postazioni itself, so no location
                 ' table is joined. The WHERE lists every key from organization down to the
@@ -457,7 +457,7 @@ Partial Public Class Asset
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
                 End If
                 If SwProsegui = False Then Exit Sub
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' For a hardware node, SwCercaTesto is overwritten whatever the dialog left in it.
                 ' It becomes True when the hardware sits on the retired workstation and False
@@ -517,7 +517,7 @@ Partial Public Class Asset
                 ' that already carries its own WHERE. All other node types pass HardwareServizi
                 ' with separate FROM, JOIN and WHERE pieces. Keep the query type and the shape of
                 ' the fragments in step when changing either.
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServiziDistinti
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 SwEscludiPostazioneDiScarico = False
                 ' For service-group nodes the whole selection is packed into QueryFrom as a
                 ' two-level derived table. SIDHardware is in the DISTINCT list, so the same
@@ -613,7 +613,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServiziDistinti
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = "  from (select distinct ServiceName, DisplayName, StartMode, StartName, SIDHardware"
                 QueryFrom = QueryFrom & "    from (select HardwareServizi.ServiceName as ServiceName,"
@@ -686,7 +686,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServiziDistinti
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = "  from (select distinct ServiceName, DisplayName, StartMode, StartName, SIDHardware"
                 QueryFrom = QueryFrom & "    from (select HardwareServizi.ServiceName as ServiceName,"
@@ -757,7 +757,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 ' Starting from Hardware with an inner join to HardwareServizi leaves out hardware
                 ' that has no recorded services.
@@ -807,7 +807,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -857,7 +857,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -912,7 +912,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -961,7 +961,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -1011,7 +1011,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -1064,7 +1064,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -1118,7 +1118,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -1167,7 +1167,7 @@ Partial Public Class Asset
                 ' ********************************************************************************
                 '  Seleziono i Servizi di Windows appartenenti agli oggetti Hardware
                 ' ********************************************************************************
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"
@@ -1210,7 +1210,7 @@ Partial Public Class Asset
                 Else
                     WhereCercaPostazioneDiScarico = ""
                 End If
-                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.HardwareServizi
+                TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
                 SwEscludiPostazioneDiScarico = False
                 QueryFrom = " from Hardware"
                 QueryJoin = " inner join HardwareServizi"

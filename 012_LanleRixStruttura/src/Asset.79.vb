@@ -64,7 +64,7 @@ Partial Public Class Asset
 
         ' The default stays the result when the type is lanlerix (that case does nothing) or
         ' when the type matches no Case.
-        Dim StatoConnettore As LanleRix.StoredProcedures.ConnectorStatus = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusError
+        Dim StatoConnettore As LanleRix.StoredProcedures.ConnectorStatus = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_ERROR
 
         Dim UrlRemoting As String
         ' These instances only supply the type passed to Activator.GetObject. Each one is
@@ -151,11 +151,11 @@ Partial Public Class Asset
             ' Only the senza type checks the Windows service and the remote call. opn returns
             ' ConnectorStatusUnknow without contacting anything.
             Select Case TipoConnettore
-                Case LanleRix.StoredProcedures.ConnectorType.lanlerix
+                Case LanleRix.StoredProcedures.ConnectorType.WEB_PAGE
                     'nulla
-                Case LanleRix.StoredProcedures.ConnectorType.opn
-                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusUnknow
-                Case LanleRix.StoredProcedures.ConnectorType.senza
+                Case LanleRix.StoredProcedures.ConnectorType.WEB_SERVICE
+                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_WARNING
+                Case LanleRix.StoredProcedures.ConnectorType.NT_SERVICE
 
                     ' Both the server and the NT service name must be non-blank, or the
                     ' connector is reported as not contactable without touching the service
@@ -254,25 +254,25 @@ Partial Public Class Asset
                             ' running.
                             If ConnessioneRemotingServer = False Then
                                 If ServiceControllerConnettore.Status = ServiceProcess.ServiceControllerStatus.Running Then
-                                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusRunning
+                                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING
                                 Else
-                                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusPaused
+                                    StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_PAUSED
                                 End If
                             Else
-                                StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusUnreachableRemoting
+                                StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_WARNING
                             End If
                         Else
-                            StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusStopped
+                            StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_STOPPED
                         End If
                     Else
-                        StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusServerNonContattabileremoting
+                        StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_ERROR
                     End If
 
             End Select
         Else
             ' Reached when the database cannot be opened, the query fails, or the connector
             ' has no record.
-            StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusSQLease
+            StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_ERROR
         End If
 
         Return StatoConnettore
@@ -493,16 +493,16 @@ Partial Public Class Asset
         'Ricostruisci il Nodo, a seconda del tipo di connettore.
 
         ' tolto PUO_ESSERE_CONDIVISO = non fatto per BAR come richiesto
-        If DirectCast(NodoSelezionato.Tag, Object).StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.ConnectorStatusRunning Then
+        If DirectCast(NodoSelezionato.Tag, Object).StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
 
             NodoNuovo = NodoSelezionato.Nodes.Add(My.Resources.Condivisioni_dati)
-            NodoNuovo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Condivisione_Dati)
+            NodoNuovo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Condivisione_Dati)
 
             NodoNuovo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = LanleRix.StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
@@ -521,13 +521,13 @@ Partial Public Class Asset
             ConnettoreLanleRixConCaricaDataShares(NodoNuovo)
 
             NodoNuovo = NodoSelezionato.Nodes.Add(My.Resources.Condivisioni_script)
-            NodoNuovo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Condivisione_Script)
+            NodoNuovo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Condivisione_Script)
 
             NodoNuovo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = LanleRix.StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
@@ -545,14 +545,14 @@ Partial Public Class Asset
             ConnettoreLanleRixConCaricaScriptShares(NodoNuovo)
 
             NodoNuovo = NodoSelezionato.Nodes.Add(My.Resources.Log_aggiornamento)
-            NodoNuovo.Tag = New LanleRix.Struttura.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Aggiornamento_Log)
+            NodoNuovo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Aggiornamento_Log)
 
             NodoNuovo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_LOG)
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_LOG)
 
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = LanleRix.StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 

@@ -110,10 +110,10 @@ Partial Public Class Asset
                 Nodo_LanleRixStru.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_LanleRixStru.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_LanleRixStru.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_LanleRixStru.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_LanleRixStru.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                 ' Folder nodes use the closed folder image normally and the open one when
                 ' selected. The special nodes further down use one image for both states.
-                Nodo_LanleRixStru.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_LanleRixStru.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                 ' Carica
                 CaricaSistemaStrumentiLocali(Nodo_LanleRixStru)
             End If
@@ -133,8 +133,8 @@ Partial Public Class Asset
                     Nodo_ServiziEnt.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_ServiziEnt.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_ServiziEnt.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_ServiziEnt.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_ServiziEnt.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_ServiziEnt.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_ServiziEnt.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' *** Gruppi di servizi enterprise ***
 
@@ -146,8 +146,8 @@ Partial Public Class Asset
                     Nodo_GrServiziEnt.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_GrServiziEnt.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_GrServiziEnt.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_GrServiziEnt.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_GrServiziEnt.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_GrServiziEnt.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_GrServiziEnt.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' Carica
                     If Not NodoEspandi Is Nothing Then
@@ -174,8 +174,8 @@ Partial Public Class Asset
                     Nodo_FlagServiziEnt1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_FlagServiziEnt1.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_FlagServiziEnt1.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_FlagServiziEnt1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_FlagServiziEnt1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_FlagServiziEnt1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_FlagServiziEnt1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' Carica
                     CaricaTipiFlag1ServizioEnterprisePrimoValore(Nodo_FlagServiziEnt1)
@@ -190,8 +190,8 @@ Partial Public Class Asset
                     Nodo_FlagServiziEnt2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_FlagServiziEnt2.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_FlagServiziEnt2.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_FlagServiziEnt2.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_FlagServiziEnt2.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_FlagServiziEnt2.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_FlagServiziEnt2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' Carica
                     CaricaTipiFlag2ServizioEnterprisePrimoValore(Nodo_FlagServiziEnt2)
@@ -206,8 +206,8 @@ Partial Public Class Asset
                     Nodo_FlagServiziEnt3.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_FlagServiziEnt3.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_FlagServiziEnt3.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_FlagServiziEnt3.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_FlagServiziEnt3.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_FlagServiziEnt3.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_FlagServiziEnt3.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' Carica
                     CaricaTipiFlag3ServizioEnterprisePrimoValore(Nodo_FlagServiziEnt3)
@@ -227,8 +227,8 @@ Partial Public Class Asset
             Nodo_Hdw_Fn.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
             Nodo_Hdw_Fn.Tag.VersioneDataBase = VersioneDataBase
             Nodo_Hdw_Fn.Tag.SIDOrganizzazione = SIDOrganizzazione
-            Nodo_Hdw_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-            Nodo_Hdw_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+            Nodo_Hdw_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+            Nodo_Hdw_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             ' *** Tipi di Hardware ***
 
@@ -242,8 +242,8 @@ Partial Public Class Asset
             Nodo_M.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
             Nodo_M.Tag.VersioneDataBase = VersioneDataBase
             Nodo_M.Tag.SIDOrganizzazione = SIDOrganizzazione
-            Nodo_M.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-            Nodo_M.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+            Nodo_M.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+            Nodo_M.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
             CaricaTipiHardwarePrimoValore(Nodo_M)
 
             ' Below 3.0.2 this whole block is skipped. That drops not only the hardware flag
@@ -254,8 +254,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Hdw_Fl1 = Nodo_Hdw_Fn.Nodes.Add(Flag_1)
-                Nodo_Hdw_Fl1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Hdw_Fl1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Hdw_Fl1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Hdw_Fl1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 1 di hardware ***
 
@@ -272,8 +272,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Hdw_Fl2 = Nodo_Hdw_Fn.Nodes.Add(Flag_2)
-                Nodo_Hdw_Fl2.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Hdw_Fl2.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Hdw_Fl2.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Hdw_Fl2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 2 di hardware ***
 
@@ -289,8 +289,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Hdw_Fl3 = Nodo_Hdw_Fn.Nodes.Add(Flag_3)
-                Nodo_Hdw_Fl3.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Hdw_Fl3.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Hdw_Fl3.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Hdw_Fl3.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 3 di hardware ***
 
@@ -308,8 +308,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Post_Fn = NodoPadre.Nodes.Add(Postazioni)
-                Nodo_Post_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Post_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Post_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Post_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                 ' The Postazioni Tag is given the server, database, configuration and version
                 ' only; SIDOrganizzazione is not set on it.
                 Nodo_Post_Fn.Tag = New TipoNodo(TipoNodoAlberoStruttura.PostazioneFn)
@@ -333,8 +333,8 @@ Partial Public Class Asset
                     Nodo_M.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_M.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_M.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_M.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_M.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_M.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_M.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiPostazionePrimoValore(Nodo_M)
 
                 End If
@@ -343,8 +343,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Post_Fl1 = Nodo_Post_Fn.Nodes.Add(Flag_1)
-                Nodo_Post_Fl1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Post_Fl1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Post_Fl1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Post_Fl1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 1 di postazione ***
 
@@ -361,8 +361,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Post_Fl2 = Nodo_Post_Fn.Nodes.Add(Flag_2)
-                Nodo_Post_Fl2.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Post_Fl2.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Post_Fl2.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Post_Fl2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 2 di postazione ***
 
@@ -379,8 +379,8 @@ Partial Public Class Asset
 
                 ' Aggiunge il nodo
                 Nodo_Post_Fl3 = Nodo_Post_Fn.Nodes.Add(Flag_3)
-                Nodo_Post_Fl3.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Post_Fl3.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Post_Fl3.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Post_Fl3.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' *** Tipi Flag 3 di postazione ***
 
@@ -407,8 +407,8 @@ Partial Public Class Asset
                     Nodo_PostIU.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_PostIU.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_PostIU.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_PostIU.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_PostIU.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_PostIU.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_PostIU.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     '  *** Ingresso ***
 
@@ -428,8 +428,8 @@ Partial Public Class Asset
                     Nodo_PostIng.Tag.SIDBuilding = FunzioniRentador.GUID_SISTEMA
                     Nodo_PostIng.Tag.SIDPiano = FunzioniRentador.GUID_SISTEMA
                     Nodo_PostIng.Tag.SIDRoom = FunzioniRentador.GUID_ROOM_INGRESSO
-                    Nodo_PostIng.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_INGRESSO)
-                    Nodo_PostIng.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_INGRESSO)
+                    Nodo_PostIng.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_INGRESSO)
+                    Nodo_PostIng.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_INGRESSO)
                     CaricaPostazioni350PrimoValore(Nodo_PostIng)
 
                     '  *** Uscita ***
@@ -449,8 +449,8 @@ Partial Public Class Asset
                     ' The exit node differs from the entry node only in its room GUID, its
                     ' image and its loader.
                     Nodo_PostUsc.Tag.SIDRoom = FunzioniRentador.GUID_ROOM_USCITA
-                    Nodo_PostUsc.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_USCITA)
-                    Nodo_PostUsc.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_USCITA)
+                    Nodo_PostUsc.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_USCITA)
+                    Nodo_PostUsc.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_USCITA)
                     ' The exit node is filled by CaricaAnniRoomUscitaPrimoValore, while the
                     ' entry node uses CaricaPostazioni350PrimoValore.
                     CaricaAnniRoomUscitaPrimoValore(Nodo_PostUsc)
@@ -469,8 +469,8 @@ Partial Public Class Asset
             Nodo_CCosto_Fn.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
             Nodo_CCosto_Fn.Tag.VersioneDataBase = VersioneDataBase
             Nodo_CCosto_Fn.Tag.SIDOrganizzazione = SIDOrganizzazione
-            Nodo_CCosto_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-            Nodo_CCosto_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+            Nodo_CCosto_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+            Nodo_CCosto_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             CaricaCentriCostoPrimoValore(Nodo_CCosto_Fn)
 
@@ -484,8 +484,8 @@ Partial Public Class Asset
             Nodo_Suppo_Fornit.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
             Nodo_Suppo_Fornit.Tag.VersioneDataBase = VersioneDataBase
             Nodo_Suppo_Fornit.Tag.SIDOrganizzazione = SIDOrganizzazione
-            Nodo_Suppo_Fornit.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-            Nodo_Suppo_Fornit.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+            Nodo_Suppo_Fornit.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+            Nodo_Suppo_Fornit.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             If VersioneDataBase < New Version(3, 5, 0) Then
 
@@ -522,7 +522,7 @@ Partial Public Class Asset
 
             ' The Starter configuration gets no support ticket section at all, including its
             ' charts, groups and codes.
-            If NodoPadre.Tag.ConfigurazioneLanleRix <> LanleRix.StoredProcedures.ConfigurazioneLanleRix.Starter Then
+            If NodoPadre.Tag.ConfigurazioneLanleRix <> LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO Then
 
                 ' *** Ticket di supporto ***
 
@@ -534,8 +534,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Fn.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Fn.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Fn.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Suppo_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Suppo_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Suppo_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' Ticket types appear only on Enterprise databases at 3.5.0 or later. Other
                 ' configurations that are not Starter still get the rest of the support
@@ -552,8 +552,8 @@ Partial Public Class Asset
                     Nodo_M.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_M.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_M.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_M.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_M.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_M.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_M.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiDiTicketPrimoValore(Nodo_M)
 
                 End If
@@ -568,8 +568,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Grf_Fn.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Grf_Fn.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Grf_Fn.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Grf_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Suppo_Grf_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Suppo_Grf_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Suppo_Grf_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' Aggiunge il nodo
                 Nodo_Suppo_Grf_Bkl = Nodo_Suppo_Grf_Fn.Nodes.Add(Backlog)
@@ -579,8 +579,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Grf_Bkl.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Grf_Bkl.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Grf_Bkl.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Grf_Bkl.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_BACKLOG)
-                Nodo_Suppo_Grf_Bkl.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_BACKLOG)
+                Nodo_Suppo_Grf_Bkl.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_BACKLOG)
+                Nodo_Suppo_Grf_Bkl.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_BACKLOG)
 
                 ' Aggiunge il nodo
                 Nodo_Suppo_Grf_Sla = Nodo_Suppo_Grf_Fn.Nodes.Add(My.Resources.Livello_del_servizio & " (SLA)")
@@ -590,8 +590,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Grf_Sla.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Grf_Sla.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Grf_Sla.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Grf_Sla.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_SLA)
-                Nodo_Suppo_Grf_Sla.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_SLA)
+                Nodo_Suppo_Grf_Sla.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_SLA)
+                Nodo_Suppo_Grf_Sla.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_SLA)
 
                 ' The evaluation chart exists only from 3.5.0, while the backlog and SLA
                 ' charts are added for every version.
@@ -605,8 +605,8 @@ Partial Public Class Asset
                     Nodo_Suppo_Grf_Val.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_Suppo_Grf_Val.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_Suppo_Grf_Val.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_Suppo_Grf_Val.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_VALUTAZIONE)
-                    Nodo_Suppo_Grf_Val.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_GRAFICO_VALUTAZIONE)
+                    Nodo_Suppo_Grf_Val.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_VALUTAZIONE)
+                    Nodo_Suppo_Grf_Val.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRAFICO_VALUTAZIONE)
 
                 End If
 
@@ -623,8 +623,8 @@ Partial Public Class Asset
                     Nodo_Suppo_Cmt.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_Suppo_Cmt.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_Suppo_Cmt.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_Suppo_Cmt.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_Suppo_Cmt.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_Suppo_Cmt.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_Suppo_Cmt.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaContratti250PrimoValore(Nodo_Suppo_Cmt)
 
                 End If
@@ -639,8 +639,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Gp_Lev_1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Gp_Lev_1.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Gp_Lev_1.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Gp_Lev_1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Suppo_Gp_Lev_1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Suppo_Gp_Lev_1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Suppo_Gp_Lev_1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
 
                 ' Support groups use the 250 loader below 3.5.0 and the level-1 type loader
@@ -662,8 +662,8 @@ Partial Public Class Asset
                 Nodo_Suppo_Tk_Fase_1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Suppo_Tk_Fase_1.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Suppo_Tk_Fase_1.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Suppo_Tk_Fase_1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Suppo_Tk_Fase_1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Suppo_Tk_Fase_1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Suppo_Tk_Fase_1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' Below 3.5.0 the codes node holds fault types; from 3.5.0 it holds problem
                 ' types in their place, never both.
@@ -679,8 +679,8 @@ Partial Public Class Asset
                     Nodo_Guast_Fn.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_Guast_Fn.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_Guast_Fn.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_Guast_Fn.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_Guast_Fn.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_Guast_Fn.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_Guast_Fn.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiGuasto250PrimoValore(Nodo_Guast_Fn)
 
                 Else
@@ -695,8 +695,8 @@ Partial Public Class Asset
                     Nodo_TpProb.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_TpProb.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_TpProb.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_TpProb.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_TpProb.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_TpProb.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_TpProb.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiProblema1_350PrimoValore(Nodo_TpProb)
 
                 End If
@@ -711,8 +711,8 @@ Partial Public Class Asset
                 Nodo_SospensTpProb.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_SospensTpProb.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_SospensTpProb.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_SospensTpProb.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_SospensTpProb.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_SospensTpProb.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_SospensTpProb.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' Suspension types are present for every version; only the loader changes at
                 ' 3.5.0.
@@ -737,8 +737,8 @@ Partial Public Class Asset
                     Nodo_RiipTpProb.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_RiipTpProb.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_RiipTpProb.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_RiipTpProb.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_RiipTpProb.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_RiipTpProb.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_RiipTpProb.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiRiparazione250PrimoValore(Nodo_RiipTpProb)
 
                 Else
@@ -753,8 +753,8 @@ Partial Public Class Asset
                     Nodo_SoluzTpProb.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_SoluzTpProb.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_SoluzTpProb.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_SoluzTpProb.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_SoluzTpProb.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_SoluzTpProb.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_SoluzTpProb.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                     CaricaTipiSoluzione1_350PrimoValore(Nodo_SoluzTpProb)
 
                 End If
@@ -773,8 +773,8 @@ Partial Public Class Asset
                     Nodo_Wrk.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                     Nodo_Wrk.Tag.VersioneDataBase = VersioneDataBase
                     Nodo_Wrk.Tag.SIDOrganizzazione = SIDOrganizzazione
-                    Nodo_Wrk.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                    Nodo_Wrk.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                    Nodo_Wrk.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                    Nodo_Wrk.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                     ' Inside the block above this condition is always true, so the loader
                     ' always runs when the node exists.
@@ -794,8 +794,8 @@ Partial Public Class Asset
                 Nodo_More.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_More.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_More.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_More.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_More.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_More.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_More.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
                 ' Accessory services and the three ticket flag nodes below are added for every
                 ' version that has the support section.
@@ -811,8 +811,8 @@ Partial Public Class Asset
                 Nodo_Usr_Fl1.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Usr_Fl1.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Usr_Fl1.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Usr_Fl1.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Usr_Fl1.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Usr_Fl1.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Usr_Fl1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                 CaricaTipiFlag1PrimoValore(Nodo_Usr_Fl1)
 
                 ' *** Flag 2 di Ticket di supporto ***
@@ -825,8 +825,8 @@ Partial Public Class Asset
                 Nodo_Usr_Fl2.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Usr_Fl2.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Usr_Fl2.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Usr_Fl2.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Usr_Fl2.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Usr_Fl2.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Usr_Fl2.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                 CaricaTipiFlag2PrimoValore(Nodo_Usr_Fl2)
 
                 ' *** Flag 3 di Ticket di supporto ***
@@ -839,8 +839,8 @@ Partial Public Class Asset
                 Nodo_Usr_Fl3.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
                 Nodo_Usr_Fl3.Tag.VersioneDataBase = VersioneDataBase
                 Nodo_Usr_Fl3.Tag.SIDOrganizzazione = SIDOrganizzazione
-                Nodo_Usr_Fl3.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-                Nodo_Usr_Fl3.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+                Nodo_Usr_Fl3.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+                Nodo_Usr_Fl3.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
                 CaricaTipiFlag3PrimoValore(Nodo_Usr_Fl3)
 
             End If
@@ -871,8 +871,8 @@ Partial Public Class Asset
             Nodo_MovHdw.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
             Nodo_MovHdw.Tag.VersioneDataBase = VersioneDataBase
             Nodo_MovHdw.Tag.SIDOrganizzazione = SIDOrganizzazione
-            Nodo_MovHdw.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_CHIUSA)
-            Nodo_MovHdw.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARTELLA_APERTA)
+            Nodo_MovHdw.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+            Nodo_MovHdw.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             Nodo_CaricoHdw = Nodo_MovHdw.Nodes.Add(My.Resources.Carico)
             Nodo_CaricoHdw.Tag = New TipoNodo(TipoNodoAlberoStruttura.Carico)
@@ -890,8 +890,8 @@ Partial Public Class Asset
             Nodo_CaricoHdw.Tag.SIDPiano = FunzioniRentador.GUID_SISTEMA
             Nodo_CaricoHdw.Tag.SIDRoom = FunzioniRentador.GUID_SISTEMA
             Nodo_CaricoHdw.Tag.SIDPostazione = FunzioniRentador.GUID_POSTAZIONE_CARICO
-            Nodo_CaricoHdw.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARICO)
-            Nodo_CaricoHdw.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_CARICO)
+            Nodo_CaricoHdw.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARICO)
+            Nodo_CaricoHdw.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARICO)
             CaricaHardwarePrimoValore(Nodo_CaricoHdw)
 
             Nodo_ScaricoHdw = Nodo_MovHdw.Nodes.Add(My.Resources.Scarico)
@@ -909,8 +909,8 @@ Partial Public Class Asset
             ' GUID_POSTAZIONE_SCARICO_250 is set here whatever the database version, including
             ' 3.5.0 and later.
             Nodo_ScaricoHdw.Tag.SIDPostazione = FunzioniRentador.GUID_POSTAZIONE_SCARICO_250
-            Nodo_ScaricoHdw.ImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_SCARICO)
-            Nodo_ScaricoHdw.SelectedImageIndex = ImageListDinamica.Images.IndexOfKey(IMMAGINE_SCARICO)
+            Nodo_ScaricoHdw.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SCARICO)
+            Nodo_ScaricoHdw.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SCARICO)
             ' The unloading node uses a different loader from the loading node above,
             ' CaricaAnniPostazioneScaricoPrimoValore instead of CaricaHardwarePrimoValore.
             CaricaAnniPostazioneScaricoPrimoValore(Nodo_ScaricoHdw)

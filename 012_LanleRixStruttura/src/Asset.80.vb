@@ -67,7 +67,7 @@ Partial Public Class Asset
             ' unreachable host only shows up as an exception from the first remote call.
             oMetodi = Activator.GetObject(oMetodi.GetType(), oPuntoDiMount)
             If IsNothing(oMetodi) = False Then
-                If oMetodi.EliminaScriptShare(NodoSelezionato.Text) = ReturnGestioneScriptShare.RitornoScriptShareCancellatoCorrettamente Then
+                If oMetodi.EliminaScriptShare(NodoSelezionato.Text) = ReturnGestioneScriptShare.ELIMINAZIONE_VALORE_SCRIPTSHARE_ESEGUITO Then
                     ' The node is removed only on a confirmed deletion, so the tree keeps the
                     ' share if the connector reports anything else.
                     NodoSelezionato.Remove()
@@ -110,7 +110,7 @@ Partial Public Class Asset
                 ' Tag, not by the node text.
                 oEsitoLanleRixCon = oMetodi.EliminaSito(NodoSelezionato.Tag.StringaShareConnettoreLanleRix, NodoSelezionato.Tag.SitoConnettoreLanleRix)
                 Select Case oEsitoLanleRixCon
-                    Case ReturnGestioneSiti.RitornoSitoCancellatoCorrettamente
+                    Case ReturnGestioneSiti.ELIMINAZIONE_SITO_ESEGUITA
                         ' The node is removed before the regeneration prompt, so it is gone
                         ' whatever the user answers or the generation returns.
                         NodoSelezionato.Remove()
@@ -127,13 +127,13 @@ Partial Public Class Asset
                             End If
                         End If
                     ' Return values not listed in this Select show no message.
-                    Case ReturnGestioneSiti.RitornoErroreSharedNonTrovata
+                    Case ReturnGestioneSiti.CHIAVE_DATASHARE_NON_TROVATA
                         MsgBox(My.Resources.La_share_dati_non_è_stata_trovata, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                    Case ReturnGestioneSiti.RitornoErroreEliminazioneSito
+                    Case ReturnGestioneSiti.ELIMINAZIONE_SITO_FALLITA
                         MsgBox(My.Resources.Errori_durante_l_eliminazione_del_sito, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                    Case ReturnGestioneSiti.RitornoErroreLetturaRegistroDataShare
+                    Case ReturnGestioneSiti.LETTURA_VALORE_DATASHARE_FALLITO
                         MsgBox(My.Resources.La_lettura_della_chiave_DataShares_è_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                    Case ReturnGestioneSiti.RitornoSitoNonTrovato
+                    Case ReturnGestioneSiti.SITO_NON_TROVATO
                         MsgBox(My.Resources.Il_sito_non_è_stato_trovato, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Select
             End If
@@ -179,7 +179,7 @@ Partial Public Class Asset
                 Catch ex As Exception
                     ' A failed read is not fatal: StringaOldDataShare is reset to empty, and
                     ' this result is always overwritten by the delete call below.
-                    oEsitoLanleRixCon = ReturnGestioneDataShare.RitornoErroreCancellazioneDataShare
+                    oEsitoLanleRixCon = ReturnGestioneDataShare.ELIMINAZIONE_VALORE_DATASHARE_FALLITA
                     StringaOldDataShare = ""
                 End Try
                 Try
@@ -187,22 +187,22 @@ Partial Public Class Asset
                     ' default-change message compares the two share names.
                     oEsitoLanleRixCon = oMetodi.EliminaDataShare20(NodoSelezionato.Text, StringaNewDataShare)
                 Catch ex As Exception
-                    oEsitoLanleRixCon = ReturnGestioneDataShare.RitornoErroreDataShareNonTrovata
+                    oEsitoLanleRixCon = ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE
                 End Try
 
                 ' A not-found result, or any exception from EliminaDataShare20, falls back to
                 ' EliminaDataShare. That call takes no StringaNewDataShare, so after the
                 ' fallback the name stays empty and no default-change message is shown.
-                If oEsitoLanleRixCon = ReturnGestioneDataShare.RitornoErroreDataShareNonTrovata Then
+                If oEsitoLanleRixCon = ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE Then
                     Try
                         oEsitoLanleRixCon = oMetodi.EliminaDataShare(NodoSelezionato.Text)
                     Catch ex As Exception
-                        oEsitoLanleRixCon = ReturnGestioneDataShare.RitornoErroreDataShareNonTrovata
+                        oEsitoLanleRixCon = ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE
                     End Try
                 End If
 
                 Select Case oEsitoLanleRixCon
-                    Case ReturnGestioneDataShare.RitornoDataShareCancellataCorrettamente
+                    Case ReturnGestioneDataShare.ELIMINAZIONE_VALORE_DATASHARE_ESEGUITA
                         NodoSelezionato.Remove()
                         If MsgBox(My.Resources.Questa_operazione_richiede_che_gli_script_di_aggiornamento_del_connettore_siano_rigenerati_Vuoi_rigenerarli_adesso, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = vbYes Then
                             'rigenero gli script del connettore LanleRix

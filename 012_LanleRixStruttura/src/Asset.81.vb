@@ -106,7 +106,7 @@ Partial Public Class Asset
                     End Try
                 End If
 
-                If ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.ShareLetto Then
+                If ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA Then
                     NodoFiglioLanleRix = NodoPadre.Nodes.Add(NomeDataShare) 'crea il nodo figlio
                     If VersioneDataShare2 = True Then
                         NodoFiglioLanleRix.Tag = New TipoNodo(TipoNodoAlberoStruttura.DataShareVersione2Normale)
@@ -158,7 +158,7 @@ Partial Public Class Asset
 
 
                     'carica gli altri valori
-                    While ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.ShareLetto
+                    While ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA
 
                         ' Shares are read by consecutive index until the first result that is not
                         ' ShareLetto; with shares at 0, 1 and 2, the call with index 3 ends the
@@ -183,7 +183,7 @@ Partial Public Class Asset
                         End If
 
                         ReturnGestioneDataShare = MetodiRemoti20.LeggiDataShare(NumeroProgressivoShare, NomeDataShare)
-                        If ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.ShareLetto Then
+                        If ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA Then
                             NodoFiglioLanleRix = NodoPadre.Nodes.Add(NomeDataShare)
 
 
@@ -297,7 +297,7 @@ Partial Public Class Asset
                 Catch Eccezzione As Exception
                     Dim SS As String = Eccezzione.Message
                 End Try
-                If ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.SitoLetto Then
+                If ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.LETTURA_SITO_ESEGUITA Then
                     NodoFiglioLanleRix = NodoPadre.Nodes.Add(SitoConnettoreLanleRix.StringaEstesa) 'crea il nodo figlio
                     NodoFiglioLanleRix.Tag = New TipoNodo(TipoNodoAlberoStruttura.SitoLanleRix)
                     NodoFiglioLanleRix.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_IP)
@@ -314,13 +314,13 @@ Partial Public Class Asset
                     ' Each site node keeps the site value it was read with, along with the share
                     ' name it belongs to.
                     NodoFiglioLanleRix.Tag.SitoConnettoreLanleRix = SitoConnettoreLanleRix
-                    While ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.SitoLetto
+                    While ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.LETTURA_SITO_ESEGUITA
                         ' Sites are read by consecutive index within the share until the first
                         ' result that is not SitoLetto; with sites at 0 and 1, the call with index
                         ' 2 ends the loop.
                         NumeroProgressivoSito = NumeroProgressivoSito + 1
                         ReturnSiti = MetodiRemoti20.LeggiSito(StringaShareLanleRixConnect, NumeroProgressivoSito, SitoConnettoreLanleRix)
-                        If ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.SitoLetto Then
+                        If ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.LETTURA_SITO_ESEGUITA Then
                             NodoFiglioLanleRix = NodoPadre.Nodes.Add(SitoConnettoreLanleRix.StringaEstesa) 'crea il nodo figlio
                             NodoFiglioLanleRix.Tag = New TipoNodo(TipoNodoAlberoStruttura.SitoLanleRix)
                             NodoFiglioLanleRix.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_IP)

@@ -75,7 +75,7 @@ Partial Public Class Asset
                     Dim stringa As String = Ecc.Message
                 End Try
 
-                If mcro = ReturnGestioneSiti.SitoLetto Then
+                If mcro = ReturnGestioneSiti.LETTURA_SITO_ESEGUITA Then
                     NodoAdd = NodoPadre.Nodes.Add(SitoTemp.StringaEstesa)
                     ' The Tag must be the new TipoNodo before the late-bound members below are set
                     ' on it.
@@ -155,7 +155,7 @@ Partial Public Class Asset
                     Dim stringa As String = Ecc.Message
                 End Try
 
-                If mcro = ReturnGestioneScriptShare.ScriptShareLetto Then
+                If mcro = ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_ESEGUITO Then
                     NodoAdd = NodoPadre.Nodes.Add(NomeShare)
                     NodoAdd.Tag = New TipoNodo(TipoNodoAlberoStruttura.ScriptShare)
                     NodoAdd.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_SCRIPT_CHIUSA)
@@ -175,11 +175,11 @@ Partial Public Class Asset
 
                     ' Ends at the first index the connector does not return as read, so shares
                     ' after a gap are never asked for.
-                    While mcro = ReturnGestioneScriptShare.ScriptShareLetto
+                    While mcro = ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_ESEGUITO
                         NumeroScriptShare = NumeroScriptShare + 1
                         mcro = MetodiRemoti.LeggiScriptShare(NumeroScriptShare, NomeShare)
 
-                        If mcro = ReturnGestioneScriptShare.ScriptShareLetto Then
+                        If mcro = ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_ESEGUITO Then
                             NodoAdd = NodoPadre.Nodes.Add(NomeShare)
                             NodoAdd.Tag = New TipoNodo(TipoNodoAlberoStruttura.ScriptShare)
                             NodoAdd.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_SCRIPT_CHIUSA)

@@ -142,7 +142,7 @@ Partial Public Class Asset
 
         ' The approval lists depend on ApprovazioneClientRichiesta, but the log node is added
         ' whenever the status is OK.
-        If Statuto = ConnectorStatus.ConnettoreOK Then
+        If Statuto = ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
             If ApprovazioneClientRichiesta = True Then
                 ' Nodes.Add appends, so the children appear in the order they are added: approval
                 ' lists, then the log node. Inside the lists, hardware comes before workstations

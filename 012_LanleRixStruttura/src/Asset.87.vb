@@ -1968,7 +1968,7 @@ Partial Public Class Asset
 
                 ' Closing the dialog without a choice leaves the method without raising the event.
                 ' The base texts built above are simply dropped.
-                If Selezione = DialogSelezioneGenericoBottoni.NESSUNO Then
+                If Selezione = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                     Exit Sub
                 End If
 

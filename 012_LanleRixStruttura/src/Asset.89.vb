@@ -1896,7 +1896,7 @@ Partial Public Class Asset
                 ' BUTTON_0 ends the method here. No join or where text is built and
                 ' RichiestaQueryChiamateAperte350 is not raised, so no query is requested for
                 ' this node.
-                If DialogResultDialogoSelezioneDatiElemcoTicket = DialogSelezioneGenericoBottoni.BUTTON_0 Then
+                If DialogResultDialogoSelezioneDatiElemcoTicket = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                     Exit Sub
                 End If
 

@@ -2382,7 +2382,7 @@ Partial Public Class Asset
                 ' BUTTON_NULL means the dialog was closed without a choice. Returning here raises
                 ' no event, so no list opens. Every other answer goes on to build the operator
                 ' queries.
-                If RispostaSelezione = DialogSelezioneGenericoBottoni.BUTTON_NULL Then
+                If RispostaSelezione = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
 
                     ' This is the only early exit in the method. Every other branch that matches a
                     ' node type always raises the event exactly once.

@@ -2182,7 +2182,7 @@ Partial Public Class Asset
                     Application.DoEvents()
                     ' BUTTON_0 ends the method without raising the event, just as cancelling a
                     ' date dialog does. The dates the user already gave are discarded.
-                    If DialogRisultatoDialogSelezioneGenerico = DialogSelezioneGenericoBottoni.BUTTON_0 Then
+                    If DialogRisultatoDialogSelezioneGenerico = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                         Exit Sub
                     Else
                         ' The join ties the ticket to GruppiSupportoOperatori only by organization

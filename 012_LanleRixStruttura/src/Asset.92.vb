@@ -1896,7 +1896,7 @@ Partial Public Class Asset
                             ' The user has already answered the confirmation and both date prompts
                             ' by this point. Closing this dialog without a choice still ends the
                             ' method and raises nothing.
-                            If theRisposta = DialogSelezioneGenericoBottoni.BUTTON_NONE Then
+                            If theRisposta = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                                 Exit Sub
                             End If
                             ' GruppiSupportoOperatori is matched on organization and on

@@ -2007,7 +2007,7 @@ Partial Public Class Asset
 
                             ' Cancelling here ends the method without raising the event, even
                             ' though the confirmation and both date prompts were already answered.
-                            If risposta = DialogSelezioneGenericoBottoni.BUTTON_CANCEL Then
+                            If risposta = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                                 Exit Select
                             End If
 

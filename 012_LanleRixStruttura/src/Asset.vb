@@ -173,6 +173,14 @@ Partial Public Class Asset
     ''' them before that throws NullReferenceException.
     ''' </summary>
     Private Icone_internal As LanleRix.IconeHardware.Icone
+    ''' <summary>
+    ''' The pieces that write Icone.X read the icon set held in Icone_internal.
+    ''' </summary>
+    Private ReadOnly Property Icone As LanleRix.IconeHardware.Icone
+        Get
+            Return Icone_internal
+        End Get
+    End Property
     Private ModuliComuni_internal As LanleRix.ModuliComuni.ModuliComuni
     Private ChiaviRegistro_internal As LanleRix.Registry.ChiaviRegistro
     ''' <summary>

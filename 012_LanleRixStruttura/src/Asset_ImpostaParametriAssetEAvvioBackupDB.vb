@@ -16,7 +16,7 @@ Partial Public Class Asset
         Dim frmInserimentoDateInizioFine As New FormInserimentoData
         Dim frmSceltaTempiPerGrafico As New FormSceltaFraTempiPerGraficoSLA
         ' The local shares its name with its enum type. In the Case lines,
-        ' TipoOggettoSLA.Assegnazione and the other values still name enum members.
+        ' TipoOggettoSLA.RESPONSE and the other values still name enum members.
         Dim TipoOggettoSLA As TipoOggettoSLA
         Dim DataIniziale As Date
         Dim DataFinale As Date
@@ -98,7 +98,7 @@ Partial Public Class Asset
                                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                                 ' The description only feeds the title and object texts. The query
                                 ' itself uses only the GUID.
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
 
                                 ' ToLower uses the current culture.
                                 TitoloGrafico = My.Resources.Livello_del_servizio_per & " " & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione
@@ -107,7 +107,7 @@ Partial Public Class Asset
                                 ' own date conditions to Query1. The shared organisation filter
                                 ' after End Select relies on all three being in place.
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         ' This outer select has no GROUP BY, so it folds all
                                         ' per-day rows into one row of four sums. If no day
                                         ' matches the filters, it still returns one row, with NULL
@@ -297,7 +297,7 @@ Partial Public Class Asset
                                     ' Same four-way split as the assignment case, keyed on
                                     ' DataPrimaLavorazione and checked with
                                     ' FNDateStartProcessingLimit.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         Query2 = "Select sum(ChiamateLavorateTotali) as ChiamateLavorateTotali,"
                                         Query2 = Query2 & " sum(ChiamateLavorateNonSospeseInTempoTotali) as ChiamateLavorateNonSospeseInTempoTotali,"
                                         Query2 = Query2 & " sum(ChiamateLavorateNonSospeseFuoriTempoTotali) as ChiamateLavorateNonSospeseFuoriTempoTotali,"
@@ -427,7 +427,7 @@ Partial Public Class Asset
                                                            & " " & DescrizioneOrganizzazione
                                     ' Same four-way split, keyed on DataChiusura and checked with
                                     ' FNDateFixLimit.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         Query2 = "Select sum(ChiamateChiuseTotali) as ChiamateChiuseTotali,"
                                         Query2 = Query2 & " sum(ChiamateChiuseNonSospeseInTempoTotali) as ChiamateChiuseNonSospeseInTempoTotali,"
                                         Query2 = Query2 & " sum(ChiamateChiuseNonSospeseFuoriTempoTotali) as ChiamateChiuseNonSospeseFuoriTempoTotali,"
@@ -580,8 +580,8 @@ Partial Public Class Asset
                                 SIDFornitore = NodoSelezionato.Tag.SIDFornitore
                                 ' Both descriptions feed only the title and object texts. The
                                 ' supplier lookup needs the organisation as well.
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                                DescrizioneFornitore = LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
 
                                 ' The title joins the organisation and supplier descriptions with
                                 ' "/".
@@ -591,7 +591,7 @@ Partial Public Class Asset
                                     ' In this node kind DescrizioneOggetto is set before the
                                     ' queries. The interval text is still appended after the outer
                                     ' Select.
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Fornitore _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore
@@ -717,7 +717,7 @@ Partial Public Class Asset
                                     ' The processing kind for a supplier repeats the organisation
                                     ' version, with SIDFornitoreSupporto added to every select and
                                     ' GROUP BY.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Fornitore _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore
@@ -836,7 +836,7 @@ Partial Public Class Asset
                                         End If
                                     ' The closing kind for a supplier repeats the organisation
                                     ' version, with the supplier column added.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Fornitore _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore
@@ -977,18 +977,18 @@ Partial Public Class Asset
                                 ' The tag exposes the contract as SIDContratto, the same name as
                                 ' the column.
                                 SIDContratto = NodoSelezionato.Tag.SIDContratto
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                                DescrizioneFornitore = LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
                                 ' The contract description lookup needs organisation and supplier
                                 ' as well as the contract.
-                                DescrizioneContratto = LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
+                                DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
 
                                 ' The title joins the organisation, supplier and contract
                                 ' descriptions with "/".
                                 TitoloGrafico = My.Resources.Livello_del_servizio_per & " " & My.Resources.Contratto.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Contratto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
@@ -1115,7 +1115,7 @@ Partial Public Class Asset
                                         End If
                                     ' The processing kind for a contract adds SIDContratto to
                                     ' every select and GROUP BY.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Contratto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
@@ -1235,7 +1235,7 @@ Partial Public Class Asset
                                         End If
                                     ' The closing kind for a contract adds SIDContratto to every
                                     ' select and GROUP BY.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Contratto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneFornitore & "/" & DescrizioneContratto
@@ -1382,14 +1382,14 @@ Partial Public Class Asset
                                 ' The tag member is SIDTipoGruppoSupporto1, the same name as the
                                 ' column.
                                 SIDTipoGruppoSupportoDiPrimoLivello = NodoSelezionato.Tag.SIDTipoGruppoSupporto1
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                                 ' The lookup needs the organisation together with the group type.
-                                DescrizioneTipoGruppoSupportoDiPrimoLivello = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
+                                DescrizioneTipoGruppoSupportoDiPrimoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
 
                                 TitoloGrafico = My.Resources.Livello_del_servizio_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello
@@ -1509,7 +1509,7 @@ Partial Public Class Asset
 
                                     ' The processing kind for a first-level type uses the same
                                     ' keys with DataPrimaLavorazione.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello
@@ -1625,7 +1625,7 @@ Partial Public Class Asset
 
                                     ' The closing kind for a first-level type uses the same keys
                                     ' with DataChiusura.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_primo_livello _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello
@@ -1766,17 +1766,17 @@ Partial Public Class Asset
                                 ' The tag member is SIDTipoGruppoSupporto2, matched against the
                                 ' column of the same name.
                                 SIDTipoGruppoSupportoDiSecondoLivello = NodoSelezionato.Tag.SIDTipoGruppoSupporto2
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                                DescrizioneTipoGruppoSupportoDiPrimoLivello = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneTipoGruppoSupportoDiPrimoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
                                 ' The second-level lookup needs the organisation and the
                                 ' first-level type as well.
-                                DescrizioneTipoGruppoSupportoDiSecondoLivello = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecondoLivello)
+                                DescrizioneTipoGruppoSupportoDiSecondoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecondoLivello)
 
                                 ' The title joins three descriptions with "/".
                                 TitoloGrafico = My.Resources.Livello_del_servizio_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello
@@ -1900,7 +1900,7 @@ Partial Public Class Asset
 
                                     ' The processing kind for a second-level type uses the same
                                     ' keys with DataPrimaLavorazione.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello
@@ -2021,7 +2021,7 @@ Partial Public Class Asset
 
                                     ' The closing kind for a second-level type uses the same keys
                                     ' with DataChiusura.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello
@@ -2170,12 +2170,12 @@ Partial Public Class Asset
                                 ' The tag member is SIDGruppoSupporto, the same name as the
                                 ' column.
                                 SIDGruppoSupporto = NodoSelezionato.Tag.SIDGruppoSupporto
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                                DescrizioneTipoGruppoSupportoDiPrimoLivello = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
-                                DescrizioneTipoGruppoSupportoDiSecondoLivello = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneTipoGruppoSupportoDiPrimoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
+                                DescrizioneTipoGruppoSupportoDiSecondoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello)
                                 ' The group lookup needs the whole chain: organisation,
                                 ' first-level type, second-level type and group.
-                                DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello, SIDGruppoSupporto)
+                                DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello, SIDGruppoSupporto)
 
                                 ' The title joins four descriptions with "/".
                                 TitoloGrafico = My.Resources.Livello_del_servizio_per & " " & My.Resources.Gruppo_di_supporto.ToLower & " " & DescrizioneOrganizzazione _
@@ -2183,7 +2183,7 @@ Partial Public Class Asset
                                               & "/" & DescrizioneGruppoSupporto
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Gruppo_di_supporto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello & "/" & DescrizioneGruppoSupporto
@@ -2312,7 +2312,7 @@ Partial Public Class Asset
 
                                     ' The processing kind for a support group uses the same keys
                                     ' with DataPrimaLavorazione.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Gruppo_di_supporto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneTipoGruppoSupportoDiPrimoLivello & "/" & DescrizioneTipoGruppoSupportoDiSecondoLivello & "/" & DescrizioneGruppoSupporto
@@ -2436,7 +2436,7 @@ Partial Public Class Asset
                                                      & ":" & StringaSecondi & "' }"
                                         End If
 
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Gruppo_di_supporto _
                                                            & " " & DescrizioneOrganizzazione & "/" & DescrizioneGruppoSupporto
@@ -2596,13 +2596,13 @@ Partial Public Class Asset
                                 ' This is a string, not a GUID, and it is placed into the SQL
                                 ' without quotes further down.
                                 StringaSIDOperatoreNT = NodoSelezionato.Tag.StringaSIDOperatoreNT
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
-                                DescrizioneTipoGruppoSupportoDiPrimoLivello = LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
-                                DescrizioneTipoGruppoSupportoDiSecondoLivello = LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello)
-                                DescrizioneGruppoSupporto = LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello, SIDGruppoSupporto)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneTipoGruppoSupportoDiPrimoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello)
+                                DescrizioneTipoGruppoSupportoDiSecondoLivello = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello)
+                                DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupportoDiPrimoLivello, SIDTipoGruppoSupportoDiSecodoLivello, SIDGruppoSupporto)
                                 ' The operator lookup needs the whole group chain and the operator
                                 ' string.
-                                DescrizioneOperatore = LeggiDescrizioneOperatore350(NomeServer, NomeDataBase, SIDOrganizzazione,
+                                DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(NomeServer, NomeDataBase, SIDOrganizzazione,
                                                                                     SIDTipoGruppoSupportoDiPrimoLivello,
                                                                                     SIDTipoGruppoSupportoDiSecodoLivello,
                                                                                     SIDGruppoSupporto, StringaSIDOperatoreNT)
@@ -2615,7 +2615,7 @@ Partial Public Class Asset
                                                                                                & "/" & DescrizioneOperatore
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _
@@ -2779,7 +2779,7 @@ Partial Public Class Asset
                                     ' For processing, the operator is still SIDOperatoreAssegnato,
                                     ' so every kind attributes tickets to the operator recorded as
                                     ' assigned on the row.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _
@@ -2926,7 +2926,7 @@ Partial Public Class Asset
                                         End If
                                     ' For closure too, the operator is the one in
                                     ' SIDOperatoreAssegnato.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _
@@ -3110,9 +3110,9 @@ Partial Public Class Asset
                                 SIDTipoGruppoSupportoDiSecodoLivello = NodoSelezionato.Tag.SIDTipoGruppoSupporto2
                                 SIDGruppoSupporto = NodoSelezionato.Tag.SIDGruppoSupporto
                                 StringaSIDOperatoreNT = NodoSelezionato.Tag.StringaSIDOperatoreNT
-                                DescrizioneOrganizzazione = LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
+                                DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                                 ' The lookup still gets the group chain from the tag.
-                                DescrizioneOperatore = LeggiDescrizioneOperatore350(NomeServer, NomeDataBase, SIDOrganizzazione,
+                                DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore350(NomeServer, NomeDataBase, SIDOrganizzazione,
                                                                                     SIDTipoGruppoSupportoDiPrimoLivello,
                                                                                     SIDTipoGruppoSupportoDiSecodoLivello,
                                                                                     SIDGruppoSupporto, StringaSIDOperatoreNT)
@@ -3122,7 +3122,7 @@ Partial Public Class Asset
                                                                                                & "/" & DescrizioneOperatore
 
                                 Select Case TipoOggettoSLA
-                                    Case TipoOggettoSLA.Assegnazione
+                                    Case TipoOggettoSLA.RESPONSE
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_l_assegnazione_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _
@@ -3252,7 +3252,7 @@ Partial Public Class Asset
                                         End If
                                     ' The processing kind for this node uses the same two keys
                                     ' with DataPrimaLavorazione.
-                                    Case TipoOggettoSLA.Lavorazione
+                                    Case TipoOggettoSLA.START_PROCESSING
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_lavorazione_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _
@@ -3374,7 +3374,7 @@ Partial Public Class Asset
                                         End If
                                     ' The closing kind for this node uses the same two keys with
                                     ' DataChiusura.
-                                    Case TipoOggettoSLA.ChiusuraTicket
+                                    Case TipoOggettoSLA.FIX
                                         DescrizioneOggetto = My.Resources.Livello_del_servizio_per_la_chiusura_dei_ticket _
                                                            & ". " & My.Resources.Operatore _
                                                            & " " & DescrizioneOrganizzazione _

@@ -39,7 +39,7 @@ Public Class FormAssociaAccessori
 
     ''' <summary>
     ''' Opens the dialog modally and returns True only if the link was saved. With
-    ''' TipoAssociazione.Padre the passed model is the parent and the model picked here becomes its
+    ''' TipoAssociazione.ASSOCIA_ACCESSORIO_A_MASTER the passed model is the parent and the model picked here becomes its
     ''' accessory; otherwise the picked model is the parent and the passed one the accessory.
     ''' </summary>
     Public Function ShowDialogConDati(ByVal TipoAssociazione As TipoAssociazione, ByVal Server As String, ByVal DataBase As String, ByVal ConnTimeOut As Short, ByVal Versione As Version, ByVal Organizzazione As Guid, ByVal TipoHardware As Guid, ByVal ProduttoreHardware As Guid, ByRef ModelloHardware As Guid) As Boolean
@@ -56,7 +56,7 @@ Public Class FormAssociaAccessori
 
         ' Only the triple for the requested direction is filled; the other keeps Guid.Empty and is
         ' not read by ButtonOK_Click.
-        If TipoAssociazione = TipoAssociazione.Padre Then
+        If TipoAssociazione = TipoAssociazione.ASSOCIA_ACCESSORIO_A_MASTER Then
             SIDTipoHardwarePadre = TipoHardware
             SIDProduttoreHardwarePadre = ProduttoreHardware
             SIDModelloHardwarePadre = ModelloHardware
@@ -147,7 +147,7 @@ Public Class FormAssociaAccessori
 
         ' The first triple passed to SPAccessorioHardwareAggiungi is the parent and the second the
         ' accessory; the two branches only swap which side comes from the combos.
-        If TipoAssociazioneRichiesta = TipoAssociazione.Padre Then
+        If TipoAssociazioneRichiesta = TipoAssociazione.ASSOCIA_ACCESSORIO_A_MASTER Then
 
             SIDTipoHardware = ImageComboTipiHardware.SelectedItem.Tag
             SIDProduttoreHardware = ImageComboProduttoriHardware.SelectedItem.Tag

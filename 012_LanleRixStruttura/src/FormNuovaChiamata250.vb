@@ -267,7 +267,7 @@ Public Class FormNuovaChiamata250
         'Se è possibile inserire il ticket
         If SwDatiOK Then
             'Chiamata della procedura di creazione chiamata
-            LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, TipoOggettoChiamata.Hardware, SIDHardware, FunzioniRentador.GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, SIDGruppoSupporto, FunzioniRentador.GUID_NULLO, "", FunzioniRentador.DATA_DUMMY, 0D, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
+            LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardware, FunzioniRentador.GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, SIDGruppoSupporto, FunzioniRentador.GUID_NULLO, "", FunzioniRentador.DATA_DUMMY, 0D, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
 
             'Prelevo i dati di ritorno
             NumeroChiamata = LogiXSP_internal.NumeroChiamata

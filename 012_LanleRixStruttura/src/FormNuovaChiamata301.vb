@@ -237,7 +237,7 @@ Public Class FormNuovaChiamata301
                                             SIDOrganizzazione, _
                                             0, _
                                             0, _
-                                            TipoOggettoChiamata.Hardware, _
+                                            TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                             SIDHardware, _
                                             GUID_NULLO, _
                                             NomeContatto, _

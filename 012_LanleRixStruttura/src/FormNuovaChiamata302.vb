@@ -266,7 +266,7 @@ Public Class FormNuovaChiamata302
                                                     False, _
                                                     SIDOrganizzazione, _
                                                     CShort(0), 0, _
-                                                    TipoOggettoChiamata.eChiamataHelpDesk, _
+                                                    TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                                     SIDHardware, GUID_NULLO, _
                                                     NomeContatto, _
                                                     TelefonoContatto, _

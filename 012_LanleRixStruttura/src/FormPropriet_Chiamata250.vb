@@ -96,7 +96,7 @@ Public Class FormProprietàChiamata250
         ' Fields this editor does not provide are sent as GUID_NULLO, empty strings, DATA_DUMMY
         ' and 0.
         SPs30.SPChiamataCreaOModifica(NomeServer, NomeDataBase, False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, _
-                                    TipoOggettoChiamata.Chiamata, OggettoModificaChiamata.SIDHardware, GUID_NULLO, OggettoModificaChiamata.NomeContatto, OggettoModificaChiamata.TelefonoContatto, OggettoModificaChiamata.EMailContatto, _
+                                    TipoOggettoChiamata.OGGETTO_HARDWARE, OggettoModificaChiamata.SIDHardware, GUID_NULLO, OggettoModificaChiamata.NomeContatto, OggettoModificaChiamata.TelefonoContatto, OggettoModificaChiamata.EMailContatto, _
                                     "", "", _
                                     OggettoModificaChiamata.SIDGuasto, GUID_NULLO, GUID_NULLO, OggettoModificaChiamata.NoteGuasto, _
                                     OggettoModificaChiamata.SIDContratto, OggettoModificaChiamata.SIDCopertura, OggettoModificaChiamata.SIDPriorità, GUID_NULLO, GUID_NULLO, OggettoModificaChiamata.SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, _

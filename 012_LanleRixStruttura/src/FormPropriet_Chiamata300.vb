@@ -186,7 +186,7 @@ Public Class FormProprietàChiamata300
             SIDOrganizzazione, _
             CShort(AnnoRiferimento), _
             CInt(NumeroChiamata), _
-            TipoOggettoChiamata.Chiamata, _
+            TipoOggettoChiamata.OGGETTO_HARDWARE, _
             Me.OggettoModificaChiamata.SIDHardware, _
             FunzioniRentador.GUID_NULLO, _
             Me.OggettoModificaChiamata.NomeContatto, _

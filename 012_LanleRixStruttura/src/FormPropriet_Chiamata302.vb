@@ -167,7 +167,7 @@ Public Class FormProprietàChiamata302
             ' This is the full create-or-modify call for an Incidente. Positions the editor does
             ' not supply are filled with GUID_NULLO, empty strings, DATA_DUMMY and zero.
             SPConnessione.SPChiamataCreaOModifica(NomeServer, NomeDataBase, _
-                                                  False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, StoredProcedures.TipoOggettoChiamata.Incidente, _
+                                                  False, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                                   .SIDHardware, GUID_NULLO, .NomeContatto, .TelefonoContatto, .EMailContatto, "", "", _
                                                   .SIDGuasto, GUID_NULLO, GUID_NULLO, .NoteGuasto, .SIDContratto, .SIDCopertura, .SIDPriorità, _
                                                   GUID_NULLO, GUID_NULLO, .SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, CDec(0), _

@@ -175,11 +175,11 @@ Public Class FormProprietàConnessione350
 
         ConfigurazioneApplicazione = LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer_internal, NomeDataBase_internal)
         Select Case ConfigurazioneApplicazione
-            Case ConfigurazioneLanleRix.LanleRixConfigurazione_smallBusiness
+            Case ConfigurazioneLanleRix.SMALLBUSINESS
                 ComboBoxVersioneApplicazione.SelectedIndex = 0
-            Case ConfigurazioneLanleRix.LanleRixConfigurazione_smallStandard
+            Case ConfigurazioneLanleRix.STANDARD
                 ComboBoxVersioneApplicazione.SelectedIndex = 1
-            Case ConfigurazioneLanleRix.LanleRixConfigurazione_smallEnterprise
+            Case ConfigurazioneLanleRix.ENTERPRISE
                 ComboBoxVersioneApplicazione.SelectedIndex = 2
             Case Else
                 ComboBoxVersioneApplicazione.SelectedIndex = -1
@@ -250,13 +250,13 @@ Public Class FormProprietàConnessione350
 
         Select Case ComboBoxVersioneApplicazione.SelectedIndex
             Case 0
-                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.LanleRixConfigurazione_smallBusiness)
+                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.SMALLBUSINESS)
                 SwModificaDemoImpostata_internal = True
             Case 1
-                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.LanleRixConfigurazione_smallStandard)
+                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.STANDARD)
                 SwModificaDemoImpostata_internal = True
             Case 2
-                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.LanleRixConfigurazione_smallEnterprise)
+                LogiXSP_internal.LX008_ImpostaEmulazioneDemo(NomeServer_internal, NomeDataBase_internal, ConfigurazioneLanleRix.ENTERPRISE)
                 SwModificaDemoImpostata_internal = True
             Case Else
                 MsgBox(My.Resources.La_selezione_non_è_valida, vbCritical, My.Resources.Attenzione)

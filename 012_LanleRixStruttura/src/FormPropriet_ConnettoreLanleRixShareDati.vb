@@ -136,28 +136,28 @@ Public Class FormProprietàConnettoreLanleRixShareDati
 			If NomeConnettoreEsiste = False Then
 				Select Case ValoreRitorno
 					' These results leave the dialog open with no message.
-					Case ReturnGestioneDataShare.DataShareNonValido, ReturnGestioneDataShare.DataShareInesistente
+					Case ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE, ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE
 						Exit Sub
-					Case ReturnGestioneDataShare.DataShareAggiunto, ReturnGestioneDataShare.DataShareModificato
+					Case ReturnGestioneDataShare.CREAZIONE_VALORE_DATASHARE_ESEGUITA, ReturnGestioneDataShare.MODIFICA_VALORE_DATASHARE_ESEGUITA
 						' The trimmed new name is returned, so after a rename the caller holds the
 						' new name.
 						StringaDataShareInterno = Trim(TextBoxDataShare.Text)
 						Me.Close()
-					Case ReturnGestioneDataShare.ChiaveConnettoreFallita
+					Case ReturnGestioneDataShare.CREAZIONE_CHIAVE_DATASHARES_FALLITA
 						'Errore creazione chiave di registro del connettore per DataShares
 						MsgBox(My.Resources.Creazione_chiave_DataShares_per_il_connettore_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-					Case ReturnGestioneDataShare.DataShareFallito
+					Case ReturnGestioneDataShare.CREAZIONE_VALORE_DATASHARE_FALLITA
 						'Errore inserimento/modifica Data Share (stringa di connessione o campi record)
 						MsgBox(My.Resources.Creazione_data_share_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-					Case ReturnGestioneDataShare.ModificaDataShareFallito
+					Case ReturnGestioneDataShare.MODIFICA_VALORE_DATASHARE_FALLITA
 						'Errore modifica data share (stringa di connessione o campi record)
 						MsgBox(My.Resources.Modifica_data_share_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-					Case ReturnGestioneDataShare.ChiaveNomeConnettoreRegRootNonTrovata
+					Case ReturnGestioneDataShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
 						'Violazione accesso al file di configurazione. Impossibile leggere la chiave SYSTEM\CurrentControlSet\LanleRixShare
 						'Se la chiave SYSTEM\CurrentControlSet\LanleRixShare non è stata creata, la console comandi risponde esattamente
 						'come se manchi il file di configurazione.
 						MsgBox(My.Resources.Impossibile_leggere_la_chiave_del_connettore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-					Case ReturnGestioneDataShare.DataShareEsistente
+					Case ReturnGestioneDataShare.VALORE_DATASHARE_GIA_PRESENTE
 						'La condivisione dati è già presente.
 						MsgBox(My.Resources.La_condivisione_dati_è_già_presente, MsgBoxStyle.Critical, My.Resources.Attenzione)
 				End Select
@@ -178,7 +178,7 @@ Public Class FormProprietàConnettoreLanleRixShareDati
 
 	Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
 		' The button's DialogResult closes the form after this handler runs.
-		ValoreRitorno = ReturnGestioneDataShare.Annulla
+		ValoreRitorno = ReturnGestioneDataShare.VALORE_DATASHARE_NON_PRESENTE
 	End Sub
 
 	Private Sub ButtonSfoglia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSfoglia.Click

@@ -123,7 +123,7 @@ Public Class FormProprietàConnettoreLanleRixShareScript
             End Try
 
         Else
-            ValoreRitorno = ReturnGestioneScriptShare.NoErrorAndModify
+            ValoreRitorno = ReturnGestioneScriptShare.MODIFICA_VALORE_SCRIPTSHARE_ESEGUITO
         End If
 
         ' After an exception ValoreRitorno is not updated and the dialog stays open for another
@@ -140,34 +140,34 @@ Public Class FormProprietàConnettoreLanleRixShareScript
             Select Case ValoreRitorno
 
                 'Scrittura chiave in ritorno
-                Case ReturnGestioneScriptShare.NoErrorAndAdd
+                Case ReturnGestioneScriptShare.CREAZIONE_VALORE_SCRIPTSHARE_ESEGUITO
 
                     StringaScriptShare = Trim(TextBoxScriptShare.Text)
                     Me.Close()
 
-                Case ReturnGestioneScriptShare.NoErrorAndModify
+                Case ReturnGestioneScriptShare.MODIFICA_VALORE_SCRIPTSHARE_ESEGUITO
 
                     StringaScriptShare = Trim(TextBoxScriptShare.Text)
                     Me.Close()
 
                 'errori in ritorno
-                Case ReturnGestioneScriptShare.ErrorCreazioneChiave
+                Case ReturnGestioneScriptShare.CREAZIONE_CHIAVE_SCRIPTSHARES_FALLITA
 
                     MsgBox(My.Resources.Creazione_chiave_ScriptShares_per_il_connettore_fallita, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
 
-                Case ReturnGestioneScriptShare.ErrorCreazioneScriptShare
+                Case ReturnGestioneScriptShare.CREAZIONE_VALORE_SCRIPTSHARE_FALLITO
 
                     MsgBox(My.Resources.Creazione_script_share_fallita, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
 
-                Case ReturnGestioneScriptShare.ErrorModificaScriptShare
+                Case ReturnGestioneScriptShare.MODIFICA_VALORE_SCRIPTSHARE_FALLITO
 
                     MsgBox(My.Resources.Modifica_script_share_fallita, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
 
-                Case ReturnGestioneScriptShare.ErrorLetturaChiave
+                Case ReturnGestioneScriptShare.LETTURA_CHIAVE_SCRIPTSHARES_FALLITA
 
                     MsgBox(My.Resources.Impossibile_leggere_la_chiave_del_connettore, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
 
-                Case ReturnGestioneScriptShare.ErrorShareScriptGiàPresente
+                Case ReturnGestioneScriptShare.VALORE_SCRIPTSHARE_GIA_PRESENTE
 
                     MsgBox(My.Resources.La_condivisione_script_è_già_presente, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
 
@@ -182,7 +182,7 @@ Public Class FormProprietàConnettoreLanleRixShareScript
     ''' </summary>
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
 
-        ValoreRitorno = ReturnGestioneScriptShare.NoErrorAndNoChange
+        ValoreRitorno = ReturnGestioneScriptShare.VALORE_SCRIPTSHARE_NON_PRESENTE
 
     End Sub
 

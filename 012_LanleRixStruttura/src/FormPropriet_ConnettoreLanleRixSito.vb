@@ -190,7 +190,7 @@ Public Class FormProprietàConnettoreLanleRixSito
     ''' The button's DialogResult is Cancel, so the form closes by itself after this runs.
     ''' </summary>
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
-        ValoreRitorno = ReturnGestioneSiti.Cancella
+        ValoreRitorno = ReturnGestioneSiti.SITO_NON_TROVATO
     End Sub
 
     ''' <summary>
@@ -240,27 +240,27 @@ Public Class FormProprietàConnettoreLanleRixSito
                     ErroreMetodo = True
                 End Try
             Else
-                ValoreRitorno = ReturnGestioneSiti.SitoPresente
+                ValoreRitorno = ReturnGestioneSiti.MODIFICA_SITO_ESEGUITA
             End If
         End If
         If ErroreMetodo = False Then
             Select Case ValoreRitorno
-                Case ReturnGestioneSiti.OK
+                Case ReturnGestioneSiti.CREAZIONE_SITO_ESEGUITA
                     ' From here on, VecchioSitoIP and NuovoSitoIP refer to the same instance.
                     VecchioSitoIP = NuovoSitoIP
                     Me.Close()
-                Case ReturnGestioneSiti.SitoPresente
+                Case ReturnGestioneSiti.MODIFICA_SITO_ESEGUITA
                     VecchioSitoIP = NuovoSitoIP
                     Me.Close()
-                Case ReturnGestioneSiti.ChiaveDataSharePresente
+                Case ReturnGestioneSiti.CHIAVE_DATASHARE_NON_TROVATA
                     MsgBox(My.Resources.Chiave_DataShares_non_presente, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                Case ReturnGestioneSiti.LetturaValoreDataShareFallita
+                Case ReturnGestioneSiti.LETTURA_VALORE_DATASHARE_FALLITO
                     MsgBox(My.Resources.Lettura_valore_DataShare_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                Case ReturnGestioneSiti.CreazioneSitoFallita
+                Case ReturnGestioneSiti.CREAZIONE_SITO_FALLITA
                     MsgBox(My.Resources.Creazione_sito_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                Case ReturnGestioneSiti.LetturaChiaveDataSharesFallita
+                Case ReturnGestioneSiti.LETTURA_CHIAVE_DATASHARES_FALLITA
                     MsgBox(My.Resources.Lettura_chiave_DataShares_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                Case ReturnGestioneSiti.SitoPresenteAncheInAltraCondivisione
+                Case ReturnGestioneSiti.SITO_GIA_PRESENTE
                     MsgBox(My.Resources.Il_sito_è_già_presente_per_la_condivisione_dati_corrente_o_per_un_altra_condivisione, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
             End Select
         Else

@@ -22,10 +22,10 @@ Public Class FormProprietàEMailServer350
         LabelPermissionSetDesc.Text = LogiXSP_internal.LeggiAssemblyPermissionSetDesc(NomeServer, NomeDatabase, Errore)
 
         Select Case PermissionSet_internal
-            Case StoredProcedures.AssemblyPermissionSet.psPollingOnly
+            Case StoredProcedures.AssemblyPermissionSet.SAFE
                 MsgBox(My.Resources.L_assembly_ha_il_valore_PermissionSet_impostato_a & " " & Me.LabelPermissionSetDesc.Text & ". " & My.Resources.Questo_valore_non_consente_a_LanleRix_di_inviare_messaggi_di_posta_elettronica, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
-            Case StoredProcedures.AssemblyPermissionSet.psInternetSimplePermissionSet
+            Case StoredProcedures.AssemblyPermissionSet.EXTERNAL_ACCESS
                 MsgBox(My.Resources.L_assembly_ha_il_valore_PermissionSet_impostato_a & " " & Me.LabelPermissionSetDesc.Text & ". " & My.Resources.Questo_valore_consente_a_LanleRix_di_inviare_messaggi_di_posta_elettronica_solamente_sulla_porta_25, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
         End Select
@@ -431,11 +431,11 @@ Public Class FormProprietàEMailServer350
             LabelPermissionSetDesc.Text = LogiXSP_internal.LeggiAssemblyPermissionSetDesc(NomeServer_internal, NomeDataBase_internal, Errore)
 
             Select Case PermissionSet_internal
-                Case StoredProcedures.AssemblyPermissionSet.psPollingOnly
+                Case StoredProcedures.AssemblyPermissionSet.SAFE
                     MsgBox(My.Resources.L_assembly_ha_il_valore_PermissionSet_impostato_a & " " & Me.LabelPermissionSetDesc.Text & ". " & My.Resources.Questo_valore_non_consente_a_LanleRix_di_inviare_messaggi_di_posta_elettronica, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Exit Sub
 
-                Case StoredProcedures.AssemblyPermissionSet.psInternetSimplePermissionSet
+                Case StoredProcedures.AssemblyPermissionSet.EXTERNAL_ACCESS
                     MsgBox(My.Resources.L_assembly_ha_il_valore_PermissionSet_impostato_a & " " & Me.LabelPermissionSetDesc.Text & ". " & My.Resources.Questo_valore_consente_a_LanleRix_di_inviare_messaggi_di_posta_elettronica_solamente_sulla_porta_25, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                     Exit Sub
 

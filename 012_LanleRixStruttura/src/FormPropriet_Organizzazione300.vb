@@ -211,10 +211,10 @@ Public Class FormProprietàOrganizzazione300
         ' A configuration not listed here loads nothing and leaves the defaults on screen. Asset
         ' loads first so the Enterprise load sets the caption, date and operator last.
         Select Case tipoConf
-            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.SuituteCompleta50LanleRix
+            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE
                 CaricaDatiLanleRixAsset()
                 CaricaDatiLanleRixEnterprise()
-            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.ServiceDeskLanleRix
+            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.STANDARD
                 CaricaDatiLanleRixAsset()
                 CaricaDatiLanleRixEnterprise()
                 'Serve solo per gli asset, disabilita la parte LanleRix
@@ -230,10 +230,10 @@ Public Class FormProprietàOrganizzazione300
                 ButtonImpostaCallServerSospensione.Visible = False
                 LabelCallServerSospensione0.Visible = False
                 TextBoxCallServerSospensione.Visible = False
-            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.ObbeniaSoloHardware
+            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS
                 CaricaDatiLanleRixAsset()
                 CaricaDatiLanleRixEnterprise()
-            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRixCon
+            Case LanleRix.StoredProcedures.ConfigurazioneLanleRix.STANDARD
                 CaricaDatiLanleRixAsset()
                 CaricaDatiLanleRixEnterprise()
         End Select
@@ -496,7 +496,7 @@ Public Class FormProprietàOrganizzazione300
 
                 ButtonImpostaBlocco.Text = My.Resources.Rimuovi
                 LabelBloccoAmministrativo.ForeColor = Color.Red
-                LabelDataBloccoAmministrativo.Text = Format(DataBloccoAmministrativo, FormatoDataOraLunga)
+                LabelDataBloccoAmministrativo.Text = Strings.Format(DataBloccoAmministrativo, FormatoDataOraLunga)
 
                 ButtonCambiaAnnoRiferimento.Enabled = True
                 CheckBoxModificaAutomaticaAnnoRiferimento.Enabled = True
@@ -523,7 +523,7 @@ Public Class FormProprietàOrganizzazione300
 
                 ButtonImpostaSospensione.Text = My.Resources.Rimuovi
                 LabelSospensioneAmministrativa.ForeColor = Color.Red
-                LabelDataSospensioneAmministrativa.Text = Format(DataSospensioneAmministrativa, FormatoDataOraLunga)
+                LabelDataSospensioneAmministrativa.Text = Strings.Format(DataSospensioneAmministrativa, FormatoDataOraLunga)
 
             Else
 
@@ -553,7 +553,7 @@ Public Class FormProprietàOrganizzazione300
 
                 ButtonImpostaBlocco.Text = My.Resources.Rimuovi
                 LabelBloccoAmministrativo.ForeColor = Color.Red
-                LabelDataBloccoAmministrativo.Text = Format(DataBloccoAmministrativo, FormatoDataOraLunga)
+                LabelDataBloccoAmministrativo.Text = Strings.Format(DataBloccoAmministrativo, FormatoDataOraLunga)
 
             Else
 
@@ -567,7 +567,7 @@ Public Class FormProprietàOrganizzazione300
 
                 ButtonImpostaSospensione.Text = My.Resources.Rimuovi
                 LabelSospensioneAmministrativa.ForeColor = Color.Red
-                LabelDataSospensioneAmministrativa.Text = Format(DataSospensioneAmministrativa, FormatoDataOraLunga)
+                LabelDataSospensioneAmministrativa.Text = Strings.Format(DataSospensioneAmministrativa, FormatoDataOraLunga)
 
             Else
 
@@ -587,7 +587,7 @@ Public Class FormProprietàOrganizzazione300
         'Aggiorna form
         Me.Text = DescrizioneOrganizzazione & " (" & My.Resources.Proprietà & ")"
 
-        LabelDataModifica.Text = Format(DataModifica, FormatoDataOraLunga)
+        LabelDataModifica.Text = Strings.Format(DataModifica, FormatoDataOraLunga)
         LabelLoginOperatore.Text = LoginOperatore
         TextBoxNoteBloccoAmministrativo.Text = NoteBloccoAmministrativo
         TextBoxNoteSospensioneAmministrativa.Text = NoteSospensioneAmministrativa
@@ -714,7 +714,7 @@ Public Class FormProprietàOrganizzazione300
         'Aggiorna form
         Me.Text = DescrizioneOrganizzazione & " (" & My.Resources.Proprietà & ")"
 
-        LabelDataModifica.Text = Format(DataModifica, FormatoDataOraLunga)
+        LabelDataModifica.Text = Strings.Format(DataModifica, FormatoDataOraLunga)
         LabelLoginOperatore.Text = LoginOperatore
 
         CheckBoxModuloStampaHardwareBloccato.Checked = ModuloStampaHardwareBloccato
@@ -1217,7 +1217,7 @@ Public Class FormProprietàOrganizzazione300
     ''' </summary>
     Private Sub ButtonImpostaModuliStampa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpostaModuliStampa.Click
         Dim FormModuloStampa As New FormProprietàOrganizzazioneImpostaModuliStampa
-        FormModuloStampa.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.Chiamate, SIDOrganizzazione, SIDModuloStampaChiamate, ModuloStampaChiamateBloccato)
+        FormModuloStampa.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO, SIDOrganizzazione, SIDModuloStampaChiamate, ModuloStampaChiamateBloccato)
         'Riposiziona lo stato del checkbox in base allo stato bloccato
         CheckBoxModuloStampaChiamateBloccato.Checked = ModuloStampaChiamateBloccato
         CaricaModuliStampaChiamate()
@@ -1225,7 +1225,7 @@ Public Class FormProprietàOrganizzazione300
 
     Private Sub ButtonImpostaModuliStampaHardware_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpostaModuliStampaHardware.Click
         Dim FormModuloStampa As New FormProprietàOrganizzazioneImpostaModuliStampa
-        FormModuloStampa.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.Hardware, SIDOrganizzazione, SIDModuloStampaHardware, ModuloStampaHardwareBloccato)
+        FormModuloStampa.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE, SIDOrganizzazione, SIDModuloStampaHardware, ModuloStampaHardwareBloccato)
         'Riposiziona lo stato del checkbox in base allo stato bloccato
         CheckBoxModuloStampaHardwareBloccato.Checked = ModuloStampaHardwareBloccato
         CaricaModuliStampaHardware()

@@ -163,7 +163,7 @@ Public Class FormProprietàOrganizzazione350
             ' In a virtual application the call, suspension and block tabs are disposed, which
             ' also removes them from the TabControl. The ticket delegate rows on the replica tab
             ' are hidden, while the hardware delegate row stays visible.
-            Case StoredProcedures.ConfigurazioneLanleRix.ApplicazioneVirtuale
+            Case StoredProcedures.ConfigurazioneLanleRix.DEMO
 
                 Me.TabPageBlocco.Dispose()
                 Me.TabPageSospensione.Dispose()

@@ -198,10 +198,10 @@ Partial Public Class FormProprietàOrganizzazioneImpostaModuliStampa
 
         Select Case TipoModuloDaModificare
 
-            Case ModuliStampa.TipoModulo.Chiamate
+            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                 SP.SPOrganizzazioneModuloStampaChiamateModifica(NomeServer, NomeDataBase, SIDOrganizzazione, Me.ImageComboModuliStampa.SelectedItem.Tag, Me.CheckBoxModuloStampaBloccato.Checked)
 
-            Case ModuliStampa.TipoModulo.Hardware
+            Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                 SP.SPOrganizzazioneModuloStampaHardwareModifica(NomeServer, NomeDataBase, SIDOrganizzazione, Me.ImageComboModuliStampa.SelectedItem.Tag, Me.CheckBoxModuloStampaBloccato.Checked)
 
         End Select

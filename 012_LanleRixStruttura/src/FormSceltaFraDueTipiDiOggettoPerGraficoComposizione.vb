@@ -74,7 +74,7 @@ Public Class FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                 Bottone.Text = My.Resources.Servizio_enterprise
                 ' Service buttons stay enabled only in the Enterprise configuration, whereas the
                 ' kinds below are disabled only in the LanleRixCon configuration.
-                If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.LanleRixEnterprise Then
+                If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then
                     Bottone.Enabled = False
                 End If
             Case TipoOggettoComposizione.POSTAZIONE
@@ -86,13 +86,13 @@ Public Class FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
             Case TipoOggettoComposizione.TICKET_SUPPORTO
                 Bottone.ImageKey = "TICKET_SUPPORTO"
                 Bottone.Text = My.Resources.Ticket_di_supporto
-                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.LanleRixCon Then
+                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.STANDARD Then
                     Bottone.Enabled = False
                 End If
             Case TipoOggettoComposizione.CONTRATTO
                 Bottone.ImageKey = "CONTRATTO"
                 Bottone.Text = My.Resources.Contratto
-                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.LanleRixCon Then
+                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.STANDARD Then
                     Bottone.Enabled = False
                 End If
             Case TipoOggettoComposizione.FORNITORE_ACQUISTO
@@ -101,7 +101,7 @@ Public Class FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
             Case TipoOggettoComposizione.FORNITORE_SUPPORTO
                 Bottone.ImageKey = "FORNITORE"
                 Bottone.Text = My.Resources.Fornitore_di_supporto
-                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.LanleRixCon Then
+                If ConfigurazioneLanleRix_internal = StoredProcedures.ConfigurazioneLanleRix.STANDARD Then
                     Bottone.Enabled = False
                 End If
             ' An unlisted kind, such as NESSUNO, leaves the button with its designer text, no

@@ -6,7 +6,7 @@ Public Class FormSceltaFraFornitoreAcquistoEFornitoreSupporto
     ''' <summary>
     ''' Only a placeholder, because ShowDialogConDati overwrites it before the form is shown.
     ''' </summary>
-    Private ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.ServerInLocale
+    Private ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.STANDARD
 
     ''' <summary>
     ''' Show dialog modale
@@ -16,7 +16,7 @@ Public Class FormSceltaFraFornitoreAcquistoEFornitoreSupporto
         Me.ConfigurazioneLanleRix = ConfigurazioneLanleRix
         ' This must run before ShowDialog. A disabled button raises no Click, so a Cliente
         ' configuration can never get FORNITORE_SUPPORTO back.
-        If Me.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.Cliente Then
+        If Me.ConfigurazioneLanleRix = StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
             Me.ButtonSelezionaFornitoreSupporto.Enabled = False
         End If
         'Mostro la maschera modale

@@ -92,14 +92,14 @@ Public Class FormSceltaFraQuattroTipiDiOggettoPerGraficoComposizione
                 Bottone.Text = My.Resources.Resources.Ticket_di_supporto
                 ' Tickets need the professional or enterprise edition; any other configuration
                 ' disables the button.
-                If (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.professional) And (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.enterprise) Then
+                If (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.STANDARD) And (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.enterprise) Then
                     Bottone.Enabled = False
                 End If
             Case TipoOggettoComposizione.CONTRATTO
                 Bottone.ImageKey = "CONTRATTO"
                 Bottone.Text = My.Resources.Resources.Contratto
                 ' Contracts follow the same edition rule as tickets.
-                If (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.professional) And (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.enterprise) Then
+                If (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.STANDARD) And (ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.enterprise) Then
                     Bottone.Enabled = False
                 End If
         End Select

@@ -89,7 +89,7 @@ Public Class FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 Bottone.Text = My.Resources.Servizio_enterprise
                 ' Enabled is only ever switched off here, so the button otherwise stays enabled
                 ' from the designer.
-                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRix_Enterprise Then Bottone.Enabled = False
+                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then Bottone.Enabled = False
             Case TipoOggettoComposizione.POSTAZIONE
                 Bottone.ImageKey = "POSTAZIONE"
                 Bottone.Text = My.Resources.Postazione
@@ -101,11 +101,11 @@ Public Class FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 Bottone.Text = My.Resources.Ticket_di_supporto
                 ' Tickets and contracts need the developer or Enterprise edition, while services
                 ' need Enterprise only.
-                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRix_PerSviluppatore And Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRix_Enterprise Then Bottone.Enabled = False
+                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO And Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then Bottone.Enabled = False
             Case TipoOggettoComposizione.CONTRATTO
                 Bottone.ImageKey = "CONTRATTO"
                 Bottone.Text = My.Resources.Contratto
-                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRix_PerSviluppatore And Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.LanleRix_Enterprise Then Bottone.Enabled = False
+                If Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.DEMO And Me.ConfigurazioneLanleRix_internal <> Global.LanleRix.StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE Then Bottone.Enabled = False
         End Select
 
     End Sub

@@ -343,7 +343,7 @@ Public Class FormProprietàOrganizzazione250
             SQLString &= " from ModuliStampa"
             ' The enum value is concatenated into the SQL as its numeric value, not passed as a
             ' parameter.
-            SQLString &= " where TipoModulo = " & LanleRix.ModuliStampa.TipoModulo.TipoModuloChiamate
+            SQLString &= " where TipoModulo = " & LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             SQLString &= " order by DescrizioneModuloStampa"
         Else
             MsgBox(msgErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -488,9 +488,9 @@ Public Class FormProprietàOrganizzazione250
         ButtonChiudi.TabIndex = ContaTab
 
         Select Case SP.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDataBase)
-            Case StoredProcedures.ConfigurazioneLanleRix.LogiXe
+            Case StoredProcedures.ConfigurazioneLanleRix.ENTERPRISE
                 CaricaDatiLogiXe()
-            Case StoredProcedures.ConfigurazioneLanleRix.LogiXa
+            Case StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS
                 ' In LogiXa only the last-modification tab remains, which is why CaricaDatiLogiXa
                 ' reads nothing else.
                 TabPageBlocco.Dispose()
@@ -498,7 +498,7 @@ Public Class FormProprietàOrganizzazione250
                 TabPageChiamate.Dispose()
                 TabPageReplica.Dispose()
                 CaricaDatiLogiXa()
-            Case StoredProcedures.ConfigurazioneLanleRix.LogiXs
+            Case StoredProcedures.ConfigurazioneLanleRix.STANDARD
                 CaricaDatiLogiXe()
                 ' LogiXs loads everything but hides the replica and call-server controls; they
                 ' stay in the form with their enabled state set.
@@ -510,7 +510,7 @@ Public Class FormProprietàOrganizzazione250
                 LabelCallServer.Visible = False
                 LabelImpostaCallServer.Visible = False
                 ButtonModificaCallServer.Visible = False
-            Case StoredProcedures.ConfigurazioneLanleRix.LogiXo
+            Case StoredProcedures.ConfigurazioneLanleRix.DEMO
                 CaricaDatiLogiXe()
         End Select
 
@@ -771,7 +771,7 @@ Public Class FormProprietàOrganizzazione250
 
         Dim FormModuli As New FormProprietàOrganizzazioneImpostaModuliStampa
 
-        FormModuli.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.TipoModuloChiamate, _
+        FormModuli.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO, _
                                      SIDOrganizzazione, SIDModuloStampaChiamate, ModuloStampaChiamateBloccato)
         ' CaricaModuliStampa selects by SIDModuloStampaChiamate, so the list follows whatever
         ' value that field holds once the dialog has closed.
