@@ -757,7 +757,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             Case TipoQueryHardwareSoftwareServizi.QueryStandard
                 ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
             Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
-                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_A_MATRICE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+                ModuliComuni.SalvaQueryXMLConDialog350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_PER_SERVIZI_ENTERPRISE, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, "", "", "", "", "", "", StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
         End Select
     End Sub
 
@@ -777,7 +777,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                 Case TipoQueryHardwareSoftwareServizi.QueryStandard
                     NomeFileAllegato = ModuloHardware.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, StringaQuerySQL, StringaCountSQL, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
                 Case TipoQueryHardwareSoftwareServizi.QueryServiziEnterprise
-                    NomeFileAllegato = ModuloHardware.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_A_MATRICE, StringaQuerySQL, StringaCountSQL, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
+                    NomeFileAllegato = ModuloHardware.SalvaQueryXMLPerAllegatoMail300(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_PER_SERVIZI_ENTERPRISE, StringaQuerySQL, StringaCountSQL, StringaWhereSQLMostraElementi, SwIsHardware, SwIncludiScarico, SIDOrganizzazioneCorrente, SIDHardwareCorrente, TitoloFinestra, TitoloFinestra)
             End Select
 
             Try

@@ -32,7 +32,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim ErroreBloccante As Boolean = False
         Dim StrSql As String = ""
 
-        Dim SPInizio As New LanleRix.StoredProcedures.SP(Me.LinguaInUso)
+        Dim SPInizio As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Creazione della connessione
         SqlCn = New SqlConnection(SPInizio.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
@@ -143,7 +143,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim ErroreBloccante As Boolean = False
         Dim StrSql As String = ""
 
-        Dim SPInizio As New LanleRix.StoredProcedures.SP(Me.LinguaInUso)
+        Dim SPInizio As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' An area equal to GUID_SISTEMA is accepted as an existing room without querying the
         ' database.
@@ -237,7 +237,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Dim DescrizionePiano As String = ""
         Dim DescrizioneRoom As String = ""
 
-        Dim SPInizio As New LanleRix.StoredProcedures.SP(Me.LinguaInUso)
+        Dim SPInizio As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         ' The two special workstation identifiers return a resource text directly and never open a
         ' connection.
         If SIDPostazione = GUID_POSTAZIONE_CARICO _

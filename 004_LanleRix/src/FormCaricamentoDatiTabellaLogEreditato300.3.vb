@@ -159,7 +159,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
     Public Function StringaPosizionePostazione(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Int16, ByVal SIDOrganizzazione As Guid, ByVal SIDPostazione As Guid) As String
 
         Dim StringaCalcolata As String = ""
-        Dim SP As New LanleRix.StoredProcedures.SP(GUID_POSTAZIONE_SCARICO)
+        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand

@@ -163,7 +163,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim NomePiano As String = ""
         Dim NomeRoom As String = ""
 
-        Dim OggettoSP As New LanleRix.StoredProcedures.SP(CodiceStoredProcedure)
+        Dim OggettoSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' The load and unload workstations are answered without any database access.
         If SIDPostazione = GUID_POSTAZIONE_CARICO Or SIDPostazione = GUID_POSTAZIONE_SCARICO_250 Then

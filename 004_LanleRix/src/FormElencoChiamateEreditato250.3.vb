@@ -25,7 +25,7 @@ Partial Public Class FormElencoChiamateEreditato250
         Dim DataReader As SqlClient.SqlDataReader = Nothing
         Dim MessaggioErrore As String = ""
         Dim IndexCampi As Int32
-        Dim StoredProcedureWebLanleRix As New StoredProcedures.SP(LivelloAccessoSoftware)
+        Dim StoredProcedureWebLanleRix As New StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim PuntatoreOggettoTicketModello As StoredProcedures.PuntatoreOggettoTicket
 
         Dim FormModificaChiamata250 As FormModificaChiamata250 = New FormModificaChiamata250

@@ -25,7 +25,7 @@ Partial Public Class FormElencoChiamateEreditato250
     Dim SQL_CommandTextNA As String
     Dim SQL_CommandTextA As String
     Dim quanteColonneREC As Integer
-    Dim SP As New StoredProcedures.SP(GRIGLIA_DATI)
+    Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
 
     If (NumeroRiga >= 0) And (NumeroRiga < GrigliaDatiVB.Rows.Count) Then

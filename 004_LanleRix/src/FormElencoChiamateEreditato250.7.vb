@@ -67,7 +67,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     ' A False result marks the organization as not found: red text and the
                     ' forbidden image. Whatever text came back is still written below.
-                    If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione) = True Then
+                    If FunzioniTabelle.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_ORGANIZZAZIONE)
                     Else
@@ -111,7 +111,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     ' The icon follows the hardware's current type, which is read through the
                     ' shared connection and then mapped to an index in the dynamic icon list.
-                    CellaML.Immagine = Icona.ImageListIconeDinamiche_internal.Images(Icona.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, SIDOrganizzazione, SIDHardware)))
+                    CellaML.Immagine = Icona.ImageListIconeDinamiche_internal.Images(Icona.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDHardware)))
                     ' The text is read from the same Icona instance that the two calls above were
                     ' made on.
                     CellaML.Testo = Icona.StringaHardwareCorrente
@@ -303,7 +303,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     Stringa = ""
 
-                    If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDGruppoSupporto) = True Then
+                    If FunzioniTabelle.LeggiDescrizioneGruppoSupporto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDGruppoSupporto) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_GRUPPOSUPPORTO)
                     Else
@@ -323,7 +323,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     Stringa = ""
 
-                    If FunzioniTabelle.LeggiDescrizioneGuasto(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDGuasto) = True Then
+                    If FunzioniTabelle.LeggiDescrizioneGuasto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDGuasto) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_GUASTO)
                     Else
@@ -399,7 +399,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneOperatoreAssegnato(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneOperatoreAssegnato(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_OPERATORE)
                         Else
@@ -444,7 +444,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneSospensione(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDSospensione) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneSospensione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDSospensione) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_SOSPENSIONE)
                         Else
@@ -503,7 +503,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneRiparazione(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDRiparazione) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneRiparazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDRiparazione) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_RIPARAZIONE)
                         Else
@@ -538,7 +538,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     Stringa = ""
 
-                    If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDContratto) = True Then
+                    If FunzioniTabelle.LeggiDescrizioneContratto250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDContratto) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_CONTRATTO)
                     Else
@@ -560,7 +560,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     ' Priority, like coverage below, is looked up with SIDContratto as well as the
                     ' organization, so the result depends on the call's contract.
-                    If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDContratto, SIDPriorità) = True Then
+                    If FunzioniTabelle.LeggiDescrizionePriorità250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDContratto, SIDPriorità) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_PRIORITA)
                     Else
@@ -580,7 +580,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     Stringa = ""
 
-                    If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDContratto, SIDCopertura) = True Then
+                    If FunzioniTabelle.LeggiDescrizioneCopertura250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDContratto, SIDCopertura) = True Then
                         CellaML.Style.ForeColor = Color.Black
                         CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_COPERTURA)
                     Else
@@ -604,7 +604,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneFlag1(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDFlag1) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneFlag1(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDFlag1) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_FLAG)
                         Else
@@ -641,7 +641,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneFlag2(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDFlag2) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneFlag2(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDFlag2) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_FLAG)
                         Else
@@ -676,7 +676,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         Stringa = ""
 
-                        If FunzioniTabelle.LeggiDescrizioneFlag3(NomeServer_internal, NomeDataBase_internal, ConnessioneAlDB, Stringa, SIDOrganizzazione, SIDFlag3) = True Then
+                        If FunzioniTabelle.LeggiDescrizioneFlag3(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Stringa, SIDOrganizzazione, SIDFlag3) = True Then
                             CellaML.Style.ForeColor = Color.Black
                             CellaML.Immagine = Icona.ImageListDinamica.Images(Icona.IMMAGINE_FLAG)
                         Else

@@ -133,7 +133,7 @@ Partial Public Class FormElencoChiamateEreditato250
     End Sub
 
     Private Sub MenuStripChiamateSalvaChiamata_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaChiamataSalva.Click
-        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(NumeroVersioneDataBase_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         ' Must run before the save, which uses the SIDOrganizzazione, AnnoRiferimento and
         ' NumeroChiamata fields that this handler does not set itself.
@@ -142,7 +142,7 @@ Partial Public Class FormElencoChiamateEreditato250
     End Sub
 
     Private Sub MenuStripChiamateInviaChiamataA_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaChiamataInviaA.Click
-        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(NumeroVersioneDataBase_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         Dim Mail As Object
         Dim PathFileTemp As String = ""
@@ -188,7 +188,7 @@ Partial Public Class FormElencoChiamateEreditato250
     End Sub
 
     Private Sub MenuStripChiamateSalvaQuery_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaQuerySalva.Click
-        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(NumeroVersioneDataBase_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index)
         ' The empty string, the two False flags and the two null GUIDs are fixed here and in the
@@ -197,7 +197,7 @@ Partial Public Class FormElencoChiamateEreditato250
     End Sub
 
     Private Sub MenuStripChiamateInviaQueryA_Click(sender As Object, e As EventArgs) Handles MenuStripChiamateEsportaQueryInviaA.Click
-        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(NumeroVersioneDataBase_internal)
+        Dim ModuliComuni As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         Dim Mail As Object
         Dim PathFileTemp As String = ""

@@ -20,7 +20,7 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim OggettoChiamata As OggettoChiamata300
         Dim LivelloColonnaCorrente As Integer
 
-        Dim StoredProcedure As New SP(StringaConnessione)
+        Dim StoredProcedure As New SP(ConnectionTimeOut_internal)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand

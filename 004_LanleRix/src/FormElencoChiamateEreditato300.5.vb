@@ -82,19 +82,19 @@ Partial Public Class FormElencoChiamateEreditato300
 
 
 		' Aggiunge le colonne e le intestazioni per le chiamate chiuse
-		For Indice = TabellaChiamateChiuse.PRIMA_COLONNA To TabellaChiamateChiuse.ULTIMA_COLONNA
+		For Indice = TabellaChiamateChiuse_internal.PRIMA_COLONNA To TabellaChiamateChiuse_internal.ULTIMA_COLONNA
 			' Empty slots are skipped and leave no gap, so grid indexes count only the filled
 			' slots. For example, with the first, second and fourth slots filled, the fourth
 			' slot's column becomes the third grid column (index 2). If every slot is empty, the
 			' grid ends up with no columns at all.
-			If Not TabellaChiamateChiuse.ColonnaPerOrdine(Indice) Is Nothing Then
+			If Not TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice) Is Nothing Then
 				' The column's identity comes from IndiceColonna, while Indice is only its
 				' position in the layout. A slot whose IndiceColonna matches no Case adds nothing.
 				' Each IndiceColonna must appear in at most one slot. A second match would
 				' configure the same column object again and call Add while that object already
 				' belongs to the grid, and DataGridView rejects that with an
 				' InvalidOperationException.
-				Select Case TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+				Select Case TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 
 					' The Case branches can be in any order, because placement comes only from the
 					' loop over positions. A new column needs a field created above, a Case here,
@@ -103,7 +103,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						' Tag keeps the enum value, so the column can be recognised by identity
 						' after the user reorders or hides columns, independent of its grid index
 						' and its Name.
-						ColonnaDescrizioneOrganizzazione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneOrganizzazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						' A String value ignores DefaultCellStyle.Format because strings take no
 						' format string. Sorting orders these cells as text.
 						ColonnaDescrizioneOrganizzazione.ValueType = "".GetType
@@ -115,15 +115,15 @@ Partial Public Class FormElencoChiamateEreditato300
 						' An empty Format shows the value as its plain ToString text.
 						ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneOrganizzazione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneOrganizzazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						' Name is stored in upper case, so NumeroChiamata, for example, becomes
 						' NUMEROCHIAMATA. Code that compares Name as an exact string must use the
 						' upper-case form.
-						ColonnaDescrizioneOrganizzazione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneOrganizzazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
 						' Hidden columns are still added. A column the user switches off stays in
 						' Columns with its values and keeps its place in the order; only Visible
 						' changes.
-						ColonnaDescrizioneOrganizzazione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneOrganizzazione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						' NotSet makes the column follow the grid's AutoSizeColumnsMode, so sizing
 						' is decided once for the whole grid rather than per column.
 						ColonnaDescrizioneOrganizzazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -138,7 +138,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOrganizzazione)
 
 					Case IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO
-						ColonnaAnnoRiferimento.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaAnnoRiferimento.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						' CType(Nothing, Short) is the default value 0, so GetType yields
 						' System.Int16. The value itself is discarded.
 						ColonnaAnnoRiferimento.ValueType = CType(Nothing, Short).GetType
@@ -149,23 +149,23 @@ Partial Public Class FormElencoChiamateEreditato300
 						' Right alignment lines up numbers of different length, for example 7
 						' under 1250.
 						ColonnaAnnoRiferimento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-						ColonnaAnnoRiferimento.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaAnnoRiferimento.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaAnnoRiferimento.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaAnnoRiferimento.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaAnnoRiferimento.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaAnnoRiferimento.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaAnnoRiferimento.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaAnnoRiferimento.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaAnnoRiferimento)
 
 					Case IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA
-						ColonnaNumeroChiamata.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNumeroChiamata.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						' Int32 holds call numbers up to 2,147,483,647.
 						ColonnaNumeroChiamata.ValueType = CType(Nothing, Integer).GetType
 						ColonnaNumeroChiamata.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
 						ColonnaNumeroChiamata.DefaultCellStyle.Format = ""
 						ColonnaNumeroChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-						ColonnaNumeroChiamata.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNumeroChiamata.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNumeroChiamata.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNumeroChiamata.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNumeroChiamata.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNumeroChiamata.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNumeroChiamata.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNumeroChiamata.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNumeroChiamata)
@@ -174,59 +174,59 @@ Partial Public Class FormElencoChiamateEreditato300
 					' working column instead of losing that slot, because an index with no Case
 					' adds nothing.
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_HARDWARE
-						ColonnaDescrizioneHardware.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneHardware.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneHardware.ValueType = "".GetType
 						ColonnaDescrizioneHardware.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneHardware.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneHardware.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneHardware.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneHardware.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneHardware.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneHardware.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneHardware.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneHardware.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardware)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_NOME_CONTATTO
-						ColonnaNomeContatto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNomeContatto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNomeContatto.ValueType = "".GetType
 						ColonnaNomeContatto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNomeContatto.DefaultCellStyle.Format = ""
 						ColonnaNomeContatto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNomeContatto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNomeContatto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNomeContatto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNomeContatto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNomeContatto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNomeContatto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNomeContatto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNomeContatto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNomeContatto)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_TELEFONO_CONTATTO
-						ColonnaTelefonoContatto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaTelefonoContatto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaTelefonoContatto.ValueType = "".GetType
 						ColonnaTelefonoContatto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaTelefonoContatto.DefaultCellStyle.Format = ""
 						ColonnaTelefonoContatto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaTelefonoContatto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaTelefonoContatto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaTelefonoContatto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaTelefonoContatto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaTelefonoContatto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaTelefonoContatto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaTelefonoContatto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaTelefonoContatto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaTelefonoContatto)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_EMAIL_CONTATTO
-						ColonnaEMailContatto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaEMailContatto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaEMailContatto.ValueType = "".GetType
 						ColonnaEMailContatto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaEMailContatto.DefaultCellStyle.Format = ""
 						ColonnaEMailContatto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaEMailContatto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaEMailContatto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaEMailContatto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaEMailContatto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaEMailContatto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaEMailContatto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaEMailContatto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaEMailContatto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaEMailContatto)
 
 					Case IndiceColonnaTabellaChiamate.DATA_APERTURA
-						ColonnaDataApertura.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDataApertura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						' CType(Nothing, DateTime) is DateTime.MinValue, so GetType yields
 						' System.DateTime. The value itself is discarded.
 						ColonnaDataApertura.ValueType = CType(Nothing, DateTime).GetType
@@ -236,22 +236,22 @@ Partial Public Class FormElencoChiamateEreditato300
 						' DateTime is shown as it is, unformatted.
 						ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaDataApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDataApertura.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDataApertura.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDataApertura.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDataApertura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDataApertura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDataApertura.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDataApertura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDataApertura.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDataApertura)
 
 					Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA
-						ColonnaLoginOperatoreApertura.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaLoginOperatoreApertura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreApertura.ValueType = "".GetType
 						ColonnaLoginOperatoreApertura.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaLoginOperatoreApertura.DefaultCellStyle.Format = ""
 						ColonnaLoginOperatoreApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaLoginOperatoreApertura.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaLoginOperatoreApertura.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaLoginOperatoreApertura.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaLoginOperatoreApertura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaLoginOperatoreApertura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaLoginOperatoreApertura.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaLoginOperatoreApertura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaLoginOperatoreApertura.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreApertura)
@@ -262,7 +262,7 @@ Partial Public Class FormElencoChiamateEreditato300
 					' ColonnaMinutiSospensioneTotali. Search by the enum value when tracing a
 					' column.
 					Case IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA
-						ColonnaDataProssimaScadenza.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDataProssimaScadenza.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataProssimaScadenza.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataProssimaScadenza.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						' All date columns share FormatoDataOraBreve, so changing that value
@@ -270,9 +270,9 @@ Partial Public Class FormElencoChiamateEreditato300
 						' dates together.
 						ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaDataProssimaScadenza.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDataProssimaScadenza.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDataProssimaScadenza.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDataProssimaScadenza.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDataProssimaScadenza.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDataProssimaScadenza.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDataProssimaScadenza.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDataProssimaScadenza.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDataProssimaScadenza.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDataProssimaScadenza)
@@ -280,248 +280,248 @@ Partial Public Class FormElencoChiamateEreditato300
 					' Status is held as text, so a header-click sort orders it alphabetically by
 					' the stored text.
 					Case IndiceColonnaTabellaChiamate.STATO_CHIAMATA
-						ColonnaStatoChiamata.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaStatoChiamata.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaStatoChiamata.ValueType = "".GetType
 						ColonnaStatoChiamata.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaStatoChiamata.DefaultCellStyle.Format = ""
 						ColonnaStatoChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaStatoChiamata.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaStatoChiamata.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaStatoChiamata.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaStatoChiamata.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaStatoChiamata.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaStatoChiamata.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaStatoChiamata.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaStatoChiamata.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaStatoChiamata)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO
-						ColonnaDescrizioneGuasto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneGuasto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneGuasto.ValueType = "".GetType
 						ColonnaDescrizioneGuasto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneGuasto.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneGuasto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneGuasto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneGuasto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneGuasto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneGuasto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneGuasto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneGuasto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneGuasto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneGuasto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneGuasto)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO
-						ColonnaNoteGuasto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteGuasto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteGuasto.ValueType = "".GetType
 						ColonnaNoteGuasto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteGuasto.DefaultCellStyle.Format = ""
 						ColonnaNoteGuasto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteGuasto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteGuasto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteGuasto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteGuasto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteGuasto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteGuasto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteGuasto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteGuasto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteGuasto)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO
-						ColonnaDescrizioneGruppoSupporto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneGruppoSupporto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneGruppoSupporto.ValueType = "".GetType
 						ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneGruppoSupporto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneGruppoSupporto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneGruppoSupporto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneGruppoSupporto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneGruppoSupporto)
 
 					Case IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE
-						ColonnaDataAssegnazione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDataAssegnazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataAssegnazione.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataAssegnazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDataAssegnazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaDataAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDataAssegnazione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDataAssegnazione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDataAssegnazione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDataAssegnazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDataAssegnazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDataAssegnazione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDataAssegnazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDataAssegnazione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDataAssegnazione)
 
 					Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE
-						ColonnaLoginOperatoreAssegnazione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaLoginOperatoreAssegnazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreAssegnazione.ValueType = "".GetType
 						ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Format = ""
 						ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaLoginOperatoreAssegnazione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaLoginOperatoreAssegnazione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaLoginOperatoreAssegnazione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaLoginOperatoreAssegnazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaLoginOperatoreAssegnazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaLoginOperatoreAssegnazione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaLoginOperatoreAssegnazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaLoginOperatoreAssegnazione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreAssegnazione)
 
 					Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO
-						ColonnaLoginOperatoreAssegnato.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaLoginOperatoreAssegnato.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreAssegnato.ValueType = "".GetType
 						ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Format = ""
 						ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaLoginOperatoreAssegnato.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaLoginOperatoreAssegnato.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaLoginOperatoreAssegnato.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaLoginOperatoreAssegnato.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaLoginOperatoreAssegnato.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaLoginOperatoreAssegnato.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaLoginOperatoreAssegnato.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaLoginOperatoreAssegnato.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreAssegnato)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO
-						ColonnaDescrizioneOperatoreAssegnato.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneOperatoreAssegnato.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneOperatoreAssegnato.ValueType = "".GetType
 						ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneOperatoreAssegnato.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneOperatoreAssegnato.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneOperatoreAssegnato.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneOperatoreAssegnato.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneOperatoreAssegnato.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneOperatoreAssegnato.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneOperatoreAssegnato.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneOperatoreAssegnato.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOperatoreAssegnato)
 
 					Case IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE
-						ColonnaDataSospensione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDataSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataSospensione.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaDataSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDataSospensione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDataSospensione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDataSospensione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDataSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDataSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDataSospensione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDataSospensione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDataSospensione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDataSospensione)
 
 					Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE
-						ColonnaLoginOperatoreSospensione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaLoginOperatoreSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreSospensione.ValueType = "".GetType
 						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaLoginOperatoreSospensione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaLoginOperatoreSospensione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaLoginOperatoreSospensione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaLoginOperatoreSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaLoginOperatoreSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaLoginOperatoreSospensione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaLoginOperatoreSospensione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaLoginOperatoreSospensione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreSospensione)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE
-						ColonnaDescrizioneSospensione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneSospensione.ValueType = "".GetType
 						ColonnaDescrizioneSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneSospensione.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneSospensione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneSospensione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneSospensione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneSospensione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneSospensione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneSospensione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSospensione)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE
-						ColonnaNoteSospensione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteSospensione.ValueType = "".GetType
 						ColonnaNoteSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteSospensione.DefaultCellStyle.Format = ""
 						ColonnaNoteSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteSospensione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteSospensione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteSospensione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteSospensione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteSospensione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteSospensione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteSospensione)
 
 					Case IndiceColonnaTabellaChiamate.DATA_CHIUSURA
-						ColonnaDataChiusura.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDataChiusura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataChiusura.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataChiusura.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
 						ColonnaDataChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDataChiusura.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDataChiusura.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDataChiusura.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDataChiusura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDataChiusura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDataChiusura.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDataChiusura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDataChiusura.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDataChiusura)
 
 					Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA
-						ColonnaLoginOperatoreChiusura.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaLoginOperatoreChiusura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreChiusura.ValueType = "".GetType
 						ColonnaLoginOperatoreChiusura.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaLoginOperatoreChiusura.DefaultCellStyle.Format = ""
 						ColonnaLoginOperatoreChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaLoginOperatoreChiusura.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaLoginOperatoreChiusura.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaLoginOperatoreChiusura.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaLoginOperatoreChiusura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaLoginOperatoreChiusura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaLoginOperatoreChiusura.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaLoginOperatoreChiusura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaLoginOperatoreChiusura.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreChiusura)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_RIPARAZIONE
-						ColonnaDescrizioneRiparazione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneRiparazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneRiparazione.ValueType = "".GetType
 						ColonnaDescrizioneRiparazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneRiparazione.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneRiparazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneRiparazione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneRiparazione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneRiparazione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneRiparazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneRiparazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneRiparazione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneRiparazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneRiparazione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRiparazione)
 
 					Case IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE
-						ColonnaNoteRiparazione.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteRiparazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteRiparazione.ValueType = "".GetType
 						ColonnaNoteRiparazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteRiparazione.DefaultCellStyle.Format = ""
 						ColonnaNoteRiparazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteRiparazione.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteRiparazione.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteRiparazione.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteRiparazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteRiparazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteRiparazione.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteRiparazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteRiparazione.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteRiparazione)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO
-						ColonnaDescrizioneContratto.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneContratto.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneContratto.ValueType = "".GetType
 						ColonnaDescrizioneContratto.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneContratto.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneContratto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneContratto.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneContratto.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneContratto.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneContratto.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneContratto.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneContratto.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneContratto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneContratto.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneContratto)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA
-						ColonnaDescrizionePriorità.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizionePriorità.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizionePriorità.ValueType = "".GetType
 						ColonnaDescrizionePriorità.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizionePriorità.DefaultCellStyle.Format = ""
 						ColonnaDescrizionePriorità.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizionePriorità.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizionePriorità.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizionePriorità.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizionePriorità.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizionePriorità.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizionePriorità.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizionePriorità.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizionePriorità.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizionePriorità)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA
-						ColonnaDescrizioneCopertura.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneCopertura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneCopertura.ValueType = "".GetType
 						ColonnaDescrizioneCopertura.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneCopertura.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneCopertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneCopertura.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneCopertura.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneCopertura.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneCopertura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneCopertura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneCopertura.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneCopertura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneCopertura.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCopertura)
@@ -529,85 +529,85 @@ Partial Public Class FormElencoChiamateEreditato300
 					' Each flag's description and note are separate layout entries, so they can be
 					' placed, shown or hidden independently of each other.
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1
-						ColonnaDescrizioneFlag1.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneFlag1.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneFlag1.ValueType = "".GetType
 						ColonnaDescrizioneFlag1.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneFlag1.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneFlag1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneFlag1.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneFlag1.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneFlag1.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneFlag1.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneFlag1.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneFlag1.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneFlag1.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneFlag1.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag1)
 
 					Case IndiceColonnaTabellaChiamate.NOTE_FLAG1
-						ColonnaNoteFlag1.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteFlag1.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteFlag1.ValueType = "".GetType
 						ColonnaNoteFlag1.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteFlag1.DefaultCellStyle.Format = ""
 						ColonnaNoteFlag1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteFlag1.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteFlag1.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteFlag1.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteFlag1.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteFlag1.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteFlag1.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteFlag1.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteFlag1.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteFlag1)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2
-						ColonnaDescrizioneFlag2.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneFlag2.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneFlag2.ValueType = "".GetType
 						ColonnaDescrizioneFlag2.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneFlag2.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneFlag2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneFlag2.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneFlag2.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneFlag2.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneFlag2.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneFlag2.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneFlag2.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneFlag2.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneFlag2.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag2)
 
 					Case IndiceColonnaTabellaChiamate.NOTE_FLAG2
-						ColonnaNoteFlag2.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteFlag2.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteFlag2.ValueType = "".GetType
 						ColonnaNoteFlag2.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteFlag2.DefaultCellStyle.Format = ""
 						ColonnaNoteFlag2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteFlag2.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteFlag2.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteFlag2.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteFlag2.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteFlag2.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteFlag2.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteFlag2.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteFlag2.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteFlag2)
 
 					Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3
-						ColonnaDescrizioneFlag3.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaDescrizioneFlag3.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDescrizioneFlag3.ValueType = "".GetType
 						ColonnaDescrizioneFlag3.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaDescrizioneFlag3.DefaultCellStyle.Format = ""
 						ColonnaDescrizioneFlag3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaDescrizioneFlag3.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaDescrizioneFlag3.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaDescrizioneFlag3.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaDescrizioneFlag3.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaDescrizioneFlag3.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaDescrizioneFlag3.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaDescrizioneFlag3.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaDescrizioneFlag3.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag3)
 
 					Case IndiceColonnaTabellaChiamate.NOTE_FLAG3
-						ColonnaNoteFlag3.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaNoteFlag3.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaNoteFlag3.ValueType = "".GetType
 						ColonnaNoteFlag3.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
 						ColonnaNoteFlag3.DefaultCellStyle.Format = ""
 						ColonnaNoteFlag3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-						ColonnaNoteFlag3.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaNoteFlag3.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaNoteFlag3.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaNoteFlag3.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaNoteFlag3.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaNoteFlag3.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaNoteFlag3.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaNoteFlag3.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaNoteFlag3)
 
 					Case IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE
-						ColonnaMinutiSospensioneTotali.Tag = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+						ColonnaMinutiSospensioneTotali.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						' The TimeSpan instance exists only to obtain System.TimeSpan through
 						' GetType, and the value itself is discarded.
 						ColonnaMinutiSospensioneTotali.ValueType = (New TimeSpan(0, 0, 0)).GetType
@@ -621,9 +621,9 @@ Partial Public Class FormElencoChiamateEreditato300
 						' Durations are right-aligned like the numeric columns, so values of
 						' different length line up.
 						ColonnaMinutiSospensioneTotali.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-						ColonnaMinutiSospensioneTotali.HeaderText = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IntestazioneColonna
-						ColonnaMinutiSospensioneTotali.Name = UCase(TabellaChiamateChiuse.ColonnaPerOrdine(Indice).NomeColonna)
-						ColonnaMinutiSospensioneTotali.Visible = TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna
+						ColonnaMinutiSospensioneTotali.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+						ColonnaMinutiSospensioneTotali.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
+						ColonnaMinutiSospensioneTotali.Visible = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna
 						ColonnaMinutiSospensioneTotali.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
 						ColonnaMinutiSospensioneTotali.SortMode = DataGridViewColumnSortMode.Automatic
 						GrigliaDatiVB.Columns.Add(ColonnaMinutiSospensioneTotali)

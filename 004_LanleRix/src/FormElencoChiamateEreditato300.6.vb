@@ -25,7 +25,7 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim ErroreStoredP As Boolean
         ' Here Sp is used only to build the connection string from the form's server and
         ' database names.
-        Dim Sp As LanleRix.StoredProcedures.SP = New StoredProcedures.SP(ObjStringaConnessione)
+        Dim Sp As LanleRix.StoredProcedures.SP = New StoredProcedures.SP(ConnectionTimeOut_internal)
         ' Out-of-range indexes do nothing. The check also keeps Rows.Item from throwing.
         ' Because a valid index is below Rows.Count, the CInt conversion of the Int64 value
         ' always fits.

@@ -141,12 +141,12 @@ Partial Public Class FormElencoChiamateEreditato300
                 For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                     TabellaChiamateAperte_internal.ImpostaOrdineColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name, GrigliaDatiVB.Columns(IndiceColonna).DisplayIndex)
                 Next
-                TabellaChiamateAperte_internal.ScriviChiaveOrdineColonne()
+                TabellaChiamateAperte_internal.ScriviChiaveOrdineColonne("")
             Case TipoElencoChiamate.CHIAMATE_CHIUSE
                 For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                     TabellaChiamateChiuse_internal.ImpostaOrdineColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name, GrigliaDatiVB.Columns(IndiceColonna).DisplayIndex)
                 Next
-                TabellaChiamateChiuse_internal.ScriviChiaveOrdineColonne()
+                TabellaChiamateChiuse_internal.ScriviChiaveOrdineColonne("")
         End Select
     End Sub
 
@@ -397,13 +397,13 @@ Partial Public Class FormElencoChiamateEreditato300
                     For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                         TabellaChiamateAperte_internal.ColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name).SwMostraColonna = GrigliaDatiVB.Columns(IndiceColonna).Visible
                     Next
-                    TabellaChiamateAperte_internal.ScriviChiaveMostraColonne()
+                    TabellaChiamateAperte_internal.ScriviChiaveMostraColonne("")
 
                 Case TipoElencoChiamate.CHIAMATE_CHIUSE
                     For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                         TabellaChiamateChiuse_internal.ColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name).SwMostraColonna = GrigliaDatiVB.Columns(IndiceColonna).Visible
                     Next
-                    TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne()
+                    TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne("")
 
             End Select
             ' The reload follows the persisted visibility, so the list is rebuilt with the new set
@@ -422,13 +422,13 @@ Partial Public Class FormElencoChiamateEreditato300
                     For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                         TabellaChiamateAperte_internal.ColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name).SwMostraColonna = GrigliaDatiVB.Columns(IndiceColonna).Visible
                     Next
-                    TabellaChiamateAperte_internal.ScriviChiaveMostraColonne()
+                    TabellaChiamateAperte_internal.ScriviChiaveMostraColonne("")
 
                 Case TipoElencoChiamate.CHIAMATE_CHIUSE
                     For IndiceColonna = 0 To GrigliaDatiVB.Columns.Count - 1
                         TabellaChiamateChiuse_internal.ColonnaPerNome(GrigliaDatiVB.Columns(IndiceColonna).Name).SwMostraColonna = GrigliaDatiVB.Columns(IndiceColonna).Visible
                     Next
-                    TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne()
+                    TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne("")
 
             End Select
             CaricaTabellaStoricoChiamateAsincrona()

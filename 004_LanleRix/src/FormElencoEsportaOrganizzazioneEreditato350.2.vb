@@ -440,7 +440,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             TimerConnessioneStd = ConnTimeOut
 
             'Viene creato un comando SP.
-            Dim sp As StoredProcedures.SP = New StoredProcedures.SP(TimerConnessioneStd)
+            Dim sp As StoredProcedures.SP = New StoredProcedures.SP(ConnectionTimeOut_internal)
 
             'Imposta alcune variabili interne coi valori inseriti dall'utente, utilizzabile in particolari condizioni.
             StringaCountSQL_internal = StringaCount

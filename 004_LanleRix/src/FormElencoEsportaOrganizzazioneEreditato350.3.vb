@@ -11,7 +11,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
     ''' return until the load ends or a close request is seen.
     ''' </summary>
     Public Sub CaricaTabellaEsportazioneAsincrona()
-        Dim SP As New StoredProcedures.SP(Connessione_DataBaseMaster)
+        Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Inserisce il conto del numero di righe trattate
         Dim Indice As Long

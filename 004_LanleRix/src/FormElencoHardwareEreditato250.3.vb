@@ -20,7 +20,7 @@ Partial Public Class FormElencoHardwareEreditato250
         Dim ComandoSQL As SqlClient.SqlCommand
         Dim ReaderSQL As SqlClient.SqlDataReader
         Dim iRiga As Int64 ' Numero riga
-        Dim SP As SP = New SP(VersioneServer_internal)
+        Dim SP As SP = New SP(ConnectionTimeOut_internal)
         Dim AsyncResult As IAsyncResult
         Dim Cronometro As New Stopwatch
         Dim StringaTempo As String = ""

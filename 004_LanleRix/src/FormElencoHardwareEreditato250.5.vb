@@ -32,7 +32,7 @@ Partial Public Class FormElencoHardwareEreditato250
         Dim Buffer As String
         Dim StringaDesc As String
         ' In this method SPLocal is used only to build the connection string.
-        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(Me.Seriale)
+        Dim SPLocal As LanleRix.StoredProcedures.SP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim CellaRigaCorrente As DataGridViewCell
         Dim CellaRigaCorrenteIcona As LanleRix.ImageControls.DataGridViewImageAndTextCell
         Dim SwHardwareMicrosoftVirtualizzato As Boolean

@@ -86,7 +86,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' The organisation cell takes its text from the DescrizioneOrganizzazione field with
             ' no lookup and no access check. Unlike the columns below, it never turns red and
             ' keeps the column's default colour and font.
-            CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_ORGANIZZAZIONE)
+            CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
             CellaCorrenteTestoImmagine.Testo = DescrizioneOrganizzazione
         End If
         '____________________________________________________________________________________________________________________
@@ -116,11 +116,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneArea, _
                                                 SIDOrganizzazione, SIDArea) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_AREA)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA)
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                                               Icone_internal.ImageListDinamica.Images(ICONA_AREA_VIETATA)
+                                               Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
                 End If
                 '__________________________________________________________________________
                 ' Imposti il testo da presentare in colonna e il font da usare
@@ -133,7 +133,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 'Origine della riga:
             ElseIf SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                 'Carico
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                 ' Carico and Scarico come from the application resources, so the marker text
                 ' follows the resource language and not any database description.
                 CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
@@ -150,7 +150,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
             Else
                 '  Scarico
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                 ' Any SIDPostazione other than GUID_POSTAZIONE_CARICO lands here and is shown as
                 ' unload. While the area is GUID_SISTEMA there is no third case and no lookup.
                 CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
@@ -189,11 +189,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneSito, _
                                                 SIDOrganizzazione, SIDArea, SIDSito) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SITO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO)
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                                                   Icone_internal.ImageListDinamica.Images(ICONA_SITO_VIETATO)
+                                                   Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO_VIETATO)
                 End If
                 '__________________________________________________________________________
                 ' Imposti il testo da presentare in colonna e il font da usare
@@ -207,14 +207,14 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' Same marker rule as in the area cell: GUID_POSTAZIONE_CARICO gives the bold
                 ' green load text, and every other postazione gives the bold red unload text.
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
                                 GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
                 Else
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
@@ -247,11 +247,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneBuilding, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_BUILDING)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING)
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                                     Icone_internal.ImageListDinamica.Images(ICONA_BUILDING_VIETATO)
+                                     Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_BUILDING_VIETATO)
                 End If
                 '__________________________________________________________________________
                 ' Imposti il testo da presentare in colonna e il font da usare
@@ -263,14 +263,14 @@ Partial Public Class FormElencoHardwareEreditato250
                                         GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
                                 GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
                 Else
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
@@ -301,11 +301,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizionePiano, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_PIANO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO)
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                                    Icone_internal.ImageListDinamica.Images(ICONA_PIANO_VIETATO)
+                                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PIANO_VIETATO)
                 End If
                 '__________________________________________________________________________
                 ' Imposti il testo da presentare in colonna e il font da usare
@@ -317,14 +317,14 @@ Partial Public Class FormElencoHardwareEreditato250
                                         GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
                                 GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
                 Else
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
@@ -355,11 +355,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneRoom, _
                                                 SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_ROOM)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM)
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                            Icone_internal.ImageListDinamica.Images(ICONA_ROOM_VIETATA)
+                            Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ROOM_VIETATA)
                 End If
                 '__________________________________________________________________________
                 ' Imposti il testo da presentare in colonna e il font da usare
@@ -371,14 +371,14 @@ Partial Public Class FormElencoHardwareEreditato250
                                         GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
                                 GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
                 Else
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
@@ -414,15 +414,15 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDOrganizzazione, SIDPostazione) Then
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                     If Not SwMostraIconaContenitore Then
-                        CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_POSTAZIONE)
+                        CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE)
                     Else
                         CellaCorrenteTestoImmagine.Immagine = _
-                                Icone_internal.ImageListDinamica.Images(ICONA_POSTAZIONE_CONTENITORE)
+                                Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_CONTENITORE)
                     End If
                 Else
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                     CellaCorrenteTestoImmagine.Immagine = _
-                         Icone_internal.ImageListDinamica.Images(ICONA_POSTAZIONE_VIETATA)
+                         Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
                 CellaCorrenteTestoImmagine.Testo = DescrizionePostazione
                 '_______________________________________________________________________________________________
@@ -433,14 +433,14 @@ Partial Public Class FormElencoHardwareEreditato250
             Else
                 ' La postazione è di {LANLERIX/CARICO}:
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Carico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
                                 GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                     CellaCorrenteTestoImmagine.Style.ForeColor = Color.Green
                 Else
-                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_SCARICO)
+                    CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SCARICO)
                     CellaCorrenteTestoImmagine.Testo = My.Resources.Scarico
                     CellaCorrenteTestoImmagine.Style.Font = New Font( _
                                 GrigliaDatiVB.Font, _
@@ -458,7 +458,7 @@ Partial Public Class FormElencoHardwareEreditato250
             '-----------------------------------------------------------------------------------------------------------
             ' IDEM -- Colonna 'Hardware ESTESa' (solo per apparati non contenitori).
             '-----------------------------------------------------------------------------------------------------------
-            GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, _
+            Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, _
                                               ConnectionTimeOut_internal, _
                                               SIDOrganizzazione, _
                                               SIDHardware)
@@ -473,7 +473,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' (09 Marzo 2005)
             '-----------------------------------------------------------------------------------------------------------
             CellaCorrenteTestoImmagine.Immagine = _
-                Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
+                Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
                                                                ConnectionTimeOut_internal, _
                                                                SIDOrganizzazione, SIDTipoHardware))
             ' The text is read from StringaHardwareCorrente, after the
@@ -508,13 +508,13 @@ Partial Public Class FormElencoHardwareEreditato250
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
                     Icone_internal.ImageListIconeDinamiche_internal.Images( _
-                             CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
+                             Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
                                                    ConnectionTimeOut_internal, _
                                                    SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                          Icone_internal.ImageListDinamica.Images(ICONA_ICONA_IGNOTO_VIETATO)
+                          Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -554,12 +554,12 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDProduttoreHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
+                    Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
                            ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_ICONA_IGNOTO_VIETATO)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -596,12 +596,12 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDModelloHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images(CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
+                    Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
                    ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                     Icone_internal.ImageListDinamica.Images(ICONA_ICONA_IGNOTO_VIETATO)
+                     Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -636,11 +636,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneCentroCosto, _
                                                 SIDOrganizzazione, SIDCentroCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CENTROCOSTO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                             Icone_internal.ImageListDinamica.Images(ICONA_CENTROCOSTO_VIETATO)
+                             Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -675,11 +675,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneCentroSubCosto, _
                                                 SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CENTROSUBCOSTO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                          Icone_internal.ImageListDinamica.Images(ICONA_CENTROSUBCOSTO_VIETATO)
+                          Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -716,11 +716,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                SIDCentroSubSubCosto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_CENTROSUBSUBCOSTO)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                            Icone_internal.ImageListDinamica.Images(ICONA_CENTROSUBSUBCOSTO_VIETATO)
+                            Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -754,11 +754,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                    ConnectionTimeOut_internal, DescrizioneContratto, _
                                                     SIDOrganizzazione, SIDContratto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_CONTRATTO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                            Icone_internal.ImageListDinamica.Images(ICONA_CONTRATTO_VIETATO)
+                            Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -793,11 +793,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizionePriorità, _
                                                 SIDOrganizzazione, SIDContratto, SIDPriorità) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_PRIORITA)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_PRIORITA_VIETATA)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -831,11 +831,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                  ConnectionTimeOut_internal, DescrizioneCopertura, _
                                                  SIDOrganizzazione, SIDContratto, SIDCopertura) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_COPERTURA)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_COPERTURA_VIETATA)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -869,11 +869,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 ConnectionTimeOut_internal, DescrizioneFornitore, _
                                                 SIDOrganizzazione, SIDFornitore) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_FORNITORE)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_FORNITORE_VIETATO)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare
@@ -907,11 +907,11 @@ Partial Public Class FormElencoHardwareEreditato250
                                           ConnectionTimeOut_internal, DescrizioneGruppoSupporto, _
                                           SIDOrganizzazione, SIDGruppoSupporto) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
-                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(ICONA_GRUPPOSUPPORTO)
+                CellaCorrenteTestoImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListDinamica.Images(ICONA_GRUPPOSUPPORTO_VIETATO)
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
             End If
             '__________________________________________________________________________
             ' Imposti il testo da presentare in colonna e il font da usare

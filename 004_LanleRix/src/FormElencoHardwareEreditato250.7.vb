@@ -36,7 +36,7 @@ Partial Public Class FormElencoHardwareEreditato250
         MyBase.EseguiGrigliaDatiVBMouseDown(sender, e)
         'Controllo per il menu contestuale
         'Apro la connessione al database
-        Dim SchedeProtectedSP250 As New SP(ModelloDataBase_internal)
+        Dim SchedeProtectedSP250 As New SP(ConnectionTimeOut_internal)
         ' e.X and e.Y are in grid client coordinates, which is what GetChildAtPoint expects.
         Dim Punto As New Point
         Punto.X = e.X

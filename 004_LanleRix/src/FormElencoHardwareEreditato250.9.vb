@@ -39,7 +39,7 @@ Partial Public Class FormElencoHardwareEreditato250
         Dim PrimoNumeroChiamataLibero As Long
         Dim ChiamateGiàApertePerOggetto As Integer = 0
 
-        Dim SPNewStored As New LanleRix.StoredProcedures.SP(CodiceVersioneDataBase_internal)
+        Dim SPNewStored As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim NumeroOggettiSelezionati, NumeroRigaOggettoSelezionato As Integer
         Dim PuntatoreOggetto As StoredProcedures.PuntatoreOggettoHardware
         Dim SIDOrganizzazioneComune As Guid

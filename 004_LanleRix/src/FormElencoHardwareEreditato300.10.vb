@@ -31,7 +31,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim StringaSqlOrderBy As String
         Dim Titolo As String
         Dim StringaHardwareCorrente As String
-        Dim SP As New LanleRix.StoredProcedures.SP(VersioneStoredProcedures_internal)
+        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 

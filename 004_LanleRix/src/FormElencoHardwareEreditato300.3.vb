@@ -38,7 +38,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim frmModificaHardware300 As New FormModificaHardware300
     Dim ContatoreRG As Long
 
-    Dim SP As New StoredProcedures.SP(TipoDataBase_internal)
+    Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         Dim TimerForm As New Stopwatch
         Dim StringaTempo As String = ""

@@ -36,7 +36,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim ErroreLettura300 As Boolean
         Dim SQL300 As String
 
-        Dim SP As New SP(Stringa_Connessione_SQL_Server)
+        Dim SP As New SP(ConnectionTimeOut_internal)
         Dim Cella As DataGridViewCell
         Dim CellaImmaginerTesto As DataGridViewImageAndTextCell
         ' Reset to False on every call, so a workstation never inherits the container state of a

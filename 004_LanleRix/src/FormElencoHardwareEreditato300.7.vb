@@ -35,7 +35,7 @@ Partial Public Class FormElencoHardwareEreditato300
     End Sub
     Public Overrides Sub EseguiGrigliaDatiVBMouseDown(sender As Object, e As MouseEventArgs)
         MyBase.EseguiGrigliaDatiVBMouseDown(sender, e)
-        Dim SPVuota As New SP(VersioneDataBaseA)
+        Dim SPVuota As New SP(ConnectionTimeOut_internal)
         Dim PuntelTest As New Point(e.X, e.Y)
 
         ' GetChildAtPoint finds only child controls of the grid, such as a scroll bar, not cells.

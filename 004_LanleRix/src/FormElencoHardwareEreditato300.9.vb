@@ -26,7 +26,7 @@ Partial Public Class FormElencoHardwareEreditato300
         Dim NumeroChiamateAperte As Integer = 0
         Dim SP As SP
 
-        SP = New SP(ChiaveCrittografia_internal)
+        SP = New SP(ConnectionTimeOut_internal)
 
         Dim Indice, NumeroRigheSelezionate As Integer
         Dim PuntatoreOggettoHardware As PuntatoreOggettoHardware
@@ -381,7 +381,7 @@ Partial Public Class FormElencoHardwareEreditato300
 
         Dim SP As SP
 
-        SP = New SP(ChiaveCrittografia_internal)
+        SP = New SP(ConnectionTimeOut_internal)
         ' The search can be slow, so nothing runs unless the user answers Yes.
         If MsgBox(My.Resources.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.Yes Then
             PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)

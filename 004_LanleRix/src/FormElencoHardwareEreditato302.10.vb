@@ -187,7 +187,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim SIDTipoHardwareAccessorio As Guid
         Dim SIDProduttoreHardwareAccessorio As Guid
         Dim SIDModelloHardwareAccessorio As Guid
-        Dim SPCorrente As New LanleRix.StoredProcedures.SP(VersioneDBCorrente)
+        Dim SPCorrente As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' If the user answers No, nothing is read from the database and no window opens.
         If MsgBox(My.Resources.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, vbYesNo + vbQuestion, My.Resources.Resources.Attenzione) = vbYes Then
@@ -382,7 +382,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim SIDModelloHardwareAccessorio As Guid
         Dim ContenitorePostazioniSelezionato As Integer
         Dim OperazioneAnnullata As Boolean = False
-        Dim SPCorrente As New LanleRix.StoredProcedures.SP(VersioneDBCorrente)
+        Dim SPCorrente As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         If MsgBox(My.Resources.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, vbYesNo + vbQuestion, My.Resources.Resources.Attenzione) = vbYes Then
             ' The selected row must hold a PuntatoreOggettoHardware in its Tag, as in the handlers

@@ -30,7 +30,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim a As Short
 
         Dim ConnessioneSQLServer As SqlConnection
-        Dim Parametri As SP = New SP(MotoreDatabase)
+        Dim Parametri As SP = New SP(ConnectionTimeOut_internal)
         Dim PerformaceCounter As New Stopwatch
         Dim StringaPerformance As String = ""
 

@@ -63,7 +63,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
     MyBase.EseguiGrigliaDatiVBMouseDown(sender, e)
 
-    Dim mySP As New SP(Me.IDConnessione)
+    Dim mySP As New SP(ConnectionTimeOut_internal)
 
     ' e.X and e.Y are used as coordinates relative to the grid.
     Dim ThePoint As Point

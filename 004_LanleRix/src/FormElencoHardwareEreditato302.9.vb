@@ -446,7 +446,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim SelectedKeyIntero As Integer = 0
         Dim AutoIncrementKeyLong As Long
 
-        Dim SP As New StoredProcedures.SP(TipoDB_internal)
+        Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim i As Integer
         Dim NumeroRigheSelezionatoInt As Integer
         Dim SlotHardware As PuntatoreOggettoHardware

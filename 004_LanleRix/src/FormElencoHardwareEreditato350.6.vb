@@ -20,17 +20,17 @@ Partial Public Class FormElencoHardwareEreditato350
         ' positions hold area, nothing and serial number, the grid shows area first and serial
         ' number second. The Clear above runs before this loop, so a rebuild never piles a
         ' second set of columns on top of the old ones.
-        For IndiceColonnaOrdinale As IndiceColonnaTabellaHardware = TabellaHardware.PRIMA_COLONNA To TabellaHardware.ULTIMA_COLONNA
+        For IndiceColonnaOrdinale As IndiceColonnaTabellaHardware = TabellaHardware_internal.PRIMA_COLONNA To TabellaHardware_internal.ULTIMA_COLONNA
             ' A position with no entry is skipped, so the grid can end up with fewer columns
             ' than there are positions. Grid column indexes then stop matching ordinal
             ' positions, and a column has to be found by Name or Tag rather than by its
             ' ordinal.
-            If TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale) IsNot Nothing Then
+            If TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale) IsNot Nothing Then
                 ' Only the indexes listed in the Cases below produce a column. An
                 ' IndiceColonna with no matching Case adds nothing and leaves no gap. If two
                 ' positions carry the same IndiceColonna, two separate columns are added and
                 ' the form field ends up pointing at the later one.
-                Select Case TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                Select Case TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                     ' DESCRIZIONE_ORGANIZZAZIONE uses
                     ' ImageControls.DataGridViewImageAndTextColumn, like the other
                     ' lookup-description cases. It is the only column built with a bold font.
@@ -40,41 +40,41 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' the old column out of GrigliaDatiVB.Columns but the field still
                         ' refers to it. Code reading the field cannot assume the column is in
                         ' the grid. The same applies to every column field assigned below.
-                        ColonnaDescrizioneOrganizzazione = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneOrganizzazione_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ' Tag holds the IndiceColonna value. It is the one setting that
                         ' identifies the logical column no matter where the user placed it,
                         ' what header it shows or what name it was saved under. Keep this line
                         ' whenever a Case is copied to add a new column.
-                        ColonnaDescrizioneOrganizzazione.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneOrganizzazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' CStr("").GetType is the String type, the same as GetType(String). It
                         ' marks the cells as text for formatting.
-                        ColonnaDescrizioneOrganizzazione.ValueType = CStr("").GetType
+                        ColonnaDescrizioneOrganizzazione_internal.ValueType = CStr("").GetType
                         ' Or-ing the grid font's style with Bold keeps whatever style the grid
                         ' font already has and adds bold, so an italic grid font gives bold
                         ' italic here. This organisation column is the only one in the loop
                         ' that is made bold.
-                        ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                        ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         ' An empty Format applies no format string, so the value is shown as
                         ' its plain text.
-                        ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                         ' The header text is taken from IntestazioneColonna as saved and not
                         ' derived from the index, so two different columns can end up showing
                         ' the same header.
-                        ColonnaDescrizioneOrganizzazione.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneOrganizzazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ' Name is the upper-cased NomeColonna, so "Sede" becomes "SEDE". Code
                         ' that looks a column up by name has to use the upper-case form or
                         ' compare without regard to case.
-                        ColonnaDescrizioneOrganizzazione.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneOrganizzazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' Visible comes from the saved SwMostraColonna flag. A hidden column
                         ' is still created and added, so it keeps its place in the order and
                         ' can still be found by Name or Tag.
-                        ColonnaDescrizioneOrganizzazione.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneOrganizzazione_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         ' NotSet makes the column follow the grid's AutoSizeColumnsMode
                         ' instead of sizing itself.
-                        ColonnaDescrizioneOrganizzazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneOrganizzazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                         ' Automatic lets a click on the header sort the grid by this column.
-                        ColonnaDescrizioneOrganizzazione.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneOrganizzazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
                             ' If Add throws, the empty Catch drops this one column and the
                             ' loop goes on with the next position. For example, a column with
@@ -84,7 +84,7 @@ Partial Public Class FormElencoHardwareEreditato350
                             ' column and no message is shown, while the form field still
                             ' refers to the column that was not added. Every Add below behaves
                             ' the same way.
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOrganizzazione)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneOrganizzazione_internal)
                         Catch ex As Exception
 
                         End Try
@@ -92,25 +92,25 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_AREA is an image-and-text column with a String value and the
                     ' grid's own font style.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_AREA
-                        ColonnaDescrizioneArea = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneArea_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneArea.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneArea.ValueType = CStr("").GetType
+                        ColonnaDescrizioneArea_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneArea_internal.ValueType = CStr("").GetType
                         ' FontStyle.Regular is 0, so Style Or Regular is simply the grid
                         ' font's own style. These columns copy the grid font as it is and do
                         ' not strip bold or italic from it. A bold grid font therefore makes
                         ' every column bold, and the organisation column then looks no
                         ' different from the rest.
-                        ColonnaDescrizioneArea.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneArea.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneArea.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneArea.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneArea.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneArea.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneArea.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneArea.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneArea_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneArea_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneArea_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneArea_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneArea_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneArea_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneArea_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneArea_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneArea)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneArea_internal)
                         Catch ex As Exception
 
                         End Try
@@ -118,20 +118,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_SITO is built exactly like DESCRIZIONE_AREA: image-and-text,
                     ' String, left-aligned.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_SITO
-                        ColonnaDescrizioneSito = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneSito_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneSito.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneSito.ValueType = CStr("").GetType
-                        ColonnaDescrizioneSito.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneSito.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneSito.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneSito.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneSito.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneSito.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneSito.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneSito.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneSito_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneSito_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneSito_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneSito_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneSito_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneSito_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneSito_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneSito_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneSito_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneSito_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSito)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneSito_internal)
                         Catch ex As Exception
 
                         End Try
@@ -139,20 +139,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_BUILDING is an image-and-text column with the same settings
                     ' as the other location descriptions.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING
-                        ColonnaDescrizioneBuilding = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneBuilding_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneBuilding.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneBuilding.ValueType = CStr("").GetType
-                        ColonnaDescrizioneBuilding.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneBuilding.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneBuilding.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneBuilding.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneBuilding.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneBuilding.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneBuilding.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneBuilding.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneBuilding_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneBuilding_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneBuilding_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneBuilding_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneBuilding_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneBuilding_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneBuilding_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuilding)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneBuilding_internal)
                         Catch ex As Exception
 
                         End Try
@@ -160,20 +160,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_PIANO is an image-and-text column with the same settings as
                     ' the other location descriptions.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO
-                        ColonnaDescrizionePiano = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizionePiano_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizionePiano.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePiano.ValueType = CStr("").GetType
-                        ColonnaDescrizionePiano.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizionePiano.DefaultCellStyle.Format = ""
-                        ColonnaDescrizionePiano.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizionePiano.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizionePiano.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizionePiano.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizionePiano.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizionePiano.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizionePiano_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizionePiano_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePiano_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizionePiano_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizionePiano_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizionePiano_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizionePiano_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizionePiano_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizionePiano_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizionePiano_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePiano)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePiano_internal)
                         Catch ex As Exception
 
                         End Try
@@ -181,21 +181,21 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_ROOM is an image-and-text column with the same settings as
                     ' the other location descriptions.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM
-                        ColonnaDescrizioneRoom = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneRoom_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 23 06 2015
-                        ColonnaDescrizioneRoom.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneRoom.ValueType = CStr("").GetType
-                        ColonnaDescrizioneRoom.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneRoom.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneRoom.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneRoom.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneRoom.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneRoom_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneRoom_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneRoom_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneRoom_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneRoom_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneRoom_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneRoom_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        ColonnaDescrizioneRoom.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneRoom.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneRoom.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneRoom_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneRoom_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneRoom_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoom)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneRoom_internal)
                         Catch ex As Exception
 
                         End Try
@@ -204,20 +204,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' workstation has its own separate case,
                     ' DESCRIZIONE_POSTAZIONE_PROPRIETARIO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE
-                        ColonnaDescrizionePostazione = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizionePostazione_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizionePostazione.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePostazione.ValueType = CStr("").GetType
-                        ColonnaDescrizionePostazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizionePostazione.DefaultCellStyle.Format = ""
-                        ColonnaDescrizionePostazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizionePostazione.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizionePostazione.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizionePostazione.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizionePostazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizionePostazione.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizionePostazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizionePostazione_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePostazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizionePostazione_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizionePostazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizionePostazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizionePostazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizionePostazione_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizionePostazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizionePostazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazione)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazione_internal)
                         Catch ex As Exception
 
                         End Try
@@ -225,20 +225,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_HARDWARE_ESTESA uses the image-and-text column, while
                     ' DESCRIZIONE_HARDWARE further down uses a plain text box column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA
-                        ColonnaDescrizioneHardwareEstesa = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneHardwareEstesa_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneHardwareEstesa.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneHardwareEstesa.ValueType = CStr("").GetType
-                        ColonnaDescrizioneHardwareEstesa.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneHardwareEstesa.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneHardwareEstesa.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneHardwareEstesa.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneHardwareEstesa.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneHardwareEstesa.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneHardwareEstesa.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneHardwareEstesa.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneHardwareEstesa_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneHardwareEstesa_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneHardwareEstesa_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneHardwareEstesa_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneHardwareEstesa_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneHardwareEstesa_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneHardwareEstesa_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardwareEstesa)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardwareEstesa_internal)
                         Catch ex As Exception
 
                         End Try
@@ -246,20 +246,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_TIPO_HARDWARE is an image-and-text column with a String
                     ' value.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE
-                        ColonnaDescrizioneTipoHardware = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneTipoHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneTipoHardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoHardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneTipoHardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneTipoHardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneTipoHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneTipoHardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneTipoHardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneTipoHardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneTipoHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneTipoHardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneTipoHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneTipoHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneTipoHardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneTipoHardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneTipoHardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneTipoHardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneTipoHardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoHardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoHardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -267,20 +267,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_PRODUTTORE_HARDWARE is an image-and-text column.
                     ' DESCRIZIONE_PRODUTTORE_RILEVATA is a separate text box column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE
-                        ColonnaDescrizioneProduttoreHardware = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneProduttoreHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneProduttoreHardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneProduttoreHardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneProduttoreHardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneProduttoreHardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneProduttoreHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneProduttoreHardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneProduttoreHardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneProduttoreHardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneProduttoreHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneProduttoreHardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneProduttoreHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneProduttoreHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneProduttoreHardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneProduttoreHardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneProduttoreHardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneProduttoreHardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneProduttoreHardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneProduttoreHardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneProduttoreHardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -288,20 +288,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_MODELLO_HARDWARE is an image-and-text column.
                     ' DESCRIZIONE_MODELLO_RILEVATA is a separate text box column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE
-                        ColonnaDescrizioneModelloHardware = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneModelloHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneModelloHardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneModelloHardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneModelloHardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneModelloHardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneModelloHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneModelloHardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneModelloHardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneModelloHardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneModelloHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneModelloHardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneModelloHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneModelloHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneModelloHardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneModelloHardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneModelloHardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneModelloHardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneModelloHardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneModelloHardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneModelloHardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -309,20 +309,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_CENTRO_COSTO is the first of three cost centre levels. All
                     ' three are image-and-text String columns.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO
-                        ColonnaDescrizioneCentroCosto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneCentroCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneCentroCosto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroCosto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneCentroCosto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneCentroCosto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneCentroCosto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneCentroCosto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneCentroCosto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneCentroCosto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneCentroCosto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneCentroCosto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneCentroCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneCentroCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneCentroCosto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneCentroCosto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneCentroCosto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneCentroCosto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneCentroCosto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroCosto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroCosto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -330,20 +330,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_CENTRO_SUB_COSTO is the second cost centre level, with the
                     ' same settings as the first.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO
-                        ColonnaDescrizioneCentroSubCosto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneCentroSubCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneCentroSubCosto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroSubCosto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneCentroSubCosto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneCentroSubCosto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneCentroSubCosto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneCentroSubCosto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneCentroSubCosto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneCentroSubCosto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneCentroSubCosto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneCentroSubCosto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneCentroSubCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneCentroSubCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneCentroSubCosto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneCentroSubCosto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneCentroSubCosto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneCentroSubCosto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneCentroSubCosto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroSubCosto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroSubCosto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -351,20 +351,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_CENTRO_SUB_SUB_COSTO is the third cost centre level, with
                     ' the same settings as the first.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO
-                        ColonnaDescrizioneCentroSubSubCosto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneCentroSubSubCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneCentroSubSubCosto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroSubSubCosto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneCentroSubSubCosto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneCentroSubSubCosto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneCentroSubSubCosto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneCentroSubSubCosto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneCentroSubSubCosto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneCentroSubSubCosto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneCentroSubSubCosto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneCentroSubSubCosto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneCentroSubSubCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneCentroSubSubCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneCentroSubSubCosto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneCentroSubSubCosto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneCentroSubSubCosto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneCentroSubSubCosto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneCentroSubSubCosto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroSubSubCosto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCentroSubSubCosto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -372,15 +372,15 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_CONTRATTO is an image-and-text column. Its visibility also
                     ' depends on ConfigurazioneLanleRix.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO
-                        ColonnaDescrizioneContratto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneContratto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneContratto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneContratto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneContratto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneContratto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneContratto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneContratto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneContratto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneContratto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneContratto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneContratto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneContratto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneContratto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneContratto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneContratto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' ConfigurazioneLanleRix equal to 1 hides this column whatever the
                         ' user saved. Any other value, 0 included, follows SwMostraColonna.
                         ' The column is still built and added in both cases, so it keeps its
@@ -390,18 +390,18 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' ATTIVA_ASSISTENZA, DESCRIZIONE_FORNITORE_SUPPORTO and both
                         ' DESCRIZIONE_TIPO_GRUPPO_SUPPORTO cases, so a change to the rule has
                         ' to be made in all eight places.
-                        If ConfigurazioneLanleRix <> 1 Then
-                            ColonnaDescrizioneContratto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        If ConfigurazioneLanleRix_internal <> 1 Then
+                            ColonnaDescrizioneContratto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
                             ' Visible is forced to False here. A user who has ticked this
                             ' column in the saved settings still does not see it while the
                             ' configuration is 1.
-                            ColonnaDescrizioneContratto.Visible = False
+                            ColonnaDescrizioneContratto_internal.Visible = False
                         End If
-                        ColonnaDescrizioneContratto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneContratto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneContratto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneContratto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneContratto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneContratto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -409,26 +409,26 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_PRIORITA follows the same ConfigurazioneLanleRix rule as
                     ' DESCRIZIONE_CONTRATTO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA
-                        ColonnaDescrizionePriorità = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizionePriorità_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizionePriorità.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePriorità.ValueType = CStr("").GetType
-                        ColonnaDescrizionePriorità.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizionePriorità.DefaultCellStyle.Format = ""
-                        ColonnaDescrizionePriorità.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizionePriorità.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizionePriorità.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizionePriorità_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizionePriorità_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePriorità_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizionePriorità_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizionePriorità_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizionePriorità_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizionePriorità_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' Under configuration 1 the saved flag is ignored and the column stays
                         ' hidden.
-                        If ConfigurazioneLanleRix <> 1 Then
-                            ColonnaDescrizionePriorità.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        If ConfigurazioneLanleRix_internal <> 1 Then
+                            ColonnaDescrizionePriorità_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizionePriorità.Visible = False
+                            ColonnaDescrizionePriorità_internal.Visible = False
                         End If
-                        ColonnaDescrizionePriorità.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizionePriorità.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizionePriorità_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizionePriorità_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePriorità)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePriorità_internal)
                         Catch ex As Exception
 
                         End Try
@@ -436,26 +436,26 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_COPERTURA follows the same ConfigurazioneLanleRix rule as
                     ' DESCRIZIONE_CONTRATTO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA
-                        ColonnaDescrizioneCopertura = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneCopertura_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneCopertura.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCopertura.ValueType = CStr("").GetType
-                        ColonnaDescrizioneCopertura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneCopertura.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneCopertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneCopertura.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneCopertura.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneCopertura_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneCopertura_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneCopertura_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneCopertura_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' Under configuration 1 this column is hidden regardless of
                         ' SwMostraColonna.
-                        If ConfigurazioneLanleRix <> 1 Then
-                            ColonnaDescrizioneCopertura.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        If ConfigurazioneLanleRix_internal <> 1 Then
+                            ColonnaDescrizioneCopertura_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizioneCopertura.Visible = False
+                            ColonnaDescrizioneCopertura_internal.Visible = False
                         End If
-                        ColonnaDescrizioneCopertura.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneCopertura.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneCopertura_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneCopertura_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCopertura)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneCopertura_internal)
                         Catch ex As Exception
 
                         End Try
@@ -464,20 +464,20 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' ConfigurazioneLanleRix rule and always follows SwMostraColonna, unlike
                     ' DESCRIZIONE_FORNITORE_SUPPORTO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO
-                        ColonnaDescrizioneFornitoreAcquisto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneFornitoreAcquisto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneFornitoreAcquisto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFornitoreAcquisto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneFornitoreAcquisto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneFornitoreAcquisto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneFornitoreAcquisto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneFornitoreAcquisto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneFornitoreAcquisto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneFornitoreAcquisto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneFornitoreAcquisto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneFornitoreAcquisto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneFornitoreAcquisto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneFornitoreAcquisto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneFornitoreAcquisto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneFornitoreAcquisto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneFornitoreAcquisto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneFornitoreAcquisto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneFornitoreAcquisto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFornitoreAcquisto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFornitoreAcquisto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -485,26 +485,26 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_GRUPPO_SUPPORTO follows the same ConfigurazioneLanleRix rule
                     ' as DESCRIZIONE_CONTRATTO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO
-                        ColonnaDescrizioneGruppoSupporto = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneGruppoSupporto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
-                        ColonnaDescrizioneGruppoSupporto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneGruppoSupporto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneGruppoSupporto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneGruppoSupporto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneGruppoSupporto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneGruppoSupporto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' Under configuration 1 this column is hidden regardless of
                         ' SwMostraColonna.
-                        If ConfigurazioneLanleRix <> 1 Then
-                            ColonnaDescrizioneGruppoSupporto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        If ConfigurazioneLanleRix_internal <> 1 Then
+                            ColonnaDescrizioneGruppoSupporto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizioneGruppoSupporto.Visible = False
+                            ColonnaDescrizioneGruppoSupporto_internal.Visible = False
                         End If
-                        ColonnaDescrizioneGruppoSupporto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneGruppoSupporto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneGruppoSupporto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneGruppoSupporto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneGruppoSupporto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneGruppoSupporto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -512,19 +512,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' From here on, apart from the flag and owner-workstation descriptions and
                     ' the support cases, the columns are plain DataGridViewTextBoxColumn.
                     Case IndiceColonnaTabellaHardware.NUMERO_BOLLA
-                        ColonnaNumeroBolla = New DataGridViewTextBoxColumn
-                        ColonnaNumeroBolla.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNumeroBolla.ValueType = CStr("").GetType
-                        ColonnaNumeroBolla.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNumeroBolla.DefaultCellStyle.Format = ""
-                        ColonnaNumeroBolla.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNumeroBolla.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNumeroBolla.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNumeroBolla.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNumeroBolla.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNumeroBolla.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNumeroBolla_internal = New DataGridViewTextBoxColumn
+                        ColonnaNumeroBolla_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNumeroBolla_internal.ValueType = CStr("").GetType
+                        ColonnaNumeroBolla_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNumeroBolla_internal.DefaultCellStyle.Format = ""
+                        ColonnaNumeroBolla_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNumeroBolla_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNumeroBolla_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNumeroBolla_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNumeroBolla_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNumeroBolla_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroBolla)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroBolla_internal)
                         Catch ex As Exception
 
                         End Try
@@ -532,45 +532,45 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DATA_BOLLA is a DateTime column using the shared short date-time format,
                     ' right-aligned.
                     Case IndiceColonnaTabellaHardware.DATA_BOLLA
-                        ColonnaDataBolla = New DataGridViewTextBoxColumn
-                        ColonnaDataBolla.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataBolla_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataBolla_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' Now.GetType is the DateTime type, so the cell value goes through the
                         ' date format below instead of being shown as raw text.
-                        ColonnaDataBolla.ValueType = Now.GetType
-                        ColonnaDataBolla.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataBolla_internal.ValueType = Now.GetType
+                        ColonnaDataBolla_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ' The format string is read from ChiaviRegistro.FormatoDataOraBreve at
                         ' the moment the columns are built and stored in the style. A later
                         ' change to that value only shows once the columns are built again.
-                        ColonnaDataBolla.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBolla_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
                         ' Dates and numbers are right-aligned, text is left-aligned, and the
                         ' Boolean columns are centred.
-                        ColonnaDataBolla.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataBolla.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataBolla.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataBolla.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataBolla.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataBolla.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataBolla_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataBolla_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataBolla_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataBolla_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataBolla_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataBolla_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataBolla)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataBolla_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DATA_DECORRENZA_GARANZIA has the same DateTime settings as DATA_BOLLA.
                     Case IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA
-                        ColonnaDataDecorrenzaGaranzia = New DataGridViewTextBoxColumn
-                        ColonnaDataDecorrenzaGaranzia.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataDecorrenzaGaranzia.ValueType = Now.GetType
-                        ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataDecorrenzaGaranzia.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataDecorrenzaGaranzia.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataDecorrenzaGaranzia.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataDecorrenzaGaranzia.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataDecorrenzaGaranzia.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataDecorrenzaGaranzia.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataDecorrenzaGaranzia_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataDecorrenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataDecorrenzaGaranzia_internal.ValueType = Now.GetType
+                        ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataDecorrenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataDecorrenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataDecorrenzaGaranzia_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataDecorrenzaGaranzia_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataDecorrenzaGaranzia_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataDecorrenzaGaranzia)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataDecorrenzaGaranzia_internal)
                         Catch ex As Exception
 
                         End Try
@@ -578,44 +578,44 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DURATA_GARANZIA_MESI is a whole number shown with group separators and
                     ' right-aligned.
                     Case IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI
-                        ColonnaDurataGaranziaMesi = New DataGridViewTextBoxColumn
-                        ColonnaDurataGaranziaMesi.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDurataGaranziaMesi_internal = New DataGridViewTextBoxColumn
+                        ColonnaDurataGaranziaMesi_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' Short holds -32,768 to 32,767 months. With "#,##0", 36 shows as "36"
                         ' and 1200 as "1,200" under a culture whose group separator is a
                         ' comma. The separator comes from the cell style's culture, not from
                         ' this string.
-                        ColonnaDurataGaranziaMesi.ValueType = New Short().GetType
-                        ColonnaDurataGaranziaMesi.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDurataGaranziaMesi_internal.ValueType = New Short().GetType
+                        ColonnaDurataGaranziaMesi_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ' "#,##0" shows whole numbers with group separators and no decimals. A
                         ' value of 0 shows as "0", not as an empty cell.
-                        ColonnaDurataGaranziaMesi.DefaultCellStyle.Format = "#,##0"
-                        ColonnaDurataGaranziaMesi.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDurataGaranziaMesi.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDurataGaranziaMesi.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDurataGaranziaMesi.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDurataGaranziaMesi.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDurataGaranziaMesi.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDurataGaranziaMesi_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaDurataGaranziaMesi_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDurataGaranziaMesi_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDurataGaranziaMesi_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDurataGaranziaMesi_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDurataGaranziaMesi_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDurataGaranziaMesi_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDurataGaranziaMesi)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDurataGaranziaMesi_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DATA_SCADENZA_GARANZIA has the same DateTime settings as DATA_BOLLA.
                     Case IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA
-                        ColonnaDataScadenzaGaranzia = New DataGridViewTextBoxColumn
-                        ColonnaDataScadenzaGaranzia.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataScadenzaGaranzia.ValueType = Now.GetType
-                        ColonnaDataScadenzaGaranzia.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataScadenzaGaranzia.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataScadenzaGaranzia.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataScadenzaGaranzia.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataScadenzaGaranzia.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataScadenzaGaranzia.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataScadenzaGaranzia.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataScadenzaGaranzia.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataScadenzaGaranzia_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataScadenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataScadenzaGaranzia_internal.ValueType = Now.GetType
+                        ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataScadenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataScadenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataScadenzaGaranzia_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataScadenzaGaranzia_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataScadenzaGaranzia_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataScadenzaGaranzia)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataScadenzaGaranzia_internal)
                         Catch ex As Exception
 
                         End Try
@@ -623,19 +623,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_HARDWARE is a plain text box column, unlike
                     ' DESCRIZIONE_HARDWARE_ESTESA.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE
-                        ColonnaDescrizioneHardware = New DataGridViewTextBoxColumn
-                        ColonnaDescrizioneHardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneHardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneHardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneHardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneHardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneHardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneHardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneHardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneHardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneHardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneHardware_internal = New DataGridViewTextBoxColumn
+                        ColonnaDescrizioneHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneHardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneHardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneHardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneHardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneHardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneHardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneHardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -643,41 +643,41 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO is a DateTime column in the shared
                     ' short date-time format.
                     Case IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO
-                        ColonnaDataUltimoAggiornamentoAutomatico = New DataGridViewTextBoxColumn
-                        ColonnaDataUltimoAggiornamentoAutomatico.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataUltimoAggiornamentoAutomatico.ValueType = Now.GetType
-                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataUltimoAggiornamentoAutomatico.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataUltimoAggiornamentoAutomatico.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataUltimoAggiornamentoAutomatico.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataUltimoAggiornamentoAutomatico.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataUltimoAggiornamentoAutomatico.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.ValueType = Now.GetType
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataUltimoAggiornamentoAutomatico)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataUltimoAggiornamentoAutomatico_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' ATTIVA_AGGIORNAMENTO_AUTOMATICO is a Boolean shown as text and centred.
                     Case IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO
-                        ColonnaAttivaAggiornamentoAutomatico = New DataGridViewTextBoxColumn
-                        ColonnaAttivaAggiornamentoAutomatico.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaAttivaAggiornamentoAutomatico_internal = New DataGridViewTextBoxColumn
+                        ColonnaAttivaAggiornamentoAutomatico_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' A Boolean held in a text box column is displayed as the text True or
                         ' False, centred, not as a check box. Turning it into a check box
                         ' means changing the column class, not this ValueType.
-                        ColonnaAttivaAggiornamentoAutomatico.ValueType = New Boolean().GetType
-                        ColonnaAttivaAggiornamentoAutomatico.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaAttivaAggiornamentoAutomatico.DefaultCellStyle.Format = ""
-                        ColonnaAttivaAggiornamentoAutomatico.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                        ColonnaAttivaAggiornamentoAutomatico.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaAttivaAggiornamentoAutomatico.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaAttivaAggiornamentoAutomatico.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaAttivaAggiornamentoAutomatico.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaAttivaAggiornamentoAutomatico.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaAttivaAggiornamentoAutomatico_internal.ValueType = New Boolean().GetType
+                        ColonnaAttivaAggiornamentoAutomatico_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaAttivaAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ""
+                        ColonnaAttivaAggiornamentoAutomatico_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        ColonnaAttivaAggiornamentoAutomatico_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaAttivaAggiornamentoAutomatico_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaAttivaAggiornamentoAutomatico_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaAttivaAggiornamentoAutomatico_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaAttivaAggiornamentoAutomatico_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaAttivaAggiornamentoAutomatico)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaAttivaAggiornamentoAutomatico_internal)
                         Catch ex As Exception
 
                         End Try
@@ -686,45 +686,45 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' ATTIVA_ASSISTENZA is a Boolean shown as text. It is the only Boolean
                     ' column that the ConfigurazioneLanleRix rule hides.
                     Case IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA
-                        ColonnaAttivaAssistenza = New DataGridViewTextBoxColumn
-                        ColonnaAttivaAssistenza.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaAttivaAssistenza.ValueType = New Boolean().GetType
-                        ColonnaAttivaAssistenza.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaAttivaAssistenza.DefaultCellStyle.Format = ""
-                        ColonnaAttivaAssistenza.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                        ColonnaAttivaAssistenza.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaAttivaAssistenza.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaAttivaAssistenza_internal = New DataGridViewTextBoxColumn
+                        ColonnaAttivaAssistenza_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaAttivaAssistenza_internal.ValueType = New Boolean().GetType
+                        ColonnaAttivaAssistenza_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaAttivaAssistenza_internal.DefaultCellStyle.Format = ""
+                        ColonnaAttivaAssistenza_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        ColonnaAttivaAssistenza_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaAttivaAssistenza_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         ' Under configuration 1 this Boolean column is hidden whatever the
                         ' user saved.
-                        If ConfigurazioneLanleRix <> 1 Then
-                            ColonnaAttivaAssistenza.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        If ConfigurazioneLanleRix_internal <> 1 Then
+                            ColonnaAttivaAssistenza_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaAttivaAssistenza.Visible = False
+                            ColonnaAttivaAssistenza_internal.Visible = False
                         End If
-                        ColonnaAttivaAssistenza.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaAttivaAssistenza.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaAttivaAssistenza_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaAttivaAssistenza_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaAttivaAssistenza)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaAttivaAssistenza_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' NOME_NETBIOS is a String column, left-aligned.
                     Case IndiceColonnaTabellaHardware.NOME_NETBIOS
-                        ColonnaNomeNetBIOS = New DataGridViewTextBoxColumn
-                        ColonnaNomeNetBIOS.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeNetBIOS.ValueType = CStr("").GetType
-                        ColonnaNomeNetBIOS.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNomeNetBIOS.DefaultCellStyle.Format = ""
-                        ColonnaNomeNetBIOS.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNomeNetBIOS.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNomeNetBIOS.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNomeNetBIOS_internal = New DataGridViewTextBoxColumn
+                        ColonnaNomeNetBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNomeNetBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaNomeNetBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNomeNetBIOS_internal.DefaultCellStyle.Format = ""
+                        ColonnaNomeNetBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNomeNetBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNomeNetBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        ColonnaNomeNetBIOS.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNomeNetBIOS.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNomeNetBIOS.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNomeNetBIOS_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNomeNetBIOS_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNomeNetBIOS_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeNetBIOS)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeNetBIOS_internal)
                         Catch ex As Exception
 
                         End Try
@@ -732,38 +732,38 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DATA_ULTIMA_LOGIN is a DateTime column in the shared short date-time
                     ' format.
                     Case IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN
-                        ColonnaDataUltimaLogin = New DataGridViewTextBoxColumn
-                        ColonnaDataUltimaLogin.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataUltimaLogin.ValueType = Now.GetType
-                        ColonnaDataUltimaLogin.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimaLogin.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataUltimaLogin.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataUltimaLogin.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataUltimaLogin.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataUltimaLogin.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataUltimaLogin.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataUltimaLogin.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataUltimaLogin_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataUltimaLogin_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataUltimaLogin_internal.ValueType = Now.GetType
+                        ColonnaDataUltimaLogin_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataUltimaLogin_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimaLogin_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataUltimaLogin_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataUltimaLogin_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataUltimaLogin_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataUltimaLogin_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataUltimaLogin_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataUltimaLogin)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataUltimaLogin_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' LOGIN_UTENTE is a String column. NOME_UTENTE is a separate column.
                     Case IndiceColonnaTabellaHardware.LOGIN_UTENTE
-                        ColonnaLoginUtente = New DataGridViewTextBoxColumn
-                        ColonnaLoginUtente.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginUtente.ValueType = CStr("").GetType
-                        ColonnaLoginUtente.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaLoginUtente.DefaultCellStyle.Format = ""
-                        ColonnaLoginUtente.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaLoginUtente.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaLoginUtente.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaLoginUtente.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaLoginUtente.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaLoginUtente.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaLoginUtente_internal = New DataGridViewTextBoxColumn
+                        ColonnaLoginUtente_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaLoginUtente_internal.ValueType = CStr("").GetType
+                        ColonnaLoginUtente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaLoginUtente_internal.DefaultCellStyle.Format = ""
+                        ColonnaLoginUtente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaLoginUtente_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaLoginUtente_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaLoginUtente_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaLoginUtente_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaLoginUtente_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginUtente)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginUtente_internal)
                         Catch ex As Exception
 
                         End Try
@@ -771,39 +771,39 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' NOME_UTENTE is a String column, left-aligned.
                     Case IndiceColonnaTabellaHardware.NOME_UTENTE
-                        ColonnaNomeUtente = New DataGridViewTextBoxColumn
-                        ColonnaNomeUtente.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeUtente.ValueType = CStr("").GetType
-                        ColonnaNomeUtente.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNomeUtente.DefaultCellStyle.Format = ""
-                        ColonnaNomeUtente.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNomeUtente.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNomeUtente.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNomeUtente_internal = New DataGridViewTextBoxColumn
+                        ColonnaNomeUtente_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNomeUtente_internal.ValueType = CStr("").GetType
+                        ColonnaNomeUtente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNomeUtente_internal.DefaultCellStyle.Format = ""
+                        ColonnaNomeUtente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNomeUtente_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNomeUtente_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        ColonnaNomeUtente.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNomeUtente.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNomeUtente.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNomeUtente_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNomeUtente_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNomeUtente_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeUtente)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeUtente_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DOMINIO_WORKGROUP is a String column, left-aligned.
                     Case IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP
-                        ColonnaDominioWorkgroup = New DataGridViewTextBoxColumn
-                        ColonnaDominioWorkgroup.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDominioWorkgroup.ValueType = CStr("").GetType
-                        ColonnaDominioWorkgroup.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDominioWorkgroup.DefaultCellStyle.Format = ""
-                        ColonnaDominioWorkgroup.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDominioWorkgroup.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDominioWorkgroup.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDominioWorkgroup.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDominioWorkgroup.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDominioWorkgroup.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDominioWorkgroup_internal = New DataGridViewTextBoxColumn
+                        ColonnaDominioWorkgroup_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDominioWorkgroup_internal.ValueType = CStr("").GetType
+                        ColonnaDominioWorkgroup_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDominioWorkgroup_internal.DefaultCellStyle.Format = ""
+                        ColonnaDominioWorkgroup_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDominioWorkgroup_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDominioWorkgroup_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDominioWorkgroup_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDominioWorkgroup_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDominioWorkgroup_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDominioWorkgroup)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDominioWorkgroup_internal)
                         Catch ex As Exception
 
                         End Try
@@ -811,19 +811,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' NOME_SISTEMA_OPERATIVO is a String column. The version, service pack and
                     ' language of the operating system are separate columns.
                     Case IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO
-                        ColonnaNomeSistemaOperativo = New DataGridViewTextBoxColumn
-                        ColonnaNomeSistemaOperativo.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeSistemaOperativo.ValueType = CStr("").GetType
-                        ColonnaNomeSistemaOperativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNomeSistemaOperativo.DefaultCellStyle.Format = ""
-                        ColonnaNomeSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNomeSistemaOperativo.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNomeSistemaOperativo.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNomeSistemaOperativo.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNomeSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNomeSistemaOperativo.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNomeSistemaOperativo_internal = New DataGridViewTextBoxColumn
+                        ColonnaNomeSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNomeSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Format = ""
+                        ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNomeSistemaOperativo_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNomeSistemaOperativo_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNomeSistemaOperativo_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNomeSistemaOperativo_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNomeSistemaOperativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeSistemaOperativo)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNomeSistemaOperativo_internal)
                         Catch ex As Exception
 
                         End Try
@@ -831,19 +831,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' VERSIONE_SISTEMA_OPERATIVO is typed as String, so sorting on it compares
                     ' text and not version numbers.
                     Case IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO
-                        ColonnaVersioneSistemaOperativo = New DataGridViewTextBoxColumn
-                        ColonnaVersioneSistemaOperativo.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaVersioneSistemaOperativo.ValueType = CStr("").GetType
-                        ColonnaVersioneSistemaOperativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaVersioneSistemaOperativo.DefaultCellStyle.Format = ""
-                        ColonnaVersioneSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaVersioneSistemaOperativo.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaVersioneSistemaOperativo.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaVersioneSistemaOperativo.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaVersioneSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaVersioneSistemaOperativo.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaVersioneSistemaOperativo_internal = New DataGridViewTextBoxColumn
+                        ColonnaVersioneSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaVersioneSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Format = ""
+                        ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaVersioneSistemaOperativo_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaVersioneSistemaOperativo_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaVersioneSistemaOperativo_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaVersioneSistemaOperativo_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaVersioneSistemaOperativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaVersioneSistemaOperativo)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaVersioneSistemaOperativo_internal)
                         Catch ex As Exception
 
                         End Try
@@ -851,19 +851,19 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' SERVICE_PACK_SISTEMA_OPERATIVO is a String column.
                     Case IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO
-                        ColonnaServicePackSistemaOperativo = New DataGridViewTextBoxColumn
-                        ColonnaServicePackSistemaOperativo.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaServicePackSistemaOperativo.ValueType = CStr("").GetType
-                        ColonnaServicePackSistemaOperativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaServicePackSistemaOperativo.DefaultCellStyle.Format = ""
-                        ColonnaServicePackSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaServicePackSistemaOperativo.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaServicePackSistemaOperativo.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaServicePackSistemaOperativo.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaServicePackSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaServicePackSistemaOperativo.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaServicePackSistemaOperativo_internal = New DataGridViewTextBoxColumn
+                        ColonnaServicePackSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaServicePackSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Format = ""
+                        ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaServicePackSistemaOperativo_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaServicePackSistemaOperativo_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaServicePackSistemaOperativo_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaServicePackSistemaOperativo_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaServicePackSistemaOperativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaServicePackSistemaOperativo)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaServicePackSistemaOperativo_internal)
                         Catch ex As Exception
 
                         End Try
@@ -871,19 +871,19 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' LINGUA_SISTEMA_OPERATIVO is a String column.
                     Case IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO
-                        ColonnaLinguaSistemaOperativo = New DataGridViewTextBoxColumn
-                        ColonnaLinguaSistemaOperativo.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLinguaSistemaOperativo.ValueType = CStr("").GetType
-                        ColonnaLinguaSistemaOperativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaLinguaSistemaOperativo.DefaultCellStyle.Format = ""
-                        ColonnaLinguaSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaLinguaSistemaOperativo.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaLinguaSistemaOperativo.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaLinguaSistemaOperativo.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaLinguaSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaLinguaSistemaOperativo.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaLinguaSistemaOperativo_internal = New DataGridViewTextBoxColumn
+                        ColonnaLinguaSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaLinguaSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Format = ""
+                        ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaLinguaSistemaOperativo_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaLinguaSistemaOperativo_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaLinguaSistemaOperativo_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaLinguaSistemaOperativo_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaLinguaSistemaOperativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaLinguaSistemaOperativo)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaLinguaSistemaOperativo_internal)
                         Catch ex As Exception
 
                         End Try
@@ -891,22 +891,22 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' RAM is a Long column, right-aligned and grouped.
                     Case IndiceColonnaTabellaHardware.RAM
-                        ColonnaRAM = New DataGridViewTextBoxColumn
-                        ColonnaRAM.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaRAM_internal = New DataGridViewTextBoxColumn
+                        ColonnaRAM_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' Long is a 64-bit integer, so values beyond the Integer range still
                         ' fit. "#,##0" shows 16384 as "16,384" with a comma separator and
                         ' never shows decimals.
-                        ColonnaRAM.ValueType = New Long().GetType
-                        ColonnaRAM.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaRAM.DefaultCellStyle.Format = "#,##0"
-                        ColonnaRAM.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaRAM.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaRAM.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaRAM.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaRAM.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaRAM.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaRAM_internal.ValueType = New Long().GetType
+                        ColonnaRAM_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaRAM_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaRAM_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaRAM_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaRAM_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaRAM_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaRAM_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaRAM_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaRAM)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaRAM_internal)
                         Catch ex As Exception
 
                         End Try
@@ -914,19 +914,19 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' TIPO_CPU is a String column, left-aligned.
                     Case IndiceColonnaTabellaHardware.TIPO_CPU
-                        ColonnaTipoCPU = New DataGridViewTextBoxColumn
-                        ColonnaTipoCPU.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaTipoCPU.ValueType = CStr("").GetType
-                        ColonnaTipoCPU.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaTipoCPU.DefaultCellStyle.Format = ""
-                        ColonnaTipoCPU.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaTipoCPU.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaTipoCPU.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaTipoCPU.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaTipoCPU.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaTipoCPU.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaTipoCPU_internal = New DataGridViewTextBoxColumn
+                        ColonnaTipoCPU_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaTipoCPU_internal.ValueType = CStr("").GetType
+                        ColonnaTipoCPU_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaTipoCPU_internal.DefaultCellStyle.Format = ""
+                        ColonnaTipoCPU_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaTipoCPU_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaTipoCPU_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaTipoCPU_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaTipoCPU_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaTipoCPU_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaTipoCPU)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaTipoCPU_internal)
                         Catch ex As Exception
 
                         End Try
@@ -934,61 +934,61 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' NUMERO_CPU is a Byte column, right-aligned and grouped.
                     Case IndiceColonnaTabellaHardware.NUMERO_CPU
-                        ColonnaNumeroCPU = New DataGridViewTextBoxColumn
-                        ColonnaNumeroCPU.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNumeroCPU_internal = New DataGridViewTextBoxColumn
+                        ColonnaNumeroCPU_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' Byte limits the value to the range 0 to 255. NUMERO_CORE and
                         ' NUMERO_VCPU use the same type and the same "#,##0" format.
-                        ColonnaNumeroCPU.ValueType = New Byte().GetType
-                        ColonnaNumeroCPU.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNumeroCPU.DefaultCellStyle.Format = "#,##0"
-                        ColonnaNumeroCPU.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaNumeroCPU.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNumeroCPU.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNumeroCPU.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNumeroCPU.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNumeroCPU.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNumeroCPU_internal.ValueType = New Byte().GetType
+                        ColonnaNumeroCPU_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNumeroCPU_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaNumeroCPU_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaNumeroCPU_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNumeroCPU_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNumeroCPU_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNumeroCPU_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNumeroCPU_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroCPU)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroCPU_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' VELOCITA_CPU is a Short column, right-aligned and grouped.
                     Case IndiceColonnaTabellaHardware.VELOCITA_CPU
-                        ColonnaVelocitàCPU = New DataGridViewTextBoxColumn
-                        ColonnaVelocitàCPU.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaVelocitàCPU_internal = New DataGridViewTextBoxColumn
+                        ColonnaVelocitàCPU_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ' Short caps the value at 32,767. Under "#,##0", 2400 shows as "2,400"
                         ' where the comma is the group separator.
-                        ColonnaVelocitàCPU.ValueType = New Short().GetType
-                        ColonnaVelocitàCPU.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaVelocitàCPU.DefaultCellStyle.Format = "#,##0"
-                        ColonnaVelocitàCPU.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaVelocitàCPU.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaVelocitàCPU.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaVelocitàCPU.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaVelocitàCPU.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaVelocitàCPU.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaVelocitàCPU_internal.ValueType = New Short().GetType
+                        ColonnaVelocitàCPU_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaVelocitàCPU_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaVelocitàCPU_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaVelocitàCPU_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaVelocitàCPU_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaVelocitàCPU_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaVelocitàCPU_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaVelocitàCPU_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaVelocitàCPU)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaVelocitàCPU_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' MATRICOLA is the stored value. MATRICOLA_RILEVATA is a separate column.
                     Case IndiceColonnaTabellaHardware.MATRICOLA
-                        ColonnaMatricola = New DataGridViewTextBoxColumn
-                        ColonnaMatricola.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMatricola.ValueType = CStr("").GetType
-                        ColonnaMatricola.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaMatricola.DefaultCellStyle.Format = ""
-                        ColonnaMatricola.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaMatricola.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaMatricola.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaMatricola.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaMatricola.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaMatricola.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaMatricola_internal = New DataGridViewTextBoxColumn
+                        ColonnaMatricola_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaMatricola_internal.ValueType = CStr("").GetType
+                        ColonnaMatricola_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaMatricola_internal.DefaultCellStyle.Format = ""
+                        ColonnaMatricola_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaMatricola_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaMatricola_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaMatricola_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaMatricola_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaMatricola_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaMatricola)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaMatricola_internal)
                         Catch ex As Exception
 
                         End Try
@@ -996,57 +996,57 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' SERIAL_NUMBER is a String column. SERIAL_NUMBER_RILEVATO and
                     ' SERIAL_NUMBER_2 are separate columns.
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER
-                        ColonnaSerialNumber = New DataGridViewTextBoxColumn
-                        ColonnaSerialNumber.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumber.ValueType = CStr("").GetType
-                        ColonnaSerialNumber.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaSerialNumber.DefaultCellStyle.Format = ""
-                        ColonnaSerialNumber.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaSerialNumber.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaSerialNumber.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaSerialNumber.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaSerialNumber.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaSerialNumber.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaSerialNumber_internal = New DataGridViewTextBoxColumn
+                        ColonnaSerialNumber_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaSerialNumber_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumber_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaSerialNumber_internal.DefaultCellStyle.Format = ""
+                        ColonnaSerialNumber_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaSerialNumber_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaSerialNumber_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaSerialNumber_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaSerialNumber_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaSerialNumber_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumber)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumber_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' VERSIONE_BIOS is typed as String, so sorting on it is textual.
                     Case IndiceColonnaTabellaHardware.VERSIONE_BIOS
-                        ColonnaVersioneBIOS = New DataGridViewTextBoxColumn
-                        ColonnaVersioneBIOS.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaVersioneBIOS.ValueType = CStr("").GetType
-                        ColonnaVersioneBIOS.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaVersioneBIOS.DefaultCellStyle.Format = ""
-                        ColonnaVersioneBIOS.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaVersioneBIOS.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaVersioneBIOS.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaVersioneBIOS.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaVersioneBIOS.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaVersioneBIOS.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaVersioneBIOS_internal = New DataGridViewTextBoxColumn
+                        ColonnaVersioneBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaVersioneBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaVersioneBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaVersioneBIOS_internal.DefaultCellStyle.Format = ""
+                        ColonnaVersioneBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaVersioneBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaVersioneBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaVersioneBIOS_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaVersioneBIOS_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaVersioneBIOS_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaVersioneBIOS)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaVersioneBIOS_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DATA_BIOS is a DateTime column in the shared short date-time format.
                     Case IndiceColonnaTabellaHardware.DATA_BIOS
-                        ColonnaDataBIOS = New DataGridViewTextBoxColumn
-                        ColonnaDataBIOS.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataBIOS.ValueType = Now.GetType
-                        ColonnaDataBIOS.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataBIOS.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataBIOS.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataBIOS.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataBIOS.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataBIOS.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataBIOS.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataBIOS.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataBIOS_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataBIOS_internal.ValueType = Now.GetType
+                        ColonnaDataBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataBIOS_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataBIOS_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataBIOS_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataBIOS_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataBIOS)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataBIOS_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1054,76 +1054,76 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' PASSWORD_BIOS gets the same text settings as the other String columns.
                     ' Whether it shows depends only on SwMostraColonna.
                     Case IndiceColonnaTabellaHardware.PASSWORD_BIOS
-                        ColonnaPasswordBIOS = New DataGridViewTextBoxColumn
-                        ColonnaPasswordBIOS.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPasswordBIOS.ValueType = CStr("").GetType
-                        ColonnaPasswordBIOS.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaPasswordBIOS.DefaultCellStyle.Format = ""
-                        ColonnaPasswordBIOS.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaPasswordBIOS.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaPasswordBIOS.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaPasswordBIOS.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaPasswordBIOS.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaPasswordBIOS.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaPasswordBIOS_internal = New DataGridViewTextBoxColumn
+                        ColonnaPasswordBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaPasswordBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaPasswordBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaPasswordBIOS_internal.DefaultCellStyle.Format = ""
+                        ColonnaPasswordBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaPasswordBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaPasswordBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaPasswordBIOS_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaPasswordBIOS_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaPasswordBIOS_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaPasswordBIOS)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaPasswordBIOS_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' LOGIN_OPERATORE_MODIFICA pairs with DATA_MODIFICA.
                     Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA
-                        ColonnaLoginOperatoreModifica = New DataGridViewTextBoxColumn
-                        ColonnaLoginOperatoreModifica.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginOperatoreModifica.ValueType = CStr("").GetType
-                        ColonnaLoginOperatoreModifica.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaLoginOperatoreModifica.DefaultCellStyle.Format = ""
-                        ColonnaLoginOperatoreModifica.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaLoginOperatoreModifica.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaLoginOperatoreModifica.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaLoginOperatoreModifica.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaLoginOperatoreModifica.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaLoginOperatoreModifica.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaLoginOperatoreModifica_internal = New DataGridViewTextBoxColumn
+                        ColonnaLoginOperatoreModifica_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaLoginOperatoreModifica_internal.ValueType = CStr("").GetType
+                        ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Format = ""
+                        ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaLoginOperatoreModifica_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaLoginOperatoreModifica_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaLoginOperatoreModifica_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaLoginOperatoreModifica_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaLoginOperatoreModifica_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreModifica)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreModifica_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DATA_MODIFICA is a DateTime column in the shared short date-time format.
                     Case IndiceColonnaTabellaHardware.DATA_MODIFICA
-                        ColonnaDataModifica = New DataGridViewTextBoxColumn
-                        ColonnaDataModifica.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataModifica.ValueType = Now.GetType
-                        ColonnaDataModifica.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataModifica.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataModifica.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataModifica.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataModifica.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataModifica.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataModifica.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataModifica.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataModifica_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataModifica_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataModifica_internal.ValueType = Now.GetType
+                        ColonnaDataModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataModifica_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataModifica_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataModifica_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataModifica_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataModifica_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataModifica)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataModifica_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' NOTE is a String column with no format, left-aligned.
                     Case IndiceColonnaTabellaHardware.NOTE
-                        ColonnaNote = New DataGridViewTextBoxColumn
-                        ColonnaNote.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNote.ValueType = CStr("").GetType
-                        ColonnaNote.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNote.DefaultCellStyle.Format = ""
-                        ColonnaNote.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNote.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNote.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNote.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNote.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNote.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNote_internal = New DataGridViewTextBoxColumn
+                        ColonnaNote_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNote_internal.ValueType = CStr("").GetType
+                        ColonnaNote_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNote_internal.DefaultCellStyle.Format = ""
+                        ColonnaNote_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNote_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNote_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNote_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNote_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNote_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNote)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNote_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1131,76 +1131,76 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' MATRICOLA_RILEVATA is kept next to MATRICOLA, and both are String
                     ' columns.
                     Case IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA
-                        ColonnaMatricolaRilevata = New DataGridViewTextBoxColumn
-                        ColonnaMatricolaRilevata.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMatricolaRilevata.ValueType = CStr("").GetType
-                        ColonnaMatricolaRilevata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaMatricolaRilevata.DefaultCellStyle.Format = ""
-                        ColonnaMatricolaRilevata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaMatricolaRilevata.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaMatricolaRilevata.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaMatricolaRilevata.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaMatricolaRilevata.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaMatricolaRilevata.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaMatricolaRilevata_internal = New DataGridViewTextBoxColumn
+                        ColonnaMatricolaRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaMatricolaRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaMatricolaRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaMatricolaRilevata_internal.DefaultCellStyle.Format = ""
+                        ColonnaMatricolaRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaMatricolaRilevata_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaMatricolaRilevata_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaMatricolaRilevata_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaMatricolaRilevata_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaMatricolaRilevata_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaMatricolaRilevata)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaMatricolaRilevata_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' SERIAL_NUMBER_RILEVATO is a String column alongside SERIAL_NUMBER.
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO
-                        ColonnaSerialNumberRilevato = New DataGridViewTextBoxColumn
-                        ColonnaSerialNumberRilevato.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumberRilevato.ValueType = CStr("").GetType
-                        ColonnaSerialNumberRilevato.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaSerialNumberRilevato.DefaultCellStyle.Format = ""
-                        ColonnaSerialNumberRilevato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaSerialNumberRilevato.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaSerialNumberRilevato.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaSerialNumberRilevato.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaSerialNumberRilevato.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaSerialNumberRilevato.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaSerialNumberRilevato_internal = New DataGridViewTextBoxColumn
+                        ColonnaSerialNumberRilevato_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaSerialNumberRilevato_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Format = ""
+                        ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaSerialNumberRilevato_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaSerialNumberRilevato_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaSerialNumberRilevato_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaSerialNumberRilevato_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaSerialNumberRilevato_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumberRilevato)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumberRilevato_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' UUID is typed as String, so it is shown and sorted as text.
                     Case IndiceColonnaTabellaHardware.UUID
-                        ColonnaUUID = New DataGridViewTextBoxColumn
-                        ColonnaUUID.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaUUID.ValueType = CStr("").GetType
-                        ColonnaUUID.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaUUID.DefaultCellStyle.Format = ""
-                        ColonnaUUID.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaUUID.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaUUID.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaUUID.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaUUID.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaUUID.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaUUID_internal = New DataGridViewTextBoxColumn
+                        ColonnaUUID_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaUUID_internal.ValueType = CStr("").GetType
+                        ColonnaUUID_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaUUID_internal.DefaultCellStyle.Format = ""
+                        ColonnaUUID_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaUUID_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaUUID_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaUUID_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaUUID_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaUUID_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaUUID)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaUUID_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' UUID_RILEVATO is a String column alongside UUID.
                     Case IndiceColonnaTabellaHardware.UUID_RILEVATO
-                        ColonnaUUIDRilevato = New DataGridViewTextBoxColumn
-                        ColonnaUUIDRilevato.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaUUIDRilevato.ValueType = CStr("").GetType
-                        ColonnaUUIDRilevato.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaUUIDRilevato.DefaultCellStyle.Format = ""
-                        ColonnaUUIDRilevato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaUUIDRilevato.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaUUIDRilevato.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaUUIDRilevato.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaUUIDRilevato.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaUUIDRilevato.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaUUIDRilevato_internal = New DataGridViewTextBoxColumn
+                        ColonnaUUIDRilevato_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaUUIDRilevato_internal.ValueType = CStr("").GetType
+                        ColonnaUUIDRilevato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaUUIDRilevato_internal.DefaultCellStyle.Format = ""
+                        ColonnaUUIDRilevato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaUUIDRilevato_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaUUIDRilevato_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaUUIDRilevato_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaUUIDRilevato_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaUUIDRilevato_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaUUIDRilevato)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaUUIDRilevato_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1209,57 +1209,57 @@ Partial Public Class FormElencoHardwareEreditato350
                         'nuova 13 07 2015
                     Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE
                         ' LOGIN_OPERATORE_CREAZIONE pairs with DATA_CREAZIONE below.
-                        ColonnaLoginOperatoreCreazione = New DataGridViewTextBoxColumn
-                        ColonnaLoginOperatoreCreazione.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginOperatoreCreazione.ValueType = CStr("").GetType
-                        ColonnaLoginOperatoreCreazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaLoginOperatoreCreazione.DefaultCellStyle.Format = ""
-                        ColonnaLoginOperatoreCreazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaLoginOperatoreCreazione.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaLoginOperatoreCreazione.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaLoginOperatoreCreazione.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaLoginOperatoreCreazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaLoginOperatoreCreazione.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaLoginOperatoreCreazione_internal = New DataGridViewTextBoxColumn
+                        ColonnaLoginOperatoreCreazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaLoginOperatoreCreazione_internal.ValueType = CStr("").GetType
+                        ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Format = ""
+                        ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaLoginOperatoreCreazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaLoginOperatoreCreazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaLoginOperatoreCreazione_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaLoginOperatoreCreazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaLoginOperatoreCreazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreCreazione)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaLoginOperatoreCreazione_internal)
                         Catch ex As Exception
 
                         End Try
                     ' DATA_CREAZIONE is a DateTime column in the shared short date-time
                     ' format.
                     Case IndiceColonnaTabellaHardware.DATA_CREAZIONE
-                        ColonnaDataCreazione = New DataGridViewTextBoxColumn
-                        ColonnaDataCreazione.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDataCreazione.ValueType = Now.GetType
-                        ColonnaDataCreazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataCreazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                        ColonnaDataCreazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaDataCreazione.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDataCreazione.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDataCreazione.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDataCreazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDataCreazione.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDataCreazione_internal = New DataGridViewTextBoxColumn
+                        ColonnaDataCreazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDataCreazione_internal.ValueType = Now.GetType
+                        ColonnaDataCreazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDataCreazione_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataCreazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaDataCreazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDataCreazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDataCreazione_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDataCreazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDataCreazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataCreazione)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDataCreazione_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' PART_NUMBER is a String column, left-aligned.
                     Case IndiceColonnaTabellaHardware.PART_NUMBER
-                        ColonnaPartNumber = New DataGridViewTextBoxColumn
-                        ColonnaPartNumber.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPartNumber.ValueType = CStr("").GetType
-                        ColonnaPartNumber.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaPartNumber.DefaultCellStyle.Format = ""
-                        ColonnaPartNumber.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaPartNumber.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaPartNumber.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaPartNumber.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaPartNumber.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaPartNumber.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaPartNumber_internal = New DataGridViewTextBoxColumn
+                        ColonnaPartNumber_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaPartNumber_internal.ValueType = CStr("").GetType
+                        ColonnaPartNumber_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaPartNumber_internal.DefaultCellStyle.Format = ""
+                        ColonnaPartNumber_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaPartNumber_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaPartNumber_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaPartNumber_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaPartNumber_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaPartNumber_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaPartNumber)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaPartNumber_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1267,19 +1267,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_PRODUTTORE_RILEVATA is a plain text box column, unlike
                     ' DESCRIZIONE_PRODUTTORE_HARDWARE.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA
-                        ColonnaDescrizioneProduttoreRilevata = New DataGridViewTextBoxColumn
-                        ColonnaDescrizioneProduttoreRilevata.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneProduttoreRilevata.ValueType = CStr("").GetType
-                        ColonnaDescrizioneProduttoreRilevata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneProduttoreRilevata.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneProduttoreRilevata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneProduttoreRilevata.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneProduttoreRilevata.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneProduttoreRilevata.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneProduttoreRilevata.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneProduttoreRilevata.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneProduttoreRilevata_internal = New DataGridViewTextBoxColumn
+                        ColonnaDescrizioneProduttoreRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneProduttoreRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneProduttoreRilevata_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneProduttoreRilevata_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneProduttoreRilevata_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneProduttoreRilevata_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneProduttoreRilevata_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneProduttoreRilevata)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneProduttoreRilevata_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1287,19 +1287,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_MODELLO_RILEVATA is a plain text box column, unlike
                     ' DESCRIZIONE_MODELLO_HARDWARE.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA
-                        ColonnaDescrizioneModelloRilevata = New DataGridViewTextBoxColumn
-                        ColonnaDescrizioneModelloRilevata.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneModelloRilevata.ValueType = CStr("").GetType
-                        ColonnaDescrizioneModelloRilevata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneModelloRilevata.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneModelloRilevata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneModelloRilevata.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneModelloRilevata.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneModelloRilevata.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneModelloRilevata.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneModelloRilevata.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneModelloRilevata_internal = New DataGridViewTextBoxColumn
+                        ColonnaDescrizioneModelloRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneModelloRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneModelloRilevata_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneModelloRilevata_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneModelloRilevata_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneModelloRilevata_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneModelloRilevata_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneModelloRilevata)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneModelloRilevata_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1308,38 +1308,38 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' IMEI is typed as String, so leading zeros are kept and sorting is
                     ' textual. IMEI_2 is a separate column.
                     Case IndiceColonnaTabellaHardware.IMEI
-                        ColonnaIMEI = New DataGridViewTextBoxColumn
-                        ColonnaIMEI.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaIMEI.ValueType = CStr("").GetType
-                        ColonnaIMEI.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaIMEI.DefaultCellStyle.Format = ""
-                        ColonnaIMEI.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaIMEI.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaIMEI.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaIMEI.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaIMEI.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaIMEI.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaIMEI_internal = New DataGridViewTextBoxColumn
+                        ColonnaIMEI_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaIMEI_internal.ValueType = CStr("").GetType
+                        ColonnaIMEI_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaIMEI_internal.DefaultCellStyle.Format = ""
+                        ColonnaIMEI_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaIMEI_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaIMEI_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaIMEI_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaIMEI_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaIMEI_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaIMEI)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaIMEI_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' PUK is a String column with the standard text settings.
                     Case IndiceColonnaTabellaHardware.PUK
-                        ColonnaPUK = New DataGridViewTextBoxColumn
-                        ColonnaPUK.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPUK.ValueType = CStr("").GetType
-                        ColonnaPUK.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaPUK.DefaultCellStyle.Format = ""
-                        ColonnaPUK.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaPUK.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaPUK.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaPUK.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaPUK.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaPUK.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaPUK_internal = New DataGridViewTextBoxColumn
+                        ColonnaPUK_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaPUK_internal.ValueType = CStr("").GetType
+                        ColonnaPUK_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaPUK_internal.DefaultCellStyle.Format = ""
+                        ColonnaPUK_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaPUK_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaPUK_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaPUK_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaPUK_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaPUK_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaPUK)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaPUK_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1347,19 +1347,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' MSISDN is typed as String, so leading zeros are kept and sorting is
                     ' textual.
                     Case IndiceColonnaTabellaHardware.MSISDN
-                        ColonnaMSISDN = New DataGridViewTextBoxColumn
-                        ColonnaMSISDN.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMSISDN.ValueType = CStr("").GetType
-                        ColonnaMSISDN.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaMSISDN.DefaultCellStyle.Format = ""
-                        ColonnaMSISDN.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaMSISDN.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaMSISDN.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaMSISDN.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaMSISDN.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaMSISDN.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaMSISDN_internal = New DataGridViewTextBoxColumn
+                        ColonnaMSISDN_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaMSISDN_internal.ValueType = CStr("").GetType
+                        ColonnaMSISDN_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaMSISDN_internal.DefaultCellStyle.Format = ""
+                        ColonnaMSISDN_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaMSISDN_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaMSISDN_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaMSISDN_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaMSISDN_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaMSISDN_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaMSISDN)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaMSISDN_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1367,19 +1367,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' The DESCRIZIONE_FLAGn_HARDWARE cases use the image-and-text column,
                     ' while their NOTE_FLAGn_HARDWARE partners are plain text.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG1_HARDWARE
-                        ColonnaDescrizioneFlag1Hardware = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneFlag1Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag1Hardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneFlag1Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneFlag1Hardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneFlag1Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneFlag1Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneFlag1Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneFlag1Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneFlag1Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneFlag1Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneFlag1Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneFlag1Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneFlag1Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneFlag1Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneFlag1Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneFlag1Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneFlag1Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneFlag1Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag1Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag1Hardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1387,38 +1387,38 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' NOTE_FLAG1_HARDWARE is the plain text partner of
                     ' DESCRIZIONE_FLAG1_HARDWARE.
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE
-                        ColonnaNoteFlag1Hardware = New DataGridViewTextBoxColumn
-                        ColonnaNoteFlag1Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag1Hardware.ValueType = CStr("").GetType
-                        ColonnaNoteFlag1Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNoteFlag1Hardware.DefaultCellStyle.Format = ""
-                        ColonnaNoteFlag1Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNoteFlag1Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNoteFlag1Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNoteFlag1Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNoteFlag1Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNoteFlag1Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNoteFlag1Hardware_internal = New DataGridViewTextBoxColumn
+                        ColonnaNoteFlag1Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNoteFlag1Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNoteFlag1Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNoteFlag1Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNoteFlag1Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNoteFlag1Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNoteFlag1Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag1Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag1Hardware_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DESCRIZIONE_FLAG2_HARDWARE is an image-and-text column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE
-                        ColonnaDescrizioneFlag2Hardware = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneFlag2Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag2Hardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneFlag2Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneFlag2Hardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneFlag2Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneFlag2Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneFlag2Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneFlag2Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneFlag2Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneFlag2Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneFlag2Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneFlag2Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneFlag2Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneFlag2Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneFlag2Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneFlag2Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneFlag2Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneFlag2Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag2Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag2Hardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1426,38 +1426,38 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' NOTE_FLAG2_HARDWARE is the plain text partner of
                     ' DESCRIZIONE_FLAG2_HARDWARE.
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE
-                        ColonnaNoteFlag2Hardware = New DataGridViewTextBoxColumn
-                        ColonnaNoteFlag2Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag2Hardware.ValueType = CStr("").GetType
-                        ColonnaNoteFlag2Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNoteFlag2Hardware.DefaultCellStyle.Format = ""
-                        ColonnaNoteFlag2Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNoteFlag2Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNoteFlag2Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNoteFlag2Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNoteFlag2Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNoteFlag2Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNoteFlag2Hardware_internal = New DataGridViewTextBoxColumn
+                        ColonnaNoteFlag2Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNoteFlag2Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNoteFlag2Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNoteFlag2Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNoteFlag2Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNoteFlag2Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNoteFlag2Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag2Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag2Hardware_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' DESCRIZIONE_FLAG3_HARDWARE is an image-and-text column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE
-                        ColonnaDescrizioneFlag3Hardware = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneFlag3Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag3Hardware.ValueType = CStr("").GetType
-                        ColonnaDescrizioneFlag3Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneFlag3Hardware.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneFlag3Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneFlag3Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneFlag3Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizioneFlag3Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizioneFlag3Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneFlag3Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneFlag3Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneFlag3Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneFlag3Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneFlag3Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneFlag3Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneFlag3Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizioneFlag3Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneFlag3Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag3Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFlag3Hardware_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1465,57 +1465,57 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' NOTE_FLAG3_HARDWARE is the plain text partner of
                     ' DESCRIZIONE_FLAG3_HARDWARE.
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE
-                        ColonnaNoteFlag3Hardware = New DataGridViewTextBoxColumn
-                        ColonnaNoteFlag3Hardware.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag3Hardware.ValueType = CStr("").GetType
-                        ColonnaNoteFlag3Hardware.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNoteFlag3Hardware.DefaultCellStyle.Format = ""
-                        ColonnaNoteFlag3Hardware.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaNoteFlag3Hardware.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNoteFlag3Hardware.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNoteFlag3Hardware.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNoteFlag3Hardware.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNoteFlag3Hardware.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNoteFlag3Hardware_internal = New DataGridViewTextBoxColumn
+                        ColonnaNoteFlag3Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNoteFlag3Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Format = ""
+                        ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaNoteFlag3Hardware_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNoteFlag3Hardware_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNoteFlag3Hardware_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNoteFlag3Hardware_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNoteFlag3Hardware_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag3Hardware)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNoteFlag3Hardware_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' EREDITA_PROPRIETARIO_DA_POSTAZIONE is a Boolean shown as centred text.
                     Case IndiceColonnaTabellaHardware.EREDITA_PROPRIETARIO_DA_POSTAZIONE
-                        ColonnaEreditaProprietarioDaPostazione = New DataGridViewTextBoxColumn
-                        ColonnaEreditaProprietarioDaPostazione.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaEreditaProprietarioDaPostazione.ValueType = New Boolean().GetType
-                        ColonnaEreditaProprietarioDaPostazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaEreditaProprietarioDaPostazione.DefaultCellStyle.Format = ""
-                        ColonnaEreditaProprietarioDaPostazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                        ColonnaEreditaProprietarioDaPostazione.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaEreditaProprietarioDaPostazione.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaEreditaProprietarioDaPostazione.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaEreditaProprietarioDaPostazione.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaEreditaProprietarioDaPostazione.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaEreditaProprietarioDaPostazione_internal = New DataGridViewTextBoxColumn
+                        ColonnaEreditaProprietarioDaPostazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaEreditaProprietarioDaPostazione_internal.ValueType = New Boolean().GetType
+                        ColonnaEreditaProprietarioDaPostazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaEreditaProprietarioDaPostazione_internal.DefaultCellStyle.Format = ""
+                        ColonnaEreditaProprietarioDaPostazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        ColonnaEreditaProprietarioDaPostazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaEreditaProprietarioDaPostazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaEreditaProprietarioDaPostazione_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaEreditaProprietarioDaPostazione_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaEreditaProprietarioDaPostazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaEreditaProprietarioDaPostazione)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaEreditaProprietarioDaPostazione_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' EREDITA_CENTRI_COSTO_DA_PROPRIETARIO is a Boolean shown as centred text.
                     Case IndiceColonnaTabellaHardware.EREDITA_CENTRI_COSTO_DA_PROPRIETARIO
-                        ColonnaEreditaCentriCostoDaProprietario = New DataGridViewTextBoxColumn
-                        ColonnaEreditaCentriCostoDaProprietario.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaEreditaCentriCostoDaProprietario.ValueType = New Boolean().GetType
-                        ColonnaEreditaCentriCostoDaProprietario.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaEreditaCentriCostoDaProprietario.DefaultCellStyle.Format = ""
-                        ColonnaEreditaCentriCostoDaProprietario.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                        ColonnaEreditaCentriCostoDaProprietario.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaEreditaCentriCostoDaProprietario.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaEreditaCentriCostoDaProprietario.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaEreditaCentriCostoDaProprietario.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaEreditaCentriCostoDaProprietario.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaEreditaCentriCostoDaProprietario_internal = New DataGridViewTextBoxColumn
+                        ColonnaEreditaCentriCostoDaProprietario_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaEreditaCentriCostoDaProprietario_internal.ValueType = New Boolean().GetType
+                        ColonnaEreditaCentriCostoDaProprietario_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaEreditaCentriCostoDaProprietario_internal.DefaultCellStyle.Format = ""
+                        ColonnaEreditaCentriCostoDaProprietario_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        ColonnaEreditaCentriCostoDaProprietario_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaEreditaCentriCostoDaProprietario_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaEreditaCentriCostoDaProprietario_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaEreditaCentriCostoDaProprietario_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaEreditaCentriCostoDaProprietario_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaEreditaCentriCostoDaProprietario)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaEreditaCentriCostoDaProprietario_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1523,38 +1523,38 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_POSTAZIONE_PROPRIETARIO is an image-and-text column,
                     ' separate from DESCRIZIONE_POSTAZIONE.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE_PROPRIETARIO
-                        ColonnaDescrizionePostazioneProprietario = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizionePostazioneProprietario.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePostazioneProprietario.ValueType = CStr("").GetType
-                        ColonnaDescrizionePostazioneProprietario.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizionePostazioneProprietario.DefaultCellStyle.Format = ""
-                        ColonnaDescrizionePostazioneProprietario.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizionePostazioneProprietario.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizionePostazioneProprietario.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaDescrizionePostazioneProprietario.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaDescrizionePostazioneProprietario.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizionePostazioneProprietario.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizionePostazioneProprietario_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizionePostazioneProprietario_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizionePostazioneProprietario_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizionePostazioneProprietario_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizionePostazioneProprietario_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizionePostazioneProprietario_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaDescrizionePostazioneProprietario_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizionePostazioneProprietario_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneProprietario)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizionePostazioneProprietario_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' NUMERO_CORE is a Byte column, so its values run from 0 to 255.
                     Case IndiceColonnaTabellaHardware.NUMERO_CORE
-                        ColonnaNumeroCore = New DataGridViewTextBoxColumn
-                        ColonnaNumeroCore.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNumeroCore.ValueType = New Byte().GetType
-                        ColonnaNumeroCore.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNumeroCore.DefaultCellStyle.Format = "#,##0"
-                        ColonnaNumeroCore.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaNumeroCore.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNumeroCore.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNumeroCore.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNumeroCore.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNumeroCore.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNumeroCore_internal = New DataGridViewTextBoxColumn
+                        ColonnaNumeroCore_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNumeroCore_internal.ValueType = New Byte().GetType
+                        ColonnaNumeroCore_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNumeroCore_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaNumeroCore_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaNumeroCore_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNumeroCore_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNumeroCore_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNumeroCore_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNumeroCore_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroCore)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroCore_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1562,19 +1562,19 @@ Partial Public Class FormElencoHardwareEreditato350
 
                     ' NUMERO_VCPU is a Byte column, so its values run from 0 to 255.
                     Case IndiceColonnaTabellaHardware.NUMERO_VCPU
-                        ColonnaNumeroVCPU = New DataGridViewTextBoxColumn
-                        ColonnaNumeroVCPU.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNumeroVCPU.ValueType = New Byte().GetType
-                        ColonnaNumeroVCPU.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaNumeroVCPU.DefaultCellStyle.Format = "#,##0"
-                        ColonnaNumeroVCPU.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        ColonnaNumeroVCPU.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaNumeroVCPU.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaNumeroVCPU.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaNumeroVCPU.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaNumeroVCPU.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaNumeroVCPU_internal = New DataGridViewTextBoxColumn
+                        ColonnaNumeroVCPU_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaNumeroVCPU_internal.ValueType = New Byte().GetType
+                        ColonnaNumeroVCPU_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaNumeroVCPU_internal.DefaultCellStyle.Format = "#,##0"
+                        ColonnaNumeroVCPU_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        ColonnaNumeroVCPU_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaNumeroVCPU_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaNumeroVCPU_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaNumeroVCPU_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaNumeroVCPU_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroVCPU)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaNumeroVCPU_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1582,25 +1582,25 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_FORNITORE_SUPPORTO follows the ConfigurazioneLanleRix rule,
                     ' unlike DESCRIZIONE_FORNITORE_ACQUISTO.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_SUPPORTO
-                        ColonnaDescrizioneFornitoreSupporto = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneFornitoreSupporto.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFornitoreSupporto.ValueType = CStr("").GetType
-                        ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneFornitoreSupporto.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneFornitoreSupporto.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneFornitoreSupporto_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneFornitoreSupporto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneFornitoreSupporto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneFornitoreSupporto_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneFornitoreSupporto_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        If ConfigurazioneLanleRix <> 1 Then
+                        If ConfigurazioneLanleRix_internal <> 1 Then
                             ' This branch runs for every configuration value except 1.
-                            ColonnaDescrizioneFornitoreSupporto.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                            ColonnaDescrizioneFornitoreSupporto_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizioneFornitoreSupporto.Visible = False
+                            ColonnaDescrizioneFornitoreSupporto_internal.Visible = False
                         End If
-                        ColonnaDescrizioneFornitoreSupporto.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneFornitoreSupporto.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneFornitoreSupporto_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneFornitoreSupporto_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFornitoreSupporto)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneFornitoreSupporto_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1608,25 +1608,25 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO is an image-and-text column,
                     ' hidden under configuration 1.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO
-                        ColonnaDescrizioneTipoGruppoSupporto1 = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneTipoGruppoSupporto1.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoGruppoSupporto1.ValueType = CStr("").GetType
-                        ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneTipoGruppoSupporto1.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneTipoGruppoSupporto1.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        If ConfigurazioneLanleRix <> 1 Then
+                        If ConfigurazioneLanleRix_internal <> 1 Then
                             ' This branch runs for every configuration value except 1.
-                            ColonnaDescrizioneTipoGruppoSupporto1.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                            ColonnaDescrizioneTipoGruppoSupporto1_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizioneTipoGruppoSupporto1.Visible = False
+                            ColonnaDescrizioneTipoGruppoSupporto1_internal.Visible = False
                         End If
-                        ColonnaDescrizioneTipoGruppoSupporto1.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneTipoGruppoSupporto1.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoGruppoSupporto1)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoGruppoSupporto1_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1634,63 +1634,63 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO follows the same rule as the
                     ' first level.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO
-                        ColonnaDescrizioneTipoGruppoSupporto2 = New ImageControls.DataGridViewImageAndTextColumn
-                        ColonnaDescrizioneTipoGruppoSupporto2.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoGruppoSupporto2.ValueType = CStr("").GetType
-                        ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Format = ""
-                        ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaDescrizioneTipoGruppoSupporto2.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaDescrizioneTipoGruppoSupporto2.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal = New ImageControls.DataGridViewImageAndTextColumn
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Format = ""
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
                         'nuova 25-06-2010
-                        If ConfigurazioneLanleRix <> 1 Then
+                        If ConfigurazioneLanleRix_internal <> 1 Then
                             ' This branch runs for every configuration value except 1.
-                            ColonnaDescrizioneTipoGruppoSupporto2.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                            ColonnaDescrizioneTipoGruppoSupporto2_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
                         Else
-                            ColonnaDescrizioneTipoGruppoSupporto2.Visible = False
+                            ColonnaDescrizioneTipoGruppoSupporto2_internal.Visible = False
                         End If
-                        ColonnaDescrizioneTipoGruppoSupporto2.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaDescrizioneTipoGruppoSupporto2.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoGruppoSupporto2)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaDescrizioneTipoGruppoSupporto2_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' SERIAL_NUMBER_2 is a String column, separate from SERIAL_NUMBER.
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_2
-                        ColonnaSerialNumber2 = New DataGridViewTextBoxColumn
-                        ColonnaSerialNumber2.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumber2.ValueType = CStr("").GetType
-                        ColonnaSerialNumber2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaSerialNumber2.DefaultCellStyle.Format = ""
-                        ColonnaSerialNumber2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaSerialNumber2.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaSerialNumber2.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaSerialNumber2.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaSerialNumber2.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaSerialNumber2.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaSerialNumber2_internal = New DataGridViewTextBoxColumn
+                        ColonnaSerialNumber2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaSerialNumber2_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumber2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaSerialNumber2_internal.DefaultCellStyle.Format = ""
+                        ColonnaSerialNumber2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaSerialNumber2_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaSerialNumber2_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaSerialNumber2_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaSerialNumber2_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaSerialNumber2_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumber2)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaSerialNumber2_internal)
                         Catch ex As Exception
 
                         End Try
 
                     ' IMEI_2 is a String column, so leading zeros are kept.
                     Case IndiceColonnaTabellaHardware.IMEI_2  'nuova 09-09-2014
-                        ColonnaIMEI2 = New DataGridViewTextBoxColumn
-                        ColonnaIMEI2.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaIMEI2.ValueType = CStr("").GetType
-                        ColonnaIMEI2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaIMEI2.DefaultCellStyle.Format = ""
-                        ColonnaIMEI2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaIMEI2.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaIMEI2.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaIMEI2.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaIMEI2.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaIMEI2.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaIMEI2_internal = New DataGridViewTextBoxColumn
+                        ColonnaIMEI2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaIMEI2_internal.ValueType = CStr("").GetType
+                        ColonnaIMEI2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaIMEI2_internal.DefaultCellStyle.Format = ""
+                        ColonnaIMEI2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaIMEI2_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaIMEI2_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaIMEI2_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaIMEI2_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaIMEI2_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaIMEI2)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaIMEI2_internal)
                         Catch ex As Exception
 
                         End Try
@@ -1698,19 +1698,19 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' PIN is a String column with the standard text settings. It is the last
                     ' case, and an index not listed above adds no column.
                     Case IndiceColonnaTabellaHardware.PIN
-                        ColonnaPIN = New DataGridViewTextBoxColumn
-                        ColonnaPIN.Tag = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPIN.ValueType = CStr("").GetType
-                        ColonnaPIN.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaPIN.DefaultCellStyle.Format = ""
-                        ColonnaPIN.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        ColonnaPIN.HeaderText = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
-                        ColonnaPIN.Name = UCase(TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
-                        ColonnaPIN.Visible = TabellaHardware.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
-                        ColonnaPIN.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                        ColonnaPIN.SortMode = DataGridViewColumnSortMode.Automatic
+                        ColonnaPIN_internal = New DataGridViewTextBoxColumn
+                        ColonnaPIN_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
+                        ColonnaPIN_internal.ValueType = CStr("").GetType
+                        ColonnaPIN_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        ColonnaPIN_internal.DefaultCellStyle.Format = ""
+                        ColonnaPIN_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        ColonnaPIN_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
+                        ColonnaPIN_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
+                        ColonnaPIN_internal.Visible = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).SwMostraColonna
+                        ColonnaPIN_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+                        ColonnaPIN_internal.SortMode = DataGridViewColumnSortMode.Automatic
                         Try
-                            Me.GrigliaDatiVB.Columns.Add(ColonnaPIN)
+                            Me.GrigliaDatiVB.Columns.Add(ColonnaPIN_internal)
                         Catch ex As Exception
 
                         End Try

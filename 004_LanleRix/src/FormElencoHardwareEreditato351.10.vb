@@ -194,7 +194,7 @@ Partial Public Class FormElencoHardwareEreditato351
             Next
 
             'Salva le impostazioni di visualizzazione nel registro
-            TabellaHardware_internal.ScriviChiaveMostraColonne()
+            TabellaHardware_internal.ScriviChiaveMostraColonne("")
 
             ' Reloading applies the new column set to the displayed data.
             Me.CaricaTabellaHardwareAsincrona()

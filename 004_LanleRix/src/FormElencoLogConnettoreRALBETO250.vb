@@ -519,13 +519,13 @@ Public Class FormElencoLogConnettoreRALBETO250
             'Colonna Tipo
             C = CType(GrigliaDatiVB(GrigliaDatiVB.Columns("TipoMessaggio").Index, NI), DataGridViewImageAndTextCell)
             Select Case CodiceRiga
-                Case TipoRigaLog.TIPO_INFO
+                Case TipoRigaLog.RIGA_INFO
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                     C.Testo = "Info"
-                Case TipoRigaLog.TIPO_WARNING
+                Case TipoRigaLog.RIGA_WARNING
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                     C.Testo = "Warning"
-                Case TipoRigaLog.TIPO_CRITICAL
+                Case TipoRigaLog.RIGA_ERRORE
                     C.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                     C.Testo = "Critical"
             End Select

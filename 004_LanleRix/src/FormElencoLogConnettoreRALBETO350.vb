@@ -583,13 +583,13 @@ Public Class FormElencoLogConnettoreRALBETO350
             Cella = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns("TipoMessaggio").Index, RigaNuova), DataGridViewImageAndTextCell)
             '
             Select Case CodiceRiga
-                Case TipoRigaLog.TIPO_INFO
+                Case TipoRigaLog.RIGA_INFO
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_INFO)
                     Cella.Testo = "Info"
-                Case TipoRigaLog.TIPO_WARNING
+                Case TipoRigaLog.RIGA_WARNING
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_WARNING)
                     Cella.Testo = "Warning"
-                Case TipoRigaLog.TIPO_CRITICAL
+                Case TipoRigaLog.RIGA_ERRORE
                     Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
                     Cella.Testo = "Critical"
             End Select

@@ -24,7 +24,7 @@ Partial Class FormElencoPostazioniEreditato302
     Dim Sql As String
     ' This is used here only to build the connection string from the form's server and database
     ' names.
-    Dim Genera_eccezione_sp = New SP(Connessione_sp)
+    Dim Genera_eccezione_sp = New SP(ConnectionTimeOut_internal)
     Dim CellaGrigliaDati As DataGridViewCell
     Dim CellaGrigliaDatiImageText As DataGridViewImageAndTextCell
     Dim DescrizioneOggetto As String

@@ -582,7 +582,7 @@ Partial Public Class FormElencoPostazioniEreditato350
             Next
 
             'aggiorna nel database
-            .ScriviChiaveOrdineColonne()
+            .ScriviChiaveOrdineColonne("")
 
         End With
 

@@ -287,7 +287,7 @@ Partial Public Class FormElencoPostazioniEreditato351
             For I = 0 To GrigliaDatiVB.Columns.Count - 1
                 TabellaPostazioni_internal.ColonnaPerNome(GrigliaDatiVB.Columns(I).Name).SwMostraColonna = GrigliaDatiVB.Columns(I).Visible
             Next
-            TabellaPostazioni_internal.ScriviChiaveMostraColonne()
+            TabellaPostazioni_internal.ScriviChiaveMostraColonne("")
             CaricaTabellaPostazioniAsincrona()
         End If
     End Sub

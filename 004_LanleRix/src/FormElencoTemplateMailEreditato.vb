@@ -29,8 +29,8 @@ Public Class FormElencoTemplateMailEreditato
     ''' Filter values are used only while the matching Sw flag is True. Removing the filter clears
     ''' just the flags, so the filter dialog reopens with the last values.
     ''' </summary>
-    Private FiltroTipoEvento_internal As MailTipoEvento = MailTipoEvento.NuovoCespite
-    Private FiltroTipoInvio_internal As MailTipoInvio = MailTipoInvio.InvioPersonalizzato
+    Private FiltroTipoEvento_internal As MailTipoEvento = MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
+    Private FiltroTipoInvio_internal As MailTipoInvio = MailTipoInvio.INVIO_PERSONALIZZATO
     Private FiltroTipoOggetto_internal As TipoOggettoChiamata = TipoOggettoChiamata.TUTTI_I_TIPI_DI_OGGETTO
     Private FiltroSIDOrganizzazione_internal As System.Guid = ModuloInizio.GUID_NULLO
     Private FiltroSIDFornitore_internal As System.Guid = ModuloInizio.GUID_NULLO
@@ -739,67 +739,67 @@ Public Class FormElencoTemplateMailEreditato
 
         ' Inserimento tipo evento
         Select Case TipoEvento
-            Case MailTipoEvento.NuovoCespite
+            Case MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Asset & " (" & My.Resources.Resources.Nuovo_oggetto_hardware.ToLower & ")"
-            Case MailTipoEvento.NuovaPostazione
+            Case MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Asset & " (" & My.Resources.Resources.Nuova_postazione.ToLower & ")"
-            Case MailTipoEvento.AperturaTicket
+            Case MailTipoEvento.TICKET_APERTURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Apertura.ToLower & ")"
-            Case MailTipoEvento.CambiamentoTicket
+            Case MailTipoEvento.TICKET_MODIFICA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Cambiamento.ToLower & ")"
-            Case MailTipoEvento.CambiamentoTipoProblema
+            Case MailTipoEvento.TICKET_MODIFICA_TIPO_PROBLEMA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Cambiamento_del_tipo_di_problema.ToLower & ")"
-            Case MailTipoEvento.CambiamentoOggetto
+            Case MailTipoEvento.TICKET_MODIFICA_OGGETTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Cambiamento_dell_oggetto.ToLower & ")"
-            Case MailTipoEvento.CambiamentoFornitoreEContratto
+            Case MailTipoEvento.TICKET_MODIFICA_FORNITORE_O_CONTRATTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Cambiamento_del_fornitore_o_del_contratto.ToLower & ")"
-            Case MailTipoEvento.ApprovazioneTicket
+            Case MailTipoEvento.TICKET_APPROVAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Approvazione.ToLower & ")"
-            Case MailTipoEvento.DisapprovazioneTicket
+            Case MailTipoEvento.TICKET_DISAPPROVAZIONE_E_CHIUSURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Disapprovazione_e_chiusura.ToLower & ")"
-            Case MailTipoEvento.RimozioneApprovazioneTicket
+            Case MailTipoEvento.TICKET_RIMOZIONE_APPROVAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Rimozione_approvazione.ToLower & ")"
-            Case MailTipoEvento.RimozioneDisapprovazioneTicket
+            Case MailTipoEvento.TICKET_RIMOZIONE_DISAPPROVAZIONE_E_RIAPERTURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Rimozione_della_disapprovazione_e_riapertura.ToLower & ")"
-            Case MailTipoEvento.CambiamentoGruppoSupportoTicket
+            Case MailTipoEvento.TICKET_RIASSEGNAZIONE_A_GRUPPO_SUPPORTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Riassegnazione_a_gruppo_di_supporto.ToLower & ")"
-            Case MailTipoEvento.CambiamentoOperatoreSupportoTicket
+            Case MailTipoEvento.TICKET_ASSEGNAZIONE_A_OPERATORE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Assegnazione_a_operatore.ToLower & ")"
-            Case MailTipoEvento.AvvioLavorazioneTicket
+            Case MailTipoEvento.TICKET_AVVIO_LAVORAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Avvio_della_lavorazione.ToLower & ")"
-            Case MailTipoEvento.ArrestoLavorazioneTicket
+            Case MailTipoEvento.TICKET_ARRESTO_LAVORAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Arresto_della_lavorazione.ToLower & ")"
-            Case MailTipoEvento.InserimentoManualePeriodoLavorazione
+            Case MailTipoEvento.TICKET_INSERIMENTO_MANUALE_PERIODO_LAVORAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Inserimento_manuale_di_un_periodo_di_lavorazione.ToLower & ")"
-            Case MailTipoEvento.SospensioneTicket
+            Case MailTipoEvento.TICKET_SOSPENSIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Sospensione.ToLower & ")"
-            Case MailTipoEvento.RiattivazioneTicket
+            Case MailTipoEvento.TICKET_RIATTIVAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Riattivazione.ToLower & ")"
-            Case MailTipoEvento.ChiusuraTicket
+            Case MailTipoEvento.TICKET_CHIUSURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Chiusura.ToLower & ")"
-            Case MailTipoEvento.ProntoPerValutazioneTicket
+            Case MailTipoEvento.TICKET_VALUTAZIONE_CHIUSURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Valutazione.ToLower & ")"
-            Case MailTipoEvento.RiapertuaTicket
+            Case MailTipoEvento.TICKET_RIAPERTURA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Riapertura.ToLower & ")"
-            Case MailTipoEvento.InserimentoNotaTicket
+            Case MailTipoEvento.TICKET_INSERIMENTO_NOTA
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Inserimento_di_una_nota.ToLower & ")"
-            Case MailTipoEvento.InserimentoDocumentoTicket
+            Case MailTipoEvento.TICKET_INSERIMENTO_DOCUMENTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Inserimento_di_un_documento.ToLower & ")"
-            Case MailTipoEvento.RimozioneDocumentoTicket
+            Case MailTipoEvento.TICKET_RIMOZIONE_DOCUMENTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Rimozione_di_un_documento.ToLower & ")"
-            Case MailTipoEvento.CreazionePersonaInCondivisioneTicket
+            Case MailTipoEvento.TICKET_INSERIMENTO_CONDIVISIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Aggiunta_di_una_condivisione.ToLower & ")"
-            Case MailTipoEvento.EliminazionePersonaInCondivisioneTicket
+            Case MailTipoEvento.TICKET_RIMOZIONE_CONDIVISIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Rimozione_di_una_condivisione.ToLower & ")"
-            Case MailTipoEvento.InserimentoServizioAccessorio
+            Case MailTipoEvento.TICKET_INSERIMENTO_SERVIZIO_ACCESSORIO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Inserimento_di_un_servizio_accessorio.ToLower & ")"
-            Case MailTipoEvento.RimozioneServizioAccessorio
+            Case MailTipoEvento.TICKET_RIMOZIONE_SERVIZIO_ACCESSORIO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Rimozione_di_un_servizio_accessorio.ToLower & ")"
-            Case MailTipoEvento.AnnullamentoTicket
+            Case MailTipoEvento.TICKET_ANNULLAMENTO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Annullamento.ToLower & ")"
-            Case MailTipoEvento.RipristinoTicket
+            Case MailTipoEvento.TICKET_RIPRISTINO
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Ripristino.ToLower & ")"
-            Case MailTipoEvento.EliminazioneTicket
+            Case MailTipoEvento.TICKET_ELIMINAZIONE
                 RiferimentoCellaTipoEvento.Testo = My.Resources.Resources.Ticket_di_supporto & " (" & My.Resources.Resources.Eliminazione.ToLower & ")"
 
         End Select
@@ -809,19 +809,19 @@ Public Class FormElencoTemplateMailEreditato
 
         ' Inserimento tipo invio
         Select Case TipoInvio
-            Case MailTipoInvio.InvioPersonalizzato
+            Case MailTipoInvio.INVIO_PERSONALIZZATO
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_personalizzato
-            Case MailTipoInvio.InvioAllUtente
+            Case MailTipoInvio.INVIO_A_UTENTE
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_all_utente
-            Case MailTipoInvio.InvioAllOperatore
+            Case MailTipoInvio.INVIO_A_OPERATORE
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_all_operatore
-            Case MailTipoInvio.InvioAllOperatorePrecedente
+            Case MailTipoInvio.INVIO_A_OPERATORE_PRECEDENTE
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_all_operatore_precedente
-            Case MailTipoInvio.InvioAlGruppoDiSupporto
+            Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_al_gruppo_di_supporto
-            Case MailTipoInvio.InvioAlGruppoDiSupportoPrecedente
+            Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO_PRECEDENTE
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_al_gruppo_di_supporto_precedente
-            Case MailTipoInvio.InvioInCondivisione
+            Case MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
                 RiferimentoCellaTipoInvio.Testo = My.Resources.Resources.Invio_alle_persone_in_condivisione
         End Select
 

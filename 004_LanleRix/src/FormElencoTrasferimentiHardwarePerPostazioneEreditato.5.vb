@@ -105,7 +105,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
     Dim errore As Boolean
     Dim SQLSelect As String = ""
 
-    Dim X As New LanleRix.StoredProcedures.SP(PingTimeOutAltaQualita)
+    Dim X As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
     CNSQL = New SqlClient.SqlConnection(X.StringaConnessione(NomeServer_internal,
                                                              NomeDataBase_internal))
@@ -184,7 +184,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
     Dim errore As Boolean
     Dim SQLSelect As String = ""
 
-    Dim X As New LanleRix.StoredProcedures.SP(PingTimeOutAltaQualita)
+    Dim X As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
     ' As in CercaTipoHardware, the connection string comes from the _internal names, not the
     ' arguments.

@@ -85,7 +85,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
     Private Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         If SwControlloInizializzato_internal = False Then
             SwControlloInizializzato_internal = True
-            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_POSTAZIONI_PER_ROOM
+            TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_POSTAZIONE_PER_ROOM
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut

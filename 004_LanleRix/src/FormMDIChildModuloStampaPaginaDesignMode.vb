@@ -151,11 +151,11 @@ Public Class FormMDIChildModuloStampaPaginaDesignMode
                     ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoOrizzontale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoDestra.Image
             End Select
             Select Case ControlloComposizionePaginaDiStampa.AllineamentoTestoVerticale
-                Case ModuliStampa.TipoAllineamentoVerticale.Superiore
+                Case ModuliStampa.TipoAllineamentoVerticale.ALTO
                     ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoAlto.Image
-                Case ModuliStampa.TipoAllineamentoVerticale.Intermedio
+                Case ModuliStampa.TipoAllineamentoVerticale.MEDIO
                     ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoMedio.Image
-                Case ModuliStampa.TipoAllineamentoVerticale.Inferiore
+                Case ModuliStampa.TipoAllineamentoVerticale.BASSO
                     ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoBasso.Image
             End Select
             Exit Sub
@@ -218,11 +218,11 @@ Public Class FormMDIChildModuloStampaPaginaDesignMode
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoOrizzontale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoDestra.Image
         End Select
         Select Case ControlloComposizionePaginaDiStampa.OggettoSelezionato.FontVerticalAlignment
-            Case ModuliStampa.TipoAllineamentoVerticale.Superiore
+            Case ModuliStampa.TipoAllineamentoVerticale.ALTO
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoAlto.Image
-            Case ModuliStampa.TipoAllineamentoVerticale.Intermedio
+            Case ModuliStampa.TipoAllineamentoVerticale.MEDIO
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoMedio.Image
-            Case ModuliStampa.TipoAllineamentoVerticale.Inferiore
+            Case ModuliStampa.TipoAllineamentoVerticale.BASSO
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Image = ModuloInizio.FinestraMDIMain_global.ToolStripMenuItemAllineamentoBasso.Image
         End Select
 

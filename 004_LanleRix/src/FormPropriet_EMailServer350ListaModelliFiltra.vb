@@ -265,7 +265,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         For TipoEvento = 0 To 33
             If TipoEvento <> 0 And TipoEvento <> 33 Then
                 Select Case TipoEvento
-                    Case MailTipoEvento.NuovoOggetto
+                    Case MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
                         ' Nuovo oggetto
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
@@ -276,7 +276,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             Indice1 = Indice
                         End If
 
-                    Case MailTipoEvento.NuovaPostazione
+                    Case MailTipoEvento.ASSET_INSERIMENTO_POSTAZIONE
                         ' Nuova postazione
                         ImageControlItem = New ImageControlItem
                         ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EVENTO))
@@ -287,7 +287,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             Indice1 = Indice
                         End If
 
-                    Case MailTipoEvento.Apertura
+                    Case MailTipoEvento.TICKET_APERTURA
                         ' Apertura
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -300,7 +300,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Modifica
+                    Case MailTipoEvento.TICKET_MODIFICA
                         ' Modifica
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -313,7 +313,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.CambiamentoTipoProblema
+                    Case MailTipoEvento.TICKET_MODIFICA_TIPO_PROBLEMA
                         ' Cambiamento del tipo di problema
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -326,7 +326,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.CambiamentoOggetto
+                    Case MailTipoEvento.TICKET_MODIFICA_OGGETTO
                         ' Cambiamento dell'oggetto
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -339,7 +339,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.CambiamentoFornitoreAnchePerContratto
+                    Case MailTipoEvento.TICKET_MODIFICA_FORNITORE_O_CONTRATTO
                         ' CambiamentoFornitoreAnchePerContratto 
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -352,7 +352,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Approvazione
+                    Case MailTipoEvento.TICKET_APPROVAZIONE
                         ' Approvazione'
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -365,7 +365,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Disapprovazione
+                    Case MailTipoEvento.TICKET_DISAPPROVAZIONE_E_CHIUSURA
                         ' Disapprovazione e chiusura
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -378,7 +378,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.RimozioneApprovazione
+                    Case MailTipoEvento.TICKET_RIMOZIONE_APPROVAZIONE
                         ' Rimozione approvazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -391,7 +391,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.RimozioneDisapprovazioneERiapertura
+                    Case MailTipoEvento.TICKET_RIMOZIONE_DISAPPROVAZIONE_E_RIAPERTURA
                         ' Rimozione della disapprovazione e riapertura
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -404,7 +404,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Riassegnazione
+                    Case MailTipoEvento.TICKET_RIASSEGNAZIONE_A_GRUPPO_SUPPORTO
                         ' Riassegnazione a Gruppo di supporto'
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -417,7 +417,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Assegnazione
+                    Case MailTipoEvento.TICKET_ASSEGNAZIONE_A_OPERATORE
                         ' Assegnazione a operatore
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -430,7 +430,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.AvvioLavorazione
+                    Case MailTipoEvento.TICKET_AVVIO_LAVORAZIONE
                         ' Avvio della lavorazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -443,7 +443,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.StopLavorazione
+                    Case MailTipoEvento.TICKET_ARRESTO_LAVORAZIONE
                         ' Arresto della lavorazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -456,7 +456,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.InserimentoManualeDiUnPeriodoDiLavorazione
+                    Case MailTipoEvento.TICKET_INSERIMENTO_MANUALE_PERIODO_LAVORAZIONE
                         ' Inserimento manuale di un periodo di lavorazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -469,7 +469,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Sospensione
+                    Case MailTipoEvento.TICKET_SOSPENSIONE
                         ' Sospensione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -482,7 +482,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Riattivazione
+                    Case MailTipoEvento.TICKET_RIATTIVAZIONE
                         ' Riattivazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -495,7 +495,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Chiusura
+                    Case MailTipoEvento.TICKET_CHIUSURA
                         ' Chiusura
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -508,7 +508,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Valutazione
+                    Case MailTipoEvento.TICKET_VALUTAZIONE_CHIUSURA
                         ' Valutazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -521,7 +521,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Riapertura
+                    Case MailTipoEvento.TICKET_RIAPERTURA
                         ' Riapertura
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -534,7 +534,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.InserimentoDiUnaNota
+                    Case MailTipoEvento.TICKET_INSERIMENTO_NOTA
                         ' Inserimento di una nota
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -547,7 +547,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.InserimentoDiUnDocumento
+                    Case MailTipoEvento.TICKET_INSERIMENTO_DOCUMENTO
                         ' Inserimento di un documento
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -560,7 +560,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.RimozioneDiUnDocumento
+                    Case MailTipoEvento.TICKET_RIMOZIONE_DOCUMENTO
                         ' Rimozione di un documento
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -573,7 +573,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.AggiuntaDiUnaCondivisione
+                    Case MailTipoEvento.TICKET_INSERIMENTO_CONDIVISIONE
                         ' Aggiunta di una condivisione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -586,7 +586,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.RimozioneDiUnaCondivisione
+                    Case MailTipoEvento.TICKET_RIMOZIONE_CONDIVISIONE
                         ' Rimozione di una condivisione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -599,7 +599,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.InserimentoDiUnServizioAccessorio
+                    Case MailTipoEvento.TICKET_INSERIMENTO_SERVIZIO_ACCESSORIO
                         ' Inserimento di un servizio accessorio
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -612,7 +612,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.RimozioneDiUnServizioAccessorio
+                    Case MailTipoEvento.TICKET_RIMOZIONE_SERVIZIO_ACCESSORIO
                         ' Rimozione di un servizio accessorio
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -625,7 +625,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Annullamento
+                    Case MailTipoEvento.TICKET_ANNULLAMENTO
                         ' Annullamento
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -638,7 +638,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Ripristino
+                    Case MailTipoEvento.TICKET_RIPRISTINO
                         ' Ripristino
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -651,7 +651,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                             End If
                         End If
 
-                    Case MailTipoEvento.Eliminazione
+                    Case MailTipoEvento.TICKET_ELIMINAZIONE
                         ' Eliminazione
                         If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                             ImageControlItem = New ImageControlItem
@@ -688,7 +688,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' preselection.
         For TipoInvio = 0 To 8
             Select Case TipoInvio
-                Case MailTipoInvio.InvioPersonalizzato
+                Case MailTipoInvio.INVIO_PERSONALIZZATO
                     ' Invio personalizzato
                     ImageControlItem = New ImageControlItem
                     ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_EMAIL))
@@ -699,7 +699,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         Indice1 = Indice
                     End If
 
-                Case MailTipoInvio.InvioAdUtente
+                Case MailTipoInvio.INVIO_A_UTENTE
                     ' Invio all'utente
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -712,7 +712,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case MailTipoInvio.InvioAOperatore
+                Case MailTipoInvio.INVIO_A_OPERATORE
                     ' Invio all'operatore
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -725,7 +725,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case MailTipoInvio.InvioAOperatorePrecedente
+                Case MailTipoInvio.INVIO_A_OPERATORE_PRECEDENTE
                     ' Invio all'operatore precedente
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -738,7 +738,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case MailTipoInvio.InvioAlGruppoDiSupporto
+                Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO
                     ' Invio al Gruppo di supporto
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -751,7 +751,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case MailTipoInvio.InvioAlGruppoDiSupportoPrecedente
+                Case MailTipoInvio.INVIO_A_GRUPPO_SUPPORTO_PRECEDENTE
                     ' Invio al Gruppo di supporto precedente
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -764,7 +764,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
                         End If
                     End If
 
-                Case MailTipoInvio.InviaAllePersoneInCondivisione
+                Case MailTipoInvio.INVIO_A_PERSONE_IN_CONDIVISIONE
                     ' Invia alle persone in condivisione
                     If Me.TipoConfigurazioneEmulata_internal <> ConfigurazioneLanleRix.SMALLBUSINESS Then
                         ImageControlItem = New ImageControlItem
@@ -1361,7 +1361,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' Once loading is over, any change of event type rebuilds both lists and throws away the
         ' user's choices in them. The arguments are only preselections, and a value that is not in
         ' a list falls back to its first item.
-        Call Me.CaricaComboBoxTipiInvio(MailTipoEvento.NuovoOggetto)
+        Call Me.CaricaComboBoxTipiInvio(MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE)
         Call Me.CaricaComboBoxTipiOggetto(TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO)
 
     End Sub

@@ -7,9 +7,9 @@ Public Class FormProprietàEMailServer350ModelloModifica
     Private NomeDatabase_internal As String = ""
     Private ConnectionTimeOut_internal As Short = 0
     Private ChiaviRegistro_internal As LanleRix.Registry.ChiaviRegistro
-    Private TipoEvento_internal As StoredProcedures.MailTipoEvento = StoredProcedures.MailTipoEvento.NonCodificato                  'Tipo di evento associato al messaggio
-    Private TipoInvio_internal As StoredProcedures.MailTipoInvio = StoredProcedures.MailTipoInvio.Immediato                         'Tipo dell'invio della messaggio
-    Private TipoOggetto_internal As StoredProcedures.TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.Nessuno
+    Private TipoEvento_internal As StoredProcedures.MailTipoEvento = StoredProcedures.MailTipoEvento.ZZZ_PRIMO_VALORE                  'Tipo di evento associato al messaggio
+    Private TipoInvio_internal As StoredProcedures.MailTipoInvio = StoredProcedures.MailTipoInvio.ZZZ_PRIMO_VALORE                         'Tipo dell'invio della messaggio
+    Private TipoOggetto_internal As StoredProcedures.TipoOggettoChiamata = StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
 
     Private Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         ' Runs once per instance; later calls keep the first server, database, timeout and window

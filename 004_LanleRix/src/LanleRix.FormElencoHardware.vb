@@ -40,7 +40,7 @@ Partial Public Class FormElencoHardwareEreditato302
         Dim SwErrore As Boolean
 
         ' MioSP is used here only to build the connection string from server and database names.
-        Dim MioSP As New StoredProcedures.SP(SP_internal)
+        Dim MioSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
         Dim FiltroSP As String
 
         Dim Cella As DataGridViewCell
