@@ -1548,7 +1548,7 @@ Partial Public Class ApriChiamata250
         ' returns 0–23, so the literal uses the 24-hour clock.
         Anno = Microsoft.VisualBasic.Right("0000" & Year(DataOraAttuale), 4)
         Mese = Microsoft.VisualBasic.Right("00" & Month(DataOraAttuale), 2)
-        Giorno = Microsoft.VisualBasic.Right("00" & Day(DataOraAttuale), 2)
+        Giorno = Microsoft.VisualBasic.Right("00" & DateAndTime.Day(DataOraAttuale), 2)
         Ora = Microsoft.VisualBasic.Right("00" & Hour(DataOraAttuale), 2)
         Minuto = Microsoft.VisualBasic.Right("00" & Minute(DataOraAttuale), 2)
 

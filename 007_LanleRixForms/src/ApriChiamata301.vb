@@ -1824,7 +1824,7 @@ Partial Public Class ApriChiamata301
     ' the minute.
     Anno = Strings.Right("0000" & Year(OraSistema), 4)
     Mese = Strings.Right("00" & Month(OraSistema), 2)
-    Giorno = Strings.Right("00" & Day(OraSistema), 2)
+    Giorno = Strings.Right("00" & DateAndTime.Day(OraSistema), 2)
 
     OraFormatted = Strings.Right("00" & Hour(OraSistema), 2)
     MinutoFormatted = Strings.Right("00" & Minute(OraSistema), 2)

@@ -1508,7 +1508,7 @@ Partial Public Class ApriChiamata302
         ' clock format does not matter.
         Anno = Microsoft.VisualBasic.Right("0000" & Year(DateTimeAttuale), 4)
         Mese = Microsoft.VisualBasic.Right("00" & Month(DateTimeAttuale), 2)
-        Giorno = Microsoft.VisualBasic.Right("00" & Day(DateTimeAttuale), 2)
+        Giorno = Microsoft.VisualBasic.Right("00" & DateAndTime.Day(DateTimeAttuale), 2)
         Ore = Microsoft.VisualBasic.Right("00" & Hour(DateTimeAttuale), 2)
         Minuti = Microsoft.VisualBasic.Right("00" & Minute(DateTimeAttuale), 2)
 

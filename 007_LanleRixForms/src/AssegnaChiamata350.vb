@@ -114,7 +114,7 @@ Public Class AssegnaChiamata350
             ' Both utility objects are created here and nowhere else, so any member that uses them
             ' needs this method to have run first.
             LogiXSP_internal = New SP(ConnectionTimeOut_internal)
-            ModuliComuni_internal = New ModuliComuni(ConnectionTimeOut_internal)
+            ModuliComuni_internal = New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
             '
             ' Tenere sempre dopo lo SwControlloInizializzato_internal = True
             CodiceTipoChiamata_internal = ModuliComuni_internal.LeggiCodiceTipoChiamata(NomeServer, NomeDatabase, SIDOrganizzazione, SIDTipoChiamata)

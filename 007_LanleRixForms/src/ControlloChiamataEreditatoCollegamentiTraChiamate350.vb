@@ -257,7 +257,7 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
 
         ' One dialog adds both kinds of link. The last argument is False here for a principal link
         ' and True in AggiungiChiamataDipendente for a dependent one.
-        Dim OK As Boolean = DlgFormAggiungiChiamataDipendente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoChiamata_inherited, AnnoRiferimento_inherited, NumeroChiamata_inherited, SIDTipoProblema1_internal, SIDTipoProblema2_internal, SIDTipoProblema3_internal, False)
+        DlgFormAggiungiChiamataDipendente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoChiamata_inherited, AnnoRiferimento_inherited, NumeroChiamata_inherited, SIDTipoProblema1_internal, SIDTipoProblema2_internal, SIDTipoProblema3_internal, False)
 
         ' The grid is reloaded and both base-class events are raised whatever the dialog returned.
         CaricaTabellaChiamatePrincipali()
@@ -329,7 +329,7 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
         Dim DlgFormAggiungiChiamataDipendente As New FormAggiungiChiamataDipendente()
 
         ' True makes the shared dialog add a dependent link instead of a principal one.
-        Dim OK As Boolean = DlgFormAggiungiChiamataDipendente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoChiamata_inherited, AnnoRiferimento_inherited, NumeroChiamata_inherited, SIDTipoProblema1_internal, SIDTipoProblema2_internal, SIDTipoProblema3_internal, True)
+        DlgFormAggiungiChiamataDipendente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoChiamata_inherited, AnnoRiferimento_inherited, NumeroChiamata_inherited, SIDTipoProblema1_internal, SIDTipoProblema2_internal, SIDTipoProblema3_internal, True)
 
         ' The reload and the events run whatever the dialog returned, as in
         ' AggiungiChiamataPrincipale.

@@ -197,7 +197,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
             '
             AnnoDataApertura = Microsoft.VisualBasic.Right("0000" & Year(DataApertura_internal), 4)
             MeseDataApertura = Microsoft.VisualBasic.Right("00" & Month(DataApertura_internal), 2)
-            GiornoDataApertura = Microsoft.VisualBasic.Right("00" & Day(DataApertura_internal), 2)
+            GiornoDataApertura = Microsoft.VisualBasic.Right("00" & DateAndTime.Day(DataApertura_internal), 2)
             OraDataApertura = Microsoft.VisualBasic.Right("00" & Hour(DataApertura_internal), 2)
             MinutiDataApertura = Microsoft.VisualBasic.Right("00" & Minute(DataApertura_internal), 2)
             '

@@ -123,7 +123,7 @@ Partial Public Class ControlloCondizionatoBase
             LogiXSP_inherited = New SP(ConnectionTimeOut)
             Icone_inherited = New Icone()
             ChiaviRegistro_inherited = New ChiaviRegistro()
-            ModuliComuni_inherited = New ModuliComuni(ConnectionTimeOut)
+            ModuliComuni_inherited = New ModuliComuni.ModuliComuni(ConnectionTimeOut)
 
             ' Date formats are read once here, so later changes in the registry keys are not
             ' picked up by this instance.

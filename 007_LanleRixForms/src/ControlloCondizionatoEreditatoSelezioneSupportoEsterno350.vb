@@ -1666,7 +1666,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
     Friend Overrides Sub ControllaVisualizzazioneControllo()
         Select Case TipoConfigurazioneControlloCorrente_inherited
 
-            Case TipoConfigurazioneControllo.demandTicket
+            Case TipoConfigurazioneControllo.ENABLED
                 If ImageComboBoxFornitoriSupporto.SelectedItem IsNot Nothing Then
                     Select Case StatusChiamata_inherited
                         ' On a ticket that is closed resolved, closed unresolved or cancelled, the
@@ -1708,7 +1708,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
                     ImageComboBoxTipiCopertura.Enabled = False
                 End If
 
-            Case TipoConfigurazioneControllo.standardTicket, TipoConfigurazioneControllo.packageTicket
+            Case TipoConfigurazioneControllo.READ_ONLY, TipoConfigurazioneControllo.DISABLED
                 ImageComboBoxFornitoriSupporto.Enabled = False
                 ImageComboBoxContratti.Enabled = False
                 ImageComboBoxTipiPriorità.Enabled = False

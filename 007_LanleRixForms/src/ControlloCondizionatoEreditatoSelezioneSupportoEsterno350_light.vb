@@ -1619,7 +1619,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
     Friend Overrides Sub ControllaVisualizzazioneControllo()
 
         Select Case TipoConfigurazioneControlloCorrente_inherited
-            Case TipoConfigurazioneControllo.ALLA_CARTELLA_DOCUMENTO
+            Case TipoConfigurazioneControllo.ENABLED
                 If ImageComboBoxFornitoriSupporto.SelectedItem IsNot Nothing Then
                     ImageComboBoxFornitoriSupporto.Enabled = True
                 Else
@@ -1640,8 +1640,8 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
                 Else
                     ImageComboBoxTipiCopertura.Enabled = False
                 End If
-            Case TipoConfigurazioneControllo.ALLA_MASCHERA_DI_DIALOGO, _
-                 TipoConfigurazioneControllo.ALLO_STORICO_DISCUSSIONE
+            Case TipoConfigurazioneControllo.READ_ONLY, _
+                 TipoConfigurazioneControllo.DISABLED
                 ImageComboBoxFornitoriSupporto.Enabled = False
                 ImageComboBoxContratti.Enabled = False
                 ImageComboBoxTipiPriorità.Enabled = False

@@ -1165,7 +1165,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                                                                         .Text = DescrizioneOperatore & " (" & NomeLoginOperatoreNT & ")", _
                                                                         .Tag = New LanleRix.StoredProcedures.OggettoOperatore350(SIDTipoGruppoSupporto1DaSelezionare, SIDTipoGruppoSupporto2DaSelezionare, SIDGruppoSupportoDaSelezionare, SIDOperatoreNT, "", "", "", NomeLoginOperatoreNT, DescrizioneOperatore)}
                             ImageComboBoxOperatori.AddItem(Elemento)
-                            If ModuliComuni_inherited.BinaryToString(SIDOperatoreNT) = BinaryToString(SIDOperatoreNTDaSelezionare) Then
+                            If ModuliComuni_inherited.BinaryToString(SIDOperatoreNT) = ModuliComuni_inherited.BinaryToString(SIDOperatoreNTDaSelezionare) Then
                                 IndiceElementoSelezionato = IndiceElementoInserito
                             End If
                             IndiceElementoInserito += 1

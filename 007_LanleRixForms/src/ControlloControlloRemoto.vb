@@ -70,7 +70,7 @@ Public Class ControlloControlloRemoto
             ' This version chooses the query set in CaricaDati and is never read again.
             VersioneDatabase_internal = LogiXSP_internal.VersioneRidottaDatabase(NomeServer_internal, NomeDatabase_internal)
 
-            ChiaviRegistro_internal.LeggiChiaveCurrentUserLogiXticaControlloRemoto()
+            ChiaviRegistro_internal.LeggiChiaveCurrentUserGarbeVoControlloRemoto()
             ' Array.Clone is shallow. This is a new array, but its slot objects are the same ones
             ' held by ChiaviRegistro_internal.
             ArrayControlliRemoti_internal = ChiaviRegistro_internal.ControlliRemoti.Clone

@@ -568,11 +568,11 @@ Partial Public Class ControlloOggettoHardware250
                 ' contract row matched SIDContratto. If nothing matched, the status shown belongs
                 ' to whatever those fields last held.
                 If Trim(Me.TipoContratto) <> "" Then
-                    If Me.TipoContratto = CustomEnumerators.TipiContratto.SenzaScadenza Then
+                    If Me.TipoContratto = TipoContrattoAssistenza.SENZA_SCADENZA Then
                         LabelTipoContratto.Text = My.Resources.Contratto_senza_scadenza
                         LabelTipoContratto.ForeColor = Color.Black
                     End If
-                    If Me.TipoContratto = CustomEnumerators.TipiContratto.Canone Then
+                    If Me.TipoContratto = TipoContrattoAssistenza.A_SCADENZA Then
                         ' Only the date parts are compared, so time of day is ignored. A canone
                         ' contract whose expiry date is today still shows as active; from the
                         ' following day it shows in red as expired.
@@ -584,7 +584,7 @@ Partial Public Class ControlloOggettoHardware250
                             LabelTipoContratto.ForeColor = Color.Black
                         End If
                     End If
-                    If Me.TipoContratto = CustomEnumerators.TipiContratto.PerChiamata Then
+                    If Me.TipoContratto = TipoContrattoAssistenza.A_CONSUMO Then
                         ' A per-call contract is exhausted once used tickets reach the maximum.
                         ' For example, 10 used of 10 shows the red "terminated" text, while 9 used
                         ' of 10 shows "9 ticket su 10" in black. With a maximum of 0 the contract

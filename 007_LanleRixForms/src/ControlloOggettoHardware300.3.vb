@@ -343,7 +343,7 @@ Partial Public Class ControlloOggettoHardware300
                         If CStr(Trim(MatricolaRilevata)) <> "" And
                                 CStr(Trim(UCase(MatricolaRilevata))) <>
                                     CStr(Trim(UCase(Matricola))) Then
-                            TextBoxMatricola.BackColor = Color.Yellow
+                            TextBoxMatricola.BackColor = System.Drawing.Color.Yellow
                             ButtonCopiaMatricola.Enabled = True
                         Else
                             TextBoxMatricola.BackColor = SystemColors.Window
@@ -352,7 +352,7 @@ Partial Public Class ControlloOggettoHardware300
                         If CStr(Trim(SerialNumberRilevato)) <> "" And
                                 CStr(Trim(UCase(SerialNumberRilevato))) <>
                                     CStr(Trim(UCase(SerialNumber))) Then
-                            TextBoxSerialNumber.BackColor = Color.Yellow
+                            TextBoxSerialNumber.BackColor = System.Drawing.Color.Yellow
                             ButtonCopiaSerialNumber.Enabled = True
                         Else
                             TextBoxSerialNumber.BackColor = SystemColors.Window
@@ -361,7 +361,7 @@ Partial Public Class ControlloOggettoHardware300
                         ' UUIDs are compared as exact GUID values. A null detected UUID never
                         ' flags a difference.
                         If UUIDRilevato <> GUID_NULLO And UUIDRilevato <> UUID Then
-                            TextBoxUUID.BackColor = Color.Yellow
+                            TextBoxUUID.BackColor = System.Drawing.Color.Yellow
                             ButtonCopiaUUID.Enabled = True
                         Else
                             TextBoxUUID.BackColor = SystemColors.Window

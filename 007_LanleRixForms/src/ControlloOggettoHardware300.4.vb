@@ -64,7 +64,7 @@ Partial Public Class ControlloOggettoHardware300
         SIDLinguaBidimensionale = 0
         ' The chosen SID goes into a field rather than a local, because RecuperaDatiModuloStampa
         ' reads it from there. It must be assigned before that call.
-        SIDModuloStampaHardwareSelezionato = FormStampaModuliPiccoli.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, ModuliStampa.TipoModulo.HardwareWorkstation, SIDRecuperatoDiFormSceltaModuloStampa, SIDOrganizzazioneBidimensionale, SIDLinguaBidimensionale)
+        SIDModuloStampaHardwareSelezionato = FormStampaModuliPiccoli.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE, SIDRecuperatoDiFormSceltaModuloStampa, SIDOrganizzazioneBidimensionale, SIDLinguaBidimensionale)
         'Se il modulo è selezionato, recupero e visualizzo il report
         If SIDModuloStampaHardwareSelezionato.ToString <> GUID_NULLO.ToString Then
             ' On False, RecuperaDatiModuloStampa has already shown its own error message, so none

@@ -89,7 +89,7 @@ Partial Public Class ControlloOggettoHardware302
                                                                                       NomeDataBase_internal, _
                                                                                       ConnectionTimeOut_internal, _
                                                                                       SIDOrganizzazione_internal, _
-                                                                                      TipoModulo.modulo_Hardware, _
+                                                                                      TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE, _
                                                                                       NomeModulo, _
                                                                                       PaginaWidth, _
                                                                                       PaginaHeight)

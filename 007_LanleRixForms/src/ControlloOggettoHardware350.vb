@@ -1317,7 +1317,7 @@ Public Class ControlloOggettoHardware350
         ' separately.
         If FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal,
                                                           ConnectionTimeOut_internal, SIDOrganizzazioneSelezionata, SIDModuloStampaSelezionato,
-                                                          DescrizioneModuloStampaSelezionato, TipoModulo._MODULO_STAMPA_HARDWARE) Then
+                                                          DescrizioneModuloStampaSelezionato, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE) Then
 
             Dim FormAnteprimaModuloStampa As New FormAnteprimaDiStampa
 

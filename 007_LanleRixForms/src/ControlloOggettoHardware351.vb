@@ -1222,7 +1222,7 @@ Public Class ControlloOggettoHardware351
                                                     SIDGruppoModuliStampa, _
                                                     SIDModuloStampa, _
                                                     NomeModuloStampa, _
-                                                    TipoModulo.Macchina) = True Then
+                                                    TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE) = True Then
             Dim FormAnteprimaDiStampa As FormAnteprimaDiStampa = New FormAnteprimaDiStampa
             FormAnteprimaDiStampa.ShowDialogConDatiPerModuloHardware(NomeServer_internal, _
                                                         NomeDatabase_internal, _

@@ -199,7 +199,7 @@ Public Class ControlloPostazione350
         SIDOrganizzazionePerModuloStampa = Me.SIDOrganizzazione_internal
         SIDModuloStampa = GUID_NULLO
 
-        If FormSceltaModuloStampa.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, SIDOrganizzazionePerModuloStampa, SIDModuloStampa, NomeModuloStampa, TipoModulo.STAMPA_POSTAZIONE) Then
+        If FormSceltaModuloStampa.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, SIDOrganizzazionePerModuloStampa, SIDModuloStampa, NomeModuloStampa, TipoModulo.MODULO_STAMPA_POSTAZIONE) Then
             'Qui bisogna caricare il form che poi caricherà l'anteprima di stampa
             Dim FormAnteprimaStampa As New FormAnteprimaDiStampa
             ' SIDOrganizzazione_internal is passed a second time, separately from the organisation

@@ -624,7 +624,7 @@ Public Class ControlloPostazione351
         ' The organization SID is the starting value passed to the module selection dialog.
         SIDModuloStampa = SIDOrganizzazione_internal
         SIDParametroStampa = GUID_NULLO
-        If oFormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDModuloStampa, SIDParametroStampa, NomeReport, TipoModulo.ModuloPostazione) Then
+        If oFormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDModuloStampa, SIDParametroStampa, NomeReport, TipoModulo.MODULO_STAMPA_POSTAZIONE) Then
             oFormAnteprimaDiStampa = New FormAnteprimaDiStampa
             oFormAnteprimaDiStampa.ShowDialogConDatiPerModuloPostazione(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, New Version(3, 5, 0), SIDModuloStampa, SIDParametroStampa, NomeReport, SIDOrganizzazione_internal, SIDPostazione)
         End If

@@ -168,7 +168,7 @@ Public Class ControlloServizioEnterprise350
 
         ' The preview opens only if the module-choice dialog returns True. The record printed is
         ' identified by the _internal keys; the locals only feed the dialog.
-        If SchedaSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDModuloStampa, LoginUtente, TipoModulo.ServizioEnterprise) Then
+        If SchedaSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDModuloStampa, LoginUtente, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE) Then
             Dim SchedaStampa As New FormAnteprimaDiStampa
             SchedaStampa.ShowDialogConDatiPerModuloServizioEnterprise(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, New Version(3, 5, 0), SIDOrganizzazione, SIDModuloStampa, LoginUtente, SIDOrganizzazione_internal, SIDServizioEnterprise_internal)
         End If

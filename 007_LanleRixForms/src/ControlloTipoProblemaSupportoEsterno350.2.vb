@@ -17,11 +17,11 @@ Inherits _ControlloTipoProblemaGenerico350
         SwDatiCaricati_inherited = True
 
         'Memorizzo i dati relativi ai valori ereditati
-        SwUtilizzabileSenzaFornitoreEContrattoEreditato_internal = SwUtilizzabileSenzaFornitoreEContrattoEreditato
+        Me.SwUtilizzabileSenzaFornitoreEContrattoEreditato = SwUtilizzabileSenzaFornitoreEContrattoEreditato
         ' ControllaStatoCheckbox reads these _internal copies, so they must be stored before it
         ' runs.
-        SwUtilizzabileConFornitoreEContrattoEreditato_internal = SwUtilizzabileConFornitoreEContrattoEreditato
-        SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato_internal = SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato
+        Me.SwUtilizzabileConFornitoreEContrattoEreditato = SwUtilizzabileConFornitoreEContrattoEreditato
+        Me.SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato = SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato
 
         Select Case TipoAzioneControllo_inherited
             Case TipoAzioneControllo.CREA_LIVELLO_1, TipoAzioneControllo.CREA_LIVELLO_2, TipoAzioneControllo.CREA_LIVELLO_3
@@ -172,7 +172,7 @@ Inherits _ControlloTipoProblemaGenerico350
 
         ' modifico lo stato dei checkbox in base ai valori eraditati 
 
-        If SwUtilizzabileSenzaFornitoreEContrattoEreditato_internal = False Then
+        If Me.SwUtilizzabileSenzaFornitoreEContrattoEreditato = False Then
             'Visualizzo l'icona che indica che il valore è stato ereditato/non ereditato
             Me.PictureBoxUtilizzabileSenzaFornitoreNonEreditato.Visible = True
             'Disabilito la modifica del controllo
@@ -187,7 +187,7 @@ Inherits _ControlloTipoProblemaGenerico350
 
         ' Locking this box to False also locks the authorize checkbox further down, because that
         ' one needs this box enabled and checked.
-        If SwUtilizzabileConFornitoreEContrattoEreditato_internal = False Then
+        If Me.SwUtilizzabileConFornitoreEContrattoEreditato = False Then
             'Visualizzo l'icona che indica che il valore è stato ereditato/non ereditato
             Me.PictureBoxUtilizzabileConFornitoreNonEreditato.Visible = True
             'Disabilito la modifica del controllo
@@ -201,7 +201,7 @@ Inherits _ControlloTipoProblemaGenerico350
         End If
 
         'verifico il valore ereditato di Autorizza Fornitore e Contratto predefiniti su Oggetto 
-        If SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato_internal = False Then
+        If Me.SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato = False Then
             'Visualizzo l'icona che indica che il valore è stato ereditato/non ereditato
             Me.PictureBoxAutorizzaFornitorePredefinitoSuOggettoNonEreditato.Visible = True
             'Disabilito la modifica del controllo

@@ -33,7 +33,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
 
         'Creazione della connessione
-        ConnessioneLocale = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
+        ConnessioneLocale = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
         ' If Open fails, a message box is shown and the method ends without touching NodoPadre.
         Try
             ConnessioneLocale.Open()
@@ -245,7 +245,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
 
         'Creazione della connessione
-        ConnessioneLocale = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
+        ConnessioneLocale = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
         Try
             ConnessioneLocale.Open()
         Catch Errore As Exception

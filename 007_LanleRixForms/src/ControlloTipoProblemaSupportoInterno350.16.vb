@@ -35,7 +35,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         Dim Predefinito As Boolean = False
 
-        MyConnClienti = New SqlConnection(StringaConnessione(NomeServer, NomeDatabase))
+        MyConnClienti = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
 
         Try
             MyConnClienti.Open()

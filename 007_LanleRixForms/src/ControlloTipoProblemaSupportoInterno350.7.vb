@@ -68,7 +68,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     If .HasRows = True Then
                         NodoTipoProblema1 = NodoPadre.Nodes.Add(My.Resources.TUTTI_I_GRUPPI_AUTORIZZATI_ALL_ASSEGNAZIONE)
                         NodoTipoProblema1.Tag =
-                            New TipoNodo(TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
+                            New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
                         NodoTipoProblema1.ImageIndex =
                             Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
                         NodoTipoProblema1.SelectedImageIndex =
@@ -141,7 +141,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             ' loader is called, because that loader reads SIDTipoGruppoSupporto1
                             ' back from NodoPadre.Tag as its filter.
                             NodoTipoProblema1.Tag =
-                                New TipoNodo(TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
+                                New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
                             NodoTipoProblema1.Tag.SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1
                             If AttivoTipoProblema1 = False Then
                                 NodoTipoProblema1.ForeColor = Color.Gray
@@ -216,7 +216,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
                                     NodoTipoProblema1 = NodoPadre.Nodes.Add(DescrizioneTipoProblema1)
                                     NodoTipoProblema1.Tag =
-                                        New TipoNodo(TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
+                                        New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA)
                                     NodoTipoProblema1.Tag.SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1
                                     ' Disabled groups stay listed but are shown grey, struck
                                     ' through and with the forbidden icon, and their children are
@@ -332,7 +332,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                         NodoTipoProblema2 = NodoPadre.Nodes.Add(My.Resources.TUTTI_GLI_OGGETTI_AL_DI_SOTTO_DI_QUESTO_LIVELLO)
                         NodoTipoProblema2.Tag =
                             New TipoNodo(
-                                TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
+                                StoredProcedures.TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
                         NodoTipoProblema2.ImageIndex =
                             Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                         NodoTipoProblema2.SelectedImageIndex =
@@ -400,7 +400,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             NodoTipoProblema2 = NodoPadre.Nodes.Add(DescrizioneTipoProblema2)
                             NodoTipoProblema2.Tag =
                                 New TipoNodo(
-                                    TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
+                                    StoredProcedures.TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
                             NodoTipoProblema2.Tag.SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1
                             ' Both IDs are set before this node is passed to the next-level
                             ' loader, so that loader gets a complete Tag.
@@ -483,7 +483,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                                     NodoTipoProblema2 = NodoPadre.Nodes.Add(DescrizioneTipoProblema2)
                                     NodoTipoProblema2.Tag =
                                         New TipoNodo(
-                                            TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
+                                            StoredProcedures.TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA)
                                     NodoTipoProblema2.Tag.SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1
                                     NodoTipoProblema2.Tag.SIDTipoGruppoSupporto2 = SIDTipoProblema2
                                     If AttivoTipoProblema2 = False Then

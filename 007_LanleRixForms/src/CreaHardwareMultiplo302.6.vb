@@ -93,7 +93,7 @@ Partial Public Class CreaHardwareMultiplo302
                 ImageControlItemLocale.Text = My.Resources.Tipo_non_definito
                 ' The placeholder is tagged with GUID_SISTEMA, and every list query excludes that
                 ' SID, so the placeholder never appears twice.
-                ImageControlItemLocale.Tag = LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA
+                ImageControlItemLocale.Tag = ModuloFunzioni.GUID_SISTEMA
 
                 ImageComboTipiHardware.AddItem(ImageControlItemLocale)
                 ImageComboTipiHardware.SelectedIndex = 0
@@ -107,7 +107,7 @@ Partial Public Class CreaHardwareMultiplo302
                 ' Guid.ToString gives the hyphenated form, which SQL Server converts to
                 ' uniqueidentifier when comparing.
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDTipoHardware <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDTipoHardware <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneTipoHardware"
 
                 ErroreSql = False
@@ -220,7 +220,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL = "Select SIDFornitore, DescrizioneFornitore"
                 StringaSQL += " from Fornitori"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDFornitore <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDFornitore <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneFornitore"
 
                 ErroreSql = False
@@ -298,7 +298,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
                 StringaSQL += " from GruppiSupporto"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDGruppoSupporto <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDGruppoSupporto <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneGruppoSupporto"
 
                 ErroreSql = False
@@ -371,7 +371,7 @@ Partial Public Class CreaHardwareMultiplo302
                 ' The system contract row, where SIDContratto equals GUID_SISTEMA, is read on its
                 ' own first so it lands at slot 0. Unlike the other lists, the "not defined"
                 ' contract entry comes from the database rather than from resources.
-                StringaSQL += "   and SIDContratto = '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDContratto = '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
 
                 ErroreSql = False
 
@@ -454,7 +454,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL += " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
                 StringaSQL += " from Contratti"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDContratto <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDContratto <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneContratto"
 
                 ErroreSql = False
@@ -890,7 +890,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL = "Select SIDFlag1Hardware, DescrizioneFlag1Hardware"
                 StringaSQL += " from TipiFlag1Hardware"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDFlag1Hardware <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDFlag1Hardware <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneFlag1Hardware"
 
                 ErroreSql = False
@@ -969,7 +969,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL = "Select SIDFlag2Hardware, DescrizioneFlag2Hardware"
                 StringaSQL += " from TipiFlag2Hardware"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDFlag2Hardware <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDFlag2Hardware <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneFlag2Hardware"
 
                 ErroreSql = False
@@ -1049,7 +1049,7 @@ Partial Public Class CreaHardwareMultiplo302
                 StringaSQL = "Select SIDFlag3Hardware, DescrizioneFlag3Hardware"
                 StringaSQL += " from TipiFlag3Hardware"
                 StringaSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                StringaSQL += "   and SIDFlag3Hardware <> '" & LanleRix.ModuliComuni.ModuloFunzioni.GUID_SISTEMA.ToString & "'"
+                StringaSQL += "   and SIDFlag3Hardware <> '" & ModuloFunzioni.GUID_SISTEMA.ToString & "'"
                 StringaSQL += " order by DescrizioneFlag3Hardware"
 
                 ErroreSql = False

@@ -19,7 +19,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         If VersioneConnettore <= New Version(2, 5, 17) Then
             Return OggettoRemoto.ImpostaInformazioniAvanzate(ConnectionTimeOutConnettore)
         Else
-            Return OggettoRemoto.ImpostaInformazioniAvanzate2_0(ConnectionTimeOutConnettore, AsyncQueryTimeOutConnettore, SleepThreadTimeOutConnettore)
+            Return OggettoRemoto.ImpostaInformazioniAvanzate20(ConnectionTimeOutConnettore, AsyncQueryTimeOutConnettore, SleepThreadTimeOutConnettore)
         End If
     End Function
 

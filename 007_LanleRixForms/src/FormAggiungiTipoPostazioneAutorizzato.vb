@@ -207,7 +207,7 @@ Public Class FormAggiungiTipoPostazioneAutorizzato
                             MyImageControlItem = New LanleRix.ImageControls.ImageControlItem
                             MyImageControlItem.Text = Descrizione
                             MyImageControlItem.Tag = SIDTipoPostazione
-                            MyImageControlItem.Image = _Icone._ImageListIconeDinamiche.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
+                            MyImageControlItem.Image = _Icone.ImageListDinamica.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
                                                                                    _NomeDatabase, _
                                                                                    _SIDOrganizzazione, _
                                                                                     SIDTipoPostazione))
@@ -348,7 +348,7 @@ Public Class FormAggiungiTipoPostazioneAutorizzato
 
 
                                 MyImageControlItem.Tag = SIDTipoPostazione
-                                MyImageControlItem.Image = _Icone._ImageListIconeDinamiche.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
+                                MyImageControlItem.Image = _Icone.ImageListDinamica.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
                                                                                        _NomeDatabase, _
                                                                                        _SIDOrganizzazione, _
                                                                                         SIDTipoPostazione))
@@ -481,7 +481,7 @@ Public Class FormAggiungiTipoPostazioneAutorizzato
 
 
                                 MyImageControlItem.Tag = SIDTipoPostazione
-                                MyImageControlItem.Image = _Icone._ImageListIconeDinamiche.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
+                                MyImageControlItem.Image = _Icone.ImageListDinamica.Images(_Icone.CodiceIconaDinamicaPerSIDTipoPostazione(_NomeServer, _
                                                                                        _NomeDatabase, _
                                                                                        _SIDOrganizzazione, _
                                                                                         SIDTipoPostazione))

@@ -82,7 +82,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemGuasto.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GUASTO)
 							ItemGuasto.Text = DescrizioneGuasto
 							ItemGuasto.Tag = SIDGuasto
-							ComboItem = ImageComboTipiGuasto.AddItem(ItemGuasto)
+							ImageComboTipiGuasto.AddItem(ItemGuasto)
 							' No id is requested for fault types. Indice keeps counting across
 							' both passes, so only the very first item added is selected: the
 							' system entry if there is one, otherwise the first by description.
@@ -140,7 +140,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemGuasto.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GUASTO)
 							ItemGuasto.Text = DescrizioneGuasto
 							ItemGuasto.Tag = SIDGuasto
-							ComboItem = ImageComboTipiGuasto.AddItem(ItemGuasto)
+							ImageComboTipiGuasto.AddItem(ItemGuasto)
 							If Indice = 0 Then
 								ImageComboTipiGuasto.SelectedIndex = Indice
 							End If
@@ -231,7 +231,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag1.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag1.Text = DescrizioneFlag1
 							ItemFlag1.Tag = SIDFlag1
-							ComboItem = ImageComboTipiFlag1.AddItem(ItemFlag1)
+							ImageComboTipiFlag1.AddItem(ItemFlag1)
 							' Every system row read here becomes the selection. It stays selected
 							' unless the second pass finds the requested id. With no system row
 							' and no match, nothing is selected.
@@ -282,7 +282,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag1.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag1.Text = DescrizioneFlag1
 							ItemFlag1.Tag = SIDFlag1
-							ComboItem = ImageComboTipiFlag1.AddItem(ItemFlag1)
+							ImageComboTipiFlag1.AddItem(ItemFlag1)
 							' Only second-pass rows are compared with SIDFlag1Selezionato. Indice
 							' continues from the first pass, so it is the row's position in the
 							' whole combo. For example, one system row plus three others puts the
@@ -370,7 +370,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag2.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag2.Text = DescrizioneFlag2
 							ItemFlag2.Tag = SIDFlag2
-							ComboItem = ImageComboTipiFlag2.AddItem(ItemFlag2)
+							ImageComboTipiFlag2.AddItem(ItemFlag2)
 							ImageComboTipiFlag2.SelectedIndex = Indice
 							Indice += 1
 						Loop
@@ -418,7 +418,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag2.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag2.Text = DescrizioneFlag2
 							ItemFlag2.Tag = SIDFlag2
-							ComboItem = ImageComboTipiFlag2.AddItem(ItemFlag2)
+							ImageComboTipiFlag2.AddItem(ItemFlag2)
 							If SIDFlag2 = SIDFlag2Selezionato Then
 								ImageComboTipiFlag2.SelectedIndex = Indice
 							End If
@@ -501,7 +501,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag3.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag3.Text = DescrizioneFlag3
 							ItemFlag3.Tag = SIDFlag3
-							ComboItem = ImageComboTipiFlag3.AddItem(ItemFlag3)
+							ImageComboTipiFlag3.AddItem(ItemFlag3)
 							ImageComboTipiFlag3.SelectedIndex = Indice
 							Indice += 1
 						Loop
@@ -549,7 +549,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemFlag3.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG)
 							ItemFlag3.Text = DescrizioneFlag3
 							ItemFlag3.Tag = SIDFlag3
-							ComboItem = ImageComboTipiFlag3.AddItem(ItemFlag3)
+							ImageComboTipiFlag3.AddItem(ItemFlag3)
 							If SIDFlag3 = SIDFlag3Selezionato Then
 								ImageComboTipiFlag3.SelectedIndex = Indice
 							End If
@@ -632,7 +632,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemGruppoSupporto.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
 							ItemGruppoSupporto.Text = DescrizioneGruppoSupporto
 							ItemGruppoSupporto.Tag = SIDGruppoSupporto
-							ComboItem = ImageComboGruppiSupporto.AddItem(ItemGruppoSupporto)
+							ImageComboGruppiSupporto.AddItem(ItemGruppoSupporto)
 							ImageComboGruppiSupporto.SelectedIndex = Indice
 							Indice += 1
 						Loop
@@ -680,7 +680,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemGruppoSupporto.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
 							ItemGruppoSupporto.Text = DescrizioneGruppoSupporto
 							ItemGruppoSupporto.Tag = SIDGruppoSupporto
-							ComboItem = ImageComboGruppiSupporto.AddItem(ItemGruppoSupporto)
+							ImageComboGruppiSupporto.AddItem(ItemGruppoSupporto)
 							If SIDGruppoSupporto = SIDGruppoSupportoSelezionato Then
 								ImageComboGruppiSupporto.SelectedIndex = Indice
 							End If
@@ -781,7 +781,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemBusiness.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
 							ItemBusiness.Text = DescrizioneContratto
 							ItemBusiness.Tag = SIDContratto
-							ComboItem = ImageComboContratti.AddItem(ItemBusiness)
+							ImageComboContratti.AddItem(ItemBusiness)
 							ImageComboContratti.SelectedIndex = Indice
 							Indice += 1
 
@@ -836,7 +836,7 @@ Partial Public Class FormApriChiamataFiglia
 							ItemBusiness.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
 							ItemBusiness.Text = DescrizioneContratto
 							ItemBusiness.Tag = SIDContratto
-							ComboItem = ImageComboContratti.AddItem(ItemBusiness)
+							ImageComboContratti.AddItem(ItemBusiness)
 							If SIDContratto = SIDContrattoSelezionato Then
 								ImageComboContratti.SelectedIndex = Indice
 								' These values come from the current row, so the label matches the

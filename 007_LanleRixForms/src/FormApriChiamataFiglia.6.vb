@@ -502,7 +502,7 @@ Partial Public Class FormApriChiamataFiglia
             Me.LabelTipoContratto.Text = My.Resources.Contratto_senza_scadenza
             Me.LabelTipoContratto.ForeColor = Drawing.Color.Black
         End If
-        If TipoContratto = LanleRix.Registry.TipoContrattoAssistenza.A_SCADENZA Then
+        If TipoContratto = LanleRix.StoredProcedures.TipoContrattoAssistenza.A_SCADENZA Then
             ' Only the date part is compared, so a contract expiring today still shows as active
             ' until the next day.
             If DataScadenzaContratto.Date < Date.Today Then
@@ -513,7 +513,7 @@ Partial Public Class FormApriChiamataFiglia
                 Me.LabelTipoContratto.ForeColor = Drawing.Color.Black
             End If
         End If
-        If TipoContratto = LanleRix.Registry.TipoContrattoAssistenza.A_CONSUMO Then
+        If TipoContratto = LanleRix.StoredProcedures.TipoContrattoAssistenza.A_CONSUMO Then
             ' A ticket count equal to the maximum already counts as exhausted. 10 used of 10 shows
             ' the exhausted text, and a maximum of 0 shows it from the start.
             If NumeroTicketUsati >= NumeroTicketMax Then

@@ -69,7 +69,7 @@ Public Class FormApriChiamataFigliaMostraLimiti
         ' Each part is zero-padded to a fixed width, so hour 9 and minute 5 give "09" and "05".
         ApprossimazioneYY = Microsoft.VisualBasic.Right("0000" & CStr(Year(OraCorrente)), 4)
         ApprossimazioneMM = Microsoft.VisualBasic.Right("00" & CStr(Month(OraCorrente)), 2)
-        ApprossimazioneDD = Microsoft.VisualBasic.Right("00" & CStr(Day(OraCorrente)), 2)
+        ApprossimazioneDD = Microsoft.VisualBasic.Right("00" & CStr(DateAndTime.Day(OraCorrente)), 2)
         Ore = Microsoft.VisualBasic.Right("00" & CStr(Hour(OraCorrente)), 2)
         Minuti = Microsoft.VisualBasic.Right("00" & CStr(Minute(OraCorrente)), 2)
 

@@ -133,7 +133,7 @@ Public Class FormAssegnazioneChiamata350
 
   Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
     Dim Help35 As New Help35
-    Dim Moduli As New ModuliComuni.ModuliComuni(TipoApplicazione.HelpDesk)
+    Dim Moduli As New ModuliComuni.ModuliComuni(30)
     Moduli.ShowHelp(Me, Help35.HelpFile, CStr(HelpNavigator.Topic), Help35.TPHelpDeskTicketAssegnazione)
   End Sub
 

@@ -41,7 +41,7 @@ Public Class FormAttesaCambioStatoServizio
         Application.DoEvents()
 
         Select Case TipoAttesaInterno
-            Case TipoAttesaCambioStatoServizio.ATTENDI_ARRESTO
+            Case TipoAttesaCambioStatoServizio.ATTENDI_ARRESTA
                 ' The status in the label is read before the Refresh inside ArrestaServizio, so it
                 ' may be the value the controller already held.
                 LabelMessaggio.Text = My.Resources.Attendere_l_arresto_del_servizio & " (" & My.Resources.stato_corrente & ": " & ServizioInterno.Status.ToString & ")"

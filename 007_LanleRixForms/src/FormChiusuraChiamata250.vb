@@ -130,7 +130,7 @@ Public Class FormChiusuraChiamata250
         obj.ShowHelp(Me, _
                      SPHelp.HelpFile, _
                      -2147483647, _
-                     SPHelp.TPHelpDeskChiamateChiusuraChiamata)
+                     SPHelp.TPHelpDeskTicketChiusura)
     End Sub
 
     Private Sub FormChiusuraChiamata_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -92,7 +92,7 @@ Public Class FormChiusuraChiamata350
 
   Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
     Dim Help35 As New Help35
-    Dim Moduli As New ModuliComuni.ModuliComuni(TipoApplicazione.HelpDesk)
+    Dim Moduli As New ModuliComuni.ModuliComuni(30)
     Moduli.ShowHelp(Me, Help35.HelpFile, CStr(HelpNavigator.Topic), Help35.TPHelpDeskTicketChiusura)
   End Sub
 
@@ -100,7 +100,7 @@ Public Class FormChiusuraChiamata350
 
     If SwValoriModificati_internal Then
       ' Answering No cancels the close and keeps the dialog open.
-      If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+      If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
         e.Cancel = False
       Else
         e.Cancel = True

@@ -40,11 +40,11 @@ Public Class FormConnettiConnettore
         ' No Case Else, so any other connector type keeps the designer placeholder text in the
         ' label.
         Select Case LocalMetadata_internal.ConnectorType
-            Case ConnectorType.ServizioWindows
+            Case ConnectorType.NT_SERVICE
                 LabelTipoConnettore.Text = My.Resources.Servizio_Windows
-            Case ConnectorType.SitoInternet
+            Case ConnectorType.WEB_PAGE
                 LabelTipoConnettore.Text = My.Resources.Sito_web
-            Case ConnectorType.ServizioWeb
+            Case ConnectorType.WEB_SERVICE
                 LabelTipoConnettore.Text = My.Resources.Servizio_web
         End Select
 
@@ -401,7 +401,7 @@ Public Class FormConnettiConnettore
 
                             ' Only Windows services and web services are restarted. A web-site
                             ' connector is left alone.
-                            If LocalMetadata_internal.ConnectorType = ConnectorType.ServizioWindows Or LocalMetadata_internal.ConnectorType = ConnectorType.ServizioWeb Then
+                            If LocalMetadata_internal.ConnectorType = ConnectorType.NT_SERVICE Or LocalMetadata_internal.ConnectorType = ConnectorType.WEB_SERVICE Then
                                 Dim ServiceController_local As New ServiceProcess.ServiceController
                                 Dim FormAttesaCambioStatoServizio_aziona As New FormAttesaCambioStatoServizio
                                 Dim FormAttesaCambioStatoServizio_attiva As New FormAttesaCambioStatoServizio
@@ -456,7 +456,7 @@ Public Class FormConnettiConnettore
 
                 SetReadOnlyForm(False)
 
-                If LocalMetadata_internal.ConnectorType = ConnectorType.ServizioWindows Or LocalMetadata_internal.ConnectorType = ConnectorType.ServizioWeb Then
+                If LocalMetadata_internal.ConnectorType = ConnectorType.NT_SERVICE Or LocalMetadata_internal.ConnectorType = ConnectorType.WEB_SERVICE Then
                     Dim ServiceController_local As New ServiceProcess.ServiceController
                     Dim FormAttesaCambioStatoServizio_aziona As New FormAttesaCambioStatoServizio
                     Dim FormAttesaCambioStatoServizio_attiva As New FormAttesaCambioStatoServizio

@@ -81,9 +81,9 @@ Public Class FormDiagrammaDiFlussoPianoOperativo
             ' added in the second loop.
             Select Case Blocco.TipoControllo
                 Case TipoOperazionePianoOperativo.OPERAZIONE_START
-                    ControlloDiagrammaDiFlussoAutomatico.AggiungiOperazione(Blocco.CodiceOperazione, TipoBloccoDiagrammaPianoOperativo.Start, Blocco.TitoloOperazione)
+                    ControlloDiagrammaDiFlussoAutomatico.AggiungiOperazione(Blocco.CodiceOperazione, TipoBloccoDiagrammaPianoOperativo.INIZIO, Blocco.TitoloOperazione)
                 Case TipoOperazionePianoOperativo.OPERAZIONE_TICKET_IT
-                    ControlloDiagrammaDiFlussoAutomatico.AggiungiOperazione(Blocco.CodiceOperazione, TipoBloccoDiagrammaPianoOperativo.Normale, Blocco.TitoloOperazione)
+                    ControlloDiagrammaDiFlussoAutomatico.AggiungiOperazione(Blocco.CodiceOperazione, TipoBloccoDiagrammaPianoOperativo.OPERAZIONE, Blocco.TitoloOperazione)
             End Select
         Next
         '

@@ -70,7 +70,7 @@ Public Class FormDisinstallaInstallaConnettore
         ButtonClose.Enabled = False
         PictureBoxInstallazione.Visible = True
         Select Case ConnettoreCorrente.InstallAction
-            Case OpenConnectorInstallAction.Install01
+            Case OpenConnectorInstallAction.INSTALLA_CONNETTORE
                 If VersioneInstallata = New Version(0, 0, 0) Then
                     'Installazione del connettore che non è mai esistito
                     '###################################################
@@ -91,8 +91,8 @@ Public Class FormDisinstallaInstallaConnettore
                 Else
                     'aggiornamento del connettore già esistente
                     '##########################################
-                    If (Metadati.ConnectorType = ConnectorType.HookDocumentReceived) Or
-                        (Metadati.ConnectorType = ConnectorType.HookDocumentSent) Then
+                    If (Metadati.ConnectorType = ConnectorType.NT_SERVICE) Or
+                        (Metadati.ConnectorType = ConnectorType.NT_SERVICE) Then
                         SwProseguire = ArrestaServizio()
                     End If
 
@@ -124,12 +124,12 @@ Public Class FormDisinstallaInstallaConnettore
                     End If
                 End If
 
-            Case OpenConnectorInstallAction.Uninstall02
+            Case OpenConnectorInstallAction.RIMUOVI_CONNETTORE
                 'Disinstallazione del connettore
                 '###############################
 
-                If (Metadati.ConnectorType = ConnectorType.HookDocumentReceived) Or
-                    (Metadati.ConnectorType = ConnectorType.HookDocumentSent) Then
+                If (Metadati.ConnectorType = ConnectorType.NT_SERVICE) Or
+                    (Metadati.ConnectorType = ConnectorType.NT_SERVICE) Then
                     SwProseguire = ArrestaServizio()
                 End If
             

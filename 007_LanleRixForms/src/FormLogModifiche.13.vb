@@ -55,51 +55,51 @@ Partial Public Class FormLogModifiche
 
         Select Case CodiceCampoModificato
 
-            Case CodiceCampoModificatoInHardware250.Postazione_SID_esterno_postazione
+            Case CodiceCampoModificatoInHardware250.CampoSIDPostazione
                 ' Identifier fields are shown by description rather than raw code. Each lookup
                 ' is scoped to SIDOrganizzazione_internal, so that value must be set before
                 ' this runs. Each description is HTML-encoded because its text comes from
                 ' data, not from this markup.
                 StringaPrefisso = My.Resources.Postazione_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePostazione(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePostazione(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.TipoHardware_ID_tipo_hardware
+            Case CodiceCampoModificatoInHardware250.CampoSIDTipoHardware
                 StringaPrefisso = My.Resources.Tipo_hardware_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneTipoHardware(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneTipoHardware(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ProduttoreHardware_ProduttoreID_produttore_hardware
+            Case CodiceCampoModificatoInHardware250.CampoSIDProduttoreHardware
                 StringaPrefisso = My.Resources.Produttore_hardware_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneProduttore(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneProduttore(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ModelloHardware_ID_modello_hardware
+            Case CodiceCampoModificatoInHardware250.CampoSIDModelloHardware
                 StringaPrefisso = My.Resources.Modello_hardware_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneModello(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneModello(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.Centro_Costo_1_centro_di_costo
+            Case CodiceCampoModificatoInHardware250.CampoSIDCentroCosto
                 StringaPrefisso = My.Resources.Centro_di_costo_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroCosto(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroCosto(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.Centro_Costo_1_centro_di_sub_costo
+            Case CodiceCampoModificatoInHardware250.CampoSIDCentroSubCosto
                 StringaPrefisso = My.Resources.Centro_di_sub_costo_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroSubCosto(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroSubCosto(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.Centro_Costo_1_centro_di_sub_sub_costo
+            Case CodiceCampoModificatoInHardware250.CampoSIDCentroSubSubCosto
                 StringaPrefisso = My.Resources.Centro_di_sub_sub_costo_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroSubSubCosto(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCentroSubSubCosto(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.PrioritaHardware_ID_tipo_priorita
+            Case CodiceCampoModificatoInHardware250.CampoSIDPriorità
                 StringaPrefisso = My.Resources.Tipo_priorità_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePriorità(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePriorità(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.CoperturaHardware_ID_tipo_copertura
+            Case CodiceCampoModificatoInHardware250.CampoSIDCopertura
                 StringaPrefisso = My.Resources.Tipo_copertura_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_FornitoreID_fornitore
+            Case CodiceCampoModificatoInHardware250.CampoSIDFornitore
                 StringaPrefisso = My.Resources.Fornitore_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_ContrattoID_contratto
+            Case CodiceCampoModificatoInHardware250.CampoSIDContratto
                 StringaPrefisso = My.Resources.Contratto_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneContratto(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneContratto(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_ID_gruppo_supporto
+            Case CodiceCampoModificatoInHardware250.CampoSIDGruppoSupporto
                 StringaPrefisso = My.Resources.Gruppo_supporto_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_CodiceDoc_codice_doc
+            Case CodiceCampoModificatoInHardware250.CampoNumeroBolla
                 ' Free-text fields append the values encoded at the start unchanged.
                 StringaPrefisso = My.Resources.Codice_documento_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_Data_documento_data_doc
+            Case CodiceCampoModificatoInHardware250.CampoDataBolla
                 StringaPrefisso = My.Resources.Data_documento_da & " " & Inizio_Vecchio_1
                 ' SqlDateTime.MinValue marks a missing date, and it is shown as
                 ' StringaNulla_internal instead of a formatted value. The old side closes with
@@ -111,76 +111,76 @@ Partial Public Class FormLogModifiche
                 ' representation.
                 If DataNuova <> SqlDateTime.MinValue Then StringaPrefisso += Format(DataNuova, FormatoDataOraLunga_internal) & Fine_Vecchio Else StringaPrefisso += StringaNulla_internal & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_Data_decorrenza_garanzia_data_dec_garanzia
+            Case CodiceCampoModificatoInHardware250.CampoDataDecorrenzaGaranzia
                 StringaPrefisso = My.Resources.Data_decorrenza_garanzia_da & " " & Inizio_Vecchio_1
                 If DataVecchia <> SqlDateTime.MinValue Then StringaPrefisso += Format(DataVecchia, FormatoDataOraLunga_internal) & Inizio_Vecchio_2 Else StringaPrefisso += StringaNulla_internal & Inizio_Vecchio_2
                 If DataNuova <> SqlDateTime.MinValue Then StringaPrefisso += Format(DataNuova, FormatoDataOraLunga_internal) & Fine_Vecchio Else StringaPrefisso += StringaNulla_internal & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_Mesi_garanzia_month_garanzia
+            Case CodiceCampoModificatoInHardware250.CampoDurataGaranziaMesi
                 ' The warranty months arrive as text and are shown as received, with no
                 ' numeric formatting.
                 StringaPrefisso = My.Resources.Mesi_garanzia_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_DescrizioneContratto_note_contratto
+            Case CodiceCampoModificatoInHardware250.CampoDescrizioneHardware
                 StringaPrefisso = My.Resources.Descrizione_oggetto_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.FornitoreHardware_ServizioAbilitato_attiva_assistenza
+            Case CodiceCampoModificatoInHardware250.CampoAttivaAssistenza
                 StringaPrefisso = My.Resources.Attiva_assistenza_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.EsecuzioneRilevazioneAutomaticaHardware_AbilitaRilevazione_abilita_rilevazione
+            Case CodiceCampoModificatoInHardware250.CampoAttivaAggiornamentoAutomatico
                 StringaPrefisso = My.Resources.Abilita_rilevazione_automatica_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_NomeNetBIOS_nome_netbios
+            Case CodiceCampoModificatoInHardware250.CampoNomeNetBIOS
                 StringaPrefisso = My.Resources.Nome_NetBIOS_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_Dominio_dominio
+            Case CodiceCampoModificatoInHardware250.CampoDominioWorkgroup
                 StringaPrefisso = My.Resources.Dominio_Workgroup_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_OSNome_nome_sistema_operativo
+            Case CodiceCampoModificatoInHardware250.CampoNomeSistemaOperativo
                 StringaPrefisso = My.Resources.Sistema_operativo_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_OSVersione_versione_SO
+            Case CodiceCampoModificatoInHardware250.CampoVersioneSistemaOperativo
                 StringaPrefisso = My.Resources.Versione_sistema_operativo_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_OSServicePack_service_pack_SO
+            Case CodiceCampoModificatoInHardware250.CampoServicePackSistemaOperativo
                 StringaPrefisso = My.Resources.Service_pack_sistema_operativo_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_OSLingua_lingua_SO
+            Case CodiceCampoModificatoInHardware250.CampoLinguaSistemaOperativo
                 StringaPrefisso = My.Resources.Lingua_sistema_operativo_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_RAM_RAM
+            Case CodiceCampoModificatoInHardware250.CampoRAM
                 StringaPrefisso = My.Resources.RAM_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_NomeCPU_nome_CPU
+            Case CodiceCampoModificatoInHardware250.CampoTipoCPU
                 StringaPrefisso = My.Resources.Modello_CPU_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_NumeroCPU_numero_CPU
+            Case CodiceCampoModificatoInHardware250.CampoNumeroCPU
                 StringaPrefisso = My.Resources.Numero_CPU_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_VelocitaCPU_velocita_CPU
+            Case CodiceCampoModificatoInHardware250.CampoVelocitàCPU
                 ' This label is built from three resources so the unit appears in parentheses
                 ' between the field name and the connecting word, rather than using a single
                 ' "_da" resource.
                 StringaPrefisso = My.Resources.Velocità_CPU & " (" & My.Resources.Mhz & ") " & My.Resources.da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.NetworkDevice_MAC_address_MAC_address
+            Case CodiceCampoModificatoInHardware250.CampoIndirizzoMAC
                 StringaPrefisso = My.Resources.Indirizzo_MAC_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.NetworkDevice_IPv4_address_IPv4_address
+            Case CodiceCampoModificatoInHardware250.CampoIndirizzoIPv4
                 StringaPrefisso = My.Resources.Indirizzo_IPv4_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.NetworkDevice_IPv6_address_IPv6_address
+            Case CodiceCampoModificatoInHardware250.CampoIndirizzoIPv6
                 StringaPrefisso = My.Resources.Indirizzo_IPv6_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
             ' Matricola and serial number are separate fields with separate labels, even
             ' though both enum names start with Serial_number.
-            Case CodiceCampoModificatoInHardware250.HardwareBase_Serial_number_numero_seriale
+            Case CodiceCampoModificatoInHardware250.CampoMatricola
                 StringaPrefisso = My.Resources.Matricola_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_Serial_number_serial_number
+            Case CodiceCampoModificatoInHardware250.CampoSerialNumber
                 StringaPrefisso = My.Resources.Numero_di_serie_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_Serial_numberUUID_UUID
+            Case CodiceCampoModificatoInHardware250.CampoUUID
                 StringaPrefisso = My.Resources.UUID_da & " " & Inizio_Vecchio_1
                 ' An all-zero GUID in its 36-character hyphenated form counts as no UUID and
                 ' is shown as blank. Encoding leaves digits and hyphens unchanged, so
@@ -189,86 +189,86 @@ Partial Public Class FormLogModifiche
                 If StringaVecchia <> "00000000-0000-0000-0000-000000000000" Then StringaPrefisso += StringaVecchia & Inizio_Vecchio_2 Else StringaPrefisso += StringaNulla_internal & Inizio_Vecchio_2
                 If StringaNuova <> "00000000-0000-0000-0000-000000000000" Then StringaPrefisso += StringaNuova & Fine_Vecchio Else StringaPrefisso += StringaNulla_internal & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_Note_note_hardware
+            Case CodiceCampoModificatoInHardware250.CampoNote
                 StringaPrefisso = My.Resources.Note_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_BIOS_versione_BIOS
+            Case CodiceCampoModificatoInHardware250.CampoVersioneBIOS
                 StringaPrefisso = My.Resources.Versione_BIOS_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_BIOS_data_BIOS
+            Case CodiceCampoModificatoInHardware250.CampoDataBIOS
                 StringaPrefisso = My.Resources.Data_BIOS_da & " " & Inizio_Vecchio_1
                 ' BIOS dates use the same missing-date rule as the document dates.
                 If DataVecchia <> SqlDateTime.MinValue Then StringaPrefisso += Format(DataVecchia, FormatoDataOraLunga_internal) & Inizio_Vecchio_2 Else StringaPrefisso += StringaNulla_internal & Inizio_Vecchio_2
                 If DataNuova <> SqlDateTime.MinValue Then StringaPrefisso += Format(DataNuova, FormatoDataOraLunga_internal) & Fine_Vecchio Else StringaPrefisso += StringaNulla_internal & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_password_BIOS
+            Case CodiceCampoModificatoInHardware250.CampoPasswordBIOS
                 StringaPrefisso = My.Resources.Password_BIOS_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_ExtNumeroMatricola_numero_matricola_rilevato
+            Case CodiceCampoModificatoInHardware250.CampoMatricolaRilevata
                 StringaPrefisso = My.Resources.Matricola_rilevata_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_ExtSerialnumber_numero_di_serie_rilevato
+            Case CodiceCampoModificatoInHardware250.CampoSerialNumberRilevato
                 StringaPrefisso = My.Resources.Numero_di_serie_rilevato_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_ExtUUID_UUID_rilevato
+            Case CodiceCampoModificatoInHardware250.CampoUUIDRilevato
                 StringaPrefisso = My.Resources.UUID_rilevato_da & " " & Inizio_Vecchio_1
                 ' The detected UUID uses the same empty-GUID rule as the base UUID above.
                 If StringaVecchia <> "00000000-0000-0000-0000-000000000000" Then StringaPrefisso += StringaVecchia & Inizio_Vecchio_2 Else StringaPrefisso += StringaNulla_internal & Inizio_Vecchio_2
                 If StringaNuova <> "00000000-0000-0000-0000-000000000000" Then StringaPrefisso += StringaNuova & Fine_Vecchio Else StringaPrefisso += StringaNulla_internal & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_ExtProduttore_descrizione_produttore_rilevata
+            Case CodiceCampoModificatoInHardware250.CampoDescrizioneProduttoreRilevata
                 StringaPrefisso = My.Resources.Descrizione_produttore_rilevata_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_ExtModello_modello_rilevataa
+            Case CodiceCampoModificatoInHardware250.CampoDescrizioneModelloRilevata
                 StringaPrefisso = My.Resources.Descrizione_modello_rilevata_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag1_Codice_Flag
+            Case CodiceCampoModificatoInHardware250.CampoSIDFlag1Hardware
                 ' Flag codes are resolved per flag number, and each flag has its own lookup.
                 ' The matching note fields below are free text and are not resolved.
                 StringaPrefisso = My.Resources.Flag1_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag1Hardware(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag1Hardware(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag1_NoteFlag
+            Case CodiceCampoModificatoInHardware250.CampoNoteFlag1Hardware
                 StringaPrefisso = My.Resources.Note_Flag1_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag2_Codice_Flag
+            Case CodiceCampoModificatoInHardware250.CampoSIDFlag2Hardware
                 StringaPrefisso = My.Resources.Flag2_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag2Hardware(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag2Hardware(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag2_NoteFlag
+            Case CodiceCampoModificatoInHardware250.CampoNoteFlag2Hardware
                 StringaPrefisso = My.Resources.Note_Flag2_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag3_Codice_Flag
+            Case CodiceCampoModificatoInHardware250.CampoSIDFlag3Hardware
                 StringaPrefisso = My.Resources.Flag3_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag3Hardware(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizioneFlag3Hardware(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareFlag3_NoteFlag
+            Case CodiceCampoModificatoInHardware250.CampoNoteFlag3Hardware
                 StringaPrefisso = My.Resources.Note_Flag3_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.MobileDevice_IMEI_IMEI
+            Case CodiceCampoModificatoInHardware250.CampoIMEI
                 ' IMEI, PUK and MSISDN use literal labels. Only the connecting word comes from
                 ' resources, so these labels stay the same in every language.
                 StringaPrefisso = "IMEI " & My.Resources.da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.MobileDevice_PUK_PUK
+            Case CodiceCampoModificatoInHardware250.CampoPUK
                 StringaPrefisso = "PUK " & My.Resources.da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.MobileDevice_MSISDN_MSISDN
+            Case CodiceCampoModificatoInHardware250.CampoMSISDN
                 StringaPrefisso = "MSISDN " & My.Resources.da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_AlternateOwnershipHardware_eredita_proprietario_da_postazione
+            Case CodiceCampoModificatoInHardware250.CampoEreditaProprietarioDaPostazione
                 StringaPrefisso = My.Resources.Eredita_proprietario_da_postazione_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.HardwareBase_AlternateCentroCostoHardware_eredita_centri_di_costo
+            Case CodiceCampoModificatoInHardware250.CampoEreditaCentriCostoDaProprietario
                 StringaPrefisso = My.Resources.Eredita_centri_di_costo_da_proprietario_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ClienteProprietarioHardware_SIDPostazione_proprietario_postazione
+            Case CodiceCampoModificatoInHardware250.CampoSIDPostazioneProprietario
                 ' The owner is resolved through the owner-specific workstation lookup, not the
                 ' one used for the workstation field, so the two fields can show different
                 ' descriptions for the same code.
                 StringaPrefisso = My.Resources.Proprietario_da & " " & Inizio_Vecchio_1 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePostazioneProprietario(SIDOrganizzazione_internal, CodiceVecchio)) & Inizio_Vecchio_2 & System.Net.WebUtility.HtmlEncode(RecuperaDescrizionePostazioneProprietario(SIDOrganizzazione_internal, CodiceNuovo)) & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_NumeroCore_numero_core_CPU
+            Case CodiceCampoModificatoInHardware250.CampoNumeroCore
                 StringaPrefisso = My.Resources.Numero_core_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
-            Case CodiceCampoModificatoInHardware250.ComputerHardware_NumeroVCPU_numero_virtual_CPU
+            Case CodiceCampoModificatoInHardware250.CampoNumeroVCPU
                 StringaPrefisso = My.Resources.Numero_VCPU_da & " " & Inizio_Vecchio_1 & StringaVecchia & Inizio_Vecchio_2 & StringaNuova & Fine_Vecchio
 
         End Select

@@ -329,7 +329,7 @@ Partial Public Class FormLogModifiche
 
             ' Oggetto_hardware_da already contains the "from" wording, so this label does not
             ' get the separate My.Resources.da that the other cases add.
-            Case CodiceCampoModificatoInChiamata250.Hardware
+            Case CodiceCampoModificatoInChiamata250.CampoSIDHardware
                 Nome = My.Resources.Oggetto_hardware_da & " " & separatore
                 ' Lookup cases pass the stored id text to a Recupera* function scoped by
                 ' SIDOrganizzazione_internal. The description it returns is inserted without
@@ -337,22 +337,22 @@ Partial Public Class FormLogModifiche
                 Nome &= RecuperaStringaHardware(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaStringaHardware(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Priorità
+            Case CodiceCampoModificatoInChiamata250.CampoSIDPriorità
                 Nome = My.Resources.Tipo_priorità & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizionePriorità(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizionePriorità(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Copertura
+            Case CodiceCampoModificatoInChiamata250.CampoSIDCopertura
                 Nome = My.Resources.Tipo_copertura & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Guasto
+            Case CodiceCampoModificatoInChiamata250.CampoSIDGuasto
                 Nome = My.Resources.Guasto & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneGuasto(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneGuasto(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.NoteGuasto
+            Case CodiceCampoModificatoInChiamata250.CampoNoteGuasto
                 Nome = My.Resources.Note_guasto & " " & My.Resources.da & " " & separatore
                 ' Free-text values are typed by users and end up inside HTML, so they go
                 ' through HtmlEncode. For example, "<b>" is shown as text rather than applied
@@ -360,64 +360,64 @@ Partial Public Class FormLogModifiche
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.NomeContatto
+            Case CodiceCampoModificatoInChiamata250.CampoNomeContatto
                 Nome = My.Resources.Nome_contatto & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.TelefonoContatto
+            Case CodiceCampoModificatoInChiamata250.CampoTelefonoContatto
                 Nome = My.Resources.Telefono_contatto & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.eMailContatto
+            Case CodiceCampoModificatoInChiamata250.CampoeMailContatto
                 Nome = My.Resources.eMail_contatto & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Flag1
+            Case CodiceCampoModificatoInChiamata250.CampoSIDFlag1
                 Nome = My.Resources.Flag1 & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneFlag1(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneFlag1(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.NoteFlag1
+            Case CodiceCampoModificatoInChiamata250.CampoNoteFlag1
                 Nome = My.Resources.Note_Flag1 & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Flag2
+            Case CodiceCampoModificatoInChiamata250.CampoSIDFlag2
                 Nome = My.Resources.Flag2 & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneFlag2(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneFlag2(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.NoteFlag2
+            Case CodiceCampoModificatoInChiamata250.CampoNoteFlag2
                 Nome = My.Resources.Note_Flag2 & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.Flag3
+            Case CodiceCampoModificatoInChiamata250.CampoSIDFlag3
                 Nome = My.Resources.Flag3 & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneFlag3(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneFlag3(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.NoteFlag3
+            Case CodiceCampoModificatoInChiamata250.CampoNoteFlag3
                 Nome = My.Resources.Note_Flag3 & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.GruppoSupporto
+            Case CodiceCampoModificatoInChiamata250.CampoSIDGruppoSupporto
                 Nome = My.Resources.Gruppo_supporto & " " & My.Resources.da & " " & separatore
                 Nome &= RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, StringaVecchia) & separatore1
                 Nome &= RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.OperatoreAssegnato
+            Case CodiceCampoModificatoInChiamata250.CampoSIDOperatoreNTAssegnato
                 Nome = My.Resources.Operatore_assegnato & " " & My.Resources.da & " " & separatore
                 ' Only this case uses OperatoreVecchio and OperatoreNuovo. For it,
                 ' StringaVecchia and StringaNuova are not read.
                 Nome &= WebUtility.HtmlEncode(OperatoreVecchio) & separatore1
                 Nome &= WebUtility.HtmlEncode(OperatoreNuovo) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.TipoSospensione
+            Case CodiceCampoModificatoInChiamata250.CampoSIDSospensione
                 Nome = My.Resources.Sospensione & " " & My.Resources.da & " " & separatore
                 ' This is an exact text comparison, so any other spelling of the same id, such
                 ' as a braced form, still goes to the lookup.
@@ -435,12 +435,12 @@ Partial Public Class FormLogModifiche
                     Nome &= StringaNulla_internal & separatore2
                 End If
 
-            Case CodiceCampoModificatoInChiamata250.NoteSospensione
+            Case CodiceCampoModificatoInChiamata250.CampoNoteSospensione
                 Nome = My.Resources.Note_sospensione & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
 
-            Case CodiceCampoModificatoInChiamata250.TipoRiparazione
+            Case CodiceCampoModificatoInChiamata250.CampoSIDRiparazione
                 Nome = My.Resources.Riparazione & " " & My.Resources.da & " " & separatore
                 ' This works the same way as the TipoSospensione case: a matching text skips
                 ' RecuperaDescrizioneRiparazione and shows StringaNulla_internal instead.
@@ -456,7 +456,7 @@ Partial Public Class FormLogModifiche
                     Nome &= StringaNulla_internal & separatore2
                 End If
 
-            Case CodiceCampoModificatoInChiamata250.NoteRiparazione
+            Case CodiceCampoModificatoInChiamata250.CampoNoteRiparazione
                 Nome = My.Resources.Note_riparazione & " " & My.Resources.da & " " & separatore
                 Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
                 Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2

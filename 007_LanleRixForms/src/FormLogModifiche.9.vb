@@ -48,7 +48,7 @@ Partial Public Class FormLogModifiche
 		' DelPrefix, old value, DelSuffix, new value, EndSuffix. For example, with label L, old X
 		' and new Y the result is L & " " & da & " " & DelPrefix & X & DelSuffix & Y & EndSuffix.
 		Select Case CodiceCampoModificato
-			Case CodiceCampoModificatoInChiamata350.Status
+			Case CodiceCampoModificatoInChiamata350.CampoStatusChiamata
 				'- Recupero eventuali informazioni su pagina 3 chiamata (status)
 				DescrizioneCampo = My.Resources.Status & " " & My.Resources.da & " " & DelPrefix
 				' The stored status is text. Val reads only its leading number: "3abc" gives 3,
@@ -61,7 +61,7 @@ Partial Public Class FormLogModifiche
 				' CByte therefore raises an exception instead of returning a line.
 				DescrizioneCampo = DescrizioneCampo & ModuliComuni_internal.StatusChiamataDescrizione350(CType(CByte(Val(ValoreStringaNuovo)), StatusChiamata), ", ", True) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoOggetto
+			Case CodiceCampoModificatoInChiamata350.CampoTipoOggetto
 				'- Recupero eventuali informazioni su pagina 4 chiamata (Tipo oggetto)
 				DescrizioneCampo = My.Resources.Tipo_oggetto_della_chiamata & " " & My.Resources.da & " " & DelPrefix
 				' This case has no Guid.Empty check. Whatever text arrives, including an empty
@@ -70,7 +70,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneTipoOggettoChiamata(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneTipoOggettoChiamata(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.OggettoChiamata
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOggetto
 				'- Recupero eventuali informazioni su pagina 4 chiamata (Oggetto chiamata)
 				DescrizioneCampo = My.Resources.Oggetto_della_chiamata & " " & My.Resources.da & " " & DelPrefix
 				' Like the object type case, both values go to the lookup unchecked. There is no
@@ -78,7 +78,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & RecuperaStringaOggettoChiamata(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaStringaOggettoChiamata(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.Fornitore
+			Case CodiceCampoModificatoInChiamata350.CampoSIDFornitoreSupporto
 				'- Recupero eventuali informazioni su pagina 5 chiamata (Fornitore)
 				DescrizioneCampo = My.Resources.Fornitore_supporto & " " & My.Resources.da & " " & DelPrefix
 				' An identifier whose text equals Guid.Empty.ToString means "no value", so the
@@ -101,7 +101,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.Contratto
+			Case CodiceCampoModificatoInChiamata350.CampoSIDContratto
 				'- Recupero eventuali informazioni su pagina 5 chiamata (Contratto)
 				DescrizioneCampo = My.Resources.Contratto & " " & My.Resources.da & " " & DelPrefix
 				' Contract identifiers reach the lookup without the Guid.Empty test used for the
@@ -109,21 +109,21 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneContratto(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneContratto(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoPriorita
+			Case CodiceCampoModificatoInChiamata350.CampoSIDPriorità
 				'- Recupero eventuali informazioni su pagina 5 chiamata (Tipo priorità)
 				DescrizioneCampo = My.Resources.Tipo_priorità & " " & My.Resources.da & " " & DelPrefix
 				' Priority values reach the lookup without the Guid.Empty test.
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizionePriorità(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizionePriorità(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoCopertura
+			Case CodiceCampoModificatoInChiamata350.CampoSIDCopertura
 				'- Recupero eventuali informazioni su pagina 6 chiamata (Tipo Copertura )
 				DescrizioneCampo = My.Resources.Tipo_copertura & " " & My.Resources.da & " " & DelPrefix
 				' Coverage values reach the lookup without the Guid.Empty test.
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneCopertura(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataScadenzaAssegnazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataResponseLimit
 				'- Recupero eventuali informazioni su pagina 6 chiamata (Data scadenza assegnazione)
 				DescrizioneCampo = My.Resources.Data_scadenza_assegnazione & " " & My.Resources.da & " " & DelPrefix
 				' A date equal to SqlDateTime.MinValue is the marker for "no date" and is shown as
@@ -143,7 +143,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.DataScadenzaInizioLavorazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataStartProcessingLimit
 				'- Recupero eventuali informazioni su pagina 6 chiamata (Data scadenza inizio lavorazione)
 				DescrizioneCampo = My.Resources.Data_scadenza_inizio_lavorazione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -157,7 +157,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.DataScadenzaChiusura
+			Case CodiceCampoModificatoInChiamata350.CampoDataFixLimit
 				'- Recupero eventuali informazioni su pagina 6 chiamata (Data scadenza chiusura)
 				DescrizioneCampo = My.Resources.Data_scadenza_chiusura & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -171,7 +171,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.CodiceTicketEsterno
+			Case CodiceCampoModificatoInChiamata350.CampoCodiceChiamataEsterna
 				'- Recupero eventuali informazioni su pagina 6 chiamata (Codice del ticket esterno )
 				DescrizioneCampo = My.Resources.Codice_del_ticket_esterno & " " & My.Resources.da & " " & DelPrefix
 				' Free-text values are HTML-encoded so that characters such as <, > and & typed
@@ -181,7 +181,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataScadenzaAttivita
+			Case CodiceCampoModificatoInChiamata350.CampoDataScadenzaAttività
 				'- Recupero eventuali informazioni su pagina 7 chiamata (DataScadenzaAttivita)
 				DescrizioneCampo = My.Resources.Data_scadenza_attività & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -195,7 +195,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.ComplPercentuale
+			Case CodiceCampoModificatoInChiamata350.CampoPercentualeCompletamento
 				'- Recupero eventuali informazioni su pagina 7 chiamata (% di completamento)
 				DescrizioneCampo = My.Resources.Percentuale_completamento & " " & My.Resources.da & " " & DelPrefix
 				' The percent sign is appended after encoding. An old value of "40" and a new
@@ -204,7 +204,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & "%" & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & "%" & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoProblemaLivello1
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoProblema1
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Tipo problema di primo livello)
 				DescrizioneCampo = My.Resources.Tipo_problema_di_primo_livello & " " & My.Resources.da & " " & DelPrefix
 				' The first problem-type level uses the same empty-identifier rule as the
@@ -221,7 +221,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TipoProblemaLivello2
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoProblema2
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Tipo problema di secondo livello)
 				DescrizioneCampo = My.Resources.Tipo_problema_di_secondo_livello & " " & My.Resources.da & " " & DelPrefix
 				If ValoreStringaVecchio <> Guid.Empty.ToString Then
@@ -235,7 +235,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TipoProblemaLivello3
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoProblema3
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Tipo problema di terzo livello)
 				DescrizioneCampo = My.Resources.Tipo_problema_di_terzo_livello & " " & My.Resources.da & " " & DelPrefix
 				If ValoreStringaVecchio <> Guid.Empty.ToString Then
@@ -249,19 +249,19 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TitoloProblema
+			Case CodiceCampoModificatoInChiamata350.CampoTitoloProblema
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Titolo problema)
 				DescrizioneCampo = My.Resources.Titolo_problema & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteProblema
+			Case CodiceCampoModificatoInChiamata350.CampoNoteProblema
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Descrizione)
 				DescrizioneCampo = My.Resources.Note_problema & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.ContattoTicket
+			Case CodiceCampoModificatoInChiamata350.CampoSIDPostazioneContatto
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Contatto del ticket)
 				DescrizioneCampo = My.Resources.Contatto_del_ticket & " " & My.Resources.da & " " & DelPrefix
 				' A contact identifier is resolved through RecuperaDescrizionePostazione. The
@@ -278,37 +278,37 @@ Partial Public Class FormLogModifiche
 				End If
 
 
-			Case CodiceCampoModificatoInChiamata350.NomeContatto
+			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoNome
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Nome nuovo contatto)
 				DescrizioneCampo = My.Resources.Nome_contatto & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TelefonoContatto
+			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoTelefono
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Telefono nuovo contatto)
 				DescrizioneCampo = My.Resources.Telefono_contatto_alternativo & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.eMailContatto
+			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoEmail
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Indirizzo e-Mail nuovo contatto)
 				DescrizioneCampo = My.Resources.eMail_contatto_alternativo & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.IndirizzoContatto
+			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoIndirizzo
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Indirizzo nuovo contatto)
 				DescrizioneCampo = My.Resources.Indirizzo_contatto & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteContatto
+			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoNote
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Note nuovo contatto)
 				DescrizioneCampo = My.Resources.Note_contatto & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoGruppoSupportoLivello1
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoGruppoSupporto1
 				'- Recupero eventuali informazioni su pagina 10 chiamata (Tipo gruppo supporto di primo livello )
 				DescrizioneCampo = My.Resources.Tipo_gruppo_supporto_di_primo_livello & " " & My.Resources.da & " " & DelPrefix
 				' Both support-group-type levels apply the Guid.Empty test before the lookup.
@@ -323,7 +323,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TipoGruppoSupportoLivello2
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoGruppoSupporto2
 				'- Recupero eventuali informazioni su pagina 10 chiamata (Tipo gruppo supporto di secondo livello )
 				DescrizioneCampo = My.Resources.Tipo_gruppo_supporto_di_secondo_livello & " " & My.Resources.da & " " & DelPrefix
 				If ValoreStringaVecchio <> Guid.Empty.ToString Then
@@ -337,7 +337,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.GruppoSupporto
+			Case CodiceCampoModificatoInChiamata350.CampoSIDGruppoSupporto
 				'- Recupero eventuali informazioni su pagina 10 chiamata (Gruppo supporto)
 				DescrizioneCampo = My.Resources.Gruppo_supporto & " " & My.Resources.da & " " & DelPrefix
 				' Unlike the two support-group-type levels above, the support group value is not
@@ -346,7 +346,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneGruppoSupporto(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreAssegnato
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreAssegnato
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore assegnato)
 				DescrizioneCampo = My.Resources.Operatore_assegnato & " " & My.Resources.da & " " & DelPrefix
 				' Operator cases read OperatoreVecchio and OperatoreNuovo and ignore the string
@@ -355,7 +355,7 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataPrimaAssegnazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataPrimaAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data prima assegnazione)
 				DescrizioneCampo = My.Resources.Data_prima_assegnazione_a_operatore & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -369,13 +369,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatorePrimaAssegnazione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatorePrimaAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore prima assegnazione)
 				DescrizioneCampo = My.Resources.Operatore_prima_assegnazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataAssegnazioneCorrente
+			Case CodiceCampoModificatoInChiamata350.CampoDataAssegnazioneCorrente
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data assegnazione corrente)
 				DescrizioneCampo = My.Resources.Data_assegnazione_corrente & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -389,13 +389,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreAssegnazione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore assegnazione corrente)
 				DescrizioneCampo = My.Resources.Operatore_assegnazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataPrimaLavorazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataPrimaLavorazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data prima lavorazione)
 				DescrizioneCampo = My.Resources.Data_prima_lavorazione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -409,13 +409,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatorePrimaLavorazione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatorePrimaLavorazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore prima lavorazione)
 				DescrizioneCampo = My.Resources.Operatore_prima_lavorazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataLavorazioneCorrente
+			Case CodiceCampoModificatoInChiamata350.CampoDataLavorazioneCorrente
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data lavorazione corrente)
 				DescrizioneCampo = My.Resources.Data_lavorazione_corrente & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -429,7 +429,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.Sospensione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Sospensione)
 				DescrizioneCampo = My.Resources.Sospensione & " " & My.Resources.da & " " & DelPrefix
 				' The suspension identifier follows the Guid.Empty rule, while its date, operator
@@ -445,7 +445,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.DataSospensione
+			Case CodiceCampoModificatoInChiamata350.CampoDataSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Data sospensione)
 				DescrizioneCampo = My.Resources.Data_sospensione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -459,19 +459,19 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreSospensione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Operatore sospensione)
 				DescrizioneCampo = My.Resources.Operatore_sospensione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteSospensione
+			Case CodiceCampoModificatoInChiamata350.ELIMINATO_CampoNoteSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Note sospensione)
 				DescrizioneCampo = My.Resources.Note_sospensione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.Flag1
+			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag1
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag1)
 				DescrizioneCampo = My.Resources.Flag1 & " " & My.Resources.da & " " & DelPrefix
 				' Flag values go to their lookup unchecked. The same applies to Flag2 and Flag3
@@ -479,37 +479,37 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag1(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag1(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteFlag1
+			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag1
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag1)
 				DescrizioneCampo = My.Resources.Note_Flag1 & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.Flag2
+			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag2
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag2)
 				DescrizioneCampo = My.Resources.Flag2 & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag2(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag2(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteFlag2
+			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag2
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag2)
 				DescrizioneCampo = My.Resources.Note_Flag2 & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.Flag3
+			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag3
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag3)
 				DescrizioneCampo = My.Resources.Flag3 & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag3(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & RecuperaDescrizioneFlag3(SIDOrganizzazione_internal, ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteFlag3
+			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag3
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag3)
 				DescrizioneCampo = My.Resources.Note_Flag3 & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.TipoSoluzioneLivello1
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoSoluzione1
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Tipo soluzione di primo livello )
 				DescrizioneCampo = My.Resources.Tipo_soluzione_di_primo_livello & " " & My.Resources.da & " " & DelPrefix
 				' All three solution-type levels apply the Guid.Empty test to both values before
@@ -525,7 +525,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TipoSoluzioneLivello2
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoSoluzione2
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Tipo soluzione di secondo livello )
 				DescrizioneCampo = My.Resources.Tipo_soluzione_di_secondo_livello & " " & My.Resources.da & " " & DelPrefix
 				If ValoreStringaVecchio <> Guid.Empty.ToString Then
@@ -540,7 +540,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.TipoSoluzioneLivello3
+			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoSoluzione3
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Tipo soluzione di terzo livello )
 				DescrizioneCampo = My.Resources.Tipo_soluzione_di_terzo_livello & " " & My.Resources.da & " " & DelPrefix
 				If ValoreStringaVecchio <> Guid.Empty.ToString Then
@@ -554,13 +554,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.NoteSoluzione
+			Case CodiceCampoModificatoInChiamata350.CampoNoteSoluzione
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Note soluzione)
 				DescrizioneCampo = My.Resources.Note_soluzione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataChiusura
+			Case CodiceCampoModificatoInChiamata350.CampoDataChiusura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data chiusura)
 				DescrizioneCampo = My.Resources.Data_chiusura & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -574,13 +574,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreChiusura
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreChiusura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore chiusura)
 				DescrizioneCampo = My.Resources.Operatore_chiusura & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataValutazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data valutazione)
 				DescrizioneCampo = My.Resources.Data_valutazione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -594,25 +594,25 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreValutazione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore valutazione)
 				DescrizioneCampo = My.Resources.Operatore_valutazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.Valutazione
+			Case CodiceCampoModificatoInChiamata350.CampoValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Valutazione)
 				DescrizioneCampo = My.Resources.Valutazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.NoteValutazione
+			Case CodiceCampoModificatoInChiamata350.CampoNoteValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Note Valutazione)
 				DescrizioneCampo = My.Resources.Note_valutazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataRiapertura
+			Case CodiceCampoModificatoInChiamata350.CampoDataRiapertura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data riapertura)
 				DescrizioneCampo = My.Resources.Data_valutazione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -626,13 +626,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreRiapertura
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreRiapertura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore riapertura)
 				DescrizioneCampo = My.Resources.Operatore_riapertura & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataAnnullamento
+			Case CodiceCampoModificatoInChiamata350.CampoDataAnnullamento
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data annullamento)
 				DescrizioneCampo = My.Resources.Data_annullamento & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -646,13 +646,13 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreAnnullato
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreAnnullamento
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore Annullato)
 				DescrizioneCampo = My.Resources.Operatore_annullamento & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
-			Case CodiceCampoModificatoInChiamata350.DataApprovazione
+			Case CodiceCampoModificatoInChiamata350.CampoDataApprovazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data approvazione)
 				DescrizioneCampo = My.Resources.Data_approvazione & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
@@ -666,7 +666,7 @@ Partial Public Class FormLogModifiche
 					DescrizioneCampo = DescrizioneCampo & StringaNulla_internal & EndSuffix
 				End If
 
-			Case CodiceCampoModificatoInChiamata350.OperatoreApprovazione
+			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreApprovazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore approvazione)
 				DescrizioneCampo = My.Resources.Operatore_approvazione & " " & My.Resources.da & " " & DelPrefix
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix

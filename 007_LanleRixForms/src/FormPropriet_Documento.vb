@@ -3450,7 +3450,7 @@ Public Class FormProprietàDocumento
 
                     'Scrive il contenuto del documento su disco
                     Dim StreamDocumento As FileStream = New FileStream(NomeCompletoDocumento, FileMode.Create)
-                    StreamDocumento.Write(DocumentoCorrente.d.ToArray, 0, DocumentoCorrente.Lunghezza)
+                    StreamDocumento.Write(DocumentoCorrente.OggettoDocumento.ToArray, 0, DocumentoCorrente.Lunghezza)
 
                     StreamDocumento.Close()
 

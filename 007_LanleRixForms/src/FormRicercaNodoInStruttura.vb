@@ -191,7 +191,7 @@ Public Class FormRicercaNodoInStruttura
         '
 
         ' Imposta il colore originale della label che contiene la descrizione della postazione
-        Me.LabelDescrizionePostazione.BackColor = SystemColors.Control
+        Me.LabelDescrizionePostazione.BackColor = System.Drawing.SystemColors.Control
 
         '
         ' IMPOSTA L'ORDINE DI TAB DEI CONTROLLI

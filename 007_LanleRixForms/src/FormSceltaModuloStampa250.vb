@@ -52,20 +52,20 @@ Public Class FormSceltaModuloStampa250
 
         Select Case TipoModulo
 
-            Case LanleRix.ModuliStampa.TipoModulo.ModuloStampaChiamate
+            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
                 ' If the default layout cannot be read, the dialog is never shown and the method
                 ' returns GUID_NULLO.
-                If CaricaModuloStampaPredefinito(LanleRix.ModuliStampa.TipoModulo.ModuloStampaChiamate) = True Then
+                If CaricaModuloStampaPredefinito(LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE) = True Then
                     CaricaModuliStampa(TipoModulo)
                     Me.ShowDialog()
                 End If
 
-            Case LanleRix.ModuliStampa.TipoModulo.ModuloStampaHardware
+            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
 
                 'verifica della versione del database 
                 If VersioneDataBase_internal >= New Version(3, 0, 0) Then
-                    If CaricaModuloStampaPredefinito(LanleRix.ModuliStampa.TipoModulo.ModuloStampaHardware) = True Then
+                    If CaricaModuloStampaPredefinito(LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE) = True Then
                         CaricaModuliStampa(TipoModulo)
                         Me.ShowDialog()
                     End If
@@ -156,9 +156,9 @@ Public Class FormSceltaModuloStampa250
 
         If Errore = False Then
             Select Case TipoModulo
-                Case ModuliStampa.TipoModulo.ModuloStampaChiamate
+                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                     Istruzione = "Select SIDModuloStampaChiamate, ModuloStampaChiamateBloccato"
-                Case ModuliStampa.TipoModulo.ModuloStampaHardware
+                Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                     Istruzione = "Select SIDModuloStampaHardware, ModuloStampaHardwareBloccato"
             End Select
 

@@ -293,7 +293,7 @@ Public Class FormSchedaPostazione302
         '***********************************************************
         mLanleRixModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
-        NomeFile = mLanleRixModuliComuni.SalvaOggettoPostazioneXML(NomeServer_internal, NomeDataBase_internal, OggettoProprietàPostazione302.SIDOrganizzazione, OggettoProprietàPostazione302.SIDPostazione)
+        mLanleRixModuliComuni.SalvaOggettoPostazioneXML(NomeServer_internal, NomeDataBase_internal, OggettoProprietàPostazione302.SIDOrganizzazione, OggettoProprietàPostazione302.SIDPostazione)
 
     End Sub
 

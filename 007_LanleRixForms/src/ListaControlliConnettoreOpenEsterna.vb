@@ -58,10 +58,10 @@ Public Class ListaControlliConnettoreOpenEsterna
             ' A catalogue version already present locally is offered as an upgrade rather than an
             ' install.
             If ListaConnettoriOpenInstallati_internal.ContainsKey(OpenConnectorCorrente.UniqueKey) Then
-                OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.UPGRADE_VERSION
+                OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.INSTALLA_CONNETTORE
                 OpenConnectorCorrente.IsInstalled = True
             Else
-                OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.INSTALL_VERSION
+                OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.INSTALLA_CONNETTORE
                 OpenConnectorCorrente.IsInstalled = False
             End If
 
@@ -76,7 +76,7 @@ Public Class ListaControlliConnettoreOpenEsterna
             Dim OpenConnectorCorrente As OpenConnector = inst_versione.Value
 
             OpenConnectorCorrente.IsInstalled = True
-            OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.UPGRADE_VERSION
+            OpenConnectorCorrente.InstallAction = OpenConnectorInstallAction.INSTALLA_CONNETTORE
 
             ' A downloadable entry with the same key wins. The installed copy was still flagged
             ' above but is dropped.

@@ -106,7 +106,7 @@ Public Class ListaOperazioniControlloScorrevole
             RicalcolaEImpostaNuovaAltezzaListaControlliInterna()
         Else
             For i = 0 To Me.Controls.Count - 1
-                If CType(Me.Controls.Item(i), ListaOperazioniControlloContenuto_virtual).TipoControllo = TipoOggettoControlloNellaListaOperazioniPianoOperativo.OPERAZIONE_INIZIALE_PIANO_OPERATIVO Then
+                If CType(Me.Controls.Item(i), ListaOperazioniControlloContenuto_virtual).TipoControllo = TipoOperazionePianoOperativo.OPERAZIONE_START Then
                     MsgBox(My.Resources.La_bozza_contiene_già_un_punto_di_avvio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Else
                     Me.Controls.Add(ControlloOperazione)

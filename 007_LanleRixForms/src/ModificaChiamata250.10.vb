@@ -484,7 +484,7 @@ Partial Public Class ModificaChiamata250
         Dim NumeroPagine As Integer = 0
         Dim NumeroOrientamento As Integer = 0
 
-        SIDModuloStampaChiamateSelezionato = Form250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, LanleRix.ModuliStampa.TipoModulo.MODULO_CHIAMATE, NomeModulo, NumeroPagine, NumeroOrientamento)
+        SIDModuloStampaChiamateSelezionato = Form250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE, NomeModulo, NumeroPagine, NumeroOrientamento)
         ' Guids are compared through their text form here. This gives the same result as comparing
         ' the values.
         If SIDModuloStampaChiamateSelezionato.ToString = GUID_NULLO.ToString Then Exit Sub

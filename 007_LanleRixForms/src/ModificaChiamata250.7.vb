@@ -427,7 +427,7 @@ Partial Public Class ModificaChiamata250
 
         Mese = Microsoft.VisualBasic.Right("00" & Month(DataAperturaChiamata), 2)
 
-        Giorno = Microsoft.VisualBasic.Right("00" & Day(DataAperturaChiamata), 2)
+        Giorno = Microsoft.VisualBasic.Right("00" & DateAndTime.Day(DataAperturaChiamata), 2)
 
         Ora = Microsoft.VisualBasic.Right("00" & Hour(DataAperturaChiamata), 2)
 

@@ -203,7 +203,7 @@ Partial Public Class ModificaChiamata300
         Dim CalendarioMeseString = Strings.Right("00" & Month(DataAperturaChiamata), 2)
 
         'giorni
-        Dim CalendarioGiornoString = Strings.Right("00" & Day(DataAperturaChiamata), 2)
+        Dim CalendarioGiornoString = Strings.Right("00" & DateAndTime.Day(DataAperturaChiamata), 2)
 
         'ore
         Dim CalendarioOraString = Strings.Right("00" & Hour(DataAperturaChiamata), 2)

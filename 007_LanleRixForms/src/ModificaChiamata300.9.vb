@@ -400,7 +400,7 @@ Partial Public Class ModificaChiamata300
 		NomeFileExcel = ""
 		ColonnaPerFiltro = 0
 		TipoColonnaPerFiltro = 0
-		SIDModuloStampaChiamateSelezionato = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, LanleRix.ModuliStampa.TipoModulo.STSChiamate, NomeFileExcel, ColonnaPerFiltro, TipoColonnaPerFiltro)
+		SIDModuloStampaChiamateSelezionato = FormSceltaModuloStampa.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE, NomeFileExcel, ColonnaPerFiltro, TipoColonnaPerFiltro)
 
 		' GUID_NULLO means no print module was chosen.
 		If SIDModuloStampaChiamateSelezionato.ToString <> GUID_NULLO.ToString Then

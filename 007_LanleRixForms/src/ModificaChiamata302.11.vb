@@ -531,7 +531,7 @@ Partial Public Class ModificaChiamata302
         Dim RevSta As Integer = 0
         Dim PagSta As Integer = 0
 
-        SIDModuloStampaChiamateSelezionato = FinestraChi.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, ModuliStampa.TipoModulo.CHIAMATE, CodModSta, RevSta, PagSta)
+        SIDModuloStampaChiamateSelezionato = FinestraChi.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE, CodModSta, RevSta, PagSta)
 
         ' GUID_NULLO means no print module was chosen in the selection dialog.
         If SIDModuloStampaChiamateSelezionato.ToString() <> GUID_NULLO.ToString() Then

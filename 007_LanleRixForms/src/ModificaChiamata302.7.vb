@@ -167,7 +167,7 @@ Partial Public Class ModificaChiamata302
     ''' convert gives False and leaves ValoreAllarmeChiamate unchanged. A missing key also gives
     ''' False.
     ''' </summary>
-    Public Function LeggiChiaveLogiXticaAllarmeChiamate(ByRef ValoreAllarmeChiamate As Integer) As Boolean
+    Public Shared Function LeggiChiaveLogiXticaAllarmeChiamate(ByRef ValoreAllarmeChiamate As Integer) As Boolean
         Dim ChiaveLogiXtica As Microsoft.Win32.RegistryKey
         Dim Esito As Boolean
 

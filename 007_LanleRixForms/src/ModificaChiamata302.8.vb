@@ -132,7 +132,7 @@ Partial Public Class ModificaChiamata302
         ' dropped.
         Anno = Microsoft.VisualBasic.Right("0000" & Year(DataAperturaChiamata), 4)
         Mese = Microsoft.VisualBasic.Right("00" & Month(DataAperturaChiamata), 2)
-        Giorno = Microsoft.VisualBasic.Right("00" & Day(DataAperturaChiamata), 2)
+        Giorno = Microsoft.VisualBasic.Right("00" & DateAndTime.Day(DataAperturaChiamata), 2)
         Ora = Microsoft.VisualBasic.Right("00" & Hour(DataAperturaChiamata), 2)
         Minuto = Microsoft.VisualBasic.Right("00" & Minute(DataAperturaChiamata), 2)
 

@@ -317,7 +317,7 @@ Public Class ModificaChiamata350
         Dim GuidModuloStampa As Guid = GUID_NULLO
         Dim GuidCategoriaModuloStampa As Guid = GUID_NULLO
         Dim NomeAziendaRicevente As String = ""
-        Dim TipoModulo As TipoModulo = TipoModulo.Ticket
+        Dim TipoModulo As TipoModulo = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
         ' The search starts from the organization SID with no category.
         GuidModuloStampa = Me.SIDOrganizzazione_internal
@@ -327,13 +327,13 @@ Public Class ModificaChiamata350
         ' currently shown on the problem type page.
         Select Case Me.TipoOggetto_internal
             Case TipoOggettoChiamata.Postazione
-                TipoModulo = TipoModulo.Ticket_postazione
+                TipoModulo = TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
             Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
-                TipoModulo = TipoModulo.Ticket_configurazione
+                TipoModulo = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             Case TipoOggettoChiamata.Contratto
-                TipoModulo = TipoModulo.Ticket_contratto
+                TipoModulo = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             Case Else
-                TipoModulo = TipoModulo.Ticket
+                TipoModulo = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
         End Select
 
         'verifico se ci sono moduli di stampa associati alla categoria

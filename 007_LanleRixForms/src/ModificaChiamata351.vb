@@ -363,7 +363,7 @@ Public Class ModificaChiamata351
         Dim SIDOrganizzazione As Guid = ModuloFunzioni.GUID_NULLO
         Dim SIDModulo As Guid = ModuloFunzioni.GUID_NULLO
         Dim NomeModulo As String = ""
-        Dim TipoModuloAScegliere As ModuliStampa.TipoModulo = ModuliStampa.TipoModulo.ChiamateVarie
+        Dim TipoModuloAScegliere As ModuliStampa.TipoModulo = ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
         SIDOrganizzazione = Me.SIDOrganizzazione_internal
         SIDModulo = ModuloFunzioni.GUID_NULLO
@@ -372,13 +372,13 @@ Public Class ModificaChiamata351
         ' ChiamateVarie, which is a different type from scheda_lavorazione_chiamate_varie.
         Select Case Me.TipoOggetto_internal
             Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
-                TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_servizi_assistenza
+                TipoModuloAScegliere = ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
-                TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_riparazioni
+                TipoModuloAScegliere = ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
-                TipoModuloAScegliere = ModuliStampa.TipoModulo.scheda_lavorazione_chiamate_varie
+                TipoModuloAScegliere = ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             Case Else
-                TipoModuloAScegliere = ModuliStampa.TipoModulo.ChiamateVarie
+                TipoModuloAScegliere = ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
 
         End Select
 

@@ -731,7 +731,7 @@ Partial Public Class ModificaPostazione302
          DataGridViewImageAndTextCell = GrigliaElencoAssistiti.Item(.Columns.Item(NOME_COLONNA_DESCRIZIONE_ASSISTITO).Index, Index)
          ' Red text and the forbidden icon mark the single row as an error message, not as a
          ' workstation.
-         DataGridViewImageAndTextCell.Style.ForeColor = Color.Red
+         DataGridViewImageAndTextCell.Style.ForeColor = System.Drawing.Color.Red
          DataGridViewImageAndTextCell.Testo = StringaErrore
          DataGridViewImageAndTextCell.Immagine = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 
@@ -767,7 +767,7 @@ Partial Public Class ModificaPostazione302
          Index = .Rows.Add
          Dim DataGridRow As DataGridViewRow = .Rows.Item(Index)
          DataGridViewImageAndTextCell = GrigliaElencoAssistenti.Item(.Columns.Item(NOME_COLONNA_DESCRIZIONE_ASSISTENTE).Index, Index)
-         DataGridViewImageAndTextCell.Style.ForeColor = Color.Red
+         DataGridViewImageAndTextCell.Style.ForeColor = System.Drawing.Color.Red
          DataGridViewImageAndTextCell.Testo = StringaErrore
          DataGridViewImageAndTextCell.Immagine = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 

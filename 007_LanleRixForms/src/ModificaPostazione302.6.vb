@@ -216,7 +216,7 @@ Partial Public Class ModificaPostazione302
                     ' The modified flag is cleared before CaricaControlli, so the reload does not
                     ' start out flagged as changed.
                     SwValoriModificati = False
-                    SIDPostazione = postazioneassistito.SIDAssistenteAssistito
+                    SIDPostazione_internal = postazioneassistito.SIDAssistenteAssistito
                     CaricaControlli()
                     TabControlPostazione.SelectTab(0)
                     TextBoxDescrizionePostazione.Focus()
@@ -250,7 +250,7 @@ Partial Public Class ModificaPostazione302
                 End If
                 If risposta = MsgBoxResult.Yes Then
                     SwValoriModificati = False
-                    SIDPostazione = postazioneassistente.SIDAssistenteAssistito
+                    SIDPostazione_internal = postazioneassistente.SIDAssistenteAssistito
                     CaricaControlli()
                     TabControlPostazione.SelectTab(0)
                     TextBoxDescrizionePostazione.Focus()
@@ -393,7 +393,7 @@ Partial Public Class ModificaPostazione302
                                 centrosubcostoid = .GetGuid(0)
                                 centrosubcostotestomsg = Trim(.GetString(1))
                                 centrosubcostoitem = New ImageControlItem
-                                centrosubcostoitem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CENTROSUBCOSTO))
+                                centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO))
                                 ' The GUID_SISTEMA row stands for "second level not defined". It
                                 ' gets a localised label instead of its stored description, but
                                 ' keeps GUID_SISTEMA as its tag so it is saved like any other row.
@@ -443,7 +443,7 @@ Partial Public Class ModificaPostazione302
                     ' centre, so the stored value stays as it was. The first two levels are then
                     ' locked.
                     centrosubcostoitem = New ImageControlItem
-                    centrosubcostoitem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                    centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
                     centrosubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
                     centrosubcostoitem.Tag = SIDCentroSubCosto
                     ImageComboCentriSubCosto.AddItem(centrosubcostoitem)
@@ -519,7 +519,7 @@ Partial Public Class ModificaPostazione302
                                 centrosubsubcostoid = .GetGuid(0)
                                 centrosubsubcostotestomsg = Trim(.GetString(1))
                                 centrosubsubcostoitem = New ImageControlItem
-                                centrosubsubcostoitem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CENTROSUBSUBCOSTO))
+                                centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO))
                                 If centrosubsubcostoid = GUID_SISTEMA Then
                                     centrosubsubcostoitem.Text = My.Resources.Resources.Centro_di_costo_terzo_livello_non_definito
                                     centrosubsubcostoitem.Tag = GUID_SISTEMA
@@ -554,13 +554,13 @@ Partial Public Class ModificaPostazione302
                     Next
                     ImageComboCentriSubCosto.Clear()
                     centrosubsubcostoitem = New ImageControlItem
-                    centrosubsubcostoitem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                    centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
                     centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
                     centrosubsubcostoitem.Tag = SIDCentroSubCosto
                     ImageComboCentriSubCosto.AddItem(centrosubsubcostoitem)
                     ImageComboCentriSubCosto.SelectedIndex = 0
                     centrosubsubcostoitem = New ImageControlItem
-                    centrosubsubcostoitem.Image = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
+                    centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
                     centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
                     centrosubsubcostoitem.Tag = SIDCentroSubSubCosto
                     ImageComboCentriSubSubCosto.AddItem(centrosubsubcostoitem)

@@ -72,6 +72,68 @@ Public Module ModuloFunzioni
         End Get
     End Property
 
+    Public Const MINUTI_IN_UN_ORA As Integer = 60
+    Public Const MINUTI_IN_UN_GIORNO As Integer = 24 * MINUTI_IN_UN_ORA
+
+    ''' <summary>
+    ''' Debug trace of the plan forms (#If DEBUG): writes the collected pieces as one line to the
+    ''' debug output and returns that text.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function ListaDebugToString(ByVal Lista As List(Of String)) As String
+        Dim Testo As String = String.Concat(Lista)
+        Debug.WriteLine(Testo)
+        Return Testo
+    End Function
+
+    ''' <summary>
+    ''' The varbinary value as a T-SQL literal (0x...), as the log form puts it into suser_sname(...).
+    ''' Nothing gives 0x0.
+    ''' </summary>
+    Public Function BinaryToSQLString(ByVal ValoreBinario As Byte()) As String
+        If ValoreBinario Is Nothing Then Return "0x0"
+        Return "0x" & New LanleRix.ModuliComuni.ModuliComuni(30).BinaryToString(ValoreBinario)
+    End Function
+
+    ''' <summary>
+    ''' True when the object (hardware, workstation or enterprise service) is authorised for the
+    ''' problem type, as the database's dbo.FNTipoProblema*Autorizzat* functions decide. Other object
+    ''' kinds, a failed read or a NULL answer give False.
+    ''' </summary>
+    Public Function LeggiOggettoCompatibileConTipoProblema(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid,
+                                                          ByVal SIDTipoProblema1 As Guid, ByVal SIDTipoProblema2 As Guid, ByVal SIDTipoProblema3 As Guid,
+                                                          ByVal TipoOggetto As TipoOggettoChiamata, ByVal SIDOggetto As Guid) As Boolean
+        Dim Funzione As String
+        Select Case TipoOggetto
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
+                Funzione = "dbo.FNTipoProblemaOggettoHardwareAutorizzato"
+            Case TipoOggettoChiamata.POSTAZIONE
+                Funzione = "dbo.FNTipoProblemaPostazioneAutorizzata"
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
+                Funzione = "dbo.FNTipoProblemaServizioEnterpriseAutorizzato"
+            Case Else
+                Return False
+        End Select
+        Dim Risultato As Boolean = False
+        Try
+            Using Connessione As New SqlConnection(New SP(ConnectionTimeOut).StringaConnessione(NomeServer, NomeDatabase))
+                Connessione.Open()
+                Using Comando As New SqlCommand("select " & Funzione & "(@SIDOrganizzazione, @SIDTipoProblema1, @SIDTipoProblema2, @SIDTipoProblema3, @SIDOggetto)", Connessione)
+                    Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
+                    Comando.Parameters.AddWithValue("@SIDTipoProblema1", SIDTipoProblema1)
+                    Comando.Parameters.AddWithValue("@SIDTipoProblema2", SIDTipoProblema2)
+                    Comando.Parameters.AddWithValue("@SIDTipoProblema3", SIDTipoProblema3)
+                    Comando.Parameters.AddWithValue("@SIDOggetto", SIDOggetto)
+                    Dim Valore As Object = Comando.ExecuteScalar()
+                    Risultato = (Valore IsNot Nothing AndAlso Not IsDBNull(Valore) AndAlso CBool(Valore))
+                End Using
+            End Using
+        Catch ex As Exception
+            Risultato = False
+        End Try
+        Return Risultato
+    End Function
+
     Public Function TogliCaratteriDaStringa(ByVal Stringa As String, ByVal CaratteriDaTogliere As String) As String
         Return CreaHardwareMultiplo302.TogliCaratteriDaStringa(Stringa, CaratteriDaTogliere)
     End Function

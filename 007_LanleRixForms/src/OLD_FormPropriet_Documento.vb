@@ -2777,7 +2777,7 @@ Public Class OLD_FormProprietàDocumento
 
                     Dim FileLocale As New FileStream(NomeFileLocale, FileMode.Create)
                     'Il Memory Stream contiene già il file completo, non devo copiare.
-                    FileLocale.Write(RigaDaMostrare.d.ToArray, 0, RigaDaMostrare.Lunghezza)
+                    FileLocale.Write(RigaDaMostrare.OggettoDocumento.ToArray, 0, RigaDaMostrare.Lunghezza)
                     FileLocale.Close()
 
 

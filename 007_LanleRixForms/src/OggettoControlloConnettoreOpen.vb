@@ -205,7 +205,7 @@ Public Class OggettoControlloConnettoreOpen
         ' Server connectors keep the tool in HomeDirectory itself, and the others keep it in its
         ' bin folder. HomeDirectory is joined without a separator, so it must end with one. Shell
         ' does not wait for the tool to exit.
-        If Metadati_internal.ConnectorType = ConnectorType.Server Then
+        If Metadati_internal.ConnectorType = ConnectorType.NT_SERVICE Then
             Try
                 Shell(Metadati_internal.HomeDirectory & "DormeNix.CustomConfiguration.exe", AppWinStyle.NormalFocus, False)
             Catch ex As Exception

@@ -99,7 +99,7 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                     TipoAggiornamento = 0
 
-                    TipoLogging = TipoLogging.Errori
+                    TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
 
                     GiorniCancellazioneLog = 1
 
@@ -129,7 +129,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                         If VersioneConnettore <= New Version("2.5.13") Then
                             'Leggo il ConnectionTimeOut
                             Select Case OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore)
-                                Case ReturnGestioneInformazioniAvanzate.Letto
+                                Case ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA
                                 Case Else
                                     ' Any result other than Letto falls back to the minimum
                                     ' timeout.
@@ -141,7 +141,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO
                         Else
                             Select Case OggettoRemoto.LeggiInformazioniAvanzate20(ConnectionTimeOutConnettore, AsyncQueryTimeOutConnettore, SleepThreadTimeOutConnettore)
-                                Case ReturnGestioneInformazioniAvanzate.Letto
+                                Case ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA
                                 ' The same fallback as above, applied to all three timeouts.
                                 Case Else
                                     'Problemi durante la lettura delle informazioni avanzate
@@ -164,7 +164,7 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                 TipoAggiornamento = 0
 
-                TipoLogging = TipoLogging.Errori
+                TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
 
                 GiorniCancellazioneLog = 1
 
@@ -208,47 +208,47 @@ Partial Public Class ProprietàConnettoreBrariDex
             ' where events go (SQL Server, application log). A value not listed here leaves the
             ' controls unchanged.
             Select Case TipoLogging
-                Case TipoLogging.Errori
+                Case TipoLogging.TIPO_CRITICAL_SYSTEM
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False     'OK
                     CheckBoxRegistraApplicationLog.Checked = True 'OK
 
-                Case TipoLogging.ErroriBD
+                Case TipoLogging.TIPO_CRITICAL_SQL
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True      'OK
                     CheckBoxRegistraApplicationLog.Checked = False 'OK
 
-                Case TipoLogging.ErroriTutti
+                Case TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True      'OK
                     CheckBoxRegistraApplicationLog.Checked = True 'OK
 
-                Case TipoLogging.ErroriWarning
+                Case TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False      'OK
                     CheckBoxRegistraApplicationLog.Checked = True 'OK
 
-                Case TipoLogging.ErroriWarningBD
+                Case TipoLogging.TIPO_WARNING_CRITICAL_SQL
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True       'OK
                     CheckBoxRegistraApplicationLog.Checked = False 'OK
 
-                Case TipoLogging.ErroriWarningTutti
+                Case TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True       'OK
                     CheckBoxRegistraApplicationLog.Checked = True  'OK
 
-                Case TipoLogging.ErroriWarningInfo
+                Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False      'OK
                     CheckBoxRegistraApplicationLog.Checked = True 'OK
 
-                Case TipoLogging.ErroriWarningInfoBD
+                Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True      'OK
                     CheckBoxRegistraApplicationLog.Checked = False 'OK
 
-                Case TipoLogging.Tutti
+                Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True      'OK
                     CheckBoxRegistraApplicationLog.Checked = True  'OK

@@ -219,7 +219,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                     End If
 
                     Select Case StatoEsecuzioneServizio
-                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.PROCESSO_COMPLETATO_CON_SUCCESSO
+                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_SUCCESSO
                             LabelStatoServizio.Text = My.Resources.COMPLETATO_CORRETTAMENTE
                             LabelStatoServizio.ForeColor = Color.Black
                             LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
@@ -275,7 +275,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             CheckBoxRegistraApplicationLog.Enabled = True
                             UpDownGiorniCancellazioneLog.Enabled = True
 
-                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.PROCESSO_COMPLETATO_CON_ERRORI
+                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_ERRORI
                             LabelStatoServizio.Text = My.Resources.COMPLETATO_CON_ERRORI
                             LabelStatoServizio.ForeColor = Color.Black
                             LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
@@ -321,7 +321,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             CheckBoxRegistraApplicationLog.Enabled = True
                             UpDownGiorniCancellazioneLog.Enabled = True
 
-                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.PROCESSO_IN_ATTESA
+                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ATTESA
                             LabelStatoServizio.Text = My.Resources.IN_ATTESA
                             LabelStatoServizio.ForeColor = Color.Black
                             LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
@@ -368,7 +368,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             UpDownGiorniCancellazioneLog.Enabled = True
 
 
-                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.PROCESSO_IN_ESECUZIONE
+                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ESECUZIONE
                             LabelStatoServizio.Text = My.Resources.IN_ESECUZIONE
                             LabelStatoServizio.ForeColor = Color.Red
                             LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
@@ -396,7 +396,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             CheckBoxRegistraApplicationLog.Enabled = False
                             UpDownGiorniCancellazioneLog.Enabled = False
 
-                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.PROCESSO_INTERROTTO_CON_ERRORI
+                        Case BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                             LabelStatoServizio.Text = My.Resources.INTERROTTO_CON_ERRORI
                             LabelStatoServizio.ForeColor = Color.Black
                             LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)

@@ -120,7 +120,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                     OggettoRemoto.LeggiTipoLogging(TipoLogging, GiorniCancellazioneLog)
 
                     ' If the advanced settings cannot be read, the minimum timeout is used.
-                    If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) <> ReturnGestioneInformazioniAvanzate.Ottenuto Then
+                    If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) <> ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA Then
                         ConnectionTimeOutConnettore = CONNECTION_TIME_OUT_MINIMO
                     End If
 
@@ -129,13 +129,13 @@ Partial Public Class ProprietàConnettoreBrariDex
                     ' rule when saving, so the two must change together.
                     If VersioneDataBase < New Version(3, 5, 0) Then
                         Select Case TipoAggiornamento
-                            Case TipoAggiornamento.AbbinamentoNetBIOS
+                            Case TipoAggiornamento.AGGIORNA_NET_BIOS
                                 RadioButtonAggiornaNetBIOS.Checked = True
-                            Case TipoAggiornamento.AbbinamentoMAC
+                            Case TipoAggiornamento.AGGIORNA_MAC_ADDRESS
                                 RadioButtonAggiornaMAC.Checked = True
                         End Select
                     Else
-                        TipoAggiornamento = TipoAggiornamento.AbbinamentoNetBIOS
+                        TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS
                         RadioButtonAggiornaNetBIOS.Checked = True
                         RadioButtonAggiornaNetBIOS.Enabled = False
                         RadioButtonAggiornaMAC.Enabled = False
@@ -143,39 +143,39 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                     ' Three levels times three destinations: application log, SQL Server, or both.
                     Select Case TipoLogging
-                        Case TipoLogging.LogCritici
+                        Case TipoLogging.TIPO_CRITICAL_SYSTEM
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case TipoLogging.LogCriticiDB
+                        Case TipoLogging.TIPO_CRITICAL_SQL
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
-                        Case TipoLogging.LogCriticiApp_DB
+                        Case TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case TipoLogging.LogCriticiWarning
+                        Case TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case TipoLogging.LogCriticiWarningDB
+                        Case TipoLogging.TIPO_WARNING_CRITICAL_SQL
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
-                        Case TipoLogging.LogCriticiWarningApp_DB
+                        Case TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case TipoLogging.LogTotale
+                        Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case TipoLogging.LogTotaleDB
+                        Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
-                        Case TipoLogging.LogTotaleApp_DB
+                        Case TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
@@ -218,7 +218,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                 End If
 
                 intRisultato = OggettoRemoto.LeggiUltimaEsecuzioneProcesso(datProcessoEseguito)
-                If intRisultato = ReturnGestionePianificazione.ProcessoEsaminato Then
+                If intRisultato = ReturnGestionePianificazione.LETTURA_ULTIMA_ESECUZIONE_ESEGUITA Then
                     ' DATA_DUMMY marks a process that has never run.
                     If datProcessoEseguito = DATA_DUMMY Then
                         LabelUltimaEsecuzioneProcesso.Text = My.Resources.Mai.ToUpper
@@ -241,13 +241,13 @@ Partial Public Class ProprietàConnettoreBrariDex
         ' Must match the version rule in TestaConnessioneConsole.
         If VersioneDataBase < New Version(3, 5, 0) Then
             If RadioButtonAggiornaNetBIOS.Checked Then
-                TipoAggiornamento = TipoAggiornamento.AbbinamentoNetBIOS
+                TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS
             Else
-                TipoAggiornamento = TipoAggiornamento.AbbinamentoMAC
+                TipoAggiornamento = TipoAggiornamento.AGGIORNA_MAC_ADDRESS
             End If
 
         Else
-            TipoAggiornamento = TipoAggiornamento.AbbinamentoNetBIOS
+            TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS
 
         End If
 
@@ -460,32 +460,32 @@ Partial Public Class ProprietàConnettoreBrariDex
 
         If RadioButtonTipoLogCritici.Checked Then
             If CheckBoxRegistraSQLServer.Checked And CheckBoxRegistraApplicationLog.Checked Then
-                TipoLogging = TipoLogging.LogCriticiApp_DB
+                TipoLogging = TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
             ElseIf CheckBoxRegistraSQLServer.Checked Then
-                TipoLogging = TipoLogging.LogCriticiDB
+                TipoLogging = TipoLogging.TIPO_CRITICAL_SQL
             Else
                 ' Application-log-only is the fallback whenever SQL Server is unticked. The check
                 ' box handlers keep at least one destination ticked, so "neither" never reaches
                 ' the server.
-                TipoLogging = TipoLogging.LogCritici
+                TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
             End If
 
         ElseIf RadioButtonTipoLogCriticiWarning.Checked Then
             If CheckBoxRegistraSQLServer.Checked And CheckBoxRegistraApplicationLog.Checked Then
-                TipoLogging = TipoLogging.LogCriticiWarningApp_DB
+                TipoLogging = TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
             ElseIf CheckBoxRegistraSQLServer.Checked Then
-                TipoLogging = TipoLogging.LogCriticiWarningDB
+                TipoLogging = TipoLogging.TIPO_WARNING_CRITICAL_SQL
             Else
-                TipoLogging = TipoLogging.LogCriticiWarning
+                TipoLogging = TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
             End If
 
         Else
             If CheckBoxRegistraSQLServer.Checked And CheckBoxRegistraApplicationLog.Checked Then
-                TipoLogging = TipoLogging.LogTotaleApp_DB
+                TipoLogging = TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
             ElseIf CheckBoxRegistraSQLServer.Checked Then
-                TipoLogging = TipoLogging.LogTotaleDB
+                TipoLogging = TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
             Else
-                TipoLogging = TipoLogging.LogTotale
+                TipoLogging = TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
             End If
 
         End If

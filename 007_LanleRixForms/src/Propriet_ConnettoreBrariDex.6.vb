@@ -69,11 +69,11 @@ Partial Public Class ProprietàConnettoreBrariDex
                     ' A thrown call is treated as ErroreFatale and keeps its message. A non-OK
                     ' return without an exception leaves the message empty, so the generic server
                     ' text is shown instead.
-                    RispostaGestionePianificazione = BrariDex.MetodiRemoti.ReturnGestionePianificazione.ErroreFatale
+                    RispostaGestionePianificazione = BrariDex.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_FALLITA
                     MessaggioRecuperaPianificaAggiornamentoIncrementale = ex.Message
                 End Try
 
-                If (RispostaGestionePianificazione <> BrariDex.MetodiRemoti.ReturnGestionePianificazione.OK) Then
+                If (RispostaGestionePianificazione <> BrariDex.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_ESEGUITA) Then
                     If (Trim(MessaggioRecuperaPianificaAggiornamentoIncrementale) <> "") Then
                         MsgBox(MessaggioRecuperaPianificaAggiornamentoIncrementale, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Else
@@ -100,10 +100,10 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                         ' Both settings are written before the service is restarted so the restart
                         ' picks them up. A failure is reported but does not stop the restart.
-                        If (ImpostaAggiornamento() <> BrariDex.MetodiRemoti.ReturnGestioneTipoAggiornamento.OK) Then
+                        If (ImpostaAggiornamento() <> BrariDex.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA) Then
                             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_aggiornamento_dei_dati_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End If
-                        If (ImpostaTipoLog() <> BrariDex.MetodiRemoti.ReturnGestioneTipoAggiornamento.OK) Then
+                        If (ImpostaTipoLog() <> BrariDex.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA) Then
                             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_registrazione_degli_eventi_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End If
 

@@ -128,7 +128,7 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                 ' Nothing is read back from this call, so the outcome of the import itself is not
                 ' reported in this panel.
-                OggettoRemoto.EseguiAggiornamentoOneWay(BrariDex.MetodiRemoti.EsecuzioneTipoAggiornamento.Incrementale, TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, DATA_DUMMY)
+                OggettoRemoto.EseguiAggiornamentoOneWay(BrariDex.MetodiRemoti.EsecuzioneTipoAggiornamento.AGGIORNAMENTO_INCREMENTALE, TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, DATA_DUMMY)
 
 
             Else
@@ -178,7 +178,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                         DominioWorkGroupLimite = ""
                     End If
 
-                    OggettoRemoto.EseguiAggiornamentoOneWay(BrariDex.MetodiRemoti.EsecuzioneTipoAggiornamento.Completo, TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, DATA_DUMMY)
+                    OggettoRemoto.EseguiAggiornamentoOneWay(BrariDex.MetodiRemoti.EsecuzioneTipoAggiornamento.AGGIORNAMENTO_TOTALE, TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, DATA_DUMMY)
 
                 Else
                     MsgBox(My.Resources.Problemi_di_comunicazione_con_il_servizio_di_aggiornamento_Il_comando_di_esecuzione_del_servizio_non_è_stato_inviato, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -242,13 +242,13 @@ Partial Public Class ProprietàConnettoreBrariDex
                 Catch ex As Exception
                     ' The exception text is kept so it can be shown instead of the generic
                     ' server-side error message.
-                    SwSuccesso = LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.PianificazioneErroreComunicazione
+                    SwSuccesso = LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_FALLITA
                     StringaErrore = ex.Message
                 End Try
 
                 ' Any result other than PianificazioneRiuscita counts as failure, and then no
                 ' restart is offered.
-                If (SwSuccesso <> LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.PianificazioneRiuscita) Then
+                If (SwSuccesso <> LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_ESEGUITA) Then
                     If (Trim(StringaErrore) <> "") Then
                         MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Else

@@ -72,7 +72,7 @@ Partial Public Class ProprietàConnettoreBrariDex
     ''' This starts as unknown so nothing is taken as the service's state until the service has
     ''' actually been queried.
     ''' </summary>
-    Private StatoEsecuzioneServizio As BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio = BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.StatoSconosciuto
+    Private StatoEsecuzioneServizio As BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio = BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ATTESA
 
     Private PortaTCP As Integer
 

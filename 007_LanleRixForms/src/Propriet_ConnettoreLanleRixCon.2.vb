@@ -255,7 +255,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                 ' of LabelStatoServizio, so a change to the enabling rules must be
                                 ' made in all four branches. A state value not listed in this
                                 ' Select leaves the label and the controls unchanged.
-                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.Completato
+                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CORRETTAMENTE
 
                                     LabelStatoServizio.Text = My.Resources.COMPLETATO_CORRETTAMENTE
                                     LabelStatoServizio.ForeColor = System.Drawing.Color.Black
@@ -329,7 +329,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True
                                     End If
 
-                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.ConErrori
+                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_ERRORI
 
                                     LabelStatoServizio.Text = My.Resources.COMPLETATO_CON_ERRORI
                                     LabelStatoServizio.ForeColor = System.Drawing.Color.Black
@@ -385,7 +385,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True
                                     End If
 
-                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.InAttesa
+                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ATTESA
 
                                     LabelStatoServizio.Text = My.Resources.IN_ATTESA
                                     LabelStatoServizio.ForeColor = System.Drawing.Color.Black
@@ -446,7 +446,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                 ' import is disabled, including the full-update buttons and the
                                 ' upload option. The NetBIOS and MAC buttons are the exception and
                                 ' still follow the database version.
-                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.InEsecuzione
+                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ESECUZIONE
 
                                     LabelStatoServizio.Text = My.Resources.IN_ESECUZIONE
                                     LabelStatoServizio.ForeColor = System.Drawing.Color.Red
@@ -485,7 +485,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                     CheckBoxGeneraScriptPerFloppy.Enabled = False
                                     CheckBoxCaricaAncheSystemComponent.Enabled = False
 
-                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.Interrotto
+                                Case LanleRixCon.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
 
                                     LabelStatoServizio.Text = My.Resources.INTERROTTO_CON_ERRORI
                                     LabelStatoServizio.ForeColor = System.Drawing.Color.Black

@@ -120,7 +120,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     OggettoRemoto.LeggiPercorsoKiXtart(PercorsoKiXtart)
                     ' If the advanced settings cannot be read, the timeout falls back to the
                     ' minimum.
-                    If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) = LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.EseguitoConSuccesso Then
+                    If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) = LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA Then
                     Else
                         ConnectionTimeOutConnettore = CONNECTION_TIME_OUT_MINIMO
                     End If
@@ -130,51 +130,51 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     ' two listed leaves both buttons as they were.
                     If VersioneDataBase < New Version(3, 5, 0) Then
                         Select Case TipoAggiornamento
-                            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaOggettoNetBIOS
+                            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                                 Me.RadioButtonAggiornaNetBIOS.Checked = True
-                            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaOggettoMAC
+                            Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
                                 Me.RadioButtonAggiornaMAC.Checked = True
                         End Select
                     Else
-                        TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaOggettoNetBIOS
+                        TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                         Me.RadioButtonAggiornaNetBIOS.Checked = True
                         Me.RadioButtonAggiornaNetBIOS.Enabled = False
                         Me.RadioButtonAggiornaMAC.Enabled = False
                     End If
                     Select Case TipoLogging
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiSuSQL
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiSuAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiSuSQLeAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCritici.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningoningsuSQL
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningsuAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningoningsuSQLeAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCriticiWarning.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningoningsuInfoSQL
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningoningEventsuInfoAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = False
                             CheckBoxRegistraApplicationLog.Checked = True
-                        Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningoningEventsuInfoSQLeAppEvent
+                        Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
                             RadioButtonTipoLogCriticiWarningInfo.Checked = True
                             CheckBoxRegistraSQLServer.Checked = True
                             CheckBoxRegistraApplicationLog.Checked = False
@@ -218,7 +218,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     End If
 
                 End If
-                If OggettoRemoto.LeggiUltimaEsecuzioneProcesso(Ora) = ReturnGestionePianificazione.EseguitoConSuccesso Then
+                If OggettoRemoto.LeggiUltimaEsecuzioneProcesso(Ora) = ReturnGestionePianificazione.LETTURA_ULTIMA_ESECUZIONE_ESEGUITA Then
                     ' DATA_DUMMY marks a process that has never run.
                     If Ora <> DATA_DUMMY Then
                         LabelUltimaEsecuzioneProcesso.Text = Format(Ora, FormatoDataOraLunga)

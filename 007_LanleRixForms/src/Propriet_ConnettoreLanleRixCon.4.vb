@@ -88,12 +88,12 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         Catch Errore
             ' A thrown exception is turned into a severe scheduling result. Its message is kept so
             ' the user sees the real cause instead of the generic text.
-            ErrorePianificazione = LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.ErroreGravePianificazione
+            ErrorePianificazione = LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_FALLITA
             StrErrore = Errore.Message
         End Try
 
         ' Se riscontra un errore lo mostra
-        If ErrorePianificazione <> LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.PianificazioneSalvata Then
+        If ErrorePianificazione <> LanleRixCon.MetodiRemoti.ReturnGestionePianificazione.MODIFICA_PIANIFICAZIONE_ESEGUITA Then
             ' StrErrore is filled only by the catch above. A non-saved result returned without an
             ' exception falls to the generic message.
             If Trim(StrErrore) <> "" Then
@@ -129,14 +129,14 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         Cursor = Cursors.AppStarting
 
         ' Legge la modalità di aggiornamento dall'oggetto
-        If ImpostaAggiornamento() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.Eseguito Then
+        If ImpostaAggiornamento() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA Then
             ' A failure is only reported. Logging and the service restart still run, so the server
             ' can end up with only part of the settings applied.
             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_aggiornamento_dei_dati_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' Legge la modalità di logging
-        If ImpostaTipoLog() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.Eseguito Then
+        If ImpostaTipoLog() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA Then
             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_registrazione_degli_eventi_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
@@ -312,12 +312,12 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             ' box is checked, the Application Log variant is used. For example, Critici with only
             ' SQL Server checked gives LogSoloCriticiSuDataBase.
             If CheckBoxRegistraSQLServer.Checked = True And CheckBoxRegistraApplicationLog.Checked = True Then
-                TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogSoloCriticiSuEntrambi
+                TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
             Else
                 If CheckBoxRegistraSQLServer.Checked = True Then
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogSoloCriticiSuDataBase
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL
                 Else
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogSoloCriticiSuApplicationLog
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                 End If
             End If
         Else
@@ -325,22 +325,22 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             ' the LogTutto values.
             If RadioButtonTipoLogCriticiWarning.Checked = True Then
                 If CheckBoxRegistraSQLServer.Checked = True And CheckBoxRegistraApplicationLog.Checked = True Then
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogCriticiWarningSuEntrambi
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
                 Else
                     If CheckBoxRegistraSQLServer.Checked = True Then
-                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogCriticiWarningSuSoloDataBase
+                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL
                     Else
-                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogCriticiWarningSuSoloApplicationLog
+                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                     End If
                 End If
             Else
                 If CheckBoxRegistraSQLServer.Checked = True And CheckBoxRegistraApplicationLog.Checked = True Then
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogTuttoSuEntrambi
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
                 Else
                     If CheckBoxRegistraSQLServer.Checked = True Then
-                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogTuttoSuDataBase
+                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
                     Else
-                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.LogTuttoSuApplicationLog
+                        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                     End If
                 End If
             End If
@@ -367,15 +367,15 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             If RadioButtonAggiornaNetBIOS.Checked = True Then
                 ' The radio button decides only when the database is 3.5.0 or later. For example,
                 ' a 3.4.9 database always gets AggiornaNetBios, even with the MAC option selected.
-                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaNetBios
+                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
             Else
-                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaMac
+                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
             End If
 
         Else ' Database minore tipo di aggiornamento per NetBIOS
 
             ' Imposta il tipo di aggiornemento su in base al controllo box locale
-            TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AggiornaNetBios
+            TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
 
         End If
 
@@ -484,24 +484,24 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         Cursor = Cursors.AppStarting
 
         ' Legge la modalità di aggiornamento dall'oggetto
-        If ImpostaAggiornamento() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.Eseguito Then
+        If ImpostaAggiornamento() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA Then
             ' The four updates are independent. Each failure is reported, the next one is still
             ' attempted, and the restart happens regardless.
             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_aggiornamento_dei_dati_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' Legge la modalità di logging
-        If ImpostaTipoLog() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.Eseguito Then
+        If ImpostaTipoLog() <> LanleRixCon.MetodiRemoti.ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA Then
             MsgBox(My.Resources.Impossibile_modificare_la_modalità_di_registrazione_degli_eventi_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' Legge il percorso di KiXtart 
-        If ImpostaKiXtart() <> LanleRixCon.MetodiRemoti.ReturnGestioneKiXtart.Eseguito Then
+        If ImpostaKiXtart() <> LanleRixCon.MetodiRemoti.ReturnGestioneKiXtart.MODIFICA_PERCORSO_KIXTART_ESEGUITA Then
             MsgBox(My.Resources.Impossibile_modificare_il_percorso_di_rete_di_KiXtart_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' Legge le impostazioni delle informazioni avanzate sul web service (TimeOut)
-        If ImpostaInformazioniAvanzate() <> LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.Eseguito Then
+        If ImpostaInformazioniAvanzate() <> LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.MODIFICA_INFORMAZIONI_ESEGUITA Then
             MsgBox(My.Resources.Impossibile_modificare_il_valore_ConnectionTimeOut_Alcuni_valori_potrebbero_non_essere_stati_modificati_sul_server, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 

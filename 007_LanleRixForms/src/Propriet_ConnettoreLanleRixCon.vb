@@ -70,7 +70,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
     ''' <summary>
     ''' The status starts as NonSpecificato until the service has been queried at least once.
     ''' </summary>
-    Private StatoEsecuzioneServizio As ReturnGestioneEsecuzioneServizio = ReturnGestioneEsecuzioneServizio.NonSpecificato
+    Private StatoEsecuzioneServizio As ReturnGestioneEsecuzioneServizio = ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ATTESA
 
     Private PortaTCP As Integer
     Private CambiaCheckBox As Boolean = False

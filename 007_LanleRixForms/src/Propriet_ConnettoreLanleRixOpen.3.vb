@@ -12,6 +12,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
 
         Dim Errore As Boolean = False
         Dim ErroreInterrogaServizio As Boolean = False
+        Dim servizioInstallato As Boolean = False
 
         ' Raised before DoEvents, which can dispatch other events while the query runs. Every
         ' branch falls through to the reset at the end of the method.
@@ -162,25 +163,25 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                         ' While an update is running every option is disabled, so settings cannot
                         ' change mid-run. Case Else leaves the label as it was.
                         Select Case StatoEsecuzioneServizio_internal
-                            Case ReturnGestioneEsecuzioneServizio.CompletatoCorrettamente
+                            Case ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_SUCCESSO
                                 LabelStatoServizio.Text = My.Resources.COMPLETATO_CORRETTAMENTE
                                 LabelStatoServizio.ForeColor = Color.Black
                                 LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = SystemColors.Control
                                 Call ControlliAttivaSelezionati()
-                            Case ReturnGestioneEsecuzioneServizio.CompletatoConErrori
+                            Case ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_ERRORI
                                 LabelStatoServizio.Text = My.Resources.COMPLETATO_CON_ERRORI
                                 LabelStatoServizio.ForeColor = Color.Black
                                 LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = Color.Yellow
                                 Call ControlliAttivaSelezionati()
-                            Case ReturnGestioneEsecuzioneServizio.EsecuzioneInCorso
+                            Case ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ESECUZIONE
                                 LabelStatoServizio.Text = My.Resources.IN_ESECUZIONE
                                 LabelStatoServizio.ForeColor = Color.Red
                                 LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = SystemColors.Control
                                 Call ControlliDisattivaTutti()
-                            Case ReturnGestioneEsecuzioneServizio.InterrottoConErrori
+                            Case ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                                 LabelStatoServizio.Text = My.Resources.INTERROTTO_CON_ERRORI
                                 LabelStatoServizio.ForeColor = Color.Black
                                 LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
@@ -526,13 +527,13 @@ ErroreTestConsole:
                 ComboBoxItem.Value = EntryHardwareObjectUniquenessType
 
                 Select Case EntryHardwareObjectUniquenessType
-                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.DomainAndComputerName
+                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.DOMAIN_AND_NETBIOS_NAME
                         ComboBoxItem.Text = My.Resources.Dominio_e_nome_NetBIOS
-                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.HardwareGUID
+                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.HARDWARE_GUID
                         ComboBoxItem.Text = My.Resources.GUID_hardware
-                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.SerialNumber
+                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.SERIAL_NUMBER
                         ComboBoxItem.Text = My.Resources.Serial_number
-                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.Matricola
+                    Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.ASSET_TAG
                         ComboBoxItem.Text = My.Resources.Matricola
                     Case LanleRix.StoredProcedures.HardwareObjectUniquenessType.IMEI
                         ComboBoxItem.Text = My.Resources.IMEI

@@ -38,11 +38,11 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
         ItemChiaveUnivocaObj.value = TipoChiave
         ' A type not listed here is still added, with its value but no text.
         Select Case TipoChiave
-          Case WorkstationObjectUniquenessType.DomainAndUser
+          Case WorkstationObjectUniquenessType.DOMAIN_AND_USER
             ItemChiaveUnivocaObj.Text = My.Resources.Dominio_e_utente
-          Case WorkstationObjectUniquenessType.WorkstationDescription
+          Case WorkstationObjectUniquenessType.DESCRIPTION
             ItemChiaveUnivocaObj.Text = My.Resources.Descrizione_postazione
-          Case WorkstationObjectUniquenessType.CompanyRegistry
+          Case WorkstationObjectUniquenessType.REGISTRATION_NUMBER
             ItemChiaveUnivocaObj.Text = My.Resources.Matricola_aziendale
         End Select
         ComboBoxChiaveUnivocaPostazioni.Items.Add(ItemChiaveUnivocaObj)
@@ -432,35 +432,35 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
         If CheckBoxRegistraSQLServer.Checked And CheckBoxRegistraApplicationLog.Checked Then
           If RadioButtonTipoLogCritici.Checked Then
             'Solo errori critici
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerEventiCritici_AppEventi_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.CRITICAL_SQL_SYSTEM
           ElseIf RadioButtonTipoLogCriticiWarning.Checked Then
             'Errori critici e allarmi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerAllarmiEventiCritici_AppEventi_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.WARNING_CRITICAL_SQL_SYSTEM
           ElseIf RadioButtonTipoLogCriticiWarningInfo.Checked Then
             'Tutti gli eventi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerEventiDiTutti_AppEventi_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.INFO_WARNING_CRITICAL_SQL_SYSTEM
           End If
         ElseIf CheckBoxRegistraSQLServer.Checked = True Then
           If RadioButtonTipoLogCritici.Checked Then
             'Solo errori critici
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.CRITICAL_SQL
           ElseIf RadioButtonTipoLogCriticiWarning.Checked Then
             'Errori critici e allarmi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerAllarmiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.WARNING_CRITICAL_SQL
           ElseIf RadioButtonTipoLogCriticiWarningInfo.Checked Then
             'Tutti gli eventi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.ServerEventiDiTutti
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.INFO_WARNING_CRITICAL_SQL
           End If
         Else
           If RadioButtonTipoLogCritici.Checked Then
             'Solo errori critici
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.AppEventi_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.CRITICAL_SYSTEM
           ElseIf RadioButtonTipoLogCriticiWarning.Checked Then
             'Errori critici e allarmi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.AppAllarmiEventiCritici_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.WARNING_CRITICAL_SYSTEM
           ElseIf RadioButtonTipoLogCriticiWarningInfo.Checked Then
             'Tutti gli eventi
-            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.AppEventiDiTutti_TuttiEventiCritici
+            ConnettoreRemoto_internal.LoggingType = StoredProcedures.LoggingType.INFO_WARNING_CRITICAL_SYSTEM
           End If
         End If
         ConnettoreRemoto_internal.LogDeletionDays = Convert.ToInt32(UpDownGiorniCancellazioneLog.Value)

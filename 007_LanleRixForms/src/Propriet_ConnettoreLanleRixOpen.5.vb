@@ -101,7 +101,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
 
                 ' The incremental run is requested as NetObjects; the full run below uses
                 ' CompleteAsap with the same filters.
-                ConnettoreRemoto_internal.ExecuteOneWayUpdate(LanleRix.StoredProcedures.UpdateType.NetObjects, DATA_DUMMY)
+                ConnettoreRemoto_internal.ExecuteOneWayUpdate(LanleRix.StoredProcedures.UpdateType.INCREMENTAL_UPDATE, DATA_DUMMY)
             Else
                 'Possibile errore di comunicazione
                 MsgBox(My.Resources.Problemi_di_comunicazione_con_il_servizio_di_aggiornamento_Il_comando_di_esecuzione_del_servizio_non_è_stato_inviato, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -151,7 +151,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                         ConnettoreRemoto_internal.DomainWorkgroupFilter = ""
                     End If
 
-                    ConnettoreRemoto_internal.ExecuteOneWayUpdate(LanleRix.StoredProcedures.UpdateType.CompleteAsap, DATA_DUMMY)
+                    ConnettoreRemoto_internal.ExecuteOneWayUpdate(LanleRix.StoredProcedures.UpdateType.FULL_UPDATE, DATA_DUMMY)
                 Else
                     'Possibile errore di comunicazione
                     MsgBox(My.Resources.Problemi_di_comunicazione_con_il_servizio_di_aggiornamento_Il_comando_di_esecuzione_del_servizio_non_è_stato_inviato, MsgBoxStyle.Critical, My.Resources.Attenzione)

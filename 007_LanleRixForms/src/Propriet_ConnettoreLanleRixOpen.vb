@@ -92,7 +92,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
     ''' <summary>
     ''' The state starts as Sconosciuto until the service has been queried.
     ''' </summary>
-    Private StatoEsecuzioneServizio_internal As ReturnGestioneEsecuzioneServizio = ReturnGestioneEsecuzioneServizio.Sconosciuto
+    Private StatoEsecuzioneServizio_internal As ReturnGestioneEsecuzioneServizio = ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ATTESA
 #End Region
 
 #Region "Eventi"

@@ -64,8 +64,8 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     SwConsoleOnLine = False
                     SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
                     DominioWorkGroupLimite = ""
-                    TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.NetBIOS
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.CriticiApplicationLog
+                    TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                     GiorniCancellazioneLog = 1
                     PercorsoKiXtart = ""
                     VersioneConnettore = New Version(0, 0)
@@ -105,8 +105,8 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             Else
                 SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
                 DominioWorkGroupLimite = ""
-                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.NetBIOS
-                TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.CriticiApplicationLog
+                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                 GiorniCancellazioneLog = 1
                 PercorsoKiXtart = ""
                 VersioneConnettore = New Version(0, 0)
@@ -119,13 +119,13 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             ' the radio buttons unchanged.
             If VersioneDataBase < New Version(3, 5, 0) Then
                 Select Case TipoAggiornamento
-                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.NetBIOS
+                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                         RadioButtonAggiornaNetBIOS.Checked = True
-                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.MAC
+                    Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_MAC_ADDRESS
                         RadioButtonAggiornaMAC.Checked = True
                 End Select
             Else
-                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.NetBIOS
+                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                 RadioButtonAggiornaNetBIOS.Checked = True
                 RadioButtonAggiornaNetBIOS.Enabled = False
                 RadioButtonAggiornaMAC.Enabled = False
@@ -139,39 +139,39 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             ' There is no Case Else. An unlisted logging type leaves the log radio buttons and
             ' checkboxes as they were.
             Select Case TipoLogging
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiSQLServerApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiSQLServer
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SQL
                     RadioButtonTipoLogCritici.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = False
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningSQLServerApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SYSTEM
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningSQLServer
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_WARNING_CRITICAL_SQL
                     RadioButtonTipoLogCriticiWarning.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = False
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningInfoSQLServerApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL_SYSTEM
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningInfoApplicationLog
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SYSTEM
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = False
                     CheckBoxRegistraApplicationLog.Checked = True
-                Case LanleRixCon.MetodiRemoti.TipoLogging.CriticiWarningInfoSQLServer
+                Case LanleRixCon.MetodiRemoti.TipoLogging.TIPO_INFO_WARNING_CRITICAL_SQL
                     RadioButtonTipoLogCriticiWarningInfo.Checked = True
                     CheckBoxRegistraSQLServer.Checked = True
                     CheckBoxRegistraApplicationLog.Checked = False

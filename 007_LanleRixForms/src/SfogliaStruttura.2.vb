@@ -181,7 +181,7 @@ Partial Public Class SfogliaStruttura
                             ' years are loaded once and the lookup is repeated. If it is still
                             ' missing, NodoAnno stays Nothing and the Expand call below throws.
                             If NodoAnno Is Nothing Then
-                                CaricaAnniPostazioneScarico(NodoAnnoRoomUscita)
+                                CaricaAnniPostazioneScarico(NodoAnnoRoomUscita, Nothing)
                                 NodoAnno = NodoAnnoRoomUscita.Nodes(Chiave)
                             End If
                             CaricaHardware(NodoAnno, NodoDaVisualizzare)
@@ -214,7 +214,7 @@ Partial Public Class SfogliaStruttura
                                      + RecuperaAnnoUscitaPostazione(SIDPostazione).ToString
                             NodoAnno = NodoExAreaPostazioneUscita.Nodes(Chiave)
                             If NodoAnno Is Nothing Then
-                                CaricaAnniRoomUscita(NodoExAreaPostazioneUscita)
+                                CaricaAnniRoomUscita(NodoExAreaPostazioneUscita, Nothing)
                                 NodoAnno = NodoExAreaPostazioneUscita.Nodes(Chiave)
                             End If
 

@@ -31,7 +31,7 @@ Partial Public Class SfogliaStruttura
             '/// Gestione Tipo Ricerca
             Select Case TipoRicercaCorrente_internal
                 Case Is = TipoRicerca.CERCA_SERVIZIO_ENTERPRISE
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.ServizioEnterprise Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.ServizioEnterprise Then
                         ' The names repeat those of the room case, but the event receives the
                         ' group ID first and the enterprise service ID second.
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDGruppoDiServizi
@@ -43,7 +43,7 @@ Partial Public Class SfogliaStruttura
                     Exit Sub
 
                 Case Is = TipoRicerca.CERCA_FORNITORE
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.Fornitore Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Fornitore Then
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDFornitore
                         RaiseEvent Evento_FornitoreSelezionato(AreaAssociata)
                     Else
@@ -52,7 +52,7 @@ Partial Public Class SfogliaStruttura
                     Exit Sub
 
                 Case Is = TipoRicerca.CERCA_CONTRATTO
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.Contratto Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Contratto Then
                         ' The supplier ID comes first, then the contract ID.
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDFornitore
                         Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDContratto
@@ -65,7 +65,7 @@ Partial Public Class SfogliaStruttura
                 ' Moving a workstation accepts only a Room node. The event gets the full path from
                 ' area down to room.
                 Case Is = TipoRicerca.TRASFERISCI_POSTAZIONE
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.Room Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Room Then
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
                         Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
                         Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding
@@ -80,7 +80,7 @@ Partial Public Class SfogliaStruttura
                 ' Searching for a workstation and moving hardware both accept only a workstation
                 ' node. Both raise the same event.
                 Case Is = TipoRicerca.CERCA_POSTAZIONE, TipoRicerca.TRASFERISCI_HARDWARE
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.Postazione Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Postazione Then
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
                         Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
                         Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding
@@ -94,7 +94,7 @@ Partial Public Class SfogliaStruttura
                     Exit Sub
 
                 Case Is = TipoRicerca.CERCA_HARDWARE
-                    If TN.Tipo = StoredProcedures.TipoNodoAlberoStruttura.Hardware Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Hardware Then
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
                         Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
                         Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding

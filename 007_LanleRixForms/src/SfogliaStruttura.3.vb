@@ -347,7 +347,7 @@ Partial Public Class SfogliaStruttura
         ' NextNode in step with it. With three children (indices 0 to 2) it runs three times. It
         ' does not stop early, so if several children match, the last one is returned.
         For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
-            If CType(NodoCorrente.Tag, TipoNodo).TipoE = TipoNodoDaTrovare Then
+            If CType(NodoCorrente.Tag, TipoNodo).f = TipoNodoDaTrovare Then
                 NodoRitorno = NodoCorrente
             End If
             NodoCorrente = NodoCorrente.NextNode

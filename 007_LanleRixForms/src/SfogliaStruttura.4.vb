@@ -99,7 +99,7 @@ Partial Public Class SfogliaStruttura
                             ' year is unique within an organisation. For example, a node for 2021
                             ' gets a key ending in "AS2021".
                             NodoFiglio.Name = SIDOrganizzazione.ToString & "AS" & AnnoScaricamento
-                            NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
+                            NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
                             NodoFiglio.Tag.NomeServer = NomeDataServer
                             NodoFiglio.Tag.NomeDataBase = NomeDataBase
                             NodoFiglio.Tag.SIDOrganizzazione = SIDOrganizzazione
@@ -133,7 +133,7 @@ Partial Public Class SfogliaStruttura
                             If NodoGiaEsistente = False Then
                                 NodoFiglio = NodoPadre.Nodes.Add(AnnoScaricamento)
                                 NodoFiglio.Name = SIDOrganizzazione.ToString & "AS" & AnnoScaricamento
-                                NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
+                                NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
                                 NodoFiglio.Tag.NomeServer = NomeDataServer
                                 NodoFiglio.Tag.NomeDataBase = NomeDataBase
                                 NodoFiglio.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
@@ -155,7 +155,7 @@ Partial Public Class SfogliaStruttura
                 'Sql errore - vedi se il server o il database sono errati
                 NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 NodoFiglio.ForeColor = Color.Red
-                NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Errore)
+                NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Errore)
                 NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                 NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
             End If
@@ -219,7 +219,7 @@ Partial Public Class SfogliaStruttura
                     NodoLetto = NodoLetto.NextNode
                 End If
                 '
-                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.Errore Then
+                If NodoFiglio.Tag.TipoNodo = StoredProcedures.TipoNodoAlberoStruttura.Errore Then
                     NodoFiglio.Remove()
                 End If
             Next
@@ -291,7 +291,7 @@ Partial Public Class SfogliaStruttura
                     'Sql errore - vedi se il server o il database sono errati
                     NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoFiglio.ForeColor = Color.Red
-                    NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Errore)
+                    NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Errore)
                     NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                     NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                 End If
@@ -359,7 +359,7 @@ Partial Public Class SfogliaStruttura
                                     ' CaricaAnniPostazioneScaricoPrimoValore.
                                     NodoFiglio = NodoPadre.Nodes.Add(AnnoScaricamento)
                                     NodoFiglio.Name = SIDOrganizzazione.ToString & "AS" & AnnoScaricamento
-                                    NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
+                                    NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
                                     NodoFiglio.Tag.NomeServer = NomeDataServer
                                     NodoFiglio.Tag.NomeDataBase = NomeDataBase
                                     NodoFiglio.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
@@ -389,7 +389,7 @@ Partial Public Class SfogliaStruttura
                                     If NodoGiaEsistente = False Then
                                         NodoFiglio = NodoPadre.Nodes.Add(AnnoScaricamento)
                                         NodoFiglio.Name = SIDOrganizzazione.ToString & "AS" & AnnoScaricamento
-                                        NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
+                                        NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.AnnoPostazioneScaricamento)
                                         NodoFiglio.Tag.NomeServer = NomeDataServer
                                         NodoFiglio.Tag.NomeDataBase = NomeDataBase
                                         NodoFiglio.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
@@ -429,7 +429,7 @@ Partial Public Class SfogliaStruttura
                     'Sql errore 2 - vedi se il server o il database sono errati
                     NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoFiglio.ForeColor = Color.Red
-                    NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Errore)
+                    NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Errore)
                     NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                     NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                 End If

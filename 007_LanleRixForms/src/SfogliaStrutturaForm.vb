@@ -196,7 +196,7 @@ Partial Public Class SfogliaStruttura
         ' A node with no Tag expands without loading anything.
         If e.Node.Tag Is Nothing = True Then Exit Sub
         Dim NodoSelezionato As New TipoNodo(CType(e.Node.Tag.TipoNodo, TipoNodoAlberoStruttura))
-        Dim TipoNodoSelezionato As TipoNodoAlberoStruttura = NodoSelezionato.TipoNodoManaged
+        Dim TipoNodoSelezionato As TipoNodoAlberoStruttura = NodoSelezionato.f
 
         ' Types without a branch here, such as SERVIZIO_ENTERPRISE or FORNITORE, load no children
         ' on expand.

@@ -1606,7 +1606,7 @@ Public Class SfogliaStrutturaPianiOperativi
 
                 ' Only nodes of kind TipoPianoOperativo3 are accepted. Organisation, first-level,
                 ' second-level and Vuoto nodes get the warning instead of the event.
-                If TipoNodoSelezionato.TipoNodo = TipoNodoAlberoStruttura.TipoPianoOperativo3 Then
+                If TipoNodoSelezionato.f = TipoNodoAlberoStruttura.TipoPianoOperativo3 Then
 
                     SIDTipoPianoOperativo1 = NodoSelezionato.Tag.SIDTipoPianoOperativo1
                     SIDTipoPianoOperativo2 = NodoSelezionato.Tag.SIDTipoPianoOperativo2
@@ -1655,7 +1655,7 @@ Public Class SfogliaStrutturaPianiOperativi
             ' Every expansion reloads that level from the database. Vuoto nodes are removed and
             ' existing children are refreshed by SID. Level-three and Vuoto nodes have no case and
             ' load nothing.
-            Select Case NodoSelezionato.TipoNodo
+            Select Case NodoSelezionato.f
 
                 Case TipoNodoAlberoStruttura.Organizzazione
                     CaricaTipiPianoOperativo1(e.Node, Nothing)
@@ -1696,7 +1696,7 @@ Public Class SfogliaStrutturaPianiOperativi
             Dim TipoNodoSelezionato As New TipoNodo(NodoSelezionato.Tag.TipoNodo)
 
             ' Same rule as ButtonOK: only a third-level node raises the event.
-            If TipoNodoSelezionato.TipoNodo = TipoNodoAlberoStruttura.TipoPianoOperativo3 Then
+            If TipoNodoSelezionato.f = TipoNodoAlberoStruttura.TipoPianoOperativo3 Then
 
                 SIDTipoPianoOperativo1 = NodoSelezionato.Tag.SIDTipoPianoOperativo1
                 SIDTipoPianoOperativo2 = NodoSelezionato.Tag.SIDTipoPianoOperativo2

@@ -163,7 +163,7 @@ Partial Public Class WizardOperazionePianoOperativo
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ' The search is limited by TipoRicerca and by the current three problem type SIDs.
         ' When the dialog returns False, no state here changes and no event is raised.
-        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.SoloServiziEnterpriseAssociati, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDServizioEnterpriseSelezionato_internal) Then
+        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.CERCA_SERVIZIO_ENTERPRISE, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDServizioEnterpriseSelezionato_internal) Then
             PictureBoxIconaServizioEnterprise.Image = PictureBoxTipoIconaServizioEnterprise.Image
             LabelDescrizioneServizioEnterprise.Text = ModuloComune.LeggiDescrizioneServizioEnterprise(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDServizioEnterpriseSelezionato_internal)
 
@@ -204,7 +204,7 @@ Partial Public Class WizardOperazionePianoOperativo
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ' The same rule as for enterprise services applies. The search is restricted to
         ' workstations for the current problem type, and state changes only on a True return.
-        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.SoloPostazioni, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDPostazioneSelezionato_internal) Then
+        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.CERCA_POSTAZIONE, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDPostazioneSelezionato_internal) Then
             PictureBoxIconaTipoPostazione.Image = ModuloComune.IconaTipoPostazione(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDPostazioneSelezionato_internal)
             LabelDescrizionePostazione.Text = ModuloComune.LeggiDescrizionePostazione(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDPostazioneSelezionato_internal)
 
@@ -243,7 +243,7 @@ Partial Public Class WizardOperazionePianoOperativo
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ' The same rule applies here, with the search restricted to hardware items for the
         ' current problem type.
-        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.SoloHardware, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDHardwareSelezionato_internal) Then
+        If FormSfoglia.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, TipoRicerca.CERCA_HARDWARE, SIDOrganizzazione_internal, SIDTipoProblema1OperazioneGoTo_internal, SIDTipoProblema2OperazioneGoTo_internal, SIDTipoProblema3OperazioneGoTo_internal, False, Nothing, "", "", "", "", SIDHardwareSelezionato_internal) Then
             PictureBoxIconaTipoHardware.Image = ModuloComune.IconaTipoHardware(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDHardwareSelezionato_internal)
             LabelDescrizioneOggettoHardware.Text = ModuloComune.StringaDescrizioneHardwareEstesa(NomeServer_internal, NomeDatabase_internal, SIDOrganizzazione_internal, SIDHardwareSelezionato_internal)
 

@@ -30,6 +30,8 @@ End Enum
 Public Enum TipoOperazionePianoOperativo As Byte
 	OPERAZIONE_START
     OPERAZIONE_TICKET_IT
+    ' Placeholder the start step's base constructor receives before it sets OPERAZIONE_START.
+    OPERAZIONE_NESSUNA
 End Enum
 
 Public Enum TipoSaltoScrollBar As Integer
@@ -167,6 +169,11 @@ Public Enum TipoAzioneControllo As Integer
 	MODIFICA_LIVELLO_1
 	MODIFICA_LIVELLO_2
 	MODIFICA_LIVELLO_3
+	' Read-only modes the document and general pages test for; nothing in this version opens them.
+	VISUALIZZA
+	VISUALIZZA_READ_ONLY
+	VISUALIZZA_REPORT
+	REPORT
 End Enum
 
 Public Enum TipoMessaggioLog As Integer
