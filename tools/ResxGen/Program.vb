@@ -390,13 +390,8 @@ Module Program
     ' ---------------------------------------------------------------- form resources
 
     Sub WriteClassResx(c As Cls)
-        Dim primary = PrimarySeg(c)
-        Dim dir = Path.GetDirectoryName(primary.File)
-        Dim stem = Path.GetFileName(primary.File)
-        stem = Regex.Replace(stem, "\.(designer\.)?vb$", "", RegexOptions.IgnoreCase)
-        stem = Regex.Replace(stem, "\.\d+$", "")
-        Dim target = Path.Combine(dir, stem & ".resx")
-        If Written.Contains(target) Then target = Path.Combine(dir, stem & "." & c.Simple & ".resx")
+        Dim target = ResxPath(c)
+        Dim dir = Path.GetDirectoryName(target)
         Dim relPh = RelPath(dir, c.Part.PlaceholderDir)
         Dim sb As New StringBuilder
         Dim entries As New SortedDictionary(Of String, Action)(StringComparer.Ordinal)
@@ -429,6 +424,25 @@ Module Program
         Next
         WriteResx(c.Part, target, c.FullName & ".resources", sb)
     End Sub
+
+    ' X.resx beside the designer piece X.Designer.vb (or X.N.Designer.vb); where two classes would take one name,
+    ' the one named like the file keeps it and the other is named after its class.
+    Function ResxPath(c As Cls) As String
+        Dim primary = PrimarySeg(c)
+        Dim dir = Path.GetDirectoryName(primary.File)
+        Dim stem = StemOf(primary.File)
+        If Not stem.Equals(c.Simple, StringComparison.OrdinalIgnoreCase) Then
+            Dim rival = Classes.Any(Function(o) o IsNot c AndAlso o.HasCrm AndAlso o.Part Is c.Part AndAlso o.Simple.Equals(stem, StringComparison.OrdinalIgnoreCase) AndAlso
+                                        Path.GetDirectoryName(PrimarySeg(o).File) = dir AndAlso StemOf(PrimarySeg(o).File).Equals(stem, StringComparison.OrdinalIgnoreCase))
+            If rival Then stem = c.Simple
+        End If
+        Return Path.Combine(dir, stem & ".resx")
+    End Function
+
+    Function StemOf(file As String) As String
+        Dim stem = Regex.Replace(Path.GetFileName(file), "\.(designer\.)?vb$", "", RegexOptions.IgnoreCase)
+        Return Regex.Replace(stem, "\.\d+$", "")
+    End Function
 
     ' The piece whose InitializeComponent builds the class: one in the build, else any, the one with most keys.
     Function PrimarySeg(c As Cls) As Seg
