@@ -89,9 +89,9 @@ Public Class FormAssegnazioneChiamata250
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object,
                                  ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim HD30 As New StoredProcedures.Help30
+        Dim HD30 As New StoredProcedures.Help35
         Dim MyModuliComuni As New ModuliComuni.ModuliComuni(30)
-        Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(-2147483647), HD30.TPHelpDeskChiamateAssegnazioneChiamata)
+        Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(-2147483647), HD30.TPHelpDeskTicketAssegnazione)
     End Sub
 #End Region
 

@@ -129,9 +129,9 @@ Public Class FormChiusuraChiamata250
 
    Private Sub ButtonHelp_Click(ByVal sender As System.Object,
                                  ByVal e As System.EventArgs) Handles ButtonHelp.Click
-      Dim HD30 As New StoredProcedures.Help30
+      Dim HD30 As New StoredProcedures.Help35
       Dim MyModuliComuni As New ModuliComuni.ModuliComuni(30)
-      Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(-2147483647), HD30.TPHelpDeskChiamateChiusuraChiamata)
+      Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(-2147483647), HD30.TPHelpDeskTicketChiusura)
    End Sub
 
 #End Region

@@ -162,7 +162,7 @@ Public Class FormContrattiElaborazioneMultiplaLog350
 
         'Agguinge descrizione oggetto
         nuovaCella = GrigliaDatiVB(GrigliaDatiVB.Columns("ColonnaOggetto").Index, NuovoIndice)
-        nuovaCella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+        nuovaCella.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
         nuovaCella.Testo = DescrizioneEstesaOggetto + " " + DescrizioneAzione
 
         ' Agguinge il messaggio

@@ -210,7 +210,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaDataApertura.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
               ' All date columns share ChiaviRegistro.FormatoDataOraBreve. Changing that one value
               ' changes the display of every date column in this grid.
-              ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ' Dates stay left-aligned, unlike the numeric columns, which are right-aligned.
               ColonnaDataApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaDataApertura.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
@@ -238,7 +238,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaDataProssimaScadenza.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IndiceColonna
               ColonnaDataProssimaScadenza.ValueType = New Date().GetType()
               ColonnaDataProssimaScadenza.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
-              ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ColonnaDataProssimaScadenza.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaDataProssimaScadenza.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
               ColonnaDataProssimaScadenza.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).NomeColonna)
@@ -305,7 +305,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaDataAssegnazione.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IndiceColonna
               ColonnaDataAssegnazione.ValueType = New Date().GetType()
               ColonnaDataAssegnazione.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
-              ColonnaDataAssegnazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaDataAssegnazione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ColonnaDataAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaDataAssegnazione.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
               ColonnaDataAssegnazione.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).NomeColonna)
@@ -359,7 +359,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaDataSospensione.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IndiceColonna
               ColonnaDataSospensione.ValueType = New Date().GetType()
               ColonnaDataSospensione.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
-              ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ColonnaDataSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaDataSospensione.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
               ColonnaDataSospensione.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).NomeColonna)
@@ -371,7 +371,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaLoginOperatoreSospensione.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IndiceColonna
               ColonnaLoginOperatoreSospensione.ValueType = "".GetType()
               ColonnaLoginOperatoreSospensione.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
-              ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ColonnaLoginOperatoreSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaLoginOperatoreSospensione.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
               ColonnaLoginOperatoreSospensione.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).NomeColonna)
@@ -410,7 +410,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ColonnaDataChiusura.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IndiceColonna
               ColonnaDataChiusura.ValueType = New Date().GetType()
               ColonnaDataChiusura.DefaultCellStyle.Font = New Font(.Font, .Font.Style Or FontStyle.Regular)
-              ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+              ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
               ColonnaDataChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
               ColonnaDataChiusura.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).IntestazioneColonna
               ColonnaDataChiusura.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(ord).NomeColonna)
@@ -585,7 +585,7 @@ Partial Public Class FormElencoChiamateEreditato300
               ' The cell value is a TimeSpan, so FormatoIntervalloBreve has to be a TimeSpan
               ' format string. Separators in custom TimeSpan formats must be escaped, for example
               ' hh\:mm. A DateTime-style pattern does not apply to a TimeSpan.
-              ColonnaMinutiSospensioneTotali.DefaultCellStyle.Format = ChiaviRegistro.FormatoIntervalloBreve
+              ColonnaMinutiSospensioneTotali.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
               ' The duration is right-aligned like the numeric columns, so equal-length values
               ' line up.
               ColonnaMinutiSospensioneTotali.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight

@@ -234,7 +234,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						' The format is applied through DateTime.ToString, so FormatoDataOraBreve
 						' must be a valid DateTime format string. A cell holding text instead of a
 						' DateTime is shown as it is, unformatted.
-						ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaDataApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaDataApertura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaDataApertura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -268,7 +268,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						' All date columns share FormatoDataOraBreve, so changing that value
 						' changes the opening, next deadline, assignment, suspension and closing
 						' dates together.
-						ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaDataProssimaScadenza.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaDataProssimaScadenza.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaDataProssimaScadenza.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -335,7 +335,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						ColonnaDataAssegnazione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataAssegnazione.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataAssegnazione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-						ColonnaDataAssegnazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaDataAssegnazione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaDataAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaDataAssegnazione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaDataAssegnazione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -387,7 +387,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						ColonnaDataSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataSospensione.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-						ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaDataSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaDataSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaDataSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -400,7 +400,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						ColonnaLoginOperatoreSospensione.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaLoginOperatoreSospensione.ValueType = "".GetType
 						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaLoginOperatoreSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaLoginOperatoreSospensione.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaLoginOperatoreSospensione.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -439,7 +439,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						ColonnaDataChiusura.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 						ColonnaDataChiusura.ValueType = CType(Nothing, DateTime).GetType
 						ColonnaDataChiusura.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-						ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+						ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
 						ColonnaDataChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 						ColonnaDataChiusura.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
 						ColonnaDataChiusura.Name = UCase(TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -617,7 +617,7 @@ Partial Public Class FormElencoChiamateEreditato300
 						' as HH make it throw a FormatException. For example, the pattern hh\:mm
 						' shows 95 minutes as 01:35. Hours beyond 23 move into the days component,
 						' so 25 hours shows as 01:00 unless the pattern also includes d.
-						ColonnaMinutiSospensioneTotali.DefaultCellStyle.Format = ChiaviRegistro.FormatoIntervalloBreve
+						ColonnaMinutiSospensioneTotali.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
 						' Durations are right-aligned like the numeric columns, so values of
 						' different length line up.
 						ColonnaMinutiSospensioneTotali.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight

@@ -110,7 +110,7 @@ Partial Public Class FormElencoChiamateEreditato300
                     ' The hardware type is read for this organisation and hardware and then mapped
                     ' to an icon code. That code indexes ImageListIconeDinamiche_internal, a
                     ' different list from the ImageListDinamica used by the other columns.
-                    CellaImmagine.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, OggettoChiamataCorrente.SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, h, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDHardware)))
+                    CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, OggettoChiamataCorrente.SIDOrganizzazione, FunzioniTabelle.LeggiSIDTipoHardwareCorrente(NomeServer_internal, NomeDataBase_internal, h, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDHardware)))
                     ' Read after GeneraStringaEstesaDescrizioneOggettoHardware has run with this
                     ' call's organisation and hardware; keep the two in this order.
                     CellaImmagine.Testo = Icone_internal.StringaHardwareCorrente

@@ -838,7 +838,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             ' The icon is taken from the dynamic icon list at the code returned
                             ' for this organisation and ticket type. The forbidden case uses the
                             ' fixed icon list instead.
-                            Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer_internal,
+                            Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer_internal,
                                                                                                                                                            NomeDataBase_internal,
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                            OggettoChiamataCorrente.SIDTipoChiamata))
@@ -878,7 +878,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                     OggettoChiamataCorrente.SIDTipoChiamata) Then
                         If DescrizioneTipoChiamata <> "" Then
                             Cella.Style.ForeColor = Color.Black
-                            Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer_internal,
+                            Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer_internal,
                                                                                                                                                            NomeDataBase_internal,
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                            OggettoChiamataCorrente.SIDTipoChiamata))
@@ -964,7 +964,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         Else
                             Cella.Style.ForeColor = Color.Black
                         End If
-                        Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal,
+                        Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal,
                                                                                                                                                NomeDataBase_internal,
                                                                                                                                                OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                OggettoChiamataCorrente.SIDOggetto))
@@ -995,7 +995,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             ' one changes neither the colour nor the icon selection.
                             If DescrizioneOrganizzazione.Trim <> "" Then
                                 Cella.Style.ForeColor = Color.Black
-                                Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDPostazione(NomeServer_internal,
+                                Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDPostazione(NomeServer_internal,
                                                                                                                                                            NomeDataBase_internal,
                                                                                                                                                            VersioneDataBase_internal,
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
@@ -1064,7 +1064,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                  OggettoChiamataCorrente.SIDPostazioneContatto) Then
                     If DescrizioneOrganizzazione.Trim <> "" Then
                         Cella.Style.ForeColor = Color.Black
-                        Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer_internal,
+                        Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer_internal,
                                                                                                                                                    NomeDataBase_internal,
                                                                                                                                                    OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                    SIDTipoPostazione))

@@ -357,7 +357,7 @@ Partial Public Class FormElencoHardwareEreditato250
                         ByVal StringaCount As String, _
                         ByVal StringaQuery As String, _
                         ByRef ProgressBarCaricamento As ProgressBar, _
-                        ByVal Titolo As String, ByRef PuntaAsset As Asset, _
+                        ByVal Titolo As String, ByRef PuntaAsset As Struttura.Asset, _
                         ByRef SwMostraSchedaAutomaticamenteSeUnicaRiga As Boolean) As Boolean
         Dim Ok As Boolean
         Dim ConnessioneCount As SqlClient.SqlConnection

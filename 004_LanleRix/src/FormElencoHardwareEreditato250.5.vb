@@ -466,7 +466,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' The icon comes from ImageListIconeDinamiche_internal, indexed by the code
                 ' returned for the hardware type. The other icon columns use the fixed
                 ' ImageListDinamica instead.
-                CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
+                CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 CellaRigaCorrenteIcona.Testo = Me.Icone_internal.StringaHardwareCorrente
             End If
 
@@ -478,7 +478,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' Type, producer and model all show the hardware type's dynamic icon when
                     ' their lookup succeeds. On failure all three fall back to
                     ' IMMAGINE_ICONA_IGNOTO_VIETATO from the fixed list.
-                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
+                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 Else
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Red
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -494,7 +494,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' is looked up within both type and producer.
                 If FunzioniTabelle.LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
-                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
+                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 Else
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Red
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -508,7 +508,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 StringaDesc = ""
                 If FunzioniTabelle.LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaDesc, Me.SIDOrganizzazione, Me.SIDTipoHardware, Me.SIDProduttoreHardware, Me.SIDModelloHardware) Then
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Black
-                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
+                    CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, Me.SIDOrganizzazione, Me.SIDTipoHardware))
                 Else
                     CellaRigaCorrenteIcona.Style.ForeColor = Color.Red
                     CellaRigaCorrenteIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)

@@ -459,7 +459,6 @@ Partial Public Class FormElencoHardwareEreditato250
             ' IDEM -- Colonna 'Hardware ESTESa' (solo per apparati non contenitori).
             '-----------------------------------------------------------------------------------------------------------
             Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                              ConnectionTimeOut_internal, _
                                               SIDOrganizzazione, _
                                               SIDHardware)
             ' This column has no access check and never turns red. It identifies the item by the
@@ -473,13 +472,12 @@ Partial Public Class FormElencoHardwareEreditato250
             ' (09 Marzo 2005)
             '-----------------------------------------------------------------------------------------------------------
             CellaCorrenteTestoImmagine.Immagine = _
-                Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                               ConnectionTimeOut_internal, _
+                Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
                                                                SIDOrganizzazione, SIDTipoHardware))
             ' The text is read from StringaHardwareCorrente, after the
             ' GeneraStringaEstesaDescrizioneOggettoHardware call above has run for SIDHardware.
             ' This line relies on that call staying ahead of it.
-            CellaCorrenteTestoImmagine.Testo = StringaHardwareCorrente
+            CellaCorrenteTestoImmagine.Testo = Icone_internal.StringaHardwareCorrente
         End If  'Colonna 'Hardware ESTESA' (solo per apparati non contenitori).
         '____________________________________________________________________________________________________________________
         ' Colonna 'TIPO HARDWARE'
@@ -507,9 +505,8 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDOrganizzazione, SIDTipoHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                    Icone_internal.ImageListDinamica.Images( _
                              Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                                                   ConnectionTimeOut_internal, _
                                                    SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
@@ -554,8 +551,7 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDProduttoreHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                           ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _
@@ -596,8 +592,7 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 SIDModelloHardware) Then
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Black
                 CellaCorrenteTestoImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, _
-                   ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoHardware))
+                    Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
             Else
                 CellaCorrenteTestoImmagine.Style.ForeColor = Color.Red
                 CellaCorrenteTestoImmagine.Immagine = _

@@ -475,7 +475,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' Dynamic type icons live in ImageListIconeDinamiche_internal, indexed by the code
                 ' returned for SIDTipoHardware. Static icons live in ImageListDinamica. Indexing
                 ' the wrong list shows an unrelated image.
-                CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
+                CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 CellaImmaginerTesto.Testo = Icone_internal.StringaHardwareCorrente
             End If
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE).SwMostraColonna = True Then
@@ -485,7 +485,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' back to the static unknown/forbidden icon and red text.
                 If LeggiDescrizioneTipoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
-                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
+                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
                     CellaImmaginerTesto.Style.ForeColor = Color.Red
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -501,7 +501,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' shows red here.
                 If LeggiDescrizioneProduttoreHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
-                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
+                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
                     CellaImmaginerTesto.Style.ForeColor = Color.Red
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -514,7 +514,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Sorgente = ""
                 If LeggiDescrizioneModelloHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
                     CellaImmaginerTesto.Style.ForeColor = Color.Black
-                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
+                    CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDTipoHardware))
                 Else
                     CellaImmaginerTesto.Style.ForeColor = Color.Red
                     CellaImmaginerTesto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)

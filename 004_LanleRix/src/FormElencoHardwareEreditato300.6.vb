@@ -378,7 +378,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' It is looked up with Me.SIDOrganizzazione, while the text uses the
                 ' organisation passed to the generator.
                 CellaImmagine.Immagine = _
-                    Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                    Icone_internal.ImageListDinamica.Images( _
                         Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                             Me.NomeServer_internal, Me.NomeDataBase_internal, _
                             Me.SIDOrganizzazione, SIDTipoHardware))
@@ -405,7 +405,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                        Icone_internal.ImageListDinamica.Images( _
                             Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))
@@ -434,7 +434,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                        Icone_internal.ImageListDinamica.Images( _
                             Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))
@@ -462,7 +462,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     CellaImmagine.Style.ForeColor = Color.Black
 
                     CellaImmagine.Immagine = _
-                        Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                        Icone_internal.ImageListDinamica.Images( _
                             Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                 Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                 Me.SIDOrganizzazione, SIDTipoHardware))

@@ -541,7 +541,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' The format string is read from ChiaviRegistro.FormatoDataOraBreve at
                         ' the moment the columns are built and stored in the style. A later
                         ' change to that value only shows once the columns are built again.
-                        ColonnaDataBolla_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBolla_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ' Dates and numbers are right-aligned, text is left-aligned, and the
                         ' Boolean columns are centred.
                         ColonnaDataBolla_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -562,7 +562,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataDecorrenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataDecorrenzaGaranzia_internal.ValueType = Now.GetType
                         ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataDecorrenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataDecorrenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -607,7 +607,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataScadenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataScadenzaGaranzia_internal.ValueType = Now.GetType
                         ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataScadenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataScadenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -647,7 +647,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.ValueType = Now.GetType
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataUltimoAggiornamentoAutomatico_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -736,7 +736,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataUltimaLogin_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataUltimaLogin_internal.ValueType = Now.GetType
                         ColonnaDataUltimaLogin_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataUltimaLogin_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataUltimaLogin_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataUltimaLogin_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataUltimaLogin_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataUltimaLogin_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -1038,7 +1038,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataBIOS_internal.ValueType = Now.GetType
                         ColonnaDataBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataBIOS_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataBIOS_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -1096,7 +1096,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataModifica_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataModifica_internal.ValueType = Now.GetType
                         ColonnaDataModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataModifica_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataModifica_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)
@@ -1232,7 +1232,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDataCreazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
                         ColonnaDataCreazione_internal.ValueType = Now.GetType
                         ColonnaDataCreazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        ColonnaDataCreazione_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataCreazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataCreazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataCreazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IntestazioneColonna
                         ColonnaDataCreazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).NomeColonna)

@@ -498,7 +498,7 @@ Partial Public Class FormElencoHardwareEreditato350
             ' The hardware icon comes from ImageListIconeDinamiche_internal and is keyed by the
             ' hardware id. Most other columns take their icons from ImageListDinamica.
             CellaTesto.Immagine =
-                Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal, NomeDataBase_internal,
+                Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal, NomeDataBase_internal,
                                                                                                                OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware))
 
             CellaTesto.Testo = Icone_internal.StringaHardwareCorrente
@@ -523,7 +523,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 ' On success the type column takes its icon from ImageListIconeDinamiche_internal,
                 ' keyed by the type id. On failure it takes the unknown-forbidden icon from
                 ' ImageListDinamica.
-                CellaTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
+                CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
                                                                                                                           OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
             Else
                 Cella = CellaTesto
@@ -552,7 +552,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 CellaTesto.Style.ForeColor = System.Drawing.Color.Black
                 ' The vendor and model columns show the hardware type's icon, keyed by
                 ' SIDTipoHardware, not an icon of their own.
-                CellaTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
+                CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
                                                                                                                           OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
             Else
                 Cella = CellaTesto
@@ -578,7 +578,7 @@ Partial Public Class FormElencoHardwareEreditato350
                                          OggettoHardwareCorrente.SIDProduttoreHardware,
                                          OggettoHardwareCorrente.SIDModelloHardware) = True Then
                 CellaTesto.Style.ForeColor = System.Drawing.Color.Black
-                CellaTesto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
+                CellaTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal,
                                                                                                                           OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDTipoHardware))
             Else
                 Cella = CellaTesto

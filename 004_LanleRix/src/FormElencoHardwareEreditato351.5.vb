@@ -492,7 +492,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' columns are rebuilt. Dates and numbers are right-aligned; text is left-aligned.
             ColonnaDataBolla_internal.ValueType = Date.Now.GetType
             ColonnaDataBolla_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataBolla_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataBolla_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataBolla_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataBolla_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataBolla_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -511,7 +511,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataDecorrenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataDecorrenzaGaranzia_internal.ValueType = Date.Now.GetType
             ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataDecorrenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataDecorrenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataDecorrenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -552,7 +552,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataScadenzaGaranzia_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataScadenzaGaranzia_internal.ValueType = Date.Now.GetType
             ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataScadenzaGaranzia_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataScadenzaGaranzia_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataScadenzaGaranzia_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -590,7 +590,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataUltimoAggiornamentoAutomatico_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataUltimoAggiornamentoAutomatico_internal.ValueType = Date.Now.GetType
             ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataUltimoAggiornamentoAutomatico_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataUltimoAggiornamentoAutomatico_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataUltimoAggiornamentoAutomatico_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -674,7 +674,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataUltimaLogin_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataUltimaLogin_internal.ValueType = Date.Now.GetType
             ColonnaDataUltimaLogin_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataUltimaLogin_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataUltimaLogin_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataUltimaLogin_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataUltimaLogin_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataUltimaLogin_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -966,7 +966,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataBIOS_internal.ValueType = Date.Now.GetType
             ColonnaDataBIOS_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataBIOS_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataBIOS_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataBIOS_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataBIOS_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -1023,7 +1023,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataModifica_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataModifica_internal.ValueType = Date.Now.GetType
             ColonnaDataModifica_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataModifica_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataModifica_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)
@@ -1156,7 +1156,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ColonnaDataCreazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(Indice).IndiceColonna
             ColonnaDataCreazione_internal.ValueType = Date.Now.GetType
             ColonnaDataCreazione_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-            ColonnaDataCreazione_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+            ColonnaDataCreazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
             ColonnaDataCreazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ColonnaDataCreazione_internal.HeaderText = TabellaHardware_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
             ColonnaDataCreazione_internal.Name = UCase(TabellaHardware_internal.ColonnaPerOrdine(Indice).NomeColonna)

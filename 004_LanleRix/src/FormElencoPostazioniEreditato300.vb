@@ -546,14 +546,14 @@ Partial Public Class FormElencoPostazioniEreditato300
                                             SIDPiano = .GetGuid(4)
                                             SIDRoom = .GetGuid(5)
                                             SIDPostazione = .GetGuid(6)
-                                            DescrizionePostazione = Trim(.GetString(7))
+                                            DescrizionePostazione = Strings.Trim(.GetString(7))
 
                                             ' Only the login (8) and the domain user (10) tolerate
                                             ' NULL here. A NULL in any other column throws out of
                                             ' the read loop into the outer Catch, and the load
                                             ' stops with the rows read so far.
                                             Try
-                                                LoginOperatoreModifica = Trim(.GetString(8))
+                                                LoginOperatoreModifica = Strings.Trim(.GetString(8))
                                             Catch ex As Exception
                                                 ' This placeholder stands in for a NULL login. When
                                                 ' the value comes from suser_sname, as in
@@ -563,13 +563,13 @@ Partial Public Class FormElencoPostazioniEreditato300
                                             End Try
                                             DataModifica = .GetDateTime(9)
                                             Try
-                                                UtenteDominioAssociato = Trim(.GetString(10))
+                                                UtenteDominioAssociato = Strings.Trim(.GetString(10))
                                             Catch ex As Exception
                                                 UtenteDominioAssociato = ""
                                             End Try
-                                            EMail = Trim(.GetString(11))
-                                            Telefono = Trim(.GetString(12))
-                                            NotePostazione = Trim(.GetString(13))
+                                            EMail = Strings.Trim(.GetString(11))
+                                            Telefono = Strings.Trim(.GetString(12))
+                                            NotePostazione = Strings.Trim(.GetString(13))
 
                                             AggiungiRigaTabellaPostazioni()
 
@@ -1374,21 +1374,21 @@ Partial Public Class FormElencoPostazioniEreditato300
                             SIDPiano = .GetGuid(4)
                             SIDRoom = .GetGuid(5)
                             SIDPostazione = .GetGuid(6)
-                            DescrizionePostazione = Trim(.GetString(7))
+                            DescrizionePostazione = Strings.Trim(.GetString(7))
                             Try
-                                LoginOperatoreModifica = Trim(.GetString(8))
+                                LoginOperatoreModifica = Strings.Trim(.GetString(8))
                             Catch ex As Exception
                                 LoginOperatoreModifica = "---\---"
                             End Try
                             DataModifica = .GetDateTime(9)
                             Try
-                                UtenteDominioAssociato = Trim(.GetString(10))
+                                UtenteDominioAssociato = Strings.Trim(.GetString(10))
                             Catch ex As Exception
                                 UtenteDominioAssociato = ""
                             End Try
-                            EMail = Trim(.GetString(11))
-                            Telefono = Trim(.GetString(12))
-                            NotePostazione = Trim(.GetString(13))
+                            EMail = Strings.Trim(.GetString(11))
+                            Telefono = Strings.Trim(.GetString(12))
+                            NotePostazione = Strings.Trim(.GetString(13))
 
                         End If
 

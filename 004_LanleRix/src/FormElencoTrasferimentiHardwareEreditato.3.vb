@@ -265,7 +265,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                         ' This format string takes effect only when the cell holds a formattable
                         ' value such as a DateTime. A value already stored as text is shown
                         ' unchanged, whatever ValueType says.
-                        ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                        ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ColonnaDataModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                         ColonnaDataModifica_internal.HeaderText = TabellaTrasferimentiHardware_internal.ColonnaPerOrdine(Col).IntestazioneColonna
                         ColonnaDataModifica_internal.Name = UCase(TabellaTrasferimentiHardware_internal.ColonnaPerOrdine(Col).NomeColonna)

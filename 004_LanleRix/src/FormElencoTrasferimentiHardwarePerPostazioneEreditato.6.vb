@@ -116,7 +116,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' The hardware icon comes from ImageListIconeDinamiche_internal, keyed by the
                     ' dynamic icon code of the hardware's type, not from ImageListDinamica as in
                     ' the location columns.
-                    DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, CercaTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)))
+                    DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, CercaTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)))
                     DataGridViewImageAndTextCell.Testo = Icone_internal.StringaHardwareCorrente
                 End If
 
@@ -351,7 +351,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     ' is read.
                     Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)
                     DataGridViewImageAndTextCell = CType(GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaTrasferimentiHardwarePerPostazioneInterno_internal(IndiceColonnaTabellaTrasferimentiHardwarePerPostazione.DESCRIZIONE_HARDWARE).NomeColonna)).Index, Indice), DataGridViewImageAndTextCell)
-                    DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, CercaTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)))
+                    DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, CercaTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)))
                     DataGridViewImageAndTextCell.Testo = Icone_internal.StringaHardwareCorrente
                 End If
 

@@ -208,7 +208,7 @@ Public Class FormFornitoriElaborazioneMultiplaLog350
             ' *** Scrive la descrizione dell'oggetto
             ' ********************************************************************
             CellaMessaggioUI = CType(.Item(.Columns("ColonnaOggetto").Index, IndiceRiga), ImageControls.DataGridViewImageAndTextCell)
-            CellaMessaggioUI.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+            CellaMessaggioUI.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
             CellaMessaggioUI.Testo = DescrizioneEstesaOggetto & " " & DescrizioneAzione
 
 

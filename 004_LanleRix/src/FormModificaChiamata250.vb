@@ -330,7 +330,7 @@ Public Class FormModificaChiamata250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim Help As New LanleRix.StoredProcedures.Help30
+        Dim Help As New LanleRix.StoredProcedures.Help35
         Dim CM As New LanleRix.ModuliComuni.ModuliComuni(30)
         CM.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPHelpDesk)
     End Sub

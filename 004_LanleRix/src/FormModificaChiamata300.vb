@@ -470,7 +470,7 @@ Public Class FormModificaChiamata300
     End Sub
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
-        Dim objHelp As New Help30
+        Dim objHelp As New Help35
         Dim objModuliComuni As New ModuliComuni.ModuliComuni(30)
         objModuliComuni.ShowHelp(Me, objHelp.HelpFile, -2147483647, objHelp.TPHelpDesk)
     End Sub

@@ -384,7 +384,7 @@ Public Class FormModificaChiamata302
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim ObjHelp As New Help30
+        Dim ObjHelp As New Help35
         Dim ObjModuliComuni As New ModuliComuni.ModuliComuni(30)
 
         ObjModuliComuni.ShowHelp(Me, ObjHelp.HelpFile, -2147483647, ObjHelp.TPHelpDesk)

@@ -1346,11 +1346,11 @@ Public Class FormModificaHardware250
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim ModuloCaricato As New StoredProcedures.Help30
+        Dim ModuloCaricato As New StoredProcedures.Help35
         Dim CF As New ModuliComuni.ModuliComuni(30)
 
         ' The help context enum value is passed as text, together with the help file and topic
-        ' taken from Help30.
+        ' taken from Help35.
         CF.ShowHelp(Me, ModuloCaricato.HelpFile, CStr(HelpContextID.TPAssetSchedeHardwareProprietà), ModuloCaricato.TPAssetSchedeHardwareProprietà)
 
     End Sub

@@ -1483,12 +1483,12 @@ Public Class FormModificaHardware300
     ''' </summary>
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         'Mostra la finestra di aiuto
-        Dim Help As Help30
+        Dim Help As Help35
         Dim ModuliComuni As ModuliComuni.ModuliComuni
 
         'Imposta le opzioni della finestraq di help
         ModuliComuni = New ModuliComuni.ModuliComuni(30)
-        Help = New Help30
+        Help = New Help35
         ModuliComuni.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPAssetSchedeHardwareProprietà)
 
     End Sub

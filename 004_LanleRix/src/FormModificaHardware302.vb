@@ -673,7 +673,7 @@ Public Class FormModificaHardware302
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim FileHelp30 As New Help30
+        Dim FileHelp30 As New Help35
         Dim oModuliComuni30 As New ModuliComuni.ModuliComuni(30)
         oModuliComuni30.ShowHelp(Me, FileHelp30.HelpFile, CStr(-2147483647), FileHelp30.TPAssetSchedeHardwareProprietà)
 

@@ -225,7 +225,7 @@ Public Class FormModificaPostazione250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim NumeroFinestraHelp As New Help30
+        Dim NumeroFinestraHelp As New Help35
         Dim Help As New ModuliComuni.ModuliComuni(30)
         Help.ShowHelp(Me, NumeroFinestraHelp.HelpFile, -2147483647, NumeroFinestraHelp.TPAssetSchedePostazioneProprietà)
     End Sub

@@ -266,7 +266,7 @@ Public Class FormModificaPostazione300
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim HelpFile As New LanleRix.StoredProcedures.Help30
+        Dim HelpFile As New LanleRix.StoredProcedures.Help35
         Dim ModuloComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         ModuloComuni.ShowHelp(Me, HelpFile.HelpFile, -2147483647, HelpFile.TPAssetSchedePostazioneProprietà)

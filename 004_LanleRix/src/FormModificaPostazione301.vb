@@ -273,7 +273,7 @@ Public Class FormModificaPostazione301
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim PuntatoreHelp As New StoredProcedures.Help30
+        Dim PuntatoreHelp As New StoredProcedures.Help35
         Dim FunzioniComuni As New ModuliComuni.ModuliComuni(30)
 
         FunzioniComuni.ShowHelp(Me, _

@@ -315,7 +315,7 @@ Public Class FormModificaPostazione302
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim HD30 As New LanleRix.StoredProcedures.Help30
+        Dim HD30 As New LanleRix.StoredProcedures.Help35
 
         Dim ModuloHelp As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuloHelp.ShowHelp(Me, HD30.HelpFile, CStr(&H80000001), HD30.TPAssetSchedePostazioneProprietà)

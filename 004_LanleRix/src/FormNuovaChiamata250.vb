@@ -299,9 +299,9 @@ Public Class FormNuovaChiamata250
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim Help As New Help30
+        Dim Help As New Help35
         Dim ModuloComune As New ModuliComuni.ModuliComuni(30)
-        ModuloComune.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskChiamateAperturaChiamata)
+        ModuloComune.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskTicketApertura)
 
     End Sub
 

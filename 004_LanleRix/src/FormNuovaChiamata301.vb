@@ -339,10 +339,10 @@ NO_BREAK_1080:
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim HD30 As New Help30
+        Dim HD30 As New Help35
         Dim ModCom As New ModuliComuni.ModuliComuni(TipoProgramma.HelpDesk)
 
         ' Opens the help topic for opening a ticket in the help-desk help file.
-        ModCom.ShowHelp(Me, HD30.HelpFile, CStr(HelpNavigator.Topic), HD30.TPHelpDeskChiamateAperturaChiamata)
+        ModCom.ShowHelp(Me, HD30.HelpFile, CStr(HelpNavigator.Topic), HD30.TPHelpDeskTicketApertura)
     End Sub
 End Class

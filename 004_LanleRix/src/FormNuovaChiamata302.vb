@@ -267,9 +267,9 @@ Public Class FormNuovaChiamata302
   End Sub
 
   Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-    Dim Help As New StoredProcedures.Help30
+    Dim Help As New StoredProcedures.Help35
     Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-    ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskChiamateAperturaChiamata)
+    ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskTicketApertura)
   End Sub
 End Class

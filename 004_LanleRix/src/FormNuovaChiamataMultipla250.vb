@@ -288,12 +288,12 @@ Public Class FormNuovaChiamataMultipla250
 
 	Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-		Dim Struttura As New LanleRix.StoredProcedures.Help30
+		Dim Struttura As New LanleRix.StoredProcedures.Help35
 		Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
 
 		ModuliComuni.ShowHelp(Me, Struttura.HelpFile, _
 							  CStr(HelpNavigator.Topic), _
-							  Struttura.TPHelpDeskChiamateAperturaChiamata)
+							  Struttura.TPHelpDeskTicketApertura)
 
 	End Sub
 

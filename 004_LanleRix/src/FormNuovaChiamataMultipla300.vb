@@ -239,11 +239,11 @@ Public Class FormNuovaChiamataMultipla300
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
     Handles ButtonHelp.Click
-        Dim Help As New LanleRix.StoredProcedures.Help30
+        Dim Help As New LanleRix.StoredProcedures.Help35
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni.ShowHelp(Me, Help.HelpFile, _
                               HelpNavigator.Topic, _
-                              Help.TPHelpDeskChiamateAperturaChiamata)
+                              Help.TPHelpDeskTicketApertura)
     End Sub
 
 End Class

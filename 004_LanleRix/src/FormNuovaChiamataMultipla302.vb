@@ -225,10 +225,10 @@ Public Class FormNuovaChiamataMultipla302
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim objhTicket As New Help30()
+        Dim objhTicket As New Help35()
         ' Richiama l'help in linea.
         Dim objModuliComuni As New ModuliComuni.ModuliComuni(30)
-        objModuliComuni.ShowHelp(Me, objhTicket.HelpFile, CStr(HelpNavigator.Topic), objhTicket.TPHelpDeskChiamateAperturaChiamata)
+        objModuliComuni.ShowHelp(Me, objhTicket.HelpFile, CStr(HelpNavigator.Topic), objhTicket.TPHelpDeskTicketApertura)
     End Sub
 
 End Class

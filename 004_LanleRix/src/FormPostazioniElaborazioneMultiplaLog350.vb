@@ -195,7 +195,7 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
 
         'COLONNA OGGETTO
         CellaCorrente = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("ColonnaOggetto").Index, NuovaRiga)
-        CellaCorrente.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+        CellaCorrente.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
         CellaCorrente.Testo = DescrizioneEstesaOggetto & " " & DescrizioneAzione
 
         'COLONNA MESSAGGIO

@@ -1635,7 +1635,7 @@ Public Class FormRicercaElementi250
     ''' <remarks></remarks>
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim Help As New Help30
+        Dim Help As New Help35
         Dim MyModuloComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         'Visualizzazione del file di Help

@@ -15,12 +15,12 @@ Partial Public Class FormRicercaElementi300
         TipoQueryRicerca = TipoRicerca.PREMUTO_ANNULLA
     End Sub
     ''' <summary>
-    ''' Opens the console-search topic named by Help30 in its help file, with this form as the owner
+    ''' Opens the console-search topic named by Help35 in its help file, with this form as the owner
     ''' window.
     ''' </summary>
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         '-----------------------------------------------------------------------------------------------------
-        Dim HelpConstants300 As New Help30
+        Dim HelpConstants300 As New Help35
         Dim ModuliComuniX As New LanleRix.ModuliComuni.ModuliComuni(30)
         '-----------------------------------------------------------------------------------------------------
         ModuliComuniX.ShowHelp(Me, HelpConstants300.HelpFile, CStr(-2147483647), HelpConstants300.TPConsoleRicerca)

@@ -12,11 +12,11 @@ Partial Public Class FormRicercaElementi301
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim ClasseHelp30 As New Help30
+        Dim ClasseHelp30 As New Help35
         Dim ClasseModuliComuni As New ModuliComuni.ModuliComuni(30)
         With ClasseHelp30
             ' Me is passed as the owner so the help window is tied to this dialog. The topic shown
-            ' is the one Help30 exposes as TPConsoleRicerca, opened from the file in its HelpFile.
+            ' is the one Help35 exposes as TPConsoleRicerca, opened from the file in its HelpFile.
             ClasseModuliComuni.ShowHelp(Me, .HelpFile, HelpNavigator.Topic, .TPConsoleRicerca)
         End With
     End Sub

@@ -44,9 +44,9 @@ Partial Public Class FormRicercaElementi302
     End Sub
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
-        ' The help file and the topic both come from this one Help30 instance, so the topic id
+        ' The help file and the topic both come from this one Help35 instance, so the topic id
         ' must belong to that file.
-        Dim HP030 As New Help30
+        Dim HP030 As New Help35
         Dim HF030 As New ModuliComuni.ModuliComuni(30)
         ' The numeric argument is passed as a string through CStr, as ShowHelp takes it here.
         HF030.ShowHelp(Me, HP030.HelpFile, CStr(-2147483647), HP030.TPConsoleRicerca)

@@ -191,7 +191,7 @@ Public Class FormServiziEnterpriseElaborazioneMultiplaLog350
 
         Cella = GrigliaDatiVB(GrigliaDatiVB.Columns("ColonnaOggetto").Index, IndiceRiga)
         ' The icon is looked up by string key. An unknown key gives no image, not an exception.
-        Cella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+        Cella.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
         Cella.Testo = DescrizioneEstesaOggetto & " " & DescrizioneAzione
 
         Cella = GrigliaDatiVB(GrigliaDatiVB.Columns("ColonnaMessaggio").Index, IndiceRiga)

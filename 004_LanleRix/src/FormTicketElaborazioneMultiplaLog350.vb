@@ -312,7 +312,7 @@ Public Class FormTicketElaborazioneMultiplaLog350
         ' those columns being DataGridViewImageAndTextColumn, so renaming or changing either
         ' column breaks this lookup.
         CelleOggettoCorrente = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns("ColonnaOggetto").Index, RigaDiftonghi), DataGridViewImageAndTextCell)
-        CelleOggettoCorrente.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+        CelleOggettoCorrente.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
         CelleOggettoCorrente.Testo = DescrizioneOggettoTicket & " " & DescrizioneAzione
 
         CelleOggettoCorrente = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns("ColonnaMessaggio").Index, RigaDiftonghi), DataGridViewImageAndTextCell)

@@ -277,7 +277,7 @@ Public Class FormTrasferimentiHardwareMultipliLog250
         ' Cells are found by the column names set in AggiungiTestataTabellaMessaggi, so those
         ' names must stay in step.
         CellaDescrizioneOggetto = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("ColonnaOggetto").Index, Indice)
-        CellaDescrizioneOggetto.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware))
+        CellaDescrizioneOggetto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware))
         CellaDescrizioneOggetto.Testo = Icone_internal.StringaHardwareCorrente
         'memorizzo la descrizione dell'operazione
         Dim CellaMessaggioEStato As LanleRix.ImageControls.DataGridViewImageAndTextCell

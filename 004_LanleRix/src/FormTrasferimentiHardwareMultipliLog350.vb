@@ -405,7 +405,7 @@ Public Class FormTrasferimentiHardwareMultipliLog350
 
         CellaGriglia = CType(GrigliaDatiVB(GrigliaDatiVB.Columns("ColonnaOggetto").Index, NumeroRiga), _
                              LanleRix.ImageControls.DataGridViewImageAndTextCell)
-        CellaGriglia.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware))
+        CellaGriglia.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware))
         ' Reads the text left by the GeneraStringaEstesaDescrizioneOggettoHardware call above, so
         ' that call must stay before this line.
         CellaGriglia.Testo = Icone_internal.StringaHardwareCorrente

@@ -979,7 +979,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 'Legge icona e stringa dalla tabella indicizzta in base al tipo di
                 'hardware. Legge dalle tabelle dell'interfaccia grafica. Se non
                 'le trovate le cerca nel database.
-                CellaIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                CellaIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images( _
                                         Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                         NomeServer_internal, _
                                         NomeDataBase_internal, _
@@ -1018,7 +1018,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     ' The type, producer and model cells all take the icon of the hardware type
                     ' through CodiceIconaDinamicaPerSIDTipoHardware, from the dynamic icon list.
                     ' When a lookup fails, the icon comes from the other list, ImageListDinamica.
-                    CellaIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                    CellaIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images( _
                                         Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                         NomeServer_internal, _
                                         NomeDataBase_internal, _
@@ -1063,7 +1063,7 @@ Partial Public Class FormElencoHardwareEreditato302
                                                       OggettoHardware.SIDProduttoreHardware) = True Then
 
                     CellaIcona.Style.ForeColor = Color.Black
-                    CellaIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                    CellaIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images( _
                                         Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                         NomeServer_internal, _
                                         NomeDataBase_internal, _
@@ -1111,7 +1111,7 @@ Partial Public Class FormElencoHardwareEreditato302
                                                    OggettoHardware.SIDModelloHardware) = True Then
 
                     CellaIcona.Style.ForeColor = Color.Black
-                    CellaIcona.Immagine = Me.Icone_internal.ImageListIconeDinamiche_internal.Images( _
+                    CellaIcona.Immagine = Me.Icone_internal.ImageListDinamica.Images( _
                                         Me.Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware( _
                                         NomeServer_internal, _
                                         NomeDataBase_internal, _

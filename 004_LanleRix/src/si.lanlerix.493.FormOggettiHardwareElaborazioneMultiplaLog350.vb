@@ -229,7 +229,7 @@ Public Class FormOggettiHardwareElaborazioneMultiplaLog350
         ' DirectCast needs the columns built by AggiungiTestataTabellaMessaggi, found by the names
         ' set there. No row may be added before that method has run.
         NuovaCella = DirectCast(GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns("ColonnaOggetto").Index, IndiceRigaAggiunta), DataGridViewImageAndTextCell)
-        NuovaCella.Immagine = Icone_internal.ImageListIconeDinamiche_internal.Images(TipoIconaAzione)
+        NuovaCella.Immagine = Icone_internal.ImageListDinamica.Images(TipoIconaAzione)
         NuovaCella.Testo = DescrizioneEstesaOggetto & " " & DescrizioneAzione
 
         NuovaCella = DirectCast(GrigliaDatiVB.Item(Me.GrigliaDatiVB.Columns("ColonnaMessaggio").Index, IndiceRigaAggiunta), DataGridViewImageAndTextCell)
