@@ -101,6 +101,23 @@ Module Program
         Next
         For Each c In Classes.Where(Function(x) x.HasCrm).OrderBy(Function(x) x.Part.Name & "|" & x.FullName, StringComparer.Ordinal)
             ComputeLayout(c)
+            For Each kv In c.Children
+                For Each ch In kv.Value
+                    Dim key As String = Nothing
+                    If c.ApplyKeys.TryGetValue(ch, key) AndAlso NodeKind(c, ch) IsNot Nothing AndAlso Not c.Layout.ContainsKey(key & ".Location") Then
+                        Warnings.Add("not laid out: " & c.FullName & " " & kv.Key & "/" & ch)
+                    End If
+                Next
+            Next
+            Dim placed As New HashSet(Of String)(c.Children.Values.SelectMany(Function(v) v), StringComparer.OrdinalIgnoreCase)
+            For Each kv In c.ApplyKeys
+                If kv.Key = "$this" OrElse placed.Contains(kv.Key) OrElse kv.Key.Contains(".") Then Continue For
+                Dim t = FwType(NodeTypeName(c, kv.Key), c.Part)
+                ' a control the designer adds to no parent (the code places it): its size only
+                If t IsNot Nothing AndAlso GetType(Control).IsAssignableFrom(t) AndAlso Not GetType(ToolStripDropDown).IsAssignableFrom(t) Then
+                    SetSize(c, kv.Value & ".Size", Measure(c, kv.Key))
+                End If
+            Next
             WriteClassResx(c)
         Next
         Console.Error.WriteLine("forms " & sw.ElapsedMilliseconds.ToString())
