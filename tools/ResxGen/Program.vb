@@ -14,6 +14,11 @@ Module Program
     Private Const GenComment As String = "<!-- " & Marker & " (issue 19): run it again rather than editing this file -->"
     Private Const TypeBitmap As String = "System.Drawing.Bitmap, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
     Private Const TypeIcon As String = "System.Drawing.Icon, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+    ' Full names: Mono resolves a preserialized value's type only by its full assembly name.
+    Private Const TypePoint As String = "System.Drawing.Point, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+    Private Const TypeSize As String = "System.Drawing.Size, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+    Private Const TypeDock As String = "System.Windows.Forms.DockStyle, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
+    Private Const TypeInt32 As String = "System.Int32, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
     Private Const Gap As Integer = 6
     Private Const WrapWidth As Integer = 640
 
@@ -717,7 +722,7 @@ Module Program
                 Dim p1 = LayoutBox(c, node & ".Panel1", "Panel")
                 Dim p2 = LayoutBox(c, node & ".Panel2", "Panel")
                 Dim key As String = Nothing
-                If c.ApplyKeys.TryGetValue(node, key) Then c.Layout(key & ".SplitterDistance") = {"System.Int32, mscorlib", p1.Width.ToString()}
+                If c.ApplyKeys.TryGetValue(node, key) Then c.Layout(key & ".SplitterDistance") = {TypeInt32, p1.Width.ToString()}
                 Return New Size(p1.Width + p2.Width + 4, Math.Max(p1.Height, p2.Height))
             Case "ToolStripContainer"
                 Dim top = LayoutBox(c, node & ".TopToolStripPanel", "ToolStripPanel")
@@ -850,13 +855,13 @@ Module Program
     Sub Place(c As Cls, node As String, p As Point, s As Size, Optional dock As String = Nothing)
         Dim key As String = Nothing
         If Not c.ApplyKeys.TryGetValue(node, key) Then Return
-        c.Layout(key & ".Location") = {"System.Drawing.Point, System.Drawing", p.X.ToString() & ", " & p.Y.ToString()}
+        c.Layout(key & ".Location") = {TypePoint, p.X.ToString() & ", " & p.Y.ToString()}
         SetSize(c, key & ".Size", s)
-        If dock IsNot Nothing Then c.Layout(key & ".Dock") = {"System.Windows.Forms.DockStyle, System.Windows.Forms", dock}
+        If dock IsNot Nothing Then c.Layout(key & ".Dock") = {TypeDock, dock}
     End Sub
 
     Sub SetSize(c As Cls, key As String, s As Size)
-        c.Layout(key) = {"System.Drawing.Size, System.Drawing", s.Width.ToString() & ", " & s.Height.ToString()}
+        c.Layout(key) = {TypeSize, s.Width.ToString() & ", " & s.Height.ToString()}
     End Sub
 
     ' ---------------------------------------------------------------- writing
