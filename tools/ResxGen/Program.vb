@@ -69,6 +69,7 @@ Module Program
         Public ReadOnly Objects As New SortedDictionary(Of String, String)(StringComparer.Ordinal)
         Public ReadOnly ApplyKeys As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly Children As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+        Public ReadOnly Cells As New Dictionary(Of String, Point)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly KeyCounts As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly CodeSizes As New Dictionary(Of String, Size)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly CodeLocs As New Dictionary(Of String, Point)(StringComparer.OrdinalIgnoreCase)
@@ -501,6 +502,7 @@ Module Program
                 Dim m = ReAdd.Match(l)
                 If m.Success Then
                     AddChild(c, If(m.Groups(1).Success, m.Groups(1).Value, "$this"), m.Groups(3).Value)
+                    If m.Groups(4).Success Then c.Cells(m.Groups(3).Value) = New Point(Integer.Parse(m.Groups(4).Value), Integer.Parse(m.Groups(5).Value))
                     Continue For
                 End If
                 m = ReAddRange.Match(l)
@@ -730,6 +732,7 @@ Module Program
                 If Kids(c, node & ".ContentPanel").Count = 0 Then content = New Size(0, 0)
                 Return New Size(Math.Max(top.Width, content.Width), top.Height + content.Height)
         End Select
+        If k = "TableLayoutPanel" AndAlso Kids(c, node).Count > 0 AndAlso Kids(c, node).All(Function(ch) c.Cells.ContainsKey(ch)) Then Return LayoutTable(c, node)
         If Kids(c, node).Count > 0 Then Return LayoutBox(c, node, k)
         Dim cs As Size
         If c.CodeSizes.TryGetValue(node, cs) Then Return cs
@@ -844,6 +847,25 @@ Module Program
             Place(c, flow(i).Item1, New Point(pos(i).X + leftW, pos(i).Y + topH), flow(i).Item2)
         Next
         Return New Size(w, h)
+    End Function
+
+    ' A table layout panel places its children in the cells the designer gave them (column, row); without the
+    ' column and row styles each column and row takes its widest and tallest child plus the 3-pixel margins.
+    Function LayoutTable(c As Cls, node As String) As Size
+        Dim children = Kids(c, node).Where(Function(ch) NodeKind(c, ch) IsNot Nothing).ToList()
+        Dim sizes = children.ToDictionary(Function(ch) ch, Function(ch) Measure(c, ch))
+        Dim cols = children.Max(Function(ch) c.Cells(ch).X) + 1, rows = children.Max(Function(ch) c.Cells(ch).Y) + 1
+        Dim colW(cols - 1) As Integer, rowH(rows - 1) As Integer
+        For Each ch In children
+            Dim cell = c.Cells(ch)
+            colW(cell.X) = Math.Max(colW(cell.X), sizes(ch).Width + 6)
+            rowH(cell.Y) = Math.Max(rowH(cell.Y), sizes(ch).Height + 6)
+        Next
+        For Each ch In children
+            Dim cell = c.Cells(ch)
+            Place(c, ch, New Point(colW.Take(cell.X).Sum() + 3, rowH.Take(cell.Y).Sum() + 3), sizes(ch))
+        Next
+        Return New Size(colW.Sum(), rowH.Sum())
     End Function
 
     Function ClassSizeInCode(c As Cls) As Size?
