@@ -156,7 +156,7 @@ Partial Public Class Asset : Inherits UserControl
 
         Dim VersioneDB As Version = TagCorrente.VersioneDataBase
 
-        Dim TipoCorrente As TipoNodoAlberoStruttura = TagCorrente.Tipo
+        Dim TipoCorrente As TipoNodoAlberoStruttura = Nodo.Tag.TipoNodo
 
         Select Case TipoCorrente
 

@@ -40,7 +40,7 @@ Partial Public Class Asset
         ' The raw TipoNodo value from the Tag is wrapped so that its TipoNodoAlbero can be
         ' matched. A node type with no Case expands without loading anything.
         With New TipoNodo(e.Node.Tag.TipoNodo)
-            Select Case .TipoNodoAlbero
+            Select Case e.Node.Tag.TipoNodo
                 Case TipoNodoAlberoStruttura.Sistema
                     ' The Sistema node's children are addressed by position: the first
                     ' receives users or groups, the second receives roles. If the node has no

@@ -780,46 +780,45 @@ Partial Public Class Asset
                                                          SIDPiano,
                                                          SIDRoom,
                                                          GUID_NULLO,    'SIDPostazione
-                                                         False,   'SwCrea
-                                                         False,   'SwAssociaModelloHardware
+                                                         False,   'SwPublic
+                                                         False,   'Contenitore
                                                          GUID_POSTAZIONE_PREDEFINITA, 'SIDTipoPostazione
-                                                         "",  'NomeCampo
-                                                         "",    'ValoreCampo
+                                                         "",  'MatricolaAziendale
+                                                         "",    'Prefisso
                                                          My.Resources.Nuova_postazione,
-                                                         "",  'Descrizione 
-                                                         False,   'SwAttiva
-                                                         "",  'Username 
-                                                         Nothing, 'Password 
-                                                         "",  'Commento
-                                                         "",  'Cpu
-                                                         "",  'Ram 
-                                                         "",  'HardDisk 
-                                                         "",  'IpAddress
-                                                         "",  'IpNetmask
-                                                         "",  'IpGateway
-                                                         "",  'IdManutentore
-                                                         "",  'IdPiastra
-                                                         GUID_NULLO,  'SIDFornitoreComputer
-                                                         GUID_NULLO,  'SIDModelloComputer 
-                                                         GUID_NULLO,  'SIDFornitoreMonitor 
-                                                         False,   'SwAssociaModelloComputer 
-                                                         False,   'SwAssociaModelloMonitor
-                                                         GUID_NULLO,  'SIDFornitorePeriferica1 
-                                                         GUID_NULLO,  'SIDModelloPeriferica1 
-                                                         GUID_NULLO,  'SIDFornitorePeriferica2 
-                                                         GUID_NULLO,  'SIDModelloPeriferica2 
-                                                         GUID_NULLO,  'SIDFornitorePeriferica3 
-                                                         GUID_NULLO,  'SIDModelloPeriferica3 
-                                                         GUID_NULLO,  'SIDFornitorePeriferica4 
-                                                         GUID_NULLO,  'SIDModelloPeriferica4 
-                                                         GUID_NULLO,  'SIDFornitorePeriferica5 
-                                                         GUID_NULLO,  'SIDModelloPeriferica5
-                                                         "",  'SerialNumberComputer
-                                                         GUID_NULLO,  'SIDPostazioneMaster 
-                                                         "",  'SerialNumberMonitor
-                                                         GUID_NULLO,  'SIDPostazioneRiferimento
-                                                         "",  'SerialNumberModelloComputer 
-                                                         "",  'SerialNumberModelloMonitor
+                                                         "",  'Ruolo
+                                                         False,   'SwPostazionePredefinita
+                                                         "",  'UtenteDominioAssociato
+                                                         Nothing, 'ImmagineUtente
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         "",
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         False,
+                                                         False,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         GUID_NULLO,
+                                                         "",
+                                                         GUID_NULLO,
+                                                         "",
+                                                         GUID_NULLO,
+                                                         "",
+                                                         "",  'NotePostazione
                                                          FunzioniRentador.DATA_DUMMY,
                                                          XMLActionsCustomValues)
                             If SP.ErroreProcedura = False Then

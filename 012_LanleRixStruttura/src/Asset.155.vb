@@ -226,8 +226,8 @@ Partial Public Class Asset
                                         SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                         SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                     Else
-                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                                     End If
                                 Else
                                     ' The For bounds are read once, when the loop starts. Nodes
@@ -248,8 +248,8 @@ Partial Public Class Asset
                                                 SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                                 SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                             Else
-                                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                                             End If
                                         End If
 
@@ -275,8 +275,8 @@ Partial Public Class Asset
                                             SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                             SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                         Else
-                                            SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                            SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                            SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                            SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                                         End If
                                     End If
 
@@ -427,8 +427,8 @@ Partial Public Class Asset
                                 SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                 SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                             Else
-                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                             End If
                         Else
                             For Count = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
@@ -442,8 +442,8 @@ Partial Public Class Asset
                                         SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                         SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                     Else
-                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                                     End If
                                 End If
 
@@ -465,8 +465,8 @@ Partial Public Class Asset
                                     SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                     SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
                                 Else
-                                    SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
-                                    SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, RecuperaEstensione(NomeDocumento))
+                                    SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                    SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
                                 End If
                             End If
 

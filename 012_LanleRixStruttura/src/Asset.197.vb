@@ -136,7 +136,7 @@ Partial Public Class Asset
                             ' and version into its own Tag. Code that starts from this node can
                             ' then rebuild the connection without going back to the parent.
                             Nodo = NodoPadre.Nodes.Add("." & Estensione)
-                            Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.EstensioneFile)
+                            Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.EstensioneFile)
                             Nodo.Tag.NomeServer = NomeServer
                             Nodo.Tag.NomeDataBase = NomeDatabase
                             Nodo.Tag.ConfigurazioneLanleRix = Configurazione
@@ -173,7 +173,7 @@ Partial Public Class Asset
                             '*************************************
                             If Not FindEstensione Then
                                 Nodo = NodoPadre.Nodes.Add("." & Estensione)
-                                Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.EstensioneFile)
+                                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.EstensioneFile)
                                 Nodo.Tag.NomeServer = NomeServer
                                 Nodo.Tag.NomeDataBase = NomeDatabase
                                 Nodo.Tag.ConfigurazioneLanleRix = Configurazione
@@ -196,7 +196,7 @@ Partial Public Class Asset
                 ' loop at the top deletes it on the next load.
                 Nodo = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                 Nodo.ForeColor = Color.Red
-                Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.Informazione)
+                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.Informazione)
                 ' IndexOfKey returns -1 when the key is not in the image list, which leaves the
                 ' node without an image.
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
@@ -338,7 +338,7 @@ Partial Public Class Asset
                     ' query fails.
                     Nodo = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Color.Red
-                    Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.Informazione)
+                    Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.Informazione)
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
@@ -404,7 +404,7 @@ Partial Public Class Asset
                                     ' BY therefore decides the order only among the nodes added in
                                     ' this pass.
                                     Nodo = NodoPadre.Nodes.Add("." & Estensione)
-                                    Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.EstensioneFile)
+                                    Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.EstensioneFile)
                                     Nodo.Tag.NomeServer = NomeServer
                                     Nodo.Tag.NomeDataBase = NomeDatabase
                                     Nodo.Tag.ConfigurazioneLanleRix = Configurazione
@@ -433,7 +433,7 @@ Partial Public Class Asset
                                     '*************************************
                                     If Not FindEstensione Then
                                         Nodo = NodoPadre.Nodes.Add("." & Estensione)
-                                        Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.EstensioneFile)
+                                        Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.EstensioneFile)
                                         Nodo.Tag.NomeServer = NomeServer
                                         Nodo.Tag.NomeDataBase = NomeDatabase
                                         Nodo.Tag.ConfigurazioneLanleRix = Configurazione
@@ -453,7 +453,7 @@ Partial Public Class Asset
                 Else
                     Nodo = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
                     Nodo.ForeColor = Color.Red
-                    Nodo.Tag = New TipoNodo(p_TipoNodo:=TipoNodoAlberoStruttura.Informazione)
+                    Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.Informazione)
                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
 

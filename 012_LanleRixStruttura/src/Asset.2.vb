@@ -31,7 +31,7 @@ Partial Public Class Asset
 
     Private SwOrdinaHardwarePerTipoProduttoreModello As Boolean = False
 
-    Private ConnectionTimeOut_internal As Integer = 30
+    Private ConnectionTimeOut_internal As Short = 30
 
 
     Private STRINGA_QUERY_DATI_GRAFICO As String = ""

@@ -527,7 +527,7 @@ Partial Public Class Asset
                                                                                                                 ' CompatibileConQualunqueTipoDiModulo is recorded,
                                                                                                                 ' but the element is still created below. Only the
                                                                                                                 ' final list tells the user.
-                                                                                                                If NuovoElemento.CompatibilitàConModulo <> LanleRix.ModuliStampa.TipoCompatibilitàElementoConModuloDiStampa.CompatibileConQualunqueTipoDiModulo Then
+                                                                                                                If NuovoElemento.CompatibilitàConModulo <> LanleRix.ModuliStampa.TipoCompatibilitàElementoConModuloDiStampa.ELEMENTO_COMPATIBILE Then
                                                                                                                     ElementiIncompatibiliTrovati = True
                                                                                                                     Try
                                                                                                                         ' SortedList.Add throws on a duplicate key, so each

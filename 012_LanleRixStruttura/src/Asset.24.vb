@@ -172,7 +172,7 @@ Partial Public Class Asset
                 ' is a bare TipoNodo with no year.
                 NodoNewkX = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 NodoNewkX.ForeColor = Color.Red
-                NodoNewkX.Tag = New TipoNodo()
+                NodoNewkX.Tag = New TipoNodo(TipoNodoAlberoStruttura.OggettoNegato)
                 NodoNewkX.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                 NodoNewkX.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
 

@@ -359,7 +359,7 @@ Partial Public Class Asset
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
             NodoNuovo.Tag.NomeServizioNT = NomeServizioNT
@@ -380,7 +380,7 @@ Partial Public Class Asset
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
             NodoNuovo.Tag.NomeServizioNT = NomeServizioNT
@@ -403,7 +403,7 @@ Partial Public Class Asset
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_LOG)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = StoredProcedures.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
             NodoNuovo.Tag.NomeServizioNT = NomeServizioNT
@@ -502,7 +502,7 @@ Partial Public Class Asset
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
@@ -527,7 +527,7 @@ Partial Public Class Asset
             NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 
@@ -552,7 +552,7 @@ Partial Public Class Asset
 
 
             'Registra Informazioni utili agli Aggiornamenti della Procedura.
-            NodoNuovo.Tag.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+            NodoNuovo.Tag.TipoConnettoreAggiornamento = Struttura.TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
             NodoNuovo.Tag.GUIDConnettore = GUIDConnettore
             NodoNuovo.Tag.NomeServerConnettore = NomeServerConnettore
 

@@ -57,7 +57,7 @@ Partial Public Class Asset
             StringaMetodoRemoto = "tcp://" & NomeServerConnettore & ":" & ValoreRitornato & "/" & "Metodi"
             ' The instance created in the declaration is only used here to supply the type for the
             ' proxy.
-            MetodiRemoti = CType(Activator.GetObject(MetodiRemoti.GetType, StringaMetodoRemoto), Metodi)
+            MetodiRemoti = CType(Activator.GetObject(MetodiRemoti.GetType, StringaMetodoRemoto), LanleRixCon.MetodiRemoti.Metodi)
             If MetodiRemoti Is Nothing Then
                 NodoAdd = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 NodoAdd.ForeColor = Color.Red
@@ -132,7 +132,7 @@ Partial Public Class Asset
 
         If ValoreRitornato > 0 Then
             StringaMetodoRemoto = "tcp://" & NomeServerConnettore & ":" & ValoreRitornato & "/" & "Metodi"
-            MetodiRemoti = CType(Activator.GetObject(MetodiRemoti.GetType, StringaMetodoRemoto), Metodi)
+            MetodiRemoti = CType(Activator.GetObject(MetodiRemoti.GetType, StringaMetodoRemoto), LanleRixCon.MetodiRemoti.Metodi)
             If MetodiRemoti Is Nothing Then
                 NodoAdd = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 NodoAdd.ForeColor = Color.Red

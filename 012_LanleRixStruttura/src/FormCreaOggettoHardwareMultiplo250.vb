@@ -312,8 +312,8 @@ Public Class FormCreaOggettoHardwareMultiplo250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim Help As New LanleRix.StoredProcedures.Help30
-        Dim VisualizzaHelp As New LanleRix.ModuliComuni.ModuliComuni(Modulo.GestioneStruttura)
+        Dim Help As New LanleRix.StoredProcedures.Help35
+        Dim VisualizzaHelp As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         VisualizzaHelp.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPAssetSchedeHardwareCreazione)
     End Sub
 

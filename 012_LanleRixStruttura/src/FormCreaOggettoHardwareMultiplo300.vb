@@ -371,7 +371,7 @@ Public Class FormCreaOggettoHardwareMultiplo300
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
         'Visualizza l'Help della finestra
-        Dim LanleRixHelp As New StoredProcedures.Help30
+        Dim LanleRixHelp As New StoredProcedures.Help35
         Dim OggettoHelp As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         OggettoHelp.ShowHelp(Me, LanleRixHelp.HelpFile, HelpNavigator.Topic, LanleRixHelp.TPAssetSchedeHardwareCreazione)

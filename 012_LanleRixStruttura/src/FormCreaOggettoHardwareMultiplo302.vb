@@ -334,7 +334,7 @@ Public Class FormCreaOggettoHardwareMultiplo302
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         ' The help topic shown is the one for creating hardware records. The numeric argument is
         ' passed unchanged to ShowHelp.
-        Dim Help30 As New Help30
+        Dim Help30 As New Help35
         Dim ModuliCondivisi As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         ModuliCondivisi.ShowHelp(Me, Help30.HelpFile, -2147483647, Help30.TPAssetSchedeHardwareCreazione)

@@ -84,7 +84,7 @@ Public Class FormMembriRuoloDataBase
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
         Dim ClHelp35 As New LanleRix.StoredProcedures.Help35
-        Dim AppModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(LanleRix.ModuliComuni.Moduli.ShellDenali)
+        Dim AppModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
         AppModuliComuni.ShowHelp(Me, ClHelp35.HelpFile, CStr(-2147483647), _
                                  ClHelp35.TPSicurezza)
     

@@ -298,9 +298,9 @@ Public Class FormNuovaChiamata250
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         'Visualizzo l'help
-        Dim HF As Help30 = New Help30
+        Dim HF As Help35 = New Help35
         Dim MC As ModuliComuni.ModuliComuni = New ModuliComuni.ModuliComuni(30)
-        MC.ShowHelp(Me, HF.HelpFile, Windows.Forms.HelpNavigator.Topic, HF.TPHelpDeskChiamateAperturaChiamata)
+        MC.ShowHelp(Me, HF.HelpFile, Windows.Forms.HelpNavigator.Topic, HF.TPHelpDeskTicketApertura)
     End Sub
 #End Region
 

@@ -298,12 +298,12 @@ Public Class FormNuovaChiamata301
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         'Gestione help in linea
-        Dim ClsHelp30 As New LanleRix.StoredProcedures.Help30
+        Dim ClsHelp30 As New LanleRix.StoredProcedures.Help35
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni.ShowHelp(Me, _
                               ClsHelp30.HelpFile, _
                               CStr(HelpNavigator.Topic), _
-                              ClsHelp30.TPHelpDeskChiamateAperturaChiamata)
+                              ClsHelp30.TPHelpDeskTicketApertura)
     End Sub
 
 

@@ -258,7 +258,7 @@ Public Class FormNuovoModuloStampa
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim StoredProcedure As LanleRix.StoredProcedures.Help35
-        Dim ModConCollection As New LanleRix.ModuliComuni.ModuliComuni(ModuliComuni.Moduli.Produzione_Stampe)
+        Dim ModConCollection As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         StoredProcedure = New LanleRix.StoredProcedures.Help35()
         ModConCollection.ShowHelp(Me, StoredProcedure.HelpFile, HelpNavigator.Topic, StoredProcedure.TPStrumentiModuliDiStampa)

@@ -68,7 +68,7 @@ Public Class FormOperatoriNuovoOperatore250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonHelp.Click
-        Dim Help30 As New Help30
+        Dim Help30 As New Help35
         Dim Moduli As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         Moduli.ShowHelp(Me, Help30.HelpFile, HelpNavigator.Topic, Help30.TPHelpDeskRuoliGruppiSupportoEOperatori)

@@ -109,7 +109,7 @@ Public Class FormOperatoriNuovoOperatore300
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         '
-        Dim H As New Help30
+        Dim H As New Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
         '
         MC.ShowHelp(Me, H.HelpFile, CStr(-2147483647), H.TPHelpDeskRuoliGruppiSupportoEOperatori)

@@ -200,7 +200,7 @@ Public Class FormOperatoriProprietàOperatore300
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim VariabiliHelp As New Help30()
+        Dim VariabiliHelp As New Help35()
         Dim FunzioniComuni As New ModuliComuni.ModuliComuni(30)
 
         FunzioniComuni.ShowHelp(CType(Me, Control), VariabiliHelp.HelpFile, CStr(-2147483647), VariabiliHelp.TPHelpDeskRuoliGruppiSupportoEOperatori)

@@ -136,7 +136,7 @@ Public Class FormProprietàChiamata250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim SPm30 As New Help30
+        Dim SPm30 As New Help35
         Dim ModuliComuni30 As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni30.ShowHelp(Me, SPm30.HelpFile, CInt("&H" & "80000001"), SPm30.TPHelpDesk)
     End Sub

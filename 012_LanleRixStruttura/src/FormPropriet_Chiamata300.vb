@@ -282,7 +282,7 @@ Public Class FormProprietàChiamata300
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim SP As New StoredProcedures.Help30
+        Dim SP As New StoredProcedures.Help35
 
         Dim MC_Help As New ModuliComuni.ModuliComuni(30)
 

@@ -223,7 +223,7 @@ Public Class FormProprietàChiamata302
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim StoredProcedure As New StoredProcedures.Help30()
+        Dim StoredProcedure As New StoredProcedures.Help35()
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
         ModuliComuni.ShowHelp(Me, StoredProcedure.HelpFile, CStr(-2147483647), StoredProcedure.TPHelpDesk)

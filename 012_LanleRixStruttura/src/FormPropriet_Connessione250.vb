@@ -244,7 +244,7 @@ Public Class FormProprietàConnessione250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim Help As New StoredProcedures.Help30
+        Dim Help As New StoredProcedures.Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
 
         MC.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPConsoleConnessioni)

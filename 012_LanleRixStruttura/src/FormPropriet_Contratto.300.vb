@@ -49,13 +49,13 @@ Public Class FormProprietàContratto300
 
 #Region " Gestione bottoni "
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim SPHelp As New LanleRix.StoredProcedures.Help30
+        Dim SPHelp As New LanleRix.StoredProcedures.Help35
         Dim MC As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         MC.ShowHelp(Me, _
                     SPHelp.HelpFile, _
                     CStr(-2147483647), _
-                    SPHelp.TPHelpDeskContratti)
+                    SPHelp.TPFornitoriSupportoContratti)
     End Sub
     ''' <summary>
     ''' Annulla closes through DialogResult.Cancel; FormClosing still asks about unsaved edits.

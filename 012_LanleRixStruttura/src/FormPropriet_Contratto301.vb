@@ -89,10 +89,10 @@ Public Class FormProprietàContratto301
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim HelpFile As New StoredProcedures.Help30
+        Dim HelpFile As New StoredProcedures.Help35
         Dim ModuliComuni30 As New ModuliComuni.ModuliComuni(30)
 
-        ModuliComuni30.ShowHelp(Me, HelpFile.HelpFile, CStr(HelpNavigator.Topic), HelpFile.TPHelpDeskContratti)
+        ModuliComuni30.ShowHelp(Me, HelpFile.HelpFile, CStr(HelpNavigator.Topic), HelpFile.TPFornitoriSupportoContratti)
     End Sub
 
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click

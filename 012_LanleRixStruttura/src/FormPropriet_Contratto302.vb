@@ -70,10 +70,10 @@ Public Class FormProprietàContratto302
 
 #Region " Help "
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim oHelp30 As New LanleRix.StoredProcedures.Help30
+        Dim oHelp30 As New LanleRix.StoredProcedures.Help35
 
         Dim oModuliComuni As New ModuliComuni.ModuliComuni(30)
-        Call oModuliComuni.ShowHelp(Me, oHelp30.HelpFile, CStr(-2147483647), oHelp30.TPHelpDeskContratti)
+        Call oModuliComuni.ShowHelp(Me, oHelp30.HelpFile, CStr(-2147483647), oHelp30.TPFornitoriSupportoContratti)
     End Sub
 #End Region
 

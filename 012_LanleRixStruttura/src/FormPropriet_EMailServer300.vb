@@ -296,7 +296,7 @@ Public Class FormProprietàEMailServer300
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim H As New Help30()
+        Dim H As New Help35()
         Dim MC As New ModuliComuni.ModuliComuni(30)
         MC.ShowHelp(Me, H.HelpFile, CInt(HelpNavigator.Topic), H.TPStrumentiGestioneEMail)
     End Sub

@@ -255,7 +255,7 @@ Public Class FormProprietàEMailServer350
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim nomefilehelp As New Help35
-        Dim modulo_comune As New LanleRix.ModuliComuni.ModuliComuni(ModuliComuni.MODULESID.LanleRix)
+        Dim modulo_comune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         modulo_comune.ShowHelp(Me, nomefilehelp.HelpFile, -System.Int32.MaxValue, nomefilehelp.TPStrumentiGestioneEMail)
     End Sub
     Private Sub TextBoxSMTPNomeServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxSMTPNomeServer.TextChanged

@@ -231,7 +231,7 @@ Public Class FormProprietàOggettoHardware302
         ButtonApplica.Enabled = False
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim ConfigurazioneHelp As New LanleRix.StoredProcedures.Help30
+        Dim ConfigurazioneHelp As New LanleRix.StoredProcedures.Help35
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         ModuliComuni.ShowHelp(Me, ConfigurazioneHelp.HelpFile, HelpNavigator.Topic, ConfigurazioneHelp.TPAssetSchedeHardwareProprietà)

@@ -773,7 +773,7 @@ Public Class FormProprietàOrganizzazione300
             StringaSQL = "Select SIDModuloStampa, DescrizioneModuloStampa, PaginaWidth, PaginaHeight"
             StringaSQL &= " from ModuliStampa"
             ' Concatenating the TipoModulo enum inserts its numeric value into the SQL.
-            StringaSQL &= " where TipoModulo = " & Chiamate
+            StringaSQL &= " where TipoModulo = " & LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             StringaSQL &= " order by DescrizioneModuloStampa"
         Else
             MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -882,7 +882,7 @@ Public Class FormProprietàOrganizzazione300
             'Costruisce e apre SqlCommand e SqlDataReader per la lettura
             StringaSQL = "Select SIDModuloStampa, DescrizioneModuloStampa, PaginaWidth, PaginaHeight"
             StringaSQL &= " from ModuliStampa"
-            StringaSQL &= " where TipoModulo = " & Hardware
+            StringaSQL &= " where TipoModulo = " & LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
             StringaSQL &= " order by DescrizioneModuloStampa"
         Else
             MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -1204,7 +1204,7 @@ Public Class FormProprietàOrganizzazione300
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-        Dim Help As New LanleRix.StoredProcedures.Help30
+        Dim Help As New LanleRix.StoredProcedures.Help35
 
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPAssetSchedeOrganizzazione)

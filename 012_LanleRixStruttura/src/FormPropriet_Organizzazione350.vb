@@ -81,7 +81,7 @@ Public Class FormProprietàOrganizzazione350
         Me.SIDOrganizzazione = SIDOrganizzazione
 
         'Inizializza elenco documenti allegati all'organizzazione
-        Me.ElencoDocumentiOrganizzazione.InizializzaControllo(NomeServer, NomeDataBase, ConnectionTimeOut, Forms.TipoFinestraDocumenti.Organizzazione)
+        Me.ElencoDocumentiOrganizzazione.InizializzaControllo(NomeServer, NomeDataBase, ConnectionTimeOut, Forms.TipoFinestraDocumenti.TIPO_ORGANIZZAZIONE)
 
         'Carica elenco documenti allegati all'organizzazione
         Me.ElencoDocumentiOrganizzazione.CaricaDocumentiOrganizzazione(NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione)

@@ -98,8 +98,8 @@ Public Class FormProprietàOrganizzazioneAvvisiAutomaticiTestoMail
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim h As New Help35
-        Dim Libreria As New LanleRix.ModuliComuni.ModuliComuni(CodiceModulo.Strumenti_Gestione_Indirizzi_EMail)
-        Libreria.ShowHelp(Me, h.HelpFile, LanleRix.ModuliComuni.CommandOrder.HELP_CONTEXT, h.TPStrumentiGestioneEMail)
+        Dim Libreria As New LanleRix.ModuliComuni.ModuliComuni(0)
+        Libreria.ShowHelp(Me, h.HelpFile, HelpNavigator.Topic, h.TPStrumentiGestioneEMail)
     End Sub
 
 

@@ -263,10 +263,10 @@ Partial Public Class FormProprietàPostazione250
     ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles ButtonHelp.Click
         '
-        Dim Help01 As LanleRix.StoredProcedures.Help30
+        Dim Help01 As LanleRix.StoredProcedures.Help35
         Dim Moduli As LanleRix.ModuliComuni.ModuliComuni
         '
-        Help01 = New LanleRix.StoredProcedures.Help30
+        Help01 = New LanleRix.StoredProcedures.Help35
         Moduli = New LanleRix.ModuliComuni.ModuliComuni(30)
         Moduli.ShowHelp(Me, Help01.HelpFile, CInt(&H80000001), Help01.TPAssetSchedePostazioneProprietà)
         '

@@ -330,8 +330,8 @@ Public Class FormProprietàPostazione300
 
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim HelpIncapsulato As Help30
-        HelpIncapsulato = New Help30
+        Dim HelpIncapsulato As Help35
+        HelpIncapsulato = New Help35
         Dim ModuliComuni As LanleRix.ModuliComuni.ModuliComuni
         ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni.ShowHelp(Me, HelpIncapsulato.HelpFile(), -2147483647, HelpIncapsulato.TPAssetSchedePostazioneProprietà())

@@ -554,10 +554,10 @@ Public Class FormProprietàTipoCopertura250
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Dim oHelp As New StoredProcedures.Help30
+        Dim oHelp As New StoredProcedures.Help35
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-        ModuliComuni.ShowHelp(Me, oHelp.HelpFile, -2147483647, oHelp.TPHelpDeskContrattiTipiCopertura)
+        ModuliComuni.ShowHelp(Me, oHelp.HelpFile, -2147483647, oHelp.TPFornitoriSupportoContrattiTipiCopertura)
 
     End Sub
 

@@ -179,9 +179,9 @@ Public Class FormProprietàTipoPriorità250
 
 	Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
-		Dim SPHelp As New LanleRix.StoredProcedures.Help30
+		Dim SPHelp As New LanleRix.StoredProcedures.Help35
 		Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
-		ModuliComuni.ShowHelp(Me, SPHelp.HelpFile, HelpNavigator.Topic, SPHelp.TPHelpDeskContrattiTipiPriorità)
+		ModuliComuni.ShowHelp(Me, SPHelp.HelpFile, HelpNavigator.Topic, SPHelp.TPFornitoriSupportoContrattiTipiPriorità)
 
 	End Sub
 

@@ -16,6 +16,7 @@ Public Module FunzioniRentador
     Public ReadOnly GUID_SOSPENSIONE_RIAPERTURA_TICKET As Guid = Valori.GUID_SOSPENSIONE_RIAPERTURA_TICKET
     Public ReadOnly GUID_SOSPENSIONE_AMMINISTRATIVA As Guid = LanleRix.Forms.ModuloFunzioni.GUID_SOSPENSIONE_AMMINISTRATIVA
     Public ReadOnly DATA_DUMMY As Date = Valori.DATA_DUMMY
+    Public ReadOnly GUID_POSTAZIONE_PREDEFINITA As Guid = LanleRix.ModuliStampa.FunzioniDiStampa.GUID_POSTAZIONE_PREDEFINITA
 
     Public ReadOnly LanleRixConGUID As Guid = Valori.GUID_LOGIXCON
     Public ReadOnly BrariDexGUID As Guid = Valori.GUID_BRARIDEX

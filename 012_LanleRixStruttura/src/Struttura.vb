@@ -760,7 +760,7 @@ Public Class FormProprietàOrganizzazione250
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonHelp.Click
 
-        Dim SP As New StoredProcedures.Help30
+        Dim SP As New StoredProcedures.Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
 
         MC.ShowHelp(Me, SP.HelpFile, HelpNavigator.Topic, SP.TPAssetSchedeOrganizzazione)
