@@ -742,7 +742,7 @@ Partial Public Class ControlloOggettoHardware300
     ''' Returns the text before the first dot, uppercased. Input with no dot gives the whole
     ''' string. Empty input or a leading dot gives "".
     ''' </summary>
-    Public Function ConvertiADominioNetBIOS(ByVal StringaDominio As String) As String
+    Public Shared Function ConvertiADominioNetBIOS(ByVal StringaDominio As String) As String
 
         Dim i As Integer
         Dim StringaTemp As String

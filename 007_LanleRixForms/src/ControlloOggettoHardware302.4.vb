@@ -390,7 +390,7 @@ Partial Public Class ControlloOggettoHardware302
             ' ***
             ' *** Verifico se l'oggetto Hardware ha degli Accessori e abilito eventualmente il pulsante 
             ' ***
-            If HaAccessori(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
+            If ModuloFunzioni.ModelloHardwareConHaAccessori(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware) = True Then
               ButtonAccessori.Enabled = True
             Else
               ButtonAccessori.Enabled = False

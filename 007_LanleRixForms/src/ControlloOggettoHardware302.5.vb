@@ -50,7 +50,7 @@ Partial Public Class ControlloOggettoHardware302
         Get
             ' Always trimmed after conversion, so callers never see leading or trailing
             ' blanks.
-            Return Trim(ConvertiADominioNetBIOS(DominioWorkgroupInterno))
+            Return Trim(ControlloOggettoHardware300.ConvertiADominioNetBIOS(DominioWorkgroupInterno))
         End Get
     End Property
 
