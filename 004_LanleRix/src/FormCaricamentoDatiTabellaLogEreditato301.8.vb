@@ -36,7 +36,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim sqlError1 As String = ""
         Dim sqlWhere1 As String = ""
         Dim oSP As SP
-        oSP = New SP(LanleRix.Varialbili_di_Sessione.Global_Chiave_Simmetrica)
+        oSP = New SP(ConnectionTimeOut_internal)
         ' At least one identifier must be present. Otherwise sqlWhere1 stays empty and the query
         ' would end in "and ()", which SQL Server rejects.
         If Trim(NomeNetBIOSSulDatabase) <> "" Or Trim(SerialNumberSulDatabase) <> "" Or Trim(MatricolaSulDatabase) <> "" Or Trim(IndirizzoMACSulDatabase) <> "" Or UUIDSulDatabase <> GUID_NULLO Then
@@ -189,7 +189,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim sqlError1 As String = ""
         Dim sqlWhere1 As String = ""
         Dim oSP As SP
-        oSP = New SP(LanleRix.Varialbili_di_Sessione.Global_Chiave_Simmetrica)
+        oSP = New SP(ConnectionTimeOut_internal)
         ' At least one identifier is required so the WHERE below is never "and ()".
         If Trim(NomeNetBIOSSulDatabase) <> "" Or Trim(SerialNumberSulDatabase) <> "" Or Trim(MatricolaSulDatabase) <> "" Or Trim(IndirizzoMACSulDatabase) <> "" Or UUIDSulDatabase <> GUID_NULLO Then
             'la condizione composta precedente sta ad indicare che il sistema cerchi gli hardware solo se specificato almeno un identificativo di quelli qui di seguito
@@ -328,7 +328,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim Contenuto As Boolean = False
         Dim sSQL1 As String = ""
         Dim oSP As SP
-        oSP = New SP(LanleRix.Varialbili_di_Sessione.Global_Chiave_Simmetrica)
+        oSP = New SP(ConnectionTimeOut_internal)
 
         'if that postazione is the SYSTEM one then:
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then
@@ -411,7 +411,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim Contenuto As Boolean = False
         Dim sSQL1 As String = ""
         Dim oSP As SP
-        oSP = New SP(LanleRix.Varialbili_di_Sessione.Global_Chiave_Simmetrica)
+        oSP = New SP(ConnectionTimeOut_internal)
 
         cn = New SqlClient.SqlConnection(oSP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Try
@@ -486,7 +486,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim Contenuto As Boolean = False
         Dim sSQL1 As String = ""
         Dim oSP As SP
-        oSP = New SP(LanleRix.Varialbili_di_Sessione.Global_Chiave_Simmetrica)
+        oSP = New SP(ConnectionTimeOut_internal)
 
         'if that postazione is the SYSTEM one then:
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then

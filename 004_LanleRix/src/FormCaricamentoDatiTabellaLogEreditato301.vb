@@ -65,7 +65,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                     ByVal Titolo As String, FileBin As Stream, NomeFileBinCompleto As String, NomeFileBin As String)
         NomeServer_internal = Server
         NomeDataBase_internal = DataBase
-        xConnectionTimeOut = ConnTimeOut
+        ConnectionTimeOut_internal = ConnTimeOut
         NomeFileBinarioCompleto = NomeFileBinCompleto
         NomeFileBinario = NomeFileBin
         FileBinario = FileBin

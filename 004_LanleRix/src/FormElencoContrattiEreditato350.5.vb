@@ -403,13 +403,13 @@ Partial Public Class FormElencoContrattiEreditato350
             MyCella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(TabellaContratti_internal.ColonnaPerIndice(IndiceColonnaTabellaContratti.TIPO_CONTRATTO).NomeColonna.ToUpper).Index, NumeroRiga)
             ' Any type value other than the three known ones shows the undefined-type text.
             Select Case OggettoContrattoCorrente.TipoContratto
-                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.TIPO_CONTRATTO_A_CONSUMO
+                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_CONSUMO
                     MyCella.Value = My.Resources.Contratto_a_consumo.ToUpper
 
-                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.TIPO_CONTRATTO_A_SCADENZA
+                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.A_SCADENZA
                     MyCella.Value = My.Resources.Contratto_a_scadenza.ToUpper
 
-                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.TIPO_CONTRATTO_SENZA_SCADENZA
+                Case LanleRix.StoredProcedures.TipoContrattoAssistenza.SENZA_SCADENZA
                     MyCella.Value = My.Resources.Contratto_senza_scadenza.ToUpper
 
                 Case Else

@@ -437,7 +437,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             NomeDataBase_internal = DataBase
 
             'Imposta alcune variabili interne coi valori inseriti dall'utente, utilizzabile in particolari condizioni.
-            TimerConnessioneStd = ConnTimeOut
+            ConnectionTimeOut_internal = ConnTimeOut
 
             'Viene creato un comando SP.
             Dim sp As StoredProcedures.SP = New StoredProcedures.SP(ConnectionTimeOut_internal)

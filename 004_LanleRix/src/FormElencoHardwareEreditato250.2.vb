@@ -337,16 +337,16 @@ Partial Public Class FormElencoHardwareEreditato250
                         ByVal ConnectionTimeOut As Short)
         ' Only the first call builds the stored-procedure, icon and shared-module helpers and
         ' reads the configuration. Later calls with another server or database keep those objects.
-        If SwControlloInizializzato_internal = False Then
-            SwControlloInizializzato_internal = True
+        If SwControlloInizializzato = False Then
+            SwControlloInizializzato = True
             TipoQuerySQL_internal = TipoQuerySQL.ELENCO_HARDWARE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut
-            LogiXSP_internal = New StoredProcedures.SP(ConnectionTimeOut)
+            LogiXSP = New StoredProcedures.SP(ConnectionTimeOut)
             Icone_internal = New IconeHardware.Icone
             ModuliComuni_internal = New ModuliComuni.ModuliComuni(ConnectionTimeOut)
-            ConfigurazioneLanleRix_internal = LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDatabase)
+            ConfigurazioneLanleRix_internal = LogiXSP.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDatabase)
         End If
     End Sub
 

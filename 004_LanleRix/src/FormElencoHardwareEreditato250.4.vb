@@ -91,16 +91,16 @@ Partial Public Class FormElencoHardwareEreditato250
         For iCapogruppo = TabellaHardwareInterno.PRIMA_COLONNA To TabellaHardwareInterno.ULTIMA_COLONNA
             ' Empty slots are skipped and leave no gap in the grid. If every slot is empty, the
             ' grid ends up with no columns at all, because the Clear above has already run.
-            If ColonnaPerOrdine(iCapogruppo) IsNot Nothing Then
+            If TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo) IsNot Nothing Then
                 ' Caricamento dei dati relativi alla colonna in esame.
-                Select Case ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                Select Case TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
 
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE        ' Colonna "DESCRIZIONE_ORGANIZZAZIONE".
                         With ColonnaDescrizioneOrganizzazione
                             ' Tag keeps the field identifier on the column itself. A handler can
                             ' then map a grid column back to its field whatever its position or
                             ' header text. Each Case below sets Tag the same way.
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             ' "".GetType is System.String. Text columns carry no format, so values
                             ' are shown exactly as stored.
                             .ValueType = "".GetType
@@ -111,15 +111,15 @@ Partial Public Class FormElencoHardwareEreditato250
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
                             ' Name is always the upper-case form of NomeColonna, whatever casing
                             ' the settings hold. Code that finds columns by name must use that
                             ' form. All other Case blocks use the same rule.
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' SwMostraColonna hides the column without removing it. A hidden
                             ' column still exists in the grid and can still be found by name or
                             ' Tag.
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             ' NotSet makes the column follow the grid's own AutoSizeColumnsMode
                             ' instead of sizing itself.
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -146,7 +146,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' location group with site, building, floor, room and workstation.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_AREA        ' Colonna "DESCRIZIONE_AREA".
                         With ColonnaDescrizioneArea
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             ' FontStyle.Regular is 0, so ORing it in leaves the grid's font style
                             ' exactly as it is. Only the organisation column differs, because it
@@ -154,9 +154,9 @@ Partial Public Class FormElencoHardwareEreditato250
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -171,14 +171,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' way as the area column above.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_SITO        ' Colonna "DESCRIZIONE_SITO".
                         With ColonnaDescrizioneSito
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -194,14 +194,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' the other location columns.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING        ' Colonna "DESCRIZIONE_BUILDING".
                         With ColonnaDescrizioneBuilding
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -217,14 +217,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' other location columns.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO        ' Colonna "DESCRIZIONE_PIANO".
                         With ColonnaDescrizionePiano
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -240,14 +240,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' other location columns.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM        ' Colonna "DESCRIZIONE_room".
                         With ColonnaDescrizioneRoom
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -263,14 +263,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' match the other location columns.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE        ' Colonna "DESCRIZIONE_POSTAZIONE".
                         With ColonnaDescrizionePostazione
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -287,14 +287,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' text column further down.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE_ESTESA        ' Colonna "DESCRIZIONE_HARDWARE_ESTESA".
                         With ColonnaDescrizioneHardwareEstesa
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -309,14 +309,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' and model columns that follow.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE        ' Colonna "DESCRIZIONE_TIPO_HARDWARE".
                         With ColonnaDescrizioneTipoHardware
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -332,14 +332,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE        ' Colonna "DESCRIZIONE_PRODUTTORE_HARDWARE".
                         With ColonnaDescrizioneProduttoreHardware
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -354,14 +354,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' This is the hardware model column. It is a plain left-aligned text column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE        ' Colonna "DESCRIZIONE_MODELLO_HARDWARE".
                         With ColonnaDescrizioneModelloHardware
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -376,14 +376,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' and can be shown or hidden on its own.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO        ' Colonna "DESCRIZIONE_CENTRO_COSTO".
                         With ColonnaDescrizioneCentroCosto
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -398,14 +398,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' visibility.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO        ' Colonna "DESCRIZIONE_CENTRO_SUB_COSTO".
                         With ColonnaDescrizioneCentroSubCosto
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -420,14 +420,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' levels' visibility.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO        ' Colonna "DESCRIZIONE_CENTRO_SUB_SUB_COSTO".
                         With ColonnaDescrizioneCentroSubSubCosto
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -442,20 +442,20 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' configuration as well as on SwMostraColonna.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO        ' Colonna "DESCRIZIONE_CONTRATTO".
                         With ColonnaDescrizioneContratto
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' In the EasyTicket configuration the contract column is always
                             ' hidden, whatever SwMostraColonna says. It is still added to the
                             ' grid, so code that reads it by name or Tag keeps working. Priority,
                             ' coverage, support group and assistance follow the same rule, but the
                             ' supplier column does not.
                             If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
-                                .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                                .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
                             End If
@@ -473,18 +473,18 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' contract column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA        ' Colonna "DESCRIZIONE_PRIORITA".
                         With ColonnaDescrizionePriorità
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' Outside EasyTicket, the user's SwMostraColonna setting decides
                             ' visibility. Under EasyTicket the column is forced hidden but still
                             ' added.
                             If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
-                                .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                                .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
                             End If
@@ -502,17 +502,17 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' contract column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA        ' Colonna "DESCRIZIONE_COPERTURA".
                         With ColonnaDescrizioneCopertura
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' The same EasyTicket rule applies here: the column is forced hidden,
                             ' not left out.
                             If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
-                                .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                                .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
                             End If
@@ -529,14 +529,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' condition. It always follows SwMostraColonna.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO       ' Colonna "DESCRIZIONE_FORNITORE_ACQUISTO".
                         With ColonnaDescrizioneFornitore
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -551,17 +551,17 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' contract column.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO        ' Colonna "DESCRIZIONE_GRUPPO_SUPPORTO".
                         With ColonnaDescrizioneGruppoSupporto
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' The same EasyTicket rule applies here: the column is forced hidden
                             ' but remains in the grid.
                             If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
-                                .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                                .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
                             End If
@@ -578,7 +578,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' and letters are kept, and no thousands grouping is applied.
                     Case IndiceColonnaTabellaHardware.NUMERO_BOLLA
                         With ColonnaNumeroBolla
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             ' From here the cell style is set through a nested With block. The
                             ' result is the same as setting DefaultCellStyle members one by one,
@@ -588,9 +588,9 @@ Partial Public Class FormElencoHardwareEreditato250
                                 .Format = ""
                                 .Alignment = DataGridViewContentAlignment.MiddleLeft
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -605,7 +605,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' DateTime type; the current time itself is not stored anywhere.
                     Case IndiceColonnaTabellaHardware.DATA_BOLLA
                         With ColonnaDataBolla
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -615,9 +615,9 @@ Partial Public Class FormElencoHardwareEreditato250
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -631,16 +631,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' like the other date columns.
                     Case IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA
                         With ColonnaDataDecorrenzaGaranzia
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -654,7 +654,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' An edited value outside that range fails conversion.
                     Case IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI
                         With ColonnaDurataGaranziaMesi
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Int16)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -666,9 +666,9 @@ Partial Public Class FormElencoHardwareEreditato250
                                 .Format = "#,##0"
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -683,16 +683,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' not computed here from the start date and the duration.
                     Case IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA
                         With ColonnaDataScadenzaGaranzia
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -706,14 +706,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' image-and-text column above carries the extended description.
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE        ' Colonna "DESCRIZIONE_HARDWARE".
                         With ColonnaDescrizioneHardware
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -727,16 +727,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' short date-time format.
                     Case IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO
                         With ColonnaDataUltimoAggiornamentoAutomatico
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -751,7 +751,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The cell shows the value's text form, for example True or False, centred.
                     Case IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO
                         With ColonnaAttivaAggiornamentoAutomatico
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Boolean)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
@@ -760,9 +760,9 @@ Partial Public Class FormElencoHardwareEreditato250
                                 .Format = ""
                                 .Alignment = DataGridViewContentAlignment.MiddleCenter
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -775,19 +775,19 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' other flag, it is a centred text box column, not a check box.
                     Case IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA
                         With ColonnaAttivaAssistenzaHardware
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Boolean)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ""
                                 .Alignment = DataGridViewContentAlignment.MiddleCenter
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
                             ' Under EasyTicket the assistance flag is forced hidden but stays in
                             ' the grid for code that reads it.
                             If ConfigurazioneLanleRix_internal <> StoredProcedures.ConfigurazioneLanleRix.SMALLBUSINESS Then
-                                .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                                .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             Else
                                 .Visible = False
                             End If
@@ -802,14 +802,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' This column holds the NetBIOS name and is a plain left-aligned text column.
                     Case IndiceColonnaTabellaHardware.NOME_NETBIOS        ' Colonna "NOME_NETBIOS".
                         With ColonnaNomeNetBIOS
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -822,16 +822,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' date-time format and right alignment.
                     Case IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN        ' Colonna "DATA_ULTIMA_LOGIN".
                         With ColonnaDataUltimaLogin
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -844,14 +844,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' NOME_UTENTE column follows.
                     Case IndiceColonnaTabellaHardware.LOGIN_UTENTE        ' Colonna "LOGIN_UTENTE".
                         With ColonnaLoginUtente
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -863,14 +863,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' This is the user's name, separate from the login column above.
                     Case IndiceColonnaTabellaHardware.NOME_UTENTE        ' Colonna "NOME_UTENTE".
                         With ColonnaNomeUtente
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -882,14 +882,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' This column holds the domain or workgroup name as plain text.
                     Case IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP        ' Colonna "DOMINIO_WORKGROUP".
                         With ColonnaDominioWorkgroup
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -902,14 +902,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' have their own column below.
                     Case IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO        ' Colonna "NOME_SISTEMA_OPERATIVO".
                         With ColonnaNomeSistemaOperativo
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -922,14 +922,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' so "10" comes before "9".
                     Case IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO        ' Colonna "VERSIONE_SISTEMA_OPERATIVO".
                         With ColonnaVersioneSistemaOperativo
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -942,14 +942,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The service pack is stored as text and sorts by characters.
                     Case IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO        ' Colonna "SERVICE_PACK_SISTEMA_OPERATIVO".
                         With ColonnaServicePackSistemaOperativo
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -962,14 +962,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The operating system language is stored as text.
                     Case IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO        ' Colonna "LINGUA_SISTEMA_OPERATIVO".
                         With ColonnaLinguaSistemaOperativo
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -985,16 +985,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' conversion happens here.
                     Case IndiceColonnaTabellaHardware.RAM        ' Colonna "RAM".
                         With ColonnaRAM
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Int64)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = "#,##0"
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1007,14 +1007,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The CPU type is free text.
                     Case IndiceColonnaTabellaHardware.TIPO_CPU        ' Colonna "TIPO_CPU".
                         With ColonnaTipoCPU
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1027,16 +1027,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' above 255 or below 0 fails conversion.
                     Case IndiceColonnaTabellaHardware.NUMERO_CPU        ' Colonna "NUMERO_CPU".
                         With ColonnaNumeroCPU
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Byte)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = "#,##0"
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1051,16 +1051,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' group separators, for example 3200 as 3,200.
                     Case IndiceColonnaTabellaHardware.VELOCITA_CPU        ' Colonna "VELOCITA_CPU".
                         With ColonnaVelocitàCPU
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = GetType(Int16)
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = "#,##0"
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1074,14 +1074,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' gets a normal text column.
                     Case IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_MAC
                         With ColonnaIndirizzoMAC
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1095,14 +1095,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' is still built when a slot refers to it.
                     Case IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV4
                         With ColonnaIndirizzoIPv4
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1115,14 +1115,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' This is the asset number, kept as text like the serial number.
                     Case IndiceColonnaTabellaHardware.MATRICOLA        ' Colonna "MATRICOLA".
                         With ColonnaMatricola
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1135,14 +1135,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The serial number is stored as text so leading zeros and letters are kept.
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER        ' Colonna "SERIAL_NUMBER".
                         With ColonnaSerialNumber
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1155,14 +1155,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' The BIOS version is text and sorts by characters.
                     Case IndiceColonnaTabellaHardware.VERSIONE_BIOS        ' Colonna "VERSIONE_BIOS".
                         With ColonnaVersioneBIOS
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1176,16 +1176,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' columns.
                     Case IndiceColonnaTabellaHardware.DATA_BIOS       ' Colonna "DATA_BIOS".
                         With ColonnaDataBIOS
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1199,14 +1199,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' through SwMostraColonna; no masking is applied here.
                     Case IndiceColonnaTabellaHardware.PASSWORD_BIOS        ' Colonna "PASSWORD_BIOS".
                         With ColonnaPasswordBIOS
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1220,14 +1220,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' the change date column below.
                     Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA        ' Colonna "LOGIN_OPERATORE_MODIFICA".
                         With ColonnaLoginOperatoreModifica
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1241,16 +1241,16 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' right alignment.
                     Case IndiceColonnaTabellaHardware.DATA_MODIFICA      ' Colonna "DATA_MODIFICA".
                         With ColonnaDataModifica
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = Date.Now.GetType
                             With .DefaultCellStyle
                                 .Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                                 .Format = ChiaviRegistro_public.FormatoDataOraBreve
                                 .Alignment = DataGridViewContentAlignment.MiddleRight
                             End With
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try
@@ -1264,14 +1264,14 @@ Partial Public Class FormElencoHardwareEreditato250
                     ' this list adds no column at all.
                     Case IndiceColonnaTabellaHardware.NOTE        ' Colonna "NOTE".
                         With ColonnaNote
-                            .Tag = ColonnaPerOrdine(iCapogruppo).IndiceColonna
+                            .Tag = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IndiceColonna
                             .ValueType = "".GetType
                             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                             .DefaultCellStyle.Format = ""
                             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            .HeaderText = ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
-                            .Name = UCase(ColonnaPerOrdine(iCapogruppo).NomeColonna)
-                            .Visible = ColonnaPerOrdine(iCapogruppo).SwMostraColonna
+                            .HeaderText = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).IntestazioneColonna
+                            .Name = UCase(TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).NomeColonna)
+                            .Visible = TabellaHardwareInterno.ColonnaPerOrdine(iCapogruppo).SwMostraColonna
                             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                             .SortMode = DataGridViewColumnSortMode.Automatic
                             Try

@@ -368,7 +368,7 @@ Partial Public Class FormElencoHardwareEreditato300
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
 
-            ConnessioneTimeOut = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             LogiXSP_internal = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
             Icone_internal = New LanleRix.IconeHardware.Icone
             ModuliComuni_internal = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
@@ -400,7 +400,7 @@ Partial Public Class FormElencoHardwareEreditato300
             'Salvo i valori di impianto in uso al momento
             Me.NomeServer_internal = Server
             Me.NomeDataBase_internal = DataBase
-            Me.ConnessioneTimeOut = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
             Me.VersioneDataBase_internal = VersioneDB
 
             'Inizializzo la tabella indicando le colonne visibili e la formattazione iniziale

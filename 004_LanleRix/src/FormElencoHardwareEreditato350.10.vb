@@ -355,7 +355,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' The dialog receives GrigliaDatiVB itself. Column visibility is read back from the grid
         ' only when the dialog returns True.
         If DialogoVisualizzazioneColonne350.ShowDialogConDati( _
-                                                        LogiXSP_internal.ConfigurazioneLanleRix, _
+                                                        ConfigurazioneLanleRix_internal, _
                                                         TipoQuerySQL_internal, _
                                                         GrigliaDatiVB) Then
 

@@ -89,7 +89,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 ' location columns is shown. It runs ahead of all six location blocks below,
                 ' which branch on the object's SIDArea, SIDPostazione and SIDRoom, so it must
                 ' stay before them.
-                ModuliComuni.LeggiPosizioneOggettoHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito, OggettoHardwareCorrente.SIDBuilding, OggettoHardwareCorrente.SIDPiano, OggettoHardwareCorrente.SIDRoom, OggettoHardwareCorrente.SIDPostazione, Matricola)
+                ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer, NomeDataBase, ConnectionTimeOut_internal, OggettoHardwareCorrente.SIDOrganizzazione, OggettoHardwareCorrente.SIDHardware, OggettoHardwareCorrente.SIDArea, OggettoHardwareCorrente.SIDSito, OggettoHardwareCorrente.SIDBuilding, OggettoHardwareCorrente.SIDPiano, OggettoHardwareCorrente.SIDRoom, OggettoHardwareCorrente.SIDPostazione, Matricola)
             End If
 
             ' DESCRIZIONE AREA

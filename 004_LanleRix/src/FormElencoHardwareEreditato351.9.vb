@@ -195,7 +195,7 @@ Partial Class FormElencoHardwareEreditato351
         If FormNuovoElenco.ShowNoDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                                ChiaviRegistro_public.ConnectionTimeOut, Me.VersioneDataBase_internal, False, _
                                          Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, StringaWhere, _
-                                         Me.ProgressBarCaricamentoDati_internal, My.Resources.Elenco_oggetti_hardware + " (" + My.Resources.Selezione.ToLower + ")", Me.PuntatoreAsset_internal) = True Then
+                                         Me.ProgressBarCaricamentoDati_internal, My.Resources.Elenco_oggetti_hardware + " (" + My.Resources.Selezione.ToLower + ")", Me.PuntatoreAsset_internal, False) = True Then
             System.Windows.Forms.Application.DoEvents()
             FormNuovoElenco.CaricaTabellaHardwareAsincrona()
             FormNuovoElenco.Focus()
@@ -246,7 +246,7 @@ Partial Class FormElencoHardwareEreditato351
         If FormNuovoElenco.ShowNoDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, _
                                          ChiaviRegistro_public.ConnectionTimeOut, Me.VersioneDataBase_internal, False, _
                                          Me.StringaFromSQL_internal, Me.StringaJoinSQL_internal, StringaWhere, _
-                                         Me.ProgressBarCaricamentoDati_internal, My.Resources.Elenco_oggetti_hardware + " (" + My.Resources.Unione.ToLower + ")", Me.PuntatoreAsset_internal) = True Then
+                                         Me.ProgressBarCaricamentoDati_internal, My.Resources.Elenco_oggetti_hardware + " (" + My.Resources.Unione.ToLower + ")", Me.PuntatoreAsset_internal, False) = True Then
             System.Windows.Forms.Application.DoEvents()
             FormNuovoElenco.CaricaTabellaHardwareAsincrona()
             FormNuovoElenco.Focus()

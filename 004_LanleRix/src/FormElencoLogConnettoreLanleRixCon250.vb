@@ -62,8 +62,8 @@ Public Class FormElencoLogConnettoreLanleRixCon250
         ' the running load.
         If Not Me.SwCaricamentoGrigliaDatiInEsecuzione_internal Then
 
-            Me.NomeServer = ServerSQL
-            Me.NomeDataBase = DataBase
+            Me.NomeServer_internal = ServerSQL
+            Me.NomeDataBase_internal = DataBase
             Me.ConnectionTimeOut_internal = ConnTimeOut
             Me.VersioneDataBase_internal = Sp.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDataBase)
             Me.NomeServerConnettore = ServerConnettore
@@ -833,7 +833,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
         ' A port of -1 means the connector configuration could not be read, and no remote call is
         ' attempted.
-        Porta = LeggiConfigurazionePorta250(ServerSQL, DataBase, ServerConnettore, ServizioNT)
+        Porta = LanleRix.Forms.ModuloFunzioni.LeggiConfigurazionePortaDelConnettore250(ServerSQL, DataBase, ConnectionTimeOut_internal, ServerConnettore, ServizioNT)
 
         If Porta <> -1 Then
             StringaRemoting = "tcp://" & Me.NomeServerConnettore & ":" & Porta & "/Metodi"

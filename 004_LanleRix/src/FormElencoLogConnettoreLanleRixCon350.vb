@@ -628,7 +628,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
         Dim UrlTerzaStringa As String
         Dim Porta As Integer
 
-        Porta = LeggiConfigurazionePorta350(GUIDConnettore, ServerSQL, DataBase, ServerConnettore)
+        Porta = LanleRix.Forms.ModuloFunzioni.LeggiConfigurazionePortaDelConnettore350(GUIDConnettore, ServerSQL, DataBase, ConnectionTimeOut_internal, ServerConnettore)
         If Porta <> -1 Then
             UrlTerzaStringa = "tcp://" + NomeServerConnettore + ":" + CStr(Porta) + "/Metodi"
             ' GetObject builds a proxy without contacting the server, so an unreachable connector

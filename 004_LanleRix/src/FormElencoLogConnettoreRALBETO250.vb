@@ -606,7 +606,7 @@ Public Class FormElencoLogConnettoreRALBETO250
 
         ' -1 means no port could be read. In that case no remote call is made and the result is
         ' NonImpostato.
-        PortaTcpMetodiRemotiConnettore = LeggiConfigurazionePorta250(ServerSQL, DataBase, ServerConnettore, ServizioNT)
+        PortaTcpMetodiRemotiConnettore = LanleRix.Forms.ModuloFunzioni.LeggiConfigurazionePortaDelConnettore250(ServerSQL, DataBase, ConnectionTimeOut_internal, ServerConnettore, ServizioNT)
 
 
         If PortaTcpMetodiRemotiConnettore <> -1 Then

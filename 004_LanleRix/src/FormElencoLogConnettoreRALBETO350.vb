@@ -668,7 +668,7 @@ Public Class FormElencoLogConnettoreRALBETO350
         ' via di servizio per leggere aggiornato il tipo di logging
         ' usato dal connettore
         ' *************************************************************
-        Porta = ModuloInizio.LeggiConfigurazionePorta350(GUIDConnettore, ServerSQL, DataBase, ServerConnettore)
+        Porta = LanleRix.Forms.ModuloFunzioni.LeggiConfigurazionePortaDelConnettore350(GUIDConnettore, ServerSQL, DataBase, ConnectionTimeOut_internal, ServerConnettore)
         '
         If Porta = -1 Then
             Return ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_FALLITA

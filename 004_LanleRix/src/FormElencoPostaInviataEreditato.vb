@@ -844,7 +844,7 @@ Public Class FormElencoPostaInviataEreditato
 
         If MsgBox(My.Resources.Confermi_la_cancellazione_dei_messaggi_con_errore, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            LogiXSP_internal.SPMailPostaInviataElimina(NomeServer_internal, NomeDataBase_internal, False, TipoMessaggioPostaInviata.MESSAGGI_CON_ERRORE)
+            LogiXSP_internal.SPMailPostaInviataElimina(NomeServer_internal, NomeDataBase_internal, False, TipoMessaggioPostaInviata.MESSAGGI_NON_INVIATI_CON_ERRORE)
 
             If Not LogiXSP_internal.ErroreProcedura Then
 
@@ -864,7 +864,7 @@ Public Class FormElencoPostaInviataEreditato
 
         If MsgBox(My.Resources.Confermi_la_cancellazione_di_tutti_i_messaggi, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            LogiXSP_internal.SPMailPostaInviataElimina(NomeServer_internal, NomeDataBase_internal, False, TipoMessaggioPostaInviata.TUTTI)
+            LogiXSP_internal.SPMailPostaInviataElimina(NomeServer_internal, NomeDataBase_internal, False, TipoMessaggioPostaInviata.TUTTI_I_MESSAGGI)
 
             If Not LogiXSP_internal.ErroreProcedura Then
 

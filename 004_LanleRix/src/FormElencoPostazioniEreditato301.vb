@@ -118,8 +118,8 @@ Public Class FormElencoPostazioniEreditato301
 
             TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI
 
-            Me.NomeServer = NomeServer
-            Me.NomeDatabase = NomeDatabase
+            Me.NomeServer_internal = NomeServer
+            Me.NomeDataBase_internal = NomeDatabase
             Me.ConnectionTimeOut_internal = ConnectionTimeOut
 
             Me.LogiXSP = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
@@ -166,15 +166,15 @@ Public Class FormElencoPostazioniEreditato301
         ' bar that the running load uses.
         If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
 
-            Me.NomeServer = Server
-            Me.NomeDatabase = DataBase
+            Me.NomeServer_internal = Server
+            Me.NomeDataBase_internal = DataBase
             Me.ConnectionTimeOut_internal = ConnTimeOut
 
             Me.SwMostraSchedaAutomatica = SwMostraSchedaAutomaticamenteSeUnicaRiga
 
             Dim LSP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
-            Me.VersioneDatabase = LSP.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDatabase)
+            Me.VersioneDataBase_internal = LSP.VersioneRidottaDatabase(Me.NomeServer, Me.NomeDatabase)
 
             ' A fresh column table is built for each query. It holds the column order and
             ' visibility that the header rebuild and the row fill read.
@@ -2529,7 +2529,7 @@ Public Class FormElencoPostazioniEreditato301
 
         Me.ModuliComuni.SalvaQueryXMLConDialog300(Me.NomeServer, _
                                                   Me.NomeDatabase, _
-                                                  ConnectionTimeOut_internal, _
+                                                  Me.VersioneDataBase_internal, _
                                                   LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, _
                                                   Me.StringaQuerySQL, _
                                                   Me.StringaCountSQL, _
@@ -2563,7 +2563,7 @@ Public Class FormElencoPostazioniEreditato301
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
 
         Fileallegato = Me.ModuliComuni.SalvaQueryXMLPerAllegatoMail300(Me.NomeServer, Me.NomeDatabase, _
-                                                         ConnectionTimeOut_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
+                                                         Me.VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_POSTAZIONI, Me.StringaQuerySQL, Me.StringaCountSQL, "", False, False, _
                                                          ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, _
                                                          Me.TitoloFinestra, Me.TitoloFinestra)
 
@@ -2679,7 +2679,7 @@ Public Class FormElencoPostazioniEreditato301
 
                     If MsgBox(My.Resources.Confermi_il_trasferimento_delle_postazioni, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-                        FormTrasferimentiPostazioniMultipleLog250.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut_internal, Me.VersioneDatabase, ListaPostazioni, _
+                        FormTrasferimentiPostazioniMultipleLog250.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut_internal, Me.VersioneDataBase_internal, ListaPostazioni, _
                                                                               Me.SIDOrganizzazione, SIDOrganizzazioneDest, SIDAreaDest, SIDSitoDest, SIDBuildingDest, SIDPianoDest, Me.ProgressBarCaricamentoDati)
 
                         Me.CaricaTabellaPostazioniAsincrona()

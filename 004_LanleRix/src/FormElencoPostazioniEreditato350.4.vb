@@ -867,7 +867,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                         ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
                         ' The format string comes from FormatoDataOraBreve, so every column that
                         ' uses it shows dates the same way.
-                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Format = FormatoDataOraBreve
+                        ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         ' Right alignment is used only for this column.
                         ColonnaDataUltimoAggiornamentoAutomatico.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         ColonnaDataUltimoAggiornamentoAutomatico.HeaderText = TabellaPostazioni.ColonnaPerOrdine(ColonnaPerOrdine).IntestazioneColonna

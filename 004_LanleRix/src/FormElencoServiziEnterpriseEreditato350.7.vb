@@ -70,7 +70,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 			If TabellaServiziEnterprise_internal(IndiceColonnaTabellaServiziEnterprise.DESCRIZIONE_GRUPPO_DI_SERVIZI).SwMostraColonna Then
 				' ********** ... IMMAGINE + TESTO **********
 				'qui faccio la ricerca della posizione dell'oggetto servizio enterprise in questione
-				LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDServizioEnterprise, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi, StringaMareriale)
+				ModuliComuni_internal.LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoServizioEnterpriseCorrente.SIDOrganizzazione, OggettoServizioEnterpriseCorrente.SIDServizioEnterprise, OggettoServizioEnterpriseCorrente.SIDGruppoDiServizi, StringaMareriale)
 
 				CellaServizioEnterpriseCorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaServiziEnterprise_internal(IndiceColonnaTabellaServiziEnterprise.DESCRIZIONE_GRUPPO_DI_SERVIZI).NomeColonna.ToUpper).Index, NumeroRiga)
 

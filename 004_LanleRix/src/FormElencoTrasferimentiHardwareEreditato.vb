@@ -235,7 +235,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
         Me.NomeServer_internal = NomeServer
         Me.NomeDataBase_internal = NomeDatabase
-        Me.TimeOut = ConnectionTimeOut
+        Me.ConnectionTimeOut_internal = ConnectionTimeOut
 
         ' The SP instance must exist before the version and configuration reads below, because
         ' both go through it. It takes the same timeout that is stored in TimeOut.

@@ -30,7 +30,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
         Dim StringaQuery As String = ""
         Dim ar As IAsyncResult
         Dim i As Int64
-        Dim Sp As New LanleRix.StoredProcedures.SP(Me)
+        Dim Sp As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         Dim TimeGetTrasferimenti As New Stopwatch
         Dim TempoStr As String = ""

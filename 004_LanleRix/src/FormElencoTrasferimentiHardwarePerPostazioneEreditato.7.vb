@@ -181,12 +181,12 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                 ' Clearing first keeps repeated openings from duplicating entries. Each entry's
                 ' text is the subkey name, which the click handlers read back as the layout name.
                 MenuStripTrasferimentiHardwarePerPostazioneLayoutApplica.DropDownItems.Clear()
-                For Each Layout In LayoutsDisponibili
+                For Each Layout As String In LayoutsDisponibili
                     AddHandler CType(MenuStripTrasferimentiHardwarePerPostazioneLayoutApplica.DropDownItems.Add(Layout), ToolStripMenuItem).Click, AddressOf MenùLayoutApplica_Click
                 Next
 
                 MenuStripTrasferimentiHardwarePerPostazioneLayoutElimina.DropDownItems.Clear()
-                For Each Layout In LayoutsDisponibili
+                For Each Layout As String In LayoutsDisponibili
                     AddHandler CType(MenuStripTrasferimentiHardwarePerPostazioneLayoutElimina.DropDownItems.Add(Layout), ToolStripMenuItem).Click, AddressOf MenùLayoutElimina_Click
                 Next
             Else

@@ -18,6 +18,10 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
 #Region " VARIABILI A LIVELLO DI FORM "
 #Region " VARIABILI PER IL CONTROLLO "
     Private SwControlloInizializzato As Boolean = False
+    ''' <summary>
+    ''' Registry key (under the current user) whose subkeys are this list's saved layouts, as TabellaTrasferimentiPostazione writes them.
+    ''' </summary>
+    Private Const CHIAVE_SOTTOMENU_LAYOUTS As String = "Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazione\Layouts"
 #End Region
 #Region " VARIABILI PER L'ELENCO "
     ''' <summary>

@@ -495,28 +495,28 @@ Partial Public Class FormGestioneConnettoriLegacy
 
     Private Sub ButtonConfiguraLogiXSCCMConnector_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonConfiguraLogiXSCCMConnector.Click
         Dim FormConfiguraComponente As New LanleRix.ConfigurazioneConnettore.FormWizardConfigurazione
-        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.RALBETOConnector, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
+        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.RALBETO_CONNECTOR, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
 
     End Sub
 
     Private Sub ButtonConfiguraLanleRixWebConnector_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonConfiguraLanleRixWebConnector.Click
         Dim FormConfiguraComponente As New LanleRix.ConfigurazioneConnettore.FormWizardConfigurazione
-        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.WebService, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
+        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.WEB_CONNECTOR, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
 
     End Sub
 
     Private Sub ButtonConfiguraLanleRixPortalConnector_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonConfiguraLanleRixPortalConnector.Click
         Dim FormConfiguraComponente As New LanleRix.ConfigurazioneConnettore.FormWizardConfigurazione
-        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.PortalConnector, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
+        FormConfiguraComponente.ShowDialogConDati(ConfigurazioneConnettore.TipoComponente.PORTAL_CONNECTOR, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataOraBreve, ChiaviRegistro_public.FormatoDataLunga, ChiaviRegistro_public.FormatoDataBreve)
 
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
         Dim Stored As New LanleRix.StoredProcedures.Help35
-        Dim Ambiente As New ModuliComuni.ModuliComuni((Moduli.Connettori))
+        Dim Ambiente As New ModuliComuni.ModuliComuni(ModuloInizio.TipoConnessione_public.Lanrotro)
 
-        Ambiente.ShowHelp(Me, Stored.HelpFile, OpzioniHelp.CercaArgomentoNEWNEW, Stored.TPInstallazioneConnettoriLegacy)
+        Ambiente.ShowHelp(Me, Stored.HelpFile, HelpNavigator.Topic, Stored.TPInstallazioneConnettoriLegacy)
 
     End Sub
 

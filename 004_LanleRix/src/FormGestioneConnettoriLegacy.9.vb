@@ -16,7 +16,7 @@ Partial Public Class FormGestioneConnettoriLegacy
     Public Sub VisualizzaRapportoErroreInstallazioneWebImpossibile()
         ' Assumes SistemaOperativo values rise with each release. Anything older than Vista skips
         ' the feature checks and gets only the unsupported message.
-        If CercaSistemaOperativo() >= SistemaOperativo.WindowsVista Then
+        If CercaSistemaOperativo() >= SistemaOperativo.WIN_VISTA_2008 Then
 
             If Not CercaVersioneMinimaIIS() Then
                 MsgBox(My.Resources.La_versione_minima_richiesta_di_Microsoft_Internet_Information_Server_non_è_installata_sul_computer_corrente, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -35,7 +35,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             End If
             ' ASP.NET 4.5 is checked only from Windows 10 onward, so older systems never see this
             ' warning.
-            If CercaSistemaOperativo() >= SistemaOperativo.Windows10 Then
+            If CercaSistemaOperativo() >= SistemaOperativo.WIN_10_2016 Then
                 If Not CercaASPNET45suIIS() Then
                     MsgBox(My.Resources.Le_pagine_ASPNET_45_non_sono_abilitate_su_Internet_Information_Server_installato_sul_computer_corrente, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If

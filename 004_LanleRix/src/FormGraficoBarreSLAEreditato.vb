@@ -89,11 +89,11 @@ Public Class FormGraficoBarreSLAEreditato
         ' Only the three ticket kinds create this series. Any other value, including the default
         ' Nessuno, leaves the field unassigned and the next lines cannot set its chart type.
         Select Case TipoOggettoSLA_internal
-            Case StoredProcedures.TipoOggettoSLA.TicketAssegnati
+            Case StoredProcedures.TipoOggettoSLA.RESPONSE
                 SerieGraficoSLAChiamateTutte_internal = New Series(My.Resources.Ticket_assegnati)
-            Case StoredProcedures.TipoOggettoSLA.TicketLavorati
+            Case StoredProcedures.TipoOggettoSLA.START_PROCESSING
                 SerieGraficoSLAChiamateTutte_internal = New Series(My.Resources.Ticket_lavorati)
-            Case StoredProcedures.TipoOggettoSLA.TicketChiusi
+            Case StoredProcedures.TipoOggettoSLA.FIX
                 SerieGraficoSLAChiamateTutte_internal = New Series(My.Resources.Ticket_chiusi)
         End Select
 
@@ -249,7 +249,7 @@ Public Class FormGraficoBarreSLAEreditato
     ''' </summary>
     Private Sub MenuStripGraficoOpzioni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripGraficoOpzioni.Click
         Dim FinestraOpzioni As FormOpzioni = New FormOpzioni
-        FinestraOpzioni.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.SchedaGraficoSLA, False)
+        FinestraOpzioni.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.GRAFICO_BARRE, False)
         DisegnaGrafico()
     End Sub
 

@@ -144,7 +144,7 @@ Public Class FormGraficoBarreValutazioneEreditato
 
     Private Sub MenuStripGraficoOpzioni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripGraficoOpzioni.Click
         Dim f As New FormOpzioni()
-        f.ShowDialogConDati(LanleRix.FinestraOpzioniSchedaPreferenziale.Grafici, False)
+        f.ShowDialogConDati(LanleRix.FinestraOpzioniSchedaPreferenziale.GRAFICO_BARRE, False)
         ' The options dialog is modal, so this redraw runs only after it closes and always picks
         ' up the current settings, even if nothing changed.
         DisegnaGrafico()

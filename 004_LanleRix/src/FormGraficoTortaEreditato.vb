@@ -194,7 +194,7 @@ Public Class FormGraficoTortaEreditato
     Private Sub MenuStripGraficoOpzioni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripGraficoOpzioni.Click
         Dim FormOpzioniLoc As New FormOpzioni
 
-        FormOpzioniLoc.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.GRAFICI_COMPOSIZIONE_PIE, False)
+        FormOpzioniLoc.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.GRAFICO_TORTA, False)
 
         ' Redraws so that preferences changed in the options window take effect.
         DisegnaGrafico()

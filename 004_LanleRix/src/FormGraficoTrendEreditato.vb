@@ -141,7 +141,7 @@ Public Class FormGraficoTrendEreditato
     Private Sub MenuStripGraficoOpzioni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripGraficoOpzioni.Click
         Dim FormOpzioniLoc As New FormOpzioni
 
-        FormOpzioniLoc.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.GRAFICI_TREND_LINEARE, False)
+        FormOpzioniLoc.ShowDialogConDati(FinestraOpzioniSchedaPreferenziale.GRAFICO_TREND, False)
 
         ' Redraws so that preferences changed in the options window take effect.
         DisegnaGrafico()

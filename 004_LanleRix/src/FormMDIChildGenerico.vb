@@ -77,7 +77,7 @@ Public Class FormMDIChildGenerico
 
             ' Only a name ending in tsv, in any letter case, is exported. Any other extension
             ' returns without writing a file or showing a message.
-            Select Case UCase(ModuloInizio.RecuperaEstensione(MySaveFile.FileName))
+            Select Case UCase(LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(MySaveFile.FileName))
                 Case "TSV"
                     Try
                         MyStreamFileTestoDataSet = MySaveFile.OpenFile()

@@ -165,7 +165,7 @@ Public Class FormMDIChildModuloStampaPaginaDesignMode
         ' formatting. Print boxes take everything but alignment. Field boxes take everything. A
         ' kind not listed leaves each control's Enabled state as it was.
         Select Case TipoOggettoVirtuale
-            Case ModuliStampa.TipoElementoVirtuale.CAMPO, ModuliStampa.TipoElementoVirtuale.LINEA_DI_STAMPA
+            Case ModuliStampa.TipoElementoVirtuale.IMMAGINE, ModuliStampa.TipoElementoVirtuale.TABELLA
                 ModuloInizio.FinestraMDIMain_global.ToolStripComboBoxFontCorrente.Enabled = False
                 ModuloInizio.FinestraMDIMain_global.ToolStripTextBoxDimensioneFont.Enabled = False
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonBold.Enabled = False
@@ -176,7 +176,7 @@ Public Class FormMDIChildModuloStampaPaginaDesignMode
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Enabled = False
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonForegroundColor.Enabled = False
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonBackgroundColor.Enabled = False
-            Case ModuliStampa.TipoElementoVirtuale.BOX_DI_STAMPA
+            Case ModuliStampa.TipoElementoVirtuale.RICHTEXTBOX
                 ModuloInizio.FinestraMDIMain_global.ToolStripComboBoxFontCorrente.Enabled = True
                 ModuloInizio.FinestraMDIMain_global.ToolStripTextBoxDimensioneFont.Enabled = True
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonBold.Enabled = True
@@ -187,7 +187,7 @@ Public Class FormMDIChildModuloStampaPaginaDesignMode
                 ModuloInizio.FinestraMDIMain_global.ToolStripDropDownButtonAllineamentoVerticale.Enabled = False
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonForegroundColor.Enabled = True
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonBackgroundColor.Enabled = True
-            Case ModuliStampa.TipoElementoVirtuale.BOX_CAMPO
+            Case ModuliStampa.TipoElementoVirtuale.TEXTBOX
                 ModuloInizio.FinestraMDIMain_global.ToolStripComboBoxFontCorrente.Enabled = True
                 ModuloInizio.FinestraMDIMain_global.ToolStripTextBoxDimensioneFont.Enabled = True
                 ModuloInizio.FinestraMDIMain_global.ToolStripButtonBold.Enabled = True

@@ -635,6 +635,19 @@ Partial Public Class FormMDIMain
 
 	End Sub 'RicercaElementi350
 
+	''' <summary>
+	''' Databases after 3.5.0 (and any version the other cases miss): the search starts from the
+	''' connection's root node and follows the same routing as a search from the tree, which for
+	''' these versions opens FormRicercaElementi351 and the 351/350 list forms.
+	''' </summary>
+	Public Sub RicercaElementi351(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Int16, ByVal VersioneDatabase As Version)
+		Dim myNodoScelto As New TreeNode
+		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag.NomeServer = NomeServer
+		myNodoScelto.Tag.NomeDatabase = NomeDatabase
+		Asset1_RichiestaRicerca(myNodoScelto)
+	End Sub 'RicercaElementi351
+
 #End Region 'Metodi Base
 
 #End Region 'metodi

@@ -432,11 +432,11 @@ Public Class FormNuovaChiamataMultiplaLog250
             ' Each of the six phone types adds exactly one column. The reader then has
             ' description, phone and e-mail at ordinals 0, 1 and 2.
             Select Case TipoTelefono
-                Case Forms.TipoTelefono.TELEFONO_1
+                Case Forms.TipoTelefono.TELEFONO
 
                     StringaSQL += " Postazioni.Telefono,"
 
-                Case Forms.TipoTelefono.TELEFONO_2
+                Case Forms.TipoTelefono.TELEFONO2
 
                     StringaSQL += " Postazioni.Telefono2,"
 
@@ -444,15 +444,15 @@ Public Class FormNuovaChiamataMultiplaLog250
 
                     StringaSQL += " Postazioni.TelefonoMobile,"
 
-                Case Forms.TipoTelefono.FAX
+                Case Forms.TipoTelefono.TELEFONO_FAX
 
                     StringaSQL += " Postazioni.TelefonoFax,"
 
-                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE_1
+                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE
 
                     StringaSQL += " Postazioni.TelefonoAbitazione,"
 
-                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE_2
+                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE2
 
                     StringaSQL += " Postazioni.TelefonoAbitazione2,"
 

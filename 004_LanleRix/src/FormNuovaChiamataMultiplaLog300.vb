@@ -352,17 +352,17 @@ Public Class FormNuovaChiamataMultiplaLog300
 
             'Informazioni specifiche.
             Select Case TipoTelefono
-                Case Forms.TipoTelefono.Generico
+                Case Forms.TipoTelefono.TELEFONO
                     Sql &= " Postazioni.Telefono,"
-                Case Forms.TipoTelefono.Generico2
+                Case Forms.TipoTelefono.TELEFONO2
                     Sql &= " Postazioni.Telefono2,"
-                Case Forms.TipoTelefono.MobileAziendale
+                Case Forms.TipoTelefono.TELEFONO_MOBILE
                     Sql &= " Postazioni.TelefonoMobile,"
-                Case Forms.TipoTelefono.Fax
+                Case Forms.TipoTelefono.TELEFONO_FAX
                     Sql &= " Postazioni.TelefonoFax,"
-                Case Forms.TipoTelefono.Abitazione
+                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE
                     Sql &= " Postazioni.TelefonoAbitazione,"
-                Case Forms.TipoTelefono.Abitazione2
+                Case Forms.TipoTelefono.TELEFONO_ABITAZIONE2
                     Sql &= " Postazioni.TelefonoAbitazione2,"
             End Select
             Sql &= " Postazioni.EMail"

@@ -337,22 +337,22 @@ Public Class FormNuovaChiamataMultiplaLog302
             ' Only the phone column that matches the preferred type is selected.
             Select Case TipoTelefono
 
-                Case LanleRix.Forms.TipoTelefono.TELEFONO1
+                Case LanleRix.Forms.TipoTelefono.TELEFONO
                     RigaGenerica = RigaGenerica & " Postazioni.Telefono,"
 
                 Case LanleRix.Forms.TipoTelefono.TELEFONO2
                     RigaGenerica = RigaGenerica & " Postazioni.Telefono2,"
 
-                Case LanleRix.Forms.TipoTelefono.CELLULARE
+                Case LanleRix.Forms.TipoTelefono.TELEFONO_MOBILE
                     RigaGenerica = RigaGenerica & " Postazioni.TelefonoMobile,"
 
-                Case LanleRix.Forms.TipoTelefono.FAX
+                Case LanleRix.Forms.TipoTelefono.TELEFONO_FAX
                     RigaGenerica = RigaGenerica & " Postazioni.TelefonoFax,"
 
-                Case LanleRix.Forms.TipoTelefono.CASA
+                Case LanleRix.Forms.TipoTelefono.TELEFONO_ABITAZIONE
                     RigaGenerica = RigaGenerica & " Postazioni.TelefonoAbitazione,"
 
-                Case LanleRix.Forms.TipoTelefono.CASA2
+                Case LanleRix.Forms.TipoTelefono.TELEFONO_ABITAZIONE2
                     RigaGenerica = RigaGenerica & " Postazioni.TelefonoAbitazione2,"
 
             End Select

@@ -102,7 +102,7 @@ Partial Public Class FormOpzioni
 
         Dim NomeFile As String
         Dim FiltroDiTipoDiFile As String = My.Resources.File_Configurazione_di_LanleRix & " (*.lxc)|*.lxc"
-        Dim CodificaTestoXML As Text.Encoding = Text.Encoding.UTF8
+        Dim CodificaTestoXML As System.Text.Encoding = System.Text.Encoding.UTF8
         Dim XmlWriter As Xml.XmlTextWriter
 
         NomeFile = My.Resources.Configurazione & ".lxc"

@@ -171,7 +171,7 @@ Public Class FormOpzioniControlloRemoto
 
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim objHelp35 As New LanleRix.StoredProcedures.Help35
-        Dim objModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(StoredProcedures.TipoFormsMetodiRemoti.TPConsoleOpzioniAccessoRemoto)
+        Dim objModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(ModuloInizio.TipoConnessione_public.Lanrotro)
         objModuliComuni.ShowHelp(Me, objHelp35.HelpFile, HelpNavigator.Topic, objHelp35.TPConsoleOpzioniAccessoRemoto)
     End Sub
 

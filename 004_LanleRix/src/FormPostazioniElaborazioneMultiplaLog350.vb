@@ -244,7 +244,7 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
         Dim CodiceSIDHex As String = "", MessaggioTraceUscita As String = "", DescrCausaleSpostamento As String = ""
 
         'SCELTA DELLA DESTINAZIONE
-        FinestraSelezioneOrg.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, LanleRix.Forms.TipoRicerca.RICERCA_STANZA_CDC, ListaPostazioni_internal.Values(0).SIDOrganizzazione, OrganizzDest, SubRoomDest, CdCDest, PostazDest, TipoCausaleDest)
+        FinestraSelezioneOrg.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, LanleRix.Forms.TipoRicerca.TRASFERISCI_POSTAZIONE, ListaPostazioni_internal.Values(0).SIDOrganizzazione, OrganizzDest, SubRoomDest, CdCDest, PostazDest, TipoCausaleDest)
         ' A null causale type means the destination browser was left without a choice.
         If TipoCausaleDest <> GUID_NULLO Then
 

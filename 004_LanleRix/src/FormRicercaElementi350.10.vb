@@ -517,7 +517,7 @@ Partial Public Class FormRicercaElementi350
     If SIDOrganizzazione = GUID_NULLO Then
       Return My.Resources.Tutto_il_database
     Else
-      Return LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione)
+      Return ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione)
     End If
   End Function
 

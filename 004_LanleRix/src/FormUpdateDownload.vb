@@ -151,7 +151,7 @@ Public Class FormUpdateDownload
                         End If
                     Else
                         'La Console non era installata:
-                        If TipoEsecuzioneForm_internal = TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_MANUALE_SENZA_BETA Then
+                        If TipoEsecuzioneForm_internal = TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_MANUALE Then
                             MsgBox(My.Resources.Nessun_aggiornamento_è_stato_trovato_La_versione_corrente_di_LanleRix_Console_è_la_più_recente_disponibile, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
                         ChiaviRegistro_public.UltimaFaseAutoUpdateEseguita = UltimaAzioneUpdate.FINITO_OK_SENZA_UPDATE

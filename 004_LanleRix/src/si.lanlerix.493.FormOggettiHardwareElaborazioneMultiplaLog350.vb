@@ -303,7 +303,7 @@ Public Class FormOggettiHardwareElaborazioneMultiplaLog350
         FormSfogliaStrutturaAcquisizione.ShowDialogConDati(NomeServer_internal, _
                                                            NomeDataBase_internal, _
                                                            ConnectionTimeOut_internal, _
-                                                           LanleRix.Forms.TipoRicerca.RICERCA_AZIENDE, _
+                                                           LanleRix.Forms.TipoRicerca.TRASFERISCI_HARDWARE, _
                                                            Me.ListaOggettiHardware_internal.Values.Item(0).SIDOrganizzazione, _
                                                            True, _
                                                            NuovoIdAssegnatarioAzienda, _
