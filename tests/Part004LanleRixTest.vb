@@ -1,0 +1,27 @@
+''' <summary>
+''' 004 LanleRix (the console): the rules its list windows rest on. The start and the main window's
+''' jobs need FormMDIMain, which waits in 004's not-yet list for 012's Asset members and 007's forms.
+''' </summary>
+Public Class Part004LanleRixTest
+
+    ' A named-pipe server fails at once here, where a TCP one would wait for the whole connect timeout.
+    Private Const ServerIrraggiungibile As String = "np:nessuno"
+
+    <Xunit.Fact>
+    Public Sub DescrizioneNonLeggibileDaFalseEIlTestoDellErrore()
+        Dim Descrizione As String = "prima"
+        Xunit.Assert.False(LanleRix.FunzioniTabelle.LeggiDescrizioneArea(ServerIrraggiungibile, "LanleRix", 5, Descrizione, Guid.NewGuid, Guid.NewGuid))
+        Xunit.Assert.NotEqual("prima", Descrizione)
+        Xunit.Assert.NotEqual("", Descrizione)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ValoriNonTestualiRestanoQuelliDelChiamanteSeLaLetturaFallisce()
+        Dim TipoPostazione As Guid = Guid.NewGuid, Descrizione As String = ""
+        Dim Atteso As Guid = TipoPostazione
+        Xunit.Assert.False(LanleRix.FunzioniTabelle.LeggiDescrizionePostazione350(ServerIrraggiungibile, "LanleRix", 5, TipoPostazione, Descrizione, Guid.NewGuid, Guid.NewGuid))
+        Xunit.Assert.Equal(Atteso, TipoPostazione)
+        Xunit.Assert.Equal(Guid.Empty, LanleRix.FunzioniTabelle.LeggiSIDTipoHardwareCorrente(ServerIrraggiungibile, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid))
+    End Sub
+
+End Class
