@@ -17,7 +17,7 @@ Partial Public Class Asset
     ''' </summary>
     Public Sub MostraGraficoBacklogChiamate250()
 
-        Dim frmModule As New LanleRix.Forms.FormInserimentoData
+        Dim frmModule As New FormInserimentoData
         Dim DataIniziale As Date = DATA_DUMMY
         Dim AnnoDataIniziale As String
         Dim MeseDataIniziale As String

@@ -2671,6 +2671,1881 @@ Partial Public Class Asset
     End Sub
 
     ''' <summary>
+    ''' CaricaDocumentiServizioEnterprise for the ModelliHardwareDocumenti level: the same query and nodes on its own table and keys.
+    ''' </summary>
+    Private Sub CaricaDocumentiModelloHardware(ByRef NodoPadre As TreeNode)
+        Dim SubNodo As New TreeNode
+        Dim Count As Long
+        Dim CountNodi As Long
+        Dim LastNode As Long
+        Dim NodoScorrimento As TreeNode
+        Dim NomeServer As String
+        Dim NomeDataBase As String
+        Dim ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix
+        Dim VersioneDataBase As Version
+        Dim ConnessioneDB As SqlConnection
+        Dim Cmd As SqlCommand
+        Dim Reader As SqlDataReader = Nothing
+        Dim ErrLettura As Boolean
+        Dim ErrApertura As Boolean
+        Dim ErrTrovato As Boolean
+        Dim DescErr As String = ""
+        Dim Sql As String
+        Dim SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware As Guid
+        Dim NomeDocumento As String
+        Dim currSIDDocumento As Guid
+        Dim currIsLink As Boolean
+        Dim CaricamentoProgressivo As Boolean
+        Dim NumeroRecord As Long
+        Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
+
+
+        NodoPadre.Tag.NodoAperto = True
+
+        RaiseEvent MostraCursoreClessidra()
+        Albero.BeginUpdate()
+
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+        SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+        SIDTipoHardware = NodoPadre.Tag.SIDTipoHardware
+        SIDProduttoreHardware = NodoPadre.Tag.SIDProduttoreHardware
+        SIDModelloHardware = NodoPadre.Tag.SIDModelloHardware
+
+        If Not NodoPadre.FirstNode Is Nothing Then
+            NodoScorrimento = NodoPadre.FirstNode
+            LastNode = NodoPadre.LastNode.Index
+            For Count = NodoPadre.FirstNode.Index To LastNode
+                SubNodo = NodoScorrimento
+                If Count <> LastNode Then NodoScorrimento = NodoScorrimento.NextNode
+                If SubNodo.Tag.TipoNodo = StoredProcedures.TipoNodoAlberoStruttura.DataVuoto Then
+                    SubNodo.Remove()
+                End If
+            Next
+        End If
+
+        Dim ConnectionString As String = SP.StringaConnessione(NomeServer, NomeDataBase)
+
+        ConnessioneDB = New SqlConnection(ConnectionString)
+        Try
+            ConnessioneDB.Open()
+        Catch ex As Exception
+            ErrApertura = True
+            DescErr = ex.Message
+        End Try
+
+        If Not ErrApertura Then
+
+            If Not ProgressBarCaricamentoDati_internal Is Nothing Then
+                CaricamentoProgressivo = True
+                ProgressBarCaricamentoDati_internal.Visible = True
+                Sql = "Select count(*) as NumeroRecord"
+                Sql &= " from ModelliHardwareDocumenti"
+                Sql &= " where SIDOrganizzazione = @SIDOrganizzazione"
+                Sql &= "   and SIDTipoHardware = @SIDTipoHardware"
+                Sql &= "   and SIDProduttoreHardware = @SIDProduttoreHardware"
+                Sql &= "   and SIDModelloHardware = @SIDModelloHardware"
+                Cmd = New SqlCommand(Sql, ConnessioneDB)
+                Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
+                Cmd.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
+                Cmd.Parameters.AddWithValue("@SIDProduttoreHardware", SIDProduttoreHardware)
+                Cmd.Parameters.AddWithValue("@SIDModelloHardware", SIDModelloHardware)
+                Try
+                    Reader = Cmd.ExecuteReader
+                Catch ex As Exception
+                    ErrLettura = True
+                    DescErr = ex.Message
+                End Try
+
+                If Not ErrLettura Then
+                    With Reader
+                        If .HasRows = True Then
+                            .Read()
+                            NumeroRecord = .GetInt32(0)
+                            ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
+                        Else
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
+                        End If
+                        .Close()
+                    End With
+                Else
+
+                    SubNodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    SubNodo.ForeColor = Drawing.Color.Red
+                    SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.DataVuoto)
+                    SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+                    SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+                End If
+            Else
+                CaricamentoProgressivo = False
+                ErrLettura = False
+            End If
+            If Not ErrLettura Then
+
+                If CaricamentoProgressivo Then
+                    Count = 0
+                    ProgressBarCaricamentoDati_internal.Value = Count
+                End If
+
+                Sql = "Select SIDDocumento, NomeDocumento, IsLink"
+                Sql &= " from ModelliHardwareDocumenti"
+                Sql &= " where SIDOrganizzazione = @SIDOrganizzazione"
+                Sql &= "   and SIDTipoHardware = @SIDTipoHardware"
+                Sql &= "   and SIDProduttoreHardware = @SIDProduttoreHardware"
+                Sql &= "   and SIDModelloHardware = @SIDModelloHardware"
+                Sql &= " order by NomeDocumento"
+                Cmd = New SqlCommand(Sql, ConnessioneDB)
+                Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
+                Cmd.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
+                Cmd.Parameters.AddWithValue("@SIDProduttoreHardware", SIDProduttoreHardware)
+                Cmd.Parameters.AddWithValue("@SIDModelloHardware", SIDModelloHardware)
+                Try
+                    Reader = Cmd.ExecuteReader
+                Catch ex As Exception
+                    ErrLettura = True
+                    DescErr = ex.Message
+                End Try
+
+                If Not ErrLettura Then
+
+                    With Reader
+                        If .HasRows = True Then
+
+                            Do While .Read()
+                                If CaricamentoProgressivo Then
+                                    Count = Count + 1
+                                    If Count <= ProgressBarCaricamentoDati_internal.Maximum Then
+                                        ProgressBarCaricamentoDati_internal.Value = Count
+                                    End If
+                                End If
+                                currSIDDocumento = .GetGuid(0)
+                                NomeDocumento = Trim(.GetString(1))
+                                currIsLink = .GetBoolean(2)
+
+                                NodoScorrimento = NodoPadre.FirstNode
+                                ErrTrovato = False
+                                If NodoPadre.FirstNode Is Nothing Then
+                                    SubNodo = NodoPadre.Nodes.Add(NomeDocumento)
+                                    SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Documento)
+                                    SubNodo.Tag.NomeServer = NomeServer
+                                    SubNodo.Tag.NomeDataBase = NomeDataBase
+                                    SubNodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                    SubNodo.Tag.VersioneDataBase = VersioneDataBase
+                                    SubNodo.Tag.SIDOrganizzazione = SIDOrganizzazione
+                                    SubNodo.Tag.SIDTipoHardware = SIDTipoHardware
+                                    SubNodo.Tag.SIDProduttoreHardware = SIDProduttoreHardware
+                                    SubNodo.Tag.SIDModelloHardware = SIDModelloHardware
+                                    SubNodo.Tag.SIDDocumento = currSIDDocumento
+
+                                    If currIsLink Then
+                                        SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                        SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                    Else
+                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                    End If
+                                Else
+                                    For CountNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        If NodoScorrimento.Tag.SIDDocumento = currSIDDocumento Then
+                                            ErrTrovato = True
+                                            SubNodo = NodoScorrimento
+                                            SubNodo.Text = NomeDocumento
+                                            If currIsLink Then
+                                                SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                                SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                            Else
+                                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                            End If
+                                        End If
+
+                                        NodoScorrimento = NodoScorrimento.NextNode
+                                    Next
+                                    If Not ErrTrovato Then
+                                        SubNodo = NodoPadre.Nodes.Add(NomeDocumento)
+                                        SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Documento)
+                                        SubNodo.Tag.NomeServer = NomeServer
+                                        SubNodo.Tag.NomeDataBase = NomeDataBase
+                                        SubNodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                        SubNodo.Tag.VersioneDataBase = VersioneDataBase
+                                        SubNodo.Tag.SIDOrganizzazione = SIDOrganizzazione
+                                        SubNodo.Tag.SIDTipoHardware = SIDTipoHardware
+                                        SubNodo.Tag.SIDProduttoreHardware = SIDProduttoreHardware
+                                        SubNodo.Tag.SIDModelloHardware = SIDModelloHardware
+                                        SubNodo.Tag.SIDDocumento = currSIDDocumento
+
+                                        If currIsLink Then
+                                            SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                            SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                        Else
+                                            SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                            SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                        End If
+                                    End If
+
+                                End If
+                            Loop
+
+                        End If
+                        .Close()
+                    End With
+                Else
+
+                    SubNodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    SubNodo.ForeColor = Drawing.Color.Red
+                    SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.DataVuoto)
+                    SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+                    SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+                End If
+            End If
+            ConnessioneDB.Close()
+        Else
+            MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        If CaricamentoProgressivo Then
+            ProgressBarCaricamentoDati_internal.Visible = False
+        End If
+
+        Albero.EndUpdate()
+        RaiseEvent MostraCursoreDefault()
+
+    End Sub
+
+    ''' <summary>
+    ''' CaricaDocumentiServizioEnterprisePrimoValore for the ModelliHardwareDocumenti level: the same query and nodes on its own table and keys.
+    ''' </summary>
+    Private Sub CaricaDocumentiModelloHardwarePrimoValore(ByRef NodoPadre As TreeNode)
+        Dim SubNodo As New TreeNode
+        Dim Count As Long
+        Dim LastNode As Long
+        Dim NodoScorrimento As TreeNode
+        Dim NomeServer As String
+        Dim NomeDataBase As String
+        Dim ConfigurazioneLanleRix As StoredProcedures.ConfigurazioneLanleRix
+        Dim VersioneDataBase As Version
+        Dim ConnessioneDB As SqlConnection
+        Dim Cmd As SqlCommand
+        Dim Reader As SqlDataReader = Nothing
+        Dim ErrLettura As Boolean
+        Dim ErrApertura As Boolean
+        Dim ErrTrovato As Boolean
+        Dim DescErr As String = ""
+        Dim Sql As String
+        Dim SIDOrganizzazione, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware As Guid
+        Dim NomeDocumento As String
+        Dim currSIDDocumento As Guid
+        Dim currIsLink As Boolean
+        Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
+
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+        SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+        SIDTipoHardware = NodoPadre.Tag.SIDTipoHardware
+        SIDProduttoreHardware = NodoPadre.Tag.SIDProduttoreHardware
+        SIDModelloHardware = NodoPadre.Tag.SIDModelloHardware
+
+        If Not NodoPadre.FirstNode Is Nothing Then
+            NodoScorrimento = NodoPadre.FirstNode
+            LastNode = NodoPadre.LastNode.Index
+            For Count = NodoPadre.FirstNode.Index To LastNode
+                SubNodo = NodoScorrimento
+                If Count <> LastNode Then NodoScorrimento = NodoScorrimento.NextNode
+                If SubNodo.Tag.TipoNodo = StoredProcedures.TipoNodoAlberoStruttura.DataVuoto Then
+                    SubNodo.Remove()
+                End If
+            Next
+        End If
+
+        Dim ConnectionString As String = SP.StringaConnessione(NomeServer, NomeDataBase)
+
+        ConnessioneDB = New SqlConnection(ConnectionString)
+        Try
+            ConnessioneDB.Open()
+        Catch ex As Exception
+            ErrApertura = True
+            DescErr = ex.Message
+        End Try
+
+        If Not ErrApertura Then
+
+            Sql = "Select SIDDocumento, NomeDocumento, IsLink"
+            Sql &= " from ModelliHardwareDocumenti"
+            Sql &= " where SIDOrganizzazione = @SIDOrganizzazione"
+            Sql &= "   and SIDTipoHardware = @SIDTipoHardware"
+            Sql &= "   and SIDProduttoreHardware = @SIDProduttoreHardware"
+            Sql &= "   and SIDModelloHardware = @SIDModelloHardware"
+            Sql &= " order by NomeDocumento"
+            Cmd = New SqlCommand(Sql, ConnessioneDB)
+            Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
+            Cmd.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
+            Cmd.Parameters.AddWithValue("@SIDProduttoreHardware", SIDProduttoreHardware)
+            Cmd.Parameters.AddWithValue("@SIDModelloHardware", SIDModelloHardware)
+            Try
+                Reader = Cmd.ExecuteReader
+            Catch ex As Exception
+                ErrLettura = True
+                DescErr = ex.Message
+            End Try
+
+            If Not ErrLettura Then
+
+                With Reader
+                    If .HasRows = True Then
+                        .Read()
+                        currSIDDocumento = .GetGuid(0)
+                        NomeDocumento = Trim(.GetString(1))
+                        currIsLink = .GetBoolean(2)
+
+                        NodoScorrimento = NodoPadre.FirstNode
+                        ErrTrovato = False
+                        If NodoPadre.FirstNode Is Nothing Then
+                            SubNodo = NodoPadre.Nodes.Add(NomeDocumento)
+                            SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Documento)
+                            SubNodo.Tag.NomeServer = NomeServer
+                            SubNodo.Tag.NomeDataBase = NomeDataBase
+                            SubNodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                            SubNodo.Tag.VersioneDataBase = VersioneDataBase
+                            SubNodo.Tag.SIDOrganizzazione = SIDOrganizzazione
+                            SubNodo.Tag.SIDTipoHardware = SIDTipoHardware
+                            SubNodo.Tag.SIDProduttoreHardware = SIDProduttoreHardware
+                            SubNodo.Tag.SIDModelloHardware = SIDModelloHardware
+                            SubNodo.Tag.SIDDocumento = currSIDDocumento
+
+                            If currIsLink Then
+                                SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                            Else
+                                SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                            End If
+                        Else
+                            For Count = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                If NodoScorrimento.Tag.SIDDocumento = currSIDDocumento Then
+                                    ErrTrovato = True
+                                    SubNodo = NodoScorrimento
+                                    SubNodo.Text = NomeDocumento
+                                    If currIsLink Then
+                                        SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                        SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                    Else
+                                        SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                        SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                    End If
+                                End If
+
+                                NodoScorrimento = NodoScorrimento.NextNode
+                            Next
+                            If Not ErrTrovato Then
+                                SubNodo = NodoPadre.Nodes.Add(NomeDocumento)
+                                SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.Documento)
+                                SubNodo.Tag.NomeServer = NomeServer
+                                SubNodo.Tag.NomeDataBase = NomeDataBase
+                                SubNodo.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                SubNodo.Tag.VersioneDataBase = VersioneDataBase
+                                SubNodo.Tag.SIDOrganizzazione = SIDOrganizzazione
+                                SubNodo.Tag.SIDTipoHardware = SIDTipoHardware
+                                SubNodo.Tag.SIDProduttoreHardware = SIDProduttoreHardware
+                                SubNodo.Tag.SIDModelloHardware = SIDModelloHardware
+                                SubNodo.Tag.SIDDocumento = currSIDDocumento
+
+                                If currIsLink Then
+                                    SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                    SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_COLLEGAMENTO)
+                                Else
+                                    SubNodo.ImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                    SubNodo.SelectedImageIndex = Icone_internal.CodiceIconaDinamicaEstensioneFile(NomeServer, NomeDataBase, LanleRix.Forms.ModuloFunzioni.RecuperaEstensione(NomeDocumento))
+                                End If
+                            End If
+
+                        End If
+                    End If
+                    .Close()
+                End With
+            Else
+
+                SubNodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                SubNodo.ForeColor = Drawing.Color.Red
+                SubNodo.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.DataVuoto)
+                SubNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+                SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
+            End If
+
+            ConnessioneDB.Close()
+        Else
+            MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' CaricaCentriSubCosto for the  level: the same query and nodes on its own table and keys.
+    ''' </summary>
+  Private Sub CaricaCentriSubSubCosto(ByRef NodoPadre As TreeNode)
+
+    Dim i_Nodo As New TreeNode
+    Dim s_NomeServer As String
+    Dim s_NomeDatabase As String
+    Dim e_ConfigurazioneLanleRix As ConfigurazioneLanleRix
+    Dim v_VersioneDatabase As Version
+    Dim l_LivelloMassimoNodoCorrente, l_LivelloMassimoNodo As Long
+    Dim b_NodoTrovato As Boolean
+    Dim n_Nodo As TreeNode
+    Dim Cn As SqlConnection
+    Dim Cmd As SqlCommand
+    Dim Dr As SqlDataReader
+    Dim b_Errore, b_NoAuth As Boolean
+    Dim s_MessaggioErrore, s_Statement As String
+    Dim g_SIDCentroSubSubCosto As Guid
+    Dim s_DescrizioneCentroSubSubCosto As String
+    Dim i_NumeroRecord As Long
+    Dim ProgressBarVisibile As Boolean
+
+
+    Dim o_SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+
+    NodoPadre.Tag.NodoAperto = True
+
+    RaiseEvent MostraCursoreClessidra()
+
+    Albero.BeginUpdate()
+
+    s_NomeServer = NodoPadre.Tag.NomeServer
+    s_NomeDatabase = NodoPadre.Tag.NomeDataBase
+    e_ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+    v_VersioneDatabase = NodoPadre.Tag.VersioneDataBase
+
+
+    If Not NodoPadre.FirstNode Is Nothing Then
+
+      n_Nodo = NodoPadre.FirstNode
+      l_LivelloMassimoNodo = NodoPadre.LastNode.Index
+
+      For l_LivelloMassimoNodoCorrente = NodoPadre.FirstNode.Index To l_LivelloMassimoNodo
+
+        i_Nodo = n_Nodo
+
+        If l_LivelloMassimoNodoCorrente <> l_LivelloMassimoNodo Then
+
+
+          n_Nodo = n_Nodo.NextNode
+
+        End If
+
+
+        If i_Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.Vuoto Then
+
+          i_Nodo.Remove()
+
+        End If
+
+      Next 'Quanti sono i nodi adiacenti, a partire dal primo nodo figlio?
+
+    End If
+
+
+    Cn = New SqlConnection(o_SP.StringaConnessione(s_NomeServer, s_NomeDatabase))
+
+    Try
+
+      Cn.Open()
+
+    Catch e As Exception
+
+      b_Errore = True
+
+      s_MessaggioErrore = e.Message
+
+    End Try
+
+    If Not b_Errore Then
+
+      If Not ProgressBarCaricamentoDati_internal Is Nothing Then
+
+        ProgressBarVisibile = True
+        ProgressBarCaricamentoDati_internal.Visible = True
+
+
+
+        s_Statement = "Select count(*) as NumeroRecord"
+        s_Statement = s_Statement & " from CentriSubSubCosto"
+        s_Statement = s_Statement & " where SIDOrganizzazione = @SIDOrganizzazione"
+        s_Statement = s_Statement & "   and SIDCentroCosto = @SIDCentroCosto"
+        s_Statement = s_Statement & "   and SIDCentroSubCosto = @SIDCentroSubCosto"
+
+        Cmd = New SqlCommand(s_Statement, Cn)
+        Cmd.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+        Cmd.Parameters.AddWithValue("@SIDCentroCosto", NodoPadre.Tag.SIDCentroCosto.ToString)
+        Cmd.Parameters.AddWithValue("@SIDCentroSubCosto", NodoPadre.Tag.SIDCentroSubCosto.ToString)
+
+
+        Try
+
+          Dr = Cmd.ExecuteReader
+
+        Catch e As Exception
+
+          b_NoAuth = True
+
+          s_MessaggioErrore = e.Message
+
+        End Try
+
+        If Not b_NoAuth Then
+
+          With Dr
+
+            If .HasRows Then
+
+              .Read()
+
+              i_NumeroRecord = .GetInt32(0)
+
+              ProgressBarCaricamentoDati_internal.Maximum = i_NumeroRecord
+
+            Else
+
+              ProgressBarCaricamentoDati_internal.Maximum = 0
+
+            End If
+
+            .Close()
+
+          End With
+
+        Else
+
+          i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+
+          i_Nodo.ForeColor = Color.Red
+          i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+          i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+          i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+
+        End If
+
+      Else
+
+        ProgressBarVisibile = False
+        b_NoAuth = False
+
+      End If
+
+      If Not b_NoAuth Then
+
+        If ProgressBarVisibile Then
+          l_LivelloMassimoNodoCorrente = 0
+          ProgressBarCaricamentoDati_internal.Value = l_LivelloMassimoNodoCorrente
+        End If
+
+
+        s_Statement = "Select SIDCentroSubSubCosto, DescrizioneCentroSubSubCosto"
+        s_Statement = s_Statement & " from CentriSubSubCosto"
+        s_Statement = s_Statement & " where SIDOrganizzazione = @SIDOrganizzazione"
+        s_Statement = s_Statement & "   and SIDCentroCosto = @SIDCentroCosto"
+        s_Statement = s_Statement & "   and SIDCentroSubCosto = @SIDCentroSubCosto"
+        s_Statement = s_Statement & " order by DescrizioneCentroSubSubCosto"
+
+        Cmd = New SqlCommand(s_Statement, Cn)
+        Cmd.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+        Cmd.Parameters.AddWithValue("@SIDCentroCosto", NodoPadre.Tag.SIDCentroCosto.ToString)
+        Cmd.Parameters.AddWithValue("@SIDCentroSubCosto", NodoPadre.Tag.SIDCentroSubCosto.ToString)
+
+
+        Try
+
+          Dr = Cmd.ExecuteReader
+
+        Catch e As Exception
+
+          b_NoAuth = True
+
+          s_MessaggioErrore = e.Message
+
+        End Try
+
+        If Not b_NoAuth Then
+
+          With Dr
+
+            If .HasRows Then
+
+              While .Read()
+
+                If ProgressBarVisibile Then
+
+                  l_LivelloMassimoNodoCorrente = l_LivelloMassimoNodoCorrente + 1
+
+                  If l_LivelloMassimoNodoCorrente <= ProgressBarCaricamentoDati_internal.Maximum Then
+
+                    ProgressBarCaricamentoDati_internal.Value = l_LivelloMassimoNodoCorrente
+
+                  End If
+                End If
+
+                g_SIDCentroSubSubCosto = .GetGuid(0)
+                s_DescrizioneCentroSubSubCosto = Trim(.GetString(1))
+
+                If g_SIDCentroSubSubCosto = GUID_SISTEMA Then
+
+                  s_DescrizioneCentroSubSubCosto = My.Resources.Centro_di_costo_secondo_livello_non_definito
+
+                End If
+
+                n_Nodo = NodoPadre.FirstNode
+
+                b_NodoTrovato = False
+
+                If NodoPadre.FirstNode Is Nothing Then
+
+
+                  i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubSubCosto)
+                  i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubSubCosto)
+                  i_Nodo.Tag.NomeServer = s_NomeServer
+                  i_Nodo.Tag.NomeDataBase = s_NomeDatabase
+                  i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
+                  i_Nodo.Tag.VersioneDataBase = v_VersioneDatabase
+                  i_Nodo.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+                  i_Nodo.Tag.SIDCentroCosto = NodoPadre.Tag.SIDCentroCosto
+                  i_Nodo.Tag.SIDCentroSubCosto = NodoPadre.Tag.SIDCentroSubCosto
+                  i_Nodo.Tag.SIDCentroSubSubCosto = g_SIDCentroSubSubCosto
+                  i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+                  i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+
+                Else
+
+
+                  For l_LivelloMassimoNodoCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+
+                    If n_Nodo.Tag.SIDCentroSubSubCosto.ToString = g_SIDCentroSubSubCosto.ToString Then
+
+                      b_NodoTrovato = True
+                      i_Nodo = n_Nodo
+                      i_Nodo.Text = s_DescrizioneCentroSubSubCosto
+
+                    End If
+
+                    n_Nodo = n_Nodo.NextNode
+
+                  Next
+
+                  If Not b_NodoTrovato Then
+
+                    i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubSubCosto)
+                    i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubSubCosto)
+                    i_Nodo.Tag.NomeServer = s_NomeServer
+                    i_Nodo.Tag.NomeDataBase = s_NomeDatabase
+                    i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
+                    i_Nodo.Tag.VersioneDataBase = v_VersioneDatabase
+                    i_Nodo.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+                    i_Nodo.Tag.SIDCentroCosto = NodoPadre.Tag.SIDCentroCosto
+                    i_Nodo.Tag.SIDCentroSubCosto = NodoPadre.Tag.SIDCentroSubCosto
+                    i_Nodo.Tag.SIDCentroSubSubCosto = g_SIDCentroSubSubCosto
+                    i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+                    i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+
+                  End If
+
+                End If
+
+
+              End While
+            End If
+
+            .Close()
+          End With
+        Else
+
+          i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+
+          i_Nodo.ForeColor = Color.Red
+          i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+          i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+          i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+
+        End If
+
+      End If
+
+      Cn.Close()
+
+    Else
+
+      MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & s_MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+
+    End If
+
+    If ProgressBarVisibile Then
+      ProgressBarCaricamentoDati_internal.Visible = False
+    End If
+    Albero.EndUpdate()
+    RaiseEvent MostraCursoreDefault()
+
+  End Sub
+
+    ''' <summary>
+    ''' CaricaCentriSubCostoPrimoValore for the  level: the same query and nodes on its own table and keys.
+    ''' </summary>
+  Private Sub CaricaCentriSubSubCostoPrimoValore(ByRef NodoPadre As TreeNode)
+
+    Dim i_Nodo As New TreeNode
+    Dim s_NomeServer As String
+    Dim s_NomeDatabase As String
+    Dim e_ConfigurazioneLanleRix As ConfigurazioneLanleRix
+    Dim v_VersioneDatabase As Version
+    Dim i As Integer
+    Dim b_NodoTrovato As Boolean
+    Dim n_Nodo As TreeNode
+    Dim Cn As SqlConnection
+    Dim Cmd As SqlCommand
+    Dim Dr As SqlDataReader
+    Dim b_Errore, b_NoAuth As Boolean
+    Dim s_MessaggioErrore, s_Statement As String
+    Dim g_SIDCentroSubSubCosto As Guid
+    Dim s_DescrizioneCentroSubSubCosto As String
+    Dim o_SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+
+    s_NomeServer = NodoPadre.Tag.NomeServer
+    s_NomeDatabase = NodoPadre.Tag.NomeDataBase
+    e_ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+    v_VersioneDatabase = NodoPadre.Tag.VersioneDataBase
+
+
+    Cn = New SqlConnection(o_SP.StringaConnessione(s_NomeServer, s_NomeDatabase))
+
+    Try
+
+      Cn.Open()
+
+    Catch e As Exception
+
+      b_Errore = True
+
+      s_MessaggioErrore = e.Message
+
+    End Try
+
+    If Not b_Errore Then
+
+
+      s_Statement = "Select SIDCentroSubSubCosto, DescrizioneCentroSubSubCosto"
+      s_Statement = s_Statement & " from CentriSubSubCosto"
+      s_Statement = s_Statement & " where SIDOrganizzazione = @SIDOrganizzazione"
+      s_Statement = s_Statement & "   and SIDCentroCosto = @SIDCentroCosto"
+      s_Statement = s_Statement & "   and SIDCentroSubCosto = @SIDCentroSubCosto"
+      s_Statement = s_Statement & " order by DescrizioneCentroSubSubCosto"
+
+      Cmd = New SqlCommand(s_Statement, Cn)
+      Cmd.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+      Cmd.Parameters.AddWithValue("@SIDCentroCosto", NodoPadre.Tag.SIDCentroCosto.ToString)
+      Cmd.Parameters.AddWithValue("@SIDCentroSubCosto", NodoPadre.Tag.SIDCentroSubCosto.ToString)
+
+
+      Try
+
+        Dr = Cmd.ExecuteReader
+
+      Catch e As Exception
+
+        b_NoAuth = True
+
+        s_MessaggioErrore = e.Message
+
+      End Try
+
+      If Not b_NoAuth Then
+
+        With Dr
+
+          If .HasRows Then
+
+            .Read()
+
+            g_SIDCentroSubSubCosto = .GetGuid(0)
+            s_DescrizioneCentroSubSubCosto = Trim(.GetString(1))
+
+            If g_SIDCentroSubSubCosto = GUID_SISTEMA Then
+
+              s_DescrizioneCentroSubSubCosto = My.Resources.Centro_di_costo_secondo_livello_non_definito
+
+            End If
+
+            n_Nodo = NodoPadre.FirstNode
+
+            b_NodoTrovato = False
+
+            If NodoPadre.FirstNode Is Nothing Then
+
+
+              i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubSubCosto)
+              i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubSubCosto)
+              i_Nodo.Tag.NomeServer = s_NomeServer
+              i_Nodo.Tag.NomeDataBase = s_NomeDatabase
+              i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
+              i_Nodo.Tag.VersioneDataBase = v_VersioneDatabase
+              i_Nodo.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+              i_Nodo.Tag.SIDCentroCosto = NodoPadre.Tag.SIDCentroCosto
+              i_Nodo.Tag.SIDCentroSubCosto = NodoPadre.Tag.SIDCentroSubCosto
+              i_Nodo.Tag.SIDCentroSubSubCosto = g_SIDCentroSubSubCosto
+              i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+              i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+
+            Else
+
+
+              For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+
+                If n_Nodo.Tag.SIDCentroSubSubCosto.ToString = g_SIDCentroSubSubCosto.ToString Then
+
+                  b_NodoTrovato = True
+                  i_Nodo = n_Nodo
+                  i_Nodo.Text = s_DescrizioneCentroSubSubCosto
+
+                End If
+
+                n_Nodo = n_Nodo.NextNode
+
+              Next
+
+              If Not b_NodoTrovato Then
+
+                i_Nodo = NodoPadre.Nodes.Add(s_DescrizioneCentroSubSubCosto)
+                i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.CentroSubSubCosto)
+                i_Nodo.Tag.NomeServer = s_NomeServer
+                i_Nodo.Tag.NomeDataBase = s_NomeDatabase
+                i_Nodo.Tag.ConfigurazioneLanleRix = e_ConfigurazioneLanleRix
+                i_Nodo.Tag.VersioneDataBase = v_VersioneDatabase
+                i_Nodo.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+                i_Nodo.Tag.SIDCentroCosto = NodoPadre.Tag.SIDCentroCosto
+                i_Nodo.Tag.SIDCentroSubCosto = NodoPadre.Tag.SIDCentroSubCosto
+                i_Nodo.Tag.SIDCentroSubSubCosto = g_SIDCentroSubSubCosto
+                i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+                i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO)
+
+              End If
+
+            End If
+
+          End If
+
+          .Close()
+
+        End With
+
+      Else
+
+        i_Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+
+        i_Nodo.ForeColor = Color.Red
+        i_Nodo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Vuoto)
+        i_Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+        i_Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO)
+
+      End If
+
+      Cn.Close()
+
+    Else
+
+      MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & s_MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+
+    End If
+
+  End Sub
+
+    ''' <summary>
+    ''' CaricaAree for the "Select SIDGruppoDiServizi, DescrizioneGruppoDiServizi" level: the same query and nodes on its own table and keys.
+    ''' </summary>
+	Private Sub CaricaGruppiDiServiziEnterprise(ByRef NodoPadre As TreeNode, ByVal NodoEspandi As TreeNode)
+
+		Dim NodoInAttesa As New TreeNode
+		Dim sp As New SP(Me.ConnectionTimeOut_internal)
+		Dim NomeServer As String
+		Dim NomeDataBase As String
+		Dim RecordCount As Long
+		Dim Contatore As Long
+		Dim UltimoIndice As Long
+
+		Dim NodoCorrente As TreeNode
+
+		Dim ConfigurazioneLanleRix As ConfigurazioneLanleRix
+		Dim VersioneDataBase As Version
+
+		Dim ErroreConnessione As Boolean = False
+		Dim DescrizioneErroreConnessione As String
+
+		Dim DescrizioneSql As String
+		Dim cm As SqlCommand = Nothing
+
+		Dim dr As SqlDataReader = Nothing
+		Dim ErroreLettura As Boolean = False
+		Dim NodoAggiunto As Boolean
+		Dim ProgressBarAttiva As Boolean
+
+		Dim SIDGruppoDiServizi As Guid
+		Dim DescrizioneGruppoDiServizi As String
+
+		NodoPadre.Tag.NodoAperto = True
+
+		RaiseEvent MostraCursoreClessidra()
+		Me.Albero.BeginUpdate()
+
+		NomeServer = CType(NodoPadre.Tag.NomeServer, String)
+		NomeDataBase = CType(NodoPadre.Tag.NomeDataBase, String)
+
+		ConfigurazioneLanleRix = CType(NodoPadre.Tag.ConfigurazioneLanleRix, ConfigurazioneLanleRix)
+		VersioneDataBase = CType(NodoPadre.Tag.VersioneDataBase, Version)
+
+
+		If Not NodoPadre.FirstNode.NextNode Is Nothing Then
+			NodoCorrente = NodoPadre.FirstNode.NextNode
+			UltimoIndice = NodoPadre.LastNode.Index
+			For Contatore = NodoPadre.FirstNode.NextNode.Index To UltimoIndice
+				NodoInAttesa = NodoCorrente
+				If Contatore <> UltimoIndice Then
+					NodoCorrente = NodoCorrente.NextNode
+				End If
+				If NodoInAttesa.Tag.TipoNodo = TipoNodoAlberoStruttura.PlaceHolder Then
+					NodoInAttesa.Remove()
+				End If
+			Next
+		End If
+
+		Dim Connessione As New SqlConnection(sp.StringaConnessione(NomeServer, NomeDataBase))
+
+		Try
+			Connessione.Open()
+		Catch ex As Exception
+			ErroreConnessione = True
+			DescrizioneErroreConnessione = ex.Message
+		End Try
+
+		If Not ErroreConnessione Then
+
+			If Not Me.ProgressBarCaricamentoDati_internal Is Nothing Then
+				ProgressBarAttiva = True
+				Me.ProgressBarCaricamentoDati_internal.Visible = True
+
+				DescrizioneSql = "Select count(*) as NumeroRecord"
+				DescrizioneSql = DescrizioneSql & " from SEGruppiDiServizi"
+				DescrizioneSql = DescrizioneSql _
+				   & " where SIDOrganizzazione = @SIDOrganizzazione"
+				DescrizioneSql = DescrizioneSql & "   and SIDGruppoDiServizi <> @SIDSistema"
+
+				cm = New SqlCommand(DescrizioneSql, Connessione)
+				cm.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+				cm.Parameters.AddWithValue("@SIDSistema", FunzioniRentador.GUID_SISTEMA.ToString)
+				Try
+					dr = cm.ExecuteReader
+				Catch ex As Exception
+					ErroreLettura = True
+					DescrizioneErroreConnessione = ex.Message
+				End Try
+				If Not ErroreLettura Then
+					With dr
+						If .HasRows Then
+							.Read()
+							RecordCount = .GetInt32(0)
+							Me.ProgressBarCaricamentoDati_internal.Maximum = RecordCount
+						Else
+							Me.ProgressBarCaricamentoDati_internal.Maximum = 0
+						End If
+						.Close()
+					End With
+				Else
+					NodoInAttesa = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+					NodoInAttesa.ForeColor = Color.Red
+					NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
+					NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
+					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
+				End If
+			Else
+				ProgressBarAttiva = False
+				ErroreLettura = False
+			End If
+
+			If Not ErroreLettura Then
+				If ProgressBarAttiva Then
+					Contatore = 0
+					Me.ProgressBarCaricamentoDati_internal.Value = Contatore
+				End If
+
+
+				DescrizioneSql = "Select SIDGruppoDiServizi, DescrizioneGruppoDiServizi"
+				DescrizioneSql = DescrizioneSql & " from SEGruppiDiServizi"
+				DescrizioneSql = DescrizioneSql _
+				   & " where SIDOrganizzazione = @SIDOrganizzazione"
+				DescrizioneSql = DescrizioneSql & "   and SIDGruppoDiServizi <> @SIDSistema"
+				DescrizioneSql = DescrizioneSql _
+				   & " order by DescrizioneGruppoDiServizi"
+
+				cm = New SqlCommand(DescrizioneSql, Connessione)
+				cm.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+				cm.Parameters.AddWithValue("@SIDSistema", FunzioniRentador.GUID_SISTEMA.ToString)
+				Try
+					dr = cm.ExecuteReader
+				Catch ex As Exception
+					ErroreLettura = True
+					DescrizioneErroreConnessione = ex.Message
+				End Try
+				If Not ErroreLettura Then
+					With dr
+						If .HasRows Then
+							While .Read
+								If ProgressBarAttiva Then
+									Contatore += 1
+									If Contatore <= Me.ProgressBarCaricamentoDati_internal.Maximum Then
+										Me.ProgressBarCaricamentoDati_internal.Value = Contatore
+									End If
+								End If
+
+								SIDGruppoDiServizi = .GetGuid(0)
+								DescrizioneGruppoDiServizi = Trim(.GetString(1))
+
+								NodoCorrente = NodoPadre.FirstNode
+								NodoAggiunto = False
+								If NodoPadre.FirstNode Is Nothing Then
+									NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneGruppoDiServizi)
+									NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
+									NodoInAttesa.Tag.NomeServer = NomeServer
+									NodoInAttesa.Tag.NomeDataBase = NomeDataBase
+									NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+									NodoInAttesa.Tag.VersioneDataBase = VersioneDataBase
+									NodoInAttesa.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+									NodoInAttesa.Tag.SIDGruppoDiServizi = SIDGruppoDiServizi
+									NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
+									NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
+								Else
+									For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+										If NodoCorrente.Tag.SIDGruppoDiServizi.ToString = SIDGruppoDiServizi.ToString Then
+											NodoAggiunto = True
+											NodoInAttesa = NodoCorrente
+											NodoInAttesa.Text = DescrizioneGruppoDiServizi
+										End If
+										NodoCorrente = NodoCorrente.NextNode
+									Next
+									If Not NodoAggiunto Then
+										NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneGruppoDiServizi)
+										NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
+										NodoInAttesa.Tag.NomeServer = NomeServer
+										NodoInAttesa.Tag.NomeDataBase = NomeDataBase
+										NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+										NodoInAttesa.Tag.VersioneDataBase = VersioneDataBase
+										NodoInAttesa.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+										NodoInAttesa.Tag.SIDGruppoDiServizi = SIDGruppoDiServizi
+										NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
+										NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
+									End If
+								End If
+								If Not NodoEspandi Is Nothing Then
+									If SIDGruppoDiServizi = CType(NodoEspandi.Tag.SIDGruppoDiServizi, Guid) Then
+										NodoInAttesa.TreeView.SelectedNode = NodoInAttesa
+										Me.CaricaServiziEnterprise350(NodoInAttesa, NodoEspandi)
+										NodoInAttesa.Expand()
+									Else
+										Me.CaricaServiziEnterprisePrimoValore350(NodoInAttesa)
+									End If
+								Else
+									Me.CaricaServiziEnterprisePrimoValore350(NodoInAttesa)
+								End If
+							End While
+						End If
+						.Close()
+					End With
+				Else
+					NodoInAttesa = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+					NodoInAttesa.ForeColor = Color.Red
+					NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PlaceHolder)
+					NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
+					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
+				End If
+			End If
+			Connessione.Close()
+		Else
+			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+		End If
+		If ProgressBarAttiva Then
+			Me.ProgressBarCaricamentoDati_internal.Visible = False
+		End If
+		Me.Albero.EndUpdate()
+
+		RaiseEvent MostraCursoreDefault()
+
+	End Sub
+
+    ''' <summary>
+    ''' EsportaOrganizzazione301 for the 250 database: the same export query, handed to the host by its own event.
+    ''' </summary>
+    Public Sub EsportaOrganizzazione250(ByRef NodoSelezionato As TreeNode)
+
+
+        Dim MyServer As String = CStr(NodoSelezionato.Tag.NomeServer)
+        Dim MyDatabase As String = CStr(NodoSelezionato.Tag.NomeDataBase)
+        Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
+        Dim NomeOrganizzazione As String = CStr(NodoSelezionato.Text)
+
+        If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+
+            Dim commandText As String = "Select Organizzazioni.DescrizioneOrganizzazione,"
+            commandText = commandText & " Aree.SIDArea,"
+            commandText = commandText & " Aree.DescrizioneArea,"
+            commandText = commandText & " Siti.DescrizioneSito,"
+            commandText = commandText & " Buildings.DescrizioneBuilding,"
+            commandText = commandText & " Piani.DescrizionePiano,"
+            commandText = commandText & " Rooms.DescrizioneRoom,"
+            commandText = commandText & " Postazioni.SIDPostazione,"
+            commandText = commandText & " Postazioni.DescrizionePostazione,"
+            commandText = commandText & " Postazioni.Telefono,"
+            commandText = commandText & " Postazioni.Telefono2,"
+            commandText = commandText & " Postazioni.TelefonoMobile,"
+            commandText = commandText & " Postazioni.TelefonoFax,"
+            commandText = commandText & " Postazioni.TelefonoAbitazione,"
+            commandText = commandText & " Postazioni.TelefonoAbitazione2,"
+            commandText = commandText & " Postazioni.EMail,"
+            commandText = commandText & " suser_sname(Postazioni.SIDUtenteDominioAssociato),"
+            commandText = commandText & " NotePostazione,"
+            commandText = commandText & " TipiHardware.DescrizioneTipoHardware,"
+            commandText = commandText & " ProduttoriHardware.DescrizioneProduttore,"
+            commandText = commandText & " ModelliHardware.DescrizioneModello,"
+            commandText = commandText & " ModelliHardware.PartNumber,"
+            commandText = commandText & " ModelliHardware.NoteModello,"
+            commandText = commandText & " CentriCosto.DescrizioneCentroCosto,"
+            commandText = commandText & " CentriSubCosto.DescrizioneCentroSubCosto,"
+            commandText = commandText & " CentriSubSubCosto.DescrizioneCentroSubSubCosto,"
+            commandText = commandText & " Contratti.DescrizioneContratto,"
+            commandText = commandText & " ContrattiTipiPriorità.DescrizionePriorità,"
+            commandText = commandText & " ContrattiTipiCopertura.DescrizioneCopertura,"
+            commandText = commandText & " Fornitori.DescrizioneFornitore,"
+            commandText = commandText & " GruppiSupporto.DescrizioneGruppoSupporto,"
+            commandText = commandText & " Hardware.SIDTipoHardware,"
+            commandText = commandText & " Hardware.SIDCentroCosto,"
+            commandText = commandText & " Hardware.SIDContratto,"
+            commandText = commandText & " Hardware.SIDPriorità,"
+            commandText = commandText & " Hardware.SIDCopertura,"
+            commandText = commandText & " Hardware.SIDFornitore,"
+            commandText = commandText & " Hardware.SIDGruppoSupporto,"
+            commandText = commandText & " Hardware.NumeroBolla,"
+            commandText = commandText & " Hardware.DataBolla,"
+            commandText = commandText & " Hardware.DataDecorrenzaGaranzia,"
+            commandText = commandText & " Hardware.DurataGaranziaMesi,"
+            commandText = commandText & " Hardware.DescrizioneHardware,"
+            commandText = commandText & " Hardware.AttivaAssistenzaHardware,"
+            commandText = commandText & " Hardware.AttivaAggiornamentoAutomatico,"
+            commandText = commandText & " Hardware.NomeNetBIOS,"
+            commandText = commandText & " Hardware.LoginUtente,"
+            commandText = commandText & " Hardware.NomeUtente,"
+            commandText = commandText & " Hardware.DominioWorkgroup,"
+            commandText = commandText & " Hardware.NomeSistemaOperativo,"
+            commandText = commandText & " Hardware.VersioneSistemaOperativo,"
+            commandText = commandText & " Hardware.ServicePackSistemaOperativo,"
+            commandText = commandText & " Hardware.LinguaSistemaOperativo,"
+            commandText = commandText & " Hardware.RAM,"
+            commandText = commandText & " Hardware.TipoCPU,"
+            commandText = commandText & " Hardware.NumeroCPU,"
+            commandText = commandText & " Hardware.VelocitàCPU,"
+            commandText = commandText & " Hardware.IndirizzoMAC,"
+            commandText = commandText & " Hardware.IndirizzoIPv4,"
+            commandText = commandText & " Hardware.IndirizzoIPv6,"
+            commandText = commandText & " Hardware.Matricola,"
+            commandText = commandText & " Hardware.SerialNumber,"
+            commandText = commandText & " Hardware.UUID,"
+            commandText = commandText & " Hardware.VersioneBIOS,"
+            commandText = commandText & " Hardware.DataBIOS,"
+            commandText = commandText & " Hardware.PasswordBIOS,"
+            commandText = commandText & " Hardware.Note"
+
+            Dim queryConto As String = "Select count(*) as NumeroRecord"
+
+            Dim queryBase As String = " from Hardware"
+            queryBase = queryBase & " inner join Organizzazioni"
+            queryBase = queryBase & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+            queryBase = queryBase & " inner join Postazioni"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
+            queryBase = queryBase & " inner join Aree"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Aree.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Aree.SIDArea)"
+            queryBase = queryBase & " inner join Siti"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Siti.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Siti.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Siti.SIDSito)"
+            queryBase = queryBase & " inner join Buildings"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Buildings.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Buildings.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Buildings.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Buildings.SIDBuilding)"
+            queryBase = queryBase & " inner join Piani"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Piani.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Piani.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Piani.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Piani.SIDBuilding"
+            queryBase = queryBase & "   and Postazioni.SIDPiano = Piani.SIDPiano)"
+            queryBase = queryBase & " inner join Rooms"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Rooms.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Rooms.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Rooms.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Rooms.SIDBuilding"
+            queryBase = queryBase & "   and Postazioni.SIDPiano = Rooms.SIDPiano"
+            queryBase = queryBase & "   and Postazioni.SIDRoom = Rooms.SIDRoom)"
+            queryBase = queryBase & " inner join TipiHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = TipiHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = TipiHardware.SIDTipoHardware)"
+            queryBase = queryBase & " inner join ProduttoriHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ProduttoriHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = ProduttoriHardware.SIDTipoHardware"
+            queryBase = queryBase & "   and Hardware.SIDProduttoreHardware = ProduttoriHardware.SIDProduttoreHardware)"
+            queryBase = queryBase & " inner join ModelliHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ModelliHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = ModelliHardware.SIDTipoHardware"
+            queryBase = queryBase & "   and Hardware.SIDProduttoreHardware = ModelliHardware.SIDProduttoreHardware"
+            queryBase = queryBase & "   and Hardware.SIDModelloHardware = ModelliHardware.SIDModelloHardware)"
+            queryBase = queryBase & " inner join CentriCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriCosto.SIDCentroCosto)"
+            queryBase = queryBase & " inner join CentriSubCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubCosto.SIDCentroCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto)"
+            queryBase = queryBase & " inner join CentriSubSubCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubSubCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubSubCosto.SIDCentroCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubSubCosto = CentriSubSubCosto.SIDCentroSubSubCosto)"
+            queryBase = queryBase & " inner join Contratti"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = Contratti.SIDContratto)"
+            queryBase = queryBase & " inner join ContrattiTipiPriorità"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ContrattiTipiPriorità.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = ContrattiTipiPriorità.SIDContratto"
+            queryBase = queryBase & "   and Hardware.SIDPriorità = ContrattiTipiPriorità.SIDPriorità)"
+            queryBase = queryBase & " inner join ContrattiTipiCopertura"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ContrattiTipiCopertura.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = ContrattiTipiCopertura.SIDContratto"
+            queryBase = queryBase & "   and Hardware.SIDCopertura = ContrattiTipiCopertura.SIDCopertura)"
+            queryBase = queryBase & " inner join Fornitori"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Fornitori.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDFornitore = Fornitori.SIDFornitore)"
+            queryBase = queryBase & " inner join GruppiSupporto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = GruppiSupporto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDGruppoSupporto = GruppiSupporto.SIDGruppoSupporto)"
+
+            Dim whereBase As String = " where Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
+
+            If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Configurazione_elenco) = MsgBoxResult.No Then
+                whereBase = whereBase & " and Hardware.SIDPostazione <> '" & FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString & "'"
+            End If
+
+            queryConto = queryConto & queryBase & whereBase
+            commandText = commandText & queryBase & whereBase
+
+            Dim Titolo As String = My.Resources.Elenco_oggetti_hardware_per_esportazione_Organizzazione & " " & NomeOrganizzazione
+
+            RaiseEvent RichiestaQueryEsportaOrganizzazione250(MyServer, MyDatabase, ConnectionTimeOut_internal, queryConto, commandText, Titolo)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' EsportaOrganizzazione301 for the 300 database: the same export query, handed to the host by its own event.
+    ''' </summary>
+    Public Sub EsportaOrganizzazione300(ByRef NodoSelezionato As TreeNode)
+
+
+        Dim MyServer As String = CStr(NodoSelezionato.Tag.NomeServer)
+        Dim MyDatabase As String = CStr(NodoSelezionato.Tag.NomeDataBase)
+        Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
+        Dim NomeOrganizzazione As String = CStr(NodoSelezionato.Text)
+
+        If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+
+            Dim commandText As String = "Select Organizzazioni.DescrizioneOrganizzazione,"
+            commandText = commandText & " Aree.SIDArea,"
+            commandText = commandText & " Aree.DescrizioneArea,"
+            commandText = commandText & " Siti.DescrizioneSito,"
+            commandText = commandText & " Buildings.DescrizioneBuilding,"
+            commandText = commandText & " Piani.DescrizionePiano,"
+            commandText = commandText & " Rooms.DescrizioneRoom,"
+            commandText = commandText & " Postazioni.SIDPostazione,"
+            commandText = commandText & " Postazioni.DescrizionePostazione,"
+            commandText = commandText & " Postazioni.Telefono,"
+            commandText = commandText & " Postazioni.Telefono2,"
+            commandText = commandText & " Postazioni.TelefonoMobile,"
+            commandText = commandText & " Postazioni.TelefonoFax,"
+            commandText = commandText & " Postazioni.TelefonoAbitazione,"
+            commandText = commandText & " Postazioni.TelefonoAbitazione2,"
+            commandText = commandText & " Postazioni.EMail,"
+            commandText = commandText & " suser_sname(Postazioni.SIDUtenteDominioAssociato),"
+            commandText = commandText & " NotePostazione,"
+            commandText = commandText & " TipiHardware.DescrizioneTipoHardware,"
+            commandText = commandText & " ProduttoriHardware.DescrizioneProduttore,"
+            commandText = commandText & " ModelliHardware.DescrizioneModello,"
+            commandText = commandText & " ModelliHardware.PartNumber,"
+            commandText = commandText & " ModelliHardware.NoteModello,"
+            commandText = commandText & " CentriCosto.DescrizioneCentroCosto,"
+            commandText = commandText & " CentriSubCosto.DescrizioneCentroSubCosto,"
+            commandText = commandText & " CentriSubSubCosto.DescrizioneCentroSubSubCosto,"
+            commandText = commandText & " Contratti.DescrizioneContratto,"
+            commandText = commandText & " ContrattiTipiPriorità.DescrizionePriorità,"
+            commandText = commandText & " ContrattiTipiCopertura.DescrizioneCopertura,"
+            commandText = commandText & " Fornitori.DescrizioneFornitore,"
+            commandText = commandText & " GruppiSupporto.DescrizioneGruppoSupporto,"
+            commandText = commandText & " Hardware.SIDTipoHardware,"
+            commandText = commandText & " Hardware.SIDCentroCosto,"
+            commandText = commandText & " Hardware.SIDContratto,"
+            commandText = commandText & " Hardware.SIDPriorità,"
+            commandText = commandText & " Hardware.SIDCopertura,"
+            commandText = commandText & " Hardware.SIDFornitore,"
+            commandText = commandText & " Hardware.SIDGruppoSupporto,"
+            commandText = commandText & " Hardware.NumeroBolla,"
+            commandText = commandText & " Hardware.DataBolla,"
+            commandText = commandText & " Hardware.DataDecorrenzaGaranzia,"
+            commandText = commandText & " Hardware.DurataGaranziaMesi,"
+            commandText = commandText & " Hardware.DescrizioneHardware,"
+            commandText = commandText & " Hardware.AttivaAssistenzaHardware,"
+            commandText = commandText & " Hardware.AttivaAggiornamentoAutomatico,"
+            commandText = commandText & " Hardware.NomeNetBIOS,"
+            commandText = commandText & " Hardware.LoginUtente,"
+            commandText = commandText & " Hardware.NomeUtente,"
+            commandText = commandText & " Hardware.DominioWorkgroup,"
+            commandText = commandText & " Hardware.NomeSistemaOperativo,"
+            commandText = commandText & " Hardware.VersioneSistemaOperativo,"
+            commandText = commandText & " Hardware.ServicePackSistemaOperativo,"
+            commandText = commandText & " Hardware.LinguaSistemaOperativo,"
+            commandText = commandText & " Hardware.RAM,"
+            commandText = commandText & " Hardware.TipoCPU,"
+            commandText = commandText & " Hardware.NumeroCPU,"
+            commandText = commandText & " Hardware.VelocitàCPU,"
+            commandText = commandText & " Hardware.IndirizzoMAC,"
+            commandText = commandText & " Hardware.IndirizzoIPv4,"
+            commandText = commandText & " Hardware.IndirizzoIPv6,"
+            commandText = commandText & " Hardware.Matricola,"
+            commandText = commandText & " Hardware.SerialNumber,"
+            commandText = commandText & " Hardware.UUID,"
+            commandText = commandText & " Hardware.VersioneBIOS,"
+            commandText = commandText & " Hardware.DataBIOS,"
+            commandText = commandText & " Hardware.PasswordBIOS,"
+            commandText = commandText & " Hardware.Note"
+
+            Dim queryConto As String = "Select count(*) as NumeroRecord"
+
+            Dim queryBase As String = " from Hardware"
+            queryBase = queryBase & " inner join Organizzazioni"
+            queryBase = queryBase & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+            queryBase = queryBase & " inner join Postazioni"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
+            queryBase = queryBase & " inner join Aree"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Aree.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Aree.SIDArea)"
+            queryBase = queryBase & " inner join Siti"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Siti.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Siti.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Siti.SIDSito)"
+            queryBase = queryBase & " inner join Buildings"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Buildings.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Buildings.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Buildings.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Buildings.SIDBuilding)"
+            queryBase = queryBase & " inner join Piani"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Piani.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Piani.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Piani.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Piani.SIDBuilding"
+            queryBase = queryBase & "   and Postazioni.SIDPiano = Piani.SIDPiano)"
+            queryBase = queryBase & " inner join Rooms"
+            queryBase = queryBase & "   on (Postazioni.SIDOrganizzazione = Rooms.SIDOrganizzazione"
+            queryBase = queryBase & "   and Postazioni.SIDArea = Rooms.SIDArea"
+            queryBase = queryBase & "   and Postazioni.SIDSito = Rooms.SIDSito"
+            queryBase = queryBase & "   and Postazioni.SIDBuilding = Rooms.SIDBuilding"
+            queryBase = queryBase & "   and Postazioni.SIDPiano = Rooms.SIDPiano"
+            queryBase = queryBase & "   and Postazioni.SIDRoom = Rooms.SIDRoom)"
+            queryBase = queryBase & " inner join TipiHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = TipiHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = TipiHardware.SIDTipoHardware)"
+            queryBase = queryBase & " inner join ProduttoriHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ProduttoriHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = ProduttoriHardware.SIDTipoHardware"
+            queryBase = queryBase & "   and Hardware.SIDProduttoreHardware = ProduttoriHardware.SIDProduttoreHardware)"
+            queryBase = queryBase & " inner join ModelliHardware"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ModelliHardware.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDTipoHardware = ModelliHardware.SIDTipoHardware"
+            queryBase = queryBase & "   and Hardware.SIDProduttoreHardware = ModelliHardware.SIDProduttoreHardware"
+            queryBase = queryBase & "   and Hardware.SIDModelloHardware = ModelliHardware.SIDModelloHardware)"
+            queryBase = queryBase & " inner join CentriCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriCosto.SIDCentroCosto)"
+            queryBase = queryBase & " inner join CentriSubCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubCosto.SIDCentroCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto)"
+            queryBase = queryBase & " inner join CentriSubSubCosto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubSubCosto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubSubCosto.SIDCentroCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubSubCosto = CentriSubSubCosto.SIDCentroSubSubCosto)"
+            queryBase = queryBase & " inner join Contratti"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = Contratti.SIDContratto)"
+            queryBase = queryBase & " inner join ContrattiTipiPriorità"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ContrattiTipiPriorità.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = ContrattiTipiPriorità.SIDContratto"
+            queryBase = queryBase & "   and Hardware.SIDPriorità = ContrattiTipiPriorità.SIDPriorità)"
+            queryBase = queryBase & " inner join ContrattiTipiCopertura"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = ContrattiTipiCopertura.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDContratto = ContrattiTipiCopertura.SIDContratto"
+            queryBase = queryBase & "   and Hardware.SIDCopertura = ContrattiTipiCopertura.SIDCopertura)"
+            queryBase = queryBase & " inner join Fornitori"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Fornitori.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDFornitore = Fornitori.SIDFornitore)"
+            queryBase = queryBase & " inner join GruppiSupporto"
+            queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = GruppiSupporto.SIDOrganizzazione"
+            queryBase = queryBase & "   and Hardware.SIDGruppoSupporto = GruppiSupporto.SIDGruppoSupporto)"
+
+            Dim whereBase As String = " where Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
+
+            If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Configurazione_elenco) = MsgBoxResult.No Then
+                whereBase = whereBase & " and Hardware.SIDPostazione <> '" & FunzioniRentador.GUID_POSTAZIONE_SCARICO_250.ToString & "'"
+            End If
+
+            queryConto = queryConto & queryBase & whereBase
+            commandText = commandText & queryBase & whereBase
+
+            Dim Titolo As String = My.Resources.Elenco_oggetti_hardware_per_esportazione_Organizzazione & " " & NomeOrganizzazione
+
+            RaiseEvent RichiestaQueryEsportaOrganizzazione300(MyServer, MyDatabase, ConnectionTimeOut_internal, queryConto, commandText, Titolo)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' CaricaQGFlag2Organizzazioni for the QueryRentadorRegioniComponenti level: the same query and nodes on its own table and keys.
+    ''' </summary>
+    Private Sub CaricaRegioniOrganizzazioni(ByRef NodoPadre As System.Windows.Forms.TreeNode)
+
+        Dim nodoAux As New System.Windows.Forms.TreeNode()
+
+        Dim NomeServer As String
+        Dim NomeDataBase As String
+        Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix
+        Dim VersioneDataBase As System.Version
+
+        Dim i As Int64
+        Dim indiceNodo As Int64
+        Dim ultimoIndice As Int64
+        Dim letto As Boolean
+        Dim nodoInEsame As System.Windows.Forms.TreeNode
+        Dim ConProgressBar As Boolean
+        Dim MessaggioErrore As String
+        Dim ObjSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+
+        NodoPadre.Tag.NodoAperto = True
+        RaiseEvent MostraCursoreClessidra()
+
+        Albero.BeginUpdate()
+
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+
+        If Not NodoPadre.FirstNode Is Nothing Then
+            nodoInEsame = NodoPadre.FirstNode
+            ultimoIndice = NodoPadre.LastNode.Index
+            For i = NodoPadre.FirstNode.Index To ultimoIndice
+                nodoAux = nodoInEsame
+                If i <> ultimoIndice Then
+                    nodoInEsame = nodoInEsame.NextNode
+                End If
+                If nodoAux.Tag.TipoNodo = LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato Then
+                    nodoAux.Remove()
+                End If
+            Next i
+        End If
+
+        Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+
+        Dim ErroreDiConnessione As Boolean
+        Dim EccezioneConnessione As Exception
+        Try
+            Connessione.Open()
+        Catch EccezioneConnessione
+            ErroreDiConnessione = True
+            MessaggioErrore = EccezioneConnessione.Message
+        End Try
+
+        If ErroreDiConnessione = False Then
+            Dim CommandSQL As String
+            Dim NumeroRecord As Int64
+
+
+            Dim Record As SqlClient.SqlDataReader = Nothing
+            Dim errore As Boolean
+            Dim EccezioneComando As Exception
+
+            If Not ProgressBarCaricamentoDati_internal Is Nothing Then
+                ConProgressBar = True
+                ProgressBarCaricamentoDati_internal.Visible = True
+                CommandSQL = "select count(*) as NumeroRecord "
+                CommandSQL = CommandSQL & " from (select distinct QueryRentadorRegioniComponenti.SIDOrganizzazione as NumeroRecord"
+                CommandSQL = CommandSQL & "         from QueryRentadorRegioniComponenti"
+                CommandSQL = CommandSQL & "         inner join Organizzazioni"
+                CommandSQL = CommandSQL & "           on QueryRentadorRegioniComponenti.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                CommandSQL = CommandSQL & "         where SIDRegione = @SIDRegione) as TabellaFinta"
+                Dim CommandoSQL As New SqlClient.SqlCommand(CommandSQL, Connessione)
+                CommandoSQL.Parameters.AddWithValue("@SIDRegione", NodoPadre.Tag.SIDRegione.ToString)
+                Try
+                    Record = CommandoSQL.ExecuteReader()
+                Catch EccezioneComando
+                    errore = True
+                    MessaggioErrore = EccezioneComando.Message
+                End Try
+
+                If errore = False Then
+                    With Record
+                        If .HasRows Then
+                            .Read()
+                            NumeroRecord = .GetInt32(0)
+
+                            ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
+                        Else
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
+                        End If
+                        .Close()
+                    End With
+                Else
+                    nodoAux = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    nodoAux.ForeColor = System.Drawing.Color.Red
+                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+                    nodoAux.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                    nodoAux.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                End If
+            Else
+                ConProgressBar = False
+                errore = False
+            End If
+
+            If errore = False Then
+                If ConProgressBar = True Then
+                    i = 0
+                    ProgressBarCaricamentoDati_internal.Value = i
+                End If
+
+                CommandSQL = "Select QueryRentadorRegioniComponenti.SIDRegione as SIDRegione,"
+                CommandSQL = CommandSQL & " QueryRentadorRegioniComponenti.SIDOrganizzazione as SIDOrganizzazione,"
+                CommandSQL = CommandSQL & " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
+                CommandSQL = CommandSQL & " from QueryRentadorRegioniComponenti"
+                CommandSQL = CommandSQL & " inner join Organizzazioni"
+                CommandSQL = CommandSQL & "   on QueryRentadorRegioniComponenti.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                CommandSQL = CommandSQL & " where SIDRegione = @SIDRegione"
+                CommandSQL = CommandSQL & " order by Organizzazioni.DescrizioneOrganizzazione"
+                Dim CommandoSQL As New SqlClient.SqlCommand(CommandSQL, Connessione)
+                CommandoSQL.Parameters.AddWithValue("@SIDRegione", NodoPadre.Tag.SIDRegione.ToString)
+                Try
+                    Record = CommandoSQL.ExecuteReader()
+                Catch EccezioneComando
+                    errore = True
+                    MessaggioErrore = EccezioneComando.Message
+                End Try
+
+                If errore = False Then
+                    Dim SIDRegione As Guid
+                    Dim SIDOrganizzazione As Guid
+                    Dim DescrizioneOrganizzazione As String
+                    With Record
+                        If .HasRows Then
+                            Do While .Read
+                                If ConProgressBar = True Then
+                                    i = i + 1
+                                    If i <= ProgressBarCaricamentoDati_internal.Maximum Then ProgressBarCaricamentoDati_internal.Value = i
+                                End If
+                                SIDRegione = .GetGuid(0)
+                                SIDOrganizzazione = .GetGuid(1)
+                                DescrizioneOrganizzazione = Trim(.GetString(2))
+
+                                nodoInEsame = NodoPadre.FirstNode
+                                letto = False
+
+                                If NodoPadre.FirstNode Is Nothing Then
+                                    nodoAux = NodoPadre.Nodes.Add(DescrizioneOrganizzazione)
+                                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione)
+                                    nodoAux.Tag.NomeServer = NomeServer
+                                    nodoAux.Tag.NomeDataBase = NomeDataBase
+                                    nodoAux.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                    nodoAux.Tag.VersioneDataBase = VersioneDataBase
+                                    nodoAux.Tag.SIDRegione = SIDRegione
+                                    nodoAux.Tag.SIDOrganizzazione = SIDOrganizzazione
+
+                                    nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                    nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+
+                                Else
+                                    For indiceNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        If nodoInEsame.Tag.SIDOrganizzazione.ToString = SIDOrganizzazione.ToString Then
+                                            letto = True
+                                            nodoAux = nodoInEsame
+                                            nodoAux.Text = DescrizioneOrganizzazione
+                                        End If
+                                        nodoInEsame = nodoInEsame.NextNode
+                                    Next
+
+                                    If letto = False Then
+                                        nodoAux = NodoPadre.Nodes.Add(DescrizioneOrganizzazione)
+                                        nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione)
+                                        nodoAux.Tag.NomeServer = NomeServer
+                                        nodoAux.Tag.NomeDataBase = NomeDataBase
+                                        nodoAux.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                        nodoAux.Tag.VersioneDataBase = VersioneDataBase
+                                        nodoAux.Tag.SIDRegione = SIDRegione
+                                        nodoAux.Tag.SIDOrganizzazione = SIDOrganizzazione
+
+                                        nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                        nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                    End If
+                                End If
+                                If nodoAux.IsExpanded = True Then
+                                    Call CaricaRegioniAree(nodoAux)
+                                Else
+                                    Call CaricaRegioniAree(nodoAux)
+                                End If
+                            Loop
+                        End If
+                        .Close()
+                    End With
+                Else
+                    nodoAux = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    nodoAux.ForeColor = System.Drawing.Color.Red
+                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+                    nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                    nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                End If
+            End If
+            Connessione.Close()
+        Else
+            MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        If ConProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
+
+        Albero.EndUpdate()
+        RaiseEvent MostraCursoreDefault()
+    End Sub
+
+    ''' <summary>
+    ''' CaricaQGFlag2Organizzazioni for the  level: the same query and nodes on its own table and keys.
+    ''' </summary>
+    Private Sub CaricaMacroOrganizzazioniOrganizzazioni(ByRef NodoPadre As System.Windows.Forms.TreeNode)
+
+        Dim nodoAux As New System.Windows.Forms.TreeNode()
+
+        Dim NomeServer As String
+        Dim NomeDataBase As String
+        Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix
+        Dim VersioneDataBase As System.Version
+
+        Dim i As Int64
+        Dim indiceNodo As Int64
+        Dim ultimoIndice As Int64
+        Dim letto As Boolean
+        Dim nodoInEsame As System.Windows.Forms.TreeNode
+        Dim ConProgressBar As Boolean
+        Dim MessaggioErrore As String
+        Dim ObjSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+
+        NodoPadre.Tag.NodoAperto = True
+        RaiseEvent MostraCursoreClessidra()
+
+        Albero.BeginUpdate()
+
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+
+        If Not NodoPadre.FirstNode Is Nothing Then
+            nodoInEsame = NodoPadre.FirstNode
+            ultimoIndice = NodoPadre.LastNode.Index
+            For i = NodoPadre.FirstNode.Index To ultimoIndice
+                nodoAux = nodoInEsame
+                If i <> ultimoIndice Then
+                    nodoInEsame = nodoInEsame.NextNode
+                End If
+                If nodoAux.Tag.TipoNodo = LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato Then
+                    nodoAux.Remove()
+                End If
+            Next i
+        End If
+
+        Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+
+        Dim ErroreDiConnessione As Boolean
+        Dim EccezioneConnessione As Exception
+        Try
+            Connessione.Open()
+        Catch EccezioneConnessione
+            ErroreDiConnessione = True
+            MessaggioErrore = EccezioneConnessione.Message
+        End Try
+
+        If ErroreDiConnessione = False Then
+            Dim CommandSQL As String
+            Dim NumeroRecord As Int64
+
+
+            Dim Record As SqlClient.SqlDataReader = Nothing
+            Dim errore As Boolean
+            Dim EccezioneComando As Exception
+
+            If Not ProgressBarCaricamentoDati_internal Is Nothing Then
+                ConProgressBar = True
+                ProgressBarCaricamentoDati_internal.Visible = True
+                CommandSQL = "select count(*) as NumeroRecord "
+                CommandSQL = CommandSQL & " from (select distinct QueryRentadorMacroOrganizzazioniComponenti.SIDOrganizzazione as NumeroRecord"
+                CommandSQL = CommandSQL & "         from QueryRentadorMacroOrganizzazioniComponenti"
+                CommandSQL = CommandSQL & "         inner join Organizzazioni"
+                CommandSQL = CommandSQL & "           on QueryRentadorMacroOrganizzazioniComponenti.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                CommandSQL = CommandSQL & "         where SIDMacroOrganizzazione = @SIDMacroOrganizzazione) as TabellaFinta"
+                Dim CommandoSQL As New SqlClient.SqlCommand(CommandSQL, Connessione)
+                CommandoSQL.Parameters.AddWithValue("@SIDMacroOrganizzazione", NodoPadre.Tag.SIDMacroOrganizzazione.ToString)
+                Try
+                    Record = CommandoSQL.ExecuteReader()
+                Catch EccezioneComando
+                    errore = True
+                    MessaggioErrore = EccezioneComando.Message
+                End Try
+
+                If errore = False Then
+                    With Record
+                        If .HasRows Then
+                            .Read()
+                            NumeroRecord = .GetInt32(0)
+
+                            ProgressBarCaricamentoDati_internal.Maximum = NumeroRecord
+                        Else
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
+                        End If
+                        .Close()
+                    End With
+                Else
+                    nodoAux = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    nodoAux.ForeColor = System.Drawing.Color.Red
+                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+                    nodoAux.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                    nodoAux.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                End If
+            Else
+                ConProgressBar = False
+                errore = False
+            End If
+
+            If errore = False Then
+                If ConProgressBar = True Then
+                    i = 0
+                    ProgressBarCaricamentoDati_internal.Value = i
+                End If
+
+                CommandSQL = "Select QueryRentadorMacroOrganizzazioniComponenti.SIDMacroOrganizzazione as SIDMacroOrganizzazione,"
+                CommandSQL = CommandSQL & " QueryRentadorMacroOrganizzazioniComponenti.SIDOrganizzazione as SIDOrganizzazione,"
+                CommandSQL = CommandSQL & " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
+                CommandSQL = CommandSQL & " from QueryRentadorMacroOrganizzazioniComponenti"
+                CommandSQL = CommandSQL & " inner join Organizzazioni"
+                CommandSQL = CommandSQL & "   on QueryRentadorMacroOrganizzazioniComponenti.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                CommandSQL = CommandSQL & " where SIDMacroOrganizzazione = @SIDMacroOrganizzazione"
+                CommandSQL = CommandSQL & " order by Organizzazioni.DescrizioneOrganizzazione"
+                Dim CommandoSQL As New SqlClient.SqlCommand(CommandSQL, Connessione)
+                CommandoSQL.Parameters.AddWithValue("@SIDMacroOrganizzazione", NodoPadre.Tag.SIDMacroOrganizzazione.ToString)
+                Try
+                    Record = CommandoSQL.ExecuteReader()
+                Catch EccezioneComando
+                    errore = True
+                    MessaggioErrore = EccezioneComando.Message
+                End Try
+
+                If errore = False Then
+                    Dim SIDMacroOrganizzazione As Guid
+                    Dim SIDOrganizzazione As Guid
+                    Dim DescrizioneOrganizzazione As String
+                    With Record
+                        If .HasRows Then
+                            Do While .Read
+                                If ConProgressBar = True Then
+                                    i = i + 1
+                                    If i <= ProgressBarCaricamentoDati_internal.Maximum Then ProgressBarCaricamentoDati_internal.Value = i
+                                End If
+                                SIDMacroOrganizzazione = .GetGuid(0)
+                                SIDOrganizzazione = .GetGuid(1)
+                                DescrizioneOrganizzazione = Trim(.GetString(2))
+
+                                nodoInEsame = NodoPadre.FirstNode
+                                letto = False
+
+                                If NodoPadre.FirstNode Is Nothing Then
+                                    nodoAux = NodoPadre.Nodes.Add(DescrizioneOrganizzazione)
+                                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione)
+                                    nodoAux.Tag.NomeServer = NomeServer
+                                    nodoAux.Tag.NomeDataBase = NomeDataBase
+                                    nodoAux.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                    nodoAux.Tag.VersioneDataBase = VersioneDataBase
+                                    nodoAux.Tag.SIDMacroOrganizzazione = SIDMacroOrganizzazione
+                                    nodoAux.Tag.SIDOrganizzazione = SIDOrganizzazione
+
+                                    nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                    nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+
+                                Else
+                                    For indiceNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        If nodoInEsame.Tag.SIDOrganizzazione.ToString = SIDOrganizzazione.ToString Then
+                                            letto = True
+                                            nodoAux = nodoInEsame
+                                            nodoAux.Text = DescrizioneOrganizzazione
+                                        End If
+                                        nodoInEsame = nodoInEsame.NextNode
+                                    Next
+
+                                    If letto = False Then
+                                        nodoAux = NodoPadre.Nodes.Add(DescrizioneOrganizzazione)
+                                        nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione)
+                                        nodoAux.Tag.NomeServer = NomeServer
+                                        nodoAux.Tag.NomeDataBase = NomeDataBase
+                                        nodoAux.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                        nodoAux.Tag.VersioneDataBase = VersioneDataBase
+                                        nodoAux.Tag.SIDMacroOrganizzazione = SIDMacroOrganizzazione
+                                        nodoAux.Tag.SIDOrganizzazione = SIDOrganizzazione
+
+                                        nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                        nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE)
+                                    End If
+                                End If
+                                If nodoAux.IsExpanded = True Then
+                                Else
+                                End If
+                            Loop
+                        End If
+                        .Close()
+                    End With
+                Else
+                    nodoAux = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                    nodoAux.ForeColor = System.Drawing.Color.Red
+                    nodoAux.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
+                    nodoAux.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                    nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+                End If
+            End If
+            Connessione.Close()
+        Else
+            MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        If ConProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
+
+        Albero.EndUpdate()
+        RaiseEvent MostraCursoreDefault()
+    End Sub
+
+    ''' <summary>
     ''' Before 3.5 the global templates sit in the same ModuliStampa table, read by the same query.
     ''' </summary>
     Private Sub CaricaModuliStampaGlobaliPrimoValore250(ByRef NodoPadre As TreeNode, ByVal TipoModulo As LanleRix.ModuliStampa.TipoModulo)
@@ -2718,5 +4593,38 @@ Partial Public Class Asset
     Private Sub CaricaModelliHardware250(ByRef NodoPadre As TreeNode)
         CaricaModelliHardware300(NodoPadre)
     End Sub
+
+    ''' <summary>
+    ''' The organization's own tools (3.5 and later): its local print templates, one folder per
+    ''' template kind as in the global tools, each given its first template so it can be expanded.
+    ''' </summary>
+    Private Sub CaricaSistemaStrumentiLocali(ByVal NodoPadre As TreeNode)
+        Dim NodoModuli As TreeNode = AggiungiCartellaStrumentiLocali(NodoPadre, My.Resources.Moduli_di_stampa, TipoNodoAlberoStruttura.LocalToolsModuliStampa)
+        Dim NodoAsset As TreeNode = AggiungiCartellaStrumentiLocali(NodoModuli, My.Resources.Asset, TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAsset)
+        Dim NodoTicket As TreeNode = AggiungiCartellaStrumentiLocali(NodoModuli, My.Resources.Ticket_di_supporto, TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupporto)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoAsset, My.Resources.Moduli_per_servizi_enterprise, TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerServiziEnterprise), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoAsset, My.Resources.Moduli_per_postazioni, TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerPostazioni), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoAsset, My.Resources.Moduli_per_oggetti_hardware, TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerOggettiHardware), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoTicket, My.Resources.Moduli_di_stampa_chiamate, TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliGenerici), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoTicket, My.Resources.Moduli_per_ticket_di_supporto_su_servizi_enterprise, TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerServiziEnterprise), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoTicket, My.Resources.Moduli_per_ticket_di_supporto_su_postazioni, TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerPostazioni), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE)
+        CaricaModuliStampaLocaliPrimoValore350(AggiungiCartellaStrumentiLocali(NodoTicket, My.Resources.Moduli_per_ticket_di_supporto_su_oggetti_hardware, TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerOggettiHardware), LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE)
+    End Sub
+
+    ''' <summary>
+    ''' A folder node under NodoPadre with the parent's connection, database and organization.
+    ''' </summary>
+    Private Function AggiungiCartellaStrumentiLocali(ByVal NodoPadre As TreeNode, ByVal Testo As String, ByVal Tipo As TipoNodoAlberoStruttura) As TreeNode
+        Dim Nodo As TreeNode = NodoPadre.Nodes.Add(Testo)
+        Nodo.Tag = New TipoNodo(Tipo)
+        Nodo.Tag.NomeServer = NodoPadre.Tag.NomeServer
+        Nodo.Tag.NomeDataBase = NodoPadre.Tag.NomeDataBase
+        Nodo.Tag.ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        Nodo.Tag.VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+        Nodo.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+        Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
+        Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CARTELLA_APERTA)
+        Return Nodo
+    End Function
 
 End Class

@@ -308,10 +308,10 @@ Partial Public Class FormProprietàPostazione250
             MioOggetto = CreateObject("Outlook.application") ' apertura outlook esistente
             Dim Versione As Short
             Versione = CShort(Val(MioOggetto.GetNameSpace("MAPI").Application.Version))
-            AttachbyMailxml = MioOggetto.createitem(olMailItem) 'apertura form mail
+            AttachbyMailxml = MioOggetto.createitem(0) ' 0 = olMailItem 'apertura form mail
             '
             AttachbyMailxml.Subject = My.Resources.Invio_postazione & " " & Me.DescrizionePostazione
-            AttachbyMailxml.Attachments.Add(NomeFile, olByValue)
+            AttachbyMailxml.Attachments.Add(NomeFile, 1) ' 1 = olByValue
             '
             AttachbyMailxml.Display()
 

@@ -114,12 +114,12 @@ Public Class FormProprietàTipoCoperturaPeriodo250
         ' Starting from the minimum SQL datetime at midnight leaves only the chosen hour and
         ' minutes meaningful, so 08 and 30 give that day at 08:30.
         OraMinutoInizio = SqlTypes.SqlDateTime.MinValue
-        OraMinutoInizio = DateAdd(DateInterval.Hour, Val(ComboBoxOraInizio.Text), OraMinutoInizio)
-        OraMinutoInizio = DateAdd(DateInterval.Minute, Val(ComboBoxMinutiInizio.Text), OraMinutoInizio)
+        OraMinutoInizio = DateAdd(DateInterval.Hour, Val(ComboBoxOraInizio.Text), OraMinutoInizio.Value)
+        OraMinutoInizio = DateAdd(DateInterval.Minute, Val(ComboBoxMinutiInizio.Text), OraMinutoInizio.Value)
 
         OraMinutoFine = SqlTypes.SqlDateTime.MinValue
-        OraMinutoFine = DateAdd(DateInterval.Hour, Val(ComboBoxOraFine.Text), OraMinutoFine)
-        OraMinutoFine = DateAdd(DateInterval.Minute, Val(ComboBoxMinutiFine.Text), OraMinutoFine)
+        OraMinutoFine = DateAdd(DateInterval.Hour, Val(ComboBoxOraFine.Text), OraMinutoFine.Value)
+        OraMinutoFine = DateAdd(DateInterval.Minute, Val(ComboBoxMinutiFine.Text), OraMinutoFine.Value)
 
         SP.SPPeriodoDiCoperturaCreaOModifica(NomeServer_internal, NomeDataBase_internal, _
                    False, SIDOrganizzazione_internal, _

@@ -277,7 +277,7 @@ Public Class FormProprietàTipoPostazione
         ApriDialogo.FilterIndex = 1
 
         'legge la chiave di registro che indica dove è installato LanleRixNet
-        Call ChiaviRegistro.LeggiChiaveLMSoftwareLogiXticaLanleRixNet(VersioneDB, NomeServerInstallazione, NomeDatabaseInstallazione)
+        Call ChiaviRegistro.LeggiChiaveLMSoftwareGarbeVoLanleRixNet(VersioneDB, NomeServerInstallazione, NomeDatabaseInstallazione)
         'imposta la directory iniziale pari al sottodirectory contenente le immagini standard
         Directory_Install_LanleRix = NomeServerInstallazione & "\images"
         'verifica che il directory delle immagini esista e, se esiste lo utilizza per la ricerca;

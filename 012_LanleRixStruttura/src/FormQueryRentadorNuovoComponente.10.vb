@@ -38,7 +38,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             TipoNodoSelezionato = New TipoNodo(e.Node.Tag.TipoNodo)
 
-            Select Case TipoNodoSelezionato.TipoNodo
+            Select Case CObj(TipoNodoSelezionato).TipoNodo
 
                 Case TipoNodoAlberoStruttura.Organizzazioni
 
