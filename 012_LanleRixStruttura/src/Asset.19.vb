@@ -188,7 +188,7 @@ Partial Public Class Asset
         If Nodo Is Nothing Then Exit Sub
         Albero.Focus()
         Albero.SelectedNode = Nodo
-        Dim TipoNodo As TipoNodoAlberoStruttura = DirectCast(Nodo.Tag, Object).TipoNodo
+        Dim TipoNodo As TipoNodoAlberoStruttura = DirectCast(Nodo.Tag, TipoNodo).f
         Dim RadiceChiusa As Boolean = (TipoNodo = TipoNodoAlberoStruttura.ServerInaccessibile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerNonSupportato OrElse TipoNodo = TipoNodoAlberoStruttura.ServerLegacy)
         For Each Voce As ToolStripItem In CTMenuStripAsset.Items
             Voce.Enabled = Not RadiceChiusa

@@ -16,7 +16,10 @@ Public Module FunzioniRentador
     Public ReadOnly GUID_SOSPENSIONE_RIAPERTURA_TICKET As Guid = Valori.GUID_SOSPENSIONE_RIAPERTURA_TICKET
     Public ReadOnly GUID_SOSPENSIONE_AMMINISTRATIVA As Guid = LanleRix.Forms.ModuloFunzioni.GUID_SOSPENSIONE_AMMINISTRATIVA
     Public ReadOnly DATA_DUMMY As Date = Valori.DATA_DUMMY
-    Public ReadOnly GUID_POSTAZIONE_PREDEFINITA As Guid = LanleRix.ModuliStampa.FunzioniDiStampa.GUID_POSTAZIONE_PREDEFINITA
+    ''' <summary>
+    ''' The default workstation is the system row ...0001 (011's Modulo_Comune).
+    ''' </summary>
+    Public ReadOnly GUID_POSTAZIONE_PREDEFINITA As Guid = Valori.GUID_SISTEMA
 
     Public ReadOnly LanleRixConGUID As Guid = Valori.GUID_LOGIXCON
     Public ReadOnly BrariDexGUID As Guid = Valori.GUID_BRARIDEX
@@ -102,7 +105,7 @@ Public Module FunzioniRentador
 
     Private Function TrovaNodoPerTipo(ByVal NodoPadre As TreeNode, ByVal Tipo As LanleRix.StoredProcedures.TipoNodoAlberoStruttura) As TreeNode
         For Each Nodo As TreeNode In NodoPadre.Nodes
-            If Nodo.Tag IsNot Nothing AndAlso Nodo.Tag.TipoNodo = Tipo Then Return Nodo
+            If TypeOf Nodo.Tag Is LanleRix.Forms.TipoNodo AndAlso DirectCast(Nodo.Tag, LanleRix.Forms.TipoNodo).f = Tipo Then Return Nodo
             Dim Trovato As TreeNode = TrovaNodoPerTipo(Nodo, Tipo)
             If Trovato IsNot Nothing Then Return Trovato
         Next

@@ -1,0 +1,85 @@
+Imports System.Windows.Forms
+Imports LanleRix.StoredProcedures
+Imports LanleRix.Struttura
+
+''' <summary>
+''' 012 LanleRix.Struttura: the structure tree's root for a saved connection without SQL Server,
+''' the right-click on a node, and the rules they rest on (tree searches, page-size units).
+''' </summary>
+Public Class Part012StrutturaTest
+
+    Private Const ServerIrraggiungibile As String = "np:nessuno"
+
+    Private Shared Function Tipo(ByVal Nodo As TreeNode) As TipoNodoAlberoStruttura
+        Return DirectCast(Nodo.Tag, LanleRix.Forms.TipoNodo).f
+    End Function
+
+    Private Shared Sub ClicDestro(ByVal Albero As TreeView, ByVal X As Integer, ByVal Y As Integer)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Albero, {New MouseEventArgs(MouseButtons.Right, 1, X, Y, 0)})
+    End Sub
+
+    <Xunit.Fact(Skip:="Waits for 007's TipoNodo to carry ErroreConnessione, which AAA_CaricaStruttura sets on this root (issue 20).")>
+    Public Sub ConnessioneSalvataSenzaServerMostraLaRadiceInaccessibile()
+        Using Struttura As New Asset
+            Struttura.ConfiguraAssetVersioneConsole(New Version(3, 5, 0, 0))
+            Struttura.AAA_Connetti(ServerIrraggiungibile, "LanleRix", 1, Date.Today, False, False)
+            Xunit.Assert.Equal(1, Struttura.Albero.Nodes.Count)
+            Xunit.Assert.Equal(ServerIrraggiungibile & "\LanleRix", Struttura.Albero.Nodes(0).Text)
+            Xunit.Assert.Equal(TipoNodoAlberoStruttura.ServerInaccessibile, Tipo(Struttura.Albero.Nodes(0)))
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ClicDestroSelezionaIlNodoEAbilitaLeVociDelSuoTipo()
+        Using Finestra As New Form, Struttura As New Asset
+            Struttura.Dock = DockStyle.Fill
+            Finestra.Controls.Add(Struttura)
+            Finestra.Show()
+            ' The root of a saved connection that cannot be reached, as AAA_CaricaStruttura builds it.
+            Dim Radice As TreeNode = Struttura.Albero.Nodes.Add(ServerIrraggiungibile & "\Primo")
+            Radice.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.ServerInaccessibile)
+            Dim Organizzazione As TreeNode = Struttura.Albero.Nodes.Add("Organizzazione")
+            Organizzazione.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Organizzazione)
+            Dim Menu As ContextMenuStrip = Struttura.Albero.ContextMenuStrip
+
+            Struttura.Albero.SelectedNode = Organizzazione
+            ClicDestro(Struttura.Albero, Radice.Bounds.X + 2, Radice.Bounds.Y + 2)
+            Xunit.Assert.Same(Radice, Struttura.Albero.SelectedNode)
+            Xunit.Assert.False(Menu.Items("CTMenuStripAssetNuovo").Enabled)
+            Xunit.Assert.True(Menu.Items("CTMenuStripAssetAggiorna").Enabled)
+            Xunit.Assert.True(Menu.Items("CTMenuStripAssetProprietà").Enabled)
+
+            ClicDestro(Struttura.Albero, Organizzazione.Bounds.X + 2, Organizzazione.Bounds.Y + 2)
+            Xunit.Assert.Same(Organizzazione, Struttura.Albero.SelectedNode)
+            Xunit.Assert.True(Menu.Items("CTMenuStripAssetNuovo").Enabled)
+            Xunit.Assert.False(Menu.Items("CTMenuStripAssetAttività").Enabled)
+
+            ' A right-click on empty space leaves the selection as it was.
+            ClicDestro(Struttura.Albero, 2, Struttura.Albero.ClientSize.Height - 2)
+            Xunit.Assert.Same(Organizzazione, Struttura.Albero.SelectedNode)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub NodiDiCaricoScaricoIngressoEUscitaSiTrovanoSottoLOrganizzazione()
+        Dim Organizzazione As New TreeNode("Org")
+        Dim Sistema As TreeNode = Organizzazione.Nodes.Add("Sistema")
+        Dim Movimenti As TreeNode = Sistema.Nodes.Add("Carico/scarico")
+        Dim Carico As TreeNode = Movimenti.Nodes.Add("Carico")
+        Carico.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Carico)
+        Dim Uscita As TreeNode = Sistema.Nodes.Add("Uscita")
+        Uscita.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.PostUscita)
+        Xunit.Assert.Same(Carico, FunzioniRentador.TrovaNodoCarico(Organizzazione))
+        Xunit.Assert.Same(Uscita, FunzioniRentador.TrovaNodoUscita(Organizzazione))
+        Xunit.Assert.Null(FunzioniRentador.TrovaNodoScarico(Organizzazione))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub DimensioniDiPaginaInCentesimiDiPolliceECentimetri()
+        ' An A4 sheet is 827 x 1169 hundredths of an inch, 21 x 29.7 cm.
+        Xunit.Assert.Equal(21.0, Math.Round(FunzioniRentador.ConvertiPolliciInCm(827), 1))
+        Xunit.Assert.Equal(1169, CInt(Int(FunzioniRentador.ConvertiCmInPollici(29.7F))))
+        Xunit.Assert.Equal("0x0AFF", FunzioniRentador.BinaryToSQLString({&HA, &HFF}))
+    End Sub
+
+End Class
