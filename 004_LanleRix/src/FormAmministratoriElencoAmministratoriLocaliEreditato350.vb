@@ -564,52 +564,52 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
             NuovaCella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(NOME_COLONNA_NOME_UTENTE).Index, Indice)
             NuovaCella.Testo = NomeUtente
             Select Case OggettoAmministratoreLocaleCorrente.TipoAmministratore
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_AUTORIZZATO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_RILEVATO_NON_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_GLOBALE_NON_RILEVATO_NON_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_SCADUTO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO_ESPLICITAMENTE))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO_ESPLICITAMENTE
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_AUTORIZZATO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_RILEVATO_DISAPPROVATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_RILEVATO_NON_AUTORIZZATO))
 
-                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_RILEVATO_DISAPPROVATO
+                Case LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_DISAPPROVATO_NON_RILEVATO
                     NuovaCella.Immagine = Icone.ImageListDinamica.Images(Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_AMMINISTRATORE_LOCALE_NON_RILEVATO_NON_AUTORIZZATO))
             End Select
 

@@ -1085,7 +1085,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                         ' similar at the row's workstation, then similar elsewhere. The
                         ' "elsewhere" searches receive the Old location and hardware variables
                         ' that the transfer uses later.
-                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione,
+                        If OggettoESATTOPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione,
                                                                               OggettoAreaPostazione, OggettoSitoPostazione, OggettoBuildingPostazione, OggettoPianoPostazione, OggettoRoomPostazione, OggettoPostazione,
                                                                               OggettoHardwareTrovato,
                                                                               SwInserireNellaTabella,
@@ -1111,7 +1111,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                             MACAddressHardware = ParametroMACAddress
                             IDUnivocoHardware = ParametroIDUnivoco
 
-                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione,
+                        ElseIf OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione,
                                                                               OggettoAreaOld, OggettoSitoOld, OggettoBuildingOld, OggettoPianoOld, OggettoRoomOld, OggettoPostazioneOld,
                                                                               OggettoHardwareOld,
                                                                               SwInserireNellaTabella,
@@ -1132,7 +1132,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                             ParametroNomeSystemNameNetBIOSSimile = ParametroNomeSystemNameNetBIOS
                             ParametroMACAddressSimile = ParametroMACAddress
 
-                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione,
+                            If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione,
                                                                               OggettoAreaPostazione, OggettoSitoPostazione, OggettoBuildingPostazione, OggettoPianoPostazione, OggettoRoomPostazione, OggettoPostazione,
                                                                               OggettoHardwareSimile,
                                                                               SwInserireNellaTabella,
@@ -1142,7 +1142,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
 
                                 OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
 
-                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione,
+                            ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione,
                                                                               OggettoAreaOld, OggettoSitoOld, OggettoBuildingOld, OggettoPianoOld, OggettoRoomOld, OggettoPostazioneOld,
                                                                               OggettoHardwareOld,
                                                                               SwInserireNellaTabella,
@@ -1318,9 +1318,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                                 ' PosizioneDestinazioneOggetto describes the one
                                                 ' held in OggettoPostazioneNew. The messages below
                                                 ' use them with that meaning.
-                                                PosizioneOrigineOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione, OggettoPostazione)
+                                                PosizioneOrigineOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione, OggettoPostazione)
 
-                                                PosizioneDestinazioneOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazioneCorrente, OggettoPostazioneNew)
+                                                PosizioneDestinazioneOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazioneCorrente, OggettoPostazioneNew)
 
                                                 ' SwTrasferimentoOggettoConfermato works like the
                                                 ' similar-object flag. Once the dialog sets it,
@@ -1338,7 +1338,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
 
                                                     GrigliaDatiVB.AutoResizeColumns()
 
-                                                    BottoneTrasferimentoOggetto = DialogTrasferimentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, OggettoTipoHardwareRicerca, OggettoOrganizzazione, OggettoAreaOld, OggettoSitoOld, OggettoBuildingOld, OggettoPianoOld, OggettoRoomOld, OggettoPostazioneOld, OggettoAreaNew, OggettoSitoNew, OggettoBuildingNew, OggettoPianoNew, OggettoRoomNew, OggettoPostazione, OggettoHardwareNew, Messaggio, StringaTrasferimentoHardware, SwTrasferimentoOggettoConfermato)
+                                                    BottoneTrasferimentoOggetto = DialogTrasferimentoOggetto.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione, OggettoAreaOld, OggettoSitoOld, OggettoBuildingOld, OggettoPianoOld, OggettoRoomOld, OggettoPostazioneOld, OggettoAreaNew, OggettoSitoNew, OggettoBuildingNew, OggettoPianoNew, OggettoRoomNew, OggettoPostazione, OggettoHardwareNew, Messaggio, StringaTrasferimentoHardware, SwTrasferimentoOggettoConfermato)
 
                                                     If BottoneTrasferimentoOggetto = BottoniDialogTrasferimentoOggetto.BUTTON_TRASFERISCI Then
 

@@ -44,7 +44,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If NumeroRiga >= 0 And NumeroRiga < GrigliaDatiVB.Rows.Count Then
             '* eseguo la connessione al database 
 
-            ConnessioneAlDB = New SqlConnection(StringaConnessione)
+            ConnessioneAlDB = New SqlConnection(New StoredProcedures.SP(ConnectionTimeOut_internal).StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
             ' One connection is opened per refresh and shared by every lookup below. It is opened
             ' only after the row index passes the range check, so an out-of-range index changes

@@ -147,14 +147,10 @@ Public Class FormElencoGestioneColonne
 
                         ' These columns are never listed, so Chiudi never changes their Visible
                         ' state.
-                        If TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_INVENTARIO OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_RITIRO OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.NUMERO_RITIRO OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO OrElse _
+                        If TagColonnaHardware = IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO OrElse _
                             TagColonnaHardware = IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_INIZIO_GARANZIA OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_FINE_GARANZIA OrElse _
-                            TagColonnaHardware = IndiceColonnaTabellaHardware.NUMERO_LISTINO_DA_INSERIRE Then
+                            TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA OrElse _
+                            TagColonnaHardware = IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA Then
 
                             Continue For
                         End If
@@ -171,14 +167,7 @@ Public Class FormElencoGestioneColonne
 
                         ' These columns are never listed, so Chiudi never changes their Visible
                         ' state.
-                        If TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DATA_INVENTARIO OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DATA_RITIRO OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.NUMERO_RITIRO OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DATA_INIZIO_GARANZIA OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DATA_FINE_GARANZIA OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.NUMERO_LISTINO_DA_INSERIRE OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.CONTRATTO OrElse _
-                        TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DATA_INVENTARIO_1 Then
+                        If TagColonnaPostazione = IndiceColonnaTabellaPostazioni.DESCRIZIONE_CONTRATTO Then
                             Continue For
                         End If
 

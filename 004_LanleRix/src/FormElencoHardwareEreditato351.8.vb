@@ -82,7 +82,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 End If
 
                 'Controllo se c'è almeno un controllo remoto da eseguire
-                If CaricaValoriPerControlloRemoto350(NomeServer_internal, NomeDataBase_internal, TipoQuerySQL_internal, PuntatoreOggComp.SIDOrganizzazione, PuntatoreOggComp.SIDHardware, TestoInfoSic) Then
+                If CaricaValoriPerControlloRemoto350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggComp.SIDOrganizzazione, PuntatoreOggComp.SIDHardware, TestoInfoSic) Then
                     'Disabilitare tutti i menu non necessari del controllo remoto
                     MenuStripHardwareControlloRemoto.Visible = True
                     ' Slots 0 to 14 map one to one onto items Connessione01 to Connessione15. The

@@ -312,7 +312,7 @@ Partial Public Class FormRicercaElementi351
         ' DATA_DUMMY marks a date that did not parse. Checking on Leave rather than on each
         ' keystroke keeps a half-typed date from being flagged. An empty box is not an error and
         ' means no date criterion.
-        If DataBolla_internal = LanleRix.ModuliComuni.ModuloInizio.DATA_DUMMY And TextBoxDataBolla.Text.Trim <> "" Then
+        If DataBolla_internal = ModuloInizio.DATA_DUMMY And TextBoxDataBolla.Text.Trim <> "" Then
             ErrorProviderRicercaElementi.SetError(TextBoxDataBolla, My.Resources.Il_valore_digitato_non_è_di_tipo_data)
         End If
 
@@ -327,7 +327,7 @@ Partial Public Class FormRicercaElementi351
             ' stores DATA_DUMMY instead of raising.
             DataBolla_internal = CDate(TextBoxDataBolla.Text)
         Catch ex As Exception
-            DataBolla_internal = LanleRix.ModuliComuni.ModuloInizio.DATA_DUMMY
+            DataBolla_internal = ModuloInizio.DATA_DUMMY
         End Try
 
         ' The selectors are recomputed even when the date fails to parse, so they see DATA_DUMMY
@@ -353,7 +353,7 @@ Partial Public Class FormRicercaElementi351
     Private Sub TextBoxUUID_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TextBoxUUID.Leave
         ' This follows the delivery-note date pattern: GUID_NULLO together with non-empty text
         ' means the typed value failed to parse.
-        If UUID_internal = LanleRix.ModuliComuni.ModuloInizio.GUID_NULLO And TextBoxUUID.Text.Trim <> "" Then
+        If UUID_internal = ModuloInizio.GUID_NULLO And TextBoxUUID.Text.Trim <> "" Then
             ErrorProviderRicercaElementi.SetError(TextBoxUUID, My.Resources.Il_valore_digitato_non_è_di_tipo_GUID)
         End If
     End Sub
@@ -366,7 +366,7 @@ Partial Public Class FormRicercaElementi351
             ' is stored instead.
             UUID_internal = New Guid(TextBoxUUID.Text)
         Catch ex As Exception
-            UUID_internal = LanleRix.ModuliComuni.ModuloInizio.GUID_NULLO
+            UUID_internal = ModuloInizio.GUID_NULLO
         End Try
         ' The selectors are recomputed even when the GUID fails to parse, so they see GUID_NULLO
         ' rather than a stale earlier value.

@@ -675,10 +675,10 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                             FinestraMDIMain_global.Cursor = Cursors.WaitCursor
 
                             'Preparo il form
-                            Dim FormElencoHardwarePerApplicazione As New FormElencoHardwareEreditato250
-                            FormElencoHardwarePerApplicazione.MdiParent = FinestraMDIMain_global
+                            Dim FormElencoHardwarePerApplicazione250 As New FormElencoHardwareEreditato250
+                            FormElencoHardwarePerApplicazione250.MdiParent = FinestraMDIMain_global
                             Titolo = My.Resources.Elenco_sistemi_per_applicazione + " " + DescrizioneComponenteSoftware
-                            If FormElencoHardwarePerApplicazione.ShowNoDialogConDati(NomeServer_internal,
+                            If FormElencoHardwarePerApplicazione250.ShowNoDialogConDati(NomeServer_internal,
                                                     NomeDataBase_internal,
                                                     ConnectionTimeOut_internal,
                                                     VersioneDataBase_internal,
@@ -691,8 +691,8 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
 
                                 Application.DoEvents()
                                 FinestraMDIMain_global.Cursor = Cursors.WaitCursor
-                                FormElencoHardwarePerApplicazione.Focus()
-                                FormElencoHardwarePerApplicazione.CaricaTabellaHardwareAsincrona()
+                                FormElencoHardwarePerApplicazione250.Focus()
+                                FormElencoHardwarePerApplicazione250.CaricaTabellaHardwareAsincrona()
                                 FinestraMDIMain_global.Cursor = Cursors.Default
                             End If
                             ' Reset in every case, so the wait cursor is not left on when
@@ -764,10 +764,10 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                             FinestraMDIMain_global.Cursor = Cursors.WaitCursor
 
                             'Preparo il form
-                            Dim FormElencoHardwarePerApplicazione As New FormElencoHardwareEreditato300
-                            FormElencoHardwarePerApplicazione.MdiParent = FinestraMDIMain_global
+                            Dim FormElencoHardwarePerApplicazione300 As New FormElencoHardwareEreditato300
+                            FormElencoHardwarePerApplicazione300.MdiParent = FinestraMDIMain_global
                             Titolo = My.Resources.Elenco_sistemi_per_applicazione + " " + DescrizioneComponenteSoftware
-                            If FormElencoHardwarePerApplicazione.ShowNoDialogConDati(NomeServer_internal,
+                            If FormElencoHardwarePerApplicazione300.ShowNoDialogConDati(NomeServer_internal,
                                                     NomeDataBase_internal,
                                                     ConnectionTimeOut_internal,
                                                     VersioneDataBase_internal,
@@ -780,8 +780,8 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
 
                                 Application.DoEvents()
                                 FinestraMDIMain_global.Cursor = Cursors.WaitCursor
-                                FormElencoHardwarePerApplicazione.Focus()
-                                FormElencoHardwarePerApplicazione.CaricaTabellaHardwareAsincrona()
+                                FormElencoHardwarePerApplicazione300.Focus()
+                                FormElencoHardwarePerApplicazione300.CaricaTabellaHardwareAsincrona()
                                 FinestraMDIMain_global.Cursor = Cursors.Default
                             End If
                             FinestraMDIMain_global.Cursor = Cursors.Default

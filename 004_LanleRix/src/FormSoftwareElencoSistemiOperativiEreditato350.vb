@@ -72,8 +72,8 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
         If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
             TipoQueryCorrente = TipoQuery
 
-            NomeServer = Server
-            NomeDataBase = DataBase
+            NomeServer_internal = Server
+            NomeDataBase_internal = DataBase
             ConnectionTimeOut_internal = ConnTimeOut
 
             Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut_internal)

@@ -342,7 +342,7 @@ Public Class TabellaChiamateAperte
     End Function
     Default Public ReadOnly Property ColonnaPerIndice(IndiceColonna As IndiceColonnaTabellaChiamate) As ColonnaTabellaChiamate
         Get
-            Return ListaColonne_internal.ToArray(CInt(IndiceColonna))
+            Return ListaColonne_internal.ToArray()(CInt(IndiceColonna))
         End Get
     End Property
     Public ReadOnly Property ColonnaPerNome(NomeColonna As String) As ColonnaTabellaChiamate

@@ -210,7 +210,7 @@ Public Class TabellaHardware
 
         If ChiaveMostraColonne Is Nothing Then
             For Index = PRIMA_COLONNA To ULTIMA_COLONNA
-                If Index = IndiceColonnaTabellaHardware.MODELLO Or Index = IndiceColonnaTabellaHardware.SERIE Or Index = IndiceColonnaTabellaHardware.STATO Then
+                If Index = IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE Or Index = IndiceColonnaTabellaHardware.SERIAL_NUMBER Or Index = IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE Then
                     ListaColonne_internal.ToArray()(Index).SwMostraColonna = True
                 End If
             Next
