@@ -165,7 +165,7 @@ Public Class FormProprietàPostazione351
 
             OutLookVersion = Val(Ole.GetNameSpace("MAPI").Application.Version())
 
-            Message = Ole.createitem(olMailItem)
+            Message = Ole.createitem(0) ' 0 = olMailItem
 
             Message.Subject = My.Resources.Invio_postazione & ": " & ControlloProprietàPostazione351.DescrizionePostazione
 
