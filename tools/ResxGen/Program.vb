@@ -53,6 +53,7 @@ Module Program
         Public InheritsName As String
         Public ReadOnly Lines As New List(Of String)
         Public ReadOnly InitLines As New List(Of String)
+        Public ReadOnly OtherLines As New List(Of String)
         Public InBuild As Boolean
     End Class
 
@@ -73,6 +74,9 @@ Module Program
         Public ReadOnly KeyCounts As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly CodeSizes As New Dictionary(Of String, Size)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly CodeLocs As New Dictionary(Of String, Point)(StringComparer.OrdinalIgnoreCase)
+        ' Left, Top, Width, Height the class's own code (outside InitializeComponent) gives a control as literals.
+        Public ReadOnly RunGeom As New Dictionary(Of String, Integer?())(StringComparer.OrdinalIgnoreCase)
+        Public ReadOnly RunGeomClash As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Public IsMdi As Boolean
         Public TreeBuilt As Boolean
         Public LayoutState As Integer
@@ -230,7 +234,7 @@ Module Program
             If m.Success AndAlso cur.InheritsName Is Nothing Then cur.InheritsName = m.Groups(1).Value
             If ReInit.IsMatch(ReAttr.Replace(l, "")) Then inInit = True
             cur.Lines.Add(l)
-            If inInit Then cur.InitLines.Add(l)
+            If inInit Then cur.InitLines.Add(l) Else cur.OtherLines.Add(l)
             If inInit AndAlso ReEndSub.IsMatch(l) Then inInit = False
         Next
     End Sub
@@ -291,7 +295,38 @@ Module Program
     Private ReadOnly ReField As New Regex("^(?:(?:Friend|Private|Public|Protected|Dim|Shared|Shadows)\s+)+(?:WithEvents\s+)?(\w+)\s+As\s+(?:New\s+)?([\w.]+)", RegexOptions.IgnoreCase)
     Private ReadOnly ReNew As New Regex("^(?:Me\.)?(\w+)\s*=\s*New\s+([\w.]+)", RegexOptions.IgnoreCase)
 
+    Private ReadOnly ReRunOne As New Regex("^(?:Me\.)?(\w+)\.(Left|Top|Width|Height)\s*=\s*(-?\d+)$", RegexOptions.IgnoreCase)
+    Private ReadOnly ReRunTwo As New Regex("^(?:Me\.)?(\w+)\.(Location|Size)\s*=\s*New\s+(?:System\.Drawing\.)?(?:Point|Size)\(\s*(-?\d+)\s*,\s*(-?\d+)\s*\)$", RegexOptions.IgnoreCase)
+
+    Sub SetRun(c As Cls, node As String, i As Integer, v As Integer)
+        Dim g As Integer?() = Nothing
+        If Not c.RunGeom.TryGetValue(node, g) Then
+            g = New Integer?(3) {}
+            c.RunGeom(node) = g
+        End If
+        If g(i).HasValue AndAlso g(i).Value <> v Then c.RunGeomClash.Add(node)
+        g(i) = v
+    End Sub
+
     Sub CollectResources(c As Cls)
+        For Each s In c.Segs
+            For Each l In s.OtherLines
+                Dim m = ReRunOne.Match(l)
+                If m.Success Then
+                    SetRun(c, m.Groups(1).Value, Array.IndexOf({"left", "top", "width", "height"}, m.Groups(2).Value.ToLowerInvariant()), Integer.Parse(m.Groups(3).Value))
+                    Continue For
+                End If
+                m = ReRunTwo.Match(l)
+                If m.Success Then
+                    Dim o = If(m.Groups(2).Value.Equals("Location", StringComparison.OrdinalIgnoreCase), 0, 2)
+                    SetRun(c, m.Groups(1).Value, o, Integer.Parse(m.Groups(3).Value))
+                    SetRun(c, m.Groups(1).Value, o + 1, Integer.Parse(m.Groups(4).Value))
+                End If
+            Next
+        Next
+        For Each n In c.RunGeomClash
+            c.RunGeom.Remove(n)
+        Next
         For Each s In c.Segs
             For Each l In s.Lines
                 Dim m = ReNew.Match(l)
@@ -706,6 +741,13 @@ Module Program
 
     ' Size of one child control, laying out its own children first.
     Function Measure(c As Cls, node As String) As Size
+        Dim s0 = MeasureDesigned(c, node)
+        Dim g As Integer?() = Nothing
+        If c.RunGeom.TryGetValue(node, g) Then s0 = New Size(If(g(2), s0.Width), If(g(3), s0.Height))
+        Return s0
+    End Function
+
+    Function MeasureDesigned(c As Cls, node As String) As Size
         Dim k = NodeKind(c, node)
         Select Case k
             Case "TabControl"
@@ -760,6 +802,8 @@ Module Program
         Dim bottoms As New List(Of Tuple(Of String, Size, String))
         Dim lefts As New List(Of Tuple(Of String, Size, String))
         Dim flow As New List(Of Tuple(Of String, Size))
+        ' controls the code itself moves to a fixed place: the others are laid out around them
+        Dim fixedRects As New List(Of Tuple(Of String, Rectangle))
         For Each ch In children
             Dim ck = NodeKind(c, ch)
             Dim s = Measure(c, ch)
@@ -780,7 +824,12 @@ Module Program
                             Case Else : bottoms.Add(Tuple.Create(ch, s, "Bottom"))
                         End Select
                     Else
-                        flow.Add(Tuple.Create(ch, s))
+                        Dim g As Integer?() = Nothing
+                        If c.RunGeom.TryGetValue(ch, g) AndAlso g(0).HasValue AndAlso g(1).HasValue Then
+                            fixedRects.Add(Tuple.Create(ch, New Rectangle(g(0).Value, g(1).Value, s.Width, s.Height)))
+                        Else
+                            flow.Add(Tuple.Create(ch, s))
+                        End If
                     End If
             End Select
         Next
@@ -794,6 +843,15 @@ Module Program
             If x > padL AndAlso x + f.Item2.Width + padR > limit Then
                 x = padL : y += rowH + gp : rowH = 0
             End If
+            For guard = 1 To 200
+                Dim r As New Rectangle(x - gp, y - gp, f.Item2.Width + 2 * gp, f.Item2.Height + 2 * gp)
+                Dim hit = fixedRects.FirstOrDefault(Function(fr) fr.Item2.IntersectsWith(r))
+                If hit Is Nothing Then Exit For
+                x = hit.Item2.Right + gp
+                If x > padL AndAlso x + f.Item2.Width + padR > limit Then
+                    x = padL : y += Math.Max(rowH, 1) + gp : rowH = 0
+                End If
+            Next
             pos.Add(New Point(x, y))
             maxR = Math.Max(maxR, x + f.Item2.Width)
             rowH = Math.Max(rowH, f.Item2.Height)
@@ -802,6 +860,10 @@ Module Program
         Dim flowW = If(flow.Count = 0, 0, maxR + padR)
         Dim flowH = If(flow.Count = 0, If(baseBlk.Height > 0, baseBlk.Height, 0), y + rowH + padB)
         flowW = Math.Max(flowW, baseBlk.Width)
+        For Each fr In fixedRects
+            flowW = Math.Max(flowW, fr.Item2.Right + padR)
+            flowH = Math.Max(flowH, fr.Item2.Bottom + padB)
+        Next
         Dim leftW = lefts.Sum(Function(t) t.Item2.Width)
         Dim leftH = If(lefts.Count = 0, 0, lefts.Max(Function(t) t.Item2.Height))
         Dim midW = leftW + flowW
@@ -817,7 +879,7 @@ Module Program
         If k = "ToolStripPanel" Then
             w = If(tops.Count = 0, 0, tops.Max(Function(t) t.Item2.Width))
         End If
-        If w = 0 AndAlso tops.Count = 0 AndAlso bottoms.Count = 0 Then
+        If w = 0 AndAlso tops.Count = 0 AndAlso bottoms.Count = 0 AndAlso fixedRects.Count = 0 Then
             Dim d = DefaultSize(If(k, "Panel"))
             If node = "$this" Then
                 Dim own = ClassSizeInCode(c)
@@ -845,6 +907,9 @@ Module Program
         Next
         For i = 0 To flow.Count - 1
             Place(c, flow(i).Item1, New Point(pos(i).X + leftW, pos(i).Y + topH), flow(i).Item2)
+        Next
+        For Each fr In fixedRects
+            Place(c, fr.Item1, fr.Item2.Location, fr.Item2.Size)
         Next
         Return New Size(w, h)
     End Function
