@@ -62,11 +62,11 @@ Public Class FormAssegnazioneChiamata350
         ControlloAssegnazione.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
 
         Select Case ControlloAssegnazione.StatusChiamata
-            Case StoredProcedures.StatusChiamata.InAttesaValutazione, StoredProcedures.StatusChiamata.InAttesaSolutionTime, StoredProcedures.StatusChiamata.InAttesaResponseTime, StoredProcedures.StatusChiamata.InAttesaSchedulazione
+            Case StoredProcedures.StatusChiamata.APERTA, StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StoredProcedures.StatusChiamata.APERTA_APPROVATA
                 ButtonAssegna.Text = My.Resources.Resources.Assegna
-            Case StoredProcedures.StatusChiamata.Assegnata, StoredProcedures.StatusChiamata.ImmessaInAziendaControparte
+            Case StoredProcedures.StatusChiamata.APERTA_ASSEGNATA, StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA, StoredProcedures.StatusChiamata.APERTA_APPROVATA_ASSEGNATA
                 ButtonAssegna.Text = My.Resources.Resources.Riassegna
-            Case StoredProcedures.StatusChiamata.InLavorazione, StoredProcedures.StatusChiamata.InAttesaChiusura, StoredProcedures.StatusChiamata.ARipristino, StoredProcedures.StatusChiamata.SospesaInAttesaDiRitorno, StoredProcedures.StatusChiamata.InPausaItem, StoredProcedures.StatusChiamata.Riaperta
+            Case StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, StoredProcedures.StatusChiamata.APERTA_APPROVATA_ASSEGNATA_IN_LAVORAZIONE, StoredProcedures.StatusChiamata.APERTA_SOSPESA, StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StoredProcedures.StatusChiamata.APERTA_SOSPESA_AMMINISTRATIVAMENTE
                 ButtonAssegna.Text = My.Resources.Resources.Assegna
         End Select
 

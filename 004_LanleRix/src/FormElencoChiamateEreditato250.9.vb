@@ -287,7 +287,7 @@ Partial Public Class FormElencoChiamateEreditato250
         End If
         ' The row is refreshed again only when the dialog reports success. Cancelling leaves the
         ' row as it was read before.
-        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
+        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(0).Index)
             End If
@@ -325,7 +325,7 @@ Partial Public Class FormElencoChiamateEreditato250
         AnnoRiferimento = PuntatoreChiamata.AnnoRiferimento
         NumeroChiamata = PuntatoreChiamata.NumeroChiamata
 
-        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
+        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata) Then
             ' After closing, an open-ticket list rereads the selected row in place rather than
             ' reloading the whole list.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then

@@ -309,7 +309,7 @@ Partial Public Class FormElencoChiamateEreditato300
         If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
             LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
         End If
-        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
+        If FormAssegnazioneChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)
             End If
@@ -335,7 +335,7 @@ Partial Public Class FormElencoChiamateEreditato300
         Dim VersioneMinimaRicerca As New Version(3, 0, 0)
         Dim PuntatoreOggettoChiamata As PuntatoreOggettoTicket = CType(GrigliaDatiVB.Rows(GrigliaDatiVB.SelectedRows(0).Index).Tag, PuntatoreOggettoTicket)
 
-        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga) Then
+        If FormChiusuraChiamata.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, PuntatoreOggettoChiamata.AnnoRiferimento, PuntatoreOggettoChiamata.NumeroChiamata) Then
             ' As with suspend, only a confirmed close on the open list rereads the row.
             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                 LeggiRigaTabellaChiamate(CInt(GrigliaDatiVB.SelectedRows(0).Index), 0, 0)

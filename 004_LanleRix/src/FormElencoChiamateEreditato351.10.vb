@@ -928,7 +928,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).NomeColonna).Index, NumeroRiga)
                 End If
                 Select Case OggettoChiamataCorrente.TipoOggetto
-                    Case TipoOggettoChiamata.HARDWARE
+                    Case TipoOggettoChiamata.OGGETTO_HARDWARE
                         Cella.Value = My.Resources.Oggetto_hardware
 
                     Case TipoOggettoChiamata.POSTAZIONE
@@ -953,7 +953,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 End If
 
                 Select Case OggettoChiamataCorrente.TipoOggetto
-                    Case TipoOggettoChiamata.HARDWARE
+                    Case TipoOggettoChiamata.OGGETTO_HARDWARE
                         ' A False result only turns the text red. The icon and text below are set
                         ' in both cases.
                         If Not Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer_internal,

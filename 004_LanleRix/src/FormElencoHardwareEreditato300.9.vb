@@ -82,9 +82,9 @@ Partial Public Class FormElencoHardwareEreditato300
                 CodiceChiamata = 0
                 NumeroChiamata = 0
                 If VersioneDataBase_internal <= New Version(3, 0, 0) Then
-                    FinestraNuovaChiamata250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataLunga)
+                    FinestraNuovaChiamata250.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
                 Else
-                    FinestraNuovaChiamata301.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata, ChiaviRegistro_public.FormatoDataOraLunga, ChiaviRegistro_public.FormatoDataLunga)
+                    FinestraNuovaChiamata301.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDHardware, CodiceChiamata, NumeroChiamata)
                 End If
                 If NumeroChiamata > 0 Then
                     Risposta = MsgBox(My.Resources.Resources.Vuoi_completare_la_chiamata, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Apertura_ticket)

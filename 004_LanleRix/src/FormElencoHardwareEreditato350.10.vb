@@ -54,7 +54,7 @@ Partial Public Class FormElencoHardwareEreditato350
         ' The wizard adds the tickets it opened to this list. It stays empty when none was opened,
         ' which skips the follow-up step.
         Dim ListaRecordChiamateAperte As New Collections.Generic.List( _
-            Of OggettoChiamata350)
+            Of StoredProcedures.OggettoChiamata350)
 
         ' The SID list is built before the zero check. With no selection the loop does not run and
         ' the handler exits below.

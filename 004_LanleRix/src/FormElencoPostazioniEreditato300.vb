@@ -2287,11 +2287,11 @@ Partial Public Class FormElencoPostazioniEreditato300
         Dim SIDNuovaOrganizzazione, SIDNuovaArea, SIDNuovaSiteLabel, SIDNuovaBuilding, SIDNuovoPiano, SIDNuovoRoom As Guid
         Dim NumeroRiga As Integer
         Dim NumeroPostazioniTrasferibili As Integer
-        Dim GruppoPostazioni As Specialized.SortedList
+        Dim GruppoPostazioni As Collections.SortedList
 
         Dim PunPostazione As StoredProcedures.PuntatoreOggettoPostazione
 
-        GruppoPostazioni = New Specialized.SortedList
+        GruppoPostazioni = New Collections.SortedList
 
         NumeroPostazioniTrasferibili = GrigliaDatiVB.SelectedRows.Count
 

@@ -19,7 +19,7 @@ Partial Public Class FormElencoPostazioniEreditato350
         Dim Errore As Boolean = False
 
         Dim Risposta As MsgBoxResult
-        Dim registro As RegistryKey
+        Dim registro As Microsoft.Win32.RegistryKey
         Dim eccezione As Exception
 
         ' Nothing is touched unless the user confirms.

@@ -44,9 +44,9 @@ Partial Public Class FormElencoPostazioniEreditato350
         Dim TipoDiOggettoSelezionato As TipoOggettoChiamata = TipoOggettoChiamata.POSTAZIONE
         Dim ListaDegliSIDOggettiSelezionati As List(Of Guid)
 
-        Dim ListaChiamateCreate As List(Of OggettoChiamata350)
+        Dim ListaChiamateCreate As List(Of StoredProcedures.OggettoChiamata350)
 
-        ListaChiamateCreate = New List(Of OggettoChiamata350)
+        ListaChiamateCreate = New List(Of StoredProcedures.OggettoChiamata350)
 
         ListaDegliSIDOggettiSelezionati = New List(Of Guid)
 

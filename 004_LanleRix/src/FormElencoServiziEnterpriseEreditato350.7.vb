@@ -20,7 +20,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 		' cells written through Testo and Immagine.
 		Dim CellaCorrente As DataGridViewCell
 
-		Dim CellaServizioEnterpriseCorrente As DataGridViewImageAndTextCell
+		Dim CellaServizioEnterpriseCorrente As LanleRix.ImageControls.DataGridViewImageAndTextCell
 		Dim PuntatoreOggettoServizioEnterpriseCorrente As Lanlerix.StoredProcedures.PuntatoreOggettoServizioEnterprise
 
 		Dim StringaMareriale As String

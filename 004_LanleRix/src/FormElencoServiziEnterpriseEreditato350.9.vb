@@ -181,7 +181,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
         ' Contiene i ticket aperti, se non ne viene aperto neanche uno
         ' ritorna una lista vuota
-        Dim ListaChiamateAperte As New List(Of OggettoChiamata350)
+        Dim ListaChiamateAperte As New List(Of StoredProcedures.OggettoChiamata350)
 
         ' ***************************************************************************
         ' Raccoglie i SID dei servizi enterprise selezionati

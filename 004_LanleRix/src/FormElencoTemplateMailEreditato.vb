@@ -31,7 +31,7 @@ Public Class FormElencoTemplateMailEreditato
     ''' </summary>
     Private FiltroTipoEvento_internal As MailTipoEvento = MailTipoEvento.ASSET_INSERIMENTO_OGGETTO_HARDWARE
     Private FiltroTipoInvio_internal As MailTipoInvio = MailTipoInvio.INVIO_PERSONALIZZATO
-    Private FiltroTipoOggetto_internal As TipoOggettoChiamata = TipoOggettoChiamata.TUTTI_I_TIPI_DI_OGGETTO
+    Private FiltroTipoOggetto_internal As TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
     Private FiltroSIDOrganizzazione_internal As System.Guid = ModuloInizio.GUID_NULLO
     Private FiltroSIDFornitore_internal As System.Guid = ModuloInizio.GUID_NULLO
     Private FiltroSIDContratto_internal As System.Guid = ModuloInizio.GUID_NULLO
@@ -387,8 +387,8 @@ Public Class FormElencoTemplateMailEreditato
                             If CounterTempo.ElapsedMilliseconds Mod 500 = 0 Then
                                 ' Right("00" & n, 2) pads to two digits, so 5 seconds becomes "05"
                                 ' and 83 seconds elapsed reads "01:23".
-                                TestoTitoloForm = Right("00" & CounterTempo.Elapsed.Minutes, 2)
-                                TestoTitoloForm = TestoTitoloForm & ":" & Right("00" & CounterTempo.Elapsed.Seconds, 2)
+                                TestoTitoloForm = Strings.Right("00" & CounterTempo.Elapsed.Minutes, 2)
+                                TestoTitoloForm = TestoTitoloForm & ":" & Strings.Right("00" & CounterTempo.Elapsed.Seconds, 2)
                                 Me.Text = My.Resources.Resources.Lista_dei_modelli_di_messaggio & " - " & My.Resources.Resources.Caricamento_in_corso & " (" & TestoTitoloForm & ")"
                                 Application.DoEvents()
                             End If
@@ -470,8 +470,8 @@ Public Class FormElencoTemplateMailEreditato
                                                     If i <= ProgressBarCaricamentoDati_internal.Maximum Then
                                                         ProgressBarCaricamentoDati_internal.Value = i
                                                         ' Aggiorno il contatore del tempo impiegato per il caricamento
-                                                        TestoTitoloForm = Right("00" & CounterTempo.Elapsed.Minutes, 2)
-                                                        TestoTitoloForm = TestoTitoloForm & ":" & Right("00" & CounterTempo.Elapsed.Seconds, 2)
+                                                        TestoTitoloForm = Strings.Right("00" & CounterTempo.Elapsed.Minutes, 2)
+                                                        TestoTitoloForm = TestoTitoloForm & ":" & Strings.Right("00" & CounterTempo.Elapsed.Seconds, 2)
 
                                                         Me.Text = My.Resources.Resources.Lista_dei_modelli_di_messaggio & " - " & My.Resources.Resources.Caricamento_in_corso & " (" & TestoTitoloForm & ")"
                                                     End If
@@ -829,11 +829,11 @@ Public Class FormElencoTemplateMailEreditato
 
         ' Inserimento tipo oggetto
         Select Case TipoOggetto
-            Case TipoOggettoChiamata.TUTTI_I_TIPI_DI_OGGETTO
+            Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                 RiferimentoCellaTipoOggetto.Testo = My.Resources.Resources.Tutti_i_tipi_di_oggetto & " (" & My.Resources.Resources.Messaggio_generico.ToLower & ")"
                 ' An object type not listed gets neither text nor icon.
                 RiferimentoCellaTipoOggetto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO)
-            Case TipoOggettoChiamata.HARDWARE
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 RiferimentoCellaTipoOggetto.Testo = My.Resources.Resources.Oggetto_hardware
                 RiferimentoCellaTipoOggetto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_OGGETTO_HARDWARE)
             Case TipoOggettoChiamata.POSTAZIONE

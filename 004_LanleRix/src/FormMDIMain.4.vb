@@ -40,7 +40,7 @@ Partial Public Class FormMDIMain
 		' The dialog expects a tree node like one taken from the structure tree. This one is built
 		' here, tagged TuttiSettoriEFunzioni and given the target server and database, so the
 		' search doesn't depend on a node the user selected.
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag = New Forms.TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
 		' Tag is typed Object, so these member assignments are late-bound. They need Option Strict
 		' off and only work while Tag holds a TipoNodo.
 		myNodoScelto.Tag.NomeServer = NomeServer
@@ -148,7 +148,7 @@ Partial Public Class FormMDIMain
 		Dim MIOFORM As New FormRicercaElementi300
 		Dim myNodoScelto As New TreeNode
 
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag = New Forms.TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
 		myNodoScelto.Tag.NomeServer = NomeServer
 		myNodoScelto.Tag.NomeDatabase = NomeDatabase
 
@@ -252,7 +252,7 @@ Partial Public Class FormMDIMain
 		Dim MIOFORM As New FormRicercaElementi301
 		Dim myNodoScelto As New TreeNode
 
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag = New Forms.TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
 		myNodoScelto.Tag.NomeServer = NomeServer
 		myNodoScelto.Tag.NomeDatabase = NomeDatabase
 
@@ -355,7 +355,7 @@ Partial Public Class FormMDIMain
 		Dim MIOFORM As New FormRicercaElementi302
 		Dim myNodoScelto As New TreeNode
 
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag = New Forms.TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
 		myNodoScelto.Tag.NomeServer = NomeServer
 		myNodoScelto.Tag.NomeDatabase = NomeDatabase
 
@@ -458,7 +458,7 @@ Partial Public Class FormMDIMain
 		Dim MIOFORM As New FormRicercaElementi350
 		Dim myNodoScelto As New TreeNode
 
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
+		myNodoScelto.Tag = New Forms.TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
 		myNodoScelto.Tag.NomeServer = NomeServer
 		myNodoScelto.Tag.NomeDatabase = NomeDatabase
 
@@ -634,20 +634,6 @@ Partial Public Class FormMDIMain
 		End Select
 
 	End Sub 'RicercaElementi350
-
-	''' <summary>
-	''' Databases after 3.5.0 (and any version the other cases miss): the search starts from the
-	''' connection's root node and follows the same routing as a search from the tree, which for
-	''' these versions opens FormRicercaElementi351 and the 351/350 list forms.
-	''' </summary>
-	Public Sub RicercaElementi351(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Int16, ByVal VersioneDatabase As Version)
-		Dim myNodoScelto As New TreeNode
-		myNodoScelto.Tag = New TipoNodo(TipoNodoAlberoStruttura.TuttiSettoriEFunzioni)
-		myNodoScelto.Tag.NomeServer = NomeServer
-		myNodoScelto.Tag.NomeDatabase = NomeDatabase
-		Asset1_RichiestaRicerca(myNodoScelto)
-	End Sub 'RicercaElementi351
-
 #End Region 'Metodi Base
 
 #End Region 'metodi

@@ -1513,7 +1513,7 @@ Public Class FormModificaHardware300
 
         ModuliComuni = New ModuliComuni.ModuliComuni(ConnectionTimeOut)
         CartellaPredefinita = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        NomeFile = ModuliComuni.SalvaOggettoHardwareXML(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware)
+        ModuliComuni.SalvaOggettoHardwareXML(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware)
 
     End Sub
 

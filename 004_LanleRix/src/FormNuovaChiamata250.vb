@@ -242,7 +242,7 @@ Public Class FormNuovaChiamata250
 
             ' The call always uses the hardware type and SIDHardware. The contact, fault, contract
             ' and flag values are the ones copied from the control above.
-            LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, TipoOggettoChiamata.Hardware, SIDHardware, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
+            LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardware, GUID_NULLO, NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
 
             ' These are read before the error check, so a failed call still overwrites them. A
             ' later close by Annulla resets only the number.

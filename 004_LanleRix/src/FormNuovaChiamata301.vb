@@ -258,7 +258,7 @@ NO_BREAK_1080:
                                                             SIDOrganizzazione, _
                                                             0, _
                                                             0, _
-                                                            TipoOggettoChiamata.Hardware, _
+                                                            TipoOggettoChiamata.OGGETTO_HARDWARE, _
                                                             SIDHardware, _
                                                             GUID_NULLO, _
                                                             NomeContatto, _
@@ -340,7 +340,7 @@ NO_BREAK_1080:
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim HD30 As New Help35
-        Dim ModCom As New ModuliComuni.ModuliComuni(TipoProgramma.HelpDesk)
+        Dim ModCom As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
 
         ' Opens the help topic for opening a ticket in the help-desk help file.
         ModCom.ShowHelp(Me, HD30.HelpFile, CStr(HelpNavigator.Topic), HD30.TPHelpDeskTicketApertura)

@@ -217,7 +217,7 @@ Public Class FormNuovaChiamata302
 
       If SwProcedi Then
         'Apre la chiamata
-        LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, StoredProcedures.TipoOggettoChiamata.Hardware, SIDHardware, GUID_NULLO, _
+        LogiXSP_internal.SPChiamataCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione, 0, 0, StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, SIDHardware, GUID_NULLO, _
          NomeContatto, TelefonoContatto, EMailContatto, "", "", SIDGuasto, GUID_NULLO, GUID_NULLO, NoteGuasto, _
          SIDContratto, SIDCopertura, SIDPriorità, GUID_NULLO, GUID_NULLO, SIDGruppoSupporto, GUID_NULLO, "", DATA_DUMMY, 0, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, Nothing, Nothing)
 

@@ -89,7 +89,7 @@ Public Class FormNuovaChiamataMultipla300
         ' This uses the stored fields, so after a second call it still loads from the first server
         ' and database.
         OggettoApriChiamataMultipla.CaricaDati(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut, Me.VersioneDataBase, _
-                                             ListaSIDHardware, ModuloInizio.ChiaviRegistro.FormatoDataLunga)
+                                             ListaSIDHardware, ModuloInizio.ChiaviRegistro_public.FormatoDataLunga)
         Me.ShowDialog()
     End Sub
 

@@ -36,7 +36,7 @@ Partial Class FormTicketAssegnazioneElaborazioneMultipla350
         Me.ControlloSelezioneOperatore.Name = "ControlloSelezioneOperatore"
         Me.ControlloSelezioneOperatore.Size = New System.Drawing.Size(454, 128)
         Me.ControlloSelezioneOperatore.TabIndex = 0
-        Me.ControlloSelezioneOperatore.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.CHIAMATA
+        Me.ControlloSelezioneOperatore.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.ENABLED
         '
         'LabelOperatore
         '

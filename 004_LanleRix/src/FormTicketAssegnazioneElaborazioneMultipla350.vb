@@ -49,7 +49,7 @@ Public Class FormTicketAssegnazioneElaborazioneMultipla350
 
         ' Data is reloaded on every call and passed null GUIDs and Nothing, so nothing is
         ' preselected.
-        ControlloSelezioneOperatore.CaricaDati(LanleRix.Forms.TipoConfigurazioneControllo.CHIAMATA, _
+        ControlloSelezioneOperatore.CaricaDati(LanleRix.Forms.TipoConfigurazioneControllo.ENABLED, _
                                                False, False, _
                                               NomeServer, _
                                               NomeDatabase, _

@@ -35,7 +35,7 @@ Partial Class FormTicketRiassegnazioneElaborazioneMultipla350
     Me.ControlloSelezioneGruppoDiSupporto.Name = "ControlloSelezioneGruppoDiSupporto"
     Me.ControlloSelezioneGruppoDiSupporto.Size = New System.Drawing.Size(454, 99)
     Me.ControlloSelezioneGruppoDiSupporto.TabIndex = 0
-    Me.ControlloSelezioneGruppoDiSupporto.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.SottoGruppo
+    Me.ControlloSelezioneGruppoDiSupporto.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.ENABLED
     '
     'LabelTipoGruppoSupporto
     '

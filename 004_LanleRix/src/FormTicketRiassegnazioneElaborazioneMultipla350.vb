@@ -58,7 +58,7 @@ Public Class FormTicketRiassegnazioneElaborazioneMultipla350
 
     ' Data is loaded and rendered before ShowDialog, so the control already holds its lists when
     ' the form's Load handler runs.
-    ControlloSelezioneGruppoDiSupporto.CaricaDati(TipoConfigurazioneControllo.SottoGruppo, False, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, GUID_NULLO, GUID_NULLO, GUID_NULLO)
+    ControlloSelezioneGruppoDiSupporto.CaricaDati(TipoConfigurazioneControllo.ENABLED, False, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, GUID_NULLO, GUID_NULLO, GUID_NULLO)
 
     ControlloSelezioneGruppoDiSupporto.Renderizza()
 

@@ -36,7 +36,7 @@ Partial Class FormTicketSelezioneTipoSoluzioneElaborazioneMultipla350
         Me.ControlloSelezioneTipoSoluzione.Name = "ControlloSelezioneTipoSoluzione"
         Me.ControlloSelezioneTipoSoluzione.Size = New System.Drawing.Size(454, 99)
         Me.ControlloSelezioneTipoSoluzione.TabIndex = 0
-        Me.ControlloSelezioneTipoSoluzione.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.Configurazione1
+        Me.ControlloSelezioneTipoSoluzione.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.ENABLED
         '
         'LabelTipoSoluzione
         '

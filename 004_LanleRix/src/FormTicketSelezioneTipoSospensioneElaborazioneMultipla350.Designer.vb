@@ -35,7 +35,7 @@ Partial Class FormTicketSelezioneTipoSospensioneElaborazioneMultipla350
     Me.ControlloSelezioneTipoSospensione.Name = "ControlloSelezioneTipoSospensione"
     Me.ControlloSelezioneTipoSospensione.Size = New System.Drawing.Size(454, 24)
     Me.ControlloSelezioneTipoSospensione.TabIndex = 0
-    Me.ControlloSelezioneTipoSospensione.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.SottoGruppo
+    Me.ControlloSelezioneTipoSospensione.TipoConfigurazione = LanleRix.Forms.TipoConfigurazioneControllo.ENABLED
     '
     'LabelTipoSospensione
     '

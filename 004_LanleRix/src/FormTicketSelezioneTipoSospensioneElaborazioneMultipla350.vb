@@ -53,7 +53,7 @@ Public Class FormTicketSelezioneTipoSospensioneElaborazioneMultipla350
 
     InizializzaFinestra(NomeServer, NomeDatabase, ConnectionTimeOut)
 
-    ControlloSelezioneTipoSospensione.CaricaDati(TipoConfigurazioneControllo.SottoGruppo, False, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, GUID_NULLO)
+    ControlloSelezioneTipoSospensione.CaricaDati(TipoConfigurazioneControllo.ENABLED, False, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, GUID_NULLO)
 
     ControlloSelezioneTipoSospensione.Renderizza()
 

@@ -30,7 +30,7 @@ Public Class FormTrasferimentiHardwareMultipliSfogliaStruttura
         Me.Width = ModuloInizio.ChiaviRegistro_public.FinestraSfogliaStruttura_Width
         Me.Height = ModuloInizio.ChiaviRegistro_public.FinestraSfogliaStruttura_Height
         ' The control is set to browse the whole organisation before the window opens.
-        OggettoSfogliaStruttura.ImpostaRicerca(Forms.TipoRicerca.OrganizzazioneIntera, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazioneDaSfogliare)
+        OggettoSfogliaStruttura.ImpostaRicerca(Forms.TipoRicerca.TRASFERISCI_HARDWARE, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazioneDaSfogliare)
         Me.ShowDialog()
         ' If the window closes without either control event, these receive whatever the fields
         ' already hold.

@@ -31,7 +31,7 @@ Public Class FormTrasferimentiPostazioniMultipleSfogliaStruttura
 
         ' The control must get its search settings before ShowDialog, so it is ready when the form
         ' loads.
-        OggettoSfogliaStruttura.ImpostaRicerca(Forms.TipoRicerca.AnagraficaUnitaImmobiliari, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazioneDaSfogliare)
+        OggettoSfogliaStruttura.ImpostaRicerca(Forms.TipoRicerca.TRASFERISCI_POSTAZIONE, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazioneDaSfogliare)
         Me.ShowDialog()
         ' This runs only after ShowDialog returns, when one of the two event handlers below has
         ' already filled the fields.
