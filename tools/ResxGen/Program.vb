@@ -18,6 +18,7 @@ Module Program
     Private Const TypePoint As String = "System.Drawing.Point, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
     Private Const TypeSize As String = "System.Drawing.Size, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
     Private Const TypeDock As String = "System.Windows.Forms.DockStyle, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
+    Private Const TypeBool As String = "System.Boolean, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
     Private Const TypeInt32 As String = "System.Int32, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
     Private Const Gap As Integer = 6
     Private Const WrapWidth As Integer = 640
@@ -892,6 +893,11 @@ Module Program
         Dim h = topH + midH + botH
         Dim yy = 0
         For Each t In tops
+            ' Mono's tool strip panel gives a second row room only when the menu strip above it is not autosized
+            Dim key As String = Nothing
+            If k = "ToolStripPanel" AndAlso tops.Count > 1 AndAlso NodeKind(c, t.Item1) = "MenuStrip" AndAlso c.ApplyKeys.TryGetValue(t.Item1, key) Then
+                c.Layout(key & ".AutoSize") = {TypeBool, "False"}
+            End If
             Place(c, t.Item1, New Point(0, yy), New Size(w, t.Item2.Height), t.Item3)
             yy += t.Item2.Height
         Next
