@@ -101,7 +101,8 @@ Partial Public Class FormMDIMain
         GlobalizzaControlli()
 
         With ChiaviRegistro_public
-            SetBounds(.FinestraMDIMain_Left, .FinestraMDIMain_Top, .FinestraMDIMain_Width, .FinestraMDIMain_Height)
+            'Left/Top -1 = never saved (010's default): keep the designer's geometry
+            If .FinestraMDIMain_Left <> -1 AndAlso .FinestraMDIMain_Top <> -1 Then SetBounds(.FinestraMDIMain_Left, .FinestraMDIMain_Top, .FinestraMDIMain_Width, .FinestraMDIMain_Height)
             If .FinestraMDIMain_Maximized Then WindowState = FormWindowState.Maximized
             Asset1.Width = .FinestraMDIMain_Asset_Width
             ToolStripButtonStruttura.Checked = .FinestraMDIMain_Asset_Visible
