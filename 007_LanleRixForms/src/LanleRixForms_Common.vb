@@ -161,6 +161,48 @@ Public Class TipoNodo
         End Get
     End Property
 
+    ''' <summary>
+    ''' The same kind as f, under the name the tree code reads (Node.Tag.TipoNodo).
+    ''' </summary>
+    Public ReadOnly Property TipoNodo As TipoNodoAlberoStruttura
+        Get
+            Return TipoOggettoInterno
+        End Get
+    End Property
+
+    ' Set by the structure tree's loaders (012 Asset) on the nodes they build, and read back there.
+    Public ErroreConnessione As String
+    Public NomeServerConnettore As String
+    Public NomeServizioNT As String
+    Public NomeConnettore As String
+    Public GUIDConnettore As Guid
+    Public StatoConnettore As ConnectorStatus
+    ''' <summary>
+    ''' Holds a 012 TipoConnettoreAggiornamento value (that enum is declared above this part).
+    ''' </summary>
+    Public TipoConnettoreAggiornamento As Object
+    Public ApprovazioneClientRichiesta As Boolean
+    Public StringaShareConnettoreLanleRix As String
+    Public SitoConnettoreLanleRix As LanleRixCon.MetodiRemoti.SitoAggiornamento
+    Public StringaSIDOperatoreNT As String
+    Public SIDGruppoDiOggetti As Guid
+    Public SIDRuoloTecnico As Guid
+    Public SIDTipoPostazione As Guid
+    Public SIDFlag1Postazione, SIDFlag2Postazione, SIDFlag3Postazione As Guid
+    Public SIDFlag1Hardware, SIDFlag2Hardware, SIDFlag3Hardware As Guid
+    Public SIDFlag1ServizioEnterprise, SIDFlag2ServizioEnterprise, SIDFlag3ServizioEnterprise As Guid
+    Public SIDTipoHardwareMaster, SIDProduttoreHardwareMaster, SIDModelloHardwareMaster As Guid
+    Public SIDTipoHardwareAccessorio, SIDProduttoreHardwareAccessorio, SIDModelloHardwareAccessorio As Guid
+    Public SIDModuloStampa As Guid
+    Public SIDPagina As Guid
+    Public SIDDocumento As Guid
+    Public EstensioneFile As String
+    Public SoftwareProvider As String
+    Public DriverClass As String
+    Public Versione As System.Version
+    Public DescrizioneBozzaPianoOperativo As String
+    Public DescrizioneVersionePianoOperativo As String
+
 End Class
 
 ''' <summary>

@@ -37,10 +37,10 @@ Partial Public Class ProprietàConnettoreBrariDex
 
         Try
             Me.OggettoRemoto.LeggiAggiornamentoIncrementale(ProgrammatoRecuperaPianificaAggiornamentoIncrementale, DataPianificaAggiornamentoIncrementale, _
-                                                    GGPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale, _
+                                                    GGPianificaAggiornamentoIncrementale, _
                                                     LuneriPianificaAggiornamentoIncrementale, MartediPianificaAggiornamentoIncrementale, _
                                                     MercolediPianificaAggiornamentoIncrementale, GiovediPianificaAggiornamentoIncrementale, _
-                                                    VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale)
+                                                    VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale)
 
         Catch ex As Exception
             ' Any failure reading the current schedule, including a Nothing OggettoRemoto, ends
@@ -57,14 +57,14 @@ Partial Public Class ProprietàConnettoreBrariDex
 
 
             If (FormProprietàConnettorePianificazione.ShowDialogConDati(ProgrammatoRecuperaPianificaAggiornamentoIncrementale, DataPianificaAggiornamentoIncrementale, _
-                        GGPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale, LuneriPianificaAggiornamentoIncrementale, MartediPianificaAggiornamentoIncrementale, _
-                        MercolediPianificaAggiornamentoIncrementale, GiovediPianificaAggiornamentoIncrementale, VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale)) Then
+                        GGPianificaAggiornamentoIncrementale, LuneriPianificaAggiornamentoIncrementale, MartediPianificaAggiornamentoIncrementale, _
+                        MercolediPianificaAggiornamentoIncrementale, GiovediPianificaAggiornamentoIncrementale, VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale)) Then
 
 
                 Try
                     RispostaGestionePianificazione = Me.OggettoRemoto.PianificaAggiornamentoIncrementale(ProgrammatoRecuperaPianificaAggiornamentoIncrementale, DataPianificaAggiornamentoIncrementale, _
-                        GGPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale, LuneriPianificaAggiornamentoIncrementale, MartediPianificaAggiornamentoIncrementale, _
-                        MercolediPianificaAggiornamentoIncrementale, GiovediPianificaAggiornamentoIncrementale, VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale)
+                        GGPianificaAggiornamentoIncrementale, LuneriPianificaAggiornamentoIncrementale, MartediPianificaAggiornamentoIncrementale, _
+                        MercolediPianificaAggiornamentoIncrementale, GiovediPianificaAggiornamentoIncrementale, VenerediPianificaAggiornamentoIncrementale, SabatoPianificaAggiornamentoIncrementale, DomeniciPianificaAggiornamentoIncrementale)
                 Catch ex As Exception
                     ' A thrown call is treated as ErroreFatale and keeps its message. A non-OK
                     ' return without an exception leaves the message empty, so the generic server

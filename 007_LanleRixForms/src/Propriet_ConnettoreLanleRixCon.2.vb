@@ -323,7 +323,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                     ButtonSfogliaKixtart.Enabled = True
                                     ButtonAggiornaScript.Enabled = True
                                     CheckBoxGeneraScriptPerFloppy.Enabled = True
-                                    If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                                         CheckBoxCaricaAncheSystemComponent.Enabled = False
                                     Else
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True
@@ -379,7 +379,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                     ButtonSfogliaKixtart.Enabled = True
                                     ButtonAggiornaScript.Enabled = True
                                     CheckBoxGeneraScriptPerFloppy.Enabled = True
-                                    If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                                         CheckBoxCaricaAncheSystemComponent.Enabled = False
                                     Else
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True
@@ -436,7 +436,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                     ButtonSfogliaKixtart.Enabled = True
                                     ButtonAggiornaScript.Enabled = True
                                     CheckBoxGeneraScriptPerFloppy.Enabled = True
-                                    If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                                         CheckBoxCaricaAncheSystemComponent.Enabled = False
                                     Else
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True
@@ -539,7 +539,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                                     ButtonSfogliaKixtart.Enabled = True
                                     ButtonAggiornaScript.Enabled = True
                                     CheckBoxGeneraScriptPerFloppy.Enabled = True
-                                    If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                                         CheckBoxCaricaAncheSystemComponent.Enabled = False
                                     Else
                                         CheckBoxCaricaAncheSystemComponent.Enabled = True

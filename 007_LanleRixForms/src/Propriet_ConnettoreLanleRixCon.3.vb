@@ -89,7 +89,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             If Risposta = 2 Then
                 TimerTestConsole.Interval = 1000
                 Ritorno = True
-                VersioneConnettore = OggettoRemoto.VersioneConnettore
+                VersioneConnettore = OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry()
                 If VersioneConnettore.Major <> 0 Then
                     If VersioneConnettore.Revision <= 0 Then
                         LabelVersioneConnettore.Text = My.Resources.LanleRix_Connector & " " & VersioneConnettore.Major & "." & VersioneConnettore.Minor & "." & VersioneConnettore.Build
@@ -106,7 +106,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 ' the stored values over any unsaved edits.
                 If PrimoCollegamento Then
 
-                    If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                         OggettoRemoto.LeggiTipoAggiornamento(TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, SwGeneraScriptPerFloppy, SwUploadFileDatiXML)
                         CheckBoxCaricaAncheSystemComponent.Checked = False
                         CheckBoxCaricaAncheSystemComponent.Enabled = False
@@ -437,7 +437,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
 
                 ' This is the same version split as on load. Older connectors get the call without
                 ' the system-component flag.
-                If OggettoRemoto.VersioneConnettore <= New Version(3, 0, 7) Then
+                If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                     OggettoRemoto.EseguiAggiornamentoOneWay(TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, SwUploadFileDatiXML, DATA_DUMMY)
                 Else
                     ' The field is taken from the checkbox only for connectors that accept it.

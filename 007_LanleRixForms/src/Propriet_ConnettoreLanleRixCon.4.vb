@@ -432,7 +432,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         SwUploadFileDatiXML = CheckBoxUploadFileXML.Checked
 
         'Scrive la modifica sul server remoto
-        If OggettoRemoto.VersioneConnettore() <= New Version(3, 0, 7) Then ' Gestito il vecchio protocollo
+        If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then ' Gestito il vecchio protocollo
             Return OggettoRemoto.ImpostaTipoAggiornamento( _
                             TipoAggiornamento, _
                             SIDOrganizzazioneLimite, _

@@ -75,7 +75,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 ElseIf ControllaCorrettoPuntamentoConnettore(ServerSQL, DataBase) Then
                     ' Connectors up to 3.0.7 do not expose the system-component flag. The
                     ' checkbox is disabled and cleared so no value is sent to them.
-                    If OggettoRemoto.VersioneConnettore() <= New Version(3, 0, 7) Then
+                    If OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry() <= New Version(3, 0, 7) Then
                         OggettoRemoto.LeggiTipoAggiornamento(TipoAggiornamento, SIDOrganizzazioneLimite, SwCreaMacchineNuoveInCarico, LimiteMacchineNuoveInCarico, DominioWorkGroupLimite, SwGeneraScriptPerFloppy, SwUploadFileDatiXML)
                         CheckBoxCaricaAncheSystemComponent.Enabled = False
                         CheckBoxCaricaAncheSystemComponent.Checked = False
@@ -86,17 +86,17 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     End If
                     OggettoRemoto.LeggiTipoLogging(TipoLogging, GiorniCancellazioneLog)
                     OggettoRemoto.LeggiPercorsoKiXtart(PercorsoKiXtart)
-                    VersioneConnettore = OggettoRemoto.VersioneConnettore()
+                    VersioneConnettore = OggettoRemoto.LeggiVersioneTalleEldedexDaRegistry()
                     ' Connectors up to 2.5.17 report only the connection timeout. The async
                     ' query and sleep thread timeouts fall back to their minimums. A failed
                     ' read in either branch also falls back to the minimums.
                     If VersioneConnettore <= New Version(2, 5, 17) Then
-                        If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) <> ReturnGestioneInformazioniAvanzate.Successo Then
+                        If OggettoRemoto.LeggiInformazioniAvanzate(ConnectionTimeOutConnettore) <> LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA Then
                             ConnectionTimeOutConnettore = CONNECTION_TIME_OUT_MINIMO
                         End If
                         AsyncQueryTimeOutConnettore = ASYNC_QUERY_TIME_OUT_MINIMO
                         SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO
-                    ElseIf OggettoRemoto.LeggiInformazioniAvanzate20(ConnectionTimeOutConnettore, AsyncQueryTimeOutConnettore, SleepThreadTimeOutConnettore) <> ReturnGestioneInformazioniAvanzate.Successo Then
+                    ElseIf OggettoRemoto.LeggiInformazioniAvanzate20(ConnectionTimeOutConnettore, AsyncQueryTimeOutConnettore, SleepThreadTimeOutConnettore) <> LanleRixCon.MetodiRemoti.ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA Then
                         ConnectionTimeOutConnettore = CONNECTION_TIME_OUT_MINIMO
                         AsyncQueryTimeOutConnettore = ASYNC_QUERY_TIME_OUT_MINIMO
                         SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO

@@ -159,5 +159,25 @@ Namespace LanleRixCon.MetodiRemoti
             Return ReturnGestioneUploadFile.CARICAMENTO_ESEGUITO
         End Function
 
+        ''' <summary>
+        ''' Reads the LanleRix server and database (and connection timeout) the connector is
+        ''' configured for, as the uninstall reads them (as in the BrariDex connector's method).
+        ''' True when a server or a database name was found.
+        ''' </summary>
+        Public Function LeggiChiaveConnettorePerDisinstallazione(ByRef Server As String, ByRef DataBase As String, ByRef ConnectionTimeOut As Short) As Boolean
+            Dim GestoreRegistro As New LanleRix.Registry.ChiaviRegistro
+            Try
+                Dim Chiave As Microsoft.Win32.RegistryKey = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+                If Chiave IsNot Nothing Then
+                    Server = CStr(Chiave.GetValue(REGISTRY_VALUE_NomeServerLanleRix))
+                    DataBase = CStr(Chiave.GetValue(REGISTRY_VALUE_NomeDataBaseLanleRix))
+                    ConnectionTimeOut = CShort(Chiave.GetValue(REGISTRY_VALUE_ConnectionTimeOut))
+                End If
+            Catch ex As Exception
+                Return False
+            End Try
+            Return Not (Trim(Server) = "" And Trim(DataBase) = "")
+        End Function
+
     End Class
 End Namespace
