@@ -96,17 +96,14 @@ Module Program
             If projs.Length = 0 Then Continue For
             Parts.Add(ReadPart(name, src, projs(0)))
         Next
-        Dim sw = Stopwatch.StartNew()
         For Each p In Parts
             For Each f In SourceFiles(p)
                 ParseFile(p, f)
             Next
         Next
-        Console.Error.WriteLine("parsed " & sw.ElapsedMilliseconds.ToString())
         For Each c In Classes
             CollectResources(c)
         Next
-        Console.Error.WriteLine("collected " & sw.ElapsedMilliseconds.ToString())
         For Each p In Parts
             WriteMyResources(p)
         Next
@@ -131,7 +128,6 @@ Module Program
             Next
             WriteClassResx(c)
         Next
-        Console.Error.WriteLine("forms " & sw.ElapsedMilliseconds.ToString())
         For Each p In Parts
             WritePlaceholders(p)
         Next
