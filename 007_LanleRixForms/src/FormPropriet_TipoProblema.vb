@@ -125,7 +125,7 @@ Public Class FormProprietàTipoProblema
     Public Sub LeggiChiaveGarbeVoFinestraProprietàTipoProblema(ByRef FinestraWidth As Int16, ByRef FinestraHeight As Int16)
         Dim _Key As RegistryKey
 
-        _Key = Registry.CurrentUser.OpenSubKey("Software\GarbeVo\FinestraProprietàTipoProblema", False)
+        _Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\FinestraProprietàTipoProblema", False)
 
         FinestraWidth = 450
         FinestraHeight = 400
@@ -144,7 +144,7 @@ Public Class FormProprietàTipoProblema
         Dim _Key, _SubKey As RegistryKey
 
         ' CreateSubKey opens the key if it exists, so this does not reset other values.
-        _Key = Registry.CurrentUser.CreateSubKey("Software\GarbeVo")
+        _Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GarbeVo")
 
         _SubKey = _Key.OpenSubKey("FinestraProprietàTipoProblema", True)
         If _SubKey Is Nothing Then
