@@ -54,6 +54,9 @@ Partial Public Class Asset
         QueryStringDW &= " Postazioni.DataModifica, suser_sname(Postazioni.SIDUtenteDominioAssociato), Postazioni.EMail,"
         QueryStringDW &= " Postazioni.Telefono, Postazioni.Telefono2, Postazioni.TelefonoMobile, Postazioni.TelefonoFax, Postazioni.TelefonoAbitazione,"
         QueryStringDW &= " Postazioni.TelefonoAbitazione2, Postazioni.NotePostazione"
+        ' A 3.0.0 database (EnumeraPostazioniTutte300) has no container flag and one phone number:
+        ' FormElencoPostazioniEreditato300 reads columns 0 to 13 of this list.
+        If VersioneDB = New Version(3, 0, 0) Then QueryStringDW = "Select Postazioni.SIDOrganizzazione, Postazioni.SIDArea, Postazioni.SIDSito, Postazioni.SIDBuilding, Postazioni.SIDPiano, Postazioni.SIDRoom, Postazioni.SIDPostazione, Postazioni.DescrizionePostazione, suser_sname(Postazioni.SIDOperatoreModifica), Postazioni.DataModifica, suser_sname(Postazioni.SIDUtenteDominioAssociato), Postazioni.EMail, Postazioni.Telefono, Postazioni.NotePostazione"
         ' Every fragment starts with a space because the pieces are joined with no separator. For
         ' an organisation node the count query reads "Select count(*) as NumeroRecord from
         ' Postazioni inner join Organizzazioni on ... where Postazioni.SIDOrganizzazione =

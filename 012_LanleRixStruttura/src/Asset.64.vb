@@ -90,6 +90,9 @@ Partial Public Class Asset
         ' The select list ends here with no trailing comma, because strFrom is appended
         ' directly after it.
         strSelect &= " Postazioni.TelefonoAbitazione2, Postazioni.NotePostazione"
+        ' 3.0.2 and 3.0.3 (EnumeraPostazioniDiTipoSpecifico302): FormElencoPostazioniEreditato302 also
+        ' reads the cost centres and the workstation flags, after the notes.
+        If VersioneDataBase >= New Version(3, 0, 2) Then strSelect &= ", Postazioni.SIDCentroCosto, Postazioni.SIDCentroSubCosto, Postazioni.SIDCentroSubSubCosto, Postazioni.SIDFlag1Postazione, Postazioni.NoteFlag1Postazione, Postazioni.SIDFlag2Postazione, Postazioni.NoteFlag2Postazione, Postazioni.SIDFlag3Postazione, Postazioni.NoteFlag3Postazione"
 
         ' Impone la condizione sul tipo di postazione scelto.
         strCondizioneContenitore = " and Postazioni.Contenitore = " & paramTipoOperazione.ToString

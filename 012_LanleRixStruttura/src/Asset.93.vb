@@ -15,7 +15,7 @@ Partial Public Class Asset
     ''' Shows the closed-or-cancelled ticket list for the selected tree node. It asks for
     ''' confirmation, then for an optional start and end opening date. It then builds
     ''' from/join/where fragments for the full history, the user's-groups view and the user's view,
-    ''' and raises RichiestaQueryChiamateChiuse351 once. Declining or cancelling any prompt, or a
+    ''' and raises RichiestaQueryChiamateChiuse351 (350 for a 3.5.0 database) once. Declining or cancelling any prompt, or a
     ''' node kind without a list, ends silently with no event.
     ''' </summary>
     Public Sub EnumeraChiamateChiuse351()
@@ -210,7 +210,7 @@ Partial Public Class Asset
                             ' the accessory flag, from/join/where for history, group view and
                             ' personal view, and then the title. RaiseEvent does nothing when no
                             ' handler is attached, so this control never runs the query itself.
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -256,7 +256,7 @@ Partial Public Class Asset
                             ' so the window names the item that was picked.
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_organizzazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -312,7 +312,7 @@ Partial Public Class Asset
                             ' text.
                             titoloMaschera = My.Resources.Elenco_ticket_chiusi_per_gruppo_di_servizi_enterprise & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -349,7 +349,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_ticket_chiusi_per_servizio_enterprise & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -393,7 +393,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_area & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -437,7 +437,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_sito & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -481,7 +481,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_building & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -525,7 +525,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_piano & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -570,7 +570,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_room & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -615,7 +615,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_postazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -664,7 +664,7 @@ Partial Public Class Asset
                             ' lists are told apart only by the node text.
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_postazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -709,7 +709,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_postazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -749,7 +749,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_oggetto_hardware & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -802,7 +802,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_room & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -847,7 +847,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_room & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -910,7 +910,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_macro_organizzazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -983,7 +983,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_regione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1066,7 +1066,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tecnico & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1131,7 +1131,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag_generale & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1191,7 +1191,7 @@ Partial Public Class Asset
                             ' appended node text tells the windows apart.
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag_generale & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1249,7 +1249,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag_generale & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1284,7 +1284,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_fornitore & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1323,7 +1323,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_contratto & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1366,7 +1366,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_copertura & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1414,7 +1414,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_priorità & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1458,7 +1458,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_ticket_chiusi_per_tipo_di_postazione & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1501,7 +1501,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_hardware & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1544,7 +1544,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_produttore_hardware & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1587,7 +1587,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_modello_hardware & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1631,7 +1631,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_centro_di_costo_di_primo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1675,7 +1675,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_centro_di_costo_di_secondo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1719,7 +1719,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_centro_di_costo_di_terzo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1759,7 +1759,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1793,7 +1793,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1827,7 +1827,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1868,7 +1868,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_ticket_chiusi_per_tipo_di_ticket & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1903,7 +1903,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_di_gruppo_di_supporto_di_primo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1938,7 +1938,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_di_gruppo_di_supporto_di_secondo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -1974,7 +1974,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_gruppo_supporto & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2090,7 +2090,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_operatore & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2124,7 +2124,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_di_problema_di_primo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2158,7 +2158,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_di_problema_di_secondo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2192,7 +2192,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_tipo_di_problema_di_terzo_livello & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2281,7 +2281,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_servizio_accessorio & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2325,7 +2325,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2368,7 +2368,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2411,7 +2411,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2461,7 +2461,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2504,7 +2504,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2547,7 +2547,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2596,7 +2596,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2640,7 +2640,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2684,7 +2684,7 @@ Partial Public Class Asset
 
                             titoloMaschera = My.Resources.Elenco_chiamate_chiuse_per_flag & " " & nodo.Text
 
-                            RaiseEvent RichiestaQueryChiamateChiuse351(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
+                            SegnalaChiamateChiuse(strNomeServer, strNomeDataBase, ConnectionTimeOut_internal, versioneDataBase, condizione_addizionale, _
                                                                     sSQLInizioSelect, sSQLInnerJoin, sSQLWhere, _
                                                                     sSQLMyGroupInizioSelect, sSQLMyGroupInnerJoin, sSQLMyGroupWhere, _
                                                                     sSQLToMeInizioSelect, sSQLToMeInnerJoin, sSQLToMeWhere, _
@@ -2706,5 +2706,18 @@ Partial Public Class Asset
         End If
     End Sub
 
+
+    ''' <summary>
+    ''' Raises the closed-ticket list event of the database's version: RichiestaQueryChiamateChiuse350
+    ''' for a 3.5.0 database (EnumeraChiamateChiuse350), RichiestaQueryChiamateChiuse351 otherwise.
+    ''' </summary>
+    Private Sub SegnalaChiamateChiuse(Server As String, DataBase As String, ConnTimeOut As Int16, VersioneDataBase As Version, SwSelectWithDistinct As Boolean, StringaFromSQL As String, StringaJoinSQL As String,
+        StringaWhereSQL As String, StringaFromSQLFallBackChiuse As String, StringaJoinSQLFallBackChiuse As String, StringaWhereSQLFallBackChiuse As String, StringaFromSQLFallBackSoloMie As String, StringaJoinSQLFallBackSoloMie As String, StringaWhereSQLFallBackSoloMie As String, TitoloFinestra As String)
+        If VersioneDataBase = New Version(3, 5, 0) Then
+            RaiseEvent RichiestaQueryChiamateChiuse350(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TitoloFinestra)
+        Else
+            RaiseEvent RichiestaQueryChiamateChiuse351(Server, DataBase, ConnTimeOut, VersioneDataBase, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, StringaFromSQLFallBackChiuse, StringaJoinSQLFallBackChiuse, StringaWhereSQLFallBackChiuse, StringaFromSQLFallBackSoloMie, StringaJoinSQLFallBackSoloMie, StringaWhereSQLFallBackSoloMie, TitoloFinestra)
+        End If
+    End Sub
 
 End Class

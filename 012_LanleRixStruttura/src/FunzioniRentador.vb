@@ -62,17 +62,6 @@ Public Module FunzioniRentador
     End Function
 
     ''' <summary>
-    ''' The configuration the database emulates (the "virtual" one), as SP.SPLeggiConfigurazione
-    ''' reads it beside the real one.
-    ''' </summary>
-    <System.Runtime.CompilerServices.Extension>
-    Public Function LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(ByVal Procedure As LanleRix.StoredProcedures.SP, ByVal NomeServer As String, ByVal NomeDataBase As String) As LanleRix.StoredProcedures.ConfigurazioneLanleRix
-        Dim ConfigurazioneReale, ConfigurazioneEmulata As LanleRix.StoredProcedures.ConfigurazioneLanleRix
-        Procedure.SPLeggiConfigurazione(NomeServer, NomeDataBase, ConfigurazioneReale, ConfigurazioneEmulata)
-        Return ConfigurazioneEmulata
-    End Function
-
-    ''' <summary>
     ''' Page sizes are kept in hundredths of an inch, as PaperSize gives them.
     ''' </summary>
     Public Function ConvertiPolliciInCm(ByVal CentesimiDiPollice As Single) As Single

@@ -1,0 +1,290 @@
+Imports LanleRix.StoredProcedures
+
+Partial Public Class Asset
+    Inherits UserControl
+
+    ''' <summary>
+    ''' Properties of the selected node (menu item Proprietà, double-click, Enter), by node kind:
+    ''' the property form of the item for the node's database version, or, on log, mail, print-page
+    ''' and web-connector nodes, the event that asks the host window for its list or designer.
+    ''' Kinds with nothing to show do nothing.
+    ''' </summary>
+    Friend Sub NodoAlberoMostraProprietà()
+        Dim Nodo As TreeNode = Albero.SelectedNode
+        If Nodo Is Nothing Then Exit Sub
+        Dim Tag As Object = Nodo.Tag
+        Dim NomeServer As String = Tag.NomeServer
+        Dim NomeDataBase As String = Tag.NomeDataBase
+        Dim Versione As Version = Tag.VersioneDataBase
+        Dim Descrizione As String = Nodo.Text
+
+        Select Case CType(Tag.TipoNodo, TipoNodoAlberoStruttura)
+
+            ' The root of a connection: its properties show the error kept from the connection attempt.
+            Case TipoNodoAlberoStruttura.ServerAggiornato, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy,
+                 TipoNodoAlberoStruttura.ServerNonSupportato, TipoNodoAlberoStruttura.ServerInaccessibile
+                If Versione < New Version(3, 5, 0) Then
+                    Call New FormProprietàConnessione250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.ErroreConnessione, Nodo, FormatoDataBreve_internal)
+                Else
+                    Call New FormProprietàConnessione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.ErroreConnessione, Nodo, FormatoDataBreve_internal)
+                End If
+
+            Case TipoNodoAlberoStruttura.Organizzazione
+                If Versione >= New Version(3, 5, 0) Then
+                    Call New FormProprietàOrganizzazione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione)
+                End If
+
+            Case TipoNodoAlberoStruttura.Postazione, TipoNodoAlberoStruttura.Postazione300, TipoNodoAlberoStruttura.NodoPostazione, TipoNodoAlberoStruttura.PostazioneDinamica
+                Select Case Versione
+                    Case Is < New Version(3, 0, 0)
+                        If New FormProprietàPostazione250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione, Descrizione) Then Nodo.Text = Descrizione
+                    Case New Version(3, 0, 0)
+                        If New FormProprietàPostazione300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione, Descrizione) Then Nodo.Text = Descrizione
+                    Case New Version(3, 5, 0)
+                        Call New FormProprietàPostazione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
+                    Case Else
+                        Call New FormProprietàPostazione351().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
+                End Select
+
+            Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.FORNITORE, TipoNodoAlberoStruttura.NodoFornitore
+                If New FormProprietàFornitore350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDFornitore, Descrizione) Then Nodo.Text = Descrizione
+
+            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.NodoContratto, TipoNodoAlberoStruttura.ContrattoPredefinito
+                Dim Modificato As Boolean
+                Select Case Versione
+                    Case Is < New Version(3, 0, 0)
+                        Modificato = New FormProprietàContratto250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Descrizione)
+                    Case New Version(3, 0, 0)
+                        Modificato = New FormProprietàContratto300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Descrizione)
+                    Case New Version(3, 0, 1)
+                        Modificato = New FormProprietàContratto301().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Descrizione)
+                    Case New Version(3, 0, 2) To New Version(3, 0, 3)
+                        Modificato = New FormProprietàContratto302().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Descrizione)
+                    Case Else
+                        Modificato = New FormProprietàContratto350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Descrizione, False)
+                End Select
+                If Modificato Then Nodo.Text = Descrizione
+
+            Case TipoNodoAlberoStruttura.Copertura, TipoNodoAlberoStruttura.ContrattoTipoCoperturaMenuAttivo, TipoNodoAlberoStruttura.ContrattoTipoCoperturaMenuAttivo350
+                If Versione < New Version(3, 5, 0) Then
+                    Call New FormProprietàTipoCopertura250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Tag.SIDCopertura)
+                Else
+                    Call New FormProprietàTipoCopertura350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDCopertura)
+                End If
+
+            Case TipoNodoAlberoStruttura.Priorità, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITAPREDEFINITA
+                If Versione < New Version(3, 5, 0) Then
+                    If New FormProprietàTipoPriorità250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDContratto, Tag.SIDPriorità, Descrizione) Then Nodo.Text = Descrizione
+                Else
+                    If New FormProprietàTipoPriorità350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDPriorità, Descrizione) Then Nodo.Text = Descrizione
+                End If
+
+            ' These forms return the node's icon; the new description and icon go on the node.
+            Case TipoNodoAlberoStruttura.TipoHardware
+                MostraIconaEDescrizione(Nodo, New FormProprietàTipoHardware().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Nodo, Tag.SIDOrganizzazione, Tag.SIDTipoHardware, Descrizione), Descrizione)
+            Case TipoNodoAlberoStruttura.TipoPostazione
+                MostraIconaEDescrizione(Nodo, New FormProprietàTipoPostazione().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Nodo, Tag.SIDOrganizzazione, Tag.SIDTipoPostazione, Descrizione), Descrizione)
+            Case TipoNodoAlberoStruttura.EstensioneFile
+                Dim Estensione As String = Tag.EstensioneFile
+                MostraIconaEDescrizione(Nodo, New FormProprietàEstensioneFile().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Nodo, Estensione), Estensione)
+
+            Case TipoNodoAlberoStruttura.SOFTWARE_PROVIDER
+                If New FormProprietàSoftwareProvider().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Nodo, Tag.SoftwareProvider, Descrizione) Then Nodo.Text = Descrizione
+            Case TipoNodoAlberoStruttura.DriverClass
+                If New FormProprietàDriverClass().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Nodo, Tag.DriverClass, Descrizione) Then Nodo.Text = Descrizione
+
+            Case TipoNodoAlberoStruttura.ModuliStampaDDT, TipoNodoAlberoStruttura.ModuliStampaEtichette, TipoNodoAlberoStruttura.ModuliStampaFatturaPA,
+                 TipoNodoAlberoStruttura.ModuliStampaFatturaVendita, TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto, TipoNodoAlberoStruttura.ModuliStampaGenerici,
+                 TipoNodoAlberoStruttura.ModuliStampaSconosciuto, TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce, TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce,
+                 TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce, TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce, TipoNodoAlberoStruttura.ModuloStampaListaDiCarico,
+                 TipoNodoAlberoStruttura.ModuloStampaPrimaNota, TipoNodoAlberoStruttura.ModuloStampaSottoConto
+                If New FormProprietàModuloStampa().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, Tag.SIDModuloStampa, Descrizione) Then Nodo.Text = Descrizione
+
+            ' A page of a print module opens in the page designer of the host window.
+            Case TipoNodoAlberoStruttura.PAGINA_BolleStampa, TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture, TipoNodoAlberoStruttura.PAGINA_OfferteStampa,
+                 TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa, TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa, TipoNodoAlberoStruttura.PAGINA_PreventiviStampa,
+                 TipoNodoAlberoStruttura.PAGINA_Report
+                RaiseEvent RichiestaModificaModuloStampaPagina(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, Tag.SIDModuloStampa, Tag.SIDPagina, Nodo.Parent.Text, Nodo.Text)
+
+            ' Mail branch of the Tools folder (Asset.196).
+            Case TipoNodoAlberoStruttura.ConfigurazioneEmail
+                If Versione < New Version(3, 5, 0) Then
+                    Call New FormProprietàEMailServer300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione)
+                Else
+                    Call New FormProprietàEMailServer350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal)
+                End If
+            Case TipoNodoAlberoStruttura.ConfigurazioneEventiTrigger
+                RaiseEvent RichiestaElencoTemplateMail(NomeServer, NomeDataBase, ConnectionTimeOut_internal)
+            Case TipoNodoAlberoStruttura.LogEmailErrori
+                RaiseEvent RichiestaLogErroriMail(NomeServer, NomeDataBase, ConnectionTimeOut_internal,
+                    "select count(*) from ConfigurazioneMailLogErrori",
+                    "select DataErrore, DescrizioneEvento from ConfigurazioneMailLogErrori order by DataErrore desc",
+                    My.Resources.Log_errori)
+            Case TipoNodoAlberoStruttura.LogEmailInviate
+                RaiseEvent RichiestaPostaInviata(NomeServer, NomeDataBase, ConnectionTimeOut_internal,
+                    "select count(*) from ConfigurazioneMailPostaInviata",
+                    "select GUIDConnettore, DataOraCreazione, GUIDMessaggio, IndirizzoTO, IndirizzoCC, IndirizzoCCN, OggettoMail, TestoMail," &
+                    " SwInviaComeHTML, DataOraUltimoInvio, SwMessaggioInviato, StringaErrore from ConfigurazioneMailPostaInviata order by DataOraCreazione desc",
+                    My.Resources.Posta_inviata)
+
+            ' Update log of a connector: the rows of AggiornamentoLog written by that connector
+            ' (by NT service name up to 3.0.x, by connector GUID from 3.5.0).
+            Case TipoNodoAlberoStruttura.ROOT_RETE_CONNETTORE_LANLERIX_LOG_AGGIORNAMENTO, TipoNodoAlberoStruttura.ROOT_RETE_CONNETTORE_MICROSOFT_LOG_AGGIORNAMENTO,
+                 TipoNodoAlberoStruttura.LogAggiornamento250, TipoNodoAlberoStruttura.LogAggiornamento250MicrosoftSCCM,
+                 TipoNodoAlberoStruttura.Connector350ConLogAggiornamento, TipoNodoAlberoStruttura.ConnectorRALBETOLogAggiornamento, TipoNodoAlberoStruttura.Connector350LogAggiornamento,
+                 TipoNodoAlberoStruttura.Nodo_cartella_Log_LanleRix_LanleRixCon_350, TipoNodoAlberoStruttura.Nodo_cartella_Log_Microsot_RALBETO_350, TipoNodoAlberoStruttura.Nodo_cartella_Log_open_350
+                Dim ServerConnettore As String = Trim(Tag.NomeServerConnettore)
+                Dim Titolo As String = My.Resources.Log_aggiornamento & " - " & ServerConnettore
+                Dim Filtro As String
+                If Versione < New Version(3, 5, 0) Then
+                    Filtro = " from AggiornamentoLog where NomeServerConnettore = '" & ServerConnettore.Replace("'", "''") & "' and NomeServizioNT = '" & Trim(Tag.NomeServizioNT).Replace("'", "''") & "'"
+                Else
+                    Filtro = " from AggiornamentoLog where GUIDConnettore = '" & Tag.GUIDConnettore.ToString & "' and NomeServerConnettore = '" & ServerConnettore.Replace("'", "''") & "'"
+                End If
+                Dim Conta As String = "select count(*)" & Filtro
+                Dim Righe As String = "select NumeroRiga, DataRiga, CodiceRiga, RigaLog, TipoOggetto, NomeOggetto, suser_sname(SIDOperatore)" & Filtro & " order by NumeroRiga"
+                Dim RigheSenzaOggetto As String = "select NumeroRiga, DataRiga, CodiceRiga, RigaLog, suser_sname(SIDOperatore)" & Filtro & " order by NumeroRiga"
+                Select Case CType(Tag.TipoConnettoreAggiornamento, TipoConnettoreAggiornamento)
+                    Case TipoConnettoreAggiornamento.CONNETTORE_LANLERIX
+                        If Versione < New Version(3, 5, 0) Then
+                            RaiseEvent RichiestaLogConnettoreLanlerix250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, ServerConnettore, Trim(Tag.NomeServizioNT), Conta, Righe, Titolo)
+                        Else
+                            RaiseEvent RichiestaLogConnettoreLanlerix350(Tag.GUIDConnettore, NomeServer, NomeDataBase, ConnectionTimeOut_internal, ServerConnettore, Conta, Righe, Titolo)
+                        End If
+                    Case TipoConnettoreAggiornamento.CONNETTORE_MICROSOFT_RALBETO
+                        If Versione < New Version(3, 5, 0) Then
+                            RaiseEvent RichiestaLogConnettoreRALBETO250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, ServerConnettore, Trim(Tag.NomeServizioNT), Conta, RigheSenzaOggetto, Titolo)
+                        Else
+                            RaiseEvent RichiestaLogConnettoreRALBETO350(Tag.GUIDConnettore, NomeServer, NomeDataBase, ConnectionTimeOut_internal, ServerConnettore, Conta, RigheSenzaOggetto, Titolo)
+                        End If
+                    Case TipoConnettoreAggiornamento.CONNETTORE_OPEN
+                        RaiseEvent RichiestaLogConnettoreOpen(Tag.GUIDConnettore, NomeServer, NomeDataBase, ConnectionTimeOut_internal, ServerConnettore, Conta, RigheSenzaOggetto, Titolo)
+                End Select
+
+            ' The web connector is a site on its server: the host opens it.
+            Case TipoNodoAlberoStruttura.ROOT_LOGIXWEB_CONNECTOR, TipoNodoAlberoStruttura.ConnettoreLanleRixWeb, TipoNodoAlberoStruttura.Nodo_connettore_LanleRixWeb_350
+                RaiseEvent RichiestaPartenzaWebConnector("http://" & Trim(Tag.NomeServerConnettore) & "/")
+
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Puts on the node the icon a property form returned (kept in Tag.TipoIcona as well) and the
+    ''' description it set.
+    ''' </summary>
+    Private Sub MostraIconaEDescrizione(ByVal Nodo As TreeNode, ByVal Icona As Integer, ByVal Descrizione As String)
+        If Descrizione <> "" Then Nodo.Text = Descrizione
+        Nodo.Tag.TipoIcona = Icona
+        Nodo.ImageIndex = Icona
+        Nodo.SelectedImageIndex = Icona
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the item behind the selected node (menu item Elimina, Delete key): asks for
+    ''' confirmation, calls the item's delete procedure, shows the procedure's outcome and removes
+    ''' the node only when the procedure reported no error. Kinds without a delete procedure do
+    ''' nothing.
+    ''' </summary>
+    Friend Sub NodoAlberoElimina()
+        Dim Nodo As TreeNode = Albero.SelectedNode
+        If Nodo Is Nothing Then Exit Sub
+        Dim Tag As Object = Nodo.Tag
+        Dim NomeServer As String = Tag.NomeServer
+        Dim NomeDataBase As String = Tag.NomeDataBase
+        Dim Procedure As New SP(ConnectionTimeOut_internal)
+        Dim Elimina As Action
+
+        Select Case CType(Tag.TipoNodo, TipoNodoAlberoStruttura)
+            Case TipoNodoAlberoStruttura.Area
+                Elimina = Sub() Procedure.SPAreaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea)
+            Case TipoNodoAlberoStruttura.Sito
+                Elimina = Sub() Procedure.SPSitoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito)
+            Case TipoNodoAlberoStruttura.Building
+                Elimina = Sub() Procedure.SPBuildingElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding)
+            Case TipoNodoAlberoStruttura.Piano
+                Elimina = Sub() Procedure.SPPianoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano)
+            Case TipoNodoAlberoStruttura.Room
+                Elimina = Sub() Procedure.SPRoomElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom)
+            Case TipoNodoAlberoStruttura.Postazione, TipoNodoAlberoStruttura.Postazione300, TipoNodoAlberoStruttura.NodoPostazione, TipoNodoAlberoStruttura.PostazioneDinamica
+                Elimina = Sub() Procedure.SPPostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione)
+            Case TipoNodoAlberoStruttura.TNAS_Hardware, TipoNodoAlberoStruttura.Device, TipoNodoAlberoStruttura.HardwarePerOrganizzazionePerGruppoDiServiziPerServizioEnterprisePerGruppoDiOggetti
+                Elimina = Sub() Procedure.SPHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDHardware)
+            Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.FORNITORE, TipoNodoAlberoStruttura.NodoFornitore
+                Elimina = Sub() Procedure.SPFornitoreElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore)
+            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.NodoContratto, TipoNodoAlberoStruttura.ContrattoPredefinito
+                Elimina = Sub() Procedure.SPContrattoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto)
+            Case TipoNodoAlberoStruttura.Copertura, TipoNodoAlberoStruttura.ContrattoTipoCoperturaMenuAttivo, TipoNodoAlberoStruttura.ContrattoTipoCoperturaMenuAttivo350
+                Elimina = Sub() Procedure.SPCoperturaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDCopertura)
+            Case TipoNodoAlberoStruttura.Priorità, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITAPREDEFINITA
+                Elimina = Sub() Procedure.SPPrioritàElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDPriorità)
+            Case TipoNodoAlberoStruttura.TipoHardware
+                Elimina = Sub() Procedure.SPTipoHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoHardware)
+            Case TipoNodoAlberoStruttura.ProduttoreHardware
+                Elimina = Sub() Procedure.SPProduttoreHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoHardware, Tag.SIDProduttoreHardware)
+            Case TipoNodoAlberoStruttura.ModelloHardware, TipoNodoAlberoStruttura.Modelloriferimentohardware
+                Elimina = Sub() Procedure.SPModelloHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoHardware, Tag.SIDProduttoreHardware, Tag.SIDModelloHardware)
+            Case TipoNodoAlberoStruttura.TipoPostazione
+                Elimina = Sub() Procedure.SPTipoPostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoPostazione)
+            Case TipoNodoAlberoStruttura.TipoProblema1
+                Elimina = Sub() Procedure.SPTipoProblema1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoProblema1)
+            Case TipoNodoAlberoStruttura.TipoProblema2
+                Elimina = Sub() Procedure.SPTipoProblema2Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoProblema1, Tag.SIDTipoProblema2)
+            Case TipoNodoAlberoStruttura.TipoProblema3
+                Elimina = Sub() Procedure.SPTipoProblema3Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoProblema1, Tag.SIDTipoProblema2, Tag.SIDTipoProblema3)
+            Case TipoNodoAlberoStruttura.EstensioneFile
+                Elimina = Sub() Procedure.SPEstensioneFileElimina(NomeServer, NomeDataBase, False, Tag.EstensioneFile)
+            Case TipoNodoAlberoStruttura.SOFTWARE_PROVIDER
+                Elimina = Sub() Procedure.SPHardwareSoftwareProviderElimina(NomeServer, NomeDataBase, False, Tag.SoftwareProvider)
+            Case TipoNodoAlberoStruttura.DriverClass
+                Elimina = Sub() Procedure.SPHardwareDriverClassElimina(NomeServer, NomeDataBase, False, Tag.DriverClass)
+            Case TipoNodoAlberoStruttura.ModuliStampaDDT, TipoNodoAlberoStruttura.ModuliStampaEtichette, TipoNodoAlberoStruttura.ModuliStampaFatturaPA,
+                 TipoNodoAlberoStruttura.ModuliStampaFatturaVendita, TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto, TipoNodoAlberoStruttura.ModuliStampaGenerici,
+                 TipoNodoAlberoStruttura.ModuliStampaSconosciuto, TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce, TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce,
+                 TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce, TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce, TipoNodoAlberoStruttura.ModuloStampaListaDiCarico,
+                 TipoNodoAlberoStruttura.ModuloStampaPrimaNota, TipoNodoAlberoStruttura.ModuloStampaSottoConto
+                Elimina = Sub() Procedure.SPModuloStampaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDModuloStampa)
+            Case TipoNodoAlberoStruttura.PAGINA_BolleStampa, TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture, TipoNodoAlberoStruttura.PAGINA_OfferteStampa,
+                 TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa, TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa, TipoNodoAlberoStruttura.PAGINA_PreventiviStampa,
+                 TipoNodoAlberoStruttura.PAGINA_Report
+                Elimina = Sub() Procedure.SPModuloStampaPaginaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDModuloStampa, Tag.SIDPagina)
+            Case Else
+                Exit Sub
+        End Select
+
+        If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            ' The outcome is read from the SP instance after the call.
+            Elimina()
+            If Procedure.ErroreProcedura = False Then
+                MsgBox(Procedure.DescrizioneErrore, MsgBoxStyle.Information, My.Resources.Comando_eseguito_correttamente)
+                Nodo.Remove()
+            Else
+                MsgBox(Procedure.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' 3.0.0 lists its workstations with the 3.0.1 filters; EnumeraPostazioniTutte301 picks the
+    ''' 3.0.0 column set for a 3.0.0 database.
+    ''' </summary>
+    Private Sub EnumeraPostazioniTutte300()
+        EnumeraPostazioniTutte301()
+    End Sub
+
+    ''' <summary>
+    ''' 3.0.2 and 3.0.3 list workstations of one kind with the 3.0.1 filters;
+    ''' EnumeraPostazioniDiTipoSpecifico301 adds the 3.0.2 columns for those databases.
+    ''' </summary>
+    Private Sub EnumeraPostazioniDiTipoSpecifico302()
+        EnumeraPostazioniDiTipoSpecifico301()
+    End Sub
+
+    ''' <summary>
+    ''' Closed tickets of a 3.5.0 database: the 3.5.1 filters, raised as RichiestaQueryChiamateChiuse350
+    ''' (SegnalaChiamateChiuse picks the event by the database version).
+    ''' </summary>
+    Public Sub EnumeraChiamateChiuse350()
+        EnumeraChiamateChiuse351()
+    End Sub
+
+End Class
