@@ -31,7 +31,7 @@ Partial Public Class FormApriChiamataFiglia
 
     ' A new connection is opened for each call and closed at the end. If it cannot be opened, the
     ' combo stays empty, as it was cleared above.
-    Conn = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+    Conn = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
     Try
       Conn.Open()
     Catch Ex As Exception
@@ -173,7 +173,7 @@ Partial Public Class FormApriChiamataFiglia
 
     ImageComboTipiCopertura.Clear()
 
-    Conn = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+    Conn = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
     Try
       Conn.Open()
     Catch Ex As Exception
@@ -475,7 +475,7 @@ Partial Public Class FormApriChiamataFiglia
 
     ' The prompts run in a fixed order, each one only if every earlier one let the operator go on.
     ' The first No stops the chain, no ticket is created and the form stays open.
-    If AperturaTicketAvvisaSeCodiceGuastoMancante And SIDGuasto = GUID_SISTEMA Then
+    If ChiaviRegistro_internal.AperturaTicketAvvisaSeCodiceGuastoMancante And SIDGuasto = GUID_SISTEMA Then
       If MsgBox(My.Resources.Tipo_guasto_non_specificato_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
         Continua = True
       Else
@@ -489,7 +489,7 @@ Partial Public Class FormApriChiamataFiglia
     If Continua Then
       ' Priority and coverage share the AperturaTicketAvvisaSeDatiContrattoIncompleti option, so
       ' with it on both can prompt in turn.
-      If AperturaTicketAvvisaSeDatiContrattoIncompleti And SIDPriorità = GUID_SISTEMA Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiContrattoIncompleti And SIDPriorità = GUID_SISTEMA Then
         If MsgBox(My.Resources.Priorità_del_contratto_non_specificata_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -501,7 +501,7 @@ Partial Public Class FormApriChiamataFiglia
     End If
 
     If Continua Then
-      If AperturaTicketAvvisaSeDatiContrattoIncompleti And SIDCopertura = GUID_SISTEMA Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiContrattoIncompleti And SIDCopertura = GUID_SISTEMA Then
         If MsgBox(My.Resources.Copertura_del_contratto_non_specificata_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -515,7 +515,7 @@ Partial Public Class FormApriChiamataFiglia
     If Continua Then
       ' Name, phone and e-mail share AperturaTicketAvvisaSeDatiUtenteIncompleti but are checked
       ' one by one, so a blank contact can raise three prompts.
-      If AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(NomeContatto) = "" Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(NomeContatto) = "" Then
         If MsgBox(My.Resources.Nome_del_contatto_non_specificato_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -527,7 +527,7 @@ Partial Public Class FormApriChiamataFiglia
     End If
 
     If Continua Then
-      If AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(TelefonoContatto) = "" Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(TelefonoContatto) = "" Then
         If MsgBox(My.Resources.Telefono_del_contatto_non_specificato_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -539,7 +539,7 @@ Partial Public Class FormApriChiamataFiglia
     End If
 
     If Continua Then
-      If AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(EMailContatto) = "" Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiUtenteIncompleti And Trim(EMailContatto) = "" Then
         If MsgBox(My.Resources.Indirizzo_eMail_del_contatto_non_specificato_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -552,7 +552,7 @@ Partial Public Class FormApriChiamataFiglia
 
     If Continua Then
       ' This checks the fault notes, which is separate from the fault type check at the start.
-      If AperturaTicketAvvisaSeDatiGuastoIncompleti And Trim(NoteGuasto) = "" Then
+      If ChiaviRegistro_internal.AperturaTicketAvvisaSeDatiGuastoIncompleti And Trim(NoteGuasto) = "" Then
         If MsgBox(My.Resources.Note_guasto_non_specificate_Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
           Continua = True
         Else
@@ -566,22 +566,22 @@ Partial Public Class FormApriChiamataFiglia
     If Continua Then
 
       ' Aprire così la chiamata figlia e legarla a quella madre
-      LogiXSP.SPChiamataFigliaCrea(NomeServer, NomeDataBase, SIDOrganizzazione, TIPO_BERSAGLIO.CHIAMATA, 0, AnnoRiferimentoChiamataMadre, NumeroChiamataMadre, _
+      LogiXSP_internal.SPChiamataFigliaCrea(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, 0, 0, AnnoRiferimentoChiamataMadre, NumeroChiamataMadre, _
                                    SIDSospensione, NoteSospensione, SIDHardware, NomeContatto, TelefonoContatto, EMailContatto, _
                                    SIDGuasto, NoteGuasto, SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, SIDContratto, SIDCopertura, SIDPriorità, SIDGruppoSupporto)
 
       ' Number and year are read before the error flag is checked. They are shown only on success,
       ' as number-year.
-      NumeroChiamataFiglia = LogiXSP.NumeroChiamata
-      AnnoRiferimentoChiamataFiglia = LogiXSP.AnnoRiferimento
+      NumeroChiamataFiglia = LogiXSP_internal.NumeroChiamata
+      AnnoRiferimentoChiamataFiglia = LogiXSP_internal.AnnoRiferimento
       ' On success the form closes. On failure the procedure's message is shown and the form stays
       ' open with its data, so the operator can try again.
-      If Not LogiXSP.ErroreProcedura Then
+      If Not LogiXSP_internal.ErroreProcedura Then
           MsgBox(My.Resources.Chiamata_aperta_correttamente_con_il_numero & " " & NumeroChiamataFiglia & "-" & AnnoRiferimentoChiamataFiglia & ".", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, My.Resources.Attenzione)
 
           Me.Close()
       Else
-        MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
+        MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
       End If
 
     End If
