@@ -4,21 +4,22 @@ Imports LanleRix.Struttura
 
 ''' <summary>
 ''' 012 LanleRix.Struttura: the structure tree's root for a saved connection without SQL Server,
-''' the right-click on a node, and the rules they rest on (tree searches, page-size units).
+''' the right-click on a node, a node's properties asking the host for its list, and the rules they
+''' rest on (tree searches, page-size units).
 ''' </summary>
 Public Class Part012StrutturaTest
 
     Private Const ServerIrraggiungibile As String = "np:nessuno"
 
     Private Shared Function Tipo(ByVal Nodo As TreeNode) As TipoNodoAlberoStruttura
-        Return DirectCast(Nodo.Tag, LanleRix.Forms.TipoNodo).f
+        Return DirectCast(Nodo.Tag, LanleRix.Forms.TipoNodo).TipoNodo
     End Function
 
     Private Shared Sub ClicDestro(ByVal Albero As TreeView, ByVal X As Integer, ByVal Y As Integer)
         GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Albero, {New MouseEventArgs(MouseButtons.Right, 1, X, Y, 0)})
     End Sub
 
-    <Xunit.Fact(Skip:="Waits for 007's TipoNodo to carry ErroreConnessione, which AAA_CaricaStruttura sets on this root (issue 20).")>
+    <Xunit.Fact>
     Public Sub ConnessioneSalvataSenzaServerMostraLaRadiceInaccessibile()
         Using Struttura As New Asset
             Struttura.ConfiguraAssetVersioneConsole(New Version(3, 5, 0, 0))
@@ -26,6 +27,7 @@ Public Class Part012StrutturaTest
             Xunit.Assert.Equal(1, Struttura.Albero.Nodes.Count)
             Xunit.Assert.Equal(ServerIrraggiungibile & "\LanleRix", Struttura.Albero.Nodes(0).Text)
             Xunit.Assert.Equal(TipoNodoAlberoStruttura.ServerInaccessibile, Tipo(Struttura.Albero.Nodes(0)))
+            Xunit.Assert.NotEmpty(DirectCast(Struttura.Albero.Nodes(0).Tag, LanleRix.Forms.TipoNodo).ErroreConnessione)
         End Using
     End Sub
 
@@ -57,6 +59,41 @@ Public Class Part012StrutturaTest
             ' A right-click on empty space leaves the selection as it was.
             ClicDestro(Struttura.Albero, 2, Struttura.Albero.ClientSize.Height - 2)
             Xunit.Assert.Same(Organizzazione, Struttura.Albero.SelectedNode)
+
+            ' The root of a legacy database is browsed and offers the database activities.
+            Dim Legacy As TreeNode = Struttura.Albero.Nodes.Add(ServerIrraggiungibile & "\Vecchio")
+            Legacy.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.ServerLegacy)
+            ClicDestro(Struttura.Albero, Legacy.Bounds.X + 2, Legacy.Bounds.Y + 2)
+            Xunit.Assert.True(Menu.Items("CTMenuStripAssetNuovo").Enabled)
+            Xunit.Assert.True(Menu.Items("CTMenuStripAssetAttività").Enabled)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ProprietàDelLogDiUnConnettoreOpenChiedonoLeSueRigheAllaFinestraPrincipale()
+        Using Struttura As New Asset
+            Dim Connettore As Guid = Guid.NewGuid()
+            Dim Log As TreeNode = Struttura.Albero.Nodes.Add("Log aggiornamento")
+            Dim Dati As New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Connector350LogAggiornamento)
+            Dati.NomeServer = ServerIrraggiungibile
+            Dati.NomeDataBase = "LanleRix"
+            Dati.VersioneDataBase = New Version(3, 5, 1)
+            Dati.TipoConnettoreAggiornamento = TipoConnettoreAggiornamento.CONNETTORE_OPEN
+            Dati.GUIDConnettore = Connettore
+            Dati.NomeServerConnettore = "srv01    "
+            Log.Tag = Dati
+            Struttura.Albero.SelectedNode = Log
+            Dim Ricevuto As Guid, ServerConnettore As String = Nothing, Conteggio As String = Nothing, Righe As String = Nothing
+            AddHandler Struttura.RichiestaLogConnettoreOpen,
+                Sub(G As Guid, S As String, D As String, T As Short, C As String, Q1 As String, Q2 As String, Titolo As String)
+                    Ricevuto = G : ServerConnettore = C : Conteggio = Q1 : Righe = Q2
+                End Sub
+            Struttura.Albero.ContextMenuStrip.Items("CTMenuStripAssetProprietà").PerformClick()
+            Xunit.Assert.Equal(Connettore, Ricevuto)
+            Xunit.Assert.Equal("srv01", ServerConnettore)
+            Xunit.Assert.StartsWith("select count(*) from AggiornamentoLog where GUIDConnettore = '" & Connettore.ToString & "' and NomeServerConnettore = 'srv01'", Conteggio)
+            ' The open connector's list reads number, date, code, text and operator, in that order.
+            Xunit.Assert.StartsWith("select NumeroRiga, DataRiga, CodiceRiga, RigaLog, suser_sname(SIDOperatore) from AggiornamentoLog", Righe)
         End Using
     End Sub
 

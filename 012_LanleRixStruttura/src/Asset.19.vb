@@ -178,9 +178,10 @@ Partial Public Class Asset
 
     ''' <summary>
     ''' A right-click selects the node under the mouse, so the context menu acts on it, and enables
-    ''' the items its kind allows: a server root that cannot be browsed (inaccessible, not
-    ''' supported, legacy) offers only Aggiorna and Proprietà; the database activities belong to the
-    ''' server roots that can be upgraded or are up to date; every other node offers the rest.
+    ''' the items its kind allows: a server root whose database could not be read (inaccessible, or
+    ''' not supported by this console: AAA_CaricaStruttura loads nothing under it) offers only
+    ''' Aggiorna and Proprietà, which shows the connection error; the database activities (upgrade,
+    ''' activation) belong to the roots of readable databases; every other node offers the rest.
     ''' </summary>
     Private Sub Albero_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Albero.MouseDown
         If e.Button <> MouseButtons.Right Then Exit Sub
@@ -188,13 +189,13 @@ Partial Public Class Asset
         If Nodo Is Nothing Then Exit Sub
         Albero.Focus()
         Albero.SelectedNode = Nodo
-        Dim TipoNodo As TipoNodoAlberoStruttura = DirectCast(Nodo.Tag, TipoNodo).f
-        Dim RadiceChiusa As Boolean = (TipoNodo = TipoNodoAlberoStruttura.ServerInaccessibile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerNonSupportato OrElse TipoNodo = TipoNodoAlberoStruttura.ServerLegacy)
+        Dim TipoNodo As TipoNodoAlberoStruttura = Nodo.Tag.TipoNodo
+        Dim RadiceChiusa As Boolean = (TipoNodo = TipoNodoAlberoStruttura.ServerInaccessibile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerNonSupportato)
         For Each Voce As ToolStripItem In CTMenuStripAsset.Items
             Voce.Enabled = Not RadiceChiusa
         Next
         CTMenuStripAssetAggiorna.Enabled = True
         CTMenuStripAssetProprietà.Enabled = True
-        CTMenuStripAssetAttività.Enabled = (TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato)
+        CTMenuStripAssetAttività.Enabled = (TipoNodo = TipoNodoAlberoStruttura.ServerLegacy OrElse TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile OrElse TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato)
     End Sub
 End Class
