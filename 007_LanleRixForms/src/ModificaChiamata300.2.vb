@@ -57,7 +57,7 @@ Partial Public Class ModificaChiamata300
         '*****************************************
         'leggo l'allarme chiamate
         '*****************************************
-        If ModificaChiamata302.LeggiChiaveLogiXticaAllarmeChiamate(AllarmeChiamate) = False Then
+        If LeggiChiaveGarbeVoAllarmeChiamate(AllarmeChiamate) = False Then
             ' If the registry key cannot be read, the alarm falls back to 120.
             AllarmeChiamate = 120
         End If
