@@ -79,6 +79,23 @@ Partial Public Class Asset
                     If New FormProprietàTipoPriorità350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDPriorità, Descrizione) Then Nodo.Text = Descrizione
                 End If
 
+            Case TipoNodoAlberoStruttura.TNAS_Hardware, TipoNodoAlberoStruttura.Device, TipoNodoAlberoStruttura.HardwarePerOrganizzazionePerGruppoDiServiziPerServizioEnterprisePerGruppoDiOggetti
+                If Versione >= New Version(3, 5, 0) Then Call New FormProprietàOggettoHardware350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
+
+            ' Types of problem, solution and operating plan, three levels each: the level is the node's.
+            Case TipoNodoAlberoStruttura.TipoProblema1, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3
+                Dim Errore As Boolean, StringaErrore As String = ""
+                Call New FormProprietàTipoProblema().ShowDialogConDati(AzioneModifica(Tag.TipoNodo, TipoNodoAlberoStruttura.TipoProblema1, TipoNodoAlberoStruttura.TipoProblema2), NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoProblema1, Tag.SIDTipoProblema2, Tag.SIDTipoProblema3, Descrizione, Errore, StringaErrore)
+                MostraDescrizioneOErrore(Nodo, Descrizione, Errore, StringaErrore)
+            Case TipoNodoAlberoStruttura.TipoSoluzione1, TipoNodoAlberoStruttura.TipoSoluzione2, TipoNodoAlberoStruttura.TipoSoluzione3
+                Dim Errore As Boolean, StringaErrore As String = ""
+                Call New FormProprietàTipoSoluzione().ShowDialogConDati(AzioneModifica(Tag.TipoNodo, TipoNodoAlberoStruttura.TipoSoluzione1, TipoNodoAlberoStruttura.TipoSoluzione2), NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoSoluzione1, Tag.SIDTipoSoluzione2, Tag.SIDTipoSoluzione3, Descrizione, FormatoDataOraLunga_internal, Errore, StringaErrore)
+                MostraDescrizioneOErrore(Nodo, Descrizione, Errore, StringaErrore)
+            Case TipoNodoAlberoStruttura.TipoPianoOperativo1, TipoNodoAlberoStruttura.TipoPianoOperativo2, TipoNodoAlberoStruttura.TipoPianoOperativo3, TipoNodoAlberoStruttura.TipoPianoOperativo3_350
+                Dim Errore As Boolean, StringaErrore As String = ""
+                Call New FormProprietàTipoPianoOperativo().ShowDialogConDati(AzioneModifica(Tag.TipoNodo, TipoNodoAlberoStruttura.TipoPianoOperativo1, TipoNodoAlberoStruttura.TipoPianoOperativo2), NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoPianoOperativo1, Tag.SIDTipoPianoOperativo2, Tag.SIDTipoPianoOperativo3, Descrizione, FormatoDataOraLunga_internal, Errore, StringaErrore)
+                MostraDescrizioneOErrore(Nodo, Descrizione, Errore, StringaErrore)
+
             ' These forms return the node's icon; the new description and icon go on the node.
             Case TipoNodoAlberoStruttura.TipoHardware
                 MostraIconaEDescrizione(Nodo, New FormProprietàTipoHardware().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Nodo, Tag.SIDOrganizzazione, Tag.SIDTipoHardware, Descrizione), Descrizione)
@@ -166,6 +183,27 @@ Partial Public Class Asset
                 RaiseEvent RichiestaPartenzaWebConnector("http://" & Trim(Tag.NomeServerConnettore) & "/")
 
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' The edit action of a three-level type for the node's own level.
+    ''' </summary>
+    Private Shared Function AzioneModifica(ByVal Tipo As TipoNodoAlberoStruttura, ByVal Livello1 As TipoNodoAlberoStruttura, ByVal Livello2 As TipoNodoAlberoStruttura) As TipoAzioneControllo
+        If Tipo = Livello1 Then Return TipoAzioneControllo.MODIFICA_LIVELLO_1
+        If Tipo = Livello2 Then Return TipoAzioneControllo.MODIFICA_LIVELLO_2
+        Return TipoAzioneControllo.MODIFICA_LIVELLO_3
+    End Function
+
+    ''' <summary>
+    ''' After a three-level type's properties: the reason the data could not be loaded, as the Nuovo
+    ''' command shows it, or the saved description on the node.
+    ''' </summary>
+    Private Shared Sub MostraDescrizioneOErrore(ByVal Nodo As TreeNode, ByVal Descrizione As String, ByVal Errore As Boolean, ByVal StringaErrore As String)
+        If Errore Then
+            MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+        ElseIf Descrizione <> "" Then
+            Nodo.Text = Descrizione
+        End If
     End Sub
 
     ''' <summary>

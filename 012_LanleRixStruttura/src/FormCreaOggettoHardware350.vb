@@ -130,7 +130,7 @@ Public Class FormCreaOggettoHardware350
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
         Dim Help As New Help35
-        Dim MC As New ModuliComuni.ModuliComuni(ModuliLanleRix.Generale)
+        Dim MC As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         MC.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPAssetSchedeHardwareCreazione)
 
     End Sub

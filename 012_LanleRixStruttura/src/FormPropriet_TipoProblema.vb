@@ -87,7 +87,7 @@ Public Class FormProprietàTipoProblema
     End Sub
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim Help As New Help35()
-        Dim ModuliComuni1 As New LanleRix.ModuliComuni.ModuliComuni(LanleRix.Software.WinNTService.TipiServizio.HelpDesk)
+        Dim ModuliComuni1 As New LanleRix.ModuliComuni.ModuliComuni(30)
         ModuliComuni1.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskCodiciTipiSoluzione)
     End Sub
 End Class
