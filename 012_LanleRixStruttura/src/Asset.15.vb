@@ -395,7 +395,7 @@ Partial Public Class Asset
         ' The wizard fills ListaChiamate; when it holds several tickets, only Item(0) is opened.
         If ListaChiamate.Count > 0 Then
 
-            Dim VistaChiamata As New oFormProprietàChiamata350
+            Dim VistaChiamata As New FormProprietàChiamata350
             ' From 3.5 a ticket is addressed by type SID, reference year and number rather than by
             ' a single SIDChiamata.
             Call VistaChiamata.ShowDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut_internal, SIDOrganizzazione, ListaChiamate.Item(0).SIDTipoChiamata, ListaChiamate.Item(0).AnnoRiferimento, ListaChiamate.Item(0).NumeroChiamata, ArrayControlliRemoti_internal, ProgressBarCaricamentoDati_internal)
