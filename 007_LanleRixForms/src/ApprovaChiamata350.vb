@@ -1,7 +1,3 @@
-Imports System.Data.SqlClient
-Imports LanleRix.StoredProcedures
-Imports LanleRix.Registry
-
 ''' <summary>
 ''' Panel of FormApprovazioneChiamata350: shows the ticket, lets the operator approve it (with the
 ''' text of the approval note and its public flag) or disapprove and close it (with the solution
@@ -29,7 +25,7 @@ Public Class ApprovaChiamata350
     Private SIDTipoProblema2_internal As Guid = GUID_NULLO
     Private SIDTipoProblema3_internal As Guid = GUID_NULLO
 
-    Private LogiXSP_internal As SP
+    Private LogiXSP_internal As StoredProcedures.SP
     Private ModuliComuni_internal As ModuliComuni.ModuliComuni
 
     Public Event ValoriSalvati()
@@ -150,7 +146,7 @@ Public Class ApprovaChiamata350
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             ConnectionTimeOut_internal = ConnectionTimeOut
-            LogiXSP_internal = New SP(ConnectionTimeOut)
+            LogiXSP_internal = New StoredProcedures.SP(ConnectionTimeOut)
             ModuliComuni_internal = New ModuliComuni.ModuliComuni(ConnectionTimeOut)
         End If
     End Sub
@@ -209,10 +205,10 @@ Public Class ApprovaChiamata350
         SIDTipoProblema3_internal = GUID_NULLO
 
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
                 For Each Sorgente As String In Sorgenti
-                    Dim Comando As New SqlCommand("Select SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3 from " & Sorgente &
+                    Dim Comando As New SqlClient.SqlCommand("Select SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3 from " & Sorgente &
                                                   " where SIDOrganizzazione = @SIDOrganizzazione and SIDTipoChiamata = @SIDTipoChiamata" &
                                                   " and AnnoRiferimento = @AnnoRiferimento and NumeroChiamata = @NumeroChiamata", Connessione)
                     Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
@@ -220,7 +216,7 @@ Public Class ApprovaChiamata350
                     Comando.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento_internal)
                     Comando.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata_internal)
                     Try
-                        Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                        Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                             If Lettore.Read() Then
                                 SIDTipoProblema1_internal = Lettore.GetGuid(0)
                                 SIDTipoProblema2_internal = Lettore.GetGuid(1)
@@ -228,7 +224,7 @@ Public Class ApprovaChiamata350
                             End If
                         End Using
                         Exit For
-                    Catch ex As SqlException
+                    Catch ex As SqlClient.SqlException
                         ' Not readable with these rights: try the next source.
                     End Try
                 Next

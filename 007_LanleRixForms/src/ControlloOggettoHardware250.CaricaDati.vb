@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ' Members of the 2.5 hardware control that its host FormSchedaHardware250 calls and that no piece
 ' of the class declares: the loader, the three normalised read-outs and the print of the hardware
 ' card. Written from the same members of ControlloOggettoHardware300 (pieces .3 and .4), on the 2.5
@@ -43,9 +41,9 @@ Partial Public Class ControlloOggettoHardware250
                                ByVal Organizzazione As Guid, ByVal Area As Guid, ByVal Sito As Guid, ByVal Building As Guid,
                                ByVal Piano As Guid, ByVal Room As Guid, ByVal Postazione As Guid, ByVal Hardware As Guid) As Boolean
         Dim Esito As Boolean = False
-        Dim ConnessioneLocale As SqlConnection
-        Dim ComandoLocale As SqlCommand
-        Dim LettoreLocale As SqlDataReader = Nothing
+        Dim ConnessioneLocale As SqlClient.SqlConnection
+        Dim ComandoLocale As SqlClient.SqlCommand
+        Dim LettoreLocale As SqlClient.SqlDataReader = Nothing
         Dim ErroreInAperturaDB As Boolean = False
         Dim ErroreInEsecuzioneQuery As Boolean = False
         Dim DescrizioneErrore As String = ""
@@ -77,7 +75,7 @@ Partial Public Class ControlloOggettoHardware250
         ImageComboCentriSubCosto.Enabled = True
         ImageComboCentriSubSubCosto.Enabled = True
 
-        ConnessioneLocale = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
+        ConnessioneLocale = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
         Try
             ConnessioneLocale.Open()
         Catch Eccezione As Exception
@@ -104,7 +102,7 @@ Partial Public Class ControlloOggettoHardware250
             StringaSQL &= "   and SIDPostazione = @SIDPostazione"
             StringaSQL &= "   and SIDHardware = @SIDHardware"
 
-            ComandoLocale = New SqlCommand(StringaSQL, ConnessioneLocale)
+            ComandoLocale = New SqlClient.SqlCommand(StringaSQL, ConnessioneLocale)
             ComandoLocale.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
             ComandoLocale.Parameters.AddWithValue("@SIDPostazione", SIDPostazione)
             ComandoLocale.Parameters.AddWithValue("@SIDHardware", SIDHardware)
@@ -292,9 +290,9 @@ Partial Public Class ControlloOggettoHardware250
     ''' One description of type, producer or model for the extended hardware string. The system
     ''' item gives its "not defined" text; a failed read leaves the text empty.
     ''' </summary>
-    Private Function LeggiDescrizioneCaricaDati(ByVal Connessione As SqlConnection, ByVal SID As Guid, ByVal TestoSistema As String, ByVal Istruzione As String) As String
+    Private Function LeggiDescrizioneCaricaDati(ByVal Connessione As SqlClient.SqlConnection, ByVal SID As Guid, ByVal TestoSistema As String, ByVal Istruzione As String) As String
         If SID = GUID_SISTEMA Then Return TestoSistema
-        Dim Comando As New SqlCommand(Istruzione, Connessione)
+        Dim Comando As New SqlClient.SqlCommand(Istruzione, Connessione)
         Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
         Comando.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
         Comando.Parameters.AddWithValue("@SIDProduttoreHardware", SIDProduttoreHardware)
@@ -338,14 +336,14 @@ Partial Public Class ControlloOggettoHardware250
     Public Function RecuperaDatiModuloStampa() As Boolean
         Dim SwErrore As Boolean = False
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
-                Dim Comando As New SqlCommand("Select count(*) as NumeroRecord from ModuliStampaPagine where SIDModuloStampa = @SIDModuloStampa", Connessione)
+                Dim Comando As New SqlClient.SqlCommand("Select count(*) as NumeroRecord from ModuliStampaPagine where SIDModuloStampa = @SIDModuloStampa", Connessione)
                 Comando.Parameters.AddWithValue("@SIDModuloStampa", SIDModuloStampaHardwareSelezionato.ToString)
                 NumeroPagineNelModulo = CInt(Comando.ExecuteScalar())
-                Comando = New SqlCommand("Select DescrizioneModuloStampa, TipoModulo, PaginaWidth, PaginaHeight from ModuliStampa where SIDModuloStampa = @SIDModuloStampa", Connessione)
+                Comando = New SqlClient.SqlCommand("Select DescrizioneModuloStampa, TipoModulo, PaginaWidth, PaginaHeight from ModuliStampa where SIDModuloStampa = @SIDModuloStampa", Connessione)
                 Comando.Parameters.AddWithValue("@SIDModuloStampa", SIDModuloStampaHardwareSelezionato.ToString)
-                Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                     If Lettore.Read() Then
                         PaginaWidth = Lettore.GetInt32(2)
                         PaginaHeight = Lettore.GetInt32(3)

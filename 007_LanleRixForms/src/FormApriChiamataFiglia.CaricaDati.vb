@@ -1,6 +1,3 @@
-Imports System.Data.SqlClient
-Imports LanleRix.ImageControls
-
 ' CaricaDati of the child-ticket wizard, declared nowhere in the repository. Written from its
 ' caller (ShowDialogConDati: the dialog opens only on True), from the loaders of the form's own
 ' pieces, and from ModificaChiamata300's CaricaDatiLogiXbase and CaricaMappa, which read the same
@@ -22,10 +19,10 @@ Partial Public Class FormApriChiamataFiglia
 
         SwFinestraInCaricamento = True
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
                 For Each Sorgente As String In Sorgenti
-                    Dim Comando As New SqlCommand("Select SIDHardware, NomeContatto, TelefonoContatto, EMailContatto," &
+                    Dim Comando As New SqlClient.SqlCommand("Select SIDHardware, NomeContatto, TelefonoContatto, EMailContatto," &
                                                   " SIDContratto, SIDPriorità, SIDCopertura, SIDGruppoSupporto," &
                                                   " SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3" &
                                                   " from " & Sorgente &
@@ -36,7 +33,7 @@ Partial Public Class FormApriChiamataFiglia
                     Comando.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimentoChiamataMadre)
                     Comando.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamataMadre)
                     Try
-                        Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                        Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                             If Lettore.Read() Then
                                 SIDHardware = Lettore.GetGuid(0)
                                 NomeContatto = Trim(Lettore.GetString(1))
@@ -55,7 +52,7 @@ Partial Public Class FormApriChiamataFiglia
                                 Trovata = True
                             End If
                         End Using
-                    Catch ex As SqlException
+                    Catch ex As SqlClient.SqlException
                         DescrizioneErrore = ex.Message
                     End Try
                     If Trovata Then Exit For
@@ -107,17 +104,17 @@ Partial Public Class FormApriChiamataFiglia
     Private Sub CaricaComboBoxTipiSospensione()
         ImageComboTipiSospensione.Clear()
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
-                Dim Comando As New SqlCommand("Select SIDSospensione, DescrizioneSospensione" &
+                Dim Comando As New SqlClient.SqlCommand("Select SIDSospensione, DescrizioneSospensione" &
                                               " from TipiSospensione" &
                                               " where SIDOrganizzazione = @SIDOrganizzazione" &
                                               " order by case when SIDSospensione = @GuidSistema then 0 else 1 end, DescrizioneSospensione", Connessione)
                 Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
                 Comando.Parameters.AddWithValue("@GuidSistema", ModuloFunzioni.GUID_SISTEMA)
-                Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                     Do While Lettore.Read()
-                        Dim Elemento As New ImageControlItem
+                        Dim Elemento As New LanleRix.ImageControls.ImageControlItem
                         Elemento.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SOSPENSIONE)
                         Elemento.Text = Trim(Lettore.GetString(1))
                         Elemento.Tag = Lettore.GetGuid(0)
@@ -127,7 +124,7 @@ Partial Public Class FormApriChiamataFiglia
             End Using
         Catch ex As Exception
             ImageComboTipiSospensione.Clear()
-            Dim Elemento As New ImageControlItem
+            Dim Elemento As New LanleRix.ImageControls.ImageControlItem
             Elemento.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
             Elemento.Text = My.Resources.ACCESSO_NEGATO
             Elemento.Tag = ModuloFunzioni.GUID_SISTEMA
@@ -148,12 +145,12 @@ Partial Public Class FormApriChiamataFiglia
         AlberoOggetto.Nodes.Clear()
         DescrizioneOrganizzazione = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal).LeggiDescrizioneOrganizzazione(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione)
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
-                Dim Comando As New SqlCommand("Select SIDPostazione, SIDTipoHardware from Hardware where SIDOrganizzazione = @SIDOrganizzazione and SIDHardware = @SIDHardware", Connessione)
+                Dim Comando As New SqlClient.SqlCommand("Select SIDPostazione, SIDTipoHardware from Hardware where SIDOrganizzazione = @SIDOrganizzazione and SIDHardware = @SIDHardware", Connessione)
                 Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
                 Comando.Parameters.AddWithValue("@SIDHardware", SIDHardware)
-                Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                     If Lettore.Read() Then
                         SIDPostazione = Lettore.GetGuid(0)
                         SIDTipoHardware = Lettore.GetGuid(1)
@@ -161,10 +158,10 @@ Partial Public Class FormApriChiamataFiglia
                     End If
                 End Using
                 If HardwareLetto Then
-                    Comando = New SqlCommand("Select DescrizionePostazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom from Postazioni where SIDOrganizzazione = @SIDOrganizzazione and SIDPostazione = @SIDPostazione", Connessione)
+                    Comando = New SqlClient.SqlCommand("Select DescrizionePostazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom from Postazioni where SIDOrganizzazione = @SIDOrganizzazione and SIDPostazione = @SIDPostazione", Connessione)
                     Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
                     Comando.Parameters.AddWithValue("@SIDPostazione", SIDPostazione)
-                    Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                    Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                         If Lettore.Read() Then
                             DescrizionePostazione = Trim(Lettore.GetString(0))
                             SIDArea = Lettore.GetGuid(1)
@@ -227,9 +224,9 @@ Partial Public Class FormApriChiamataFiglia
     ''' </summary>
     Private Function LeggiDescrizione(ByVal StringaSQL As String) As String
         Try
-            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Using Connessione As New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Connessione.Open()
-                Dim Comando As New SqlCommand(StringaSQL, Connessione)
+                Dim Comando As New SqlClient.SqlCommand(StringaSQL, Connessione)
                 Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
                 Comando.Parameters.AddWithValue("@SIDArea", SIDArea)
                 Comando.Parameters.AddWithValue("@SIDSito", SIDSito)
