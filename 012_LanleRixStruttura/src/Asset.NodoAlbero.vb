@@ -80,7 +80,11 @@ Partial Public Class Asset
                 End If
 
             Case TipoNodoAlberoStruttura.TNAS_Hardware, TipoNodoAlberoStruttura.Device, TipoNodoAlberoStruttura.HardwarePerOrganizzazionePerGruppoDiServiziPerServizioEnterprisePerGruppoDiOggetti
-                If Versione >= New Version(3, 5, 0) Then Call New FormProprietàOggettoHardware350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
+                If Versione < New Version(3, 5, 0) Then
+                    Call New FormProprietàOggettoHardware302().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Me, Nodo)
+                Else
+                    Call New FormProprietàOggettoHardware350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
+                End If
 
             ' Types of problem, solution and operating plan, three levels each: the level is the node's.
             Case TipoNodoAlberoStruttura.TipoProblema1, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3
