@@ -131,6 +131,18 @@ Partial Public Class ControlloOggettoHardware302
         End If
     End Sub
 
+    ''' <summary>
+    ''' Clears the owner workstation: the owner list is emptied and, while the cost centres are
+    ''' inherited from the owner, they follow it as in ButtonSfogliaPostazioneProprietario_Click.
+    ''' </summary>
+    Private Sub ButtonCancellaProprietario_Click(sender As Object, e As EventArgs) Handles ButtonCancellaProprietario.Click
+        SIDPostazioneProprietario = GUID_NULLO
+        AggiornaProprietarioOggetto(SIDPostazioneProprietario)
+        If CheckBoxEreditaCentriCostoDaProprietario.Checked Then
+            AggiornaCentriDiCosto(SIDPostazioneProprietario)
+        End If
+    End Sub
+
     Private Sub CalendarioPersonalizzatoDataBIOS_Load(sender As Object, e As EventArgs) Handles CalendarioPersonalizzatoDataBIOS.Load
 
     End Sub
@@ -1815,6 +1827,12 @@ Partial Public Class ControlloOggettoHardware302
         ModificaValori()
     End Sub
 
+    Private Sub TextBoxIndirizzoIPv6_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxIndirizzoIPv6.LostFocus
+        If Trim(TextBoxIndirizzoIPv6.Text) <> "" Then
+            TextBoxIndirizzoIPv6.Text = TogliCaratteriDaStringa(TextBoxIndirizzoIPv6.Text, " ")
+        End If
+    End Sub
+
     Private Sub TextBoxIndirizzoMAC_LostFocus(sender As Object, e As EventArgs) Handles TextBoxIndirizzoMAC.LostFocus
         TextBoxIndirizzoMAC.Text = UCase(Trim(TextBoxIndirizzoMAC.Text))
     End Sub
@@ -1949,6 +1967,19 @@ Partial Public Class ControlloOggettoHardware302
                 MsgBox(Ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 NumeroCore = Short.MaxValue
                 TextBoxNumeroCore.Text = NumeroCore
+            End Try
+        End If
+        ModificaValori()
+    End Sub
+
+    Private Sub TextBoxNumeroVCPU_TextChanged(sender As Object, e As EventArgs) Handles TextBoxNumeroVCPU.TextChanged
+        If FinestraInCaricamento = False Then
+            Try
+                NumeroVCPU = Val(TextBoxNumeroVCPU.Text)
+            Catch Ex As Exception
+                MsgBox(Ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                NumeroVCPU = Short.MaxValue
+                TextBoxNumeroVCPU.Text = NumeroVCPU
             End Try
         End If
         ModificaValori()
