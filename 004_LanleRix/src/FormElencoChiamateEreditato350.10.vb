@@ -44,7 +44,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
 		' While the form is being closed the method does nothing at all. No row is added, no cell
 		' is written and no resize happens.
-		If Not SwRichiestaChiusuraForm Then
+		If Not SwRichiestaChiusuraForm_internal Then
 
 			' Se è richiesta l'aggiunta di una riga, determina il prossimo numero di riga...
 			If NumeroRiga = -1 Then
@@ -71,8 +71,8 @@ Partial Public Class FormElencoChiamateEreditato350
 			If NumeroRiga >= 0 And NumeroRiga < GrigliaDatiVB.Rows.Count Then
 
 				' Organizzazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna) Then        ' 20050101
 
 					' Here the name is used as stored, while most other columns are looked up with
 					' UCase applied. Both spellings have to resolve to the grid's column, so a
@@ -83,21 +83,21 @@ Partial Public Class FormElencoChiamateEreditato350
 						' the grid under its NomeColonna. The cell is assigned to a
 						' DataGridViewImageAndTextCell variable, so the column must hold cells of
 						' that type.
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna).Index, NumeroRiga)
 					End If
 
 					' DescrizioneOrganizzazione is not set to "" before this lookup, unlike
 					' DescrizioneTabellare1 in the later blocks. The text written below is
 					' whatever the variable holds after the call. A false result gives red text
 					' and IMMAGINE_ORGANIZZAZIONE_VIETATA, but the text is still written.
-					If LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, VersioneDB, DescrizioneOrganizzazione, OggettoChiamataCorrente.SIDOrganizzazione) Then
+					If LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, ConnectionTimeOut_internal, DescrizioneOrganizzazione, OggettoChiamataCorrente.SIDOrganizzazione) Then
 						CellaConTesto.Style.ForeColor = System.Drawing.Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_ORGANIZZAZIONE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
 					Else
 						CellaConTesto.Style.ForeColor = System.Drawing.Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_ORGANIZZAZIONE_VIETATA)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
 					End If
 					' The text is written on both outcomes, so a failed lookup still shows
 					' whatever description came back next to the red icon.
@@ -106,13 +106,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Anno riferimento
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The year shown here and the number below are the same values that make up
@@ -122,13 +122,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Numero chiamata
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = OggettoChiamataCorrente.NumeroChiamata
@@ -136,13 +136,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data di apertura
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna) Or _
-					(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna) Or _
+					(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_APERTURA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' DATA_DUMMY stands for "no date". Writing "" instead of the date also clears
@@ -155,13 +155,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore apertura
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna) Then        ' 20050130
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).SwMostraColonna) Then        ' 20050130
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The opening login is shown as received, while the suspension, closing,
@@ -170,19 +170,19 @@ Partial Public Class FormElencoChiamateEreditato350
 					' With a blank or all-space login the text is still written, untrimmed, but
 					' the icon is not touched. A reused row keeps whatever icon it had before.
 					If Trim(OggettoChiamataCorrente.LoginOperatoreApertura) <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Prossima scadenza
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna) Then        ' 20050130
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).SwMostraColonna) Then        ' 20050130
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If (OggettoChiamataCorrente.DataProssimaScadenza <> DATA_DUMMY) Then
@@ -192,7 +192,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						' time now 10:00, a deadline of 10:45 stays black and regular. A deadline
 						' of 10:20 turns bold red, and so does one already in the past. Raising
 						' the registry value makes more rows turn red sooner.
-						If (OggettoChiamataCorrente.DataProssimaScadenza >= DateAdd(DateInterval.Minute, ChiaviRegistro.AllarmeChiamate, DateTime.Now)) Then
+						If (OggettoChiamataCorrente.DataProssimaScadenza >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, DateTime.Now)) Then
 							' FontStyle.Regular is zero, so this keeps exactly the grid font's own
 							' style. If the grid font is italic the cell stays italic, and if it
 							' is bold this "regular" cell is bold too.
@@ -216,36 +216,35 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Status chiamata
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna) Then        ' 20050130
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).SwMostraColonna) Then        ' 20050130
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.STATO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The description is built once from the status with ", " as separator and
 					' then reused by every branch below. Only the font and colour depend on the
 					' status group.
-					DescrizioneTabellare1 = ModuliComuni.StatusChiamataDescrizione350(OggettoChiamataCorrente.StatoChiamata, ", ", False)
-					' Statuses fall into groups by appearance. inevaso, inAttesaDiAutorizzazione
-					' and rifiutata are bold red. chiusa, evasa and Resolved are regular red.
-					' lavorata, inLavorazioneParziale and inDifferita are regular blue.
+					DescrizioneTabellare1 = ModuliComuni_internal.StatusChiamataDescrizione350(OggettoChiamataCorrente.StatoChiamata, ", ", False)
+					' Statuses fall into groups by appearance (011's StatusChiamata): open and not yet
+					' assigned are bold red, closed are regular red, being worked or suspended are regular blue.
 					Select Case OggettoChiamataCorrente.StatoChiamata
-						Case LanleRix.StoredProcedures.StatusChiamata.inevaso, LanleRix.StoredProcedures.StatusChiamata.inAttesaDiAutorizzazione, LanleRix.StoredProcedures.StatusChiamata.rifiutata     ' 20120106
+						Case LanleRix.StoredProcedures.StatusChiamata.APERTA, LanleRix.StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, LanleRix.StoredProcedures.StatusChiamata.APERTA_APPROVATA     ' 20120106
 							' Aperte
 							Casella.Value = DescrizioneTabellare1
 							Casella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Bold)
 							Casella.Style.ForeColor = Color.Red
 						' Closed statuses share the red colour of the unhandled ones and differ
 						' from them only by regular weight.
-						Case LanleRix.StoredProcedures.StatusChiamata.chiusa, LanleRix.StoredProcedures.StatusChiamata.evasa, LanleRix.StoredProcedures.StatusChiamata.Resolved
+						Case LanleRix.StoredProcedures.StatusChiamata.CHIUSA, LanleRix.StoredProcedures.StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, LanleRix.StoredProcedures.StatusChiamata.CHIUSA_APPROVATA, LanleRix.StoredProcedures.StatusChiamata.CHIUSA_APPROVATA_IN_ATTESA_DI_VALUTAZIONE, LanleRix.StoredProcedures.StatusChiamata.CHIUSA_NON_APPROVATA
 							' Chiuse
 							Casella.Value = DescrizioneTabellare1
 							Casella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
 							Casella.Style.ForeColor = Color.Red
-						Case LanleRix.StoredProcedures.StatusChiamata.lavorata, LanleRix.StoredProcedures.StatusChiamata.inLavorazioneParziale, LanleRix.StoredProcedures.StatusChiamata.inDifferita
+						Case LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, LanleRix.StoredProcedures.StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, LanleRix.StoredProcedures.StatusChiamata.APERTA_APPROVATA_ASSEGNATA_IN_LAVORAZIONE, LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA, LanleRix.StoredProcedures.StatusChiamata.APERTA_ASSEGNATA_SOSPESA
 							' Aperte lavorate
 							Casella.Value = DescrizioneTabellare1
 							Casella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -260,30 +259,30 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Gruppo di supporto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
 					' The support group is resolved through organisation, both group type ids and
 					' the group id together. A lookup failure shows red text with
 					' IMMAGINE_GRUPPOSUPPORTO_VIETATO.
-					If LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneGruppoSupporto350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 						DescrizioneTabellare1, _
 						OggettoChiamataCorrente.SIDOrganizzazione, _
 						OggettoChiamataCorrente.SIDTipoGruppoSupporto1, _
 						OggettoChiamataCorrente.SIDTipoGruppoSupporto2, _
 						OggettoChiamataCorrente.SIDGruppoSupporto) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_GRUPPOSUPPORTO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_GRUPPOSUPPORTO)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					' The font is reset on every refresh so the cell does not inherit a bold style
@@ -293,13 +292,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data prima assegnazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataPrimaAssegnazione <> DATA_DUMMY Then
@@ -311,67 +310,67 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore prima assegnazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna) Then        ' 20050130
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).SwMostraColonna) Then        ' 20050130
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreAssegnazione
 					If Trim(OggettoChiamataCorrente.LoginOperatoreAssegnazione) <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Operatore assegnato
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna) Then        ' 20050130
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).SwMostraColonna) Then        ' 20050130
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreAssegnato
 					If OggettoChiamataCorrente.LoginOperatoreAssegnato.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Descrizione operatore assegnazione corrente
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna)) _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).SwMostraColonna)) _
 						AndAlso OggettoChiamataCorrente.DataAssegnazioneCorrente <> DATA_DUMMY Then        ' 20050101
 
 					' This block is reached only when DataAssegnazioneCorrente is set. Without a
 					' current assignment the cell keeps its previous text, icon and colour.
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
 					' The assigned operator's description is looked up by organisation, reference
 					' year and ticket number, that is, per ticket. No operator id from the object
 					' is passed.
-					If LeggiDescrizioneOperatoreAssegnato(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneOperatoreAssegnato(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.AnnoRiferimento, _
 							OggettoChiamataCorrente.NumeroChiamata _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -379,13 +378,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data sospensione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' There is no else branch here. When DataSospensione is DATA_DUMMY the cell
@@ -398,39 +397,39 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore sospensione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna) Then
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).SwMostraColonna) Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The login is trimmed before display. The icon appears only if something is
 					' left after trimming.
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreSospensione.Trim
 					If OggettoChiamataCorrente.LoginOperatoreSospensione.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Descrizione sospensione
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna)) _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).SwMostraColonna)) _
 						AndAlso OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
 
 					' This block is reached only when DataSospensione is set. Otherwise the
 					' suspension description cell is left as it was.
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneSospensione(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneSospensione(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDSospensione _
@@ -441,13 +440,13 @@ Partial Public Class FormElencoChiamateEreditato350
 						' description of only spaces still gets the black colour and the icon.
 						If DescrizioneTabellare1 <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_SOSPENSIONE)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_SOSPENSIONE)
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_SOSPENSIONE_VIETATA)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -455,13 +454,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data chiusura
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' Like the suspension date, an absent closing date leaves the cell's previous
@@ -473,30 +472,30 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore chiusura
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna) Then
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).SwMostraColonna) Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreChiusura.Trim
 					If OggettoChiamataCorrente.LoginOperatoreChiusura.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Contratto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
@@ -509,17 +508,17 @@ Partial Public Class FormElencoChiamateEreditato350
 					Else
 						' A contract is looked up within organisation and support provider. The
 						' same contract id under another provider is a different lookup.
-						If LeggiDescrizioneContratto350(NomeServer, NomeDataBase, VersioneDB, _
+						If LeggiDescrizioneContratto350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 								DescrizioneTabellare1, _
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDFornitoreSupporto, _
 								OggettoChiamataCorrente.SIDContratto _
 								) Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_CONTRATTO)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_CONTRATTO)
 						Else
 							CellaConTesto.Style.ForeColor = Color.Red
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_CONTRATTO_VIETATO)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
 						End If
 						CellaConTesto.Testo = DescrizioneTabellare1
 						CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -528,13 +527,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Priorità
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
@@ -546,7 +545,7 @@ Partial Public Class FormElencoChiamateEreditato350
 					Else
 						' A priority is resolved within organisation, provider and contract, so a
 						' changed contract can make the same priority id fail to resolve.
-						If LeggiDescrizionePriorità350(NomeServer, NomeDataBase, VersioneDB, _
+						If LeggiDescrizionePriorità350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDFornitoreSupporto, _
@@ -554,10 +553,10 @@ Partial Public Class FormElencoChiamateEreditato350
 								OggettoChiamataCorrente.SIDPriorità _
 								) Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA)
 						Else
 							CellaConTesto.Style.ForeColor = Color.Red
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA_VIETATA)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
 						End If
 						CellaConTesto.Testo = DescrizioneTabellare1
 						CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -566,13 +565,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Copertura
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna) Then
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna) Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
@@ -582,7 +581,7 @@ Partial Public Class FormElencoChiamateEreditato350
 					Else
 						' Coverage is scoped the same way as priority: organisation, provider,
 						' contract and then coverage id.
-						If LeggiDescrizioneCopertura350(NomeServer, NomeDataBase, VersioneDB, _
+						If LeggiDescrizioneCopertura350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 								DescrizioneTabellare1, _
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDFornitoreSupporto, _
@@ -590,10 +589,10 @@ Partial Public Class FormElencoChiamateEreditato350
 								OggettoChiamataCorrente.SIDCopertura _
 								) Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_COPERTURA)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_COPERTURA)
 						Else
 							CellaConTesto.Style.ForeColor = Color.Red
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_COPERTURA_VIETATA)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
 						End If
 						CellaConTesto.Testo = DescrizioneTabellare1
 						CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -602,29 +601,29 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Flag1
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna)) _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna)) _
 						AndAlso OggettoChiamataCorrente.SIDFlag1 <> GUID_SISTEMA Then        ' 20050101
 
 					' The flag cell is written only when SIDFlag1 differs from GUID_SISTEMA. With
 					' GUID_SISTEMA the cell keeps its previous content.
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneFlag1(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneFlag1(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDFlag1 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -632,13 +631,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note flag1
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG1).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The cell shows the normalised form of the trimmed note, and the tooltip
@@ -658,28 +657,28 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Flag2
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna)) _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).SwMostraColonna)) _
 						AndAlso OggettoChiamataCorrente.SIDFlag2 <> GUID_SISTEMA Then        ' 20050101
 
 					' Same rule as flag 1: GUID_SISTEMA in SIDFlag2 leaves the cell untouched.
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneFlag2(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneFlag2(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDFlag2 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -687,13 +686,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note flag2
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG2).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoChiamataCorrente.NoteFlag2.Trim)
@@ -707,28 +706,28 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Flag3
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna)) _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).SwMostraColonna)) _
 						AndAlso OggettoChiamataCorrente.SIDFlag3 <> GUID_SISTEMA Then        ' 20050101
 
 					' Same rule as flag 1: GUID_SISTEMA in SIDFlag3 leaves the cell untouched.
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneFlag3(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneFlag3(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDFlag3 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FLAG_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FLAG_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -736,13 +735,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note flag3
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_FLAG3).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoChiamataCorrente.NoteFlag3.Trim)
@@ -756,13 +755,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Durata sospensione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).NomeColonna).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).NomeColonna).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).NomeColonna).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE).NomeColonna).Index, NumeroRiga)
 					End If
 
 					' The total suspension time is written as stored, with no formatting or unit
@@ -772,18 +771,18 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Codice tipo chiamata
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
 						OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiCodiceTipoChiamata(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiCodiceTipoChiamata(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 						DescrizioneTabellare1, _
 						OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata) Then
 						' An empty code on a successful lookup disposes the cell's current image
@@ -794,13 +793,13 @@ Partial Public Class FormElencoChiamateEreditato350
 							' the code from CodiceIconaDinamicaPerSIDTipoChiamata. The failure
 							' icon comes from ImageListDinamica instead. Each index must be used
 							' with the list it was made for.
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_CHIAMATA_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_CHIAMATA_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -808,31 +807,31 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo chiamata
-				If ((SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
+				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna) Or _
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
 						OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoChiamata(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoChiamata(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 						DescrizioneTabellare1, _
 						OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata) Then
 						If DescrizioneTabellare1 <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
 							' This is the same icon source as the type code column. Both columns
 							' show the dynamic icon for the ticket type.
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_CHIAMATA_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_CHIAMATA_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -840,13 +839,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data assegnazione corrente
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataAssegnazioneCorrente <> DATA_DUMMY Then
@@ -858,60 +857,60 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo oggetto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).NomeColonna).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).NomeColonna).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).NomeColonna).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TIPO_OGGETTO).NomeColonna).Index, NumeroRiga)
 					End If
 
 					' Only the three known object types write this cell. Any other TipoOggetto
 					' leaves its previous text in place.
 					Select Case OggettoChiamataCorrente.TipoOggetto
-						Case LanleRix.StoredProcedures.TipoOggettoChiamata.oggettoHardware
+						Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
 							' The text comes from the resources, so it follows the application's
 							' resource language rather than any stored value.
 							Casella.Value = My.Resources.Resources.Oggetto_hardware
 						Case LanleRix.StoredProcedures.TipoOggettoChiamata.postazione
 							Casella.Value = My.Resources.Resources.Postazione
-						Case LanleRix.StoredProcedures.TipoOggettoChiamata.servizioEnterprise
+						Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 							Casella.Value = My.Resources.Resources.Servizio_enterprise
 					End Select
 
 				End If
 
 				' Descrizione oggetto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The three object types take different lookups and icon sources. An unknown
 					' type leaves the cell unchanged.
 					Select Case OggettoChiamataCorrente.TipoOggetto
-						Case LanleRix.StoredProcedures.TipoOggettoChiamata.oggettoHardware
+						Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
 
 							' The boolean from this call only chooses the colour. The text shown
 							' comes from Icone.StringaHardwareCorrente, which is read after this
 							' call for the same organisation and object. Keep the call ahead of
 							' that read so that the text and the colour refer to the same object.
-							If Not Icone.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto) Then
+							If Not Icone_internal.GeneraStringaEstesaDescrizioneOggettoHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto) Then
 								CellaConTesto.Style.ForeColor = Color.Red
 							Else
 								CellaConTesto.Style.ForeColor = Color.Black
 							End If
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDHardware(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 							' This text is taken from state held on Icone and not from a value
 							' returned here. It must be read after
 							' GeneraStringaEstesaDescrizioneOggettoHardware has run for this
 							' ticket's object.
-							CellaConTesto.Testo = Icone.StringaHardwareCorrente
+							CellaConTesto.Testo = Icone_internal.StringaHardwareCorrente
 
 						Case LanleRix.StoredProcedures.TipoOggettoChiamata.postazione
 
@@ -919,7 +918,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' GUID_NULLO is passed in the position where the contact workstation
 							' block passes SIDTIPOPOSTAZIONE350. That value is not used afterwards
 							' in this branch.
-							If LeggiDescrizionePostazione350(NomeServer, NomeDataBase, VersioneDB, _
+							If LeggiDescrizionePostazione350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 								GUID_NULLO, DescrizioneTabellare1, _
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDOggetto) Then
@@ -927,27 +926,27 @@ Partial Public Class FormElencoChiamateEreditato350
 								' treated as empty. Its image is then disposed and no icon is set.
 								If DescrizioneTabellare1.Trim <> "" Then
 									CellaConTesto.Style.ForeColor = Color.Black
-									CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDPostazione(NomeServer, NomeDataBase, VersioneDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
+									CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDPostazione(NomeServer, NomeDataBase, VersioneDataBase_internal, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 								Else
 									If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 								End If
 							Else
 								CellaConTesto.Style.ForeColor = Color.Red
-								CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_POSTAZIONE_VIETATA)
+								CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 							End If
 							CellaConTesto.Testo = DescrizioneTabellare1
 							CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
 
 
-						Case LanleRix.StoredProcedures.TipoOggettoChiamata.servizioEnterprise
+						Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 
 							DescrizioneTabellare1 = ""
-							If LeggiDescrizioneServizioEnterprise302(NomeServer, NomeDataBase, VersioneDB, DescrizioneTabellare1, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto) Then
+							If LeggiDescrizioneServizioEnterprise302(NomeServer, NomeDataBase, ConnectionTimeOut_internal, DescrizioneTabellare1, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto) Then
 								CellaConTesto.Style.ForeColor = Color.Black
-								CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDServizioEnterprise(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
+								CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDServizioEnterprise(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 							Else
 								CellaConTesto.Style.ForeColor = Color.Red
-								CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO)
+								CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO)
 							End If
 							CellaConTesto.Testo = DescrizioneTabellare1
 							CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -957,21 +956,21 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Descrizione postazione contatto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).SwMostraColonna) Then        ' 20050101
 
 					' SIDTIPOPOSTAZIONE350 starts as GUID_NULLO and goes into the lookup. After
 					' the lookup, its value chooses the workstation-type icon.
 					Dim SIDTIPOPOSTAZIONE350 As Guid = GUID_NULLO
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizionePostazione350(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizionePostazione350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 						SIDTIPOPOSTAZIONE350, DescrizioneTabellare1, _
 						OggettoChiamataCorrente.SIDOrganizzazione, _
 						OggettoChiamataCorrente.SIDPostazioneContatto) Then
@@ -980,13 +979,13 @@ Partial Public Class FormElencoChiamateEreditato350
 							' The icon depends on the workstation type, not on the workstation
 							' itself. A different type gives a different icon even for the same
 							' SIDPostazioneContatto.
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, SIDTIPOPOSTAZIONE350))
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, SIDTIPOPOSTAZIONE350))
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_POSTAZIONE_VIETATA)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -994,13 +993,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Nome contatto alternativo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' Contact fields are trimmed before display. A Nothing value here throws
@@ -1010,13 +1009,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Telefono contatto alternativo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = OggettoChiamataCorrente.TelefonoContattoAlternativo.Trim
@@ -1024,13 +1023,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' eMail contatto alternativo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = OggettoChiamataCorrente.EMailContattoAlternativo.Trim
@@ -1038,13 +1037,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Indirizzo contatto alternativo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = OggettoChiamataCorrente.IndirizzoContattoAlternativo.Trim
@@ -1052,13 +1051,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note contatto alternativo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = OggettoChiamataCorrente.NoteContattoAlternativo.Trim
@@ -1066,26 +1065,26 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo problema1
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoProblema1(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoProblema1(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoProblema1 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA1)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA1)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA1_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA1_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1093,26 +1092,26 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo problema2
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoProblema2(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoProblema2(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoProblema2 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA2)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA2)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA2_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA2_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1120,26 +1119,26 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo problema3
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoProblema3(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoProblema3(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoProblema3 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA3)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA3)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_PROBLEMA3_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_PROBLEMA3_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1147,13 +1146,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Titolo
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The title is trimmed but not normalised, and it gets no tooltip.
@@ -1162,13 +1161,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note problema
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_PROBLEMA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoChiamataCorrente.NoteProblema.Trim)
@@ -1184,26 +1183,26 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo gruppo di supporto 1
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoGruppoSupporto1 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					' The font is reset on every write so that the group type cells always show
@@ -1213,26 +1212,26 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo gruppo di supporto 2
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoGruppoSupporto2 _
 							) Then
 						CellaConTesto.Style.ForeColor = Color.Black
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1240,13 +1239,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data annullamento
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' DATA_DUMMY clears the cell, so a row whose cancellation was undone stops
@@ -1260,32 +1259,32 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore annullamento
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).SwMostraColonna) Then
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).SwMostraColonna) Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The cancellation login is trimmed, and the icon is set only when it is not
 					' blank. Otherwise the previous icon stays.
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreAnnullamento.Trim
 					If OggettoChiamataCorrente.LoginOperatoreAnnullamento.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Data prima lavorazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' As with the other dates, DATA_DUMMY writes "" so that a date from an earlier
@@ -1299,13 +1298,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data ultima lavorazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataLavorazioneCorrente <> DATA_DUMMY Then
@@ -1317,13 +1316,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Durata lavorazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DURATA_LAVORAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The total work time is written as stored, so its display depends on the
@@ -1333,17 +1332,17 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo soluzione1
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoSoluzione1(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoSoluzione1(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoSoluzione1 _
@@ -1352,13 +1351,13 @@ Partial Public Class FormElencoChiamateEreditato350
 						' nothing new is assigned, and the blank text is written as returned.
 						If DescrizioneTabellare1.Trim <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE1)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1)
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1366,30 +1365,30 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo soluzione2
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoSoluzione2(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoSoluzione2(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoSoluzione2 _
 							) Then
 						If DescrizioneTabellare1.Trim <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE2)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2)
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE2_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1397,30 +1396,30 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Tipo soluzione3
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
-					If LeggiDescrizioneTipoSoluzione3(NomeServer, NomeDataBase, VersioneDB, _
+					If LeggiDescrizioneTipoSoluzione3(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 							DescrizioneTabellare1, _
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoSoluzione3 _
 							) Then
 						If DescrizioneTabellare1.Trim <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE3)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE3)
 						Else
 							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_TIPO_SOLUZIONE3_VIETATO)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE3_VIETATO)
 					End If
 					CellaConTesto.Testo = DescrizioneTabellare1
 					CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1428,13 +1427,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Note soluzione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					Casella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(OggettoChiamataCorrente.NoteSoluzione.Trim)
@@ -1450,13 +1449,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data valutazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataValutazione <> DATA_DUMMY Then
@@ -1468,32 +1467,32 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Operatore valutazione
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).SwMostraColonna) Then
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).SwMostraColonna) Then
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The valuation login follows the same rule: a blank value leaves the existing
 					' icon in place.
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreValutazione.Trim
 					If OggettoChiamataCorrente.LoginOperatoreValutazione.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Valutazione chiamata
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.VALUTAZIONE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.VALUTAZIONE).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.VALUTAZIONE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.VALUTAZIONE).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.VALUTAZIONE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The valuation is written as stored, with no mapping to a description.
@@ -1502,13 +1501,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Fornitore supporto
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
@@ -1518,16 +1517,16 @@ Partial Public Class FormElencoChiamateEreditato350
 						CellaConTesto.Immagine = Nothing
 						CellaConTesto.Testo = ""
 					Else
-						If LeggiDescrizioneFornitore(NomeServer, NomeDataBase, VersioneDB, _
+						If LeggiDescrizioneFornitore(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 								DescrizioneTabellare1, _
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDFornitoreSupporto _
 								) Then
 							CellaConTesto.Style.ForeColor = Color.Black
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FORNITORE)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FORNITORE)
 						Else
 							CellaConTesto.Style.ForeColor = Color.Red
-							CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_FORNITORE_VIETATO)
+							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
 						End If
 						CellaConTesto.Testo = DescrizioneTabellare1
 						CellaConTesto.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Drawing.FontStyle.Regular)
@@ -1536,13 +1535,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Codice chiamata esterna
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The external code is written as stored and is not trimmed, unlike the
@@ -1552,13 +1551,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data scadenza attività
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataScadenzaAttività <> DATA_DUMMY Then
@@ -1570,13 +1569,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Percentuale completamento
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The percentage is written as stored. No range check to 0 to 100 is made
@@ -1586,13 +1585,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data ultima modifica
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_MODIFICA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_MODIFICA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_MODIFICA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_MODIFICA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_MODIFICA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' An absent modification date, DATA_DUMMY, clears the cell instead of showing
@@ -1605,32 +1604,32 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Login operatore ultima modifica
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).SwMostraColonna) Then        ' 20050101
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
 					Else
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' The modification login follows the same rule: trimmed text, and an icon only
 					' when it is not blank.
 					CellaConTesto.Testo = OggettoChiamataCorrente.LoginOperatoreModifica.Trim
 					If OggettoChiamataCorrente.LoginOperatoreModifica.Trim <> "" Then
-						CellaConTesto.Immagine = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_OPERATORE)
+						CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_OPERATORE)
 					End If
 
 				End If
 
 				' Data limite di response
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).SwMostraColonna) Then        ' 20060418
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).SwMostraColonna) Then        ' 20060418
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' Deadline-type dates such as this one are shown plainly. Only
@@ -1644,13 +1643,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data START PROCESSING limite
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).SwMostraColonna) Then        ' 20060418
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).SwMostraColonna) Then        ' 20060418
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataStartProcessingLimite <> DATA_DUMMY Then
@@ -1662,13 +1661,13 @@ Partial Public Class FormElencoChiamateEreditato350
 				End If
 
 				' Data FIX limite
-				If (SwChiamateAperte And TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).SwMostraColonna) Or _
-							(Not SwChiamateAperte And TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).SwMostraColonna) Then        ' 20060418
+				If (SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).SwMostraColonna) Or _
+							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).SwMostraColonna) Then        ' 20060418
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte.Item(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).NomeColonna)).Index, NumeroRiga)
 					Else
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse.Item(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).NomeColonna)).Index, NumeroRiga)
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					If OggettoChiamataCorrente.DataFixLimite <> DATA_DUMMY Then

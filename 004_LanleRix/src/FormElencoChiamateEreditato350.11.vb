@@ -39,7 +39,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
         ' The grid and this form are passed along with the four ticket keys.
         FinestraModificaChiamata350_internal.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, _
-                                                      NumeroVersioneDataBase_internal, _
+                                                      ConnectionTimeOut_internal, _
                                                       PuntatoreOggettoTicket.SIDOrganizzazione, _
                                                       PuntatoreOggettoTicket.SIDTipoChiamata, _
                                                       PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, _
@@ -315,27 +315,29 @@ Partial Public Class FormElencoChiamateEreditato350
         ' organisation, while SIDOrganizzazioneTicket keeps identifying the ticket for the
         ' preview.
         SIDOrganizzazione = SIDOrganizzazioneTicket
-        TipoOggettoChiamata = FunzioniTabelle.LeggiTipoOggettoChiamata350(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+        TipoOggettoChiamata = FunzioniTabelle.LeggiTipoOggettoChiamata350(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                           SIDOrganizzazioneTicket, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
 
         'Seleziono il codice ModuloRegistro in modo che sia compatibile con il tipo di chiamata che posso stampare
 
         Select Case TipoOggettoChiamata
-            ' Each call type selects the one form type the chooser should offer. Any other value
-            ' leaves CodiceTipoModulo at its default, the enum member whose value is zero.
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.MODULO_REGISTRO
-                CodiceTipoModulo = TipoModulo.RAPPORTO_REGISTRO
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.TICKET_ASSISTENZA
-                CodiceTipoModulo = TipoModulo.RAPPORTO_TICKET
-            Case LanleRix.StoredProcedures.TipoOggettoChiamata.TICKET_DOCUMENTO
-                CodiceTipoModulo = TipoModulo.RAPPORTO_DOCUMENTO
+            ' The kind of object the ticket is about selects the one ticket form type the chooser
+            ' offers (009's TipoModulo); a ticket on no object, a supplier or a contract gets the generic one.
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
+                CodiceTipoModulo = TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.POSTAZIONE
+                CodiceTipoModulo = TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
+            Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
+                CodiceTipoModulo = TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
+            Case Else
+                CodiceTipoModulo = TipoModulo.MODULO_STAMPA_TICKET_GENERICO
         End Select
 
 
         '------------------------------------------------------------------------------------------
         'Invoco la form per la scelta
 
-        If FormScelta350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+        If FormScelta350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
              SIDOrganizzazione, _
              SIDTipoModuloStampa, _
              NomeModuloStampa, _
@@ -347,7 +349,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                 'Vado a leggere i dati del modulo di stampa
 
-                If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, _
+                If FunzioniTabelle.LeggiDatiModuloStampa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, _
                                       SIDOrganizzazione, SIDTipoModuloStampa, _
                                       NomeModuloStampa, CodiceTipoModulo, _
                                       NumeroRighe, NumeroColonne, NumeroPagine) Then
@@ -358,7 +360,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Dim FormAnteprimaDiStampa As New FormAnteprimaDiStampa
 
                         FormAnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(NomeServer_internal, _
-                                NomeDataBase_internal, NumeroVersioneDataBase_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDTipoModuloStampa, NomeModuloStampa, _
+                                NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SIDOrganizzazione, SIDTipoModuloStampa, NomeModuloStampa, _
                                 SIDOrganizzazioneTicket, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TipoOggettoChiamata)
 
                     Else
@@ -449,7 +451,7 @@ Partial Public Class FormElencoChiamateEreditato350
             'Invoco il metodo dello stato che mi permette di prendere in carico il box
             'sulla cordata e sul server
 
-            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                            TipoLogElaborazioneMultiplaTicket.LOG_PRESA_IN_CARICO, _
                                                            ListaTicketAccorpamento)
 
@@ -531,7 +533,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
             'Invoco il metodo dello stato che mi permette di prendere in carico il box
             'sulla cordata e sul server
-            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                            TipoLogElaborazioneMultiplaTicket.LOG_ASSEGNAZIONE, _
                                                            ListaTicketAccorpamento)
 
@@ -611,7 +613,7 @@ Partial Public Class FormElencoChiamateEreditato350
             'Invoco il metodo dello stato che mi permette di prendere in carico il box
             'sulla cordata e sul server
 
-            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                            TipoLogElaborazioneMultiplaTicket.LOG_RIASSEGNAZIONE, _
                                                            ListaTicketAccorpamento)
 
@@ -691,7 +693,7 @@ Partial Public Class FormElencoChiamateEreditato350
             'Invoco il metodo dello stato che mi permette di prendere in carico il box
             'sulla cordata e sul server
 
-            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                            TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE, _
                                                            ListaOggettiTickets)
 
@@ -772,7 +774,7 @@ Partial Public Class FormElencoChiamateEreditato350
             'Invoco il metodo dello stato che mi permette di prendere in carico il box
             'sulla cordata e sul server
 
-            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, NumeroVersioneDataBase_internal, _
+            FinestreElaborazioniMultiple350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                            TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE_RIMUOVI, _
                                                            ListaOggettiTickets)
 

@@ -103,7 +103,7 @@ Partial Public Class FormElencoChiamateEreditato350
             ' next.
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE, _
                                     colPuntatoreOggettoTicket)
             ' SelectedRows is read again after the modal dialog returns instead of reusing the
@@ -179,7 +179,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE_RIMUOVI, _
                                     colPuntatoreOggettoTicket)
             ' Rereads the rows that are selected after the dialog closes, not the list passed to
@@ -253,7 +253,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_INIZIO_LAVORAZIONE, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -325,7 +325,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_FINE_LAVORAZIONE, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -397,7 +397,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_SOSPENSIONE, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -469,7 +469,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_RIATTIVAZIONE, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -541,7 +541,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_CHIUSURA, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -613,7 +613,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_RIAPERTURA, _
                                     colPuntatoreOggettoTicket)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -685,7 +685,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If result = System.Windows.Forms.DialogResult.Yes Then
             fetcm.ShowDialogConDati(NomeServer_internal, _
                                     NomeDataBase_internal, _
-                                    UtenteLoggato_internal, _
+                                    ConnectionTimeOut_internal, _
                                     TipoLogElaborazioneMultiplaTicket.LOG_ANNULLAMENTO, _
                                     colPuntatoreOggettoTicket)
             ' Rereads the rows that are selected after the dialog closes, whatever the outcome of

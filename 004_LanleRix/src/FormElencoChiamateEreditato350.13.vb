@@ -65,7 +65,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
         If RisultatoConferma = DialogResult.Yes Then
             'Chiama il metodo che esegue l'elaborazione multipla passando come argomento il riferimento al Puntatore alla 
-            FormTicketElaborazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, PreferenzeUtente, TipoLogElaborazioneMultiplaTicket.LOG_RIPRISTINO, ListaTicket)
+            FormTicketElaborazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_RIPRISTINO, ListaTicket)
 
             'Ricarica lo stato dell'oggetto selezionato
             For NumeroElementi = 0 To Me.GrigliaDatiVB.SelectedRows.Count - 1
@@ -115,9 +115,9 @@ Partial Public Class FormElencoChiamateEreditato350
         ' Only enterprise service, MDT workstation and generic hardware objects are handled.
         ' Any other object type ends the handler with no message and no navigation.
         Select Case TipoChiamata
-            Case TipoOggettoChiamata.OGGETTO_SERVIZIO_ENTERPRISE
+            Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
                 'Legge la posizione dell'oggetto servizio enterprise e 
-                If ModuliComuni_internal.LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, PreferenzeUtente, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDSistema, Messaggio) = True Then
+                If ModuliComuni_internal.LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDSistema, Messaggio) = True Then
                     'Mostra il puntatore all'oggetto
                     PuntatoreStruttura_internal.MostraServizioEnterprise(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDSistema, SIDOggetto)
                 Else
@@ -128,18 +128,18 @@ Partial Public Class FormElencoChiamateEreditato350
                 End If
             ' The position values read here are the same variables later passed to
             ' MostraPostazione, so the read must come before the show and must succeed.
-            Case TipoOggettoChiamata.OGGETTO_POSTAZIONE_MDT
+            Case TipoOggettoChiamata.POSTAZIONE
                 'Legge la posizione dell'oggetto postazione aziendale e 
-                If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, PreferenzeUtente, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDUtente, SIDSistema, SIDPostazione, SIDTerminale, SIDHardware, Messaggio) = True Then
+                If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDUtente, SIDSistema, SIDPostazione, SIDTerminale, SIDHardware, Messaggio) = True Then
                     'Mostra il puntatore all'oggetto
                     PuntatoreStruttura_internal.MostraPostazione(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDUtente, SIDSistema, SIDPostazione, SIDTerminale, SIDHardware, SIDOggetto)
                 Else
                     MsgBox(Messaggio, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                     Exit Sub
                 End If
-            Case TipoOggettoChiamata.OGGETTO_HARDWARE_GENERICO
+            Case TipoOggettoChiamata.OGGETTO_HARDWARE
                 'Legge la posizione del PuntatoreOggettoHardware
-                If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, PreferenzeUtente, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDSistema, SIDHardware, SIDGruppoGerarchico, SIDAreaRete, SIDTerminale, SIDTipologiaHardware, Messaggio) = True Then
+                If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDOggetto, SIDSistema, SIDHardware, SIDGruppoGerarchico, SIDAreaRete, SIDTerminale, SIDTipologiaHardware, Messaggio) = True Then
                     'Mostra il puntatore all'oggetto
                     PuntatoreStruttura_internal.MostraHardware(NomeServer_internal, NomeDataBase_internal, PuntatoreOggettoChiamata.SIDOrganizzazione, SIDSistema, SIDHardware, SIDGruppoGerarchico, SIDAreaRete, SIDTerminale, SIDTipologiaHardware, SIDOggetto)
                 Else

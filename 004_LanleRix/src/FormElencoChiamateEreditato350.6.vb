@@ -49,7 +49,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
 
         'Variabile da usare per verificare che un metodo non sia chiamato due volte o che non si tenti di inviare più commandi all'SQLDataReader mentre è già in esecuzione ShowDialog
-        If SwCaricamentoGrigliaDatiInEsecuzione = True Then
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal = True Then
             ' Nothing has changed yet at this point: the grid, the strings and the connection are
             ' untouched.
             MsgBox(My.Resources.Il_form_corrente_già_impegnato_nel_caricamento_di_una_query_Se_si_desidera_caricare_un_altra_query_occorre_prima_interrompere_il_caricamento_corrente_chiudendo_il_form, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -59,15 +59,15 @@ Partial Public Class FormElencoChiamateEreditato350
         ' Set before the first Application.DoEvents. DoEvents can run event handlers that call
         ' this method again, and the check above must already see True. The flag goes back to
         ' False only at the very end of the method.
-        SwCaricamentoGrigliaDatiInEsecuzione = True
+        SwCaricamentoGrigliaDatiInEsecuzione_internal = True
 
         ' A fresh Icone instance is created for every load.
-        Icone = New LanleRix.IconeHardware.Icone
+        Icone_internal = New LanleRix.IconeHardware.Icone
         ' Rows are cleared before the header routines rebuild the columns for the chosen list.
         GrigliaDatiVB.Rows.Clear()
         ' The two routines for each list type set the header and footer SQL pieces used just
         ' below. For any other list type the pieces keep their previous values.
-        Select Case TipoElencoCorrente
+        Select Case TipoElencoCorrente_internal
             Case TipoElencoChiamate.CHIAMATE_APERTE
                 ' i commenti sui campi non utilizzati sono eliminati nella sub per mantenere più leggibile il codice
                 Me.AggiungiTestataTabellaChiamateAperte()
@@ -82,23 +82,23 @@ Partial Public Class FormElencoChiamateEreditato350
         ' le operazioni del caricamento possono essere delegate alle funzioni header+footer, che a loro volta possono prelevare informazioni delle colonne per crearsi le proprie query
         ' ad esempio le stringhe SQL per contare e caricare le chiamate sono composte da Header+Footer:
 
-        StringaCountSQL = StringaCountSQL & StringaFromSQL & StringaJoinSQL & StringaWhereSQL
+        StringaCountSQL_internal = StringaCountSQL_internal & StringaFromSQL_internal & StringaJoinSQL_internal & StringaWhereSQL_internal
         ' Each level is built as head, FROM, JOIN and WHERE. The count has no ORDER BY. The head
         ' field is appended to, so it must hold only the head text when it reaches this point. A
         ' head left over from an earlier load would get the rest appended twice.
-        StringaCountSQLFallBackPrimoLivello = StringaCountSQLFallBackPrimoLivello & StringaFromSQLFallBackPrimoLivello & StringaJoinSQLFallBackPrimoLivello & StringaWhereSQLFallBackPrimoLivello
-        StringaCountSQLFallBackSecondoLivello = StringaCountSQLFallBackSecondoLivello & StringaFromSQLFallBackSecondoLivello & StringaJoinSQLFallBackSecondoLivello & StringaWhereSQLFallBackSecondoLivello
+        StringaCountSQLFallBackPrimoLivello_internal = StringaCountSQLFallBackPrimoLivello_internal & StringaFromSQLFallBackPrimoLivello_internal & StringaJoinSQLFallBackPrimoLivello_internal & StringaWhereSQLFallBackPrimoLivello_internal
+        StringaCountSQLFallBackSecondoLivello_internal = StringaCountSQLFallBackSecondoLivello_internal & StringaFromSQLFallBackSecondoLivello_internal & StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLFallBackSecondoLivello_internal
 
         ' The list statement shares FROM, JOIN and WHERE with the count at the same level, so both
         ' select the same tickets. Only ORDER BY is added.
-        StringaQuerySQL = StringaQuerySQL & StringaFromSQL & StringaJoinSQL & StringaWhereSQL & StringaOrderSQL
-        StringaQuerySQLFallBackPrimoLivello = StringaQuerySQLFallBackPrimoLivello & StringaFromSQLFallBackPrimoLivello & StringaJoinSQLFallBackPrimoLivello & StringaWhereSQLFallBackPrimoLivello & StringaOrderSQLFallBackPrimoLivello
-        StringaQuerySQLFallBackSecondoLivello = StringaQuerySQLFallBackSecondoLivello & StringaFromSQLFallBackSecondoLivello & StringaJoinSQLFallBackSecondoLivello & StringaWhereSQLFallBackSecondoLivello & StringaOrderSQLFallBackSecondoLivello
+        StringaQuerySQL_internal = StringaQuerySQL_internal & StringaFromSQL_internal & StringaJoinSQL_internal & StringaWhereSQL_internal & StringaOrderSQL_internal
+        StringaQuerySQLFallBackPrimoLivello_internal = StringaQuerySQLFallBackPrimoLivello_internal & StringaFromSQLFallBackPrimoLivello_internal & StringaJoinSQLFallBackPrimoLivello_internal & StringaWhereSQLFallBackPrimoLivello_internal & StringaOrderSQLFallBackPrimoLivello_internal
+        StringaQuerySQLFallBackSecondoLivello_internal = StringaQuerySQLFallBackSecondoLivello_internal & StringaFromSQLFallBackSecondoLivello_internal & StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLFallBackSecondoLivello_internal & StringaOrderSQLFallBackSecondoLivello_internal
 
         ' On .NET Framework, BeginExecuteReader throws InvalidOperationException unless the
         ' connection string enables asynchronous processing. Every command in this method uses
         ' this one connection.
-        Sqlcnn = New SqlConnection(LogiXSP.StringaConnessioneAsincrona(NomeServer, NomeDataBase))
+        Sqlcnn = New SqlConnection(LogiXSP_internal.StringaConnessioneAsincrona(NomeServer, NomeDataBase))
 
         Try
 
@@ -116,7 +116,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If SwErrore = False Then
 
             ' The count command keeps the default CommandTimeout of 30 seconds.
-            SqlCmdCount = New SqlCommand(StringaCountSQL, Sqlcnn)
+            SqlCmdCount = New SqlCommand(StringaCountSQL_internal, Sqlcnn)
 
             Try
 
@@ -164,7 +164,7 @@ Partial Public Class FormElencoChiamateEreditato350
                     SwErrore = False
 
                     ' The fallback runs on the same connection as the failed attempt.
-                    SqlCmdCount = New SqlCommand(StringaCountSQLFallBackPrimoLivello, Sqlcnn)
+                    SqlCmdCount = New SqlCommand(StringaCountSQLFallBackPrimoLivello_internal, Sqlcnn)
                     AsyncResult = SqlCmdCount.BeginExecuteReader()
                     Application.DoEvents()
                     While Not AsyncResult.IsCompleted
@@ -190,7 +190,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                         SwErrore = False
 
-                        SqlCmdCount = New SqlCommand(StringaCountSQLFallBackSecondoLivello, Sqlcnn)
+                        SqlCmdCount = New SqlCommand(StringaCountSQLFallBackSecondoLivello_internal, Sqlcnn)
                         AsyncResult = SqlCmdCount.BeginExecuteReader()
                         Application.DoEvents()
                         While Not AsyncResult.IsCompleted
@@ -229,15 +229,15 @@ Partial Public Class FormElencoChiamateEreditato350
                             ' GetInt32 requires the count statement's first field to be a SQL int,
                             ' such as COUNT(*). A bigint result such as COUNT_BIG throws here.
                             ContaChiamate = .GetInt32(0)
-                            ProgressBarCaricamentoDati.Maximum = ContaChiamate
+                            ProgressBarCaricamentoDati_internal.Maximum = ContaChiamate
                             ' Saved so that each row can restore Maximum from it while the form is
                             ' open.
-                            ProgressBarMaximumSalvato = ContaChiamate
+                            ProgressBarMaximumSalvato_internal = ContaChiamate
 
                         Else
 
-                            ProgressBarCaricamentoDati.Maximum = 0
-                            ProgressBarMaximumSalvato = 0
+                            ProgressBarCaricamentoDati_internal.Maximum = 0
+                            ProgressBarMaximumSalvato_internal = 0
 
                         End If
 
@@ -248,7 +248,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                     End With
 
-                    SqlCmd = New SqlCommand(StringaQuerySQL, Sqlcnn)
+                    SqlCmd = New SqlCommand(StringaQuerySQL_internal, Sqlcnn)
                     ' Zero means the list query waits indefinitely. The count commands and the two
                     ' fallback list commands keep the default of 30 seconds.
                     SqlCmd.CommandTimeout = 0
@@ -279,7 +279,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         ' The wait ends when the query completes or when the form asks to close.
                         ' On a close request, EndExecuteReader is not called and control goes to
                         ' closing the connection.
-                        While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm = False
+                        While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm_internal = False
                             'Ogni 500 msec circa ho un match col resto
                             If (OraStart.ElapsedMilliseconds Mod 500) = 0 Then
 
@@ -300,7 +300,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                         ' When closing was requested, reading and error reporting are skipped.
                         ' Sqlcnn.Close is still reached further down.
-                        If SwRichiestaChiusuraForm = False Then
+                        If SwRichiestaChiusuraForm_internal = False Then
 
                             Try
 
@@ -322,7 +322,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                 ' This command keeps the default 30-second CommandTimeout. The
                                 ' timeout of 0 applies only to the full-level query.
-                                SqlCmd = New SqlCommand(StringaQuerySQLFallBackPrimoLivello, Sqlcnn)
+                                SqlCmd = New SqlCommand(StringaQuerySQLFallBackPrimoLivello_internal, Sqlcnn)
                                 AsyncResult = SqlCmd.BeginExecuteReader()
                                 Application.DoEvents()
                                 Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso
@@ -332,7 +332,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                 ' includes the time spent on the failed full-level query.
                                 OraStart.Start()
 
-                                While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm = False
+                                While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm_internal = False
 
                                     If (OraStart.ElapsedMilliseconds Mod 500) = 0 Then
 
@@ -348,7 +348,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                 ' A close request during the first fallback's wait skips its
                                 ' EndExecuteReader and the second level.
-                                If SwRichiestaChiusuraForm = False Then
+                                If SwRichiestaChiusuraForm_internal = False Then
 
                                     Try
 
@@ -368,7 +368,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                         ' Default 30-second timeout again. This is the last level;
                                         ' if it fails too, the error text from this attempt alone
                                         ' is shown.
-                                        SqlCmd = New SqlCommand(StringaQuerySQLFallBackSecondoLivello, Sqlcnn)
+                                        SqlCmd = New SqlCommand(StringaQuerySQLFallBackSecondoLivello_internal, Sqlcnn)
                                         AsyncResult = SqlCmd.BeginExecuteReader()
                                         Application.DoEvents()
                                         Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso
@@ -377,7 +377,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                         ' keeps counting from the start of the full-level query.
                                         OraStart.Start()
 
-                                        While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm = False
+                                        While Not AsyncResult.IsCompleted And SwRichiestaChiusuraForm_internal = False
 
                                             If (OraStart.ElapsedMilliseconds Mod 500) = 0 Then
 
@@ -391,7 +391,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                         End While
 
-                                        If SwRichiestaChiusuraForm = False Then
+                                        If SwRichiestaChiusuraForm_internal = False Then
 
                                             Try
 
@@ -423,17 +423,17 @@ Partial Public Class FormElencoChiamateEreditato350
                                         ' the value returned by the count query.
                                         ProgressivoChiamataCorrente = 0
 
-                                        ProgressBarCaricamentoDati.Visible = True
+                                        ProgressBarCaricamentoDati_internal.Visible = True
                                         ' The bar starts at 0 for every load, even when the saved
                                         ' Maximum is 0.
-                                        ProgressBarCaricamentoDati.Value = ProgressivoChiamataCorrente
+                                        ProgressBarCaricamentoDati_internal.Value = ProgressivoChiamataCorrente
 
                                         Try
 
                                             ' And is not short-circuit. Read is called before the
                                             ' close flag is checked, so one more row is fetched
                                             ' from the server when closing is requested.
-                                            While .Read() And SwRichiestaChiusuraForm = False
+                                            While .Read() And SwRichiestaChiusuraForm_internal = False
 
                                                 ' le variabili SwAggiungi... identificano colonne il cui dato va caricato UNA volta sola, questo perchè un dato viene spesso espanso su più colonne in tabella
                                                 SwAggiungiType = True
@@ -472,10 +472,10 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                                 ' Maximum is set back from the saved value on every
                                                 ' row, but only while the form is not closing.
-                                                If SwRichiestaChiusuraForm = False Then
+                                                If SwRichiestaChiusuraForm_internal = False Then
 
-                                                    ProgressBarCaricamentoDati.Maximum = ProgressBarMaximumSalvato
-                                                    ProgressBarCaricamentoDati.Visible = True
+                                                    ProgressBarCaricamentoDati_internal.Maximum = ProgressBarMaximumSalvato_internal
+                                                    ProgressBarCaricamentoDati_internal.Visible = True
 
                                                 End If
 
@@ -503,12 +503,12 @@ Partial Public Class FormElencoChiamateEreditato350
                                                 ' il caricamento dei dati avviene a seconda delle colonna attualmente visibili su tabella, per compatibilità con la griglia
                                                 ' si possono anceh usare cicli come for, foreach, ma occorre incrementare manualment il campo IndiceColonna per odni colonna da caricare
 
-                                                Select Case TipoElencoCorrente
+                                                Select Case TipoElencoCorrente_internal
 
                                                     Case TipoElencoChiamate.CHIAMATE_APERTE
 
                                                         ' caricamento solo delle colonne da parte dell'operatore corrente
-                                                        For IndiceColonnaVB = TabellaChiamateAperte.PRIMA_COLONNA To CInt(TabellaChiamateAperte.ULTIMA_COLONNA)
+                                                        For IndiceColonnaVB = TabellaChiamateAperte_internal.PRIMA_COLONNA To CInt(TabellaChiamateAperte_internal.ULTIMA_COLONNA)
 
                                                             ' The SELECT list built by
                                                             ' CaricaStringheSQLTabellaChiamateAperte has to
@@ -521,9 +521,9 @@ Partial Public Class FormElencoChiamateEreditato350
                                                             ' shifts by one. A Get call then throws
                                                             ' InvalidCastException, or it silently reads a
                                                             ' neighbouring field of the same type.
-                                                            If Not (TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonnaVB) Is Nothing) AndAlso TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonnaVB).SwMostraColonna = True Then
+                                                            If Not (TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonnaVB) Is Nothing) AndAlso TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonnaVB).SwMostraColonna = True Then
 
-                                                                Select Case TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna
+                                                                Select Case TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna
 
                                                                     ' The four fixed columns and the four DEPRECATO
                                                                     ' columns consume no field here. The first four were
@@ -1214,7 +1214,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                                     Case TipoElencoChiamate.CHIAMATE_CHIUSE
 
                                                         ' come nel caso sopra, caricamento colonne visibili da parte dell'opertore corrente
-                                                        For IndiceColonnaVB = TabellaChiamateChiuse.PRIMA_COLONNA To CInt(TabellaChiamateChiuse.ULTIMA_COLONNA)
+                                                        For IndiceColonnaVB = TabellaChiamateChiuse_internal.PRIMA_COLONNA To CInt(TabellaChiamateChiuse_internal.ULTIMA_COLONNA)
 
                                                             ' Same rule as the open-ticket list. The SELECT from
                                                             ' CaricaStringheSQLTabellaChiamateChiuse must list
@@ -1222,9 +1222,9 @@ Partial Public Class FormElencoChiamateEreditato350
                                                             ' columns, with the same group sizes as the cases
                                                             ' below. Otherwise the ordinals drift out of step
                                                             ' with the reader.
-                                                            If Not (TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonnaVB) Is Nothing) AndAlso TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonnaVB).SwMostraColonna = True Then
+                                                            If Not (TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonnaVB) Is Nothing) AndAlso TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonnaVB).SwMostraColonna = True Then
 
-                                                                Select Case TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna
+                                                                Select Case TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna
 
                                                                     ' As in the open-ticket list, these eight cases read
                                                                     ' nothing. The fixed fields are already loaded, and
@@ -1826,7 +1826,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                                 End Select
 
-                                                Select Case TipoElencoCorrente
+                                                Select Case TipoElencoCorrente_internal
 
                                                     Case TipoElencoChiamate.CHIAMATE_APERTE
 
@@ -1848,7 +1848,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                                 ' so after N rows it equals N.
                                                 ProgressivoChiamataCorrente = ProgressivoChiamataCorrente + 1
                                                 ' Fix di errore in trasformazione da 32 a 64 bit
-                                                If Not (SwRichiestaChiusuraForm = True) AndAlso Not (ProgressivoChiamataCorrente > ProgressBarCaricamentoDati.Maximum) Then
+                                                If Not (SwRichiestaChiusuraForm_internal = True) AndAlso Not (ProgressivoChiamataCorrente > ProgressBarCaricamentoDati_internal.Maximum) Then
                                                     ' ProgressBar.Value throws
                                                     ' ArgumentOutOfRangeException above Maximum. Maximum
                                                     ' comes from the earlier count, so more rows may
@@ -1856,7 +1856,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                                     ' count of 100 and 103 rows read, the bar and title
                                                     ' stop updating after row 100 while rows keep
                                                     ' loading.
-                                                    ProgressBarCaricamentoDati.Value = ProgressivoChiamataCorrente
+                                                    ProgressBarCaricamentoDati_internal.Value = ProgressivoChiamataCorrente
                                                     OraCaricamento = Strings.Right("00" & OraStart.Elapsed.Minutes, 2)
                                                     OraCaricamento = OraCaricamento & ":" & Strings.Right("00" & OraStart.Elapsed.Seconds, 2)
                                                     Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso & " (" & OraCaricamento & ")"
@@ -1867,14 +1867,14 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                         Catch ex As Exception
                                             ' Debug catch eccezioni
-                                            If TipoElencoCorrente = TipoElencoChiamate.CHIAMATE_APERTE Then
+                                            If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                                                 ' The message names the column at IndiceColonnaVB,
                                                 ' the grid slot being handled when the read failed.
                                                 ' After this message the row loop is over, and the
                                                 ' reader is closed below.
-                                                MsgBox(ex.Message & " - " & TipoElencoCorrente.ToString() & " - " & TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                                MsgBox(ex.Message & " - " & TipoElencoCorrente_internal.ToString() & " - " & TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
                                             Else
-                                                MsgBox(ex.Message & " - " & TipoElencoCorrente.ToString() & " - " & TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                                MsgBox(ex.Message & " - " & TipoElencoCorrente_internal.ToString() & " - " & TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
                                             End If
                                         End Try
 
@@ -1913,20 +1913,20 @@ Partial Public Class FormElencoChiamateEreditato350
             Sqlcnn.Close()
 
             ' The title and the bar are left untouched when the form is closing.
-            If SwRichiestaChiusuraForm = False Then
+            If SwRichiestaChiusuraForm_internal = False Then
                 GrigliaDatiVB.AutoResizeColumns()
                 ' The number shown is the count of rows read in this pass. For example, 250 rows
                 ' gives TitoloFinestra followed by "(250 " plus the lowercased Elementi text and
                 ' ")".
-                Me.Text = TitoloFinestra & " (" & ProgressivoChiamataCorrente & " " & My.Resources.Elementi.ToLower() & ")"
-                ProgressBarCaricamentoDati.Visible = False
+                Me.Text = TitoloFinestra_internal & " (" & ProgressivoChiamataCorrente & " " & My.Resources.Elementi.ToLower() & ")"
+                ProgressBarCaricamentoDati_internal.Visible = False
             End If
 
             OraStart.Stop()
 
             ' Direct opening is one-shot. It opens the ticket only when exactly one row was
             ' loaded. With zero or several rows it closes the form and shows the warning.
-            If SwMostraSchedaAutomatica = True Then
+            If SwMostraSchedaAutomatica_internal = True Then
 
                 ' A zero-row result also lands in the Else branch and closes the form.
                 If GrigliaDatiVB.Rows.Count = 1 Then
@@ -1951,7 +1951,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                 ' Cleared so that a later reload of the list does not open or close anything on
                 ' its own.
-                SwMostraSchedaAutomatica = False
+                SwMostraSchedaAutomatica_internal = False
 
             End If
 
@@ -1959,7 +1959,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
         ' Reached on every path that does not throw, including a failed Open and a close request,
         ' so the next load is allowed.
-        SwCaricamentoGrigliaDatiInEsecuzione = False
+        SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
 
     End Sub

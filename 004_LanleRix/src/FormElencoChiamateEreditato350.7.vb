@@ -31,12 +31,12 @@ Partial Public Class FormElencoChiamateEreditato350
         ' Every integer from PRIMA_COLONNA to ULTIMA_COLONNA inclusive is visited, including any
         ' value with no named member, so ColonnaPerOrdine must accept the whole range. For
         ' example, bounds of 0 and 49 mean 50 lookups, however few columns are configured.
-        For Indice = IndiceColonnaTabellaChiamate.PRIMA_COLONNA To IndiceColonnaTabellaChiamate.ULTIMA_COLONNA
+        For Indice = TabellaChiamateAperte_internal.PRIMA_COLONNA To TabellaChiamateAperte_internal.ULTIMA_COLONNA
 
             ' A position with no configured column is skipped and leaves no gap in the grid,
             ' because the next configured column takes the next free slot. For example, entries
             ' only at positions 0, 2 and 5 produce three adjacent columns.
-            If (TabellaChiamateAperte.ColonnaPerOrdine(Indice) Is Nothing) Then
+            If (TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice) Is Nothing) Then
 
                 Continue For
 
@@ -46,7 +46,7 @@ Partial Public Class FormElencoChiamateEreditato350
             ' column may appear at any position the layout gives it. An entry whose IndiceColonna
             ' has no Case below adds no column and raises no error. If two positions carry the
             ' same IndiceColonna, both add a column, and the field keeps only the one added later.
-            Select Case TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+            Select Case TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE
 
@@ -55,91 +55,91 @@ Partial Public Class FormElencoChiamateEreditato350
                     ' while dates, numbers, notes and contact details use
                     ' DataGridViewTextBoxColumn. The field's declared type has to accept whichever
                     ' class is assigned to it.
-                    Me.ColonnaDescrizioneOrganizzazione = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneOrganizzazione_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
                     ' The Tag carries the layout's enum value, so the column can be matched back
                     ' to its layout entry without relying on its Name, header text or display
                     ' position, all of which come from configuration.
-                    Me.ColonnaDescrizioneOrganizzazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneOrganizzazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' "".GetType() is String. ValueType is the type the grid converts edited or
                     ' pasted text into, so for a string column the text is stored as typed.
-                    Me.ColonnaDescrizioneOrganizzazione.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneOrganizzazione_internal.ValueType = "".GetType()
                     ' FontStyle.Regular is 0, so Or-ing it keeps the grid font's style as it is:
                     ' an Italic grid font stays Italic. Each column gets its own Font built from
                     ' the grid's current font, so changing GrigliaDatiVB.Font later does not
                     ' restyle these columns until this method runs again.
-                    Me.ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                     ' An empty format leaves the value to its default ToString, so text appears
                     ' unchanged.
-                    Me.ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneOrganizzazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneOrganizzazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     ' HeaderText is for display only, while lookups go through Name. The two can
                     ' therefore differ, and changing the wording of a header does not affect code
                     ' that finds the column by name.
-                    Me.ColonnaDescrizioneOrganizzazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneOrganizzazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
                     ' Upper-casing makes the Name independent of how NomeColonna is cased in the
                     ' layout: "dataApertura" and "DATAAPERTURA" give the same Name. Any code
                     ' looking a column up by name must use the upper-case form.
-                    Me.ColonnaDescrizioneOrganizzazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneOrganizzazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
                     ' Hidden columns are still created and added, so they keep their Name, Tag and
                     ' slot. They can be shown later by setting Visible alone, without rebuilding
                     ' the grid.
-                    Me.ColonnaDescrizioneOrganizzazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneOrganizzazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
                     ' Assigning False to this enum property converts it to 0, which is
                     ' DataGridViewAutoSizeColumnMode.NotSet. The column's width sizing therefore
                     ' follows the grid's AutoSizeColumnsMode rather than a mode of its own.
-                    Me.ColonnaDescrizioneOrganizzazione.AutoSizeMode = False
+                    Me.ColonnaDescrizioneOrganizzazione_internal.AutoSizeMode = False
                     ' With Automatic sorting, a header click sorts the rows by this column's cell
                     ' values. Dates and numbers order by value only when the cells hold those
                     ' types; preformatted text sorts alphabetically, which puts 10 before 9.
-                    Me.ColonnaDescrizioneOrganizzazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneOrganizzazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
                     ' Columns are appended in loop order, and that order is what the operator sees
                     ' from left to right.
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOrganizzazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOrganizzazione_internal)
 
                 ' The year is a small integer column, shown Bold and right-aligned with no format.
                 Case IndiceColonnaTabellaChiamate.ANNO_RIFERIMENTO
 
-                    Me.ColonnaAnnoRiferimento = New DataGridViewTextBoxColumn()
-                    Me.ColonnaAnnoRiferimento.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaAnnoRiferimento_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaAnnoRiferimento_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Int16 spans -32768 to 32767, which bounds any year typed into the cell. Year
                     ' and call number are the only columns right-aligned in Bold.
-                    Me.ColonnaAnnoRiferimento.ValueType = GetType(System.Int16)
+                    Me.ColonnaAnnoRiferimento_internal.ValueType = GetType(System.Int16)
                     ' Or adds Bold on top of the grid font's own style, so an Italic grid font
                     ' gives Bold Italic here.
-                    Me.ColonnaAnnoRiferimento.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Bold)
-                    Me.ColonnaAnnoRiferimento.DefaultCellStyle.Format = ""
+                    Me.ColonnaAnnoRiferimento_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    Me.ColonnaAnnoRiferimento_internal.DefaultCellStyle.Format = ""
                     ' Right alignment lines up numbers of different lengths at the same edge, so 7
                     ' and 1234 end in the same place.
-                    Me.ColonnaAnnoRiferimento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaAnnoRiferimento.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaAnnoRiferimento.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaAnnoRiferimento.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaAnnoRiferimento.AutoSizeMode = False
-                    Me.ColonnaAnnoRiferimento.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaAnnoRiferimento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaAnnoRiferimento_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaAnnoRiferimento_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaAnnoRiferimento_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaAnnoRiferimento_internal.AutoSizeMode = False
+                    Me.ColonnaAnnoRiferimento_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaAnnoRiferimento)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaAnnoRiferimento_internal)
 
 
                 ' The call number is an integer column, Bold and right-aligned, sorted numerically
                 ' as long as the cells hold Int32 values.
                 Case IndiceColonnaTabellaChiamate.NUMERO_CHIAMATA
 
-                    Me.ColonnaNumeroChiamata = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNumeroChiamata.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNumeroChiamata_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNumeroChiamata_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Int32 allows call numbers up to 2147483647; an edit beyond that cannot be
                     ' parsed into the cell.
-                    Me.ColonnaNumeroChiamata.ValueType = GetType(System.Int32)
-                    Me.ColonnaNumeroChiamata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Bold)
-                    Me.ColonnaNumeroChiamata.DefaultCellStyle.Format = ""
-                    Me.ColonnaNumeroChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaNumeroChiamata.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNumeroChiamata.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNumeroChiamata.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNumeroChiamata.AutoSizeMode = False
-                    Me.ColonnaNumeroChiamata.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNumeroChiamata_internal.ValueType = GetType(System.Int32)
+                    Me.ColonnaNumeroChiamata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    Me.ColonnaNumeroChiamata_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNumeroChiamata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaNumeroChiamata_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNumeroChiamata_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNumeroChiamata_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNumeroChiamata_internal.AutoSizeMode = False
+                    Me.ColonnaNumeroChiamata_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNumeroChiamata)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNumeroChiamata_internal)
 
 
                 ' This is the first of the date-time columns. Each one is DateTime-typed, uses
@@ -147,97 +147,97 @@ Partial Public Class FormElencoChiamateEreditato350
                 ' setup.
                 Case IndiceColonnaTabellaChiamate.DATA_APERTURA
 
-                    Me.ColonnaDataApertura = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataApertura.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataApertura_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataApertura_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Only the type of Date.Now is used, which is DateTime. Reading the clock here
                     ' has no other effect, so this line is equivalent to GetType(Date).
-                    Me.ColonnaDataApertura.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataApertura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataApertura_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataApertura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                     ' The format string is taken from ChiaviRegistro at the moment the column is
                     ' built, so a change to that setting shows only after the next rebuild. It
                     ' applies only to cells holding a DateTime; a date stored as text is shown
                     ' exactly as stored.
-                    Me.ColonnaDataApertura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
+                    Me.ColonnaDataApertura_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                     ' Dates are left-aligned like text, unlike numbers and durations, which are
                     ' right-aligned.
-                    Me.ColonnaDataApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataApertura.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataApertura.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataApertura.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataApertura.AutoSizeMode = False
-                    Me.ColonnaDataApertura.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataApertura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataApertura_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataApertura_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataApertura_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataApertura_internal.AutoSizeMode = False
+                    Me.ColonnaDataApertura_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataApertura)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataApertura_internal)
 
                 ' Login columns share the image-and-text class with the description columns and
                 ' hold plain strings.
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_APERTURA
 
-                    Me.ColonnaLoginOperatoreApertura = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreApertura_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreApertura.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreApertura.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreApertura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreApertura.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreApertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreApertura.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreApertura.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreApertura.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreApertura.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreApertura.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreApertura_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreApertura_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreApertura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreApertura_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreApertura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreApertura_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreApertura_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreApertura_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreApertura_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreApertura_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreApertura)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreApertura_internal)
 
 
                 ' The next deadline is built like the other date columns, so it sorts
                 ' chronologically only when the cells hold DateTime values.
                 Case IndiceColonnaTabellaChiamate.PROSSIMA_SCADENZA
 
-                    Me.ColonnaDataProssimaScadenza = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataProssimaScadenza.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataProssimaScadenza.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataProssimaScadenza.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataProssimaScadenza.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataProssimaScadenza.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataProssimaScadenza.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataProssimaScadenza.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataProssimaScadenza.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataProssimaScadenza.AutoSizeMode = False
-                    Me.ColonnaDataProssimaScadenza.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataProssimaScadenza_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataProssimaScadenza_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataProssimaScadenza_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataProssimaScadenza_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataProssimaScadenza_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataProssimaScadenza_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataProssimaScadenza_internal.AutoSizeMode = False
+                    Me.ColonnaDataProssimaScadenza_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataProssimaScadenza)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataProssimaScadenza_internal)
 
 
                 ' The call status is a plain text column, so it sorts alphabetically by its text,
                 ' not by any status order.
                 Case IndiceColonnaTabellaChiamate.STATO_CHIAMATA
 
-                    Me.ColonnaStatoChiamata = New DataGridViewTextBoxColumn()
-                    Me.ColonnaStatoChiamata.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaStatoChiamata.ValueType = "".GetType()
-                    Me.ColonnaStatoChiamata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaStatoChiamata.DefaultCellStyle.Format = ""
-                    Me.ColonnaStatoChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaStatoChiamata.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaStatoChiamata.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaStatoChiamata.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaStatoChiamata.AutoSizeMode = False
-                    Me.ColonnaStatoChiamata.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaStatoChiamata_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaStatoChiamata_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaStatoChiamata_internal.ValueType = "".GetType()
+                    Me.ColonnaStatoChiamata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaStatoChiamata_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaStatoChiamata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaStatoChiamata_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaStatoChiamata_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaStatoChiamata_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaStatoChiamata_internal.AutoSizeMode = False
+                    Me.ColonnaStatoChiamata_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaStatoChiamata)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaStatoChiamata_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_GRUPPO_SUPPORTO
 
                     Me.ColonnaDescrizioneGruppoSupporto = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneGruppoSupporto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneGruppoSupporto.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     Me.ColonnaDescrizioneGruppoSupporto.ValueType = "".GetType()
                     Me.ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                     Me.ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Format = ""
                     Me.ColonnaDescrizioneGruppoSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneGruppoSupporto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneGruppoSupporto.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneGruppoSupporto.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneGruppoSupporto.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
                     Me.ColonnaDescrizioneGruppoSupporto.AutoSizeMode = False
                     Me.ColonnaDescrizioneGruppoSupporto.SortMode = DataGridViewColumnSortMode.Automatic
 
@@ -245,719 +245,719 @@ Partial Public Class FormElencoChiamateEreditato350
 
                 Case IndiceColonnaTabellaChiamate.DATA_PRIMA_ASSEGNAZIONE
 
-                    Me.ColonnaDataPrimaAssegnazione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataPrimaAssegnazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataPrimaAssegnazione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataPrimaAssegnazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Like every date column, this one is typed DateTime so that its format and
                     ' chronological sorting apply.
-                    Me.ColonnaDataPrimaAssegnazione.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataPrimaAssegnazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataPrimaAssegnazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataPrimaAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataPrimaAssegnazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataPrimaAssegnazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataPrimaAssegnazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataPrimaAssegnazione.AutoSizeMode = False
-                    Me.ColonnaDataPrimaAssegnazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataPrimaAssegnazione_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataPrimaAssegnazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataPrimaAssegnazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataPrimaAssegnazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataPrimaAssegnazione_internal.AutoSizeMode = False
+                    Me.ColonnaDataPrimaAssegnazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataPrimaAssegnazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataPrimaAssegnazione_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNAZIONE
 
-                    Me.ColonnaLoginOperatoreAssegnazione = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreAssegnazione_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreAssegnazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreAssegnazione.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreAssegnazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreAssegnazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreAssegnazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreAssegnazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreAssegnazione.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreAssegnazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreAssegnazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAssegnazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAssegnazione_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ASSEGNATO
 
-                    Me.ColonnaLoginOperatoreAssegnato = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreAssegnato_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreAssegnato.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreAssegnato.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreAssegnato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreAssegnato.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreAssegnato.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreAssegnato.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreAssegnato.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreAssegnato.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreAssegnato_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreAssegnato_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreAssegnato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreAssegnato_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreAssegnato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreAssegnato_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreAssegnato_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreAssegnato_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreAssegnato_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreAssegnato_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAssegnato)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAssegnato_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_OPERATORE_ASSEGNATO
 
-                    Me.ColonnaDescrizioneOperatoreAssegnato = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneOperatoreAssegnato.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneOperatoreAssegnato.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneOperatoreAssegnato.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneOperatoreAssegnato.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneOperatoreAssegnato.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneOperatoreAssegnato.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneOperatoreAssegnato.AutoSizeMode = False
-                    Me.ColonnaDescrizioneOperatoreAssegnato.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneOperatoreAssegnato_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOperatoreAssegnato)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOperatoreAssegnato_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE
 
-                    Me.ColonnaDataSospensione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataSospensione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataSospensione.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataSospensione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataSospensione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataSospensione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataSospensione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataSospensione.AutoSizeMode = False
-                    Me.ColonnaDataSospensione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataSospensione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataSospensione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataSospensione_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataSospensione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataSospensione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataSospensione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataSospensione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataSospensione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataSospensione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataSospensione_internal.AutoSizeMode = False
+                    Me.ColonnaDataSospensione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataSospensione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataSospensione_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_SOSPENSIONE
 
-                    Me.ColonnaLoginOperatoreSospensione = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreSospensione_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreSospensione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreSospensione.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreSospensione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreSospensione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaLoginOperatoreSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreSospensione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreSospensione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreSospensione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreSospensione.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreSospensione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreSospensione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreSospensione_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreSospensione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreSospensione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreSospensione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreSospensione_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreSospensione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreSospensione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreSospensione_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_SOSPENSIONE
 
-                    Me.ColonnaDescrizioneSospensione = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneSospensione_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneSospensione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneSospensione.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneSospensione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneSospensione.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneSospensione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneSospensione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneSospensione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneSospensione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneSospensione.AutoSizeMode = False
-                    Me.ColonnaDescrizioneSospensione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneSospensione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneSospensione_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneSospensione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneSospensione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneSospensione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneSospensione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneSospensione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneSospensione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneSospensione_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneSospensione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneSospensione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneSospensione_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DATA_CHIUSURA
 
-                    Me.ColonnaDataChiusura = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataChiusura.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataChiusura.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataChiusura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataChiusura.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataChiusura.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataChiusura.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataChiusura.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataChiusura.AutoSizeMode = False
-                    Me.ColonnaDataChiusura.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataChiusura_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataChiusura_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataChiusura_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataChiusura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataChiusura_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataChiusura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataChiusura_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataChiusura_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataChiusura_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataChiusura_internal.AutoSizeMode = False
+                    Me.ColonnaDataChiusura_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataChiusura)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataChiusura_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_CHIUSURA
 
-                    Me.ColonnaLoginOperatoreChiusura = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreChiusura_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreChiusura.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreChiusura.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreChiusura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreChiusura.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreChiusura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreChiusura.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreChiusura.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreChiusura.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreChiusura.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreChiusura.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreChiusura_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreChiusura_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreChiusura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreChiusura_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreChiusura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreChiusura_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreChiusura_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreChiusura_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreChiusura_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreChiusura_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreChiusura)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreChiusura_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_CONTRATTO
 
-                    Me.ColonnaDescrizioneContratto = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneContratto_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneContratto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneContratto.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneContratto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneContratto.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneContratto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneContratto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneContratto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneContratto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneContratto.AutoSizeMode = False
-                    Me.ColonnaDescrizioneContratto.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneContratto_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneContratto_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneContratto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneContratto_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneContratto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneContratto_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneContratto_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneContratto_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneContratto_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneContratto_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneContratto)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneContratto_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA
 
-                    Me.ColonnaDescrizionePriorità = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizionePriorità_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizionePriorità.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizionePriorità.ValueType = "".GetType()
-                    Me.ColonnaDescrizionePriorità.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizionePriorità.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizionePriorità.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizionePriorità.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizionePriorità.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizionePriorità.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizionePriorità.AutoSizeMode = False
-                    Me.ColonnaDescrizionePriorità.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizionePriorità_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizionePriorità_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizionePriorità_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizionePriorità_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizionePriorità_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizionePriorità_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizionePriorità_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizionePriorità_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizionePriorità_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizionePriorità_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizionePriorità)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizionePriorità_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA
 
-                    Me.ColonnaDescrizioneCopertura = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneCopertura_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneCopertura.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneCopertura.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneCopertura.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneCopertura.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneCopertura.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneCopertura.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneCopertura.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneCopertura.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneCopertura.AutoSizeMode = False
-                    Me.ColonnaDescrizioneCopertura.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneCopertura_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneCopertura_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneCopertura_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneCopertura_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneCopertura_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneCopertura_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneCopertura_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneCopertura)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneCopertura_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1
 
-                    Me.ColonnaDescrizioneFlag1 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneFlag1_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneFlag1.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneFlag1.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneFlag1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneFlag1.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneFlag1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneFlag1.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneFlag1.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneFlag1.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneFlag1.AutoSizeMode = False
-                    Me.ColonnaDescrizioneFlag1.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneFlag1_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneFlag1_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneFlag1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneFlag1_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneFlag1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneFlag1_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneFlag1_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneFlag1_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneFlag1_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneFlag1_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag1)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag1_internal)
 
 
                 ' Note columns are plain text boxes with no format, left-aligned, and sort
                 ' alphabetically.
                 Case IndiceColonnaTabellaChiamate.NOTE_FLAG1
 
-                    Me.ColonnaNoteFlag1 = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteFlag1.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteFlag1.ValueType = "".GetType()
-                    Me.ColonnaNoteFlag1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteFlag1.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteFlag1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteFlag1.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteFlag1.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteFlag1.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteFlag1.AutoSizeMode = False
-                    Me.ColonnaNoteFlag1.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteFlag1_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteFlag1_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteFlag1_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteFlag1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteFlag1_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteFlag1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteFlag1_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteFlag1_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteFlag1_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteFlag1_internal.AutoSizeMode = False
+                    Me.ColonnaNoteFlag1_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag1)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag1_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG2
 
-                    Me.ColonnaDescrizioneFlag2 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneFlag2_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneFlag2.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneFlag2.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneFlag2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneFlag2.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneFlag2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneFlag2.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneFlag2.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneFlag2.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneFlag2.AutoSizeMode = False
-                    Me.ColonnaDescrizioneFlag2.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneFlag2_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneFlag2_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneFlag2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneFlag2_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneFlag2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneFlag2_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneFlag2_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneFlag2_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneFlag2_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneFlag2_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag2)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag2_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.NOTE_FLAG2
 
-                    Me.ColonnaNoteFlag2 = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteFlag2.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteFlag2.ValueType = "".GetType()
-                    Me.ColonnaNoteFlag2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteFlag2.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteFlag2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteFlag2.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteFlag2.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteFlag2.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteFlag2.AutoSizeMode = False
-                    Me.ColonnaNoteFlag2.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteFlag2_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteFlag2_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteFlag2_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteFlag2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteFlag2_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteFlag2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteFlag2_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteFlag2_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteFlag2_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteFlag2_internal.AutoSizeMode = False
+                    Me.ColonnaNoteFlag2_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag2)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag2_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG3
 
-                    Me.ColonnaDescrizioneFlag3 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneFlag3_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneFlag3.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneFlag3.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneFlag3.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneFlag3.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneFlag3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneFlag3.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneFlag3.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneFlag3.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneFlag3.AutoSizeMode = False
-                    Me.ColonnaDescrizioneFlag3.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneFlag3_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneFlag3_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneFlag3_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneFlag3_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneFlag3_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneFlag3_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneFlag3_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneFlag3_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneFlag3_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneFlag3_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag3)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFlag3_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.NOTE_FLAG3
 
-                    Me.ColonnaNoteFlag3 = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteFlag3.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteFlag3.ValueType = "".GetType()
-                    Me.ColonnaNoteFlag3.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteFlag3.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteFlag3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteFlag3.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteFlag3.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteFlag3.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteFlag3.AutoSizeMode = False
-                    Me.ColonnaNoteFlag3.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteFlag3_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteFlag3_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteFlag3_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteFlag3_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteFlag3_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteFlag3_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteFlag3_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteFlag3_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteFlag3_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteFlag3_internal.AutoSizeMode = False
+                    Me.ColonnaNoteFlag3_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag3)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteFlag3_internal)
 
                 ' This is one of the two duration columns, the other being DURATA_LAVORAZIONE.
                 ' Both are typed TimeSpan, use FormatoIntervalloBreve and are right-aligned.
                 Case IndiceColonnaTabellaChiamate.DURATA_SOSPENSIONE
 
-                    Me.ColonnaMinutiSospensioneTotali = New DataGridViewTextBoxColumn()
-                    Me.ColonnaMinutiSospensioneTotali.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaMinutiSospensioneTotali_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaMinutiSospensioneTotali_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' TimeSpan.Zero.GetType() is TimeSpan. The duration format below applies only
                     ' when the cell holds a TimeSpan, for example TimeSpan.FromMinutes(90) for an
                     ' hour and a half; a plain number in the cell is not read as a duration.
-                    Me.ColonnaMinutiSospensioneTotali.ValueType = System.TimeSpan.Zero.GetType()
-                    Me.ColonnaMinutiSospensioneTotali.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaMinutiSospensioneTotali_internal.ValueType = System.TimeSpan.Zero.GetType()
+                    Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                     ' TimeSpan custom formats need literal characters escaped, so a pattern like
                     ' "hh\:mm" renders 90 minutes as 01:30. Whole days are held apart from hours,
                     ' so 26 hours under "hh\:mm" shows as 02:00 unless the pattern includes "d".
-                    Me.ColonnaMinutiSospensioneTotali.DefaultCellStyle.Format = ChiaviRegistro.FormatoIntervalloBreve
+                    Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
                     ' Durations are right-aligned like numbers, so values of different lengths
                     ' line up at the right edge.
-                    Me.ColonnaMinutiSospensioneTotali.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaMinutiSospensioneTotali.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaMinutiSospensioneTotali.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaMinutiSospensioneTotali.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaMinutiSospensioneTotali.AutoSizeMode = False
-                    Me.ColonnaMinutiSospensioneTotali.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaMinutiSospensioneTotali_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaMinutiSospensioneTotali_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaMinutiSospensioneTotali_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaMinutiSospensioneTotali_internal.AutoSizeMode = False
+                    Me.ColonnaMinutiSospensioneTotali_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaMinutiSospensioneTotali)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaMinutiSospensioneTotali_internal)
 
 
                 ' The call-type code is held as text, so codes sort alphabetically: "10" comes
                 ' before "9".
                 Case IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA
 
-                    Me.ColonnaCodiceTipoChiamata = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
-                    Me.ColonnaCodiceTipoChiamata.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaCodiceTipoChiamata.ValueType = "".GetType()
-                    Me.ColonnaCodiceTipoChiamata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaCodiceTipoChiamata.DefaultCellStyle.Format = ""
-                    Me.ColonnaCodiceTipoChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaCodiceTipoChiamata.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaCodiceTipoChiamata.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaCodiceTipoChiamata.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaCodiceTipoChiamata.AutoSizeMode = False
-                    Me.ColonnaCodiceTipoChiamata.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaCodiceTipoChiamata_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaCodiceTipoChiamata_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaCodiceTipoChiamata_internal.ValueType = "".GetType()
+                    Me.ColonnaCodiceTipoChiamata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaCodiceTipoChiamata_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaCodiceTipoChiamata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaCodiceTipoChiamata_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaCodiceTipoChiamata_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaCodiceTipoChiamata_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaCodiceTipoChiamata_internal.AutoSizeMode = False
+                    Me.ColonnaCodiceTipoChiamata_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaCodiceTipoChiamata)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaCodiceTipoChiamata_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA
 
-                    Me.ColonnaDescrizioneTipoChiamata = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoChiamata_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoChiamata.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoChiamata.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoChiamata.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoChiamata.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoChiamata.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoChiamata.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoChiamata.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoChiamata.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoChiamata.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoChiamata.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoChiamata_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoChiamata_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoChiamata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoChiamata_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoChiamata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoChiamata_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoChiamata_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoChiamata_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoChiamata_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoChiamata_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoChiamata)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoChiamata_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DATA_ASSEGNAZIONE_CORRENTE
 
-                    Me.ColonnaDataAssegnazioneCorrente = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataAssegnazioneCorrente.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataAssegnazioneCorrente.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataAssegnazioneCorrente.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataAssegnazioneCorrente.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataAssegnazioneCorrente.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataAssegnazioneCorrente.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataAssegnazioneCorrente.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataAssegnazioneCorrente.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataAssegnazioneCorrente.AutoSizeMode = False
-                    Me.ColonnaDataAssegnazioneCorrente.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataAssegnazioneCorrente_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataAssegnazioneCorrente_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataAssegnazioneCorrente_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataAssegnazioneCorrente_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataAssegnazioneCorrente_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataAssegnazioneCorrente_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataAssegnazioneCorrente_internal.AutoSizeMode = False
+                    Me.ColonnaDataAssegnazioneCorrente_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataAssegnazioneCorrente)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataAssegnazioneCorrente_internal)
 
                 ' The object type is shown as plain text in a text-box column rather than in the
                 ' image-and-text class used for descriptions.
                 Case IndiceColonnaTabellaChiamate.TIPO_OGGETTO
 
-                    Me.ColonnaTipoOggetto = New DataGridViewTextBoxColumn()
-                    Me.ColonnaTipoOggetto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaTipoOggetto.ValueType = "".GetType()
-                    Me.ColonnaTipoOggetto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaTipoOggetto.DefaultCellStyle.Format = ""
-                    Me.ColonnaTipoOggetto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaTipoOggetto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaTipoOggetto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaTipoOggetto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaTipoOggetto.AutoSizeMode = False
-                    Me.ColonnaTipoOggetto.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaTipoOggetto_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaTipoOggetto_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaTipoOggetto_internal.ValueType = "".GetType()
+                    Me.ColonnaTipoOggetto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaTipoOggetto_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaTipoOggetto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaTipoOggetto_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaTipoOggetto_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaTipoOggetto_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaTipoOggetto_internal.AutoSizeMode = False
+                    Me.ColonnaTipoOggetto_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTipoOggetto)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTipoOggetto_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_OGGETTO
 
-                    Me.ColonnaDescrizioneOggetto = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneOggetto_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneOggetto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneOggetto.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneOggetto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneOggetto.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneOggetto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneOggetto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneOggetto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneOggetto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneOggetto.AutoSizeMode = False
-                    Me.ColonnaDescrizioneOggetto.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneOggetto_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneOggetto_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneOggetto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneOggetto_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneOggetto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneOggetto_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneOggetto_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneOggetto_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneOggetto_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneOggetto_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOggetto)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneOggetto_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO
 
-                    Me.ColonnaDescrizionePostazioneContatto = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizionePostazioneContatto_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizionePostazioneContatto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizionePostazioneContatto.ValueType = "".GetType()
-                    Me.ColonnaDescrizionePostazioneContatto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizionePostazioneContatto.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizionePostazioneContatto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizionePostazioneContatto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizionePostazioneContatto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizionePostazioneContatto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizionePostazioneContatto.AutoSizeMode = False
-                    Me.ColonnaDescrizionePostazioneContatto.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizionePostazioneContatto_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizionePostazioneContatto_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizionePostazioneContatto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizionePostazioneContatto_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizionePostazioneContatto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizionePostazioneContatto_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizionePostazioneContatto_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizionePostazioneContatto_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizionePostazioneContatto_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizionePostazioneContatto_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizionePostazioneContatto)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizionePostazioneContatto_internal)
 
                 ' The alternative contact fields (name, phone, email, address, notes) are all
                 ' plain text columns. Phone numbers are strings here, so leading zeros and symbols
                 ' are kept.
                 Case IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO
 
-                    Me.ColonnaNomeContattoAlternativo = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNomeContattoAlternativo.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNomeContattoAlternativo.ValueType = "".GetType()
-                    Me.ColonnaNomeContattoAlternativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNomeContattoAlternativo.DefaultCellStyle.Format = ""
-                    Me.ColonnaNomeContattoAlternativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNomeContattoAlternativo.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNomeContattoAlternativo.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNomeContattoAlternativo.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNomeContattoAlternativo.AutoSizeMode = False
-                    Me.ColonnaNomeContattoAlternativo.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNomeContattoAlternativo_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNomeContattoAlternativo_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNomeContattoAlternativo_internal.ValueType = "".GetType()
+                    Me.ColonnaNomeContattoAlternativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNomeContattoAlternativo_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNomeContattoAlternativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNomeContattoAlternativo_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNomeContattoAlternativo_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNomeContattoAlternativo_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNomeContattoAlternativo_internal.AutoSizeMode = False
+                    Me.ColonnaNomeContattoAlternativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNomeContattoAlternativo)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNomeContattoAlternativo_internal)
 
 
                 ' Because the phone number is held as text, a value like 0039... keeps its leading
                 ' zeros. Sorting is by character, not by numeric value.
                 Case IndiceColonnaTabellaChiamate.TELEFONO_CONTATTO_ALTERNATIVO
 
-                    Me.ColonnaTelefonoContattoAlternativo = New DataGridViewTextBoxColumn()
-                    Me.ColonnaTelefonoContattoAlternativo.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaTelefonoContattoAlternativo.ValueType = "".GetType()
-                    Me.ColonnaTelefonoContattoAlternativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaTelefonoContattoAlternativo.DefaultCellStyle.Format = ""
-                    Me.ColonnaTelefonoContattoAlternativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaTelefonoContattoAlternativo.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaTelefonoContattoAlternativo.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaTelefonoContattoAlternativo.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaTelefonoContattoAlternativo.AutoSizeMode = False
-                    Me.ColonnaTelefonoContattoAlternativo.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaTelefonoContattoAlternativo_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaTelefonoContattoAlternativo_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaTelefonoContattoAlternativo_internal.ValueType = "".GetType()
+                    Me.ColonnaTelefonoContattoAlternativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaTelefonoContattoAlternativo_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaTelefonoContattoAlternativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaTelefonoContattoAlternativo_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaTelefonoContattoAlternativo_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaTelefonoContattoAlternativo_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaTelefonoContattoAlternativo_internal.AutoSizeMode = False
+                    Me.ColonnaTelefonoContattoAlternativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTelefonoContattoAlternativo)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTelefonoContattoAlternativo_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.EMAIL_CONTATTO_ALTERNATIVO
 
-                    Me.ColonnaEMailContattoAlternativo = New DataGridViewTextBoxColumn()
-                    Me.ColonnaEMailContattoAlternativo.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaEMailContattoAlternativo.ValueType = "".GetType()
-                    Me.ColonnaEMailContattoAlternativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaEMailContattoAlternativo.DefaultCellStyle.Format = ""
-                    Me.ColonnaEMailContattoAlternativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaEMailContattoAlternativo.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaEMailContattoAlternativo.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaEMailContattoAlternativo.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaEMailContattoAlternativo.AutoSizeMode = False
-                    Me.ColonnaEMailContattoAlternativo.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaEMailContattoAlternativo_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaEMailContattoAlternativo_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaEMailContattoAlternativo_internal.ValueType = "".GetType()
+                    Me.ColonnaEMailContattoAlternativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaEMailContattoAlternativo_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaEMailContattoAlternativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaEMailContattoAlternativo_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaEMailContattoAlternativo_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaEMailContattoAlternativo_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaEMailContattoAlternativo_internal.AutoSizeMode = False
+                    Me.ColonnaEMailContattoAlternativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaEMailContattoAlternativo)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaEMailContattoAlternativo_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.INDIRIZZO_CONTATTO_ALTERNATIVO
 
-                    Me.ColonnaIndirizzoContattoAlternativo = New DataGridViewTextBoxColumn()
-                    Me.ColonnaIndirizzoContattoAlternativo.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaIndirizzoContattoAlternativo.ValueType = "".GetType()
-                    Me.ColonnaIndirizzoContattoAlternativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaIndirizzoContattoAlternativo.DefaultCellStyle.Format = ""
-                    Me.ColonnaIndirizzoContattoAlternativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaIndirizzoContattoAlternativo.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaIndirizzoContattoAlternativo.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaIndirizzoContattoAlternativo.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaIndirizzoContattoAlternativo.AutoSizeMode = False
-                    Me.ColonnaIndirizzoContattoAlternativo.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaIndirizzoContattoAlternativo_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.ValueType = "".GetType()
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.AutoSizeMode = False
+                    Me.ColonnaIndirizzoContattoAlternativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaIndirizzoContattoAlternativo)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaIndirizzoContattoAlternativo_internal)
 
                 Case IndiceColonnaTabellaChiamate.NOTE_CONTATTO_ALTERNATIVO
 
-                    Me.ColonnaNoteContattoAlternativo = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteContattoAlternativo.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteContattoAlternativo.ValueType = "".GetType()
-                    Me.ColonnaNoteContattoAlternativo.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteContattoAlternativo.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteContattoAlternativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteContattoAlternativo.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteContattoAlternativo.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteContattoAlternativo.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteContattoAlternativo.AutoSizeMode = False
-                    Me.ColonnaNoteContattoAlternativo.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteContattoAlternativo_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteContattoAlternativo_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteContattoAlternativo_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteContattoAlternativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteContattoAlternativo_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteContattoAlternativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteContattoAlternativo_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteContattoAlternativo_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteContattoAlternativo_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteContattoAlternativo_internal.AutoSizeMode = False
+                    Me.ColonnaNoteContattoAlternativo_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteContattoAlternativo)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteContattoAlternativo_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA1
 
-                    Me.ColonnaDescrizioneTipoProblema1 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoProblema1_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoProblema1.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoProblema1.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoProblema1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoProblema1.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoProblema1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoProblema1.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoProblema1.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoProblema1.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoProblema1.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoProblema1.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoProblema1_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoProblema1_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoProblema1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoProblema1_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoProblema1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoProblema1_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoProblema1_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoProblema1_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoProblema1_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoProblema1_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema1)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema1_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA2
 
-                    Me.ColonnaDescrizioneTipoProblema2 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoProblema2_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoProblema2.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoProblema2.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoProblema2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoProblema2.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoProblema2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoProblema2.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoProblema2.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoProblema2.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoProblema2.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoProblema2.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoProblema2_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoProblema2_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoProblema2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoProblema2_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoProblema2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoProblema2_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoProblema2_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoProblema2_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoProblema2_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoProblema2_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema2)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema2_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_PROBLEMA3
 
-                    Me.ColonnaDescrizioneTipoProblema3 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoProblema3_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoProblema3.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoProblema3.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoProblema3.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoProblema3.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoProblema3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoProblema3.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoProblema3.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoProblema3.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoProblema3.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoProblema3.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoProblema3_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoProblema3_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoProblema3_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoProblema3_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoProblema3_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoProblema3_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoProblema3_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoProblema3_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoProblema3_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoProblema3_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema3)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoProblema3_internal)
 
                 Case IndiceColonnaTabellaChiamate.TITOLO_PROBLEMA
 
-                    Me.ColonnaTitoloProblema = New DataGridViewTextBoxColumn()
-                    Me.ColonnaTitoloProblema.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaTitoloProblema.ValueType = "".GetType()
-                    Me.ColonnaTitoloProblema.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaTitoloProblema.DefaultCellStyle.Format = ""
-                    Me.ColonnaTitoloProblema.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaTitoloProblema.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaTitoloProblema.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaTitoloProblema.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaTitoloProblema.AutoSizeMode = False
-                    Me.ColonnaTitoloProblema.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaTitoloProblema_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaTitoloProblema_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaTitoloProblema_internal.ValueType = "".GetType()
+                    Me.ColonnaTitoloProblema_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaTitoloProblema_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaTitoloProblema_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaTitoloProblema_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaTitoloProblema_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaTitoloProblema_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaTitoloProblema_internal.AutoSizeMode = False
+                    Me.ColonnaTitoloProblema_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTitoloProblema)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaTitoloProblema_internal)
 
                 Case IndiceColonnaTabellaChiamate.NOTE_PROBLEMA
 
-                    Me.ColonnaNoteProblema = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteProblema.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteProblema.ValueType = "".GetType()
-                    Me.ColonnaNoteProblema.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteProblema.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteProblema.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteProblema.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteProblema.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteProblema.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteProblema.AutoSizeMode = False
-                    Me.ColonnaNoteProblema.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteProblema_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteProblema_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteProblema_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteProblema_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteProblema_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteProblema_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteProblema_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteProblema_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteProblema_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteProblema_internal.AutoSizeMode = False
+                    Me.ColonnaNoteProblema_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteProblema)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteProblema_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO1
 
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoGruppoSupporto1.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoGruppoSupporto1_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoGruppoSupporto1)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoGruppoSupporto1_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO2
 
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoGruppoSupporto2.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoGruppoSupporto2_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoGruppoSupporto2)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoGruppoSupporto2_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_ANNULLAMENTO
 
-                    Me.ColonnaDataAnnullamento = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataAnnullamento.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataAnnullamento.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataAnnullamento.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataAnnullamento.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataAnnullamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataAnnullamento.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataAnnullamento.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataAnnullamento.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataAnnullamento.AutoSizeMode = False
-                    Me.ColonnaDataAnnullamento.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataAnnullamento_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataAnnullamento_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataAnnullamento_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataAnnullamento_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataAnnullamento_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataAnnullamento_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataAnnullamento_internal.AutoSizeMode = False
+                    Me.ColonnaDataAnnullamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataAnnullamento)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataAnnullamento_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_ANNULLAMENTO
 
-                    Me.ColonnaLoginOperatoreAnnullamento = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreAnnullamento_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreAnnullamento.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreAnnullamento.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreAnnullamento.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreAnnullamento.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreAnnullamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreAnnullamento.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreAnnullamento.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreAnnullamento.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreAnnullamento.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreAnnullamento.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreAnnullamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAnnullamento)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreAnnullamento_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_PRIMA_LAVORAZIONE
 
-                    Me.ColonnaDataPrimaLavorazione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataPrimaLavorazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataPrimaLavorazione.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataPrimaLavorazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataPrimaLavorazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataPrimaLavorazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataPrimaLavorazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataPrimaLavorazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataPrimaLavorazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataPrimaLavorazione.AutoSizeMode = False
-                    Me.ColonnaDataPrimaLavorazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataPrimaLavorazione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataPrimaLavorazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataPrimaLavorazione_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataPrimaLavorazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataPrimaLavorazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataPrimaLavorazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataPrimaLavorazione_internal.AutoSizeMode = False
+                    Me.ColonnaDataPrimaLavorazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataPrimaLavorazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataPrimaLavorazione_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_LAVORAZIONE_CORRENTE
 
-                    Me.ColonnaDataLavorazioneCorrente = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataLavorazioneCorrente.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataLavorazioneCorrente.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataLavorazioneCorrente.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataLavorazioneCorrente.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataLavorazioneCorrente.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataLavorazioneCorrente.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataLavorazioneCorrente.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataLavorazioneCorrente.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataLavorazioneCorrente.AutoSizeMode = False
-                    Me.ColonnaDataLavorazioneCorrente.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataLavorazioneCorrente_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataLavorazioneCorrente_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataLavorazioneCorrente_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataLavorazioneCorrente_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataLavorazioneCorrente_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataLavorazioneCorrente_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataLavorazioneCorrente_internal.AutoSizeMode = False
+                    Me.ColonnaDataLavorazioneCorrente_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataLavorazioneCorrente)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataLavorazioneCorrente_internal)
 
                 ' The processing duration is typed TimeSpan and right-aligned, matching
                 ' DURATA_SOSPENSIONE.
@@ -965,299 +965,299 @@ Partial Public Class FormElencoChiamateEreditato350
 
                     ' A cell must hold a TimeSpan for the interval format to apply, for example
                     ' TimeSpan.FromHours(2.5) for two and a half hours.
-                    Me.ColonnaMinutiLavorazioneTotale = New DataGridViewTextBoxColumn()
-                    Me.ColonnaMinutiLavorazioneTotale.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaMinutiLavorazioneTotale.ValueType = System.TimeSpan.Zero.GetType()
-                    Me.ColonnaMinutiLavorazioneTotale.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaMinutiLavorazioneTotale.DefaultCellStyle.Format = ChiaviRegistro.FormatoIntervalloBreve
-                    Me.ColonnaMinutiLavorazioneTotale.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaMinutiLavorazioneTotale.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaMinutiLavorazioneTotale.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaMinutiLavorazioneTotale.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaMinutiLavorazioneTotale.AutoSizeMode = False
-                    Me.ColonnaMinutiLavorazioneTotale.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaMinutiLavorazioneTotale_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaMinutiLavorazioneTotale_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaMinutiLavorazioneTotale_internal.ValueType = System.TimeSpan.Zero.GetType()
+                    Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
+                    Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaMinutiLavorazioneTotale_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaMinutiLavorazioneTotale_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaMinutiLavorazioneTotale_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaMinutiLavorazioneTotale_internal.AutoSizeMode = False
+                    Me.ColonnaMinutiLavorazioneTotale_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaMinutiLavorazioneTotale)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaMinutiLavorazioneTotale_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE1
 
-                    Me.ColonnaDescrizioneTipoSoluzione1 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoSoluzione1.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoSoluzione1.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoSoluzione1.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoSoluzione1.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoSoluzione1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoSoluzione1.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoSoluzione1.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoSoluzione1.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoSoluzione1.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoSoluzione1.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoSoluzione1_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione1)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione1_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE2
 
-                    Me.ColonnaDescrizioneTipoSoluzione2 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoSoluzione2.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoSoluzione2.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoSoluzione2.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoSoluzione2.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoSoluzione2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoSoluzione2.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoSoluzione2.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoSoluzione2.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoSoluzione2.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoSoluzione2.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoSoluzione2_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione2)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione2_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_SOLUZIONE3
 
-                    Me.ColonnaDescrizioneTipoSoluzione3 = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneTipoSoluzione3.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneTipoSoluzione3.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneTipoSoluzione3.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneTipoSoluzione3.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneTipoSoluzione3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneTipoSoluzione3.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneTipoSoluzione3.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneTipoSoluzione3.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneTipoSoluzione3.AutoSizeMode = False
-                    Me.ColonnaDescrizioneTipoSoluzione3.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneTipoSoluzione3_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione3)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneTipoSoluzione3_internal)
 
                 Case IndiceColonnaTabellaChiamate.NOTE_SOLUZIONE
 
-                    Me.ColonnaNoteSoluzione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaNoteSoluzione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaNoteSoluzione.ValueType = "".GetType()
-                    Me.ColonnaNoteSoluzione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaNoteSoluzione.DefaultCellStyle.Format = ""
-                    Me.ColonnaNoteSoluzione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaNoteSoluzione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaNoteSoluzione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaNoteSoluzione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaNoteSoluzione.AutoSizeMode = False
-                    Me.ColonnaNoteSoluzione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaNoteSoluzione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaNoteSoluzione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaNoteSoluzione_internal.ValueType = "".GetType()
+                    Me.ColonnaNoteSoluzione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaNoteSoluzione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaNoteSoluzione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaNoteSoluzione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaNoteSoluzione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaNoteSoluzione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaNoteSoluzione_internal.AutoSizeMode = False
+                    Me.ColonnaNoteSoluzione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteSoluzione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaNoteSoluzione_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_VALUTAZIONE
 
-                    Me.ColonnaDataValutazione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataValutazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataValutazione.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataValutazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataValutazione.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataValutazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataValutazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataValutazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataValutazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataValutazione.AutoSizeMode = False
-                    Me.ColonnaDataValutazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataValutazione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataValutazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataValutazione_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataValutazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataValutazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataValutazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataValutazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataValutazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataValutazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataValutazione_internal.AutoSizeMode = False
+                    Me.ColonnaDataValutazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataValutazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataValutazione_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_VALUTAZIONE
 
-                    Me.ColonnaLoginOperatoreValutazione = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreValutazione_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreValutazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreValutazione.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreValutazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreValutazione.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreValutazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreValutazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreValutazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreValutazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreValutazione.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreValutazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreValutazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreValutazione_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreValutazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreValutazione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreValutazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreValutazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreValutazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreValutazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreValutazione_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreValutazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreValutazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreValutazione_internal)
 
                 ' The rating is stored in a Byte, right-aligned with no format.
                 Case IndiceColonnaTabellaChiamate.VALUTAZIONE
 
-                    Me.ColonnaValutazione = New DataGridViewTextBoxColumn()
-                    Me.ColonnaValutazione.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaValutazione_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaValutazione_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Byte holds 0 to 255. An edited value outside that range cannot be parsed
                     ' into the cell, and the grid reports it as a data error instead of storing
                     ' it.
-                    Me.ColonnaValutazione.ValueType = GetType(System.Byte)
-                    Me.ColonnaValutazione.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaValutazione.DefaultCellStyle.Format = ""
-                    Me.ColonnaValutazione.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaValutazione.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaValutazione.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaValutazione.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaValutazione.AutoSizeMode = False
-                    Me.ColonnaValutazione.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaValutazione_internal.ValueType = GetType(System.Byte)
+                    Me.ColonnaValutazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaValutazione_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaValutazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaValutazione_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaValutazione_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaValutazione_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaValutazione_internal.AutoSizeMode = False
+                    Me.ColonnaValutazione_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaValutazione)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaValutazione_internal)
 
                 Case IndiceColonnaTabellaChiamate.DESCRIZIONE_FORNITORE_SUPPORTO
 
-                    Me.ColonnaDescrizioneFornitoreSupporto = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaDescrizioneFornitoreSupporto.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDescrizioneFornitoreSupporto.ValueType = "".GetType()
-                    Me.ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Format = ""
-                    Me.ColonnaDescrizioneFornitoreSupporto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDescrizioneFornitoreSupporto.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDescrizioneFornitoreSupporto.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDescrizioneFornitoreSupporto.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDescrizioneFornitoreSupporto.AutoSizeMode = False
-                    Me.ColonnaDescrizioneFornitoreSupporto.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.ValueType = "".GetType()
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.AutoSizeMode = False
+                    Me.ColonnaDescrizioneFornitoreSupporto_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFornitoreSupporto)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDescrizioneFornitoreSupporto_internal)
 
                 ' The external call code is free text and sorts alphabetically.
                 Case IndiceColonnaTabellaChiamate.CODICE_CHIAMATA_ESTERNA
 
-                    Me.ColonnaCodiceChiamataEsterna = New DataGridViewTextBoxColumn()
-                    Me.ColonnaCodiceChiamataEsterna.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaCodiceChiamataEsterna.ValueType = "".GetType()
-                    Me.ColonnaCodiceChiamataEsterna.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaCodiceChiamataEsterna.DefaultCellStyle.Format = ""
-                    Me.ColonnaCodiceChiamataEsterna.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaCodiceChiamataEsterna.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaCodiceChiamataEsterna.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaCodiceChiamataEsterna.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaCodiceChiamataEsterna.AutoSizeMode = False
-                    Me.ColonnaCodiceChiamataEsterna.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaCodiceChiamataEsterna_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaCodiceChiamataEsterna_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaCodiceChiamataEsterna_internal.ValueType = "".GetType()
+                    Me.ColonnaCodiceChiamataEsterna_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaCodiceChiamataEsterna_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaCodiceChiamataEsterna_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaCodiceChiamataEsterna_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaCodiceChiamataEsterna_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaCodiceChiamataEsterna_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaCodiceChiamataEsterna_internal.AutoSizeMode = False
+                    Me.ColonnaCodiceChiamataEsterna_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaCodiceChiamataEsterna)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaCodiceChiamataEsterna_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_SCADENZA_ATTIVITA
 
-                    Me.ColonnaDataScadenzaAttività = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataScadenzaAttività.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataScadenzaAttività.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataScadenzaAttività.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataScadenzaAttività.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataScadenzaAttività.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataScadenzaAttività.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataScadenzaAttività.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataScadenzaAttività.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataScadenzaAttività.AutoSizeMode = False
-                    Me.ColonnaDataScadenzaAttività.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataScadenzaAttività_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataScadenzaAttività_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataScadenzaAttività_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataScadenzaAttività_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataScadenzaAttività_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataScadenzaAttività_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataScadenzaAttività_internal.AutoSizeMode = False
+                    Me.ColonnaDataScadenzaAttività_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataScadenzaAttività)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataScadenzaAttività_internal)
 
                 ' The completion percentage is a Byte column, right-aligned, and shows the bare
                 ' number.
                 Case IndiceColonnaTabellaChiamate.PERCENTUALE_COMPLETAMENTO
 
-                    Me.ColonnaPercentualeCompletamento = New DataGridViewTextBoxColumn()
-                    Me.ColonnaPercentualeCompletamento.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaPercentualeCompletamento_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaPercentualeCompletamento_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
                     ' Byte covers the 0 to 100 range of a percentage, with room to spare up to
                     ' 255. Nothing here limits the value to 100.
-                    Me.ColonnaPercentualeCompletamento.ValueType = GetType(System.Byte)
-                    Me.ColonnaPercentualeCompletamento.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaPercentualeCompletamento_internal.ValueType = GetType(System.Byte)
+                    Me.ColonnaPercentualeCompletamento_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                     ' With an empty format the value is shown bare, so 75 appears as 75 rather
                     ' than 75 %. The header text is the only place where the unit can appear.
-                    Me.ColonnaPercentualeCompletamento.DefaultCellStyle.Format = ""
-                    Me.ColonnaPercentualeCompletamento.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Me.ColonnaPercentualeCompletamento.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaPercentualeCompletamento.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaPercentualeCompletamento.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaPercentualeCompletamento.AutoSizeMode = False
-                    Me.ColonnaPercentualeCompletamento.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaPercentualeCompletamento_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaPercentualeCompletamento_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Me.ColonnaPercentualeCompletamento_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaPercentualeCompletamento_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaPercentualeCompletamento_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaPercentualeCompletamento_internal.AutoSizeMode = False
+                    Me.ColonnaPercentualeCompletamento_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaPercentualeCompletamento)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaPercentualeCompletamento_internal)
 
                 Case IndiceColonnaTabellaChiamate.DATA_MODIFICA
 
-                    Me.ColonnaDataModifica = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataModifica.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataModifica.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataModifica.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataModifica.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataModifica.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataModifica.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataModifica.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataModifica.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataModifica.AutoSizeMode = False
-                    Me.ColonnaDataModifica.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataModifica_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataModifica_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataModifica_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataModifica_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataModifica_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataModifica_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataModifica_internal.AutoSizeMode = False
+                    Me.ColonnaDataModifica_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataModifica)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataModifica_internal)
 
                 Case IndiceColonnaTabellaChiamate.LOGIN_OPERATORE_MODIFICA
 
-                    Me.ColonnaLoginOperatoreModifica = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
+                    Me.ColonnaLoginOperatoreModifica_internal = New LanleRix.ImageControls.DataGridViewImageAndTextColumn()
 
-                    Me.ColonnaLoginOperatoreModifica.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaLoginOperatoreModifica.ValueType = "".GetType()
-                    Me.ColonnaLoginOperatoreModifica.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaLoginOperatoreModifica.DefaultCellStyle.Format = ""
-                    Me.ColonnaLoginOperatoreModifica.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaLoginOperatoreModifica.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaLoginOperatoreModifica.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaLoginOperatoreModifica.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaLoginOperatoreModifica.AutoSizeMode = False
-                    Me.ColonnaLoginOperatoreModifica.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaLoginOperatoreModifica_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaLoginOperatoreModifica_internal.ValueType = "".GetType()
+                    Me.ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Format = ""
+                    Me.ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaLoginOperatoreModifica_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaLoginOperatoreModifica_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaLoginOperatoreModifica_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaLoginOperatoreModifica_internal.AutoSizeMode = False
+                    Me.ColonnaLoginOperatoreModifica_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreModifica)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaLoginOperatoreModifica_internal)
 
 
                 ' The three limit dates that follow (response, start of processing, fix) are
                 ' DateTime columns set up like DATA_APERTURA.
                 Case IndiceColonnaTabellaChiamate.DATA_RESPONSE_LIMITE
 
-                    Me.ColonnaDataResponseLimite = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataResponseLimite.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataResponseLimite.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataResponseLimite.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataResponseLimite.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataResponseLimite.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataResponseLimite.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataResponseLimite.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataResponseLimite.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataResponseLimite.AutoSizeMode = False
-                    Me.ColonnaDataResponseLimite.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataResponseLimite_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataResponseLimite_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataResponseLimite_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataResponseLimite_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataResponseLimite_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataResponseLimite_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataResponseLimite_internal.AutoSizeMode = False
+                    Me.ColonnaDataResponseLimite_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataResponseLimite)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataResponseLimite_internal)
 
 
                 Case IndiceColonnaTabellaChiamate.DATA_START_PROCESSING_LIMITE
 
-                    Me.ColonnaDataStartProcessingLimite = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataStartProcessingLimite.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataStartProcessingLimite.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataStartProcessingLimite.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataStartProcessingLimite.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataStartProcessingLimite.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataStartProcessingLimite.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataStartProcessingLimite.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataStartProcessingLimite.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataStartProcessingLimite.AutoSizeMode = False
-                    Me.ColonnaDataStartProcessingLimite.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataStartProcessingLimite_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataStartProcessingLimite_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataStartProcessingLimite_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataStartProcessingLimite_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataStartProcessingLimite_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataStartProcessingLimite_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataStartProcessingLimite_internal.AutoSizeMode = False
+                    Me.ColonnaDataStartProcessingLimite_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataStartProcessingLimite)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataStartProcessingLimite_internal)
 
 
                 ' This is the last Case. Any IndiceColonna value without a Case, here or above,
                 ' adds no column to the grid.
                 Case IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE
 
-                    Me.ColonnaDataFixLimite = New DataGridViewTextBoxColumn()
-                    Me.ColonnaDataFixLimite.Tag = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
-                    Me.ColonnaDataFixLimite.ValueType = Date.Now.GetType()
-                    Me.ColonnaDataFixLimite.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                    Me.ColonnaDataFixLimite.DefaultCellStyle.Format = ChiaviRegistro.FormatoDataOraBreve
-                    Me.ColonnaDataFixLimite.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    Me.ColonnaDataFixLimite.HeaderText = TabellaChiamateAperte.ColonnaPerOrdine(Indice).IntestazioneColonna
-                    Me.ColonnaDataFixLimite.Name = UCase(TabellaChiamateAperte.ColonnaPerOrdine(Indice).NomeColonna)
-                    Me.ColonnaDataFixLimite.Visible = TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna
-                    Me.ColonnaDataFixLimite.AutoSizeMode = False
-                    Me.ColonnaDataFixLimite.SortMode = DataGridViewColumnSortMode.Automatic
+                    Me.ColonnaDataFixLimite_internal = New DataGridViewTextBoxColumn()
+                    Me.ColonnaDataFixLimite_internal.Tag = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
+                    Me.ColonnaDataFixLimite_internal.ValueType = Date.Now.GetType()
+                    Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
+                    Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    Me.ColonnaDataFixLimite_internal.HeaderText = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IntestazioneColonna
+                    Me.ColonnaDataFixLimite_internal.Name = UCase(TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).NomeColonna)
+                    Me.ColonnaDataFixLimite_internal.Visible = TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna
+                    Me.ColonnaDataFixLimite_internal.AutoSizeMode = False
+                    Me.ColonnaDataFixLimite_internal.SortMode = DataGridViewColumnSortMode.Automatic
 
-                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataFixLimite)
+                    Me.GrigliaDatiVB.Columns.Add(Me.ColonnaDataFixLimite_internal)
 
 
             End Select

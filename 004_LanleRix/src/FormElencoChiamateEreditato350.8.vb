@@ -131,7 +131,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         ' culture. It must be a valid DateTime format string, or painting the cell
                         ' throws FormatException. A null or DBNull date shows the cell style's
                         ' NullValue, which is empty for a text box column.
-                        Me.ColonnaDataApertura_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataApertura_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataApertura_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataApertura_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataApertura_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -163,7 +163,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataProssimaScadenza_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataProssimaScadenza_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataProssimaScadenza_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataProssimaScadenza_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataProssimaScadenza_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -207,7 +207,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataPrimaAssegnazione_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataPrimaAssegnazione_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataPrimaAssegnazione_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataPrimaAssegnazione_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataPrimaAssegnazione_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -265,7 +265,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataSospensione_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataSospensione_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataSospensione_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataSospensione_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataSospensione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataSospensione_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataSospensione_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataSospensione_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -280,7 +280,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaLoginOperatoreSospensione_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaLoginOperatoreSospensione_internal.ValueType = ("").GetType
                         Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaLoginOperatoreSospensione_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaLoginOperatoreSospensione_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaLoginOperatoreSospensione_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -308,7 +308,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataChiusura_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataChiusura_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataChiusura_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataChiusura_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataChiusura_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataChiusura_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataChiusura_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataChiusura_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -471,7 +471,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         ' TimeSpan custom formats differ from DateTime ones, and literal
                         ' separators must be escaped. An invalid FormatoIntervalloBreve throws
                         ' FormatException when the cell is painted.
-                        Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Format = FormatoIntervalloBreve
+                        Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
                         ' Durations are right aligned, like the other numeric columns.
                         Me.ColonnaMinutiSospensioneTotali_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
                         Me.ColonnaMinutiSospensioneTotali_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
@@ -514,7 +514,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataAssegnazioneCorrente_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataAssegnazioneCorrente_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataAssegnazioneCorrente_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataAssegnazioneCorrente_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataAssegnazioneCorrente_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -743,7 +743,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataAnnullamento_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataAnnullamento_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataAnnullamento_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataAnnullamento_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataAnnullamento_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -772,7 +772,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataPrimaLavorazione_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataPrimaLavorazione_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataPrimaLavorazione_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataPrimaLavorazione_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataPrimaLavorazione_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -786,7 +786,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataLavorazioneCorrente_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataLavorazioneCorrente_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataLavorazioneCorrente_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataLavorazioneCorrente_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataLavorazioneCorrente_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -802,7 +802,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaMinutiLavorazioneTotale_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaMinutiLavorazioneTotale_internal.ValueType = (New TimeSpan(0, 0, 0)).GetType
                         Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Format = FormatoIntervalloBreve
+                        Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoIntervalloBreve
                         Me.ColonnaMinutiLavorazioneTotale_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
                         Me.ColonnaMinutiLavorazioneTotale_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaMinutiLavorazioneTotale_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -873,7 +873,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataValutazione_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataValutazione_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataValutazione_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataValutazione_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataValutazione_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataValutazione_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataValutazione_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataValutazione_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -948,7 +948,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataScadenzaAttività_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataScadenzaAttività_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataScadenzaAttività_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataScadenzaAttività_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataScadenzaAttività_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -979,7 +979,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataModifica_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataModifica_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataModifica_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataModifica_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataModifica_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataModifica_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataModifica_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataModifica_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -1008,7 +1008,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataResponseLimite_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataResponseLimite_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataResponseLimite_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataResponseLimite_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataResponseLimite_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -1022,7 +1022,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataStartProcessingLimite_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataStartProcessingLimite_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataStartProcessingLimite_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataStartProcessingLimite_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataStartProcessingLimite_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper
@@ -1037,7 +1037,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         Me.ColonnaDataFixLimite_internal.Tag = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IndiceColonna
                         Me.ColonnaDataFixLimite_internal.ValueType = (New Date).GetType
                         Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
-                        Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Format = FormatoDataOraBreve
+                        Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Format = ChiaviRegistro_public.FormatoDataOraBreve
                         Me.ColonnaDataFixLimite_internal.DefaultCellStyle.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
                         Me.ColonnaDataFixLimite_internal.HeaderText = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).IntestazioneColonna
                         Me.ColonnaDataFixLimite_internal.Name = TabellaChiamateChiuse_internal.ColonnaPerOrdine(ni).NomeColonna.ToUpper

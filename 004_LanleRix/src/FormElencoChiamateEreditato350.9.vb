@@ -88,7 +88,7 @@ Partial Public Class FormElencoChiamateEreditato350
                 ' Each list loads its own SELECT, FROM and JOIN pieces and builds three WHERE
                 ' clauses, one for each source. Every clause is qualified with the table or view
                 ' that its own query reads, so a clause cannot be moved to another source.
-                Select Case TipoElencoCorrente
+                Select Case TipoElencoCorrente_internal
 
                     Case TipoElencoChiamate.CHIAMATE_APERTE
                         ' Must run before the concatenation below, which reads the
@@ -141,14 +141,14 @@ Partial Public Class FormElencoChiamateEreditato350
 
                 ' Each statement is select, from, join and where, in that order. Each WHERE string
                 ' starts with a space, which keeps it apart from the join piece before it.
-                StringaSQLDaEseguire = Me.StringaQuerySQL & Me.StringaFromSQL & Me.StringaJoinSQL & StringaWhereSQLSuperSelezioneChiamata
-                StringaSQLDaEseguireFallBackPrimoLivello = Me.StringaQuerySQLFallBackPrimoLivello & Me.StringaFromSQLFallBackPrimoLivello & Me.StringaJoinSQLFallBackPrimoLivello & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackPrimoLivello
-                StringaSQLDaEseguireFallBackSecondoLivello = Me.StringaQuerySQLFallBackSecondoLivello & Me.StringaFromSQLFallBackSecondoLivello & Me.StringaJoinSQLFallBackSecondoLivello & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackSecondoLivello
+                StringaSQLDaEseguire = Me.StringaQuerySQL_internal & Me.StringaFromSQL_internal & Me.StringaJoinSQL_internal & StringaWhereSQLSuperSelezioneChiamata
+                StringaSQLDaEseguireFallBackPrimoLivello = Me.StringaQuerySQLFallBackPrimoLivello_internal & Me.StringaFromSQLFallBackPrimoLivello_internal & Me.StringaJoinSQLFallBackPrimoLivello_internal & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackPrimoLivello
+                StringaSQLDaEseguireFallBackSecondoLivello = Me.StringaQuerySQLFallBackSecondoLivello_internal & Me.StringaFromSQLFallBackSecondoLivello_internal & Me.StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackSecondoLivello
 
                 ' One connection serves all three attempts. If Open fails, SwErrore stays True and
                 ' the whole block below is skipped, message box included, so the row stays as it
                 ' was.
-                ConnessioneChiamate = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(Me.NomeServer, Me.NomeDataBase))
+                ConnessioneChiamate = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(Me.NomeServer, Me.NomeDataBase))
                 Try
                     ConnessioneChiamate.Open()
                 Catch Ecc As Exception
@@ -256,7 +256,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                 Posizione = Posizione + 1
                                 ChiamataExp.NumeroChiamata = .GetInt32(Posizione)
 
-                                Select Case TipoElencoCorrente
+                                Select Case TipoElencoCorrente_internal
 
                                     Case TipoElencoChiamate.CHIAMATE_APERTE
 
@@ -264,12 +264,12 @@ Partial Public Class FormElencoChiamateEreditato350
                                         ' hidden columns are skipped and use no ordinal. This is
                                         ' why the SELECT must hold only the shown columns, in this
                                         ' same order.
-                                        For Indice = TabellaChiamateAperte.PRIMA_COLONNA To TabellaChiamateAperte.ULTIMA_COLONNA
+                                        For Indice = TabellaChiamateAperte_internal.PRIMA_COLONNA To TabellaChiamateAperte_internal.ULTIMA_COLONNA
 
-                                            If Not (TabellaChiamateAperte.ColonnaPerOrdine(Indice) Is Nothing) Then
-                                                If TabellaChiamateAperte.ColonnaPerOrdine(Indice).SwMostraColonna Then
+                                            If Not (TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice) Is Nothing) Then
+                                                If TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).SwMostraColonna Then
 
-                                                    Select Case TabellaChiamateAperte.ColonnaPerOrdine(Indice).IndiceColonna
+                                                    Select Case TabellaChiamateAperte_internal.ColonnaPerOrdine(Indice).IndiceColonna
 
                                                         ' These columns read nothing here. The key values
                                                         ' were already read at ordinals 0 to 4, and the
@@ -769,12 +769,12 @@ Partial Public Class FormElencoChiamateEreditato350
                                     ' matching CaricaStringheSQL method.
                                     Case TipoElencoChiamate.CHIAMATE_CHIUSE
 
-                                        For Indice = TabellaChiamateChiuse.PRIMA_COLONNA To TabellaChiamateChiuse.ULTIMA_COLONNA
+                                        For Indice = TabellaChiamateChiuse_internal.PRIMA_COLONNA To TabellaChiamateChiuse_internal.ULTIMA_COLONNA
 
-                                            If Not (TabellaChiamateChiuse.ColonnaPerOrdine(Indice) Is Nothing) Then
-                                                If TabellaChiamateChiuse.ColonnaPerOrdine(Indice).SwMostraColonna Then
+                                            If Not (TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice) Is Nothing) Then
+                                                If TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).SwMostraColonna Then
 
-                                                    Select Case TabellaChiamateChiuse.ColonnaPerOrdine(Indice).IndiceColonna
+                                                    Select Case TabellaChiamateChiuse_internal.ColonnaPerOrdine(Indice).IndiceColonna
 
                                                         ' As in the open list, these columns use no ordinal.
                                                         Case Is = IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE
@@ -1214,7 +1214,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                 ' The row at NumeroRiga is rewritten with the object built above.
                                 ' The last argument is True only for the open list.
-                                Select Case TipoElencoCorrente
+                                Select Case TipoElencoCorrente_internal
                                     Case TipoElencoChiamate.CHIAMATE_APERTE
                                         Call AggiungiOModificaRigaTabellaChiamata(NumeroRiga, ChiamataExp, True)
 

@@ -93,7 +93,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 ' becomes valid on refresh turns black again.
                 If LeggiDescrizioneOrganizzazione(NomeServer_internal,
                                                   NomeDataBase_internal,
-                                                  VersioneDataBase_internal,
+                                                  ConnectionTimeOut_internal,
                                                   DescrizioneOrganizzazione,
                                                   OggettoChiamataCorrente.SIDOrganizzazione) Then
                     Cella.Style.ForeColor = Color.Black
@@ -245,25 +245,20 @@ Partial Public Class FormElencoChiamateEreditato351
                 ' The description is computed once before the Select, so every branch shows the
                 ' same text and the branches differ only in font and colour.
                 DescriteStatoChiamata = ModuliComuni_internal.StatusChiamataDescrizione350(OggettoChiamataCorrente.StatoChiamata, ", ", False)
-                ' Disabled, out of warranty and closing soon show bold red. The three cancellation
-                ' states show regular red. The three reopen states show regular blue. Any other
+                ' Administratively suspended (011's StatusChiamata has no disabled, out-of-warranty,
+                ' closing-soon or reopen states) shows bold red, cancelled regular red. Any other
                 ' state shows regular black. Every branch sets both font and colour, so a state
                 ' change on refresh clears the previous look.
                 Select Case OggettoChiamataCorrente.StatoChiamata
-                    Case StatusChiamata.CHIAMATA_DISABILITATA, StatusChiamata.CHIAMATA_FUORI_GARANZIA, StatusChiamata.CHIAMATA_IN_CHIUSURA_IMMINENTE
+                    Case StatusChiamata.APERTA_SOSPESA_AMMINISTRATIVAMENTE
                         Cella.Value = DescriteStatoChiamata
                         Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
                         Cella.Style.ForeColor = Color.Red
 
-                    Case StatusChiamata.CHIAMATA_ANNULLATA, StatusChiamata.CHIAMATA_ANNULLATA_GIA_CHIUSA, StatusChiamata.CHIAMATA_ANNULLATA_NON_AUTORIZZATA
+                    Case StatusChiamata.ANNULLATA
                         Cella.Value = DescriteStatoChiamata
                         Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         Cella.Style.ForeColor = Color.Red
-
-                    Case StatusChiamata.CHIAMATA_REOPEN, StatusChiamata.CHIAMATA_REOPEN_GIA_APERTA, StatusChiamata.CHIAMATA_REOPEN_NON_AUTORIZZATA
-                        Cella.Value = DescriteStatoChiamata
-                        Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                        Cella.Style.ForeColor = Color.Blue
 
                     Case Else
                         Cella.Value = DescriteStatoChiamata
@@ -291,7 +286,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 ' ticket, so the description depends on that whole combination.
                 If LeggiDescrizioneGruppoSupporto350(NomeServer_internal,
                                                      NomeDataBase_internal,
-                                                     VersioneDataBase_internal,
+                                                     ConnectionTimeOut_internal,
                                                      DescrizioneGruppoSupporto,
                                                      OggettoChiamataCorrente.SIDOrganizzazione,
                                                      OggettoChiamataCorrente.SIDTipoGruppoSupporto1,
@@ -383,7 +378,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     ' come from different sources.
                     If LeggiDescrizioneOperatoreAssegnato(NomeServer_internal,
                                                           NomeDataBase_internal,
-                                                          VersioneDataBase_internal,
+                                                          ConnectionTimeOut_internal,
                                                           DescrizioneOperatoreAssegnato,
                                                           OggettoChiamataCorrente.SIDOrganizzazione,
                                                           OggettoChiamataCorrente.AnnoRiferimento,
@@ -457,7 +452,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneOrganizzazione = ""
                     If LeggiDescrizioneSospensione(NomeServer_internal,
                                                    NomeDataBase_internal,
-                                                   VersioneDataBase_internal,
+                                                   ConnectionTimeOut_internal,
                                                    DescrizioneOrganizzazione,
                                                    OggettoChiamataCorrente.SIDOrganizzazione,
                                                    OggettoChiamataCorrente.SIDSospensione) Then
@@ -533,7 +528,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 Else
                     If LeggiDescrizioneContratto350(NomeServer_internal,
                                                     NomeDataBase_internal,
-                                                    VersioneDataBase_internal,
+                                                    ConnectionTimeOut_internal,
                                                     DescrizioneContratto,
                                                     OggettoChiamataCorrente.SIDOrganizzazione,
                                                     OggettoChiamataCorrente.SIDFornitoreSupporto,
@@ -571,7 +566,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     ' set to GUID_NULLO.
                     If LeggiDescrizionePriorità350(NomeServer_internal,
                                                    NomeDataBase_internal,
-                                                   VersioneDataBase_internal,
+                                                   ConnectionTimeOut_internal,
                                                    DescrizionePriorita,
                                                    OggettoChiamataCorrente.SIDOrganizzazione,
                                                    OggettoChiamataCorrente.SIDFornitoreSupporto,
@@ -609,7 +604,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 Else
                     If LeggiDescrizioneCopertura350(NomeServer_internal,
                                                     NomeDataBase_internal,
-                                                    VersioneDataBase_internal,
+                                                    ConnectionTimeOut_internal,
                                                     DescrizioneCopertura,
                                                     OggettoChiamataCorrente.SIDOrganizzazione,
                                                     OggettoChiamataCorrente.SIDFornitoreSupporto,
@@ -644,7 +639,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneFlag = ""
                     If LeggiDescrizioneFlag1(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             VersioneDataBase_internal,
+                                             ConnectionTimeOut_internal,
                                              DescrizioneFlag,
                                              OggettoChiamataCorrente.SIDOrganizzazione,
                                              OggettoChiamataCorrente.SIDFlag1) Then
@@ -701,7 +696,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneFlag = ""
                     If LeggiDescrizioneFlag2(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             VersioneDataBase_internal,
+                                             ConnectionTimeOut_internal,
                                              DescrizioneFlag,
                                              OggettoChiamataCorrente.SIDOrganizzazione,
                                              OggettoChiamataCorrente.SIDFlag2) Then
@@ -754,7 +749,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneFlag = ""
                     If LeggiDescrizioneFlag3(NomeServer_internal,
                                              NomeDataBase_internal,
-                                             VersioneDataBase_internal,
+                                             ConnectionTimeOut_internal,
                                              DescrizioneFlag,
                                              OggettoChiamataCorrente.SIDOrganizzazione,
                                              OggettoChiamataCorrente.SIDFlag3) Then
@@ -829,7 +824,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneTipoChiamata = ""
                     If LeggiCodiceTipoChiamata(NomeServer_internal,
                                                NomeDataBase_internal,
-                                               VersioneDataBase_internal,
+                                               ConnectionTimeOut_internal,
                                                DescrizioneTipoChiamata,
                                                OggettoChiamataCorrente.SIDOrganizzazione,
                                                OggettoChiamataCorrente.SIDTipoChiamata) Then
@@ -872,7 +867,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     DescrizioneTipoChiamata = ""
                     If LeggiDescrizioneTipoChiamata(NomeServer_internal,
                                                     NomeDataBase_internal,
-                                                    VersioneDataBase_internal,
+                                                    ConnectionTimeOut_internal,
                                                     DescrizioneTipoChiamata,
                                                     OggettoChiamataCorrente.SIDOrganizzazione,
                                                     OggettoChiamataCorrente.SIDTipoChiamata) Then
@@ -986,7 +981,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         ' instead.
                         If LeggiDescrizionePostazione350(NomeServer_internal,
                                                          NomeDataBase_internal,
-                                                         VersioneDataBase_internal,
+                                                         ConnectionTimeOut_internal,
                                                          GUID_NULLO,
                                                          DescrizioneOrganizzazione,
                                                          OggettoChiamataCorrente.SIDOrganizzazione,
@@ -1017,7 +1012,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         DescrizioneServizioEnterprise = ""
                         If LeggiDescrizioneServizioEnterprise302(NomeServer_internal,
                                                                  NomeDataBase_internal,
-                                                                 VersioneDataBase_internal,
+                                                                 ConnectionTimeOut_internal,
                                                                  DescrizioneServizioEnterprise,
                                                                  OggettoChiamataCorrente.SIDOrganizzazione,
                                                                  OggettoChiamataCorrente.SIDOggetto) Then
@@ -1057,7 +1052,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescrizioneOrganizzazione = ""
                 If LeggiDescrizionePostazione350(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 VersioneDataBase_internal,
+                                                 ConnectionTimeOut_internal,
                                                  SIDTipoPostazione,
                                                  DescrizioneOrganizzazione,
                                                  OggettoChiamataCorrente.SIDOrganizzazione,
@@ -1173,7 +1168,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 ' The lookup always runs and its result alone decides black or red.
                 If LeggiDescrizioneTipoProblema1(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 VersioneDataBase_internal,
+                                                 ConnectionTimeOut_internal,
                                                  DescriteTipoProblema1,
                                                  OggettoChiamataCorrente.SIDOrganizzazione,
                                                  OggettoChiamataCorrente.SIDTipoProblema1) Then
@@ -1202,7 +1197,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescriteTipoProblema2 = ""
                 If LeggiDescrizioneTipoProblema2(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 VersioneDataBase_internal,
+                                                 ConnectionTimeOut_internal,
                                                  DescriteTipoProblema2,
                                                  OggettoChiamataCorrente.SIDOrganizzazione,
                                                  OggettoChiamataCorrente.SIDTipoProblema2) Then
@@ -1231,7 +1226,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescriteTipoProblema3 = ""
                 If LeggiDescrizioneTipoProblema3(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 VersioneDataBase_internal,
+                                                 ConnectionTimeOut_internal,
                                                  DescriteTipoProblema3,
                                                  OggettoChiamataCorrente.SIDOrganizzazione,
                                                  OggettoChiamataCorrente.SIDTipoProblema3) Then
@@ -1297,7 +1292,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescrizioneTipoGruppoSupporto1 = ""
                 If LeggiDescrizioneTipoGruppoSupporto1(NomeServer_internal,
                                                        NomeDataBase_internal,
-                                                       VersioneDataBase_internal,
+                                                       ConnectionTimeOut_internal,
                                                        DescrizioneTipoGruppoSupporto1,
                                                        OggettoChiamataCorrente.SIDOrganizzazione,
                                                        OggettoChiamataCorrente.SIDTipoGruppoSupporto1) Then
@@ -1326,7 +1321,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescrizioneTipoGruppoSupporto2 = ""
                 If LeggiDescrizioneTipoGruppoSupporto2(NomeServer_internal,
                                                        NomeDataBase_internal,
-                                                       VersioneDataBase_internal,
+                                                       ConnectionTimeOut_internal,
                                                        DescrizioneTipoGruppoSupporto2,
                                                        OggettoChiamataCorrente.SIDOrganizzazione,
                                                        OggettoChiamataCorrente.SIDTipoGruppoSupporto2) Then
@@ -1445,7 +1440,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescriteTipoSoluzione1 = ""
                 If LeggiDescrizioneTipoSoluzione1(NomeServer_internal,
                                                   NomeDataBase_internal,
-                                                  VersioneDataBase_internal,
+                                                  ConnectionTimeOut_internal,
                                                   DescriteTipoSoluzione1,
                                                   OggettoChiamataCorrente.SIDOrganizzazione,
                                                   OggettoChiamataCorrente.SIDTipoSoluzione1) Then
@@ -1480,7 +1475,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescriteTipoSoluzione2 = ""
                 If LeggiDescrizioneTipoSoluzione2(NomeServer_internal,
                                                   NomeDataBase_internal,
-                                                  VersioneDataBase_internal,
+                                                  ConnectionTimeOut_internal,
                                                   DescriteTipoSoluzione2,
                                                   OggettoChiamataCorrente.SIDOrganizzazione,
                                                   OggettoChiamataCorrente.SIDTipoSoluzione2) Then
@@ -1513,7 +1508,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 DescriteTipoSoluzione3 = ""
                 If LeggiDescrizioneTipoSoluzione3(NomeServer_internal,
                                                   NomeDataBase_internal,
-                                                  VersioneDataBase_internal,
+                                                  ConnectionTimeOut_internal,
                                                   DescriteTipoSoluzione3,
                                                   OggettoChiamataCorrente.SIDOrganizzazione,
                                                   OggettoChiamataCorrente.SIDTipoSoluzione3) Then
@@ -1623,7 +1618,7 @@ Partial Public Class FormElencoChiamateEreditato351
                 Else
                     If LeggiDescrizioneFornitore(NomeServer_internal,
                                                  NomeDataBase_internal,
-                                                 VersioneDataBase_internal,
+                                                 ConnectionTimeOut_internal,
                                                  DescrizioneFornitore,
                                                  OggettoChiamataCorrente.SIDOrganizzazione,
                                                  OggettoChiamataCorrente.SIDFornitoreSupporto) Then

@@ -15,7 +15,7 @@ Partial Public Class FormElencoChiamateEreditato351
         With Me
             ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.WaitCursor
             FinestraModificaChiamata351_internal = New FormModificaChiamata351
-            FinestraModificaChiamata351_internal.ShowDialogConDati(.NomeServer_internal, .NomeDataBase_internal, .h, PuntatoreOggettoTicket.SIDOrganizzazione, PuntatoreOggettoTicket.SIDTipoChiamata, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, .GrigliaDatiVB, Me)
+            FinestraModificaChiamata351_internal.ShowDialogConDati(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, PuntatoreOggettoTicket.SIDOrganizzazione, PuntatoreOggettoTicket.SIDTipoChiamata, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, .GrigliaDatiVB, Me)
             ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
         End With
     End Sub
@@ -98,7 +98,7 @@ Partial Public Class FormElencoChiamateEreditato351
             ' selected ticket. The selected row is re-read first, so at least one row must be
             ' selected.
             .LeggiRigaTabellaChiamate(.GrigliaDatiVB.SelectedRows(0).Index, GUID_NULLO, 0, 0)
-            .ModuliComuni_internal.SalvaQueryXMLConDialog350(.NomeServer_internal, .NomeDataBase_internal, .VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_RECORDS_CONDIZIONE, .SwSelectWithDistinct_internal, .StringaFromSQL_internal, .StringaJoinSQL_internal, .StringaWhereSQL_internal, .StringaFromSQLFallBackPrimoLivello_internal, .StringaJoinSQLFallBackPrimoLivello_internal, .StringaWhereSQLFallBackPrimoLivello_internal, .StringaFromSQLFallBackSecondoLivello_internal, .StringaJoinSQLFallBackSecondoLivello_internal, .StringaWhereSQLFallBackSecondoLivello_internal, "", "", "", False, False, GUID_NULLO, GUID_NULLO, .TitoloFinestra_internal, .TitoloFinestra_internal)
+            .ModuliComuni_internal.SalvaQueryXMLConDialog350(.NomeServer_internal, .NomeDataBase_internal, .VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_CHIAMATE, .SwSelectWithDistinct_internal, .StringaFromSQL_internal, .StringaJoinSQL_internal, .StringaWhereSQL_internal, .StringaFromSQLFallBackPrimoLivello_internal, .StringaJoinSQLFallBackPrimoLivello_internal, .StringaWhereSQLFallBackPrimoLivello_internal, .StringaFromSQLFallBackSecondoLivello_internal, .StringaJoinSQLFallBackSecondoLivello_internal, .StringaWhereSQLFallBackSecondoLivello_internal, "", "", "", False, False, GUID_NULLO, GUID_NULLO, .TitoloFinestra_internal, .TitoloFinestra_internal)
         End With
     End Sub
 
@@ -118,7 +118,7 @@ Partial Public Class FormElencoChiamateEreditato351
 
             ' This runs after the elevation check, so no query file is produced when elevated.
             .LeggiRigaTabellaChiamate(.GrigliaDatiVB.SelectedRows(0).Index, GUID_NULLO, 0, 0)
-            NomeFileResocontoChiamata = .ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(.NomeServer_internal, .NomeDataBase_internal, .VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_RECORDS_CONDIZIONE, .SwSelectWithDistinct_internal, .StringaFromSQL_internal, .StringaJoinSQL_internal, .StringaWhereSQL_internal, .StringaFromSQLFallBackPrimoLivello_internal, .StringaJoinSQLFallBackPrimoLivello_internal, .StringaWhereSQLFallBackPrimoLivello_internal, .StringaFromSQLFallBackSecondoLivello_internal, .StringaJoinSQLFallBackSecondoLivello_internal, .StringaWhereSQLFallBackSecondoLivello_internal, "", "", "", False, False, GUID_NULLO, GUID_NULLO, .TitoloFinestra_internal, .TitoloFinestra_internal)
+            NomeFileResocontoChiamata = .ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(.NomeServer_internal, .NomeDataBase_internal, .VersioneDataBase_internal, LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_CHIAMATE, .SwSelectWithDistinct_internal, .StringaFromSQL_internal, .StringaJoinSQL_internal, .StringaWhereSQL_internal, .StringaFromSQLFallBackPrimoLivello_internal, .StringaJoinSQLFallBackPrimoLivello_internal, .StringaWhereSQLFallBackPrimoLivello_internal, .StringaFromSQLFallBackSecondoLivello_internal, .StringaJoinSQLFallBackSecondoLivello_internal, .StringaWhereSQLFallBackSecondoLivello_internal, "", "", "", False, False, GUID_NULLO, GUID_NULLO, .TitoloFinestra_internal, .TitoloFinestra_internal)
             Try
                 OutlApp = CreateObject("Outlook.application")
                 VersioneOutlook = Val(OutlApp.GetNameSpace("MAPI").Application.Version)
@@ -165,30 +165,31 @@ Partial Public Class FormElencoChiamateEreditato351
 
             Dim TipologiaChiamata As LanleRix.StoredProcedures.TipoOggettoChiamata
 
-            TipologiaChiamata = LeggiTipoOggettoChiamata350(.NomeServer_internal, .NomeDataBase_internal, .h, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
+            TipologiaChiamata = LeggiTipoOggettoChiamata350(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
 
-            ' There is no Case Else, so any other type leaves ModuloChiamataPrimoLivello at the
-            ' enum's zero value when it is passed to the dialog.
+            ' The kind of object the ticket is about selects the ticket form type (009's TipoModulo).
             Select Case TipologiaChiamata
-                Case LanleRix.StoredProcedures.TipoOggettoChiamata.CHIAMATA
-                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.CHIAMATA
-                Case LanleRix.StoredProcedures.TipoOggettoChiamata.EVENTO_CHIAMATA
-                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.EVENTO_TICKET
-                Case LanleRix.StoredProcedures.TipoOggettoChiamata.ATTIVITA
-                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.WORKINFO_TICKET
+                Case LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE
+                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
+                Case LanleRix.StoredProcedures.TipoOggettoChiamata.POSTAZIONE
+                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
+                Case LanleRix.StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
+                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
+                Case Else
+                    ModuloChiamataPrimoLivello = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
             End Select
 
-            If FinestraSceltaModuloDiStampaPrimoLivello.ShowDialogConDati(.NomeServer_internal, .NomeDataBase_internal, .h, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, ModuloChiamataPrimoLivello) Then
+            If FinestraSceltaModuloDiStampaPrimoLivello.ShowDialogConDati(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, ModuloChiamataPrimoLivello) Then
                 ' Confirming the dialog while SIDModuloPrimoLivello is still GUID_NULLO ends here
                 ' without a message.
                 If SIDModuloPrimoLivello <> GUID_NULLO Then
                     ' When LeggiDatiModuloStampa returns False the handler ends without a message.
-                    If LeggiDatiModuloStampa(.NomeServer_internal, .NomeDataBase_internal, .h, .VersioneDataBase_internal, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, ModuloChiamataPrimoLivello, VersioneModuloPrimoLivello, NumeroPagineDiStampaPerModuloPrimoLivello, NumeroPagineDiStampaComplessivo) Then
+                    If LeggiDatiModuloStampa(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, .VersioneDataBase_internal, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, ModuloChiamataPrimoLivello, VersioneModuloPrimoLivello, NumeroPagineDiStampaPerModuloPrimoLivello, NumeroPagineDiStampaComplessivo) Then
                         ' A template with zero total pages gets a warning instead of an empty
                         ' preview.
                         If NumeroPagineDiStampaComplessivo > 0 Then
                             Dim FinestraAnteprimaDiStampa As New LanleRix.ModuliStampa.FormAnteprimaDiStampa
-                            FinestraAnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(.NomeServer_internal, .NomeDataBase_internal, .h, .VersioneDataBase_internal, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TipologiaChiamata)
+                            FinestraAnteprimaDiStampa.ShowDialogConDatiPerModuloChiamata(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, .VersioneDataBase_internal, SIDOrganizzazioneModuloPrimoLivello, SIDModuloPrimoLivello, NomeModuloPrimoLivello, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, TipologiaChiamata)
                         Else
                             MsgBox(My.Resources.Resources.Impossibile_visualizzare_l_anteprima_di_stampa & ". " & My.Resources.Resources.Il_modulo_selezionato_non_contiene_pagine, vbExclamation, My.Resources.Resources.Attenzione)
                         End If
@@ -246,7 +247,7 @@ Partial Public Class FormElencoChiamateEreditato351
 
         If RisposteSiNo = DialogResult.Yes Then
             ' The changes happen inside this dialog, for every ticket in the list.
-            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.h, TipoLogElaborazioneMultiplaTicket.LOG_PRESA_IN_CARICO, ElencoChiamateChiusura)
+            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_PRESA_IN_CARICO, ElencoChiamateChiusura)
             ' Each selected row is re-read afterwards so the grid shows the new state. This uses
             ' the current selection count, not NumeroOggetti.
             For IndiceOggetti = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -295,7 +296,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
 
         If RisposteSiNo = DialogResult.Yes Then
-            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.h, TipoLogElaborazioneMultiplaTicket.LOG_ASSEGNAZIONE, ElencoChiamateChiusura)
+            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_ASSEGNAZIONE, ElencoChiamateChiusura)
             ' Re-reads the still-selected rows after the dialog so the grid shows the result.
             For IndiceOggetti = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(IndiceOggetti).Index, GUID_NULLO, 0, 0)
@@ -344,7 +345,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
 
         If RisposteSiNo = DialogResult.Yes Then
-            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.h, TipoLogElaborazioneMultiplaTicket.LOG_RIASSEGNAZIONE, ElencoChiamateChiusura)
+            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_RIASSEGNAZIONE, ElencoChiamateChiusura)
             ' Re-reads the still-selected rows after the dialog so the grid shows the result.
             For IndiceOggetti = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(IndiceOggetti).Index, GUID_NULLO, 0, 0)
@@ -391,7 +392,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
 
         If RisposteSiNo = DialogResult.Yes Then
-            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.h, TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE, ElencoChiamateChiusura)
+            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE, ElencoChiamateChiusura)
             ' Re-reads the still-selected rows after the dialog so the grid shows the result.
             For IndiceOggetti = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(IndiceOggetti).Index, GUID_NULLO, 0, 0)
@@ -439,7 +440,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
 
         If RisposteSiNo = DialogResult.Yes Then
-            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.h, TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE_RIMUOVI, ElencoChiamateChiusura)
+            FinestraElaborazioneMultiplaTicket.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_APPROVAZIONE_RIMUOVI, ElencoChiamateChiusura)
             ' Re-reads the still-selected rows after the dialog so the grid shows the result.
             For IndiceOggetti = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(IndiceOggetti).Index, GUID_NULLO, 0, 0)

@@ -51,7 +51,7 @@ Partial Public Class FormElencoChiamateEreditato351
         ' Any answer other than Yes leaves every ticket and every grid row untouched.
         If Risposta = DialogResult.Yes Then
             ' The whole batch goes to the log form in one call, marked LOG_DISAPPROVAZIONE.
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE, Arr)
             ' Rows are re-read by grid index after the log form closes, whatever it returned. Each
             ' selected row then shows what the database holds at that point.
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -91,7 +91,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
         ' Only Yes reaches the log form and the row refresh.
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE_RIMUOVI, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_DISAPPROVAZIONE_RIMUOVI, Arr)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
             Next
@@ -129,7 +129,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_avvieranno_il_processo_di_lavorazione & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_INIZIO_LAVORAZIONE, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_INIZIO_LAVORAZIONE, Arr)
             ' The refresh runs after the log form closes, whatever it returned.
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
@@ -167,7 +167,7 @@ Partial Public Class FormElencoChiamateEreditato351
         End If
         ' Any answer other than Yes leaves the tickets as they were.
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_FINE_LAVORAZIONE, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_FINE_LAVORAZIONE, Arr)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
             Next
@@ -203,7 +203,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_saranno_sospesi & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_SOSPENSIONE, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_SOSPENSIONE, Arr)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
             Next
@@ -238,7 +238,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_saranno_riattivati & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_RIATTIVAZIONE, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_RIATTIVAZIONE, Arr)
             ' Rows are re-read by grid index so the grid matches the database after the log form
             ' closes.
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
@@ -276,7 +276,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_saranno_chiusi & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_CHIUSURA, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_CHIUSURA, Arr)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
             Next
@@ -312,7 +312,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_saranno_riaperti & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_RIAPERTURA, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_RIAPERTURA, Arr)
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)
             Next
@@ -348,7 +348,7 @@ Partial Public Class FormElencoChiamateEreditato351
             Risposta = MsgBox(My.Resources.Tutti_i_ticket_selezionati_saranno_annullati & ". " & My.Resources.Confermi_l_esecuzione, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
         End If
         If Risposta = DialogResult.Yes Then
-            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, UtenteInUso, TipoLogElaborazioneMultiplaTicket.LOG_ANNULLAMENTO, Arr)
+            FormTestoElaborazioneLog.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_ANNULLAMENTO, Arr)
             ' The refresh runs whatever the log form returned.
             For i = 0 To GrigliaDatiVB.SelectedRows.Count - 1
                 Me.LeggiRigaTabellaChiamate(GrigliaDatiVB.SelectedRows(i).Index, ModuloInizio.GUID_NULLO, 0, 0)

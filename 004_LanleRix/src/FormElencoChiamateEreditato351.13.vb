@@ -67,7 +67,7 @@ Partial Public Class FormElencoChiamateEreditato351
 
 			If (RispostaMsgBox = MsgBoxResult.Yes) Then
 				'Mostro la form di elaborazione multipla di ticket in modalità LOG_RIPRISTINO
-				FormElaborazioneMultiplaTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, BindingSourceTabella, TipoLogElaborazioneMultiplaTicket.LOG_RIPRISTINO, ElencoTickets)
+				FormElaborazioneMultiplaTicket.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_RIPRISTINO, ElencoTickets)
 
 				' After the restore dialog closes, each still-selected row is read again by
 				' its grid index, so the grid shows the updated ticket state.
@@ -109,22 +109,22 @@ Partial Public Class FormElencoChiamateEreditato351
 			' Service, workstation and hardware are the only types handled. For any other type
 			' nothing is shown.
 			Select Case TipoOggetto
-				Case TipoOggettoChiamata.Servizio
+				Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
 					' The location ids are used only when the lookup returns True. Otherwise
 					' the returned MessaggioErrore is shown.
-					If ModuliComuni_internal.LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, BindingSourceTabella, Ticket.SIDOrganizzazione, IDOggetto, SIDServizio, MessaggioErrore) Then
+					If ModuliComuni_internal.LeggiPosizioneServizioEnterprise(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Ticket.SIDOrganizzazione, IDOggetto, SIDServizio, MessaggioErrore) Then
 						PuntatoreStruttura_internal.MostraServizioEnterprise(NomeServer_internal, NomeDataBase_internal, Ticket.SIDOrganizzazione, SIDServizio, IDOggetto)
 					Else
 						MsgBox(MessaggioErrore, vbCritical, My.Resources.Attenzione)
 					End If
 				Case TipoOggettoChiamata.Postazione
-					If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, BindingSourceTabella, Ticket.SIDOrganizzazione, IDOggetto, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, MessaggioErrore) Then
+					If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Ticket.SIDOrganizzazione, IDOggetto, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, MessaggioErrore) Then
 						PuntatoreStruttura_internal.MostraPostazione(NomeServer_internal, NomeDataBase_internal, Ticket.SIDOrganizzazione, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, IDOggetto)
 					Else
 						MsgBox(MessaggioErrore, vbCritical, My.Resources.Attenzione)
 					End If
-				Case TipoOggettoChiamata.OggettoHardware
-					If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, BindingSourceTabella, Ticket.SIDOrganizzazione, IDOggetto, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, SIDOggettoHardware, MessaggioErrore) Then
+				Case TipoOggettoChiamata.OGGETTO_HARDWARE
+					If ModuliComuni_internal.LeggiPosizioneOggettoHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Ticket.SIDOrganizzazione, IDOggetto, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, SIDOggettoHardware, MessaggioErrore) Then
 						PuntatoreStruttura_internal.MostraHardware(NomeServer_internal, NomeDataBase_internal, Ticket.SIDOrganizzazione, SIDPostazioneETipoSpecie, SIDPostazioneETipoGruppo, SIDPostazioneMarcaETipoModello, SIDPostazione, SIDOggettoInterfacciaVirtualeHW, SIDOggettoHardware, IDOggetto)
 					Else
 						MsgBox(MessaggioErrore, vbCritical, My.Resources.Attenzione)
@@ -351,7 +351,7 @@ Partial Public Class FormElencoChiamateEreditato351
 					Next
 
 					'Salvo la chiave in registry contenente l'aspetto della griglia modificato
-					TabellaChiamateAperte_internal.ScriviChiaveMostraColonne()
+					TabellaChiamateAperte_internal.ScriviChiaveMostraColonne("")
 				Case TipoElencoChiamate.CHIAMATE_CHIUSE
 					'Allineo le proprietà SwMostraColonna tra la griglia e la relativa collection
 					For Indice = 0 To GrigliaDatiVB.Columns.Count - 1
@@ -359,7 +359,7 @@ Partial Public Class FormElencoChiamateEreditato351
 					Next
 
 					'Salvo la chiave in registry contenente l'aspetto della griglia modificato
-					TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne()
+					TabellaChiamateChiuse_internal.ScriviChiaveMostraColonne("")
 			End Select
 			' The list is reloaded after a confirmed dialog. If the list type is neither open
 			' nor closed, nothing is saved, but the reload still runs.

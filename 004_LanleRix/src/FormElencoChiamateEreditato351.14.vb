@@ -76,12 +76,12 @@ Partial Public Class FormElencoChiamateEreditato351
             ' messages and No to the deletion that sends them.
             If RispostaConfermaEliminazione = Windows.Forms.DialogResult.Yes Then
                 ''CANCELLA TUTTO SENZA INVIARE I MESSAGGI
-                FormElaborazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, bd, _
+                FormElaborazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                    TipoLogElaborazioneMultiplaTicket.LOG_ELIMINAZIONE_SENZA_MESSAGGI, _
                                                    TicketDaEliminare)
             Else
                 ''CANCELLA TUTTO INVIANDO I MESSAGGI
-                FormElaborazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, bd, _
+                FormElaborazione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, _
                                                    TipoLogElaborazioneMultiplaTicket.LOG_ELIMINAZIONE_CON_MESSAGGI, _
                                                    TicketDaEliminare)
             End If

@@ -357,7 +357,7 @@ Partial Public Class FormElencoChiamateEreditato351
             TipoQuerySQL_internal = LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_CHIAMATE
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
-            TimeOut_internal = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             '
             LogiXSP_internal = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
             ' Both helpers get the same timeout as the connection, so every query from this form

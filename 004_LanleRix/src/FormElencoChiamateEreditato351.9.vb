@@ -61,7 +61,7 @@ Partial Public Class FormElencoChiamateEreditato351
             ' operand.
             If OggettoChiamataAggiornato.SIDTipoChiamata = SIDTipoChiamataChiamataVisualizzata And OggettoChiamataAggiornato.AnnoRiferimento = AnnoRiferimentoChiamataVisualizzata And OggettoChiamataAggiornato.NumeroChiamata = NumeroChiamataVisualizzata Or AnnoRiferimentoChiamataVisualizzata = 0 And NumeroChiamataVisualizzata = 0 Then
                 Dim IndiceColonna As Integer
-                Select Case TipoElencoCorrente
+                Select Case TipoElencoCorrente_internal
                     Case TipoElencoChiamate.CHIAMATE_APERTE
                         CaricaStringheSQLTabellaChiamateAperte()
                         ' Each WHERE string begins with a space because it is appended directly
@@ -105,10 +105,10 @@ Partial Public Class FormElencoChiamateEreditato351
                 ' StringaQuerySQL, StringaFromSQL, StringaJoinSQL and their fallback counterparts
                 ' are fields filled by the CaricaStringheSQL call in the Select Case above, so
                 ' that call must come before this concatenation.
-                StringaSQL = StringaQuerySQL & StringaFromSQL & StringaJoinSQL & StringaWhereSQL
-                StringaSQLFallBackPrimoLivello = StringaQuerySQLFallBackPrimoLivello & StringaFromSQLFallBackPrimoLivello & StringaJoinSQLFallBackPrimoLivello & StringaWhereSQLFallBackPrimoLivello
-                StringaSQLFallBackSecondoLivello = StringaQuerySQLFallBackSecondoLivello & StringaFromSQLFallBackSecondoLivello & StringaJoinSQLFallBackSecondoLivello & StringaWhereSQLFallBackSecondoLivello
-                Connessione = New SqlClient.SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDataBase))
+                StringaSQL = StringaQuerySQL_internal & StringaFromSQL_internal & StringaJoinSQL_internal & StringaWhereSQL
+                StringaSQLFallBackPrimoLivello = StringaQuerySQLFallBackPrimoLivello_internal & StringaFromSQLFallBackPrimoLivello_internal & StringaJoinSQLFallBackPrimoLivello_internal & StringaWhereSQLFallBackPrimoLivello
+                StringaSQLFallBackSecondoLivello = StringaQuerySQLFallBackSecondoLivello_internal & StringaFromSQLFallBackSecondoLivello_internal & StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLFallBackSecondoLivello
+                Connessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
                 ' If Open fails, SwErrore stays True and everything below is skipped. The message
                 ' is kept in MessaggioErrore but never shown, since the MsgBox sits inside the
                 ' branch that needs an open connection.
@@ -217,7 +217,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                 OggettoChiamataAggiornato.AnnoRiferimento = .GetInt16(IndiceColonnaLetta)
                                 IndiceColonnaLetta = IndiceColonnaLetta + 1
                                 OggettoChiamataAggiornato.NumeroChiamata = .GetInt32(IndiceColonnaLetta)
-                                Select Case TipoElencoCorrente
+                                Select Case TipoElencoCorrente_internal
                                     Case TipoElencoChiamate.CHIAMATE_APERTE
                                         ' Columns are walked in display order through
                                         ' ColonnaPerOrdine, from PRIMA_COLONNA to ULTIMA_COLONNA
@@ -230,10 +230,10 @@ Partial Public Class FormElencoChiamateEreditato351
                                         ' result column too many or too few shifts every later
                                         ' read into the wrong field, or makes a typed getter throw
                                         ' InvalidCastException.
-                                        For IndiceColonna = TabellaChiamateAperte.PRIMA_COLONNA To TabellaChiamateAperte.ULTIMA_COLONNA
-                                            If TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
-                                                If TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonna).SwMostraColonna Then
-                                                    Select Case TabellaChiamateAperte.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+                                        For IndiceColonna = TabellaChiamateAperte_internal.PRIMA_COLONNA To TabellaChiamateAperte_internal.ULTIMA_COLONNA
+                                            If TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
+                                                If TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna Then
+                                                    Select Case TabellaChiamateAperte_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
                                                         ' Organization, type, year and number are already
                                                         ' read in the fixed prefix, and the DEPRECATO
                                                         ' columns have no field to fill. These cases
@@ -690,10 +690,10 @@ Partial Public Class FormElencoChiamateEreditato351
                                         ' The expected result layout here comes from
                                         ' CaricaStringheSQLTabellaChiamateChiuse and follows this
                                         ' table's own display order.
-                                        For IndiceColonna = TabellaChiamateChiuse.PRIMA_COLONNA To TabellaChiamateChiuse.ULTIMA_COLONNA
-                                            If TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
-                                                If TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonna).SwMostraColonna Then
-                                                    Select Case TabellaChiamateChiuse.ColonnaPerOrdine(IndiceColonna).IndiceColonna
+                                        For IndiceColonna = TabellaChiamateChiuse_internal.PRIMA_COLONNA To TabellaChiamateChiuse_internal.ULTIMA_COLONNA
+                                            If TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonna) IsNot Nothing Then
+                                                If TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonna).SwMostraColonna Then
+                                                    Select Case TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonna).IndiceColonna
                                                         ' As for open tickets, these identity and DEPRECATO
                                                         ' columns consume no result column.
                                                         Case IndiceColonnaTabellaChiamate.DESCRIZIONE_ORGANIZZAZIONE
@@ -1077,7 +1077,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                 ' argument is True for the open list and False for the closed one,
                                 ' and this choice must stay in step with the Select Case that
                                 ' chose the query strings.
-                                Select Case TipoElencoCorrente
+                                Select Case TipoElencoCorrente_internal
                                     Case TipoElencoChiamate.CHIAMATE_APERTE
                                         ' Modifica riga
                                         AggiungiOModificaRigaTabellaChiamata(NumeroRiga, OggettoChiamataAggiornato, True)

@@ -84,11 +84,7 @@ Partial Public Class FormElencoHardwareEreditato350
         Dim RecordLetti As Int64
         Dim CronoCaricamento As New Stopwatch
         Dim DescrittoreOre As String
-        Dim PosizioneColonna As Integer
         Dim OggettoHardware As oOggettoHardware350
-
-        Dim SwProcessaIntestazione, SwProcessaModifica, SwProcessaLocazione, SwProcessaTipizzazione As Boolean
-        Dim SwProcessaCentroCosto, SwProcessaSupporto, SwProcessaProprietaFlag As Boolean
 
         ' Application.DoEvents runs throughout the load, so the user can trigger another load
         ' meanwhile. This flag refuses it, and it is cleared only at the end of the method.
@@ -261,14 +257,6 @@ Partial Public Class FormElencoHardwareEreditato350
                                         ' request. Rows already added remain.
                                         While .Read = True And SwRichiestaChiusuraForm_internal = False
 
-                                            'Reset processamento record
-                                            SwProcessaIntestazione = True
-                                            SwProcessaModifica = True
-                                            SwProcessaLocazione = True
-                                            SwProcessaTipizzazione = True
-                                            SwProcessaCentroCosto = True
-                                            SwProcessaSupporto = True
-                                            SwProcessaProprietaFlag = True
 
                                             '****************************
                                             'Secondo Carica gli elementi
@@ -286,331 +274,7 @@ Partial Public Class FormElencoHardwareEreditato350
                                                 ProgressBarCaricamentoDati_internal.Visible = True
                                             End If
 
-                                            'Reset puntatore in colonna
-                                            PosizioneColonna = 0
-
-                                            '*********************
-                                            'Popolamento bufferDS
-                                            '*********************
-
-                                            '******************************
-                                            'SIDOrganizzazione
-                                            '******************************
-                                            OggettoHardware.SIDOrganizzazione = .GetGuid(PosizioneColonna)
-                                            PosizioneColonna += 1
-
-                                            '*******************************
-                                            'NomeOrganizzazione
-                                            '*******************************
-                                            OggettoHardware.DescrizioneOrganizzazione = .GetString(PosizioneColonna).Trim
-                                            PosizioneColonna += 1
-
-                                            '*******************************
-                                            'SIDHardware
-                                            '*******************************
-                                            OggettoHardware.SIDHardware = .GetGuid(PosizioneColonna)
-
-                                            ' Walks the columns in display order and skips hidden
-                                            ' ones, so the SELECT must hold the same columns in
-                                            ' this same order. A column that is added, removed or
-                                            ' moved on one side only shifts every later read.
-                                            For ColonnaCorrente As Int16 = TabellaHardware_internal.PRIMA_COLONNA To TabellaHardware_internal.ULTIMA_COLONNA
-                                                If TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente) IsNot Nothing AndAlso TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente).SwMostraColonna Then
-                                                    Select Case TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente).IndiceColonna
-                                                        ' Consumes no column, because the organization name
-                                                        ' is already read at the fixed position 1.
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_AREA,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_SITO,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE
-                                                            ' All six location columns share one SIDPostazione.
-                                                            ' It is read once per row, for the first of them
-                                                            ' shown, and the rest consume nothing.
-                                                            If SwProcessaLocazione Then
-                                                                SwProcessaLocazione = False
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDPostazione = .GetGuid(PosizioneColonna)
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE,
-                                                            IndiceColonnaTabellaHardware.PART_NUMBER
-                                                            ' The type group takes three columns, always in the
-                                                            ' order type, maker, model, whichever of the four
-                                                            ' columns comes first.
-                                                            If SwProcessaTipizzazione Then
-                                                                SwProcessaTipizzazione = False
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDTipoHardware = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDProduttoreHardware = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDModelloHardware = .GetGuid(PosizioneColonna)
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO
-                                                            ' The cost centre group takes three columns: centre,
-                                                            ' sub centre, sub-sub centre.
-                                                            If SwProcessaCentroCosto Then
-                                                                SwProcessaCentroCosto = False
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDCentroCosto = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDCentroSubCosto = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDCentroSubSubCosto = .GetGuid(PosizioneColonna)
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA,
-                                                            IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_SUPPORTO
-                                                            ' The support group takes four columns in the order
-                                                            ' supplier, contract, priority, coverage. This is
-                                                            ' not the order the Case lists them in.
-                                                            If SwProcessaSupporto Then
-                                                                SwProcessaSupporto = False
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDFornitoreSupporto = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDContratto = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDPriorità = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDCopertura = .GetGuid(PosizioneColonna)
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SIDFornitoreAcquisto = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO,
-                                                             IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO,
-                                                             IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO
-                                                            ' This group takes three columns: level 1 type,
-                                                            ' level 2 type, then group.
-                                                            If SwProcessaProprietaFlag Then
-                                                                SwProcessaProprietaFlag = False
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDTipoGruppoSupporto1 = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDTipoGruppoSupporto2 = .GetGuid(PosizioneColonna)
-                                                                PosizioneColonna += 1
-                                                                OggettoHardware.SIDGruppoSupporto = .GetGuid(PosizioneColonna)
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.NUMERO_BOLLA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NumeroBolla = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DATA_BOLLA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataBolla = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataDecorrenzaGaranzia = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI
-                                                            PosizioneColonna += 1
-                                                            ' SqlDataReader getters do not convert types.
-                                                            ' GetByte needs a tinyint column, GetInt16 a
-                                                            ' smallint and GetInt64 a bigint, otherwise an
-                                                            ' InvalidCastException is thrown.
-                                                            OggettoHardware.DurataGaranziaMesi = .GetByte(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataScadenzaGaranzia = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DescrizioneHardware = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataUltimoAggiornamentoAutomatico = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.AttivaAggiornamentoAutomatico = .GetBoolean(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.AttivaAssistenzaHardware = .GetBoolean(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NOME_NETBIOS
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NomeNetBIOS = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataUltimaLogin = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.LOGIN_UTENTE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.LoginUtente = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.NOME_UTENTE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NomeUtente = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DominioWorkgroup = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NomeSistemaOperativo = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.VersioneSistemaOperativo = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.ServicePackSistemaOperativo = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.LinguaSistemaOperativo = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.RAM
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.RAM = .GetInt64(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.TIPO_CPU
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.TipoCPU = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.NUMERO_CPU
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NumeroCPU = .GetInt16(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.VELOCITA_CPU
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.VelocitàCPU = .GetInt16(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.MATRICOLA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.Matricola = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SerialNumber = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.VERSIONE_BIOS
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.VersioneBIOS = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DATA_BIOS
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DataBIOS = .GetDateTime(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.PASSWORD_BIOS
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.PasswordBIOS = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA,
-                                                            IndiceColonnaTabellaHardware.DATA_MODIFICA
-                                                            ' This group takes the date column and then the
-                                                            ' login column, even when the login column is shown
-                                                            ' first. GetDateTime throws on a NULL, so a missing
-                                                            ' date becomes DATA_DUMMY. A missing login becomes
-                                                            ' "---\---" when a date exists and an empty string
-                                                            ' when it does not.
-                                                            If SwProcessaModifica Then
-                                                                SwProcessaModifica = False
-                                                                PosizioneColonna += 1
-                                                                Try
-                                                                    OggettoHardware.DataModifica = .GetDateTime(PosizioneColonna)
-                                                                Catch ex As Exception
-                                                                    OggettoHardware.DataModifica = DATA_DUMMY
-                                                                End Try
-                                                                PosizioneColonna += 1
-                                                                Try
-                                                                    OggettoHardware.LoginOperatoreModifica = .GetString(PosizioneColonna).Trim
-                                                                Catch ex As Exception
-                                                                    If OggettoHardware.DataModifica <> DATA_DUMMY Then
-                                                                        OggettoHardware.LoginOperatoreModifica = "---\---"
-                                                                    Else
-                                                                        OggettoHardware.LoginOperatoreModifica = ""
-                                                                    End If
-                                                                End Try
-                                                            End If
-
-                                                        Case IndiceColonnaTabellaHardware.NOTE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.Note = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.MatricolaRilevata = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SerialNumberRilevato = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.UUID
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.UUID = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.UUID_RILEVATO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.UUIDRilevato = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE,
-                                                            IndiceColonnaTabellaHardware.DATA_CREAZIONE
-                                                            ' Same two-column rule as the modification group:
-                                                            ' creation date first, then the creation login, with
-                                                            ' the same NULL fallbacks.
-                                                            If SwProcessaIntestazione Then
-                                                                SwProcessaIntestazione = False
-                                                                PosizioneColonna += 1
-                                                                Try
-                                                                    OggettoHardware.DataCreazione = .GetDateTime(PosizioneColonna)
-                                                                Catch ex As Exception
-                                                                    OggettoHardware.DataCreazione = DATA_DUMMY
-                                                                End Try
-                                                                PosizioneColonna += 1
-                                                                Try
-                                                                    OggettoHardware.LoginOperatoreCreazione = .GetString(PosizioneColonna).Trim
-                                                                Catch ex As Exception
-                                                                    If OggettoHardware.DataCreazione <> DATA_DUMMY Then
-                                                                        OggettoHardware.LoginOperatoreCreazione = "---\---"
-                                                                    Else
-                                                                        OggettoHardware.LoginOperatoreCreazione = ""
-                                                                    End If
-                                                                End Try
-                                                            End If
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DescrizioneProduttoreRilevata = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.DescrizioneModelloRilevata = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.IMEI
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.IMEI = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.PUK
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.PUK = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.MSISDN
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.MSISDN = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG1_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SIDFlag1Hardware = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NoteFlag1Hardware = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SIDFlag2Hardware = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NoteFlag2Hardware = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SIDFlag3Hardware = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NoteFlag3Hardware = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.EREDITA_PROPRIETARIO_DA_POSTAZIONE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.EreditaProprietarioDaPostazione = .GetBoolean(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.EREDITA_CENTRI_COSTO_DA_PROPRIETARIO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.EreditaCentriCostoDaProprietario = .GetBoolean(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE_PROPRIETARIO
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SIDPostazioneProprietario = .GetGuid(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NUMERO_CORE
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NumeroCore = .GetInt16(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.NUMERO_VCPU
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.NumeroVCPU = .GetInt16(PosizioneColonna)
-                                                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_2
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.SerialNumber2 = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.IMEI_2
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.IMEI2 = .GetString(PosizioneColonna).Trim
-                                                        Case IndiceColonnaTabellaHardware.PIN
-                                                            PosizioneColonna += 1
-                                                            OggettoHardware.PIN = .GetString(PosizioneColonna).Trim
-                                                    End Select
-                                                End If
-                                            Next ' ColonnaCorrente
+                                            LeggiRecordHardware(myReader, OggettoHardware)
 
                                             ' Each record goes in as a grid row through the shared
                                             ' helper, with -1 as the row argument.
@@ -724,6 +388,373 @@ Partial Public Class FormElencoHardwareEreditato350
         SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
     End Sub  'CaricaTabellaHardwareAsincrona
+
+    ' One record of the hardware query into OggettoHardware: the columns are read in the order
+    ' CaricaStringheSQLTabellaHardware wrote them (used by the full load and by LeggiRigaTabellaHardware)
+    Private Sub LeggiRecordHardware(ByVal Lettore As SqlDataReader, ByRef OggettoHardware As oOggettoHardware350)
+        Dim PosizioneColonna As Integer
+        Dim SwProcessaIntestazione, SwProcessaModifica, SwProcessaLocazione, SwProcessaTipizzazione As Boolean
+        Dim SwProcessaCentroCosto, SwProcessaSupporto, SwProcessaProprietaFlag As Boolean
+
+        'Reset processamento record
+        SwProcessaIntestazione = True
+        SwProcessaModifica = True
+        SwProcessaLocazione = True
+        SwProcessaTipizzazione = True
+        SwProcessaCentroCosto = True
+        SwProcessaSupporto = True
+        SwProcessaProprietaFlag = True
+
+        With Lettore
+            'Reset puntatore in colonna
+            PosizioneColonna = 0
+
+            '*********************
+            'Popolamento bufferDS
+            '*********************
+
+            '******************************
+            'SIDOrganizzazione
+            '******************************
+            OggettoHardware.SIDOrganizzazione = .GetGuid(PosizioneColonna)
+            PosizioneColonna += 1
+
+            '*******************************
+            'NomeOrganizzazione
+            '*******************************
+            OggettoHardware.DescrizioneOrganizzazione = .GetString(PosizioneColonna).Trim
+            PosizioneColonna += 1
+
+            '*******************************
+            'SIDHardware
+            '*******************************
+            OggettoHardware.SIDHardware = .GetGuid(PosizioneColonna)
+
+            ' Walks the columns in display order and skips hidden
+            ' ones, so the SELECT must hold the same columns in
+            ' this same order. A column that is added, removed or
+            ' moved on one side only shifts every later read.
+            For ColonnaCorrente As Int16 = TabellaHardware_internal.PRIMA_COLONNA To TabellaHardware_internal.ULTIMA_COLONNA
+                If TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente) IsNot Nothing AndAlso TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente).SwMostraColonna Then
+                    Select Case TabellaHardware_internal.ColonnaPerOrdine(ColonnaCorrente).IndiceColonna
+                        ' Consumes no column, because the organization name
+                        ' is already read at the fixed position 1.
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_ORGANIZZAZIONE
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_AREA,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_SITO,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_BUILDING,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_PIANO,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_ROOM,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE
+                            ' All six location columns share one SIDPostazione.
+                            ' It is read once per row, for the first of them
+                            ' shown, and the rest consume nothing.
+                            If SwProcessaLocazione Then
+                                SwProcessaLocazione = False
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDPostazione = .GetGuid(PosizioneColonna)
+                            End If
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_HARDWARE,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_HARDWARE,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_HARDWARE,
+                            IndiceColonnaTabellaHardware.PART_NUMBER
+                            ' The type group takes three columns, always in the
+                            ' order type, maker, model, whichever of the four
+                            ' columns comes first.
+                            If SwProcessaTipizzazione Then
+                                SwProcessaTipizzazione = False
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDTipoHardware = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDProduttoreHardware = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDModelloHardware = .GetGuid(PosizioneColonna)
+                            End If
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_COSTO,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_COSTO,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_CENTRO_SUB_SUB_COSTO
+                            ' The cost centre group takes three columns: centre,
+                            ' sub centre, sub-sub centre.
+                            If SwProcessaCentroCosto Then
+                                SwProcessaCentroCosto = False
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDCentroCosto = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDCentroSubCosto = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDCentroSubSubCosto = .GetGuid(PosizioneColonna)
+                            End If
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_CONTRATTO,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_PRIORITA,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_COPERTURA,
+                            IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_SUPPORTO
+                            ' The support group takes four columns in the order
+                            ' supplier, contract, priority, coverage. This is
+                            ' not the order the Case lists them in.
+                            If SwProcessaSupporto Then
+                                SwProcessaSupporto = False
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDFornitoreSupporto = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDContratto = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDPriorità = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDCopertura = .GetGuid(PosizioneColonna)
+                            End If
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_ACQUISTO
+                            PosizioneColonna += 1
+                            OggettoHardware.SIDFornitoreAcquisto = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_GRUPPO_SUPPORTO,
+                             IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO,
+                             IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO
+                            ' This group takes three columns: level 1 type,
+                            ' level 2 type, then group.
+                            If SwProcessaProprietaFlag Then
+                                SwProcessaProprietaFlag = False
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDTipoGruppoSupporto1 = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDTipoGruppoSupporto2 = .GetGuid(PosizioneColonna)
+                                PosizioneColonna += 1
+                                OggettoHardware.SIDGruppoSupporto = .GetGuid(PosizioneColonna)
+                            End If
+                        Case IndiceColonnaTabellaHardware.NUMERO_BOLLA
+                            PosizioneColonna += 1
+                            OggettoHardware.NumeroBolla = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DATA_BOLLA
+                            PosizioneColonna += 1
+                            OggettoHardware.DataBolla = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DATA_DECORRENZA_GARANZIA
+                            PosizioneColonna += 1
+                            OggettoHardware.DataDecorrenzaGaranzia = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DURATA_GARANZIA_MESI
+                            PosizioneColonna += 1
+                            ' SqlDataReader getters do not convert types.
+                            ' GetByte needs a tinyint column, GetInt16 a
+                            ' smallint and GetInt64 a bigint, otherwise an
+                            ' InvalidCastException is thrown.
+                            OggettoHardware.DurataGaranziaMesi = .GetByte(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DATA_SCADENZA_GARANZIA
+                            PosizioneColonna += 1
+                            OggettoHardware.DataScadenzaGaranzia = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.DescrizioneHardware = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO
+                            PosizioneColonna += 1
+                            OggettoHardware.DataUltimoAggiornamentoAutomatico = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.ATTIVA_AGGIORNAMENTO_AUTOMATICO
+                            PosizioneColonna += 1
+                            OggettoHardware.AttivaAggiornamentoAutomatico = .GetBoolean(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.ATTIVA_ASSISTENZA
+                            PosizioneColonna += 1
+                            OggettoHardware.AttivaAssistenzaHardware = .GetBoolean(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NOME_NETBIOS
+                            PosizioneColonna += 1
+                            OggettoHardware.NomeNetBIOS = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DATA_ULTIMA_LOGIN
+                            PosizioneColonna += 1
+                            OggettoHardware.DataUltimaLogin = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.LOGIN_UTENTE
+                            PosizioneColonna += 1
+                            OggettoHardware.LoginUtente = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.NOME_UTENTE
+                            PosizioneColonna += 1
+                            OggettoHardware.NomeUtente = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP
+                            PosizioneColonna += 1
+                            OggettoHardware.DominioWorkgroup = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO
+                            PosizioneColonna += 1
+                            OggettoHardware.NomeSistemaOperativo = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO
+                            PosizioneColonna += 1
+                            OggettoHardware.VersioneSistemaOperativo = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO
+                            PosizioneColonna += 1
+                            OggettoHardware.ServicePackSistemaOperativo = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO
+                            PosizioneColonna += 1
+                            OggettoHardware.LinguaSistemaOperativo = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.RAM
+                            PosizioneColonna += 1
+                            OggettoHardware.RAM = .GetInt64(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.TIPO_CPU
+                            PosizioneColonna += 1
+                            OggettoHardware.TipoCPU = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.NUMERO_CPU
+                            PosizioneColonna += 1
+                            OggettoHardware.NumeroCPU = .GetInt16(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.VELOCITA_CPU
+                            PosizioneColonna += 1
+                            OggettoHardware.VelocitàCPU = .GetInt16(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.MATRICOLA
+                            PosizioneColonna += 1
+                            OggettoHardware.Matricola = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER
+                            PosizioneColonna += 1
+                            OggettoHardware.SerialNumber = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.VERSIONE_BIOS
+                            PosizioneColonna += 1
+                            OggettoHardware.VersioneBIOS = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DATA_BIOS
+                            PosizioneColonna += 1
+                            OggettoHardware.DataBIOS = .GetDateTime(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.PASSWORD_BIOS
+                            PosizioneColonna += 1
+                            OggettoHardware.PasswordBIOS = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA,
+                            IndiceColonnaTabellaHardware.DATA_MODIFICA
+                            ' This group takes the date column and then the
+                            ' login column, even when the login column is shown
+                            ' first. GetDateTime throws on a NULL, so a missing
+                            ' date becomes DATA_DUMMY. A missing login becomes
+                            ' "---\---" when a date exists and an empty string
+                            ' when it does not.
+                            If SwProcessaModifica Then
+                                SwProcessaModifica = False
+                                PosizioneColonna += 1
+                                Try
+                                    OggettoHardware.DataModifica = .GetDateTime(PosizioneColonna)
+                                Catch ex As Exception
+                                    OggettoHardware.DataModifica = DATA_DUMMY
+                                End Try
+                                PosizioneColonna += 1
+                                Try
+                                    OggettoHardware.LoginOperatoreModifica = .GetString(PosizioneColonna).Trim
+                                Catch ex As Exception
+                                    If OggettoHardware.DataModifica <> DATA_DUMMY Then
+                                        OggettoHardware.LoginOperatoreModifica = "---\---"
+                                    Else
+                                        OggettoHardware.LoginOperatoreModifica = ""
+                                    End If
+                                End Try
+                            End If
+
+                        Case IndiceColonnaTabellaHardware.NOTE
+                            PosizioneColonna += 1
+                            OggettoHardware.Note = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA
+                            PosizioneColonna += 1
+                            OggettoHardware.MatricolaRilevata = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO
+                            PosizioneColonna += 1
+                            OggettoHardware.SerialNumberRilevato = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.UUID
+                            PosizioneColonna += 1
+                            OggettoHardware.UUID = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.UUID_RILEVATO
+                            PosizioneColonna += 1
+                            OggettoHardware.UUIDRilevato = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE,
+                            IndiceColonnaTabellaHardware.DATA_CREAZIONE
+                            ' Same two-column rule as the modification group:
+                            ' creation date first, then the creation login, with
+                            ' the same NULL fallbacks.
+                            If SwProcessaIntestazione Then
+                                SwProcessaIntestazione = False
+                                PosizioneColonna += 1
+                                Try
+                                    OggettoHardware.DataCreazione = .GetDateTime(PosizioneColonna)
+                                Catch ex As Exception
+                                    OggettoHardware.DataCreazione = DATA_DUMMY
+                                End Try
+                                PosizioneColonna += 1
+                                Try
+                                    OggettoHardware.LoginOperatoreCreazione = .GetString(PosizioneColonna).Trim
+                                Catch ex As Exception
+                                    If OggettoHardware.DataCreazione <> DATA_DUMMY Then
+                                        OggettoHardware.LoginOperatoreCreazione = "---\---"
+                                    Else
+                                        OggettoHardware.LoginOperatoreCreazione = ""
+                                    End If
+                                End Try
+                            End If
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA
+                            PosizioneColonna += 1
+                            OggettoHardware.DescrizioneProduttoreRilevata = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA
+                            PosizioneColonna += 1
+                            OggettoHardware.DescrizioneModelloRilevata = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.IMEI
+                            PosizioneColonna += 1
+                            OggettoHardware.IMEI = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.PUK
+                            PosizioneColonna += 1
+                            OggettoHardware.PUK = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.MSISDN
+                            PosizioneColonna += 1
+                            OggettoHardware.MSISDN = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG1_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.SIDFlag1Hardware = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.NoteFlag1Hardware = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.SIDFlag2Hardware = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.NoteFlag2Hardware = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.SIDFlag3Hardware = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE
+                            PosizioneColonna += 1
+                            OggettoHardware.NoteFlag3Hardware = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.EREDITA_PROPRIETARIO_DA_POSTAZIONE
+                            PosizioneColonna += 1
+                            OggettoHardware.EreditaProprietarioDaPostazione = .GetBoolean(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.EREDITA_CENTRI_COSTO_DA_PROPRIETARIO
+                            PosizioneColonna += 1
+                            OggettoHardware.EreditaCentriCostoDaProprietario = .GetBoolean(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE_PROPRIETARIO
+                            PosizioneColonna += 1
+                            OggettoHardware.SIDPostazioneProprietario = .GetGuid(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NUMERO_CORE
+                            PosizioneColonna += 1
+                            OggettoHardware.NumeroCore = .GetInt16(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.NUMERO_VCPU
+                            PosizioneColonna += 1
+                            OggettoHardware.NumeroVCPU = .GetInt16(PosizioneColonna)
+                        Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_2
+                            PosizioneColonna += 1
+                            OggettoHardware.SerialNumber2 = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.IMEI_2
+                            PosizioneColonna += 1
+                            OggettoHardware.IMEI2 = .GetString(PosizioneColonna).Trim
+                        Case IndiceColonnaTabellaHardware.PIN
+                            PosizioneColonna += 1
+                            OggettoHardware.PIN = .GetString(PosizioneColonna).Trim
+                    End Select
+                End If
+            Next ' ColonnaCorrente
+        End With
+    End Sub
+
+    ''' <summary>Re-reads the record behind grid row NumeroRiga and rewrites that row; out of range, a failed read or no record leaves it as it is</summary>
+    Public Sub LeggiRigaTabellaHardware(ByVal NumeroRiga As Integer)
+        If NumeroRiga < 0 OrElse NumeroRiga >= GrigliaDatiVB.Rows.Count Then Exit Sub
+        Dim PuntRiga As LanleRix.StoredProcedures.PuntatoreOggettoHardware = CType(GrigliaDatiVB.Rows(NumeroRiga).Tag, LanleRix.StoredProcedures.PuntatoreOggettoHardware)
+        Dim OggettoHardware As oOggettoHardware350
+        CaricaStringheSQLTabellaHardware()
+        Try
+            Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+                Connessione.Open()
+                Dim Comando As New SqlCommand(StringaQuerySQL_internal & StringaFromSQL_internal & StringaJoinSQL_internal & " where Hardware.SIDHardware = @SIDHardware", Connessione)
+                Comando.Parameters.AddWithValue("@SIDHardware", PuntRiga.SIDHardware)
+                Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                    If Not Lettore.Read() Then Exit Sub
+                    LeggiRecordHardware(Lettore, OggettoHardware)
+                End Using
+            End Using
+        Catch ex As Exception
+            Exit Sub
+        End Try
+        AggiungiOModificaRigaTabellaHardware(NumeroRiga, OggettoHardware)
+    End Sub
 
 
 End Class

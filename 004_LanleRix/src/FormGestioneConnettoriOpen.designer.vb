@@ -23,7 +23,7 @@ Partial Class FormGestioneConnettoriOpen
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.ButtonChiudi = New System.Windows.Forms.Button()
-        Me.ControlloListaControlliConnettoreOpen = New LanleRix.Forms.ListaControlliConnettoreOpen()
+        Me.ControlloListaControlliConnettoreOpen = New LanleRix.Forms.ListaControlliConnettoreOpenEsterna()
         Me.SuspendLayout()
         '
         'ButtonChiudi
@@ -67,6 +67,6 @@ Partial Class FormGestioneConnettoriOpen
     End Sub
 
 
-    Friend WithEvents ControlloListaControlliConnettoreOpen As LanleRix.Forms.ListaControlliConnettoreOpen
+    Friend WithEvents ControlloListaControlliConnettoreOpen As LanleRix.Forms.ListaControlliConnettoreOpenEsterna
     Friend WithEvents ButtonChiudi As System.Windows.Forms.Button
 End Class

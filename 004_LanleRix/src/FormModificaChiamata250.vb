@@ -218,7 +218,7 @@ Public Class FormModificaChiamata250
         ' back to SPChiamataModificaPropria, which sends only the contact, fault and flag fields.
         ' The form stays open when both fail, because ButtonOK has no DialogResult.
         LogiXSP.SPChiamataCreaOModifica(Me.NomeServer, Me.NomeDataBase, False, Me.SIDOrganizzazione, Me.AnnoRiferimento, Me.NumeroChiamata, _
-                                        StoredProcedures.TipoOggettoChiamata.Incident, OggettoModificaChiamata.SIDHardware, ModuloInizio.GUID_NULLO, _
+                                        StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, OggettoModificaChiamata.SIDHardware, ModuloInizio.GUID_NULLO, _
                                         OggettoModificaChiamata.NomeContatto, OggettoModificaChiamata.TelefonoContatto, OggettoModificaChiamata.EMailContatto, _
                                         "", "", OggettoModificaChiamata.SIDGuasto, ModuloInizio.GUID_NULLO, _
                                         ModuloInizio.GUID_NULLO, OggettoModificaChiamata.NoteGuasto, OggettoModificaChiamata.SIDContratto, OggettoModificaChiamata.SIDCopertura, OggettoModificaChiamata.SIDPriorità, _
@@ -265,7 +265,7 @@ Public Class FormModificaChiamata250
 
     Private Sub ButtonApplica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonApplica.Click
         LogiXSP.SPChiamataCreaOModifica(Me.NomeServer, Me.NomeDataBase, False, Me.SIDOrganizzazione, Me.AnnoRiferimento, Me.NumeroChiamata, _
-                                        StoredProcedures.TipoOggettoChiamata.Incident, OggettoModificaChiamata.SIDHardware, ModuloInizio.GUID_NULLO, _
+                                        StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, OggettoModificaChiamata.SIDHardware, ModuloInizio.GUID_NULLO, _
                                         OggettoModificaChiamata.NomeContatto, OggettoModificaChiamata.TelefonoContatto, OggettoModificaChiamata.EMailContatto, _
                                         "", "", OggettoModificaChiamata.SIDGuasto, ModuloInizio.GUID_NULLO, _
                                         ModuloInizio.GUID_NULLO, OggettoModificaChiamata.NoteGuasto, OggettoModificaChiamata.SIDContratto, _

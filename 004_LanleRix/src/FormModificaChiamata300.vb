@@ -229,7 +229,7 @@ Public Class FormModificaChiamata300
                                                          SIDOrganizzazione,
                                                          AnnoRiferimento,
                                                          NumeroChiamata,
-                                                         TipoOggettoChiamata.Richiesta,
+                                                         TipoOggettoChiamata.OGGETTO_HARDWARE,
                                                          OggettoModificaChiamata.SIDHardware,
                                                          GUID_NULLO, 'SIDModello
                                                          OggettoModificaChiamata.NomeContatto,
@@ -352,7 +352,7 @@ Public Class FormModificaChiamata300
                                                          SIDOrganizzazione,
                                                          AnnoRiferimento,
                                                          NumeroChiamata,
-                                                         TipoOggettoChiamata.Richiesta,
+                                                         TipoOggettoChiamata.OGGETTO_HARDWARE,
                                                          OggettoModificaChiamata.SIDHardware,
                                                          GUID_NULLO, 'SIDModello
                                                          OggettoModificaChiamata.NomeContatto,

@@ -1349,7 +1349,7 @@ Public Class FormModificaHardware250
         Dim ModuloCaricato As New StoredProcedures.Help35
         Dim CF As New ModuliComuni.ModuliComuni(30)
 
-        ' The help context enum value is passed as text, together with the help file and topic
+        ' The topic navigator value is passed as text, together with the help file and topic
         ' taken from Help35.
         CF.ShowHelp(Me, ModuloCaricato.HelpFile, CStr(HelpContextID.TPAssetSchedeHardwareProprietà), ModuloCaricato.TPAssetSchedeHardwareProprietà)
 

@@ -38,7 +38,7 @@ Partial Public Class FormRicercaElementi350
         Else
             ' Each lookup receives all the parent identifiers, so a name is resolved within its
             ' parent chain.
-            NomeArea = ModuliComuni_internal.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea)
+            NomeArea = FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea)
             ' Levels are joined with a backslash, from organisation down to the deepest level set.
             RisolviStringaAmbitoOggettoHardwareOPostazione = RisolviStringaAmbitoOggettoHardwareOPostazione & "\" & NomeArea
         End If
@@ -46,28 +46,28 @@ Partial Public Class FormRicercaElementi350
         If SIDSito = GUID_NULLO Then
             Exit Function
         Else
-            NomeSito = ModuliComuni_internal.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito)
+            NomeSito = FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito)
             RisolviStringaAmbitoOggettoHardwareOPostazione = RisolviStringaAmbitoOggettoHardwareOPostazione & "\" & NomeSito
         End If
         Dim NomeBuilding As String
         If SIDBuilding = GUID_NULLO Then
             Exit Function
         Else
-            NomeBuilding = ModuliComuni_internal.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
+            NomeBuilding = FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
             RisolviStringaAmbitoOggettoHardwareOPostazione = RisolviStringaAmbitoOggettoHardwareOPostazione & "\" & NomeBuilding
         End If
         Dim NomePiano As String
         If SIDPiano = GUID_NULLO Then
             Exit Function
         Else
-            NomePiano = ModuliComuni_internal.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
+            NomePiano = FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
             RisolviStringaAmbitoOggettoHardwareOPostazione = RisolviStringaAmbitoOggettoHardwareOPostazione & "\" & NomePiano
         End If
         Dim NomeRoom As String
         If SIDRoom = GUID_NULLO Then
             Exit Function
         Else
-            NomeRoom = ModuliComuni_internal.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
+            NomeRoom = FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
             RisolviStringaAmbitoOggettoHardwareOPostazione = RisolviStringaAmbitoOggettoHardwareOPostazione & "\" & NomeRoom
         End If
         Dim NomePostazione As String

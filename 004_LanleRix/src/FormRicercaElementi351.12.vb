@@ -32,15 +32,15 @@ Partial Public Class FormRicercaElementi351
             ' empty SID, so a room given without a floor is dropped. Example: organisation, area
             ' and site set, building empty gives "Org\Area\Site".
             If SIDArea <> ModuloInizio.GUID_NULLO Then
-                ris &= "\" & ModuliComuni_internal.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea)
+                ris &= "\" & FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea)
                 If SIDSito <> ModuloInizio.GUID_NULLO Then
-                    ris &= "\" & ModuliComuni_internal.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito)
+                    ris &= "\" & FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito)
                     If SIDBuilding <> ModuloInizio.GUID_NULLO Then
-                        ris &= "\" & ModuliComuni_internal.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
+                        ris &= "\" & FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
                         If SIDPiano <> ModuloInizio.GUID_NULLO Then
-                            ris &= "\" & ModuliComuni_internal.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
+                            ris &= "\" & FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
                             If SIDRoom <> ModuloInizio.GUID_NULLO Then
-                                ris &= "\" & ModuliComuni_internal.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
+                                ris &= "\" & FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
                                 If SIDPostazione <> ModuloInizio.GUID_NULLO Then
                                     ' Unlike the levels above, the workstation description is
                                     ' looked up by organisation and workstation SID only.

@@ -60,6 +60,89 @@ Public Module FunzioniTabelle
         Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneRoom from Rooms where SIDOrganizzazione = @P0 and SIDArea = @P1 and SIDSito = @P2 and SIDBuilding = @P3 and SIDPiano = @P4 and SIDRoom = @P5", SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom)
     End Function
 
+    ''' <summary>
+    ''' Name, kind and page size of print layout SIDModuloStampa (table ModuliStampa, as 007's ticket card reads it) and its
+    ''' page count (rows of ModuliStampaPagine). True when the layout was found; otherwise False and the ByRef values unchanged.
+    ''' VersioneDataBase and SIDOrganizzazione are not needed: the layout key is the SID alone in every version.
+    ''' </summary>
+    Public Function LeggiDatiModuloStampa(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal VersioneDataBase As Version,
+                                          ByVal SIDOrganizzazione As Guid, ByVal SIDModuloStampa As Guid, ByRef NomeModulo As String, ByRef TipoModulo As LanleRix.ModuliStampa.TipoModulo,
+                                          ByRef PaginaWidth As Integer, ByRef PaginaHeight As Integer, ByRef NumeroPagine As Integer) As Boolean
+        Try
+            Using Connessione As New SqlConnection(New LanleRix.StoredProcedures.SP(ConnectionTimeOut).StringaConnessione(NomeServer, NomeDataBase))
+                Connessione.Open()
+                Using Comando As New SqlCommand("Select DescrizioneModuloStampa, TipoModulo, PaginaWidth, PaginaHeight, (Select count(*) from ModuliStampaPagine where SIDModuloStampa = @SID) from ModuliStampa where SIDModuloStampa = @SID", Connessione)
+                    Comando.Parameters.AddWithValue("@SID", SIDModuloStampa)
+                    Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                        If Not Lettore.Read() Then Return False
+                        NomeModulo = CStr(Lettore(0)).Trim
+                        TipoModulo = CType(Convert.ToInt16(Lettore(1)), LanleRix.ModuliStampa.TipoModulo)
+                        PaginaWidth = Convert.ToInt32(Lettore(2))
+                        PaginaHeight = Convert.ToInt32(Lettore(3))
+                        NumeroPagine = Convert.ToInt32(Lettore(4))
+                        Return True
+                    End Using
+                End Using
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    'Ticket classification readers of the 3.5.0 ticket lists (each level's SID is unique, so the parent levels are not needed)
+    Public Function LeggiDescrizioneTipoProblema1(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoProblema1 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoProblema1 from TipiProblema1 where SIDOrganizzazione = @P0 and SIDTipoProblema1 = @P1", SIDOrganizzazione, SIDTipoProblema1)
+    End Function
+    Public Function LeggiDescrizioneTipoProblema2(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoProblema2 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoProblema2 from TipiProblema2 where SIDOrganizzazione = @P0 and SIDTipoProblema2 = @P1", SIDOrganizzazione, SIDTipoProblema2)
+    End Function
+    Public Function LeggiDescrizioneTipoProblema3(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoProblema3 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoProblema3 from TipiProblema3 where SIDOrganizzazione = @P0 and SIDTipoProblema3 = @P1", SIDOrganizzazione, SIDTipoProblema3)
+    End Function
+    Public Function LeggiDescrizioneTipoSoluzione1(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoSoluzione1 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoSoluzione1 from TipiSoluzione1 where SIDOrganizzazione = @P0 and SIDTipoSoluzione1 = @P1", SIDOrganizzazione, SIDTipoSoluzione1)
+    End Function
+    Public Function LeggiDescrizioneTipoSoluzione2(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoSoluzione2 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoSoluzione2 from TipiSoluzione2 where SIDOrganizzazione = @P0 and SIDTipoSoluzione2 = @P1", SIDOrganizzazione, SIDTipoSoluzione2)
+    End Function
+    Public Function LeggiDescrizioneTipoSoluzione3(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoSoluzione3 As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoSoluzione3 from TipiSoluzione3 where SIDOrganizzazione = @P0 and SIDTipoSoluzione3 = @P1", SIDOrganizzazione, SIDTipoSoluzione3)
+    End Function
+    Public Function LeggiDescrizioneTipoChiamata(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoChiamata As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneTipoChiamata from TipiChiamata where SIDOrganizzazione = @P0 and SIDTipoChiamata = @P1", SIDOrganizzazione, SIDTipoChiamata)
+    End Function
+    Public Function LeggiCodiceTipoChiamata(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Codice As String, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoChiamata As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Codice, "Select CodiceTipoChiamata from TipiChiamata where SIDOrganizzazione = @P0 and SIDTipoChiamata = @P1", SIDOrganizzazione, SIDTipoChiamata)
+    End Function
+    Public Function LeggiDescrizioneServizioEnterprise302(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDServizioEnterprise As Guid) As Boolean
+        Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizioneServizioEnterprise from SEGruppiDiServiziServiziEnterprise where SIDOrganizzazione = @P0 and SIDServizioEnterprise = @P1", SIDOrganizzazione, SIDServizioEnterprise)
+    End Function
+    ''' <summary>Kind of object ticket (SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata) is about (column TipoOggetto of StoricoChiamate); OGGETTO_PREDEFINITO_O_NESSUNO when it cannot be read</summary>
+    Public Function LeggiTipoOggettoChiamata350(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoChiamata As Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As LanleRix.StoredProcedures.TipoOggettoChiamata
+        Dim Valore As Object = Nothing
+        If LeggiValore(NomeServer, NomeDataBase, ConnectionTimeOut, Valore, "Select TipoOggetto from StoricoChiamate where SIDOrganizzazione = @P0 and SIDTipoChiamata = @P1 and AnnoRiferimento = @P2 and NumeroChiamata = @P3", SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata) Then
+            Return CType(Convert.ToByte(Valore), LanleRix.StoredProcedures.TipoOggettoChiamata)
+        End If
+        Return LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
+    End Function
+
+    'The same five readers returning the text ("" when not found), for callers that build a path (FormRicercaElementi350/351)
+    Public Function LeggiDescrizioneArea(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDArea As Guid) As String
+        Dim d As String = "" : LeggiDescrizioneArea(NomeServer, NomeDataBase, ConnectionTimeOut, d, SIDOrganizzazione, SIDArea) : Return d
+    End Function
+    Public Function LeggiDescrizioneSito(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDArea As Guid, ByVal SIDSito As Guid) As String
+        Dim d As String = "" : LeggiDescrizioneSito(NomeServer, NomeDataBase, ConnectionTimeOut, d, SIDOrganizzazione, SIDArea, SIDSito) : Return d
+    End Function
+    Public Function LeggiDescrizioneBuilding(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDArea As Guid, ByVal SIDSito As Guid, ByVal SIDBuilding As Guid) As String
+        Dim d As String = "" : LeggiDescrizioneBuilding(NomeServer, NomeDataBase, ConnectionTimeOut, d, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding) : Return d
+    End Function
+    Public Function LeggiDescrizionePiano(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDArea As Guid, ByVal SIDSito As Guid, ByVal SIDBuilding As Guid, ByVal SIDPiano As Guid) As String
+        Dim d As String = "" : LeggiDescrizionePiano(NomeServer, NomeDataBase, ConnectionTimeOut, d, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano) : Return d
+    End Function
+    Public Function LeggiDescrizioneRoom(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDArea As Guid, ByVal SIDSito As Guid, ByVal SIDBuilding As Guid, ByVal SIDPiano As Guid, ByVal SIDRoom As Guid) As String
+        Dim d As String = "" : LeggiDescrizioneRoom(NomeServer, NomeDataBase, ConnectionTimeOut, d, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom) : Return d
+    End Function
+
     Public Function LeggiDescrizionePostazione250(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByRef Descrizione As String, ByVal SIDOrganizzazione As Guid, ByVal SIDPostazione As Guid) As Boolean
         Return LeggiTesto(NomeServer, NomeDataBase, ConnectionTimeOut, Descrizione, "Select DescrizionePostazione from Postazioni where SIDOrganizzazione = @P0 and SIDPostazione = @P1", SIDOrganizzazione, SIDPostazione)
     End Function
