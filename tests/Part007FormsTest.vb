@@ -55,4 +55,47 @@ Public Class Part007FormsTest
                                                                               LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_HARDWARE, Guid.NewGuid))
     End Sub
 
+    <Xunit.Fact>
+    Public Sub ApprovazioneChiedeITipiDiSoluzioneSoloPerLaDisapprovazione()
+        ' The approval panel asks for solution types only when disapproving (disapproval closes the
+        ' ticket), keeps the public flag for the approval note, and tells its host which action is
+        ' chosen.
+        Using Pannello As New ApprovaChiamata350
+            Dim Ultimo As Boolean? = Nothing
+            AddHandler Pannello.CambioTipoApprovazione, Sub(SwApprova As Boolean) Ultimo = SwApprova
+            Dim Soluzione As Control = Pannello.Controls("ControlloSelezioneTipoSoluzione")
+            Dim Pubblica As Control = Pannello.Controls("CheckBoxPubblica")
+            Dim Testo As Control = Pannello.Controls("LabelDescrizioneTesto")
+            Pannello.GlobalizzaControlli()
+            Xunit.Assert.False(Soluzione.Enabled)
+            Xunit.Assert.True(Pubblica.Enabled)
+
+            CType(Pannello.Controls("RadioButtonDisapprova"), RadioButton).Checked = True
+            Xunit.Assert.Equal(False, Ultimo)
+            Xunit.Assert.True(Soluzione.Enabled)
+            Xunit.Assert.False(Pubblica.Enabled)
+            Dim TestoDisapprovazione As String = Testo.Text
+
+            CType(Pannello.Controls("RadioButtonApprova"), RadioButton).Checked = True
+            Xunit.Assert.Equal(True, Ultimo)
+            Xunit.Assert.NotEqual(TestoDisapprovazione, Testo.Text)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub NoteDelTipoProblemaNuovoPortanoUtenteEOraCorrentiESegnalanoSoloLeModifiche()
+        Using Pagina As New ControlloTipoProblemaNote350
+            Dim Modifiche As Integer = 0
+            AddHandler Pagina.ValoriModificati, Sub() Modifiche += 1
+            Pagina.CaricaDati(TipoAzioneControllo.CREA_LIVELLO_1, "np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.Empty, Guid.Empty,
+                              "prima nota", "", ModuloFunzioni.DATA_DUMMY, "", ModuloFunzioni.DATA_DUMMY)
+            Xunit.Assert.Equal(0, Modifiche)
+            Xunit.Assert.Equal("prima nota", Pagina.NoteProblema)
+            Xunit.Assert.EndsWith("\" & Environment.UserName, Pagina.Controls("LabelOperatoreCreazione").Text)
+
+            Pagina.Controls("TextBoxNote").Text = "seconda nota"
+            Xunit.Assert.Equal(1, Modifiche)
+        End Using
+    End Sub
+
 End Class

@@ -59,19 +59,33 @@ Public Class ApprovaChiamata350
     Private Sub InitializeComponent()
         Dim ColoreEtichetta As Color = Color.FromArgb(255, 128, 128)
         Me.LabelDescrizioneDescrizioneOrganizzazione = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneDescrizioneOrganizzazione.Name = "LabelDescrizioneDescrizioneOrganizzazione"
         Me.LabelDescrizioneOrganizzazione = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneOrganizzazione.Name = "LabelDescrizioneOrganizzazione"
         Me.LabelDescrizioneNumeroChiamata = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneNumeroChiamata.Name = "LabelDescrizioneNumeroChiamata"
         Me.LabelNumeroChiamata = New System.Windows.Forms.Label()
+        Me.LabelNumeroChiamata.Name = "LabelNumeroChiamata"
         Me.LabelDescrizioneStatoChiamata = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneStatoChiamata.Name = "LabelDescrizioneStatoChiamata"
         Me.LabelStatoChiamata = New System.Windows.Forms.Label()
+        Me.LabelStatoChiamata.Name = "LabelStatoChiamata"
         Me.LabelDescrizioneTipoApprovazione = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneTipoApprovazione.Name = "LabelDescrizioneTipoApprovazione"
         Me.RadioButtonApprova = New System.Windows.Forms.RadioButton()
+        Me.RadioButtonApprova.Name = "RadioButtonApprova"
         Me.RadioButtonDisapprova = New System.Windows.Forms.RadioButton()
+        Me.RadioButtonDisapprova.Name = "RadioButtonDisapprova"
         Me.LabelDescrizioneTipiSoluzione = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneTipiSoluzione.Name = "LabelDescrizioneTipiSoluzione"
         Me.ControlloSelezioneTipoSoluzione = New LanleRix.Forms.ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light()
+        Me.ControlloSelezioneTipoSoluzione.Name = "ControlloSelezioneTipoSoluzione"
         Me.LabelDescrizioneTesto = New System.Windows.Forms.Label()
+        Me.LabelDescrizioneTesto.Name = "LabelDescrizioneTesto"
         Me.TextBoxTesto = New System.Windows.Forms.TextBox()
+        Me.TextBoxTesto.Name = "TextBoxTesto"
         Me.CheckBoxPubblica = New System.Windows.Forms.CheckBox()
+        Me.CheckBoxPubblica.Name = "CheckBoxPubblica"
         Me.SuspendLayout()
 
         Me.LabelDescrizioneDescrizioneOrganizzazione.BackColor = ColoreEtichetta

@@ -28,13 +28,21 @@ Public Class ControlloTipoProblemaNote350
     Private Sub InitializeComponent()
         Dim ColoreEtichetta As Color = Color.FromArgb(255, 128, 128)
         Me.LabelNote = New System.Windows.Forms.Label()
+        Me.LabelNote.Name = "LabelNote"
         Me.TextBoxNote = New System.Windows.Forms.TextBox()
+        Me.TextBoxNote.Name = "TextBoxNote"
         Me.LabelUltimaModifica = New System.Windows.Forms.Label()
+        Me.LabelUltimaModifica.Name = "LabelUltimaModifica"
         Me.LabelDataUltimaModifica = New System.Windows.Forms.Label()
+        Me.LabelDataUltimaModifica.Name = "LabelDataUltimaModifica"
         Me.LabelOperatoreUltimaModifica = New System.Windows.Forms.Label()
+        Me.LabelOperatoreUltimaModifica.Name = "LabelOperatoreUltimaModifica"
         Me.LabelCreazione = New System.Windows.Forms.Label()
+        Me.LabelCreazione.Name = "LabelCreazione"
         Me.LabelDataCreazione = New System.Windows.Forms.Label()
+        Me.LabelDataCreazione.Name = "LabelDataCreazione"
         Me.LabelOperatoreCreazione = New System.Windows.Forms.Label()
+        Me.LabelOperatoreCreazione.Name = "LabelOperatoreCreazione"
         Me.SuspendLayout()
 
         Me.LabelNote.BackColor = ColoreEtichetta

@@ -45,15 +45,25 @@ Public Class FormProprietàWorkInfo302
 
     Private Sub InitializeComponent()
         Me.LabelGruppoSupporto = New System.Windows.Forms.Label()
+        Me.LabelGruppoSupporto.Name = "LabelGruppoSupporto"
         Me.ImageComboGruppiSupporto = New LanleRix.ImageControls.ImageComboBox()
+        Me.ImageComboGruppiSupporto.Name = "ImageComboGruppiSupporto"
         Me.LabelOperatore = New System.Windows.Forms.Label()
+        Me.LabelOperatore.Name = "LabelOperatore"
         Me.ImageComboOperatori = New LanleRix.ImageControls.ImageComboBox()
+        Me.ImageComboOperatori.Name = "ImageComboOperatori"
         Me.LabelTipoWorkInfo = New System.Windows.Forms.Label()
+        Me.LabelTipoWorkInfo.Name = "LabelTipoWorkInfo"
         Me.ImageComboTipiWorkInfo = New LanleRix.ImageControls.ImageComboBox()
+        Me.ImageComboTipiWorkInfo.Name = "ImageComboTipiWorkInfo"
         Me.LabelTestoWorkInfo = New System.Windows.Forms.Label()
+        Me.LabelTestoWorkInfo.Name = "LabelTestoWorkInfo"
         Me.TextBoxTestoWorkInfo = New System.Windows.Forms.TextBox()
+        Me.TextBoxTestoWorkInfo.Name = "TextBoxTestoWorkInfo"
         Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.ButtonOK.Name = "ButtonOK"
         Me.ButtonAnnulla = New System.Windows.Forms.Button()
+        Me.ButtonAnnulla.Name = "ButtonAnnulla"
         Me.SuspendLayout()
 
         Me.LabelGruppoSupporto.SetBounds(8, 12, 130, 20)
