@@ -244,7 +244,7 @@ Public Class FormCreaHardwareMultiplo250
     ''' of the click.
     ''' </summary>
     Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
-        Dim FormCreaHardwareMultiploLog As New FormCreaHardwareMultiploLog250
+        Dim FormCreaHardwareMultiploLog As New FormCreaOggettoHardwareMultiploLog250
 
         DescrizioneHardware = OggettoCreaHardwareMultiplo250.DescrizioneHardware
         NomeNetBIOS = OggettoCreaHardwareMultiplo250.NomeNetBIOS

@@ -192,7 +192,7 @@ Public Class FormCreaHardwareMultiplo300
         ' window modally, so this dialog closes only after the log window returns. The object
         ' count goes from the up-down Decimal to Short, which rounds and throws OverflowException
         ' above 32767.
-        Dim CreaHardwareMultiploLog As New FormCreaHardwareMultiploLog300
+        Dim CreaHardwareMultiploLog As New FormCreaOggettoHardwareMultiploLog300
 
         'dati primari
         DescrizioneHardware = OggettoCreaHardwareMultiplo300.DescrizioneHardware

@@ -421,7 +421,7 @@ Partial Public Class SfogliaStruttura
                             Dim NuovoHW As New FormCreaHardwareMultiplo300
                             NuovoHW.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Nodo, ProgressBarCaricamentoDati)
                         Case New Version(3, 0, 2) To New Version(3, 0, 3)
-                            Dim NuovoHW As New FormCreaHardwareMultiplo302
+                            Dim NuovoHW As New FormCreaOggettoHardwareMultiplo302
                             NuovoHW.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Nodo, ProgressBarCaricamentoDati)
                         Case Else
                             Dim NuovoHW As New FormCreaHardwareMultiplo350

@@ -914,14 +914,14 @@ Partial Public Class Asset
                     ' opens FormCreaOggettoHardware351.
                     Select Case VersioneDataBase
                         Case < New Version(3, 0, 0)
-                            Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo250
+                            Dim NuovaPostazione As New FormCreaHardwareMultiplo250
                             ' The dialog's return value is not read. The hardware folder is
                             ' reloaded and expanded whatever the user did in the dialog.
                             NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 0) To New Version(3, 0, 1)
-                            Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo300
+                            Dim NuovaPostazione As New FormCreaHardwareMultiplo300
                             NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
@@ -2180,12 +2180,12 @@ Partial Public Class Asset
                     ' cursor is not changed here.
                     Select Case VersioneDataBase
                         Case < New Version(3, 0, 0)
-                            Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo250
+                            Dim NuovaPostazione As New FormCreaHardwareMultiplo250
                             NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()
                         Case New Version(3, 0, 0) To New Version(3, 0, 1)
-                            Dim NuovaPostazione As New FormCreaOggettoHardwareMultiplo300
+                            Dim NuovaPostazione As New FormCreaHardwareMultiplo300
                             NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre, NomeDataBase, ConnectionTimeOut, NodoPadre, ProgressBarCaricamentoDati_internal)
                             CaricaHardware(NodoPadre, Nothing)
                             NodoPadre.Expand()

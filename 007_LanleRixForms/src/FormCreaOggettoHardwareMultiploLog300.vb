@@ -95,7 +95,7 @@ Public Class FormCreaOggettoHardwareMultiploLog300
 
         ' Every call in the creation loop passes this same value, and nothing here changes it
         ' after this line.
-        SIDHardware = FunzioniRentador.GUID_NULLO
+        SIDHardware = ModuloFunzioni.GUID_NULLO
         NomeServer = Server
         NomeDataBase = DataBase
         ConnectionTimeOut = ConnTimeOut
@@ -195,13 +195,13 @@ Public Class FormCreaOggettoHardwareMultiploLog300
             ' The literal zeros, empty strings, GUID_NULLO and DATA_DUMMY fill fields that this
             ' dialog does not collect.
             SP.SPHardwareCreaOModifica_ASYNC(NomeServer, NomeDataBase, False, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione,
-                                             SIDHardware, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware, False, False, FunzioniRentador.GUID_NULLO, SIDCentroCosto, SIDCentroSubCosto,
-                                             SIDCentroSubSubCosto, FunzioniRentador.GUID_NULLO, SIDContratto, SIDPriorità, SIDCopertura, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO,
+                                             SIDHardware, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware, False, False, ModuloFunzioni.GUID_NULLO, SIDCentroCosto, SIDCentroSubCosto,
+                                             SIDCentroSubSubCosto, ModuloFunzioni.GUID_NULLO, SIDContratto, SIDPriorità, SIDCopertura, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO,
                                              SIDGruppoSupporto, SIDFornitore, NumeroBolla, DataBolla, DataDecorrenzaGaranzia, DurataGaranziaMesi, DescrizioneHardware, AttivaAssistenzaHardware,
                                              AttivaAggiornamentoAutomatico, NomeNetBIOS, DominioWorkgroup, NomeSistemaOperativo, VersioneSistemaOperativo, ServicePackSistemaOperativo, LinguaSistemaOperativo,
                                              RAM, TipoCPU, NumeroCPU, 0, 0, VelocitàCPU, IndirizzoMAC, IndirizzoIPv4, IndirizzoIPv6, SerialNumber, "", VersioneBIOS,
-                                             DataBIOS, PasswordBIOS, Matricola, Note, UUID, FunzioniRentador.GUID_NULLO, "", FunzioniRentador.GUID_NULLO, "", FunzioniRentador.GUID_NULLO, "",
-                                             "", "", "", "", "", FunzioniRentador.DATA_DUMMY, xmlcustomElement)
+                                             DataBIOS, PasswordBIOS, Matricola, Note, UUID, ModuloFunzioni.GUID_NULLO, "", ModuloFunzioni.GUID_NULLO, "", ModuloFunzioni.GUID_NULLO, "",
+                                             "", "", "", "", "", ModuloFunzioni.DATA_DUMMY, xmlcustomElement)
 
             ' Set after the call, so the bar advances only once a record has been attempted. i
             ' stays within 0..Maximum.
