@@ -159,19 +159,18 @@ Partial Public Class WizardApriChiamata351
 
 #Region "Eventi"
     ''' <summary>
-    ''' These events are Private, so only code inside this class can attach handlers to them,
-    ''' through AddHandler or Handles. A form that hosts this control cannot subscribe to them
-    ''' directly.
+    ''' These events tell the hosting form (FormWizardNuovaChiamata351) when to enable or disable
+    ''' its wizard buttons and that a value changed, as WizardApriChiamata350's do.
     ''' </summary>
-    Private Event ValoriModificati As ValoriModificatiEventHandler
-    Private Event DisattivaBottoneAvanti As DisattivaBottoneAvantiEventHandler
-    Private Event AttivaBottoneAvanti As AttivaBottoneAvantiEventHandler
-    Private Event DisattivaBottoneIndietro As DisattivaBottoneIndietroEventHandler
-    Private Event AttivaBottoneIndietro As AttivaBottoneIndietroEventHandler
-    Private Event DisattivaBottoneEsegui As DisattivaBottoneEseguiEventHandler
-    Private Event AttivaBottoneEsegui As AttivaBottoneEseguiEventHandler
-    Private Event DisattivaBottoneAnnulla As DisattivaBottoneAnnullaEventHandler
-    Private Event AttivaBottoneAnnulla As AttivaBottoneAnnullaEventHandler
+    Public Event ValoriModificati As ValoriModificatiEventHandler
+    Public Event DisattivaBottoneAvanti As DisattivaBottoneAvantiEventHandler
+    Public Event AttivaBottoneAvanti As AttivaBottoneAvantiEventHandler
+    Public Event DisattivaBottoneIndietro As DisattivaBottoneIndietroEventHandler
+    Public Event AttivaBottoneIndietro As AttivaBottoneIndietroEventHandler
+    Public Event DisattivaBottoneEsegui As DisattivaBottoneEseguiEventHandler
+    Public Event AttivaBottoneEsegui As AttivaBottoneEseguiEventHandler
+    Public Event DisattivaBottoneAnnulla As DisattivaBottoneAnnullaEventHandler
+    Public Event AttivaBottoneAnnulla As AttivaBottoneAnnullaEventHandler
 #End Region
 
 #Region "Proprietà private"

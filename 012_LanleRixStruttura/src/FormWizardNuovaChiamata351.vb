@@ -155,7 +155,7 @@ Public Class FormWizardNuovaChiamata351
     Private Sub ButtonHelp_Click(sender As System.Object, e As System.EventArgs) Handles ButtonHelp.Click
         Dim MyHelp As New Help35
 
-        Dim MyModuliComuni As New ModuliComuni.ModuliComuni(TipoParteComune.Struttura)
+        Dim MyModuliComuni As New ModuliComuni.ModuliComuni(30)
         MyModuliComuni.ShowHelp(Me, MyHelp.HelpFile, CInt(HelpNavigator.Topic), MyHelp.TPHelpDeskTicketApertura)
     End Sub
 End Class
