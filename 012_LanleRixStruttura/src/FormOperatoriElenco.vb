@@ -84,7 +84,7 @@ Public Class FormOperatoriElenco
         End Try
 
         If Not ErroreConnessioneSQL Then
-            StringaSQL = "execute " & S30.OggettoDataBase(LanleRix.StoredProcedures.CodiceOggetto30._StoredProcedure_Operatori_Elenco).NomeOggetto
+            StringaSQL = "execute " & S30.OggettoDataBase(LanleRix.StoredProcedures.CodiceOggetto30.SPUtenteNTElenca).NomeOggetto
             ComandoSQL = New SqlCommand(StringaSQL, ConnessioneSQL)
             Try
                 TabellaSQL = ComandoSQL.ExecuteReader()
