@@ -24,4 +24,15 @@ Public Class Part004LanleRixTest
         Xunit.Assert.Equal(Guid.Empty, LanleRix.FunzioniTabelle.LeggiSIDTipoHardwareCorrente(ServerIrraggiungibile, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid))
     End Sub
 
+    <Xunit.Fact>
+    Public Sub StampaConDatiNonLeggibiliOffreIlModuloGenericoENonApreLAnteprima()
+        ' The ticket lists pick the print form from the ticket's object kind: unreadable means "no object" (generic form).
+        Xunit.Assert.Equal(LanleRix.StoredProcedures.TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO,
+                           LanleRix.FunzioniTabelle.LeggiTipoOggettoChiamata350(ServerIrraggiungibile, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1))
+        Dim Nome As String = "", Tipo As LanleRix.ModuliStampa.TipoModulo = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE, Larghezza, Altezza, Pagine As Integer
+        Xunit.Assert.False(LanleRix.FunzioniTabelle.LeggiDatiModuloStampa(ServerIrraggiungibile, "LanleRix", 5, New Version(3, 5, 0, 0), Guid.NewGuid, Guid.NewGuid, Nome, Tipo, Larghezza, Altezza, Pagine))
+        Xunit.Assert.Equal(0, Pagine)
+        Xunit.Assert.Equal(LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE, Tipo)
+    End Sub
+
 End Class

@@ -432,7 +432,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     If Not Errore Then
                         ' The location kind is asked for only after the device lookup succeeds. If
                         ' the device is missing, no dialog opens.
-                        Dim FormSceltaCronTab As New FormScegliTipoPostazione301
+                        Dim FormSceltaCronTab As New LanleRix.Struttura.FormScegliTipoPostazione301
                         ContenitorePostazioniSelezionato = FormSceltaCronTab.ShowDialogConDati()
                         ' A return of -1 means the user cancelled. No query is built and no window
                         ' opens, but the connection is still closed below.

@@ -658,7 +658,7 @@ Partial Public Class FormElencoHardwareEreditato302
 
         Dim Modifica As Boolean
         Dim IndiceColonnaInt As Integer
-        Dim ColonnaErogatoreXML As StoredProcedures.ColonnaErogatoreXML
+        Dim ColonnaErogatoreXML As ColonnaTabellaHardware
         Dim FormEditor As New FormElencoGestioneColonne
 
         ' The loop below reads column visibility back from the grid after the editor closes, so

@@ -84,8 +84,8 @@ Partial Public Class FormElencoHardwareEreditato351
                     .Close()
                 End With
                 If Not Errore Then
-                    Dim FormScegliTipoPostazione_temp As FormScegliTipoPostazione350
-                    FormScegliTipoPostazione_temp = New FormScegliTipoPostazione350
+                    Dim FormScegliTipoPostazione_temp As LanleRix.Struttura.FormScegliTipoPostazione350
+                    FormScegliTipoPostazione_temp = New LanleRix.Struttura.FormScegliTipoPostazione350
                     SIDTipoPostazione_temp = FormScegliTipoPostazione_temp.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggettoHardware_temp.SIDOrganizzazione)
                     ' GUID_NULLO from the dialog means no workstation type was chosen, so the
                     ' command ends without opening a list.

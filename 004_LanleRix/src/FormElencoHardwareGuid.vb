@@ -106,7 +106,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End With
 
                     If SwErrore = False Then
-                        Dim EH As New FormScegliTipoPostazione350
+                        Dim EH As New LanleRix.Struttura.FormScegliTipoPostazione350
                         SIDTipoPostazione = EH.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, PuntatoreOggetto.SIDOrganizzazione)
                         ' A GUID_NULLO result is treated as cancel and no list is opened.
                         If SIDTipoPostazione = GUID_NULLO Then

@@ -1351,7 +1351,7 @@ Public Class FormModificaHardware250
 
         ' The topic navigator value is passed as text, together with the help file and topic
         ' taken from Help35.
-        CF.ShowHelp(Me, ModuloCaricato.HelpFile, CStr(HelpContextID.TPAssetSchedeHardwareProprietà), ModuloCaricato.TPAssetSchedeHardwareProprietà)
+        CF.ShowHelp(Me, ModuloCaricato.HelpFile, CStr(HelpNavigator.Topic), ModuloCaricato.TPAssetSchedeHardwareProprietà)
 
     End Sub
 
