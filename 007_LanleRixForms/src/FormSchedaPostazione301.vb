@@ -87,7 +87,7 @@ Public Class FormSchedaPostazione301
     ''' checks fail, the dialog is never shown and False is returned. A null workstation SID means a
     ''' new workstation and skips the existence check.
     ''' </summary>
-    Friend Function ShowDialogConDati(ByVal NomeServer As String, _
+    Public Function ShowDialogConDati(ByVal NomeServer As String, _
                                       ByVal NomeDataBase As String, _
                                       ByVal ConnectionTimeOut As Short, _
                                       ByVal Organizzazione As Guid, _

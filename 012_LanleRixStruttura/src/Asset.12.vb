@@ -758,10 +758,10 @@ Partial Public Class Asset
 
                     ' Creation has finer cuts than loading. Below 3.0.0 the row is inserted
                     ' directly, and 3.0.0 opens FormProprietàPostazione300. Exactly 3.0.1 opens
-                    ' FormProprietàPostazione301, and 3.0.2 to 3.0.3 open
-                    ' FormProprietàPostazione302. Exactly 3.5.0 opens FormProprietàPostazione350,
+                    ' FormSchedaPostazione301, and 3.0.2 to 3.0.3 open
+                    ' FormSchedaPostazione302. Exactly 3.5.0 opens FormProprietàPostazione350,
                     ' and any other version, such as 3.1.0 or 3.5.1, opens
-                    ' FormProprietàPostazione351. The 302, 350 and 351 forms get Me and NodoPadre
+                    ' FormProprietàPostazione351. The 350 and 351 forms get Me and NodoPadre
                     ' instead of the separate SIDs.
                     Select Case VersioneDataBase
                         Case < New Version(3, 0, 0)
@@ -846,7 +846,7 @@ Partial Public Class Asset
                                 NodoPadre.Expand()
                             End If
                         Case New Version(3, 0, 1)
-                            Dim NuovaPostazione As New FormProprietàPostazione301
+                            Dim NuovaPostazione As New FormSchedaPostazione301
                             If NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre,
                                                                  NomeDataBase,
                                                                  ConnectionTimeOut,
@@ -857,21 +857,24 @@ Partial Public Class Asset
                                                                  SIDPiano,
                                                                  SIDRoom,
                                                                  GUID_NULLO,
-                                                                 NomeProcedura,
-                                                                 SwAssociaModelloHardware,
-                                                                 Me) = False Then
+                                                                 NodoPadre) = False Then
                                 Exit Sub
                             Else
                                 CaricaPostazioni301(NodoPadre, Nothing)
                                 NodoPadre.Expand()
                             End If
                         Case New Version(3, 0, 2) To New Version(3, 0, 3)
-                            Dim NuovaPostazione As New FormProprietàPostazione302
+                            Dim NuovaPostazione As New FormSchedaPostazione302
                             If NuovaPostazione.ShowDialogConDati(NomeServerNodoPadre,
                                                                  NomeDataBase,
                                                                  ConnectionTimeOut,
-                                                                 Me,
-                                                                 NodoPadre) = False Then
+                                                                 SIDOrganizzazione,
+                                                                 SIDArea,
+                                                                 SIDSito,
+                                                                 SIDBuilding,
+                                                                 SIDPiano,
+                                                                 SIDRoom,
+                                                                 GUID_NULLO) = False Then
                                 Exit Sub
                             Else
                                 CaricaPostazioni301(NodoPadre, Nothing)

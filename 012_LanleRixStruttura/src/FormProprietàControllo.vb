@@ -19,9 +19,11 @@ Public MustInherit Class FormProprietàControllo
     Protected MustOverride Function Salva() As Boolean
 
     ''' <summary>
-    ''' Puts the control and the button bar on the form.
+    ''' Puts the control and the button bar on the form. Without Applica (ConApplica False) for new
+    ''' items whose key the save does not hand back, so that a second save makes no second item.
     ''' </summary>
-    Protected Sub Componi(ByVal Controllo As Control, ByVal Titolo As String)
+    Protected Sub Componi(ByVal Controllo As Control, ByVal Titolo As String, Optional ByVal ConApplica As Boolean = True)
+        ButtonApplica.Visible = ConApplica
         Dim ButtonOK As New Button With {.Text = My.Resources.OK, .AutoSize = True}
         Dim ButtonAnnulla As New Button With {.Text = My.Resources.Annulla, .AutoSize = True}
         Dim Barra As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .AutoSize = True}
@@ -42,6 +44,38 @@ Public MustInherit Class FormProprietàControllo
                                             Close()
                                         End Sub
     End Sub
+
+    ''' <summary>
+    ''' A panel of labelled fields (label, field, label, field, ...), one per row, for the forms
+    ''' whose item has no property control in part 007; editing a field counts as a change.
+    ''' </summary>
+    Protected Function Campi(ByVal ParamArray EtichetteECampi() As Object) As Control
+        Dim Tabella As New TableLayoutPanel With {.ColumnCount = 2, .Width = 460, .Height = 16, .Padding = New Padding(8)}
+        For I As Integer = 0 To EtichetteECampi.Length - 1 Step 2
+            Dim Campo As Control = EtichetteECampi(I + 1)
+            Campo.Dock = DockStyle.Fill
+            Tabella.Controls.Add(New Label With {.Text = EtichetteECampi(I), .AutoSize = True, .Anchor = AnchorStyles.Left})
+            Tabella.Controls.Add(Campo)
+            Tabella.Height += Campo.Height + 8
+            AddHandler Campo.TextChanged, Sub() ValoriModificati()
+            If TypeOf Campo Is CheckBox Then AddHandler DirectCast(Campo, CheckBox).CheckedChanged, Sub() ValoriModificati()
+        Next
+        Return Tabella
+    End Function
+
+    ''' <summary>
+    ''' Outcome of a save through the procedures object: on success the description is kept for
+    ''' the caller and the changes count as saved; on failure the procedure's error is shown.
+    ''' </summary>
+    Protected Function EsitoSalvataggio(ByVal Procedure As SP, ByVal Descrizione As String) As Boolean
+        If Procedure.ErroreProcedura Then
+            MsgBox(Procedure.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Return False
+        End If
+        NuovaDescrizione_internal = Descrizione
+        ValoriSalvati()
+        Return True
+    End Function
 
     Protected Sub ValoriModificati()
         SwValoriModificati_internal = True
