@@ -174,7 +174,7 @@ Public Class FormModificaChiamata302
                               SIDOrganizzazione, _
                               AnnoRiferimento, _
                               NumeroChiamata, _
-                              TipoOggettoChiamata.Chiamata, _
+                              TipoOggettoChiamata.OGGETTO_HARDWARE, _
                               OggettoModificaChiamata.SIDHardware, _
                               ModuloInizio.GUID_NULLO, _
                               OggettoModificaChiamata.NomeContatto, _
@@ -283,7 +283,7 @@ Public Class FormModificaChiamata302
                               SIDOrganizzazione, _
                               AnnoRiferimento, _
                               NumeroChiamata, _
-                              TipoOggettoChiamata.Chiamata, _
+                              TipoOggettoChiamata.OGGETTO_HARDWARE, _
                               OggettoModificaChiamata.SIDHardware, _
                               ModuloInizio.GUID_NULLO, _
                               OggettoModificaChiamata.NomeContatto, _
