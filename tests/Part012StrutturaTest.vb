@@ -4,8 +4,9 @@ Imports LanleRix.Struttura
 
 ''' <summary>
 ''' 012 LanleRix.Struttura: the structure tree's root for a saved connection without SQL Server,
-''' the right-click on a node, a node's properties asking the host for its list, and the rules they
-''' rest on (tree searches, page-size units).
+''' the right-click on a node, a node's properties asking the host for its list, the 3.5.1 new-ticket
+''' window following its wizard's Next events, and the rules they rest on (tree searches, page-size
+''' units).
 ''' </summary>
 Public Class Part012StrutturaTest
 
@@ -117,6 +118,26 @@ Public Class Part012StrutturaTest
         Xunit.Assert.Equal(21.0, Math.Round(FunzioniRentador.ConvertiPolliciInCm(827), 1))
         Xunit.Assert.Equal(1169, CInt(Int(FunzioniRentador.ConvertiCmInPollici(29.7F))))
         Xunit.Assert.Equal("0x0AFF", FunzioniRentador.BinaryToSQLString({&HA, &HFF}))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub LaProceduraGuidataDelTicket351AccendeAvantiSoloConUnContattoUtilizzabile()
+        Using Finestra As New FormWizardNuovaChiamata351
+            Dim Trova = Function(Contenitore As Control, Nome As String) Contenitore.Controls.Find(Nome, True)(0)
+            Dim Procedura As Control = Trova(Finestra, "ControlloWizardNuovaChiamata")
+            Dim Avanti As Control = Trova(Finestra, "ButtonAvanti")
+            DirectCast(Trova(Procedura, "CheckBoxContattoSpecificaPostazione"), CheckBox).Checked = False
+            DirectCast(Trova(Procedura, "CheckBoxContattoSpecificaContattoAlternativo"), CheckBox).Checked = True
+            ' The contact fields start empty, as the wizard's first panel leaves them.
+            Trova(Procedura, "TextBoxTelefonoContattoAlternativo").Text = ""
+            Trova(Procedura, "TextBoxEMailContattoAlternativo").Text = ""
+            Avanti.Enabled = True
+            ' A contact with a name but neither phone nor e-mail cannot be reached.
+            Trova(Procedura, "TextBoxNomeContattoAlternativo").Text = "Mario Rossi"
+            Xunit.Assert.False(Avanti.Enabled)
+            Trova(Procedura, "TextBoxTelefonoContattoAlternativo").Text = "0123 456"
+            Xunit.Assert.True(Avanti.Enabled)
+        End Using
     End Sub
 
 End Class
