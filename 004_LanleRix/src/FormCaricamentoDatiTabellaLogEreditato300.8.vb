@@ -1,9 +1,440 @@
 Imports System.Data.SqlClient
 
-' The exact-match lookups of the 3.0.0 load: the 3.0.0 Hardware table has the same identifying columns as 3.0.1
-' (SerialNumber, Matricola, DominioWorkgroup, NomeNetBIOS, IndirizzoMAC, UUID; see OggettoSIMILE... in .7), so they are
-' the 3.0.1 form's, called with the same arguments.
+' The workstation step and the exact-match lookups of the 3.0.0 load, taken from the 3.0.1 form: the 3.0.0 Hardware table
+' has the same identifying columns (see OggettoSIMILE... in .7) and the workstation helpers of .7 are the 3.0.1 ones without the
+' public-workstation flag, so a workstation is saved as not public (the flag stays False).
 Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
+
+    ''' <summary>
+    ''' Finds or creates the workstation for one input row and returns its location and key through
+    ''' the ByRef SIDs. It returns True for the system area, and True when the re-read after saving
+    ''' finds the workstation. It returns False when that re-read finds nothing. It also returns
+    ''' False on any stored procedure or SQL error, because the return value is then never assigned.
+    ''' </summary>
+    Public Function CreaAggiornaPostazione(ByVal RigaCorrente As Integer, _
+                                                       ByRef TipoAzionePostazioneSimileMemorizzata As BottoniDialogOggettoSimile, _
+                                                       ByRef NonMostrarePiùDialogPostazioneSimile As Boolean, _
+                                                       ByVal SIDOrganizzazioneSulFileDiInput As Guid, _
+                                                       ByVal DescrizioneOrganizzazioneSulFileDiInput As String, _
+                                                       ByRef SIDAreaPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizioneAreaSulFileDiInput As String, _
+                                                       ByVal NomePostazioneScarico As String, _
+                                                       ByRef SIDSitoPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizioneSitoSulFileDiInput As String, _
+                                                       ByRef SIDBuildingPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizioneBuildingSulFileDiInput As String, _
+                                                       ByRef SIDPianoPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizionePianoSulFileDiInput As String, _
+                                                       ByRef SIDRoomPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizioneRoomSulFileDiInput As String, _
+                                                       ByRef SIDPostazioneSulDatabase As Guid, _
+                                                       ByVal DescrizionePostazioneSulFileDiInput As String, _
+                                                       ByVal CodicePostazioneSulFileDiInput As String, _
+                                                       ByVal DescrizioneEstesaPostazioneSulFileDiInput As String, _
+                                                       ByVal NotePostazioneSulFileDiInput As String, _
+                                                       ByVal DescrizioneAttributiPostazioneSulFileDiInput As String) As Boolean
+        ' The 3.0.0 load file has no domain user, phones or e-mail for the workstation: they stay empty (the
+        ' domain-user check below is then skipped). Code, extended description and attributes have no slot in
+        ' 011's SPPostazioneCreaOModifica and are not stored; the name is the workstation's description, as in 3.0.1.
+        Dim UtenteDominioCollegatoSulFileDiInput As String = ""
+        Dim TelefonoSulFileDiInput As String = "", Telefono2SulFileDiInput As String = "", TelefonoMobileSulFileDiInput As String = ""
+        Dim TelefonoFaxSulFileDiInput As String = "", TelefonoAbitazioneSulFileDiInput As String = "", TelefonoAbitazione2SulFileDiInput As String = ""
+        Dim EMailSulFileDiInput As String = ""
+        Dim FormDialogPostazioneSimile As New FormCaricamentoDatiDialogPostazioneSimile
+
+        Dim StatoRicerca As StatoRicercaPostazione = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
+
+        Dim Connessione As SqlConnection
+        Dim Comando As SqlCommand
+        Dim MyReader As SqlDataReader = Nothing
+        Dim SwErrore As Boolean = False
+        Dim DescrizioneErrore As String = ""
+        Dim Sql As String = ""
+        Dim MessaggioErrore As String = ""
+
+        ' The same instance is read after the save through ErroreProcedura and DescrizioneErrore.
+        Dim StoredProcedures As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
+
+        ' These copies, not the caller's ByRef values, go to the lookups. The caller's values
+        ' change only in the branches below that copy them back.
+        Dim SIDAreaPostazioneSulDatabaseTemp As Guid = SIDAreaPostazioneSulDatabase
+        Dim SIDSitoPostazioneSulDatabaseTemp As Guid = SIDSitoPostazioneSulDatabase
+        Dim SIDBuildingPostazioneSulDatabaseTemp As Guid = SIDBuildingPostazioneSulDatabase
+        Dim SIDPianoPostazioneSulDatabaseTemp As Guid = SIDPianoPostazioneSulDatabase
+        Dim SIDRoomPostazioneSulDatabaseTemp As Guid = SIDRoomPostazioneSulDatabase
+
+        ' These receive the location of a similar workstation found elsewhere. They are copied to
+        ' the ByRef outputs only when the user chooses to update it.
+        Dim SIDAreaPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SIDSitoPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SIDBuildingPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SIDPianoPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SIDRoomPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SIDPostazioneSulDatabaseSimile As Guid = GUID_NULLO
+        Dim SwUnaPostazioneSimilePresenteNelDatabaseStessoPathFisico As Boolean
+
+        Dim SIDPostazioneSulDatabaseTemp As Guid = GUID_NULLO
+        Dim SwUnaPostazioneEsattaPresenteNelDatabase As Boolean
+
+        Dim StringaSql As String = ""
+
+        Dim SwNewPostazioneSimile As Boolean
+
+        ' An empty CustomValues element is sent, so the save carries no custom values.
+        Dim XmlObj As XElement = <CustomValues/>
+
+        StatoRicerca = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
+
+        ' The system area needs no database access. Every location level becomes GUID_SISTEMA. The
+        ' workstation is one of two fixed keys, chosen by a case-insensitive compare of its
+        ' description with NomePostazioneScarico.
+        If SIDAreaPostazioneSulDatabaseTemp = GUID_SISTEMA Then
+            CreaAggiornaPostazione = True
+            SIDAreaPostazioneSulDatabase = GUID_SISTEMA
+            SIDSitoPostazioneSulDatabase = GUID_SISTEMA
+            SIDBuildingPostazioneSulDatabase = GUID_SISTEMA
+            SIDPianoPostazioneSulDatabase = GUID_SISTEMA
+            SIDRoomPostazioneSulDatabase = GUID_SISTEMA
+            If UCase(DescrizionePostazioneSulFileDiInput) = UCase(NomePostazioneScarico) Then
+                SIDPostazioneSulDatabase = GUID_POSTAZIONE_SCARICO_250
+            Else
+                SIDPostazioneSulDatabase = GUID_POSTAZIONE_CARICO
+            End If
+        Else
+            If PostazioneEsattaPresenteNelDatabasePerDescrizione(NomeServer_internal, _
+                                                                 NomeDataBase_internal, _
+                                                                 ConnectionTimeOut_internal, _
+                                                                 SIDOrganizzazioneSulFileDiInput, _
+                                                                 SIDAreaPostazioneSulDatabaseTemp, _
+                                                                 SIDSitoPostazioneSulDatabaseTemp, _
+                                                                 SIDBuildingPostazioneSulDatabaseTemp, _
+                                                                 SIDPianoPostazioneSulDatabaseTemp, _
+                                                                 SIDRoomPostazioneSulDatabaseTemp, _
+                                                                 SIDPostazioneSulDatabaseTemp, _
+                                                                 DescrizionePostazioneSulFileDiInput) Then
+
+                StatoRicerca = StatoRicercaPostazione.POSTAZIONE_TROVATA_ESATTA
+                SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSulDatabaseTemp
+                SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSulDatabaseTemp
+                SIDBuildingPostazioneSulDatabase = SIDBuildingPostazioneSulDatabaseTemp
+                SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseTemp
+                SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
+                SIDPostazioneSulDatabase = SIDPostazioneSulDatabaseTemp
+                ' For an exact match, SwNewPostazioneSimile is taken from the lookup's own flag
+                ' rather than forced to False.
+                SwNewPostazioneSimile = SwUnaPostazioneEsattaPresenteNelDatabase
+            Else
+                ' With a blank description, no workstation is looked up by name. Only the room's
+                ' existence is checked, and the workstation key is left GUID_NULLO.
+                If Trim(DescrizionePostazioneSulFileDiInput) = "" Then
+                    If RoomEsattaPresenteNelDatabase(NomeServer_internal, _
+                                                         NomeDataBase_internal, _
+                                                         ConnectionTimeOut_internal, _
+                                                         SIDOrganizzazioneSulFileDiInput, _
+                                                         SIDAreaPostazioneSulDatabaseTemp, _
+                                                         SIDSitoPostazioneSulDatabaseTemp, _
+                                                         SIDBuildingPostazioneSulDatabaseTemp, _
+                                                         SIDPianoPostazioneSulDatabaseTemp, _
+                                                         SIDRoomPostazioneSulDatabaseTemp) Then
+
+                        ' The room exists, so its location is adopted. The workstation key stays
+                        ' GUID_NULLO and the row is logged as a creation.
+                        StatoRicerca = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
+                        SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSulDatabaseTemp
+                        SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSulDatabaseTemp
+                        SIDBuildingPostazioneSulDatabase = SIDBuildingPostazioneSulDatabaseTemp
+                        SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseTemp
+                        SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
+                        SIDPostazioneSulDatabase = GUID_NULLO
+                    Else
+                        ' When the room is missing, the error is shown and logged, but the steps
+                        ' below still run. They use the location values the caller passed in.
+                        MessaggioErrore = My.Resources.La_postazione_selezionata_non_esiste
+                        MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioErrore)
+                    End If
+                ElseIf PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, _
+                                                                NomeDataBase_internal, _
+                                                                ConnectionTimeOut_internal, _
+                                                                SIDOrganizzazioneSulFileDiInput, _
+                                                                SIDAreaPostazioneSulDatabaseSimile, _
+                                                                SIDSitoPostazioneSulDatabaseSimile, _
+                                                                SIDBuildingPostazioneSulDatabaseSimile, _
+                                                                SIDPianoPostazioneSulDatabaseSimile, _
+                                                                SIDRoomPostazioneSulDatabaseSimile, _
+                                                                SIDPostazioneSulDatabaseSimile, _
+                                                                DescrizionePostazioneSulFileDiInput) Then
+
+                    ' The ByRef SIDs are not touched yet. Which location is used depends on the
+                    ' user's choice handled below.
+                    StatoRicerca = StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE
+
+                Else
+                    StatoRicerca = StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
+                    SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSulDatabaseTemp
+                    SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSulDatabaseTemp
+                    SIDBuildingPostazioneSulDatabase = SIDBuildingPostazioneSulDatabaseTemp
+                    SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseTemp
+                    SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
+                    SIDPostazioneSulDatabase = GUID_NULLO
+                    SwNewPostazioneSimile = False
+                End If
+
+                If StatoRicerca = StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE Then
+                    If Not SwNonMostrarePiùDialogPostazioneSimile Then
+                        'la dialog non è mai stata visualizzata e si deve visualizzare
+                        StringaSql = My.Resources.La_postazione & " """ & DescrizionePostazioneSulFileDiInput & """ "
+                        ' The message sets the database path of the similar workstation against
+                        ' the path from the input file. The file path is built by joining the
+                        ' descriptions with "\".
+                        StringaSql = StringaSql & My.Resources.è_già_presente_nel_database_in_questa_posizione _
+                                            & ": " & StringaPosizionePostazione(NomeServer_internal, _
+                                                                              NomeDataBase_internal, _
+                                                                              ConnectionTimeOut_internal, _
+                                                                              SIDOrganizzazioneSulFileDiInput, _
+                                                                              SIDPostazioneSulDatabaseSimile) & " "
+                        StringaSql = StringaSql & My.Resources.mentre_per_il_file_di_input_si_trova_qui _
+                                            & ": " & DescrizioneOrganizzazioneSulFileDiInput _
+                                            & "\" & DescrizioneAreaSulFileDiInput _
+                                            & "\" & DescrizioneSitoSulFileDiInput _
+                                            & "\" & DescrizioneBuildingSulFileDiInput _
+                                            & "\" & DescrizionePianoSulFileDiInput _
+                                            & "\" & DescrizioneRoomSulFileDiInput & ". "
+                        StringaSql = StringaSql & My.Resources.Vuoi_aggiornare_la_postazione_già_presente_o_crearne_una_nuova
+                        ' The answer goes into the ByRef parameter so the caller can pass it back
+                        ' on the next row. It is then reused whenever the dialog is skipped.
+                        TipoAzionePostazioneSimileMemorizzata = FormDialogPostazioneSimile.ShowDialogConDati(My.Resources.Trovata_postazione_simile, _
+                                                                                                             StringaSql, _
+                                                                                                             IconeDialogPostazioneSimileSelezione.ICONA_QUESTION, _
+                                                                                                             SwNonMostrarePiùDialogPostazioneSimile)
+                    End If
+                    ' If the stored choice is neither AGGIORNA nor CREA, no case runs. The ByRef
+                    ' location SIDs then keep the values the caller passed in, and
+                    ' SwNewPostazioneSimile stays False.
+                    Select Case TipoAzionePostazioneSimileMemorizzata
+                        Case BottoniDialogOggettoSimile.BUTTON_AGGIORNA
+                            SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSulDatabaseSimile
+                            SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSulDatabaseSimile
+                            SIDBuildingPostazioneSulDatabase = SIDBuildingPostazioneSulDatabaseSimile
+                            SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseSimile
+                            SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseSimile
+                            SIDPostazioneSulDatabase = SIDPostazioneSulDatabaseSimile
+                            ' When updating, SwNewPostazioneSimile carries whether the similar
+                            ' workstation is on the same physical path. It is passed straight to
+                            ' the save procedure.
+                            SwNewPostazioneSimile = SwUnaPostazioneSimilePresenteNelDatabaseStessoPathFisico
+                        ' Creating a new workstation uses the location from the input file and
+                        ' GUID_NULLO as the workstation key.
+                        Case BottoniDialogOggettoSimile.BUTTON_CREA
+                            SIDAreaPostazioneSulDatabase = SIDAreaPostazioneSulDatabaseTemp
+                            SIDSitoPostazioneSulDatabase = SIDSitoPostazioneSulDatabaseTemp
+                            SIDBuildingPostazioneSulDatabase = SIDBuildingPostazioneSulDatabaseTemp
+                            SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseTemp
+                            SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
+                            SIDPostazioneSulDatabase = GUID_NULLO
+                            SwNewPostazioneSimile = False
+                    End Select
+                End If
+            End If
+
+            Select Case StatoRicerca
+                Case StatoRicercaPostazione.POSTAZIONE_NON_TROVATA
+                    MessaggioErrore = My.Resources.Creazione_postazione & " " & _
+                        DescrizioneOrganizzazioneSulFileDiInput & "\" & _
+                        DescrizioneAreaSulFileDiInput & "\" & _
+                        DescrizioneSitoSulFileDiInput & "\" & _
+                        DescrizioneBuildingSulFileDiInput & "\" & _
+                        DescrizionePianoSulFileDiInput & "\" & _
+                        DescrizioneRoomSulFileDiInput & "\" & _
+                        DescrizionePostazioneSulFileDiInput & "."
+                    ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, MessaggioErrore)
+                Case StatoRicercaPostazione.POSTAZIONE_TROVATA_ESATTA
+                    MessaggioErrore = My.Resources.Aggiornamento_postazione & " " & _
+                        DescrizioneOrganizzazioneSulFileDiInput & "\" & _
+                        DescrizioneAreaSulFileDiInput & "\" & _
+                        DescrizioneSitoSulFileDiInput & "\" & _
+                        DescrizioneBuildingSulFileDiInput & "\" & _
+                        DescrizionePianoSulFileDiInput & "\" & _
+                        DescrizioneRoomSulFileDiInput & "\" & _
+                        DescrizionePostazioneSulFileDiInput & "."
+                    ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, MessaggioErrore)
+                Case StatoRicercaPostazione.POSTAZIONE_TROVATA_SIMILE
+                    ' Only an explicit CREA is logged as a creation. Any other stored choice,
+                    ' including one matched by no case above, is logged as an update.
+                    If TipoAzionePostazioneSimileMemorizzata = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                        MessaggioErrore = My.Resources.Creazione_postazione & " " & _
+                            DescrizioneOrganizzazioneSulFileDiInput & "\" & _
+                            DescrizioneAreaSulFileDiInput & "\" & _
+                            DescrizioneSitoSulFileDiInput & "\" & _
+                            DescrizioneBuildingSulFileDiInput & "\" & _
+                            DescrizionePianoSulFileDiInput & "\" & _
+                            DescrizioneRoomSulFileDiInput & "\" & _
+                            DescrizionePostazioneSulFileDiInput & "."
+                        ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, MessaggioErrore)
+                    Else
+                        MessaggioErrore = My.Resources.Aggiornamento_postazione & " " & _
+                            DescrizioneOrganizzazioneSulFileDiInput & "\" & _
+                            DescrizioneAreaSulFileDiInput & "\" & _
+                            DescrizioneSitoSulFileDiInput & "\" & _
+                            DescrizioneBuildingSulFileDiInput & "\" & _
+                            DescrizionePianoSulFileDiInput & "\" & _
+                            DescrizioneRoomSulFileDiInput & "\" & _
+                            DescrizionePostazioneSulFileDiInput & "."
+                        ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, MessaggioErrore)
+                    End If
+            End Select
+
+            ' And does not short-circuit in VB, so IsUserAD runs even when the user is blank. Only
+            ' the combined result decides the warning.
+            If Trim(UtenteDominioCollegatoSulFileDiInput) <> "" And Not (StoredProcedures.IsUserAD(NomeServer_internal, _
+                                                         NomeDataBase_internal, _
+                                                         UtenteDominioCollegatoSulFileDiInput, _
+                                                         MessaggioErrore)) Then
+                MessaggioErrore = My.Resources.L_utente_Microsoft_associato_alla_postazione & " " & Trim(DescrizionePostazioneSulFileDiInput) & " " & _
+                            "(" & Trim(UtenteDominioCollegatoSulFileDiInput) & ") " & My.Resources.non_è_un_utente_di_dominio_valido
+
+                ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_WARNING, MessaggioErrore)
+                ' An invalid domain user is logged as a warning and cleared. The workstation is
+                ' then still saved, with no linked user, rather than the row failing.
+                UtenteDominioCollegatoSulFileDiInput = ""
+            End If
+
+            ' The arguments are positional. Their order must match the stored procedure wrapper
+            ' exactly, because many adjacent arguments share the type Guid or String and a swap
+            ' would not fail to compile.
+            StoredProcedures.SPPostazioneCreaOModifica(NomeServer_internal, _
+                                                       NomeDataBase_internal, _
+                                                       False, _
+                                                       SIDOrganizzazioneSulFileDiInput, _
+                                                       SIDAreaPostazioneSulDatabase, _
+                                                       SIDSitoPostazioneSulDatabase, _
+                                                       SIDBuildingPostazioneSulDatabase, _
+                                                       SIDPianoPostazioneSulDatabase, _
+                                                       SIDRoomPostazioneSulDatabase, _
+                                                       SIDPostazioneSulDatabase, _
+                                                       SwNewPostazioneSimile, _
+                                                       False, _
+                                                       GUID_NULLO, _
+                                                       "", _
+                                                       "", _
+                                                       DescrizionePostazioneSulFileDiInput, _
+                                                       "", _
+                                                       False, _
+                                                       UtenteDominioCollegatoSulFileDiInput, _
+                                                       Nothing, _
+                                                       TelefonoSulFileDiInput, _
+                                                       Telefono2SulFileDiInput, _
+                                                       TelefonoMobileSulFileDiInput, _
+                                                       TelefonoFaxSulFileDiInput, _
+                                                       TelefonoAbitazioneSulFileDiInput, _
+                                                       TelefonoAbitazione2SulFileDiInput, _
+                                                       EMailSulFileDiInput, _
+                                                       "", _
+                                                       "", _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       False, _
+                                                       False, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       GUID_NULLO, _
+                                                       "", _
+                                                       GUID_NULLO, _
+                                                       "", _
+                                                       GUID_NULLO, _
+                                                       "", _
+                                                       NotePostazioneSulFileDiInput, _
+                                                       DATA_DUMMY, _
+                                                       XmlObj)
+
+            ' On a failed save, the error is shown and logged and the function exits with False,
+            ' skipping the key re-read. DoEvents lets the grid repaint before the log line is
+            ' written.
+            If StoredProcedures.ErroreProcedura Then
+                GrigliaDatiVB.AutoResizeColumns()
+                MsgBox(StoredProcedures.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Application.DoEvents()
+                ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, StoredProcedures.DescrizioneErrore)
+                Exit Function
+            End If
+
+
+            '----------------------------------------------------------
+            'SE SONO ARRIVATO QUI AREA E POSTAZIONE ESISTONO NEL DATABASE
+            'QUINDI LEGGO LE LORO CHIAVI ID
+            '----------------------------------------------------------
+            Connessione = New SqlConnection(StoredProcedures.StringaConnessione(NomeServer_internal, _
+                                                                                     NomeDataBase_internal))
+
+            ' A failed Open only sets SwErrore. The command below then runs on an unopened
+            ' connection, and its exception is caught the same way.
+            Try
+                Connessione.Open()
+            Catch exSQL As Exception
+                SwErrore = True
+                DescrizioneErrore = exSQL.Message
+            End Try
+
+            ' This re-reads the workstation by full location and description to get its key after
+            ' the save. SIDPostazioneSulDatabase is GUID_NULLO here for every new workstation, so
+            ' this query is the only place the new key is obtained. The Guids are written as
+            ' literals in the hyphenated form Guid.ToString gives, and the free-text description
+            ' goes as a parameter.
+            Sql = "Select SIDPostazione"
+            Sql = Sql & " from Postazioni"
+            Sql = Sql & " where SIDOrganizzazione = '" & SIDOrganizzazioneSulFileDiInput.ToString & "'"
+            Sql = Sql & "   and SIDArea = '" & SIDAreaPostazioneSulDatabase.ToString & "'"
+            Sql = Sql & "   and SIDSito = '" & SIDSitoPostazioneSulDatabase.ToString & "'"
+            Sql = Sql & "   and SIDBuilding = '" & SIDBuildingPostazioneSulDatabase.ToString & "'"
+            Sql = Sql & "   and SIDPiano = '" & SIDPianoPostazioneSulDatabase.ToString & "'"
+            Sql = Sql & "   and SIDRoom = '" & SIDRoomPostazioneSulDatabase.ToString & "'"
+            Sql = Sql & "   and DescrizionePostazione = @DescrizionePostazione"
+
+            Comando = New SqlCommand(Sql, Connessione)
+            ' A Nothing description becomes an empty string, so the parameter always has a value
+            ' when the command runs.
+            Comando.Parameters.AddWithValue("@DescrizionePostazione", If(DescrizionePostazioneSulFileDiInput, ""))
+            Try
+                MyReader = Comando.ExecuteReader()
+            Catch exSQL As Exception
+                SwErrore = True
+                DescrizioneErrore = exSQL.Message
+            End Try
+
+            If Not SwErrore Then
+                With MyReader
+                    ' The query has no ORDER BY. If several workstations share the same location
+                    ' and description, which key is returned is not fixed.
+                    If .HasRows Then
+                        .Read()
+                        SIDPostazioneSulDatabase = .GetGuid(0)  'primo campo della query: SIDPostazione()
+                        CreaAggiornaPostazione = True
+                    Else
+                        ' No matching row gives back GUID_NULLO and False, even though the save
+                        ' reported no error.
+                        SIDPostazioneSulDatabase = GUID_NULLO
+                        CreaAggiornaPostazione = False
+                    End If
+
+                    .Close()
+                End With
+                Connessione.Close()
+            Else
+                MessaggioErrore = DescrizioneErrore
+                GrigliaDatiVB.AutoResizeColumns()
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Application.DoEvents()
+                ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioErrore)
+            End If
+        End If
+    End Function
 
     ''' <summary>
     ''' Returns True and the hardware key when a hardware item in exactly this workstation and
