@@ -32,6 +32,10 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.Organizzazione
                 If Versione >= New Version(3, 5, 0) Then
                     Call New FormProprietàOrganizzazione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione)
+                ElseIf Versione >= New Version(3, 0, 0) Then
+                    Call New FormProprietàOrganizzazione300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, FormatoDataOraLunga_internal)
+                Else
+                    Call New FormProprietàOrganizzazione250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, FormatoDataOraLunga_internal)
                 End If
 
             Case TipoNodoAlberoStruttura.Postazione, TipoNodoAlberoStruttura.Postazione300, TipoNodoAlberoStruttura.NodoPostazione, TipoNodoAlberoStruttura.PostazioneDinamica
@@ -40,6 +44,11 @@ Partial Public Class Asset
                         If New FormProprietàPostazione250().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione, Descrizione) Then Nodo.Text = Descrizione
                     Case New Version(3, 0, 0)
                         If New FormProprietàPostazione300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione, Descrizione) Then Nodo.Text = Descrizione
+                    Case New Version(3, 0, 1)
+                        Call New FormSchedaPostazione301().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione, Nodo)
+                    Case New Version(3, 0, 2) To New Version(3, 0, 3)
+                        Dim Scheda As New FormSchedaPostazione302
+                        If Scheda.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDArea, Tag.SIDSito, Tag.SIDBuilding, Tag.SIDPiano, Tag.SIDRoom, Tag.SIDPostazione) Then Nodo.Text = Scheda.DescrizionePostazione
                     Case New Version(3, 5, 0)
                         Call New FormProprietàPostazione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
                     Case Else
