@@ -48,13 +48,11 @@ Namespace LanleRixCon.MetodiRemoti
         End Function
 
         ''' <summary>
-        ''' Licence check that gates GeneraScriptKiXtart. The check it stands for is not in the
-        ''' repository (no stored procedure, database function or SP member names it), so it fails
-        ''' closed: it never reports a valid licence, and the script generation logs that the
-        ''' LanleRix licence is not valid.
+        ''' Licence check that gates GeneraScriptKiXtart: the licence stored in the database, as its
+        ''' LX002 procedure reports it (011 SP). Without the database the licence is not valid.
         ''' </summary>
         Private Function ControllaDemo(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short) As Boolean
-            Return False
+            Return New LanleRix.StoredProcedures.SP(ConnectionTimeOut).LX002_LicenzaLanleRix(NomeServer, NomeDataBase)
         End Function
 
         ''' <summary>
