@@ -8,7 +8,7 @@ Public Class FormScegliTipoPostazione301
     Private ValoreRitorno As Integer = 0
     Private Icone_internal As New LanleRix.IconeHardware.Icone
 
-    Friend Function ShowDialogConDati() As Integer
+    Public Function ShowDialogConDati() As Integer
 
         ShowDialog()
 

@@ -19,7 +19,7 @@ Public Class FormScegliTipoPostazione350
     ''' The values must be stored before ShowDialog, because Load runs CaricaValori inside it and
     ''' reads them to connect.
     ''' </summary>
-    Friend Function ShowDialogConDati(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid) As Guid
+    Public Function ShowDialogConDati(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid) As Guid
 
         NomeServer_internal = NomeServer
         NomeDatabase_internal = NomeDatabase
