@@ -79,7 +79,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     ModuloInizio.FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.WaitCursor
                     ' The asset tree is moved to the selected object before the wizard opens. The
                     ' wait cursor covers only this step.
-                    PuntatoreAsset_internal.MostraHardware(NomeServer_internal, NomeDataBase_internal, PH.SIDOrganizzazione, SIDUbicazioneSupporto, SIDOggettoFisico, SIDSubOggetto, SIDOggettoLogico, SIDStradale, PH.SIDHardware)
+                    PuntatoreAsset_internal.MostraHardware(NomeServer_internal, NomeDataBase_internal, PH.SIDOrganizzazione, SIDUbicazioneSupporto, SIDOggettoFisico, SIDSubOggetto, SIDOggettoLogico, SIDStradale, Ubicazione, PH.SIDHardware)
                     ModuloInizio.FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.Default
                     PuntatoreAsset_internal.Focus()
                     ' Only the single path reads an owner for the object and hands it to the
