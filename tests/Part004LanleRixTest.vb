@@ -1,6 +1,6 @@
 ''' <summary>
 ''' 004 LanleRix (the console): the rules its list windows rest on. The start and the main window's
-''' jobs need FormMDIMain, which waits in 004's not-yet list for 012's Asset members and 007's forms.
+''' jobs are in Part004LanleRixStartTest.
 ''' </summary>
 Public Class Part004LanleRixTest
 

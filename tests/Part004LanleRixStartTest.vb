@@ -3,9 +3,8 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' 004 LanleRix: the start (the main window created and loaded as My.Application's OnCreateMainForm does),
 ''' then the main window's jobs that need no SQL Server: geometry restored and saved, child windows arranged.
-''' Runs under the test user's registry; the saved connection points at a server that fails at once.
-''' Kept as .vb.pending while FormMDIMain is in 004's not-yet list (it would break the test build); rename to .vb
-''' when it builds. Checked green against 004 built with private stand-ins for the other parts' missing members.
+''' Runs under the test user's registry: the two keys it sets are put back as they were when the test ends; the
+''' saved connection points at a server that fails at once.
 ''' </summary>
 Public Class Part004LanleRixStartTest
     Implements IDisposable
@@ -32,9 +31,26 @@ Public Class Part004LanleRixStartTest
         End With
     End Sub
 
+    ' The user's own values under the two keys (they hold values only), restored by Dispose.
+    Private ReadOnly Salvati As New Dictionary(Of String, Dictionary(Of String, Object))
+
+    Public Sub New()
+        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI}
+            Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Percorso)
+                If K IsNot Nothing Then Salvati(Percorso) = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
+            End Using
+        Next
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE_FINESTRA, False)
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE_CONNESSIONI, False)
+        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI}
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Percorso, False)
+            If Salvati.ContainsKey(Percorso) Then
+                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Percorso)
+                    For Each Valore In Salvati(Percorso) : K.SetValue(Valore.Key, Valore.Value) : Next
+                End Using
+            End If
+        Next
     End Sub
 
     Private Shared Function VoceMenu(Menu As ToolStripItemCollection, Nome As String) As ToolStripMenuItem
