@@ -12,7 +12,7 @@ Friend Module ModuloConnettoriOpen
         Dim PercorsoAggiornamenti As String = ""
         Dim Documento As New System.Xml.XmlDocument
 
-        If Not New LanleRix.Registry.ChiaviRegistro().LeggiChiaveLMSoftwareGarbeVoLanleRixNet(VersioneConsole, PercorsoInstallazione, PercorsoAggiornamenti) OrElse PercorsoAggiornamenti.Trim = "" Then Return False
+        If Not New LanleRix.Registry.ChiaviRegistro().LeggiChiaveLMSoftwareGarbeVoLanleRixNet(VersioneConsole, PercorsoInstallazione, PercorsoAggiornamenti) OrElse Trim(PercorsoAggiornamenti) = "" Then Return False
         Try
             Documento.XmlResolver = Nothing
             Documento.LoadXml(New System.Net.WebClient().DownloadString(PercorsoAggiornamenti & "/versioni2.xml?" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString))
