@@ -41,6 +41,14 @@ Public Class Part006DBMTest
     End Function
 
     ''' <summary>
+    ''' Clicks once the timer's tick is over: Mono's timer does not tick again while a tick is still
+    ''' running, so a message box opened by a click inside the tick would never be answered.
+    ''' </summary>
+    Private Shared Sub Premi(B As Button)
+        B.BeginInvoke(New MethodInvoker(AddressOf B.PerformClick))
+    End Sub
+
+    ''' <summary>
     ''' Answers the message box on top (Yes, else OK) and returns its text.
     ''' </summary>
     Private Shared Function RispondiAMessaggio(F As Form) As String
@@ -48,7 +56,7 @@ Public Class Part006DBMTest
         Dim Bottoni = F.Controls.Cast(Of Control).SelectMany(Function(C) C.Controls.Cast(Of Control).Concat({C})).OfType(Of Button)()
         Dim Si = Bottoni.FirstOrDefault(Function(B) B.DialogResult = DialogResult.Yes)
         If Si Is Nothing Then Si = Bottoni.FirstOrDefault(Function(B) B.DialogResult = DialogResult.OK)
-        If Si IsNot Nothing Then Si.PerformClick() Else F.DialogResult = DialogResult.Yes
+        If Si IsNot Nothing Then Premi(Si) Else F.DialogResult = DialogResult.Yes
         Return Testo
     End Function
 
@@ -56,7 +64,7 @@ Public Class Part006DBMTest
     ' CANCELLATA, 004 ModuloChiaviRegistro until OK or Cancel). With no SQL Server the local
     ' instance from the registry cannot be started: the wizard shows its own error, stays on the
     ' connection page, and once cancelled returns a value that ends both callers' loops at once.
-    <Fact(Skip:="FormCreazione cannot be built until the resource sets it reads exist (issue 19): FormCreazione.resx with its ImageListStreamer, 006 and 011 My/Resources/Resources.resx")>
+    <Fact>
     Public Sub CreazioneGuidataSenzaSQLServerTerminaConErroreENonSiRiapre()
         Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath(), "Part006Wizard")
         IO.Directory.CreateDirectory(Cartella)
@@ -74,13 +82,13 @@ Public Class Part006DBMTest
                                     Select Case Passo
                                         Case 0 ' splash page
                                             Istanze = Controllo(Of ComboBox)(Cima, "ComboBoxNomeServer").Items.Count
-                                            Controllo(Of Button)(Cima, "ButtonAvanti").PerformClick()
+                                            Premi(Controllo(Of Button)(Cima, "ButtonAvanti"))
                                         Case 1 ' connection page: the local instance
                                             Controllo(Of RadioButton)(Cima, "RadioButtonInstallazioneLocale").Checked = True
-                                            Controllo(Of Button)(Cima, "ButtonAvanti").PerformClick()
+                                            Premi(Controllo(Of Button)(Cima, "ButtonAvanti"))
                                         Case 2 ' after the error the connection page is still shown
                                             PaginaDopoErrore = Controllo(Of GroupBox)(Cima, "GroupBoxConnessione").Visible
-                                            Controllo(Of Button)(Cima, "ButtonAnnulla").PerformClick()
+                                            Premi(Controllo(Of Button)(Cima, "ButtonAnnulla"))
                                     End Select
                                     Passo += 1
                                 End Sub
@@ -103,6 +111,7 @@ Public Class Part006DBMTest
         Finally
             Pilota.Stop()
             CancellaRegistro()
+            IO.Directory.Delete(Cartella, True)
         End Try
     End Sub
 

@@ -86,10 +86,10 @@ Public Class FormAttivazione
             ' "." is the local machine.
             ServiceControllerWMI.MachineName = "."
             'Avvio dei servizi WMI locali
-            ServiceControllerWMI.ServiceName = "winmgmt"
             ' Start throws if the service is already running or cannot be started. That is ignored
             ' and the dialog is shown anyway.
             Try
+                ServiceControllerWMI.ServiceName = "winmgmt"
                 'Avvio del servizio WMI locale
                 ServiceControllerWMI.Start()
             Catch

@@ -101,10 +101,10 @@ Public Class FormCreazione
         ServiceControllerWMI.MachineName = "."
 
         'Avvia servizio di WMI se non è attivo
-        ServiceControllerWMI.ServiceName = "winmgmt"
 
         'Richiesta di avvio del servizio se non è attivo
         Try
+            ServiceControllerWMI.ServiceName = "winmgmt"
             ' Start throws when the service is already running or cannot be started. Any failure
             ' is ignored so the dialog still opens.
             ServiceControllerWMI.Start()

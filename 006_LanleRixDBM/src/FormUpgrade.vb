@@ -105,10 +105,10 @@ Public Class FormUpgrade
             ServiceControllerSQLService.MachineName = "."
             ' "." is the local machine.
             ServiceControllerWMI.MachineName = "."
-            ServiceControllerWMI.ServiceName = "winmgmt"
 
             'Avvia il servizio WMI
             Try
+                ServiceControllerWMI.ServiceName = "winmgmt"
                 ' ServiceController.Start throws when the service cannot be started, including
                 ' when it is already running. The error is ignored and the wizard opens anyway.
                 ServiceControllerWMI.Start()
