@@ -287,8 +287,8 @@ Module Program
 
     ' ---------------------------------------------------------------- resources asked for by code
 
-    Private ReadOnly ReCrmDim As New Regex("(?:Dim\s+)?(\w+)\s+As\s+(?:New\s+)?(?:Global\.)?(?:System\.ComponentModel\.)?ComponentResourceManager\b.*?GetType\(([\w.]+)\)", RegexOptions.IgnoreCase)
-    Private ReadOnly ReCrmSet As New Regex("^(\w+)\s*=\s*New\s+(?:Global\.)?(?:System\.ComponentModel\.)?ComponentResourceManager\s*\(\s*GetType\(([\w.]+)\)", RegexOptions.IgnoreCase)
+    Private ReadOnly ReCrmDim As New Regex("(?:Dim\s+)?(\w+)\s+As\s+(?:New\s+)?(?:Global\.)?(?:System\.)?(?:ComponentModel\.)?ComponentResourceManager\b.*?GetType\(([\w.]+)\)", RegexOptions.IgnoreCase)
+    Private ReadOnly ReCrmSet As New Regex("^(\w+)\s*=\s*New\s+(?:Global\.)?(?:System\.)?(?:ComponentModel\.)?ComponentResourceManager\s*\(\s*GetType\(([\w.]+)\)", RegexOptions.IgnoreCase)
     Private ReadOnly ReField As New Regex("^(?:(?:Friend|Private|Public|Protected|Dim|Shared|Shadows)\s+)+(?:WithEvents\s+)?(\w+)\s+As\s+(?:New\s+)?([\w.]+)", RegexOptions.IgnoreCase)
     Private ReadOnly ReNew As New Regex("^(?:Me\.)?(\w+)\s*=\s*New\s+([\w.]+)", RegexOptions.IgnoreCase)
 
