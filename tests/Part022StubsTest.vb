@@ -1,6 +1,7 @@
 ''' <summary>
 ''' 022 stand-ins in stubs/: the connectors' remoting host (ConnectorHost.exe), reached as the clients
-''' reach it, and the Outlook stand-in, reached through CreateObject("Outlook.application").
+''' reach it, and the Outlook stand-in, reached through CreateObject("Outlook.application") by a
+''' ticket card's "send by mail" button.
 ''' </summary>
 Public Class Part022StubsTest
 
@@ -35,16 +36,27 @@ Public Class Part022StubsTest
 
     Private Shared ReadOnly FileOutlook As String = IO.Path.Combine(IO.Path.GetTempPath(), "Outlook.Display.txt")
 
+    ''' <summary>
+    ''' The ticket card's "Allega e invia" (012 FormProprietàChiamata302), holding a ticket as
+    ''' ShowDialogConDati leaves it: the attachment is written from those values alone, and the mail
+    ''' reaches the Outlook stand-in through CreateObject("Outlook.application").
+    ''' </summary>
     <Xunit.Fact>
-    Public Sub CreateObjectOutlookRaggiungeLoStandInEDisplayRegistraOggettoEAllegato()
-        Dim Oggetto = "Part022 " & Guid.NewGuid().ToString
-        Dim Outlook = CreateObject("Outlook.application")
-        Xunit.Assert.Equal(16, CShort(Val(Outlook.GetNameSpace("MAPI").Application.Version)))
-        Dim Mail = Outlook.CreateItem(0)
-        Mail.Subject = Oggetto
-        Mail.Attachments.Add("/tmp/Part022.lxo", 1)
-        Mail.Display()
-        Xunit.Assert.Contains(Oggetto & Environment.NewLine & "  Attachment: /tmp/Part022.lxo", IO.File.ReadAllText(FileOutlook))
+    Public Sub AllegaEInviaDellaSchedaTicketPreparaLaMailConLAllegato()
+        Dim Numero = New Random().Next(100000, 999999)
+        Using Scheda As New LanleRix.Struttura.FormProprietàChiamata302
+            Dim Imposta = Sub(Campo As String, Valore As Object) Scheda.GetType().GetField(Campo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Scheda, Valore)
+            Imposta("NomeServer", "np:nessuno")
+            Imposta("NomeDataBase", "LanleRix")
+            Imposta("SIDOrganizzazione", Guid.NewGuid)
+            Imposta("AnnoRiferimento", 2024)
+            Imposta("NumeroChiamata", CLng(Numero))
+            GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Scheda.Controls.Find("ButtonAllegaEInvia", True)(0), {EventArgs.Empty})
+        End Using
+        Dim Allegato = Environment.GetFolderPath(Environment.SpecialFolder.InternetCache) & "\Ticket " & Numero & "-2024.lxo"
+        Xunit.Assert.Contains("Subject: Invio chiamata Ticket " & Numero & "-2024" & Environment.NewLine & "  Attachment: " & Allegato & Environment.NewLine, IO.File.ReadAllText(FileOutlook))
+        Xunit.Assert.True(IO.File.Exists(Allegato))
+        IO.File.Delete(Allegato)
     End Sub
 
 End Class
