@@ -105,4 +105,94 @@ Public Class Part004LanleRixStartTest
         End Using
     End Sub
 
+    ' Runs Azione (which opens a modal window) and hands that window to Risposta, or closes it.
+    Private Shared Function FinestraModale(Azione As Action, Optional Risposta As Action(Of Form) = Nothing) As Form
+        Dim Aperta As Form = Nothing
+        Using Orologio As New Timer With {.Interval = 200}
+            AddHandler Orologio.Tick, Sub()
+                                          Aperta = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(F) F.Modal)
+                                          If Aperta Is Nothing Then Return
+                                          Orologio.Stop()
+                                          If Risposta IsNot Nothing Then Risposta(Aperta) Else Aperta.Close()
+                                      End Sub
+            Orologio.Start()
+            Azione()
+        End Using
+        Return Aperta
+    End Function
+
+    ' The tree's root nodes as AAA_Connetti leaves them for the databases it connected (012 Asset.7).
+    Private Shared Sub RadiciConnesse(Finestra As Form, ParamArray Tipi() As LanleRix.StoredProcedures.TipoNodoAlberoStruttura)
+        Dim Albero = DirectCast(Finestra.Controls.Find("Asset1", True)(0), LanleRix.Struttura.Asset).Albero
+        Albero.Nodes.Clear()
+        For Each Tipo In Tipi
+            Albero.Nodes.Add(New TreeNode(Tipo.ToString) With {.Tag = New LanleRix.Forms.TipoNodo(Tipo) With {.NomeServer = "np:nessuno", .NomeDataBase = Tipo.ToString, .VersioneDataBase = New Version(3, 5, 0)}})
+        Next
+    End Sub
+
+    Private Shared Function Menu(Finestra As Form) As ToolStripItemCollection
+        Return DirectCast(Finestra.Controls.Find("StrisciaMenuPrincipale", True)(0), MenuStrip).Items
+    End Function
+
+    ' Search (M5): with two connected databases the user first picks one of them.
+    <Xunit.Fact>
+    Public Sub CercaConDueDatabaseConnessiFaScegliereFraLeDue()
+        PreparaRegistro(0, 0, 1000, 700)
+        Using Finestra As New LanleRix.FormMDIMain
+            Finestra.Show()
+            Application.DoEvents()
+            RadiciConnesse(Finestra, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ServerAggiornato, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ServerLegacy)
+            Dim Voci As Integer = -1
+            Dim Scelta = FinestraModale(Sub() VoceMenu(Menu(Finestra), "MainMenuStripVisualizzaCerca").PerformClick(),
+                                        Sub(F)
+                                            Voci = DirectCast(F.Controls.Find("ImageComboSceltaConnessione", True)(0), LanleRix.ImageControls.ImageComboBox).Items.Count
+                                            F.Close()
+                                        End Sub)
+            Xunit.Assert.IsType(Of LanleRix.FormSceltaConnessione)(Scelta)
+            Xunit.Assert.Equal(2, Voci)
+            Finestra.Close()
+        End Using
+    End Sub
+
+    ' Import of external data (M9): with one connected database it goes straight to the choice of the file.
+    <Xunit.Fact>
+    Public Sub ImportaDatiEsterniConUnDatabaseConnessoChiedeIlFile()
+        PreparaRegistro(0, 0, 1000, 700)
+        Using Finestra As New LanleRix.FormMDIMain
+            Finestra.Show()
+            Application.DoEvents()
+            RadiciConnesse(Finestra, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.ServerAggiornabile)
+            Dim Dialogo = FinestraModale(Sub() VoceMenu(Menu(Finestra), "MainMenuStripStrumentiImportaDatiEsterni").PerformClick())
+            Xunit.Assert.NotNull(Dialogo)
+            Xunit.Assert.DoesNotContain("MessageBox", Dialogo.GetType().FullName)
+            Finestra.Close()
+        End Using
+    End Sub
+
+    ' A list window that records what its closing hook receives.
+    Private Class FinestraElenco
+        Inherits LanleRix.FormMDIChildGenerico
+        Public Chiusura As FormClosingEventArgs
+        Public Overrides Sub EseguiClosing(sender As Object, e As FormClosingEventArgs)
+            Chiusura = e
+        End Sub
+    End Class
+
+    ' Close all windows (M16): once confirmed, the list windows close through their closing hook.
+    <Xunit.Fact>
+    Public Sub ChiudiTutteChiudeLeFinestreElencoDopoLaConferma()
+        PreparaRegistro(0, 0, 1000, 700)
+        Using Finestra As New LanleRix.FormMDIMain
+            Finestra.Show()
+            Dim Elenco As New FinestraElenco With {.MdiParent = Finestra}
+            Elenco.Show()
+            Application.DoEvents()
+            FinestraModale(Sub() VoceMenu(Menu(Finestra), "MainMenuStripFinestreChiudiTutte").PerformClick(), Sub(F) F.DialogResult = DialogResult.Yes)
+            Application.DoEvents()
+            Xunit.Assert.Empty(Finestra.MdiChildren)
+            Xunit.Assert.NotNull(Elenco.Chiusura)
+            Finestra.Close()
+        End Using
+    End Sub
+
 End Class

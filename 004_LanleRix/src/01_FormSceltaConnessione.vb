@@ -41,7 +41,7 @@ Public Class FormSceltaConnessione
             ' listed.
             Do Until CurrentNode Is Nothing
                 ' Tag is read late-bound, so every root node needs a Tag exposing TipoNodo.
-                If (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.Sede) Or (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.Cluster) Or (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.Dominio) Then
+                If (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato) Or (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile) Or (CurrentNode.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerLegacy) Then
                     Dim Configurazione As ConfigurazioneLanleRix = CurrentNode.Tag.ConfigurazioneLanleRix
                     ' With SwEscludiAsset set, nodes whose configuration equals 1 are skipped.
                     ' Both branches otherwise build the item the same way.

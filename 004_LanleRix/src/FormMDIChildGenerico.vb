@@ -348,7 +348,7 @@ Public Class FormMDIChildGenerico
     Private Sub FormMDIChildGenerico_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         EseguiLoad()
     End Sub
-    Private Sub FormMDIChildGenerico_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub FormMDIChildGenerico_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.FormClosing
         EseguiClosing(sender, e)
     End Sub
     ''' <summary>

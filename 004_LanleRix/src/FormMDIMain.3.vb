@@ -594,9 +594,9 @@ Partial Public Class FormMDIMain
       ' each of them.
       Do Until AlberoStrutturaNodo Is Nothing
         'DBMS E WINDOWS CLUSTER
-        If AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.DB_Connesso Or
-          AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.DB_Gestito_Bastion_Host Or
-          AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.DB_Secondario Then
+        If AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato Or
+          AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile Or
+          AlberoStrutturaNodo.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerLegacy Then
 
           NumeroDatabasePresenti += 1
 

@@ -472,7 +472,7 @@ Partial Public Class FormMDIMain
 												  postazione,
 												  hardware,
 												  contratto,
-												  legenda_ricerca,
+												  elementi_chiamate_preimpostati,
 												  servizio,
 												  fornitore,
 												  legenda_ricerca)

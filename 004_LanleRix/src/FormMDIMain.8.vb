@@ -37,7 +37,7 @@ Partial Public Class FormMDIMain
         Dim VersioneDataBaseDestinazione As Version
 
 
-        Dim FinestraLogFileDialog As New OpenFileDialog
+        Dim FinestraLogFileDialog As New Windows.Forms.OpenFileDialog
 
         Dim streamfinestraLogFileDialog As Stream
         Dim PathAssoluto As String
@@ -65,9 +65,9 @@ Partial Public Class FormMDIMain
             ' Only top-level nodes are walked, through NextNode. Child nodes are never counted as
             ' connections.
             Do While NodoTemp IsNot Nothing
-                If NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.TN_Connessione_connessa_con_TConnection Or _
-                    NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.TN_Connessione_connessa_con_SqlConnection Or _
-                    NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.TN_Connessione_connessa_MicrosoftTransactSQL Then
+                If NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornato Or _
+                    NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerAggiornabile Or _
+                    NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.ServerLegacy Then
                     NumeroDiConnessioniValide += 1
                     ' With exactly one connected node, the first match becomes the destination
                     ' without asking the user.
@@ -355,7 +355,7 @@ Partial Public Class FormMDIMain
 
     Public Sub PremutoBottoneApri()
         Dim ContenuturaDelComando As String = ""
-        Dim FinestraLogFileDialog As New OpenFileDialog
+        Dim FinestraLogFileDialog As New Windows.Forms.OpenFileDialog
 
         Dim TestQueryXConnessioneQueQuery As Guid = New Guid(GUID_NULLO.ToString)
         Dim CampiSelezionatiSub1 As Guid = New Guid(GUID_NULLO.ToString)

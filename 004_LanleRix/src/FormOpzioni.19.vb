@@ -98,7 +98,7 @@ Partial Public Class FormOpzioni
     Private Sub ButtonSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSalva.Click
 
         Dim XmlConfigurazioneConsole As New Xml.XmlDocument
-        Dim SalvaFile As New SaveFileDialog
+        Dim SalvaFile As New Windows.Forms.SaveFileDialog
 
         Dim NomeFile As String
         Dim FiltroDiTipoDiFile As String = My.Resources.File_Configurazione_di_LanleRix & " (*.lxc)|*.lxc"
