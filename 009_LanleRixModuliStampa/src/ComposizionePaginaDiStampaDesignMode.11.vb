@@ -470,8 +470,8 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
         Get
             If Not Me.OggettoSelezionato Is Nothing Then
-                ' This property reads and writes BackgroundColor of the selected element.
-                Return Me.OggettoSelezionato.BackgroundColor
+                ' This property reads and writes FontBackColor of the selected element.
+                Return Me.OggettoSelezionato.FontBackColor
 
             Else
                 Return Me.ParametroBackgroundColorCorrente_internal
@@ -480,7 +480,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
         End Get
         Set(ByVal Valore As System.Drawing.Color)
             If Not Me.OggettoSelezionato Is Nothing Then
-                Me.OggettoSelezionato.BackgroundColor = Valore
+                Me.OggettoSelezionato.FontBackColor = Valore
 
             Else
                 Me.ParametroBackgroundColorCorrente_internal = Valore
