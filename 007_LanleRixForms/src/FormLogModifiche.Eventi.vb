@@ -39,21 +39,15 @@ Partial Public Class FormLogModifiche
     End Sub
 
     ''' <summary>
-    ''' The size the user gives the window is kept in the registry (FinestraLog_Width/Height), which
-    ''' InizializzaControllo applies the next time.
-    ''' </summary>
-    Private Sub FormLogModifiche_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        If ChiaviRegistro_internal Is Nothing OrElse Me.WindowState <> FormWindowState.Normal Then Exit Sub
-        ChiaviRegistro_internal.FinestraLog_Width = Me.Width
-        ChiaviRegistro_internal.FinestraLog_Height = Me.Height
-    End Sub
-
-    ''' <summary>
     ''' Sets the close request the loading loops test between rows, so a list still loading stops
-    ''' and is not shown in a closing window.
+    ''' and is not shown in a closing window. The size the user gave the window is kept in the
+    ''' registry (FinestraLog_Width/Height), which InizializzaControllo applies the next time.
     ''' </summary>
     Private Sub FormLogModifiche_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SwRichiestaChiusuraForm_internal = True
+        If ChiaviRegistro_internal Is Nothing OrElse Me.WindowState <> FormWindowState.Normal Then Exit Sub
+        ChiaviRegistro_internal.FinestraLog_Width = Me.Width
+        ChiaviRegistro_internal.FinestraLog_Height = Me.Height
     End Sub
 
     Private Sub ToolStripButtonAggiorna_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonAggiorna.Click
