@@ -16,21 +16,13 @@ Public Class FormWizardConfigurazione
     ''' Stays False unless the new connection was written to the connector's key.
     ''' </summary>
     Private ValoreRitornoInterno As Boolean = False
-    ' The console's date formats, as the caller hands them over. No page of this wizard shows a date.
-    Private FormatoDataOraLungaInterno As String
-    Private FormatoDataOraBreveInterno As String
-    Private FormatoDataLungaInterno As String
-    Private FormatoDataBreveInterno As String
 
     ''' <summary>
     ''' Opens the wizard for the given connector. A connector whose key is missing (not installed) gets a
-    ''' message and no wizard. Returns True when the new connection was saved.
+    ''' message and no wizard. Returns True when the new connection was saved. The console's date formats
+    ''' are not used: no page of this wizard shows a date.
     ''' </summary>
     Public Function ShowDialogConDati(ByVal Tipo As TipoComponente, ByVal FormatoDataOraLunga As String, ByVal FormatoDataOraBreve As String, ByVal FormatoDataLunga As String, ByVal FormatoDataBreve As String) As Boolean
-        FormatoDataOraLungaInterno = FormatoDataOraLunga
-        FormatoDataOraBreveInterno = FormatoDataOraBreve
-        FormatoDataLungaInterno = FormatoDataLunga
-        FormatoDataBreveInterno = FormatoDataBreve
         If CaricaConfigurazioneAttuale(Tipo) Then
             Me.ShowDialog()
         Else
