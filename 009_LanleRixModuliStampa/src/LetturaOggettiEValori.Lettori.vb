@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ''' <summary>
 ''' The readers the print preview calls and the other pieces of this module lack. They follow
 ''' the rules of their neighbours: the values are parameters of the query, a failed connection or
@@ -20,13 +18,13 @@ Partial Module LetturaOggettiEValori
         MessaggioErrore = Nothing
         Dim SPConnessione As New SP(ConnectionTimeOut)
         Try
-            Using Connessione As New SqlConnection(SPConnessione.StringaConnessione(NomeServer, NomeDataBase))
+            Using Connessione As New SqlClient.SqlConnection(SPConnessione.StringaConnessione(NomeServer, NomeDataBase))
                 Connessione.Open()
-                Using Comando As New SqlCommand(SQLString, Connessione)
+                Using Comando As New SqlClient.SqlCommand(SQLString, Connessione)
                     For i As Integer = 0 To Parametri.Length - 2 Step 2
                         Comando.Parameters.AddWithValue(CStr(Parametri(i)), Parametri(i + 1))
                     Next
-                    Using Lettore As SqlDataReader = Comando.ExecuteReader()
+                    Using Lettore As SqlClient.SqlDataReader = Comando.ExecuteReader()
                         If Lettore.Read() Then
                             Riga = New Object(Lettore.FieldCount - 1) {}
                             Lettore.GetValues(Riga)
