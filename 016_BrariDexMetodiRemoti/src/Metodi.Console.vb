@@ -1,6 +1,3 @@
-Imports Microsoft.Win32
-Imports LanleRix.Registry
-
 ' Members of Metodi that the console's BrariDex connector screen (007 Propriet_ConnettoreBrariDex)
 ' calls on the remote object and that no piece declares. Written from those callers, from the
 ' registry names in Metodi.vb and from their counterparts in this class (LeggiAggiornamentoCompleto,
@@ -15,12 +12,12 @@ Partial Public Class Metodi
     ''' </summary>
     Public Sub LeggiAggiornamentoIncrementale(ByRef AIAbilitato As Boolean, ByRef AIOraInizio As Date, ByRef AIRipetiOgniMinuti As Integer, ByRef AISwLun As Boolean, ByRef AISwMar As Boolean, ByRef AISwMer As Boolean, ByRef AISwGio As Boolean, ByRef AISwVen As Boolean, ByRef AISwSab As Boolean, ByRef AISwDom As Boolean)
 
-        Dim ChiaviRegistro As New ChiaviRegistro
+        Dim ChiaviRegistro As New LanleRix.Registry.ChiaviRegistro
         Dim Temporaneo As String = ""
         Dim Letto As Boolean = False
 
         Try
-            Dim RegistryKeyApplications As RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, False)
+            Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, False)
             If RegistryKeyApplications IsNot Nothing Then
                 AIAbilitato = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_AIAbilitato), Boolean)
                 Temporaneo = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_AIOraInizio), String)
@@ -67,8 +64,8 @@ Partial Public Class Metodi
     ''' </summary>
     Public Function ImpostaTipoAggiornamento(ByVal TipoAggiornamento As TipoAggiornamento, ByVal SIDOrganizzazioneLimite As Guid, ByVal SwCreaMacchineNuoveInCarico As Boolean, ByVal LimiteMacchineNuoveInCarico As Integer, ByVal DominioWorkGroupLimite As String) As ReturnGestioneTipoAggiornamento
 
-        Dim ChiaviRegistro As New ChiaviRegistro
-        Dim RegistryKeyApplications As RegistryKey
+        Dim ChiaviRegistro As New LanleRix.Registry.ChiaviRegistro
+        Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey
 
         Try
             RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
@@ -78,7 +75,7 @@ Partial Public Class Metodi
         If RegistryKeyApplications Is Nothing Then Return ReturnGestioneTipoAggiornamento.LETTURA_CHIAVE_CONNETTORE_FALLITA
 
         Try
-            RegistryKeyApplications.SetValue(REGISTRY_VALUE_TipoAggiornamento, CInt(TipoAggiornamento), RegistryValueKind.DWord)
+            RegistryKeyApplications.SetValue(REGISTRY_VALUE_TipoAggiornamento, CInt(TipoAggiornamento), Microsoft.Win32.RegistryValueKind.DWord)
             RegistryKeyApplications.SetValue(REGISTRY_VALUE_SIDOrganizzazioneLimite, SIDOrganizzazioneLimite.ToString)
             RegistryKeyApplications.SetValue(REGISTRY_VALUE_CreaMacchineNuoveInCarico, SwCreaMacchineNuoveInCarico)
             RegistryKeyApplications.SetValue(REGISTRY_VALUE_LimiteMacchineNuoveInCarico, LimiteMacchineNuoveInCarico)
@@ -96,8 +93,8 @@ Partial Public Class Metodi
     ''' </summary>
     Public Function LeggiTipoAggiornamento(ByRef TipoAggiornamentoImpostato As TipoAggiornamento, ByRef SIDOrganizzazioneLimite As Guid, ByRef SwCreaMacchineNuoveInCarico As Boolean, ByRef LimiteMacchineNuoveInCarico As Integer, ByRef DominioWorkGroupLimite As String) As ReturnGestioneTipoAggiornamento
 
-        Dim ChiaviRegistro As New ChiaviRegistro
-        Dim RegistryKeyApplications As RegistryKey
+        Dim ChiaviRegistro As New LanleRix.Registry.ChiaviRegistro
+        Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey
 
         Try
             RegistryKeyApplications = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
@@ -137,10 +134,10 @@ Partial Public Class Metodi
     ''' </summary>
     Public Function LeggiChiaveConnettorePerDisinstallazione(ByRef Server As String, ByRef DataBase As String, ByRef ConnectionTimeOut As Short) As Boolean
 
-        Dim ChiaviRegistro As New ChiaviRegistro
+        Dim ChiaviRegistro As New LanleRix.Registry.ChiaviRegistro
 
         Try
-            Dim RegistryKeyApplications As RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
+            Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
             If RegistryKeyApplications IsNot Nothing Then
                 Server = CStr(RegistryKeyApplications.GetValue(REGISTRY_VALUE_NomeServerLanleRix))
                 DataBase = CStr(RegistryKeyApplications.GetValue(REGISTRY_VALUE_NomeDataBaseLanleRix))
