@@ -15,7 +15,6 @@ Public Class FormSceltaModuloStampa350
     Friend WithEvents ButtonAnnulla As New Button
 
     Private SIDModuli_internal As New List(Of Guid)
-    Private DescrizioniModuli_internal As New List(Of String)
     Private IndiceScelto_internal As Integer = -1
 
     Public Sub New()
@@ -35,7 +34,7 @@ Public Class FormSceltaModuloStampa350
                                       ByRef SIDOrganizzazione As Guid, ByRef SIDModuloStampa As Guid, ByRef DescrizioneModuloStampa As String,
                                       ByVal TipoModulo As LanleRix.ModuliStampa.TipoModulo) As Boolean
         IndiceScelto_internal = -1
-        SIDModuli_internal.Clear() : DescrizioniModuli_internal.Clear() : ListBoxModuliStampa.Items.Clear()
+        SIDModuli_internal.Clear() : ListBoxModuliStampa.Items.Clear()
         Try
             Using Connessione As New SqlConnection(New LanleRix.StoredProcedures.SP(ConnectionTimeOut).StringaConnessione(NomeServer, NomeDatabase))
                 Connessione.Open()
@@ -45,7 +44,6 @@ Public Class FormSceltaModuloStampa350
                     Using Lettore As SqlDataReader = Comando.ExecuteReader()
                         Do While Lettore.Read()
                             SIDModuli_internal.Add(Lettore.GetGuid(0))
-                            DescrizioniModuli_internal.Add(Lettore.GetString(1).Trim)
                             ListBoxModuliStampa.Items.Add(Lettore.GetString(1).Trim)
                         Loop
                     End Using
@@ -63,7 +61,7 @@ Public Class FormSceltaModuloStampa350
         Me.ShowDialog()
         If IndiceScelto_internal < 0 Then Return False
         SIDModuloStampa = SIDModuli_internal(IndiceScelto_internal)
-        DescrizioneModuloStampa = DescrizioniModuli_internal(IndiceScelto_internal)
+        DescrizioneModuloStampa = CStr(ListBoxModuliStampa.Items(IndiceScelto_internal))
         Return True
     End Function
 
