@@ -30,8 +30,7 @@ Public Module FunzioniRentador
     ''' The bytes as a SQL binary literal, 0x followed by two hex digits per byte; Nothing gives 0x0.
     ''' </summary>
     Public Function BinaryToSQLString(ByVal ValoreBinario As Byte()) As String
-        If ValoreBinario Is Nothing Then Return "0x0"
-        Return "0x" & BitConverter.ToString(ValoreBinario).Replace("-", "")
+        Return LanleRix.Forms.ModuloFunzioni.BinaryToSQLString(ValoreBinario)
     End Function
 
     ''' <summary>
