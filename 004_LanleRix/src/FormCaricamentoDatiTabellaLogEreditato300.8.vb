@@ -33,8 +33,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                                        ByVal DescrizioneEstesaPostazioneSulFileDiInput As String, _
                                                        ByVal NotePostazioneSulFileDiInput As String, _
                                                        ByVal DescrizioneAttributiPostazioneSulFileDiInput As String) As Boolean
-        ' The 3.0.0 load file has no domain user, phones or e-mail for the workstation: they stay empty (the
-        ' domain-user check below is then skipped). Code, extended description and attributes have no slot in
+        ' The 3.0.0 load file has no domain user, phones or e-mail for the workstation: they stay empty (so
+        ' there is no domain user to check). Code, extended description and attributes have no slot in
         ' 011's SPPostazioneCreaOModifica and are not stored; the name is the workstation's description, as in 3.0.1.
         Dim UtenteDominioCollegatoSulFileDiInput As String = ""
         Dim TelefonoSulFileDiInput As String = "", Telefono2SulFileDiInput As String = "", TelefonoMobileSulFileDiInput As String = ""
@@ -283,21 +283,6 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, MessaggioErrore)
                     End If
             End Select
-
-            ' And does not short-circuit in VB, so IsUserAD runs even when the user is blank. Only
-            ' the combined result decides the warning.
-            If Trim(UtenteDominioCollegatoSulFileDiInput) <> "" And Not (StoredProcedures.IsUserAD(NomeServer_internal, _
-                                                         NomeDataBase_internal, _
-                                                         UtenteDominioCollegatoSulFileDiInput, _
-                                                         MessaggioErrore)) Then
-                MessaggioErrore = My.Resources.L_utente_Microsoft_associato_alla_postazione & " " & Trim(DescrizionePostazioneSulFileDiInput) & " " & _
-                            "(" & Trim(UtenteDominioCollegatoSulFileDiInput) & ") " & My.Resources.non_è_un_utente_di_dominio_valido
-
-                ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_WARNING, MessaggioErrore)
-                ' An invalid domain user is logged as a warning and cleared. The workstation is
-                ' then still saved, with no linked user, rather than the row failing.
-                UtenteDominioCollegatoSulFileDiInput = ""
-            End If
 
             ' The arguments are positional. Their order must match the stored procedure wrapper
             ' exactly, because many adjacent arguments share the type Guid or String and a swap
