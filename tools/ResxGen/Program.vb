@@ -61,7 +61,6 @@ Module Program
     Class Cls
         Public FullName As String
         Public Simple As String
-        Public InheritsName As String
         Public Part As Part
         Public ReadOnly Segs As New List(Of Seg)
         Public ReadOnly FieldTypes As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
@@ -263,6 +262,11 @@ Module Program
         End If
         c.Segs.Add(s)
     End Sub
+
+    ' The base class named by the first piece that has an Inherits line.
+    Function InheritsOf(c As Cls) As String
+        Return c.Segs.Select(Function(s) s.InheritsName).FirstOrDefault(Function(x) x IsNot Nothing)
+    End Function
 
     Function ClassOf(s As Seg) As Cls
         Return ClassByKey(s.Part.Name & "|" & s.FullName)
@@ -591,8 +595,7 @@ Module Program
         Dim name = Regex.Replace(typeName, "^Global\.", "", RegexOptions.IgnoreCase)
         Dim pc = FindClass(name, prefer)
         If pc IsNot Nothing Then
-            If pc.InheritsName Is Nothing Then pc.InheritsName = pc.Segs.Select(Function(s) s.InheritsName).FirstOrDefault(Function(x) x IsNot Nothing)
-            Return FwType(pc.InheritsName, pc.Part, depth + 1)
+            Return FwType(InheritsOf(pc), pc.Part, depth + 1)
         End If
         Dim simple = name.Substring(name.LastIndexOf("."c) + 1)
         For Each cand In {name, "System.Windows.Forms." & simple, "System.Windows.Forms.DataVisualization.Charting." & simple}
@@ -689,15 +692,12 @@ Module Program
             Return Nothing
         End If
         BuildTree(pc)
-        Dim s As Size
-        If pc.CodeSizes.TryGetValue("$this", s) Then Return s
-        Return Nothing
+        Return ClassSizeInCode(pc)
     End Function
 
     ' Client area a base class fills with its own controls (a derived form places its controls below it).
     Function BaseBlock(c As Cls) As Size
-        Dim inh = c.Segs.Select(Function(sg) sg.InheritsName).FirstOrDefault(Function(x) x IsNot Nothing)
-        Dim b = FindClass(inh, c.Part)
+        Dim b = FindClass(InheritsOf(c), c.Part)
         If b Is Nothing OrElse b Is c Then Return Size.Empty
         Dim s = ClassSize(b)
         If s.HasValue Then Return s.Value
