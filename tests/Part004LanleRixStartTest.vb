@@ -97,7 +97,7 @@ Public Class Part004LanleRixStartTest
             Finestra.Show()
             Dim Figlie = {New Form With {.MdiParent = Finestra}, New Form With {.MdiParent = Finestra}}
             For Each Figlia In Figlie : Figlia.Show() : Next
-            VoceMenu(DirectCast(Finestra.Controls.Find("StrisciaMenuPrincipale", True)(0), MenuStrip).Items, "MainMenuStripFinestreAffiancaVerticalmente").PerformClick()
+            VoceMenu(Menu(Finestra), "MainMenuStripFinestreAffiancaVerticalmente").PerformClick()
             Application.DoEvents()
             Xunit.Assert.Equal(Figlie(0).Top, Figlie(1).Top)
             Xunit.Assert.NotEqual(Figlie(0).Left, Figlie(1).Left)
