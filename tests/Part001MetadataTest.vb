@@ -1,6 +1,5 @@
 Imports DormeNix.Metadata
 Imports LanleRix.StoredProcedures
-Imports Microsoft.Win32
 Imports Xunit
 
 ' Part 001: the connector metadata kept under HKLM\software\GarbeVo\Connettori\DormeNix\{UpgradeCode}
@@ -11,12 +10,6 @@ Public Class Part001MetadataTest
     Private ReadOnly Upgrade As Guid = Guid.NewGuid()
     Private ReadOnly Product As Guid = Guid.NewGuid()
 
-    Private Shared Function Software() As RegistryKey
-        ' Same root the class picks: the 32-bit view where a wow6432node key exists.
-        Dim Wow = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\wow6432node", True)
-        Return If(Wow, Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software"))
-    End Function
-
     Private ReadOnly Property ChiaveConnettore As String
         Get
             Return "GarbeVo\Connettori\DormeNix\{" & Upgrade.ToString() & "}"
@@ -25,18 +18,18 @@ Public Class Part001MetadataTest
 
     ' What the connector's installer leaves behind: its key with the ProductCode and, when installed, the Uninstall entry.
     Private Sub Installa(Optional ConUninstall As Boolean = True)
-        Software().CreateSubKey(ChiaveConnettore).SetValue("ProductCode", Product.ToString())
-        If ConUninstall Then Software().CreateSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}")
+        SoftwareMetadata().CreateSubKey(ChiaveConnettore).SetValue("ProductCode", Product.ToString())
+        If ConUninstall Then SoftwareMetadata().CreateSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}")
     End Sub
 
     Private Function Valore(Nome As String, Optional SubKey As String = "") As Object
-        Dim K = Software().OpenSubKey(ChiaveConnettore & If(SubKey = "", "", "\" & SubKey))
+        Dim K = SoftwareMetadata().OpenSubKey(ChiaveConnettore & If(SubKey = "", "", "\" & SubKey))
         Return If(K Is Nothing, Nothing, K.GetValue(Nome))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Software().DeleteSubKeyTree(ChiaveConnettore, False)
-        Software().DeleteSubKeyTree("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}", False)
+        SoftwareMetadata().DeleteSubKeyTree(ChiaveConnettore, False)
+        SoftwareMetadata().DeleteSubKeyTree("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}", False)
     End Sub
 
     Private Shared Function Task(Chiave As String) As OpenConnectorTask
@@ -92,8 +85,8 @@ Public Class Part001MetadataTest
         Assert.Equal("DormeNixSvc", Riletto.ServiceName)
         Assert.Equal({CStr(CShort(HardwareObjectUniquenessType.HARDWARE_GUID))}, DirectCast(Valore("HardwareObjectAvailableUniquenessTypes"), String()))
         ' Only the declared number of tasks is kept and gets its key.
-        Assert.NotNull(Software().OpenSubKey(ChiaveConnettore & "\Tasks\FULL"))
-        Assert.Null(Software().OpenSubKey(ChiaveConnettore & "\Tasks\EXTRA"))
+        Assert.NotNull(SoftwareMetadata().OpenSubKey(ChiaveConnettore & "\Tasks\FULL"))
+        Assert.Null(SoftwareMetadata().OpenSubKey(ChiaveConnettore & "\Tasks\EXTRA"))
     End Sub
 
     <Fact>
@@ -122,8 +115,8 @@ Public Class Part001MetadataTest
         Assert.Equal(1, New Metadata(Upgrade).LogDeletionDays)
         Assert.Equal(1, New Metadata(Upgrade).ApprovalListDeletionMinutes)
 
-        Software().OpenSubKey(ChiaveConnettore, True).SetValue("FilterOrganization", "non-un-guid")
-        Software().OpenSubKey(ChiaveConnettore, True).SetValue("MinimumDBVersion", "3")
+        SoftwareMetadata().OpenSubKey(ChiaveConnettore, True).SetValue("FilterOrganization", "non-un-guid")
+        SoftwareMetadata().OpenSubKey(ChiaveConnettore, True).SetValue("MinimumDBVersion", "3")
         Dim Riletto As New Metadata(Upgrade)
         Assert.Equal(Guid.Empty, Riletto.FilterOrganization)
         Assert.Equal(New Version(3, 5, 0), Riletto.MinimumDBVersion)

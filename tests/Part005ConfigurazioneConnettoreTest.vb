@@ -18,13 +18,8 @@ Public Class Part005ConfigurazioneConnettoreTest
         EliminaChiavi()
     End Sub
 
-    Private Shared Function Software() As Microsoft.Win32.RegistryKey
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software").Close()
-        Return New LanleRix.Registry.ChiaviRegistro().ChiaveLocalMachineSoftware32Bit(True)
-    End Function
-
     Private Shared Function CreaChiave(ByVal Percorso As String, ByVal ParamArray Valori() As Object) As Microsoft.Win32.RegistryKey
-        Dim Chiave = Software().CreateSubKey(Percorso)
+        Dim Chiave = SoftwareChiaviRegistro().CreateSubKey(Percorso)
         For I As Integer = 0 To Valori.Length - 1 Step 2
             Chiave.SetValue(CStr(Valori(I)), Valori(I + 1))
         Next
@@ -32,8 +27,8 @@ Public Class Part005ConfigurazioneConnettoreTest
     End Function
 
     Private Shared Sub EliminaChiavi()
-        Software().DeleteSubKeyTree(CHIAVE_WEB, False)
-        Software().DeleteSubKeyTree(CHIAVE_PORTAL, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_WEB, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_PORTAL, False)
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(CHIAVE_SERVIZIO, False)
     End Sub
 
@@ -92,7 +87,7 @@ Public Class Part005ConfigurazioneConnettoreTest
             Xunit.Assert.Equal("VECCHIO", Wizard.Controls.Find("TextBoxNomeServerLanleRix", True)(0).Text)
             Xunit.Assert.True(Wizard.SalvaConfigurazione("SRV02", "LanleRix2", 90, "RALBETO", "SMS"))
         End Using
-        Using Chiave = Software().OpenSubKey(CHIAVE_WEB)
+        Using Chiave = SoftwareChiaviRegistro().OpenSubKey(CHIAVE_WEB)
             Xunit.Assert.Equal("SRV02", Chiave.GetValue("NomeServerLanleRix"))
             Xunit.Assert.Equal("LanleRix2", Chiave.GetValue("NomeDataBaseLanleRix"))
             Xunit.Assert.Equal(90, Chiave.GetValue("ConnectionTimeOut"))
@@ -112,10 +107,10 @@ Public Class Part005ConfigurazioneConnettoreTest
     <Xunit.Fact>
     Public Sub CulturaDiDefaultScrittaSoloSeLaChiaveEsiste()
         Modulo("ScriviChiaveLMConnettore", New Globalization.CultureInfo("it-IT"), LanleRix.ConfigurazioneConnettore.TipoComponente.PORTAL_CONNECTOR)
-        Xunit.Assert.Null(Software().OpenSubKey(CHIAVE_PORTAL))
+        Xunit.Assert.Null(SoftwareChiaviRegistro().OpenSubKey(CHIAVE_PORTAL))
         CreaChiave(CHIAVE_PORTAL).Close()
         Modulo("ScriviChiaveLMConnettore", New Globalization.CultureInfo("it-IT"), LanleRix.ConfigurazioneConnettore.TipoComponente.PORTAL_CONNECTOR)
-        Xunit.Assert.Equal("it-IT", Software().OpenSubKey(CHIAVE_PORTAL).GetValue("DefaultCulture"))
+        Xunit.Assert.Equal("it-IT", SoftwareChiaviRegistro().OpenSubKey(CHIAVE_PORTAL).GetValue("DefaultCulture"))
     End Sub
 
     <Xunit.Fact>

@@ -117,8 +117,7 @@ Public Class Part010ChiaviRegistroTest
     <Fact>
     Public Sub DatiInstallazioneConsoleDaLocalMachine()
         Dim C As New ChiaviRegistro
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software").Close()
-        Dim Software = C.ChiaveLocalMachineSoftware32Bit(True)
+        Dim Software = SoftwareChiaviRegistro()
         Using K = Software.CreateSubKey("GarbeVo\LanleRixNet")
             K.SetValue("ProductVersion", "3.5.301")
             K.SetValue("HomeDirectory", "/opt/lanlerix")

@@ -18,17 +18,12 @@ Public Class Part013LanleRixConTest
         EliminaChiave()
     End Sub
 
-    Private Shared Function Software() As Microsoft.Win32.RegistryKey
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software").Close()
-        Return New LanleRix.Registry.ChiaviRegistro().ChiaveLocalMachineSoftware32Bit(True)
-    End Function
-
     Private Shared Sub CreaChiave()
-        Software().CreateSubKey(CHIAVE_LANLERIXCON).Close()
+        SoftwareChiaviRegistro().CreateSubKey(CHIAVE_LANLERIXCON).Close()
     End Sub
 
     Private Shared Sub EliminaChiave()
-        Software().DeleteSubKeyTree(CHIAVE_LANLERIXCON, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_LANLERIXCON, False)
     End Sub
 
     <Xunit.Fact>

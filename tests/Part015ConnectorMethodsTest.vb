@@ -19,22 +19,16 @@ Public Class Part015ConnectorMethodsTest
         Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", Prima)
     End Sub
 
-    Private Shared Function Software() As Microsoft.Win32.RegistryKey
-        ' The root Metadata picks: the 32-bit view where a wow6432node key exists.
-        Dim Wow = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\wow6432node", True)
-        Return If(Wow, Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software"))
-    End Function
-
     ' What the connector's installer leaves: its key with the ProductCode, and the Uninstall entry.
     Private Sub Installa(Connettore As DormeNix.RemoteMethods.ConnectorMethods)
         ChiaveConnettore = "GarbeVo\Connettori\DormeNix\{" & Connettore.CONNECTOR_GUID.ToString() & "}"
-        Software().CreateSubKey(ChiaveConnettore).SetValue("ProductCode", Product.ToString())
-        Software().CreateSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}").Close()
+        SoftwareMetadata().CreateSubKey(ChiaveConnettore).SetValue("ProductCode", Product.ToString())
+        SoftwareMetadata().CreateSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}").Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If ChiaveConnettore IsNot Nothing Then Software().DeleteSubKeyTree(ChiaveConnettore, False)
-        Software().DeleteSubKeyTree("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}", False)
+        If ChiaveConnettore IsNot Nothing Then SoftwareMetadata().DeleteSubKeyTree(ChiaveConnettore, False)
+        SoftwareMetadata().DeleteSubKeyTree("Microsoft\Windows\CurrentVersion\Uninstall\{" & Product.ToString() & "}", False)
     End Sub
 
     <Xunit.Fact>
@@ -61,7 +55,7 @@ Public Class Part015ConnectorMethodsTest
         Connettore.LogDeletionDays = 30
         Connettore.LoggingType = LanleRix.StoredProcedures.LoggingType.WARNING_CRITICAL_SQL
 
-        Xunit.Assert.Equal(30, Software().OpenSubKey(ChiaveConnettore).GetValue("LogDeletionDays"))
+        Xunit.Assert.Equal(30, SoftwareMetadata().OpenSubKey(ChiaveConnettore).GetValue("LogDeletionDays"))
         Dim Altra As New DormeNix.RemoteMethods.ConnectorMethods
         Xunit.Assert.True(Altra.IsConnectorInstalled)
         Xunit.Assert.Equal(30, Altra.LogDeletionDays)

@@ -16,17 +16,12 @@ Public Class Part016MetodiRemotiTest
         EliminaChiave()
     End Sub
 
-    Private Shared Function Software() As Microsoft.Win32.RegistryKey
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software").Close()
-        Return New LanleRix.Registry.ChiaviRegistro().ChiaveLocalMachineSoftware32Bit(True)
-    End Function
-
     Private Shared Function CreaChiave() As Microsoft.Win32.RegistryKey
-        Return Software().CreateSubKey(CHIAVE_BRARIDEX)
+        Return SoftwareChiaviRegistro().CreateSubKey(CHIAVE_BRARIDEX)
     End Function
 
     Private Shared Sub EliminaChiave()
-        Software().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
     End Sub
 
     <Xunit.Fact>
@@ -86,7 +81,7 @@ Public Class Part016MetodiRemotiTest
         CreaChiave().Close()
         Dim M As New BrariDex.MetodiRemoti.Metodi
         M.PianificaAggiornamentoIncrementale(True, New Date(2000, 1, 1, 22, 5, 0), 15, False, False, False, False, False, False, False)
-        Xunit.Assert.Equal("False", CStr(Software().OpenSubKey(CHIAVE_BRARIDEX & "\Aggiornamento").GetValue("AIAbilitato")))
+        Xunit.Assert.Equal("False", CStr(SoftwareChiaviRegistro().OpenSubKey(CHIAVE_BRARIDEX & "\Aggiornamento").GetValue("AIAbilitato")))
     End Sub
 
     <Xunit.Fact>
@@ -135,7 +130,7 @@ Public Class Part016MetodiRemotiTest
         Dim Cultura As Globalization.CultureInfo = Nothing
         Xunit.Assert.Equal(BrariDex.MetodiRemoti.ReturnGestioneDefaultCulture.LETTURA_DEFAULT_CULTURE_ESEGUITA, M.LeggiDefaultCulture(Cultura))
         Xunit.Assert.Equal("it-IT", Cultura.Name)
-        Software().OpenSubKey(CHIAVE_BRARIDEX, True).DeleteValue("DefaultCulture")
+        SoftwareChiaviRegistro().OpenSubKey(CHIAVE_BRARIDEX, True).DeleteValue("DefaultCulture")
         Xunit.Assert.Equal(BrariDex.MetodiRemoti.ReturnGestioneDefaultCulture.LETTURA_DEFAULT_CULTURE_FALLITA, M.LeggiDefaultCulture(Cultura))
         Xunit.Assert.Equal("en-US", Cultura.Name)
     End Sub
