@@ -71,10 +71,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
         Dim SIDPianoPostazioneSulDatabaseSimile As Guid = GUID_NULLO
         Dim SIDRoomPostazioneSulDatabaseSimile As Guid = GUID_NULLO
         Dim SIDPostazioneSulDatabaseSimile As Guid = GUID_NULLO
-        Dim SwUnaPostazioneSimilePresenteNelDatabaseStessoPathFisico As Boolean
 
         Dim SIDPostazioneSulDatabaseTemp As Guid = GUID_NULLO
-        Dim SwUnaPostazioneEsattaPresenteNelDatabase As Boolean
 
         Dim StringaSql As String = ""
 
@@ -120,9 +118,6 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseTemp
                 SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
                 SIDPostazioneSulDatabase = SIDPostazioneSulDatabaseTemp
-                ' For an exact match, SwNewPostazioneSimile is taken from the lookup's own flag
-                ' rather than forced to False.
-                SwNewPostazioneSimile = SwUnaPostazioneEsattaPresenteNelDatabase
             Else
                 ' With a blank description, no workstation is looked up by name. Only the room's
                 ' existence is checked, and the workstation key is left GUID_NULLO.
@@ -219,10 +214,6 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                             SIDPianoPostazioneSulDatabase = SIDPianoPostazioneSulDatabaseSimile
                             SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseSimile
                             SIDPostazioneSulDatabase = SIDPostazioneSulDatabaseSimile
-                            ' When updating, SwNewPostazioneSimile carries whether the similar
-                            ' workstation is on the same physical path. It is passed straight to
-                            ' the save procedure.
-                            SwNewPostazioneSimile = SwUnaPostazioneSimilePresenteNelDatabaseStessoPathFisico
                         ' Creating a new workstation uses the location from the input file and
                         ' GUID_NULLO as the workstation key.
                         Case BottoniDialogOggettoSimile.BUTTON_CREA
