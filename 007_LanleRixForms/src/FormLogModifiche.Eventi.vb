@@ -3,32 +3,20 @@ Imports LanleRix.StoredProcedures
 Partial Public Class FormLogModifiche
 
     ''' <summary>
-    ''' Title of the window and texts of the tool bar, by the list the ShowDialogConDati* routine
-    ''' chose.
+    ''' Title of the window for the two lists whose ShowDialogConDati* routine sets none (the
+    ''' others keep the title their routine set), and texts of the tool bar.
     ''' </summary>
     Private Sub FormLogModifiche_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Text = TitoloElenco(TipoElenco_internal)
+        Select Case TipoElenco_internal
+            Case TipoElencoModifiche.LOG_MODIFICHE_OGGETTO_HARDWARE
+                Me.Text = My.Resources.Elenco_modifiche_oggetto_hardware
+            Case TipoElencoModifiche.LOG_MODIFICHE_POSTAZIONE
+                Me.Text = My.Resources.Elenco_modifiche_postazione
+        End Select
         ToolStripButtonAggiorna.Text = My.Resources.Aggiorna
         ToolStripButtonAggiungi.Text = My.Resources.Aggiungi
         ToolStripButtonCancellaModifiche.Text = My.Resources.Elimina
     End Sub
-
-    Friend Shared Function TitoloElenco(ByVal TipoElenco As TipoElencoModifiche) As String
-        Select Case TipoElenco
-            Case TipoElencoModifiche.LOG_MODIFICHE_OGGETTO_HARDWARE
-                Return My.Resources.Elenco_modifiche_oggetto_hardware
-            Case TipoElencoModifiche.LOG_MODIFICHE_POSTAZIONE
-                Return My.Resources.Elenco_modifiche_postazione
-            Case TipoElencoModifiche.LOG_MODIFICHE_TICKET
-                Return My.Resources.Elenco_modifiche_ticket_di_supporto
-            Case TipoElencoModifiche.LOG_SOSPENSIONI_TICKET
-                Return My.Resources.Elenco_dei_periodi_di_sospensione
-            Case TipoElencoModifiche.LOG_LAVORAZIONI_TICKET
-                Return My.Resources.Elenco_dei_periodi_di_lavorazione
-            Case Else
-                Return My.Resources.Elenco_delle_note_di_lavorazione
-        End Select
-    End Function
 
     ''' <summary>
     ''' The hardware log is the only list ShowDialogConDatiModificheHardware does not load before
