@@ -44,7 +44,6 @@ Partial Module Funzioni_XML
         Dim ColonnaDescrizione As String = If(SwSoftware, "DescrizioneComponenteSoftware", "DescrizioneComponenteHardware")
         Dim LunghezzaTipo As Integer = If(SwSoftware, 10, 50)
         Dim Chiave As String = " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'   and SIDHardware = '" & SIDHardware.ToString & "'"
-        Dim LivelloProgressione As Short = 0
         Dim ErroreFunzione As Boolean = False
         Dim Tipo, Descrizione, Filtro As String
         Dim Patch As Boolean
