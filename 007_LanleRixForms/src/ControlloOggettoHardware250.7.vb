@@ -354,7 +354,7 @@ Partial Public Class ControlloOggettoHardware250
 
   End Sub
 
-  Private Sub CheckBoxAttivaAssistenzaHardware_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAttivaAggiornamentoAutomatico.CheckedChanged
+  Private Sub CheckBoxAttivaAssistenzaHardware_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAttivaAssistenzaHardware.CheckedChanged
 
     If Not FinestraInCaricamento Then
 
