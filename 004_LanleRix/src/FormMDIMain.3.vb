@@ -425,6 +425,7 @@ Partial Public Class FormMDIMain
 
     'Trovo tutti i font di sistema e li inserisco all'interno 
     ToolStripComboBoxFontCorrente.Enabled = True
+    ToolStripTextBoxDimensioneFont.Enabled = True
 
     ' The list is cleared first so that repeated calls do not add the families twice.
     ToolStripComboBoxFontCorrente.Items.Clear()
@@ -516,11 +517,12 @@ Partial Public Class FormMDIMain
   End Sub
 
   ''' <summary>
-  ''' An active MDI child of type FormMDIChildGenerico must exist. DirectCast throws on any other
-  ''' child type, and when there is no active child the call is made on Nothing.
+  ''' The active MDI child must be a FormMDIChildGenerico: DirectCast throws on any other child
+  ''' type. With no active child nothing happens.
   ''' </summary>
   Public Sub PremutoBottoneMostraGrafico()
 
+    If ActiveMdiChild Is Nothing Then Exit Sub
     'FINESTRA FIGLIA FOCALIZZATA
     DirectCast(ActiveMdiChild, FormMDIChildGenerico).AttivaGrafico()
 

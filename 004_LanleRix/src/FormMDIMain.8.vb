@@ -275,8 +275,8 @@ Partial Public Class FormMDIMain
     End Sub
     Public Sub PremutoBottoneAnteprimaDiStampa()  'dipendentedal FormMDIChildAttivo
         Dim MdiChildCorrente As TipoMDIChild
-        ' There must be an active MDI child whose Tag holds a TipoMDIChild. Tags not listed below
-        ' do nothing.
+        ' With no active child nothing happens. Tags not listed below do nothing.
+        If Me.ActiveMdiChild Is Nothing Then Exit Sub
         MdiChildCorrente = Me.ActiveMdiChild.Tag
 
         Select Case MdiChildCorrente
@@ -304,7 +304,8 @@ Partial Public Class FormMDIMain
 
     Public Sub PremutoBottoneSalva()
         ' Every active child other than a page print module is cast to FormMDIChildGenerico. A
-        ' child of any other type throws InvalidCastException.
+        ' child of any other type throws InvalidCastException; with no child nothing happens.
+        If Me.ActiveMdiChild Is Nothing Then Exit Sub
         If Me.ActiveMdiChild.Tag = TipoMDIChild.MODULO_STAMPA_PAGINA Then
             Dim MdiChildCorrente_ModuloStampaPagina As FormMDIChildModuloStampaPaginaDesignMode = Me.ActiveMdiChild
             MdiChildCorrente_ModuloStampaPagina.SalvaModulo()

@@ -126,6 +126,7 @@ Partial Public Class FormMDIMain
         DisattivaBottoneFloppy()
         DisattivaBottoneAnteprimaDiStampa()
         DisattivaControlliFormattazione()
+        AddHandler Controls.OfType(Of MdiClient)().First().ControlRemoved, Sub(Figlia, Evento) FormMDIMain_MdiChildActivate(Figlia, Evento)
         CaricaMenuQuery()
 
         ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(Asset1, False, True)
@@ -137,6 +138,35 @@ Partial Public Class FormMDIMain
     Private Sub FormMDIMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ProgressBarCaricamentoDati.SetBounds(StatusBarPrincipale.Left + StatusBarPrincipale.Width \ 2, StatusBarPrincipale.Top + 2, StatusBarPrincipale.Width \ 2 - 20, StatusBarPrincipale.Height - 4)
         ProgressBarCaricamentoDati.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' Save, Show chart, Print preview and the format toolbar follow the kind (Tag) of the active child:
+    ''' Save for the lists and the page designer, Show chart for the lists that draw one, Print preview for
+    ''' the charts and the page designer, the format toolbar for the page designer; all off with no child.
+    ''' Mono raises no MdiChildActivate when a child closes, so Load joins it to a child leaving the MDI area too.
+    ''' </summary>
+    Private Sub FormMDIMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        DisattivaBottoneFloppy()
+        DisattivaBottoneGrafico()
+        DisattivaBottoneAnteprimaDiStampa()
+        DisattivaControlliFormattazione()
+        If ActiveMdiChild Is Nothing OrElse ActiveMdiChild.Tag Is Nothing Then Return
+        Select Case CType(ActiveMdiChild.Tag, TipoMDIChild)
+            Case TipoMDIChild.MODULO_STAMPA_PAGINA
+                AttivaBottoneFloppy()
+                AttivaBottoneAnteprimaDiStampa()
+                With DirectCast(ActiveMdiChild, FormMDIChildModuloStampaPaginaDesignMode).ControlloComposizionePaginaDiStampa
+                    AttivaControlliFormattazione(.NomeFontCorrente, .DimensioneFontCorrente, .FontBoldCorrente, .FontItalicCorrente, .FontUnderlineCorrente, .FontBorderCorrente, .AllineamentoTestoOrizzontale, .AllineamentoTestoVerticale)
+                End With
+            Case TipoMDIChild.GRAFICO_BARRE_SLA, TipoMDIChild.GRAFICO_BARRE_VALUTAZIONE, TipoMDIChild.GRAFICO_TORTA, TipoMDIChild.GRAFICO_TREND
+                AttivaBottoneAnteprimaDiStampa()
+            Case TipoMDIChild.ELENCO_COMPOSIZIONE, TipoMDIChild.ELENCO_BACKLOG, TipoMDIChild.ELENCO_SLA, TipoMDIChild.ELENCO_VALUTAZIONE
+                AttivaBottoneFloppy()
+                AttivaBottoneGrafico()
+            Case Else
+                AttivaBottoneFloppy()
+        End Select
     End Sub
 
     Private Sub FormMDIMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
