@@ -20,6 +20,10 @@ Partial Public Class Part004LanleRixStartTest
         Return DirectCast(Finestra.Controls.Find("ProgressBarCaricamentoDati", True)(0), ProgressBar)
     End Function
 
+    Private Shared Function Campo(Oggetto As Object, Tipo As Type, Nome As String) As Object
+        Return Tipo.GetField(Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Oggetto)
+    End Function
+
     ' Mono's SqlClient refuses the lists' asynchronous connection ("Asynchronous Processing"): their count or
     ' load stops there with NotSupportedException, after the window has taken its data.
     Private Shared Sub FinoAllaConnessioneAsincrona(Azione As Action)
@@ -103,6 +107,61 @@ Partial Public Class Part004LanleRixStartTest
             ApriComposizione(Finestra)
             Xunit.Assert.False(Caratteri.Enabled)
             Xunit.Assert.False(Bottone(Finestra, "ToolStripButtonBold").Enabled)
+            Finestra.Close()
+        End Using
+    End Sub
+
+    ' Opens the query files through the Query menu (the folder set in the options), as File > Open does.
+    Private Shared Sub ApriDalMenuQuery(Finestra As Form, ParamArray Files() As String)
+        Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath, "Issue30" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Cartella)
+        For Each File In Files : IO.File.Move(File, IO.Path.Combine(Cartella, IO.Path.GetFileName(File))) : Next
+        Using Opzioni = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GarbeVo\Opzioni\Oggetti")
+            Dim Prima = Opzioni.GetValue("PercorsoQueryPersonalizzate")
+            Opzioni.SetValue("PercorsoQueryPersonalizzate", Cartella)
+            Try
+                Finestra.Show()
+                Application.DoEvents()
+            Finally
+                If Prima Is Nothing Then Opzioni.DeleteValue("PercorsoQueryPersonalizzate") Else Opzioni.SetValue("PercorsoQueryPersonalizzate", Prima)
+            End Try
+        End Using
+        For Each Voce As ToolStripItem In VoceMenu(Menu(Finestra), "MainMenuStripQuery").DropDownItems
+            FinoAllaConnessioneAsincrona(Sub() FinestraModale(Sub() Voce.PerformClick()))
+            Application.DoEvents()
+        Next
+        IO.Directory.Delete(Cartella, True)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub QueryDelleListeAmministratoriEServizi35ApronoLaLoroListaConLaStessaQuery()
+        PreparaRegistro(0, 0, 1000, 700)
+        Dim Moduli As New LanleRix.ModuliComuni.ModuliComuni(5)
+        Dim Da = " from Hardware inner join HardwareServizi on HardwareServizi.SIDHardware = Hardware.SIDHardware", Dove = " where Hardware.SIDOrganizzazione = 'x'"
+        Dim ContoAmministratori = "select count(distinct HardwareAmministratoriLocali.NomeDominio + HardwareAmministratoriLocali.NomeUtente) as QuantitàAmministratori" & Da & Dove
+        Dim ContoServizi = "select count(distinct HardwareServizi.ServiceName) as QuantitàServizio" & Da & Dove
+        Using Finestra As New LanleRix.FormMDIMain
+            ApriDalMenuQuery(Finestra,
+                Moduli.SalvaQueryXMLPerAllegatoMail300("np:nessuno", "LanleRix", New Version(0, 0, 0), LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, "select count(*) as Q" & Da & Dove, ContoAmministratori, "", True, False, Guid.NewGuid, Guid.NewGuid, "A", "A" & Guid.NewGuid.ToString("N")),
+                Moduli.SalvaQueryXMLPerAllegatoMail300("np:nessuno", "LanleRix", New Version(0, 0, 0), LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_SERVIZI_DEMONI, "select count(*) as Q" & Da & Dove, ContoServizi, "", True, False, Guid.NewGuid, Guid.NewGuid, "S", "S" & Guid.NewGuid.ToString("N")))
+            ' Each list rebuilt the count of the file from the parts it was given.
+            Dim Amministratori = Finestra.MdiChildren.OfType(Of LanleRix.FormAmministratoriElencoAmministratoriLocaliEreditato350).Single
+            Xunit.Assert.Equal(ContoAmministratori, Campo(Amministratori, Amministratori.GetType, "StringaCountSQL"))
+            Xunit.Assert.Equal(Dove, Campo(Amministratori, Amministratori.GetType, "StringaWhereSQL"))
+            Dim Servizi = Finestra.MdiChildren.OfType(Of LanleRix.FormServiziElencoServiziEreditato350).Single
+            Xunit.Assert.Equal(ContoServizi, Campo(Servizi, Servizi.GetType, "StringaCountSQL_internal"))
+            Finestra.Close()
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub QueryV2PassaLaJoinDiMostraElementiAllaLista()
+        PreparaRegistro(0, 0, 1000, 700)
+        Using Finestra As New LanleRix.FormMDIMain
+            ApriDalMenuQuery(Finestra, New LanleRix.ModuliComuni.ModuliComuni(5).SalvaQueryXMLPerAllegatoMail350("np:nessuno", "LanleRix", New Version(0, 0, 0), LanleRix.ModuliComuni.TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI, True,
+                " from Hardware", "", "", "", "", "", "", "", "", " from Hardware", " inner join Postazioni on Postazioni.SIDPostazione = Hardware.SIDPostazione", " and 1 = 1", True, False, Guid.NewGuid, Guid.NewGuid, "Q" & Guid.NewGuid.ToString("N"), "Q"))
+            Dim Amministratori = Finestra.MdiChildren.OfType(Of LanleRix.FormAmministratoriElencoAmministratoriLocaliEreditato350).Single
+            Xunit.Assert.Equal(" inner join Postazioni on Postazioni.SIDPostazione = Hardware.SIDPostazione", Campo(Amministratori, Amministratori.GetType, "StringaJoinSQLMostraElementi"))
             Finestra.Close()
         End Using
     End Sub

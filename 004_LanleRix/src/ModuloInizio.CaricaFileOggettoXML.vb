@@ -20,6 +20,25 @@ Partial Module ModuloInizio
     End Function
 
     ''' <summary>
+    ''' The 3.5 lists that mail an .lxq (workstations, local administrators, services) build their select from
+    ''' their own columns and take the FROM, JOIN and WHERE parts. The count holds those parts after its select
+    ''' (administrators, services); the workstation lists read the selected row just before mailing, which
+    ''' leaves their count bare and their query limited to that workstation. The parts come from the first of
+    ''' the two that has a FROM: FROM (with the joins) up to its first " where ", WHERE from there on;
+    ''' DISTINCT as in its select.
+    ''' </summary>
+    Private Sub PartiQueryElenco350(ByVal StringaQuerySQL As String, ByVal StringaCountSQL As String, ByRef SwSelectWithDistinct As Boolean, ByRef StringaFromSQL As String, ByRef StringaWhereSQL As String)
+        Dim Fonte As String = If(InStr(1, StringaCountSQL, " from ", CompareMethod.Text) > 0, StringaCountSQL, StringaQuerySQL)
+        Dim InizioFrom As Integer = InStr(1, Fonte, " from ", CompareMethod.Text)
+        If InizioFrom = 0 Then Return
+        Dim InizioWhere As Integer = InStr(InizioFrom, Fonte, " where ", CompareMethod.Text)
+        If InizioWhere = 0 Then InizioWhere = Len(Fonte) + 1
+        SwSelectWithDistinct = InStr(1, Left(Fonte, InizioFrom), "distinct", CompareMethod.Text) > 0
+        StringaFromSQL = Mid(Fonte, InizioFrom, InizioWhere - InizioFrom)
+        StringaWhereSQL = Mid(Fonte, InizioWhere)
+    End Sub
+
+    ''' <summary>
     ''' Opens a file saved by the console (File > Open and the Query menu): an object (.lxo) opens
     ''' its list window, a query (.lxq, .lxq2) opens the list it was saved from, a configuration
     ''' (.lxc) is imported into the current user's settings. A file the readers reject opens nothing.
@@ -81,6 +100,7 @@ Partial Module ModuloInizio
                 Dim Tipo As TipoQuerySQL = RestituisciOggettoLXQ(PercorsoENomeFile, Versione, VersioneOriginaria, NomeServer, NomeDataBase, Q, C, Q1, C1, Q2, C2, Dove, SwIsHardware, SwIncludiScarico, SIDOrganizzazione, SIDHardware, Titolo)
                 If Tipo = TipoQuerySQL.NON_RICONOSCIUTO Then Exit Select
                 Dim Banda As Integer = BandaVersioneDataBase(Versione)
+                PartiQueryElenco350(Q, C, SwDistinct, F, W)
                 Select Case Tipo
                     Case TipoQuerySQL.ELENCO_CHIAMATE
                         If Banda = 250 Then MostraQueryChiamate250(NomeServer, NomeDataBase, Versione, C, C1, C2, Q, Q1, Q2, Titolo, ProgressBarCaricamentoDati) Else MostraQueryChiamate300(NomeServer, NomeDataBase, Versione, C, C1, C2, Q, Q1, Q2, Titolo, ProgressBarCaricamentoDati)
@@ -89,7 +109,9 @@ Partial Module ModuloInizio
                             Case 250 : MostraQueryPostazioni250(NomeServer, NomeDataBase, Versione, C, Q, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
                             Case 300 : MostraQueryPostazioni300(NomeServer, NomeDataBase, Versione, C, Q, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
                             Case 301 : MostraQueryPostazioni301(NomeServer, NomeDataBase, Versione, C, Q, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
-                            Case Else : MostraQueryPostazioni302(NomeServer, NomeDataBase, Versione, C, Q, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                            Case 302 : MostraQueryPostazioni302(NomeServer, NomeDataBase, Versione, C, Q, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                            Case 350 : MostraQueryPostazioni350(NomeServer, NomeDataBase, SwDistinct, F, J, W, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                            Case Else : MostraQueryPostazioni351(NomeServer, NomeDataBase, SwDistinct, F, J, W, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
                         End Select
                     Case TipoQuerySQL.ELENCO_HARDWARE
                         Select Case Banda
@@ -105,6 +127,14 @@ Partial Module ModuloInizio
                         MostraQueryComponentiHardwarePerOggettiHardware250(NomeServer, NomeDataBase, Versione, C, Q, SwIncludiScarico, SwIsHardware, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
                     Case TipoQuerySQL.ELENCO_COMPONENTI_HARDWARE_PER_SERVIZI_ENTERPRISE
                         MostraQueryComponentiHardwarePerServiziEnterprise302(NomeServer, NomeDataBase, Versione, C, Q, SwIncludiScarico, SwIsHardware, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                    Case TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI
+                        MostraQueryAmministratoriLocaliPerOggettiHardware350(NomeServer, NomeDataBase, Versione, SwDistinct, F, J, W, SwIncludiScarico, SwIsHardware, FM, JM, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                    Case TipoQuerySQL.ELENCO_AMMINISTRATORI_LOCALI_PER_SERVIZI_ENTERPRISE
+                        MostraQueryAmministratoriLocaliPerServiziEnterprise350(NomeServer, NomeDataBase, Versione, SwDistinct, F, J, W, SwIncludiScarico, SwIsHardware, FM, JM, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                    Case TipoQuerySQL.ELENCO_SERVIZI_DEMONI
+                        MostraQueryServiziDemoniPerOggettiHardware350(NomeServer, NomeDataBase, Versione, SwDistinct, F, J, W, SwIncludiScarico, SwIsHardware, FM, JM, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
+                    Case TipoQuerySQL.ELENCO_SERVIZI_DEMONI_PER_SERVIZI_ENTERPRISE
+                        MostraQueryServiziDemoniPerServiziEnterprise350(NomeServer, NomeDataBase, Versione, SwDistinct, F, J, W, SwIncludiScarico, SwIsHardware, FM, JM, Dove, SIDOrganizzazione, SIDHardware, Titolo, PuntatoreStruttura, ProgressBarCaricamentoDati)
                     Case Else : Exit Select
                 End Select
                 Return
