@@ -166,4 +166,23 @@ Partial Public Class Part004LanleRixStartTest
         End Using
     End Sub
 
+    <Xunit.Fact>
+    Public Sub ListeTicketContrattiETrasferimentiPerPostazioneTengonoIlTimeOut()
+        PreparaRegistro(0, 0, 1000, 700)
+        Using Finestra As New LanleRix.FormMDIMain
+            Finestra.Show()
+            Application.DoEvents()
+            Dim Ticket As New LanleRix.FormElencoChiamateEreditato350 With {.MdiParent = Finestra}
+            Ticket.ShowNoDialogConDati("np:nessuno", "LanleRix", 17, New Version(3, 5, 0), False, " from Chiamate", "", "", "", "", "", "", "", "", LanleRix.TipoElencoChiamate.CHIAMATE_APERTE, Barra(Finestra), "T", Nothing, False)
+            Dim Contratti As New LanleRix.FormElencoContrattiEreditato350 With {.MdiParent = Finestra}
+            Contratti.ShowNoDialogConDati("np:nessuno", "LanleRix", 17, False, " from Contratti", "", "", Barra(Finestra), "C", Nothing, False)
+            Dim Trasferimenti As New LanleRix.FormElencoTrasferimentiHardwarePerPostazioneEreditato With {.MdiParent = Finestra}
+            FinoAllaConnessioneAsincrona(Sub() FinestraModale(Sub() Trasferimenti.ShowNoDialogConDati("np:nessuno", "LanleRix", New Version(3, 5, 0), 17, Guid.NewGuid, "select 1", "select 1", Barra(Finestra), Nothing, "H")))
+            For Each Elenco As Form In {Ticket, Contratti, Trasferimenti}
+                Xunit.Assert.Equal(17S, Campo(Elenco, GetType(LanleRix.FormMDIChildGenerico), "ConnectionTimeOut_internal"))
+            Next
+            Finestra.Close()
+        End Using
+    End Sub
+
 End Class

@@ -364,6 +364,7 @@ Partial Public Class FormElencoChiamateEreditato350
             NomeServer_internal = NomeServer
             NomeDataBase_internal = NomeDatabase
             h = ConnectionTimeOut
+            ConnectionTimeOut_internal = ConnectionTimeOut
             LogiXSP_internal = New StoredProcedures.SP(ConnectionTimeOut)
             ModuliComuni_internal = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
             Icone_internal = New LanleRix.IconeHardware.Icone 'ver. 1.4.36 icona stati

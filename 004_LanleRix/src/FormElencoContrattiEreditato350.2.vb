@@ -223,6 +223,7 @@ Partial Public Class FormElencoContrattiEreditato350
 			Me.NomeServer_internal = NomeServer
 			Me.NomeDataBase_internal = NomeDatabase
 			Me.h = ConnectionTimeOut
+			Me.ConnectionTimeOut_internal = ConnectionTimeOut
 
 			Me.LogiXSP_internal = New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
 			Me.Icone_internal = New LanleRix.IconeHardware.Icone

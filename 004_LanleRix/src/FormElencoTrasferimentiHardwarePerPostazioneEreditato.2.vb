@@ -179,6 +179,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             Me.NomeServer_internal = NomeServer
             Me.NomeDataBase_internal = NomeDatabase
             Me.h = ConnectionTimeOut
+            Me.ConnectionTimeOut_internal = ConnectionTimeOut
 
             'Inizializza il puntatore agli Stored Procedures.
             Me.LogiXSP_internal = New StoredProcedures.SP(ConnectionTimeOut)
@@ -223,6 +224,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             Me.NomeDataBase_internal = DataBase
             Me.VersioneDataBase_internal = Versione
             Me.h = ConnTimeOut
+            Me.ConnectionTimeOut_internal = ConnTimeOut
             SIDPostazioneCorrente_internal = PostazioneCorrente
             PuntatoreAsset_internal = PuntaAsset
 
