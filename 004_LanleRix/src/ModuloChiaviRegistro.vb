@@ -371,7 +371,10 @@ Module ModuloChiaviRegistro
                         ' with a snooze until 10 March the check is skipped on 9 March and runs on
                         ' 10 March.
                         If SwLeggiScadenzaLicenze = True And (DataSuperamentoVisualizzazioneLicenza = DATA_DUMMY Or DataSuperamentoVisualizzazioneLicenza <= Today) Then
+                            ' The check opens and closes Connessioni too (under Mono that spoils every other handle of it).
+                            EConnessioni.Close()
                             DataSuperamentoVisualizzazioneLicenza = ControllaScadenzaLicenzaEScriviAggiornamentoNonDisturbare(ii, NomeServer, NomeDataBase)
+                            EConnessioni = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Connessioni", True)
                         End If
 
                         If ii = 0 Then
@@ -628,7 +631,10 @@ Module ModuloChiaviRegistro
                                     ' imported values are written, so the tree is empty at this
                                     ' point. Passing True suppresses the "create a database"
                                     ' prompt, and passing False skips licence checks.
+                                    ' The reload opens and closes Connessioni too (under Mono that spoils every other handle of it).
+                                    ChiaveConnessioni.Close()
                                     LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(FinestraMDIMain_global.Asset1, True, False)
+                                    ChiaveConnessioni = CurrentUser.OpenSubKey("Connessioni", True)
                                     i = 0
                                     For Each FiglioConnessioni As Xml.XmlNode In FiglioOggetto.ChildNodes
                                         If UCase(FiglioConnessioni.Name) = "CONNESSIONE" Then
