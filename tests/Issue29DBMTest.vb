@@ -1,0 +1,55 @@
+Imports LanleRix.DBM
+Imports LanleRix.StoredProcedures
+Imports Xunit
+
+''' <summary>
+''' Issue 29 (006, 011): the object codes where the wizards look for them, the creation result, the
+''' final steps of the 3.5.0 upgrade.
+''' </summary>
+Public Class Issue29DBMTest
+
+    Private Shared Function Limite(Wizard As Object, Nome As String) As Integer
+        Return CInt(Wizard.GetType().GetField(Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Wizard))
+    End Function
+
+    ''' <summary>
+    ''' Walks the object list at the wizard's own bounds: each category's bounds are placeholders,
+    ''' every object between them is of that category, the first and last are the ones named (table,
+    ''' procedure, function, view), LX000 is LX000, and the two scripts are the initial and final one.
+    ''' </summary>
+    Private Shared Sub VerificaLimiti(Wizard As Object, Oggetto As Func(Of Integer, SchemaOggettoDataBase), Nomi As String(), BuildScript As Short(), TestoScript As String())
+        Dim Categorie = {("TABELLA", TipoOggetto.TABELLA), ("STORED_PROCEDURE", TipoOggetto.STOREDPROCEDURE), ("FUNCTION", TipoOggetto.FUNZIONE), ("VIEW", TipoOggetto.VIEW)}
+        For c As Integer = 0 To 3
+            Dim Prima = Limite(Wizard, "PRIMA_" & Categorie(c).Item1), Ultima = Limite(Wizard, "ULTIMA_" & Categorie(c).Item1)
+            Assert.Equal("", Oggetto(Prima).NomeOggetto & Oggetto(Ultima).NomeOggetto)
+            Assert.Equal(Nomi(2 * c), Oggetto(Prima + 1).NomeOggetto)
+            Assert.Equal(Nomi(2 * c + 1), Oggetto(Ultima - 1).NomeOggetto)
+            For i As Integer = Prima To Ultima
+                Assert.Equal(Categorie(c).Item2, Oggetto(i).TipoOggetto)
+            Next
+        Next
+        Assert.Equal("LX000", Oggetto(Limite(Wizard, "LX000")).NomeOggetto)
+        Assert.Contains(TestoScript(0), Oggetto(Limite(Wizard, "SCRIPT_UPGRADE_INIZIALE")).SQLScriptServicePack(BuildScript(0)))
+        Assert.Contains(TestoScript(1), Oggetto(Limite(Wizard, "SCRIPT_UPGRADE_FINALE")).SQLScriptServicePack(BuildScript(1)))
+    End Sub
+
+    ' Create, upgrade and activate (006) of 3.5 and 3.0 find, at their first commit's bounds, the
+    ' objects of OggettiDatabase35 and OggettiDatabase30 they mean there.
+    <Fact>
+    Public Sub IWizardTrovanoGliOggettiAiLoroLimiti()
+        Dim Lista35 As New OggettiDatabase35, Lista30 As New OggettiDatabase30
+        Dim Nomi35 = {"AggiornamentoConnettori", "TipiSospensione", "LX000", "SP_UpgradeFinale_TraduciToken", "FNMajorVersion", "FNPostazionePredefinitaPerUtenteNT", "VWListOfPublicTicketTypes", "VWElencoChiamateSuHardwareMio"}
+        Dim Nomi30 = {"AggiornamentoConnettori", "TipiSospensione", "LX000", "SPQueryRentadorFlag3ComponenteElimina", "FNMajorVersion", "FNServicePackBuildVersion", "VWStoricoChiamateAssegnateAMe", "VWElencoChiamateSuHardwareMio"}
+        For Each Wizard As Object In {New Crea35(False, False, "127.0.0.1,1", "", 1, "", "", "", Nothing, Nothing, Nothing, Lista35),
+                                      New Aggiorna35("127.0.0.1,1", "", 1, Nothing, Nothing, Nothing, Nothing, Nothing, Lista35),
+                                      New Attiva35("127.0.0.1,1", "", 1, "", Nothing, Nothing, Nothing, Lista35)}
+            VerificaLimiti(Wizard, Function(i) Lista35(CType(i, CodiceOggetto35)), Nomi35, {0, 0}, {"set InAggiornamento = 1", "set InAggiornamento = 0"})
+        Next
+        For Each Wizard As Object In {New Crea30(False, False, "127.0.0.1,1", "", 1, "", "", "", Nothing, Nothing, Nothing, Lista30),
+                                      New Aggiorna30("127.0.0.1,1", "", 1, Nothing, Nothing, Nothing, Nothing, Nothing, Lista30),
+                                      New Attiva30("127.0.0.1,1", "", 1, "", Nothing, Nothing, Nothing, Lista30)}
+            VerificaLimiti(Wizard, Function(i) Lista30(CType(i, CodiceOggetto30)), Nomi30, {2, 3}, {"grant view definition", "dbo.FNHardwareLastChange"})
+        Next
+    End Sub
+
+End Class
