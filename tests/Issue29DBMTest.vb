@@ -52,4 +52,49 @@ Public Class Issue29DBMTest
         Next
     End Sub
 
+    ' Tools > Create database: when a step of the creation fails (here the first, the CLR check, on
+    ' an instance that does not answer) the wizard hands back no database and no success, so
+    ' neither the main window nor the first start registers a half-built database. The instance and
+    ' the name stand for the connection and database pages, which need a SQL Server.
+    <Fact>
+    Public Sub CreazioneFermataAUnPassoNonERiportataComeRiuscita()
+        Dim VersionePrima = ModuloVariabiliGlobali.VersioneAssemblyPiùRecente, PercorsoPrima = ModuloVariabiliGlobali.PercorsoAssemblyPiùRecente
+        Dim Passo As Integer = 0, TestoOK As String = "", Righe As Integer
+        Dim Pilota As New Timer With {.Interval = 200}
+        AddHandler Pilota.Tick, Sub()
+                                    Dim Cima As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+                                    If Cima Is Nothing Then Exit Sub
+                                    If Not TypeOf Cima Is FormCreazione Then Part006DBMTest.RispondiAMessaggio(Cima) : Exit Sub
+                                    Dim OK = Part006DBMTest.Controllo(Of Button)(Cima, "ButtonOK")
+                                    If Passo = 0 Then
+                                        Dim Campo = Function(Nome As String) GetType(FormCreazione).GetField(Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                        Campo("IstanzaCorrente").SetValue(Cima, New OggettoIstanzaSQL(True, False, "127.0.0.1,1", "", "", "", "", "", "", "", "", "", "", "", New Version(10, 50, 1600), TipoArchitetturaSQLServer.x64, True, "", ""))
+                                        Campo("NomeDataBaseDaCreare").SetValue(Cima, "LanleRix")
+                                        ModuloVariabiliGlobali.VersioneAssemblyPiùRecente = New Version(3, 5, 1, 0)
+                                        ModuloVariabiliGlobali.PercorsoAssemblyPiùRecente = "LanleRixDatabase.dll"
+                                        TestoOK = OK.Text
+                                        OK.Enabled = True
+                                        Part006DBMTest.Premi(OK)
+                                        Passo = 1
+                                    ElseIf Passo = 1 AndAlso OK.Text <> TestoOK Then ' the creation is over: OK now closes
+                                        Righe = Part006DBMTest.Controllo(Of DataGridView)(Cima, "DataGridViewElencoComandi").Rows.Count
+                                        Part006DBMTest.Premi(OK)
+                                        Passo = 2
+                                    End If
+                                End Sub
+        Try
+            Pilota.Start()
+            Dim Server As String = "", DataBase As String = ""
+            Dim Ritorno = New FormCreazione().ShowDialogConDati(Server, DataBase)
+            Assert.Equal(2, Passo)
+            Assert.True(Righe >= 1)
+            Assert.NotEqual(RitornoFinestra.CREAZIONE_COMPLETATA_CON_SUCCESSO, Ritorno)
+            Assert.Equal("", DataBase)
+        Finally
+            Pilota.Stop()
+            ModuloVariabiliGlobali.VersioneAssemblyPiùRecente = VersionePrima
+            ModuloVariabiliGlobali.PercorsoAssemblyPiùRecente = PercorsoPrima
+        End Try
+    End Sub
+
 End Class

@@ -36,7 +36,7 @@ Public Class Part006DBMTest
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(CHIAVE_CONSOLE, False)
     End Sub
 
-    Private Shared Function Controllo(Of T As Control)(F As Form, Nome As String) As T
+    Friend Shared Function Controllo(Of T As Control)(F As Form, Nome As String) As T
         Return CType(F.Controls.Find(Nome, True)(0), T)
     End Function
 
@@ -44,14 +44,14 @@ Public Class Part006DBMTest
     ''' Clicks once the timer's tick is over: Mono's timer does not tick again while a tick is still
     ''' running, so a message box opened by a click inside the tick would never be answered.
     ''' </summary>
-    Private Shared Sub Premi(B As Button)
+    Friend Shared Sub Premi(B As Button)
         B.BeginInvoke(New MethodInvoker(AddressOf B.PerformClick))
     End Sub
 
     ''' <summary>
     ''' Answers the message box on top (Yes, else OK) and returns its text.
     ''' </summary>
-    Private Shared Function RispondiAMessaggio(F As Form) As String
+    Friend Shared Function RispondiAMessaggio(F As Form) As String
         Dim Testo As String = F.Text
         Dim Bottoni = F.Controls.Cast(Of Control).SelectMany(Function(C) C.Controls.Cast(Of Control).Concat({C})).OfType(Of Button)()
         Dim Si = Bottoni.FirstOrDefault(Function(B) B.DialogResult = DialogResult.Yes)

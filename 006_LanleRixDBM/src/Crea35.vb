@@ -328,13 +328,14 @@ Public Class Crea35
         If SwEsito Then
             ' Eseguita con errore
             MsgBox(My.Resources.Errori_riscontrati_durante_la_creazione_del_database, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            ' As in Crea30, a failed run returns 0, which FormCreazione reads as "not created".
+            NumeroPasso = 0
         Else
             ' Eseguita correttamente
             MsgBox(My.Resources.Il_database & " " & NomeDataBaseDaCreare_internal & " " & My.Resources.è_stato_creato_con_successo, MsgBoxStyle.Information, My.Resources.Attenzione)
         End If
 
-        ' In a real run this is the number of the last step attempted. It is lower than the
-        ' counted total when a step fails.
+        ' In a real run that ends without errors this is the number of the last step.
         Return NumeroPasso
 
     End Function
