@@ -97,4 +97,24 @@ Public Class Issue29DBMTest
         End Try
     End Sub
 
+    ' The 3.5.0 final script: every row it adds is added only where it is missing, so the step can
+    ' run twice; it creates the rows the 3.5 code names and fills the ticket values the rebuilds
+    ' left empty; only the four steps the README names add nothing.
+    <Fact>
+    Public Sub Upgrade350FinaleScriveIPassiDeterminatiDalCodice()
+        Dim Finale = New ScriptUpgrade_Finale(New Version(3, 5, 1)).ScriptServicePack(New Version(3, 5, 0))
+        Dim Conta = Function(Testo As String) (Finale.Length - Finale.Replace(Testo, "").Length) \ Testo.Length
+        Assert.Equal(58, Conta(" insert into "))
+        Assert.Equal(58, Conta(" not exists (select * from "))
+        Dim SP As New SP(1)
+        Assert.Contains("insert into Rooms (SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, DescrizioneRoom, SIDOperatoreModifica, DataModifica) select O.SIDOrganizzazione, " &
+                        String.Join(", ", Enumerable.Repeat("'" & SP.GUID_SISTEMA.ToString & "'", 4)) & ", '" & SP.GUID_ROOM_USCITA.ToString & "'", Finale)
+        Assert.Contains("insert into TipiSospensione (SIDOrganizzazione, SIDSospensione, DescrizioneSospensione, SwDisabled, SIDOperatoreModifica, DataModifica) select O.SIDOrganizzazione, '" & SP.GUID_SOSPENSIONE_RIAPERTURA_TICKET.ToString & "'", Finale)
+        Assert.Contains("insert into TipiProblema3ServiziEnterpriseAutorizzati (SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3, SIDServizioEnterprise,", Finale)
+        Assert.Contains(" update StoricoChiamate set SIDTipoSoluzione3 = dbo.FNPrimoTipoSoluzione3Figlio(SIDOrganizzazione, SIDTipoSoluzione1, SIDTipoSoluzione2)", Finale)
+        Dim Modulo = GetType(SP).Assembly.GetType("LanleRix.StoredProcedures.Elenco_script_upgrade_350_finale")
+        Dim Vuoti = From Metodo In Modulo.GetMethods() Where Metodo.Name.StartsWith("ScriptFinale_") AndAlso CStr(Metodo.Invoke(Nothing, Nothing)) = "" Select Passo = Metodo.Name.Substring(19) Order By Passo
+        Assert.Equal({"CambiaValoriPredefinitiTipiProblema1", "CambiaValoriPredefinitiTipiSoluzione1", "CreaSoftwareProvidersPredefiniti", "PopolaStoricoChiamateChiuseValoriApprovazione"}, Vuoti)
+    End Sub
+
 End Class
