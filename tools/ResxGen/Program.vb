@@ -4,7 +4,8 @@
 '  - X.resx beside the designer of each class that creates ComponentResourceManager(GetType(X)): the objects it
 '    reads (blank image/icon placeholders, image streams with one blank image per SetKeyName), the strings it reads
 '    and, for every control laid out by ApplyResources, a Location and Size so that no two children of one parent
-'    overlap and each lies inside its parent (and the form's ClientSize or the user control's Size).
+'    overlap and each lies inside its parent (and the form's ClientSize or the user control's Size), and what the
+'    code relies on the designer to have given such a control (CollectCodeDefaults).
 '  - tools/ResxGen/EmbeddedResources.props: each .resx with the manifest name its code asks for.
 ' Output is deterministic; running it again rewrites the same files and removes .resx files it wrote before that
 ' no class asks for any more.
@@ -125,6 +126,7 @@ Module Program
                     SetSize(c, kv.Value & ".Size", Measure(c, kv.Key))
                 End If
             Next
+            CollectCodeDefaults(c)
             WriteClassResx(c)
         Next
         For Each p In Parts
@@ -393,6 +395,57 @@ Module Program
         Next
         For Each m As Match In Regex.Matches(l, "\b" & rv & "\.GetString\(""([^""]*)""\)", RegexOptions.IgnoreCase)
             c.Strings(m.Groups(1).Value) = DesignerString(m.Groups(1).Value)
+        Next
+    End Sub
+
+    ' What the designer gave a control that ApplyResources sets up and that the code relies on (issue 32):
+    '  - an image (Image, BackgroundImage) or icon that the code of the class (or of a class derived from it) reads
+    '    and never sets, from the control itself or through a field the code assigns the control to: a blank
+    '    placeholder, as for the images the designer reads itself;
+    '  - a button (or tool strip button) whose Enabled the code only ever sets True starts disabled, else those lines
+    '    would change nothing: it waits for what the code enables it on (a finished run, a loaded address, a list
+    '    that adds). Menu items are left out: the list windows set their context menus' whole state on each click,
+    '    so True there tells nothing of the designer's.
+    Private ReadOnly ReProp As New Regex("(?<![\w.])(?:Me\.)?(\w+)\.(Image|BackgroundImage|Icon|Enabled)\b(?=(\s*=(?!=)\s*(.*))?)", RegexOptions.IgnoreCase)
+    Private ReadOnly ReAlias As New Regex("^(?:Me\.)?(\w+)\s*=\s*(?:Me\.)?(\w+)$")
+
+    Sub CollectCodeDefaults(c As Cls)
+        Dim derived = Classes.Where(Function(d) d IsNot c AndAlso FindClass(InheritsOf(d), d.Part) Is c)
+        Dim reads As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        Dim writes As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+        Dim aliases As New List(Of Tuple(Of String, String))
+        For Each l In c.Segs.Concat(derived.SelectMany(Function(d) d.Segs)).SelectMany(Function(s) s.OtherLines)
+            Dim a = ReAlias.Match(l)
+            If a.Success AndAlso c.ApplyKeys.ContainsKey(a.Groups(2).Value) Then aliases.Add(Tuple.Create(a.Groups(1).Value, a.Groups(2).Value))
+            For Each m As Match In ReProp.Matches(l)
+                Dim k = m.Groups(1).Value & "." & m.Groups(2).Value
+                Dim before = l.Substring(0, m.Index).TrimEnd()
+                If m.Groups(3).Success AndAlso (before = "" OrElse Regex.IsMatch(before, "(\bThen|\bElse|:)$", RegexOptions.IgnoreCase)) Then
+                    If Not writes.ContainsKey(k) Then writes(k) = New List(Of String)
+                    writes(k).Add(Regex.Replace(m.Groups(4).Value, "\s*'.*$", ""))
+                Else
+                    reads.Add(k)
+                End If
+            Next
+        Next
+        For Each a In aliases
+            For Each p In {"Image", "BackgroundImage", "Icon"}
+                If reads.Contains(a.Item1 & "." & p) Then reads.Add(a.Item2 & "." & p)
+            Next
+        Next
+        For Each kv In c.ApplyKeys
+            Dim t = FwType(NodeTypeName(c, kv.Key), c.Part)
+            If kv.Key = "$this" OrElse t Is Nothing Then Continue For
+            For Each p In {"Image", "BackgroundImage", "Icon"}
+                If reads.Contains(kv.Key & "." & p) AndAlso Not writes.ContainsKey(kv.Key & "." & p) AndAlso t.GetProperty(p) IsNot Nothing Then
+                    c.Objects(kv.Value & "." & p) = If(p = "Icon", "Icon", "Image")
+                End If
+            Next
+            Dim w As List(Of String) = Nothing
+            If (GetType(ButtonBase).IsAssignableFrom(t) OrElse GetType(ToolStripButton).IsAssignableFrom(t)) AndAlso
+               writes.TryGetValue(kv.Key & ".Enabled", w) AndAlso w.All(Function(v) v.Equals("True", StringComparison.OrdinalIgnoreCase)) Then
+                c.Layout(kv.Value & ".Enabled") = {TypeBool, "False"}
+            End If
         Next
     End Sub
 
