@@ -50,7 +50,7 @@ Partial Public Class FormAnteprimaDiStampa
         DescrizioneModuloStampa_internal = DescrizioneModuloStampa
 
         ' This entry point sets no SIDOrganizzazioneModuloStampa_internal and loads no object
-        ' data. It only records the page to preview.
+        ' data. It records the page to preview, the only one Document_PrintPage then loads.
         SIDPaginaAnteprima_internal = SIDPagina
 
         ShowDialogConDati()

@@ -196,6 +196,8 @@ Partial Public Class FormAnteprimaDiStampa
                             'che supporta le pagine da stampare.
                             While .Read
                                 SIDPaginaDaElaborare = .GetGuid(0)
+                                ' The designer's preview shows only the page it was asked for.
+                                If SIDPaginaAnteprima_internal <> GUID_NULLO AndAlso SIDPaginaDaElaborare <> SIDPaginaAnteprima_internal Then Continue While
                                 ' A NULL DescrizionePagina makes GetString throw here, because
                                 ' only the open and ExecuteReader calls are inside Try.
                                 DescrizionePaginaCorrente = .GetString(1).Trim

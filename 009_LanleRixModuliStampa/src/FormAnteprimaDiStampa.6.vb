@@ -1257,8 +1257,9 @@ Partial Public Class FormAnteprimaDiStampa
 
                                         ' Only the hardware load runs.
                                         ' HOO_SIDPostazioneProprietario is passed as it stands
-                                        ' after it.
-                                        Case TipoElementoModuloStampa.POSTAZIONE_PROPRIETARIO_HARDWARE_ESTESO
+                                        ' after it. The owner's picture takes the same workstation.
+                                        Case TipoElementoModuloStampa.POSTAZIONE_PROPRIETARIO_HARDWARE_ESTESO,
+                                             TipoElementoModuloStampa.Oggetto_Hardware_Proprietario_Immagine_utente
                                             If SwStampaAnteprima_internal = False Then
                                                 Dim OggettoLocale As New OggettoPostazione
                                                 RecuperaDatiInizialiModuloDiTipoOggettoHardware()
@@ -2534,11 +2535,13 @@ Partial Public Class FormAnteprimaDiStampa
 
                                         ' Takes the same ST_Valutazione as VALUTAZIONE; any
                                         ' difference lies in the object CreaElementoStampa built
-                                        ' for this code.
-                                        Case TipoElementoModuloStampa.VALUTAZIONE2
+                                        ' for this code. The rating charts (colour and
+                                        ' monochrome) take it as the Byte it is read as.
+                                        Case TipoElementoModuloStampa.VALUTAZIONE2,
+                                             TipoElementoModuloStampa.OggettoTicketValutazioneMonocoloreImmagine
                                             If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione_internal)
+                                                OggettoGrafico.GeneraValoreAutomatico(CByte(ST_Valutazione_internal))
                                             End If
 
                                         ' For the manager workstation, the workstation load runs

@@ -7,7 +7,8 @@ Namespace Global.LanleRix.StoredProcedures
     ''' (3, 5, 23, 43, 45, 47, 58, 59, 71, 88, 91, 106, 129, 158, 194, 197, 200, 226, 287, 307, 312 …)
     ''' all fall on it; 42 and 44 are not used. The second block gives the names other versions of
     ''' the element classes use for the same codes. The last block holds elements that have no
-    ''' case in the preview; they get codes from 1001 on.
+    ''' place in the preview's order; they get codes from 1001 on, and the preview fills 1001 and
+    ''' 1002 beside VALUTAZIONE2 and POSTAZIONE_PROPRIETARIO_HARDWARE_ESTESO.
     ''' </summary>
     Public Enum TipoElementoModuloStampa As Short
         IMMAGINE = 1
