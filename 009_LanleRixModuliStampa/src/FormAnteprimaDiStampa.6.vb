@@ -2441,7 +2441,7 @@ Partial Public Class FormAnteprimaDiStampa
                                         Case TipoElementoModuloStampa.VALUTAZIONE
                                             If SwStampaAnteprima_internal = False Then
                                                 RecuperaDatiInizialiModuloDiTipoChiamata()
-                                                OggettoGrafico.GeneraValoreAutomatico(ST_Valutazione_internal)
+                                                OggettoGrafico.GeneraValoreAutomatico(CObj(ST_Valutazione_internal))
                                             End If
 
                                         Case TipoElementoModuloStampa.LOGIN_OPERATORE_VALUTAZIONE
