@@ -24,17 +24,10 @@ Partial Public Class Part004LanleRixStartTest
         Return Tipo.GetField(Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Oggetto)
     End Function
 
-    ' Mono's SqlClient refuses the lists' asynchronous connection ("Asynchronous Processing"): their count or
-    ' load stops there with NotSupportedException, after the window has taken its data.
-    Private Shared Sub FinoAllaConnessioneAsincrona(Azione As Action)
-        Dim Eccezione = Xunit.Record.Exception(Azione)
-        If Eccezione IsNot Nothing Then Xunit.Assert.IsType(Of NotSupportedException)(Eccezione)
-    End Sub
-
     ' The composition list (it draws a chart), opened as the tree's request opens it, with one row of data.
     Private Shared Function ApriComposizione(Finestra As Form) As LanleRix.FormElencoComposizioneEreditato
         Dim Elenco As New LanleRix.FormElencoComposizioneEreditato With {.MdiParent = Finestra}
-        FinoAllaConnessioneAsincrona(Sub() Elenco.ShowNoDialogConDati("np:nessuno", "LanleRix", 5, "select 1", "select 'Monitor', 3", Barra(Finestra), "Composizione", ""))
+        Elenco.ShowNoDialogConDati("np:nessuno", "LanleRix", 5, "select 1", "select 'Monitor', 3", Barra(Finestra), "Composizione", "")
         Elenco.Show()
         Elenco.AggiungiTestataTabellaComposizione()
         DirectCast(Elenco.Controls.Find("GrigliaDatiVB", True)(0), DataGridView).Rows.Add("Monitor", 3L)
@@ -127,7 +120,7 @@ Partial Public Class Part004LanleRixStartTest
             End Try
         End Using
         For Each Voce As ToolStripItem In VoceMenu(Menu(Finestra), "MainMenuStripQuery").DropDownItems
-            FinoAllaConnessioneAsincrona(Sub() FinestraModale(Sub() Voce.PerformClick()))
+            FinestraModale(Sub() Voce.PerformClick())
             Application.DoEvents()
         Next
         IO.Directory.Delete(Cartella, True)
@@ -177,7 +170,7 @@ Partial Public Class Part004LanleRixStartTest
             Dim Contratti As New LanleRix.FormElencoContrattiEreditato350 With {.MdiParent = Finestra}
             Contratti.ShowNoDialogConDati("np:nessuno", "LanleRix", 17, False, " from Contratti", "", "", Barra(Finestra), "C", Nothing, False)
             Dim Trasferimenti As New LanleRix.FormElencoTrasferimentiHardwarePerPostazioneEreditato With {.MdiParent = Finestra}
-            FinoAllaConnessioneAsincrona(Sub() FinestraModale(Sub() Trasferimenti.ShowNoDialogConDati("np:nessuno", "LanleRix", New Version(3, 5, 0), 17, Guid.NewGuid, "select 1", "select 1", Barra(Finestra), Nothing, "H")))
+            FinestraModale(Sub() Trasferimenti.ShowNoDialogConDati("np:nessuno", "LanleRix", New Version(3, 5, 0), 17, Guid.NewGuid, "select 1", "select 1", Barra(Finestra), Nothing, "H"))
             For Each Elenco As Form In {Ticket, Contratti, Trasferimenti}
                 Xunit.Assert.Equal(17S, Campo(Elenco, GetType(LanleRix.FormMDIChildGenerico), "ConnectionTimeOut_internal"))
             Next

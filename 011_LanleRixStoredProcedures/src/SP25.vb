@@ -146,7 +146,9 @@ Partial Public Class SP25
     End Function
 
     ''' <summary>
-    ''' Builds the same string as StringaConnessione with Asynchronous Processing=true added.
+    ''' Builds the same string as StringaConnessione.
+    ''' Without Asynchronous Processing=true: .NET Framework 4.5 and later ignore it (the Begin/End
+    ''' command methods work without it) and Mono's SqlClient refuses it (NotSupportedException).
     ''' </summary>
     Friend Function StringaConnessioneAsincrona(ByVal NomeServer As String, ByVal NomeDataBase As String) As String
         Dim Conn As String
@@ -155,7 +157,6 @@ Partial Public Class SP25
             Conn = Conn & "Integrated Security=SSPI;"
             Conn = Conn & "database=" & NomeDataBase & ";"
             Conn = Conn & "server=" & NomeServer & ";"
-            Conn = Conn & "Asynchronous Processing=true;"
             Conn = Conn & "Connect Timeout=" & ConnectionTimeOut
         Else
             Conn = "Persist Security Info=false;"
@@ -163,7 +164,6 @@ Partial Public Class SP25
             Conn = Conn & "server=" & NomeServer & ";"
             Conn = Conn & "user id=" & NomeUtenteSQL & ";"
             Conn = Conn & "password=" & PasswordUtenteSQL & ";"
-            Conn = Conn & "Asynchronous Processing=true;"
             Conn = Conn & "Connect Timeout=" & ConnectionTimeOut
         End If
         Return Conn

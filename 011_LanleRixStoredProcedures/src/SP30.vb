@@ -132,13 +132,13 @@ Partial Public Class SP30
     '----------------------------------------------------------------------------------------------
     Friend Function StringaConnessioneAsincrona(ByVal NomeServer As String, ByVal NomeDataBase As String) As String
 
-        ' Builds the same keywords as StringaConnessione, plus Asynchronous Processing=true.
+        ' Builds the same keywords as StringaConnessione; Asynchronous Processing=true is left out (.NET Framework
+        ' 4.5 and later ignore it, Mono's SqlClient refuses it).
         If SwUsaConnessioniTrusted Then
             StringaConnessioneAsincrona = "Persist Security Info=false;"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "Integrated Security=SSPI;"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "database=" & NomeDataBase & ";"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "server=" & NomeServer & ";"
-            StringaConnessioneAsincrona = StringaConnessioneAsincrona & "Asynchronous Processing=true;"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "Connect Timeout=" & ConnectionTimeOut
         Else
             StringaConnessioneAsincrona = "Persist Security Info=false;"
@@ -146,7 +146,6 @@ Partial Public Class SP30
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "server=" & NomeServer & ";"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "user id=" & NomeUtenteSQL & ";"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "password=" & PasswordUtenteSQL & ";"
-            StringaConnessioneAsincrona = StringaConnessioneAsincrona & "Asynchronous Processing=true;"
             StringaConnessioneAsincrona = StringaConnessioneAsincrona & "Connect Timeout=" & ConnectionTimeOut
 
         End If

@@ -490,8 +490,9 @@ Partial Public Class SP35
     End Function
 
     ''' <summary>
-    ''' Identical to StringaConnessione except for Asynchronous Processing=true, which SqlClient
-    ''' uses to allow the Begin/End asynchronous command methods.
+    ''' Identical to StringaConnessione.
+    ''' Without Asynchronous Processing=true: .NET Framework 4.5 and later ignore it (the Begin/End
+    ''' command methods work without it) and Mono's SqlClient refuses it (NotSupportedException).
     ''' </summary>
     Friend Function StringaConnessioneAsincrona(NomeServer As String, NomeDataBase As String) As String
         Dim Risultato As String
@@ -500,7 +501,6 @@ Partial Public Class SP35
             Risultato += "Integrated Security=SSPI;"
             Risultato = Risultato & "database=" & NomeDataBase & ";"
             Risultato = Risultato & "server=" & NomeServer & ";"
-            Risultato += "Asynchronous Processing=true;"
             Risultato = Risultato & "Connect Timeout=" & CStr(CInt(ConnectionTimeOut_internal))
         Else
             Risultato = "Persist Security Info=false;"
@@ -508,7 +508,6 @@ Partial Public Class SP35
             Risultato = Risultato & "server=" & NomeServer & ";"
             Risultato = Risultato & "user id=" & NomeUtenteSQL_internal & ";"
             Risultato = Risultato & "password=" & PasswordUtenteSQL_internal & ";"
-            Risultato += "Asynchronous Processing=true;"
             Risultato = Risultato & "Connect Timeout=" & CStr(CInt(ConnectionTimeOut_internal))
         End If
         Return Risultato

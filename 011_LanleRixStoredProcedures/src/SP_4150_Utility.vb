@@ -62,8 +62,9 @@ Partial Public Class SP
         Return Stringa
     End Function
     ''' <summary>
-    ''' SqlClient on .NET Framework requires Asynchronous Processing=true before the Begin command
-    ''' methods can be used. Unlike StringaConnessione, this function does not trim the values.
+    ''' For the Begin command methods. Without Asynchronous Processing=true: .NET Framework 4.5 and later ignore it (the Begin/End
+    ''' command methods work without it) and Mono's SqlClient refuses it (NotSupportedException).
+    ''' Unlike StringaConnessione, this function does not trim the values.
     ''' </summary>
     Public Function StringaConnessioneAsincrona(ByVal NomeServer As String, ByVal NomeDataBase As String) As String
         ' Torna la stringa di connessione al DB in modo Asincrono
@@ -73,7 +74,6 @@ Partial Public Class SP
             Stringa = Stringa & "Integrated Security=SSPI;"
             Stringa = Stringa & "database=" & NomeDataBase & ";"
             Stringa = Stringa & "server=" & NomeServer & ";"
-            Stringa = Stringa & "Asynchronous Processing=true;"
             Stringa = Stringa & "Connect Timeout=" & CStr(ConnectionTimeOut_internal)
         Else
             Stringa = "Persist Security Info=false;"
@@ -81,7 +81,6 @@ Partial Public Class SP
             Stringa = Stringa & "server=" & NomeServer & ";"
             Stringa = Stringa & "user id=" & NomeUtenteSQL_internal & ";"
             Stringa = Stringa & "password=" & PasswordUtenteSQL_internal & ";"
-            Stringa = Stringa & "Asynchronous Processing=true;"
             Stringa = Stringa & "Connect Timeout=" & CStr(ConnectionTimeOut_internal)
         End If
         Return Stringa
