@@ -792,6 +792,11 @@ Partial Public Class ControlloOggettoHardware302
       TabControlHardware.Visible = True
     End If
 
+    ' The document list loads even when the item was not found or the database could not be
+    ' opened, as in the 3.0 and 2.5 controls.
+    ElencoDocumentiHardware.CaricaDocumentiHardware(NomeServer, NomeDataBase, ConnectionTimeOut,
+                                                    SIDOrganizzazione_internal, SIDHardware_internal)
+
     ' ***
     ' *** Disabilito la modalità di caricamento dati
     ' ***

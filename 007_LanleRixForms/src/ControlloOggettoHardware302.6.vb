@@ -24,8 +24,8 @@ Partial Public Class ControlloOggettoHardware302
     ''' Rebuilds the three cost centre lists for the given workstation and preselects the centres
     ''' stored on it. The second and third levels are filtered by the centres stored on the
     ''' workstation, not by what is currently selected in the first two lists. The public
-    ''' SIDCentroCosto, SIDCentroSubCosto and SIDCentroSubSubCosto fields are assigned here only
-    ''' when the connection cannot be opened.
+    ''' SIDCentroCosto, SIDCentroSubCosto and SIDCentroSubSubCosto fields receive the centres read
+    ''' (or the fallback values when they cannot be read).
     ''' </summary>
     Sub AggiornaCentriDiCosto(ByVal SIDPostazionePadre As Guid)
         Dim SP As New StoredProcedures.SP(ConnectionTimeOut_internal)
@@ -115,6 +115,13 @@ Partial Public Class ControlloOggettoHardware302
                 SIDCentroSubSubCostoLetto = GUID_SISTEMA
 
             End If
+
+            ' The fields receive the workstation's centres, as CreaHardwareMultiplo302's
+            ' CaricaCentriDiCostoDaPostazione does: the inheritance handlers run this while
+            ' FinestraInCaricamento is set, when the lists' own handlers copy nothing into them.
+            SIDCentroCosto = SIDCentroCostoLetto
+            SIDCentroSubCosto = SIDCentroSubCostoLetto
+            SIDCentroSubSubCosto = SIDCentroSubSubCostoLetto
 
 
             ' Compongo e visualizzo la prima lista di centri di costo
@@ -391,8 +398,7 @@ Partial Public Class ControlloOggettoHardware302
             ' Non devo accedere a nessun centro di costo
 
             SIDCentroCostoLetto = GUID_SISTEMA
-            ' Fallback values for the connection failure case. Unlike the read failure above, they
-            ' are also copied into the public fields.
+            ' Fallback values for the connection failure case, also copied into the public fields.
             SIDCentroSubCostoLetto = GUID_NULLO
             SIDCentroSubSubCostoLetto = GUID_SISTEMA
             SIDCentroCosto = SIDCentroCostoLetto

@@ -2,7 +2,8 @@
 ' handler and CaricaDati call it, as the 3.0 control's Load calls RefreshHardware. It fills the
 ' lists and selects the values CaricaDati read. The lists of types, suppliers, support groups,
 ' contracts, priorities, coverages and flags are those of CreaHardwareMultiplo302.RefreshHardware
-' (the same 3.0.2 schema and lists); the cost centres are those of
+' (the same 3.0.2 schema and lists); producers and models are those of
+' ControlloOggettoHardware300.RefreshHardware (the stored ones selected); the cost centres are those of
 ' ControlloOggettoHardware300.RefreshHardware (the hardware's own centres, which the 3.0.2 creation
 ' control takes from the workstation instead); the owner is shown by AggiornaProprietarioOggetto.
 Partial Public Class ControlloOggettoHardware302
@@ -71,8 +72,8 @@ Partial Public Class ControlloOggettoHardware302
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
                 CicloLocale = 0
-                ' Producer and model lists are cleared together with the types. Below they receive
-                ' only their placeholder entry, whose icon is borrowed from the selected type.
+                ' Producer and model lists are cleared together with the types, because producers
+                ' are filtered by type, and models by type and producer.
                 ImageComboTipiHardware.Clear()
                 ImageComboProduttoriHardware.Clear()
                 ImageComboModelliHardware.Clear()
@@ -169,25 +170,130 @@ Partial Public Class ControlloOggettoHardware302
 
                 End If
 
-                ' SelectedItem here is whatever the type list ended up selecting, or the
-                ' placeholder when nothing matched. This block must therefore stay after the type
-                ' list is filled.
+                ' Producers and models of the stored type (and producer), the stored ones selected,
+                ' as ControlloOggettoHardware300.RefreshHardware loads them. Their items borrow the
+                ' icon of the selected type, so this stays after the type list is filled.
                 CicloLocale = 0
-                ImageControlItemLocale = New ImageControls.ImageControlItem()
-                ImageControlItemLocale.Image = ImageComboTipiHardware.SelectedItem.Image
-                ImageControlItemLocale.Text = My.Resources.Produttore_non_definito
-                ImageControlItemLocale.Tag = ModuloFunzioni.GUID_SISTEMA
-                ImageComboProduttoriHardware.AddItem(ImageControlItemLocale)
+                StringaSQL = "Select SIDProduttoreHardware, DescrizioneProduttore"
+                StringaSQL += " from ProduttoriHardware"
+                StringaSQL += " where SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSQL += "   and SIDTipoHardware = @SIDTipoHardware"
+                StringaSQL += "  order by DescrizioneProduttore"
 
-                ImageComboProduttoriHardware.SelectedIndex = 0
+                ErroreSql = False
+                ComandoLocale = New System.Data.SqlClient.SqlCommand(StringaSQL, ConnessioneLocale)
+                ComandoLocale.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
+                ComandoLocale.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
+                Try
+                    RecordsetLocale = ComandoLocale.ExecuteReader()
+                Catch ex As System.Exception
+                    ErroreSql = True
+                    Dim ErroreDiRecordset As String = ex.Message
+                End Try
 
-                ImageControlItemLocale = New ImageControls.ImageControlItem()
-                ImageControlItemLocale.Image = ImageComboTipiHardware.SelectedItem.Image
-                ImageControlItemLocale.Text = My.Resources.Modello_non_definito
-                ImageControlItemLocale.Tag = ModuloFunzioni.GUID_SISTEMA
-                ImageComboModelliHardware.AddItem(ImageControlItemLocale)
+                If (Not ErroreSql) Then
+                    With RecordsetLocale
+                        If (.HasRows) Then
 
-                ImageComboModelliHardware.SelectedIndex = 0
+                            Dim SIDProduttoreHardwareLocale As System.Guid
+
+                            Do While .Read = True
+                                SIDProduttoreHardwareLocale = .GetGuid(0)
+                                DescrizioneProduttore = Trim(.GetString(1))
+                                ImageControlItemLocale = New ImageControls.ImageControlItem()
+                                ImageControlItemLocale.Image = ImageComboTipiHardware.SelectedItem.Image
+                                ' A system row of this type shows the "producer not defined" text.
+                                If SIDProduttoreHardwareLocale = ModuloFunzioni.GUID_SISTEMA Then
+                                    ImageControlItemLocale.Text = My.Resources.Produttore_non_definito
+                                    ImageControlItemLocale.Tag = ModuloFunzioni.GUID_SISTEMA
+                                Else
+                                    ImageControlItemLocale.Text = DescrizioneProduttore
+                                    ImageControlItemLocale.Tag = SIDProduttoreHardwareLocale
+                                End If
+                                ImageComboProduttoriHardware.AddItem(ImageControlItemLocale)
+                                If SIDProduttoreHardwareLocale = SIDProduttoreHardware Then ImageComboProduttoriHardware.SelectedIndex = CicloLocale
+                                CicloLocale += 1
+                            Loop
+                        End If
+
+                        .Close()
+                    End With
+
+                Else
+                    ImageControlItemLocale = New ImageControls.ImageControlItem()
+                    ImageControlItemLocale.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    ImageControlItemLocale.Text = My.Resources.ACCESSO_NEGATO
+                    ImageControlItemLocale.Tag = SIDProduttoreHardware
+                    ImageComboProduttoriHardware.AddItem(ImageControlItemLocale)
+                    ImageComboProduttoriHardware.SelectedIndex = 0
+                    ' A failure here locks the type combo as well, so the user cannot change a
+                    ' type whose producers cannot be listed.
+                    ImageComboTipiHardware.Enabled = False
+                    ImageComboProduttoriHardware.Enabled = False
+
+                End If
+
+                CicloLocale = 0
+                StringaSQL = "Select SIDModelloHardware, DescrizioneModello"
+                StringaSQL += " from ModelliHardware"
+                StringaSQL += " where SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSQL += "   and SIDTipoHardware = @SIDTipoHardware"
+                StringaSQL += "   and SIDProduttoreHardware = @SIDProduttoreHardware"
+                StringaSQL += "  order by DescrizioneModello"
+
+                ErroreSql = False
+                ComandoLocale = New System.Data.SqlClient.SqlCommand(StringaSQL, ConnessioneLocale)
+                ComandoLocale.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
+                ComandoLocale.Parameters.AddWithValue("@SIDTipoHardware", SIDTipoHardware)
+                ComandoLocale.Parameters.AddWithValue("@SIDProduttoreHardware", SIDProduttoreHardware)
+                Try
+                    RecordsetLocale = ComandoLocale.ExecuteReader()
+                Catch ex As System.Exception
+                    ErroreSql = True
+                    Dim ErroreDiRecordset As String = ex.Message
+                End Try
+
+                If (Not ErroreSql) Then
+                    With RecordsetLocale
+                        If (.HasRows) Then
+
+                            Dim SIDModelloHardwareLocale As System.Guid
+
+                            Do While .Read = True
+                                SIDModelloHardwareLocale = .GetGuid(0)
+                                DescrizioneModello = Trim(.GetString(1))
+                                ImageControlItemLocale = New ImageControls.ImageControlItem()
+                                ImageControlItemLocale.Image = ImageComboTipiHardware.SelectedItem.Image
+                                If SIDModelloHardwareLocale = ModuloFunzioni.GUID_SISTEMA Then
+                                    ImageControlItemLocale.Text = My.Resources.Modello_non_definito
+                                    ImageControlItemLocale.Tag = ModuloFunzioni.GUID_SISTEMA
+                                Else
+                                    ImageControlItemLocale.Text = DescrizioneModello
+                                    ImageControlItemLocale.Tag = SIDModelloHardwareLocale
+                                End If
+                                ImageComboModelliHardware.AddItem(ImageControlItemLocale)
+                                If SIDModelloHardwareLocale = SIDModelloHardware Then ImageComboModelliHardware.SelectedIndex = CicloLocale
+                                CicloLocale += 1
+                            Loop
+                        End If
+
+                        .Close()
+                    End With
+
+                Else
+                    ImageControlItemLocale = New ImageControls.ImageControlItem()
+                    ImageControlItemLocale.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    ImageControlItemLocale.Text = My.Resources.ACCESSO_NEGATO
+                    ImageControlItemLocale.Tag = SIDModelloHardware
+                    ImageComboModelliHardware.AddItem(ImageControlItemLocale)
+                    ImageComboModelliHardware.SelectedIndex = 0
+                    ' A model failure locks type and producer too, so none of the three linked
+                    ' choices can be changed.
+                    ImageComboTipiHardware.Enabled = False
+                    ImageComboProduttoriHardware.Enabled = False
+                    ImageComboModelliHardware.Enabled = False
+
+                End If
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++

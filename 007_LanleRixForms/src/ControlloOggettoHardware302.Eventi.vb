@@ -128,6 +128,7 @@ Partial Public Class ControlloOggettoHardware302
             If CheckBoxEreditaCentriCostoDaProprietario.Checked Then
                 AggiornaCentriDiCosto(SIDPostazioneProprietario)
             End If
+            ModificaValori()
         End If
     End Sub
 
@@ -141,6 +142,7 @@ Partial Public Class ControlloOggettoHardware302
         If CheckBoxEreditaCentriCostoDaProprietario.Checked Then
             AggiornaCentriDiCosto(SIDPostazioneProprietario)
         End If
+        ModificaValori()
     End Sub
 
     Private Sub CalendarioPersonalizzatoDataBIOS_Load(sender As Object, e As EventArgs) Handles CalendarioPersonalizzatoDataBIOS.Load
@@ -187,6 +189,20 @@ Partial Public Class ControlloOggettoHardware302
     Private Sub CheckBoxAttivaAggiornamentoAutomatico_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAttivaAggiornamentoAutomatico.CheckedChanged
         If FinestraInCaricamento = False Then
             AttivaAggiornamentoAutomatico = CheckBoxAttivaAggiornamentoAutomatico.Checked
+
+            If CheckBoxAttivaAggiornamentoAutomatico.Checked = True Then
+
+                LabelDataUltimoAggiornamentoAutomatico2.Visible = True
+
+                LabelDataUltimoAggiornamentoAutomatico1.Visible = True
+
+            Else
+
+                LabelDataUltimoAggiornamentoAutomatico2.Visible = False
+
+                LabelDataUltimoAggiornamentoAutomatico1.Visible = False
+
+            End If
         End If
         ModificaValori()
     End Sub
@@ -246,6 +262,7 @@ Partial Public Class ControlloOggettoHardware302
                     ' While inheriting, the owner comes only from the workstation, so browsing is
                     ' disabled.
                     ButtonSfogliaPostazioneProprietario.Enabled = False
+                    ButtonCancellaProprietario.Enabled = False
 
                     ' This is the SIDPostazione field, the workstation set for this control, not a
                     ' browsed one.
@@ -263,6 +280,7 @@ Partial Public Class ControlloOggettoHardware302
             Else
                 If MsgBox(My.Resources.Confermi_l_interruzione_dell_ereditarietà_dei_dati_dalla_postazione, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ButtonSfogliaPostazioneProprietario.Enabled = True
+                    ButtonCancellaProprietario.Enabled = True
                 Else
                     ' Declined, so inheritance stays on and the browse button stays disabled.
                     CheckBoxEreditaProprietarioDaPostazione.Checked = True
@@ -1261,6 +1279,24 @@ Partial Public Class ControlloOggettoHardware302
         TextBoxPartNumber.Text = PartNumber
         TextBoxNoteModello.Text = NoteModello
 
+        ' The accessories button is enabled only when the selected type, producer and model
+        ' combination has accessories.
+        If ModuloFunzioni.ModelloHardwareConHaAccessori(NomeServer_internal,
+                                                        NomeDataBase_internal,
+                                                        ConnectionTimeOut_internal,
+                                                        SIDOrganizzazione_internal,
+                                                        SIDTipoHardware,
+                                                        SIDProduttoreHardware,
+                                                        SIDModelloHardware) = True Then
+
+            ButtonAccessori.Enabled = True
+
+        Else
+
+            ButtonAccessori.Enabled = False
+
+        End If
+
         ' Uses the tags straight from the three combos, also while loading. All three must have a
         ' selected item when this runs.
         ElencoDocumentiModelloHardware.CaricaDocumentiModelloHardware(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ImageComboTipiHardware.SelectedItem.Tag, ImageComboProduttoriHardware.SelectedItem.Tag, ImageComboModelliHardware.SelectedItem.Tag)
@@ -1818,6 +1854,9 @@ Partial Public Class ControlloOggettoHardware302
             IndirizzoIPv4 = Trim(TextBoxIndirizzoIPv4.Text)
         End If
         ModificaValori()
+
+        ' As in the NetBIOS handler, this is refreshed even during load.
+        ControlloControlliRemoti.CaricaDatiLegacy(TextBoxNomeNetBIOS.Text, TextBoxIndirizzoIPv4.Text, TextBoxIndirizzoIPv6.Text)
     End Sub
 
     Private Sub TextBoxIndirizzoIPv6_TextChanged(sender As Object, e As EventArgs) Handles TextBoxIndirizzoIPv6.TextChanged
@@ -1825,6 +1864,9 @@ Partial Public Class ControlloOggettoHardware302
             IndirizzoIPv6 = Trim(TextBoxIndirizzoIPv6.Text)
         End If
         ModificaValori()
+
+        ' As in the NetBIOS handler, this is refreshed even during load.
+        ControlloControlliRemoti.CaricaDatiLegacy(TextBoxNomeNetBIOS.Text, TextBoxIndirizzoIPv4.Text, TextBoxIndirizzoIPv6.Text)
     End Sub
 
     Private Sub TextBoxIndirizzoIPv6_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxIndirizzoIPv6.LostFocus
@@ -1865,6 +1907,22 @@ Partial Public Class ControlloOggettoHardware302
     Private Sub TextBoxMatricola_TextChanged(sender As Object, e As EventArgs) Handles TextBoxMatricola.TextChanged
         If FinestraInCaricamento = False Then
             Matricola = Trim(TextBoxMatricola.Text)
+
+            ' The box is highlighted when a detected value exists and differs from the entered
+            ' one. Case and surrounding blanks are ignored, so "abc " and "ABC" count as
+            ' equal. Enabling the copy button lets the detected value be taken over.
+            If Trim(TextBoxMatricolaRilevata.Text) <> "" And
+                Trim(UCase(TextBoxMatricola.Text)) <> Trim(UCase(TextBoxMatricolaRilevata.Text)) Then
+
+                TextBoxMatricola.BackColor = Color.Yellow
+
+                ButtonCopiaMatricola.Enabled = True
+
+            Else
+
+                TextBoxMatricola.BackColor = System.Drawing.SystemColors.Window
+
+            End If
         End If
         ModificaValori()
     End Sub
@@ -1887,6 +1945,10 @@ Partial Public Class ControlloOggettoHardware302
             NomeNetBIOSInterno = UCase(Trim(TextBoxNomeNetBIOS.Text))
         End If
         ModificaValori()
+
+        ' This runs even while loading and passes the untrimmed text of all three boxes, so
+        ' the remote-control panel always matches what is shown.
+        ControlloControlliRemoti.CaricaDatiLegacy(TextBoxNomeNetBIOS.Text, TextBoxIndirizzoIPv4.Text, TextBoxIndirizzoIPv6.Text)
     End Sub
 
     Private Sub TextBoxNomeSistemaOperativo_TextChanged(sender As Object, e As EventArgs) Handles TextBoxNomeSistemaOperativo.TextChanged
@@ -2028,6 +2090,21 @@ Partial Public Class ControlloOggettoHardware302
     Private Sub TextBoxSerialNumber_TextChanged(sender As Object, e As EventArgs) Handles TextBoxSerialNumber.TextChanged
         If FinestraInCaricamento = False Then
             SerialNumber = Trim(TextBoxSerialNumber.Text)
+
+            ' This uses the same comparison as for Matricola, against the detected serial
+            ' number.
+            If Trim(TextBoxSerialNumberRilevato.Text) <> "" And
+                Trim(UCase(TextBoxSerialNumber.Text)) <> Trim(UCase(TextBoxSerialNumberRilevato.Text)) Then
+
+                TextBoxSerialNumber.BackColor = Color.Yellow
+
+                ButtonCopiaSerialNumber.Enabled = True
+
+            Else
+
+                TextBoxSerialNumber.BackColor = System.Drawing.SystemColors.Window
+
+            End If
         End If
         ModificaValori()
     End Sub
@@ -2054,6 +2131,20 @@ Partial Public Class ControlloOggettoHardware302
                 UUID = New Guid(Trim(TextBoxUUID.Text))
             Catch EX As Exception
             End Try
+
+            ' This uses the same comparison, against the detected UUID.
+            If Trim(TextBoxUUIDRilevato.Text) <> "" And
+               Trim(UCase(TextBoxUUID.Text)) <> Trim(UCase(TextBoxUUIDRilevato.Text)) Then
+
+                TextBoxUUID.BackColor = Color.Yellow
+
+                ButtonCopiaUUID.Enabled = True
+
+            Else
+
+                TextBoxUUID.BackColor = System.Drawing.SystemColors.Window
+
+            End If
         End If
         ModificaValori()
     End Sub
