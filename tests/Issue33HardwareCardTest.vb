@@ -3,8 +3,8 @@ Imports LanleRix.Forms
 Imports LanleRix.ImageControls
 
 ''' <summary>
-''' Issue 33: the 3.0.2 hardware card (ControlloOggettoHardware302) does what its 3.0 / 3.0.2 siblings
-''' do. No SQL Server: the card is filled the way CaricaDati fills it (before
+''' Issue 33: the 3.0.2 hardware card (ControlloOggettoHardware302) and the change-log window do what
+''' their 3.0 / 3.0.2 siblings do. No SQL Server: the card is filled the way CaricaDati fills it (before
 ''' its load ends, so no handler records the values), then loaded from a server that fails at once.
 ''' </summary>
 Public Class Issue33HardwareCardTest
@@ -175,6 +175,43 @@ Public Class Issue33HardwareCardTest
         Dim Documenti = C(Of DataGridView)(C(Of ElencoDocumenti)(Card, "ElencoDocumentiHardware"), "GrigliaDati")
         Xunit.Assert.Equal(1, Documenti.Rows.Count)
         Chiudi(Card)
+    End Sub
+
+    ' Item 10: the change list follows the window's height, as the other log windows' grids do; the
+    ' size is still saved on closing (under the test user's key, put back afterwards).
+    <Xunit.Fact>
+    Public Sub ListaModificheSegueL_AltezzaDellaFinestra()
+        Const CHIAVE As String = "Software\GarbeVo\DimensioneFinestre\FinestraLog"
+        Dim Salvati As Dictionary(Of String, Object) = Nothing
+        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE)
+            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
+        End Using
+        Dim Finestra As New FormLogModifiche
+        Dim Crescita, Scarto, Altezza As Integer
+        AddHandler Finestra.Shown, Sub() Finestra.BeginInvoke(New MethodInvoker(
+            Sub()
+                Dim Lista = C(Of Control)(Finestra, "OggettoBrowser")
+                Finestra.Height = 400
+                Dim Prima = Lista.Height
+                Finestra.Height += 150
+                Crescita = Lista.Height - Prima
+                Scarto = Finestra.ClientSize.Height - C(Of Control)(Finestra, "TableLayoutPanelListaModifiche").Bottom
+                Altezza = Finestra.Height
+                Finestra.Close()
+            End Sub))
+        Try
+            Rispondendo(Sub() Finestra.ShowDialogConDatiModifichePostazione(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid))
+            Xunit.Assert.Equal(150, Crescita)
+            Xunit.Assert.Equal(0, Scarto)
+            Xunit.Assert.Equal(Altezza, New LanleRix.Registry.ChiaviRegistro().FinestraLog_Height)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
+            If Salvati IsNot Nothing Then
+                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CHIAVE)
+                    For Each Valore In Salvati : K.SetValue(Valore.Key, Valore.Value) : Next
+                End Using
+            End If
+        End Try
     End Sub
 
 End Class

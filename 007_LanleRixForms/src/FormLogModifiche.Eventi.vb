@@ -27,6 +27,15 @@ Partial Public Class FormLogModifiche
     End Sub
 
     ''' <summary>
+    ''' The list ends at the bottom of the window, as the grids of the other log windows end where
+    ''' their buttons start; the page takes all of it but the progress bar's row.
+    ''' </summary>
+    Private Sub FormLogModifiche_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        TableLayoutPanelListaModifiche.Height = Me.ClientSize.Height - TableLayoutPanelListaModifiche.Top
+        OggettoBrowser.Height = TableLayoutPanelListaModifiche.Height - OggettoBrowser.Margin.Vertical - ProgressBarCaricamentoDati.Height - ProgressBarCaricamentoDati.Margin.Vertical
+    End Sub
+
+    ''' <summary>
     ''' Sets the close request the loading loops test between rows, so a list still loading stops
     ''' and is not shown in a closing window. The size the user gave the window is kept in the
     ''' registry (FinestraLog_Width/Height), which InizializzaControllo applies the next time.
