@@ -7,8 +7,6 @@ Imports System.Xml
 Partial Public Class FormGestioneConnettoriLegacy
     Inherits Form
 
-    Private SwProcessoInstallazioneModuloInEsecuzione As Boolean
-
 #Region "Metodi IIS e WebConnector e PortalConnector"
     ''' <summary>
     ''' Same rules as the web connector writer, applied to the LanleRixPortal key and without the
@@ -665,19 +663,21 @@ Partial Public Class FormGestioneConnettoriLegacy
         CassettoPosta.StartInfo.CreateNoWindow = False
         CassettoPosta.StartInfo.Arguments = StringaArgomenti
         ' The flag is set before Start so that, if the process ends almost at once, a change made
-        ' to the flag by an Exited handler cannot be overwritten afterwards.
-        SwProcessoInstallazioneModuloInEsecuzione = True
+        ' to the flag by the Exited handler (ProcessoInstallazioneTerminato) cannot be overwritten
+        ' afterwards.
+        SwProcessoInstallazioneModuloInEsecuzione_internal = True
         Try
             CassettoPosta.Start()
         Catch ex As Exception
             Risultato = False
+            ' A process that never started raises no Exited, so the wait below must not run.
+            SwProcessoInstallazioneModuloInEsecuzione_internal = False
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
-        ' The wait ends only when SwProcessoInstallazioneModuloInEsecuzione becomes False, and
-        ' nothing in this method sets it to False. DoEvents keeps the form painting and handling
-        ' messages while msiexec runs, so user input can trigger other event handlers during the
-        ' wait.
-        Do While SwProcessoInstallazioneModuloInEsecuzione
+        ' The wait ends when ProcessoInstallazioneTerminato clears the flag on msiexec's exit.
+        ' DoEvents keeps the form painting and handling messages while msiexec runs, so user input
+        ' can trigger other event handlers during the wait.
+        Do While SwProcessoInstallazioneModuloInEsecuzione_internal
             System.Windows.Forms.Application.DoEvents()
         Loop
 

@@ -34,6 +34,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             ProcessoInstallazione.Start()
         Catch ex As Exception
             RisultatoProgramma = False
+            SwProcessoInstallazioneModuloInEsecuzione_internal = False
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
