@@ -254,7 +254,7 @@ Partial Public Class FormOpzioni
         SwGraficiDatiInCaricamento_internal = True
         ' The flag is raised only around this assignment and reset right after, so the font-size
         ' and colour loads below run with it False.
-        ComboBoxGraficiLegendaNomeFont.SelectedItem = ChiaviRegistro_internal.GraficiLegendaFontName
+        ComboBoxGraficiLegendaNomeFont.SelectedItem = New Font(ChiaviRegistro_internal.GraficiLegendaFontName, 8).FontFamily.Name
         SwGraficiDatiInCaricamento_internal = False
 
         Try
@@ -367,7 +367,7 @@ Partial Public Class FormOpzioni
         CheckBoxGraficiAsseXMostraTitoloAsse.Checked = ChiaviRegistro_internal.GraficiAsseXMostraTitolo
         ' The flag brackets only the font-name selection, matching the legend page.
         SwGraficiDatiInCaricamento_internal = True
-        ComboBoxGraficiAsseXFontTitolo.SelectedItem = ChiaviRegistro_internal.GraficiAsseXFontName
+        ComboBoxGraficiAsseXFontTitolo.SelectedItem = New Font(ChiaviRegistro_internal.GraficiAsseXFontName, 8).FontFamily.Name
         SwGraficiDatiInCaricamento_internal = False
         ' The title size gets its saved bounds before its value. CDec turns the stored size into
         ' the Decimal that Value requires.

@@ -98,9 +98,9 @@ Partial Public Class FormOpzioni
         ' The flag is raised only around the font selection. A handler that checks it treats this
         ' change as loading; the other assignments in this method are not covered.
         SwGraficiDatiInCaricamento_internal = True
-        ' FontFamily.Families lists installed fonts only, so a stored font that is not installed
-        ' matches no item.
-        ComboBoxGraficiAsseYFontTitolo.SelectedItem = ChiaviRegistro_internal.GraficiAsseYFontName
+        ' FontFamily.Families lists installed fonts only, so the family the stored name resolves to
+        ' is selected: a stored font that is not installed gives the installed substitute.
+        ComboBoxGraficiAsseYFontTitolo.SelectedItem = New Font(ChiaviRegistro_internal.GraficiAsseYFontName, 8).FontFamily.Name
         SwGraficiDatiInCaricamento_internal = False
         UpDownGraficiAsseYFontTitoloDimensione.Minimum = ChiaviRegistro_internal.GraficiAsseYFontSize_MinValue
         UpDownGraficiAsseYFontTitoloDimensione.Maximum = ChiaviRegistro_internal.GraficiAsseYFontSize_MaxValue

@@ -339,8 +339,9 @@ Partial Public Class FormOpzioni
         SwGraficiDatiInCaricamento_internal = True
 
 
-        ' The saved name must match FontFamily.Name exactly for the selection to take effect.
-        ComboBoxGraficiTitoloNomeFont.SelectedItem = ChiaviRegistro_internal.GraficiTitoloFontName
+        ' The family the saved name resolves to is selected; a saved font that is not installed
+        ' resolves to the installed substitute, so the list always has it.
+        ComboBoxGraficiTitoloNomeFont.SelectedItem = New Font(ChiaviRegistro_internal.GraficiTitoloFontName, 8).FontFamily.Name
 
 
         SwGraficiDatiInCaricamento_internal = False

@@ -109,10 +109,9 @@ Partial Public Class FormOpzioni
         ' The loading flag is True only while the saved font name is selected. Any handler reading
         ' it sees False for every other selection made below.
         SwGraficiDatiInCaricamento_internal = True
-        ' Selection works only if the saved name exactly matches an installed family name. If it
-        ' doesn't, SelectedItem leaves the current index unchanged, so on a first load nothing is
-        ' selected.
-        ComboBoxGraficiSottotitoloNomeFont.SelectedItem = ChiaviRegistro_internal.GraficiSottotitoloFontName
+        ' The family the saved name resolves to is selected, so a saved font that is not installed
+        ' selects its installed substitute.
+        ComboBoxGraficiSottotitoloNomeFont.SelectedItem = New Font(ChiaviRegistro_internal.GraficiSottotitoloFontName, 8).FontFamily.Name
         SwGraficiDatiInCaricamento_internal = False
 
         Me.UpDownGraficiSottotitoloDimensioneFont.Minimum = ChiaviRegistro_internal.GraficiSottotitoloFontSize_MinValue
