@@ -41,6 +41,50 @@ Public Class Issue26ChartTest
         Return DirectCast(Contenitore.Controls.Find(Nome, True)(0), T)
     End Function
 
+    ' Message boxes met on the way (closed, so that no test waits on one).
+    Private Avvisi As Integer
+
+    ' Clicks Strumenti > Opzioni and hands the options window, once shown, to Risposta.
+    Private Sub Opzioni(Finestra As Form, Risposta As Action(Of Form))
+        Dim Menu = DirectCast(Finestra.Controls.Find("StrisciaMenuPrincipale", True)(0), MenuStrip).Items.OfType(Of ToolStripMenuItem)
+        Dim Voce = Menu.SelectMany(Function(M) M.DropDownItems.OfType(Of ToolStripMenuItem)).First(Function(V) V.Name = "MainMenuStripStrumentiOpzioni")
+        Using Orologio As New Timer With {.Interval = 200}
+            AddHandler Orologio.Tick, Sub()
+                                          Dim F = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(X) X.Modal AndAlso X.Visible)
+                                          If F Is Nothing Then Return
+                                          If TypeOf F IsNot LanleRix.FormOpzioni Then Avvisi += 1 : F.Close() : Return
+                                          Orologio.Stop()
+                                          F.BeginInvoke(Sub() Risposta(F))
+                                      End Sub
+            Orologio.Start()
+            Voce.PerformClick()
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub OpzioniDalMenuDisegnanoLEsempioERileggonoLAncoraggioSalvato()
+        Dim Punti As Integer, Ancoraggio As Object = Nothing, Legenda As Docking
+        Using Finestra As New LanleRix.FormMDIMain
+            Finestra.Show()
+            Application.DoEvents()
+            Opzioni(Finestra, Sub(F)
+                                  Punti = Trova(Of Chart)(F, "GraficoEsempio").Series.Sum(Function(S) S.Points.Count)
+                                  Trova(Of ComboBox)(F, "ComboBoxGraficiLegendaAncoraggio").SelectedItem = "Bottom"
+                                  Trova(Of Button)(F, "ButtonImposta").PerformClick()
+                              End Sub)
+            Opzioni(Finestra, Sub(F)
+                                  Ancoraggio = Trova(Of ComboBox)(F, "ComboBoxGraficiLegendaAncoraggio").SelectedItem
+                                  Legenda = Trova(Of Chart)(F, "GraficoEsempio").Legends(0).Docking
+                                  F.Close()
+                              End Sub)
+            Finestra.Close()
+        End Using
+        Xunit.Assert.Equal(0, Avvisi)
+        Xunit.Assert.True(Punti > 0)
+        Xunit.Assert.Equal("Bottom", Ancoraggio)
+        Xunit.Assert.Equal(Docking.Bottom, Legenda)
+    End Sub
+
     ' The composition list hands its two-column grid (name, count) to the pie chart window as AttivaGrafico does.
     <Xunit.Fact>
     Public Sub FinestraGraficoDisegnaLeRigheDellElenco()
