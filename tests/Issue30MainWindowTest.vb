@@ -54,7 +54,7 @@ Partial Public Class Part004LanleRixStartTest
         End Using
     End Sub
 
-    <Xunit.Fact(Skip:="needs the charting stand-in (issue 26)")>
+    <Xunit.Fact>
     Public Sub MostraGraficoApreIlGraficoDellaListaConLAnteprimaDiStampa()
         PreparaRegistro(0, 0, 1000, 700)
         Using Finestra As New LanleRix.FormMDIMain
