@@ -41,7 +41,7 @@ Partial Public Class Asset
         ' matched. A node type with no Case expands without loading anything.
         With New TipoNodo(e.Node.Tag.TipoNodo)
             Select Case e.Node.Tag.TipoNodo
-                Case TipoNodoAlberoStruttura.Sistema
+                Case TipoNodoAlberoStruttura.Sistema, TipoNodoAlberoStruttura.ProtezioneServer
                     ' The Sistema node's children are addressed by position: the first
                     ' receives users or groups, the second receives roles. If the node has no
                     ' first child, FirstNode.NextNode on the next line throws. Reordering the
@@ -152,7 +152,7 @@ Partial Public Class Asset
                     CaricaQGFlag3Organizzazioni(e.Node)
                 Case TipoNodoAlberoStruttura.QGFlag3OrganizzazioniFlag
                     CaricaQGFlag3OrganizzazioniFlag(e.Node)
-                Case TipoNodoAlberoStruttura.TreeOrganigramma
+                Case TipoNodoAlberoStruttura.TreeOrganigramma, TipoNodoAlberoStruttura.Organizzazione250
                     ' The first child receives the system level, while areas are added under
                     ' the expanded node itself. Both calls pass Nothing as their second
                     ' argument.

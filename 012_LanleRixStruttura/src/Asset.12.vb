@@ -65,7 +65,8 @@ Partial Public Class Asset
             ' Node kinds matched by no Case are ignored.
             Select Case Tipo
                 Case TipoNodoAlberoStruttura.CartellaOrganizzazioni,
-                     TipoNodoAlberoStruttura.Organizzazione_senza_connessione
+                     TipoNodoAlberoStruttura.Organizzazione_senza_connessione,
+                     TipoNodoAlberoStruttura.ServerAggiornato, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                     ' False and GUID_NULLO fill the delete-flag and record-SID slots, the same two
                     ' slots the annotated calls further down label SwEliminaDati and SID. The
                     ' other arguments are default texts from My.Resources.
@@ -101,7 +102,7 @@ Partial Public Class Asset
                     End If
                 ' Same call and follow-up as the folder Case above. Keep the two argument lists
                 ' identical.
-                Case TipoNodoAlberoStruttura.Organizzazione
+                Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
                     SP.SPOrganizzazioneCreaOModifica(NomeServerNodoPadre,
                                                      NomeDataBase,
                                                      False,

@@ -63,7 +63,9 @@ Partial Public Class Asset
             ' Server-level nodes are rebuilt as a whole from the server and database names taken
             ' from the Tag. No child is removed in this branch, and the licence date from the Tag
             ' is passed through unchanged.
-            Case TipoNodoAlberoStruttura.ServerSQL, TipoNodoAlberoStruttura.Server_versioneLanleRixOpen, TipoNodoAlberoStruttura.ServerAzienda
+            Case TipoNodoAlberoStruttura.ServerSQL, TipoNodoAlberoStruttura.Server_versioneLanleRixOpen, TipoNodoAlberoStruttura.ServerAzienda,
+                 TipoNodoAlberoStruttura.ServerAggiornato, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy,
+                 TipoNodoAlberoStruttura.ServerNonSupportato, TipoNodoAlberoStruttura.ServerInaccessibile
                 ' If the Tag returns Nothing for this member, the late-bound conversion gives the
                 ' default Date instead of throwing.
                 Dim NonVisualizzareScadenzaLicenzaFinoAData As Date = myNode.Tag.NonVisualizzareScadenzaLicenzaFinoAData
@@ -658,7 +660,7 @@ Partial Public Class Asset
 
             ' Only Sito_Filtro1 children are removed from the system node, and two loads follow,
             ' in this order.
-            Case TipoNodoAlberoStruttura.Sistema_Filtro1
+            Case TipoNodoAlberoStruttura.Sistema_Filtro1, TipoNodoAlberoStruttura.Organizzazione250
                 If ExistFirst Then
                     For N As Integer = myNode.FirstNode.Index To myNode.LastNode.Index
                         TNPostazioni = TN.NextNode

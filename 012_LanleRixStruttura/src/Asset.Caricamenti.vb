@@ -1566,7 +1566,7 @@ Partial Public Class Asset
                         If NodoPadre.FirstNode Is Nothing Then
 
                             Nodo = NodoPadre.Nodes.Add(DescrizionePriorità)
-                            Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.Priorità)
+                            Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA)
                             Nodo.Tag.NomeServer = NomeServer
                             Nodo.Tag.NomeDataBase = NomeDB
                             Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneInt
@@ -1596,7 +1596,7 @@ Partial Public Class Asset
                             If OK = False Then
 
                                 Nodo = NodoPadre.Nodes.Add(DescrizionePriorità)
-                                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.Priorità)
+                                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA)
                                 Nodo.Tag.NomeServer = NomeServer
                                 Nodo.Tag.NomeDataBase = NomeDB
                                 Nodo.Tag.ConfigurazioneLanleRix = ConfigurazioneInt
@@ -1702,7 +1702,7 @@ Partial Public Class Asset
                         Esiste = False
                         If NodoPadre.FirstNode Is Nothing Then
                             NodoCorrente = NodoPadre.Nodes.Add(chiave)
-                            NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.CopertureContratto)
+                            NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA)
                             NodoCorrente.Tag.NomeServer = NomeServer
                             NodoCorrente.Tag.NomeDataBase = NomeDataBase
                             NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -1725,7 +1725,7 @@ Partial Public Class Asset
 
                             If Not Esiste Then
                                 NodoCorrente = NodoPadre.Nodes.Add(chiave)
-                                NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.CopertureContratto)
+                                NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA)
                                 NodoCorrente.Tag.NomeServer = NomeServer
                                 NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                 NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -3708,7 +3708,7 @@ Partial Public Class Asset
 								NodoAggiunto = False
 								If NodoPadre.FirstNode Is Nothing Then
 									NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneGruppoDiServizi)
-									NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
+									NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.GruppoDiServizi)
 									NodoInAttesa.Tag.NomeServer = NomeServer
 									NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 									NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -3728,7 +3728,7 @@ Partial Public Class Asset
 									Next
 									If Not NodoAggiunto Then
 										NodoInAttesa = NodoPadre.Nodes.Add(DescrizioneGruppoDiServizi)
-										NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.Area)
+										NodoInAttesa.Tag = New LanleRix.Forms.TipoNodo(TipoNodoAlberoStruttura.GruppoDiServizi)
 										NodoInAttesa.Tag.NomeServer = NomeServer
 										NodoInAttesa.Tag.NomeDataBase = NomeDataBase
 										NodoInAttesa.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
