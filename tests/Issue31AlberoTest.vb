@@ -25,24 +25,49 @@ Public Class Issue31AlberoTest
         Return CType([Enum].Parse(GetType(TipoNodoAlberoStruttura), Nome, True), TipoNodoAlberoStruttura)
     End Function
 
-    ' Right-clicks the node and clicks the item; returns the modal windows it opened (message boxes
-    ' too), each answered with Risposta.
-    Private Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel) As List(Of String)
+    ' The texts of the message boxes the last Clic answered.
+    Private Shared Messaggi As New List(Of String)
+
+    ' Right-clicks the node and clicks the item (then runs Poi); returns the modal windows it opened
+    ' (message boxes too), each answered with Risposta.
+    Private Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
         Dim Albero As TreeView = N.TreeView, Viste As New List(Of String), Gestite As New List(Of Form)
         N.EnsureVisible()
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Albero, {New MouseEventArgs(MouseButtons.Right, 1, N.Bounds.X + 2, N.Bounds.Y + 2, 0)})
         Xunit.Assert.Same(N, Albero.SelectedNode)
+        Messaggi.Clear()
         Using Orologio As New Timer With {.Interval = 100}
             AddHandler Orologio.Tick, Sub()
                                           For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
                                               Gestite.Add(F) : Viste.Add(F.GetType().Name)
+                                              If TypeOf F.Tag Is String OrElse F.GetType().Name = "MessageBoxForm" Then Messaggi.Add(String.Join(" ", F.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(C) C.FieldType Is GetType(String)).Select(Function(C) C.GetValue(F))))
                                               F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
                                           Next
                                       End Sub
             Orologio.Start()
-            DirectCast(Albero.ContextMenuStrip.Items.Find(Voce, True)(0), ToolStripItem).PerformClick()
+            Trova(Albero.ContextMenuStrip.Items, Voce).PerformClick()
+            If Poi IsNot Nothing Then Poi()
         End Using
         Return Viste
+    End Function
+
+    Private Shared Function Trova(Voci As ToolStripItemCollection, Nome As String) As ToolStripItem
+        For Each V As ToolStripItem In Voci
+            If V.Name = Nome Then Return V
+            If TypeOf V Is ToolStripDropDownItem AndAlso Trova(DirectCast(V, ToolStripDropDownItem).DropDownItems, Nome) IsNot Nothing Then Return Trova(DirectCast(V, ToolStripDropDownItem).DropDownItems, Nome)
+        Next
+        Return Nothing
+    End Function
+
+    ' Records the name of every event the control raises.
+    Private Shared Function Eventi(Struttura As Asset) As List(Of String)
+        Dim Nomi As New List(Of String)
+        For Each Evento In GetType(Asset).GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
+            Dim Registra = Expressions.Expression.Call(Expressions.Expression.Constant(Nomi), GetType(List(Of String)).GetMethod("Add"), Expressions.Expression.Constant(Evento.Name))
+            Evento.AddEventHandler(Struttura, Expressions.Expression.Lambda(Evento.EventHandlerType, Registra, Parametri).Compile())
+        Next
+        Return Nomi
     End Function
 
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
@@ -99,6 +124,66 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("Estensioni", "3.5.1")>
     Public Sub NuovoCreaNellaCartella(Cartella As String, Versione As String)
         ConAlbero(Sub(Struttura) Xunit.Assert.NotEmpty(Clic(Nodo(Struttura.Albero.Nodes, Cartella, Versione), "CTMenuStripAssetNuovo")))
+    End Sub
+
+    ' Rinomina (group 5): the new label of a manufacturer, a 2.5 model, a support group, a cost
+    ' centre is written to the database (here its error is shown and the edit is undone).
+    <Xunit.Theory>
+    <Xunit.InlineData("Produttore", "3.5.1")>
+    <Xunit.InlineData("ModelloHardware", "2.5.0")>
+    <Xunit.InlineData("GruppoSupporto", "3.0.0")>
+    <Xunit.InlineData("TipoCentroCosto", "3.5.1")>
+    Public Sub RinominaScriveIlNuovoNome(Voce As String, Versione As String)
+        ConAlbero(Sub(Struttura)
+                      Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Voce, Versione)
+                      Dim Modifica As New NodeLabelEditEventArgs(N, "Nuovo nome")
+                      Xunit.Assert.Contains("MessageBoxForm", Clic(N, "CTMenuStripAssetRinomina", Poi:=Sub() GetType(TreeView).GetMethod("OnAfterLabelEdit", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Struttura.Albero, {Modifica})))
+                      Xunit.Assert.True(Modifica.CancelEdit)
+                  End Sub)
+    End Sub
+
+    ' The other items on the nodes the loaders of each version build: the window they open, the
+    ' event they raise for the host, or the message their database call shows (answered Risposta).
+    <Xunit.Theory>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "Hardware", "3.5.1", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "NODO_ROOM", "3.0.2", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "Produttore", "3.5.0", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "GruppoSupporto", "3.5.1", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "ServizioEnterprise", "3.0.2", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "Organizzazione250", "2.5.0", "FormProprietàOrganizzazione250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "Hardware", "3.5.1", "FormProprietàOggettoHardware350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "GruppoSupporto", "3.5.1", "FormProprietàGruppoSupporto350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "TipoGruppoSupporto1", "3.5.1", "FormProprietàTipoGruppoSupporto350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "ServizioEnterprise", "3.0.2", "FormProprietàServizioEnterprise302", 0)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "ChiamataAziendale", "3.5.1", "FormProprietàTipoChiamata", 0)>
+    <Xunit.InlineData("CTMenuStripAssetTrasferisci", "NodoPostazione", "3.5.0", "FormTrasferimentiSfogliaStruttura", 0)>
+    <Xunit.InlineData("CTMenuStripAssetTrasferisci", "Device", "3.0.2", "FormTrasferimentiSfogliaStruttura", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTrasferimentiDiPostazioni", "NODO_ROOM", "3.5.1", "FormInserimentoData", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTrasferimentiDiOggetti", "Device", "3.5.1", "RichiestaQueryTrasferimentiHardware", 0)>
+    <Xunit.InlineData("CTMenuStripAssetCerca", "ServerAggiornabile", "3.5.1", "RichiestaRicerca", 0)>
+    <Xunit.InlineData("CTMenuStripAssetCerca", "Sito", "3.0.1", "RichiestaRicerca", 0)>
+    <Xunit.InlineData("CTMenuStripAssetCerca", "ListeDiApprovazioneOggettoHardwareApprovati", "3.5.1", "FormCercaOggettiInListaApprovazione", 0)>
+    <Xunit.InlineData("CTMenuStripAssetCerca", "Connector350ListeDiApprovazioneListaPostazioniApprovate", "3.5.1", "FormCercaPostazioniInListaApprovazione", 0)>
+    Public Sub VoceAgisceSulNodo(Voce As String, Tipo As String, Versione As String, Atteso As String, Risposta As Integer)
+        ConAlbero(Sub(Struttura)
+                      Dim Sollevati = Eventi(Struttura)
+                      Dim Viste = Clic(Nodo(Struttura.Albero.Nodes, Tipo, Versione), Voce, If(Risposta = 0, DialogResult.Cancel, DialogResult.Yes))
+                      Xunit.Assert.Contains(Atteso, Viste.Concat(Sollevati))
+                      Xunit.Assert.True(Viste.Count >= Risposta)
+                  End Sub)
+    End Sub
+
+    ' Crea ticket (group 11): from 3.5.0 too the ticket opens only once the count of the object's
+    ' open tickets is answered, as up to 3.0.3; with no count (no database) the wizard stays closed.
+    <Xunit.Theory>
+    <Xunit.InlineData("3.5.0")>
+    <Xunit.InlineData("3.5.1")>
+    Public Sub CreaTicketSenzaConteggioNonApreLaProcedura(Versione As String)
+        ConAlbero(Sub(Struttura)
+                      Dim Viste = Clic(Nodo(Struttura.Albero.Nodes, "NodoPostazione", Versione), "CTMenuStripAssetCreaTicket")
+                      Xunit.Assert.Contains("MessageBoxForm", Viste)
+                      Xunit.Assert.Contains("chiamate già aperte", Messaggi.Last())
+                  End Sub)
     End Sub
 
 End Class

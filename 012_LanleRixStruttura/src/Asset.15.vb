@@ -381,7 +381,9 @@ Partial Public Class Asset
         Select Case chiamate_aperte
 
             Case -1
+                ris = MsgBoxResult.No
             Case 0
+                ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
                     ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
@@ -389,6 +391,8 @@ Partial Public Class Asset
                     ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
         End Select
+
+        If ris <> MsgBoxResult.Yes Then Exit Sub
 
         Dim Nuova_Chiamata As New FormWizardNuovaChiamata350
         Call Nuova_Chiamata.ShowDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, SIDOrganizzazioneProprietaria, ListaSIDOggetto, TipoOggettoChiamata, ProgressBarCaricamentoDati_internal, ListaChiamate)
@@ -437,7 +441,9 @@ Partial Public Class Asset
         Select Case chiamate_aperte
 
             Case -1
+                ris = MsgBoxResult.No
             Case 0
+                ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
                     ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
@@ -445,6 +451,8 @@ Partial Public Class Asset
                     ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
         End Select
+
+        If ris <> MsgBoxResult.Yes Then Exit Sub
 
         Dim Nuova_Chiamata As New FormWizardNuovaChiamata351
         Call Nuova_Chiamata.ShowDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut_internal, VersioneDatabase, SIDOrganizzazione, SIDOrganizzazioneProprietaria, ListaSIDOggetto, TipoOggettoChiamata, ProgressBarCaricamentoDati_internal, ListaChiamate)

@@ -55,7 +55,8 @@ Partial Public Class Asset
         'selezione del nodo
         Select Case TipoNodo
             ' Root, area and site nodes hand the node itself to the host through RichiestaRicerca.
-            Case TipoNodoAlberoStruttura.IdNodoRoot, TipoNodoAlberoStruttura.IdNodoArea, TipoNodoAlberoStruttura.IdNodoSiti
+            Case TipoNodoAlberoStruttura.IdNodoRoot, TipoNodoAlberoStruttura.IdNodoArea, TipoNodoAlberoStruttura.IdNodoSiti,
+                 TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 RaiseEvent RichiestaRicerca(NodoSelezionato)
             Case TipoNodoAlberoStruttura.IDNodoOggettiHardware
                 Dim FormRichiesta As New FormCercaOggettiInListaApprovazione

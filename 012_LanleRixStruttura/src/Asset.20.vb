@@ -738,7 +738,7 @@ Partial Public Class Asset
                         e.CancelEdit = True
                         Exit Sub
                     End If
-                Case TipoNodoAlberoStruttura.QueryRentadorFlag1
+                Case TipoNodoAlberoStruttura.QueryRentadorFlag1, TipoNodoAlberoStruttura.CategoriaFlag
                     Dim SIDCampo As Guid = NodoStruttura.Tag.SIDQGFlag1
 
                     SP.SPQueryRentadorFlag1CreaOModifica(NomeServer, NomeDatabase, False, SIDCampo, e.Label)
@@ -749,7 +749,7 @@ Partial Public Class Asset
                         Exit Sub
                     End If
 
-                Case TipoNodoAlberoStruttura.QueryRentadorFlag2
+                Case TipoNodoAlberoStruttura.QueryRentadorFlag2, TipoNodoAlberoStruttura.QGFlag2
                     Dim SIDCampo As Guid = NodoStruttura.Tag.SIDQGFlag2
 
                     SP.SPQueryRentadorFlag2CreaOModifica(NomeServer, NomeDatabase, False, SIDCampo, e.Label)
@@ -759,7 +759,7 @@ Partial Public Class Asset
                         e.CancelEdit = True
                         Exit Sub
                     End If
-                Case TipoNodoAlberoStruttura.QueryRentadorFlag3
+                Case TipoNodoAlberoStruttura.QueryRentadorFlag3, TipoNodoAlberoStruttura.CategoriaAssetPerSerialNumber
                     Dim SIDCampo As Guid = NodoStruttura.Tag.SIDQGFlag3
 
                     SP.SPQueryRentadorFlag3CreaOModifica(NomeServer, NomeDatabase, False, SIDCampo, e.Label)

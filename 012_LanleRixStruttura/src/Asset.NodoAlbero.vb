@@ -29,7 +29,7 @@ Partial Public Class Asset
                     Call New FormProprietàConnessione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.ErroreConnessione, Nodo, FormatoDataBreve_internal)
                 End If
 
-            Case TipoNodoAlberoStruttura.Organizzazione
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
                 If Versione >= New Version(3, 5, 0) Then
                     Call New FormProprietàOrganizzazione350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione)
                 ElseIf Versione >= New Version(3, 0, 0) Then
@@ -94,6 +94,33 @@ Partial Public Class Asset
                 Else
                     Call New FormProprietàOggettoHardware350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Me, Nodo)
                 End If
+
+            ' Support groups with their two grouping levels and operators, enterprise services, ticket kinds.
+            Case TipoNodoAlberoStruttura.GruppoSupporto
+                If Versione < New Version(3, 5, 0) Then
+                    If New FormProprietàGruppoSupporto301().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, Tag.SIDGruppoSupporto, Descrizione) Then Nodo.Text = Descrizione
+                Else
+                    Dim EMail As String = "", Telefono As String = ""
+                    If New FormProprietàGruppoSupporto350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Tag.SIDGruppoSupporto, Descrizione, EMail, Telefono) Then Nodo.Text = Descrizione
+                End If
+            Case TipoNodoAlberoStruttura.TipoGruppoSupporto1
+                If New FormProprietàTipoGruppoSupporto350().ShowDialogConDatiTipoGruppoSupporto1(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Descrizione) Then Nodo.Text = Descrizione
+            Case TipoNodoAlberoStruttura.TipoGruppoSupporto2
+                If New FormProprietàTipoGruppoSupporto350().ShowDialogConDatiTipoGruppoSupporto2(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Descrizione) Then Nodo.Text = Descrizione
+            Case TipoNodoAlberoStruttura.Operatore
+                If Versione < New Version(3, 5, 0) Then
+                    Call New FormOperatoriProprietàOperatore300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Nodo, Tag.SIDOrganizzazione, Tag.SIDGruppoSupporto, Tag.SIDOperatore)
+                Else
+                    Call New FormOperatoriProprietàOperatore350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Nodo, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Tag.SIDGruppoSupporto, Tag.StringaSIDOperatoreNT)
+                End If
+            Case TipoNodoAlberoStruttura.ServizioEnterprise
+                If Versione < New Version(3, 5, 0) Then
+                    If New FormProprietàServizioEnterprise302().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi, Tag.SIDServizioEnterprise, Descrizione, FormatoDataLunga_internal) Then Nodo.Text = Descrizione
+                Else
+                    If New FormProprietàServizioEnterprise350().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi, Tag.SIDServizioEnterprise, Descrizione) Then Nodo.Text = Descrizione
+                End If
+            Case TipoNodoAlberoStruttura.NodoTipoTicket
+                MostraIconaEDescrizione(Nodo, New FormProprietàTipoChiamata().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoChiamata, Nodo, Descrizione), Descrizione)
 
             ' Types of problem, solution and operating plan, three levels each: the level is the node's.
             Case TipoNodoAlberoStruttura.TipoProblema1, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3
@@ -268,6 +295,60 @@ Partial Public Class Asset
                 Elimina = Sub() Procedure.SPCoperturaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDCopertura)
             Case TipoNodoAlberoStruttura.Priorità, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITA, TipoNodoAlberoStruttura.CONTRATTOTIPOPRIORITAPREDEFINITA
                 Elimina = Sub() Procedure.SPPrioritàElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFornitore, Tag.SIDContratto, Tag.SIDPriorità)
+            Case TipoNodoAlberoStruttura.GruppoSupporto
+                Elimina = Sub() Procedure.SPGruppoSupportoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Tag.SIDGruppoSupporto)
+            Case TipoNodoAlberoStruttura.TipoGruppoSupporto1
+                Elimina = Sub() Procedure.SPTipoGruppoSupporto1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1)
+            Case TipoNodoAlberoStruttura.TipoGruppoSupporto2
+                Elimina = Sub() Procedure.SPTipoGruppoSupporto2Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2)
+            Case TipoNodoAlberoStruttura.GruppoDiServizi
+                Elimina = Sub() Procedure.SPServiziEnterpriseGruppoDiServiziElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi)
+            Case TipoNodoAlberoStruttura.ServizioEnterprise
+                Elimina = Sub() Procedure.SPServiziEnterpriseServizioEnterpriseElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi, Tag.SIDServizioEnterprise)
+            Case TipoNodoAlberoStruttura.GruppoDiOggetti
+                Elimina = Sub() Procedure.SPServiziEnterpriseGruppoDiOggettiElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi, Tag.SIDServizioEnterprise, Tag.SIDGruppoDiOggetti)
+            Case TipoNodoAlberoStruttura.RuoloTecnico
+                Elimina = Sub() Procedure.SPServiziEnterpriseRuoloTecnicoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDGruppoDiServizi, Tag.SIDServizioEnterprise, Tag.SIDRuoloTecnico)
+            Case TipoNodoAlberoStruttura.TipoFlag1ServizioEnterprise
+                Elimina = Sub() Procedure.SPFlag1ServizioEnterpriseElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1ServizioEnterprise)
+            Case TipoNodoAlberoStruttura.FlagServizioEnterprise
+                Elimina = Sub() Procedure.SPFlag2ServizioEnterpriseElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag2ServizioEnterprise)
+            Case TipoNodoAlberoStruttura.TipoFlag3ServizioEnterprise
+                Elimina = Sub() Procedure.SPFlag3ServizioEnterpriseElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag3ServizioEnterprise)
+            Case TipoNodoAlberoStruttura.Flag1Hardware
+                Elimina = Sub() Procedure.SPFlag1HardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1Hardware)
+            Case TipoNodoAlberoStruttura.Flag1Postazione
+                Elimina = Sub() Procedure.SPFlag1PostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1Postazione)
+            Case TipoNodoAlberoStruttura.Flag2Postazione
+                Elimina = Sub() Procedure.SPFlag2PostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag2Postazione)
+            Case TipoNodoAlberoStruttura.Flag3Postazione
+                Elimina = Sub() Procedure.SPFlag3PostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag3Postazione)
+            Case TipoNodoAlberoStruttura.TipoFlag1
+                Elimina = Sub() Procedure.SPFlag1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1)
+            Case TipoNodoAlberoStruttura.TipoFlag2
+                Elimina = Sub() Procedure.SPFlag2Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag2)
+            Case TipoNodoAlberoStruttura.TipoCentroCosto
+                Elimina = Sub() Procedure.SPCentroCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto)
+            Case TipoNodoAlberoStruttura.CentroSubCosto
+                Elimina = Sub() Procedure.SPCentroSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto)
+            Case TipoNodoAlberoStruttura.CentroSubSubCosto
+                Elimina = Sub() Procedure.SPCentroSubSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto, Tag.SIDCentroSubSubCosto)
+            Case TipoNodoAlberoStruttura.TipoSoluzione1
+                Elimina = Sub() Procedure.SPTipoSoluzione1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoSoluzione1)
+            Case TipoNodoAlberoStruttura.TipoSoluzione2
+                Elimina = Sub() Procedure.SPTipoSoluzione2Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoSoluzione1, Tag.SIDTipoSoluzione2)
+            Case TipoNodoAlberoStruttura.TipoSoluzione3
+                Elimina = Sub() Procedure.SPTipoSoluzione3Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoSoluzione1, Tag.SIDTipoSoluzione2, Tag.SIDTipoSoluzione3)
+            Case TipoNodoAlberoStruttura.NodoTipoTicket
+                Elimina = Sub() Procedure.SPTipoChiamataElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoChiamata)
+            Case TipoNodoAlberoStruttura.TipoGuasto
+                Elimina = Sub() Procedure.SPGuastoElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDGuasto)
+            Case TipoNodoAlberoStruttura.TipoRiparazione
+                Elimina = Sub() Procedure.SPRiparazioneElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDRiparazione)
+            Case TipoNodoAlberoStruttura.ServizioAccessorioStrumentazione
+                Elimina = Sub() Procedure.SPServizioAccessorioElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDServizioAccessorio)
+            Case TipoNodoAlberoStruttura.ListaTipiWorkInfo
+                Elimina = Sub() Procedure.SPTipoWorkInfoElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDTipoWorkInfo)
             Case TipoNodoAlberoStruttura.TipoHardware
                 Elimina = Sub() Procedure.SPTipoHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoHardware)
             Case TipoNodoAlberoStruttura.ProduttoreHardware
