@@ -38,10 +38,14 @@ Public Class Issue31AlberoTest
         Messaggi.Clear()
         Using Orologio As New Timer With {.Interval = 100}
             AddHandler Orologio.Tick, Sub()
+                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Gestite.Contains(A)).ToList()
+                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = DialogResult.Cancel))
+                                          Next
                                           For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
                                               Gestite.Add(F) : Viste.Add(F.GetType().Name)
                                               If TypeOf F.Tag Is String OrElse F.GetType().Name = "MessageBoxForm" Then Messaggi.Add(String.Join(" ", F.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(C) C.FieldType Is GetType(String)).Select(Function(C) C.GetValue(F))))
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
+                                              Dim OK = F.Controls.Find("ButtonOK", True)
+                                              If Risposta = DialogResult.Yes AndAlso OK.Length > 0 Then F.BeginInvoke(New MethodInvoker(AddressOf DirectCast(OK(0), Button).PerformClick)) Else F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
                                           Next
                                       End Sub
             Orologio.Start()
@@ -164,6 +168,37 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetCerca", "Sito", "3.0.1", "RichiestaRicerca", 0)>
     <Xunit.InlineData("CTMenuStripAssetCerca", "ListeDiApprovazioneOggettoHardwareApprovati", "3.5.1", "FormCercaOggettiInListaApprovazione", 0)>
     <Xunit.InlineData("CTMenuStripAssetCerca", "Connector350ListeDiApprovazioneListaPostazioniApprovate", "3.5.1", "FormCercaPostazioniInListaApprovazione", 0)>
+    <Xunit.InlineData("CTMenuStripAssetEsportaSalva", "Postazione", "3.5.1", "DialogForm", 0)>
+    <Xunit.InlineData("CTMenuStripAssetEsportaElenco", "Organizzazione", "3.5.1", "RichiestaQueryEsportaOrganizzazione350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEsportaElenco", "Organizzazione250", "2.5.0", "RichiestaQueryEsportaOrganizzazione250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Area", "3.0.2", "RichiestaQueryChiamateAperte250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Organizzazione", "3.5.0", "RichiestaQueryChiamateAperte350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Room", "3.5.1", "RichiestaQueryChiamateAperte351", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Organizzazione250", "2.5.0", "RichiestaQueryChiamateChiuse250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "ServerAggiornato", "3.5.0", "RichiestaQueryChiamateChiuse350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "ServerAggiornato", "3.5.1", "RichiestaQueryChiamateChiuse351", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraPostazioniTutte", "Area", "2.5.0", "RichiestaQueryPostazioni250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraPostazioniTutte", "ServerAggiornato", "3.5.0", "RichiestaQueryPostazioni350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraPostazioniTutte", "ServerAggiornato", "3.5.1", "RichiestaQueryPostazioni351", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraPostazioniTipoSpecifico", "Area", "3.5.0", "RichiestaQueryPostazioni350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "ServerAggiornato", "3.0.1", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Area", "3.5.0", "RichiestaQueryHardware350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Sito", "3.5.1", "RichiestaQueryHardware351", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraAccessoriOvunque", "ModelloHardware", "3.0.1", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraAccessoriOvunque", "Hardware", "3.5.0", "RichiestaQueryHardware350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetAmministratoriLocaliElencoAmministratori", "Area", "3.5.1", "RichiestaQueryElencoAmministratoriLocali350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoSistemiOperativi", "Area", "3.0.1", "RichiestaQueryElencoSoftwareSistemiOperativi250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Area", "3.0.1", "RichiestaQueryElencoHardwareSistemi250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Area", "3.5.1", "RichiestaQueryElencoHardwareSistemi350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoApplicazioni", "Area", "3.0.1", "RichiestaQueryElencoSoftwareApplicazioni250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoApplicazioni", "Area", "3.5.1", "RichiestaQueryElencoSoftwareApplicazioni350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoComponentiHardware", "Area", "3.5.1", "RichiestaQueryElencoHardwareComponenti350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetComposizione", "Organizzazione250", "2.5.0", "FormSceltaFraDueTipiDiOggettoPerGraficoComposizione", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraFornitori", "ServerAggiornato", "3.5.1", "RichiestaQueryFornitori350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraContratti", "ServerAggiornato", "3.5.1", "RichiestaQueryContratti350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1", "RichiestaQueryGraficoBacklogTicket", 1)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "Valutazione", "3.5.1", "RichiestaQueryGraficoValutazioneTicket", 1)>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "GrafSupportoSLA", "3.0.2", "FormSceltaFraTempiPerGraficoSLA", 1)>
     Public Sub VoceAgisceSulNodo(Voce As String, Tipo As String, Versione As String, Atteso As String, Risposta As Integer)
         ConAlbero(Sub(Struttura)
                       Dim Sollevati = Eventi(Struttura)
@@ -183,6 +218,20 @@ Public Class Issue31AlberoTest
                       Dim Viste = Clic(Nodo(Struttura.Albero.Nodes, "NodoPostazione", Versione), "CTMenuStripAssetCreaTicket")
                       Xunit.Assert.Contains("MessageBoxForm", Viste)
                       Xunit.Assert.Contains("chiamate già aperte", Messaggi.Last())
+                  End Sub)
+    End Sub
+
+
+    ' Sistemi hardware / operativi up to 3.0.1 (items 21, 22): a node they have no list for raises
+    ' no list request with an empty query.
+    <Xunit.Theory>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware")>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoSistemiOperativi")>
+    Public Sub SistemiSenzaElencoNonChiedonoNulla(Voce As String)
+        ConAlbero(Sub(Struttura)
+                      Dim Sollevati = Eventi(Struttura)
+                      Clic(Nodo(Struttura.Albero.Nodes, "Carico", "3.0.1"), Voce, DialogResult.Yes)
+                      Xunit.Assert.Empty(Sollevati)
                   End Sub)
     End Sub
 

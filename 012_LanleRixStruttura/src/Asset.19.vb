@@ -41,11 +41,11 @@ Partial Public Class Asset
         Dim VersioneDB As System.Version
         VersioneDB = NodoCorrente.Tag.VersioneDataBase
 
-        ' Only workstation nodes are exported; any other node type leaves the handler without
-        ' doing anything.
+        ' Organisation (and workstation) nodes are exported; any other node type leaves the handler
+        ' without doing anything.
         Select Case TipoNodoSelezionato
 
-            Case TipoNodoAlberoStruttura.Postazione
+            Case TipoNodoAlberoStruttura.Postazione, TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
 
                 Select Case VersioneDB
                     Case Is < New Version(3, 0, 0)

@@ -112,17 +112,17 @@ Partial Public Class Asset
                             Select Case TipoModulo
                                 Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_POSTAZIONE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                     Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                             End Select
                             Nodo.Tag.NomeServer = NomeServer
@@ -154,17 +154,17 @@ Partial Public Class Asset
                                 Select Case TipoModulo
                                     Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_POSTAZIONE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                    Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                         Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                 End Select
                                 Nodo.Tag.NomeServer = NomeServer
@@ -363,17 +363,17 @@ Partial Public Class Asset
                                     Select Case TipoModulo
                                         Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_POSTAZIONE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                        Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                             Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                     End Select
                                     Nodo.Tag.NomeServer = NomeServer
@@ -401,17 +401,17 @@ Partial Public Class Asset
                                         Select Case TipoModulo
                                             Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFattureAcquisto)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaVendita)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaDDT)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaFatturaPA)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaEtichette)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_POSTAZIONE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaGenerici)
-                                            Case TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuliStampaSconosciuto)
                                         End Select
                                         Nodo.Tag.NomeServer = NomeServer

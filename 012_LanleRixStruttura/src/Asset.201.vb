@@ -229,22 +229,22 @@ Partial Public Class Asset
                                         Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                             NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                     End Select
@@ -292,22 +292,22 @@ Partial Public Class Asset
                                             Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                                 NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                         End Select
@@ -487,22 +487,22 @@ Partial Public Class Asset
                                 Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                     NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                             End Select
@@ -542,22 +542,22 @@ Partial Public Class Asset
                                     Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaEntrataMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaBollaUscitaMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoEntrataMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaDocumentoUscitaMerce)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaListaDiCarico)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaPrimaNota)
 
-                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
                                         NodoAttuale.Tag = New TipoNodo(TipoNodoAlberoStruttura.ModuloStampaSottoConto)
 
                                 End Select

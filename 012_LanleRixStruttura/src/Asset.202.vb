@@ -158,27 +158,27 @@ Partial Public Class Asset
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                Case ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
 
                                     NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -232,27 +232,27 @@ Partial Public Class Asset
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                    Case ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
 
                                         NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -565,27 +565,27 @@ Partial Public Class Asset
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                        Case ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
 
                                             NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 
@@ -636,27 +636,27 @@ Partial Public Class Asset
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_BolleStampa)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OfferteStampa)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_POSTAZIONE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_PreventiviStampa)
 
-                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO
+                                            Case ModuliStampa.TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE
 
                                                 NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.PAGINA_Report)
 

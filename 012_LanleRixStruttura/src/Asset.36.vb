@@ -51,7 +51,7 @@ Partial Public Class Asset
                 ' organization across the whole database. None of these nodes' own SIDs are read.
                 Case StoredProcedures.TipoNodoAlberoStruttura.Organizzazione _
                     , StoredProcedures.TipoNodoAlberoStruttura.Area _
-                    , StoredProcedures.TipoNodoAlberoStruttura.Piano
+                    , StoredProcedures.TipoNodoAlberoStruttura.Piano, StoredProcedures.TipoNodoAlberoStruttura.Organizzazione250
                     Dim DialogForm As New FormSceltaFraDueTipiDiOggettoPerGraficoComposizione
                     ' The chooser is given the two types it may return. At this level they are
                     ' workstations and hardware objects.

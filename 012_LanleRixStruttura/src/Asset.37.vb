@@ -98,7 +98,7 @@ Partial Public Class Asset
             ' Organisation, organisation-list and database nodes all chart the whole database
             ' grouped by organisation. No organisation filter is applied in this branch, and the
             ' title names the database instead.
-            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.DataBase
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250, TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.DataBase
 
                 Dim formSceltaTipoOggetto As New FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 ' The three-way dialog offers enterprise services, workstations and hardware.

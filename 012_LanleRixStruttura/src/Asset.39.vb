@@ -98,7 +98,7 @@ Partial Public Class Asset
                     ' contract, organization and support group, or operator. Every case fills the
                     ' same set of variables used by the event.
                     Select Case TipoNodo
-                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione
+                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Organizzazione, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.GrafSupportoBackLog
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
                             DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                             ' Each case nests the same three steps. The inner union counts tickets
@@ -162,7 +162,7 @@ Partial Public Class Asset
                             QueryGrafico = QueryGrafico & FromClause & WhereClause
                             Descrizione = My.Resources.Backlog_per + " " + DescrizioneOrganizzazione
                             DescrizioneCompleta = My.Resources.Backlog_per + " " + DescrizioneOrganizzazione + "."
-                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Contratto
+                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Contratto, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Backlog
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
                             SIDContratto = CType(TreeNodeInst.Tag.SIDContratto, System.Guid)
                             DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
@@ -203,7 +203,7 @@ Partial Public Class Asset
                             ' Contract and group descriptions add the organization in parentheses.
                             ' The short Descrizione names only the node itself.
                             DescrizioneCompleta = My.Resources.Backlog_per + " " + DescrizioneContratto + " (" + My.Resources.Organizzazione.ToLower + " " + DescrizioneOrganizzazione + ")."
-                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto
+                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.GraficoBackLog
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
                             SIDGruppoSupporto = CType(TreeNodeInst.Tag.SIDGruppoSupporto, System.Guid)
                             DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
@@ -244,7 +244,7 @@ Partial Public Class Asset
                             QueryGrafico = QueryGrafico & FromClause & WhereClause
                             Descrizione = My.Resources.Backlog_per + " " + DescrizioneGruppoSupporto
                             DescrizioneCompleta = My.Resources.Backlog_per + " " + DescrizioneGruppoSupporto + " (" + My.Resources.Organizzazione.ToLower + " " + DescrizioneOrganizzazione + ")."
-                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Operatore
+                        Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Operatore, LanleRix.StoredProcedures.TipoNodoAlberoStruttura.GraficoBacklogOperatore
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
                             SIDGruppoSupporto = CType(TreeNodeInst.Tag.SIDGruppoSupporto, System.Guid)
                             SIDOperatore = CType(TreeNodeInst.Tag.SIDOperatore, System.Guid)

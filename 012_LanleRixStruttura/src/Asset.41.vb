@@ -81,7 +81,7 @@ Partial Public Class Asset
                         ' TipoNodo, QuerySomma stays empty, yet the date texts are still built
                         ' and the event is still raised.
                         Select Case TipoNodo
-                            Case TipoNodoAlberoStruttura.GruppoOrganizzazioni
+                            Case TipoNodoAlberoStruttura.GruppoOrganizzazioni, TipoNodoAlberoStruttura.GrafSupportoSLA
                                 Dim GID As Guid
                                 Dim DescrizioneOrganizzazione As String
 
@@ -379,7 +379,7 @@ Partial Public Class Asset
                             ' Contract node. It works like the organisation case, with
                             ' SIDContratto added to every grouping so the where clause can
                             ' restrict the result to one contract.
-                            Case TipoNodoAlberoStruttura.Contratto
+                            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.SLA
                                 Dim GID As Guid
                                 Dim GIDContratto As Guid
                                 Dim DescrizioneOrganizzazione As String
@@ -597,7 +597,7 @@ Partial Public Class Asset
                             ' Support group node. Tickets are grouped by organisation, support
                             ' group and day. A ticket belongs to the group stored in its own
                             ' SIDGruppoSupporto.
-                            Case TipoNodoAlberoStruttura.GruppoSupporto
+                            Case TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GraficoSLA
                                 Dim GID As Guid
                                 Dim GIDGruppoSupporto As Guid
                                 Dim DescrizioneOrganizzazione As String
@@ -801,7 +801,7 @@ Partial Public Class Asset
                             ' Operator node. Tickets are grouped by their assigned account and
                             ' then joined to GruppiSupportoOperatori to link that account to
                             ' the node's SIDOperatore.
-                            Case TipoNodoAlberoStruttura.Operatore
+                            Case TipoNodoAlberoStruttura.Operatore, TipoNodoAlberoStruttura.GraficoSOLOperatore
                                 Dim GID As Guid
                                 Dim GIDGruppoSupporto As Guid
                                 Dim GIDOperatore As Guid

@@ -110,7 +110,7 @@ Partial Public Class Asset
                     ' column therefore means adding it to all eleven branches and to the
                     ' middle level too.
                     Select Case TipoNodo
-                        Case TipoNodoAlberoStruttura.Organizzazione
+                        Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.GrafSupportoVal
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(StrServerConnessione, StrDBConnessione, SIDOrganizzazione)
                             TitoloGrafico = My.Resources.Valutazione_per & " " & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione
@@ -407,7 +407,7 @@ Partial Public Class Asset
 
                         ' Supplier node: the same query, with SIDFornitoreSupporto kept at
                         ' every level. The Tag's SIDFornitore is compared with that column.
-                        Case TipoNodoAlberoStruttura.Fornitore
+                        Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.GraficoOrganizzazioneValutazioni
 
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             SIDFornitore = NodoCorrente.Tag.SIDFornitore
@@ -1483,7 +1483,7 @@ Partial Public Class Asset
 
                         ' Support group node: both type levels and SIDGruppoSupporto are kept,
                         ' and all four keys with the organisation are tested.
-                        Case TipoNodoAlberoStruttura.GruppoSupporto
+                        Case TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GraficoValutazione
 
                             SIDOrganizzazione = NodoCorrente.Tag.SIDOrganizzazione
                             SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1

@@ -479,7 +479,7 @@ Partial Public Class Asset
             ' Only the three node types below raise the query event. For any other node type the
             ' method ends silently after the dialog.
             Select Case TipoNodo
-                Case TipoNodoAlberoStruttura.Modello
+                Case TipoNodoAlberoStruttura.Modello, TipoNodoAlberoStruttura.Hardware
                     'Passaggio dati necessario in quanto lo schema SQL è lo stesso
                     Dim SIDOrganizzazione, SIDHardware, TipoHardware, ProduttoreHardware, ModelloHardware As Guid
                     SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
@@ -489,7 +489,7 @@ Partial Public Class Asset
                     ModelloHardware = NodoSelezionato.Tag.SIDModelloHardware
                     'se l'accessorio non è disponibile vuol dire che qualcosa è andato storto
                     'oppure annullato
-                    If RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware, TipoHardware, ProduttoreHardware, ModelloHardware) = False Then
+                    If SIDHardware <> FunzioniRentador.GUID_NULLO AndAlso RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware, TipoHardware, ProduttoreHardware, ModelloHardware) = False Then
                         Exit Sub
                     End If
                     'Modello selezionato per aggiunta accessorio

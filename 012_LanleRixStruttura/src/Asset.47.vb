@@ -130,7 +130,7 @@ Partial Public Class Asset
                 Dim SIDModelloHardware As Guid = TN.Tag.SIDModelloHardware
                 'Su modello hardware
                 'Recupara il modello dell'hardware
-                If RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware,
+                If SIDHardware <> FunzioniRentador.GUID_NULLO AndAlso RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware,
                                            SIDTipoHardware,
                                            SIDProduttoreHardware,
                                            SIDModelloHardware) = False Then Exit Sub
@@ -289,7 +289,7 @@ Partial Public Class Asset
                 Dim SIDModelloHardware As Guid = TN.Tag.SIDModelloHardware
                 'Su modello hardware
                 'Recupara il modello dell'hardware
-                If RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware,
+                If SIDHardware <> FunzioniRentador.GUID_NULLO AndAlso RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware,
                                            SIDTipoHardware,
                                            SIDProduttoreHardware,
                                            SIDModelloHardware) = False Then Exit Sub

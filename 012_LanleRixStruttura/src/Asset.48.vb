@@ -116,7 +116,7 @@ Partial Public Class Asset
                 SIDModelloHardware = NodoCorrente.Tag.SIDModelloHardware
                 ' When this returns False the method ends without asking anything and without
                 ' raising the event.
-                If (Not RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware)) Then
+                If SIDHardware <> FunzioniRentador.GUID_NULLO AndAlso (Not RecuperaModelloHardware(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware)) Then
                     Exit Sub
                 End If
 

@@ -137,7 +137,7 @@ Partial Public Class Asset
         Select Case TipoNodo
 
             ' Elenco accessori per modello hardware associati alla postazione
-            Case TipoNodoAlberoStruttura.NodoPostazione
+            Case TipoNodoAlberoStruttura.NodoPostazione, TipoNodoAlberoStruttura.Hardware
 
                 Dim SIDOrganizzazione As Guid = nodoSelezionato.Tag.SIDOrganizzazione
                 Dim SIDHardware As Guid = nodoSelezionato.Tag.SIDHardware
@@ -147,7 +147,7 @@ Partial Public Class Asset
 
                 ' The WHERE clause is built and the event raised only when this returns True. On
                 ' False nothing is raised and the written-off question is never asked.
-                If RecuperaModelloHardware(DBMaster,
+                If SIDHardware = FunzioniRentador.GUID_NULLO OrElse RecuperaModelloHardware(DBMaster,
                                            OrgDBMaster,
                                            SIDOrganizzazione,
                                            SIDHardware,
@@ -334,7 +334,7 @@ Partial Public Class Asset
         Select Case TipoNodo
 
             ' Elenco accessori per modello hardware associati alla postazione
-            Case TipoNodoAlberoStruttura.NodoPostazione
+            Case TipoNodoAlberoStruttura.NodoPostazione, TipoNodoAlberoStruttura.Hardware
 
                 Dim SIDOrganizzazione As Guid = nodoSelezionato.Tag.SIDOrganizzazione
                 Dim SIDHardware As Guid = nodoSelezionato.Tag.SIDHardware
@@ -343,7 +343,7 @@ Partial Public Class Asset
                 Dim SIDModelloHardware As Guid = nodoSelezionato.Tag.SIDModelloHardware
 
                 ' As in the 302 variant, nothing is raised when this returns anything but True.
-                If RecuperaModelloHardware(DBMaster,
+                If SIDHardware = FunzioniRentador.GUID_NULLO OrElse RecuperaModelloHardware(DBMaster,
                                            OrgDBMaster,
                                            SIDOrganizzazione,
                                            SIDHardware,

@@ -156,7 +156,7 @@ Partial Public Class Asset
                 ' every organization in the database.
                 Case TipoNodoAlberoStruttura.GruppoOggettiHardware, _
                      TipoNodoAlberoStruttura.OggettiHardware, _
-                     TipoNodoAlberoStruttura.GruppoOggettiHardwareGlobale
+                     TipoNodoAlberoStruttura.GruppoOggettiHardwareGlobale, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                     ' Both joins are inner joins, so items without a matching organization or
                     ' location row are left out of the list and the count alike. Postazioni is
                     ' matched on both the organization and the location key, so the location is
@@ -224,7 +224,7 @@ Partial Public Class Asset
                 ' through the location join. This branch shows no prompt, so items at
                 ' GUID_POSTAZIONE_SCARICO_250 are listed whenever that location belongs to the
                 ' area.
-                Case TipoNodoAlberoStruttura.GruppoArea
+                Case TipoNodoAlberoStruttura.GruppoArea, TipoNodoAlberoStruttura.Area
                     SIDOrganizzazione = .Tag.SIDOrganizzazione
                     SIDArea = .Tag.SIDArea
 

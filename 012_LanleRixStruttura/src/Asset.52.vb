@@ -126,7 +126,7 @@ Partial Public Class Asset
         ' both organisation and station. Hardware whose station row is missing in its own
         ' organisation therefore never appears, in either the list or the count.
         Select Case TipoNodo
-            Case TipoNodoAlberoStruttura.HardwareGlobale, TipoNodoAlberoStruttura.HardwareGlobaleAttivo, TipoNodoAlberoStruttura.HardwareGlobaleCompleto
+            Case TipoNodoAlberoStruttura.HardwareGlobale, TipoNodoAlberoStruttura.HardwareGlobaleAttivo, TipoNodoAlberoStruttura.HardwareGlobaleCompleto, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 JoinQuery = " inner join Organizzazioni"
                 JoinQuery += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 JoinQuery += " inner join Postazioni"

@@ -48,7 +48,7 @@ Partial Public Class Asset
             ' database. Where stays empty unless the user answers No below.
             Case TipoNodoAlberoStruttura.MondoRoot,
                  TipoNodoAlberoStruttura.MondoIssuerRoot,
-                 TipoNodoAlberoStruttura.MondoConsumerRoot
+                 TipoNodoAlberoStruttura.MondoConsumerRoot, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                 ' OptionSelect is set in every branch and passed to the event unchanged. Only this
                 ' method decides its value.

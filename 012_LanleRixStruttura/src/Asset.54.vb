@@ -88,7 +88,7 @@ Partial Public Class Asset
                 GoTo TuttiGliOggettiHardwareGlobale
             Case TipoNodoAlberoStruttura.Backup1
                 GoTo TuttiGliOggettiHardwareGlobale
-            Case TipoNodoAlberoStruttura.TuttiGliOggettiHardwareGlobale
+            Case TipoNodoAlberoStruttura.TuttiGliOggettiHardwareGlobale, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 GoTo TuttiGliOggettiHardwareGlobale
             Case TipoNodoAlberoStruttura.TuttiGliOggettiHardwareSuOrganizzazioniMultiple
                 GoTo TuttiGliOggettiHardwareSuOrganizzazioniMultiple

@@ -119,7 +119,7 @@ Partial Public Class Asset
             ' this point, and the method simply returns.
             Select Case TipoNodo
 
-                Case TipoNodoAlberoStruttura.Organizzazione ' Organizzazioni
+                Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250 ' Organizzazioni
 
                     Query_4 = " inner join Organizzazioni"
                     Query_4 += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"

@@ -249,7 +249,7 @@ Partial Public Class Asset
 
                 ' Organization: the only place filters are the organization and the container
                 ' type. This is the widest scope of all cases.
-                Case TipoNodoAlberoStruttura.Organizzazione
+                Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
 
                     JoinComune = " inner join Organizzazioni"
                     JoinComune &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"

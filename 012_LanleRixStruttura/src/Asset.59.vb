@@ -85,7 +85,7 @@ Partial Public Class Asset
             ' workstations.
             Case TipoNodoAlberoStruttura.PopolamentoPostazioniGlobali,
                 TipoNodoAlberoStruttura.PopolamentoPostazioniServer,
-                TipoNodoAlberoStruttura.PopolamentoPostazioniDatabase
+                TipoNodoAlberoStruttura.PopolamentoPostazioniDatabase, TipoNodoAlberoStruttura.ServerAggiornabile
 
                 ' The inner join is required because the order by sorts on the organisation
                 ' description. A workstation whose organisation has no row in Organizzazioni

@@ -69,7 +69,7 @@ Partial Public Class Asset
         ' is dropped from both queries. The join is also what makes
         ' Organizzazioni.DescrizioneOrganizzazione available to the ORDER BY.
         Select Case TipoNodoAlbero
-            Case TipoNodoAlberoStruttura.Radice, TipoNodoAlberoStruttura.LocalitaRadice, TipoNodoAlberoStruttura.StrutturaRadice
+            Case TipoNodoAlberoStruttura.Radice, TipoNodoAlberoStruttura.LocalitaRadice, TipoNodoAlberoStruttura.StrutturaRadice, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 GruppiJoinDI = " inner join Organizzazioni"
                 GruppiJoinDI &= "   on Postazioni.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 ' The root branches keep every organisation and drop only the two workstations
@@ -85,7 +85,7 @@ Partial Public Class Asset
                 TestoDescrittivoDiMotivazione = My.Resources.Resources.Elenco_postazioni_globale
                 RaiseEvent RichiestaQueryPostazioni250(VersioneDB, DBServer, DBName, ConnectionTimeOut_internal, QueryStringDI,
                                                             QueryStringDW, TestoDescrittivoDiMotivazione)
-            Case TipoNodoAlberoStruttura.Organizzazione
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
 
 
 

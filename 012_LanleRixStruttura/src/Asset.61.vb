@@ -96,7 +96,7 @@ Partial Public Class Asset
             ' GUID_POSTAZIONE_SCARICO_250 and GUID_POSTAZIONE_CARICO workstations left out.
             Case TipoNodoAlberoStruttura.TutteLivello1, _
                 TipoNodoAlberoStruttura.TutteLivello2, _
-                TipoNodoAlberoStruttura.TutteLivello3
+                TipoNodoAlberoStruttura.TutteLivello3, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
 #Region " == SQL: Tutte o Postazioni all'interno di altri Nodi == "
 
@@ -138,7 +138,7 @@ Partial Public Class Asset
 
 #End Region
 
-            Case TipoNodoAlberoStruttura.Organizzazione
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
 
                 ' The Tag must hold a Guid here; the late-bound value is converted to Guid at this
                 ' line.

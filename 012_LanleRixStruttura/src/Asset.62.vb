@@ -67,7 +67,7 @@ Partial Public Class Asset
 			' These three node types share one branch and produce the same global list and title.
 			Case StoredProcedures.TipoNodoAlberoStruttura.NodoPostazioniTutte,
 			StoredProcedures.TipoNodoAlberoStruttura.NodoPostazioniStruttura,
-			StoredProcedures.TipoNodoAlberoStruttura.NodoPostazioniElencoGlobale
+			StoredProcedures.TipoNodoAlberoStruttura.NodoPostazioniElencoGlobale, StoredProcedures.TipoNodoAlberoStruttura.ServerAggiornabile, StoredProcedures.TipoNodoAlberoStruttura.ServerLegacy
 				Storico = False
 				' An inner join, so a workstation whose SIDOrganizzazione has no row in
 				' Organizzazioni never appears, whatever the WHERE clause says.

@@ -97,7 +97,7 @@ Partial Public Class Asset
         Select Case tipoNodo
             ' The three root types have no organisation condition. The list covers every
             ' workstation in this database that has a matching Organizzazioni row.
-            Case TipoNodoAlberoStruttura.RadiceStruttura, TipoNodoAlberoStruttura.RadiceOrganizzazioni, TipoNodoAlberoStruttura.RadicePostazioni
+            Case TipoNodoAlberoStruttura.RadiceStruttura, TipoNodoAlberoStruttura.RadiceOrganizzazioni, TipoNodoAlberoStruttura.RadicePostazioni, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 usaDistinct = False
                 ' This is an inner join, so a workstation whose SIDOrganizzazione has no row in
                 ' Organizzazioni never appears in any list built here.

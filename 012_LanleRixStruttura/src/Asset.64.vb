@@ -109,10 +109,10 @@ Partial Public Class Asset
                  TipoNodoAlberoStruttura.PiattaForma, TipoNodoAlberoStruttura.Modello, _
                  TipoNodoAlberoStruttura.Apparecchiatura, TipoNodoAlberoStruttura.ElencoFlag1, _
                  TipoNodoAlberoStruttura.ElencoFlag2, TipoNodoAlberoStruttura.ElencoFlag3, _
-                 TipoNodoAlberoStruttura.ElencoCoperture, TipoNodoAlberoStruttura.ElencoTipiGruppoSupporto
+                 TipoNodoAlberoStruttura.ElencoCoperture, TipoNodoAlberoStruttura.ElencoTipiGruppoSupporto, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 ' Nessun elenco previsto per questi tipi di nodo.
 
-            Case TipoNodoAlberoStruttura.Organizzazione
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
                 ' -----------------------------------------------------------------------
                 ' Organizzazione. Tutte le postazioni, escluse quelle di carico e scarico.
                 ' -----------------------------------------------------------------------

@@ -55,7 +55,7 @@ Partial Public Class Asset
         ' Only database-level and organisation nodes raise a request. A supplier node or any
         ' other node type leaves the method without raising an event.
         Select Case vCurrentNodeType
-            Case TipoNodoAlberoStruttura.Database, TipoNodoAlberoStruttura.DataBaseFolderContenitore, TipoNodoAlberoStruttura.DataBaseFolderContenuto
+            Case TipoNodoAlberoStruttura.Database, TipoNodoAlberoStruttura.DataBaseFolderContenitore, TipoNodoAlberoStruttura.DataBaseFolderContenuto, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                 ' vSingleStruct is False on every path in both methods.
                 vSingleStruct = False
@@ -117,7 +117,7 @@ Partial Public Class Asset
         ' Database-level, organisation and supplier nodes each raise exactly one request. Any
         ' other node type returns without raising an event.
         Select Case vCurrentNodeType
-            Case TipoNodoAlberoStruttura.Database, TipoNodoAlberoStruttura.DataBaseFolderContenitore, TipoNodoAlberoStruttura.DataBaseFolderContenuto
+            Case TipoNodoAlberoStruttura.Database, TipoNodoAlberoStruttura.DataBaseFolderContenitore, TipoNodoAlberoStruttura.DataBaseFolderContenuto, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                 vSingleStruct = False
 

@@ -278,7 +278,7 @@ Partial Public Class Asset
                 '*************************************************************************************************
                 ' Nodo Area
                 '*************************************************************************************************
-            Case TipoNodoAlberoStruttura.NodoArea
+            Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.Area
 
                 ' The location branches set the flag to False before the dialog and show no
                 ' message box. Without the dialog, the flag sent stays False.
@@ -370,7 +370,7 @@ Partial Public Class Asset
                 '*************************************************************************************************
                 ' Nodo Sito
                 '*************************************************************************************************
-            Case TipoNodoAlberoStruttura.NodoSito
+            Case TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.Sito
 
                 ' Same pattern as the area branch: the flag starts False, and there is no message
                 ' box when the dialog is not shown.
@@ -463,7 +463,7 @@ Partial Public Class Asset
                 '*************************************************************************************************
                 ' Nodo Building
                 '*************************************************************************************************
-            Case TipoNodoAlberoStruttura.NodoBuilding
+            Case TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.Building
 
                 ' Same pattern as the other location branches: the flag starts False and no
                 ' message box is shown.
@@ -562,7 +562,7 @@ Partial Public Class Asset
                 '*************************************************************************************************
                 ' Nodo Piano
                 '*************************************************************************************************
-            Case TipoNodoAlberoStruttura.NodoPiano
+            Case TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.Piano
 
                 ' Same pattern as the other location branches: the flag starts False and no
                 ' message box is shown.
@@ -666,7 +666,7 @@ Partial Public Class Asset
                 '*************************************************************************************************
                 ' Nodo Room
                 '*************************************************************************************************
-            Case TipoNodoAlberoStruttura.NodoRoom
+            Case TipoNodoAlberoStruttura.NodoRoom, TipoNodoAlberoStruttura.Room
 
                 ' Same pattern as the other location branches: the flag starts False and no
                 ' message box is shown.

@@ -750,9 +750,11 @@ Partial Public Class Asset
             ' Raised only after the user confirms. ConnectionTimeOut_internal is passed along
             ' with the server and database read from the node, so the handler runs both
             ' queries with these settings.
-            RaiseEvent RichiestaQueryElencoHardwareSistemi250(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
-                                                                      SIDOrganizzazione, SelectCount, SelectDati, _
-                                                                      Titolo, MostraPostazioniScarico, Where)
+            If SelectCount IsNot Nothing Then
+                RaiseEvent RichiestaQueryElencoHardwareSistemi250(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
+                                                                          SIDOrganizzazione, SelectCount, SelectDati, _
+                                                                          Titolo, MostraPostazioniScarico, Where)
+            End If
         End If
     End Sub
 

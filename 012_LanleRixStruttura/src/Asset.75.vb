@@ -833,8 +833,10 @@ Partial Public Class Asset
             ' RichiestaQueryElencoSoftwareSistemiOperativi250EventHandler, so adding or moving one
             ' means changing that delegate and every handler. QueryRecordCount and QuerySelect
             ' must filter the same rows, or the count will not match the list.
-            RaiseEvent RichiestaQueryElencoSoftwareSistemiOperativi250(TipoRichiestaQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal,
-                                                                   SIDOrganizzazione, QueryRecordCount, QuerySelect, NomeQuery, EscludiElementiScaricati, Condition)
+            If QuerySelect IsNot Nothing Then
+                RaiseEvent RichiestaQueryElencoSoftwareSistemiOperativi250(TipoRichiestaQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal,
+                                                                       SIDOrganizzazione, QueryRecordCount, QuerySelect, NomeQuery, EscludiElementiScaricati, Condition)
+            End If
         End If
     End Sub
 

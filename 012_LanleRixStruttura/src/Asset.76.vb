@@ -82,7 +82,7 @@ Partial Public Class Asset
                      TipoNodoAlberoStruttura.Utenti_e_protezione,
                      TipoNodoAlberoStruttura.Industria,
                      TipoNodoAlberoStruttura.Segmenti_Organizzazione,
-                     TipoNodoAlberoStruttura.Segmenti_Fornitore
+                     TipoNodoAlberoStruttura.Segmenti_Fornitore, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                     Exit Sub
 

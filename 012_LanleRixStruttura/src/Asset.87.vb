@@ -255,7 +255,7 @@ Partial Public Class Asset
             ' tickets are listed.
             Case TipoNodoAlberoStruttura.TUTTE_LE_ORGANIZZAZIONI, _
                 TipoNodoAlberoStruttura.MACRO_ORGANIZZAZIONE, _
-                TipoNodoAlberoStruttura.ORGANIZZAZIONE
+                TipoNodoAlberoStruttura.ORGANIZZAZIONE, TipoNodoAlberoStruttura.ServerAggiornabile
 
                 ' Every branch keeps the condition that DataChiusura is null. That condition is
                 ' what limits the lists to open tickets.

@@ -305,7 +305,7 @@ Partial Public Class Asset
             ' no organisation restriction and no extra joins.
             Case TipoNodoAlberoStruttura.MacroStrutturaFiscaleGlobale, _
                  TipoNodoAlberoStruttura.MacroStrutturaGenGlobale, _
-                 TipoNodoAlberoStruttura.MacroStrutturaGenSpecificaGlobale
+                 TipoNodoAlberoStruttura.MacroStrutturaGenSpecificaGlobale, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                 ' Caso ottimizzato per il server 2000
                 QuerySQLJoinConFiltri = " where StoricoChiamate.DataChiusura is null"
                 ' Filter strings begin with a space because they are appended directly after the

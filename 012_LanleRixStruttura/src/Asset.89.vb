@@ -71,7 +71,7 @@ Partial Public Class Asset
             ' filter is the open-state pair, so open tickets from every organization are
             ' included. The inner join to Organizzazioni still drops any ticket whose
             ' SIDOrganizzazione has no row in that table.
-            Case TipoNodoAlberoStruttura.Server, TipoNodoAlberoStruttura.DataBase, TipoNodoAlberoStruttura.Aziende
+            Case TipoNodoAlberoStruttura.Server, TipoNodoAlberoStruttura.DataBase, TipoNodoAlberoStruttura.Aziende, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                 ' Every join string starts with the Organizzazioni join, and each branch opens
                 ' it with a plain assignment. The value is rebuilt from scratch, so any
@@ -116,7 +116,7 @@ Partial Public Class Asset
                 ' it has to be made in all of them.
                 RaiseEvent RichiestaQueryChiamateAperte350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, Enterprise, ColonneBaseSoloInvio, JoinMieChiamate, WhereMieChiamate, ColonneBaseGruppiDiLavoro, JoinGruppiDiLavoro, WhereGruppiDiLavoro, ColonneBaseMieChiamate, JoinSoloInvio, WhereSoloInvio, Titolo)
 
-            Case TipoNodoAlberoStruttura.Azienda
+            Case TipoNodoAlberoStruttura.Azienda, TipoNodoAlberoStruttura.Organizzazione
 
                 ' The Guid read from the Tag is turned into text with ToString and no format.
                 ' That gives the hyphenated form of 36 characters, 32 hex digits and 4
@@ -727,7 +727,7 @@ Partial Public Class Asset
             ' joins QueryRentadorMacroOrganizzazioni, and the where keeps the selected
             ' SIDMacroOrganizzazione. The list therefore spans every organization that has a
             ' component row for the macro.
-            Case TipoNodoAlberoStruttura.Macro_Organizzazione
+            Case TipoNodoAlberoStruttura.Macro_Organizzazione, TipoNodoAlberoStruttura.MacroOrganizzazione
 
                 Dim SIDOrganizzazione As Guid = Nodo.Tag.SIDOrganizzazione
                 Dim SIDMacroOrganizzazione As Guid = Nodo.Tag.SIDMacroOrganizzazione

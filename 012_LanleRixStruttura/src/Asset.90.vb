@@ -1142,7 +1142,7 @@ Partial Public Class Asset
 
             ' The case, server and database nodes share one global list. No organisation or object
             ' predicate is added, so open tickets of every organisation are returned.
-            Case TipoNodoAlberoStruttura.TN_Case, TipoNodoAlberoStruttura.TN_Server, TipoNodoAlberoStruttura.TN_DataBase
+            Case TipoNodoAlberoStruttura.TN_Case, TipoNodoAlberoStruttura.TN_Server, TipoNodoAlberoStruttura.TN_DataBase, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
 
                 'Chiamate aperte globali
                 Join1Storico &= " inner join Organizzazioni"

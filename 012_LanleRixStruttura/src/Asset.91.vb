@@ -303,7 +303,7 @@ Partial Public Class Asset
                 ' The root, company and organization-list nodes add no organization filter. Their
                 ' queries span every organization, limited only by DataChiusura and the optional
                 ' dates.
-                Case TipoNodoAlberoStruttura.Azienda, TipoNodoAlberoStruttura.TreeViewRoot, TipoNodoAlberoStruttura.Organizzazioni
+                Case TipoNodoAlberoStruttura.Azienda, TipoNodoAlberoStruttura.TreeViewRoot, TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.ServerAggiornabile
                     ElencoBase = _
                         " where StoricoChiamate.DataChiusura is not null" & _
                         FiltroData
@@ -355,7 +355,7 @@ Partial Public Class Asset
                     ' same argument order.
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
-                Case TipoNodoAlberoStruttura.Organizzazione
+                Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
                     Dim SidOrganizzazione As Guid
 
                     ' The SID comes from the node's Tag. Guid.ToString gives the default form of
@@ -940,7 +940,7 @@ Partial Public Class Asset
                     NomeQuery = My.Resources.Elenco_chiamate_chiuse_per_postazione + " " + TN.Text
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
-                Case TipoNodoAlberoStruttura.OggettoHardware
+                Case TipoNodoAlberoStruttura.OggettoHardware, TipoNodoAlberoStruttura.Hardware
                     Dim SidOrganizzazione As Guid
                     Dim SidHardware As Guid
 

@@ -298,7 +298,7 @@ Partial Public Class Asset
                         ' The three root node types add no filter beyond DataChiusura and the
                         ' optional dates. These queries therefore span every organization in the
                         ' database.
-                        Case TipoNodoAlberoStruttura.root, TipoNodoAlberoStruttura.RootOrganizzazioni, TipoNodoAlberoStruttura.RootArchivio
+                        Case TipoNodoAlberoStruttura.root, TipoNodoAlberoStruttura.RootOrganizzazioni, TipoNodoAlberoStruttura.RootArchivio, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                             ' --------------------------------------------------
                             ' RICHIESTA DI TUTTE LE CHIAMATE CHIUSE
                             ' --------------------------------------------------
@@ -355,7 +355,7 @@ Partial Public Class Asset
 
                         ' For an organization node there is no extra join: the call's own
                         ' SIDOrganizzazione is filtered directly.
-                        Case TipoNodoAlberoStruttura.Organizzazioni
+                        Case TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.Organizzazione250
                             Dim theSIDOrganizzazione As Guid = CType(theNodo.Tag.SIDOrganizzazione, Guid)
                             strSQLWhere = " where StoricoChiamate.DataChiusura is not null"
                             ' The Guid is placed in the SQL as a quoted literal. Guid.ToString

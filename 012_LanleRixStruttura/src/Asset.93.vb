@@ -172,7 +172,7 @@ Partial Public Class Asset
                         ' dates.
                         Case TipoNodoAlberoStruttura.TipoNodoAlberoStrutturaRadice, _
                              TipoNodoAlberoStruttura.TipoNodoAlberoStrutturaTotaleTickets, _
-                             TipoNodoAlberoStruttura.TipoNodoAlberoStrutturaTotaleChiamate
+                             TipoNodoAlberoStruttura.TipoNodoAlberoStrutturaTotaleChiamate, TipoNodoAlberoStruttura.ServerAggiornabile, TipoNodoAlberoStruttura.ServerLegacy
                             ' Organizzazioni is joined in every branch. As an inner join, it
                             ' leaves out of all three lists any ticket whose SIDOrganizzazione has
                             ' no row there.

@@ -122,6 +122,29 @@ Partial Public Class Asset
             Case TipoNodoAlberoStruttura.NodoTipoTicket
                 MostraIconaEDescrizione(Nodo, New FormProprietàTipoChiamata().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Tag.SIDOrganizzazione, Tag.SIDTipoChiamata, Nodo, Descrizione), Descrizione)
 
+            ' Chart nodes open the backlog, service-level or rating chart of their object (the host
+            ' draws it), through the chart routine of the database's version.
+            Case TipoNodoAlberoStruttura.GrafSupportoBackLog, TipoNodoAlberoStruttura.Backlog, TipoNodoAlberoStruttura.GraficoBackLog,
+                 TipoNodoAlberoStruttura.GraficoBacklogMasterTipoGruppoSupporto1, TipoNodoAlberoStruttura.GraficoBacklogInterventiRichiesti, TipoNodoAlberoStruttura.OperatoreGraficoBacklogGruppo,
+                 TipoNodoAlberoStruttura.OperatoreGraficoBacklogOrganizzazione, TipoNodoAlberoStruttura.GraficoBacklogForniture, TipoNodoAlberoStruttura.GraficoBacklogOperatore,
+                 TipoNodoAlberoStruttura.GraficoBacklogOperatoreInOrganizzazione
+                If Versione < New Version(3, 5, 0) Then MostraGraficoBacklogChiamate250() Else MostraGraficoBacklogChiamate350()
+            Case TipoNodoAlberoStruttura.GrafSupportoSLA, TipoNodoAlberoStruttura.SLA, TipoNodoAlberoStruttura.GraficoSLA,
+                 TipoNodoAlberoStruttura.GraficoSLAMasterTipoGruppoSupporto1, TipoNodoAlberoStruttura.GraficoSLAInterventiRichiesti, TipoNodoAlberoStruttura.OperatoreGraficoSLAGruppo,
+                 TipoNodoAlberoStruttura.OperatoreGraficoSLAOrganizzazione, TipoNodoAlberoStruttura.GraficoSLATrend, TipoNodoAlberoStruttura.GraficoSOLOperatore,
+                 TipoNodoAlberoStruttura.GraficoSOLOperatoreInOrganizzazione
+                If Versione < New Version(3, 0, 0) Then
+                    MostraGraficoSLAChiamate250()
+                ElseIf Versione < New Version(3, 5, 0) Then
+                    MostraGraficoSLAChiamate300()
+                Else
+                    MostraGraficoSLAChiamate350()
+                End If
+            Case TipoNodoAlberoStruttura.GrafSupportoVal, TipoNodoAlberoStruttura.Valutazione, TipoNodoAlberoStruttura.GraficoValutazione,
+                 TipoNodoAlberoStruttura.GraficoValutazioneMasterTipoGruppoSupporto1, TipoNodoAlberoStruttura.GraficoValutazioneInterventiRichiesti, TipoNodoAlberoStruttura.OperatoreGraficoValutazioneGruppo,
+                 TipoNodoAlberoStruttura.OperatoreGraficoValutazioneOrganizzazione, TipoNodoAlberoStruttura.GraficoOrganizzazioneValutazioni
+                MostraGraficoValutazioneChiamate350()
+
             ' Types of problem, solution and operating plan, three levels each: the level is the node's.
             Case TipoNodoAlberoStruttura.TipoProblema1, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3
                 Dim Errore As Boolean, StringaErrore As String = ""

@@ -185,7 +185,7 @@ Partial Public Class Asset
 #Region " Enumera Oggetti Hardware "
       ' These three node types share one list of all organisations with no organisation filter.
       ' Only the optional disposal filter can narrow it.
-      Case TipoNodoAlberoStruttura.EnumeraOggettiHardware, TipoNodoAlberoStruttura.EnumeraOggettiTerminaliWindows, TipoNodoAlberoStruttura.EnumeraOggettiTerminaliBlackBerry
+      Case TipoNodoAlberoStruttura.EnumeraOggettiHardware, TipoNodoAlberoStruttura.EnumeraOggettiTerminaliWindows, TipoNodoAlberoStruttura.EnumeraOggettiTerminaliBlackBerry, TipoNodoAlberoStruttura.ServerAggiornabile
         ' Postazioni is joined on both the organisation and the location SID, because a location
         ' is identified by that pair. Both joins are inner joins, so hardware with no matching
         ' Organizzazioni or Postazioni row is missing from both the count and the list.
@@ -226,7 +226,7 @@ Partial Public Class Asset
 #Region " Enumera Elementi di Struttura "
       ' This lists all hardware of one organisation. Unlike the location branches below, it asks
       ' whether to include disposed items.
-      Case TipoNodoAlberoStruttura.Organizzazioni
+      Case TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.Organizzazione250
         'recupero informazioni nodo corrente
         SIDOrganizzazione1 = CurrentTreeNode.Tag.SIDOrganizzazione
 

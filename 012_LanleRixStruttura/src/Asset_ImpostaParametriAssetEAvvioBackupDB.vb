@@ -91,7 +91,7 @@ Partial Public Class Asset
                         Select Case TipoNodo
                             ' An organisation node filters on SIDOrganizzazione alone, so every
                             ' level groups by organisation and day.
-                            Case TipoNodoAlberoStruttura.Organizzazione
+                            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.GrafSupportoSLA
                                 Dim SIDOrganizzazione As Guid
                                 Dim DescrizioneOrganizzazione As String
 
@@ -570,7 +570,7 @@ Partial Public Class Asset
                             ' A supplier node filters on organisation and supplier. The tag calls
                             ' the supplier SIDFornitore, while StoricoChiamate's column is
                             ' SIDFornitoreSupporto.
-                            Case TipoNodoAlberoStruttura.Fornitore
+                            Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.GraficoSLATrend
                                 Dim SIDOrganizzazione As Guid
                                 Dim SIDFornitore As Guid
                                 Dim DescrizioneOrganizzazione As String
@@ -964,7 +964,7 @@ Partial Public Class Asset
 
                             ' A contract node filters on organisation, supplier and contract. The
                             ' contract key in StoricoChiamate is SIDContratto.
-                            Case TipoNodoAlberoStruttura.Contratto
+                            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.SLA
                                 Dim SIDOrganizzazione As Guid
                                 Dim SIDFornitore As Guid
                                 Dim SIDContratto As Guid
@@ -2154,7 +2154,7 @@ Partial Public Class Asset
 
                             ' A support group node filters on organisation, both group types and
                             ' SIDGruppoSupporto.
-                            Case TipoNodoAlberoStruttura.GruppoSupporto
+                            Case TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GraficoSLA
                                 Dim SIDOrganizzazione As Guid
                                 Dim SIDTipoGruppoSupportoDiPrimoLivello As Guid
                                 Dim SIDTipoGruppoSupportoDiSecodoLivello As Guid
@@ -2577,7 +2577,7 @@ Partial Public Class Asset
 
                             ' An operator node filters on the full group chain plus the operator.
                             ' The operator comes from StoricoChiamate's SIDOperatoreAssegnato.
-                            Case TipoNodoAlberoStruttura.Operatore
+                            Case TipoNodoAlberoStruttura.Operatore, TipoNodoAlberoStruttura.OperatoreGraficoSLAGruppo
                                 Dim SIDOrganizzazione As Guid
                                 Dim SIDTipoGruppoSupportoDiPrimoLivello As Guid
                                 Dim SIDTipoGruppoSupportoDiSecodoLivello As Guid
@@ -3095,7 +3095,7 @@ Partial Public Class Asset
                             ' An operator-in-organisation node filters on organisation and
                             ' operator only. The group members read from the tag serve only the
                             ' operator description lookup.
-                            Case TipoNodoAlberoStruttura.OperatoreOrganizzazione
+                            Case TipoNodoAlberoStruttura.OperatoreOrganizzazione, TipoNodoAlberoStruttura.OperatoreGraficoSLAOrganizzazione
                                 Dim SIDOrganizzazione As Guid
                                 Dim SIDTipoGruppoSupportoDiPrimoLivello As Guid
                                 Dim SIDTipoGruppoSupportoDiSecodoLivello As Guid
