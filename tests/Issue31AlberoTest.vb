@@ -194,6 +194,7 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetSoftwareElencoApplicazioni", "Area", "3.5.1", "RichiestaQueryElencoSoftwareApplicazioni350", 1)>
     <Xunit.InlineData("CTMenuStripAssetHardwareElencoComponentiHardware", "Area", "3.5.1", "RichiestaQueryElencoHardwareComponenti350", 1)>
     <Xunit.InlineData("CTMenuStripAssetComposizione", "Organizzazione250", "2.5.0", "FormSceltaFraDueTipiDiOggettoPerGraficoComposizione", 1)>
+    <Xunit.InlineData("CTMenuStripAssetComposizione", "TipoProblema", "3.5.1", "RichiestaQueryComposizione", 1)>
     <Xunit.InlineData("CTMenuStripAssetEnumeraFornitori", "ServerAggiornato", "3.5.1", "RichiestaQueryFornitori350", 1)>
     <Xunit.InlineData("CTMenuStripAssetEnumeraContratti", "ServerAggiornato", "3.5.1", "RichiestaQueryContratti350", 1)>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1", "RichiestaQueryGraficoBacklogTicket", 1)>
