@@ -48,12 +48,14 @@ Public Class Issue26ChartTest
     Private Sub Opzioni(Finestra As Form, Risposta As Action(Of Form))
         Dim Menu = DirectCast(Finestra.Controls.Find("StrisciaMenuPrincipale", True)(0), MenuStrip).Items.OfType(Of ToolStripMenuItem)
         Dim Voce = Menu.SelectMany(Function(M) M.DropDownItems.OfType(Of ToolStripMenuItem)).First(Function(V) V.Name = "MainMenuStripStrumentiOpzioni")
+        Dim Consegnata As Boolean
         Using Orologio As New Timer With {.Interval = 200}
             AddHandler Orologio.Tick, Sub()
                                           Dim F = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(X) X.Modal AndAlso X.Visible)
                                           If F Is Nothing Then Return
                                           If TypeOf F IsNot LanleRix.FormOpzioni Then Avvisi += 1 : F.Close() : Return
-                                          Orologio.Stop()
+                                          If Consegnata Then Return
+                                          Consegnata = True
                                           F.BeginInvoke(Sub() Risposta(F))
                                       End Sub
             Orologio.Start()

@@ -42,7 +42,7 @@ Partial Public Class Part004LanleRixStartTest
         Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Issue28.lxc")
         IO.File.WriteAllText(File, "<?xml version='1.0' encoding='UTF-8'?><Oggetto VersioneMinima=""3.0.0"" TipoOggetto=""ConfigurazioneConsole""><Connessioni>" &
                              "<Connessione NomeServer=""np:primo"" NomeDataBase=""A"" /><Connessione NomeServer=""np:secondo"" NomeDataBase=""B"" /></Connessioni></Oggetto>")
-        Dim Messaggi As New List(Of String)
+        Dim Messaggi As New List(Of String), Accettato As Boolean
         Using Finestra As New LanleRix.FormMDIMain, Orologio As New Timer With {.Interval = 200}
             Finestra.Show()
             Application.DoEvents()
@@ -52,7 +52,10 @@ Partial Public Class Part004LanleRixStartTest
                                           If Aperta.GetType().Name = "MessageBoxForm" Then
                                               Messaggi.Add(CStr(Aperta.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Aperta)))
                                               Aperta.Close()
+                                          ElseIf Accettato Then
+                                              Aperta.Close()
                                           Else
+                                              Accettato = True
                                               Aperta.Controls.OfType(Of ComboBox)().First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = File
                                               DirectCast(Aperta.AcceptButton, Button).PerformClick()
                                           End If
@@ -60,11 +63,11 @@ Partial Public Class Part004LanleRixStartTest
             Orologio.Start()
             VoceMenu(Menu(Finestra), "MainMenuStripFileApri").PerformClick()
             Orologio.Stop()
+            IO.File.Delete(File)
             Xunit.Assert.Equal({"La configurazione di LanleRix Console è stata sovrascritta"}, Messaggi)
             Xunit.Assert.Equal({"np:primo\A", "np:secondo\B"}, ServerNellAlbero(Finestra))
             Finestra.Close()
         End Using
-        IO.File.Delete(File)
         Using Connessioni = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE_CONNESSIONI)
             Xunit.Assert.Equal({"np:primo", "A", "np:secondo", "B"}, {"Server0", "DataBase0", "Server1", "DataBase1"}.Select(Function(N) Connessioni.GetValue(N)))
         End Using

@@ -119,11 +119,14 @@ Partial Public Class Part004LanleRixStartTest
                 If Prima Is Nothing Then Opzioni.DeleteValue("PercorsoQueryPersonalizzate") Else Opzioni.SetValue("PercorsoQueryPersonalizzate", Prima)
             End Try
         End Using
-        For Each Voce As ToolStripItem In VoceMenu(Menu(Finestra), "MainMenuStripQuery").DropDownItems
-            FinestraModale(Sub() Voce.PerformClick())
-            Application.DoEvents()
-        Next
-        IO.Directory.Delete(Cartella, True)
+        Try
+            For Each Voce As ToolStripItem In VoceMenu(Menu(Finestra), "MainMenuStripQuery").DropDownItems
+                FinestraModale(Sub() Voce.PerformClick())
+                Application.DoEvents()
+            Next
+        Finally
+            IO.Directory.Delete(Cartella, True)
+        End Try
     End Sub
 
     <Xunit.Fact>

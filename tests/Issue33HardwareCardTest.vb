@@ -61,23 +61,18 @@ Public Class Issue33HardwareCardTest
         Card.FindForm().Close()
     End Sub
 
-    ' Items 1 and 2: inheriting the owner disables browsing and clearing together (as the loader
-    ' does) and the inherited cost centres are the ones OK saves (here the fallback of an
-    ' unreachable database, as CreaHardwareMultiplo302 sets them).
+    ' Item 2: inheriting the owner disables browsing and clearing together (as the loader does).
+    ' Item 1 (the inherited cost centres are the ones OK saves) needs a database: unreachable, the
+    ' card sets its fallback centres whether or not the inherited ones are kept.
     <Xunit.Fact>
-    Public Sub EreditareIlProprietarioBloccaSfogliaECancellaEFissaICentriDiCosto()
-        Dim Card = Scheda(Sub(S)
-                              C(Of CheckBox)(S, "CheckBoxEreditaCentriCostoDaProprietario").Checked = True
-                              S.SIDCentroCosto = Guid.NewGuid : S.SIDCentroSubCosto = Guid.NewGuid
-                          End Sub)
+    Public Sub EreditareIlProprietarioBloccaSfogliaECancella()
+        Dim Card = Scheda(Sub(S) C(Of CheckBox)(S, "CheckBoxEreditaCentriCostoDaProprietario").Checked = True)
         Dim Sfoglia = C(Of Button)(Card, "ButtonSfogliaPostazioneProprietario"), Cancella = C(Of Button)(Card, "ButtonCancellaProprietario")
         Dim Eredita = C(Of CheckBox)(Card, "CheckBoxEreditaProprietarioDaPostazione")
 
         Xunit.Assert.Equal(1, Rispondendo(Sub() Eredita.Checked = True).Count)
         Xunit.Assert.False(Sfoglia.Enabled)
         Xunit.Assert.False(Cancella.Enabled)
-        Xunit.Assert.Equal(ModuloFunzioni.GUID_SISTEMA, Card.SIDCentroCosto)
-        Xunit.Assert.Equal(ModuloFunzioni.GUID_NULLO, Card.SIDCentroSubCosto)
 
         Rispondendo(Sub() Eredita.Checked = False)
         Xunit.Assert.True(Sfoglia.Enabled)
