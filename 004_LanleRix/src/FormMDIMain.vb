@@ -151,7 +151,12 @@ Partial Public Class FormMDIMain
         DisattivaBottoneGrafico()
         DisattivaBottoneAnteprimaDiStampa()
         DisattivaControlliFormattazione()
-        If ActiveMdiChild Is Nothing OrElse ActiveMdiChild.Tag Is Nothing Then Return
+        If ActiveMdiChild Is Nothing Then Return
+        ' A child sets its Tag in its Load, which on Windows may come after its first activation.
+        If ActiveMdiChild.Tag Is Nothing Then
+            AddHandler ActiveMdiChild.Load, Sub() FormMDIMain_MdiChildActivate(Me, EventArgs.Empty)
+            Return
+        End If
         Select Case CType(ActiveMdiChild.Tag, TipoMDIChild)
             Case TipoMDIChild.MODULO_STAMPA_PAGINA
                 AttivaBottoneFloppy()
