@@ -76,6 +76,25 @@ Public Class Issue31AlberoTest
 
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
     Private Shared Sub ConAlbero(Prova As Action(Of Asset))
+        ' The browse window of the transfers saves its size here; put back as it was.
+        Const CHIAVE As String = "Software\GarbeVo\DimensioneFinestre\FinestraSfogliaStruttura"
+        Dim Salvati As Dictionary(Of String, Object) = Nothing
+        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE)
+            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(V) V, Function(V) K.GetValue(V))
+        End Using
+        Try
+            ConAlberoMostrato(Prova)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
+            If Salvati IsNot Nothing Then
+                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CHIAVE)
+                    For Each V In Salvati : K.SetValue(V.Key, V.Value) : Next
+                End Using
+            End If
+        End Try
+    End Sub
+
+    Private Shared Sub ConAlberoMostrato(Prova As Action(Of Asset))
         Using Finestra As New Form, Struttura As New Asset
             Struttura.Dock = DockStyle.Fill
             Finestra.Controls.Add(Struttura)
@@ -103,7 +122,8 @@ Public Class Issue31AlberoTest
     Public Sub AggiornaRicaricaIlNodo(Radice As String, Versione As String, Figlio As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Radice, Versione)
-                      If Figlio <> "" Then Nodo(N.Nodes, "Sistema", Versione) : Nodo(N.Nodes, Figlio, Versione)
+                      ' The system folder comes first; a 2.5 organisation builds it as an area.
+                      If Figlio <> "" Then Nodo(N.Nodes, If(Radice = "Organizzazione250", "Area", "Sistema"), Versione).Text = "Sistema" : Nodo(N.Nodes, Figlio, Versione)
                       Dim Clessidra As Boolean
                       AddHandler Struttura.MostraCursoreClessidra, Sub() Clessidra = True
                       Dim Viste = Clic(N, "CTMenuStripAssetAggiorna")
@@ -111,6 +131,7 @@ Public Class Issue31AlberoTest
                       If Figlio <> "" Then
                           Xunit.Assert.True(Clessidra)
                           Xunit.Assert.DoesNotContain(N.Nodes.Cast(Of TreeNode)(), Function(C) C.Text = Figlio)
+                          Xunit.Assert.Equal("Sistema", N.FirstNode.Text)
                       End If
                   End Sub)
     End Sub
@@ -185,7 +206,7 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Area", "3.5.0", "RichiestaQueryHardware350", 1)>
     <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Sito", "3.5.1", "RichiestaQueryHardware351", 1)>
     <Xunit.InlineData("CTMenuStripAssetEnumeraAccessoriOvunque", "ModelloHardware", "3.0.1", "RichiestaQueryHardware250", 1)>
-    <Xunit.InlineData("CTMenuStripAssetEnumeraAccessoriOvunque", "Hardware", "3.5.0", "RichiestaQueryHardware350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraAccessoriOvunque", "Hardware", "3.5.0", "MessageBoxForm", 1)>
     <Xunit.InlineData("CTMenuStripAssetAmministratoriLocaliElencoAmministratori", "Area", "3.5.1", "RichiestaQueryElencoAmministratoriLocali350", 1)>
     <Xunit.InlineData("CTMenuStripAssetSoftwareElencoSistemiOperativi", "Area", "3.0.1", "RichiestaQueryElencoSoftwareSistemiOperativi250", 1)>
     <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Area", "3.0.1", "RichiestaQueryElencoHardwareSistemi250", 1)>
@@ -219,6 +240,7 @@ Public Class Issue31AlberoTest
                       Dim Viste = Clic(Nodo(Struttura.Albero.Nodes, "NodoPostazione", Versione), "CTMenuStripAssetCreaTicket")
                       Xunit.Assert.Contains("MessageBoxForm", Viste)
                       Xunit.Assert.Contains("chiamate già aperte", Messaggi.Last())
+                      Xunit.Assert.DoesNotContain("FormWizardNuovaChiamata350", Viste)
                   End Sub)
     End Sub
 

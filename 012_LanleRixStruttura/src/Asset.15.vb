@@ -377,7 +377,7 @@ Partial Public Class Asset
 
         chiamate_aperte = SP.ContaChiamateGiàApertePerOggetto(NomeServer, NomeDatabase, SIDOrganizzazione, SIDOggetto)
 
-        ' Only a positive count shows a message; -1 and 0 go straight to the wizard.
+        ' Only a positive count shows a message; -1 (the count failed) stops, 0 goes straight to the wizard.
         Select Case chiamate_aperte
 
             Case -1

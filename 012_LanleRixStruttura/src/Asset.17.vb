@@ -664,7 +664,8 @@ Partial Public Class Asset
                 If ExistFirst Then
                     For N As Integer = myNode.FirstNode.Index To myNode.LastNode.Index
                         TNPostazioni = TN.NextNode
-                        If TN.Tag.TipoNodo = TipoNodoAlberoStruttura.Sito_Filtro1 Then
+                        ' A 2.5 organisation's first child is its system folder, built as an area.
+                        If TN.Tag.TipoNodo = TipoNodoAlberoStruttura.Sito_Filtro1 AndAlso TN IsNot myNode.FirstNode Then
                             TN.Remove()
                         End If
                         TN = TNPostazioni

@@ -147,7 +147,7 @@ Partial Public Class Asset
 
                 ' The WHERE clause is built and the event raised only when this returns True. On
                 ' False nothing is raised and the written-off question is never asked.
-                If SIDHardware = FunzioniRentador.GUID_NULLO OrElse RecuperaModelloHardware(DBMaster,
+                If RecuperaModelloHardware(DBMaster,
                                            OrgDBMaster,
                                            SIDOrganizzazione,
                                            SIDHardware,
@@ -343,7 +343,7 @@ Partial Public Class Asset
                 Dim SIDModelloHardware As Guid = nodoSelezionato.Tag.SIDModelloHardware
 
                 ' As in the 302 variant, nothing is raised when this returns anything but True.
-                If SIDHardware = FunzioniRentador.GUID_NULLO OrElse RecuperaModelloHardware(DBMaster,
+                If RecuperaModelloHardware(DBMaster,
                                            OrgDBMaster,
                                            SIDOrganizzazione,
                                            SIDHardware,

@@ -98,9 +98,8 @@ Partial Public Class Asset
             Dim FiltroScarico As String
             Dim Join As String
 
-            ' A node type not listed here skips every assignment. The event is then raised
-            ' with SelectCount, SelectDati, Titolo and Where as Nothing and TipoQuery at its
-            ' default value.
+            ' A node type not listed here skips every assignment, so SelectCount stays Nothing
+            ' and no event is raised.
             Select Case unNodo
                 Case TipoNodoAlberoStruttura.OrganizzazioneServerDB250
                     TipoQuery = TipoQueryHardwareSoftwareServizi.QueryStandard
