@@ -190,6 +190,7 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetCerca", "ListeDiApprovazioneOggettoHardwareApprovati", "3.5.1", "FormCercaOggettiInListaApprovazione", 0)>
     <Xunit.InlineData("CTMenuStripAssetCerca", "Connector350ListeDiApprovazioneListaPostazioniApprovate", "3.5.1", "FormCercaPostazioniInListaApprovazione", 0)>
     <Xunit.InlineData("CTMenuStripAssetEsportaSalva", "Postazione", "3.5.1", "DialogForm", 0)>
+    <Xunit.InlineData("CTMenuStripAssetEsportaSalva", "ModuloStampaBollaEntrataMerce", "3.5.1", "DialogForm", 0)>
     <Xunit.InlineData("CTMenuStripAssetEsportaElenco", "Organizzazione", "3.5.1", "RichiestaQueryEsportaOrganizzazione350", 1)>
     <Xunit.InlineData("CTMenuStripAssetEsportaElenco", "Organizzazione250", "2.5.0", "RichiestaQueryEsportaOrganizzazione250", 1)>
     <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Area", "3.0.2", "RichiestaQueryChiamateAperte250", 0)>

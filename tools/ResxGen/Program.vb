@@ -1,6 +1,7 @@
 ' ResxGen: writes the .resx data behind the parts' My.Resources and form designers (issue 19).
 '  - My/Resources/Resources.resx per part: every key that My/Resources/*.vb reads. A string's value is its own
-'    name with "_" read as a space; a bitmap is a ResXFileRef to the part's blank Placeholder.png.
+'    name with "_" read as a space (a file dialog's filter as a filter); a bitmap is a ResXFileRef to the part's
+'    blank Placeholder.png.
 '  - X.resx beside the designer of each class that creates ComponentResourceManager(GetType(X)): the objects it
 '    reads (blank image/icon placeholders, image streams with one blank image per SetKeyName), the strings it reads
 '    and, for every control laid out by ApplyResources, a Location and Size so that no two children of one parent
@@ -483,6 +484,14 @@ Module Program
             Next
         Next
         If baseName Is Nothing Then Return
+        ' A string that the code gives whole to a file dialog's Filter is a filter: its name ends with the extension
+        ' twice (File_modello_di_LanleRix_LXT_LXT), read as "File modello di LanleRix (*.LXT)|*.LXT".
+        For Each f In SourceFiles(p)
+            For Each g As Match In Regex.Matches(File.ReadAllText(f, Encoding.UTF8), "\.Filter\s*=\s*My\.Resources\.(?:Resources\.)?(\w+)_(\w+)_\2\s*$", RegexOptions.Multiline)
+                Dim key = g.Groups(1).Value & "_" & g.Groups(2).Value & "_" & g.Groups(2).Value
+                If strings.ContainsKey(key) Then strings(key) = g.Groups(1).Value.Replace("_", " ") & " (*." & g.Groups(2).Value & ")|*." & g.Groups(2).Value
+            Next
+        Next
         Dim sb As New StringBuilder
         Dim relPh = RelPath(dir, p.PlaceholderDir)
         For Each kv In strings
