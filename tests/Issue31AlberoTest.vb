@@ -158,6 +158,7 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("ModelloHardware", "2.5.0")>
     <Xunit.InlineData("GruppoSupporto", "3.0.0")>
     <Xunit.InlineData("TipoCentroCosto", "3.5.1")>
+    <Xunit.InlineData("Flag3Hardware", "3.0.2")>
     Public Sub RinominaScriveIlNuovoNome(Voce As String, Versione As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Voce, Versione)
@@ -222,6 +223,24 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1", "RichiestaQueryGraficoBacklogTicket", 1)>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "Valutazione", "3.5.1", "RichiestaQueryGraficoValutazioneTicket", 1)>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GrafSupportoSLA", "3.0.2", "FormSceltaFraTempiPerGraficoSLA", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "Flag2Hardware", "3.5.1", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag2Hardware", "2.5.0", "RichiestaQueryChiamateAperte250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag3Hardware", "3.0.1", "RichiestaQueryChiamateAperte250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag2Hardware", "3.5.0", "RichiestaQueryChiamateAperte350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag3Hardware", "3.5.1", "RichiestaQueryChiamateAperte351", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag2Hardware", "2.5.0", "RichiestaQueryChiamateChiuse250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag3Hardware", "3.0.3", "RichiestaQueryChiamateChiuse250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag2Hardware", "3.5.1", "RichiestaQueryChiamateChiuse351", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag2Hardware", "2.5.0", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag3Hardware", "3.0.0", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag2Hardware", "3.0.2", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag3Hardware", "3.5.0", "RichiestaQueryHardware350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Flag2Hardware", "3.0.1", "RichiestaQueryElencoHardwareSistemi250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Flag3Hardware", "3.5.1", "RichiestaQueryElencoHardwareSistemi350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoComponentiHardware", "Flag2Hardware", "3.5.0", "RichiestaQueryElencoHardwareComponenti350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoApplicazioni", "Flag3Hardware", "3.0.2", "RichiestaQueryElencoSoftwareApplicazioni250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetServiziElencoServizi", "Flag2Hardware", "3.5.1", "RichiestaQueryElencoServizi350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetAmministratoriLocaliElencoAmministratori", "Flag3Hardware", "3.5.0", "RichiestaQueryElencoAmministratoriLocali350", 1)>
     Public Sub VoceAgisceSulNodo(Voce As String, Tipo As String, Versione As String, Atteso As String, Risposta As Integer)
         ConAlbero(Sub(Struttura)
                       Dim Sollevati = Eventi(Struttura)

@@ -102,7 +102,7 @@ Partial Public Class Asset
                             ' Child tags copy the parent's server, database, configuration,
                             ' version and organization, so the child can open its own connection
                             ' later.
-                            NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.FlagHardware)
+                            NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Flag2Hardware)
 
                             NodoFiglio.Tag.NomeServer = Server
                             NodoFiglio.Tag.NomeDataBase = DataBase
@@ -133,7 +133,7 @@ Partial Public Class Asset
                             If NodoAggiornato = False Then
                                 '-----------------------------------------------------------------------------------
                                 NodoFiglio = NodoPadre.Nodes.Add(DescrizioneFlag2Hardware)
-                                NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.FlagHardware)
+                                NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Flag2Hardware)
 
                                 NodoFiglio.Tag.NomeServer = Server
                                 NodoFiglio.Tag.NomeDataBase = DataBase
@@ -378,7 +378,7 @@ Partial Public Class Asset
 
                                     '-----------------------------------------------------------------------------------
                                     NodoFiglio = NodoPadre.Nodes.Add(DescrizioneFlag2Hardware)
-                                    NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.FlagHardware)
+                                    NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Flag2Hardware)
 
                                     NodoFiglio.Tag.NomeServer = Server
                                     NodoFiglio.Tag.NomeDataBase = DataBase
@@ -408,7 +408,7 @@ Partial Public Class Asset
                                     If NodoAggiornato = False Then
                                         '-----------------------------------------------------------------------------------
                                         NodoFiglio = NodoPadre.Nodes.Add(DescrizioneFlag2Hardware)
-                                        NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.FlagHardware)
+                                        NodoFiglio.Tag = New TipoNodo(TipoNodoAlberoStruttura.Flag2Hardware)
 
                                         NodoFiglio.Tag.NomeServer = Server
                                         NodoFiglio.Tag.NomeDataBase = DataBase

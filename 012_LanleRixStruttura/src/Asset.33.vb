@@ -106,7 +106,7 @@ Partial Public Class Asset
 
                             TN = NodoPadre.Nodes.Add(DescrizioneFlag3Hardware)
 
-                            TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.FlagHardware)
+                            TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Flag3Hardware)
 
                             TN.Tag.NomeServer = NomeServer
                             TN.Tag.NomeDataBase = NomeDataBase
@@ -137,7 +137,7 @@ Partial Public Class Asset
 
                                 TN = NodoPadre.Nodes.Add(DescrizioneFlag3Hardware)
 
-                                TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.FlagHardware)
+                                TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Flag3Hardware)
 
                                 TN.Tag.NomeServer = NomeServer
                                 TN.Tag.NomeDataBase = NomeDataBase
@@ -390,7 +390,7 @@ Partial Public Class Asset
 
                                     TN = NodoPadre.Nodes.Add(DescrizioneFlag3Hardware)
 
-                                    TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.FlagHardware)
+                                    TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Flag3Hardware)
 
                                     TN.Tag.NomeServer = NomeServer
                                     TN.Tag.NomeDataBase = NomeDataBase
@@ -416,7 +416,7 @@ Partial Public Class Asset
 
                                         TN = NodoPadre.Nodes.Add(DescrizioneFlag3Hardware)
 
-                                        TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.FlagHardware)
+                                        TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Flag3Hardware)
 
                                         TN.Tag.NomeServer = NomeServer
                                         TN.Tag.NomeDataBase = NomeDataBase

@@ -340,6 +340,10 @@ Partial Public Class Asset
                 Elimina = Sub() Procedure.SPFlag3ServizioEnterpriseElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag3ServizioEnterprise)
             Case TipoNodoAlberoStruttura.Flag1Hardware
                 Elimina = Sub() Procedure.SPFlag1HardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1Hardware)
+            Case TipoNodoAlberoStruttura.Flag2Hardware
+                Elimina = Sub() Procedure.SPFlag2HardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag2Hardware)
+            Case TipoNodoAlberoStruttura.Flag3Hardware
+                Elimina = Sub() Procedure.SPFlag3HardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag3Hardware)
             Case TipoNodoAlberoStruttura.Flag1Postazione
                 Elimina = Sub() Procedure.SPFlag1PostazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1Postazione)
             Case TipoNodoAlberoStruttura.Flag2Postazione
