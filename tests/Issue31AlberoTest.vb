@@ -119,6 +119,10 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("Room", "3.0.0", "Postazione")>
     <Xunit.InlineData("Room", "2.5.0", "Postazione")>
     <Xunit.InlineData("Postazione", "3.5.1", "Hardware")>
+    <Xunit.InlineData("ModuliStampaServizi", "3.5.1", "ModuliStampaSconosciuto")>
+    <Xunit.InlineData("ModuliStampaFattureAcquisto", "3.5.1", "PAGINA_BolleStampa")>
+    <Xunit.InlineData("LocalToolsModuliStampaTicketSupportoModuliGenerici", "3.5.1", "ModuloStampaBollaEntrataMerce")>
+    <Xunit.InlineData("ModuloStampaBollaEntrataMerce", "3.5.1", "PAGINA_BolleStampa")>
     Public Sub AggiornaRicaricaIlNodo(Radice As String, Versione As String, Figlio As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Radice, Versione)
@@ -147,6 +151,10 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("TipoHdw", "3.5.1")>
     <Xunit.InlineData("TipoPost", "3.5.1")>
     <Xunit.InlineData("Estensioni", "3.5.1")>
+    <Xunit.InlineData("ModuliStampaTicketAssetGeneric", "3.5.1")>
+    <Xunit.InlineData("ModuliStampaEtichette", "3.0.2")>
+    <Xunit.InlineData("LocalToolsModuliStampaElementiAssetModuliPerPostazioni", "3.5.1")>
+    <Xunit.InlineData("ModuloStampaSottoConto", "3.5.1")>
     Public Sub NuovoCreaNellaCartella(Cartella As String, Versione As String)
         ConAlbero(Sub(Struttura) Xunit.Assert.NotEmpty(Clic(Nodo(Struttura.Albero.Nodes, Cartella, Versione), "CTMenuStripAssetNuovo")))
     End Sub
@@ -159,6 +167,7 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("GruppoSupporto", "3.0.0")>
     <Xunit.InlineData("TipoCentroCosto", "3.5.1")>
     <Xunit.InlineData("Flag3Hardware", "3.0.2")>
+    <Xunit.InlineData("PAGINA_Report", "3.5.1")>
     Public Sub RinominaScriveIlNuovoNome(Voce As String, Versione As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Voce, Versione)

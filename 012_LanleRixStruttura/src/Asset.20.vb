@@ -130,8 +130,14 @@ Partial Public Class Asset
                      TipoNodoAlberoStruttura.CartellaPagineModuliStampaFlag3, _
                      TipoNodoAlberoStruttura.CartellaPagineModuliStampaLinguaggio, _
                      TipoNodoAlberoStruttura.CartellaPagineModuliStampaTipoSistemaOperativo, _
-                     TipoNodoAlberoStruttura.CartellaPagineModuliStampaVersioneSistemaOperativo
+                     TipoNodoAlberoStruttura.CartellaPagineModuliStampaVersioneSistemaOperativo, _
+                     TipoNodoAlberoStruttura.PAGINA_BolleStampa, TipoNodoAlberoStruttura.PAGINA_ModuliStampaFatture, _
+                     TipoNodoAlberoStruttura.PAGINA_OfferteStampa, TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa, _
+                     TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa, TipoNodoAlberoStruttura.PAGINA_PreventiviStampa, _
+                     TipoNodoAlberoStruttura.PAGINA_Report
 
+                    ' The page loader gives global and local pages the same PAGINA_ kinds; a page
+                    ' of a global module carries GUID_NULLO as its organisation.
                     Dim SIDOrganizzazione As Guid = NodoStruttura.Tag.SIDOrganizzazione
                     Dim SIDModuloStampa As Guid = NodoStruttura.Tag.SIDModuloStampa
                     Dim SIDPagina As Guid = NodoStruttura.Tag.SIDPagina
