@@ -123,6 +123,8 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("ModuliStampaFattureAcquisto", "3.5.1", "PAGINA_BolleStampa")>
     <Xunit.InlineData("LocalToolsModuliStampaTicketSupportoModuliGenerici", "3.5.1", "ModuloStampaBollaEntrataMerce")>
     <Xunit.InlineData("ModuloStampaBollaEntrataMerce", "3.5.1", "PAGINA_BolleStampa")>
+    <Xunit.InlineData("GruppoDiOggetti", "3.5.1", "TNAS_Hardware")>
+    <Xunit.InlineData("RuoloTecnico", "3.0.2", "PostazioneDinamica")>
     Public Sub AggiornaRicaricaIlNodo(Radice As String, Versione As String, Figlio As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Radice, Versione)

@@ -56,10 +56,10 @@ Partial Public Class FormRicercaElementi350
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
                     ' No page is removed here, so every page left by the edition stays available.
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom
+                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom, TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
                         ' Location nodes drop the supplier search; hardware and workstation
                         ' searches stay scoped to the location SIDs.
                         TabPageFornitori.Dispose()
@@ -85,10 +85,10 @@ Partial Public Class FormRicercaElementi350
                     Case 2 To 6
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoFornitore
+                    Case TipoNodoAlberoStruttura.NodoFornitore, TipoNodoAlberoStruttura.Fornitore
                         ' For a supplier node only Ticket and Contratti remain, since
                         ' ServiziEnterprise is already gone above.
                         TabPageHardware.Dispose()
@@ -96,7 +96,7 @@ Partial Public Class FormRicercaElementi350
                         TabPageFornitori.Dispose()
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoFornitore(SIDOrganizzazioneAmbito_internal, SIDFornitoreAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom
+                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom, TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
                         TabPageFornitori.Dispose()
                         TabPageContratti.Dispose()
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
@@ -118,7 +118,7 @@ Partial Public Class FormRicercaElementi350
                     Case 2 To 6
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
                     Case TipoNodoAlberoStruttura.NodoServizio
@@ -130,7 +130,7 @@ Partial Public Class FormRicercaElementi350
                         TabPageContratti.Dispose()
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoServizioEnterprise(SIDOrganizzazioneAmbito_internal, SIDGruppoDiServiziAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoFornitore
+                    Case TipoNodoAlberoStruttura.NodoFornitore, TipoNodoAlberoStruttura.Fornitore
                         ' Same result as the Enterprise supplier case: Ticket and Contratti
                         ' remain.
                         TabPageHardware.Dispose()
@@ -139,7 +139,7 @@ Partial Public Class FormRicercaElementi350
                         TabPageFornitori.Dispose()
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoFornitore(SIDOrganizzazioneAmbito_internal, SIDFornitoreAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom
+                    Case TipoNodoAlberoStruttura.NodoArea, TipoNodoAlberoStruttura.NodoSito, TipoNodoAlberoStruttura.NodoBuilding, TipoNodoAlberoStruttura.NodoPiano, TipoNodoAlberoStruttura.NodoRoom, TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
                         TabPageServiziEnterprise.Dispose()
                         TabPageFornitori.Dispose()
                         TabPageContratti.Dispose()

@@ -60,7 +60,7 @@ Partial Public Class FormRicercaElementi351
 
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
 
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
@@ -68,7 +68,8 @@ Partial Public Class FormRicercaElementi351
                         TipoNodoAlberoStruttura.NodoSito, _
                         TipoNodoAlberoStruttura.NodoBuilding, _
                         TipoNodoAlberoStruttura.NodoPiano, _
-                        TipoNodoAlberoStruttura.NodoRoom
+                        TipoNodoAlberoStruttura.NodoRoom, _
+                        TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
 
                         TabPageFornitori.Dispose()
 
@@ -98,13 +99,13 @@ Partial Public Class FormRicercaElementi351
 
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
 
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
                     ' A supplier node limits the scope to that supplier within its organization.
                     ' Ticket and Contratti are the only tabs left.
-                    Case TipoNodoAlberoStruttura.NodoFornitore
+                    Case TipoNodoAlberoStruttura.NodoFornitore, TipoNodoAlberoStruttura.Fornitore
 
 
                         TabPageHardware.Dispose()
@@ -116,7 +117,8 @@ Partial Public Class FormRicercaElementi351
                         TipoNodoAlberoStruttura.NodoSito, _
                         TipoNodoAlberoStruttura.NodoBuilding, _
                         TipoNodoAlberoStruttura.NodoPiano, _
-                        TipoNodoAlberoStruttura.NodoRoom
+                        TipoNodoAlberoStruttura.NodoRoom, _
+                        TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
 
                         TabPageFornitori.Dispose()
                         TabPageContratti.Dispose()
@@ -143,7 +145,7 @@ Partial Public Class FormRicercaElementi351
 
                         TextBoxAmbitoRicerca.Text = My.Resources.Tutto_il_database
 
-                    Case TipoNodoAlberoStruttura.NodoOrganizzazione
+                    Case TipoNodoAlberoStruttura.NodoOrganizzazione, TipoNodoAlberoStruttura.Organizzazione
 
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoOggettoHardwareOPostazione(SIDOrganizzazioneAmbito_internal, SIDAreaAmbito_internal, SIDSitoAmbito_internal, SIDBuildingAmbito_internal, SIDPianoAmbito_internal, SIDRoomAmbito_internal, SIDPostazioneAmbito_internal)
 
@@ -155,7 +157,7 @@ Partial Public Class FormRicercaElementi351
                         TabPageContratti.Dispose()
                         TextBoxAmbitoRicerca.Text = RisolviStringaAmbitoServizioEnterprise(SIDOrganizzazioneAmbito_internal, SIDGruppoDiServiziAmbito_internal)
 
-                    Case TipoNodoAlberoStruttura.NodoFornitore
+                    Case TipoNodoAlberoStruttura.NodoFornitore, TipoNodoAlberoStruttura.Fornitore
 
                         TabPageHardware.Dispose()
                         TabPagePostazioni.Dispose()
@@ -167,7 +169,8 @@ Partial Public Class FormRicercaElementi351
                         TipoNodoAlberoStruttura.NodoSito, _
                         TipoNodoAlberoStruttura.NodoBuilding, _
                         TipoNodoAlberoStruttura.NodoPiano, _
-                        TipoNodoAlberoStruttura.NodoRoom
+                        TipoNodoAlberoStruttura.NodoRoom, _
+                        TipoNodoAlberoStruttura.Sito, TipoNodoAlberoStruttura.Building, TipoNodoAlberoStruttura.Piano, TipoNodoAlberoStruttura.Room
 
                         TabPageServiziEnterprise.Dispose()
                         TabPageFornitori.Dispose()

@@ -1182,7 +1182,7 @@ Public Enum TipoNodoAlberoStruttura
     HardwareGlobale = Struttura
     HardwareGlobaleAttivo = 1064
     HardwareGlobaleCompleto = 1065
-    HardwareGruppoDiOggetti = 1066
+    HardwareGruppoDiOggetti = TNAS_Hardware
     HardwareHardwareManufacturer = Produttore
     HardwareHardwareType = TipoHardware
     HardwarePath = 1069
@@ -1456,7 +1456,7 @@ Public Enum TipoNodoAlberoStruttura
     Nodo_Workstation_list_approved_350 = 1337
     Nodo_Workstation_list_waiting_approval_350 = 1338
     NodoAccessoNegato = 1339
-    NodoArea = 1340
+    NodoArea = Area
     NodoAreaFunzionale = 1341
     NodoBuilding = 1342
     NodoCategoriaPostazioni_IN_DB_MODELLO = 1343
@@ -1728,7 +1728,7 @@ Public Enum TipoNodoAlberoStruttura
     PostazioneHardware_Filtro1 = TipoFlag1Post
     PostazioneHardware_Filtro2 = TipoFlag2Post
     PostazioneHardware_Filtro3 = TipoFlag3Post
-    PostazioneRuoloTecnico = 1612
+    PostazioneRuoloTecnico = PostazioneDinamica
     PostazioneScarico = 1613
     PostazioneScarico250 = Scarico
     PostazioneScaricoAnno = 1615

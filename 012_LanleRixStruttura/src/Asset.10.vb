@@ -160,7 +160,7 @@ Partial Public Class Asset : Inherits UserControl
 
         Select Case TipoCorrente
 
-            Case TipoNodoAlberoStruttura.NodoOggettoHardware
+            Case TipoNodoAlberoStruttura.NodoOggettoHardware, TipoNodoAlberoStruttura.Hardware
                 AggiornaNodoOggettoHardware250(Nodo)
 
             Case TipoNodoAlberoStruttura.NodoPostazione
