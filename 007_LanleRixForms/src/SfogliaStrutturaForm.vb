@@ -43,7 +43,7 @@ Partial Public Class SfogliaStruttura
         Select Case TipoNodoSelezionato
             '*******************************
             ' ORGANIZZAZIONE
-            Case TipoNodoAlberoStruttura.ORGANIZZAZIONE
+            Case TipoNodoAlberoStruttura.ORGANIZZAZIONE, TipoNodoAlberoStruttura.NODO_ORGANIZZAZIONI
                 ' Each save passes the full chain of ancestor SIDs, from the organisation down to
                 ' the node itself. A ROOM needs six, so the Tag of a deeper node must carry all of
                 ' them.
@@ -203,7 +203,7 @@ Partial Public Class SfogliaStruttura
         Select Case TipoNodoSelezionato
             '*******************************
             ' ORGANIZZAZIONE
-            Case TipoNodoAlberoStruttura.ORGANIZZAZIONE
+            Case TipoNodoAlberoStruttura.ORGANIZZAZIONE, TipoNodoAlberoStruttura.NODO_ORGANIZZAZIONI
                 ' An organisation loads its areas only in these four workstation and hardware
                 ' search modes. In any other mode, expanding it loads nothing here.
                 If TipoRicercaCorrente_internal = TipoRicerca.TRASFERISCI_POSTAZIONE Or
