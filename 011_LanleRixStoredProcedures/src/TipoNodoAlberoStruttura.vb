@@ -1464,10 +1464,10 @@ Public Enum TipoNodoAlberoStruttura
     NodoContratto = ContrattoPredefinito
     NodoContrattoTipoCopertura = 1346
     NodoContrattoTipoPrioritàAutorizzata = 1347
-    NodoDatabase = 1348
-    NodoDatabaseConVersioneIncompleta = 1349
-    NodoDatabaseIncompatibile = 1350
-    NodoDatabaseSconosciuto = 1351
+    NodoDatabase = ServerAggiornato
+    NodoDatabaseConVersioneIncompleta = ServerAggiornabile
+    NodoDatabaseIncompatibile = ServerInaccessibile
+    NodoDatabaseSconosciuto = ServerNonSupportato
     NodoDinamicoOrganizzazione = 1352
     NodoDocumentoOggettoHardware = 1353
     NodoDocumentoPostazione = 1354
@@ -2483,9 +2483,9 @@ Public Enum TipoNodoAlberoStruttura
     TNAS_CENTROCOSTO = TipoCentroCosto
     TNAS_CENTROSUBCOSTO = CentroSubCosto
     TNAS_CENTROSUBSUBCOSTO = CentroSubSubCosto
-    TNAS_DataBaseConnesso = 2367
-    TNAS_DataBaseDisconesso = 2368
-    TNAS_DataBaseNonTrustworthy = 2369
+    TNAS_DataBaseConnesso = ServerAggiornato
+    TNAS_DataBaseDisconesso = ServerNonSupportato
+    TNAS_DataBaseNonTrustworthy = ServerAggiornabile
     TNAS_FLAG1_POSTAZIONE = Flag1Postazione
     TNAS_FLAG2_POSTAZIONE = Flag2Postazione
     TNAS_FLAG3_POSTAZIONE = Flag3Postazione
@@ -2502,7 +2502,7 @@ Public Enum TipoNodoAlberoStruttura
     TNAS_ROOM = Room
     TNAS_ROOM_INGRESSO = PostIngresso
     TNAS_ROOM_USCITA = PostUscita
-    TNAS_ServerNonDisponibile = 2386
+    TNAS_ServerNonDisponibile = ServerInaccessibile
     TNAS_SITO = Sito
     TNAS_TIPOGRUPPOSUPPORTO_I = TipoGruppoSupporto1
     TNAS_TIPOGRUPPOSUPPORTO_II = TipoGruppoSupporto2
