@@ -119,6 +119,12 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("Room", "3.0.0", "Postazione")>
     <Xunit.InlineData("Room", "2.5.0", "Postazione")>
     <Xunit.InlineData("Postazione", "3.5.1", "Hardware")>
+    <Xunit.InlineData("ModuliStampaServizi", "3.5.1", "ModuliStampaSconosciuto")>
+    <Xunit.InlineData("ModuliStampaFattureAcquisto", "3.5.1", "PAGINA_BolleStampa")>
+    <Xunit.InlineData("LocalToolsModuliStampaTicketSupportoModuliGenerici", "3.5.1", "ModuloStampaBollaEntrataMerce")>
+    <Xunit.InlineData("ModuloStampaBollaEntrataMerce", "3.5.1", "PAGINA_BolleStampa")>
+    <Xunit.InlineData("GruppoDiOggetti", "3.5.1", "TNAS_Hardware")>
+    <Xunit.InlineData("RuoloTecnico", "3.0.2", "PostazioneDinamica")>
     Public Sub AggiornaRicaricaIlNodo(Radice As String, Versione As String, Figlio As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Radice, Versione)
@@ -147,6 +153,10 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("TipoHdw", "3.5.1")>
     <Xunit.InlineData("TipoPost", "3.5.1")>
     <Xunit.InlineData("Estensioni", "3.5.1")>
+    <Xunit.InlineData("ModuliStampaTicketAssetGeneric", "3.5.1")>
+    <Xunit.InlineData("ModuliStampaEtichette", "3.0.2")>
+    <Xunit.InlineData("LocalToolsModuliStampaElementiAssetModuliPerPostazioni", "3.5.1")>
+    <Xunit.InlineData("ModuloStampaSottoConto", "3.5.1")>
     Public Sub NuovoCreaNellaCartella(Cartella As String, Versione As String)
         ConAlbero(Sub(Struttura) Xunit.Assert.NotEmpty(Clic(Nodo(Struttura.Albero.Nodes, Cartella, Versione), "CTMenuStripAssetNuovo")))
     End Sub
@@ -158,6 +168,8 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("ModelloHardware", "2.5.0")>
     <Xunit.InlineData("GruppoSupporto", "3.0.0")>
     <Xunit.InlineData("TipoCentroCosto", "3.5.1")>
+    <Xunit.InlineData("Flag3Hardware", "3.0.2")>
+    <Xunit.InlineData("PAGINA_Report", "3.5.1")>
     Public Sub RinominaScriveIlNuovoNome(Voce As String, Versione As String)
         ConAlbero(Sub(Struttura)
                       Dim N As TreeNode = Nodo(Struttura.Albero.Nodes, Voce, Versione)
@@ -222,6 +234,24 @@ Public Class Issue31AlberoTest
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1", "RichiestaQueryGraficoBacklogTicket", 1)>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "Valutazione", "3.5.1", "RichiestaQueryGraficoValutazioneTicket", 1)>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GrafSupportoSLA", "3.0.2", "FormSceltaFraTempiPerGraficoSLA", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElimina", "Flag2Hardware", "3.5.1", "MessageBoxForm", 2)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag2Hardware", "2.5.0", "RichiestaQueryChiamateAperte250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag3Hardware", "3.0.1", "RichiestaQueryChiamateAperte250", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag2Hardware", "3.5.0", "RichiestaQueryChiamateAperte350", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Flag3Hardware", "3.5.1", "RichiestaQueryChiamateAperte351", 0)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag2Hardware", "2.5.0", "RichiestaQueryChiamateChiuse250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag3Hardware", "3.0.3", "RichiestaQueryChiamateChiuse250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Flag2Hardware", "3.5.1", "RichiestaQueryChiamateChiuse351", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag2Hardware", "2.5.0", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag3Hardware", "3.0.0", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag2Hardware", "3.0.2", "RichiestaQueryHardware250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiOvunque", "Flag3Hardware", "3.5.0", "RichiestaQueryHardware350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Flag2Hardware", "3.0.1", "RichiestaQueryElencoHardwareSistemi250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoSistemiHardware", "Flag3Hardware", "3.5.1", "RichiestaQueryElencoHardwareSistemi350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetHardwareElencoComponentiHardware", "Flag2Hardware", "3.5.0", "RichiestaQueryElencoHardwareComponenti350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetSoftwareElencoApplicazioni", "Flag3Hardware", "3.0.2", "RichiestaQueryElencoSoftwareApplicazioni250", 1)>
+    <Xunit.InlineData("CTMenuStripAssetServiziElencoServizi", "Flag2Hardware", "3.5.1", "RichiestaQueryElencoServizi350", 1)>
+    <Xunit.InlineData("CTMenuStripAssetAmministratoriLocaliElencoAmministratori", "Flag3Hardware", "3.5.0", "RichiestaQueryElencoAmministratoriLocali350", 1)>
     Public Sub VoceAgisceSulNodo(Voce As String, Tipo As String, Versione As String, Atteso As String, Risposta As Integer)
         ConAlbero(Sub(Struttura)
                       Dim Sollevati = Eventi(Struttura)
