@@ -77,21 +77,7 @@ Public Class Issue31AlberoTest
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
     Private Shared Sub ConAlbero(Prova As Action(Of Asset))
         ' The browse window of the transfers saves its size here; put back as it was.
-        Const CHIAVE As String = "Software\GarbeVo\DimensioneFinestre\FinestraSfogliaStruttura"
-        Dim Salvati As Dictionary(Of String, Object) = Nothing
-        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE)
-            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(V) V, Function(V) K.GetValue(V))
-        End Using
-        Try
-            ConAlberoMostrato(Prova)
-        Finally
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-            If Salvati IsNot Nothing Then
-                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CHIAVE)
-                    For Each V In Salvati : K.SetValue(V.Key, V.Value) : Next
-                End Using
-            End If
-        End Try
+        ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraSfogliaStruttura", Sub() ConAlberoMostrato(Prova))
     End Sub
 
     Private Shared Sub ConAlberoMostrato(Prova As Action(Of Asset))

@@ -49,12 +49,7 @@ Public Class Issue32Test
     ''' </summary>
     <Xunit.Fact>
     Public Sub LogModificheAbilitaAggiungiSoloPerGliElenchiCheAggiungono()
-        Const CHIAVE As String = "Software\GarbeVo\DimensioneFinestre\FinestraLog"
-        Dim Salvati As Dictionary(Of String, Object) = Nothing
-        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE)
-            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
-        End Using
-        Try
+        ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraLog", Sub()
             ' The failed connection's message boxes are closed; the log window is read once shown, then closed.
             Dim Abilitato = Function(Apri As Action(Of LanleRix.Forms.FormLogModifiche)) As Boolean
                                 Dim Stato As Boolean
@@ -72,14 +67,7 @@ Public Class Issue32Test
                             End Function
             Xunit.Assert.False(Abilitato(Sub(F) F.ShowDialogConDatiModificheHardware("np:nessuno", "LanleRix", 1, Guid.NewGuid, Guid.NewGuid)))
             Xunit.Assert.True(Abilitato(Sub(F) F.ShowDialogConDatiElencoWorkinfo("np:nessuno", "LanleRix", 1, Guid.NewGuid, Guid.NewGuid, 2024, 1)))
-        Finally
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-            If Salvati IsNot Nothing Then
-                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CHIAVE)
-                    For Each Valore In Salvati : K.SetValue(Valore.Key, Valore.Value) : Next
-                End Using
-            End If
-        End Try
+        End Sub)
     End Sub
 
 End Class

@@ -176,11 +176,6 @@ Public Class Issue33HardwareCardTest
     ' size is still saved on closing (under the test user's key, put back afterwards).
     <Xunit.Fact>
     Public Sub ListaModificheSegueL_AltezzaDellaFinestra()
-        Const CHIAVE As String = "Software\GarbeVo\DimensioneFinestre\FinestraLog"
-        Dim Salvati As Dictionary(Of String, Object) = Nothing
-        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CHIAVE)
-            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
-        End Using
         Dim Finestra As New FormLogModifiche
         Dim Crescita, Scarto, Altezza As Integer
         AddHandler Finestra.Shown, Sub() Finestra.BeginInvoke(New MethodInvoker(
@@ -194,19 +189,12 @@ Public Class Issue33HardwareCardTest
                 Altezza = Finestra.Height
                 Finestra.Close()
             End Sub))
-        Try
+        ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraLog", Sub()
             Rispondendo(Sub() Finestra.ShowDialogConDatiModifichePostazione(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid))
             Xunit.Assert.Equal(150, Crescita)
             Xunit.Assert.Equal(0, Scarto)
             Xunit.Assert.Equal(Altezza, New LanleRix.Registry.ChiaviRegistro().FinestraLog_Height)
-        Finally
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-            If Salvati IsNot Nothing Then
-                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CHIAVE)
-                    For Each Valore In Salvati : K.SetValue(Valore.Key, Valore.Value) : Next
-                End Using
-            End If
-        End Try
+        End Sub)
     End Sub
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The HKLM software roots the parts' code picks (Mono keeps HKLM in files), shared by the tests that seed
-''' and remove the connectors' keys.
+''' and remove the connectors' keys, and the putting back of a test user's key a test changes.
 ''' </summary>
 Friend Module RegistroDiProva
 
@@ -15,5 +15,23 @@ Friend Module RegistroDiProva
         Dim Wow = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\wow6432node", True)
         Return If(Wow, Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software"))
     End Function
+
+    ''' <summary>Runs Prova, then puts the values of the test user's key Chiave back as they were (or removes it).</summary>
+    Sub ConChiaveRipristinata(Chiave As String, Prova As Action)
+        Dim Salvati As Dictionary(Of String, Object) = Nothing
+        Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Chiave)
+            If K IsNot Nothing Then Salvati = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
+        End Using
+        Try
+            Prova()
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Chiave, False)
+            If Salvati IsNot Nothing Then
+                Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Chiave)
+                    For Each Valore In Salvati : K.SetValue(Valore.Key, Valore.Value) : Next
+                End Using
+            End If
+        End Try
+    End Sub
 
 End Module
