@@ -97,7 +97,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     ' keep every entry disabled. Each node's Tag is read late bound and must
                     ' expose TipoNodo, otherwise this Select fails.
                     Case TipoNodoAlberoStruttura.ServerDB
-                    Case TipoNodoAlberoStruttura.Fornitore
+                    Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.ElencoTipiProblema2Fornitori, TipoNodoAlberoStruttura.Struttura, TipoNodoAlberoStruttura.TipoProblema3FornitoreContrattoAutorizzato
                         'Verifica di aver selezionato un fornitore globale
                         Select Case CType(TN.Tag.SIDFornitore, System.Guid)
                             ' A supplier node with a real SIDFornitore offers only Add, which
@@ -113,7 +113,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     ' Contract nodes, and the contract priority and coverage leaves below them,
                     ' offer only Remove. The matching branches of the remove handler read their
                     ' SIDs from the Tag.
-                    Case TipoNodoAlberoStruttura.Contratto
+                    Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContratti, TipoNodoAlberoStruttura.SupportoEsterno_Contratto350Predefinito, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblema
                         'Attiva il menu per la rimozione
                         ContextMenuStripFornitoriContrattiRimuovi.Enabled = True
                     Case TipoNodoAlberoStruttura.DefinizioneDominio
@@ -132,20 +132,20 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     Case TipoNodoAlberoStruttura.TipoRegola
                     ' Problem-type nodes of any level are the only ones given Refresh. This
                     ' matches the Aggiorna handler, which reloads only these three types.
-                    Case TipoNodoAlberoStruttura.TipoProblema, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3
+                    Case TipoNodoAlberoStruttura.TipoProblema, TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.TipoProblema3, TipoNodoAlberoStruttura.RadiceTipiProblema1Fornitori, TipoNodoAlberoStruttura.RadiceFornitoriAutorizzatiTipiProblema2, TipoNodoAlberoStruttura.TipoNodo_TipiProblema3
                         'Attivo il pulsante per l'aggiunta
                         ContextMenuStripFornitoriContrattiAggiungi.Enabled = True
                         ContextMenuStripFornitoriContrattiAggiorna.Enabled = True
-                    Case TipoNodoAlberoStruttura.TipoPriorità
+                    Case TipoNodoAlberoStruttura.TipoPriorità, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContrattiTipiPriorità, TipoNodoAlberoStruttura.SupportoEsterno_PrioritàTipiProblema350, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblemaTipoPriorità
                         'Attivo il pulsante per l'aggiunta
                         ContextMenuStripFornitoriContrattiAggiungi.Enabled = True
-                    Case TipoNodoAlberoStruttura.ContrattoTipoPriorità
+                    Case TipoNodoAlberoStruttura.ContrattoTipoPriorità, TipoNodoAlberoStruttura.NodoContrattoTipoPrioritàAutorizzata, TipoNodoAlberoStruttura.contrattoTipiprioritàAutorizzati
                         'Attiva il menu per la rimozione
                         ContextMenuStripFornitoriContrattiRimuovi.Enabled = True
-                    Case TipoNodoAlberoStruttura.TipoCopertura
+                    Case TipoNodoAlberoStruttura.TipoCopertura, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContrattiTipiCopertura, TipoNodoAlberoStruttura.SupportoEsterno_CoperturaTipiProblema350, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoCopertura
                         'Attivo il pulsante per l'aggiunta
                         ContextMenuStripFornitoriContrattiAggiungi.Enabled = True
-                    Case TipoNodoAlberoStruttura.ContrattoTipoCopertura
+                    Case TipoNodoAlberoStruttura.ContrattoTipoCopertura, TipoNodoAlberoStruttura.NodoContrattoTipoCopertura, TipoNodoAlberoStruttura.TipoNodo_TipiCopertura, TipoNodoAlberoStruttura.TipoProblema3FornitoreContrattoTipoCopertura
                         'Attivo il pulsante per la rimozione
                         ContextMenuStripFornitoriContrattiRimuovi.Enabled = True
                 End Select
@@ -275,7 +275,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             Case TipoNodoAlberoStruttura.Gruppo
 
-            Case TipoNodoAlberoStruttura.TipoProblema
+            Case TipoNodoAlberoStruttura.TipoProblema, TipoNodoAlberoStruttura.RadiceTipiProblema1Fornitori
 
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoAutorizzato
@@ -294,7 +294,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                 'Ricarica l'albero
                 CaricaTipiProblema1FornitoriAutorizzati(NOD)
 
-            Case TipoNodoAlberoStruttura.TipoProblema2
+            Case TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.RadiceFornitoriAutorizzatiTipiProblema2
 
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoAutorizzato
@@ -313,7 +313,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                 'Ricarica l'albero
                 CaricaTipiProblema2FornitoriAutorizzati(NOD)
 
-            Case TipoNodoAlberoStruttura.TipoProblema3
+            Case TipoNodoAlberoStruttura.TipoProblema3, TipoNodoAlberoStruttura.TipoNodo_TipiProblema3
 
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoAutorizzato
@@ -332,7 +332,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                 'Ricarica l'albero
                 CaricaTipiProblema3FornitoriAutorizzati(NOD)
 
-            Case TipoNodoAlberoStruttura.Fornitore
+            Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.ElencoTipiProblema2Fornitori, TipoNodoAlberoStruttura.Struttura, TipoNodoAlberoStruttura.TipoProblema3FornitoreContrattoAutorizzato
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoAutorizzato
                 ' Adding under a supplier is the only dialog call that passes a real SIDFornitore
@@ -363,7 +363,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     CaricaTipiProblema3FornitoriContrattiAutorizzati(NOD)
                 End If
 
-            Case TipoNodoAlberoStruttura.TipoPriorità
+            Case TipoNodoAlberoStruttura.TipoPriorità, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContrattiTipiPriorità, TipoNodoAlberoStruttura.SupportoEsterno_PrioritàTipiProblema350, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblemaTipoPriorità
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
                 SIDFornitore_ = CType(NOD.Tag.SIDFornitore, Guid)
@@ -392,7 +392,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     CaricaTipiProblema3FornitoriContrattiTipiPrioritàAutorizzati(NOD)
                 End If
 
-            Case TipoNodoAlberoStruttura.TipoCopertura
+            Case TipoNodoAlberoStruttura.TipoCopertura, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContrattiTipiCopertura, TipoNodoAlberoStruttura.SupportoEsterno_CoperturaTipiProblema350, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoCopertura
 
                 'Carica lo userform di gestione
                 Dim FRM As New FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
@@ -455,7 +455,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         Select Case TPN
             Case TipoNodoAlberoStruttura.ServerDB
 
-            Case TipoNodoAlberoStruttura.Fornitore
+            Case TipoNodoAlberoStruttura.Fornitore, TipoNodoAlberoStruttura.ElencoTipiProblema2Fornitori, TipoNodoAlberoStruttura.Struttura, TipoNodoAlberoStruttura.TipoProblema3FornitoreContrattoAutorizzato
                 ' A supplier node is removed with whatever SIDContratto its Tag holds, through the
                 ' same procedures used for a single contract.
                 SIDFornitore_ = CType(NOD.Tag.SIDFornitore, Guid)
@@ -547,7 +547,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             Case TipoNodoAlberoStruttura.TipoProblema3
 
-            Case TipoNodoAlberoStruttura.Contratto
+            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.ElencoTipiProblema2FornitoriContratti, TipoNodoAlberoStruttura.SupportoEsterno_Contratto350Predefinito, TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblema
                 ' Same removal as the supplier branch, chosen by the same level rule. It differs
                 ' only in how the node leaves the tree.
                 SIDFornitore_ = CType(NOD.Tag.SIDFornitore, Guid)
@@ -612,7 +612,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             ' Coverage and priority leaves are removed without the success message used for
             ' suppliers and contracts. The coverage SID comes from Tag.SIDCopertura.
-            Case TipoNodoAlberoStruttura.ContrattoTipoCopertura
+            Case TipoNodoAlberoStruttura.ContrattoTipoCopertura, TipoNodoAlberoStruttura.NodoContrattoTipoCopertura, TipoNodoAlberoStruttura.TipoNodo_TipiCopertura, TipoNodoAlberoStruttura.TipoProblema3FornitoreContrattoTipoCopertura
                 SIDFornitore_ = CType(NOD.Tag.SIDFornitore, Guid)
                 SIDContratto_ = CType(NOD.Tag.SIDContratto, Guid)
                 SIDTipoCopertura_ = CType(NOD.Tag.SIDCopertura, Guid)
@@ -669,7 +669,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             ' The priority SID comes from Tag.SIDPriorità. The procedure is chosen by problem
             ' level as in the branches above.
-            Case TipoNodoAlberoStruttura.ContrattoTipoPriorità
+            Case TipoNodoAlberoStruttura.ContrattoTipoPriorità, TipoNodoAlberoStruttura.NodoContrattoTipoPrioritàAutorizzata, TipoNodoAlberoStruttura.contrattoTipiprioritàAutorizzati
                 SIDFornitore_ = CType(NOD.Tag.SIDFornitore, Guid)
                 SIDContratto_ = CType(NOD.Tag.SIDContratto, Guid)
                 SIDPriorità_ = CType(NOD.Tag.SIDPriorità, Guid)
@@ -767,15 +767,15 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             Case TipoNodoAlberoStruttura.Gruppo
 
-            Case TipoNodoAlberoStruttura.TipoProblema
+            Case TipoNodoAlberoStruttura.TipoProblema, TipoNodoAlberoStruttura.RadiceTipiProblema1Fornitori
                 'Carica gli elementi associati ai tipi di problema livello 1
                 CaricaTipiProblema1FornitoriAutorizzati(NOD)
 
-            Case TipoNodoAlberoStruttura.TipoProblema2
+            Case TipoNodoAlberoStruttura.TipoProblema2, TipoNodoAlberoStruttura.RadiceFornitoriAutorizzatiTipiProblema2
                 'Carica gli elementi associati ai tipi di problema livello 2
                 CaricaTipiProblema2FornitoriAutorizzati(NOD)
 
-            Case TipoNodoAlberoStruttura.TipoProblema3
+            Case TipoNodoAlberoStruttura.TipoProblema3, TipoNodoAlberoStruttura.TipoNodo_TipiProblema3
                 'Carica gli elementi associati ai tipi di problema livello 3
                 CaricaTipiProblema3FornitoriAutorizzati(NOD)
 
