@@ -37,7 +37,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 ' fails here at run time.
                 TipoNodo = CType(pNode.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura)
                 Select Case TipoNodo
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTuttiTipiGruppoSupporto1_Autorizzato_Assegnazione, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO1_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.SiglaTipiProblema3Gruppi_Supporto_Autorizzati_Assegnamento_Tipi_Gruppo_Supporto_1
 
                         ' A type-group node with a real SID offers only Add. One whose SID is
                         ' GUID_NULLO offers only Remove, never both.
@@ -47,7 +47,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             Me.ContextMenuStripGruppiSupportoAutorizzatiAssegnazioneRimuovi.Enabled = True
                         End If
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_4, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO2_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.AlberoTipiGruppoSupporto_TipoGruppoSupporto2Totale
                         If CType(pNode.Tag.SIDTipoGruppoSupporto2, Guid) <> ModuloFunzioni.GUID_NULLO Then
                             Me.ContextMenuStripGruppiSupportoAutorizzatiAssegnazioneAggiungi.Enabled = True
                         Else
@@ -55,12 +55,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                         End If
                     ' Support-group nodes are leaves and only offer Remove. The Add handler's
                     ' Select has no branch for them.
-                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto
+                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_5, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.TreeViewGruppoSupportoAutorizzatoAssegnazione
                         Me.ContextMenuStripGruppiSupportoAutorizzatiAssegnazioneRimuovi.Enabled = True
 
                     ' Problem-type nodes at any of the three levels offer Add and Refresh, but
                     ' never Remove.
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3, StoredProcedures.TipoNodoAlberoStruttura.NodoRadice_NodoForm_GruppiSupportoAutorizzatiAssegnazione, StoredProcedures.TipoNodoAlberoStruttura.NodoRadice_TipoGruppoSupporto1Autorizzati, StoredProcedures.TipoNodoAlberoStruttura.NodoGruppiSupportoAutorizzatiAssegnazione
                         Me.ContextMenuStripGruppiSupportoAutorizzatiAssegnazioneAggiungi.Enabled = True
                         Me.ContextMenuStripGruppiSupportoAutorizzatiAssegnazioneAggiorna.Enabled = True
                     ' Any other node type leaves every item disabled.
@@ -101,7 +101,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 Me.TreeViewGruppiSupportoAutorizzatiChiusura.SelectedNode = pNode
                 TipoNodo = CType(pNode.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura)
                 Select Case TipoNodo
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TipiProblema3GruppiSupportoAutorizzatiChiusuraTipoNodo
 
                         If CType(pNode.Tag.SIDTipoGruppoSupporto1, Guid) <> ModuloFunzioni.GUID_NULLO Then
                             Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraAggiungi.Enabled = True
@@ -109,16 +109,16 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraRimuovi.Enabled = True
                         End If
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto2
                         If CType(pNode.Tag.SIDTipoGruppoSupporto2, Guid) <> ModuloFunzioni.GUID_NULLO Then
                             Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraAggiungi.Enabled = True
                         Else
                             Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraRimuovi.Enabled = True
                         End If
-                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto
+                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.ProblemaTipoGruppoSupportoAutorizzatoGruppoSupportoAutorizzato
                         Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraRimuovi.Enabled = True
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_2, StoredProcedures.TipoNodoAlberoStruttura.TreeViewRadiceTipiProblema3GruppiSupportoAutorizzatiChiusura
                         Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraAggiungi.Enabled = True
                         Me.ContextMenuStripGruppiSupportoAutorizzatiChiusuraAggiorna.Enabled = True
                     Case Else
@@ -157,7 +157,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 Me.TreeViewGruppiSupportoAutorizzatiApprovazione.SelectedNode = pNode
                 TipoNodo = CType(pNode.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura)
                 Select Case TipoNodo
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO1, StoredProcedures.TipoNodoAlberoStruttura.GruppoSupportoAutorizzatoApprovazioneGenitoreFiglio
 
                         If CType(pNode.Tag.SIDTipoGruppoSupporto1, Guid) <> ModuloFunzioni.GUID_NULLO Then
                             Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneAggiungi.Enabled = True
@@ -165,16 +165,16 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneRimuovi.Enabled = True
                         End If
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO2, StoredProcedures.TipoNodoAlberoStruttura.TIPONODO_TIPOGRUPPOSUPPORTO2
                         If CType(pNode.Tag.SIDTipoGruppoSupporto2, Guid) <> ModuloFunzioni.GUID_NULLO Then
                             Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneAggiungi.Enabled = True
                         Else
                             Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneRimuovi.Enabled = True
                         End If
-                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto
+                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.GruppoSupportoTipoProblema, StoredProcedures.TipoNodoAlberoStruttura.GruppoSupportoAutorizzatoApprovazioneTipoProblema
                         Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneRimuovi.Enabled = True
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3
+                    Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3, StoredProcedures.TipoNodoAlberoStruttura.ProblemaTipoGruppoSupportoAutorizzatoApprovazioneDettaglio
                         Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneAggiungi.Enabled = True
                         Me.ContextMenuStripGruppiSupportoAutorizzatiApprovazioneAggiorna.Enabled = True
                     Case Else
@@ -262,7 +262,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         TipoNodo = CType(pNodo.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura)
 
         Select Case TipoNodo
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1, StoredProcedures.TipoNodoAlberoStruttura.NodoRadice_NodoForm_GruppiSupportoAutorizzatiAssegnazione
                 ' Problem levels below the node's own level are passed as GUID_NULLO. For example,
                 ' a level-2 node passes TipoProblema1 and TipoProblema2, and GUID_NULLO for level
                 ' 3.
@@ -270,13 +270,13 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 ' The children are reloaded whether the dialog was confirmed or cancelled. No
                 ' dialog result is checked.
                 Me.CaricaTipiProblema1GruppiSupportoAutorizzatiAssegnazioneTipiGruppoSupporto1(pNodo)
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2, StoredProcedures.TipoNodoAlberoStruttura.NodoRadice_TipoGruppoSupporto1Autorizzati
                 pForm.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_inherited, Me.SIDTipoProblema2_inherited, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO, False, ModuloFunzioni.GUID_NULLO, False)
                 Me.CaricaTipiProblema2GruppiSupportoAutorizzatiAssegnazioneTipiGruppoSupporto1(pNodo)
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoProblema3, StoredProcedures.TipoNodoAlberoStruttura.NodoGruppiSupportoAutorizzatiAssegnazione
                 pForm.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_inherited, Me.SIDTipoProblema2_inherited, Me.SIDTipoProblema3_inherited, ModuloFunzioni.GUID_NULLO, False, ModuloFunzioni.GUID_NULLO, False)
                 Me.CaricaTipiProblema3GruppiSupportoAutorizzatiAssegnazioneTipiGruppoSupporto1(pNodo)
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTuttiTipiGruppoSupporto1_Autorizzato_Assegnazione, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO1_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.SiglaTipiProblema3Gruppi_Supporto_Autorizzati_Assegnamento_Tipi_Gruppo_Supporto_1
 
                 ' For type-group nodes, the problem depth comes from the inherited SIDs, not from
                 ' the node: TipoProblema2 = GUID_NULLO means level 1, else TipoProblema3 =
@@ -295,7 +295,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 Else
                     Me.CaricaTipiProblema3GruppiSupportoAutorizzatiAssegnazioneTipiGruppoSupporto2(pNodo)
                 End If
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_4, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO2_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.AlberoTipiGruppoSupporto_TipoGruppoSupporto2Totale
 
                 SIDTipoGruppoSupporto1 = CType(pNodo.Tag.SIDTipoGruppoSupporto1, Guid)
                 SIDTipoGruppoSupporto2 = CType(pNodo.Tag.SIDTipoGruppoSupporto2, Guid)
@@ -338,7 +338,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         TipoNodo = CType(pNodo.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura)
 
         Select Case TipoNodo
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTuttiTipiGruppoSupporto1_Autorizzato_Assegnazione, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO1_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.SiglaTipiProblema3Gruppi_Supporto_Autorizzati_Assegnamento_Tipi_Gruppo_Supporto_1
 
                 SIDTipoGruppoSupporto1 = CType(pNodo.Tag.SIDTipoGruppoSupporto1, Guid)
 
@@ -366,7 +366,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
 
-            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2
+            Case StoredProcedures.TipoNodoAlberoStruttura.TipoGruppoSupporto2, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_4, StoredProcedures.TipoNodoAlberoStruttura.AstrazioneDESC_LIVELLO2_TipoProblema2TipoGruppoSupporto1, StoredProcedures.TipoNodoAlberoStruttura.AlberoTipiGruppoSupporto_TipoGruppoSupporto2Totale
 
                 SIDTipoGruppoSupporto1 = CType(pNodo.Tag.SIDTipoGruppoSupporto1, Guid)
                 SIDTipoGruppoSupporto2 = CType(pNodo.Tag.SIDTipoGruppoSupporto2, Guid)
@@ -396,7 +396,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                         End If
                     End If
                 End If
-            Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto
+            Case StoredProcedures.TipoNodoAlberoStruttura.GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_5, StoredProcedures.TipoNodoAlberoStruttura.TipoProblema2GruppoSupporto, StoredProcedures.TipoNodoAlberoStruttura.TreeViewGruppoSupportoAutorizzatoAssegnazione
                 ' A support-group node is expected to sit under a type-group-2 node, which in turn
                 ' sits under a type-group-1 node. The pruning below dereferences both ancestors.
                 SIDTipoGruppoSupporto1 = CType(pNodo.Tag.SIDTipoGruppoSupporto1, Guid)

@@ -20,13 +20,13 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         TipoNodoSelezionato = NodoAlberoStrutturaSelezionato.Tag.TipoNodo
 
         Select Case TipoNodoSelezionato
-            Case TipoProblema1
+            Case TipoProblema1, NodoRadice_NodoForm_GruppiSupportoAutorizzatiAssegnazione
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema1GruppiSupportoAutorizzatiAssegnazione_NodoRadice()
-            Case TipoProblema2
+            Case TipoProblema2, NodoRadice_TipoGruppoSupporto1Autorizzati
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema2GruppiSupportoAutorizzatiAssegnazione_NodoRadice()
-            Case TipoProblema3
+            Case TipoProblema3, NodoGruppiSupportoAutorizzatiAssegnazione
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema3GruppiSupportoAutorizzatiAssegnazione_NodoRadice()
         End Select
@@ -56,18 +56,18 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' GUID_NULLO for the rest. For example, a level-2 root passes SIDTipoProblema1 and
         ' SIDTipoProblema2, and SIDTipoProblema3 stays GUID_NULLO.
         Select Case TipoNodoSelezionato
-            Case TipoProblema1
+            Case TipoProblema1, TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_2
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, GUID_NULLO, GUID_NULLO, GUID_NULLO, False, GUID_NULLO, False)
                 CaricaTipiProblema1GruppiSupportoAutorizzatiChiusuraTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
             Case TipoProblema2
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, GUID_NULLO, GUID_NULLO, False, GUID_NULLO, False)
                 CaricaTipiProblema2GruppiSupportoAutorizzatiChiusuraTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
-            Case TipoProblema3
+            Case TipoProblema3, TreeViewRadiceTipiProblema3GruppiSupportoAutorizzatiChiusura
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited, GUID_NULLO, False, GUID_NULLO, False)
                 CaricaTipiProblema3GruppiSupportoAutorizzatiChiusuraTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
             ' This node type is used at every problem-type level. The level is worked out from the
             ' inherited SIDs, not from the node.
-            Case TipoGruppoSupporto1
+            Case TipoGruppoSupporto1, TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA, TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto1, TipiProblema3GruppiSupportoAutorizzatiChiusuraTipoNodo
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 ' Each support-group-type GUID is followed by a flag that is True only when the
                 ' value comes from the selected node.
@@ -83,7 +83,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             ' This node carries both SIDTipoGruppoSupporto1 and SIDTipoGruppoSupporto2, so both
             ' are passed with their flags set to True.
-            Case TipoGruppoSupporto2
+            Case TipoGruppoSupporto2, TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA, TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto2
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto2
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited, SIDTipoGruppoSupporto1, True, SIDTipoGruppoSupporto2, True)
@@ -115,7 +115,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' The depth of the node decides how many SIDs go to the procedure. Deeper levels that do
         ' not apply are passed as GUID_NULLO.
         Select Case TipoNodoSelezionato
-            Case TipoGruppoSupporto1
+            Case TipoGruppoSupporto1, TIPO_ROOT_GRUPPI_SUPPORTO_AUTORIZZATI_CHIUSURA, TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto1, TipiProblema3GruppiSupportoAutorizzatiChiusuraTipoNodo
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 If MsgBox(My.Resources.Sei_sicuro_di_rimuovere_l_elemento_selezionato, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     If SIDTipoProblema2_inherited = GUID_NULLO Then
@@ -139,7 +139,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             ' Removing the last child also removes its parent, so that no empty type node is left
             ' in the tree.
-            Case TipoGruppoSupporto2
+            Case TipoGruppoSupporto2, TIPO_GRUPPO_SUPPORTO2_AUTORIZZATO_CHIUSURA, TipoProblema2GruppoSupportoAutorizzatoChiusuraGruppoSupporto2
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto2
                 If MsgBox(My.Resources.Sei_sicuro_di_rimuovere_l_elemento_selezionato, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
@@ -168,7 +168,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             ' This node holds all three SIDs, and the procedure receives SIDGruppoSupporto as
             ' well.
-            Case GruppoSupporto
+            Case GruppoSupporto, ProblemaTipoGruppoSupportoAutorizzatoGruppoSupportoAutorizzato
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto2
                 SIDGruppoSupporto = NodoAlberoStrutturaSelezionato.Tag.SIDGruppoSupporto
@@ -216,13 +216,13 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         TipoNodoSelezionato = NodoAlberoStrutturaSelezionato.Tag.TipoNodo
 
         Select Case TipoNodoSelezionato
-            Case TipoProblema1
+            Case TipoProblema1, TIPO_PROBLEMA_1_GRUPPO_SUPPORTO_AUTORIZZATO_2
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema1GruppiSupportoAutorizzatiChiusura_NodoRadice()
             Case TipoProblema2
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema2GruppiSupportoAutorizzatiChiusura_NodoRadice()
-            Case TipoProblema3
+            Case TipoProblema3, TreeViewRadiceTipiProblema3GruppiSupportoAutorizzatiChiusura
                 NodoAlberoStrutturaSelezionato.Remove()
                 CaricaTipiProblema3GruppiSupportoAutorizzatiChiusura_NodoRadice()
         End Select
@@ -251,7 +251,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             Case TipoProblema1
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, GUID_NULLO, GUID_NULLO, GUID_NULLO, False, GUID_NULLO, False)
                 CaricaTipiProblema1GruppiSupportoAutorizzatiApprovazioneTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
-            Case TipoProblema2
+            Case TipoProblema2, ProblemaTipoGruppoSupportoAutorizzatoApprovazioneDettaglio
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, GUID_NULLO, GUID_NULLO, False, GUID_NULLO, False)
                 CaricaTipiProblema2GruppiSupportoAutorizzatiApprovazioneTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
             Case TipoProblema3
@@ -259,7 +259,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 CaricaTipiProblema3GruppiSupportoAutorizzatiApprovazioneTipiGruppoSupporto1(NodoAlberoStrutturaSelezionato)
             ' The problem-type level comes from the inherited SIDs, not from the node type,
             ' exactly as in the closing tree.
-            Case TipoGruppoSupporto1
+            Case TipoGruppoSupporto1, TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto1, DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO1, GruppoSupportoAutorizzatoApprovazioneGenitoreFiglio
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited, SIDTipoGruppoSupporto1, True, GUID_NULLO, False)
                 If SIDTipoProblema2_inherited = GUID_NULLO Then
@@ -270,7 +270,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     CaricaTipiProblema3GruppiSupportoAutorizzatiApprovazioneTipiGruppoSupporto2(NodoAlberoStrutturaSelezionato)
                 End If
             ' Both group-type SIDs are read from the node, and their flags are set to True.
-            Case TipoGruppoSupporto2
+            Case TipoGruppoSupporto2, TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto2, DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO2, TIPONODO_TIPOGRUPPOSUPPORTO2
                 SIDTipoGruppoSupporto1 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoAlberoStrutturaSelezionato.Tag.SIDTipoGruppoSupporto2
                 FormCorrente.ShowDialogConDati(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited, SIDTipoGruppoSupporto1, True, SIDTipoGruppoSupporto2, True)

@@ -16,7 +16,7 @@ Inherits _ControlloTipoProblemaGenerico350
         ' nothing.
         TipoNodo = NodoCorrente.Tag.TipoNodo
         Select Case TipoNodo
-            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTuttiTipiGruppoSupporto1_Autorizzato_Assegnazione
+            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTuttiTipiGruppoSupporto1_Autorizzato_Assegnazione, TipoNodoAlberoStruttura.TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto1, TipoNodoAlberoStruttura.DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO1, TipoNodoAlberoStruttura.GruppoSupportoAutorizzatoApprovazioneGenitoreFiglio
                 SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
                 If MsgBox(My.Resources.Sei_sicuro_di_rimuovere_l_elemento_selezionato, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ' The deepest category level whose key is not GUID_NULLO picks the procedure:
@@ -43,7 +43,7 @@ Inherits _ControlloTipoProblemaGenerico350
                         NodoCorrente.Remove()
                     End If
                 End If
-            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTipoGruppoSupporto1_Autorizzato_Assegnazione
+            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoTipoGruppoSupporto1_Autorizzato_Assegnazione, TipoNodoAlberoStruttura.TipoProblema1GruppiSupportoAutorizzatiApprovazioneTipoGruppoSupporto2, TipoNodoAlberoStruttura.DiagrammaGruppiSupportoAutorizzati_livelloTIPOGRUPPOSUPPORTO2, TipoNodoAlberoStruttura.TIPONODO_TIPOGRUPPOSUPPORTO2
                 SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoCorrente.Tag.SIDTipoGruppoSupporto2
                 If MsgBox(My.Resources.Sei_sicuro_di_rimuovere_l_elemento_selezionato, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
@@ -72,7 +72,7 @@ Inherits _ControlloTipoProblemaGenerico350
                         End If
                     End If
                 End If
-            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoGruppoSupporto_Autorizzato_Assegnazione 'gruppo supporto
+            Case TipoNodoAlberoStruttura.TipoProblema1GruppoSupportoGruppoSupporto_Autorizzato_Assegnazione, TipoNodoAlberoStruttura.GruppoSupportoTipoProblema, TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GruppoSupportoAutorizzatoApprovazioneTipoProblema 'gruppo supporto
                 SIDTipoGruppoSupporto1 = NodoCorrente.Tag.SIDTipoGruppoSupporto1
                 SIDTipoGruppoSupporto2 = NodoCorrente.Tag.SIDTipoGruppoSupporto2
                 SIDGruppoSupporto = NodoCorrente.Tag.SIDGruppoSupporto
@@ -120,13 +120,13 @@ Inherits _ControlloTipoProblemaGenerico350
         TipoNodo = NodoCorrente.Tag.TipoNodo
         Select Case TipoNodo
             'Nodi di tipo problema
-            Case TipoNodoAlberoStruttura.NodoRadice_NodoForm_GruppiSupportoAutorizzatiAssegnazione
+            Case TipoNodoAlberoStruttura.NodoRadice_NodoForm_GruppiSupportoAutorizzatiAssegnazione, TipoNodoAlberoStruttura.TipoProblema1
                 NodoCorrente.Remove()
                 CaricaTipiProblema1GruppiSupportoAutorizzatiApprovazione_NodoRadice()
-            Case TipoNodoAlberoStruttura.TipoProblema1_NodoForm_GruppiSupportoAutorizzatiAssegnazione
+            Case TipoNodoAlberoStruttura.TipoProblema1_NodoForm_GruppiSupportoAutorizzatiAssegnazione, TipoNodoAlberoStruttura.ProblemaTipoGruppoSupportoAutorizzatoApprovazioneDettaglio
                 NodoCorrente.Remove()
                 CaricaTipiProblema2GruppiSupportoAutorizzatiApprovazione_NodoRadice()
-            Case TipoNodoAlberoStruttura.TipoProblema2_NodoForm_GruppiSupportoAutorizzatiAssegnazione
+            Case TipoNodoAlberoStruttura.TipoProblema2_NodoForm_GruppiSupportoAutorizzatiAssegnazione, TipoNodoAlberoStruttura.TipoProblema3
                 NodoCorrente.Remove()
                 CaricaTipiProblema3GruppiSupportoAutorizzatiApprovazione_NodoRadice()
         End Select
