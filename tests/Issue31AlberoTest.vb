@@ -15,7 +15,7 @@ Public Class Issue31AlberoTest
     Private Const Server As String = "np:nessuno"
 
     ' A node as the loader of its version builds it, already loaded (so that showing it loads nothing).
-    Private Shared Function Nodo(Padre As TreeNodeCollection, Nome As String, Versione As String) As TreeNode
+    Friend Shared Function Nodo(Padre As TreeNodeCollection, Nome As String, Versione As String) As TreeNode
         Dim N As TreeNode = Padre.Add(Nome)
         N.Tag = New TipoNodo(Tipo(Nome)) With {.NomeServer = Server, .NomeDataBase = "LanleRix", .VersioneDataBase = New Version(Versione), .NodoAperto = True}
         Return N
@@ -55,7 +55,7 @@ Public Class Issue31AlberoTest
         Return Viste
     End Function
 
-    Private Shared Function Trova(Voci As ToolStripItemCollection, Nome As String) As ToolStripItem
+    Friend Shared Function Trova(Voci As ToolStripItemCollection, Nome As String) As ToolStripItem
         For Each V As ToolStripItem In Voci
             If V.Name = Nome Then Return V
             If TypeOf V Is ToolStripDropDownItem AndAlso Trova(DirectCast(V, ToolStripDropDownItem).DropDownItems, Nome) IsNot Nothing Then Return Trova(DirectCast(V, ToolStripDropDownItem).DropDownItems, Nome)
@@ -75,7 +75,7 @@ Public Class Issue31AlberoTest
     End Function
 
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
-    Private Shared Sub ConAlbero(Prova As Action(Of Asset))
+    Friend Shared Sub ConAlbero(Prova As Action(Of Asset))
         ' The browse window of the transfers saves its size here; put back as it was.
         ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraSfogliaStruttura", Sub() ConAlberoMostrato(Prova))
     End Sub

@@ -40,12 +40,12 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             Select Case CObj(TipoNodoSelezionato).TipoNodo
 
-                Case TipoNodoAlberoStruttura.Organizzazioni
+                Case TipoNodoAlberoStruttura.Organizzazioni, TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_AREA
 
                     'Aree
                     CaricaAree(e.Node)
 
-                Case TipoNodoAlberoStruttura.GruppiSupporto
+                Case TipoNodoAlberoStruttura.GruppiSupporto, TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_TECNICO
 
                     ' Databases older than 3.5.0 load support groups directly. From 3.5.0 on, a
                     ' level of support group types sits between this node and the groups.
@@ -61,17 +61,17 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
                     End If
 
-                Case TipoNodoAlberoStruttura.TipiGruppoSupporto
+                Case TipoNodoAlberoStruttura.TipiGruppoSupporto, TipoNodoAlberoStruttura.TN_TipoGruppoSupporto1, TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO_1
 
                     'Gruppi supporto
                     CaricaTipiGruppoSupporto2_350(e.Node)
 
-                Case TipoNodoAlberoStruttura.GruppoSupporto
+                Case TipoNodoAlberoStruttura.TIPO_GRUPPO_SUPPORTO_2, TipoNodoAlberoStruttura.TipoGruppoSupporto2
 
                     'Sottogruppi di supporto
                     CaricaGruppiSupporto350(e.Node)
 
-                Case TipoNodoAlberoStruttura.TitolareOperatori
+                Case TipoNodoAlberoStruttura.TitolareOperatori, TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GruppoSupportoSistemaOperativo, TipoNodoAlberoStruttura.GruppoSupportoAlbero
 
                     ' Same 3.5.0 boundary as for support groups. Older databases use the 250
                     ' loader for operators.
@@ -87,17 +87,17 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
                     End If
 
-                Case TipoNodoAlberoStruttura.TitolareTipiFlag1
+                Case TipoNodoAlberoStruttura.TitolareTipiFlag1, TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_FLAG1
 
                     'Tipi flag1
                     CaricaTipiFlag1(e.Node)
 
-                Case TipoNodoAlberoStruttura.TitolareTipiFlag2
+                Case TipoNodoAlberoStruttura.TitolareTipiFlag2, TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_FLAG2
 
                     'Tipi flag2
                     CaricaTipiFlag2(e.Node)
 
-                Case TipoNodoAlberoStruttura.TitolareTipiFlag3
+                Case TipoNodoAlberoStruttura.TitolareTipiFlag3, TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_FLAG3
 
                     'Tipi flag3
                     CaricaTipiFlag3(e.Node)
