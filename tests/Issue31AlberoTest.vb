@@ -15,7 +15,7 @@ Public Class Issue31AlberoTest
     Private Const Server As String = "np:nessuno"
 
     ' A node as the loader of its version builds it, already loaded (so that showing it loads nothing).
-    Private Shared Function Nodo(Padre As TreeNodeCollection, Nome As String, Versione As String) As TreeNode
+    Friend Shared Function Nodo(Padre As TreeNodeCollection, Nome As String, Versione As String) As TreeNode
         Dim N As TreeNode = Padre.Add(Nome)
         N.Tag = New TipoNodo(Tipo(Nome)) With {.NomeServer = Server, .NomeDataBase = "LanleRix", .VersioneDataBase = New Version(Versione), .NodoAperto = True}
         Return N
@@ -30,7 +30,7 @@ Public Class Issue31AlberoTest
 
     ' Right-clicks the node and clicks the item (then runs Poi); returns the modal windows it opened
     ' (message boxes too), each answered with Risposta.
-    Private Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
+    Friend Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
         Dim Albero As TreeView = N.TreeView, Viste As New List(Of String), Gestite As New List(Of Form)
         N.EnsureVisible()
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Albero, {New MouseEventArgs(MouseButtons.Right, 1, N.Bounds.X + 2, N.Bounds.Y + 2, 0)})
@@ -64,7 +64,7 @@ Public Class Issue31AlberoTest
     End Function
 
     ' Records the name of every event the control raises.
-    Private Shared Function Eventi(Struttura As Asset) As List(Of String)
+    Friend Shared Function Eventi(Struttura As Asset) As List(Of String)
         Dim Nomi As New List(Of String)
         For Each Evento In GetType(Asset).GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
             Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
@@ -75,7 +75,7 @@ Public Class Issue31AlberoTest
     End Function
 
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
-    Private Shared Sub ConAlbero(Prova As Action(Of Asset))
+    Friend Shared Sub ConAlbero(Prova As Action(Of Asset))
         ' The browse window of the transfers saves its size here; put back as it was.
         ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraSfogliaStruttura", Sub() ConAlberoMostrato(Prova))
     End Sub

@@ -134,21 +134,21 @@ Partial Public Class Asset
                     CaricaTecniciGruppiSupporto350(e.Node)
                 Case TipoNodoAlberoStruttura.QGeneralTree_TecniciOperatori
                     If Versione < New Version(3, 5, 0) Then CaricaTecniciOperatori250(e.Node) Else CaricaTecniciOperatori350(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag1
+                Case TipoNodoAlberoStruttura.CartellaQGFlag1
                     CaricaQGFlag1(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag1Organizzazioni
+                Case TipoNodoAlberoStruttura.QGFlag1Organizzazioni, TipoNodoAlberoStruttura.QGFlag1, TipoNodoAlberoStruttura.CategoriaFlag
                     CaricaQGFlag1Organizzazioni(e.Node)
                 Case TipoNodoAlberoStruttura.QGFlag1OrganizzazioniFlag
                     CaricaQGFlag1OrganizzazioniFlag(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag2
+                Case TipoNodoAlberoStruttura.CartellaQGFlag2
                     CaricaQGFlag2(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag2Organizzazioni
+                Case TipoNodoAlberoStruttura.QGFlag2Organizzazioni, TipoNodoAlberoStruttura.QGFlag2
                     CaricaQGFlag2Organizzazioni(e.Node)
                 Case TipoNodoAlberoStruttura.QGFlag2OrganizzazioniFlag
                     CaricaQGFlag2OrganizzazioniFlag(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag3
+                Case TipoNodoAlberoStruttura.CartellaQGFlag3
                     CaricaQGFlag3(e.Node)
-                Case TipoNodoAlberoStruttura.QGFlag3Organizzazioni
+                Case TipoNodoAlberoStruttura.QGFlag3Organizzazioni, TipoNodoAlberoStruttura.QGFlag3
                     CaricaQGFlag3Organizzazioni(e.Node)
                 Case TipoNodoAlberoStruttura.QGFlag3OrganizzazioniFlag
                     CaricaQGFlag3OrganizzazioniFlag(e.Node)
@@ -186,6 +186,18 @@ Partial Public Class Asset
                     CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliLocali
                     CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerServiziEnterprise
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_SERVIZIO_ENTERPRISE)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerPostazioni
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_POSTAZIONE)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaElementiAssetModuliPerOggettiHardware
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerServiziEnterprise
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_SERVIZIO_ENTERPRISE)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerPostazioni
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_POSTAZIONE)
+                Case TipoNodoAlberoStruttura.LocalToolsModuliStampaTicketSupportoModuliPerOggettiHardware
+                    CaricaModuliStampaLocali350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE)
                 Case TipoNodoAlberoStruttura.StrutturaTreeModuliLocaliViewPagine
                     CaricaModuliStampaLocaliPagine350(e.Node, TipoModulo.MODULO_STAMPA_TICKET_GENERICO)
                 Case TipoNodoAlberoStruttura.ServiziEnterpriseXAccountGruppiDiServizi

@@ -2216,7 +2216,7 @@ Partial Public Class Asset
 
             ' First-level support-group-type node. It is a direct column equality on
             ' SIDTipoGruppoSupporto1.
-            Case TipoNodoAlberoStruttura.TN_TipoGruppoSupporto1
+            Case TipoNodoAlberoStruttura.TN_TipoGruppoSupporto1, TipoNodoAlberoStruttura.TipoGruppoSupporto1
 
                 'Chiamate aperte per tipo di gruppo di supporto di primo livello
                 Dim SIDOrganizzazione As Guid
