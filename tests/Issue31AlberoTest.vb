@@ -30,7 +30,7 @@ Public Class Issue31AlberoTest
 
     ' Right-clicks the node and clicks the item (then runs Poi); returns the modal windows it opened
     ' (message boxes too), each answered with Risposta.
-    Private Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
+    Friend Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
         Dim Albero As TreeView = N.TreeView, Viste As New List(Of String), Gestite As New List(Of Form)
         N.EnsureVisible()
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Albero, {New MouseEventArgs(MouseButtons.Right, 1, N.Bounds.X + 2, N.Bounds.Y + 2, 0)})
@@ -64,7 +64,7 @@ Public Class Issue31AlberoTest
     End Function
 
     ' Records the name of every event the control raises.
-    Private Shared Function Eventi(Struttura As Asset) As List(Of String)
+    Friend Shared Function Eventi(Struttura As Asset) As List(Of String)
         Dim Nomi As New List(Of String)
         For Each Evento In GetType(Asset).GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
             Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
