@@ -20,7 +20,7 @@ Public Class Issue36SupportoEsternoTest
 
     ' Runs Azione, answering every modal window it opens (a message box with Yes, a dialog with
     ' Cancel); returns their type names.
-    Private Shared Function Rispondi(Azione As Action) As List(Of String)
+    Friend Shared Function Rispondi(Azione As Action) As List(Of String)
         Dim Viste As New List(Of String), Gestite As New List(Of Form)
         Using Orologio As New Timer With {.Interval = 100}
             AddHandler Orologio.Tick, Sub()

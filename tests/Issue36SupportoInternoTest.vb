@@ -12,23 +12,6 @@ Imports LanleRix.StoredProcedures
 ''' </summary>
 Public Class Issue36SupportoInternoTest
 
-    ' Runs Azione, answering each modal window it opens (message boxes Yes, dialogs Cancel); returns their names.
-    Private Shared Function Rispondi(Azione As Action) As List(Of String)
-        Dim Viste As New List(Of String), Gestite As New List(Of Form)
-        Using Orologio As New Timer With {.Interval = 100}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal).ToList()
-                                              If Not Gestite.Contains(F) Then Gestite.Add(F) : Viste.Add(F.GetType().Name)
-                                              Dim Risposta = If(F.GetType().Name = "MessageBoxForm", DialogResult.Yes, DialogResult.Cancel)
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            Azione()
-        End Using
-        Return Viste
-    End Function
-
     ' Percorso: the kinds from the root to the node, as the loaders of that tree and level build them;
     ' the node's own SID is GUID_NULLO on the "all" nodes the loaders add (the ones Rimuovi is offered on).
     <Xunit.Theory>
@@ -51,7 +34,7 @@ Public Class Issue36SupportoInternoTest
             Finestra.Controls.Add(Pagina)
             Finestra.Show()
             ' As the problem type's properties window loads the page of a type of this level.
-            Rispondi(Sub() Pagina.CaricaDati(CType([Enum].Parse(GetType(TipoAzioneControllo), "MODIFICA_LIVELLO_" & Livello), TipoAzioneControllo), "np:nessuno", "LanleRix", 5, Guid.NewGuid,
+            Issue36SupportoEsternoTest.Rispondi(Sub() Pagina.CaricaDati(CType([Enum].Parse(GetType(TipoAzioneControllo), "MODIFICA_LIVELLO_" & Livello), TipoAzioneControllo), "np:nessuno", "LanleRix", 5, Guid.NewGuid,
                                              Guid.NewGuid, If(Livello > 1, Guid.NewGuid, Nullo), If(Livello > 2, Guid.NewGuid, Nullo),
                                              True, True, True, True, True, True, True, True, True, Nullo, Nullo, Nullo))
             Dim Vista = DirectCast(Pagina.Controls.Find("TreeViewGruppiSupportoAutorizzati" & Albero, True)(0), TreeView)
@@ -72,7 +55,7 @@ Public Class Issue36SupportoInternoTest
             N.EnsureVisible()
             GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Vista, {New MouseEventArgs(MouseButtons.Right, 1, N.Bounds.X + 2, N.Bounds.Y + 2, 0)})
             Xunit.Assert.Same(N, Vista.SelectedNode)
-            Dim Viste = Rispondi(Sub() Vista.ContextMenuStrip.Items("ContextMenuStripGruppiSupportoAutorizzati" & Albero & Voce).PerformClick())
+            Dim Viste = Issue36SupportoEsternoTest.Rispondi(Sub() Vista.ContextMenuStrip.Items("ContextMenuStripGruppiSupportoAutorizzati" & Albero & Voce).PerformClick())
             Xunit.Assert.Equal(Finestre, String.Join(" ", Viste))
             If Voce = "Aggiorna" Then Xunit.Assert.Equal(1, Vista.Nodes.Count)
         End Using
