@@ -81,7 +81,7 @@ Partial Public Class SfogliaStruttura
                     Case TipoNodoAlberoStruttura.NODO_POSTAZIONE
                         CaricaSistema(NodoOrganizzazione, NodoDaVisualizzare)
                         CaricaAree(NodoOrganizzazione, NodoDaVisualizzare)
-                    Case TipoNodoAlberoStruttura.NODO_HARDWARE
+                    Case TipoNodoAlberoStruttura.NODO_HARDWARE, TipoNodoAlberoStruttura.HARDWARE
                         CaricaSistema(NodoOrganizzazione, NodoDaVisualizzare)
                         CaricaAree(NodoOrganizzazione, NodoDaVisualizzare)
                     Case Else

@@ -52,7 +52,7 @@ Partial Public Class SfogliaStruttura
                     Exit Sub
 
                 Case Is = TipoRicerca.CERCA_CONTRATTO
-                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Contratto Then
+                    If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Contratto Or TN.f = StoredProcedures.TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto Then
                         ' The supplier ID comes first, then the contract ID.
                         Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDFornitore
                         Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDContratto
@@ -160,7 +160,7 @@ Partial Public Class SfogliaStruttura
                         CTMenuStripAssetElimina.Enabled = True
                         CTMenuStripAssetProprietà.Enabled = True
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoArea
+                    Case StoredProcedures.TipoNodoAlberoStruttura.GruppoArea, StoredProcedures.TipoNodoAlberoStruttura.RADICE_AREE
                         CTMenuStripAssetNuovo.Enabled = True
                         CTMenuStripAssetAggiorna.Enabled = True
 
@@ -171,7 +171,7 @@ Partial Public Class SfogliaStruttura
                         CTMenuStripAssetProprietà.Enabled = True
                         CTMenuStripAssetAggiorna.Enabled = True
 
-                    Case StoredProcedures.TipoNodoAlberoStruttura.Contratto
+                    Case StoredProcedures.TipoNodoAlberoStruttura.Contratto, StoredProcedures.TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto
                         CTMenuStripAssetElimina.Enabled = True
                         CTMenuStripAssetProprietà.Enabled = True
 

@@ -58,7 +58,7 @@ Partial Public Class SfogliaStruttura
                     Exit Sub
 
 #Region "Crea Nuova Area"
-                Case TipoNodoAlberoStruttura.Aree
+                Case TipoNodoAlberoStruttura.Aree, TipoNodoAlberoStruttura.RADICE_AREE
 
                     Dim DataPerBulkCopy As TreeNode = Nothing
                     ' The children are loaded before the procedure runs and loaded again after it
@@ -176,7 +176,7 @@ Partial Public Class SfogliaStruttura
 #End Region
 
 #Region "Crea Nuovo Contratto"
-                Case TipoNodoAlberoStruttura.Contratti
+                Case TipoNodoAlberoStruttura.Contratti, TipoNodoAlberoStruttura.Fornitore
                     'Stringa di select restituita, da usare inalterata in caso venga modificato il servizio
                     Dim StringaSelect As String = ""
 

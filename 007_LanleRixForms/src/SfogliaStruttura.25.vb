@@ -105,7 +105,7 @@ Partial Public Class SfogliaStruttura
 
                 End If
 
-            Case TipoNodoAlberoStruttura.Contratto
+            Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto
 
                 If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 

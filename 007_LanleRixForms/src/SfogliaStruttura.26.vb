@@ -61,7 +61,7 @@ Partial Public Class SfogliaStruttura
                 End If
 
 
-            Case TipoNodoAlberoStruttura.OrganizzazioneEsterna
+            Case TipoNodoAlberoStruttura.OrganizzazioneEsterna, TipoNodoAlberoStruttura.Fornitore
 
                 Dim NomeFornitore As String = ""
                 Dim SIDOrganizzazione As Guid = If(NodoSelezionato.Tag.SIDOrganizzazione, Nothing)
@@ -87,7 +87,7 @@ Partial Public Class SfogliaStruttura
                 End If
 
 
-            Case TipoNodoAlberoStruttura.ContrattoPassivo
+            Case TipoNodoAlberoStruttura.ContrattoPassivo, TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto
 
                 Dim NomeContrattoPassivo As String = ""
                 Dim SIDOrganizzazione As Guid = If(NodoSelezionato.Tag.SIDOrganizzazione, Nothing)

@@ -67,7 +67,7 @@ Partial Public Class SfogliaStruttura
                 If (ContieneFigli) Then
                     For i As Integer = NodoCorrente.FirstNode.Index To NodoCorrente.LastNode.Index
                         Dim Temp As TreeNode = NodoTemp.NextNode
-                        If (NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.GRUPPO_DI_SERVIZI_ENTERPRISE) Then
+                        If (NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.GRUPPO_DI_SERVIZI_ENTERPRISE Or NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.GRUPPO_SERVIZI_ENTERPRISE) Then
                             NodoTemp.Remove()
                         End If
                         NodoTemp = Temp
@@ -92,7 +92,7 @@ Partial Public Class SfogliaStruttura
                 If (ContieneFigli) Then
                     For i As Integer = NodoCorrente.FirstNode.Index To NodoCorrente.LastNode.Index
                         Dim Temp As TreeNode = NodoTemp.NextNode
-                        If (NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.CONTRATTO) Then
+                        If (NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.CONTRATTO Or NodoTemp.Tag.TipoNodo = TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto) Then
                             NodoTemp.Remove()
                         End If
                         NodoTemp = Temp

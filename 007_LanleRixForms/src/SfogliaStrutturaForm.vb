@@ -230,7 +230,7 @@ Partial Public Class SfogliaStruttura
 
                 '*******************************
                 ' SERVIZIO ENTERPRISE ISTANZIATO
-            Case TipoNodoAlberoStruttura.SERVIZIO_ENTERPRISE_ISTANZIATO
+            Case TipoNodoAlberoStruttura.SERVIZIO_ENTERPRISE_ISTANZIATO, TipoNodoAlberoStruttura.FORNITORE
                 CaricaContratti(e.Node, Nothing)
 
                 '*******************************

@@ -1223,8 +1223,8 @@ Public Enum TipoNodoAlberoStruttura
     ItemDiLinguetta = 1104
     LanleRix_Accesso_negato = 1105
     LanleRix_Tipo_Sospensione = TipoSospensione
-    LanleRixPostazione = 1107
-    LanleRixRoom = 1108
+    LanleRixPostazione = Postazione
+    LanleRixRoom = Room
     LanleRixStrumenti = 1109
     LISTA_METODI_CALCOLO_SLA_DATA = 1110
     LISTA_NEGOZI_CATENA_DATA = 1111
@@ -1437,10 +1437,10 @@ Public Enum TipoNodoAlberoStruttura
     Nodo_connettore_LanleRixWeb_350 = 1318
     Nodo_connettore_Microsoft_RALBETO_350 = 1319
     Nodo_connettore_open_350 = 1320
-    NODO_CONTRATTO = 1321
+    NODO_CONTRATTO = Contratto
     NODO_ErroreTopologia = 1322
     Nodo_fittizio = 1323
-    NODO_GRUPPO_DI_SERVIZI = 1324
+    NODO_GRUPPO_DI_SERVIZI = GRUPPO_DI_SERVIZI
     NODO_GruppoSupporto = GruppoSupporto
     NODO_HARDWARE = 1326
     Nodo_hardware_objects_list_approved_350 = 1327
@@ -1449,7 +1449,7 @@ Public Enum TipoNodoAlberoStruttura
     Nodo_lista_di_approvazione_350 = 1330
     NODO_LivelloServizio = 1331
     NODO_ORGANIZZAZIONI = 1332
-    NODO_POSTAZIONE = 1333
+    NODO_POSTAZIONE = Postazione
     NODO_ROOM = Room
     NODO_SERVIZIO_ENTERPRISE = 1335
     Nodo_Workstation = 1336
@@ -1709,7 +1709,7 @@ Public Enum TipoNodoAlberoStruttura
     postazione250 = Postazione
     Postazione300 = Postazione
     Postazione350 = Postazione
-    Postazione_301 = 1593
+    Postazione_301 = Postazione
     POSTAZIONE_DATA = Postazione
     Postazione_di_carico = Carico
     POSTAZIONE_DI_DESTINAZIONE = Ingresso
