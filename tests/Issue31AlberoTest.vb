@@ -63,17 +63,6 @@ Public Class Issue31AlberoTest
         Return Nothing
     End Function
 
-    ' Records the name of every event the control raises.
-    Friend Shared Function Eventi(Struttura As Asset) As List(Of String)
-        Dim Nomi As New List(Of String)
-        For Each Evento In GetType(Asset).GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
-            Dim Registra = Expressions.Expression.Call(Expressions.Expression.Constant(Nomi), GetType(List(Of String)).GetMethod("Add"), Expressions.Expression.Constant(Evento.Name))
-            Evento.AddEventHandler(Struttura, Expressions.Expression.Lambda(Evento.EventHandlerType, Registra, Parametri).Compile())
-        Next
-        Return Nomi
-    End Function
-
     ' Runs Prova on a tree shown in a window, after the control has connected once (an unreachable root).
     Friend Shared Sub ConAlbero(Prova As Action(Of Asset))
         ' The browse window of the transfers saves its size here; put back as it was.

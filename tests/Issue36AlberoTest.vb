@@ -11,19 +11,8 @@ Public Class Issue36AlberoTest
     ' Expands the node (not yet loaded, as its loader leaves it); returns the modal windows it
     ' opened, each cancelled.
     Private Shared Function Espandi(N As TreeNode) As List(Of String)
-        Dim Viste As New List(Of String), Gestite As New List(Of Form)
         DirectCast(N.Tag, TipoNodo).NodoAperto = False
-        Using Orologio As New Timer With {.Interval = 100}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
-                                              Gestite.Add(F) : Viste.Add(F.GetType().Name)
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = DialogResult.Cancel))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            N.Expand()
-        End Using
-        Return Viste
+        Return Modali(Sub() N.Expand())
     End Function
 
     ' Item 3: Ticket aperti on a first-level support-group type of a 3.5.1 database asks the
@@ -31,7 +20,7 @@ Public Class Issue36AlberoTest
     <Xunit.Fact>
     Public Sub TicketApertiSuTipoGruppoSupporto1()
         Issue31AlberoTest.ConAlbero(Sub(Struttura)
-                                        Dim Sollevati = Issue31AlberoTest.Eventi(Struttura)
+                                        Dim Sollevati = Eventi(Struttura)
                                         Issue31AlberoTest.Clic(Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "TipoGruppoSupporto1", "3.5.1"), "CTMenuStripAssetElencoTicketAperti")
                                         Xunit.Assert.Contains("RichiestaQueryChiamateAperte351", Sollevati)
                                     End Sub)

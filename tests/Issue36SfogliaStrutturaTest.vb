@@ -15,23 +15,6 @@ Public Class Issue36SfogliaStrutturaTest
     Private Const Server As String = "np:nessuno"
     Private Shared ReadOnly Org As Guid = Guid.NewGuid()
 
-    ' Runs Azione while a timer answers each modal window (message boxes too) with Risposta; returns
-    ' the names of the windows it answered.
-    Private Shared Function Modali(Azione As Action, Optional Risposta As DialogResult = DialogResult.Cancel) As List(Of String)
-        Dim Viste As New List(Of String), Gestite As New List(Of Form)
-        Using Orologio As New Timer With {.Interval = 100}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
-                                              Gestite.Add(F) : Viste.Add(F.GetType().Name)
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            Azione()
-        End Using
-        Return Viste
-    End Function
-
     ' Opens the node's branch, as the user did to reach it (the loaders of its folders show their
     ' connection errors here, answered).
     Private Shared Sub Mostra(N As TreeNode)
@@ -88,17 +71,6 @@ Public Class Issue36SfogliaStrutturaTest
     ' A contract as CaricaContratti builds it (New TipoNodo(193)) under its supplier.
     Private Shared Function Contratto(C As SfogliaStruttura) As TreeNode
         Return Figlio(Fornitore(C), "SistemaFornitoriFornitoreContrattiContratto", Sub(T) T.SIDContratto = Guid.NewGuid())
-    End Function
-
-    ' Records the name of every event the control raises for its host.
-    Private Shared Function Eventi(C As SfogliaStruttura) As List(Of String)
-        Dim Nomi As New List(Of String)
-        For Each Evento In GetType(SfogliaStruttura).GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
-            Dim Registra = Expressions.Expression.Call(Expressions.Expression.Constant(Nomi), GetType(List(Of String)).GetMethod("Add"), Expressions.Expression.Constant(Evento.Name))
-            Evento.AddEventHandler(C, Expressions.Expression.Lambda(Evento.EventHandlerType, Registra, Parametri).Compile())
-        Next
-        Return Nomi
     End Function
 
     ' A double-click picks the node the search asks for: a contract, a workstation of a room loaded

@@ -18,23 +18,6 @@ Public Class Issue36SupportoEsternoTest
         New String() {"RadiceFornitoriAutorizzatiTipiProblema2", "Struttura", "SupportoEsterno_Contratto350Predefinito", "SupportoEsterno_PrioritàTipiProblema350", "contrattoTipiprioritàAutorizzati", "SupportoEsterno_CoperturaTipiProblema350", "TipoNodo_TipiCopertura"},
         New String() {"TipoNodo_TipiProblema3", "TipoProblema3FornitoreContrattoAutorizzato", "FornitoreContrattiAutorizzatiTipoProblema", "FornitoreContrattiAutorizzatiTipoProblemaTipoPriorità", "ContrattoTipoPriorità", "FornitoreContrattiAutorizzatiTipoCopertura", "TipoProblema3FornitoreContrattoTipoCopertura"}}
 
-    ' Runs Azione, answering every modal window it opens (a message box with Yes, a dialog with
-    ' Cancel); returns their type names.
-    Friend Shared Function Rispondi(Azione As Action) As List(Of String)
-        Dim Viste As New List(Of String), Gestite As New List(Of Form)
-        Using Orologio As New Timer With {.Interval = 100}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
-                                              Gestite.Add(F) : Viste.Add(F.GetType().Name)
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = If(F.GetType().Name = "MessageBoxForm", DialogResult.Yes, DialogResult.Cancel)))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            Azione()
-        End Using
-        Return Viste
-    End Function
-
     ' Right-click on the node at Posizione (0 root ... 6 coverage) of the level's tree, then the item.
     ' Tutti: the chain under "all suppliers", which the loaders build with supplier and contract GUID_NULLO.
     <Xunit.Theory>
@@ -51,7 +34,7 @@ Public Class Issue36SupportoEsternoTest
         Dim Nullo = Guid.Empty
         Using Finestra As New Form With {.Size = New Drawing.Size(700, 500)}, Controllo As New ControlloTipoProblemaSupportoEsterno350
             Finestra.Controls.Add(Controllo)
-            Rispondi(Sub() Controllo.CaricaDati({TipoAzioneControllo.MODIFICA_LIVELLO_1, TipoAzioneControllo.MODIFICA_LIVELLO_2, TipoAzioneControllo.MODIFICA_LIVELLO_3}(Livello - 1), "np:nessuno", "LanleRix", 1, Guid.NewGuid(), Guid.NewGuid(), If(Livello > 1, Guid.NewGuid(), Nullo), If(Livello > 2, Guid.NewGuid(), Nullo),
+            Modali(Sub() Controllo.CaricaDati({TipoAzioneControllo.MODIFICA_LIVELLO_1, TipoAzioneControllo.MODIFICA_LIVELLO_2, TipoAzioneControllo.MODIFICA_LIVELLO_3}(Livello - 1), "np:nessuno", "LanleRix", 1, Guid.NewGuid(), Guid.NewGuid(), If(Livello > 1, Guid.NewGuid(), Nullo), If(Livello > 2, Guid.NewGuid(), Nullo),
                                                 True, True, True, True, True, True, False, Nullo, Nullo, Nullo, Nullo))
             Finestra.Show()
             Dim Albero = DirectCast(Controllo.Controls.Find("TreeViewFornitoriContrattiAutorizzati", True)(0), TreeView)
@@ -71,7 +54,7 @@ Public Class Issue36SupportoEsternoTest
             Xunit.Assert.Same(Scelto, Albero.SelectedNode)
             Dim Voci = Albero.ContextMenuStrip.Items
             Xunit.Assert.True(Voci("ContextMenuStripFornitoriContratti" & Voce).Enabled)
-            Xunit.Assert.Equal(Atteso, String.Join(" ", Rispondi(Sub() Voci("ContextMenuStripFornitoriContratti" & Voce).PerformClick())))
+            Xunit.Assert.Equal(Atteso, String.Join(" ", Modali(Sub() Voci("ContextMenuStripFornitoriContratti" & Voce).PerformClick(), DialogResult.Yes)))
         End Using
     End Sub
 

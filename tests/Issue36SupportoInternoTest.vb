@@ -34,7 +34,7 @@ Public Class Issue36SupportoInternoTest
             Finestra.Controls.Add(Pagina)
             Finestra.Show()
             ' As the problem type's properties window loads the page of a type of this level.
-            Issue36SupportoEsternoTest.Rispondi(Sub() Pagina.CaricaDati(CType([Enum].Parse(GetType(TipoAzioneControllo), "MODIFICA_LIVELLO_" & Livello), TipoAzioneControllo), "np:nessuno", "LanleRix", 5, Guid.NewGuid,
+            Modali(Sub() Pagina.CaricaDati(CType([Enum].Parse(GetType(TipoAzioneControllo), "MODIFICA_LIVELLO_" & Livello), TipoAzioneControllo), "np:nessuno", "LanleRix", 5, Guid.NewGuid,
                                              Guid.NewGuid, If(Livello > 1, Guid.NewGuid, Nullo), If(Livello > 2, Guid.NewGuid, Nullo),
                                              True, True, True, True, True, True, True, True, True, Nullo, Nullo, Nullo))
             Dim Vista = DirectCast(Pagina.Controls.Find("TreeViewGruppiSupportoAutorizzati" & Albero, True)(0), TreeView)
@@ -55,7 +55,7 @@ Public Class Issue36SupportoInternoTest
             N.EnsureVisible()
             GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Vista, {New MouseEventArgs(MouseButtons.Right, 1, N.Bounds.X + 2, N.Bounds.Y + 2, 0)})
             Xunit.Assert.Same(N, Vista.SelectedNode)
-            Dim Viste = Issue36SupportoEsternoTest.Rispondi(Sub() Vista.ContextMenuStrip.Items("ContextMenuStripGruppiSupportoAutorizzati" & Albero & Voce).PerformClick())
+            Dim Viste = Modali(Sub() Vista.ContextMenuStrip.Items("ContextMenuStripGruppiSupportoAutorizzati" & Albero & Voce).PerformClick(), DialogResult.Yes)
             Xunit.Assert.Equal(Finestre, String.Join(" ", Viste))
             If Voce = "Aggiorna" Then Xunit.Assert.Equal(1, Vista.Nodes.Count)
         End Using

@@ -1,0 +1,38 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' The answering of the modal windows a test's action opens, and the recording of the events a
+''' control raises, shared by the tests that drive the trees' menus.
+''' </summary>
+Friend Module FinestreDiProva
+
+    ''' <summary>Runs Azione while a timer answers each modal window it opens (message boxes too) with
+    ''' Risposta; returns the names of the windows it answered.</summary>
+    Function Modali(Azione As Action, Optional Risposta As DialogResult = DialogResult.Cancel) As List(Of String)
+        Dim Viste As New List(Of String), Gestite As New List(Of Form)
+        Using Orologio As New Timer With {.Interval = 100}
+            AddHandler Orologio.Tick, Sub()
+                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
+                                              Gestite.Add(F) : Viste.Add(F.GetType().Name)
+                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
+                                          Next
+                                      End Sub
+            Orologio.Start()
+            Azione()
+        End Using
+        Return Viste
+    End Function
+
+    ''' <summary>Records the name of every event the control declares, each time it raises it.</summary>
+    Function Eventi(Controllo As Control) As List(Of String)
+        Dim Nomi As New List(Of String)
+        For Each Evento In Controllo.GetType().GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expressions.Expression.Parameter(P.ParameterType)).ToArray()
+            Dim Registra = Expressions.Expression.Call(Expressions.Expression.Constant(Nomi), GetType(List(Of String)).GetMethod("Add"), Expressions.Expression.Constant(Evento.Name))
+            Evento.AddEventHandler(Controllo, Expressions.Expression.Lambda(Evento.EventHandlerType, Registra, Parametri).Compile())
+        Next
+        Return Nomi
+    End Function
+
+End Module
