@@ -20,6 +20,7 @@ Public Class Issue26ChartTest
             Connessioni.SetValue("Server0", "np:nessuno") : Connessioni.SetValue("DataBase0", "LanleRix")
             Connessioni.SetValue("GiornoAvvisoLicenza0", Rinvio.Day) : Connessioni.SetValue("MeseAvvisoLicenza0", Rinvio.Month) : Connessioni.SetValue("AnnoAvvisoLicenza0", Rinvio.Year)
         End Using
+        AvvioSenzaDomande()
     End Sub
 
     Private Sub Fotografa(Percorso As String)

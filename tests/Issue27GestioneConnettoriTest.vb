@@ -34,6 +34,8 @@ Public Class Issue27GestioneConnettoriTest
     Public Sub New()
         Salva(Microsoft.Win32.Registry.CurrentUser, "Software\GarbeVo\Connessioni")
         Salva(Microsoft.Win32.Registry.CurrentUser, "Software\GarbeVo\DimensioneFinestre\FinestraMDIMain")
+        Salva(Microsoft.Win32.Registry.CurrentUser, "Software\GarbeVo\Opzioni\Avanzate")
+        Salva(Microsoft.Win32.Registry.CurrentUser, "Software\GarbeVo\Varie")
         Salva(Microsoft.Win32.Registry.LocalMachine, SoftwareChiaviRegistro().Name.Substring("HKEY_LOCAL_MACHINE\".Length) & "\GarbeVo\Connettori\LanleRixCon")
         Salva(Microsoft.Win32.Registry.LocalMachine, "SYSTEM\CurrentControlSet\Services\LanleRixCon")
         ' One unreachable saved connection, licence reminder postponed: the main window opens with no question.
@@ -42,6 +44,7 @@ Public Class Issue27GestioneConnettoriTest
             Connessioni.SetValue("Server0", "np:nessuno") : Connessioni.SetValue("DataBase0", "LanleRix")
             Connessioni.SetValue("GiornoAvvisoLicenza0", Rinvio.Day) : Connessioni.SetValue("MeseAvvisoLicenza0", Rinvio.Month) : Connessioni.SetValue("AnnoAvvisoLicenza0", Rinvio.Year)
         End Using
+        AvvioSenzaDomande()
         Using Connettore = SoftwareChiaviRegistro().CreateSubKey("GarbeVo\Connettori\LanleRixCon")
             Connettore.SetValue("ProductCode", "{6F1C2B0E-27A4-4C51-9E3D-2A7B5C8D9E10}") : Connettore.SetValue("ProductVersion", "3.5.100")
             Connettore.SetValue("NomeServerLanleRix", "np:nessuno") : Connettore.SetValue("NomeDataBaseLanleRix", "LanleRix")

@@ -3,17 +3,18 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' 004 LanleRix: the start (the main window created and loaded as My.Application's OnCreateMainForm does),
 ''' then the main window's jobs that need no SQL Server: geometry restored and saved, child windows arranged.
-''' Runs under the test user's registry: the two keys it sets are put back as they were when the test ends; the
-''' saved connection points at a server that fails at once.
+''' Runs under the test user's registry: the keys it sets are put back as they were when the test ends; the
+''' saved connection points at a server that fails at once, the language is chosen and the update check at start skipped.
 ''' </summary>
 Public Class Part004LanleRixStartTest
     Implements IDisposable
 
     Private Const CHIAVE_FINESTRA As String = "Software\GarbeVo\DimensioneFinestre\FinestraMDIMain"
     Private Const CHIAVE_CONNESSIONI As String = "Software\GarbeVo\Connessioni"
+    Private Const CHIAVE_LINGUA As String = "Software\GarbeVo\Opzioni\Avanzate", CHIAVE_VARIE As String = "Software\GarbeVo\Varie"
 
     ' One unreachable saved connection whose licence reminder is postponed past today: Load finds a
-    ' database (no "create one?" question) and the licence check is not due.
+    ' database (no "create one?" question) and the licence check is not due; no question of a first start.
     Private Shared Sub PreparaRegistro(Left As Integer, Top As Integer, Width As Integer, Height As Integer)
         With Microsoft.Win32.Registry.CurrentUser
             .DeleteSubKeyTree(CHIAVE_FINESTRA, False)
@@ -29,13 +30,14 @@ Public Class Part004LanleRixStartTest
                 Connessioni.SetValue("GiornoAvvisoLicenza0", Rinvio.Day) : Connessioni.SetValue("MeseAvvisoLicenza0", Rinvio.Month) : Connessioni.SetValue("AnnoAvvisoLicenza0", Rinvio.Year)
             End Using
         End With
+        AvvioSenzaDomande()
     End Sub
 
-    ' The user's own values under the two keys (they hold values only), restored by Dispose.
+    ' The user's own values under the keys (they hold values only), restored by Dispose.
     Private ReadOnly Salvati As New Dictionary(Of String, Dictionary(Of String, Object))
 
     Public Sub New()
-        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI}
+        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI, CHIAVE_LINGUA, CHIAVE_VARIE}
             Using K = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Percorso)
                 If K IsNot Nothing Then Salvati(Percorso) = K.GetValueNames().ToDictionary(Function(N) N, Function(N) K.GetValue(N))
             End Using
@@ -43,7 +45,7 @@ Public Class Part004LanleRixStartTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI}
+        For Each Percorso In {CHIAVE_FINESTRA, CHIAVE_CONNESSIONI, CHIAVE_LINGUA, CHIAVE_VARIE}
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Percorso, False)
             If Salvati.ContainsKey(Percorso) Then
                 Using K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Percorso)

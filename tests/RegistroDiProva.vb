@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The HKLM software roots the parts' code picks (Mono keeps HKLM in files), shared by the tests that seed
-''' and remove the connectors' keys, and the putting back of a test user's key a test changes.
+''' and remove the connectors' keys, the putting back of a test user's key a test changes, and what lets the main window start with no question.
 ''' </summary>
 Friend Module RegistroDiProva
 
@@ -15,6 +15,15 @@ Friend Module RegistroDiProva
         Dim Wow = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\wow6432node", True)
         Return If(Wow, Microsoft.Win32.Registry.LocalMachine.CreateSubKey("software"))
     End Function
+
+    ''' <summary>The language chosen on a first start (it-IT) and the options' update check at start turned off (no update
+    ''' location here): the main window then opens with no question. Callers put both keys back.</summary>
+    Sub AvvioSenzaDomande()
+        With New LanleRix.Registry.ChiaviRegistro
+            .DefaultCulture = New Globalization.CultureInfo("it-IT")
+            .SaltaAutoUpdateInAvvio = True
+        End With
+    End Sub
 
     ''' <summary>Runs Prova, then puts the values of the test user's key Chiave back as they were (or removes it).</summary>
     Sub ConChiaveRipristinata(Chiave As String, Prova As Action)

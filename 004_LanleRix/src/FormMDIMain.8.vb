@@ -198,6 +198,13 @@ Partial Public Class FormMDIMain
     End Sub
 
     Private Sub MenuStripStrumentiLanleRixUpdate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenuStripStrumentiLanleRixUpdate.Click
+        ControllaAggiornamenti(TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_MANUALE)
+    End Sub
+
+    ''' <summary>
+    ''' The update check (the menu's, or the automatic one at start) and its follow-up: installing a downloaded update closes the program.
+    ''' </summary>
+    Private Sub ControllaAggiornamenti(ByVal TipoEsecuzione As TipoEsecuzioneControlloAggiornamenti)
         Dim FormDownloadAggiornamento As New FormUpdateDownload
         Dim PathAssolutoInstallerDaLanciare As String
         Dim RitornoDownload As Boolean
@@ -205,7 +212,7 @@ Partial Public Class FormMDIMain
         PathAssolutoInstallerDaLanciare = ""
         FinestraMDIMain_global.Cursor = Cursors.WaitCursor
         Application.DoEvents()
-        RitornoDownload = FormDownloadAggiornamento.ShowDialogConDati(TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_MANUALE, PathAssolutoInstallerDaLanciare)
+        RitornoDownload = FormDownloadAggiornamento.ShowDialogConDati(TipoEsecuzione, PathAssolutoInstallerDaLanciare)
         If RitornoDownload = True Then
             If MsgBox(My.Resources.È_necessario_chiudere_LanleRix_Console_al_fine_di_installare_l_aggiornamento_scaricato_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 ' Shell starts the installer without waiting for it. The update phase is recorded

@@ -89,14 +89,16 @@ Partial Public Class FormMDIMain
     End Sub
     ''' <summary>
     ''' Sets up what the rest of the program reads from the main window and the globals: the shared
-    ''' registry settings and timeout, the language, the saved geometry, the tree's configuration, the
-    ''' query menu and the saved connections (with their licence check).
+    ''' registry settings and timeout, the language (asked on the first start), the saved geometry, the tree's
+    ''' configuration, the query menu and the saved connections (with their licence check), under the splash;
+    ''' then the automatic update check when the options ask for it.
     ''' </summary>
     Private Sub FormMDIMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ModuloInizio.FinestraMDIMain_global = Me
         ModuloInizio.ChiaviRegistro_public = New ChiaviRegistro
         ConnectionTimeOut_internal = ChiaviRegistro_public.ConnectionTimeOut
         TipoConnessione_public.Lanrotro = ConnectionTimeOut_internal
+        If Not ChiaviRegistro_public.DefaultCultureIsDefined Then ChiaviRegistro_public.DefaultCulture = New FormSceltaLinguaDefault().ShowDialogConDati()
         System.Threading.Thread.CurrentThread.CurrentUICulture = ChiaviRegistro_public.DefaultCulture
         GlobalizzaControlli()
 
@@ -121,6 +123,9 @@ Partial Public Class FormMDIMain
             Asset1.ConfiguraAssetTipoOrdinamento(.OrdinaOggettiHardwarePerTipoProduttoreModello)
             Asset1.ConfiguraAssetVersioneConsole(VersioneLanlerixConsole_public)
         End With
+        Dim Splash As New FormSplash
+        Splash.CaricaDati(VersioneLanlerixConsole_public, VersioneLanleRixDatabaseDLLAllegatoPiùRecente_public)
+        Splash.Show()
 
         DisattivaBottoneGrafico()
         DisattivaBottoneFloppy()
@@ -130,6 +135,9 @@ Partial Public Class FormMDIMain
         CaricaMenuQuery()
 
         ModuloChiaviRegistro.LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(Asset1, False, True)
+        Splash.AttendiChiusura()
+        Splash.Close()
+        If ChiaviRegistro_public.EseguiAutoUpdateInAvvio AndAlso Not ChiaviRegistro_public.SaltaAutoUpdateInAvvio Then ControllaAggiornamenti(TipoEsecuzioneControlloAggiornamenti.ESECUZIONE_AUTOMATICA_ALL_AVVIO)
     End Sub
 
     ''' <summary>
