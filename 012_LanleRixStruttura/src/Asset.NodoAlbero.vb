@@ -292,8 +292,11 @@ Partial Public Class Asset
         Dim Tag As Object = Nodo.Tag
         Dim NomeServer As String = Tag.NomeServer
         Dim NomeDataBase As String = Tag.NomeDataBase
+        Dim Versione As Version = Tag.VersioneDataBase
         Dim Procedure As New SP(ConnectionTimeOut_internal)
-        Dim Elimina As Action
+        Dim Elimina As Action = Nothing
+        ' Operators of 3.5 carry their NT SID as the string BinaryToSQLString made of it (none: empty).
+        Dim SIDOperatoreNT As Byte() = ModuliComuni_internal.StringToBinary(Tag.StringaSIDOperatoreNT)
 
         Select Case CType(Tag.TipoNodo, TipoNodoAlberoStruttura)
             Case TipoNodoAlberoStruttura.Area
@@ -354,12 +357,16 @@ Partial Public Class Asset
                 Elimina = Sub() Procedure.SPFlag1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag1)
             Case TipoNodoAlberoStruttura.TipoFlag2
                 Elimina = Sub() Procedure.SPFlag2Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag2)
+            ' Cost centres below 3.5.0 have procedures of their own, as Rinomina and Nuovo call them.
             Case TipoNodoAlberoStruttura.TipoCentroCosto
-                Elimina = Sub() Procedure.SPCentroCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto)
+                Elimina = If(Versione < New Version(3, 5, 0), New Action(Sub() Procedure.SPCostoElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDCentroCosto)),
+                             Sub() Procedure.SPCentroCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto))
             Case TipoNodoAlberoStruttura.CentroSubCosto
-                Elimina = Sub() Procedure.SPCentroSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto)
+                Elimina = If(Versione < New Version(3, 5, 0), New Action(Sub() Procedure.SPSubCostoElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto)),
+                             Sub() Procedure.SPCentroSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto))
             Case TipoNodoAlberoStruttura.CentroSubSubCosto
-                Elimina = Sub() Procedure.SPCentroSubSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto, Tag.SIDCentroSubSubCosto)
+                Elimina = If(Versione < New Version(3, 5, 0), New Action(Sub() Procedure.SPSubSubCostoElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto, Tag.SIDCentroSubSubCosto)),
+                             Sub() Procedure.SPCentroSubSubCostoElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDCentroCosto, Tag.SIDCentroSubCosto, Tag.SIDCentroSubSubCosto))
             Case TipoNodoAlberoStruttura.TipoSoluzione1
                 Elimina = Sub() Procedure.SPTipoSoluzione1Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoSoluzione1)
             Case TipoNodoAlberoStruttura.TipoSoluzione2
@@ -406,9 +413,53 @@ Partial Public Class Asset
                  TipoNodoAlberoStruttura.PAGINA_OrdiniClientiStampa, TipoNodoAlberoStruttura.PAGINA_OrdiniFornitoriStampa, TipoNodoAlberoStruttura.PAGINA_PreventiviStampa,
                  TipoNodoAlberoStruttura.PAGINA_Report
                 Elimina = Sub() Procedure.SPModuloStampaPaginaElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDModuloStampa, Tag.SIDPagina)
-            Case Else
-                Exit Sub
+            Case TipoNodoAlberoStruttura.Organizzazione, TipoNodoAlberoStruttura.Organizzazione250
+                Elimina = Sub() Procedure.SPOrganizzazioneElimina_ASYNC(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione)
+            Case TipoNodoAlberoStruttura.Operatore
+                Elimina = Sub() Procedure.SPOperatoreElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Tag.SIDGruppoSupporto, Tag.SIDOperatore, SIDOperatoreNT)
+            ' A flag-3 value; the query tree's Flag 3 folder has this kind too, and no flag.
+            Case TipoNodoAlberoStruttura.Flag3
+                If Tag.SIDFlag3 <> FunzioniRentador.GUID_NULLO Then Elimina = Sub() Procedure.SPFlag3Elimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDFlag3)
+            ' A suspension type; their folder has this kind too, and no suspension type.
+            Case TipoNodoAlberoStruttura.TipoSospensione
+                If Tag.SIDSospensione <> FunzioniRentador.GUID_NULLO Then Elimina = Sub() Procedure.SPSospensioneElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDSospensione)
+            Case TipoNodoAlberoStruttura.TipoPianoOperativo1
+                Elimina = Sub() Procedure.SPTipoPianoOperativo1Elimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDTipoPianoOperativo1)
+            Case TipoNodoAlberoStruttura.TipoPianoOperativo2
+                Elimina = Sub() Procedure.SPTipoPianoOperativo2Elimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDTipoPianoOperativo1, Tag.SIDTipoPianoOperativo2)
+            Case TipoNodoAlberoStruttura.TipoPianoOperativo3
+                Elimina = Sub() Procedure.SPTipoPianoOperativo3Elimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDTipoPianoOperativo1, Tag.SIDTipoPianoOperativo2, Tag.SIDTipoPianoOperativo3)
+            Case TipoNodoAlberoStruttura.TipoPianoOperativoBozze
+                Elimina = Sub() Procedure.SPTipoPianoOperativoBozzaElimina(NomeServer, NomeDataBase, Tag.SIDOrganizzazione, Tag.SIDTipoPianoOperativo1, Tag.SIDTipoPianoOperativo2, Tag.SIDTipoPianoOperativo3, Tag.DescrizioneBozzaPianoOperativo)
+            ' A document of a hardware model; those of an enterprise service have this kind too, and no model.
+            Case TipoNodoAlberoStruttura.Documento
+                If Tag.SIDModelloHardware <> FunzioniRentador.GUID_NULLO Then Elimina = Sub() Procedure.SPDocumentoModelloHardwareElimina(NomeServer, NomeDataBase, False, Tag.SIDOrganizzazione, Tag.SIDTipoHardware, Tag.SIDProduttoreHardware, Tag.SIDModelloHardware, Tag.SIDDocumento)
         End Select
+
+        ' The query tree (CaricaQueryRentador) puts on a group its own SID, and on each node under it
+        ' that SID and the organisation's: whatever its kind, a group is deleted and any other node is
+        ' removed from its group, never deleted as the item it names.
+        Dim Gruppo As Boolean = Tag.SIDOrganizzazione = FunzioniRentador.GUID_NULLO
+        If Tag.SIDMacroOrganizzazione <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorMacroOrganizzazioneElimina(NomeServer, NomeDataBase, False, Tag.SIDMacroOrganizzazione)),
+                         Sub() Procedure.SPQueryRentadorMacroOrganizzazioneComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDMacroOrganizzazione, Tag.SIDOrganizzazione))
+        ElseIf Tag.SIDRegione <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorRegioneElimina(NomeServer, NomeDataBase, False, Tag.SIDRegione)),
+                         Sub() Procedure.SPQueryRentadorRegioneComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDRegione, Tag.SIDOrganizzazione, Tag.SIDArea))
+        ElseIf Tag.SIDTecnico <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorTecnicoElimina(NomeServer, NomeDataBase, False, Tag.SIDTecnico)),
+                         Sub() Procedure.SPQueryRentadorTecnicoComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDTecnico, Tag.SIDOrganizzazione, Tag.SIDTipoGruppoSupporto1, Tag.SIDTipoGruppoSupporto2, Tag.SIDGruppoSupporto, Tag.SIDOperatore, SIDOperatoreNT))
+        ElseIf Tag.SIDQGFlag1 <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorFlag1Elimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag1)),
+                         Sub() Procedure.SPQueryRentadorFlag1ComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag1, Tag.SIDOrganizzazione, Tag.SIDFlag1))
+        ElseIf Tag.SIDQGFlag2 <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorFlag2Elimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag2)),
+                         Sub() Procedure.SPQueryRentadorFlag2ComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag2, Tag.SIDOrganizzazione, Tag.SIDFlag2))
+        ElseIf Tag.SIDQGFlag3 <> FunzioniRentador.GUID_NULLO Then
+            Elimina = If(Gruppo, New Action(Sub() Procedure.SPQueryRentadorFlag3Elimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag3)),
+                         Sub() Procedure.SPQueryRentadorFlag3ComponenteElimina(NomeServer, NomeDataBase, False, Tag.SIDQGFlag3, Tag.SIDOrganizzazione, Tag.SIDFlag3))
+        End If
+        If Elimina Is Nothing Then Exit Sub
 
         If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             ' The outcome is read from the SP instance after the call.
