@@ -25,42 +25,55 @@ Public Class Issue36QueryRentadorTest
     Public Sub NuovoEspandeIlLivello(Ramo As String, Percorso As String, Resta As Integer)
         Issue31AlberoTest.ConAlbero(
             Sub(Struttura)
-                Dim Cartella As TreeNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, Ramo, "3.5.1")
-                Dim Viste As New List(Of Form), Espanso As TreeNode = Nothing, Errori As Integer = -1
-                Using Orologio As New Timer With {.Interval = 100}
-                    AddHandler Orologio.Tick,
-                        Sub()
-                            For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Viste.Contains(A)).ToList()
-                                Dim Albero = F.Controls.Find("Albero", True)
-                                If Not TypeOf F Is FormQueryRentadorNuovoComponente Then
-                                    Viste.Add(F) : F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = DialogResult.Cancel))
-                                ElseIf DirectCast(Albero(0), TreeView).Nodes.Count > 0 Then
-                                    ' Loaded (its root added once its own connection error was answered).
-                                    Viste.Add(F)
-                                    F.BeginInvoke(New MethodInvoker(
-                                        Sub()
-                                            Dim Padre As TreeNode = DirectCast(Albero(0), TreeView).Nodes(0)
+                Dim Espanso As TreeNode = Nothing
+                Dim Errori = NelDialogo(Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, Ramo, "3.5.1"),
+                                        Sub(Radice)
+                                            Dim Padre As TreeNode = Radice
                                             For Each Tipo In Percorso.Split(" "c)
                                                 Espanso = Padre : Padre = Issue31AlberoTest.Nodo(Padre.Nodes, Tipo, "3.5.1")
                                             Next
-                                            Dim Prima = Viste.Count
                                             Espanso.Expand()
-                                            Errori = Viste.Count - Prima
-                                            F.DialogResult = DialogResult.Cancel
-                                        End Sub))
-                                End If
-                            Next
-                        End Sub
-                    Orologio.Start()
-                    Cartella.EnsureVisible()
-                    GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Struttura.Albero, {New MouseEventArgs(MouseButtons.Right, 1, Cartella.Bounds.X + 2, Cartella.Bounds.Y + 2, 0)})
-                    Xunit.Assert.Same(Cartella, Struttura.Albero.SelectedNode)
-                    Issue31AlberoTest.Trova(Struttura.Albero.ContextMenuStrip.Items, "CTMenuStripAssetNuovo").PerformClick()
-                End Using
+                                        End Sub)
                 Xunit.Assert.NotNull(Espanso)
                 Xunit.Assert.True(Errori > 0, "no loader reached")
                 Xunit.Assert.Equal(Resta, Espanso.Nodes.Count)
             End Sub)
     End Sub
+
+    ' Right-clicks the folder, clicks Nuovo and, once the dialog has loaded (its root added once its
+    ' own connection error was answered), runs Azione on the dialog's root, then closes the dialog;
+    ' returns the modal windows Azione opened (each answered), -1 if it never ran or failed.
+    Friend Shared Function NelDialogo(Cartella As TreeNode, Azione As Action(Of TreeNode)) As Integer
+        Dim Viste As New List(Of Form), Aperte As Integer = -1
+        Using Orologio As New Timer With {.Interval = 100}
+            AddHandler Orologio.Tick,
+                Sub()
+                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Viste.Contains(A)).ToList()
+                        Dim Albero = F.Controls.Find("Albero", True)
+                        If Not TypeOf F Is FormQueryRentadorNuovoComponente Then
+                            Viste.Add(F) : F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = DialogResult.Cancel))
+                        ElseIf DirectCast(Albero(0), TreeView).Nodes.Count > 0 Then
+                            Viste.Add(F)
+                            F.BeginInvoke(New MethodInvoker(
+                                Sub()
+                                    Dim Prima = Viste.Count
+                                    Try
+                                        Azione(DirectCast(Albero(0), TreeView).Nodes(0))
+                                        Aperte = Viste.Count - Prima
+                                    Finally
+                                        F.DialogResult = DialogResult.Cancel
+                                    End Try
+                                End Sub))
+                        End If
+                    Next
+                End Sub
+            Orologio.Start()
+            Cartella.EnsureVisible()
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Cartella.TreeView, {New MouseEventArgs(MouseButtons.Right, 1, Cartella.Bounds.X + 2, Cartella.Bounds.Y + 2, 0)})
+            Xunit.Assert.Same(Cartella, Cartella.TreeView.SelectedNode)
+            Issue31AlberoTest.Trova(Cartella.TreeView.ContextMenuStrip.Items, "CTMenuStripAssetNuovo").PerformClick()
+        End Using
+        Return Aperte
+    End Function
 
 End Class

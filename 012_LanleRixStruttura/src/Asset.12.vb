@@ -462,7 +462,7 @@ Partial Public Class Asset
                         End If
                         NodoPadre.Expand()
                     End If
-                Case TipoNodoAlberoStruttura.RamoQGFlag1
+                Case TipoNodoAlberoStruttura.RamoQGFlag1, TipoNodoAlberoStruttura.QGFlag1
                     Dim NuovaQueryRentadorNuovoComponente As New FormQueryRentadorNuovoComponente
                     If NuovaQueryRentadorNuovoComponente.ShowDialogConDati(NomeServerNodoPadre,
                                                                            NomeDataBase,
@@ -2165,6 +2165,9 @@ Partial Public Class Asset
                         MsgBox(SP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 Case TipoNodoAlberoStruttura.CartellaQGFlag3
+                    ' Flag3 is also a flag-3 value (its Tag carries SIDFlag3): only the query tree's folder
+                    ' creates a query group.
+                    If NodoPadre.Tag.SIDFlag3 <> GUID_NULLO Then Exit Sub
                     CaricaQGFlag3(NodoPadre)
                     SP.SPQueryRentadorFlag3CreaOModifica(NomeServerNodoPadre,
                                                        NomeDataBase,

@@ -744,7 +744,7 @@ Partial Public Class Asset
                         e.CancelEdit = True
                         Exit Sub
                     End If
-                Case TipoNodoAlberoStruttura.QueryRentadorFlag1, TipoNodoAlberoStruttura.CategoriaFlag
+                Case TipoNodoAlberoStruttura.QueryRentadorFlag1, TipoNodoAlberoStruttura.CategoriaFlag, TipoNodoAlberoStruttura.QGFlag1
                     Dim SIDCampo As Guid = NodoStruttura.Tag.SIDQGFlag1
 
                     SP.SPQueryRentadorFlag1CreaOModifica(NomeServer, NomeDatabase, False, SIDCampo, e.Label)

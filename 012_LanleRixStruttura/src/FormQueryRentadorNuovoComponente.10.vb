@@ -109,6 +109,42 @@ Partial Public Class FormQueryRentadorNuovoComponente
     End Sub
 
     ''' <summary>
+    ''' A double-click on a node of the kind the tree offers (an organisation, an area, a support
+    ''' group or operator, a flag value) adds it to the group of NodoPadre and closes the dialog with
+    ''' success. The root, the folders and the placeholders are not taken; an error of the procedure
+    ''' is shown and the dialog stays open.
+    ''' </summary>
+    Private Sub Albero_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles Albero.NodeMouseDoubleClick
+        Dim SP As New SP(ConnectionTimeOut_internal)
+        Dim Gruppo As Object = NodoPadre_internal.Tag, Nodo As Object = e.Node.Tag
+        Select Case Nodo.TipoNodo
+            Case TipoNodoAlberoStruttura.TIPO_ORGANIZZAZIONE_MACROSISTEMA
+                SP.SPQueryRentadorMacroOrganizzazioneComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDMacroOrganizzazione, Nodo.SIDOrganizzazione)
+            Case TipoNodoAlberoStruttura.TN_Area
+                SP.SPQueryRentadorRegioneComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDRegione, Nodo.SIDOrganizzazione, Nodo.SIDArea)
+            Case TipoNodoAlberoStruttura.GruppoSupporto, TipoNodoAlberoStruttura.GruppoSupportoSistemaOperativo, TipoNodoAlberoStruttura.GruppoSupportoAlbero,
+                 TipoNodoAlberoStruttura.OperatoreAlbero, TipoNodoAlberoStruttura.Person, TipoNodoAlberoStruttura.NodoOperatoreGruppiSupporto
+                ' Operators of 3.5 carry their NT SID as the string BinaryToSQLString made of it.
+                SP.SPQueryRentadorTecnicoComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDTecnico, Nodo.SIDOrganizzazione, Nodo.SIDTipoGruppoSupporto1, Nodo.SIDTipoGruppoSupporto2,
+                                                                 Nodo.SIDGruppoSupporto, Nodo.SIDOperatore, New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal).StringToBinary(Nodo.StringaSIDOperatoreNT))
+            Case TipoNodoAlberoStruttura.NodoTipoFlag1, TipoNodoAlberoStruttura.TIPI_FLAG
+                SP.SPQueryRentadorFlag1ComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDQGFlag1, Nodo.SIDOrganizzazione, Nodo.SIDFlag1)
+            Case TipoNodoAlberoStruttura.TIPI_FLAG2
+                SP.SPQueryRentadorFlag2ComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDQGFlag2, Nodo.SIDOrganizzazione, Nodo.SIDFlag2)
+            Case TipoNodoAlberoStruttura.Flag3
+                SP.SPQueryRentadorFlag3ComponenteCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Gruppo.SIDQGFlag3, Nodo.SIDOrganizzazione, Nodo.SIDFlag3)
+            Case Else
+                Exit Sub
+        End Select
+        If SP.ErroreProcedura = False Then
+            EsitoForm_internal = True
+            Me.Close()
+        Else
+            MsgBox(SP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Loads only the TipiFlag3 row whose SIDFlag3 equals GUID_SISTEMA, the row that
     ''' CaricaTipiFlag3 leaves out. Only the first row returned is read. The row is merged into the
     ''' existing children of NodoPadre, so calling this again renames the node it added before
