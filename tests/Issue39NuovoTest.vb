@@ -49,16 +49,19 @@ Public Class Issue39NuovoTest
             End Sub)
     End Sub
 
-    ' Item 5: Nuovo on a ticket flag-3 value (Flag3 as CaricaTipiFlag3 builds it, with its SIDFlag3)
-    ' creates no query group; on the query tree's Flag 3 folder it still does (here its error).
+    ' Item 5 and issue 43 item 2: Nuovo on a flag value (Flag3 as CaricaTipiFlag3 builds it, Flag1
+    ' and Flag2 as the query groups' flag components, each with its SIDFlagN) creates no query group;
+    ' on the query tree's Flag 3 folder it still does (here its error).
     <Xunit.Theory>
-    <Xunit.InlineData(True)>
-    <Xunit.InlineData(False)>
-    Public Sub NuovoSuUnValoreFlag3NonCreaGruppi(Valore As Boolean)
+    <Xunit.InlineData("Flag1", True)>
+    <Xunit.InlineData("Flag2", True)>
+    <Xunit.InlineData("Flag3", True)>
+    <Xunit.InlineData("Flag3", False)>
+    Public Sub NuovoSuUnValoreFlagNonCreaGruppi(Tipo As String, Valore As Boolean)
         Issue31AlberoTest.ConAlbero(
             Sub(Struttura)
-                Dim N As TreeNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "Flag3", "3.5.1")
-                If Valore Then N.Tag.SIDFlag3 = Guid.NewGuid()
+                Dim N As TreeNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, Tipo, "3.5.1")
+                If Valore Then CallByName(N.Tag, "SID" & Tipo, CallType.Let, Guid.NewGuid())
                 Xunit.Assert.Equal(Valore, Issue31AlberoTest.Clic(N, "CTMenuStripAssetNuovo").Count = 0)
             End Sub)
     End Sub

@@ -64,6 +64,8 @@ Public Class Part006DBMTest
     ' CANCELLATA, 004 ModuloChiaviRegistro until OK or Cancel). With no SQL Server the local
     ' instance from the registry cannot be started: the wizard shows its own error, stays on the
     ' connection page, and once cancelled returns a value that ends both callers' loops at once.
+    ' Its constructor reads the schema version from the build's LanleRixDatabase.dll in the program
+    ' folder: 3.5.1, the title "LanleRix 3.5 (SP1)" (issue 43).
     <Fact>
     Public Sub CreazioneGuidataSenzaSQLServerTerminaConErroreENonSiRiapre()
         Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath(), "Part006Wizard")
@@ -71,7 +73,7 @@ Public Class Part006DBMTest
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanleRixDatabase.dll"), IO.Path.Combine(Cartella, "LanleRixDatabase.dll"), True)
         RegistraIstanzaEConsole(Cartella)
         Dim Messaggi As New List(Of String)
-        Dim Istanze As Integer = -1
+        Dim Istanze As Integer = -1, Titolo As String = ""
         Dim PaginaDopoErrore As Boolean
         Dim Passo As Integer = 0
         Dim Pilota As New Timer With {.Interval = 200}
@@ -82,6 +84,7 @@ Public Class Part006DBMTest
                                     Select Case Passo
                                         Case 0 ' splash page
                                             Istanze = Controllo(Of ComboBox)(Cima, "ComboBoxNomeServer").Items.Count
+                                            Titolo = Controllo(Of Label)(Cima, "LabelVersione").Text
                                             Premi(Controllo(Of Button)(Cima, "ButtonAvanti"))
                                         Case 1 ' connection page: the local instance
                                             Controllo(Of RadioButton)(Cima, "RadioButtonInstallazioneLocale").Checked = True
@@ -95,6 +98,7 @@ Public Class Part006DBMTest
         Try
             Pilota.Start()
             Dim Creazione As New FormCreazione
+            Assert.Equal(New Version(3, 5, 1, 0), ModuloVariabiliGlobali.VersioneAssemblyPiùRecente)
             Dim Server As String = "", DataBase As String = ""
             Dim Ritorno As RitornoFinestra = RitornoFinestra.FINESTRA_ANCORA_ATTIVA
             Dim Aperture As Integer = 0
@@ -105,6 +109,7 @@ Public Class Part006DBMTest
             Assert.Equal(1, Aperture)
             Assert.Equal(RitornoFinestra.Cancel, Ritorno)
             Assert.Equal(1, Istanze)
+            Assert.Equal("LanleRix 3.5 (SP1)", Titolo)
             Assert.True(PaginaDopoErrore)
             Assert.Equal(2, Messaggi.Count) ' the service error, then "cancel this procedure?"
             Assert.Equal("", Server & DataBase)
@@ -186,7 +191,7 @@ Public Class Part006DBMTest
         Dim Base = AppDomain.CurrentDomain.BaseDirectory
         IO.File.Copy(IO.Path.Combine(Base, "LanleRixDatabase.dll"), IO.Path.Combine(Cartella, "300", "LanleRixDatabase.dll"))
         ' Another assembly with a higher version, under the pattern's name.
-        IO.File.Copy(IO.Path.Combine(Base, "xunit.assert.dll"), IO.Path.Combine(Cartella, "351", "LanleRixDatabase351.dll"))
+        IO.File.Copy(IO.Path.Combine(Base, "System.Resources.Extensions.dll"), IO.Path.Combine(Cartella, "351", "LanleRixDatabase351.dll"))
         Dim Nuovo = IO.Path.Combine(Cartella, "351", "LanleRixDatabase351.dll")
         RegistraIstanzaEConsole(Cartella)
         Try

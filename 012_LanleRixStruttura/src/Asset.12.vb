@@ -2137,6 +2137,9 @@ Partial Public Class Asset
                         MsgBox(SP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 Case TipoNodoAlberoStruttura.CartellaQGFlag1
+                    ' Flag1 is also a flag-1 component of a query group (its Tag carries SIDFlag1): only the
+                    ' query tree's folder creates a query group.
+                    If NodoPadre.Tag.SIDFlag1 <> GUID_NULLO Then Exit Sub
                     CaricaQGFlag1(NodoPadre)
                     SP.SPQueryRentadorFlag1CreaOModifica(NomeServerNodoPadre,
                                                        NomeDataBase,
@@ -2151,6 +2154,9 @@ Partial Public Class Asset
                         MsgBox(SP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 Case TipoNodoAlberoStruttura.CartellaQGFlag2
+                    ' Flag2 is also a flag-2 component of a query group (its Tag carries SIDFlag2): only the
+                    ' query tree's folder creates a query group.
+                    If NodoPadre.Tag.SIDFlag2 <> GUID_NULLO Then Exit Sub
                     CaricaQGFlag2(NodoPadre)
                     SP.SPQueryRentadorFlag2CreaOModifica(NomeServerNodoPadre,
                                                        NomeDataBase,
