@@ -122,6 +122,7 @@ Partial Public Class Metadata
         Dim RaiseAnException As Boolean = False
         Dim sFullSubKey As String
         Dim Chiave As RegistryKey = Nothing
+        Dim Padre As RegistryKey = Nothing
 
         ' A blank SubKey selects the connector's own key. Otherwise the subkey is appended. For
         ' example, "Tasks" gives ...\{upgrade code}\Tasks. Guid.ToString() has no braces, so they
@@ -133,7 +134,8 @@ Partial Public Class Metadata
         End If
 
         Try
-            Chiave = ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(sFullSubKey, False)
+            Padre = ChiaveLocalMachineSoftware32Bit(False)
+            Chiave = Padre.OpenSubKey(sFullSubKey, False)
         Catch ex As Exception
             RaiseAnException = True
         End Try
@@ -147,6 +149,7 @@ Partial Public Class Metadata
                 RaiseAnException = True
             End Try
         End If
+        ChiudiChiavi(Chiave, Padre)
         Return Not RaiseAnException
 
     End Function
@@ -278,6 +281,7 @@ Partial Public Class Metadata
             'Questo è un sistema a 32 bit.
             'Retvalue è già a False
         End If
+        ChiudiChiavi(ChiaveWoW64)
 
         Return Retvalue
 
@@ -296,7 +300,10 @@ Partial Public Class Metadata
         sFullPath_Garbevo = "GarbeVo\Connettori\DormeNix\{" + UpgradeCode_internal.ToString() + "}" + "\" + SubKey
         If IsAdministrator() Then
 
-            If ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(sFullSubKey).OpenSubKey(SubKey) Is Nothing Then
+            Dim Chiave_Connettore As RegistryKey = ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(sFullSubKey)
+            If Chiave_Connettore Is Nothing Then
+                RaiseAnException = True
+            ElseIf Chiave_Connettore.OpenSubKey(SubKey) Is Nothing Then
 
                 Try
                     Chiave = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(sFullSubKey, True) ' l'OpenSubKey in scrittura
@@ -346,17 +353,20 @@ Partial Public Class Metadata
 
             ' A writable open is allowed under a read-only parent handle, because writability
             ' belongs to each handle.
-            If ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(sFullSubKey_Connettori, True) Is Nothing Then
+            Dim Chiave_Software As RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
+            Chiave_Connettori = Chiave_Software.OpenSubKey(sFullSubKey_Connettori, True)
+            If Chiave_Connettori Is Nothing Then
                 ' Prima devo assicurarmi del percorso GarbeVo\Connettori
+                Dim Chiave_SoftwareW As RegistryKey = ChiaveLocalMachineSoftware32Bit(True)
                 Try
                     ' CreateSubKey builds every missing level of a multi-level path in one call.
-                    Chiave_Connettori = ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(sFullSubKey_Connettori)
+                    Chiave_Connettori = Chiave_SoftwareW.CreateSubKey(sFullSubKey_Connettori)
                 Catch ex As Exception
                     RaiseAnException = True
                 End Try
-            Else
-                Chiave_Connettori = ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(sFullSubKey_Connettori, True)
+                ChiudiChiavi(Chiave_SoftwareW)
             End If
+            ChiudiChiavi(Chiave_Software)
             ' Ora devo aggiungere la subkey GUID_Connettore
             If Not RaiseAnException Then
                 If Not Chiave_Connettori Is Nothing Then
@@ -399,26 +409,36 @@ Partial Public Class Metadata
 
 
                     ' verifico se esiste la chiave del task
-                    If Chiave_Tasks.OpenSubKey(sFullSubKey_TaskName, True) Is Nothing Then
+                    Dim Chiave_TaskName As RegistryKey = Chiave_Tasks.OpenSubKey(sFullSubKey_TaskName, True)
+                    If Chiave_TaskName Is Nothing Then
                         ' la chiave non c'era, la creo
                         Try
-                            ' Only existence matters, so the new key is not kept.
-                            Chiave_Tasks.CreateSubKey(sFullSubKey_TaskName)
+                            ' Only existence matters, so the new key is closed at once.
+                            Chiave_TaskName = Chiave_Tasks.CreateSubKey(sFullSubKey_TaskName)
                         Catch ex As Exception
                             RaiseAnException = True
                         End Try
                     End If
+                    ChiudiChiavi(Chiave_TaskName)
 
 
                 Else
                     RaiseAnException = True
+                    ChiudiChiavi(Chiave_Connettore, Chiave_Connettori)
                     Exit Sub
                 End If
             End If
+            ChiudiChiavi(Chiave_Tasks, Chiave_Connettore, Chiave_Connettori)
         Else
             RaiseAnException = True
         End If
 
+    End Sub
+
+    Private Sub ChiudiChiavi(ParamArray Chiavi As RegistryKey())
+        For Each k As RegistryKey In Chiavi
+            If Not k Is Nothing Then k.Close()
+        Next
     End Sub
 
     ''' <summary>
@@ -545,19 +565,25 @@ Partial Public Class Metadata
         Dim RetVal As Boolean = False
 
         ' Cerco il nome del connettore sotto 32 bit
-        If Not ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" + ProductCode.ToString() + "}", False) Is Nothing Then
+        Dim Padre As RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
+        Dim Chiave As RegistryKey = Padre.OpenSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" + ProductCode.ToString() + "}", False)
+        If Not Chiave Is Nothing Then
             RetVal = True
 
         End If
+        ChiudiChiavi(Chiave, Padre)
 
         ' Se è presente un sistema a 64 bit, ma devo leggere la versione che trova a 32 bit, 
         ' (verificato informalmente che in questo caso, nel programma che chiama ne esce la versione giusta)
         ' Cerco il nome del connettore sotto 64 bit
         If WoW64() Then
-            If Not ChiaveLocalMachineSoftware64Bit(False).OpenSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" + ProductCode.ToString() + "}", False) Is Nothing Then
+            Padre = ChiaveLocalMachineSoftware64Bit(False)
+            Chiave = Padre.OpenSubKey("Microsoft\Windows\CurrentVersion\Uninstall\{" + ProductCode.ToString() + "}", False)
+            If Not Chiave Is Nothing Then
                 RetVal = True
 
             End If
+            ChiudiChiavi(Chiave, Padre)
         End If
 
         Return RetVal
@@ -952,7 +978,7 @@ Partial Public Class Metadata
         End Get
         Set(Value As Globalization.CultureInfo)
             ' Prima di scrivere nel registro devo verificare che il valore da scrivere sia tra quelli disponibili
-            For Each sCulture As String In AvailableCultures
+            For Each sCulture As String In If(AvailableCultures, New String() {})
                 ' Value.ToString() gives the culture name, such as "pt-BR". A culture missing from
                 ' AvailableCultures is dropped without any write.
                 If UCase(sCulture) = UCase(Value.ToString()) Then
