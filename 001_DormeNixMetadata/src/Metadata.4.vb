@@ -205,7 +205,7 @@ Partial Public Class Metadata
 
     Public ReadOnly Property [NUMBER_OF_FOLDERS] As Integer
         Get
-            Dim TempResult As Boolean = Nothing
+            Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfFolders, "", TempResult) Then
                 NumberOfFolders_internal = CInt(TempResult)
             End If
@@ -235,7 +235,7 @@ Partial Public Class Metadata
 
     Public ReadOnly Property NUMBER_OF_FOLDERS_IN_SITE As Integer
         Get
-            Dim TempResult As Boolean = Nothing
+            Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfFoldersInSite, "", TempResult) Then
                 NumberOfFoldersInSite_internal = CInt(TempResult)
             End If
@@ -255,7 +255,7 @@ Partial Public Class Metadata
 
     Public ReadOnly Property [NUMBER_OF_IPv4_NETWORKS_IN_SITE] As Integer
         Get
-            Dim TempResult As Boolean = Nothing
+            Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfIPv4NetworksInSite, "", TempResult) Then
                 NumberOfIPv4NetworksInSite_internal = CInt(TempResult)
             End If
@@ -275,7 +275,7 @@ Partial Public Class Metadata
 
     Public ReadOnly Property [NUMBER_OF_IPv6_NETWORKS_IN_SITE] As Integer
         Get
-            Dim TempResult As Boolean = Nothing
+            Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfIPv6NetworksInSite, "", TempResult) Then
                 NumberOfIPv6NetworksInSite_internal = CInt(TempResult)
             End If
