@@ -537,7 +537,7 @@ Partial Public Class Metadata
     End Property
 
     ''' <summary>
-    ''' Unlike the contact fields, the default here is not the empty string, and a successful read
+    ''' As with the contact fields, the default here is the empty string, but a successful read
     ''' is cached and returned without a Nothing check.
     ''' </summary>
     Property TicketProblemTitle(Ticket As Integer) As String
@@ -547,13 +547,12 @@ Partial Public Class Metadata
                 If ReadMetadataElement(REGISTRY_VALUE_TicketProblemTitle, "Tasks\" & ConnectorTasks_internal(Ticket).TASK_UNIQUE_KEY, _Title) Then
                     ConnectorTasks_internal(Ticket).TicketProblemTitle = _Title
                 Else
-                    ' CStr(False) is the text "False", so a missing title or an uninstalled
-                    ' connector makes the getter return "False". A caller that tests for "" will
-                    ' not see the value as absent.
-                    ConnectorTasks_internal(Ticket).TicketProblemTitle = CStr(False)
+                    ' A missing title or an uninstalled connector makes the getter return "", so
+                    ' a caller that tests for "" sees the value as absent.
+                    ConnectorTasks_internal(Ticket).TicketProblemTitle = ""
                 End If
             Else
-                ConnectorTasks_internal(Ticket).TicketProblemTitle = CStr(False)
+                ConnectorTasks_internal(Ticket).TicketProblemTitle = ""
             End If
 
             Return ConnectorTasks_internal(Ticket).TicketProblemTitle
@@ -570,7 +569,7 @@ Partial Public Class Metadata
     End Property
 
     ''' <summary>
-    ''' Same default rules as TicketProblemTitle: "False" when missing, and no Nothing check after a
+    ''' Same default rules as TicketProblemTitle: "" when missing, and no Nothing check after a
     ''' successful read.
     ''' </summary>
     Property TicketProblemDescription(Ticket As Integer) As String
@@ -580,12 +579,11 @@ Partial Public Class Metadata
                 If ReadMetadataElement(REGISTRY_VALUE_TicketProblemDescription, "Tasks\" & ConnectorTasks_internal(Ticket).TASK_UNIQUE_KEY, _Description) Then
                     ConnectorTasks_internal(Ticket).TicketProblemDescription = _Description
                 Else
-                    ' CStr(False) gives the text "False", not "", for a missing description or an
-                    ' uninstalled connector.
-                    ConnectorTasks_internal(Ticket).TicketProblemDescription = CStr(False)
+                    ' A missing description or an uninstalled connector gives "".
+                    ConnectorTasks_internal(Ticket).TicketProblemDescription = ""
                 End If
             Else
-                ConnectorTasks_internal(Ticket).TicketProblemDescription = CStr(False)
+                ConnectorTasks_internal(Ticket).TicketProblemDescription = ""
             End If
 
             Return ConnectorTasks_internal(Ticket).TicketProblemDescription
