@@ -280,6 +280,11 @@ Partial Public Class Icone
 
                             End If
 
+                        Else
+
+                            ' Descrive l'icona di default "icona ignoto"
+                            CodiceIconaDinamicaDriverClass = ImageListDinamica.Images.IndexOfKey(IMMAGINE_ICONA_IGNOTO)
+
                         End If
                         .Close()
                     End With
@@ -386,6 +391,11 @@ Partial Public Class Icone
                                 CodiceIconaDinamicaSoftwareProvider = ImageListDinamica.Images.IndexOfKey(IMMAGINE_ICONA_SOFTWARE_VIETATO)
 
                             End If
+
+                        Else
+
+                            ' Descrive l'icona di default "icona software"
+                            CodiceIconaDinamicaSoftwareProvider = ImageListDinamica.Images.IndexOfKey(IMMAGINE_ICONA_SOFTWARE)
 
                         End If
                         .Close()
