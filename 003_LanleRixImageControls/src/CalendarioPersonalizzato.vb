@@ -75,6 +75,7 @@ Public Class CalendarioPersonalizzato
             Try
                 ' Throws if value is outside MinDate..MaxDate. If the value changes, this also
                 ' runs the ValueChanged handler before the text is set below.
+                If value <> DATA_DUMMY Then OggettoCalendario.Checked = True
                 OggettoCalendario.Value = value
                 If value = DATA_DUMMY Then
                     OggettoTextBox.Text = ""
@@ -206,8 +207,10 @@ Public Class CalendarioPersonalizzato
 
     End Sub
     Private Sub CopiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopiaToolStripMenuItem.Click
-        ' Copies the picker Value, not the text shown, even when the picker is unchecked.
-        Clipboard.SetData(DataFormats.Text, OggettoCalendario.Value)
+        ' Copies the picker Value, not the text shown. Nothing is copied when no date is stored.
+        If Data_internal <> DATA_DUMMY Then
+            Clipboard.SetData(DataFormats.Text, OggettoCalendario.Value)
+        End If
     End Sub
     Private Sub IncollaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles IncollaToolStripMenuItem.Click
 
