@@ -64,8 +64,7 @@ Public Class ControlloPeriodiCopertura
 
    ''' <summary>
    ''' CultureInfo.Equals compares the culture name, so only these six exact cultures switch images.
-   ''' For any other culture, it-CH included, the current images stay and rectangles drawn by an
-   ''' earlier call stay on them.
+   ''' Any other culture, it-CH included, gets the default images.
    ''' </summary>
    Private Sub GlobalizzaControlli()
       Dim CulturaCorrente As CultureInfo = Thread.CurrentThread.CurrentUICulture
@@ -88,6 +87,9 @@ Public Class ControlloPeriodiCopertura
       ElseIf CulturaCorrente.Equals(New CultureInfo("pt-PT")) Then
          PictureBoxDefault.Image = ImageListGraficiCopertura.Images(KEY_POR)
          PictureBoxVietatoDefault.Image = ImageListGraficiCoperturaVietati.Images(KEY_POR)
+      Else
+         PictureBoxDefault.Image = ImageListGraficiCopertura.Images(KEY_DEFAULT)
+         PictureBoxVietatoDefault.Image = ImageListGraficiCoperturaVietati.Images(KEY_DEFAULT)
       End If
    End Sub
 
@@ -175,6 +177,7 @@ Public Class ControlloPeriodiCopertura
          If Not SwErrore Then
             ' Images are chosen before drawing because the rectangles are painted straight onto
             ' PictureBoxDefault.Image.
+            Try
             GlobalizzaControlli()
             With Lettore
                If .HasRows Then
@@ -209,6 +212,10 @@ Public Class ControlloPeriodiCopertura
                End If
                .Close()
             End With
+            Finally
+               Lettore.Close()
+               Connessione.Close()
+            End Try
          Else
             ' The query failed: the not-allowed picture replaces the chart. Clone gives a separate
             ' copy, so later drawing never touches PictureBoxVietatoDefault's own image.
@@ -278,6 +285,7 @@ Public Class ControlloPeriodiCopertura
          End Try
 
          If Not SwErrore Then
+            Try
             GlobalizzaControlli()
             With Lettore
                If .HasRows Then
@@ -305,6 +313,10 @@ Public Class ControlloPeriodiCopertura
                End If
                .Close()
             End With
+            Finally
+               Lettore.Close()
+               Connessione.Close()
+            End Try
          Else
             PictureBoxDefault.Image = CType(PictureBoxVietatoDefault.Image.Clone(), Image)
          End If
