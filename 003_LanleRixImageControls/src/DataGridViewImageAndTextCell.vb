@@ -20,6 +20,7 @@ Public Class DataGridViewImageAndTextCell
             Return Immagine_internal
         End Get
         Set(ByVal value As Image)
+            Dim Precedente As Image = Immagine_internal
             If value IsNot Nothing Then
                 ' Stores a copy, so the cell keeps its image even if the caller disposes of the
                 ' original.
@@ -27,6 +28,7 @@ Public Class DataGridViewImageAndTextCell
             Else
                 Immagine_internal = CType(Nothing, Image)
             End If
+            If Precedente IsNot Nothing Then Precedente.Dispose()
         End Set
     End Property
 
@@ -177,11 +179,13 @@ Public Class DataGridViewImageAndTextCellModuloStampa
             Return ImmagineInterno
         End Get
         Set(ByVal value As Image)
+            Dim Precedente As Image = ImmagineInterno
             If value IsNot Nothing Then
                 ImmagineInterno = CType(value.Clone, Image)
             Else
                 ImmagineInterno = Nothing
             End If
+            If Precedente IsNot Nothing Then Precedente.Dispose()
         End Set
     End Property
 
