@@ -211,8 +211,8 @@ Public Class DropDownAutocompleteIfContains
         ' The selection is cleared first, so an unknown key leaves nothing selected. With
         ' duplicate keys, the last match wins.
         ComboBoxAutocomplete.SelectedIndex = -1
-        For Index = 0 To ListaOggettiInterna.Count - 1
-            If ListaOggettiInterna.Item(Index).ChiaveUnivoca = OggettoSelezionato.ChiaveUnivoca Then
+        For Index = 0 To ComboBoxAutocomplete.Items.Count - 1
+            If CType(ComboBoxAutocomplete.Items(Index), DropDownAutocompleteOggettoLista).ChiaveUnivoca = OggettoSelezionato.ChiaveUnivoca Then
                 ComboBoxAutocomplete.SelectedIndex = Index
             End If
         Next
@@ -225,8 +225,8 @@ Public Class DropDownAutocompleteIfContains
         ' This is skipped entirely when the list is empty.
         If ComboBoxAutocomplete.Items.Count > 0 Then
             ComboBoxAutocomplete.SelectedIndex = -1
-            For Index = 0 To ListaOggettiInterna.Count - 1
-                If ListaOggettiInterna.Item(Index).ChiaveUnivoca = ChiaveUnivoca Then
+            For Index = 0 To ComboBoxAutocomplete.Items.Count - 1
+                If CType(ComboBoxAutocomplete.Items(Index), DropDownAutocompleteOggettoLista).ChiaveUnivoca = ChiaveUnivoca Then
                     ComboBoxAutocomplete.SelectedIndex = Index
                 End If
             Next
