@@ -8,6 +8,7 @@ Public Class TextBoxHalfReadOnly
   Public Event TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
   Private StringaReadonly_internal As String = ""
   Private SwOggettoInInizializzazione_internal As Boolean = False
+  Private LunghezzaTestoPrecedente_internal As Integer = 0
   Private Sub ControlloTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlloTextBox.TextChanged
     If SwOggettoInInizializzazione_internal = False Then
       Dim Stringa_appo_internal As String
@@ -15,7 +16,9 @@ Public Class TextBoxHalfReadOnly
       ' editable tail; the flag stops the rebuild's own TextChanged from recursing.
       If ControlloTextBox.SelectionStart < StringaReadonly_internal.Length Then
         SwOggettoInInizializzazione_internal = True
-        Stringa_appo_internal = GetWritableText
+        Dim Coda_internal As String = ControlloTextBox.Text.Substring(ControlloTextBox.SelectionStart)
+        Dim CaratteriFissiInCoda_internal As Integer = StringaReadonly_internal.Length - (LunghezzaTestoPrecedente_internal - Coda_internal.Length)
+        Stringa_appo_internal = Coda_internal.Substring(Math.Max(CaratteriFissiInCoda_internal, 0))
         ControlloTextBox.Text = StringaReadonly_internal & Stringa_appo_internal
         ControlloTextBox.SelectionStart = StringaReadonly_internal.Length
         SwOggettoInInizializzazione_internal = False
@@ -24,6 +27,7 @@ Public Class TextBoxHalfReadOnly
       ' text.
       RaiseEvent TextChanged(sender, e)
     End If
+    LunghezzaTestoPrecedente_internal = ControlloTextBox.Text.Length
   End Sub
   Public Sub SetAllText(ByVal StringaReadOnly As String, ByVal StringaScrivibile As String)
     SwOggettoInInizializzazione_internal = True
