@@ -214,7 +214,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                 SqlConnection.Close()
             End If
 
-            If Not SwError Then
+            If Not SwError AndAlso Not SwConnectionError Then
                 Me.Show()
                 Return True
             Else
@@ -505,6 +505,10 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
                 Cronometro.Stop()
             End If
 
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
+
             SwCaricamentoGrigliaDatiInEsecuzione_internal = False
         Else
             MsgBox(My.Resources.Il_form_corrente_già_impegnato_nel_caricamento_di_una_query_Se_si_desidera_caricare_un_altra_query_occorre_prima_interrompere_il_caricamento_corrente_chiudendo_il_form, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -630,8 +634,10 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         If HitTestInformazioni.RowIndex >= 0 Then
             ' Seleziona la riga corrente
             GrigliaDatiVB.ClearSelection()
-            GrigliaDatiVB.Item(HitTestInformazioni.ColumnIndex, HitTestInformazioni.RowIndex).OwningRow.Selected = True
-            GrigliaDatiVB.CurrentCell = GrigliaDatiVB.Item(HitTestInformazioni.ColumnIndex, HitTestInformazioni.RowIndex)
+            GrigliaDatiVB.Rows(HitTestInformazioni.RowIndex).Selected = True
+            If HitTestInformazioni.ColumnIndex >= 0 Then
+                GrigliaDatiVB.CurrentCell = GrigliaDatiVB.Item(HitTestInformazioni.ColumnIndex, HitTestInformazioni.RowIndex)
+            End If
 
             MenuStripMostraElementi.Enabled = True
         Else
@@ -649,7 +655,7 @@ Public Class FormAmministratoriElencoAmministratoriLocaliEreditato350
         Dim LogiXSP As SP = New SP(ConnectionTimeOut_internal)
         Dim ElencoStandardFinestraCorrente As FormElencoHardwareEreditato350
 
-        If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
+        If GrigliaDatiVB.SelectedRows.Count > 0 AndAlso GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
             OggettoAmministratoreLocaleGriglia = GrigliaDatiVB.SelectedRows(0).Tag
             If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 Select Case TipoQueryCorrente
