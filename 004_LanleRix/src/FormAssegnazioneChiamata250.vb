@@ -63,6 +63,7 @@ Public Class FormAssegnazioneChiamata250
         'Carico i dati
         Me.ControlloAssegnazione.CaricaDati(NomeServer, NomeDataBase, ConnectionTimeOut, VersioneDatabase, SIDOrganizzazione, AnnoRiferimento, NumeroChiamata)
 
+        Me.PremutoAnnulla = True
         Me.ShowDialog()
 
         Return Not Me.PremutoAnnulla
