@@ -70,10 +70,11 @@ Public Class FormAssegnazioneChiamata350
                 ButtonAssegna.Text = My.Resources.Resources.Assegna
         End Select
 
+        PremutoAnnulla_internal = True
         Me.ShowDialog()
 
-        ' Returns True unless ButtonAnnulla was clicked: the flag starts False and only that click
-        ' sets it.
+        ' Returns True only when the assignment succeeded: the flag is set True before showing and
+        ' only AssegnazioneAvvenuta clears it.
         Return Not (PremutoAnnulla_internal)
 
     End Function
@@ -108,7 +109,9 @@ Public Class FormAssegnazioneChiamata350
 
     Public Sub GlobalizzaControlli()
         Me.Text = My.Resources.Resources.Assegnazione_chiamata
-        ButtonAssegna.Text = My.Resources.Resources.Assegna
+        If ButtonAssegna.Text <> My.Resources.Resources.Riassegna Then
+            ButtonAssegna.Text = My.Resources.Resources.Assegna
+        End If
         ButtonAnnulla.Text = My.Resources.Resources.Annulla
     End Sub
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
