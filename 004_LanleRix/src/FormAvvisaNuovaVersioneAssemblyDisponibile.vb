@@ -55,18 +55,16 @@ Public Class FormAvvisaNuovaVersioneAssemblyDisponibile
         'Composizione della stringa della versione
         Select Case NuovaVersioneDisponibile.Build
             ' Version.Build is -1 when the version has only two parts, so new Version(1, 1) is
-            ' shown as "1.1 beta 1".
+            ' shown as "1.1".
             Case Is < 0
 
-                'Probabilmente si tratta di una "beta" che ha un formato del genere
-                '1.1 beta 9
-                '* le beta sono rappresentate nello strumento visuale dal Major numerico (seguito da un punto)
-                '  e da "beta" senza virgolette seguita da uno spazio e il numero di beta
-                '* le beta sono delle Build Number negative e sono rappresentate con il segno negativo nella codifica binaria
-                '  cioè come nel campo System.Version.ToString
+                'Si tratta di una versione con solo Major e Minor (Build non definita) che ha un formato del genere
+                '1.1
+                '* è rappresentata nello strumento visuale dal Major numerico (seguito da un punto) e dal Minor
+                '* System.Version non ammette Build Number negative diverse da -1 (Build non definita)
 
                 'Creo la stringa
-                StringaVersione = NuovaVersioneDisponibile.Major & "." & NuovaVersioneDisponibile.Minor & " beta " & -NuovaVersioneDisponibile.Build
+                StringaVersione = NuovaVersioneDisponibile.Major & "." & NuovaVersioneDisponibile.Minor
             Case 0
                 'Probabilmente si tratta di una "build" che ha un formato del genere
                 '1.1 (build 9)
