@@ -118,6 +118,7 @@ Public Class FormAvvisaNuovaVersioneConnettoreLegacyDisponibile
 
         'Apro la form Gestione connettori legacy
         FormGestioneConnettoriLegacylocale.ShowDialogConDati(ModuloInizio.VersioneLanleRixDatabaseDLLAllegatoPiùRecente_public)
+        FormGestioneConnettoriLegacylocale.Dispose()
 
     End Sub
 
