@@ -56,7 +56,7 @@ Public Class FormCaricamentoDatiDialogTrasferimentoOggetto
                                        Hardware As System.Guid, RichiestaTrasferimento As String, ByRef CausaleTrasferimento As String, ByRef SwNonMostrarePiù As Boolean) As BottoniDialogTrasferimentoOggetto
 
         ' Low-level stored procedure -----------------------------------------------------------------------------------------------
-        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
+        Dim SP As New LanleRix.StoredProcedures.SP(ConnTimeOut)
         ' --------------------------------------------------------------------------------------------------------------------------
 
         NomeServer = Server
