@@ -103,6 +103,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Windows.Forms.Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, sp.DescrizioneErrore)
+                    Cn.Close()
                     Exit Function
                 End If
 
@@ -155,6 +156,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         ' True only when the row already existed, was created and read back, or the area
         ' short-circuit applied. Every error path reports and gives False.
+        Cn.Close()
         Return TrovatoRecord
 
     End Function
@@ -243,6 +245,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Windows.Forms.Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, sp.DescrizioneErrore)
+                    Cn.Close()
                     Exit Function
                 End If
 
@@ -291,6 +294,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         End If
 
         ' False after any error; TipoHW is then left as passed in.
+        Cn.Close()
         Return TrovatoRecord
 
     End Function
@@ -375,6 +379,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Windows.Forms.Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, sp.DescrizioneErrore)
+                    Cn.Close()
                     Exit Function
                 End If
 
@@ -422,6 +427,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
         End If
 
+        Cn.Close()
         Return TrovatoRecord
 
     End Function
@@ -506,6 +512,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Windows.Forms.Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, sp.DescrizioneErrore)
+                    Cn.Close()
                     Exit Function
                 End If
 
@@ -554,6 +561,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         End If
 
         ' True only when a model row was found, or the type short-circuit applied.
+        Cn.Close()
         Return TrovatoRecord
 
     End Function
@@ -649,6 +657,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Windows.Forms.Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, sp.DescrizioneErrore)
+                    Cn.Close()
                     Exit Function
                 End If
 
@@ -698,6 +707,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
         ' False after any error, with Costo left as passed in. True for found, created or blank
         ' names.
+        Cn.Close()
         Return TrovatoRecord
 
     End Function
