@@ -202,6 +202,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             End If
 
+            oSqlConnection.Close()
+
         End If
 
         Return ok
@@ -382,6 +384,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneErrore)
 
             End If
+
+            oSqlConnection.Close()
 
         End If
 
@@ -566,6 +570,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             End If
 
+            oSqlConnection.Close()
+
         End If
 
         Return ok
@@ -736,6 +742,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneErrore)
 
             End If
+
+            oSqlConnection.Close()
 
         End If
 
@@ -908,6 +916,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneErrore)
 
             End If
+
+            oSqlConnection.Close()
 
         End If
 
