@@ -127,6 +127,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, ro)
         End If
+        conn.Close()
         Exit Function
     End Function
 
@@ -230,6 +231,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, ro)
         End If
+        conn.Close()
         Exit Function
     End Function
 
@@ -347,6 +349,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                         DescrizioneErrore = My.Resources.La_postazione_selezionata_non_esiste
                         MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneErrore)
+                        Exit Function
                     End If
                 Else
                     ' Searches the whole organization by description only, ignoring position, and
@@ -432,7 +435,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, FRM.DescrizioneErrore)
             Else
-                ' A new connection for the read-back. It is closed only after a successful read.
+                ' A new connection for the read-back. It is closed once the read-back ends.
                 conn = New SqlConnection(FRM.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
                 Try
                     conn.Open()
@@ -481,6 +484,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                     MsgBox(ro, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Application.DoEvents()
                     ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, ro)
+                    conn.Close()
                 End If
             End If
         End If
