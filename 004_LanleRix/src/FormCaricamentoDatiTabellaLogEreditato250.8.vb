@@ -318,12 +318,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
                         ' GetString throws if a description column is NULL. Trim removes only
                         ' surrounding spaces.
-                        DescrizioneUnitaOrganizzativa = Trim(.GetString(0))
-                        DescrizioneArea = Trim(.GetString(1))
-                        DescrizioneSito = Trim(.GetString(2))
-                        DescrizioneBuilding = Trim(.GetString(3))
-                        DescrizionePiano = Trim(.GetString(4))
-                        DescrizioneRoom = Trim(.GetString(5))
+                        Try
+                            DescrizioneUnitaOrganizzativa = Trim(.GetString(0))
+                            DescrizioneArea = Trim(.GetString(1))
+                            DescrizioneSito = Trim(.GetString(2))
+                            DescrizioneBuilding = Trim(.GetString(3))
+                            DescrizionePiano = Trim(.GetString(4))
+                            DescrizioneRoom = Trim(.GetString(5))
+                        Catch
+                            .Close()
+                            SqlCn.Close()
+                            Throw
+                        End Try
 
                     Else
                         ' With no matching row all six parts stay empty, and the result is five
