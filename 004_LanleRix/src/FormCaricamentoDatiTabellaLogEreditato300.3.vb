@@ -159,7 +159,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
     Public Function StringaPosizionePostazione(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Int16, ByVal SIDOrganizzazione As Guid, ByVal SIDPostazione As Guid) As String
 
         Dim StringaCalcolata As String = ""
-        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+        Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
 
         Dim Connessione As SqlClient.SqlConnection
         Dim Comando As SqlClient.SqlCommand
@@ -186,7 +186,7 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
             End If
         Else
 
-            Connessione = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Connessione = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
 
             ' The failure is kept in the result string and no exception escapes this method.
             Try
