@@ -158,6 +158,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 'modifica stato riga carico
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RiferimentoLogDettaglio)
             End If
+            Connessione.Dispose()
 
         End If
 
@@ -294,6 +295,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 'modifica stato riga carico
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RiferimentoLogDettaglio)
             End If
+            Connessione.Dispose()
 
         End If
 
@@ -429,6 +431,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 'modifica stato riga carico
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RiferimentoLogDettaglio)
             End If
+            Connessione.Dispose()
 
         End If
 
@@ -558,6 +561,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 'modifica stato riga carico
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RiferimentoLogDettaglio)
             End If
+            Connessione.Dispose()
         End If
 
     End Function
@@ -688,6 +692,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 'modifica stato riga carico
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RiferimentoLogDettaglio)
             End If
+            Connessione.Dispose()
         End If
 
     End Function
