@@ -187,6 +187,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessLog)
             End If
+            Connessione.Close()
         End If
 
         ' True only when an id was obtained or the name was blank. On every False path the user
@@ -351,6 +352,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessLog)
             End If
+            Connessione.Close()
         End If
 
         Return Esito
@@ -513,6 +515,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessLog)
             End If
+            Connessione.Close()
         End If
 
         Return Esito
@@ -730,6 +733,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessLog)
             End If
+            Connessione.Close()
         End If
 
         Return Esito
@@ -883,6 +887,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessLog)
             End If
+            Connessione.Close()
         End If
 
         Return Esito
