@@ -165,6 +165,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Estremi)
             End If
+            ConnessioneLocale.Dispose()
 
         End If
 
@@ -302,6 +303,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Estremi)
             End If
+            ConnessioneLocale.Dispose()
 
         End If
 
@@ -435,6 +437,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Estremi)
             End If
+            ConnessioneLocale.Dispose()
 
         End If
 
