@@ -163,7 +163,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         Dim NomePiano As String = ""
         Dim NomeRoom As String = ""
 
-        Dim OggettoSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+        Dim OggettoSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
 
         ' The load and unload workstations are answered without any database access.
         If SIDPostazione = GUID_POSTAZIONE_CARICO Or SIDPostazione = GUID_POSTAZIONE_SCARICO_250 Then
@@ -173,7 +173,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 Risultato = My.Resources.Resources.Scarico
             End If
         Else
-            ConnessioneSQL = New SqlConnection(OggettoSP.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            ConnessioneSQL = New SqlConnection(OggettoSP.StringaConnessione(NomeServer, NomeDataBase))
             Try
                 ConnessioneSQL.Open()
             Catch ex As Exception
