@@ -182,6 +182,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         End If
 
 
+        CnCercaTabella.Close()
+
         ' False on every error path. The caller should not use Costo unless this is True.
         Return (Fatto)
     End Function
@@ -345,6 +347,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
         End If
 
+        CnCercaTabella.Close()
 
         Return (Fatto)
     End Function
@@ -513,6 +516,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
         End If
 
+        CnCercaTabella.Close()
         Return (Fatto)
     End Function
 
@@ -654,6 +658,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, StringaErrore)
         End If
 
+        CnCercaTabella.Close()
         Return (Fatto)
     End Function
 
@@ -807,6 +812,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, StringaErrore)
         End If
 
+        CnCercaTabella.Close()
         Return (Fatto)
     End Function
 
