@@ -151,6 +151,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             Me.ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
         End If
 
+        objConnection.Close()
         Return DialogResult
 
     End Function
@@ -286,6 +287,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             Me.ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
         End If
 
+        objConnection.Close()
         Return DialogResult
 
     End Function
@@ -420,6 +422,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             Me.ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
         End If
 
+        objConnection.Close()
         Return DialogResult
 
     End Function
