@@ -382,6 +382,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 MsgBox(StoredProcedures.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, StoredProcedures.DescrizioneErrore)
+                FormDialogPostazioneSimile.Dispose()
                 Exit Function
             End If
 
@@ -447,6 +448,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 End With
                 Connessione.Close()
             Else
+                Connessione.Close()
                 MessaggioErrore = DescrizioneErrore
                 GrigliaDatiVB.AutoResizeColumns()
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -454,6 +456,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioErrore)
             End If
         End If
+        FormDialogPostazioneSimile.Dispose()
     End Function
 
     ''' <summary>
