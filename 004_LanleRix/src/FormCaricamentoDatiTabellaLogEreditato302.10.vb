@@ -25,7 +25,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         If SIDAreaSulFileDiInput = ModuloInizio.GUID_SISTEMA Then
             Trovato = True
         Else
-            MyConnection = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            MyConnection = New SqlClient.SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
 
             Try
                 MyConnection.Open()
