@@ -226,7 +226,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         '--- Gestione Postazione di Carico e Scarico 
 
 
-        ConnessioneDB = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        ConnessioneDB = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
 
         Try
             ConnessioneDB.Open()
@@ -403,14 +403,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         ' above has already returned.
         ComandoSQL.Parameters.AddWithValue("@DescrizioneArea", NomeArea)
 
-        Try
-            ' If Open failed, this call fails as well and is caught. Flow then reaches the error
-            ' branch below, with MessaggioErrore holding this second message.
-            Dataset = ComandoSQL.ExecuteReader()
-        Catch ex As Exception
-            Errore = True
-            MessaggioErrore = ex.Message
-        End Try
+        ' If Open failed, the query is not run. Flow then reaches the error branch below, with
+        ' MessaggioErrore holding the Open message.
+        If Errore = False Then
+            Try
+                Dataset = ComandoSQL.ExecuteReader()
+            Catch ex As Exception
+                Errore = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
 
         If Errore = False Then
             With Dataset
@@ -591,12 +593,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         ' server and the command fails.
         ComandoSQL.Parameters.AddWithValue("@DescrizioneSito", If(NomeSito, ""))
 
-        Try
-            Dataset = ComandoSQL.ExecuteReader()
-        Catch ex As Exception
-            Errore = True
-            MessaggioErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Dataset = ComandoSQL.ExecuteReader()
+            Catch ex As Exception
+                Errore = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
 
         If Errore = False Then
             With Dataset
@@ -770,12 +774,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         ComandoSQL = New SqlClient.SqlCommand(StringaSQL, ConnessioneDB)
         ComandoSQL.Parameters.AddWithValue("@DescrizioneBuilding", If(NomeBuilding, ""))
 
-        Try
-            Dataset = ComandoSQL.ExecuteReader()
-        Catch ex As Exception
-            Errore = True
-            MessaggioErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Dataset = ComandoSQL.ExecuteReader()
+            Catch ex As Exception
+                Errore = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
 
         If Errore = False Then
             With Dataset
