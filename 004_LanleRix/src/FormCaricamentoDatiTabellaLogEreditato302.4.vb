@@ -133,6 +133,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, TestoLog)
             End If
+            DBLoc.Dispose()
         End If
         Return TmpCreaAggiornaPiano
     End Function
@@ -243,6 +244,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, TestoLog)
             End If
+            DBLoc.Dispose()
         End If
         Return TmpCreaAggiornaRoom
     End Function
@@ -355,6 +357,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, TestoLog)
             End If
+            DBLoc.Dispose()
         End If
         Return TmpCreaAggiornaCentroCosto
     End Function
@@ -464,6 +467,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, TestoLog)
             End If
+            DBLoc.Dispose()
         End If
         Return TmpCreaAggiornaCentroSubCosto
     End Function
@@ -575,6 +579,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, TestoLog)
             End If
+            DBLoc.Dispose()
         End If
         ' False means an error was shown and logged. SubSubCosto then keeps the value passed in.
         Return TmpCreaAggiornaCentroSubSubCosto
