@@ -51,6 +51,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         ' Ricerco il tipo hardware
         SQLStr = "Select SIDTipoHardware"
         SQLStr = SQLStr & " from TipiHardware"
@@ -139,6 +140,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RigaLog)
         End If
+        Finally
+            SqlConnectionCS.Dispose()
+        End Try
 
     End Function
 
@@ -176,6 +180,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         ' Ricerco il produttore hardware
         SQLStr = "Select SIDProduttoreHardware"
         SQLStr = SQLStr & " from ProduttoriHardware"
@@ -254,6 +259,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RigaLog)
         End If
+        Finally
+            SqlConnectionCS.Dispose()
+        End Try
 
     End Function
 
@@ -291,6 +299,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         ' Ricerco il modello hardware
         SQLStr = "Select SIDModelloHardware"
         SQLStr = SQLStr & " from ModelliHardware"
@@ -371,6 +380,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RigaLog)
         End If
+        Finally
+            SqlConnectionCS.Dispose()
+        End Try
 
     End Function
 
@@ -407,6 +419,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         ' Ricerco il contratto
         SQLStr = "Select SIDContratto"
         SQLStr = SQLStr & " from Contratti"
@@ -485,6 +498,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RigaLog)
         End If
+        Finally
+            SqlConnectionCS.Dispose()
+        End Try
 
     End Function
 
@@ -521,6 +537,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         ' Il tipo priorità esiste inserito sul contratto?
         SQLStr = "Select SIDPriorità"
         SQLStr = SQLStr & " from ContrattiTipiPriorità"
@@ -600,6 +617,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             Application.DoEvents()
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, RigaLog)
         End If
+        Finally
+            SqlConnectionCS.Dispose()
+        End Try
 
     End Function
 
