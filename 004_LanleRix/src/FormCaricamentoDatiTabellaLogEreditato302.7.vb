@@ -147,6 +147,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, messaggio)
             End If
+            QL.Dispose()
         End If
 
         ' True means Flag3Hardware holds GUID_SISTEMA, a found id or a newly created id.
@@ -272,6 +273,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, messaggio)
             End If
+            QL.Dispose()
         End If
 
         Return Flag1Postazione_internal
@@ -398,6 +400,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, messaggio)
             End If
+            QL.Dispose()
         End If
 
         Return Flag2Postazione_internal
@@ -520,6 +523,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, messaggio)
             End If
+            QL.Dispose()
         End If
 
         ' True means Flag3Postazione holds GUID_SISTEMA, a found id or a newly created id.
