@@ -159,6 +159,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                         OutputSigla = My.Resources.Resources.La_postazione_selezionata_non_esiste
                         MsgBox(OutputSigla, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, OutputSigla)
+                        DialogPostazioneSimile.Dispose()
+                        Return False
                     End If
                 Else
                     ' The Simile variables start at GUID_NULLO. The AGGIORNA branch reads them
@@ -330,6 +332,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                     End With
                     Connessione.Close()
                 Else
+                    Connessione.Close()
                     OutputSigla = StringaErroreSuDataReader
                     GrigliaDatiVB.AutoResizeColumns()
                     MsgBox(OutputSigla, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -340,6 +343,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         End If
         ' True means the system area was selected or the workstation was found again after the
         ' save. False means an error or no row on read-back.
+        DialogPostazioneSimile.Dispose()
         Return PostazioneCreata
     End Function
     ''' <summary>
