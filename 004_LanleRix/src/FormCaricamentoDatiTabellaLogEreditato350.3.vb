@@ -390,6 +390,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Application.DoEvents()
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgLog)
             End If            'If Not Errore
+            ConnString.Close()
         End If
 
         Return RitornoOK
@@ -519,6 +520,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Application.DoEvents()
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgLog)
             End If            'If Not Errore
+            FromDB.Close()
         End If
 
         Return RitornoOK
@@ -651,6 +653,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Application.DoEvents()
                 Call ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgLog)
             End If            'If Not Errore
+            FromDB.Close()
         End If
 
         Return RitornoOK
