@@ -152,6 +152,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
             End If
+            Connessione.Dispose()
         End If
 
         Return TrovatoTipo
@@ -281,6 +282,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
             End If
+            Connessione.Dispose()
         End If
 
         Return TrovatoProduttore
@@ -414,6 +416,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
             End If
+            Connessione.Dispose()
         End If
 
         Return TrovatoModello
@@ -565,6 +568,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
             End If
+            Connessione.Dispose()
         End If
 
         Return TrovatoContratto
@@ -696,6 +700,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, Messaggio)
             End If
+            Connessione.Dispose()
         End If
 
         Return TrovatoPriorità
