@@ -26,7 +26,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         'ESISTE GIA '
 
         'Apro connessione 
-        Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         ' Errore stays True once any step fails. If Open fails, ExecuteReader is still attempted
         ' and its message replaces DescrErrore, so the text shown comes from the last failing
         ' step.
@@ -152,6 +152,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgErrore)
             Exit Function
         End If
+        End Using
 
     End Function
 
@@ -176,7 +177,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         'ESISTE GIA '
         'Apro connessione
-        Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim Errore As Boolean = False
         Dim DescrErrore As String = ""
         Try
@@ -271,6 +272,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgErrore)
             Exit Function
         End If
+        End Using
 
     End Function
 
@@ -298,7 +300,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         'ESISTE GIA '
         'Apro connessione
-        Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim Errore As Boolean = False
         Dim DescrErrore As String = ""
         Try
@@ -392,6 +394,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgErrore)
             Exit Function
         End If
+        End Using
 
     End Function
 
@@ -418,7 +421,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         'ESISTE GIA '
         'Apro connessione
-        Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim Errore As Boolean = False
         Dim DescrErrore As String = ""
         Try
@@ -515,6 +518,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgErrore)
             Exit Function
         End If
+        End Using
 
     End Function
 
@@ -538,7 +542,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         'ESISTE GIA '
         'Apro connessione
-        Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim Errore As Boolean = False
         Dim DescrErrore As String = ""
         Try
@@ -638,6 +642,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MsgErrore)
             Exit Function
         End If
+        End Using
 
     End Function
 
