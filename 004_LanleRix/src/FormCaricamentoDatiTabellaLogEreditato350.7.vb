@@ -150,6 +150,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneReport)
 
         End If
+        DBC.Close()
     End Function
 
     ''' <summary>
@@ -270,6 +271,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneReport)
 
         End If
+        DBC.Close()
     End Function
 
     ''' <summary>
@@ -389,6 +391,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneReport)
 
         End If
+        DBC.Close()
     End Function
 
     ''' <summary>
@@ -507,6 +510,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneReport)
 
         End If
+        DBC.Close()
     End Function
 
     ''' <summary>
@@ -625,6 +629,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneReport)
 
         End If
+        DBC.Close()
     End Function
 
 End Class
