@@ -252,7 +252,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Dim SIDPianoPostazioneSulFileDiInput As Guid = SIDPianoPostazioneSulDatabase
         Dim SIDRoomPostazioneSulFileDiInput As Guid = SIDRoomPostazioneSulDatabase
 
-        Dim NonMostrarePiùDialogPostazioneSimileTemporaneo As Boolean = False
+        Dim NonMostrarePiùDialogPostazioneSimileTemporaneo As Boolean = NonMostrarePiùDialogPostazioneSimile
 
         Dim SIDAreaPostazioneSimileSulDatabase As Guid = GUID_NULLO
         Dim SIDSitoPostazioneSimileSulDatabase As Guid = GUID_NULLO
@@ -351,6 +351,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneAttività)
 
+                        Return False
+
                     End If
                 Else
 
@@ -429,6 +431,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                                                                                          IconeDialogPostazioneSimileSelezione.ICONA_QUESTION, _
                                                                                                                          NonMostrarePiùDialogPostazioneSimileTemporaneo _
                                                                                                                     )
+                        NonMostrarePiùDialogPostazioneSimile = NonMostrarePiùDialogPostazioneSimileTemporaneo
                     End If
 
                     ' Only these two answers change the SIDs. Any other value leaves the location
@@ -685,6 +688,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                 Else
                     MessaggioErrore = DescrizioneErroreOnLine
+                    Connessione.Close()
                     GrigliaDatiVB.AutoResizeColumns()
                     MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Application.DoEvents()
@@ -698,7 +702,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         End If
 
 
-        ' False covers every failure here: wrapper error, connection or query error, or no row
+        ' False covers every failure here: missing room, wrapper error, connection or query error, or no row
         ' found on read-back.
         CreaAggiornaPostazione = ValoreRitorno
 
