@@ -383,7 +383,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 			Catch exc As Exception
 				'Errore durante il tentativo di connessione al database
 				ErroreSQL = True
-				MsgBox(exc.Message, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, My.Resources.Attenzione)
+				MsgBox(exc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
 			End Try
 
 			If ErroreSQL = False Then
@@ -431,7 +431,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 					ReaderMyRecordset = SQLCommand.ExecuteReader
 				Catch exc As Exception
 					ErroreSQL = True
-					MsgBox(exc.Message, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, My.Resources.Attenzione)
+					MsgBox(exc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
 				End Try
 
 				If ErroreSQL = False Then
