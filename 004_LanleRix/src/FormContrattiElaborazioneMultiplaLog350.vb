@@ -201,6 +201,7 @@ Public Class FormContrattiElaborazioneMultiplaLog350
         ' While this flag is True, FormClosing asks for confirmation instead of closing straight
         ' away. It is reset once the loop ends.
         SwElaborazioneInCorso_internal = True
+        SwRichiestaStopElaborazione_internal = False
         Me.Cursor = Cursors.WaitCursor
         ProgressBarEsecuzioneOperazioni.Maximum = ListaContratti_internal.Count
         ProgressBarEsecuzioneOperazioni.Value = 0
@@ -209,16 +210,15 @@ Public Class FormContrattiElaborazioneMultiplaLog350
         AggiungiTestataTabellaMessaggi()
 
         For Each v As KeyValuePair(Of String, PuntatoreOggettoContratto) In ListaContratti_internal
-            ' The stop flag is checked before pumping messages. A stop confirmed during DoEvents
-            ' is seen only on the next pass, so the contract already picked up still gets
-            ' processed.
-            If (SwRichiestaStopElaborazione_internal) Then
-                Exit For
-            End If
             ' The run executes inside the Shown handler on the UI thread, so this pumps pending
             ' messages. It is what lets a close request reach FormClosing and set the stop flag
             ' mid-run.
             Application.DoEvents()
+            ' The stop flag is checked after pumping messages, so a stop confirmed during
+            ' DoEvents ends the run before the next contract is processed.
+            If (SwRichiestaStopElaborazione_internal) Then
+                Exit For
+            End If
 
             If (ModuliComuni_internal.LeggiPosizioneContratto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, v.Value.SIDOrganizzazione, v.Value.SIDContratto, SIDOrganizzazione, DescrizioneErroreAccessoAlContratto)) Then
                 DescrizioneOggetto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, v.Value.SIDOrganizzazione, SIDOrganizzazione, v.Value.SIDContratto)
@@ -232,13 +232,14 @@ Public Class FormContrattiElaborazioneMultiplaLog350
                     AggiungiRigaTabellaMessaggi(DescrizioneOggetto, Icone_internal.MASCHERA_VIETATO, TipoRigaLog.RIGA_INFO, My.Resources.Eliminazione_oggetto, Descrizione)
                 End If
 
-                qi = qi + 1
-                ProgressBarEsecuzioneOperazioni.Value = qi
             Else
                 ' When the contract position cannot be read, no description is available. The
                 ' contract SID is logged instead, with the error text returned by the read.
                 AggiungiRigaTabellaMessaggi(v.Value.SIDContratto.ToString, Icone_internal.MASCHERA_VIETATO, TipoRigaLog.RIGA_ERRORE, My.Resources.Eliminazione_oggetto, DescrizioneErroreAccessoAlContratto)
             End If
+
+            qi = qi + 1
+            ProgressBarEsecuzioneOperazioni.Value = qi
         Next
 
         Me.Cursor = Cursors.Default
