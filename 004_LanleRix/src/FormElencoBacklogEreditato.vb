@@ -353,9 +353,10 @@ Partial Public Class FormElencoBacklogEreditato
     Public Sub ApriGrafico()
 
         If (FinestraGraficoBacklog_internal Is Nothing = True) Then
-            FinestraGraficoBacklog_internal.Show()
+            AttivaGrafico()
 
         Else
+            FinestraGraficoBacklog_internal.Show()
             FinestraGraficoBacklog_internal.Focus()
 
         End If
@@ -503,6 +504,7 @@ Partial Public Class FormElencoBacklogEreditato
             Catch ex As Exception
                 CicloErrore = True
                 MessaggioErrore = ex.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -563,6 +565,7 @@ Partial Public Class FormElencoBacklogEreditato
                         Catch ex As Exception
                             CicloErrore = True
                             MessaggioErrore = ex.Message
+                            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         If (CicloErrore = False) Then
