@@ -79,6 +79,7 @@ Partial Public Class FormElencoChiamateEreditato250
         If Not ChiaveTabella Is Nothing Then
             ' Each saved layout is one subkey under Layouts, and its name is the layout name.
             Dim Layouts() As String = ChiaveTabella.GetSubKeyNames
+            ChiaveTabella.Close()
             ' If the key is missing or holds no layouts, Apply and Delete are disabled rather than
             ' left with stale entries.
             If Layouts.Length > 0 Then
@@ -159,6 +160,8 @@ Partial Public Class FormElencoChiamateEreditato250
                 Catch ex As Exception
                     ErroreEliminazione = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Finally
+                    ChiaveTabella.Close()
                 End Try
             End If
 
