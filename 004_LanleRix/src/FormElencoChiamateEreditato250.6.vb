@@ -283,6 +283,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
         ' When all three queries fail, errore stays True. No field after the key is touched, and
         ' the grid row keeps its old content.
+        Try
+
         If Not errore Then
 
           With SQL_DataReader
@@ -402,8 +404,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
               End Try
               ' When DataSospensione is set, SIDSospensione and NoteSospensione are read without
-              ' a guard. They must be non-NULL, or the exception leaves this method with the
-              ' reader still open.
+              ' a guard. They must be non-NULL, or the exception leaves this method.
               If DataSospensione <> DATA_DUMMY Then
 
                 quanteColonneREC = quanteColonneREC + 1
@@ -531,7 +532,12 @@ Partial Public Class FormElencoChiamateEreditato250
 
         End If
 
+        Finally
+
+        If SQL_DataReader IsNot Nothing Then SQL_DataReader.Close()
         SQL_cn.Close()
+
+        End Try
 
       End If
 
