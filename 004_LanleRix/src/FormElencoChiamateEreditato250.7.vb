@@ -51,6 +51,8 @@ Partial Public Class FormElencoChiamateEreditato250
             ' nothing and never reaches the database.
             ConnessioneAlDB.Open()
 
+            Try
+
             '* carico gli oggetti della riga corrente 
 
             With GrigliaDatiVB.Rows(NumeroRiga)
@@ -420,6 +422,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     If DataSospensione <> ModuloInizio.DATA_DUMMY Then
                         CellaGriglia.Value = DataSospensione
+                    Else
+                        CellaGriglia.Value = ""
                     End If
                 End If
 
@@ -480,6 +484,8 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     If DataChiusura <> ModuloInizio.DATA_DUMMY Then
                         CellaGriglia.Value = DataChiusura
+                    Else
+                        CellaGriglia.Value = ""
                     End If
                 End If
 
@@ -705,9 +711,12 @@ Partial Public Class FormElencoChiamateEreditato250
 
             End With
 
+            Finally
+
             '* rilascio gli oggetti aperti 
 
             ConnessioneAlDB.Close()
+            End Try
         End If
     End Sub
 
