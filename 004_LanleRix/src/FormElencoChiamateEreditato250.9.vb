@@ -245,6 +245,7 @@ Partial Public Class FormElencoChiamateEreditato250
         Dim NumeroChiamata As Integer
         Dim TipoModulo As TipoModulo
 
+        If GrigliaDatiVB.SelectedRows.Count = 0 Then Exit Sub
         PuntatoreChiamata = GrigliaDatiVB.SelectedRows(0).Tag
         SIDOrganizzazione = PuntatoreChiamata.SIDOrganizzazione
         AnnoRiferimento = PuntatoreChiamata.AnnoRiferimento
