@@ -101,14 +101,14 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         If DataFixLimite >= Date.Now Then
                             If DataFixLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Date.Now) Then
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                Cella.Style.Font = FontCella(FontStyle.Regular)
                                 Cella.Style.ForeColor = Color.Black
                             Else
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                Cella.Style.Font = FontCella(FontStyle.Bold)
                                 Cella.Style.ForeColor = Color.Red
                             End If
                         Else
-                            Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                            Cella.Style.Font = FontCella(FontStyle.Bold)
                             Cella.Style.ForeColor = Color.Black
                         End If
                     Else
@@ -116,21 +116,21 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         If DataResponseLimite >= Date.Now Then
                             If DataResponseLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Date.Now) Then
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                Cella.Style.Font = FontCella(FontStyle.Regular)
                                 Cella.Style.ForeColor = Color.Black
                             Else
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                Cella.Style.Font = FontCella(FontStyle.Bold)
                                 Cella.Style.ForeColor = Color.Red
                             End If
                         Else
-                            Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                            Cella.Style.Font = FontCella(FontStyle.Bold)
                             Cella.Style.ForeColor = Color.Black
                         End If
                     End If
 
                 Else
                     Cella.Value = DataChiusura
-                    Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    Cella.Style.Font = FontCella(FontStyle.Regular)
                     Cella.Style.ForeColor = Color.Black
                 End If
 
@@ -146,17 +146,17 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         If SIDSospensione = ModuloInizio.GUID_SISTEMA Then
                             Cella.Value = My.Resources.Sospensione_amministrativa
-                            Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                            Cella.Style.Font = FontCella(FontStyle.Regular)
                             Cella.Style.ForeColor = Color.Blue
                         Else
 
                             If DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
                                 Cella.Value = My.Resources.Assegnata_sospesa
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                Cella.Style.Font = FontCella(FontStyle.Regular)
                                 Cella.Style.ForeColor = Color.Blue
                             Else
                                 Cella.Value = My.Resources.Sospesa
-                                Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                Cella.Style.Font = FontCella(FontStyle.Regular)
                                 Cella.Style.ForeColor = Color.Blue
                             End If
 
@@ -166,11 +166,11 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         If DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
                             Cella.Value = My.Resources.Assegnata
-                            Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                            Cella.Style.Font = FontCella(FontStyle.Regular)
                             Cella.Style.ForeColor = Color.Red
                         Else
                             Cella.Value = My.Resources.Aperta
-                            Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                            Cella.Style.Font = FontCella(FontStyle.Bold)
                             Cella.Style.ForeColor = Color.Red
                         End If
 
@@ -180,11 +180,11 @@ Partial Public Class FormElencoChiamateEreditato250
 
                     If DataSospensione <> ModuloInizio.DATA_DUMMY Then
                         Cella.Value = My.Resources.Sospesa_chiusa
-                        Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        Cella.Style.Font = FontCella(FontStyle.Regular)
                         Cella.Style.ForeColor = Color.Black
                     Else
                         Cella.Value = My.Resources.Chiusa
-                        Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        Cella.Style.Font = FontCella(FontStyle.Regular)
                         Cella.Style.ForeColor = Color.Black
                     End If
 
@@ -206,7 +206,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaDigitale.Testo = StringaTestoCella
-                CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
             End If
 
             If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
@@ -223,7 +223,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaDigitale.Testo = StringaTestoCella
-                CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
             End If
 
             If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Then
@@ -274,7 +274,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
             End If
@@ -312,7 +312,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
             End If
@@ -357,7 +357,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
             End If
@@ -383,7 +383,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaDigitale.Testo = StringaTestoCella
-                CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
             End If
 
             If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
@@ -400,7 +400,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaDigitale.Testo = StringaTestoCella
-                CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
             End If
 
             If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
@@ -417,7 +417,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaDigitale.Testo = StringaTestoCella
-                CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
             End If
 
             If TabellaChiamateAperteInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna Then
@@ -436,7 +436,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
             End If
 
@@ -463,7 +463,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
             End If
 
@@ -490,7 +490,7 @@ Partial Public Class FormElencoChiamateEreditato250
                     End If
 
                     CellaDigitale.Testo = StringaTestoCella
-                    CellaDigitale.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaDigitale.Style.Font = FontCella(FontStyle.Regular)
                 End If
             End If
 
@@ -508,5 +508,17 @@ Partial Public Class FormElencoChiamateEreditato250
         End If
 
     End Sub
+
+    Private FontCellaCache As Font
+    Private FontCellaBase As Font
+
+    Private Function FontCella(ByVal Stile As FontStyle) As Font
+        If (GrigliaDatiVB.Font.Style Or Stile) = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaCache Is Nothing OrElse FontCellaBase IsNot GrigliaDatiVB.Font OrElse FontCellaCache.Style <> (GrigliaDatiVB.Font.Style Or Stile) Then
+            FontCellaCache = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Stile)
+            FontCellaBase = GrigliaDatiVB.Font
+        End If
+        Return FontCellaCache
+    End Function
 
 End Class
