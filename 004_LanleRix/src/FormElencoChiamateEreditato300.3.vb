@@ -58,6 +58,7 @@ Partial Public Class FormElencoChiamateEreditato300
             Catch ex As Exception
                 CiSonoErrori = True
                 MessaggioErrore = ex.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -131,7 +132,14 @@ Partial Public Class FormElencoChiamateEreditato300
                             CiSonoErrori = False
                             Comando = New SqlClient.SqlCommand(StringaQuerySQLFallBackPrimoLivello_internal, Connessione)
 
-                            AsyncCR = Comando.BeginExecuteReader()
+                            Try
+                                AsyncCR = Comando.BeginExecuteReader()
+
+                            Catch ex As Exception
+                                CiSonoErrori = True
+                                MessaggioErrore = ex.Message
+
+                            End Try
 
                             Application.DoEvents()
 
@@ -155,7 +163,7 @@ Partial Public Class FormElencoChiamateEreditato300
 
                             End While
 
-                            If SwRichiestaChiusuraForm_internal = False Then
+                            If CiSonoErrori = False And SwRichiestaChiusuraForm_internal = False Then
                                 Try
                                     Risultato = Comando.EndExecuteReader(AsyncCR)
 
@@ -171,7 +179,14 @@ Partial Public Class FormElencoChiamateEreditato300
                                     CiSonoErrori = False
                                     Comando = New SqlClient.SqlCommand(StringaQuerySQLFallBackSecondoLivello_internal, Connessione)
 
-                                    AsyncCR = Comando.BeginExecuteReader()
+                                    Try
+                                        AsyncCR = Comando.BeginExecuteReader()
+
+                                    Catch ex As Exception
+                                        CiSonoErrori = True
+                                        MessaggioErrore = ex.Message
+
+                                    End Try
 
                                     Application.DoEvents()
 
@@ -193,7 +208,7 @@ Partial Public Class FormElencoChiamateEreditato300
 
                                     End While
 
-                                    If SwRichiestaChiusuraForm_internal = False Then
+                                    If CiSonoErrori = False And SwRichiestaChiusuraForm_internal = False Then
                                         Try
                                             Risultato = Comando.EndExecuteReader(AsyncCR)
 
