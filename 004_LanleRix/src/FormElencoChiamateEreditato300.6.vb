@@ -291,10 +291,12 @@ Partial Public Class FormElencoChiamateEreditato300
                         End If
                     End If
 
+                    Try
                     If Not (ErroreStoredP) Then
                         With Dr
                             ' With no row the reader is closed and the grid keeps its old
                             ' values.
+                            Try
                             If .HasRows Then
                                 .Read()
                                 ' Every read below goes by column position, not by name. The
@@ -484,10 +486,14 @@ Partial Public Class FormElencoChiamateEreditato300
                             End If
                             ' The reader is closed here, before the connection is closed
                             ' below.
+                            Finally
                             .Close()
+                            End Try
                         End With
                     End If
+                    Finally
                     Cn0.Close()
+                    End Try
                 End If
             End If
         End If
