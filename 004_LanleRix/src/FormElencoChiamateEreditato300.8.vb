@@ -40,6 +40,7 @@ Partial Public Class FormElencoChiamateEreditato300
             ' handler that reads SelectedRows(0) act on the row under the pointer.
             GrigliaDatiVB.Rows(e.RowIndex).Selected = True
             MenuStripChiamateProprietà.Enabled = True
+            MenuStripChiamateStampa.Enabled = True
 
             MenuStripChiamateEsporta.Enabled = True
             MenuStripChiamateEsportaChiamata.Enabled = True
@@ -63,6 +64,7 @@ Partial Public Class FormElencoChiamateEreditato300
             MenuStripChiamateLayoutElimina.Enabled = True
         Else
             MenuStripChiamateProprietà.Enabled = False
+            MenuStripChiamateStampa.Enabled = False
 
             MenuStripChiamateEsporta.Enabled = False
             MenuStripChiamateEsportaChiamata.Enabled = False
@@ -101,6 +103,7 @@ Partial Public Class FormElencoChiamateEreditato300
 
         If GrigliaDatiVB.GetChildAtPoint(PuntoRiferimentoDatagrid) Is Nothing Then
             MenuStripChiamateProprietà.Enabled = False
+            MenuStripChiamateStampa.Enabled = False
 
             MenuStripChiamateEsporta.Enabled = False
             MenuStripChiamateEsportaChiamata.Enabled = False
