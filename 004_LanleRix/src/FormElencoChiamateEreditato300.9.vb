@@ -78,6 +78,7 @@ Partial Public Class FormElencoChiamateEreditato300
         If TipoTabella IsNot Nothing Then
             Dim NomiLayout() As String
             NomiLayout = TipoTabella.GetSubKeyNames
+            TipoTabella.Close()
             If NomiLayout.Length > 0 Then
                 MenuStripChiamateLayoutApplica.Enabled = True
                 MenuStripChiamateLayoutElimina.Enabled = True
@@ -153,6 +154,8 @@ Partial Public Class FormElencoChiamateEreditato300
                 Catch ex As Exception
                     ErroreEliminazioneLayout = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
+                Finally
+                    TipoTabella.Close()
                 End Try
             End If
             If Not ErroreEliminazioneLayout Then
