@@ -23,8 +23,8 @@ Partial Public Class FormElencoChiamateEreditato350
 
     ''' <summary>
     ''' Opens the ticket named by the pointer's organisation, call type, year and number. The wait
-    ''' cursor on the main MDI window is set before the editor is built and is reset only once
-    ''' ShowDialogConDati returns.
+    ''' cursor on the main MDI window is set before the editor is built and is reset once
+    ''' ShowDialogConDati returns or fails.
     ''' </summary>
     Public Sub MostraOggettoTicket(ByVal PuntatoreOggettoTicket As PuntatoreOggettoTicket)
 
@@ -32,6 +32,8 @@ Partial Public Class FormElencoChiamateEreditato350
         'della chiamata selezionata
 
         ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.WaitCursor
+
+        Try
 
         ' A new editor is created on every call; the field keeps only the latest one.
         FinestraModificaChiamata350_internal = New FormModificaChiamata350
@@ -45,7 +47,9 @@ Partial Public Class FormElencoChiamateEreditato350
                                                       PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, _
                                                       GrigliaDatiVB, Me)
 
-        ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
+        Finally
+            ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
