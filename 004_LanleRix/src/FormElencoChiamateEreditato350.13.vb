@@ -96,6 +96,12 @@ Partial Public Class FormElencoChiamateEreditato350
         Dim SIDTerminale As Guid
         Dim SIDTipologiaHardware As Guid
 
+        'Se non è stato selezionato nessun elemento errore
+        If GrigliaDatiVB.SelectedRows.Count = 0 Then
+            MsgBox(My.Resources.Nessun_oggetto_selezionato, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Exit Sub
+        End If
+
         'Ricava il puntatore al ticket
         PuntatoreOggettoChiamata = GrigliaDatiVB.SelectedRows(0).Tag
 
