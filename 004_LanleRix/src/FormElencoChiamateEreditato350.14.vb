@@ -12,8 +12,8 @@ Partial Public Class FormElencoChiamateEreditato350
     Private Sub MenuStripChiamateElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuStripChiamateElimina.Click
 
         Dim PuntChiamata As LanleRix.StoredProcedures.PuntatoreOggettoTicket
-        Dim FormTicketEsegui350 As New FormTicketElaborazioneMultiplaLog350
-        Dim FormTicketWorkinfoInserimento As New FormInserimentoWorkinfo350
+        Dim FormTicketEsegui350 As FormTicketElaborazioneMultiplaLog350
+        Dim FormTicketWorkinfoInserimento As FormInserimentoWorkinfo350
         Dim Risposta As DialogResult
         Dim NumChiamateSelezionate As Integer
         Dim NumChiamata As Integer
@@ -57,6 +57,7 @@ Partial Public Class FormElencoChiamateEreditato350
         End If
 
         If (Risposta = DialogResult.Yes) Then
+            FormTicketEsegui350 = New FormTicketElaborazioneMultiplaLog350
             ' This second question asks whether to disable messages, so Yes maps to
             ' LOG_ELIMINAZIONE_SENZA_MESSAGGI and No maps to LOG_ELIMINAZIONE_CON_MESSAGGI.
             Risposta = MsgBox(My.Resources.Vuoi_disabilitare_l_invio_dei_messaggi + " " + My.Resources.La_cancellazione_dei_ticket_può_generare_un_numero_elevato_di_messaggi_di_avviso, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
@@ -65,6 +66,7 @@ Partial Public Class FormElencoChiamateEreditato350
             Else
                 FormTicketEsegui350.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, TipoLogElaborazioneMultiplaTicket.LOG_ELIMINAZIONE_CON_MESSAGGI, TabellaChiamateSelezionate)
             End If
+            FormTicketEsegui350.Dispose()
             ' The list reloads after the processing dialog closes, but only when the user
             ' confirmed the deletion.
             CaricaTabellaStoricoChiamateAsincrona()
@@ -160,6 +162,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
         If (Not ElencoTabelle Is Nothing) Then
             SubKeyNames = ElencoTabelle.GetSubKeyNames
+            ElencoTabelle.Close()
             ' When no layouts are saved, both menus are disabled and their old items are left in
             ' place.
             If (SubKeyNames.Length > 0) Then
@@ -254,6 +257,7 @@ Partial Public Class FormElencoChiamateEreditato350
                     Errore = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                ChiaveRegistroTabelle.Close()
             End If
             If Not Errore Then
                 MsgBox(My.Resources.Il_layout_è_stato_correttamente_eliminato, _
