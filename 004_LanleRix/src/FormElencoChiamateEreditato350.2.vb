@@ -520,7 +520,7 @@ Partial Public Class FormElencoChiamateEreditato350
         GrigliaDatiVB.AllowUserToOrderColumns = True
         Me.GrigliaDatiVB.MultiSelect = True
         ' Full-row selection means a cell click selects its whole row. The double-click handler
-        ' relies on this, because it reads SelectedRows(0) and not the clicked cell.
+        ' reads the clicked row by its index.
         Me.GrigliaDatiVB.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         'elimina tutte le righe nella lista altrimenti la richiesta viene duplicata quando si richiama piu' di una volta
         GrigliaDatiVB.Rows.Clear()
@@ -541,7 +541,7 @@ Partial Public Class FormElencoChiamateEreditato350
         If e.RowIndex >= 0 Then
             ' Every grid row's Tag must hold a PuntatoreOggettoTicket. Any other non-null Tag
             ' makes CType throw an InvalidCastException.
-            Dim RigaCorrente As StoredProcedures.PuntatoreOggettoTicket = CType(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoTicket)
+            Dim RigaCorrente As StoredProcedures.PuntatoreOggettoTicket = CType(GrigliaDatiVB.Rows(e.RowIndex).Tag, StoredProcedures.PuntatoreOggettoTicket)
             MostraOggettoTicket(RigaCorrente)
         End If
     End Sub
