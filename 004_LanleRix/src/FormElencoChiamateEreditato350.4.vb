@@ -536,7 +536,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDContratto,"
 						StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDCopertura,"
 						StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDPriorità,"
-						StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataResponseLimite"
+						StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataStartProcessingLimite"
 						StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.AnnoRiferimento,"
@@ -545,7 +545,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDContratto,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDCopertura,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDPriorità,"
-						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.DataApertura) as DataResponseLimite"
+						StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.DataApertura) as DataStartProcessingLimite"
 						StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.AnnoRiferimento,"
@@ -554,7 +554,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDContratto,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDCopertura,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDPriorità,"
-						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+						StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataStartProcessingLimite"
 					' This function takes the same nine arguments in the same order as the
 					' response-limit function above.
 					Case IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE
@@ -566,7 +566,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQL_internal &= "                     StoricoChiamate.SIDContratto,"
 						StringaQuerySQL_internal &= "                     StoricoChiamate.SIDCopertura,"
 						StringaQuerySQL_internal &= "                     StoricoChiamate.SIDPriorità,"
-						StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataResponseLimite"
+						StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataFixLimite"
 						StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.AnnoRiferimento,"
@@ -575,7 +575,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDContratto,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDCopertura,"
 						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDPriorità,"
-						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.DataApertura) as DataResponseLimite"
+						StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.DataApertura) as DataFixLimite"
 						StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.AnnoRiferimento,"
@@ -584,7 +584,7 @@ Partial Public Class FormElencoChiamateEreditato350
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDContratto,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDCopertura,"
 						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDPriorità,"
-						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+						StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataFixLimite"
 				End Select
 			End If
 		Next i ' TabellaChiamateAperte_internal.Colonne.Colonna
