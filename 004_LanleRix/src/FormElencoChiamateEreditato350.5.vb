@@ -657,7 +657,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDContratto,"
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDCopertura,"
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDPriorità,"
-                            StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataResponseLimite"
+                            StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataStartProcessingLimite"
 
                             StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWElencoChiamateChiuse.SIDOrganizzazione,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDTipoChiamata,"
@@ -667,7 +667,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDContratto,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDCopertura,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDPriorità,"
-                            StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.DataApertura) as DataStartProcessingLimite"
 
                             StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -677,7 +677,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDContratto,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDCopertura,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDPriorità,"
-                            StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataStartProcessingLimite"
 
                         '------------------------------------------
                         'Colonna DataFixLimite
@@ -692,7 +692,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDContratto,"
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDCopertura,"
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDPriorità,"
-                            StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataResponseLimite"
+                            StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataFixLimite"
 
                             StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateFixLimit(VWElencoChiamateChiuse.SIDOrganizzazione,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDTipoChiamata,"
@@ -702,7 +702,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDContratto,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDCopertura,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDPriorità,"
-                            StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.DataApertura) as DataFixLimite"
 
                             StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -712,7 +712,7 @@ Inherits LanleRix.FormElencoChiamateEreditatoGenerico
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDContratto,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDCopertura,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDPriorità,"
-                            StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataFixLimite"
                     End Select
 
 
