@@ -462,7 +462,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             Cella.Style.ForeColor = Color.Black
                             Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SOSPENSIONE)
                         Else
-                            If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                            Cella.Immagine = Nothing
                         End If
                     Else
                         Cella.Style.ForeColor = Color.Red
@@ -810,7 +810,6 @@ Partial Public Class FormElencoChiamateEreditato351
             '-------------------------------------------------------
             If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna Or _
                 Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna Then
-                If OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
                     Dim Cella As DataGridViewImageAndTextCell
 
                     If SwChiamateAperte Then
@@ -838,7 +837,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                            OggettoChiamataCorrente.SIDTipoChiamata))
                         Else
-                            If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                            Cella.Immagine = Nothing
                         End If
                     Else
                         Cella.Style.ForeColor = Color.Red
@@ -846,7 +845,6 @@ Partial Public Class FormElencoChiamateEreditato351
                     End If
                     Cella.Testo = DescrizioneTipoChiamata
                     Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                End If
             End If
 
             '-------------------------------------------------------
@@ -854,7 +852,6 @@ Partial Public Class FormElencoChiamateEreditato351
             '-------------------------------------------------------
             If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna Or _
                 Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna Then
-                If OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
                     Dim Cella As DataGridViewImageAndTextCell
 
                     If SwChiamateAperte Then
@@ -878,7 +875,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                            OggettoChiamataCorrente.SIDTipoChiamata))
                         Else
-                            If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                            Cella.Immagine = Nothing
                         End If
                     Else
                         Cella.Style.ForeColor = Color.Red
@@ -886,7 +883,6 @@ Partial Public Class FormElencoChiamateEreditato351
                     End If
                     Cella.Testo = DescrizioneTipoChiamata
                     Cella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
-                End If
             End If
 
             '-------------------------------------------------------
@@ -996,7 +992,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                                                                                                                            OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                            OggettoChiamataCorrente.SIDOggetto))
                             Else
-                                If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                                Cella.Immagine = Nothing
                             End If
                         Else
                             Cella.Style.ForeColor = Color.Red
@@ -1042,9 +1038,9 @@ Partial Public Class FormElencoChiamateEreditato351
                 Dim SIDTipoPostazione As Guid = GUID_NULLO
 
                 If SwChiamateAperte Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
-                Else
                     Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
+                Else
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
                 End If
                 ' DescrizioneOrganizzazione is reused once more, here for the contact location.
                 ' Clearing it keeps text from the organisation, suspension or object blocks out of
@@ -1064,7 +1060,7 @@ Partial Public Class FormElencoChiamateEreditato351
                                                                                                                                                    OggettoChiamataCorrente.SIDOrganizzazione,
                                                                                                                                                    SIDTipoPostazione))
                     Else
-                        If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                        Cella.Immagine = Nothing
                     End If
                 Else
                     Cella.Style.ForeColor = Color.Red
@@ -1082,9 +1078,9 @@ Partial Public Class FormElencoChiamateEreditato351
                 Dim Cella As DataGridViewCell
 
                 If SwChiamateAperte Then
-                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
-                Else
                     Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+                Else
+                    Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
                 End If
                 Cella.Value = OggettoChiamataCorrente.NomeContattoAlternativo.Trim
             End If
@@ -1450,7 +1446,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         Cella.Style.ForeColor = Color.Black
                         Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1)
                     Else
-                        If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                        Cella.Immagine = Nothing
                     End If
                 Else
                     Cella.Style.ForeColor = Color.Red
@@ -1483,7 +1479,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         Cella.Style.ForeColor = Color.Black
                         Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2)
                     Else
-                        If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                        Cella.Immagine = Nothing
                     End If
                 Else
                     Cella.Style.ForeColor = Color.Red
@@ -1516,7 +1512,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         Cella.Style.ForeColor = Color.Black
                         Cella.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TIPO_SOLUZIONE3)
                     Else
-                        If Cella.Immagine IsNot Nothing Then Cella.Immagine.Dispose()
+                        Cella.Immagine = Nothing
                     End If
                 Else
                     Cella.Style.ForeColor = Color.Red
