@@ -150,6 +150,7 @@ Partial Public Class FormElencoChiamateEreditato351
 		' With no selection the handler exits before any SQL is built.
 		If (NumeroTickets = 0) Then
 			MsgBox(My.Resources.Nessun_oggetto_selezionato, vbCritical + vbOKOnly, My.Resources.Attenzione)
+			Form.Dispose()
 			Exit Sub
 		ElseIf (NumeroTickets = 1) Then
 			'Estraggo il ticket selezionato
@@ -221,7 +222,7 @@ Partial Public Class FormElencoChiamateEreditato351
 		' The current FROM and JOIN strings are handed on with the new ticket filters, so the
 		' new list queries the same sources as this one. The title suffix marks it as a
 		' selection.
-		If (Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaJoinSQL, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, _
+		If (Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaJoinSQL, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello, StringaFromSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, _
 							   My.Resources.Elenco_ticket & " (" & My.Resources.Selezione.ToLower & ")", PuntatoreStruttura_internal, False) = True) Then
 			' Application.DoEvents processes pending window messages, so the new child can
 			' draw before its data load starts.
@@ -295,19 +296,19 @@ Partial Public Class FormElencoChiamateEreditato351
 				For Indice = 0 To FormFiglio.GrigliaDatiVB.Rows.Count - 1
 					Ticket = FormFiglio.GrigliaDatiVB.Rows(Indice).Tag
 
-					' Rows from the other list are always appended with " or", because the
-					' first group was already written from this list's rows.
-					StringaJoinSQL = StringaJoinSQL & " or (StoricoChiamate.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
+					' Rows from the other list are appended with " or" after the groups written
+					' from this list's rows, or open the clause with " where" when there are none.
+					StringaJoinSQL = StringaJoinSQL & If(StringaJoinSQL = "", " where", " or") & " (StoricoChiamate.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
 					StringaJoinSQL = StringaJoinSQL & "       and StoricoChiamate.SIDTipoChiamata = '" & Ticket.SIDTipoChiamata.ToString & "'"
 					StringaJoinSQL = StringaJoinSQL & "       and StoricoChiamate.AnnoRiferimento = " & Ticket.AnnoRiferimento.ToString
 					StringaJoinSQL = StringaJoinSQL & "       and StoricoChiamate.NumeroChiamata = " & Ticket.NumeroChiamata.ToString & ")"
 
-					StringaJoinSQLFallBackPrimoLivello = StringaJoinSQLFallBackPrimoLivello & " or (VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
+					StringaJoinSQLFallBackPrimoLivello = StringaJoinSQLFallBackPrimoLivello & If(StringaJoinSQLFallBackPrimoLivello = "", " where", " or") & " (VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
 					StringaJoinSQLFallBackPrimoLivello = StringaJoinSQLFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata = '" & Ticket.SIDTipoChiamata.ToString & "'"
 					StringaJoinSQLFallBackPrimoLivello = StringaJoinSQLFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.AnnoRiferimento = " & Ticket.AnnoRiferimento.ToString
 					StringaJoinSQLFallBackPrimoLivello = StringaJoinSQLFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.NumeroChiamata = " & Ticket.NumeroChiamata.ToString & ")"
 
-					StringaJoinSQLFallBackSecondoLivello = StringaJoinSQLFallBackSecondoLivello & " or (VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
+					StringaJoinSQLFallBackSecondoLivello = StringaJoinSQLFallBackSecondoLivello & If(StringaJoinSQLFallBackSecondoLivello = "", " where", " or") & " (VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" & Ticket.SIDOrganizzazione.ToString & "'"
 					StringaJoinSQLFallBackSecondoLivello = StringaJoinSQLFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.SIDTipoChiamata = '" & Ticket.SIDTipoChiamata.ToString & "'"
 					StringaJoinSQLFallBackSecondoLivello = StringaJoinSQLFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.AnnoRiferimento = " & Ticket.AnnoRiferimento.ToString
 					StringaJoinSQLFallBackSecondoLivello = StringaJoinSQLFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.NumeroChiamata = " & Ticket.NumeroChiamata.ToString & ")"
@@ -316,7 +317,7 @@ Partial Public Class FormElencoChiamateEreditato351
 		Next
 
 		' The call is the same as for a selection, but with the union title suffix.
-		If (Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaJoinSQL, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, _
+		If (Form.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaJoinSQL, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello, StringaFromSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, _
 							   My.Resources.Elenco_ticket & " (" & My.Resources.Unione.ToLower & ")", PuntatoreStruttura_internal, False) = True) Then
 			Application.DoEvents()
 			Form.CaricaTabellaStoricoChiamateAsincrona()
