@@ -29,6 +29,7 @@ Partial Public Class FormElencoChiamateEreditato351
 
         FormElaborazione = New FormTicketElaborazioneMultiplaLog350
         FormEliminaChiusura = New FormInserimentoWorkinfo350
+        Try
 
         ''PRELIEVO PUNTATORE
         TicketDaEliminare = New SortedList(Of String, PuntatoreOggettoTicket)
@@ -88,6 +89,10 @@ Partial Public Class FormElencoChiamateEreditato351
             ''RICARICO IL CONTENUTO DELLA TABELLA
             CaricaTabellaStoricoChiamateAsincrona()
         End If
+        Finally
+            FormElaborazione.Dispose()
+            FormEliminaChiusura.Dispose()
+        End Try
     End Sub
 
     Private Sub ContextMenuStripChiamate_Opening(sender As Object, e As CancelEventArgs) _
@@ -175,6 +180,7 @@ Partial Public Class FormElencoChiamateEreditato351
             ''ESISTONO LAYOUT RECUPERO... LI CARICO NEL MENU
             Dim LayoutsDisponibili() As String
             LayoutsDisponibili = Chiave.GetSubKeyNames()
+            Chiave.Close()
             If LayoutsDisponibili.Length > 0 Then
                 ''IMPOSTO IL MENU ATTIVO
                 MenuStripChiamateLayoutApplica.Enabled = True
@@ -274,6 +280,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     EliminazioneAnnullata = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                Chiave.Close()
             End If
             ' The submenus are reloaded only after a successful delete, so the removed name no
             ' longer appears.
