@@ -628,7 +628,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDContratto,"
                         StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDCopertura,"
                         StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDPriorità,"
-                        StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataResponseLimite"
+                        StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataStartProcessingLimite"
 
                         StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata,"
@@ -638,7 +638,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDContratto,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDCopertura,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.SIDPriorità,"
-                        StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.DataApertura) as DataResponseLimite"
+                        StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWListOfTicketsAssignedToMyGroups.DataApertura) as DataStartProcessingLimite"
 
                         StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -648,7 +648,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDContratto,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDCopertura,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDPriorità,"
-                        StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                        StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataStartProcessingLimite"
 
                     Case IndiceColonnaTabellaChiamate.DATA_FIX_LIMITE
                         StringaQuerySQL_internal &= ", dbo.FNDateFixLimit(StoricoChiamate.SIDOrganizzazione,"
@@ -659,7 +659,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQL_internal &= "                     StoricoChiamate.SIDContratto,"
                         StringaQuerySQL_internal &= "                     StoricoChiamate.SIDCopertura,"
                         StringaQuerySQL_internal &= "                     StoricoChiamate.SIDPriorità,"
-                        StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataResponseLimite"
+                        StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataFixLimite"
 
                         StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata,"
@@ -669,7 +669,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDContratto,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDCopertura,"
                         StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.SIDPriorità,"
-                        StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.DataApertura) as DataResponseLimite"
+                        StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWListOfTicketsAssignedToMyGroups.DataApertura) as DataFixLimite"
 
                         StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -679,7 +679,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDContratto,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDCopertura,"
                         StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDPriorità,"
-                        StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                        StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataFixLimite"
 
                 End Select
             End If
