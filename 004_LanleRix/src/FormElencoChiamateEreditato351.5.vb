@@ -698,7 +698,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDContratto,"
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDCopertura,"
                             StringaQuerySQL_internal &= "                                 StoricoChiamate.SIDPriorità,"
-                            StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataResponseLimite"
+                            StringaQuerySQL_internal &= "                                 StoricoChiamate.DataApertura) as DataStartProcessingLimite"
 
                             StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWElencoChiamateChiuse.SIDOrganizzazione,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDTipoChiamata,"
@@ -708,7 +708,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDContratto,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDCopertura,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.SIDPriorità,"
-                            StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackPrimoLivello_internal &= "                                 VWElencoChiamateChiuse.DataApertura) as DataStartProcessingLimite"
 
                             StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateStartProcessingLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -718,7 +718,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDContratto,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDCopertura,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.SIDPriorità,"
-                            StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackSecondoLivello_internal &= "                                 VWListOfTicketsAssignedToMe.DataApertura) as DataStartProcessingLimite"
 
 
                         ' Same nine arguments again, kept identical across the three strings.
@@ -732,7 +732,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDContratto,"
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDCopertura,"
                             StringaQuerySQL_internal &= "                     StoricoChiamate.SIDPriorità,"
-                            StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataResponseLimite"
+                            StringaQuerySQL_internal &= "                     StoricoChiamate.DataApertura) as DataFixLimite"
 
                             StringaQuerySQLFallBackPrimoLivello_internal &= ", dbo.FNDateFixLimit(VWElencoChiamateChiuse.SIDOrganizzazione,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDTipoChiamata,"
@@ -742,7 +742,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDContratto,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDCopertura,"
                             StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.SIDPriorità,"
-                            StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackPrimoLivello_internal &= "                     VWElencoChiamateChiuse.DataApertura) as DataFixLimite"
 
                             StringaQuerySQLFallBackSecondoLivello_internal &= ", dbo.FNDateFixLimit(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
@@ -752,7 +752,7 @@ Partial Public Class FormElencoChiamateEreditato351
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDContratto,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDCopertura,"
                             StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.SIDPriorità,"
-                            StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataResponseLimite"
+                            StringaQuerySQLFallBackSecondoLivello_internal &= "                     VWListOfTicketsAssignedToMe.DataApertura) as DataFixLimite"
 
 
                     End Select
