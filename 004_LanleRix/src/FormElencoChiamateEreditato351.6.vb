@@ -123,6 +123,7 @@ Partial Public Class FormElencoChiamateEreditato351
         Catch Errore As Exception
             SwErroreCaricamento = True
             MsgErrore = Errore.Message
+            MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         ' Count phase. Its result only sizes the progress bar; the grid is filled from the data
@@ -179,7 +180,12 @@ Partial Public Class FormElencoChiamateEreditato351
                     Comando = New SqlCommand(StringaCountSQLFallBackPrimoLivello_internal, Connessione)
 
                     'eseguo la query in modalità asincrona
-                    AsyncResult = Comando.BeginExecuteReader()
+                    Try
+                        AsyncResult = Comando.BeginExecuteReader()
+                    Catch Errore As Exception
+                        SwErroreCaricamento = True
+                        MsgErrore = MsgErrore & " - " & Errore.Message
+                    End Try
 
                     'faccio girare gli eventi ed aspetto il completamento della query
                     Application.DoEvents()
@@ -190,6 +196,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     End While
 
                     'aspetto che venga eseguita la query
+                    If SwErroreCaricamento = False Then
                     Try
                         ' A failure here leaves the flag set, which is what starts the level-two
                         ' attempt below.
@@ -200,6 +207,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         ' failure adds one more " - " part.
                         MsgErrore = MsgErrore & " - " & Errore.Message
                     End Try
+                    End If
 
                 End If
 
@@ -217,7 +225,12 @@ Partial Public Class FormElencoChiamateEreditato351
                     Comando = New SqlCommand(StringaCountSQLFallBackSecondoLivello_internal, Connessione)
 
                     'eseguo la query in modalità asincrona
-                    AsyncResult = Comando.BeginExecuteReader()
+                    Try
+                        AsyncResult = Comando.BeginExecuteReader()
+                    Catch Errore As Exception
+                        SwErroreCaricamento = True
+                        MsgErrore = MsgErrore & " - " & Errore.Message
+                    End Try
 
                     'faccio girare gli eventi ed aspetto il completamento della query
                     Application.DoEvents()
@@ -227,6 +240,7 @@ Partial Public Class FormElencoChiamateEreditato351
                     End While
 
                     'aspetto che venga eseguita la query
+                    If SwErroreCaricamento = False Then
                     Try
                         ' If this last count also fails, the flag stays set and the whole data
                         ' phase is skipped.
@@ -235,6 +249,7 @@ Partial Public Class FormElencoChiamateEreditato351
                         SwErroreCaricamento = True
                         MsgErrore = MsgErrore & " - " & Errore.Message
                     End Try
+                    End If
 
                 End If
 
@@ -346,7 +361,12 @@ Partial Public Class FormElencoChiamateEreditato351
                                 Comando = New SqlCommand(StringaQuerySQLFallBackPrimoLivello_internal, Connessione)
                                 ' The level-one query must give the same column layout as the main
                                 ' query, because the same read loop follows.
-                                AsyncResult = Comando.BeginExecuteReader()
+                                Try
+                                    AsyncResult = Comando.BeginExecuteReader()
+                                Catch Errore As Exception
+                                    SwErroreCaricamento = True
+                                    MsgErrore = Errore.Message
+                                End Try
 
                                 'faccio girare gli eventi ed aspetto il completamento della query
                                 Application.DoEvents()
@@ -366,9 +386,9 @@ Partial Public Class FormElencoChiamateEreditato351
                                     End If
                                 End While
 
-                                ' If a close was requested during this wait, the level-one reader
-                                ' is not ended.
-                                If SwRichiestaChiusuraForm_internal = False Then
+                                ' If the command could not be started, or a close was requested
+                                ' during this wait, the level-one reader is not ended.
+                                If SwErroreCaricamento = False And SwRichiestaChiusuraForm_internal = False Then
 
                                     'aspetto che venga eseguita la query
                                     Try
@@ -397,7 +417,12 @@ Partial Public Class FormElencoChiamateEreditato351
                                 Comando = New SqlCommand(StringaQuerySQLFallBackSecondoLivello_internal, Connessione)
                                 ' The level-two query must also keep the main query's column
                                 ' layout and types.
-                                AsyncResult = Comando.BeginExecuteReader()
+                                Try
+                                    AsyncResult = Comando.BeginExecuteReader()
+                                Catch Errore As Exception
+                                    SwErroreCaricamento = True
+                                    MsgErrore = Errore.Message
+                                End Try
 
                                 'faccio girare gli eventi ed aspetto il completamento della query
                                 Application.DoEvents()
@@ -416,9 +441,9 @@ Partial Public Class FormElencoChiamateEreditato351
                                     End If
                                 End While
 
-                                ' If a close was requested during this wait, the level-two reader
-                                ' is not ended.
-                                If SwRichiestaChiusuraForm_internal = False Then
+                                ' If the command could not be started, or a close was requested
+                                ' during this wait, the level-two reader is not ended.
+                                If SwErroreCaricamento = False And SwRichiestaChiusuraForm_internal = False Then
 
                                     'aspetto che venga eseguita la query
                                     Try
@@ -1927,19 +1952,23 @@ Partial Public Class FormElencoChiamateEreditato351
                                             End While
 
                                         Catch Errore As Exception
-                                            ' i is the display-order position of the column being
-                                            ' handled when the exception was raised, so the
-                                            ' message names that grid column. The exception ends
+                                            ' When i points at a column of the display order, the
+                                            ' message names that grid column; otherwise only the
+                                            ' error and the list type are shown. The exception ends
                                             ' the While loop at the current row. Rows already
                                             ' passed to AggiungiOModificaRigaTabellaChiamata stay
                                             ' in the grid, and the reader is still closed below.
-                                            If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
-                                                MsgBox(Errore.Message & " - " & TipoElencoCorrente_internal.ToString & " - " & TabellaChiamateAperte_internal.ColonnaPerOrdine(i).IndiceColonna.ToString, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                                            Else
-                                                ' The closed list reports the failing grid column
-                                                ' the same way, through its own column table.
-                                                MsgBox(Errore.Message & " - " & TipoElencoCorrente_internal.ToString & " - " & TabellaChiamateChiuse_internal.ColonnaPerOrdine(i).IndiceColonna.ToString, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                                            End If
+                                            Try
+                                                If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
+                                                    MsgBox(Errore.Message & " - " & TipoElencoCorrente_internal.ToString & " - " & TabellaChiamateAperte_internal.ColonnaPerOrdine(i).IndiceColonna.ToString, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                                Else
+                                                    ' The closed list reports the failing grid column
+                                                    ' the same way, through its own column table.
+                                                    MsgBox(Errore.Message & " - " & TipoElencoCorrente_internal.ToString & " - " & TabellaChiamateChiuse_internal.ColonnaPerOrdine(i).IndiceColonna.ToString, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                                End If
+                                            Catch
+                                                MsgBox(Errore.Message & " - " & TipoElencoCorrente_internal.ToString, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                            End Try
                                         End Try
 
                                     End If
