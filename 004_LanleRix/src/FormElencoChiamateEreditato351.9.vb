@@ -110,15 +110,16 @@ Partial Public Class FormElencoChiamateEreditato351
                 StringaSQLFallBackSecondoLivello = StringaQuerySQLFallBackSecondoLivello_internal & StringaFromSQLFallBackSecondoLivello_internal & StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLFallBackSecondoLivello
                 Connessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
                 ' If Open fails, SwErrore stays True and everything below is skipped. The message
-                ' is kept in MessaggioErrore but never shown, since the MsgBox sits inside the
-                ' branch that needs an open connection.
+                ' is kept in MessaggioErrore and shown to the user right away.
                 Try
                     Connessione.Open()
                 Catch ex As Exception
                     SwErrore = True
                     MessaggioErrore = ex.Message
+                    MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 If SwErrore = False Then
+                    Try
                     ComandoSQL = New SqlClient.SqlCommand(StringaSQL, Connessione)
                     AggiungiParametriChiamata(ComandoSQL, OggettoChiamataAggiornato)
                     Try
@@ -1096,7 +1097,10 @@ Partial Public Class FormElencoChiamateEreditato351
                         ' the last one.
                         MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
-                    Connessione.Close()
+                    Finally
+                        If ReaderRiga IsNot Nothing Then ReaderRiga.Close()
+                        Connessione.Close()
+                    End Try
                 End If
             End If
         End If
