@@ -73,7 +73,7 @@ Public Class FormElencoComposizioneEreditato
                     IAResult = SQLCmdCount.BeginExecuteReader()
                 Catch ex As Exception
                     SwErroreCount = True
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    ErrMessaggio = ex.Message
                 End Try
                 If Not SwErroreCount Then
                     ' Pumps messages while the count query runs so the application stays
@@ -109,7 +109,7 @@ Public Class FormElencoComposizioneEreditato
                 End If
                 SQLCasConnB.Close()
             End If
-            If Not SwErrore Then
+            If Not SwErrore And Not SwErroreCount Then
                 Show()
                 Return (True)
             Else
@@ -170,9 +170,8 @@ Public Class FormElencoComposizioneEreditato
     End Sub
 
     Public Sub ApriGrafico()
-        If FinestraGraficoTorta_internal Is Nothing Then
+        If FinestraGraficoTorta_internal IsNot Nothing Then
             FinestraGraficoTorta_internal.Show()
-        Else
             FinestraGraficoTorta_internal.Focus()
         End If
     End Sub
