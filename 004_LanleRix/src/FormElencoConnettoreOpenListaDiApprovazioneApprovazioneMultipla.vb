@@ -73,7 +73,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneApprovazioneMultipla
 
         ' Bar runs from 0 to Count - 1, e.g. 5 items give Maximum 4, and the bar is full when the
         ' last item starts.
-        ProgressBarApprovazione.Maximum = ListaOggettiDaApprovareODisapprovare_internal.Count - 1
+        ProgressBarApprovazione.Maximum = Math.Max(0, ListaOggettiDaApprovareODisapprovare_internal.Count - 1)
         ProgressBarApprovazione.Value = 0
 
         Dim GUIDOggettoDaApprovareODisapprovare As Guid
