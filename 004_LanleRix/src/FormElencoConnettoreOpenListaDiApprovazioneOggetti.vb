@@ -221,6 +221,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
         Catch Exc As Exception
             SwErrore = True
             MsgErrore = Exc.Message
+            MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If SwErrore = False Then
@@ -250,6 +251,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
                 Catch Exc As Exception
                     SwErrore = True
                     MsgErrore = Exc.Message
+                    MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If SwErrore = False Then
@@ -325,6 +327,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
             Catch Exc As Exception
                 SwErrore = True
                 MsgErrore = Exc.Message
+                MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
