@@ -498,6 +498,9 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
                 End If
 
                 TimerCaricamento.Stop()
+            Else
+                Text = TitoloFinestra_internal
+                MsgBox(ErroreDescrizione, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             'Fine caricamento dei dati
@@ -868,6 +871,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
 
             ' When the recount fails, the grid keeps its old rows.
             If Not NumeroRecord = -1 Then
+                ProgressBarMaximumSalvato = NumeroRecord
                 CaricaTabellaApprovazioniAsincrona()
             End If
 
@@ -881,6 +885,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
         NumeroRecord = CalcolaNumeroRecord()
 
         If Not NumeroRecord = -1 Then
+            ProgressBarMaximumSalvato = NumeroRecord
             CaricaTabellaApprovazioniAsincrona()
         End If
 
