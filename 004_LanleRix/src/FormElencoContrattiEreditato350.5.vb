@@ -83,6 +83,7 @@ Partial Public Class FormElencoContrattiEreditato350
             '------------------------------
             ' Lettura dei risultati 
             '------------------------------
+            Try
             If ErroreInLettura = False Then
                 With Reader
 
@@ -297,8 +298,11 @@ Partial Public Class FormElencoContrattiEreditato350
                 End With
             End If
 
-            Connessione.Close()
-            Connessione.Dispose()
+            Finally
+                If Reader IsNot Nothing Then Reader.Dispose()
+                Connessione.Close()
+                Connessione.Dispose()
+            End Try
 
         End If
 
@@ -719,6 +723,7 @@ Partial Public Class FormElencoContrattiEreditato350
                 MenuStripContrattiColonneLayoutApplica.Enabled = False
                 MenuStripContrattiColonneLayoutElimina.Enabled = False
             End If
+            MyRegistry.Close()
         Else
             MenuStripContrattiColonneLayoutApplica.Enabled = False
             MenuStripContrattiColonneLayoutElimina.Enabled = False
