@@ -149,6 +149,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                 SqlConnessioneDB.Open()
             Catch ex As Exception
                 SwErrore = True
+                SwErroreCount = True
                 Messaggio = ex.Message
             End Try
 
@@ -293,6 +294,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             Catch ex As Exception
                 SwErrore = True
                 Messaggio = ex.Message
+                Text = TitoloFinestra_internal
+                MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -305,7 +308,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                     AsyncResult = SqlCommandQuery.BeginExecuteReader
                 Catch ex As Exception
                     SwErrore = True
+                    Text = TitoloFinestra_internal
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    SqlConnessioneDB.Close()
                 End Try
                 If Not SwErrore Then
 
@@ -503,10 +508,22 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                             ' The final title is the caller's title followed by the count of rows
                             ' actually added. For example, 1200 rows give "(1200 " plus the
                             ' lowercased Elementi text and ")".
-                            Text = TitoloFinestra_internal & " (" & ContatoreRecord & " " & My.Resources.Elementi.ToLower & ")"
-                            MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
+                            If SwErroreQuery Then
+                                Text = TitoloFinestra_internal
+                                MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                            Else
+                                Text = TitoloFinestra_internal & " (" & ContatoreRecord & " " & My.Resources.Elementi.ToLower & ")"
+                                MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
+                            End If
                         End If
 
+                    Else
+                        Try
+                            SqlCommandQuery.Cancel()
+                            SqlCommandQuery.EndExecuteReader(AsyncResult).Close()
+                        Catch ex As Exception
+                        End Try
+                        SqlConnessioneDB.Close()
                     End If
                 End If
             End If
@@ -1550,7 +1567,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
     ''' Sets the window title from the localized resources.
     ''' </summary>
     Public Sub GlobalizzaControlli()
-        Text = My.Resources.Export_organizzazione
+        If TitoloFinestra_internal = "" Then
+            Text = My.Resources.Export_organizzazione
+        End If
     End Sub
 
 End Class
