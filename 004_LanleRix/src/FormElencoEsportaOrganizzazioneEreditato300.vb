@@ -212,6 +212,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ConnessioneSQL.Open()
             Catch ex As Exception
                 swErroreConnessione = True
+                swErroreLetture = True
                 MsgErrore = ex.Message
             End Try
             '-------------------------------------------------------------------------------------------
@@ -392,6 +393,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 swErroreConnessione = True
                 '
                 Dim MsgErroreConnessione As String = ex.Message
+                Call MsgBox(MsgErroreConnessione, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End Try
             '-------------------------------------------------------------------------------------------
             If Not swErroreConnessione Then
@@ -409,6 +411,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                     ' A query that cannot be started is reported here, and the rest of the load is
                     ' skipped.
                     swErroreConnessione = True
+                    ConnessioneSQL.Close()
                     Call MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End Try
                 '--------------------------------------------------------------------------------------------------------------------------------
@@ -451,6 +454,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                             swErroreLetture = True
                             '
                             Dim MsgErroreLetture As String = ex.Message
+                            Call MsgBox(MsgErroreLetture, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                         End Try
                         '-------------------------------------------------------------------------------------------
                         If Not swErroreLetture Then
@@ -472,7 +476,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                                         ' not match the getter, leaves this loop and goes to the
                                         ' Catch below. The rows added before the failing record
                                         ' stay in the grid.
-                                        While .Read
+                                        While Not SwRichiestaChiusuraForm AndAlso .Read
                                             '--------------------------------------------------------------------------------------
                                             If Not SwRichiestaChiusuraForm Then
                                                 '-----------------------------------------------------------------------------------
@@ -762,6 +766,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                                     End Try
                                 End If 'If .HasRows Then 'se ho effettivamente generato dei risultati statici Then
                                 '
+                                If SwRichiestaChiusuraForm Then ComandoSQL.Cancel()
                                 .Close()
                             End With 'With LetturaSQL
                         End If 'If Not swErroreLetture Then
@@ -782,8 +787,11 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                             '-------------------------------------------------------------------------------------------
                             Text = TitoloFinestra_internal & " (" & CountAdd & " " & My.Resources.Resources.Elementi.ToLower & ")"
                             '-------------------------------------------------------------------------------------------
-                            Call MsgBox(My.Resources.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
+                            If Not swErroreLetture Then Call MsgBox(My.Resources.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
                         End If
+                    Else
+                        ComandoSQL.Cancel()
+                        ConnessioneSQL.Close()
                     End If 'If Not SwRichiestaChiusuraForm Then
                 End If 'If Not swErroreConnessione Then
             End If 'If Not swErroreConnessione Then
