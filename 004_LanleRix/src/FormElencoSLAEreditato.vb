@@ -235,8 +235,9 @@ Public Class FormElencoSLAEreditato
 
     Public Sub ApriGrafico()
         If FinestraGraficoSLA_internal Is Nothing Then
-            FinestraGraficoSLA_internal.Show()
+            AttivaGrafico()
         Else
+            FinestraGraficoSLA_internal.Show()
             FinestraGraficoSLA_internal.Focus()
         End If
     End Sub
@@ -405,6 +406,7 @@ Public Class FormElencoSLAEreditato
             Catch ex As Exception
                 ConnessioneRiuscita = True
                 MessaggioErrore = ex.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If ConnessioneRiuscita = False Then
@@ -460,6 +462,7 @@ Public Class FormElencoSLAEreditato
                         Catch exGENERALE As Exception
                             ConnessioneRiuscita = True
                             MessaggioErrore = exGENERALE.Message
+                            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         '--- Controllo se ho record
