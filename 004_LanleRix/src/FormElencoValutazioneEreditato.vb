@@ -356,8 +356,9 @@ Public Class FormElencoValutazioneEreditato '<< Cambio intestazione
     Public Sub ApriGrafico()
         'Apre il grafico del livello di servizio
         If FinestraGraficoValutazione_internal Is Nothing = True Then
-            FinestraGraficoValutazione_internal.Show()
+            AttivaGrafico()
         Else
+            FinestraGraficoValutazione_internal.Show()
             FinestraGraficoValutazione_internal.Focus()
         End If
     End Sub
@@ -560,6 +561,7 @@ Public Class FormElencoValutazioneEreditato '<< Cambio intestazione
             Catch ex As Exception
                 SwErrore = True
                 StringaErrore = ex.Message
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             'Controlla se si è verificato un errore
@@ -627,6 +629,7 @@ Public Class FormElencoValutazioneEreditato '<< Cambio intestazione
                         Catch ex As Exception
                             SwErrore = True
                             StringaErrore = ex.Message
+                            MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         'Controlla se si è verificato un errore
