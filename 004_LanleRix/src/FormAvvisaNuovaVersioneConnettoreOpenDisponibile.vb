@@ -60,5 +60,6 @@ Public Class FormAvvisaNuovaVersioneConnettoreOpenDisponibile
         SwLanciataGestioneConnettori_internal = True
         Close()
         FormGestioneConnettoriOpen.ShowDialogConDati()
+        FormGestioneConnettoriOpen.Dispose()
     End Sub
 End Class
