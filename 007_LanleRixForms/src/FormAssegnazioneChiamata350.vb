@@ -82,9 +82,10 @@ Public Class FormAssegnazioneChiamata350
         ButtonAssegna.Text = My.Resources.Assegna
     End Select
 
+    PremutoAnnulla_internal = True
     ShowDialog()
-    ' True unless ButtonAnnulla was clicked. Esc also clicks it, since it is the form's
-    ' CancelButton.
+    ' True only when the control raised AssegnazioneAvvenuta: the flag is set before showing, so
+    ' Annulla, Esc and the close box all give False.
     Return Not PremutoAnnulla_internal
 
   End Function
