@@ -338,6 +338,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 MsgBox(StoredProcedures.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Application.DoEvents()
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, StoredProcedures.DescrizioneErrore)
+                FormDialogPostazioneSimile.Dispose()
                 Exit Function
             End If
 
@@ -403,6 +404,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 End With
                 Connessione.Close()
             Else
+                Connessione.Close()
                 MessaggioErrore = DescrizioneErrore
                 GrigliaDatiVB.AutoResizeColumns()
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -410,6 +412,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioErrore)
             End If
         End If
+        FormDialogPostazioneSimile.Dispose()
     End Function
 
     ''' <summary>
