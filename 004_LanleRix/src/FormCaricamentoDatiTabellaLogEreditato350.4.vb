@@ -197,6 +197,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' ----- Scrittura sul file di Log -----
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioRigaCorrente)
             End If
+            Connessione.Dispose()
         End If
 
         ' True only when Piano holds a SID found or just created, or GUID_SISTEMA from the
@@ -367,6 +368,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' ----- Scrittura sul file di Log -----
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioRigaCorrente)
             End If
+            Connessione.Dispose()
         End If
 
         Return Risultato
@@ -528,6 +530,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' ----- Scrittura sul file di Log -----
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioRigaCorrente)
             End If
+            Connessione.Dispose()
         End If
 
         Return Risultato
@@ -686,6 +689,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' ----- Scrittura sul file di Log -----
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioRigaCorrente)
             End If
+            Connessione.Dispose()
         End If
 
         Return Risultato
@@ -847,6 +851,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 ' ----- Scrittura sul file di Log -----
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioRigaCorrente)
             End If
+            Connessione.Dispose()
         End If
 
         Return Risultato
