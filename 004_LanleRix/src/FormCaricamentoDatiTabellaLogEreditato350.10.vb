@@ -90,7 +90,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Connessione.Open()
             Catch excpErroreDiConnessioneAlDatabase As Exception
                 ErroreInFunzione = True
-                MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If ErroreInFunzione = False Then
@@ -126,7 +126,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                     DRDatabase = Comando.ExecuteReader()
                 Catch excpErroreDiCaricamentoDati As Exception
                     ErroreInFunzione = True
-                    MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If ErroreInFunzione = False Then
@@ -241,7 +241,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Connessione.Open()
             Catch excpErroreDiConnessioneAlDatabase As Exception
                 ErroreInFunzione = True
-                MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If ErroreInFunzione = False Then
@@ -264,7 +264,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                     DRDatabase = Comando.ExecuteReader()
                 Catch excpErroreDiCaricamentoDati As Exception
                     ErroreInFunzione = True
-                    MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If ErroreInFunzione = False Then
@@ -321,7 +321,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Connessione.Open()
         Catch excpErroreDiConnessioneAlDatabase As Exception
             ErroreInFunzione = True
-            MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+            MsgBox(excpErroreDiConnessioneAlDatabase.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If ErroreInFunzione = False Then
@@ -337,7 +337,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 DRDatabase = Comando.ExecuteReader()
             Catch excpErroreDiCaricamentoDati As Exception
                 ErroreInFunzione = True
-                MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                MsgBox(excpErroreDiCaricamentoDati.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If ErroreInFunzione = False Then
