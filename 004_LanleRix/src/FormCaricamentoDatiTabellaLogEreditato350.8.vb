@@ -351,6 +351,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, DescrizioneAttività)
 
+                        FinestraDialogPostazioneSimile.Dispose()
                         Return False
 
                     End If
@@ -704,6 +705,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         ' False covers every failure here: missing room, wrapper error, connection or query error, or no row
         ' found on read-back.
+        FinestraDialogPostazioneSimile.Dispose()
         CreaAggiornaPostazione = ValoreRitorno
 
     End Function
