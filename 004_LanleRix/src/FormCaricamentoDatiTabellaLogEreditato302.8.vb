@@ -381,7 +381,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         Dim ReadData As SqlClient.SqlDataReader = Nothing
         Dim ErroreSuDatareader As Boolean = False
         Dim Stringa As String = ""
-        Connessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Connessione = New SqlClient.SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
         Try
             Connessione.Open()
         Catch ex As Exception
@@ -527,7 +527,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         Dim ReadData As SqlClient.SqlDataReader = Nothing
         Dim ErroreSuDatareader As Boolean = False
         Dim Stringa As String = ""
-        Connessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Connessione = New SqlClient.SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
         Try
             Connessione.Open()
         Catch ex As Exception
