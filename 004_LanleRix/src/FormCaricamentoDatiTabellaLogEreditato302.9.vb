@@ -67,7 +67,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 FiltroQuery = FiltroQuery & "Hardware.UUID = '" & UUIDSulDatabase.ToString & "'"
             End If
 
-            MyConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            MyConnection = New SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
             ' A failure to open the connection is shown to the user and the method returns False,
             ' with every ByRef argument left as it came in.
             Try
@@ -217,7 +217,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 FiltroQuery = FiltroQuery & "Hardware.UUID = '" & UUIDSulDatabase.ToString & "'"
             End If
 
-            MyConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            MyConnection = New SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
             Try
                 MyConnection.Open()
             Catch objException As Exception
@@ -339,7 +339,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then 'È un sistema di TERZI, quindi non lo tocco nemmeno
             PostazioneEsattaPresente = True
         Else
-            MyConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            MyConnection = New SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
             Try
                 MyConnection.Open()
             Catch objException As Exception
@@ -426,7 +426,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         Dim ErroreInQuery As Boolean = False
         Dim StringaQuery As String = ""
 
-        MyConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        MyConnection = New SqlConnection((New SqlClient.SqlConnectionStringBuilder(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase)) With {.ConnectTimeout = ConnectionTimeOut}).ConnectionString)
         Try
             MyConnection.Open()
         Catch objException As Exception
