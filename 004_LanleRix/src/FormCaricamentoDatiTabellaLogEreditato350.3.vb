@@ -170,7 +170,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 StringaRitorno = My.Resources.Scarico
             End If
         Else
-            ConnString = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            ConnString = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
             Try
                 ConnString.Open()
             Catch ex As Exception
