@@ -748,7 +748,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         ' Connection and query errors are shown in a message box and return False with the ByRef
         ' outputs untouched, so the caller cannot tell them apart from "not found".
-        Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
         Try
             Connessione.Open()
 
