@@ -27,7 +27,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 		QueryString = ""
 
 		'---- CONNESSIONE ALLA TABELLA
-		DatabaseConnection = New System.Data.SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+		DatabaseConnection = New System.Data.SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
 
 		Try
 			DatabaseConnection.Open()
@@ -376,7 +376,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
 
 			'---- CONNESSIONE ALLA TABELLA
-			DatabaseConnection = New System.Data.SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+			DatabaseConnection = New System.Data.SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
 
 			Try
 				DatabaseConnection.Open()
