@@ -82,7 +82,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 End If
                 Clausola = Clausola & "upper(Hardware.IMEI2) = upper(@IMEI2)"
             End If
-            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
 
             ' A failed open shows the message, and the function then returns False just as if
             ' nothing matched. The ByRef values stay as passed in.
@@ -236,7 +236,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then
             EsisteOggetto = True
         Else
-            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
             Try
                 Connessione.Open()
             Catch excpErroreDiConnessioneAlDatabase As Exception
@@ -316,7 +316,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         ' Unlike the exact search, there is no system-area shortcut here, so the query always
         ' runs once the connection opens.
-        Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
         Try
             Connessione.Open()
         Catch excpErroreDiConnessioneAlDatabase As Exception
@@ -406,7 +406,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         If SIDAreaSulFileDiInput = GUID_SISTEMA Then
             EsisteRoom = True
         Else
-            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer, NomeDataBase))
 
             Try
                 Connessione.Open()
