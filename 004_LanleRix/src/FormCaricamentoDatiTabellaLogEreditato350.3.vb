@@ -302,12 +302,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' If(…, "") sends an empty string instead of Nothing. A parameter whose value is
             ' Nothing is not sent, and the command then fails.
             SqlCmd.Parameters.AddWithValue("@DescrizioneArea", If(NomeArea, ""))
-            Try
-                MyReader = SqlCmd.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                MsgErrore = ex.Message
-            End Try
+            If Not Errore Then
+                Try
+                    MyReader = SqlCmd.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    MsgErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 With MyReader
                     If .HasRows Then
@@ -438,12 +440,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             ' Organizzazione and Area go into the text as GUID strings, while the description goes
             ' through a parameter. An empty NomeSito is sent as "".
             SqlCmd.Parameters.AddWithValue("@DescrizioneSito", If(NomeSito, ""))
-            Try
-                MyReader = SqlCmd.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                MsgErrore = ex.Message
-            End Try
+            If Not Errore Then
+                Try
+                    MyReader = SqlCmd.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    MsgErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 With MyReader
                     If .HasRows Then
@@ -569,12 +573,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Query = Query & "   and DescrizioneBuilding = @DescrizioneBuilding"
             SqlCmd = New SqlCommand(Query, FromDB)
             SqlCmd.Parameters.AddWithValue("@DescrizioneBuilding", If(NomeBuilding, ""))
-            Try
-                MyReader = SqlCmd.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                MsgErrore = ex.Message
-            End Try
+            If Not Errore Then
+                Try
+                    MyReader = SqlCmd.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    MsgErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 With MyReader
                     If .HasRows Then
