@@ -58,6 +58,7 @@ Partial Public Class FormElencoChiamateEreditato250
             Catch Eccezzione As Exception
                 SwErroreInCaricamento = True
                 MessaggioErrore = Eccezzione.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErroreInCaricamento Then
@@ -119,7 +120,12 @@ Partial Public Class FormElencoChiamateEreditato250
                             SwErroreInCaricamento = False
                             ComandoQuery = New SqlClient.SqlCommand(StringaQuerySQLFallBackPrimoLivello_internal, Connessione)
 
-                            AsynchResult = ComandoQuery.BeginExecuteReader
+                            Try
+                                AsynchResult = ComandoQuery.BeginExecuteReader
+                            Catch Eccezzione As Exception
+                                SwErroreInCaricamento = True
+                                MessaggioErrore = Eccezzione.Message
+                            End Try
 
                             Application.DoEvents()
                             Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso
@@ -142,7 +148,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                             'Blocco IF inserito al fine di evitare che dopo l'exit do del ciclo precedente vengano eseguite le istruzioni al di sotto di esso se lo Stato del Form  = Chiusura
                             '(serve al fine di migliorare la velocità di risposta della funzionalità di chiusura forme in corso di esecuzione)
-                            If SwRichiestaChiusuraForm = False Then
+                            If SwErroreInCaricamento = False And SwRichiestaChiusuraForm = False Then
 
                                 Try
                                     DataReader = ComandoQuery.EndExecuteReader(AsynchResult)
@@ -159,7 +165,12 @@ Partial Public Class FormElencoChiamateEreditato250
                                     SwErroreInCaricamento = False
                                     ComandoQuery = New SqlClient.SqlCommand(StringaQuerySQLFallBackSecondoLivello_internal, Connessione)
 
-                                    AsynchResult = ComandoQuery.BeginExecuteReader
+                                    Try
+                                        AsynchResult = ComandoQuery.BeginExecuteReader
+                                    Catch Eccezzione As Exception
+                                        SwErroreInCaricamento = True
+                                        MessaggioErrore = Eccezzione.Message
+                                    End Try
 
 
                                     Application.DoEvents()
@@ -181,7 +192,7 @@ Partial Public Class FormElencoChiamateEreditato250
 
                                     'Blocco IF inserito al fine di evitare che dopo l'exit do del ciclo precedente vengano eseguite le istruzioni al di sotto di esso se lo Stato del Form  = Chiusura
                                     '(serve al fine di migliorare la velocità di risposta della funzionalità di chiusura forme in corso di esecuzione)
-                                    If SwRichiestaChiusuraForm = False Then
+                                    If SwErroreInCaricamento = False And SwRichiestaChiusuraForm = False Then
 
                                         Try
                                             DataReader = ComandoQuery.EndExecuteReader(AsynchResult)
