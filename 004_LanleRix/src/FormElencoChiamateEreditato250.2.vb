@@ -312,7 +312,12 @@ Partial Public Class FormElencoChiamateEreditato250
 
                         LocalCommandSQL = New SqlClient.SqlCommand(StringaCountSQLFallBackPrimoLivello_internal, LocalConnectionSQL)
 
-                        ResultCommandSQL = LocalCommandSQL.BeginExecuteReader
+                        Try
+                            ResultCommandSQL = LocalCommandSQL.BeginExecuteReader
+                        Catch ex As Exception
+                            SwErrorConFallBack = True
+                            StringaError = StringaError & " - " & ex.Message
+                        End Try
 
                         Application.DoEvents()
                         Do While Not (ResultCommandSQL.IsCompleted) ' per rispondere alla richieste del sistema operativo
@@ -322,7 +327,7 @@ Partial Public Class FormElencoChiamateEreditato250
                         Loop
 
                         Try
-                            LocalDtrReader = LocalCommandSQL.EndExecuteReader(ResultCommandSQL)
+                            If Not (SwErrorConFallBack) Then LocalDtrReader = LocalCommandSQL.EndExecuteReader(ResultCommandSQL)
                         Catch ex As Exception
                             SwErrorConFallBack = True
                             StringaError = StringaError & " - " & ex.Message
@@ -336,7 +341,12 @@ Partial Public Class FormElencoChiamateEreditato250
                             ' StringaCountSQLFallBackSecondoLivello_internal, which was set above.
                             LocalCommandSQL = New SqlClient.SqlCommand(StringaCountFallBackSecondoLivello, LocalConnectionSQL)
 
-                            ResultCommandSQL = LocalCommandSQL.BeginExecuteReader
+                            Try
+                                ResultCommandSQL = LocalCommandSQL.BeginExecuteReader
+                            Catch ex As Exception
+                                SwErrorConFallBack = True
+                                StringaError = StringaError & " - " & ex.Message
+                            End Try
 
                             Application.DoEvents()
                             Do While Not (ResultCommandSQL.IsCompleted) ' per rispondere alla richieste del sistema operativo
@@ -346,7 +356,7 @@ Partial Public Class FormElencoChiamateEreditato250
                             Loop
 
                             Try
-                                LocalDtrReader = LocalCommandSQL.EndExecuteReader(ResultCommandSQL)
+                                If Not (SwErrorConFallBack) Then LocalDtrReader = LocalCommandSQL.EndExecuteReader(ResultCommandSQL)
                             Catch ex As Exception
                                 SwErrorConFallBack = True
                                 StringaError = StringaError & " - " & ex.Message
