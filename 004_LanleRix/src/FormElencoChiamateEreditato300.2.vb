@@ -312,14 +312,19 @@ Partial Public Class FormElencoChiamateEreditato300
                         IsError = False
 
                         SqlCommand = New SqlCommand(StringaCountSQLFallBackPrimoLivello_internal, SqlConnessione)
-                        estart = SqlCommand.BeginExecuteReader()
+                        Try
+                            estart = SqlCommand.BeginExecuteReader()
+                        Catch ex As Exception
+                            IsError = True
+                            MessageError = MessageError & " - " & ex.Message
+                        End Try
                         System.Windows.Forms.Application.DoEvents()
                         While Not estart.IsCompleted
                             System.Windows.Forms.Application.DoEvents()
                         End While
 
                         Try
-                            SqlDataReaderRisultati = SqlCommand.EndExecuteReader(estart)
+                            If Not IsError Then SqlDataReaderRisultati = SqlCommand.EndExecuteReader(estart)
                         Catch ex As Exception
                             IsError = True
                             MessageError = MessageError & " - " & ex.Message
@@ -332,14 +337,19 @@ Partial Public Class FormElencoChiamateEreditato300
                             IsError = False
 
                             SqlCommand = New SqlCommand(StringaCountFallBackSecondoLivello, SqlConnessione)
-                            estart = SqlCommand.BeginExecuteReader()
+                            Try
+                                estart = SqlCommand.BeginExecuteReader()
+                            Catch ex As Exception
+                                IsError = True
+                                MessageError = MessageError & " - " & ex.Message
+                            End Try
                             System.Windows.Forms.Application.DoEvents()
                             While Not estart.IsCompleted
                                 System.Windows.Forms.Application.DoEvents()
                             End While
 
                             Try
-                                SqlDataReaderRisultati = SqlCommand.EndExecuteReader(estart)
+                                If Not IsError Then SqlDataReaderRisultati = SqlCommand.EndExecuteReader(estart)
                             Catch ex As Exception
                                 IsError = True
                                 MessageError = MessageError & " - " & ex.Message
