@@ -325,10 +325,12 @@ Partial Public Class FormElencoChiamateEreditato250
             ' 19) Data Sospensione
             If TabellaChiamateChiuseInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Then
                 Cella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
-                ' An unset suspension date leaves the cell untouched, rather than writing an empty
-                ' string as the opening date does.
+                ' An unset suspension date writes an empty string, as the opening date does, so a
+                ' date left from an earlier refresh does not stay.
                 If Not DataSospensione = DATA_DUMMY Then
                     Cella.Value = DataSospensione
+                Else
+                    Cella.Value = ""
                 End If
             End If
 
@@ -370,9 +372,11 @@ Partial Public Class FormElencoChiamateEreditato250
             ' 23) Data chiusura
             If TabellaChiamateChiuseInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).SwMostraColonna Then
                 Cella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuseInterno.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DATA_CHIUSURA).NomeColonna)).Index, NumeroRiga)
-                ' An unset closing date leaves the cell untouched, as for the suspension date.
+                ' An unset closing date writes an empty string, as for the suspension date.
                 If Not DataChiusura = DATA_DUMMY Then
                     Cella.Value = DataChiusura
+                Else
+                    Cella.Value = ""
                 End If
             End If
 
