@@ -97,15 +97,15 @@ Partial Public Class FormElencoChiamateEreditato250
                     If DataFixLimite >= Date.Now Then
 
                         If DataFixLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Date.Now) Then
-                            CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                            CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                             CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                         Else
-                            CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Bold)
+                            CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Bold)
                             CellaGriglia.Style.ForeColor = System.Drawing.Color.Red
                         End If
 
                     Else
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Bold)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Bold)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                     End If
                 Else
@@ -113,21 +113,21 @@ Partial Public Class FormElencoChiamateEreditato250
                     If DataResponseLimite >= Date.Now Then
 
                         If DataResponseLimite >= DateAdd(DateInterval.Minute, ChiaviRegistro_public.AllarmeChiamate, Date.Now) Then
-                            CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                            CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                             CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                         Else
-                            CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Bold)
+                            CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Bold)
                             CellaGriglia.Style.ForeColor = System.Drawing.Color.Red
                         End If
 
                     Else
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Bold)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Bold)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                     End If
                 End If
             Else
                 CellaGriglia.Value = DataChiusura
-                CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
             End If
         End If
@@ -138,36 +138,36 @@ Partial Public Class FormElencoChiamateEreditato250
                 If DataSospensione <> DATA_DUMMY Then
                     If SIDSospensione = GUID_SISTEMA Then
                         CellaGriglia.Value = My.Resources.Sospensione_amministrativa
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Blue
                     ElseIf DataAssegnazione <> DATA_DUMMY Then
                         CellaGriglia.Value = My.Resources.Assegnata_sospesa
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Blue
                     Else
                         CellaGriglia.Value = My.Resources.Sospesa
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Blue
                     End If
                 Else
                     If DataAssegnazione <> DATA_DUMMY Then
                         CellaGriglia.Value = My.Resources.Assegnata
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Red
                     Else
                         CellaGriglia.Value = My.Resources.Aperta
-                        CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Bold)
+                        CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Bold)
                         CellaGriglia.Style.ForeColor = System.Drawing.Color.Red
                     End If
                 End If
             Else
                 If DataSospensione <> DATA_DUMMY Then
                     CellaGriglia.Value = My.Resources.Sospesa_chiusa
-                    CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                    CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                     CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                 Else
                     CellaGriglia.Value = My.Resources.Chiusa
-                    CellaGriglia.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                    CellaGriglia.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
                     CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
                 End If
             End If
@@ -185,7 +185,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
@@ -200,7 +200,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Then
@@ -250,7 +250,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Then
@@ -280,7 +280,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).SwMostraColonna Then
@@ -320,7 +320,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
 
@@ -346,7 +346,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
@@ -361,7 +361,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
@@ -376,7 +376,7 @@ Partial Public Class FormElencoChiamateEreditato250
             End If
 
             CellaGrigliaTestoImmagine.Testo = StringaNome
-            CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+            CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
         End If
 
         If TabellaChiamateChiuseInterno(IndiceColonnaTabellaChiamate.DESCRIZIONE_FLAG1).SwMostraColonna Then
@@ -392,7 +392,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaGrigliaTestoImmagine.Testo = StringaNome
-                CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
             End If
         End If
 
@@ -419,7 +419,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaGrigliaTestoImmagine.Testo = StringaNome
-                CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
             End If
         End If
 
@@ -447,7 +447,7 @@ Partial Public Class FormElencoChiamateEreditato250
                 End If
 
                 CellaGrigliaTestoImmagine.Testo = StringaNome
-                CellaGrigliaTestoImmagine.Style.Font = New System.Drawing.Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or System.Drawing.FontStyle.Regular)
+                CellaGrigliaTestoImmagine.Style.Font = FontCella(System.Drawing.FontStyle.Regular)
             End If
         End If
 
