@@ -400,10 +400,12 @@ Partial Public Class FormElencoChiamateEreditato300
                     Else
                         CellaCorrente = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).NomeColonna)).Index, NumeroRiga)
                     End If
-                    ' Without a suspension date the cell is not written. The opening date, by
-                    ' contrast, writes an empty string.
+                    ' Without a suspension date the cell gets an empty string, as the opening date
+                    ' does, so a date left from an earlier refresh does not stay.
                     If OggettoChiamataCorrente.DataSospensione <> ModuloInizio.DATA_DUMMY Then
                         CellaCorrente.Value = OggettoChiamataCorrente.DataSospensione
+                    Else
+                        CellaCorrente.Value = ""
                     End If
                 End If
 
@@ -461,6 +463,8 @@ Partial Public Class FormElencoChiamateEreditato300
                     End If
                     If OggettoChiamataCorrente.DataChiusura <> ModuloInizio.DATA_DUMMY Then
                         CellaCorrente.Value = OggettoChiamataCorrente.DataChiusura
+                    Else
+                        CellaCorrente.Value = ""
                     End If
                 End If
 
