@@ -195,16 +195,16 @@ Partial Public Class FormElencoChiamateEreditato300
                                     ' style unchanged, and a grid font that is already bold stays
                                     ' bold. Or-ing FontStyle.Bold adds bold on top of whatever the
                                     ' grid style is.
-                                    CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                    CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                                     CellaCorrente.Style.ForeColor = Color.Black
                                 Else
-                                    CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                    CellaCorrente.Style.Font = FontCella(FontStyle.Bold)
                                     CellaCorrente.Style.ForeColor = Color.Red
                                 End If
                             Else
                                 ' A deadline already passed is bold but black. Only a deadline
                                 ' still ahead and inside the alarm window is shown in red.
-                                CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                CellaCorrente.Style.Font = FontCella(FontStyle.Bold)
                                 CellaCorrente.Style.ForeColor = Color.Black
                             End If
                         Else
@@ -213,20 +213,20 @@ Partial Public Class FormElencoChiamateEreditato300
                             ' response deadline of a call not yet assigned.
                             If OggettoChiamataCorrente.DataResponseLimite >= Now Then
                                 If OggettoChiamataCorrente.DataResponseLimite >= DateAdd(DateInterval.Minute, ModuloInizio.ChiaviRegistro_public.AllarmeChiamate, Now) Then
-                                    CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                    CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                                     CellaCorrente.Style.ForeColor = Color.Black
                                 Else
-                                    CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                    CellaCorrente.Style.Font = FontCella(FontStyle.Bold)
                                     CellaCorrente.Style.ForeColor = Color.Red
                                 End If
                             Else
-                                CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                                CellaCorrente.Style.Font = FontCella(FontStyle.Bold)
                                 CellaCorrente.Style.ForeColor = Color.Black
                             End If
                         End If
                     Else
                         CellaCorrente.Value = OggettoChiamataCorrente.DataChiusura
-                        CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                         CellaCorrente.Style.ForeColor = Color.Black
                     End If
                 End If
@@ -248,33 +248,33 @@ Partial Public Class FormElencoChiamateEreditato300
                                 ' Status labels come from My.Resources, so they follow the
                                 ' localized resources rather than fixed text.
                                 CellaCorrente.Value = My.Resources.Sospensione_amministrativa
-                                CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                                 CellaCorrente.Style.ForeColor = Color.Blue
                             ElseIf OggettoChiamataCorrente.DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
                                 CellaCorrente.Value = My.Resources.Assegnata_sospesa
-                                CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                                 CellaCorrente.Style.ForeColor = Color.Blue
                             Else
                                 CellaCorrente.Value = My.Resources.Sospesa
-                                CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                                CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                                 CellaCorrente.Style.ForeColor = Color.Blue
                             End If
                         ElseIf OggettoChiamataCorrente.DataAssegnazione <> ModuloInizio.DATA_DUMMY Then
                             CellaCorrente.Value = My.Resources.Assegnata
-                            CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                            CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                             CellaCorrente.Style.ForeColor = Color.Red
                         Else
                             CellaCorrente.Value = My.Resources.Aperta
-                            CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                            CellaCorrente.Style.Font = FontCella(FontStyle.Bold)
                             CellaCorrente.Style.ForeColor = Color.Red
                         End If
                     ElseIf OggettoChiamataCorrente.DataSospensione <> ModuloInizio.DATA_DUMMY Then
                         CellaCorrente.Value = My.Resources.Sospesa_chiusa
-                        CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                         CellaCorrente.Style.ForeColor = Color.Black
                     Else
                         CellaCorrente.Value = My.Resources.Chiusa
-                        CellaCorrente.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                        CellaCorrente.Style.Font = FontCella(FontStyle.Regular)
                         CellaCorrente.Style.ForeColor = Color.Black
                     End If
                 End If
@@ -296,7 +296,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DEPRECATO_DESCRIZIONE_GUASTO).SwMostraColonna Then
@@ -314,7 +314,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_GUASTO_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_GUASTO).SwMostraColonna Then
@@ -391,7 +391,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DATA_SOSPENSIONE).SwMostraColonna Then
@@ -438,7 +438,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_SOSPENSIONE).SwMostraColonna Then
@@ -497,7 +497,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DEPRECATO_NOTE_RIPARAZIONE).SwMostraColonna Then
@@ -529,7 +529,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_PRIORITA).SwMostraColonna Then
@@ -550,7 +550,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.DESCRIZIONE_COPERTURA).SwMostraColonna Then
@@ -568,7 +568,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 ' A flag equal to GUID_SISTEMA gets no lookup and its cell is not written. The
@@ -588,7 +588,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 ' Flag notes are written even when the flag itself was skipped above, using the
@@ -622,7 +622,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.NOTE_FLAG2).SwMostraColonna Then
@@ -654,7 +654,7 @@ Partial Public Class FormElencoChiamateEreditato300
                         CellaImmagine.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FLAG_VIETATO)
                     End If
                     CellaImmagine.Testo = StringaDescrizione
-                    CellaImmagine.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                    CellaImmagine.Style.Font = FontCella(FontStyle.Regular)
                 End If
 
                 If SwChiamateAperte And TabellaChiamateAperte_internal(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna Or Not SwChiamateAperte And TabellaChiamateChiuse_internal(IndiceColonnaTabellaChiamate.NOTE_FLAG3).SwMostraColonna Then
@@ -695,5 +695,17 @@ Partial Public Class FormElencoChiamateEreditato300
             End If
         End If
     End Sub
+
+    Private FontCellaCache As Font
+    Private FontCellaBase As Font
+
+    Private Function FontCella(ByVal Stile As FontStyle) As Font
+        If (GrigliaDatiVB.Font.Style Or Stile) = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaCache Is Nothing OrElse FontCellaBase IsNot GrigliaDatiVB.Font OrElse FontCellaCache.Style <> (GrigliaDatiVB.Font.Style Or Stile) Then
+            FontCellaCache = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Stile)
+            FontCellaBase = GrigliaDatiVB.Font
+        End If
+        Return FontCellaCache
+    End Function
 
 End Class
