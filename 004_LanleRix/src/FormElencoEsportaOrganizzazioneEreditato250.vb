@@ -360,7 +360,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                                     ProgressBarCaricamentoDati.Visible = True
                                     ProgressBarCaricamentoDati.Value = ContatoreRecord
                                     Try
-                                        Do While .Read
+                                        Do While Not SwRichiestaChiusuraForm AndAlso .Read
                                             If Not SwRichiestaChiusuraForm Then
 
                                                 ' Messages are pumped on records 0, 30, 60 and so
@@ -491,6 +491,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                     End Try
                                 End If
+                                If SwRichiestaChiusuraForm Then SqlCommandQuery.Cancel()
                                 .Close()
                             End With
                         End If
