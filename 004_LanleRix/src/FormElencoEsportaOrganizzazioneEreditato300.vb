@@ -288,8 +288,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' This title marks the interval between showing the window and starting the load,
                 ' which then replaces it.
                 Text = TitoloFinestra_internal & " (... " & My.Resources.Resources.lettura_dei_dati_in_corso & ")"
-                ' The form is shown modelessly, so this call returns at once. On the first Show
-                ' the Load event runs GlobalizzaControlli, which sets Text again.
+                ' The form is shown modelessly, so this call returns at once.
                 MyBase.Show()
                 ShowNoDialogConDati = True
             Else
@@ -393,6 +392,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 swErroreConnessione = True
                 '
                 Dim MsgErroreConnessione As String = ex.Message
+                Text = TitoloFinestra_internal
                 Call MsgBox(MsgErroreConnessione, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End Try
             '-------------------------------------------------------------------------------------------
@@ -412,6 +412,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                     ' skipped.
                     swErroreConnessione = True
                     ConnessioneSQL.Close()
+                    Text = TitoloFinestra_internal
                     Call MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End Try
                 '--------------------------------------------------------------------------------------------------------------------------------
@@ -2036,11 +2037,10 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
         Call GlobalizzaControlli()
     End Sub
     ''' <summary>
-    ''' This handler runs when the form is first shown. It therefore replaces any title that was set
-    ''' before Show, including the one set in ShowNoDialogConDati.
+    ''' This handler runs when the form is first shown. It keeps a title set by ShowNoDialogConDati.
     ''' </summary>
     Sub GlobalizzaControlli()
-        Me.Text = My.Resources.Resources.Export_organizzazione
+        If TitoloFinestra_internal = "" Then Me.Text = My.Resources.Resources.Export_organizzazione
     End Sub
 #End Region
 
