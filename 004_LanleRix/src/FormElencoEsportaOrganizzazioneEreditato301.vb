@@ -221,6 +221,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
         Con.Open()
       Catch ex As Exception
         ErraoreRiscontrato = True
+        ErraoreRiscontrato2 = True
         MessaggioErrore = ex.Message
       End Try
 
@@ -401,6 +402,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       Catch ex As Exception
         ErraoreRiscontrato = True
         Dim MessaggioErrore As String = ex.Message
+        Text = TitoloFinestra_internal
+        MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
       End Try
 
 
@@ -416,6 +419,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
           CantataPerResult = Cmd.BeginExecuteReader()
         Catch ex As Exception
           ErraoreRiscontrato = True
+          Con.Close()
+          Text = TitoloFinestra_internal
           MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
@@ -452,6 +457,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
             Catch ex As Exception
               ErraoreRiscontrato2 = True
               Dim MessaggioErrore As String = ex.Message
+              MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If ErraoreRiscontrato2 = False Then
@@ -469,9 +475,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
                   ProgressBarCaricamentoDati.Value = NumeroRigheLette
 
                   Try
-                    While .Read
-                      ' Once closing is requested, the loop keeps calling Read until the result
-                      ' set is exhausted, but no further row is added and no progress is shown.
+                    While SwRichiestaChiusuraForm = False AndAlso .Read
+                      ' Once closing is requested, the loop stops at the next Read, and no further
+                      ' row is added and no progress is shown.
                       If SwRichiestaChiusuraForm = False Then
 
                         ' Messages are pumped on rows 0, 30, 60 and so on. This keeps the window
@@ -771,6 +777,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
 
                 End If 'Hasrow
 
+                If SwRichiestaChiusuraForm Then Cmd.Cancel()
                 .Close()
 
               End With 'DR
@@ -792,9 +799,12 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
               ProgressBarCaricamentoDati.Visible = False
               Text = TitoloFinestra_internal & " (" & NumeroRigheLette & " " & My.Resources.Elementi.ToLower & ")"
 
-              MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
+              If ErraoreRiscontrato2 = False Then MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
             End If
 
+          Else
+            Cmd.Cancel()
+            Con.Close()
           End If 'SwRichiestaChiusuraForm
 
         End If 'ErraoreRiscontrato
@@ -2040,9 +2050,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
   End Sub
 
   Sub GlobalizzaControlli()
-    ' Takes the title from resources. The loading code later replaces it with its own progress
-    ' texts.
-    Me.Text = My.Resources.Export_organizzazione
+    ' Takes the title from resources, unless ShowNoDialogConDati has set one. The loading code
+    ' later replaces it with its own progress texts.
+    If TitoloFinestra_internal = "" Then Me.Text = My.Resources.Export_organizzazione
   End Sub
 
 End Class
