@@ -248,7 +248,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
 
         Dim SwErrore As Boolean
         ' Returns True and shows the form once the count has been read. The return value depends
-        ' only on SwErroreSqlDataReader (an EndExecuteReader failure) and on the in-progress guard
+        ' only on SwErroreSqlDataReader (an open or EndExecuteReader failure) and on the in-progress guard
         ' below. If a load is already running, it shows a message and returns False without
         ' touching stored settings.
         Dim ErrMsg As String = ""
@@ -285,6 +285,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 cnn.Open()
             Catch excp As Exception
                 SwErrore = True
+                SwErroreSqlDataReader = True
                 ErrMsg = excp.Message
             End Try
             If Not SwErrore Then
@@ -361,9 +362,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
         ' The form is shown only when the count reader came back without error. The grid itself is
         ' filled later by CaricaTabellaEsportazioneAsincrona.
         If Not SwErroreSqlDataReader Then
-            ' Show raises Load on first display, and the Load handler sets Text through
-            ' GlobalizzaControlli. The title set here therefore lasts only until that handler
-            ' runs.
+            ' Show raises Load on first display; GlobalizzaControlli keeps the title set here.
             Text = TitoloFinestra_internal & " (... " & My.Resources.lettura_dei_dati_in_corso & ")"
             MyBase.Show()
             Return True
@@ -467,6 +466,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             Catch excp As Exception
                 SwErrore = True
                 ErrMsg = excp.Message
+                Text = TitoloFinestra_internal
+                MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not SwErrore Then
                 '   creo il comando asincrono
@@ -479,6 +480,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     IAsyncResult = cmm.BeginExecuteReader   'l'avvio asincrono
                 Catch excp As Exception
                     SwErrore = True
+                    cnn.Close()
+                    Text = TitoloFinestra_internal
                     MsgBox(excp.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 ' Only a successful start reaches the wait loop, the reader and the final title.
@@ -539,10 +542,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                                     ProgressBarCaricamentoDati.Visible = True
                                     ProgressBarCaricamentoDati.Value = IndiceGenerico
                                     Try
-                                        ' After a close request, the loop still calls Read until
-                                        ' the result set ends but skips all per-row work. The
-                                        ' reader is drained rather than abandoned.
-                                        While .Read
+                                        ' After a close request, the loop stops at the next Read
+                                        ' and the command is cancelled below.
+                                        While Not SwRichiestaChiusuraForm AndAlso .Read
                                             ' riempio la griglia con i record restituiti dall'sdr
                                             If Not SwRichiestaChiusuraForm Then
                                                 ' ricicla solo se non è "stato strattonato" da una richiesta di chiusura pendente
@@ -824,6 +826,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                                 End If
                                 ' Closing the reader discards any rows not yet read after an
                                 ' exception.
+                                If SwRichiestaChiusuraForm Then cmm.Cancel()
                                 .Close()
                             End With
                         Else
@@ -852,9 +855,12 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             ' The completion message is shown whenever the reader opened and no
                             ' close was requested, including after a loop exception reported
                             ' above.
-                            MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
+                            If Not SwErroreReader Then MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
                         End If
 
+                    Else
+                        cmm.Cancel()
+                        cnn.Close()
                     End If
                 End If
             End If
@@ -2714,7 +2720,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
 
 
     ''' <summary>
-    ''' Runs on first Show. It replaces the title set just before Show in ShowNoDialogConDati.
+    ''' Runs on first Show. It keeps the title set just before Show in ShowNoDialogConDati.
     ''' </summary>
     Private Sub FormElencoEsportaOrganizzazioneEreditato302_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Load only sets the localised title. The grid is set up in EseguiLoad and filled by
@@ -2729,7 +2735,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
     Public Sub GlobalizzaControlli()
         ' CaricaTabellaEsportazioneAsincrona later overwrites this title with its progress and
         ' final row-count texts.
-        Text = My.Resources.Export_organizzazione
+        If TitoloFinestra_internal = "" Then Text = My.Resources.Export_organizzazione
     End Sub
 
 End Class
