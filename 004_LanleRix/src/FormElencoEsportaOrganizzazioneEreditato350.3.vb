@@ -51,6 +51,8 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
         Catch ex As Exception
             SwErroriAperturaConnessione = True
             StringaErroreAperturaConnessione = ex.Message
+            Me.Text = TitoloFinestra_internal
+            MsgBox(StringaErroreAperturaConnessione, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         'Se si è aperta correttamente la connessione esequo altrimenti lancio un messaggio di errore e esco
         If SwErroriAperturaConnessione = False Then
@@ -66,6 +68,8 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                 SwErroriAperturaConnessione = True
                 ' A failure to start the command is reported here at once, and the flag then skips
                 ' the rest of the work.
+                ConnessioneAsincrona.Close()
+                Me.Text = TitoloFinestra_internal
                 MsgBox(exAsincrona.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             'Se si è aperta correttamente il comando esequo altrimenti lancio un messaggio di errore e esco
@@ -102,8 +106,8 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                 Loop
 
                 ' After a close request the reader is never taken, and everything down to the
-                ' final title and message is skipped. Only the busy flag and the stopwatch are
-                ' reset at the end.
+                ' final title and message is skipped. The command is cancelled and the connection
+                ' closed instead.
                 If SwRichiestaChiusuraForm_internal = False Then
                     Try
                         ' Errors raised by the server while running the query come out here rather
@@ -126,9 +130,9 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                                 ProgressBarCaricamentoDati_internal.Value = CInt(Indice)
                                 Dim NumeroColonnaAleaDati As Integer
                                 Try
-                                    Do While .Read()
-                                        ' Once closing is requested, Read keeps advancing to the
-                                        ' end of the result set, but no row is processed or added.
+                                    Do While SwRichiestaChiusuraForm_internal = False AndAlso .Read()
+                                        ' Once closing is requested, the loop stops at the next
+                                        ' Read, and no row is processed or added.
                                         If SwRichiestaChiusuraForm_internal = False Then
                                             ' Pumps messages on rows 0, 30, 60 and so on. This
                                             ' keeps the window responsive and gives a close
@@ -493,6 +497,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                                 End Try
                             End If
                             ' Closed whether or not the result had rows.
+                            If SwRichiestaChiusuraForm_internal Then Comando.Cancel()
                             .Close()
                         End With
                     Else
@@ -511,8 +516,11 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
 
                         ProgressBarCaricamentoDati_internal.Visible = False
                         Me.Text = TitoloFinestra_internal + " (" + CType(Indice, String) + " " + My.Resources.Elementi.ToLower + ")"
-                        MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
+                        If SwErroriAperturaConnessione = False Then MsgBox(My.Resources.Il_processo_di_esportazione_dei_dati_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
                     End If
+                Else
+                    Comando.Cancel()
+                    ConnessioneAsincrona.Close()
                 End If
             End If
 

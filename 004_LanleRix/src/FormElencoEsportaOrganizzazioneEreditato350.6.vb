@@ -18,7 +18,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
     ''' Public, so callers can re-apply the resource text after the form is loaded.
     ''' </summary>
     Public Sub GlobalizzaControlli()
-        Me.Text = My.Resources.Export_organizzazione
+        If TitoloFinestra_internal = "" Then Me.Text = My.Resources.Export_organizzazione
     End Sub
 
 
