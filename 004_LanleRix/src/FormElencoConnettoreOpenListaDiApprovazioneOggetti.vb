@@ -984,7 +984,10 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
             End If
 
             NumeroRecord = CalcolaNumeroRecord()
-            If NumeroRecord <> -1 Then CaricaTabellaApprovazioniAsincrona()
+            If NumeroRecord <> -1 Then
+                ProgressBarMaximumSalvato = CInt(NumeroRecord)
+                CaricaTabellaApprovazioniAsincrona()
+            End If
 
         End If
 
@@ -998,11 +1001,13 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
     ''' <remarks></remarks>
     Private Sub MenuStripLanleRixOpenAggiorna_Click(sender As Object, e As EventArgs) Handles MenuStripLanleRixOpenAggiorna.Click
 
-        ' The new count is used only for the -1 failure check. The progress maximum keeps the
-        ' value saved when the window was opened.
+        ' The new count becomes the progress maximum restored during the load.
         NumeroRecord = CalcolaNumeroRecord()
 
-        If NumeroRecord <> -1 Then CaricaTabellaApprovazioniAsincrona()
+        If NumeroRecord <> -1 Then
+            ProgressBarMaximumSalvato = CInt(NumeroRecord)
+            CaricaTabellaApprovazioniAsincrona()
+        End If
     End Sub
 
     ''' <summary>
