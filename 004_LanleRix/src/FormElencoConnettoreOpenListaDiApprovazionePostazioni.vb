@@ -189,8 +189,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
 
     ''' <summary>
     ''' Runs StringaCountSQL_internal and returns the first column of the first row. It returns 0
-    ''' when there are no rows and -1 on any failure. Only a failure in BeginExecuteReader shows a
-    ''' message; open and read failures return -1 silently.
+    ''' when there are no rows and -1 on any failure, after showing its message.
     ''' </summary>
     Private Function CalcolaNumeroRecord() As Long
 
@@ -207,6 +206,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
         Catch ExCC As Exception
             ErroreConnessione = True
             DescrizioneErrore = ExCC.Message
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If ErroreConnessione = False Then
@@ -243,6 +243,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
                 Catch ExCC As Exception
                     ErroreConnessione = True
                     DescrizioneErrore = ExCC.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If (ErroreConnessione = False) Then
