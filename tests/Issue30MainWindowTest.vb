@@ -27,7 +27,8 @@ Partial Public Class Part004LanleRixStartTest
     ' The composition list (it draws a chart), opened as the tree's request opens it, with one row of data.
     Private Shared Function ApriComposizione(Finestra As Form) As LanleRix.FormElencoComposizioneEreditato
         Dim Elenco As New LanleRix.FormElencoComposizioneEreditato With {.MdiParent = Finestra}
-        Elenco.ShowNoDialogConDati("np:nessuno", "LanleRix", 5, "select 1", "select 'Monitor', 3", Barra(Finestra), "Composizione", "")
+        ' The server cannot be reached, so the list reports the error (answered here) and opens below.
+        Modali(Sub() Elenco.ShowNoDialogConDati("np:nessuno", "LanleRix", 5, "select 1", "select 'Monitor', 3", Barra(Finestra), "Composizione", ""))
         Elenco.Show()
         Elenco.AggiungiTestataTabellaComposizione()
         DirectCast(Elenco.Controls.Find("GrigliaDatiVB", True)(0), DataGridView).Rows.Add("Monitor", 3L)
