@@ -166,11 +166,13 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                         SIDRoomPostazioneSulDatabase = SIDRoomPostazioneSulDatabaseTemp
                         SIDPostazioneSulDatabase = GUID_NULLO
                     Else
-                        ' When the room is missing, the error is shown and logged, but the steps
-                        ' below still run. They use the location values the caller passed in.
+                        ' When the room is missing, the error is shown and logged, and the row
+                        ' stops here.
                         MessaggioErrore = My.Resources.La_postazione_selezionata_non_esiste
                         MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_ERRORE, MessaggioErrore)
+                        FormDialogPostazioneSimile.Dispose()
+                        Return False
                     End If
                 ElseIf PostazioneSimilePresenteNelDatabasePerDescrizione(NomeServer_internal, _
                                                                 NomeDataBase_internal, _
