@@ -179,9 +179,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 ConnessioneDB.Open()
 
             Catch excDB As Exception
-                ' If Open fails, the query below still runs on the closed connection. Its
-                ' exception is caught as well, so ErroreDB stays True and the failure is reported
-                ' once, in the Else branch at the end.
+                ' If Open fails, the query below is skipped, so ErroreDB stays True and this
+                ' message is reported once, in the Else branch at the end.
                 ErroreDB = True
                 CodiceErrore = excDB.Message
             End Try
@@ -197,12 +196,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             ' then fails. So a missing name is sent as "", which matches only an empty
             ' description.
             ComandoLeggiDati.Parameters.AddWithValue("@DescrizioneArea", If(NomeArea, ""))
-            Try
-                ReadTabella = ComandoLeggiDati.ExecuteReader
-            Catch excDB As Exception
-                ErroreDB = True
-                CodiceErrore = excDB.Message
-            End Try
+            If ErroreDB = False Then
+                Try
+                    ReadTabella = ComandoLeggiDati.ExecuteReader
+                Catch excDB As Exception
+                    ErroreDB = True
+                    CodiceErrore = excDB.Message
+                End Try
+            End If
             If Not ErroreDB Then
                 With ReadTabella
                     If .HasRows Then
@@ -325,12 +326,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             TestoQuery &= "   and DescrizioneSito = @DescrizioneSito"
             ComandoLeggiDati = New SqlClient.SqlCommand(TestoQuery, ConnessioneDB)
             ComandoLeggiDati.Parameters.AddWithValue("@DescrizioneSito", If(NomeSito, ""))
-            Try
-                ReadTabella = ComandoLeggiDati.ExecuteReader
-            Catch excDB As Exception
-                ErroreDB = True
-                CodiceErrore = excDB.Message
-            End Try
+            If ErroreDB = False Then
+                Try
+                    ReadTabella = ComandoLeggiDati.ExecuteReader
+                Catch excDB As Exception
+                    ErroreDB = True
+                    CodiceErrore = excDB.Message
+                End Try
+            End If
             If Not ErroreDB Then
                 With ReadTabella
                     If .HasRows Then
@@ -443,12 +446,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             TestoQuery &= "   and DescrizioneBuilding = @DescrizioneBuilding"
             ComandoLeggiDati = New SqlClient.SqlCommand(TestoQuery, ConnessioneDB)
             ComandoLeggiDati.Parameters.AddWithValue("@DescrizioneBuilding", If(NomeBuilding, ""))
-            Try
-                ReadTabella = ComandoLeggiDati.ExecuteReader
-            Catch excDB As Exception
-                ErroreDB = True
-                CodiceErrore = excDB.Message
-            End Try
+            If ErroreDB = False Then
+                Try
+                    ReadTabella = ComandoLeggiDati.ExecuteReader
+                Catch excDB As Exception
+                    ErroreDB = True
+                    CodiceErrore = excDB.Message
+                End Try
+            End If
             If Not ErroreDB Then
                 With ReadTabella
                     If .HasRows Then
@@ -560,12 +565,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
             TestoQuery &= "   and DescrizionePiano = @DescrizionePiano"
             ComandoLeggiDati = New SqlClient.SqlCommand(TestoQuery, ConnessioneDB)
             ComandoLeggiDati.Parameters.AddWithValue("@DescrizionePiano", If(NomePiano, ""))
-            Try
-                ReadTabella = ComandoLeggiDati.ExecuteReader
-            Catch excDB As Exception
-                ErroreDB = True
-                CodiceErrore = excDB.Message
-            End Try
+            If ErroreDB = False Then
+                Try
+                    ReadTabella = ComandoLeggiDati.ExecuteReader
+                Catch excDB As Exception
+                    ErroreDB = True
+                    CodiceErrore = excDB.Message
+                End Try
+            End If
             If Not ErroreDB Then
                 With ReadTabella
                     If .HasRows Then
