@@ -60,12 +60,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         ' ToString form inside quotes.
         Sql &= "   and DescrizioneRoom = '" & sp.FormattaStringaPerQuerySQL(NomeRoom) & "'"
         Cmd = New SqlCommand(Sql, Cn)
-        Try
-            Dtr = Cmd.ExecuteReader()
-        Catch ex As Exception
-            ErroreLettura = True
-            ErroreGenerico = ex.Message
-        End Try
+        If ErroreLettura = False Then
+            Try
+                Dtr = Cmd.ExecuteReader()
+            Catch ex As Exception
+                ErroreLettura = True
+                ErroreGenerico = ex.Message
+            End Try
+        End If
 
         If Not ErroreLettura Then
             With Dtr
@@ -209,12 +211,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         ' Types are unique per organisation and description only.
         Sql &= "   and DescrizioneTipoHardware = '" & sp.FormattaStringaPerQuerySQL(NomeTipoHW) & "'"
         Cmd = New SqlCommand(Sql, Cn)
-        Try
-            Dtr = Cmd.ExecuteReader()
-        Catch ex As Exception
-            ErroreLettura = True
-            ErroreGenerico = ex.Message
-        End Try
+        If ErroreLettura = False Then
+            Try
+                Dtr = Cmd.ExecuteReader()
+            Catch ex As Exception
+                ErroreLettura = True
+                ErroreGenerico = ex.Message
+            End Try
+        End If
 
         If Not ErroreLettura Then
             With Dtr
@@ -341,12 +345,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Sql &= "   and SIDTipoHardware = '" & TipoHW.ToString & "'"
         Sql &= "   and DescrizioneProduttore = '" & sp.FormattaStringaPerQuerySQL(NomeProduttoreHW) & "'"
         Cmd = New SqlCommand(Sql, Cn)
-        Try
-            Dtr = Cmd.ExecuteReader()
-        Catch ex As Exception
-            ErroreLettura = True
-            ErroreGenerico = ex.Message
-        End Try
+        If ErroreLettura = False Then
+            Try
+                Dtr = Cmd.ExecuteReader()
+            Catch ex As Exception
+                ErroreLettura = True
+                ErroreGenerico = ex.Message
+            End Try
+        End If
 
         If Not ErroreLettura Then
             With Dtr
@@ -476,12 +482,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         Sql &= "   and SIDProduttoreHardware = '" & ProduttoreHW.ToString & "'"
         Sql &= "   and DescrizioneModello = '" & sp.FormattaStringaPerQuerySQL(NomeModelloHw) & "'"
         Cmd = New SqlCommand(Sql, Cn)
-        Try
-            Dtr = Cmd.ExecuteReader()
-        Catch ex As Exception
-            ErroreLettura = True
-            ErroreGenerico = ex.Message
-        End Try
+        If ErroreLettura = False Then
+            Try
+                Dtr = Cmd.ExecuteReader()
+            Catch ex As Exception
+                ErroreLettura = True
+                ErroreGenerico = ex.Message
+            End Try
+        End If
 
         If Not ErroreLettura Then
             With Dtr
@@ -607,12 +615,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         ' Cost centres are unique per organisation and description.
         Sql &= "   and DescrizioneCentroCosto = '" & sp.FormattaStringaPerQuerySQL(NomeCosto) & "'"
         Cmd = New SqlCommand(Sql, Cn)
-        Try
-            Dtr = Cmd.ExecuteReader()
-        Catch ex As Exception
-            ErroreLettura = True
-            ErroreGenerico = ex.Message
-        End Try
+        If ErroreLettura = False Then
+            Try
+                Dtr = Cmd.ExecuteReader()
+            Catch ex As Exception
+                ErroreLettura = True
+                ErroreGenerico = ex.Message
+            End Try
+        End If
 
         If Not ErroreLettura Then
             With Dtr
