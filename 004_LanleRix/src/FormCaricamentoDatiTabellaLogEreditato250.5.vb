@@ -68,12 +68,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             oSqlCommand = New SqlCommand(sComando, oSqlConnection)
 
-            Try
-                oSqlDataReader = oSqlCommand.ExecuteReader()
-            Catch objException As Exception
-                VarErrore = True
-                TestoErrore = objException.Message
-            End Try
+            If VarErrore = False Then
+                Try
+                    oSqlDataReader = oSqlCommand.ExecuteReader()
+                Catch objException As Exception
+                    VarErrore = True
+                    TestoErrore = objException.Message
+                End Try
+            End If
 
             If Not VarErrore Then
 
@@ -270,12 +272,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             oSqlCommand = New SqlCommand(sComando, oSqlConnection)
 
-            Try
-                oSqlDataReader = oSqlCommand.ExecuteReader()
-            Catch objException As Exception
-                VarErrore = True
-                TestoErrore = objException.Message
-            End Try
+            If VarErrore = False Then
+                Try
+                    oSqlDataReader = oSqlCommand.ExecuteReader()
+                Catch objException As Exception
+                    VarErrore = True
+                    TestoErrore = objException.Message
+                End Try
+            End If
 
             If Not VarErrore Then
 
@@ -446,12 +450,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             oSqlCommand = New SqlCommand(sComando, oSqlConnection)
 
-            Try
-                oSqlDataReader = oSqlCommand.ExecuteReader()
-            Catch objException As Exception
-                VarErrore = True
-                TestoErrore = objException.Message
-            End Try
+            If VarErrore = False Then
+                Try
+                    oSqlDataReader = oSqlCommand.ExecuteReader()
+                Catch objException As Exception
+                    VarErrore = True
+                    TestoErrore = objException.Message
+                End Try
+            End If
 
             If Not VarErrore Then
 
@@ -634,12 +640,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             oSqlCommand = New SqlCommand(sComando, oSqlConnection)
 
-            Try
-                oSqlDataReader = oSqlCommand.ExecuteReader()
-            Catch objException As Exception
-                VarErrore = True
-                TestoErrore = objException.Message
-            End Try
+            If VarErrore = False Then
+                Try
+                    oSqlDataReader = oSqlCommand.ExecuteReader()
+                Catch objException As Exception
+                    VarErrore = True
+                    TestoErrore = objException.Message
+                End Try
+            End If
 
             If Not VarErrore Then
 
@@ -805,12 +813,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
 
             oSqlCommand = New SqlCommand(sComando, oSqlConnection)
 
-            Try
-                oSqlDataReader = oSqlCommand.ExecuteReader()
-            Catch objException As Exception
-                VarErrore = True
-                TestoErrore = objException.Message
-            End Try
+            If VarErrore = False Then
+                Try
+                    oSqlDataReader = oSqlCommand.ExecuteReader()
+                Catch objException As Exception
+                    VarErrore = True
+                    TestoErrore = objException.Message
+                End Try
+            End If
 
             If Not VarErrore Then
 
