@@ -34,8 +34,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         End If
 
         conn = New SqlConnection(FRM.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-        ' A failed open only sets SwErrore. The query below still runs, and the failure is
-        ' reported by the final Else branch.
+        ' A failed open only sets SwErrore. The query below is then skipped, and the failure
+        ' is reported by the final Else branch.
         Try
             conn.Open()
         Catch ex As Exception
@@ -51,12 +51,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         sqlC = sqlC & "   and DescrizioneFornitore = @DescrizioneFornitore"
         comm = New SqlCommand(sqlC, conn)
         comm.Parameters.AddWithValue("@DescrizioneFornitore", NomeFornitore)
-        Try
-            rec = comm.ExecuteReader()
-        Catch ex1 As Exception
-            SwErrore = True
-            DescrizioneErrore = ex1.Message
-        End Try
+        If SwErrore = False Then
+            Try
+                rec = comm.ExecuteReader()
+            Catch ex1 As Exception
+                SwErrore = True
+                DescrizioneErrore = ex1.Message
+            End Try
+        End If
         If SwErrore = False Then
             With rec
                 ' Only the first matching row is read. Several suppliers with the same description
@@ -167,12 +169,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
         sqlC = sqlC & "   and DescrizioneGruppoSupporto = @DescrizioneGruppoSupporto"
         comm = New SqlCommand(sqlC, conn)
         comm.Parameters.AddWithValue("@DescrizioneGruppoSupporto", NomeGruppoSupporto)
-        Try
-            rec = comm.ExecuteReader()
-        Catch ex1 As Exception
-            SwErrore = True
-            DescrizioneErrore = ex1.Message
-        End Try
+        If SwErrore = False Then
+            Try
+                rec = comm.ExecuteReader()
+            Catch ex1 As Exception
+                SwErrore = True
+                DescrizioneErrore = ex1.Message
+            End Try
+        End If
         If SwErrore = False Then
             With rec
                 If .HasRows Then
@@ -457,12 +461,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                 sqlC = sqlC & "   and DescrizionePostazione = @DescrizionePostazione"
                 comm = New SqlCommand(sqlC, conn)
                 comm.Parameters.AddWithValue("@DescrizionePostazione", DescrizionePostazioneSulFileDiInput)
-                Try
-                    rec = comm.ExecuteReader()
-                Catch ex1 As Exception
-                    SwErrore = True
-                    DescrizioneErrore = ex1.Message
-                End Try
+                If SwErrore = False Then
+                    Try
+                        rec = comm.ExecuteReader()
+                    Catch ex1 As Exception
+                        SwErrore = True
+                        DescrizioneErrore = ex1.Message
+                    End Try
+                End If
                 If SwErrore = False Then
                     With rec
                         If .HasRows Then
