@@ -329,14 +329,16 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
             Comando = New SqlClient.SqlCommand(SQLString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneArea", NomeArea)
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                OnError = True
-                MessaggioErrore = ex.Message
-            End Try
-            ' A failed Open has already set OnError, so the lookup's result is ignored and the
-            ' error branch reports instead.
+            If OnError = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    OnError = True
+                    MessaggioErrore = ex.Message
+                End Try
+            End If
+            ' A failed Open has already set OnError, so the lookup is not run and the error
+            ' branch reports the Open message instead.
             If Not OnError Then
                 With Lettore
                     ' Only the first match is used. If several areas share a name, whichever the
@@ -458,12 +460,14 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
             Comando = New SqlClient.SqlCommand(SQLString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneSito", NomeSito)
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                OnError = True
-                MessaggioErrore = ex.Message
-            End Try
+            If OnError = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    OnError = True
+                    MessaggioErrore = ex.Message
+                End Try
+            End If
             If Not OnError Then
                 With Lettore
                     If .HasRows Then
@@ -576,12 +580,14 @@ Partial Class FormCaricamentoDatiTabellaLogEreditato300
 
             Comando = New SqlClient.SqlCommand(SQLString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneBuilding", NomeBuilding)
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                OnError = True
-                MessaggioErrore = ex.Message
-            End Try
+            If OnError = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    OnError = True
+                    MessaggioErrore = ex.Message
+                End Try
+            End If
             If Not OnError Then
                 With Lettore
                     If .HasRows Then
