@@ -40,8 +40,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Dim RiferimentoLogDettaglio As String = ""
 
             Try
-                ' If Open fails, Errore stays set through the query below, so the function
-                ' ends in the error branch at the bottom and returns False.
+                ' If Open fails, Errore skips the query below, so the function ends in the
+                ' error branch at the bottom and returns False.
                 Connessione.Open()
             Catch ex As Exception
                 Errore = True
@@ -61,12 +61,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Stringa += "   and DescrizionePiano = '" & SPeSQL.FormattaStringaPerQuerySQL(NomePiano) & "'"
 
             Comando = New SqlCommand(Stringa, Connessione)
-            Try
-                dr = Comando.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                DescErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    dr = Comando.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    DescErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 'estrazione piano
                 With dr
@@ -216,12 +218,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Stringa += "   and DescrizioneRoom = '" & SPeSQL.FormattaStringaPerQuerySQL(NomeRoom) & "'"
 
             Comando = New SqlCommand(Stringa, Connessione)
-            Try
-                dr = Comando.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                DescErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    dr = Comando.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    DescErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 'estrazione room
                 With dr
@@ -350,12 +354,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Stringa += "   and DescrizioneTipoHardware = '" & SPeSQL.FormattaStringaPerQuerySQL(NomeTipoHW) & "'"
 
             Comando = New SqlCommand(Stringa, Connessione)
-            Try
-                dr = Comando.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                DescErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    dr = Comando.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    DescErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 'estrazione tipi hardware
                 With dr
@@ -482,12 +488,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Stringa += "   and DescrizioneProduttore = '" & SPeSQL.FormattaStringaPerQuerySQL(NomeProduttoreHW) & "'"
 
             Comando = New SqlCommand(Stringa, Connessione)
-            Try
-                dr = Comando.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                DescErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    dr = Comando.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    DescErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 'estrazione produttore hardware
                 With dr
@@ -611,12 +619,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Stringa += "   and DescrizioneModello = '" & SPeSQL.FormattaStringaPerQuerySQL(NomeModelloHw) & "'"
 
             Comando = New SqlCommand(Stringa, Connessione)
-            Try
-                dr = Comando.ExecuteReader
-            Catch ex As Exception
-                Errore = True
-                DescErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    dr = Comando.ExecuteReader
+                Catch ex As Exception
+                    Errore = True
+                    DescErrore = ex.Message
+                End Try
+            End If
             If Not Errore Then
                 'estrazione Modello hardware
                 With dr
