@@ -44,9 +44,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                 Connessione.Open()
 
             Catch ex As Exception
-                ' Failure is only recorded here and the query below is still attempted. If that
-                ' also fails, its message replaces this one, so the text shown is from the last
-                ' step that failed.
+                ' Failure is only recorded here. The query below is then skipped, so the text
+                ' shown is this one.
                 ErrConnessione = True
                 MessErrore = ex.Message
 
@@ -61,14 +60,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Query = Query & "   and DescrizioneCentroCosto = '" & myStoredProcedures.FormattaStringaPerQuerySQL(NomeCosto) & "'"
 
             Comando = New SqlClient.SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader()
+            If ErrConnessione = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
 
-            Catch ex As Exception
-                ErrConnessione = True
-                MessErrore = ex.Message
+                Catch ex As Exception
+                    ErrConnessione = True
+                    MessErrore = ex.Message
 
-            End Try
+                End Try
+            End If
 
             If Not ErrConnessione Then
 
@@ -245,14 +246,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Query = Query & "   and DescrizioneCentroSubCosto = '" & myStoredProcedures.FormattaStringaPerQuerySQL(NomeSubcosto) & "'"
 
             Comando = New SqlClient.SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader()
+            If ErrConnessione = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
 
-            Catch ex As Exception
-                ErrConnessione = True
-                MessErrore = ex.Message
+                Catch ex As Exception
+                    ErrConnessione = True
+                    MessErrore = ex.Message
 
-            End Try
+                End Try
+            End If
 
             If Not ErrConnessione Then
 
@@ -409,14 +412,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Query = Query & "   and DescrizioneCentroSubSubCosto = '" & myStoredProcedures.FormattaStringaPerQuerySQL(NomeSubSubCosto) & "'"
 
             Comando = New SqlClient.SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader()
+            If ErrConnessione = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
 
-            Catch ex As Exception
-                ErrConnessione = True
-                MessErrore = ex.Message
+                Catch ex As Exception
+                    ErrConnessione = True
+                    MessErrore = ex.Message
 
-            End Try
+                End Try
+            End If
 
             If Not ErrConnessione Then
 
@@ -568,14 +573,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Query = Query & "   and DescrizioneContratto = '" & myStoredProcedures.FormattaStringaPerQuerySQL(DescrizioneContrattoSulFileDiInput) & "'"
 
             Comando = New SqlClient.SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader()
+            If ErrConnessione = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
 
-            Catch ex As Exception
-                ErrConnessione = True
-                MessErrore = ex.Message
+                Catch ex As Exception
+                    ErrConnessione = True
+                    MessErrore = ex.Message
 
-            End Try
+                End Try
+            End If
 
             If Not ErrConnessione Then
 
@@ -787,14 +794,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Query = Query & "   and DescrizionePriorità = '" & myStoredProcedures.FormattaStringaPerQuerySQL(NomePriorità) & "'"
 
             Comando = New SqlClient.SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader()
+            If ErrConnessione = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
 
-            Catch ex As Exception
-                ErrConnessione = True
-                MessErrore = ex.Message
+                Catch ex As Exception
+                    ErrConnessione = True
+                    MessErrore = ex.Message
 
-            End Try
+                End Try
+            End If
 
             If Not ErrConnessione Then
 
