@@ -61,12 +61,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Comando.Parameters.AddWithValue("@SIDContratto", Contratto)
             Comando.Parameters.AddWithValue("@DescrizioneCopertura", NomeCopertura)
 
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                Errore = True
-                CodiceErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    Errore = True
+                    CodiceErrore = ex.Message
+                End Try
+            End If
 
 
             ' Errore is never reset after a failure. A failure opening the connection or
@@ -217,12 +219,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Comando.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             Comando.Parameters.AddWithValue("@DescrizioneFornitore", NomeFornitore)
 
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                Errore = True
-                CodiceErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    Errore = True
+                    CodiceErrore = ex.Message
+                End Try
+            End If
 
 
             If Not Errore Then
@@ -353,12 +357,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
             Comando.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             Comando.Parameters.AddWithValue("@DescrizioneGruppoSupporto", NomeGruppoSupporto)
 
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                Errore = True
-                CodiceErrore = ex.Message
-            End Try
+            If Errore = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    Errore = True
+                    CodiceErrore = ex.Message
+                End Try
+            End If
 
 
             If Not Errore Then
