@@ -305,14 +305,16 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             StringaComandoSQL = StringaComandoSQL & "   and DescrizioneArea = @DescrizioneArea"
             ComandoSQL = New SqlCommand(StringaComandoSQL, ConnessioneSQL)
             ComandoSQL.Parameters.AddWithValue("@DescrizioneArea", If(NomeArea, ""))
-            Try
-                DatiSQL = ComandoSQL.ExecuteReader()
-            Catch ex As Exception
-                ErroreNellaConnessione = True
-                StringaEccezione = ex.Message
-            End Try
-            ' If Open failed, ExecuteReader has also failed on the closed connection, so this one
-            ' flag sends both cases to the error branch below.
+            If ErroreNellaConnessione = False Then
+                Try
+                    DatiSQL = ComandoSQL.ExecuteReader()
+                Catch ex As Exception
+                    ErroreNellaConnessione = True
+                    StringaEccezione = ex.Message
+                End Try
+            End If
+            ' If Open failed, ExecuteReader was not run, so this one flag sends both a failed
+            ' Open and a failed query to the error branch below.
             If ErroreNellaConnessione = False Then
                 With DatiSQL
                     If .HasRows = True Then
@@ -430,12 +432,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             StringaComandoSQL = StringaComandoSQL & "   and DescrizioneSito = @DescrizioneSito"
             ComandoSQL = New SqlCommand(StringaComandoSQL, ConnessioneSQL)
             ComandoSQL.Parameters.AddWithValue("@DescrizioneSito", If(NomeSito, ""))
-            Try
-                DatiSQL = ComandoSQL.ExecuteReader()
-            Catch ex As Exception
-                ErroreNellaConnessione = True
-                StringaEccezione = ex.Message
-            End Try
+            If ErroreNellaConnessione = False Then
+                Try
+                    DatiSQL = ComandoSQL.ExecuteReader()
+                Catch ex As Exception
+                    ErroreNellaConnessione = True
+                    StringaEccezione = ex.Message
+                End Try
+            End If
             If ErroreNellaConnessione = False Then
                 With DatiSQL
                     If .HasRows = True Then
@@ -549,12 +553,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             StringaComandoSQL = StringaComandoSQL & "   and DescrizioneBuilding = @DescrizioneBuilding"
             ComandoSQL = New SqlCommand(StringaComandoSQL, ConnessioneSQL)
             ComandoSQL.Parameters.AddWithValue("@DescrizioneBuilding", If(NomeBuilding, ""))
-            Try
-                DatiSQL = ComandoSQL.ExecuteReader()
-            Catch ex As Exception
-                ErroreNellaConnessione = True
-                StringaEccezione = ex.Message
-            End Try
+            If ErroreNellaConnessione = False Then
+                Try
+                    DatiSQL = ComandoSQL.ExecuteReader()
+                Catch ex As Exception
+                    ErroreNellaConnessione = True
+                    StringaEccezione = ex.Message
+                End Try
+            End If
             If ErroreNellaConnessione = False Then
                 With DatiSQL
                     If .HasRows = True Then
