@@ -29,7 +29,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
         ConnessioneDB = New SqlClient.SqlConnection(SPLocal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         ' A failure here is only recorded and does not stop the method. The ExecuteReader below
-        ' then runs on a closed connection, and its error path reports the problem.
+        ' is then skipped, and its error path reports the problem.
         Try
             ConnessioneDB.Open()
         Catch Errore As Exception
@@ -50,12 +50,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         StringaQuery += "   and DescrizionePiano = '" & SPLocal.FormattaStringaPerQuerySQL(NomePiano) & "'"
 
         Query = New SqlClient.SqlCommand(StringaQuery, ConnessioneDB)
-        Try
-            QueryReader = Query.ExecuteReader
-        Catch Errore As Exception
-            ErroreQuery = True
-            ErroreQueryDescrizione = Errore.Message
-        End Try
+        If ErroreQuery = False Then
+            Try
+                QueryReader = Query.ExecuteReader
+            Catch Errore As Exception
+                ErroreQuery = True
+                ErroreQueryDescrizione = Errore.Message
+            End Try
+        End If
         If Not ErroreQuery Then
             With QueryReader
                 ' Only the first row is read. With no ORDER BY, if duplicates exist, which one's
@@ -184,12 +186,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         StringaQuery += "   and DescrizioneRoom = '" & SPLocal.FormattaStringaPerQuerySQL(NomeRoom) & "'"
 
         Query = New SqlClient.SqlCommand(StringaQuery, ConnessioneDB)
-        Try
-            QueryReader = Query.ExecuteReader
-        Catch Errore As Exception
-            ErroreQuery = True
-            ErroreQueryDescrizione = Errore.Message
-        End Try
+        If ErroreQuery = False Then
+            Try
+                QueryReader = Query.ExecuteReader
+            Catch Errore As Exception
+                ErroreQuery = True
+                ErroreQueryDescrizione = Errore.Message
+            End Try
+        End If
         If Not ErroreQuery Then
             With QueryReader
                 If .HasRows Then
@@ -303,12 +307,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         StringaQuery += "   and DescrizioneTipoHardware = '" & SPLocal.FormattaStringaPerQuerySQL(NomeTipoHW) & "'"
 
         Query = New SqlClient.SqlCommand(StringaQuery, ConnessioneDB)
-        Try
-            QueryReader = Query.ExecuteReader
-        Catch Errore As Exception
-            ErroreQuery = True
-            ErroreQueryDescrizione = Errore.Message
-        End Try
+        If ErroreQuery = False Then
+            Try
+                QueryReader = Query.ExecuteReader
+            Catch Errore As Exception
+                ErroreQuery = True
+                ErroreQueryDescrizione = Errore.Message
+            End Try
+        End If
         If Not ErroreQuery Then
             With QueryReader
                 If .HasRows Then
@@ -414,12 +420,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         StringaQuery += "   and DescrizioneProduttore = '" & SPLocal.FormattaStringaPerQuerySQL(NomeProduttoreHW) & "'"
 
         Query = New SqlClient.SqlCommand(StringaQuery, ConnessioneDB)
-        Try
-            QueryReader = Query.ExecuteReader
-        Catch Errore As Exception
-            ErroreQuery = True
-            ErroreQueryDescrizione = Errore.Message
-        End Try
+        If ErroreQuery = False Then
+            Try
+                QueryReader = Query.ExecuteReader
+            Catch Errore As Exception
+                ErroreQuery = True
+                ErroreQueryDescrizione = Errore.Message
+            End Try
+        End If
         If Not ErroreQuery Then
             With QueryReader
                 If .HasRows Then
@@ -526,12 +534,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         StringaQuery += "   and DescrizioneModello = '" & SPLocal.FormattaStringaPerQuerySQL(NomeModelloHw) & "'"
 
         Query = New SqlClient.SqlCommand(StringaQuery, ConnessioneDB)
-        Try
-            QueryReader = Query.ExecuteReader
-        Catch Errore As Exception
-            ErroreQuery = True
-            ErroreQueryDescrizione = Errore.Message
-        End Try
+        If ErroreQuery = False Then
+            Try
+                QueryReader = Query.ExecuteReader
+            Catch Errore As Exception
+                ErroreQuery = True
+                ErroreQueryDescrizione = Errore.Message
+            End Try
+        End If
         If Not ErroreQuery Then
             With QueryReader
                 If .HasRows Then
