@@ -70,12 +70,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         ' Nothing cannot reach this point because of the Trim check above. The If keeps the
         ' parameter value a string either way.
         CmCercaTabella.Parameters.AddWithValue("@DescrizioneCentroCosto", If(NomeCosto, ""))
-        Try
-            RdCercaTabella = CmCercaTabella.ExecuteReader
-        Catch ExErrore As Exception
-            Errore = True
-            MessaggioErrore = ExErrore.Message
-        End Try
+        If Errore = False Then
+            Try
+                RdCercaTabella = CmCercaTabella.ExecuteReader
+            Catch ExErrore As Exception
+                Errore = True
+                MessaggioErrore = ExErrore.Message
+            End Try
+        End If
         If Not Errore Then
             With RdCercaTabella
                 ' Only the first row is used. If two centres share the same description, the
@@ -244,12 +246,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         CmCercaTabella.Parameters.AddWithValue("@SIDCentroCosto", Costo)
         ' Nothing is sent as an empty description, so it matches a sub-centre stored with "".
         CmCercaTabella.Parameters.AddWithValue("@DescrizioneCentroSubCosto", If(NomeSubcosto, ""))
-        Try
-            RdCercaTabella = CmCercaTabella.ExecuteReader
-        Catch ExErrore As Exception
-            Errore = True
-            MessaggioErrore = ExErrore.Message
-        End Try
+        If Errore = False Then
+            Try
+                RdCercaTabella = CmCercaTabella.ExecuteReader
+            Catch ExErrore As Exception
+                Errore = True
+                MessaggioErrore = ExErrore.Message
+            End Try
+        End If
         If Not Errore Then
             With RdCercaTabella
                 ' Only the first row is read. With duplicate descriptions under the same cost
@@ -410,12 +414,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         CmCercaTabella.Parameters.AddWithValue("@SIDCentroSubCosto", SubCosto)
         ' Nothing becomes "", so it matches a row stored with an empty description.
         CmCercaTabella.Parameters.AddWithValue("@DescrizioneCentroSubSubCosto", If(NomeSubSubCosto, ""))
-        Try
-            RdCercaTabella = CmCercaTabella.ExecuteReader
-        Catch ExErrore As Exception
-            Errore = True
-            MessaggioErrore = ExErrore.Message
-        End Try
+        If Errore = False Then
+            Try
+                RdCercaTabella = CmCercaTabella.ExecuteReader
+            Catch ExErrore As Exception
+                Errore = True
+                MessaggioErrore = ExErrore.Message
+            End Try
+        End If
         If Not Errore Then
             With RdCercaTabella
                 ' Only the first matching row is used. Which row that is among duplicates is
@@ -578,12 +584,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         CmCercaTabella = New SqlClient.SqlCommand(StringaSQL, CnCercaTabella)
         CmCercaTabella.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
         CmCercaTabella.Parameters.AddWithValue("@DescrizioneContratto", If(DescrizioneContrattoSulFileDiInput, ""))
-        Try
-            RdCercaTabella = CmCercaTabella.ExecuteReader
-        Catch ExErrore As Exception
-            Errore = True
-            MessaggioErrore = ExErrore.Message
-        End Try
+        If Errore = False Then
+            Try
+                RdCercaTabella = CmCercaTabella.ExecuteReader
+            Catch ExErrore As Exception
+                Errore = True
+                MessaggioErrore = ExErrore.Message
+            End Try
+        End If
         If Not Errore Then
             With RdCercaTabella
                 ' Only the first row is read. Duplicate descriptions in one organisation
@@ -721,12 +729,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         CmCercaTabella.Parameters.AddWithValue("@SIDContratto", Contratto)
         ' Nothing is sent as "", so it matches a priority stored with an empty description.
         CmCercaTabella.Parameters.AddWithValue("@DescrizionePriorita", If(NomePriorità, ""))
-        Try
-            RdCercaTabella = CmCercaTabella.ExecuteReader
-        Catch ExErrore As Exception
-            Errore = True
-            MessaggioErrore = ExErrore.Message
-        End Try
+        If Errore = False Then
+            Try
+                RdCercaTabella = CmCercaTabella.ExecuteReader
+            Catch ExErrore As Exception
+                Errore = True
+                MessaggioErrore = ExErrore.Message
+            End Try
+        End If
         If Not Errore Then
             With RdCercaTabella
                 ' Only the first row is used. With duplicate names under one contract, the
