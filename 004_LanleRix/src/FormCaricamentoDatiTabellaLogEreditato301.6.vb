@@ -61,12 +61,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         objCommand.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
         objCommand.Parameters.AddWithValue("@SIDContratto", Contratto)
         objCommand.Parameters.AddWithValue("@DescrizioneCopertura", NomeCopertura)
-        Try
-            objDataReader = objCommand.ExecuteReader()
-        Catch ex As Exception
-            bErrore = True
-            query = ex.Message
-        End Try
+        If bErrore = False Then
+            Try
+                objDataReader = objCommand.ExecuteReader()
+            Catch ex As Exception
+                bErrore = True
+                query = ex.Message
+            End Try
+        End If
         If Not (bErrore = True) Then
             With objDataReader
                 ' If several rows match, only the first one read is used.
@@ -204,12 +206,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         objCommand = New SqlCommand(SQL, objConnection)
         objCommand.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
         objCommand.Parameters.AddWithValue("@DescrizioneFornitore", NomeFornitore)
-        Try
-            objDataReader = objCommand.ExecuteReader()
-        Catch ex As Exception
-            bErrore = True
-            query = ex.Message
-        End Try
+        If bErrore = False Then
+            Try
+                objDataReader = objCommand.ExecuteReader()
+            Catch ex As Exception
+                bErrore = True
+                query = ex.Message
+            End Try
+        End If
         If Not (bErrore = True) Then
             With objDataReader
                 If .HasRows Then
@@ -339,12 +343,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
         objCommand = New SqlCommand(SQL, objConnection)
         objCommand.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
         objCommand.Parameters.AddWithValue("@DescrizioneGruppoSupporto", NomeGruppoSupporto)
-        Try
-            objDataReader = objCommand.ExecuteReader()
-        Catch ex As Exception
-            bErrore = True
-            query = ex.Message
-        End Try
+        If bErrore = False Then
+            Try
+                objDataReader = objCommand.ExecuteReader()
+            Catch ex As Exception
+                bErrore = True
+                query = ex.Message
+            End Try
+        End If
         If Not (bErrore = True) Then
             With objDataReader
                 If .HasRows Then
