@@ -396,8 +396,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             Connessione = New SqlConnection(StoredProcedures.StringaConnessione(NomeServer_internal, _
                                                                                      NomeDataBase_internal))
 
-            ' A failed Open only sets SwErrore. The command below then runs on an unopened
-            ' connection, and its exception is caught the same way.
+            ' A failed Open only sets SwErrore. The command below is then skipped, so the
+            ' Open message is the one reported.
             Try
                 Connessione.Open()
             Catch exSQL As Exception
@@ -424,12 +424,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
             ' A Nothing description becomes an empty string, so the parameter always has a value
             ' when the command runs.
             Comando.Parameters.AddWithValue("@DescrizionePostazione", If(DescrizionePostazioneSulFileDiInput, ""))
-            Try
-                MyReader = Comando.ExecuteReader()
-            Catch exSQL As Exception
-                SwErrore = True
-                DescrizioneErrore = exSQL.Message
-            End Try
+            If SwErrore = False Then
+                Try
+                    MyReader = Comando.ExecuteReader()
+                Catch exSQL As Exception
+                    SwErrore = True
+                    DescrizioneErrore = exSQL.Message
+                End Try
+            End If
 
             If Not SwErrore Then
                 With MyReader
