@@ -30,8 +30,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             TmpCreaAggiornaPiano = True
         Else
             DBLoc = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-            ' A failed Open only sets the flag. The query below still runs and fails on the closed
-            ' connection, so MessaggioErrore ends up holding that second message.
+            ' A failed Open only sets the flag. The query below is then skipped, so
+            ' MessaggioErrore keeps the Open message.
             Try
                 DBLoc.Open()
             Catch exLoc As Exception
@@ -52,12 +52,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             ' A Nothing name is sent as an empty string so the parameter always carries a value.
             ' SqlClient does not send a parameter whose value is Nothing.
             CMDLoc.Parameters.AddWithValue("@DescrizionePiano", If(NomePiano, ""))
-            Try
-                DRLoc = CMDLoc.ExecuteReader
-            Catch exLoc As Exception
-                MsgErrore = True
-                MessaggioErrore = exLoc.Message
-            End Try
+            If MsgErrore = False Then
+                Try
+                    DRLoc = CMDLoc.ExecuteReader
+                Catch exLoc As Exception
+                    MsgErrore = True
+                    MessaggioErrore = exLoc.Message
+                End Try
+            End If
             If MsgErrore = False Then
                 With DRLoc
                     If .HasRows Then
@@ -177,12 +179,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             SQLLoc = SQLLoc & "   and DescrizioneRoom = @DescrizioneRoom"
             CMDLoc = New SqlClient.SqlCommand(SQLLoc, DBLoc)
             CMDLoc.Parameters.AddWithValue("@DescrizioneRoom", If(NomeRoom, ""))
-            Try
-                DRLoc = CMDLoc.ExecuteReader
-            Catch exLoc As Exception
-                MsgErrore = True
-                MessaggioErrore = exLoc.Message
-            End Try
+            If MsgErrore = False Then
+                Try
+                    DRLoc = CMDLoc.ExecuteReader
+                Catch exLoc As Exception
+                    MsgErrore = True
+                    MessaggioErrore = exLoc.Message
+                End Try
+            End If
             If MsgErrore = False Then
                 With DRLoc
                     If .HasRows Then
@@ -284,12 +288,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             SQLLoc = SQLLoc & "   and DescrizioneCentroCosto = @DescrizioneCentroCosto"
             CMDLoc = New SqlClient.SqlCommand(SQLLoc, DBLoc)
             CMDLoc.Parameters.AddWithValue("@DescrizioneCentroCosto", If(NomeCosto, ""))
-            Try
-                DRLoc = CMDLoc.ExecuteReader
-            Catch exLoc As Exception
-                MsgErrore = True
-                MessaggioErrore = exLoc.Message
-            End Try
+            If MsgErrore = False Then
+                Try
+                    DRLoc = CMDLoc.ExecuteReader
+                Catch exLoc As Exception
+                    MsgErrore = True
+                    MessaggioErrore = exLoc.Message
+                End Try
+            End If
             If MsgErrore = False Then
                 With DRLoc
                     If .HasRows Then
@@ -396,12 +402,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             SQLLoc = SQLLoc & "   and DescrizioneCentroSubCosto = @DescrizioneCentroSubCosto"
             CMDLoc = New SqlClient.SqlCommand(SQLLoc, DBLoc)
             CMDLoc.Parameters.AddWithValue("@DescrizioneCentroSubCosto", If(NomeSubcosto, ""))
-            Try
-                DRLoc = CMDLoc.ExecuteReader
-            Catch exLoc As Exception
-                MsgErrore = True
-                MessaggioErrore = exLoc.Message
-            End Try
+            If MsgErrore = False Then
+                Try
+                    DRLoc = CMDLoc.ExecuteReader
+                Catch exLoc As Exception
+                    MsgErrore = True
+                    MessaggioErrore = exLoc.Message
+                End Try
+            End If
             If MsgErrore = False Then
                 With DRLoc
                     If .HasRows Then
@@ -507,12 +515,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             SQLLoc = SQLLoc & "   and DescrizioneCentroSubSubCosto = @DescrizioneCentroSubSubCosto"
             CMDLoc = New SqlClient.SqlCommand(SQLLoc, DBLoc)
             CMDLoc.Parameters.AddWithValue("@DescrizioneCentroSubSubCosto", If(NomeSubSubCosto, ""))
-            Try
-                DRLoc = CMDLoc.ExecuteReader
-            Catch exLoc As Exception
-                MsgErrore = True
-                MessaggioErrore = exLoc.Message
-            End Try
+            If MsgErrore = False Then
+                Try
+                    DRLoc = CMDLoc.ExecuteReader
+                Catch exLoc As Exception
+                    MsgErrore = True
+                    MessaggioErrore = exLoc.Message
+                End Try
+            End If
             If MsgErrore = False Then
                 With DRLoc
                     If .HasRows Then
