@@ -42,8 +42,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
 
         ' Apro una connessione SQL allo Stato impianti del Cliente
         SqlConnectionCS = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-        ' A failed open does not return at once. The lookup below then fails on the closed
-        ' connection, its message replaces this one, and the final Else reports it.
+        ' A failed open does not return at once. The lookup below is then skipped, and the
+        ' final Else reports this message.
         Try
             SqlConnectionCS.Open()
         Catch ex As Exception
@@ -59,12 +59,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         SQLStr = SQLStr & "   and DescrizioneTipoHardware = @DescrizioneTipoHardware"
         SqlCommandCS = New SqlCommand(SQLStr, SqlConnectionCS)
         SqlCommandCS.Parameters.AddWithValue("@DescrizioneTipoHardware", NomeTipoHW)
-        Try
-            SqlDataReaderCS = SqlCommandCS.ExecuteReader()
-        Catch ex As Exception
-            RitornoErrore = True
-            DescrizioneErrore = ex.Message
-        End Try
+        If RitornoErrore = False Then
+            Try
+                SqlDataReaderCS = SqlCommandCS.ExecuteReader()
+            Catch ex As Exception
+                RitornoErrore = True
+                DescrizioneErrore = ex.Message
+            End Try
+        End If
         If Not RitornoErrore Then
             With SqlDataReaderCS
                 ' Only the first row is read. If the same description exists more than once, which
@@ -193,12 +195,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         ' If(..., "") turns Nothing into an empty string. An ADO.NET parameter whose value is
         ' Nothing is not sent, and SQL Server rejects the query for a missing parameter.
         SqlCommandCS.Parameters.AddWithValue("@DescrizioneProduttore", If(NomeProduttoreHW, ""))
-        Try
-            SqlDataReaderCS = SqlCommandCS.ExecuteReader()
-        Catch ex As Exception
-            RitornoErrore = True
-            DescrizioneErrore = ex.Message
-        End Try
+        If RitornoErrore = False Then
+            Try
+                SqlDataReaderCS = SqlCommandCS.ExecuteReader()
+            Catch ex As Exception
+                RitornoErrore = True
+                DescrizioneErrore = ex.Message
+            End Try
+        End If
         If Not RitornoErrore Then
             With SqlDataReaderCS
                 If .HasRows Then
@@ -309,12 +313,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         SQLStr = SQLStr & "   and DescrizioneModello = @DescrizioneModello"
         SqlCommandCS = New SqlCommand(SQLStr, SqlConnectionCS)
         SqlCommandCS.Parameters.AddWithValue("@DescrizioneModello", If(NomeModelloHw, ""))
-        Try
-            SqlDataReaderCS = SqlCommandCS.ExecuteReader()
-        Catch ex As Exception
-            RitornoErrore = True
-            DescrizioneErrore = ex.Message
-        End Try
+        If RitornoErrore = False Then
+            Try
+                SqlDataReaderCS = SqlCommandCS.ExecuteReader()
+            Catch ex As Exception
+                RitornoErrore = True
+                DescrizioneErrore = ex.Message
+            End Try
+        End If
         If Not RitornoErrore Then
             With SqlDataReaderCS
                 If .HasRows Then
@@ -429,12 +435,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         SQLStr = SQLStr & "   and DescrizioneContratto = @DescrizioneContratto"
         SqlCommandCS = New SqlCommand(SQLStr, SqlConnectionCS)
         SqlCommandCS.Parameters.AddWithValue("@DescrizioneContratto", DescrizioneContrattoSulFileDiInput)
-        Try
-            SqlDataReaderCS = SqlCommandCS.ExecuteReader()
-        Catch ex As Exception
-            RitornoErrore = True
-            DescrizioneErrore = ex.Message
-        End Try
+        If RitornoErrore = False Then
+            Try
+                SqlDataReaderCS = SqlCommandCS.ExecuteReader()
+            Catch ex As Exception
+                RitornoErrore = True
+                DescrizioneErrore = ex.Message
+            End Try
+        End If
         If Not RitornoErrore Then
             With SqlDataReaderCS
                 If .HasRows Then
@@ -550,12 +558,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
         SQLStr = SQLStr & "   and DescrizionePriorità = @DescrizionePriorita"
         SqlCommandCS = New SqlCommand(SQLStr, SqlConnectionCS)
         SqlCommandCS.Parameters.AddWithValue("@DescrizionePriorita", NomePriorità)
-        Try
-            SqlDataReaderCS = SqlCommandCS.ExecuteReader()
-        Catch ex As Exception
-            RitornoErrore = True
-            DescrizioneErrore = ex.Message
-        End Try
+        If RitornoErrore = False Then
+            Try
+                SqlDataReaderCS = SqlCommandCS.ExecuteReader()
+            Catch ex As Exception
+                RitornoErrore = True
+                DescrizioneErrore = ex.Message
+            End Try
+        End If
         If Not RitornoErrore Then
             With SqlDataReaderCS
                 If .HasRows Then
