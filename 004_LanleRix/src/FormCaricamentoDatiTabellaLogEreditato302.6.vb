@@ -47,12 +47,14 @@ Inherits FormMDIChildGenerico
             Querystring = Querystring & "   and DescrizioneCopertura = @DescrizioneCopertura"
             Comando = New SqlCommand(Querystring, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneCopertura", NomeCopertura)
-            Try
-                DatiLetti = Comando.ExecuteReader
-            Catch Eccezione As Exception
-                ErroreBoolean = True
-                ErroreString = Eccezione.Message
-            End Try
+            If ErroreBoolean = False Then
+                Try
+                    DatiLetti = Comando.ExecuteReader
+                Catch Eccezione As Exception
+                    ErroreBoolean = True
+                    ErroreString = Eccezione.Message
+                End Try
+            End If
 
             If Not ErroreBoolean Then
                 With DatiLetti
@@ -178,12 +180,14 @@ Inherits FormMDIChildGenerico
             QueryString = QueryString & "   and DescrizioneFornitore = @DescrizioneFornitore"
             Comando = New SqlCommand(QueryString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneFornitore", NomeFornitore)
-            Try
-                DatiLetti = Comando.ExecuteReader
-            Catch Eccezione As Exception
-                ErroreBoolean = True
-                ErroreString = Eccezione.Message
-            End Try
+            If ErroreBoolean = False Then
+                Try
+                    DatiLetti = Comando.ExecuteReader
+                Catch Eccezione As Exception
+                    ErroreBoolean = True
+                    ErroreString = Eccezione.Message
+                End Try
+            End If
 
             If Not ErroreBoolean Then
                 With DatiLetti
@@ -302,12 +306,14 @@ Inherits FormMDIChildGenerico
             QueryString = QueryString & "   and DescrizioneGruppoSupporto = @DescrizioneGruppoSupporto"
             Comando = New SqlCommand(QueryString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneGruppoSupporto", NomeGruppoSupporto)
-            Try
-                DatiLetti = Comando.ExecuteReader
-            Catch Eccezione As Exception
-                ErroreBoolean = True
-                ErroreString = Eccezione.Message
-            End Try
+            If ErroreBoolean = False Then
+                Try
+                    DatiLetti = Comando.ExecuteReader
+                Catch Eccezione As Exception
+                    ErroreBoolean = True
+                    ErroreString = Eccezione.Message
+                End Try
+            End If
 
             If Not ErroreBoolean Then
                 With DatiLetti
@@ -421,12 +427,14 @@ Inherits FormMDIChildGenerico
             QueryString = QueryString & "   and DescrizioneFlag1Hardware = @DescrizioneFlag1Hardware"
             Comando = New SqlCommand(QueryString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneFlag1Hardware", NomeFlag1Hardware)
-            Try
-                DatiLetti = Comando.ExecuteReader
-            Catch Eccezione As Exception
-                ErroreBoolean = True
-                ErroreString = Eccezione.Message
-            End Try
+            If ErroreBoolean = False Then
+                Try
+                    DatiLetti = Comando.ExecuteReader
+                Catch Eccezione As Exception
+                    ErroreBoolean = True
+                    ErroreString = Eccezione.Message
+                End Try
+            End If
 
             If Not ErroreBoolean Then
                 With DatiLetti
@@ -539,12 +547,14 @@ Inherits FormMDIChildGenerico
             QueryString = QueryString & "   and DescrizioneFlag2Hardware = @DescrizioneFlag2Hardware"
             Comando = New SqlCommand(QueryString, Connessione)
             Comando.Parameters.AddWithValue("@DescrizioneFlag2Hardware", NomeFlag2Hardware)
-            Try
-                DatiLetti = Comando.ExecuteReader
-            Catch Eccezione As Exception
-                ErroreBoolean = True
-                ErroreString = Eccezione.Message
-            End Try
+            If ErroreBoolean = False Then
+                Try
+                    DatiLetti = Comando.ExecuteReader
+                Catch Eccezione As Exception
+                    ErroreBoolean = True
+                    ErroreString = Eccezione.Message
+                End Try
+            End If
 
             If Not ErroreBoolean Then
                 With DatiLetti
