@@ -59,12 +59,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             ' AddWithValue infers uniqueidentifier from the Guid and nvarchar from the String.
             CMD.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             CMD.Parameters.AddWithValue("@DescrizioneFlag3Hardware", NomeFlag3Hardware)
-            Try
-                DBR = CMD.ExecuteReader()
-            Catch ex As Exception
-                errore = True
-                messaggioerrore = ex.Message
-            End Try
+            If errore = False Then
+                Try
+                    DBR = CMD.ExecuteReader()
+                Catch ex As Exception
+                    errore = True
+                    messaggioerrore = ex.Message
+                End Try
+            End If
 
             If Not errore Then
                 With DBR
@@ -196,12 +198,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             CMD = New SqlCommand(strSQL, QL)
             CMD.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             CMD.Parameters.AddWithValue("@DescrizioneFlag1Postazione", NomeFlag1Postazione)
-            Try
-                DBR = CMD.ExecuteReader()
-            Catch ex As Exception
-                errore = True
-                messaggioerrore = ex.Message
-            End Try
+            If errore = False Then
+                Try
+                    DBR = CMD.ExecuteReader()
+                Catch ex As Exception
+                    errore = True
+                    messaggioerrore = ex.Message
+                End Try
+            End If
 
             If Not errore Then
                 With DBR
@@ -319,12 +323,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             CMD = New SqlCommand(strSQL, QL)
             CMD.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             CMD.Parameters.AddWithValue("@DescrizioneFlag2Postazione", NomeFlag2Postazione)
-            Try
-                DBR = CMD.ExecuteReader()
-            Catch ex As Exception
-                errore = True
-                messaggioerrore = ex.Message
-            End Try
+            If errore = False Then
+                Try
+                    DBR = CMD.ExecuteReader()
+                Catch ex As Exception
+                    errore = True
+                    messaggioerrore = ex.Message
+                End Try
+            End If
 
             If Not errore Then
                 With DBR
@@ -446,12 +452,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
             CMD = New SqlCommand(strSQL, QL)
             CMD.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             CMD.Parameters.AddWithValue("@DescrizioneFlag3Postazione", NomeFlag3Postazione)
-            Try
-                DBR = CMD.ExecuteReader()
-            Catch ex As Exception
-                errore = True
-                messaggioerrore = ex.Message
-            End Try
+            If errore = False Then
+                Try
+                    DBR = CMD.ExecuteReader()
+                Catch ex As Exception
+                    errore = True
+                    messaggioerrore = ex.Message
+                End Try
+            End If
 
             If Not errore Then
                 With DBR
