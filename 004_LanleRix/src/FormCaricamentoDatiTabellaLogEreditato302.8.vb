@@ -308,12 +308,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                 ' leaves the parameter unsupplied, and the command fails. An empty string instead
                 ' matches workstations whose description is empty.
                 Command.Parameters.AddWithValue("@DescrizionePostazione", If(DescrizionePostazioneSulFileDiInput, ""))
-                Try
-                    DataReader = Command.ExecuteReader()
-                Catch ex As Exception
-                    ErroreSuDataReader = True
-                    StringaErroreSuDataReader = ex.Message
-                End Try
+                If ErroreSuDataReader = False Then
+                    Try
+                        DataReader = Command.ExecuteReader()
+                    Catch ex As Exception
+                        ErroreSuDataReader = True
+                        StringaErroreSuDataReader = ex.Message
+                    End Try
+                End If
                 ' False here means both the open and the query succeeded.
                 If ErroreSuDataReader = False Then
                     With DataReader
