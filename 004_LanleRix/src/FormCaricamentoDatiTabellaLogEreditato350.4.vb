@@ -87,12 +87,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando = New SqlCommand(Query, Connessione)
             ' Failures are recorded in ErroreDurante and MessaggioErrore instead of
             ' propagating to the caller.
-            Try
-                Lettore = Comando.ExecuteReader
-            Catch eccezzione As Exception
-                ErroreDurante = True
-                MessaggioErrore = eccezzione.Message
-            End Try
+            If ErroreDurante = False Then
+                Try
+                    Lettore = Comando.ExecuteReader
+                Catch eccezzione As Exception
+                    ErroreDurante = True
+                    MessaggioErrore = eccezzione.Message
+                End Try
+            End If
 
             ' ----- Verifica della presa in carico della Query -----
             If Not ErroreDurante Then
@@ -275,12 +277,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             ' ----- Creazione dell oggetto Command e dell oggetto Data Reader -----
             Comando = New SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader
-            Catch eccezzione As Exception
-                ErroreDurante = True
-                MessaggioErrore = eccezzione.Message
-            End Try
+            If ErroreDurante = False Then
+                Try
+                    Lettore = Comando.ExecuteReader
+                Catch eccezzione As Exception
+                    ErroreDurante = True
+                    MessaggioErrore = eccezzione.Message
+                End Try
+            End If
 
             ' ----- Verifica della presa in carico della Query -----
             If Not ErroreDurante Then
@@ -430,12 +434,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             ' ----- Creazione dell oggetto Command e dell oggetto Data Reader -----
             Comando = New SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader
-            Catch eccezzione As Exception
-                ErroreDurante = True
-                MessaggioErrore = eccezzione.Message
-            End Try
+            If ErroreDurante = False Then
+                Try
+                    Lettore = Comando.ExecuteReader
+                Catch eccezzione As Exception
+                    ErroreDurante = True
+                    MessaggioErrore = eccezzione.Message
+                End Try
+            End If
 
             ' ----- Verifica della presa in carico della Query -----
             If Not ErroreDurante Then
@@ -596,12 +602,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             ' ----- Creazione dell oggetto Command e dell oggetto Data Reader -----
             Comando = New SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader
-            Catch eccezzione As Exception
-                ErroreDurante = True
-                MessaggioErrore = eccezzione.Message
-            End Try
+            If ErroreDurante = False Then
+                Try
+                    Lettore = Comando.ExecuteReader
+                Catch eccezzione As Exception
+                    ErroreDurante = True
+                    MessaggioErrore = eccezzione.Message
+                End Try
+            End If
 
             ' ----- Verifica della presa in carico della Query -----
             If Not ErroreDurante Then
@@ -757,12 +765,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
             ' ----- Creazione dell oggetto Command e dell oggetto Data Reader -----
             Comando = New SqlCommand(Query, Connessione)
-            Try
-                Lettore = Comando.ExecuteReader
-            Catch eccezzione As Exception
-                ErroreDurante = True
-                MessaggioErrore = eccezzione.Message
-            End Try
+            If ErroreDurante = False Then
+                Try
+                    Lettore = Comando.ExecuteReader
+                Catch eccezzione As Exception
+                    ErroreDurante = True
+                    MessaggioErrore = eccezzione.Message
+                End Try
+            End If
 
             ' ----- Verifica della presa in carico della Query -----
             If Not ErroreDurante Then
