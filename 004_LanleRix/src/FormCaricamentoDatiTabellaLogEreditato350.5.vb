@@ -59,12 +59,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@DescrizioneTipoHardware", NomeTipoHW)
 
             'Per la verifica se il record esiste giá
-            Try
-                Reader = Comando.ExecuteReader
-            Catch ex As Exception
-                ErroreVerificaEsistenza = True
-                MessaggioErroreVerificaEsistenza = ex.Message
-            End Try
+            If ErroreVerificaEsistenza = False Then
+                Try
+                    Reader = Comando.ExecuteReader
+                Catch ex As Exception
+                    ErroreVerificaEsistenza = True
+                    MessaggioErroreVerificaEsistenza = ex.Message
+                End Try
+            End If
             ' A failed lookup goes to the error branch and never leads to creation. Only a lookup
             ' that ran and found nothing creates a record.
             If Not ErroreVerificaEsistenza Then
@@ -206,12 +208,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@DescrizioneProduttore", NomeProduttoreHW)
 
             'Per la verifica se il record esiste giá
-            Try
-                Reader = Comando.ExecuteReader
-            Catch ex As Exception
-                ErroreVerificaEsistenza = True
-                MessaggioErroreVerificaEsistenza = ex.Message
-            End Try
+            If ErroreVerificaEsistenza = False Then
+                Try
+                    Reader = Comando.ExecuteReader
+                Catch ex As Exception
+                    ErroreVerificaEsistenza = True
+                    MessaggioErroreVerificaEsistenza = ex.Message
+                End Try
+            End If
             If Not ErroreVerificaEsistenza Then
                 With Reader
                     If .HasRows Then
@@ -335,12 +339,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@SIDProduttoreHardware", ProduttoreHW)
             Comando.Parameters.AddWithValue("@DescrizioneModello", NomeModelloHw)
             'Per la verifica se il record esiste giá
-            Try
-                Reader = Comando.ExecuteReader
-            Catch ex As Exception
-                ErroreVerificaEsistenza = True
-                MessaggioErroreVerificaEsistenza = ex.Message
-            End Try
+            If ErroreVerificaEsistenza = False Then
+                Try
+                    Reader = Comando.ExecuteReader
+                Catch ex As Exception
+                    ErroreVerificaEsistenza = True
+                    MessaggioErroreVerificaEsistenza = ex.Message
+                End Try
+            End If
             If Not ErroreVerificaEsistenza Then
                 With Reader
                     If .HasRows Then
@@ -468,12 +474,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@DescrizioneContratto", DescrizioneContrattoSulFileDiInput)
 
             'Per la verifica se il record esiste giá
-            Try
-                Reader = Comando.ExecuteReader
-            Catch ex As Exception
-                ErroreVerificaEsistenza = True
-                MessaggioErroreVerificaEsistenza = ex.Message
-            End Try
+            If ErroreVerificaEsistenza = False Then
+                Try
+                    Reader = Comando.ExecuteReader
+                Catch ex As Exception
+                    ErroreVerificaEsistenza = True
+                    MessaggioErroreVerificaEsistenza = ex.Message
+                End Try
+            End If
             If Not ErroreVerificaEsistenza Then
                 With Reader
                     If .HasRows Then
@@ -623,12 +631,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@DescrizionePriorita", NomePriorità)
 
             'Per la verifica se il record esiste giá
-            Try
-                Reader = Comando.ExecuteReader
-            Catch ex As Exception
-                ErroreVerificaEsistenza = True
-                MessaggioErroreVerificaEsistenza = ex.Message
-            End Try
+            If ErroreVerificaEsistenza = False Then
+                Try
+                    Reader = Comando.ExecuteReader
+                Catch ex As Exception
+                    ErroreVerificaEsistenza = True
+                    MessaggioErroreVerificaEsistenza = ex.Message
+                End Try
+            End If
             If Not ErroreVerificaEsistenza Then
                 With Reader
                     If .HasRows Then
