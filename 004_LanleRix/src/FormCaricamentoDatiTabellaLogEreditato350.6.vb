@@ -27,9 +27,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
         'Apro connessione 
         Using Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-        ' Errore stays True once any step fails. If Open fails, ExecuteReader is still attempted
-        ' and its message replaces DescrErrore, so the text shown comes from the last failing
-        ' step.
+        ' Errore stays True once any step fails. If Open fails, ExecuteReader is skipped, so
+        ' the text shown is the Open message.
         Dim Errore As Boolean = False
         Dim DescrErrore As String
         Try
@@ -53,12 +52,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Comando.Parameters.AddWithValue("@DescrizioneCopertura", NomeCopertura)
         Dim Lettore As SqlDataReader
         Dim MsgErrore As String = ""
-        Try
-            Lettore = Comando.ExecuteReader
-        Catch ex As Exception
-            Errore = True
-            DescrErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Lettore = Comando.ExecuteReader
+            Catch ex As Exception
+                Errore = True
+                DescrErrore = ex.Message
+            End Try
+        End If
 
         If Not Errore Then
             With Lettore
@@ -196,12 +197,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Comando.Parameters.AddWithValue("@DescrizioneFornitore", DescrizioneFornitore)
         Dim Lettore As SqlDataReader
         Dim MsgErrore As String = ""
-        Try
-            Lettore = Comando.ExecuteReader
-        Catch ex As Exception
-            Errore = True
-            DescrErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Lettore = Comando.ExecuteReader
+            Catch ex As Exception
+                Errore = True
+                DescrErrore = ex.Message
+            End Try
+        End If
 
         If Not Errore Then
             With Lettore
@@ -319,12 +322,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Comando.Parameters.AddWithValue("@DescrizioneTipoGruppoSupporto1", DescrizioneTipoGruppoSupporto1)
         Dim Lettore As SqlDataReader
         Dim MsgErrore As String = ""
-        Try
-            Lettore = Comando.ExecuteReader
-        Catch ex As Exception
-            Errore = True
-            DescrErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Lettore = Comando.ExecuteReader
+            Catch ex As Exception
+                Errore = True
+                DescrErrore = ex.Message
+            End Try
+        End If
 
         If Not Errore Then
             With Lettore
@@ -444,12 +449,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Comando.Parameters.AddWithValue("@DescrizioneTipoGruppoSupporto2", If(DescrizioneTipoGruppoSupporto2, ""))
         Dim Lettore As SqlDataReader
         Dim MsgErrore As String = ""
-        Try
-            Lettore = Comando.ExecuteReader
-        Catch ex As Exception
-            Errore = True
-            DescrErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Lettore = Comando.ExecuteReader
+            Catch ex As Exception
+                Errore = True
+                DescrErrore = ex.Message
+            End Try
+        End If
 
         If Not Errore Then
             With Lettore
@@ -568,12 +575,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         Comando.Parameters.AddWithValue("@DescrizioneGruppoSupporto", If(DescrizioneGruppoSupporto, ""))
         Dim Lettore As SqlDataReader
         Dim MsgErrore As String = ""
-        Try
-            Lettore = Comando.ExecuteReader
-        Catch ex As Exception
-            Errore = True
-            DescrErrore = ex.Message
-        End Try
+        If Errore = False Then
+            Try
+                Lettore = Comando.ExecuteReader
+            Catch ex As Exception
+                Errore = True
+                DescrErrore = ex.Message
+            End Try
+        End If
 
         If Not Errore Then
             With Lettore
