@@ -50,12 +50,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         ' new id.
         Comando = New SqlCommand(SQL, DBC)
         Comando.Parameters.AddWithValue("@DescrizioneFlag1Hardware", NomeFlag1Hardware)
-        Try
-            DR = Comando.ExecuteReader()
-        Catch ex As Exception
-            ErroreComandoSql = True
-            MessaggioErrore = ex.Message
-        End Try
+        If ErroreComandoSql = False Then
+            Try
+                DR = Comando.ExecuteReader()
+            Catch ex As Exception
+                ErroreComandoSql = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
         If Not ErroreComandoSql Then
             With DR
                 ' Only the first row is read; if several types share the description, whichever
@@ -192,12 +194,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         SQL = SQL & "   and DescrizioneFlag2Hardware = @DescrizioneFlag2Hardware"
         Comando = New SqlCommand(SQL, DBC)
         Comando.Parameters.AddWithValue("@DescrizioneFlag2Hardware", NomeFlag2Hardware)
-        Try
-            DR = Comando.ExecuteReader()
-        Catch ex As Exception
-            ErroreComandoSql = True
-            MessaggioErrore = ex.Message
-        End Try
+        If ErroreComandoSql = False Then
+            Try
+                DR = Comando.ExecuteReader()
+            Catch ex As Exception
+                ErroreComandoSql = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
         If Not ErroreComandoSql Then
             With DR
                 If .HasRows Then
@@ -310,12 +314,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         SQL = SQL & "   and DescrizioneFlag3Hardware = @DescrizioneFlag3Hardware"
         Comando = New SqlCommand(SQL, DBC)
         Comando.Parameters.AddWithValue("@DescrizioneFlag3Hardware", NomeFlag3Hardware)
-        Try
-            DR = Comando.ExecuteReader()
-        Catch ex As Exception
-            ErroreComandoSql = True
-            MessaggioErrore = ex.Message
-        End Try
+        If ErroreComandoSql = False Then
+            Try
+                DR = Comando.ExecuteReader()
+            Catch ex As Exception
+                ErroreComandoSql = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
         If Not ErroreComandoSql Then
             With DR
                 ' With duplicate descriptions, the first row returned is used.
@@ -430,12 +436,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         SQL = SQL & "   and DescrizioneFlag1Postazione = @DescrizioneFlag1Postazione"
         Comando = New SqlCommand(SQL, DBC)
         Comando.Parameters.AddWithValue("@DescrizioneFlag1Postazione", NomeFlag1Postazione)
-        Try
-            DR = Comando.ExecuteReader()
-        Catch ex As Exception
-            ErroreComandoSql = True
-            MessaggioErrore = ex.Message
-        End Try
+        If ErroreComandoSql = False Then
+            Try
+                DR = Comando.ExecuteReader()
+            Catch ex As Exception
+                ErroreComandoSql = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
         If Not ErroreComandoSql Then
             With DR
                 If .HasRows Then
@@ -549,12 +557,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
         SQL = SQL & "   and DescrizioneFlag2Postazione = @DescrizioneFlag2Postazione"
         Comando = New SqlCommand(SQL, DBC)
         Comando.Parameters.AddWithValue("@DescrizioneFlag2Postazione", NomeFlag2Postazione)
-        Try
-            DR = Comando.ExecuteReader()
-        Catch ex As Exception
-            ErroreComandoSql = True
-            MessaggioErrore = ex.Message
-        End Try
+        If ErroreComandoSql = False Then
+            Try
+                DR = Comando.ExecuteReader()
+            Catch ex As Exception
+                ErroreComandoSql = True
+                MessaggioErrore = ex.Message
+            End Try
+        End If
         If Not ErroreComandoSql Then
             With DR
                 If .HasRows Then
