@@ -53,12 +53,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
             Comando.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
             Comando.Parameters.AddWithValue("@DescrizioneFlag3Postazione", NomeFlag3Postazione)
 
-            Try
-                Lettore = Comando.ExecuteReader()
-            Catch ex As Exception
-                ErroreOnLine = True
-                DescrizioneErroreOnLine = ex.Message
-            End Try
+            If ErroreOnLine = False Then
+                Try
+                    Lettore = Comando.ExecuteReader()
+                Catch ex As Exception
+                    ErroreOnLine = True
+                    DescrizioneErroreOnLine = ex.Message
+                End Try
+            End If
 
 
             If Not ErroreOnLine Then
@@ -658,12 +660,14 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                 Comando.Parameters.AddWithValue("@SIDPiano", SIDPianoPostazioneSulDatabase)
                 Comando.Parameters.AddWithValue("@SIDRoom", SIDRoomPostazioneSulDatabase)
                 Comando.Parameters.AddWithValue("@DescrizionePostazione", If(DescrizionePostazioneSulFileDiInput, ""))
-                Try
-                    Lettore = Comando.ExecuteReader()
-                Catch ex As Exception
-                    ErroreOnLine = True
-                    DescrizioneErroreOnLine = ex.Message
-                End Try
+                If ErroreOnLine = False Then
+                    Try
+                        Lettore = Comando.ExecuteReader()
+                    Catch ex As Exception
+                        ErroreOnLine = True
+                        DescrizioneErroreOnLine = ex.Message
+                    End Try
+                End If
 
                 ' ValoreRitorno is True only when the read-back finds the row. If the row is
                 ' missing after a save with no reported error, SIDPostazioneSulDatabase becomes
