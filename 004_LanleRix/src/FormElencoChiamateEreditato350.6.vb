@@ -110,6 +110,7 @@ Partial Public Class FormElencoChiamateEreditato350
             ' skipped.
             SwErrore = True
             StringaErrore = ex.Message
+            MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         End Try
 
@@ -165,7 +166,12 @@ Partial Public Class FormElencoChiamateEreditato350
 
                     ' The fallback runs on the same connection as the failed attempt.
                     SqlCmdCount = New SqlCommand(StringaCountSQLFallBackPrimoLivello_internal, Sqlcnn)
-                    AsyncResult = SqlCmdCount.BeginExecuteReader()
+                    Try
+                        AsyncResult = SqlCmdCount.BeginExecuteReader()
+                    Catch ex As Exception
+                        SwErrore = True
+                        StringaErrore = StringaErrore & " - " & ex.Message
+                    End Try
                     Application.DoEvents()
                     While Not AsyncResult.IsCompleted
 
@@ -173,6 +179,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                     End While
 
+                    If SwErrore = False Then
                     Try
 
                         SqlDtr = SqlCmdCount.EndExecuteReader(AsyncResult)
@@ -183,6 +190,7 @@ Partial Public Class FormElencoChiamateEreditato350
                         StringaErrore = StringaErrore & " - " & ex.Message
 
                     End Try
+                    End If
 
                     ' If all three count levels fail, SwErrore stays True. Neither the count nor
                     ' the list query runs, and the grid stays empty.
@@ -191,7 +199,12 @@ Partial Public Class FormElencoChiamateEreditato350
                         SwErrore = False
 
                         SqlCmdCount = New SqlCommand(StringaCountSQLFallBackSecondoLivello_internal, Sqlcnn)
-                        AsyncResult = SqlCmdCount.BeginExecuteReader()
+                        Try
+                            AsyncResult = SqlCmdCount.BeginExecuteReader()
+                        Catch ex As Exception
+                            SwErrore = True
+                            StringaErrore = StringaErrore & " - " & ex.Message
+                        End Try
                         Application.DoEvents()
                         While Not AsyncResult.IsCompleted
 
@@ -199,6 +212,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                         End While
 
+                        If SwErrore = False Then
                         Try
 
                             SqlDtr = SqlCmdCount.EndExecuteReader(AsyncResult)
@@ -209,6 +223,7 @@ Partial Public Class FormElencoChiamateEreditato350
                             StringaErrore = StringaErrore & " - " & ex.Message
 
                         End Try
+                        End If
 
                     End If
 
@@ -323,7 +338,12 @@ Partial Public Class FormElencoChiamateEreditato350
                                 ' This command keeps the default 30-second CommandTimeout. The
                                 ' timeout of 0 applies only to the full-level query.
                                 SqlCmd = New SqlCommand(StringaQuerySQLFallBackPrimoLivello_internal, Sqlcnn)
-                                AsyncResult = SqlCmd.BeginExecuteReader()
+                                Try
+                                    AsyncResult = SqlCmd.BeginExecuteReader()
+                                Catch ex As Exception
+                                    SwErrore = True
+                                    StringaErrore = ex.Message
+                                End Try
                                 Application.DoEvents()
                                 Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso
 
@@ -350,6 +370,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                 ' EndExecuteReader and the second level.
                                 If SwRichiestaChiusuraForm_internal = False Then
 
+                                    If SwErrore = False Then
                                     Try
 
                                         SqlDtr = SqlCmd.EndExecuteReader(AsyncResult)
@@ -360,6 +381,7 @@ Partial Public Class FormElencoChiamateEreditato350
                                         StringaErrore = ex.Message
 
                                     End Try
+                                    End If
 
                                     If SwErrore = True Then
 
@@ -369,7 +391,12 @@ Partial Public Class FormElencoChiamateEreditato350
                                         ' if it fails too, the error text from this attempt alone
                                         ' is shown.
                                         SqlCmd = New SqlCommand(StringaQuerySQLFallBackSecondoLivello_internal, Sqlcnn)
-                                        AsyncResult = SqlCmd.BeginExecuteReader()
+                                        Try
+                                            AsyncResult = SqlCmd.BeginExecuteReader()
+                                        Catch ex As Exception
+                                            SwErrore = True
+                                            StringaErrore = ex.Message
+                                        End Try
                                         Application.DoEvents()
                                         Me.Text = My.Resources.Elenco_ticket & " - " & My.Resources.Caricamento_in_corso
 
@@ -391,7 +418,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                         End While
 
-                                        If SwRichiestaChiusuraForm_internal = False Then
+                                        If SwErrore = False And SwRichiestaChiusuraForm_internal = False Then
 
                                             Try
 
@@ -1867,6 +1894,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
                                         Catch ex As Exception
                                             ' Debug catch eccezioni
+                                            Try
                                             If TipoElencoCorrente_internal = TipoElencoChiamate.CHIAMATE_APERTE Then
                                                 ' The message names the column at IndiceColonnaVB,
                                                 ' the grid slot being handled when the read failed.
@@ -1876,6 +1904,11 @@ Partial Public Class FormElencoChiamateEreditato350
                                             Else
                                                 MsgBox(ex.Message & " - " & TipoElencoCorrente_internal.ToString() & " - " & TabellaChiamateChiuse_internal.ColonnaPerOrdine(IndiceColonnaVB).IndiceColonna.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
                                             End If
+                                            Catch
+                                                ' IndiceColonnaVB is past the last column or on an
+                                                ' empty slot: only the error and the list type.
+                                                MsgBox(ex.Message & " - " & TipoElencoCorrente_internal.ToString(), MsgBoxStyle.Critical, My.Resources.Attenzione)
+                                            End Try
                                         End Try
 
                                     End If
