@@ -145,17 +145,19 @@ Partial Public Class FormElencoChiamateEreditato350
                 StringaSQLDaEseguireFallBackPrimoLivello = Me.StringaQuerySQLFallBackPrimoLivello_internal & Me.StringaFromSQLFallBackPrimoLivello_internal & Me.StringaJoinSQLFallBackPrimoLivello_internal & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackPrimoLivello
                 StringaSQLDaEseguireFallBackSecondoLivello = Me.StringaQuerySQLFallBackSecondoLivello_internal & Me.StringaFromSQLFallBackSecondoLivello_internal & Me.StringaJoinSQLFallBackSecondoLivello_internal & StringaWhereSQLSuperSelezioneChiamataPerQueryFallBackSecondoLivello
 
-                ' One connection serves all three attempts. If Open fails, SwErrore stays True and
-                ' the whole block below is skipped, message box included, so the row stays as it
-                ' was.
+                ' One connection serves all three attempts. If Open fails, SwErrore stays True,
+                ' the message is shown and the whole block below is skipped, so the row stays as
+                ' it was.
                 ConnessioneChiamate = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(Me.NomeServer, Me.NomeDataBase))
                 Try
                     ConnessioneChiamate.Open()
                 Catch Ecc As Exception
                     SwErrore = True
                     MessaggioErrore = Ecc.Message
+                    MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 If SwErrore = False Then
+                    Try
 
                     ' The main query runs first. A fallback runs only when ExecuteReader throws.
                     ' If a query runs but returns no row, that result is final, no fallback is
@@ -1234,7 +1236,10 @@ Partial Public Class FormElencoChiamateEreditato350
                     End If
                     ' Runs after the queries, whether they worked or not. After a failed Open this
                     ' line is not reached.
-                    ConnessioneChiamate.Close()
+                    Finally
+                        If DataReaderChiamata IsNot Nothing Then DataReaderChiamata.Close()
+                        ConnessioneChiamate.Close()
+                    End Try
                 End If
             End If
         End If
