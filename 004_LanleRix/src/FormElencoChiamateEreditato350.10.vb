@@ -435,14 +435,14 @@ Partial Public Class FormElencoChiamateEreditato350
 							OggettoChiamataCorrente.SIDSospensione _
 							) Then
 						' A successful lookup with an empty description sets no colour and no new
-						' icon. The image currently held by the cell is disposed, and the text
+						' icon. The image currently held by the cell is cleared, and the text
 						' becomes "". The empty test here is on the untrimmed text, so a
 						' description of only spaces still gets the black colour and the icon.
 						If DescrizioneTabellare1 <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_SOSPENSIONE)
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -772,8 +772,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
 				' Codice tipo chiamata
 				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
-						OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).SwMostraColonna)) Then
 
 					If SwChiamateAperte Then
 						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.CODICE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
@@ -785,7 +784,7 @@ Partial Public Class FormElencoChiamateEreditato350
 					If LeggiCodiceTipoChiamata(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
 						DescrizioneTabellare1, _
 						OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata) Then
-						' An empty code on a successful lookup disposes the cell's current image
+						' An empty code on a successful lookup clears the cell's current image
 						' and assigns no new one, and the text becomes "".
 						If DescrizioneTabellare1 <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
@@ -795,7 +794,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' with the list it was made for.
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -808,8 +807,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
 				' Tipo chiamata
 				If ((SwChiamateAperte And TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna) Or _
-						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna)) AndAlso _
-						OggettoChiamataCorrente.DataSospensione <> DATA_DUMMY Then
+						(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).SwMostraColonna)) Then
 
 					If SwChiamateAperte Then
 						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_TIPO_CHIAMATA).NomeColonna)).Index, NumeroRiga)
@@ -827,7 +825,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' show the dynamic icon for the ticket type.
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoChiamata(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDTipoChiamata))
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -923,12 +921,12 @@ Partial Public Class FormElencoChiamateEreditato350
 								OggettoChiamataCorrente.SIDOrganizzazione, _
 								OggettoChiamataCorrente.SIDOggetto) Then
 								' The empty test trims first, so a description of only spaces is
-								' treated as empty. Its image is then disposed and no icon is set.
+								' treated as empty. Its image is then cleared and no icon is set.
 								If DescrizioneTabellare1.Trim <> "" Then
 									CellaConTesto.Style.ForeColor = Color.Black
 									CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDPostazione(NomeServer, NomeDataBase, VersioneDataBase_internal, OggettoChiamataCorrente.SIDOrganizzazione, OggettoChiamataCorrente.SIDOggetto))
 								Else
-									If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+									CellaConTesto.Immagine = Nothing
 								End If
 							Else
 								CellaConTesto.Style.ForeColor = Color.Red
@@ -981,7 +979,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							' SIDPostazioneContatto.
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.CodiceIconaDinamicaPerSIDTipoPostazione(NomeServer, NomeDataBase, OggettoChiamataCorrente.SIDOrganizzazione, SIDTIPOPOSTAZIONE350))
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -1347,13 +1345,13 @@ Partial Public Class FormElencoChiamateEreditato350
 							OggettoChiamataCorrente.SIDOrganizzazione, _
 							OggettoChiamataCorrente.SIDTipoSoluzione1 _
 							) Then
-						' A description of only spaces counts as empty. The image is disposed,
+						' A description of only spaces counts as empty. The image is cleared,
 						' nothing new is assigned, and the blank text is written as returned.
 						If DescrizioneTabellare1.Trim <> "" Then
 							CellaConTesto.Style.ForeColor = Color.Black
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1)
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -1384,7 +1382,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							CellaConTesto.Style.ForeColor = Color.Black
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2)
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
@@ -1415,7 +1413,7 @@ Partial Public Class FormElencoChiamateEreditato350
 							CellaConTesto.Style.ForeColor = Color.Black
 							CellaConTesto.Immagine = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_TIPO_SOLUZIONE3)
 						Else
-							If Not CellaConTesto.Immagine Is Nothing Then CellaConTesto.Immagine.Dispose()
+							CellaConTesto.Immagine = Nothing
 						End If
 					Else
 						CellaConTesto.Style.ForeColor = Color.Red
