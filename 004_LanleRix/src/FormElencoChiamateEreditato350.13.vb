@@ -180,6 +180,7 @@ Partial Public Class FormElencoChiamateEreditato350
         'Se non è stato selezionato nessun elemento errore
         If NumeroElementiSelezionati = 0 Then
             MsgBox(My.Resources.Nessun_oggetto_selezionato, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            FormElencoChiamateEstratte.Dispose()
             Exit Sub
 
             'Se dalla griglia è stato selezionato un elemento
@@ -266,7 +267,7 @@ Partial Public Class FormElencoChiamateEreditato350
         'If
 
         'Passa la stringa from per estrarre il report alla Form FormElencoChiamate, 
-        If FormElencoChiamateEstratte.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaFromSQLEstratta, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaFromSQLEstrattaFallBackPrimoLivello, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaFromSQLEstrattaFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, My.Resources.Elenco_ticket & " (" & My.Resources.Selezione.ToLower & ")", PuntatoreStruttura_internal, False) Then
+        If FormElencoChiamateEstratte.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaFromSQLEstratta, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaFromSQLEstrattaFallBackPrimoLivello, StringaFromSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaFromSQLEstrattaFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, My.Resources.Elenco_ticket & " (" & My.Resources.Selezione.ToLower & ")", PuntatoreStruttura_internal, False) Then
             'Forza un refresh prima di caricare l'elenco delle chiamate estratte
             Application.DoEvents()
 
@@ -348,25 +349,25 @@ Partial Public Class FormElencoChiamateEreditato350
             ' Only the MDI child whose window handle matches the clicked menu item's Tag is
             ' merged, and every other child is skipped. The For Each converts every MDI child
             ' to FormMDIChildGenerico, so each child must be of that type. The other window's
-            ' rows are always appended with " or (", so the merged clause begins with "where"
-            ' only when this grid has at least one row.
+            ' rows are appended with " or (", or open the clause with " where (" when this grid
+            ' has no row.
             If FormCorrente.Handle = CType(sender.tag, IntPtr) Then
                 ' Every row of the other window must carry a PuntatoreOggettoTicket in its
                 ' Tag, as the rows of this grid do.
                 For J = 0 To FormCorrente.GrigliaDatiVB.Rows.Count - 1
                     PuntatoreOggettoChiamata = CType(FormCorrente.GrigliaDatiVB.Rows(J).Tag, PuntatoreOggettoTicket)
 
-                    StringaFromSQLUnioneSelezione = StringaFromSQLUnioneSelezione & " or (StoricoChiamate.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
+                    StringaFromSQLUnioneSelezione = StringaFromSQLUnioneSelezione & If(StringaFromSQLUnioneSelezione = "", " where", " or") & " (StoricoChiamate.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
                     StringaFromSQLUnioneSelezione = StringaFromSQLUnioneSelezione & "       and StoricoChiamate.SIDTipoChiamata = '" & PuntatoreOggettoChiamata.SIDTipoChiamata.ToString & "'"
                     StringaFromSQLUnioneSelezione = StringaFromSQLUnioneSelezione & "       and StoricoChiamate.AnnoRiferimento = " & PuntatoreOggettoChiamata.AnnoRiferimento.ToString
                     StringaFromSQLUnioneSelezione = StringaFromSQLUnioneSelezione & "       and StoricoChiamate.NumeroChiamata = " & PuntatoreOggettoChiamata.NumeroChiamata.ToString & ")"
 
-                    StringaFromSQLUnioneSelezioneFallBackPrimoLivello = StringaFromSQLUnioneSelezioneFallBackPrimoLivello & " or (VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
+                    StringaFromSQLUnioneSelezioneFallBackPrimoLivello = StringaFromSQLUnioneSelezioneFallBackPrimoLivello & If(StringaFromSQLUnioneSelezioneFallBackPrimoLivello = "", " where", " or") & " (VWListOfTicketsAssignedToMyGroups.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
                     StringaFromSQLUnioneSelezioneFallBackPrimoLivello = StringaFromSQLUnioneSelezioneFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.SIDTipoChiamata = '" & PuntatoreOggettoChiamata.SIDTipoChiamata.ToString & "'"
                     StringaFromSQLUnioneSelezioneFallBackPrimoLivello = StringaFromSQLUnioneSelezioneFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.AnnoRiferimento = " & PuntatoreOggettoChiamata.AnnoRiferimento.ToString
                     StringaFromSQLUnioneSelezioneFallBackPrimoLivello = StringaFromSQLUnioneSelezioneFallBackPrimoLivello & "       and VWListOfTicketsAssignedToMyGroups.NumeroChiamata = " & PuntatoreOggettoChiamata.NumeroChiamata.ToString & ")"
 
-                    StringaFromSQLUnioneSelezioneFallBackSecondoLivello = StringaFromSQLUnioneSelezioneFallBackSecondoLivello & " or (VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
+                    StringaFromSQLUnioneSelezioneFallBackSecondoLivello = StringaFromSQLUnioneSelezioneFallBackSecondoLivello & If(StringaFromSQLUnioneSelezioneFallBackSecondoLivello = "", " where", " or") & " (VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" & PuntatoreOggettoChiamata.SIDOrganizzazione.ToString & "'"
                     StringaFromSQLUnioneSelezioneFallBackSecondoLivello = StringaFromSQLUnioneSelezioneFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.SIDTipoChiamata = '" & PuntatoreOggettoChiamata.SIDTipoChiamata.ToString & "'"
                     StringaFromSQLUnioneSelezioneFallBackSecondoLivello = StringaFromSQLUnioneSelezioneFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.AnnoRiferimento = " & PuntatoreOggettoChiamata.AnnoRiferimento.ToString
                     StringaFromSQLUnioneSelezioneFallBackSecondoLivello = StringaFromSQLUnioneSelezioneFallBackSecondoLivello & "       and VWListOfTicketsAssignedToMe.NumeroChiamata = " & PuntatoreOggettoChiamata.NumeroChiamata.ToString & ")"
@@ -376,7 +377,7 @@ Partial Public Class FormElencoChiamateEreditato350
 
         'Passa la stringa da utilizzare come from alla Form di Elenco Ticket. Eregue il caricamento dell'elenco Ticket
         'estratti dalla selezione.
-        If FormElencoChiamateEstratte.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaFromSQLUnioneSelezione, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaFromSQLUnioneSelezioneFallBackPrimoLivello, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaFromSQLUnioneSelezioneFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, My.Resources.Elenco_ticket & " (" & My.Resources.Unione.ToLower & ")", PuntatoreStruttura_internal, False) Then
+        If FormElencoChiamateEstratte.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ModuloInizio.ChiaviRegistro_public.ConnectionTimeOut, VersioneDataBase_internal, False, StringaFromSQL_internal, StringaJoinSQL_internal, StringaFromSQLUnioneSelezione, StringaFromSQLFallBackPrimoLivello_internal, StringaJoinSQLFallBackPrimoLivello_internal, StringaFromSQLUnioneSelezioneFallBackPrimoLivello, StringaFromSQLFallBackSecondoLivello_internal, StringaJoinSQLFallBackSecondoLivello_internal, StringaFromSQLUnioneSelezioneFallBackSecondoLivello, TipoElencoCorrente_internal, ProgressBarCaricamentoDati_internal, My.Resources.Elenco_ticket & " (" & My.Resources.Unione.ToLower & ")", PuntatoreStruttura_internal, False) Then
             'Forza un refresh prima di caricare l'elenco delle chiamate estratte
             Application.DoEvents()
 
