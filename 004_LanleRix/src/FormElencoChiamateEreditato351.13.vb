@@ -94,6 +94,10 @@ Partial Public Class FormElencoChiamateEreditato351
 
 
 		' At least one row must be selected. Only the first selected row is used.
+		If (GrigliaDatiVB.SelectedRows.Count = 0) Then
+			MsgBox(My.Resources.Nessun_oggetto_selezionato, vbCritical + vbOKOnly, My.Resources.Attenzione)
+			Exit Sub
+		End If
 		Ticket = GrigliaDatiVB.SelectedRows(0).Tag
 
 		'Verifico che l'oggetto del ticket esista
