@@ -552,11 +552,9 @@ Partial Public Class FormElencoChiamateEreditato351
         MyBase.EseguiGrigliaDatiVBCellMouseDoubleClick(sender, e)
         '
         If e.RowIndex >= 0 Then
-            ' The row opened comes from the selection, not from e.RowIndex; the index check only
-            ' skips double-clicks on the column header, where RowIndex is -1. FullRowSelect, set
-            ' in EseguiLoad, keeps the selection in whole rows, so SelectedRows holds at least the
-            ' clicked row.
-            Dim Riga As DataGridViewRow = GrigliaDatiVB.SelectedRows(0)
+            ' The row opened is the clicked one, e.RowIndex; the index check skips double-clicks
+            ' on the column header, where RowIndex is -1.
+            Dim Riga As DataGridViewRow = GrigliaDatiVB.Rows(e.RowIndex)
             ' Every row's Tag must hold a PuntatoreOggettoTicket; any other object there makes
             ' CType throw InvalidCastException, and an empty Tag passes Nothing on to
             ' MostraOggettoTicket.
