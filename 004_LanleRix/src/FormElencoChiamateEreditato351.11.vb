@@ -8,15 +8,18 @@ Partial Public Class FormElencoChiamateEreditato351
     ''' <summary>
     ''' Opens the modal edit dialog for one ticket, identified by organization, type, year and
     ''' number, and passes the grid and this window along. Each call creates a new dialog and
-    ''' replaces the field. The wait cursor on the MDI main window is set back only when the dialog
-    ''' returns normally.
+    ''' replaces the field. The wait cursor on the MDI main window is set back when the dialog
+    ''' returns or fails.
     ''' </summary>
     Sub MostraOggettoTicket(ByVal PuntatoreOggettoTicket As LanleRix.StoredProcedures.PuntatoreOggettoTicket)
         With Me
             ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.WaitCursor
+            Try
             FinestraModificaChiamata351_internal = New FormModificaChiamata351
             FinestraModificaChiamata351_internal.ShowDialogConDati(.NomeServer_internal, .NomeDataBase_internal, .ConnectionTimeOut_internal, PuntatoreOggettoTicket.SIDOrganizzazione, PuntatoreOggettoTicket.SIDTipoChiamata, PuntatoreOggettoTicket.AnnoRiferimento, PuntatoreOggettoTicket.NumeroChiamata, .GrigliaDatiVB, Me)
-            ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
+            Finally
+                ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
+            End Try
         End With
     End Sub
 
