@@ -9,7 +9,7 @@ Imports Xunit
 ''' passed server: it takes the connection and drops it, so the open fails and the method returns
 ''' the error text.
 ''' </summary>
-Public Class Issue46hCTest
+Public Class Issue46PosizionePostazioneTest
 
     <Theory>
     <InlineData(GetType(LanleRix.FormCaricamentoDatiTabellaLogEreditato300))>

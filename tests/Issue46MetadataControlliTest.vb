@@ -6,10 +6,10 @@ Imports LanleRix.StoredProcedures
 Imports Xunit
 
 ''' <summary>
-''' Issue 46 (group A): the connector metadata read back from the registry (001 Metadata) and the
+''' Issue 46: the connector metadata read back from the registry (001 Metadata) and the
 ''' image controls' editing and selecting (003), on plain input.
 ''' </summary>
-Public Class Issue46hATest
+Public Class Issue46MetadataControlliTest
     Implements IDisposable
 
     Private ReadOnly Upgrade As Guid = Guid.NewGuid()

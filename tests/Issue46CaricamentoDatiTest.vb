@@ -4,10 +4,10 @@ Imports System.Windows.Forms
 Imports LanleRix
 Imports Xunit
 
-' Issue 46, group D: the import windows FormCaricamentoDatiTabellaLogEreditato302 and 350 with no
+' Issue 46: the import windows FormCaricamentoDatiTabellaLogEreditato302 and 350 with no
 ' SQL Server, so every open fails. Each case drives one import step and reads the message boxes it
 ' shows (answered at once) and the log rows it writes in the grid.
-Public Class Issue46DTest
+Public Class Issue46CaricamentoDatiTest
 
     Private Const ServerIrraggiungibile As String = "np:nessuno"
 
@@ -21,7 +21,7 @@ Public Class Issue46DTest
     End Function
 
     Private Shared Function Crea(Tipo As Type) As FormMDIChildGenerico
-        Return DirectCast(GetType(Issue46DTest).GetMethod("Finestra", BindingFlags.NonPublic Or BindingFlags.Static).MakeGenericMethod(Tipo).Invoke(Nothing, Nothing), FormMDIChildGenerico)
+        Return DirectCast(GetType(Issue46CaricamentoDatiTest).GetMethod("Finestra", BindingFlags.NonPublic Or BindingFlags.Static).MakeGenericMethod(Tipo).Invoke(Nothing, Nothing), FormMDIChildGenerico)
     End Function
 
     ' Runs the named method with the given arguments (by parameter name; the others empty) while a

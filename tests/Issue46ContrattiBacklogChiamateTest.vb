@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Imports LanleRix.StoredProcedures
 
 ''' <summary>
-''' Issue 46, group E (004 LanleRix): the multiple deletion of contracts, the backlog list and the ticket
+''' Issue 46 (004 LanleRix): the multiple deletion of contracts, the backlog list and the ticket
 ''' lists 2.5 and 3.0. With no SQL Server every read ends on its connection error.
 ''' </summary>
-Public Class Issue46HETest
+Public Class Issue46ContrattiBacklogChiamateTest
 
     Private Const Server As String = "np:nessuno"
 

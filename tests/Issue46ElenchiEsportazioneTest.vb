@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 ''' 004 LanleRix, issue 46: the composition list, the connector's multiple approval and the organisation
 ''' export lists on a server that cannot be reached, or with nothing to do.
 ''' </summary>
-Public Class Issue46hGTest
+Public Class Issue46ElenchiEsportazioneTest
 
     ' A named-pipe server fails at once here, where a TCP one would wait for the whole connect timeout.
     Private Const ServerIrraggiungibile As String = "np:nessuno"

@@ -2,11 +2,11 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Issue 46, group B (004): the assignment dialogs closed without assigning, and the local
+''' Issue 46 (004): the assignment dialogs closed without assigning, and the local
 ''' administrators list's "show elements" item with no row selected. With no SQL Server the
 ''' dialogs' loading shows its errors, which are answered.
 ''' </summary>
-Public Class Issue46BTest
+Public Class Issue46AssegnazioneTest
 
     ' Closed by the window (not by a click on Assegna) the dialog reports no assignment; 007 holds
     ' the copy of the 3.5 dialog that the internal support ticket opens.
