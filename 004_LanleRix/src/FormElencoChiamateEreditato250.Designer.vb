@@ -509,16 +509,4 @@ Partial Public Class FormElencoChiamateEreditato250
 
     End Sub
 
-    Private FontCellaCache As Font
-    Private FontCellaBase As Font
-
-    Private Function FontCella(ByVal Stile As FontStyle) As Font
-        If (GrigliaDatiVB.Font.Style Or Stile) = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-        If FontCellaCache Is Nothing OrElse FontCellaBase IsNot GrigliaDatiVB.Font OrElse FontCellaCache.Style <> (GrigliaDatiVB.Font.Style Or Stile) Then
-            FontCellaCache = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Stile)
-            FontCellaBase = GrigliaDatiVB.Font
-        End If
-        Return FontCellaCache
-    End Function
-
 End Class
