@@ -261,6 +261,8 @@ Public Class FormProprietàChiamata300
 
                     'Esce
 
+                    Me.OggettoModificaChiamata.OggettoModificato = False
+
                     Me.Close()
 
 
