@@ -203,6 +203,8 @@ Public Class FormProprietàChiamata302
 
                     If Not SPConnessione.ErroreProcedura Then  'Nessun errore
 
+                        OggettoModificaChiamata.OggettoModificato = False
+
                         Close()
 
                     Else  'Errore
