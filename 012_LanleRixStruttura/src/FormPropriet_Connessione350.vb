@@ -298,6 +298,7 @@ Public Class FormProprietàConnessione350
         If FormImpostaDimensione.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, DimensioneMassimaAllegato_internal) Then
             VisualizzaDimensioneMassimaAllegato()
         End If
+        FormImpostaDimensione.Dispose()
     End Sub
 
     ''' <summary>
@@ -322,6 +323,7 @@ Public Class FormProprietàConnessione350
 
         Form = New FormImpostaAssemblyPermissionSet
         Form.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
+        Form.Dispose()
 
         'Aggiorna la descrizione
         LabelPermissionSetDesc.Text = LogiXSP_internal.LeggiAssemblyPermissionSetDesc(NomeServer_internal, NomeDataBase_internal, NomeAssembly)
