@@ -56,6 +56,7 @@ Public Class FormProprietàDriverClass
                 Cn.Open()
             Catch ex As Exception
                 ErrConn = True
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not ErrConn Then
                 Sql = "Select TipoIcona, DescrizioneDriverClass"
@@ -64,11 +65,12 @@ Public Class FormProprietàDriverClass
                 Cmd = New SqlCommand(Sql, Cn)
                 ' A Nothing class name is sent as an empty string rather than as a null parameter
                 ' value.
-                Cmd.Parameters.AddWithValue("@DriverClass", If(DriverClass, ""))
+                Cmd.Parameters.AddWithValue("@DriverClass", If(DriverClassInterno, ""))
                 Try
                     Rs = Cmd.ExecuteReader
                 Catch ex As Exception
                     ErrConn = True
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 If Not ErrConn Then
                     With Rs
@@ -86,6 +88,7 @@ Public Class FormProprietàDriverClass
                                 ' The stream stays open because an image read with
                                 ' Image.FromStream needs its stream for its whole lifetime.
                                 StreamDaByteArray.Write(ImmagineByte, 0, ImmagineByte.Length)
+                                StreamDaByteArray.Position = 0
                                 Try
                                     ButtonSfoglia.Image = Image.FromStream(StreamDaByteArray)
                                 Catch ex As Exception
@@ -158,10 +161,11 @@ Public Class FormProprietàDriverClass
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim sp As New SP(NomeServer, NomeDataBase, ConnectionTimeOut)
         ' The icon is always stored as BMP, whatever format the chosen file had.
+        ImmagineArray.SetLength(0)
         ButtonSfoglia.Image.Save(ImmagineArray, System.Drawing.Imaging.ImageFormat.Bmp)
-        DescrizioneDriverClassInterno = TextBoxDescrizioneDriverClass.Text
+        Dim DescrizioneDaSalvare As String = TextBoxDescrizioneDriverClass.Text
 
-        sp.SPHardwareDriverClassCreaOModifica(NomeServer, NomeDataBase, False, DriverClassInterno, ImmagineArray.ToArray, DescrizioneDriverClassInterno)
+        sp.SPHardwareDriverClassCreaOModifica(NomeServer, NomeDataBase, False, DriverClassInterno, ImmagineArray.ToArray, DescrizioneDaSalvare)
 
         If Not sp.ErroreProcedura Then
             TipoIcona = Icone.CodiceIconaDinamicaDriverClass(NomeServer, NomeDataBase, DriverClassInterno)
@@ -206,11 +210,17 @@ Public Class FormProprietàDriverClass
         End If
 
         If FileBrowser.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Immagine = Image.FromFile(FileBrowser.FileName)
+            Try
+                Immagine = Image.FromFile(FileBrowser.FileName)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Exit Sub
+            End Try
             ' Only exactly 16×16 images are accepted; any other size leaves the current icon and
             ' the flag unchanged.
             If Immagine.Height <> 16 Or Immagine.Width <> 16 Then
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Immagine.Dispose()
             Else
                 SwValoriModificati = True
                 ButtonSfoglia.Image = Immagine
