@@ -259,7 +259,12 @@ Public Class FormProprietàEMailServer300
         ' Parametri server della corrica
         ' ----------------------------------------------
         SMTPServer = Trim(TextBoxSMTPNomeServer.Text)
-        SMTPPort = NumericUpDownSMTPPort.Value
+        Try
+            SMTPPort = CShort(NumericUpDownSMTPPort.Value)
+        Catch ex As OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+            Exit Sub
+        End Try
         ' User and password are always sent empty, so saving replaces any credentials read in
         ' CaricaDati with empty strings.
         SMTPUser = ""
