@@ -70,7 +70,7 @@ Partial Class FormProprietàEMailServer350
         'NumericUpDownSMTPPort
         '
         resources.ApplyResources(Me.NumericUpDownSMTPPort, "NumericUpDownSMTPPort")
-        Me.NumericUpDownSMTPPort.Maximum = New Decimal(New Integer() {65536, 0, 0, 0})
+        Me.NumericUpDownSMTPPort.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.NumericUpDownSMTPPort.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.NumericUpDownSMTPPort.Name = "NumericUpDownSMTPPort"
         Me.NumericUpDownSMTPPort.Value = New Decimal(New Integer() {1, 0, 0, 0})
