@@ -141,6 +141,7 @@ Public Class FormProprietàEMailServer350
                 Errore = ex.Message
             End Try
             If Not SwErrore Then
+                Try
                 With SqlDR
                     If .HasRows Then
                         .Read()
@@ -217,6 +218,10 @@ Public Class FormProprietàEMailServer350
                     End If
                     .Close()
                 End With
+                Finally
+                    SqlDR.Close()
+                    Sqlconnessione.Close()
+                End Try
             Else
                 MsgBox(Errore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
