@@ -232,6 +232,7 @@ Public Class FormProprietàEstensioneFile
             VersioneDataBase = CP1.VersioneRidottaDatabase(NomeServer, NomeDataBase)
 
             'Trasferisco 
+            ImmagineArray.SetLength(0)
             Me.ButtonSfoglia.Image.Save(ImmagineArray, ImageFormat.Bmp)
 
             EstensioneFile = Trim(UCase(Me.TextBoxEstensioneFile.Text))
@@ -400,6 +401,7 @@ Public Class FormProprietàEstensioneFile
 
             ' Any size other than exactly 16x16 is rejected and the previous image is kept.
             If Not ImmagineDaCaricare.Height = 16 Or Not ImmagineDaCaricare.Width = 16 Then
+                ImmagineDaCaricare.Dispose()
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
             Else
                 Me.ButtonSfoglia.Image = ImmagineDaCaricare
