@@ -30,6 +30,7 @@ Public Class FormProprietàFornitore350
                                       ByVal SIDOrganizzazione As Guid,
                                       ByVal SIDFornitore As Guid,
                                       ByRef DescrizioneFornitore As String) As Boolean
+        ValoreRitorno = False
         InizializzaFinestra(NomeServer, NomeDatabase, ConnectionTimeOut)
 
         ControlloProprietàFornitore.CaricaDati(NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, SIDFornitore)
