@@ -103,6 +103,7 @@ Public Class FormProprietàModuloStampa
                 End Try
                 If WRitorno = False Then
 
+                    Try
                     With Dr
                         ' No row means no template with this SID, so nothing is shown and the
                         ' function returns False.
@@ -141,6 +142,10 @@ Public Class FormProprietàModuloStampa
                         End If
                         .Close()
                     End With
+                    Catch exr As Exception
+                        Dr.Close()
+                        MsgBox(exr.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    End Try
                 Else
                     MsgBox(ErrDescrizione, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
@@ -203,10 +208,10 @@ Public Class FormProprietàModuloStampa
         Dim Larghezza As Integer = 0
         Dim Altezza As Integer = 0
 
-        ' Int drops the fractional part of the converted value, so a converted 8.9 is saved as 8
-        ' and the size can shrink on each save.
-        Larghezza = Int(ConvertiCmInPollici(NumericUpDownLarghezzaCM.Value))
-        Altezza = Int(ConvertiCmInPollici(NumericUpDownAltezzaCM.Value))
+        ' The converted value is rounded to the nearest unit, so a converted 8.9 is saved as 9
+        ' and the size does not shrink on each save.
+        Larghezza = CInt(Math.Round(ConvertiCmInPollici(NumericUpDownLarghezzaCM.Value)))
+        Altezza = CInt(Math.Round(ConvertiCmInPollici(NumericUpDownAltezzaCM.Value)))
         MySP.SPModuloStampaCreaOModifica(NomeServer_internal, NomeDataBase_internal, _
                                         False, _
                                         SIDOrganizzazione_internal, _
