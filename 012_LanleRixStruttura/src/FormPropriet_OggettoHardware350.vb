@@ -147,7 +147,7 @@ Public Class FormProprietàOggettoHardware350
 
     Private Sub ButtonSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSalva.Click
         Dim SST As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
-        SST.SalvaOggettoPostazioneXML(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDPostazione_internal)
+        SST.SalvaOggettoHardwareXML(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione_internal, SIDHardware_internal)
 
     End Sub
 
