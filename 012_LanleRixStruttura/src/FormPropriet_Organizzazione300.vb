@@ -415,6 +415,10 @@ Public Class FormProprietàOrganizzazione300
             CNLanleRix.Close()
         End If
 
+        If Errore Then
+            MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
+        End If
+
         'Aggiorna i controlli
         TextBoxCallServer.Text = CallServer_internal
         TextBoxCallServerModifica.Text = CallServerModifica_internal
@@ -548,6 +552,7 @@ Public Class FormProprietàOrganizzazione300
             ButtonImpostaCallServerModifica.Enabled = False
             ButtonImpostaCallServerSospensione.Enabled = False
             ButtonImpostaHardwareServerModifica.Enabled = False
+            ButtonCambiaStatusReplicaSoloQuestoServer.Enabled = False
 
             If BloccoAmministrativo = True Then
 
@@ -632,8 +637,9 @@ Public Class FormProprietàOrganizzazione300
         CNLanleRix = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
             CNLanleRix.Open()
-        Catch
+        Catch Eccezione As Exception
             Errore = True
+            MsgBox(Eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If Errore = False Then
             ' IPv4/IPv6 log columns are selected only from 3.0.1 on. Older databases keep both
@@ -649,8 +655,9 @@ Public Class FormProprietàOrganizzazione300
                 CMLanleRix.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
                 Try
                     RDLanleRix = CMLanleRix.ExecuteReader
-                Catch
+                Catch Eccezione As Exception
                     Errore = True
+                    MsgBox(Eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 If Errore = False Then
                     With RDLanleRix
@@ -686,6 +693,7 @@ Public Class FormProprietàOrganizzazione300
                 Catch Eccezione As Exception
                     Errore = True
                     Dim msg As String = Eccezione.Message
+                    MsgBox(msg, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
                 If Errore = False Then
                     With RDLanleRix
