@@ -26,13 +26,13 @@ Public Class FormProprietàOrganizzazione350
     ''' <summary>
     ''' A blank HomeServer is treated by CaricaDati as "editable on all servers".
     ''' </summary>
-    Private HomeServer As String
-    Private TicketServer As String
-    Private TicketServerModifica As String
-    Private TicketServerSospensione As String
-    Private TicketServerLavorazione As String
-    Private HardwareServerModifica As String
-    Private ServerAttuale As String
+    Private HomeServer As String = ""
+    Private TicketServer As String = ""
+    Private TicketServerModifica As String = ""
+    Private TicketServerSospensione As String = ""
+    Private TicketServerLavorazione As String = ""
+    Private HardwareServerModifica As String = ""
+    Private ServerAttuale As String = ""
 
     ''' <summary>
     ''' Reset at the end of Load, so the initial load itself never counts as an unsaved change.
@@ -268,6 +268,7 @@ Public Class FormProprietàOrganizzazione350
             SQLCn.Open()
         Catch ex As Exception
             SwErrore = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If SwErrore = False Then
@@ -295,6 +296,7 @@ Public Class FormProprietàOrganizzazione350
                 Rs = SQLCmd.ExecuteReader
             Catch ex As Exception
                 SwErrore = True
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
@@ -365,7 +367,7 @@ Public Class FormProprietàOrganizzazione350
                     End If
 
                     ' The reader must be closed before the connection is closed below. Open and
-                    ' query failures only set SwErrore, and no message is shown.
+                    ' query failures set SwErrore and show the error message.
                     .Close()
 
                 End With
@@ -446,10 +448,10 @@ Public Class FormProprietàOrganizzazione350
             Me.ButtonImpostaBlocco.Enabled = True
             Me.ButtonImpostaSospensione.Enabled = True
 
-            ' This comparison is exact and untrimmed, so a blank HomeServer always takes the Else
-            ' branch and is reported as editable on all servers. The button states set here
+            ' A blank HomeServer always takes the Else branch and is reported as editable on all
+            ' servers. The button states set here
             ' override those chosen just above.
-            If Me.HomeServer = Me.ServerAttuale Then
+            If Me.HomeServer.Trim <> "" AndAlso Me.HomeServer.Trim.ToUpper = Me.ServerAttuale.Trim.ToUpper Then
                 messaggioReplica = My.Resources.L_organizzazione_è_modificabile_solo_su_questo_server & " (" & Me.HomeServer & ")"
                 Me.ButtonCambiaStatusReplicaTuttiIServer.Enabled = True
                 Me.ButtonCambiaStatusReplicaSoloQuestoServer.Enabled = False
