@@ -207,7 +207,7 @@ Public Class FormProprietàOrganizzazioneImpostaChiamateSenzaFornitoreEContratto
 
     ''' <summary>
     ''' Used when nothing could be loaded, so that values never read from the database cannot be
-    ''' edited. The buttons stay enabled.
+    ''' edited or saved. ButtonAnnulla stays enabled.
     ''' </summary>
     Public Sub DisattivaTuttiIControlli()
         CheckBoxConsentiSospensioneChiamate.Enabled = False
@@ -225,6 +225,7 @@ Public Class FormProprietàOrganizzazioneImpostaChiamateSenzaFornitoreEContratto
         CheckBoxConsentiAnnullamentoChiamate.Enabled = False
         LabelMinutiPerAnnullamentoChiamataUtente.Enabled = False
         NumericUpDownMinutiAnnullamentoChiamataUtente.Enabled = False
+        ButtonOK.Enabled = False
     End Sub
 
     Private Sub ButtonAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles ButtonAnnulla.Click
