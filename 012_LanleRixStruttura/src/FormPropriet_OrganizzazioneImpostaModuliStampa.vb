@@ -190,6 +190,8 @@ Partial Public Class FormProprietàOrganizzazioneImpostaModuliStampa
             ImageComboModuliStampa.Enabled = False
         End If
 
+        Myconnection.Dispose()
+
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
