@@ -182,8 +182,8 @@ Partial Public Class FormProprietàPostazione250
         '
         Me.DescrizionePostazione = Trim(Me.TextBoxDescrizionePostazione.Text)
         Me.Telefono = Trim(Me.TextBoxTelefono.Text)
-        ' The address is lowercased but, unlike the other two fields, not trimmed.
-        Me.EMail = LCase(Me.TextBoxEMail.Text)
+        ' The address is trimmed like the other two fields and also lowercased.
+        Me.EMail = LCase(Trim(Me.TextBoxEMail.Text))
         '
         SP.SPPostazioneCreaOModifica( _
             Me.NomeServer, _
