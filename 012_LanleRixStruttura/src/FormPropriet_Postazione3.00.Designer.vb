@@ -23,7 +23,8 @@ Partial Class FormProprietàPostazione300
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormProprietàPostazione300))
-        Me.ImageListBottoni = New System.Windows.Forms.ImageList()
+        Me.components = New System.ComponentModel.Container()
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
         Me.TextBoxNotePostazione = New System.Windows.Forms.TextBox()
         Me.LabelNotePostazione = New System.Windows.Forms.Label()
         Me.TextBoxUtenteDominioAssociato = New System.Windows.Forms.TextBox()
