@@ -114,7 +114,7 @@ Public Class FormProprietàPostazione300
             Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
             Comando.Parameters.AddWithValue("@SIDPostazione", SIDPostazione)
             Try
-                ReaderTabella = Comando.ExecuteReader()
+                If SwErrore = False Then ReaderTabella = Comando.ExecuteReader()
             Catch ExceptionSQL As Exception
                 SwErrore = True
                 DescrizioneErrore = ExceptionSQL.Message
@@ -159,6 +159,7 @@ Public Class FormProprietàPostazione300
                 Connessione.Close()
 
             Else
+                Connessione.Close()
                 MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 DescrizionePostazione = ""
                 DescrizionePostazioneOriginaria = ""
