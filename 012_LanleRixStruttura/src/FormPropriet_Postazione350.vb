@@ -29,6 +29,7 @@ Public Class FormProprietàPostazione350
     Private SIDPiano_internal As Guid
     Private SIDRoom_internal As Guid
     Private SIDPostazione_internal As Guid
+    Private SwTitoloImpostato_internal As Boolean = False
 
     Public Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         ' Only the first call takes effect. Later calls with another server or database keep the
@@ -95,6 +96,7 @@ Public Class FormProprietàPostazione350
         ' Cleared after loading, so a change flagged while the data loads does not trigger the
         ' close warning.
         SwValoriModificati_internal = False
+        SwTitoloImpostato_internal = True
         ' Blocks until the dialog closes.
         ShowDialog()
         Return ValoreRitorno_internal
@@ -153,7 +155,9 @@ Public Class FormProprietàPostazione350
     End Sub
 
     Public Sub GlobalizzaControlli()
-        Me.Text = My.Resources.Proprietà_postazione
+        If Not SwTitoloImpostato_internal Then
+            Me.Text = My.Resources.Proprietà_postazione
+        End If
         ButtonOK.Text = My.Resources.OK
         ButtonAnnulla.Text = My.Resources.Annulla
     End Sub
