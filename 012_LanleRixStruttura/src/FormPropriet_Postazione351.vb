@@ -21,6 +21,7 @@ Public Class FormProprietàPostazione351
     Private ModuliComuni_internal As ModuliComuni.ModuliComuni
     Private SIDPostazioneIniziale_internal As System.Guid
     Private DescrizionePostazioneIniziale_internal As String = ""
+    Private TitoloFinestra_internal As String = ""
     Private SIDTipoPostazioneIniziale_internal As System.Guid
     Private SIDOrganizzazione_internal As System.Guid
     Private SIDArea_internal As System.Guid
@@ -82,6 +83,7 @@ Public Class FormProprietàPostazione351
         ' Cleared just before showing, so only edits made inside the dialog trigger the close
         ' prompt.
         SwValoriModificati_internal = False
+        TitoloFinestra_internal = Me.Text
         Me.ShowDialog()
         Return ValoreRitorno_internal
     End Function
@@ -102,6 +104,7 @@ Public Class FormProprietàPostazione351
 
     Private Sub FormProprietàPostazione350_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GlobalizzaControlli()
+        If TitoloFinestra_internal <> "" Then Me.Text = TitoloFinestra_internal
         ' Tab order is set at load time and numbered in sequence, from the workstation control
         ' through to Annulla.
         Dim TabIndex As Integer = 0
