@@ -66,6 +66,8 @@ Public Class FormProprietàSoftwareProvider
             Catch ex As Exception
                 Errore = True
                 Dim Messaggio As String = ex.Message
+                MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                TextBoxDescrizioneSoftwareProvider.Text = My.Resources.ERRORE_LETTURA
             End Try
 
             If Errore = False Then
@@ -82,6 +84,8 @@ Public Class FormProprietàSoftwareProvider
                 Catch ex As Exception
                     Dim Messaggio As String = ex.Message
                     Errore = True
+                    MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    TextBoxDescrizioneSoftwareProvider.Text = My.Resources.ERRORE_LETTURA
                 End Try
 
                 If Errore = False Then
@@ -104,6 +108,7 @@ Public Class FormProprietàSoftwareProvider
                             If Errore = False Then
                                 'Visualizza l'immagine associata
                                 MemStream.Write(DatiBlob, 0, DatiBlob.Length)
+                                MemStream.Position = 0
                                 Try
                                     ButtonSfoglia.Image = Image.FromStream(MemStream)
                                 Catch ex As Exception
@@ -251,6 +256,7 @@ Public Class FormProprietàSoftwareProvider
             ' Only exactly 16x16 is accepted. A rejected image leaves the current icon and the
             ' modified flag unchanged.
             If Immagine.Height <> 16 Or Immagine.Width <> 16 Then
+                Immagine.Dispose()
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             Else
                 SwValoriModificati = True
