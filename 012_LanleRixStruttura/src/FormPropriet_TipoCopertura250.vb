@@ -120,7 +120,11 @@ Public Class FormProprietàTipoCopertura250
     ''' </summary>
     Private Sub CancellaGrafico()
         'riporta il grafico alla forma iniziale (una volta aperto)
+        Dim ImmaginePrecedente As Image = Me.PictureBoxGrafico.Image
         Me.PictureBoxGrafico.Image = Me.PictureBoxGraficoNascosto.Image.Clone
+        If ImmaginePrecedente IsNot Nothing AndAlso ImmaginePrecedente IsNot Me.PictureBoxGraficoNascosto.Image Then
+            ImmaginePrecedente.Dispose()
+        End If
     End Sub
 
     ''' <summary>
@@ -252,6 +256,8 @@ Public Class FormProprietàTipoCopertura250
                     End If
                     .Close()
                 End With
+            Else
+                MsgBox(DescrizioneErrore, vbOKOnly + vbCritical, My.Resources.Attenzione)
             End If
 
             SqlConnection1.Close()
