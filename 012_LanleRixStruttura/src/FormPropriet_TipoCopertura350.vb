@@ -201,8 +201,7 @@ Public Class FormProprietàTipoCopertura350
             DBT.Open()
 
         Catch ex As Exception
-            ' A connection failure is the only error shown to the user, through the message box at
-            ' the end.
+            ' A connection failure is shown to the user through the message box at the end.
             Pareggio = True
             Errore = ex.Message
 
@@ -257,6 +256,7 @@ Public Class FormProprietàTipoCopertura350
                 ' If the query fails, no reader is read and only the connection is closed.
                 Pareggio = True
                 Errore = ex.Message
+                MsgBox(Errore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -493,6 +493,8 @@ Public Class FormProprietàTipoCopertura350
             DBT.Close()
 
         End If
+
+        If Pareggio Then MsgBox(Errore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         ' Refilling the list drops the selection, so delete stays disabled until an item is
         ' clicked again.
