@@ -244,11 +244,17 @@ Public Class FormProprietàTipoHardware
         FileDialog.RestoreDirectory = True
 
         If FileDialog.ShowDialog() = DialogResult.OK Then
-            Immagine = Image.FromFile(FileDialog.FileName)
+            Try
+                Immagine = Image.FromFile(FileDialog.FileName)
+            Catch EccezioneImmagine As Exception
+                MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End Try
 
             ' Only exactly 16x16 is accepted. A 16x32 or 32x32 image is rejected and the previous
             ' icon stays.
             If Immagine.Height <> 16 Or Immagine.Width <> 16 Then
+                Immagine.Dispose()
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
             Else
                 Me.ButtonSfoglia.Image = Immagine
