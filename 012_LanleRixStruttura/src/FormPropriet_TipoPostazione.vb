@@ -129,6 +129,7 @@ Public Class FormProprietàTipoPostazione
                                 ' The stream is never closed: an Image created by FromStream needs
                                 ' its stream open for the image's whole lifetime.
                                 AreaDatiBinaria.Write(Immagine, 0, Immagine.Length)
+                                AreaDatiBinaria.Position = 0
                                 Me.ButtonSfoglia.Image = Drawing.Image.FromStream(AreaDatiBinaria)
                             End If
                         End If
@@ -229,7 +230,11 @@ Public Class FormProprietàTipoPostazione
         ' Whatever format was loaded, the icon is stored as BMP bytes.
         Dim AreaDatiBinaria As New System.IO.MemoryStream
         ' Requires the button to hold an image. One is set only by a successful load from the
-        ' database or from a file.
+        ' database or from a file; without one the user is asked to load an image.
+        If Me.ButtonSfoglia.Image Is Nothing Then
+            MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+            Exit Sub
+        End If
         Me.ButtonSfoglia.Image.Save(AreaDatiBinaria, System.Drawing.Imaging.ImageFormat.Bmp)
         Dim myData() As Byte = AreaDatiBinaria.ToArray
 
@@ -300,6 +305,7 @@ Public Class FormProprietàTipoPostazione
                 ' Only images of exactly 16x16 pixels are accepted. For any other size the
                 ' previous icon stays.
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Immagine.Dispose()
                 Exit Sub
             Else
                 ' An image from FromFile keeps its file locked while the image is in use.
