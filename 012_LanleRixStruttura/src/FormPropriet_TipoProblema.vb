@@ -88,6 +88,6 @@ Public Class FormProprietàTipoProblema
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim Help As New Help35()
         Dim ModuliComuni1 As New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliComuni1.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskCodiciTipiSoluzione)
+        ModuliComuni1.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskCodiciTipiProblema)
     End Sub
 End Class
