@@ -166,6 +166,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         Dim MessaggioErrore As String
         Dim i As Long
         Dim UltimoIndice As Long
+        Dim j As Long
         Dim NodoEsiste As Boolean
         Dim NodoFiglio As TreeNode
         Dim SIDNuovaArea As Guid
@@ -328,7 +329,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     NuovoNodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA)
                                 Else
 
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoFiglio.Tag.SIDArea.ToString = SIDNuovaArea.ToString Then
                                             NodoEsiste = True
                                             NuovoNodoFiglio = NodoFiglio
