@@ -234,7 +234,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     '
                                     ' ricerca se il tipo è già stato inserito
                                     '
-                                    For ProgressBarValore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For Contatore As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' The loop does not exit on a match, so if several
                                         ' children carry the same SID, the last one is the node
                                         ' reused. Reusing instead of adding keeps a reload from
@@ -254,7 +254,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                         End If
                                         '
                                         NodoTmp = NodoTmp.NextNode()
-                                    Next ProgressBarValore
+                                    Next Contatore
                                     '
                                     If Not FlagTrovato Then
                                         '
