@@ -185,7 +185,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                 Else
 
                                     ' Ciclo la lista dei nodi
-                                    For Occorrenze = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceNodo As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by SID, so an existing node is reused and
                                         ' only its text is refreshed. There is no early exit, so
                                         ' if several children match, the last one becomes
@@ -228,8 +228,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
                     NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoFiglio.ForeColor = Color.Red
                     NodoFiglio.Tag = New TipoNodo(StoredProcedures.TipoNodoAlberoStruttura.NonDefinito)
-                    NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
-                    NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
+                    NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
+                    NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
                 End If
 
             End If
