@@ -180,7 +180,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     ' walk itself follows NextNode from the first child, and it
                                     ' does not stop at a match, so if two children carry the same
                                     ' SID, the last one is used.
-                                    For ConteggioProgressivoBarra = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For Conteggio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If MyAddNode.Tag.SIDGruppoSupporto.ToString = SIDGruppoSupporto.ToString Then
                                             TrovatoNodo = True
                                             Nodo = MyAddNode
