@@ -45,7 +45,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         '---------------------------------------------------------------
         Dim ChildNode As TreeNode
         '---------------------------------------------------------------
-        Dim Connessione As SqlClient.SqlConnection
+        Dim Connessione As SqlClient.SqlConnection = Nothing
         '---------------------------------------------------------------
         Dim ComandoSql As SqlClient.SqlCommand
         '---------------------------------------------------------------
@@ -82,6 +82,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' BeginUpdate stops redrawing until the EndUpdate at the end of this method. Any new exit
         ' from the method must still pass through EndUpdate and the cursor reset.
         Me.Albero.BeginUpdate()
+        Try
         '---------------------------------------------
         NomeServer = NodoPadre.Tag.NomeServer
         '---------------------------------------------
@@ -230,11 +231,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 If Not ErroreAperturaConnessione Then
                     With MyDataReader
                         If .HasRows Then
-                            ' conta is also the counter of the For loop further down, so after
-                            ' each scan of existing children it holds the child count of
-                            ' NodoPadre, not the number of rows read. The bar then continues from
-                            ' that value. For example, with 5 children already present, the next
-                            ' row sets the bar to 6.
+                            ' conta counts only the rows read, and the bar follows it.
                             Do While .Read()
                                 If UsaProgressBar Then
                                     ' Aggiorno la ProgressBar
@@ -288,7 +285,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     ' ----------------------------------------------------------------------------
                                     ' Controlliamo all'interno del nodo se esiste già al posto di accodarlo 
                                     ' ----------------------------------------------------------------------------
-                                    For conta = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For contaFigli As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' prendo in esame il secondo nodo
                                         '---------------------------------
                                         If CType(ChildNode.Tag.SIDGruppoSupporto, Guid) = SIDGruppoSupporto Then
@@ -303,7 +300,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                             NuovoNodo.Text = DescrizioneGruppoSupporto
                                         End If
                                         ChildNode = ChildNode.NextNode
-                                    Next conta
+                                    Next contaFigli
                                     ' Non ho trovato il Record nell'elenco, quindi, aggiungo il nuovo nodo
                                     '----------------------------------------------------------------------
                                     If Not TrovatoGiaInElenco Then
@@ -365,6 +362,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 MsgBoxStyle.OkOnly, My.Resources.Attenzione _
                 )
         End If
+        Finally
+        If Connessione IsNot Nothing Then Connessione.Close()
         ' The bar is hidden only when this method showed it. The flag is False when the control is
         ' absent or the connection failed.
         If UsaProgressBar Then
@@ -376,6 +375,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         Me.Albero.EndUpdate()
         '---------------------------------------------
         Me.Albero.Cursor = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>
