@@ -233,7 +233,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
                                 Else
 
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' The children were cleared above, so a match here can
                                         ' only be a node added earlier in this same read. A
                                         ' repeated SIDOperatore therefore updates that node's
