@@ -339,7 +339,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                 Else
 
                                     'Cicla coi nodi dell'albero
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         'Verifica se c'è già il nodo relativo
                                         If nodoCorrente.Tag.StringaSIDOperatoreNT = BinaryToSQLString(SIDOperatoreNT) Then
@@ -356,7 +356,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                         'Visita il nodo successivo
                                         nodoCorrente = nodoCorrente.NextNode
 
-                                    Next i
+                                    Next j
 
                                     'Verifica se non è stato trovato nell'albero
                                     If Trovato = False Then
