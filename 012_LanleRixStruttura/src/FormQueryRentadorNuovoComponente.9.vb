@@ -241,7 +241,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     ' The scan follows NextNode from FirstNode and does not stop
                                     ' at a match. Every sibling with this SIDFlag1 gets the new
                                     ' description, and NodoFiglio ends on the last one.
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' Tags are read late-bound, so every child already under
                                         ' NodoPadre must expose SIDFlag1. The GUIDs are compared
@@ -671,7 +671,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
                                     ' The scan does not stop at a match. Every sibling with this
                                     ' SIDFlag2 is renamed, and NodoFiglio ends on the last match.
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' Every existing child of NodoPadre must expose SIDFlag2
                                         ' on its Tag for this late-bound read.
