@@ -370,7 +370,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
                                     ' SID, not the text. With children at indexes 0 to 4 it runs 5
                                     ' times. It does not stop at the first match, so all matching
                                     ' nodes are renamed and Figlio ends on the last one.
-                                    For IndiceTastoBottoneSblocco = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCiclo.Tag.SIDOrganizzazione.ToString = SIDOrganizzazione.ToString Then
                                             TrovatoFiglio = True
                                             Figlio = NodoCiclo
