@@ -3,9 +3,9 @@ Public Class FormScegliTipoPostazione301
     Private StringaRicercaInterno As String = ""
     ''' <summary>
     ''' Closing the window from the title bar runs neither button handler, so the caller then gets
-    ''' 0, the same as choosing a plain workstation.
+    ''' -1, the same as pressing Annulla.
     ''' </summary>
-    Private ValoreRitorno As Integer = 0
+    Private ValoreRitorno As Integer = -1
     Private Icone_internal As New LanleRix.IconeHardware.Icone
 
     Public Function ShowDialogConDati() As Integer
