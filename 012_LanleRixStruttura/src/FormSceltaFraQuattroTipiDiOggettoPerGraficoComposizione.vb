@@ -19,6 +19,8 @@ Public Class FormSceltaFraQuattroTipiDiOggettoPerGraficoComposizione
         'configura il bottone 4
         ConfiguraBottone(4, TipoOggetto4_internal)
 
+        ValoreRitorno_internal = TipoOggettoComposizione.NESSUNO
+
         ' Blocks until a click handler or the window's close box closes the form; the choice is
         ' read only after that.
         ShowDialog()
