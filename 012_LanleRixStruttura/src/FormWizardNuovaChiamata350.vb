@@ -65,7 +65,7 @@ Public Class FormWizardNuovaChiamata350
     ''' </summary>
     Private Sub WizardNuovaChiamata350_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If SwValoriModificati_internal = True Then
-            If (MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes) Then
+            If (MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes) Then
                 e.Cancel = False
             Else
                 e.Cancel = True
