@@ -51,6 +51,7 @@ Partial Public Class Asset
             Err1 = ex.Message
         End Try
         If Errore = False Then
+            Try
             ' The query text is fixed and takes no input, so it needs no parameters.
             SQLQuery = "Select NomeServerConnettore, NomeServizioNT"
             SQLQuery = SQLQuery & " from AggiornamentoConnettori"
@@ -349,9 +350,11 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONNETTORE_VIETATO)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONNETTORE_VIETATO)
             End If
+            Finally
             ' The connection is closed after a successful query and after a failed one. When Open
             ' failed it was never opened, so that path skips this line.
             CnDB.Close()
+            End Try
         Else
             ' If the connection cannot be opened, only a message box appears and no node is added
             ' to the tree.
