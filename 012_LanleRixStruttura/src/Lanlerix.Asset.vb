@@ -81,6 +81,7 @@ Partial Public Class Asset
         Dim SidContratto As System.Guid
         Dim DescrizioneContratto As String
         Dim SwAperturaNodiContratto As Boolean
+        Try
         ' A failed Open skips every query and adds no nodes. The exception message is shown in
         ' a message box instead of an access-denied node.
         Try
@@ -793,6 +794,11 @@ Partial Public Class Asset
             ' The exception text from Open is appended after the localized prefix.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not DataReaderSql Is Nothing Then
+            DataReaderSql.Close()
+        End If
+        ConnessioneSql.Close()
         ' The bar is hidden only if this call showed it. SwAperturaNodiContratto is True only
         ' when a progress bar exists and the connection opened.
         If SwAperturaNodiContratto Then
@@ -801,6 +807,7 @@ Partial Public Class Asset
         Call Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
 
     End Sub
