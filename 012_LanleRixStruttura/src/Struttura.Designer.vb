@@ -90,7 +90,6 @@ Partial Class FormProprietàOrganizzazione250
         '
         'ButtonHelp
         '
-        Me.ButtonHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
         resources.ApplyResources(Me.ButtonHelp, "ButtonHelp")
         Me.ButtonHelp.Name = "ButtonHelp"
         '
