@@ -246,6 +246,10 @@ Public Class FormOperatoriProprietàOperatore350
 
                 Sc.Close()
 
+            Else
+                MsgBox(TestoErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Me.Close()
+
             End If ' If Errore = False Then             
 
         End If
