@@ -287,7 +287,11 @@ Public Class FormProprietàOrganizzazione250
                     If .HasRows Then
                         .Read()
                         DescrizioneOrganizzazione = Trim(.GetString(0))
-                        LoginOperatore = Trim(.GetString(1))
+                        Try
+                            LoginOperatore = Trim(.GetString(1))
+                        Catch ex As Exception
+                            LoginOperatore = "---\---"
+                        End Try
                         DataModifica = .GetDateTime(2)
                     End If
                 End With
@@ -414,6 +418,7 @@ Public Class FormProprietàOrganizzazione250
             ImageComboModuliStampaChiamate.SelectedIndex = 0
             ImageComboModuliStampaChiamate.Enabled = False
         End If
+        CnSQL.Close()
 
     End Sub
 
