@@ -89,11 +89,12 @@ Public Class FormProprietàConnettorePianificazione
         Else
             Try
 
-                ' Builds text such as "08.30" and parses it with the current culture. If parsing
-                ' fails the caller gets Nothing, which is DateTime.MinValue.
-                OraInizio = CDate(Me.ComboBoxOre.Text & "." & Me.ComboBoxMinuti.Text)
+                ' Builds the time from the hour and minute texts. If they cannot be read the caller
+                ' gets Nothing, which is DateTime.MinValue, and the result is False.
+                OraInizio = New DateTime(1, 1, 1, CInt(Me.ComboBoxOre.Text), CInt(Me.ComboBoxMinuti.Text), 0)
             Catch ex As Exception
                 OraInizio = Nothing
+                ValoreRitorno = False
             End Try
         End If
         ' The designer limits the value to 0–1440 (24 × 60 minutes), which fits in Int16.
