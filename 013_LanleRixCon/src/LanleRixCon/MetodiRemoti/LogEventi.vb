@@ -178,8 +178,8 @@ Public Class LogEventi
       ScriviRigaLog = Not MySP.ErroreProcedura
     End If
 
-    ' SwScriviComunque also writes to the event log under the SQL-only levels.
-    If SWScriviSistema Or SwScriviComunque Then
+    ' The event log is written only when the configured level includes it.
+    If SWScriviSistema Then
       EventLog.WriteEntry(StringaRiga, TipoLogEventiWin)
     End If
 
