@@ -110,6 +110,7 @@ Partial Public Class Metodi
                     ' because the run's own log is built from these settings. The run does not
                     ' start.
                     System.Diagnostics.EventLog.WriteEntry(My.Resources.LanleRix_Connector, My.Resources.Impossibile_leggere_i_parametri_di_configurazione_del_connettore_Il_processo_di_aggiornamento_richiesto_non_può_essere_eseguito, EventLogEntryType.Error)
+                    SwServizioAggiornamentoInEsecuzione = False
                     Exit Sub
                 Else
                     'Determino le impostazioni legate alla lingua
@@ -117,6 +118,7 @@ Partial Public Class Metodi
                         'Se non sono state configurate impostazioni relative alla lingua del log eventi e della data, imposto il default italiano
                         Thread.CurrentThread.CurrentUICulture = New CultureInfo("it-IT")
                         Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
+                        CultureParam = New CultureInfo("it-IT")
                     Else
                         'Altrimenti imposto l'interfaccia utente e l'area locale scelta
                         Thread.CurrentThread.CurrentUICulture = CultureParam
@@ -478,6 +480,7 @@ Partial Public Class Metodi
                                                                                         'L'utente non è locale e non è di dominio
                                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Il_file_contiene_un_amministratore_locale_di_tipo_imprevisto & ": (" & NomeAmministratore & ")"
                                                                                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
+                                                                                        Continue For
                                                                                     Case 4
                                                                                         'L'utente è di tipo reale con prefisso
                                                                                         MacchinaDiDominio = ListaParoleAmministratore(2)
@@ -490,6 +493,7 @@ Partial Public Class Metodi
                                                                                         'In tutti gli altri casi esplodono oppure esce un utente di tipo imprevisto
                                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Il_file_contiene_un_amministratore_locale_di_tipo_imprevisto & ": (" & NomeAmministratore & ")"
                                                                                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
+                                                                                        Continue For
                                                                                 End Select
                                                                                 Dim Amministratore As New OggettoHardwareAmministratoreLocale(TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO, SIDOrganizzazioneLimite, ModuloFunzioni.GUID_NULLO, MacchinaDiDominio, UtenteDiDominio)
                                                                                 oggetto.AggiungiAmministratoreLocale(Amministratore)
@@ -742,6 +746,7 @@ Partial Public Class Metodi
                                                                     'Informazioni multiprocessore
                                                                     Try
                                                                         If Nodo.Item(XML_NODE_NAME_LISTA_PROCESSORI).IsEmpty = True Then
+                                                                            SwBloccoProcessori = True
                                                                             RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Il_tag_XML_è_vuoto & ": <" & XML_NODE_NAME_LISTA_PROCESSORI & ">"
                                                                             LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
                                                                         Else
