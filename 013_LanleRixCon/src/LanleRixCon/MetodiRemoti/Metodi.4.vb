@@ -62,7 +62,9 @@ Partial Public Class Metodi
         Try
             ' Read methods pass False to both ChiaveLocalMachineSoftware32Bit and OpenSubKey, and
             ' write methods pass True to both. Keep the two flags in step.
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(False)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            End Using
         Catch ex As Exception
             SwErrore = True
             ' DescrizioneErroreMetodo is set only when opening the key throws, not when a value
@@ -82,6 +84,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErrore = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             If Not SwErrore Then
 
@@ -143,7 +146,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento, True)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento, True)
+            End Using
         Catch ex As Exception
             SwErroreLettura = True
         End Try
@@ -157,7 +162,9 @@ Partial Public Class Metodi
                     ' Only the schedule writer creates its key when it is absent. The methods that
                     ' write to the main connector key never create it. When that key is missing,
                     ' the write fails and a FALLITA status is returned.
-                    regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).CreateSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento)
+                    Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                        regKey = chiaveBase.CreateSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento)
+                    End Using
                 Catch ex As Exception
                     SwErroreScrittura = True
                 End Try
@@ -188,6 +195,7 @@ Partial Public Class Metodi
                 Catch ex As Exception
                     SwErroreScrittura = True
                 End Try
+                If regKey IsNot Nothing Then regKey.Close()
 
                 'Se non si è verificato un errore restituisce l'esito positivo
                 If Not SwErroreScrittura Then
@@ -231,7 +239,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento, False)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(False)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon_Aggiornamento, False)
+            End Using
         Catch ex As Exception
             SwErrore = True
         End Try
@@ -275,6 +285,7 @@ Partial Public Class Metodi
                     ACSwDom = False
 
                 End Try
+                regKey.Close()
 
             Else
                 'Impostazione Variabili in caso di Errore
@@ -350,7 +361,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            End Using
         Catch ex As Exception
             SwErroreLettura = True
         End Try
@@ -378,6 +391,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErroreScrittura = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             'Se non si è verificato un errore restituisce l'esito positivo
             If Not SwErroreScrittura Then
@@ -405,7 +419,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            End Using
         Catch ex As Exception
             SwErroreLettura = True
         End Try
@@ -419,6 +435,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErroreScrittura = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             'Se non si è verificato un errore restituisce l'esito positivo
             If Not SwErroreScrittura Then
@@ -446,7 +463,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(False)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            End Using
         Catch ex As Exception
             SwErrore = True
             Me.DescrizioneErroreMetodo = ex.Message
@@ -462,6 +481,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErrore = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             If Not SwErrore Then
                 Return ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA
@@ -494,7 +514,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(False)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            End Using
         Catch ex As Exception
             SwErrore = True
             Me.DescrizioneErroreMetodo = ex.Message
@@ -526,6 +548,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SleepThreadTO = Me.VALORE_MINIMO_SLEEPTHREAD_TIME_OUT
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             If Not SwErrore Then
                 Return ReturnGestioneInformazioniAvanzate.LETTURA_INFORMAZIONI_ESEGUITA
@@ -568,7 +591,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            End Using
         Catch ex As Exception
             SwErroreLettura = True
         End Try
@@ -582,6 +607,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErroreScrittura = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             'Se non si è verificato un errore restituisce l'esito positivo
             If Not SwErroreScrittura Then
@@ -610,7 +636,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(False)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+            End Using
         Catch ex As Exception
             SwErrore = True
             Me.DescrizioneErroreMetodo = ex.Message
@@ -626,6 +654,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErrore = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             If Not SwErrore Then
                 Esito = ReturnGestioneTipoAggiornamento.LETTURA_TIPO_AGGIORNAMENTO_ESEGUITA
@@ -669,7 +698,9 @@ Partial Public Class Metodi
 
         'Lettura della chiave
         Try
-            regKey = chiavi.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            Using chiaveBase As RegistryKey = chiavi.ChiaveLocalMachineSoftware32Bit(True)
+                regKey = chiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            End Using
         Catch ex As Exception
             SwErroreLettura = True
         End Try
@@ -710,6 +741,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErroreScrittura = True
             End Try
+            If regKey IsNot Nothing Then regKey.Close()
 
             'Se non si è verificato un errore restituisce l'esito positivo
             If Not SwErroreScrittura Then
