@@ -162,9 +162,9 @@ Partial Public Class Metodi
         End Try
         If Not SwErrore Then
             'LETTURA DEL VALORE DELLA CHIAVE DI REGISTRO RELATIVA AL TIPO AGGIORNAMENTO
-            CodiceTipoAggiornamento = KeyLanleRixConnector.GetValue(Me.REGISTRY_VALUE_TipoAggiornamento)
             'SELEZIONE DEL VALORE TROVATO NEL REGISTRO
             Try
+                CodiceTipoAggiornamento = KeyLanleRixConnector.GetValue(Me.REGISTRY_VALUE_TipoAggiornamento)
                 ' A stored code matching neither case leaves TipoAggiornamentoImpostato as the
                 ' caller passed it, and no error is raised.
                 Select Case CodiceTipoAggiornamento
@@ -306,9 +306,9 @@ Partial Public Class Metodi
         End Try
         If Not SwErrore Then
             'LETTURA DEL VALORE DELLA CHIAVE DI REGISTRO RELATIVA AL TIPO AGGIORNAMENTO
-            CodiceTipoAggiornamento = KeyLanleRixConnector.GetValue(Me.REGISTRY_VALUE_TipoAggiornamento)
             'SELEZIONE DEL VALORE TROVATO NEL REGISTRO
             Try
+                CodiceTipoAggiornamento = KeyLanleRixConnector.GetValue(Me.REGISTRY_VALUE_TipoAggiornamento)
                 Select Case CodiceTipoAggiornamento
                     Case TipoAggiornamento.AGGIORNA_NET_BIOS
                         TipoAggiornamentoImpostato = TipoAggiornamento.AGGIORNA_NET_BIOS
@@ -506,6 +506,8 @@ Partial Public Class Metodi
                 Else
                     Return ReturnGestioneDataShare.LETTURA_VALORE_DEFAULT_DATASHARE_FALLITA
                 End If
+            Else
+                Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
         Else
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
@@ -596,6 +598,8 @@ Partial Public Class Metodi
                 Else
                     Return ReturnGestioneDataShare.ELIMINAZIONE_VALORE_DATASHARE_FALLITA
                 End If
+            Else
+                Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
         Else
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
@@ -669,14 +673,16 @@ Partial Public Class Metodi
                     'PRELIEVO DEL PRIMO VALORE DI SHARE TROVATO
                     Try
                         Share = KeyLanleRixConDataShares.GetValueNames()(IndiceShare).ToString
+                    Catch ex As IndexOutOfRangeException
+                        Share = Nothing
                     Catch ex As Exception
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
-                        ' Names are re-read on every pass. The loop stops only when the index runs
-                        ' past the last name, throws, and sets SwErrore. After a full scan,
-                        ' SwErrore is therefore always True. An empty key throws on the first read
-                        ' and skips the loop.
+                        ' Names are re-read on every pass. The loop stops when the index runs
+                        ' past the last name, which sets Share to Nothing. Any other exception
+                        ' sets SwErrore. An empty key gives Nothing on the first read and skips
+                        ' the loop.
                         While Not (Share Is Nothing) And Not SwErrore
                             If UCase(Trim(Share)) = UCase(Trim(StringaShareOld)) Then
                                 SwShareOldTrovata = True
@@ -688,14 +694,15 @@ Partial Public Class Metodi
                             IndiceShare += 1
                             Try
                                 Share = KeyLanleRixConDataShares.GetValueNames()(IndiceShare).ToString
+                            Catch ex As IndexOutOfRangeException
+                                Share = Nothing
                             Catch ex As Exception
                                 SwErrore = True
                             End Try
                         End While
                     End If
-                    ' Because the scan always ends with SwErrore True, this passes only when the
-                    ' old name was found. An old name that is absent returns
-                    ' LETTURA_VALORE_DATASHARE_FALLITA.
+                    ' This passes when the scan completed or the old name was found. A completed
+                    ' scan without the old name returns VALORE_DATASHARE_NON_PRESENTE.
                     If Not SwErrore Or SwShareOldTrovata Then
                         'VERIFICA ESISTENZA CHIAVE DI REGISTRO CON LA NEW SHARE
                         If SwShareOldTrovata Then
