@@ -123,7 +123,7 @@ Namespace LanleRixCon.MetodiRemoti
                 End If
 
                 'Stabilisco i formati data internazionali da utilizzare nelle stampe
-                With gCiInfo.DateTimeFormat
+                With System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat
                     Dim FormatoCorto As String = .ShortDatePattern
                     Dim FormatoLungo As String = .LongDatePattern
                     Dim FormatoCortoConOra As String = .ShortDatePattern & " - " & .ShortTimePattern
@@ -483,6 +483,9 @@ Namespace LanleRixCon.MetodiRemoti
                                                                     ErroriGenerazioneScript = True
                                                                     MessaggioErrore = "(LXLcl) " & My.Resources.Errore_durante_la_creazione_del_file_eseguibile_di_script_per_il_supporto_locale_Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message
                                                                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
+                                                                    If Not StreamLettura Is Nothing Then StreamLettura.Close()
+                                                                    If Not StreamScriptLocaleLettura Is Nothing Then StreamScriptLocaleLettura.Close()
+                                                                    If Not StreamKiXtartLettura Is Nothing Then StreamKiXtartLettura.Close()
                                                                 End Try
 
                                                                 'Creo l'eseguibile di script
@@ -751,6 +754,9 @@ Namespace LanleRixCon.MetodiRemoti
                                                                                 ErroriGenerazioneScript = True
                                                                                 MessaggioErrore = "(LXLcl) " & My.Resources.Errore_durante_la_creazione_del_file_eseguibile_di_script_per_il_supporto_locale_Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message
                                                                                 LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
+                                                                                If Not StreamLettura Is Nothing Then StreamLettura.Close()
+                                                                                If Not StreamSourceScriptLocaleLettura Is Nothing Then StreamSourceScriptLocaleLettura.Close()
+                                                                                If Not StreamKiXtartLettura Is Nothing Then StreamKiXtartLettura.Close()
 
                                                                             End Try
 
@@ -1046,11 +1052,10 @@ Namespace LanleRixCon.MetodiRemoti
                                                         SWScript.WriteLine("NEXT")
                                                         SWScript.WriteLine("$IndirizzoIP = '$IP1.$IP2.$IP3.$IP4'")
 
-                                                        ' Only the first collected site is tested here. When
-                                                        ' its Ip1 is 0, the network script gets neither the
-                                                        ' default $ReteOutput line nor the SELECT block,
-                                                        ' even if a later site set SitoValidoTrovato.
-                                                        If ShareSiti(0).Sito.Ip1 <> 0 Then
+                                                        ' At least one collected site has a nonzero Ip1
+                                                        ' here, so the network script always gets the
+                                                        ' default $ReteOutput line and the SELECT block.
+                                                        If SitoValidoTrovato Then
 
                                                             'Impostazione della variabile ReteOutput sulla share di default
                                                             'Se la share di default non è disponibile uso la share del primo sito
@@ -1129,10 +1134,13 @@ Namespace LanleRixCon.MetodiRemoti
                                                                 ErroriGenerazioneScript = True
                                                                 MessaggioErrore = "(LX) " & My.Resources.Errore_durante_la_creazione_del_file_eseguibile_di_script_Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message
                                                                 LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
+                                                                If Not StreamLettura Is Nothing Then StreamLettura.Close()
+                                                                If Not StreamScriptLettura Is Nothing Then StreamScriptLettura.Close()
+                                                                If Not StreamKiXtartLettura Is Nothing Then StreamKiXtartLettura.Close()
                                                             End Try
 
                                                             'Creo l'eseguibile di script
-                                                            If Not ErroriGenerazioneScript Then
+                                                            If Not FileServiceScriptExe Then
 
                                                                 ' The network executable uses the same three-block
                                                                 ' layout as the local one: launcher, separator, .kix
@@ -1502,7 +1510,7 @@ Namespace LanleRixCon.MetodiRemoti
                                                                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                                                                     End If
 
-                                                                    If Not ErroriGenerazioneScript Then
+                                                                    If Not FileServiceScriptExe Then
 
                                                                         ' All four files are opened together. Any failure
                                                                         ' leaves the network executable unbuilt and
@@ -1521,10 +1529,13 @@ Namespace LanleRixCon.MetodiRemoti
                                                                             ErroriGenerazioneScript = True
                                                                             MessaggioErrore = "(LX) " & My.Resources.Errore_durante_la_creazione_del_file_eseguibile_di_script_Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message
                                                                             LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
+                                                                            If Not StreamLettura Is Nothing Then StreamLettura.Close()
+                                                                            If Not StreamSourceScriptLettura Is Nothing Then StreamSourceScriptLettura.Close()
+                                                                            If Not StreamKiXtartLettura Is Nothing Then StreamKiXtartLettura.Close()
                                                                         End Try
 
                                                                         'Creo l'eseguibile di script
-                                                                        If Not ErroriGenerazioneScript Then
+                                                                        If Not FileServiceScriptExe Then
 
                                                                             ' The network executable layout is launcher,
                                                                             ' separator, compiled .kx, separator, interpreter.
