@@ -60,7 +60,7 @@ Namespace LanleRixCon.MetodiRemoti
             Dim SwErroriLetturaFile As Boolean = False
             Dim sMessaggioErroreLettura As String = ""
             Dim sNomeFileXMLSuCartellaCondivisa As String = ""
-            Dim fsr As System.IO.StreamReader
+            Dim fsr As System.IO.StreamReader = Nothing
             Dim reader As XmlTextReader
             Dim xmlNodoOggetto As XmlNode
             Dim oOggettoHardware As LanleRix.StoredProcedures.OggettoHardware
@@ -88,6 +88,7 @@ Namespace LanleRixCon.MetodiRemoti
                     If Not (oCR.LeggiChiaveLMGarbevoConnettoriLanleRixCon(Server, Database, Autenticazione, Porta, Pacchetto, Cultura)) Then
                         'se non riesco a leggere i valori nel registry aggiorno l'event log e poi esco
                         EventLog.WriteEntry(My.Resources.LanleRix_Connector, My.Resources.Impossibile_leggere_i_parametri_di_configurazione_del_connettore_Il_processo_di_aggiornamento_richiesto_non_può_essere_eseguito, EventLogEntryType.Error)
+                        Me.SwServizioAggiornamentoInEsecuzione = False
                         Exit Try
                     End If
                     ' Recreated after the registry read, so that the authentication value read
@@ -632,12 +633,12 @@ Namespace LanleRixCon.MetodiRemoti
                                                                 Try
                                                                     ' When this succeeds, NumeroVCPU takes the Numero
                                                                     ' attribute of CPU2. When CPU2 or its attribute is
-                                                                    ' missing, it becomes 0, replacing the 1 set above.
+                                                                    ' missing, it stays 1, as set above.
                                                                     ' A processor list that can be read replaces it
                                                                     ' again further down.
                                                                     oOggettoHardware.NumeroVCPU = xmlNodoOggetto.Item("CPU2").Attributes("Numero").Value
                                                                 Catch ex As Exception
-                                                                    oOggettoHardware.NumeroVCPU = 0
+                                                                    oOggettoHardware.NumeroVCPU = 1
                                                                     sTesto = sNomeFileXMLSuCartellaCondivisa & "->CPU2->Quantity: (" & ex.Message & ")"
                                                                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, sTesto)
                                                                 End Try
@@ -688,14 +689,13 @@ Namespace LanleRixCon.MetodiRemoti
                                                                         ' comment nodes in the list do not add processors.
                                                                         If XMLNodeCorrente.NodeType = XmlNodeType.Element Then
                                                                             ContatoreProcessoriFisici += 1
-                                                                            ' This loop has no local Try. A processor element
-                                                                            ' that lacks NumberOfCores,
+                                                                            ' A processor element that lacks NumberOfCores,
                                                                             ' NumberOfLogicalProcessors, Name or MaxClockSpeed
-                                                                            ' raises a null reference. That exception ends the
-                                                                            ' whole run through the outer handler, and the
-                                                                            ' current file is neither deleted nor moved. A count
-                                                                            ' above the Short range raises an overflow, which
-                                                                            ' has the same effect.
+                                                                            ' raises a null reference. A count above the Short
+                                                                            ' range raises an overflow. Either one marks the
+                                                                            ' file as unreadable, so it goes to the unreadable
+                                                                            ' folder.
+                                                                            Try
                                                                             ContatoreNumeroCore += Val(XMLNodeCorrente.Attributes("NumberOfCores").Value)
                                                                             ContatoreNumeroVCPU += Val(XMLNodeCorrente.Attributes("NumberOfLogicalProcessors").Value)
                                                                             'sovrascriviamo le informazioni relative al processore
@@ -708,6 +708,12 @@ Namespace LanleRixCon.MetodiRemoti
                                                                             'la nomenclatura prevede MaxClockSpeed
                                                                             oOggettoHardware.VelocitàCPU1_LanleRixCon = Val(XMLNodeCorrente.Attributes("MaxClockSpeed").Value)
                                                                             oOggettoHardware.VelocitàCPU2_LanleRixCon = oOggettoHardware.VelocitàCPU1_LanleRixCon
+                                                                            Catch ex As Exception
+                                                                                SwErroreLettura = True
+                                                                                SwErroriLetturaFile = True
+                                                                                sTesto = sNomeFileXMLSuCartellaCondivisa & "->" & XML_NODE_NAME_LISTA_PROCESSORI & ": (" & ex.Message & ")"
+                                                                                Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, sTesto)
+                                                                            End Try
                                                                         End If
                                                                     Next
                                                                     'attribuisco i valori alla classe
@@ -1297,7 +1303,13 @@ Namespace LanleRixCon.MetodiRemoti
 
                 ' Reached by any exception not caught locally, for example a processor element
                 ' with a missing attribute. The stream of the file being read at that moment is
-                ' not closed here.
+                ' closed here.
+                Try
+                    If fsr IsNot Nothing Then
+                        fsr.Close()
+                    End If
+                Catch exClose As Exception
+                End Try
                 sTesto = My.Resources.Il_processo_di_aggiornamento_è_terminato_inaspettatamente_con_il_messaggio + ": " & ex.Message & "."
                 Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, sTesto)
 
