@@ -260,6 +260,9 @@ Partial Public Class Metodi
             Catch ex As Exception
                 ErroreScrittura = True
             End Try
+            If Chiave IsNot Nothing Then
+                Chiave.Close()
+            End If
             If Not ErroreScrittura Then
                 Esito = ReturnGestioneTipoLogging.MODIFICA_TIPO_LOGGING_ESEGUITA
             Else
@@ -294,6 +297,9 @@ Partial Public Class Metodi
             Catch ex As Exception
                 Errore = True
             End Try
+            If Chiave IsNot Nothing Then
+                Chiave.Close()
+            End If
             If Not Errore Then
                 If VersioneRegistry.Build Mod 100 <> 0 Then
                     VersioneRisultato = New Version(VersioneRegistry.Major, VersioneRegistry.Minor, VersioneRegistry.Build \ 100, VersioneRegistry.Build Mod 100)
@@ -330,6 +336,9 @@ Partial Public Class Metodi
                 Errore = True
                 GiorniCL = 1
             End Try
+            If Chiave IsNot Nothing Then
+                Chiave.Close()
+            End If
             ' The retention returned is never below 1 day, the same lower bound ImpostaTipoLogging
             ' applies on write.
             If GiorniCL < 1 Then
@@ -374,6 +383,9 @@ Partial Public Class Metodi
                 Errore = True
                 DefaultCulture = New CultureInfo("it-IT")
             End Try
+            If Chiave IsNot Nothing Then
+                Chiave.Close()
+            End If
             If Not Errore Then
                 Esito = ReturnGestioneDefaultCulture.LETTURA_DEFAULT_CULTURE_ESEGUITA
             Else
@@ -411,6 +423,9 @@ Partial Public Class Metodi
             Catch ex As Exception
                 ErroreScrittura = True
             End Try
+            If Chiave IsNot Nothing Then
+                Chiave.Close()
+            End If
             If Not ErroreScrittura Then
                 Esito = ReturnGestionePianificazione.SCRITTURA_ULTIMA_ESECUZIONE_ESEGUITA
             Else
