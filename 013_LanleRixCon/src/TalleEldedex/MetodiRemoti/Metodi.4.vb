@@ -37,6 +37,7 @@ Partial Public Class Metodi
         Dim IndexShares As Integer
         Dim ShareDati As String = ""
         Dim SwShareNew As Boolean = False, SwShareOld As Boolean = False
+        Dim SwFineElenco As Boolean = False, SwErroreDefault As Boolean = False
 
 
         Dim StringaShareData() As String
@@ -86,6 +87,7 @@ Partial Public Class Metodi
             ShareDati = RegKey_TalleEldedex_DataShares.GetValueNames(IndexShares).ToString
         Catch ex As Exception
             SwErrore = True
+            SwFineElenco = TypeOf ex Is IndexOutOfRangeException
         End Try
 
         ' The scan ends when the index passes the last value name and the array access throws. So
@@ -104,6 +106,7 @@ Partial Public Class Metodi
                 ShareDati = RegKey_TalleEldedex_DataShares.GetValueNames(IndexShares).ToString
             Catch ex As Exception
                 SwErrore = True
+                SwFineElenco = TypeOf ex Is IndexOutOfRangeException
             End Try
         Loop
 
@@ -114,7 +117,7 @@ Partial Public Class Metodi
             SwDefaultShare = True
         End If
 
-        If SwErrore = True And SwShareOld = False Then
+        If SwErrore = True And SwFineElenco = False And SwShareOld = False Then
             Return ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_FALLITA
         End If
 
@@ -154,15 +157,14 @@ Partial Public Class Metodi
                     Try
                         RegKey_TalleEldedex.SetValue(REGISTRY_VALUE_DefaultDataShare, StringaShareNew)
                     Catch ex As Exception
-                        SwErroreCancellazioneValore = True
+                        SwErroreDefault = True
                     End Try
                 End If
 
                 'CREA IL NUOVO VALORE
 
                 If SwErroreCancellazioneValore = False Then
-                    ' The new value is written only when both the delete and the default update
-                    ' succeeded.
+                    ' The new value is written only when the delete succeeded.
                     Try
                         RegKey_TalleEldedex_DataShares.SetValue(StringaShareNew, StringaShareData)
                     Catch ex As Exception
@@ -171,7 +173,7 @@ Partial Public Class Metodi
                     End Try
                 End If
 
-                If SwErroreCancellazioneValore = True Then
+                If SwErroreCancellazioneValore = True Or SwErroreDefault = True Then
                     Return ReturnGestioneDataShare.MODIFICA_VALORE_DATASHARE_FALLITA
                 Else
                     Return ReturnGestioneDataShare.MODIFICA_VALORE_DATASHARE_ESEGUITA
@@ -607,6 +609,7 @@ Partial Public Class Metodi
         Dim IndexShares As Integer
         Dim ShareDati As String = ""
         Dim SwShareNew As Boolean = False, SwShareOld As Boolean = False
+        Dim SwFineElenco As Boolean = False
 
         Dim oChiaveRegistro As New LanleRix.Registry.ChiaviRegistro
 
@@ -645,6 +648,7 @@ Partial Public Class Metodi
             ShareDati = RegKey_TalleEldedex_ScriptShares.GetValueNames(IndexShares).ToString
         Catch ex As Exception
             SwErrore = True
+            SwFineElenco = TypeOf ex Is IndexOutOfRangeException
         End Try
 
         ' As with data shares, the loop ends on the out-of-range exception, so SwErrore is always
@@ -661,10 +665,11 @@ Partial Public Class Metodi
                 ShareDati = RegKey_TalleEldedex_ScriptShares.GetValueNames(IndexShares).ToString
             Catch ex As Exception
                 SwErrore = True
+                SwFineElenco = TypeOf ex Is IndexOutOfRangeException
             End Try
         Loop
 
-        If SwErrore = True And SwShareOld = False Then
+        If SwErrore = True And SwFineElenco = False And SwShareOld = False Then
             Return ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_FALLITO
         End If
 
