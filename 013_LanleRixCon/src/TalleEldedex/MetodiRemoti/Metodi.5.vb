@@ -401,6 +401,7 @@ Namespace LanleRixCon.MetodiRemoti
             Dim NomeChiaveExistOnTarget As Boolean = False
             Dim CopiaValoreSiti As String() = Nothing  'Array di appoggio per valori DataSahre Esistente
             Dim SitoGiaInserito As Boolean = False
+            Dim NomeChiaveTarget As String = StringaShare
             Dim CopiaValoreSitiAppoggio As String() = Nothing  'Array di appoggio per inserimento nuovoi siti
             Dim CopiaSitoAppoggio As SitoAggiornamento
             Dim ValoreDuplicatiServerConflicts As New SortedList
@@ -440,6 +441,7 @@ Namespace LanleRixCon.MetodiRemoti
                         If UCase(Trim(NomeChiaveExist)) = UCase(Trim(StringaShare)) Then
                             NomeChiaveExistOnTarget = True
                             CopiaValoreSitiAppoggio = CopiaValoreSiti
+                            NomeChiaveTarget = NomeChiaveExist
                         End If
 
                         ' Every share is searched, not only the target one. A site key may appear
@@ -488,7 +490,7 @@ Namespace LanleRixCon.MetodiRemoti
                             Next
 
                             Try
-                                ChiaveStrutturaDataShare.SetValue(StringaShare, NuovoVettoreSiti)
+                                ChiaveStrutturaDataShare.SetValue(NomeChiaveTarget, NuovoVettoreSiti)
                             Catch ex As Exception
                                 ErroreDurantePrescansione = True
                             End Try
@@ -578,6 +580,7 @@ Namespace LanleRixCon.MetodiRemoti
                         If UCase(Trim(NomeChiaveExist)) = UCase(Trim(StringaShare)) Then
                             NomeChiaveExistOnTarget = True
                             CopiaValoreSitiAppoggio = CopiaValoreSiti
+                            StringaShare = NomeChiaveExist
 
                             For IndiceSito = 0 To CopiaValoreSiti.Length - 1
                                 CopiaSitoAppoggio = New SitoAggiornamento(CopiaValoreSiti(IndiceSito))
@@ -655,7 +658,7 @@ Namespace LanleRixCon.MetodiRemoti
 
                         'SECONDO BLOCCO if: sito equivalente gia' presente viene comunque eseguita la modifica per mantenere allineato server e SoureReplicationHistory 
 
-                    ElseIf NomeChiaveExistOnTarget And SitoTrovato And StringaShareGiaInserita = StringaShare And PosizioneSitoGiaInserito = PosizioneSito Then
+                    ElseIf NomeChiaveExistOnTarget And SitoTrovato And UCase(Trim(StringaShareGiaInserita)) = UCase(Trim(StringaShare)) And PosizioneSitoGiaInserito = PosizioneSito Then
 
                         CopiaValoreSitiAppoggio(PosizioneSito) = NuovoSito.ToString
 
