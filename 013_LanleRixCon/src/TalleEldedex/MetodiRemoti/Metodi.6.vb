@@ -422,8 +422,8 @@ Namespace LanleRixCon.MetodiRemoti
             ' and closing tag, and written with one WRITELINE. Each piece carries its own
             ' $FineLinea, because KiXtart WRITELINE adds no line end.
             FileDiTesto.WriteLine("        $StringaInterfaccia = " + Chr(34) + "    <" + XML_NODE_NAME_LISTA_SCHEDE_DI_RETE_SCHEDA_DI_RETE + Chr(34))
-            FileDiTesto.WriteLine("        $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + " Description=" + Chr(34) + " + " + "$Apici" + " + " + "$RecordWMI.Description" + " + " + "$Apici")
-            FileDiTesto.WriteLine("        $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + " MACAddress=" + Chr(34) + " + " + "$Apici" + " + " + "$RecordWMI.MACAddress" + " + " + "$Apici")
+            FileDiTesto.WriteLine("        $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + " Description=" + Chr(34) + " + " + "$Apici" + " + " + "StringaCodificata($RecordWMI.Description, $CodificaFileXML)" + " + " + "$Apici")
+            FileDiTesto.WriteLine("        $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + " MACAddress=" + Chr(34) + " + " + "$Apici" + " + " + "StringaCodificata($RecordWMI.MACAddress, $CodificaFileXML)" + " + " + "$Apici")
             FileDiTesto.WriteLine("        $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + ">" + Chr(34) + " + " + "$FineLinea")
             FileDiTesto.WriteLine("        FOR EACH $IndirizzoIP IN $RecordWMI.IPAddress")
             FileDiTesto.WriteLine("          $StringaInterfaccia = $StringaInterfaccia + " + Chr(34) + "      <" + XML_NODE_NAME_LISTA_SCHEDE_DI_RETE_SCHEDA_DI_RETE_INDIRIZZO_IP + ">" + Chr(34) + " + " + "$IndirizzoIP" + " + " + Chr(34) + "</" + XML_NODE_NAME_LISTA_SCHEDE_DI_RETE_SCHEDA_DI_RETE_INDIRIZZO_IP + ">" + Chr(34) + " + " + "$FineLinea")
