@@ -143,7 +143,7 @@ Partial Public Class Metodi
                 Case -10 'Diritti insufficienti per aggiornare l'oggetto
                     AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_PRESENTE_NEL_CONTESTO_MA_NON_ABILITATO_PER_AGGIORNAMENTO
                     If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + _
+                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + _
                                                                               OggettoHardware.DominioWorkgroup + "\" + _
                                                                               OggettoHardware.NomeNetBIOS + " " + _
                                                                               My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto + _
@@ -162,7 +162,7 @@ Partial Public Class Metodi
                 Case -9
                     AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_UNICO_NEL_CONTESTO
                     If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
+                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                     OggettoHardware.NomeNetBIOS + " " + _
                                     My.Resources.non_è_unico_nel_contesto_di_aggiornamento + _
                                     "."
@@ -178,7 +178,7 @@ Partial Public Class Metodi
                 Case -8
                     AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_NON_PRESENTE_NEL_CONTESTO
                     If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
+                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                      OggettoHardware.NomeNetBIOS + " " + _
                                      My.Resources.non_è_presente_nel_contesto_di_aggiornamento + _
                                      "."
@@ -195,7 +195,7 @@ Partial Public Class Metodi
                 Case -7
                     AggiornaInformazioniNelDatabase250 = LanleRixCon.MetodiRemoti.ReturnGestioneAggiornamento.OGGETTO_SENZA_REQUISITI_DEL_CONTESTO
                     If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + OggettoHardware.DominioWorkgroup + "\" + _
+                        StringaLog = NomeFileTesto + "->" + My.Resources.L_oggetto + " " + OggettoHardware.DominioWorkgroup + "\" + _
                                 OggettoHardware.NomeNetBIOS + " " + _
                                 My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto + _
                                 "."
@@ -352,6 +352,7 @@ Partial Public Class Metodi
                 SqlConnessione.Open()
             Catch ex As Exception
                 ErroreDBStringaConnessione = True
+                TestoErroreDB = ex.Message
                 StringaLog = ex.Message
                 LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, _
                     StringaLog, _
@@ -407,6 +408,7 @@ Partial Public Class Metodi
                     SqlDataReader = SqlComando.ExecuteReader()
                 Catch ex As Exception
                     ErroreDBComando = True
+                    TestoErroreDB = ex.Message
                     StringaLog = ex.Message
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, _
                         StringaLog, _
