@@ -44,8 +44,8 @@ Module AAA_Funzioni_Visual_Basic_Chiamate
         MyComando.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata)
 
         Try
-            ' A failure here is not rethrown. The message goes to the client through the pipe, and
-            ' the function returns the default value of StatusChiamata.
+            ' On a failure here the message goes to the client through the pipe, and the error is
+            ' then passed on to the caller.
             MyDataReader = MyComando.ExecuteReader()
         Catch ErroreEsecuzioneOperazione As Exception
             'se opero con una transazione ricordarsi di fare il rollback della 
@@ -53,6 +53,7 @@ Module AAA_Funzioni_Visual_Basic_Chiamate
             IsErrore = True      'imposto il flag per l'uscita anticipata dal ciclo 
             StringaDiErrore = ErroreEsecuzioneOperazione.Message & " (LeggiStatoChiamata - 0001)"
             MySPPipe.Send(StringaDiErrore.ToString())
+            Throw
         End Try
 
         If IsErrore = False Then
@@ -69,7 +70,7 @@ Module AAA_Funzioni_Visual_Basic_Chiamate
 
         End If
 
-        ' With no row or after an error, the return variable still holds the default of
+        ' With no row, the return variable still holds the default of
         ' StatusChiamata.
         Return LeggiStatoChiamata
 
