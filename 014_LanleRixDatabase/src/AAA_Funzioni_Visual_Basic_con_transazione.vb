@@ -38,14 +38,15 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
         ' command on a connection that has a pending local transaction unless Transaction is set.
         COMMAND.Transaction = TransazioneCorrente
 
-        ' A failing query is reported only through the pipe. The caller then gets StatusChiamata's
-        ' default value and cannot tell it apart from a real status.
+        ' A failing query is reported through the pipe and then raised to the caller as an
+        ' exception, so no status value is returned for it.
         Try
             rdr = COMMAND.ExecuteReader()
         Catch ex As Exception
             ErroreRiscontrato = True
             StringaErrore = ex.Message & " (LeggiStatoChiamata - 0001)"
             pipe.Send(StringaErrore.ToString)
+            Throw
         End Try
 
         If ErroreRiscontrato = False Then
@@ -119,10 +120,11 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
             Catch ex As Exception
                 ErroreRiscontrato = True
                 StringaErrore = ex.Message & " (ControllaDipendenzaRicorsivaFraChiamate - 0001)"
+                Throw New Exception(StringaErrore, ex)
             End Try
 
-            ' When the query fails, the result stays False and the error text is kept only in a
-            ' local variable, so the caller sees it as "not dependent".
+            ' When the query fails, the error is raised to the caller with the text built above,
+            ' so a failure is never read as "not dependent".
             If ErroreRiscontrato = False Then
                 With LeggitoreDati
                     If .HasRows Then
@@ -221,6 +223,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
         Catch ex As Exception
             ErroreRiscontrato = True
             StringaErrore = ex.Message & " (ControllaDipendenzaDirettaFraChiamate - 0001)"
+            Throw New Exception(StringaErrore, ex)
         End Try
 
         If ErroreRiscontrato = False Then
@@ -1305,6 +1308,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                                         COMMAND.ExecuteNonQuery()
                                     Catch ex As Exception
                                         ErroreRiscontrato = True
+                                        ImpostazioneFallita = True
                                         StringaErrore = "[TutteLeMieChiamateInLavorazioneArrestaLavorazione - " & Right("0000" & ContatoreControlloCambiamento.ToString, 4) & "] - " & ex.Message
                                         pipe.Send(StringaErrore.ToString)
                                     End Try
@@ -1454,7 +1458,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
         Dim IndirizziTO() As String
         Dim IndirizziCC() As String
         Dim IndirizziCCN() As String
-        Dim SMTPClient As System.Net.Mail.SmtpClient
+        Dim SMTPClient As System.Net.Mail.SmtpClient = Nothing
         Dim MailMessage As System.Net.Mail.MailMessage
         Dim ConnessioneAbilitataSSL As Boolean
         Dim AutenticazioneAbilitata As Boolean
@@ -1572,7 +1576,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                                 Try
                                     ' Each list is split on ";". A trailing separator, as in
                                     ' "a@x;b@y;", leaves an empty last element, and that element
-                                    ' fails MailAddress with error 0005, 0007 or 0009.
+                                    ' is skipped.
                                     IndirizziTO = Split(IndirizzoTO, ";")
                                 Catch ex As Exception
                                     ErroreRiscontrato = True
@@ -1583,7 +1587,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                                 If ErroreRiscontrato = False Then
 
                                     ' A list is skipped only when its first element is blank.
-                                    ' Blank elements later in the list are still parsed and fail.
+                                    ' Blank elements later in the list are skipped.
                                     If Trim(IndirizziTO(0)) <> "" Then
 
                                         AlmenoUnIndirizzoValido = True
@@ -1593,7 +1597,9 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                                                 ' A bad address does not stop the loop. Every bad
                                                 ' address is reported to the pipe, the flag blocks
                                                 ' sending, and only the last message is logged.
-                                                MailMessage.To.Add(New System.Net.Mail.MailAddress(IndirizziTO(Posizione)))
+                                                If Trim(IndirizziTO(Posizione)) <> "" Then
+                                                    MailMessage.To.Add(New System.Net.Mail.MailAddress(IndirizziTO(Posizione)))
+                                                End If
                                             Catch ex As Exception
                                                 ErroreRiscontrato = True
                                                 StringaErrore = ex.Message & " (InviaMailTest - 0005)"
@@ -1621,7 +1627,9 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
 
                                             For Posizione = 0 To IndirizziCC.Length - 1
                                                 Try
-                                                    MailMessage.CC.Add(New System.Net.Mail.MailAddress(IndirizziCC(Posizione)))
+                                                    If Trim(IndirizziCC(Posizione)) <> "" Then
+                                                        MailMessage.CC.Add(New System.Net.Mail.MailAddress(IndirizziCC(Posizione)))
+                                                    End If
                                                 Catch ex As Exception
                                                     ErroreRiscontrato = True
                                                     StringaErrore = ex.Message & " (InviaMailTest - 0007)"
@@ -1646,7 +1654,9 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
 
                                                 For Posizione = 0 To IndirizziCCN.Length - 1
                                                     Try
-                                                        MailMessage.Bcc.Add(New System.Net.Mail.MailAddress(IndirizziCCN(Posizione)))
+                                                        If Trim(IndirizziCCN(Posizione)) <> "" Then
+                                                            MailMessage.Bcc.Add(New System.Net.Mail.MailAddress(IndirizziCCN(Posizione)))
+                                                        End If
                                                     Catch ex As Exception
                                                         ErroreRiscontrato = True
                                                         StringaErrore = ex.Message & " (InviaMailTest - 0009)"
@@ -1692,7 +1702,7 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                                                                 SMTPClient.Send(MailMessage)
                                                             Catch ex1 As Exception
                                                                 ErroreRiscontrato = True
-                                                                StringaErrore = ex.Message & " (InviaMailTest - 0011)"
+                                                                StringaErrore = ex1.Message & " (InviaMailTest - 0011)"
                                                                 pipe.Send(StringaErrore.ToString)
                                                             End Try
                                                         End Try
@@ -1752,6 +1762,11 @@ Module AAA_Funzioni_Visual_Basic_con_transazione
                 pipe.Send(StringaErrore.ToString)
             End Try
 
+        End If
+
+        MailMessage.Dispose()
+        If TryCast(SMTPClient, IDisposable) IsNot Nothing Then
+            TryCast(SMTPClient, IDisposable).Dispose()
         End If
 
         Return Not ErroreRiscontrato
