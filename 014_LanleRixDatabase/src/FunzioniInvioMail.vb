@@ -239,6 +239,9 @@ Friend Module FunzioniInvioMail
             StringaErrore = "[" & MyFunctionName & " - " & Right("0000" & My_Step.ToString, 4) & "] - " & "Sender address cannot be an empty string"
         End If
 
+        If SmtpMail IsNot Nothing Then SmtpMail.Dispose()
+        ObjMessage.Dispose()
+
         InviaMessaggio = Not blnErrore
 
     End Function
