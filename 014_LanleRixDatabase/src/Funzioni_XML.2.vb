@@ -137,6 +137,7 @@ Partial Module Funzioni_XML
                     End Try
                 End If
 
+                If Not Errore Then
                 'Compongo la query completa di aggiornamento per quanto riguarda la parte relativa all'IP
                 Q = "update HardwareInterfacceIndirizziIP"
                 ' This runs for both existing and newly inserted rows, so every call stamps the
@@ -163,6 +164,7 @@ Partial Module Funzioni_XML
                     Context.Send(StringaErrore.ToString)
 
                 End Try
+                End If
             End If
 
         Else
