@@ -262,8 +262,9 @@ Partial Module Funzioni_XML
                 Dim SingoloProfilo As XmlNode
                 For Each SingoloProfilo In ProfiliLocaliXML
 
-                    ' A failed lookup, insert or update does not stop this loop. The error is
-                    ' sent, and the next profile clears the flag again.
+                    ' A failed attribute read or lookup does not stop this loop. The error is
+                    ' sent, and the next profile clears the flag again. A failed insert or update
+                    ' ends the loop.
                     ErroreSuEsecuzioneQuery = False
 
                     PasSQLCorr = 2
@@ -360,6 +361,9 @@ Partial Module Funzioni_XML
                                     End Try
 
                                 End If
+
+                                ' Esce alla prima esecuzione fallita
+                                If ErroreSuEsecuzioneQuery Then Exit For
 
                             End If
                         End If
