@@ -137,7 +137,9 @@ Partial Module Funzioni_XML
                             With DataReader
                                 If .HasRows Then
                                     .Read()
-                                    UserLogin = Trim(.GetString(0))
+                                    If Not .IsDBNull(0) Then
+                                        UserLogin = Trim(.GetString(0))
+                                    End If
                                 End If
                                 .Close()
                             End With
@@ -188,6 +190,7 @@ Partial Module Funzioni_XML
                                     End Try
 
                                     If Not ErroreSQL Then
+                                        NewSIDOrganizzazione = GUID_NULLO
                                         With DataReader
                                             If .HasRows Then
                                                 .Read()
