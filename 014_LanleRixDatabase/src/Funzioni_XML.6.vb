@@ -4,6 +4,7 @@ Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Imports Microsoft.SqlServer.Server
 Imports System.Xml
+Imports System.Globalization
 
 Partial Module Funzioni_XML
 
@@ -161,9 +162,9 @@ Partial Module Funzioni_XML
 
         If SessoRitorno = False Then
             Try
-                ' The decimal separator follows the current thread culture. Text written with the
-                ' other separator either fails or reads as a different number.
-                Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Single)
+                ' The text is read with invariant rules, so the decimal separator is a dot
+                ' whatever the current thread culture.
+                Valore = Single.Parse(XMLObjectHeader.Attributes(NomeValore).Value, CultureInfo.InvariantCulture)
                 SessoRitorno = True
             Catch ex As Exception
                 Valore = CType(0, Single)
@@ -200,7 +201,7 @@ Partial Module Funzioni_XML
 
         If SessoRitorno = False Then
             Try
-                Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Double)
+                Valore = Double.Parse(XMLObjectHeader.Attributes(NomeValore).Value, CultureInfo.InvariantCulture)
                 SessoRitorno = True
             Catch ex As Exception
                 Valore = CType(0, Double)
@@ -356,7 +357,7 @@ Partial Module Funzioni_XML
         Dim SessoRitorno As Boolean = False
 
         Try
-            Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Single)
+            Valore = Single.Parse(XMLObjectHeader.Attributes(NomeValore).Value, CultureInfo.InvariantCulture)
             SessoRitorno = True
         Catch ex As Exception
             Valore = CType(0, Single)
@@ -374,7 +375,7 @@ Partial Module Funzioni_XML
         Dim SessoRitorno As Boolean = False
 
         Try
-            Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Double)
+            Valore = Double.Parse(XMLObjectHeader.Attributes(NomeValore).Value, CultureInfo.InvariantCulture)
             SessoRitorno = True
         Catch ex As Exception
             Valore = CType(0, Double)
