@@ -397,6 +397,7 @@ Partial Module Funzioni_XML
                                     And Trim(IP) <> "" Then
                                         'Esiste un indirizzo IP, lo proseguo:
                                         If Tran_ScriviIndirizzoIPInInterfaccia(ConnessioneSQLCorrente, TransazioneSQL, StringaErrore, SIDOperatore, DataModifica, SIDOrganizzazione, SIDHardware, SIDNuovaInterfaccia, IP) = False Then
+                                            ErroreFunzione = True
                                             Exit For
                                         End If
                                     End If
@@ -420,6 +421,7 @@ Partial Module Funzioni_XML
                                         And Trim(IP) <> "" Then
                                             'Esiste un indirizzo IP, lo proseguo:
                                             If Tran_ScriviIndirizzoIPInInterfaccia(ConnessioneSQLCorrente, TransazioneSQL, StringaErrore, SIDOperatore, DataModifica, SIDOrganizzazione, SIDHardware, SIDInterfaccia, IP) = False Then
+                                                ErroreFunzione = True
                                                 Exit For
                                             End If
                                         End If
@@ -430,6 +432,7 @@ Partial Module Funzioni_XML
                                 End If
                             End If
                         End If
+                        If ErroreFunzione = True Then Exit For
                     Next
                 End If
             End If
