@@ -78,9 +78,8 @@ Partial Class OggettoMail
             ' example, 1234 with "#,##0" prints "1,234" in an English culture. CInt rounds a
             ' fractional value to the nearest even integer, so 2.5 becomes 2.
             Case Is = TOKEN_HOO_VP_NumeroTicketUsati.ToUpper : RitornoFunzione = Format(CInt(HOO_VP_NumeroTicketUsati), StringaFormatoNumerico)
-            ' CShort accepts only -32768 to 32767. A larger ticket limit raises OverflowException,
-            ' which nothing here catches, so the whole expansion fails.
-            Case Is = TOKEN_HOO_VP_NumeroTicketMax.ToUpper : RitornoFunzione = Format(CShort(HOO_VP_NumeroTicketMax), StringaFormatoNumerico)
+            ' The ticket limit goes through CInt, like the other ticket counters.
+            Case Is = TOKEN_HOO_VP_NumeroTicketMax.ToUpper : RitornoFunzione = Format(CInt(HOO_VP_NumeroTicketMax), StringaFormatoNumerico)
             Case Is = TOKEN_HOO_VP_NumeroTicketResidui.ToUpper : RitornoFunzione = Format(CInt(HOO_VP_NumeroTicketResidui), StringaFormatoNumerico)
             Case Is = TOKEN_HOO_VP_NoteContratto.ToUpper : RitornoFunzione = HOO_VP_NoteContratto.ToString
             Case Is = TOKEN_HOO_VP_SIDPriorità.ToUpper : RitornoFunzione = HOO_VP_SIDPriorità.ToString
