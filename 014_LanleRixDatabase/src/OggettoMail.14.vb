@@ -191,9 +191,9 @@ Partial Friend Class OggettoMail
             Case TOKEN_ST_VP_LoginOperatoreAssegnazioneCorrente.ToUpper
                 s = CType(ST_VP_LoginOperatoreAssegnazioneCorrente, String)
             Case TOKEN_ST_VP_LoginOperatoreAssegnazioneCorrente_Immagine64.ToUpper
-                s = TOKEN_ST_VP_LoginOperatoreAssegnazioneCorrente_Immagine64
+                s = CType(ST_VP_LoginOperatoreAssegnazioneCorrente_Immagine64, String)
             Case TOKEN_ST_VP_LoginOperatoreAssegnazioneCorrente_Descrizione.ToUpper
-                s = TOKEN_ST_VP_LoginOperatoreAssegnazioneCorrente_Descrizione
+                s = CType(ST_VP_LoginOperatoreAssegnazioneCorrente_Descrizione, String)
 
 
             Case TOKEN_ST_VP_DataAssegnazioneCorrente.ToUpper
@@ -224,7 +224,7 @@ Partial Friend Class OggettoMail
             Case TOKEN_ST_VP_DescrizioneOperatoreAssegnato.ToUpper
                 s = ST_VP_DescrizioneOperatoreAssegnato
             Case TOKEN_ST_VP_LoginOperatoreAssegnato_Immagine64.ToUpper
-                s = TOKEN_ST_VP_LoginOperatoreAssegnato_Immagine64
+                s = CType(ST_VP_LoginOperatoreAssegnato_Immagine64, String)
 
             Case TOKEN_ST_VP_DataAnnullamento.ToUpper
                 If ST_VP_DataAnnullamento <> DATA_DUMMY Then
@@ -259,7 +259,7 @@ Partial Friend Class OggettoMail
             Case TOKEN_ST_VP_LoginOperatoreApprovazione_Descrizione.ToUpper
                 s = ST_VP_LoginOperatoreApprovazione_Descrizione
             Case TOKEN_ST_VP_DataApprovazione.ToUpper
-                If ST_DataApprovazione <> DATA_DUMMY Then
+                If ST_VP_DataApprovazione <> DATA_DUMMY Then
                     s = Format(CType(ST_VP_DataApprovazione, DateTime), StringaFormatoData)
                 Else
                     s = ""
@@ -271,7 +271,7 @@ Partial Friend Class OggettoMail
             Case TOKEN_ST_VP_LoginOperatoreSospensione_Descrizione.ToUpper
                 s = ST_VP_LoginOperatoreSospensione_Descrizione
             Case TOKEN_ST_VP_DataSospensione.ToUpper
-                If ST_DataSospensione <> DATA_DUMMY Then
+                If ST_VP_DataSospensione <> DATA_DUMMY Then
                     s = Format(CType(ST_VP_DataSospensione, DateTime), StringaFormatoData)
                 Else
                     s = ""
