@@ -344,7 +344,7 @@ Partial Friend Class OggettoMail
                 StringaEspansa = Format(ES_VP_MinutiPrimaLavorazione, StringaFormatoNumerico)
 
             Case TOKEN_ES_VP_MinutiChiusura.ToUpper
-                StringaEspansa = Format(ES_MinutiChiusura, StringaFormatoNumerico)
+                StringaEspansa = Format(ES_VP_MinutiChiusura, StringaFormatoNumerico)
 
             Case TOKEN_ES_VP_SIDCopertura.ToUpper
                 StringaEspansa = ES_VP_SIDCopertura.ToString
