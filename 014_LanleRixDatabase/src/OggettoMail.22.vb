@@ -567,11 +567,10 @@ Partial Friend Class OggettoMail
         ' rather than an error.
         ST_VP_LoginOperatoreChiusura_internal = ValorePrecedente_LoginOperatoreChiusura
         ' The target field is a Byte, so the SqlByte is narrowed on assignment. A Null
-        ' evaluation throws SqlNullValueException here, before any message is queued.
-        ST_VP_Valutazione_internal = ValorePrecedente_Valutazione
-        ' Same narrowing into a String field: a Null SqlString throws on conversion, so the
-        ' previous evaluation notes must be present.
-        ST_VP_NoteValutazione_internal = ValorePrecedente_NoteValutazione
+        ' evaluation is stored as the Byte default value.
+        ST_VP_Valutazione_internal = If(ValorePrecedente_Valutazione.IsNull, Nothing, ValorePrecedente_Valutazione.Value)
+        ' Same narrowing into a String field: a Null SqlString is stored as an empty string.
+        ST_VP_NoteValutazione_internal = If(ValorePrecedente_NoteValutazione.IsNull, "", ValorePrecedente_NoteValutazione.Value)
         ST_VP_DataValutazione_internal = ValorePrecedente_DataValutazione
         ST_VP_LoginOperatoreValutazione_internal = ValorePrecedente_LoginOperatoreValutazione
 
