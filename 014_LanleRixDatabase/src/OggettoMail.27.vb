@@ -1229,10 +1229,13 @@ Partial Friend Class OggettoMail
                 ' With no rows the loop is skipped and EmailIndirizzo keeps its initial "".
                 If .HasRows() Then
                     Do While .Read
-                        ' GetString throws SqlNullValueException when the eMail column is
-                        ' NULL. This call is outside the Try, so that exception reaches the
-                        ' caller instead of producing "". It also leaves the reader unclosed.
-                        EmailIndirizzo = .GetString(0).Trim
+                        ' A NULL eMail column is read as "", so the reader is always closed
+                        ' below.
+                        If .IsDBNull(0) Then
+                            EmailIndirizzo = ""
+                        Else
+                            EmailIndirizzo = .GetString(0).Trim
+                        End If
                     Loop
                 End If
                 ' The reader is closed before returning because the same connection and
