@@ -211,6 +211,7 @@ Partial Class OggettoMail
     If ErroreBooleano = False Then
       ' The reader is touched only when ExecuteReader succeeded. On failure it is still Nothing.
       With ReaderSQL_Leggi
+        Try
         ' Only the first row is read. If the two keys match more than one row, the rest are
         ' ignored.
         If .HasRows = True Then
@@ -477,9 +478,11 @@ Partial Class OggettoMail
           LoginOperatoreCreazione = CType("", SqlTypes.SqlString)
           DataCreazione = DATA_DUMMY
         End If
+        Finally
         ' Closing the reader frees the connection for the next command. Without MARS, a second
         ' command on the same connection fails while a reader is open.
         .Close()
+        End Try
       End With
     End If
 
