@@ -7,6 +7,9 @@ Imports LanleRix.Security.Framework
 Partial Friend Class OggettoMail
 #Region " Oggetto hardware collegato "
 
+    Private HO_SwIconaOggettoHardwareCaricata_internal As Boolean = False
+    Private HO_VP_SwIconaOggettoHardwareCaricata_internal As Boolean = False
+
     ''' <summary>
     ''' Read straight from the field with no load call. It holds whatever was set before any lazy
     ''' loading, and the icon lookup uses it as its key.
@@ -152,8 +155,8 @@ Partial Friend Class OggettoMail
             Me.CaricaDatiOggettoHardware()
 
             ' carico gli eventuali dati
-            If Me.HO_SwDatiTipoHardwareCaricati_internal = False Then
-                Me.HO_SwDatiTipoHardwareCaricati_internal = True
+            If Me.HO_SwIconaOggettoHardwareCaricata_internal = False Then
+                Me.HO_SwIconaOggettoHardwareCaricata_internal = True
 
                 ' This lookup passes the public properties rather than the fields, and keys the
                 ' icon by the hardware item's own SID, not by its type SID. HO_SIDHardware makes
@@ -174,8 +177,8 @@ Partial Friend Class OggettoMail
             Me.CaricaDatiOggettoHardware_ValoriPrecedenti()
 
             ' carico gli eventuali dati
-            If Me.HO_VP_SwDatiTipoHardwareCaricati_internal = False Then
-                Me.HO_VP_SwDatiTipoHardwareCaricati_internal = True
+            If Me.HO_VP_SwIconaOggettoHardwareCaricata_internal = False Then
+                Me.HO_VP_SwIconaOggettoHardwareCaricata_internal = True
 
                 ' The previous-value icon is keyed by HO_VP_SIDHardware. That field is read
                 ' straight, without a load, like its current-value counterpart.
