@@ -111,7 +111,7 @@ Partial Class OggettoMail
                 HOO_VP_SIDTipoGruppoSupporto1_internal, HOO_VP_SIDTipoGruppoSupporto2_internal, HOO_VP_SIDGruppoSupporto_internal, _
                 HOO_VP_SIDFlag1Postazione_internal, HOO_VP_NoteFlag1Postazione_internal, HOO_VP_SIDFlag2Postazione_internal, _
                 HOO_VP_NoteFlag2Postazione_internal, HOO_VP_SIDFlag3Postazione_internal, HOO_VP_NoteFlag3Postazione_internal, _
-                HOO_VP_LoginOperatoreModifica_internal, HOO_VP_DataModifica_internal, HOO_LoginOperatoreCreazione_internal, HOO_DataCreazione_internal)
+                HOO_VP_LoginOperatoreModifica_internal, HOO_VP_DataModifica_internal, HOO_VP_LoginOperatoreCreazione_internal, HOO_VP_DataCreazione_internal)
         End If
     End Sub
 
@@ -408,11 +408,14 @@ Partial Class OggettoMail
 
 #Region " Proprieta' IconaPostazione_Immagine64 "
 
+    Private HOO_SwDatiIconaPostazioneCaricata_internal As Boolean = False
+    Private HOO_VP_SwDatiIconaPostazioneCaricata_internal As Boolean = False
+
     Public ReadOnly Property HOO_IconaPostazione_Immagine64() As String
         Get
             Me.CaricaDatiPostazione()
-            If HOO_SwDatiTipoPostazioneCaricati_internal = False Then
-                HOO_SwDatiTipoPostazioneCaricati_internal = True
+            If HOO_SwDatiIconaPostazioneCaricata_internal = False Then
+                HOO_SwDatiIconaPostazioneCaricata_internal = True
                 ' The public HOO_SIDPostazioneProprietario getter loads the hardware record
                 ' first, so the key is set before the icon lookup.
                 Me.CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.Postazione, HOO_SIDPostazioneProprietario, HOO_IconaPostazione_Immagine64_internal)
@@ -424,8 +427,8 @@ Partial Class OggettoMail
     Public ReadOnly Property HOO_VP_IconaPostazione_Immagine64() As String
         Get
             Me.CaricaDatiPostazione_ValoriPrecedenti()
-            If HOO_VP_SwDatiTipoPostazioneCaricati_internal = False Then
-                HOO_VP_SwDatiTipoPostazioneCaricati_internal = True
+            If HOO_VP_SwDatiIconaPostazioneCaricata_internal = False Then
+                HOO_VP_SwDatiIconaPostazioneCaricata_internal = True
                 ' The public HOO_VP_SIDPostazioneProprietario getter loads the previous
                 ' hardware record before the key is used.
                 Me.CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.Postazione, HOO_VP_SIDPostazioneProprietario, HOO_VP_IconaPostazione_Immagine64_internal)

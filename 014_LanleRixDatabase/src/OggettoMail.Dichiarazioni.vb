@@ -1598,6 +1598,7 @@ Partial Friend Class OggettoMail
     Private ES_TelefonoFornitoreSupporto_internal As String
     Private ES_TelefonoGruppoSupporto_internal As String
     Private ES_VP_AttivaAssistenza_internal As Boolean
+    Private ES_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private ES_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private ES_VP_DataScadenzaContratto_internal As System.Data.SqlTypes.SqlDateTime
     Private ES_VP_DescrizioneCentroCosto_internal As System.Data.SqlTypes.SqlString
@@ -1622,6 +1623,7 @@ Partial Friend Class OggettoMail
     Private ES_VP_IndirizzoFornitoreSupporto_internal As String
     Private ES_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private ES_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private ES_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private ES_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private ES_VP_MinutiChiusura_internal As Short
     Private ES_VP_MinutiPrimaAssegnazione_internal As Short
@@ -2167,6 +2169,7 @@ Partial Friend Class OggettoMail
     Private HOO_VP_ArrayImmagineUtente_internal As Byte()
     Private HOO_VP_AttivaAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlBoolean
     Private HOO_VP_AttivaAssistenza_internal As System.Data.SqlTypes.SqlBoolean
+    Private HOO_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private HOO_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private HOO_VP_DataScadenzaContratto_internal As System.Data.SqlTypes.SqlDateTime
     Private HOO_VP_DataUltimoAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlDateTime
@@ -2199,6 +2202,7 @@ Partial Friend Class OggettoMail
     Private HOO_VP_IndirizzoFornitoreSupporto_internal As System.Data.SqlTypes.SqlString
     Private HOO_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private HOO_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private HOO_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private HOO_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private HOO_VP_LoginUtenteDominioAssociato_internal As System.Data.SqlTypes.SqlString
     Private HOO_VP_MatricolaAziendale_internal As System.Data.SqlTypes.SqlString
@@ -2604,6 +2608,7 @@ Partial Friend Class OggettoMail
     Private STC_VP_ArrayImmagineUtente_internal As Byte()
     Private STC_VP_AttivaAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlBoolean
     Private STC_VP_AttivaAssistenza_internal As System.Data.SqlTypes.SqlBoolean
+    Private STC_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private STC_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private STC_VP_DataScadenzaContratto_internal As System.Data.SqlTypes.SqlDateTime
     Private STC_VP_DataUltimoAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlDateTime
@@ -2636,6 +2641,7 @@ Partial Friend Class OggettoMail
     Private STC_VP_IndirizzoFornitoreSupporto_internal As System.Data.SqlTypes.SqlString
     Private STC_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private STC_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private STC_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private STC_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private STC_VP_LoginUtenteDominioAssociato_internal As System.Data.SqlTypes.SqlString
     Private STC_VP_MatricolaAziendale_internal As System.Data.SqlTypes.SqlString
@@ -2877,6 +2883,7 @@ Partial Friend Class OggettoMail
     Private WS_VP_ArrayImmagineUtente_internal As Byte()
     Private WS_VP_AttivaAggiornamentoAutomatico_internal As Boolean
     Private WS_VP_AttivaAssistenza_internal As Boolean
+    Private WS_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private WS_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private WS_VP_DataScadenzaContratto_internal As System.Data.SqlTypes.SqlDateTime
     Private WS_VP_DataUltimoAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlDateTime
@@ -2909,6 +2916,7 @@ Partial Friend Class OggettoMail
     Private WS_VP_IndirizzoFornitoreSupporto_internal As String
     Private WS_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private WS_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private WS_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private WS_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private WS_VP_LoginUtenteDominioAssociato_internal As String
     Private WS_VP_MatricolaAziendale_internal As String
