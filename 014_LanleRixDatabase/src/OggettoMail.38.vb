@@ -31,7 +31,7 @@ Partial Class OggettoMail
                                   WSM_VP_TelefonoAbitazione_internal, WSM_VP_TelefonoAbitazione2_internal, WSM_VP_eMail_internal, WSM_VP_Dipartimento_internal,
                                   WSM_VP_NotePostazione_internal, WSM_VP_SIDCentroCosto_internal, WSM_VP_SIDCentroSubCosto_internal, WSM_VP_SIDCentroSubSubCosto_internal,
                                   WSM_VP_AttivaAssistenza_internal, WSM_VP_AttivaAggiornamentoAutomatico_internal, WSM_VP_DataUltimoAggiornamentoAutomatico_internal,
-                                  GuidAppoggio, WSM_SIDFornitoreSupporto_internal, WSM_VP_SIDContratto_internal, WSM_VP_SIDPriorità_internal, WSM_VP_SIDCopertura_internal,
+                                  GuidAppoggio, WSM_VP_SIDFornitoreSupporto_internal, WSM_VP_SIDContratto_internal, WSM_VP_SIDPriorità_internal, WSM_VP_SIDCopertura_internal,
                                   WSM_VP_SIDTipoGruppoSupporto1_internal, WSM_VP_SIDTipoGruppoSupporto2_internal, WSM_VP_SIDGruppoSupporto_internal,
                                   WSM_VP_SIDFlag1Postazione_internal, WSM_VP_NoteFlag1Postazione_internal,
                                   WSM_VP_SIDFlag2Postazione_internal, WSM_VP_NoteFlag2Postazione_internal,
@@ -409,6 +409,9 @@ Partial Class OggettoMail
         End Get
     End Property
 
+    Private WSM_SwIconaPostazioneCaricata_internal As Boolean = False
+    Private WSM_VP_SwIconaPostazioneCaricata_internal As Boolean = False
+
     ''' <summary>
     ''' Tipo Postazione Visio (da 64 pxl di dim.)
     ''' </summary>
@@ -417,8 +420,8 @@ Partial Class OggettoMail
             CaricaDatiPostazione()
             CaricaDatiPostazioneManager()
 
-            If Not WSM_SwDatiTipoPostazioneCaricati_internal Then
-                WSM_SwDatiTipoPostazioneCaricati_internal = True
+            If Not WSM_SwIconaPostazioneCaricata_internal Then
+                WSM_SwIconaPostazioneCaricata_internal = True
 
                 ' Reads GB_SIDOrganizzazione and WSM_SIDPostazioneManager through their public
                 ' properties, not the backing fields. Those properties run their own loaders,
@@ -441,8 +444,8 @@ Partial Class OggettoMail
             CaricaDatiPostazione_ValoriPrecedenti()
             CaricaDatiPostazioneManager_ValoriPrecedenti()
 
-            If Not WSM_VP_SwDatiTipoPostazioneCaricati_internal Then
-                WSM_VP_SwDatiTipoPostazioneCaricati_internal = True
+            If Not WSM_VP_SwIconaPostazioneCaricata_internal Then
+                WSM_VP_SwIconaPostazioneCaricata_internal = True
 
                 ' Previous-value icon, keyed by WSM_VP_SIDPostazioneManager, read through its
                 ' property.
