@@ -661,8 +661,8 @@ Partial Class OggettoMail
                                  , Me.WS_VP_NoteFlag3Postazione_internal _
                                  , Me.WS_VP_LoginOperatoreModifica_internal _
                                  , Me.WS_VP_DataModifica_internal _
-                                 , Me.WS_LoginOperatoreCreazione_internal _
-                                 , Me.WS_DataCreazione_internal _
+                                 , Me.WS_VP_LoginOperatoreCreazione_internal _
+                                 , Me.WS_VP_DataCreazione_internal _
           )
       End If
 
