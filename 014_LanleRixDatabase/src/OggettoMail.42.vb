@@ -79,7 +79,9 @@ Partial Friend Class OggettoMail
             SIDRoom = GUID_NULLO
             SIDTipoPostazione = GUID_NULLO
             MatricolaAziendale = ex.Message
+            Prefisso = ex.Message
             DescrizionePostazione = ex.Message
+            Ruolo = ex.Message
             LoginUtenteDominioAssociato = ex.Message
             Telefono = ex.Message
             Telefono2 = ex.Message
@@ -119,6 +121,7 @@ Partial Friend Class OggettoMail
         ' check.
         If Errore = False Then
             With DataReader
+              Try
                 ' Only the first row is read. The two keys in the WHERE clause are expected to
                 ' identify at most one workstation.
                 If .HasRows Then
@@ -241,7 +244,9 @@ Partial Friend Class OggettoMail
                     SIDRoom = GUID_NULLO
                     SIDTipoPostazione = GUID_NULLO
                     MatricolaAziendale = ""
+                    Prefisso = ""
                     DescrizionePostazione = ""
+                    Ruolo = ""
                     LoginUtenteDominioAssociato = ""
                     Telefono = ""
                     Telefono2 = ""
@@ -277,9 +282,11 @@ Partial Friend Class OggettoMail
                     LoginOperatoreCreazione = "---\---"
                     DataCreazione = DATA_DUMMY
                 End If
+              Finally
                 ' Without MARS a connection allows only one open reader. It must be closed before
                 ' another command can run on the shared connection.
                 .Close()
+              End Try
             End With
         End If
     End Sub
