@@ -158,6 +158,7 @@ Partial Friend Class OggettoMail
 
         If Not (swErrore) Then
             With rdr
+                Try
                 ' HasRows does not position the reader on a row; the Read below does. Only the
                 ' first row is used.
                 If .HasRows = True Then
@@ -297,7 +298,9 @@ Partial Friend Class OggettoMail
                 End If
                 ' The reader is closed before the routine returns. Without MARS, a SqlConnection
                 ' accepts no other command while a reader is open on it.
-                .Close()
+                Finally
+                    .Close()
+                End Try
             End With
         End If
     End Sub
