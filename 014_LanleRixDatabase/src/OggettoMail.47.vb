@@ -98,8 +98,8 @@ Partial Class OggettoMail
                                           ES_VP_Note_internal, _
                                           ES_VP_LoginOperatoreModifica_internal, _
                                           ES_VP_DataModifica_internal, _
-                                          ES_LoginOperatoreCreazione_internal, _
-                                          ES_DataCreazione_internal)
+                                          ES_VP_LoginOperatoreCreazione_internal, _
+                                          ES_VP_DataCreazione_internal)
 
             CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.SERVIZIO_ENTERPRISE, ES_VP_SIDServizioEnterprise, ES_VP_IconaServizioEnterprise_Immagine64_internal)
 
