@@ -36,7 +36,7 @@ Partial Class OggettoMail
     Public ReadOnly Property ES_DescrizioneCentroCosto() As SqlTypes.SqlString
         Get
             CaricaDatiServizioEnterprise()
-            If ES_SwDatiCentroCostoCaricati_internal = True Then
+            If ES_SwDatiCentroCostoCaricati_internal = False Then
                 ES_SwDatiCentroCostoCaricati_internal = True
                 CaricaDatiCentroCosto(GB_SIDOrganizzazione_internal, _
                         ES_SIDCentroCosto_internal, ES_DescrizioneCentroCosto_internal)
@@ -51,7 +51,7 @@ Partial Class OggettoMail
     Public ReadOnly Property ES_VP_DescrizioneCentroCosto() As SqlTypes.SqlString
         Get
             CaricaDatiServizioEnterprise_ValoriPrecedenti()
-            If ES_VP_SwDatiCentroCostoCaricati_internal = True Then
+            If ES_VP_SwDatiCentroCostoCaricati_internal = False Then
                 ES_VP_SwDatiCentroCostoCaricati_internal = True
                 CaricaDatiCentroCosto(GB_SIDOrganizzazione_internal, ES_VP_SIDCentroCosto_internal, ES_VP_DescrizioneCentroCosto_internal)
             End If
@@ -83,7 +83,7 @@ Partial Class OggettoMail
     Public ReadOnly Property ES_DescrizioneCentroSubCosto() As SqlTypes.SqlString
         Get
             CaricaDatiServizioEnterprise()
-            If ES_SwDatiCentroSubCostoCaricati_internal = True Then
+            If ES_SwDatiCentroSubCostoCaricati_internal = False Then
                 ES_SwDatiCentroSubCostoCaricati_internal = True
                 CaricaDatiCentroSubCosto(GB_SIDOrganizzazione_internal, _
                         ES_SIDCentroCosto_internal, ES_SIDCentroSubCosto_internal, _
@@ -98,8 +98,8 @@ Partial Class OggettoMail
     ''' La lunghezza massima è di 255 caratteri.
     Public ReadOnly Property ES_VP_DescrizioneCentroSubCosto() As SqlTypes.SqlString
         Get
-            CaricaDatiServizioEnterprise()
-            If ES_VP_SwDatiCentroSubCostoCaricati_internal = True Then
+            CaricaDatiServizioEnterprise_ValoriPrecedenti()
+            If ES_VP_SwDatiCentroSubCostoCaricati_internal = False Then
                 ES_VP_SwDatiCentroSubCostoCaricati_internal = True
                 CaricaDatiCentroSubCosto(GB_SIDOrganizzazione_internal, ES_VP_SIDCentroCosto_internal, ES_VP_SIDCentroSubCosto_internal, ES_VP_DescrizioneCentroSubCosto_internal)
             End If
@@ -131,7 +131,7 @@ Partial Class OggettoMail
     Public ReadOnly Property ES_DescrizioneCentroSubSubCosto() As SqlTypes.SqlString
         Get
             CaricaDatiServizioEnterprise()
-            If ES_SwDatiCentroSubSubCostoCaricati_internal = True Then
+            If ES_SwDatiCentroSubSubCostoCaricati_internal = False Then
                 ES_SwDatiCentroSubSubCostoCaricati_internal = True
                 CaricaDatiCentroSubSubCosto(GB_SIDOrganizzazione_internal, _
                         ES_SIDCentroCosto_internal, ES_SIDCentroSubCosto_internal, _
@@ -147,7 +147,7 @@ Partial Class OggettoMail
     Public ReadOnly Property ES_VP_DescrizioneCentroSubSubCosto() As SqlTypes.SqlString
         Get
             CaricaDatiServizioEnterprise_ValoriPrecedenti()
-            If ES_VP_SwDatiCentroSubSubCostoCaricati_internal = True Then
+            If ES_VP_SwDatiCentroSubSubCostoCaricati_internal = False Then
                 ES_VP_SwDatiCentroSubSubCostoCaricati_internal = True
                 CaricaDatiCentroSubSubCosto(GB_SIDOrganizzazione_internal, _
                         ES_VP_SIDCentroCosto_internal, ES_VP_SIDCentroSubCosto_internal, _
