@@ -585,8 +585,8 @@ Partial Friend Class OggettoMail
                 , STC_VP_NoteFlag3Postazione_internal _
                 , STC_VP_LoginOperatoreModifica_internal _
                 , STC_VP_DataModifica_internal _
-                , STC_LoginOperatoreCreazione_internal _
-                , STC_DataCreazione_internal _
+                , STC_VP_LoginOperatoreCreazione_internal _
+                , STC_VP_DataCreazione_internal _
                 )
         End If
     End Sub
