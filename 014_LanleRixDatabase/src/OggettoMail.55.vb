@@ -168,13 +168,16 @@ ReadOnly Property STC_VP_SIDTipoPostazione() As SqlGuid
 
 End Property
 
+Private STC_SwIconaPostazioneCaricata_internal As Boolean = False
+Private STC_VP_SwIconaPostazioneCaricata_internal As Boolean = False
+
 ReadOnly Property STC_IconaPostazione_Immagine64() As String
 
     Get
 
         Call Me.CaricaDatiPostazioneContattoTicketSupporto()
-        If Me.STC_SwDatiTipoPostazioneCaricati_internal = False Then
-            Me.STC_SwDatiTipoPostazioneCaricati_internal = True
+        If Me.STC_SwIconaPostazioneCaricata_internal = False Then
+            Me.STC_SwIconaPostazioneCaricata_internal = True
             ' The icon is looked up by the workstation SID with object type
             ' POSTAZIONE_CONTATTO, not by SIDTipoPostazione. If the SID is Null, CType to Guid
             ' throws SqlNullValueException. The flag is already True by then, so later reads
@@ -192,8 +195,8 @@ ReadOnly Property STC_VP_IconaPostazione_Immagine64() As String
     Get
 
         Call Me.CaricaDatiPostazioneContattoTicketSupporto_ValoriPrecedenti()
-        If Me.STC_VP_SwDatiTipoPostazioneCaricati_internal = False Then
-            Me.STC_VP_SwDatiTipoPostazioneCaricati_internal = True
+        If Me.STC_VP_SwIconaPostazioneCaricata_internal = False Then
+            Me.STC_VP_SwIconaPostazioneCaricata_internal = True
             ' The previous icon is keyed on the previous workstation SID. It throws
             ' SqlNullValueException in the same way when that SID is Null.
             Call Me.CaricaImmagine64IconaOggetto(Me.GB_SIDOrganizzazione, TipoOggettoChiamata.POSTAZIONE, CType(Me.STC_VP_SIDPostazioneContatto, Guid), Me.STC_VP_IconaPostazione_Immagine64_internal)
