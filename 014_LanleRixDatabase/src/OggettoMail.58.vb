@@ -180,10 +180,11 @@ Partial Class OggettoMail
 		If ST_SwDatiTicketSupportoCaricati_internal = False Then
 
 			' The flag is set before the read, not after. Any call back into this Sub while the
-			' load is running returns at once instead of reading again. The flip side is that if
-			' LeggiValoriChiamata throws, the flag is already True. Later calls then skip the
-			' read, and the fields keep whatever they held when the exception was raised.
+			' load is running returns at once instead of reading again. If LeggiValoriChiamata
+			' throws, the flag is cleared again before the exception is passed on, so a later
+			' call repeats the read.
 			ST_SwDatiTicketSupportoCaricati_internal = True
+			Try
 			' The arguments are matched by position only. Long runs of them share a type (SqlGuid,
 			' SqlString, SqlDateTime), so swapping two neighbours still compiles but stores a
 			' value in the wrong field. Examples are the three SIDTipoProblema values, or a
@@ -199,6 +200,10 @@ Partial Class OggettoMail
 													ST_LoginOperatoreApprovazione_internal, ST_DataSospensione_internal, ST_LoginOperatoreSospensione_internal, ST_SIDSospensione_internal, ST_DataChiusura_internal, ST_LoginOperatoreChiusura_internal, ST_DataValutazione_internal, _
 													ST_LoginOperatoreValutazione_internal, ST_Valutazione_internal, ST_NoteValutazione_internal, ST_SIDTipoSoluzione1_internal, ST_SIDTipoSoluzione2_internal, ST_SIDTipoSoluzione3_internal, ST_NoteSoluzione_internal, _
 													ST_SIDFlag1_internal, ST_NoteFlag1_internal, ST_SIDFlag2_internal, ST_NoteFlag2_internal, ST_SIDFlag3_internal, ST_NoteFlag3_internal, ST_LoginOperatoreModifica_internal, ST_DataModifica_internal)
+			Catch
+				ST_SwDatiTicketSupportoCaricati_internal = False
+				Throw
+			End Try
 
 			' The twin copies must come after the read. If they ran first, every twin would hold
 			' the default or previous value, and each field would look changed. The copies go
