@@ -155,10 +155,8 @@ Partial Friend Class OggettoMail
                     ' culture.
                     EspandiToken_WS_VP = Format(WS_VP_NumeroTicketUsati, StringaFormatoNumerico)
                 Case TOKEN_WS_VP_NumeroTicketMax.ToUpper
-                    ' CShort narrows the value before it is formatted. A value outside -32768 to
-                    ' 32767 raises OverflowException, and a fractional value is rounded to the
-                    ' nearest even integer.
-                    EspandiToken_WS_VP = Format(CShort(WS_VP_NumeroTicketMax), StringaFormatoNumerico)
+                    ' Formatted like the other ticket counts, with the value left as stored.
+                    EspandiToken_WS_VP = Format(WS_VP_NumeroTicketMax, StringaFormatoNumerico)
                 Case TOKEN_WS_VP_NumeroTicketResidui.ToUpper
                     EspandiToken_WS_VP = Format(WS_VP_NumeroTicketResidui, StringaFormatoNumerico)
                 Case TOKEN_WS_VP_NoteContratto.ToUpper
