@@ -36,26 +36,25 @@ Partial Friend Class OggettoMail
     Private ST_DescrizioneFornitoreSupporto_internal As SqlTypes.SqlString
     Private ST_VP_DescrizioneFornitoreSupporto_internal As SqlTypes.SqlString
 
-    Private ST_IndirizzoFornitoreSupporto_internal As SqlTypes.SqlString
-    Private ST_VP_IndirizzoFornitoreSupporto_internal As SqlTypes.SqlString
+    Private ST_IndirizzoFornitoreSupporto_internal As String
+    Private ST_VP_IndirizzoFornitoreSupporto_internal As String
 
-    Private ST_TelefonoFornitoreSupporto_internal As SqlTypes.SqlString
-    Private ST_VP_TelefonoFornitoreSupporto_internal As SqlTypes.SqlString
+    Private ST_TelefonoFornitoreSupporto_internal As String
+    Private ST_VP_TelefonoFornitoreSupporto_internal As String
 
-    Private ST_eMailFornitoreSupporto_internal As SqlTypes.SqlString
-    Private ST_VP_eMailFornitoreSupporto_internal As SqlTypes.SqlString
+    Private ST_eMailFornitoreSupporto_internal As String
+    Private ST_VP_eMailFornitoreSupporto_internal As String
 
-    Private ST_SitoWebFornitoreSupporto_internal As SqlTypes.SqlString
-    Private ST_VP_SitoWebFornitoreSupporto_internal As SqlTypes.SqlString
+    Private ST_SitoWebFornitoreSupporto_internal As String
+    Private ST_VP_SitoWebFornitoreSupporto_internal As String
 
-    Private ST_NoteFornitoreSupporto_internal As SqlTypes.SqlString
-    Private ST_VP_NoteFornitoreSupporto_internal As SqlTypes.SqlString
+    Private ST_NoteFornitoreSupporto_internal As String
+    Private ST_VP_NoteFornitoreSupporto_internal As String
 
 
     ''' <summary>
-    ''' The value is a SqlString returned as String, a narrowing conversion allowed by Option Strict
-    ''' Off. A Null SqlString, either a database null or a field never assigned, throws
-    ''' SqlNullValueException at this point instead of returning Nothing.
+    ''' The supplier details are plain String, as CaricaDatiFornitore takes them, so a field never
+    ''' assigned returns Nothing.
     ''' </summary>
     Public ReadOnly Property ST_VP_IndirizzoFornitoreSupporto() As String
 
