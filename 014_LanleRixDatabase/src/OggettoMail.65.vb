@@ -872,6 +872,8 @@ Partial Friend Class OggettoMail
         End Get
     End Property
 
+    Private STS_SwDatiIconaPostazioneImmagine64Caricata_internal As Boolean = False
+
     ''' <summary>
     ''' (System.Data.SqlTypes.SqlString) Descrizione dell'icona associata al Tipo di Postazione Ultima Condivisione Assegnata all'Chiamata in base all'immagine associata al Tipo o alla Postazione.
     ''' </summary>
@@ -884,8 +886,8 @@ Partial Friend Class OggettoMail
             ' STS_SIDPostazioneUltimaCondivisione property. That key is available even before the
             ' load.
             Call CaricaDatiUltimaPostazioneCondivisaTicketSupporto()
-            If Not STS_SwDatiTipoPostazioneCaricati_internal Then
-                STS_SwDatiTipoPostazioneCaricati_internal = True
+            If Not STS_SwDatiIconaPostazioneImmagine64Caricata_internal Then
+                STS_SwDatiIconaPostazioneImmagine64Caricata_internal = True
                 ' The icon is requested for object kind Postazione with the workstation key, not
                 ' with STS_SIDTipoPostazione. So it is bound to the workstation record rather than
                 ' to its type.
