@@ -461,7 +461,7 @@ Partial Friend Class OggettoMail
     End Property
 
     Dim STS_SwDatiLoginOperatoreModifica_Immagine64_Caricata_internal As Boolean
-    Dim STS_LoginOperatoreModifica_Immagine64_internal As SqlString
+    Dim STS_LoginOperatoreModifica_Immagine64_internal As String
     Public ReadOnly Property STS_LoginOperatoreModifica_Immagine64() As String
         Get
             ' There is no direct call to CaricaDatiUltimaPostazioneCondivisaTicketSupporto here.
@@ -473,14 +473,13 @@ Partial Friend Class OggettoMail
                 ' stored for this object, even if the login read later differs.
                 CaricaImmagine64Operatore(GB_SIDOrganizzazione, STS_LoginOperatoreModifica, STS_LoginOperatoreModifica_Immagine64_internal)
             End If
-            ' The SqlString is returned as String through its value, so a Null image raises
-            ' SqlNullValueException instead of returning Nothing.
+            ' A plain String, as the loader takes it, so an image never assigned returns Nothing.
             Return STS_LoginOperatoreModifica_Immagine64_internal
         End Get
     End Property
 
     Dim STS_SwDatiLoginOperatoreModifica_Descrizione_Caricata_internal As Boolean
-    Dim STS_LoginOperatoreModifica_Descrizione_internal As SqlString
+    Dim STS_LoginOperatoreModifica_Descrizione_internal As String
     Public ReadOnly Property STS_LoginOperatoreModifica_Descrizione() As String
         Get
             ' This property has its own flag, separate from the image above. Reading the
@@ -492,7 +491,7 @@ Partial Friend Class OggettoMail
                 ' login.
                 CaricaDescrizioneOperatore(GB_SIDOrganizzazione, STS_LoginOperatoreModifica, STS_LoginOperatoreModifica_Descrizione_internal)
             End If
-            ' A Null description raises SqlNullValueException on the conversion to String.
+            ' A description never assigned returns Nothing.
             Return STS_LoginOperatoreModifica_Descrizione_internal
         End Get
     End Property
@@ -516,7 +515,7 @@ Partial Friend Class OggettoMail
     End Property
 
     Dim STS_SwDatiLoginOperatoreCreazione_Immagine64_Caricata_internal As Boolean
-    Dim STS_LoginOperatoreCreazione_Immagine64_internal As SqlString
+    Dim STS_LoginOperatoreCreazione_Immagine64_internal As String
     Public ReadOnly Property STS_LoginOperatoreCreazione_Immagine64() As String
         Get
             ' This mirrors the modifying operator's image but keys on the creation login. Both
@@ -528,13 +527,13 @@ Partial Friend Class OggettoMail
                 ' refetched afterwards.
                 CaricaImmagine64Operatore(GB_SIDOrganizzazione, STS_LoginOperatoreCreazione, STS_LoginOperatoreCreazione_Immagine64_internal)
             End If
-            ' A Null image raises SqlNullValueException on the conversion to String.
+            ' An image never assigned returns Nothing.
             Return STS_LoginOperatoreCreazione_Immagine64_internal
         End Get
     End Property
 
     Dim STS_SwDatiLoginOperatoreCreazione_Descrizione_Caricata_internal As Boolean
-    Dim STS_LoginOperatoreCreazione_Descrizione_internal As SqlString
+    Dim STS_LoginOperatoreCreazione_Descrizione_internal As String
     Public ReadOnly Property STS_LoginOperatoreCreazione_Descrizione() As String
         Get
             If Not STS_SwDatiLoginOperatoreCreazione_Descrizione_Caricata_internal Then
@@ -543,7 +542,7 @@ Partial Friend Class OggettoMail
                 ' before the description lookup.
                 CaricaDescrizioneOperatore(GB_SIDOrganizzazione, STS_LoginOperatoreCreazione, STS_LoginOperatoreCreazione_Descrizione_internal)
             End If
-            ' A Null description raises SqlNullValueException on the conversion to String.
+            ' A description never assigned returns Nothing.
             Return STS_LoginOperatoreCreazione_Descrizione_internal
         End Get
     End Property
