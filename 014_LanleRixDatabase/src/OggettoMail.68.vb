@@ -12,10 +12,14 @@ Partial Friend Class OggettoMail
     Private ST_UltimaWorkinfoInserita_internal As SqlTypes.SqlString
 
     ''' <summary>
-    ''' Set before the first load, not after it. A failed or empty lookup is therefore never
-    ''' retried, and the description keeps whatever that first load produced.
+    ''' Set before the first load, not after it. An empty lookup is therefore never retried, and
+    ''' the description keeps whatever that load produced. A failed query clears it again.
     ''' </summary>
     Private GB_SwDatiOrganizzazioneCaricati_internal As Boolean
+    ''' <summary>
+    ''' Set when a template read of the current CalcolaTemplateTicketCorrente call failed.
+    ''' </summary>
+    Private SwErroreLetturaTemplate_internal As Boolean
     Private GB_DescrizioneOrganizzazione_internal As SqlTypes.SqlString
 
     Public ReadOnly Property GB_SIDOrganizzazione() As SqlTypes.SqlGuid
@@ -35,9 +39,8 @@ Partial Friend Class OggettoMail
                 ' The flag is raised before the query runs, so a read from inside the load cannot
                 ' start a second load.
                 GB_SwDatiOrganizzazioneCaricati_internal = True
-                ' On a query error this holds the exception message. When no organisation row
-                ' exists it holds the GUID as text. Callers cannot tell either case from a real
-                ' name.
+                ' On a query error, or when no organisation row exists, it holds the GUID as text.
+                ' Callers cannot tell either case from a real name.
                 CaricaDatiOrganizzazione(GB_SIDOrganizzazione_internal, GB_DescrizioneOrganizzazione_internal)
             End If
             GB_DescrizioneOrganizzazione = GB_DescrizioneOrganizzazione_internal
@@ -239,6 +242,7 @@ Partial Friend Class OggettoMail
 
         CalcolaTemplateTicketCorrente = False
         SwTemplateTrovato = False
+        SwErroreLetturaTemplate_internal = False
 
         'Partiamo dal livello generale ad andare fino a quello particolare
 
@@ -396,6 +400,7 @@ Partial Friend Class OggettoMail
         End If
 
         'Adesso provo a vedere se c'è il template definito solo per Tipo chiamata
+        SwTemplateTrovatoSovrascriviInferiori = False
         If LeggiSingoloTemplate(AAA_Funzioni_Visual_Basic.GUID_NULLO, _
                                   AAA_Funzioni_Visual_Basic.GUID_NULLO, _
                                   AAA_Funzioni_Visual_Basic.GUID_NULLO, _
@@ -436,9 +441,9 @@ Partial Friend Class OggettoMail
 
         'Adesso provo a vedere se c'è il template definito solo per Tipo chiamata e organizzazione
         If Not SwTemplateTrovatoSovrascriviInferiori Then
-            ' The flag tested before this read is the one left by the last active template. If the
-            ' type-specific general row was missing or disabled, that flag comes from the
-            ' predefined chain above. In that case it can skip all remaining type-specific levels.
+            ' The flag tested before this read comes only from the type-specific chain, because it
+            ' is cleared before that chain starts. A missing or disabled type-specific general row
+            ' leaves it False.
             If LeggiSingoloTemplate(GB_SIDOrganizzazione_internal, _
                                       AAA_Funzioni_Visual_Basic.GUID_NULLO, _
                                       AAA_Funzioni_Visual_Basic.GUID_NULLO, _
@@ -551,14 +556,15 @@ Partial Friend Class OggettoMail
         End If
 
         ' True if any of the eight reads gave an active row. The outputs reflect the last active
-        ' row read, not necessarily the most specific row that exists.
-        CalcolaTemplateTicketCorrente = SwTemplateTrovato
+        ' row read, not necessarily the most specific row that exists. A failed read gives False,
+        ' so no less specific template is used in its place.
+        CalcolaTemplateTicketCorrente = SwTemplateTrovato And Not SwErroreLetturaTemplate_internal
     End Function
 
     ''' <summary>
     ''' Reads the single template row that matches all six keys exactly. Returns True when a row
     ''' exists, even a disabled one. The ByRef outputs are written only in that case. A query error
-    ''' returns False, the same as a missing row, so the caller moves on to the next level.
+    ''' goes to the caller through the pipe and sets SwErroreLetturaTemplate_internal.
     ''' </summary>
     Private Function LeggiSingoloTemplate( _
             ByVal SIDOrganizzazione As System.Guid, _
@@ -624,10 +630,11 @@ Partial Friend Class OggettoMail
         Try
             TmpRow = CmdTmp.ExecuteReader()
         Catch Errore As Exception
-            ' The message is captured, but the function still reports only "not found". A broken
-            ' query and a missing template look the same to the caller.
+            ' The error is reported, so a broken query is not taken for a missing template.
             DevoGestireErrore = True
             DescrizioneErrore = Errore.Message
+            SwErroreLetturaTemplate_internal = True
+            sqlP_internal.Send(DescrizioneErrore)
         End Try
 
         If Not DevoGestireErrore Then
@@ -968,8 +975,8 @@ Partial Friend Class OggettoMail
 
     ''' <summary>
     ''' Fills DescrizioneOrganizzazione for the given organisation key. The output is always written
-    ''' on the paths shown: the name when a row is found, the key as text when no row exists, the
-    ''' exception message when the query fails.
+    ''' on the paths shown: the name when a row is found, the key as text when no row exists or
+    ''' when the query fails. A failed query also clears the loaded flag so the next read retries.
     ''' </summary>
     Private Sub CaricaDatiOrganizzazione(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, _
                                          ByRef DescrizioneOrganizzazione As SqlTypes.SqlString)
@@ -998,9 +1005,9 @@ Partial Friend Class OggettoMail
         Catch Errore As Exception
 
             SwErroreConnessioneSQL = True
-            ' The error text is stored as if it were the organisation name, and the cached
-            ' property will keep returning it.
-            DescrizioneOrganizzazione = Errore.Message
+            ' The key is shown as text for now, and the next read of the property loads again.
+            DescrizioneOrganizzazione = SIDOrganizzazione.ToString()
+            GB_SwDatiOrganizzazioneCaricati_internal = False
         End Try
 
         If Not SwErroreConnessioneSQL Then
