@@ -50,21 +50,23 @@ Partial Friend Class OggettoMail
         If Not (Errore) Then
             With DTR
                 ' Only the first row is read. No row yields empty strings, not Nothing.
-                If .HasRows Then
-                    .Read()
-                    ' This lookup is the only one that upper-cases its results. The other
-                    ' descriptions are only trimmed. GetString throws on a NULL column, and that
-                    ' exception is not caught here.
-                    CodiceTipoChiamata = .GetString(0).Trim.ToUpper
-                    DescrizioneTipoChiamata = .GetString(1).Trim.ToUpper
-                Else
-                    CodiceTipoChiamata = ""
-                    DescrizioneTipoChiamata = ""
-                End If
-
-                ' The reader must be closed before the next lookup. Without MARS, a connection
-                ' allows only one open reader at a time.
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        ' This lookup is the only one that upper-cases its results. The other
+                        ' descriptions are only trimmed. GetString throws on a NULL column, and that
+                        ' exception is not caught here.
+                        CodiceTipoChiamata = .GetString(0).Trim.ToUpper
+                        DescrizioneTipoChiamata = .GetString(1).Trim.ToUpper
+                    Else
+                        CodiceTipoChiamata = ""
+                        DescrizioneTipoChiamata = ""
+                    End If
+                Finally
+                    ' The reader must be closed before the next lookup. Without MARS, a connection
+                    ' allows only one open reader at a time.
+                    .Close()
+                End Try
             End With
         End If
 
@@ -98,14 +100,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneGruppoDiServizi = .GetString(0).Trim
-                Else
-                    DescrizioneGruppoDiServizi = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneGruppoDiServizi = .GetString(0).Trim
+                    Else
+                        DescrizioneGruppoDiServizi = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -211,14 +215,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneOperatore = .GetString(0).Trim()
-                Else
-                    DescrizioneOperatore = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneOperatore = .GetString(0).Trim()
+                    Else
+                        DescrizioneOperatore = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -449,14 +455,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneTipoProblema1 = .GetString(0).Trim
-                Else
-                    DescrizioneTipoProblema1 = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneTipoProblema1 = .GetString(0).Trim
+                    Else
+                        DescrizioneTipoProblema1 = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -493,14 +501,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneTipoProblema2 = .GetString(0).Trim
-                Else
-                    DescrizioneTipoProblema2 = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneTipoProblema2 = .GetString(0).Trim
+                    Else
+                        DescrizioneTipoProblema2 = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -538,14 +548,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneTipoProblema3 = .GetString(0).Trim
-                Else
-                    DescrizioneTipoProblema3 = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneTipoProblema3 = .GetString(0).Trim
+                    Else
+                        DescrizioneTipoProblema3 = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -576,14 +588,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneTipoGruppoSupporto1 = .GetString(0).Trim
-                Else
-                    DescrizioneTipoGruppoSupporto1 = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneTipoGruppoSupporto1 = .GetString(0).Trim
+                    Else
+                        DescrizioneTipoGruppoSupporto1 = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
@@ -619,14 +633,16 @@ Partial Friend Class OggettoMail
 
         If Not (Errore) Then
             With DTR
-                If .HasRows Then
-                    .Read()
-                    DescrizioneTipoGruppoSupporto2 = .GetString(0).Trim
-                Else
-                    DescrizioneTipoGruppoSupporto2 = ""
-                End If
-
-                .Close()
+                Try
+                    If .HasRows Then
+                        .Read()
+                        DescrizioneTipoGruppoSupporto2 = .GetString(0).Trim
+                    Else
+                        DescrizioneTipoGruppoSupporto2 = ""
+                    End If
+                Finally
+                    .Close()
+                End Try
             End With
         End If
 
