@@ -59,12 +59,13 @@ Partial Class OggettoMail
         End Try
         If Not pErr Then
             With dbREC
+                Try
                 ' When HasRows is true, the following Read is sure to return a row.
                 If .HasRows Then
                     ' Only the first matching row is used; with no ORDER BY, which duplicate
                     ' wins is not defined.
                     .Read()
-                    ' GetString throws on a NULL column, and this happens outside the Try.
+                    ' GetString throws on a NULL column; the Finally below still closes the reader.
                     DescrizioneGruppoSupporto = .GetString(0).Trim
                     eMailGruppoSupporto = .GetString(1).Trim
                     TelefonoGruppoSupporto = .GetString(2).Trim
@@ -76,7 +77,9 @@ Partial Class OggettoMail
                 ' The reader must be closed before the next command runs on this connection,
                 ' because SqlClient allows one open reader per connection unless multiple
                 ' active result sets are enabled.
+                Finally
                 .Close()
+                End Try
             End With
         End If
     End Sub
