@@ -41,7 +41,7 @@ Partial Class OggettoMail
             ' A segment with no closing separator has one element, so only its expansion is
             ' appended.
             If ArrayToken2(Indice).GetLength(0) > 1 Then
-                ContenutoTemplateEspanso.Append(ArrayToken2(Indice)(1))
+                ContenutoTemplateEspanso.Append(String.Join(SEPARATORE_FINALE, ArrayToken2(Indice), 1, ArrayToken2(Indice).GetLength(0) - 1))
             End If
         Next
         Return ContenutoTemplateEspanso.ToString
