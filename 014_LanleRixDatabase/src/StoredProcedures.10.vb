@@ -457,6 +457,10 @@ Partial Public Class StoredProcedures
         DBTransaction.Rollback()
       End If
       Ritorno = -1
+    Finally
+      If Not Conn Is Nothing Then
+        Conn.Close()
+      End If
     End Try
     '
   End Sub
