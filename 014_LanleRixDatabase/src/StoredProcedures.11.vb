@@ -28,6 +28,9 @@ Partial Public Class StoredProcedures
 			lPipe.Send(lErrore.ToString)
 		End Try
 
+		lTrans.Commit()
+		lConn.Close()
+
 	End Sub
 
 	<Microsoft.SqlServer.Server.SqlProcedure()> _
@@ -42,12 +45,13 @@ Partial Public Class StoredProcedures
 		Dim lCount As Integer
 		Dim lError As Boolean = False
 		Dim lTabelle As New ArrayList
+		Dim lSchemi As New ArrayList
 
 		lConn.Open()
 
 		lTrans = lConn.BeginTransaction()
 
-		lSQLText = "SELECT TABLE_NAME"
+		lSQLText = "SELECT TABLE_SCHEMA, TABLE_NAME"
 		lSQLText += " FROM INFORMATION_SCHEMA.TABLES"
 		lSQLText += " WHERE TABLE_TYPE = 'BASE TABLE'"
 		lSQLText += " order by Table_name"
@@ -66,21 +70,24 @@ Partial Public Class StoredProcedures
 			With lDReader
 				If .HasRows Then
 					Do While .Read
-						lTabelle.Add(.GetString(0).Trim)
+						lSchemi.Add(.GetString(0))
+						lTabelle.Add(.GetString(1).Trim)
 					Loop
 				End If
 				' The context connection allows only one open reader, so this one must be closed
 				' before the count commands run.
 				.Close()
 			End With
-			For Each lTabella As String In lTabelle
+			For lIndice As Integer = 0 To lTabelle.Count - 1
+				Dim lTabella As String = CStr(lTabelle(lIndice))
 				' Doubling "]" keeps a name that contains it inside one bracketed identifier, e.g.
 				' a]b becomes [a]]b].
-				lSQLText = "select count(*) from [" & lTabella.Replace("]", "]]") & "]"
+				lSQLText = "select count(*) from [" & CStr(lSchemi(lIndice)).Replace("]", "]]") & "].[" & lTabella.Replace("]", "]]") & "]"
 				lSQLC = New SqlCommand(lSQLText, lConn)
 				' A command on a connection with an open local transaction must be enlisted in it,
 				' or execution fails.
 				lSQLC.Transaction = lTrans
+				lError = False
 				Try
 					lDReader = lSQLC.ExecuteReader()
 				Catch ex As Exception
@@ -107,6 +114,7 @@ Partial Public Class StoredProcedures
 			Next
 		End If
 
+		lTrans.Commit()
 		lConn.Close()
 
 	End Sub
