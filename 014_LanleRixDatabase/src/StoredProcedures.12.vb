@@ -1050,8 +1050,8 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                                                     NumeroChiamata, _
                                                                                                                                                                                                                     UltimoProgressivoModifica, _
                                                                                                                                                                                                                     CodiceCampoModificatoInChiamata.CampoDataLavorazioneCorrente, _
-                                                                                                                                                                                                                    CType(AAA_Funzioni_Visual_Basic.DATA_DUMMY, Date), _
-                                                                                                                                                                                                                    CType(DataLavorazioneCorrente, Date) _
+                                                                                                                                                                                                                    CType(DataLavorazioneCorrente, Date), _
+                                                                                                                                                                                                                    CType(AAA_Funzioni_Visual_Basic.DATA_DUMMY, Date) _
                                                                                                                                                                                                                     )
 
                                                                                                                                                     '*** *** *** Prepara la modifica *** *** ***
@@ -1307,6 +1307,10 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & SorgenteProcedura.ToString & " - 0000 - LP: " & Right("0000" & Progressivo.ToString, 4) & "] - " & ERR.Message
             PipeComunicazione.Send(StringaErrore.ToString)
 
+            If Not LetturaEffettuataDB Is Nothing AndAlso Not LetturaEffettuataDB.IsClosed Then
+                LetturaEffettuataDB.Close()
+            End If
+
             ' When the failure happens before BeginTransaction, TransazioneDB is still Nothing and
             ' there is nothing to roll back.
             If Not TransazioneDB Is Nothing Then
@@ -1314,6 +1318,10 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not ConnessioneDB Is Nothing Then
+                ConnessioneDB.Dispose()
+            End If
         End Try
 
         '*** *** *** Punto finale di uscita "normale" *** *** ***
