@@ -644,7 +644,7 @@ Partial Public Class StoredProcedures
                                                                                                                                 ' A blank or whitespace-only note adds no work-log
                                                                                                                                 ' row. Trimming is only for this test; the text is
                                                                                                                                 ' stored as given.
-                                                                                                                                If Not TestoWorkinfo.ToString.Trim = "" Then
+                                                                                                                                If Not TestoWorkinfo.IsNull AndAlso Not TestoWorkinfo.ToString.Trim = "" Then
                                                                                                                                     TestoComando = "insert into StoricoChiamateWorkLog"
                                                                                                                                     TestoComando = TestoComando & " (SIDOrganizzazione,"
                                                                                                                                     TestoComando = TestoComando & " SIDTipoChiamata,"
@@ -822,7 +822,7 @@ Partial Public Class StoredProcedures
                                                                                                                                             ' conditional clearing at 467 and 487.
                                                                                                                                             If Not SwErrore AndAlso DataLavorazioneCorrente <> DATA_DUMMY Then
                                                                                                                                                 TestoComando = FunzioniLogModifiche.StringaModificaChiamataData(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, ProgressivoModifica, _
-                                                                                                                                                                                         CodiceCampoModificatoInChiamata.CampoDataLavorazioneCorrente, DATA_DUMMY, DataLavorazioneCorrente)
+                                                                                                                                                                                         CodiceCampoModificatoInChiamata.CampoDataLavorazioneCorrente, DataLavorazioneCorrente, DATA_DUMMY)
                                                                                                                                                 Comando = New SqlClient.SqlCommand(TestoComando, CNSQL)
                                                                                                                                                 Comando.Transaction = Transazione
                                                                                                                                                 ContaScorrimento = 19
