@@ -82,7 +82,7 @@ Partial Public Class StoredProcedures
         ' ***--- Variabili Globali Stored
         Dim pipe As SqlPipe = SqlContext.Pipe
         Dim cmd As SqlCommand = Nothing
-        Dim SQLConnect As SqlConnection
+        Dim SQLConnect As SqlConnection = Nothing
         Dim SQLTrans As SqlTransaction
 
         Dim sSQL As String
@@ -387,10 +387,17 @@ Partial Public Class StoredProcedures
 
             ' SQLTrans is still Nothing when the failure happens before the transaction begins,
             ' for example on opening the connection.
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then
+                objReader.Close()
+            End If
             If Not SQLTrans Is Nothing Then
                 SQLTrans.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not SQLConnect Is Nothing Then
+                SQLConnect.Close()
+            End If
         End Try
 
     End Sub
