@@ -442,6 +442,10 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not TConn Is Nothing Then
+                TConn.Dispose()
+            End If
         End Try
 
     End Sub
