@@ -402,6 +402,7 @@ Partial Public Class StoredProcedures
 
          Else
             ' -86 means no stored call with these keys matched the given organization.
+            Tr.Rollback()
             Ritorno = -86
          End If
 
@@ -413,6 +414,7 @@ Partial Public Class StoredProcedures
          ' Tr is Nothing when the failure happened before BeginTransaction, for example while
          ' opening the connection.
          If Not Tr Is Nothing Then
+            If Not Dr Is Nothing Then Dr.Close()
             Tr.Rollback()
          End If
          Ritorno = -1
@@ -421,6 +423,7 @@ Partial Public Class StoredProcedures
 
 ' Every early exit jumps here, with Ritorno already set.
 ESCI:
+      If Not Cn Is Nothing Then Cn.Close()
    End Sub
 
 
