@@ -30,6 +30,7 @@ Partial Public Class StoredProcedures
         Const StrConnessione As String = "context connection=true"
         ' Starts as Nothing so the outer Catch can tell whether a transaction exists.
         Dim Trans As SqlClient.SqlTransaction = Nothing
+        Dim Conn As SqlClient.SqlConnection = Nothing
         Dim ValoreRitornoProcedura As Short = 0
         Dim SwTestaDirittiEsecuzione_Loc As Boolean = False
         Dim Pipe As SqlPipe = SqlContext.Pipe
@@ -89,7 +90,6 @@ Partial Public Class StoredProcedures
             ' *** AREA Dichiarazioni e Decodifiche
             ' ----------------------------------------------------
             Dim Param As SqlClient.SqlParameter
-            Dim Conn As SqlClient.SqlConnection
             ' The time is read once, so the day, month and year keys agree even if the call runs
             ' across midnight.
             Dim TimePresente As DateTime = DateTime.Now
@@ -311,6 +311,7 @@ Partial Public Class StoredProcedures
                                     Trans.Rollback()
                                 End If
                             Else
+                                Trans.Rollback()
                                 Ritorno = -86
                             End If
                         Else
@@ -340,6 +341,8 @@ Partial Public Class StoredProcedures
             ' failed.
             If Not Trans Is Nothing Then Trans.Rollback()
             Ritorno = -1
+        Finally
+            If Not Conn Is Nothing Then Conn.Dispose()
         End Try
     End Sub
 #End Region
