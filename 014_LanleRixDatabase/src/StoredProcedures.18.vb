@@ -448,6 +448,11 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TipoProcedura.ToString & " - 0000 - " & "LP: " & Microsoft.VisualBasic.Right("0000" & PuntoDiErrore.ToString, 4) & "] - " & Ex.Message
             PipeMessage.Send(StringaErrore.ToString)
 
+            ' Il DataReader eventualmente ancora aperto va chiuso prima del rollback
+            If Not drReader Is Nothing AndAlso Not drReader.IsClosed Then
+                drReader.Close()
+            End If
+
             ' An exception raised before BeginTransaction leaves hTransaction as Nothing, so there
             ' is nothing to roll back.
             If Not hTransaction Is Nothing Then
