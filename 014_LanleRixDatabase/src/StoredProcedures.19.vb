@@ -395,6 +395,7 @@ Partial Public Class StoredProcedures
                                     Transazione.Rollback()
                                 End If
                             Else
+                                Transazione.Rollback()
                                 Ritorno = -86
                             End If
 
@@ -431,12 +432,20 @@ Partial Public Class StoredProcedures
 
             ' An exception before BeginTransaction leaves Transazione unset, so only an opened
             ' transaction is rolled back.
+            If SqlReader IsNot Nothing AndAlso Not SqlReader.IsClosed Then
+                SqlReader.Close()
+            End If
+
             If Transazione IsNot Nothing Then
                 Transazione.Rollback()
             End If
 
             Ritorno = -1
 
+        Finally
+            If Connessione IsNot Nothing Then
+                Connessione.Close()
+            End If
         End Try
 
     End Sub
