@@ -2065,6 +2065,10 @@ Partial Public Class StoredProcedures
                 cnTran.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not cn Is Nothing Then
+                cn.Dispose()
+            End If
         End Try
     End Sub
 
