@@ -451,6 +451,7 @@ Partial Public Class StoredProcedures
                                                                             ComandoSQL = ComandoSQL & " set DataApprovazione = " & TimeToSQLString(DataAdesso) & ","
                                                                             ComandoSQL = ComandoSQL & "   SIDOperatoreApprovazione = " & BinaryToSQLString(SIDOperatoreApprovazioneLetto) & ","
                                                                             ComandoSQL = ComandoSQL & "   SwChiamataApprovata = 1,"
+                                                                            ComandoSQL = ComandoSQL & "   DataModifica = " & TimeToSQLString(DataAdesso) & ","
                                                                             ' When AttivaLogChiamate is set, this writes the
                                                                             ' incremented counter. Otherwise it rewrites the
                                                                             ' value just read. For example, 7 becomes 8 with
@@ -473,7 +474,7 @@ Partial Public Class StoredProcedures
                                                                             If Not SwErrore Then
                                                                                 ' Text that is empty or only blanks adds no
                                                                                 ' work-info row. The approval still proceeds.
-                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                     ComandoSQL = "insert into StoricoChiamateWorkLog"
                                                                                     ComandoSQL = ComandoSQL & " (SIDOrganizzazione,"
                                                                                     ComandoSQL = ComandoSQL & " SIDTipoChiamata,"
@@ -893,8 +894,9 @@ Partial Public Class StoredProcedures
             Pipe.Send(StringaErrore.ToString)
             ' The transaction is Nothing when the failure happens before BeginTransaction, for
             ' example while opening the connection.
-            If Not MyTrans Is Nothing Then MyTrans.Rollback()
             Ritorno = -1
+            If Not Reader Is Nothing Then Reader.Close()
+            If Not MyTrans Is Nothing Then MyTrans.Rollback()
 
         End Try
 
