@@ -764,7 +764,7 @@ Partial Public Class StoredProcedures
                                                                                                                         ' Size -1 is nvarchar(max), matching the SqlFacet
                                                                                                                         ' MaxSize of -1 on the argument, so long notes are
                                                                                                                         ' not cut.
-                                                                                                                        Cmd.Parameters.Add("@NoteSoluzione", SqlDbType.NVarChar, -1).Value = NoteSoluzione.ToString()
+                                                                                                                        Cmd.Parameters.Add("@NoteSoluzione", SqlDbType.NVarChar, -1).Value = If(NoteSoluzione.IsNull, CObj(DBNull.Value), NoteSoluzione.Value)
 
                                                                                                                         ErroreAccessoDB = 13
                                                                                                                         Try
@@ -1052,13 +1052,13 @@ Partial Public Class StoredProcedures
                                                                                                                                     ' The stored notes serve only for this comparison,
                                                                                                                                     ' made after trimming both sides. The logged old
                                                                                                                                     ' value is an empty string.
-                                                                                                                                    If Not ErroreLock AndAlso NoteSoluzioneTicket.ToString().Trim() <> NoteSoluzione.ToString().Trim() Then
+                                                                                                                                    If Not ErroreLock AndAlso NoteSoluzioneTicket.ToString().Trim() <> If(NoteSoluzione.IsNull, "", NoteSoluzione.Value).Trim() Then
 
                                                                                                                                         ' aggiungo log di modifiche al DB Note Soluzione
                                                                                                                                         Stringa = StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, _
                                                                                                                                                                               AnnoRiferimento, NumeroChiamata, _
                                                                                                                                                                               UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoNoteSoluzione, _
-                                                                                                                                                                              "", NoteSoluzione.ToString().Trim())
+                                                                                                                                                                              "", If(NoteSoluzione.IsNull, "", NoteSoluzione.Value).Trim())
 
                                                                                                                                         Cmd = New SqlClient.SqlCommand(Stringa, MyConn)
                                                                                                                                         Cmd.Transaction = Tran
@@ -1433,6 +1433,7 @@ Partial Public Class StoredProcedures
 
             ' Tran is still Nothing if the failure came before BeginTransaction, for example when
             ' Open fails. In that case there is nothing to roll back.
+            If Not SQLDReader Is Nothing AndAlso Not SQLDReader.IsClosed Then SQLDReader.Close()
             If Not Tran Is Nothing Then Tran.Rollback()
 
             ' Any exception not caught by a step-level Try lands here. This covers a NULL in a
@@ -1440,6 +1441,8 @@ Partial Public Class StoredProcedures
             ' and a throw from the mail step. The whole change is undone.
             Ritorno = -1
 
+        Finally
+            If Not MyConn Is Nothing Then MyConn.Dispose()
         End Try
 
     End Sub
