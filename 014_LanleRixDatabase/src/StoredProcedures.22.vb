@@ -440,7 +440,7 @@ Partial Public Class StoredProcedures
 
                                                                             If SwTest = False Then
                                                                                 ' Aggiungo sul workinfo, se presente, la stringa di creazione
-                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                     CampoSelect = "insert into StoricoChiamateWorkLog"
                                                                                     CampoSelect = CampoSelect & " (SIDOrganizzazione,"
                                                                                     CampoSelect = CampoSelect & " SIDTipoChiamata,"
