@@ -127,7 +127,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
         ' original_login() returns the login that opened the session, even under impersonation.
         ' Its SID is used to check authorisation and is recorded as approving operator, closing
         ' operator and modifying operator.
-        Sql = "select @@servername, suser_sid(original_login()), original_login"
+        Sql = "select @@servername, suser_sid(original_login()), original_login()"
         Cmd = New SqlCommand(Sql, Cn)
         Cmd.Transaction = Tran
 
