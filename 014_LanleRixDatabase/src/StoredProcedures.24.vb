@@ -569,6 +569,9 @@ Partial Public Class StoredProcedures
                                                     Select Case TipoProceduraLocale
                                                         Case TipoProcedura.SPChiamataAssegnaNelMioGruppo
 
+                                                            SIDTipoGruppoSupporto1 = TipoGruppoSupporto1
+                                                            SIDTipoGruppoSupporto2 = TipoGruppoSupporto2
+                                                            SIDGruppoSupporto = GruppoSupporto
                                                         Case TipoProcedura.SPChiamataAssegnaAMe, TipoProcedura.SPChiamataMiaAssegnaAdAltroOperatoreNelMioGruppo, TipoProcedura.SPChiamataMiaAssegnaAMeNelMioGruppo
                                                             SIDTipoGruppoSupporto1 = TipoGruppoSupporto1
                                                             SIDTipoGruppoSupporto2 = TipoGruppoSupporto2
@@ -1371,9 +1374,11 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                 End If
 
                                                                                                                                                                                 If SwTornaSubito = False Then
-                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
+                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY _
+                                                                                                                                                                                    And Funzioni_di_conversione.BinaryToString(CType(SIDOperatoreAssegnato, Byte())) <> "00" Then
                                                                                                                                                                                         ' This row is logged when the ticket had no
-                                                                                                                                                                                        ' first-assignment date before this call. The old
+                                                                                                                                                                                        ' first-assignment date before this call and an
+                                                                                                                                                                                        ' operator is named. The old
                                                                                                                                                                                         ' value written is DATA_DUMMY, and the new one is
                                                                                                                                                                                         ' DataLettura.
                                                                                                                                                                                         StringaSQL = FunzioniLogModifiche.StringaModificaChiamataData(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, ProgressivoModifica, CodiceCampoModificatoInChiamata.CampoDataPrimaAssegnazione, CType(AAA_Funzioni_Visual_Basic.DATA_DUMMY, DateTime), DataLettura)
@@ -1396,7 +1401,8 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                 End If
 
                                                                                                                                                                                 If SwTornaSubito = False Then
-                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
+                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY _
+                                                                                                                                                                                    And Funzioni_di_conversione.BinaryToString(CType(SIDOperatoreAssegnato, Byte())) <> "00" Then
                                                                                                                                                                                         ' Same condition as the date row above. The old
                                                                                                                                                                                         ' first-assigning SID is the one read from the
                                                                                                                                                                                         ' ticket, and the new one is the caller's SID.
