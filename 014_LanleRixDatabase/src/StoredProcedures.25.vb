@@ -1267,7 +1267,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                         LP = 18
 
                                                                                                                                                         Try
-                                                                                                                                                            Cm.ExecuteNonQuery()
+                                                                                                                                                            If DataLavorazioneCorrenteOld <> DATA_DUMMY Then Cm.ExecuteNonQuery()
                                                                                                                                                         Catch ex As Exception
                                                                                                                                                             TerminaRoutine = True
                                                                                                                                                             StringaErrore = "[" & Tipo.ToString & " - " & Microsoft.VisualBasic.Right("0000" & LP.ToString, 4) & "] - " & ex.Message
@@ -1279,7 +1279,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                             ' A note that is empty or only blanks adds no
                                                                                                                                                             ' work-log row. The assignment and its history are
                                                                                                                                                             ' still written.
-                                                                                                                                                            If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                                            If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                                                                                                 StringaServer = "insert into StoricoChiamateWorkLog"
                                                                                                                                                                 StringaServer += " (SIDOrganizzazione,"
