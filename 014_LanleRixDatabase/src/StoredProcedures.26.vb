@@ -1131,7 +1131,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                             ' once trimmed, is not empty. An empty text leaves
                                                                                                                                                             ' SwInterrompi untouched, so the logging and
                                                                                                                                                             ' notification still run.
-                                                                                                                                                            If Not TestoWorkinfo.ToString.Trim = "" Then
+                                                                                                                                                            If Not TestoWorkinfo.IsNull AndAlso Not TestoWorkinfo.ToString.Trim = "" Then
                                                                                                                                                                 Query = "insert into StoricoChiamateWorkLog"
                                                                                                                                                                 Query &= " (SIDOrganizzazione,"
                                                                                                                                                                 Query &= " SIDTipoChiamata,"
@@ -1834,6 +1834,9 @@ Partial Public Class StoredProcedures
 
             ' tran is still Nothing when the failure happened before BeginTransaction, so there is
             ' nothing to roll back.
+            If Not Reader Is Nothing AndAlso Not Reader.IsClosed Then
+                Reader.Close()
+            End If
             If Not tran Is Nothing Then
                 tran.Rollback()
             End If
