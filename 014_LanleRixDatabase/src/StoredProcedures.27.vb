@@ -1406,7 +1406,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                         If Not Sw_Errore Then
 
                                                                                                                                                             'Inserisco il WorkInfo se valorizzato
-                                                                                                                                                            If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                                            If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                                                                                                 SqlSelect = "insert into StoricoChiamateWorkLog"
                                                                                                                                                                 SqlSelect = SqlSelect & " (SIDOrganizzazione,"
@@ -1659,11 +1659,11 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                                                 If Not Sw_Errore Then
 
-                                                                                                                                                                                    ' The first-assignment date is logged whenever there
-                                                                                                                                                                                    ' was none before, from DATA_DUMMY to now. Unlike
-                                                                                                                                                                                    ' the update at 1157, this condition does not look
-                                                                                                                                                                                    ' at the target operator.
-                                                                                                                                                                                    If AppoggioDataPrimaAssegnazione = DATA_DUMMY Then
+                                                                                                                                                                                    ' The first-assignment date is logged when there
+                                                                                                                                                                                    ' was none before, from DATA_DUMMY to now, under
+                                                                                                                                                                                    ' the same condition as the update at 1157,
+                                                                                                                                                                                    ' including the target operator.
+                                                                                                                                                                                    If AppoggioDataPrimaAssegnazione = DATA_DUMMY And Not (BinaryToString(SIDOperatoreAssegnato) = "00") Then
 
                                                                                                                                                                                         'Creo l'istruzione di insert sullo STORICOCHIAMATELOGMODIFICHE
                                                                                                                                                                                         SqlSelect = FunzioniLogModifiche.StringaModificaChiamataData(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoDataPrimaAssegnazione, DATA_DUMMY, DataOdierna)
@@ -1697,7 +1697,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                     ' The old first assigner is the value read at 397,
                                                                                                                                                                                     ' an empty binary when it was NULL, and the new one
                                                                                                                                                                                     ' is the caller.
-                                                                                                                                                                                    If AppoggioDataPrimaAssegnazione = DATA_DUMMY Then
+                                                                                                                                                                                    If AppoggioDataPrimaAssegnazione = DATA_DUMMY And Not (BinaryToString(SIDOperatoreAssegnato) = "00") Then
 
                                                                                                                                                                                         'Creo l'istruzione di insert sullo STORICOCHIAMATELOGMODIFICHE
                                                                                                                                                                                         SqlSelect = FunzioniLogModifiche.StringaModificaChiamataSID(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoSIDOperatorePrimaAssegnazione, SIDAppoggioOperatorePrimaAssegnazione, SIDOperatoreDiServizio)
@@ -2383,6 +2383,7 @@ Partial Public Class StoredProcedures
             Pipe.Send(StringaErrore.ToString)
 
             'Effettuo il Rollback della transazione logica
+            If Rdr IsNot Nothing AndAlso Not Rdr.IsClosed Then Rdr.Close()
             If Trn IsNot Nothing Then
                 Trn.Rollback()
             End If
