@@ -552,7 +552,7 @@ Partial Public Class StoredProcedures
                                                                                         ' The work logs are written only when the text is
                                                                                         ' not blank. The link removal and any suspension are
                                                                                         ' committed even without them.
-                                                                                        If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                        If TestoWorkinfo.IsNull = False AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                             '   Scrittura del Worklog Associato alla Cancellazione della Chiamata Dipendente
                                                                                             '   ============================================================================
                                                                                             Q = "insert into StoricoChiamateWorkLog"
@@ -737,6 +737,7 @@ Partial Public Class StoredProcedures
 
             ' sqlTrans is Nothing when the exception comes before BeginTransaction, and rollback
             ' is skipped in that case.
+            If sqlReader Is Nothing = False AndAlso sqlReader.IsClosed = False Then sqlReader.Close()
             If sqlTrans Is Nothing = False Then sqlTrans.Rollback()
 
             Ritorno = -1
