@@ -541,12 +541,19 @@ Partial Public Class StoredProcedures
                                                                                                                 ex.Message
                                                                                                 pipe.Send(StringaErrore.ToString)
                                                                                             End Try
+                                                                                            If Not Errore AndAlso CInt(pRitorno.Value) < 0 Then
+                                                                                                Errore = True
+                                                                                                StringaErrore = "[" & TipoProcedura.ToString & " - " & _
+                                                                                                                Right("0000" & i.ToString, 4) & "] - " & _
+                                                                                                                pStringaErrore.Value.ToString
+                                                                                                pipe.Send(StringaErrore.ToString)
+                                                                                            End If
                                                                                         End If
 
-                                                                                        ' A blank or whitespace-only note skips both
+                                                                                        ' A NULL, blank or whitespace-only note skips both
                                                                                         ' inserts. This block runs whether or not the
                                                                                         ' dependent ticket was suspended.
-                                                                                        If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                        If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                             queryInAggiornamento = "insert into StoricoChiamateWorkLog"
                                                                                             queryInAggiornamento &= " (SIDOrganizzazione,"
                                                                                             queryInAggiornamento &= " SIDTipoChiamata,"
