@@ -111,6 +111,7 @@ Public Class FormProprietàTipoHardware
                                 ' The stream is never disposed because GDI+ needs the source
                                 ' stream open for as long as the image lives.
                                 MemoryStreamFoto.Write(Foto, 0, Foto.Length)
+                                MemoryStreamFoto.Position = 0
 
                                 ' Trasformo la foto in immagine e l'appendo al pictureBox del form.
                                 Me.ButtonSfoglia.Image = Image.FromStream(MemoryStreamFoto)
@@ -185,6 +186,10 @@ Public Class FormProprietàTipoHardware
         'Salvo come stream di memoria.
         LogiXSP = New SP(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut)
         MemoryStreamFoto = New System.IO.MemoryStream()
+        If Me.ButtonSfoglia.Image Is Nothing Then
+            MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+            Exit Sub
+        End If
         ' Whatever format was picked, the icon is stored as BMP bytes.
         Me.ButtonSfoglia.Image.Save(MemoryStreamFoto, System.Drawing.Imaging.ImageFormat.Bmp)
         LogiXSP.SPTipoHardwareCreaOModifica(Me.NomeServer, Me.NomeDataBase, False, Me.SIDOrganizzazione, Me.SIDTipoHardware, MemoryStreamFoto.ToArray, Me.TextBoxDescrizioneTipo.Text.Trim())
