@@ -137,6 +137,7 @@ Public Class FormProprietàEstensioneFile
 
                             If Not ConnessioneFallita Then
                                 MemoryStreamIcona.Write(BBIcona, 0, BBIcona.Length)
+                                MemoryStreamIcona.Position = 0
                                 ' MemoryStreamIcona is not disposed: a GDI+ image built from a
                                 ' stream needs that stream open for as long as the image is in
                                 ' use.
@@ -232,6 +233,10 @@ Public Class FormProprietàEstensioneFile
             VersioneDataBase = CP1.VersioneRidottaDatabase(NomeServer, NomeDataBase)
 
             'Trasferisco 
+            If Me.ButtonSfoglia.Image Is Nothing Then
+                MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End If
             ImmagineArray.SetLength(0)
             Me.ButtonSfoglia.Image.Save(ImmagineArray, ImageFormat.Bmp)
 
