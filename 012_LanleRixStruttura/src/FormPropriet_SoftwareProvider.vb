@@ -197,6 +197,10 @@ Public Class FormProprietàSoftwareProvider
         Dim SP As New LanleRix.StoredProcedures.SP(NomeServerInterno, NomeDataBaseInterno, ConnectionTimeOutInterno)
 
         'Mette in ImmagineArray i dati dell'immagine
+        If ButtonSfoglia.Image Is Nothing Then
+            MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+            Exit Sub
+        End If
         ImmagineArray.SetLength(0)
         ' The icon is always stored as BMP, whatever format was loaded.
         ButtonSfoglia.Image.Save(ImmagineArray, Imaging.ImageFormat.Bmp)
