@@ -160,6 +160,10 @@ Public Class FormProprietàDriverClass
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim sp As New SP(NomeServer, NomeDataBase, ConnectionTimeOut)
+        If ButtonSfoglia.Image Is Nothing Then
+            MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+            Exit Sub
+        End If
         ' The icon is always stored as BMP, whatever format the chosen file had.
         ImmagineArray.SetLength(0)
         ButtonSfoglia.Image.Save(ImmagineArray, System.Drawing.Imaging.ImageFormat.Bmp)
