@@ -234,9 +234,9 @@ Public Class FormNuovoModuloStampa
         ' Leading and trailing spaces are removed before the description is saved.
         DescrizioneModuloStampa_internal = Trim(TextBoxDescrizioneModulo.Text)
 
-        ' Int drops the fractional part of the converted size before it is stored.
-        LarghezzaPollici = Int(FunzioniRentador.ConvertiCmInPollici(NumericUpDownLarghezzaCM.Value))
-        AltezzaPollici = Int(FunzioniRentador.ConvertiCmInPollici(NumericUpDownAltezzaCM.Value))
+        ' The converted size is rounded to the nearest unit before it is stored.
+        LarghezzaPollici = Math.Round(FunzioniRentador.ConvertiCmInPollici(NumericUpDownLarghezzaCM.Value))
+        AltezzaPollici = Math.Round(FunzioniRentador.ConvertiCmInPollici(NumericUpDownAltezzaCM.Value))
 
         sp.SPModuloStampaCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, SIDOrganizzazione_internal, FunzioniRentador.GUID_NULLO, DescrizioneModuloStampa_internal, TipoModulo_internal, LarghezzaPollici, AltezzaPollici)
 
