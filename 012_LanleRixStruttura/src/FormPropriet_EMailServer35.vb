@@ -238,7 +238,12 @@ Public Class FormProprietàEMailServer350
     End Sub
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim LogiXSP_locale As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
+        Try
         LogiXSP_locale.SPServerConfiguraMail(NomeServer_internal, NomeDataBase_internal, False, TextBoxSMTPNomeServer.Text.Trim, Convert.ToInt16(NumericUpDownSMTPPort.Value), TextBoxSMTPUser.Text.Trim, TextBoxSMTPPassword.Text, CheckBoxSMTPAuthenticate.Checked, CheckBoxSMTPEnableSSL.Checked, TextBoxSMTPInviaDaIndirizzo.Text.Trim, TextBoxSMTPInviaDaDisplayAs.Text.Trim, Convert.ToInt16(NumericUpDownGiorniDurataLog.Value), CheckBoxSMTPInviaMailSubito.Checked)
+        Catch ex As OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Exit Sub
+        End Try
         If LogiXSP_locale.ErroreProcedura Then
             MsgBox(LogiXSP_locale.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
@@ -248,7 +253,12 @@ Public Class FormProprietàEMailServer350
     End Sub
     Private Sub ButtonApplica_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonApplica.Click
         Dim LogiXSP_locale As New SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
+        Try
         LogiXSP_locale.SPServerConfiguraMail(NomeServer_internal, NomeDataBase_internal, False, TextBoxSMTPNomeServer.Text.Trim, Convert.ToInt16(NumericUpDownSMTPPort.Value), TextBoxSMTPUser.Text.Trim, TextBoxSMTPPassword.Text, CheckBoxSMTPAuthenticate.Checked, CheckBoxSMTPEnableSSL.Checked, TextBoxSMTPInviaDaIndirizzo.Text.Trim, TextBoxSMTPInviaDaDisplayAs.Text.Trim, Convert.ToInt16(NumericUpDownGiorniDurataLog.Value), CheckBoxSMTPInviaMailSubito.Checked)
+        Catch ex As OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Exit Sub
+        End Try
         If LogiXSP_locale.ErroreProcedura Then
             MsgBox(LogiXSP_locale.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
