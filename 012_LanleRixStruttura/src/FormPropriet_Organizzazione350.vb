@@ -505,6 +505,7 @@ Public Class FormProprietàOrganizzazione350
             Me.ButtonImpostaTicketServerSospensione.Enabled = False
             Me.ButtonImpostaTicketServerLavorazione.Enabled = False
             Me.ButtonImpostaHardwareServerModifica.Enabled = False
+            Me.ButtonCambiaStatusReplicaSoloQuestoServer.Enabled = False
 
             'Visualizza lo status del BloccoAmministrativo
             If BloccoAmministrativo = True Then
