@@ -23,7 +23,7 @@ Public Class FormProprietàContratto300
     ''' </summary>
     Private Sub FormProprietàContratto301_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.SwValoriModificati_internal Then
-            If (MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)) = MsgBoxResult.Yes Then
+            If (MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
