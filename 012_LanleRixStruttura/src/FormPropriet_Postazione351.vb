@@ -92,7 +92,7 @@ Public Class FormProprietàPostazione351
         ' Every way of closing passes through here, including Annulla, Esc, the title bar and OK.
         ' Answering No cancels the close and keeps the edits.
         If SwValoriModificati_internal = True Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
