@@ -153,7 +153,7 @@ Public Class FormProprietàChiamata300
         If Me.OggettoModificaChiamata.OggettoModificato Then
 
             If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, _
-                MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                 e.Cancel = False
 
