@@ -95,7 +95,7 @@ Public Class FormProprietàOggettoHardware350
             ' Only Yes lets the form close. Any other answer cancels the close and keeps the
             ' edits.
             If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, _
-                    MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, _
+                    MsgBoxStyle.Question Or MsgBoxStyle.YesNo, _
                     My.Resources.Attenzione) = MsgBoxResult.Yes Then            '20160316
                 e.Cancel = False 'With MsgBoxResult
             Else    '20160324
