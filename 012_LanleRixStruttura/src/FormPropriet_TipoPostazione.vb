@@ -298,7 +298,12 @@ Public Class FormProprietàTipoPostazione
         ' Cancelling the file dialog leaves the current icon unchanged.
         If ApriDialogo.ShowDialog() = DialogResult.OK Then
             'carica l’immagine selezionata nell’oggetto immagine
-            Immagine = Image.FromFile(ApriDialogo.FileName)
+            Try
+                Immagine = Image.FromFile(ApriDialogo.FileName)
+            Catch EccezioneImmagine As Exception
+                MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End Try
 
             'verifica che le dimensioni dell’immagine siano corrette
             If Not (Immagine.Height = 16) Or Not (Immagine.Width = 16) Then
