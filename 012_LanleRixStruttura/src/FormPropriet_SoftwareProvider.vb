@@ -255,7 +255,12 @@ Public Class FormProprietàSoftwareProvider
         If ApriFile.ShowDialog = Windows.Forms.DialogResult.OK Then
             'Controlla che l'immagine sia 16x16 pixel
             Dim Immagine As Image
-            Immagine = Image.FromFile(ApriFile.FileName)
+            Try
+                Immagine = Image.FromFile(ApriFile.FileName)
+            Catch EccezioneImmagine As Exception
+                MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End Try
 
             ' Only exactly 16x16 is accepted. A rejected image leaves the current icon and the
             ' modified flag unchanged.
