@@ -402,7 +402,12 @@ Public Class FormProprietàEstensioneFile
 
             ' Image.FromFile keeps the file locked while the image exists, and here that is as
             ' long as the button shows it.
-            ImmagineDaCaricare = Image.FromFile(OpenFileDialogSfogliaImmagine.FileName)
+            Try
+                ImmagineDaCaricare = Image.FromFile(OpenFileDialogSfogliaImmagine.FileName)
+            Catch EccezioneImmagine As Exception
+                MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_16x16, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End Try
 
             ' Any size other than exactly 16x16 is rejected and the previous image is kept.
             If Not ImmagineDaCaricare.Height = 16 Or Not ImmagineDaCaricare.Width = 16 Then
