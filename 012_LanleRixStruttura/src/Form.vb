@@ -119,6 +119,7 @@ Public Class FormProprietàTipoHardwareModello
                             ' needs a stream. GDI+ keeps reading from that stream for the life of
                             ' the image, so ms must stay open while the picture is shown.
                             ms.Write(Buffer, 0, Buffer.Length)
+                            ms.Position = 0
                             PictureBoxIcona.Image = Image.FromStream(ms)
                         End If
                     End If
@@ -186,6 +187,7 @@ Public Class FormProprietàTipoHardwareModello
                             DescrizioneModelloOriginario = DescrizioneModello
 
                             ms.Write(Buffer, 0, Buffer.Length)
+                            ms.Position = 0
                             PictureBoxIcona.Image = Image.FromStream(ms)
                         End If
                     Else
