@@ -150,13 +150,17 @@ Public Class FormOperatoriProprietàOperatore300
 
             Else
 
-                ' Only a failed query shows a message and closes the dialog.
+                ' A failed query, like a failed connection, shows a message and closes the dialog.
                 MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Me.Close()
 
             End If
 
             Connessione.Close()
+
+        Else
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Me.Close()
 
         End If
 
