@@ -646,6 +646,7 @@ Namespace LanleRixCon.MetodiRemoti
                                                                 'prima di procedere alla lettura dei valori della lista dei processori verifico se la lista è gestibile
                                                                 Try
                                                                     If xmlNodoOggetto.Item(XML_NODE_NAME_LISTA_PROCESSORI).IsEmpty Then
+                                                                        SwGestioneListaProcessori = True
                                                                         sTesto = sNomeFileXMLSuCartellaCondivisa & "->" & My.Resources.Il_tag_XML_è_vuoto & " <" & XML_NODE_NAME_LISTA_PROCESSORI & ">"
                                                                         Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, sTesto)
                                                                     Else
