@@ -68,7 +68,7 @@ Public Class LogEventi
 
 
         ' Each level decides the SQL and event-log targets on its own. If no level matches,
-        ' both stay False and only forced lines reach the event log.
+        ' both stay False and no line is written.
         Select Case TipoLogEventi
             Case TipoLogging.TIPO_CRITICAL_SQL
                 SWSCRIVISYSTEM = False
@@ -178,8 +178,8 @@ Public Class LogEventi
             ValoreDiRitorno = Not SP1.ErroreProcedura
         End If
 
-        ' A forced line always goes to the event log, even under the SQL-only levels.
-        If SWSCRIVISYSTEM Or SwScriviComunque Then
+        ' The event log is written only when the configured level includes it.
+        If SWSCRIVISYSTEM Then
             MyBase.EventLog.WriteEntry(StringaRiga, TipoEventoLog)
         End If
 
