@@ -257,9 +257,9 @@ Public Class LanleRixEventLog
             Riuscito = Not LogiXSP_internal.ErroreProcedura
         End If
 
-        ' DaRegistrare rows reach the Windows event log in every mode, including the database-only
-        ' ones. Exceptions from that write are swallowed and never change the return value.
-        If ScriviSuWindowsEventLog Or WriteType = EventLogWriteType.WRITE_ALWAYS Then
+        ' The Windows event log is written only when the mode includes it. Exceptions from that
+        ' write are swallowed and never change the return value.
+        If ScriviSuWindowsEventLog Then
             Try
                 ApplicationEventLog_internal.WriteEntry(Message, ApplicationEventLogEntryType)
             Catch ex As Exception
