@@ -93,7 +93,7 @@ Partial Public Class Metodi
                     'L'oggetto è presente nel contesto ma non è abilitato all'aggiornamento. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_PRESENTE_NEL_CONTESTO_MA_NON_ABILITATO_PER_AGGIORNAMENTO
                     If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto & "."
+                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.è_presente_ma_non_è_abilitato_all_aggiornamento_nel_contesto & "."
                     End If
@@ -102,7 +102,7 @@ Partial Public Class Metodi
                     'L'oggetto non è unico nel contesto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_NON_UNICO_NEL_CONTESTO
                     If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_unico_nel_contesto_di_aggiornamento & "."
+                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_unico_nel_contesto_di_aggiornamento & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_è_unico_nel_contesto_di_aggiornamento & "."
                     End If
@@ -111,7 +111,7 @@ Partial Public Class Metodi
                     'L'oggetto non è presente nel contesto. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_NON_PRESENTE_NEL_CONTESTO
                     If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_presente_nel_contesto_di_aggiornamento & "."
+                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.non_è_presente_nel_contesto_di_aggiornamento & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_è_presente_nel_contesto_di_aggiornamento & "."
                     End If
@@ -120,7 +120,7 @@ Partial Public Class Metodi
                     'L'oggetto non rientra nei requisiti del contesto di aggiornamento. 
                     ReturnGestioneAggiornamento = ReturnGestioneAggiornamento.OGGETTO_SENZA_REQUISITI_DEL_CONTESTO
                     If TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
-                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto & "."
+                        StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto & " " & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & " " & My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto & "."
                     Else
                         StringaLog = NomeFileTesto & "->" & My.Resources.L_oggetto_con_MAC_Address & " " & OggettoHardware.IndirizzoMAC & " " & My.Resources.è_fuori_dai_requisiti_di_aggiornamento_del_contesto & "."
                     End If
