@@ -163,11 +163,8 @@ Partial Friend Class OggettoMail
                 ' culture and into "1.234" under an Italian one.
                 TestoEspanso = Format(ESO_VP_NumeroTicketUsati, StringaFormatoNumerico)
             Case TOKEN_ESO_VP_NumeroTicketMax.ToUpper
-                ' CShort converts the value before formatting, so a stored maximum outside
-                ' -32768 to 32767 raises OverflowException here instead of producing text. A
-                ' fractional value would be rounded to the nearest integer, with halves going
-                ' to the even one (2.5 gives 2).
-                TestoEspanso = Format(CShort(ESO_VP_NumeroTicketMax), StringaFormatoNumerico)
+                ' Formatted like the other ticket counts, with the value left as stored.
+                TestoEspanso = Format(ESO_VP_NumeroTicketMax, StringaFormatoNumerico)
             Case TOKEN_ESO_VP_NumeroTicketResidui.ToUpper
                 TestoEspanso = Format(ESO_VP_NumeroTicketResidui, StringaFormatoNumerico)
             Case TOKEN_ESO_VP_NoteContratto.ToUpper
