@@ -154,10 +154,8 @@ Partial Class OggettoMail
                 ' where the group separator is a comma.
                 Ris = Format(WSM_VP_NumeroTicketUsati, StringaFormatoNumerico)
             Case TOKEN_WSM_VP_NumeroTicketMax.ToUpper
-                ' CShort limits this value to -32768..32767. A larger value raises an
-                ' OverflowException instead of being formatted. The used and remaining counts
-                ' are formatted without this conversion.
-                Ris = Format(CShort(WSM_VP_NumeroTicketMax), StringaFormatoNumerico)
+                ' Formatted like the used and remaining counts, with the value left as stored.
+                Ris = Format(WSM_VP_NumeroTicketMax, StringaFormatoNumerico)
             Case TOKEN_WSM_VP_NumeroTicketResidui.ToUpper
                 Ris = Format(WSM_VP_NumeroTicketResidui, StringaFormatoNumerico)
             Case TOKEN_WSM_VP_NoteContratto.ToUpper
