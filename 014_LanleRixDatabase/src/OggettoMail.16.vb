@@ -374,11 +374,8 @@ Partial Friend Class OggettoMail
                 ' TOKEN_STC_VP_NumeroTicketMax
                 ' *****************************************
             Case TOKEN_STC_VP_NumeroTicketMax.ToUpper
-                ' CShort narrows the maximum to a 16-bit integer before formatting. A value
-                ' outside -32768 to 32767 throws OverflowException, and a fractional value is
-                ' rounded to the nearest even integer: 2.5 becomes 2 and 3.5 becomes 4. The used
-                ' and remaining counts are formatted without this conversion.
-                StringaTrasformata = Format(CShort(STC_VP_NumeroTicketMax), StringaFormatoNumerico)
+                ' Formatted like the used and remaining counts, with the value left as stored.
+                StringaTrasformata = Format(STC_VP_NumeroTicketMax, StringaFormatoNumerico)
 
                 ' *****************************************
                 ' TOKEN_STC_VP_NumeroTicketResidui
