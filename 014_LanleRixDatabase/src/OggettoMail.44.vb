@@ -97,6 +97,9 @@ Partial Friend Class OggettoMail
             Return WS_VP_SIDTipoPostazione_internal
         End Get
     End Property
+    Private WS_SwIconaPostazioneCaricata_internal As Boolean = False
+    Private WS_VP_SwIconaPostazioneCaricata_internal As Boolean = False
+
     ''' <summary>
     ''' The workstation icon, as a base64 string, is loaded on first read and then served from the
     ''' cached field.
@@ -105,8 +108,8 @@ Partial Friend Class OggettoMail
         Get
             CaricaDatiPostazione()
 
-            If Not CBool(WS_SwDatiTipoPostazioneCaricati_internal) Then
-                WS_SwDatiTipoPostazioneCaricati_internal = True
+            If Not CBool(WS_SwIconaPostazioneCaricata_internal) Then
+                WS_SwIconaPostazioneCaricata_internal = True
                 ' The icon is looked up with the Postazione object type and the workstation id,
                 ' read through the public property.
                 Me.CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.Postazione, WS_SIDPostazione, WS_IconaPostazione_Immagine64_internal)
@@ -119,8 +122,8 @@ Partial Friend Class OggettoMail
         Get
             CaricaDatiPostazione_ValoriPrecedenti()
 
-            If Not CBool(WS_VP_SwDatiTipoPostazioneCaricati_internal) Then
-                WS_VP_SwDatiTipoPostazioneCaricati_internal = True
+            If Not CBool(WS_VP_SwIconaPostazioneCaricata_internal) Then
+                WS_VP_SwIconaPostazioneCaricata_internal = True
                 ' Same lookup as the current icon, keyed on the previous workstation id.
                 Me.CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.Postazione, WS_VP_SIDPostazione, WS_VP_IconaPostazione_Immagine64_internal)
             End If
