@@ -196,12 +196,15 @@ Partial Friend Class OggettoMail
         End Get
     End Property
 
+    Private ESO_SwIconaPostazioneCaricata_internal As Boolean = False
+    Private ESO_VP_SwIconaPostazioneCaricata_internal As Boolean = False
+
     Public ReadOnly Property ESO_IconaPostazione_Immagine64() As String
         Get
             CaricaDatiServizioEnterprise()
             CaricaDatiPostazioneProprietarioServizioEnterprise()
-            If ESO_SwDatiTipoPostazioneCaricati_internal = False Then
-                ESO_SwDatiTipoPostazioneCaricati_internal = True
+            If ESO_SwIconaPostazioneCaricata_internal = False Then
+                ESO_SwIconaPostazioneCaricata_internal = True
                 ' The icon is looked up by the owner workstation's own ID with object type
                 ' Postazione, not by the workstation type ID. Unlike the other lookups, this
                 ' one reads the public properties, so ESO_SIDPostazioneProprietario runs both
@@ -217,8 +220,8 @@ Partial Friend Class OggettoMail
         Get
             CaricaDatiServizioEnterprise_ValoriPrecedenti()
             CaricaDatiPostazioneProprietarioServizioEnterprise_ValoriPrecedenti()
-            If ESO_VP_SwDatiTipoPostazioneCaricati_internal = False Then
-                ESO_VP_SwDatiTipoPostazioneCaricati_internal = True
+            If ESO_VP_SwIconaPostazioneCaricata_internal = False Then
+                ESO_VP_SwIconaPostazioneCaricata_internal = True
                 ' The previous icon uses the previous owner workstation ID but the same
                 ' organisation as the current one.
                 CaricaImmagine64IconaOggetto(GB_SIDOrganizzazione, TipoOggettoChiamata.Postazione, ESO_VP_SIDPostazioneProprietario, ESO_VP_IconaPostazione_Immagine64_internal)
