@@ -1990,6 +1990,7 @@ Partial Friend Class OggettoMail
     Private HO_VelocitàCPU_internal As System.Data.SqlTypes.SqlInt16
     Private HO_VersioneBIOS_internal As System.Data.SqlTypes.SqlString
     Private HO_VersioneSistemaOperativo_internal As System.Data.SqlTypes.SqlString
+    Private HO_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private HO_VP_DataScadenzaContratto_internal As System.Data.SqlTypes.SqlDateTime
     Private HO_VP_DataScadenzaGaranzia_internal As System.Data.SqlTypes.SqlDateTime
     Private HO_VP_DescrizioneCentroCosto_internal As System.Data.SqlTypes.SqlString
@@ -2018,6 +2019,7 @@ Partial Friend Class OggettoMail
     Private HO_VP_IndirizzoFornitoreSupporto_internal As System.Data.SqlTypes.SqlString
     Private HO_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private HO_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private HO_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private HO_VP_MinutiChiusura_internal As System.Data.SqlTypes.SqlInt16
     Private HO_VP_MinutiPrimaAssegnazione_internal As System.Data.SqlTypes.SqlInt16
     Private HO_VP_MinutiPrimaLavorazione_internal As System.Data.SqlTypes.SqlInt16
