@@ -1769,6 +1769,7 @@ Partial Friend Class OggettoMail
     Private ESO_VP_ArrayImmagineUtente_internal As Byte()
     Private ESO_VP_AttivaAggiornamentoAutomatico_internal As Boolean
     Private ESO_VP_AttivaAssistenza_internal As Boolean
+    Private ESO_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private ESO_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private ESO_VP_DataUltimoAggiornamentoAutomatico_internal As System.Data.SqlTypes.SqlDateTime
     Private ESO_VP_DescrizioneArea_internal As String
@@ -1796,6 +1797,7 @@ Partial Friend Class OggettoMail
     Private ESO_VP_IconaPostazione_Immagine64_internal As String
     Private ESO_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private ESO_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private ESO_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private ESO_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private ESO_VP_LoginUtenteDominioAssociato_internal As String
     Private ESO_VP_MatricolaAziendale_internal As String
