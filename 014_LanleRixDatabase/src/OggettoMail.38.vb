@@ -36,7 +36,7 @@ Partial Class OggettoMail
                                   WSM_VP_SIDFlag1Postazione_internal, WSM_VP_NoteFlag1Postazione_internal,
                                   WSM_VP_SIDFlag2Postazione_internal, WSM_VP_NoteFlag2Postazione_internal,
                                   WSM_VP_SIDFlag3Postazione_internal, WSM_VP_NoteFlag3Postazione_internal,
-                                  WSM_VP_LoginOperatoreModifica_internal, WSM_VP_DataModifica_internal, WSM_LoginOperatoreCreazione_internal, WSM_DataCreazione_internal)
+                                  WSM_VP_LoginOperatoreModifica_internal, WSM_VP_DataModifica_internal, WSM_VP_LoginOperatoreCreazione_internal, WSM_VP_DataCreazione_internal)
         End If
     End Sub
 

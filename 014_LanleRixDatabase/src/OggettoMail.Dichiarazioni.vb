@@ -3084,6 +3084,7 @@ Partial Friend Class OggettoMail
     Private WSM_TelefonoMobile_internal As String
     Private WSM_VP_ArrayImmagineUtente_internal As Byte()
     Private WSM_VP_AttivaAssistenza_internal As Boolean
+    Private WSM_VP_DataCreazione_internal As System.Data.SqlTypes.SqlDateTime
     Private WSM_VP_DataModifica_internal As System.Data.SqlTypes.SqlDateTime
     Private WSM_VP_DescrizioneArea_internal As String
     Private WSM_VP_DescrizioneBuilding_internal As String
@@ -3110,6 +3111,7 @@ Partial Friend Class OggettoMail
     Private WSM_VP_IconaPostazione_Immagine64_internal As String
     Private WSM_VP_LoginOperatoreModifica_Descrizione_internal As String
     Private WSM_VP_LoginOperatoreModifica_Immagine64_internal As String
+    Private WSM_VP_LoginOperatoreCreazione_internal As System.Data.SqlTypes.SqlString
     Private WSM_VP_LoginOperatoreModifica_internal As System.Data.SqlTypes.SqlString
     Private WSM_VP_LoginUtenteDominioAssociato_internal As String
     Private WSM_VP_MatricolaAziendale_internal As String
