@@ -586,6 +586,9 @@ Partial Public Class UserDefinedFunctions
             End If
 
             'a questo punto vado a vedere cosa accade con il tipo oggetto
+            ' The object type pass starts afresh, as the mail's template choice does, so an
+            ' override of the TUTTI pass does not skip the object type levels.
+            xSwSovrascriviInferiori = False
             xStringaQuery = "select SwDisattivato, SwSovrascriviInferiori"
             xStringaQuery &= " from ConfigurazioneMailModelliMessaggio"
             xStringaQuery &= " where TipoEvento = " & TipoEvento.ToString()
@@ -606,11 +609,8 @@ Partial Public Class UserDefinedFunctions
                 xPipe.Send(ex.Message)
             End Try
 
-            ' A row for this object type replaces the result of the TUTTI pass. Without a row, the
-            ' TUTTI result is kept. Example: if the TUTTI global row is (SwDisattivato=0,
-            ' SwSovrascriviInferiori=0) and the TUTTI organization row is (0, 1), the first pass
-            ' yields True. If there is no global row for the object type, True stays, the lookups
-            ' below are skipped, and True is returned.
+            ' Only the rows for this object type decide the result; the TUTTI pass does not carry
+            ' over into it.
             If Not xDisattivato Then
                 With xReader
                     If .HasRows Then
