@@ -137,7 +137,7 @@ Public Class FormModificaChiamata300
             If OggettoModificaChiamata.OggettoModificato Then
                 'Visualizzo il MsgBox
                 If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire,
-                              MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question,
+                              MsgBoxStyle.YesNo Or MsgBoxStyle.Question,
                              My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     ' Discarding edits clears the flag and disables Applica before the next ticket
@@ -186,7 +186,7 @@ Public Class FormModificaChiamata300
             If OggettoModificaChiamata.OggettoModificato Then
                 'Visualizzo il MsgBox
                 If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire,
-                              MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question,
+                              MsgBoxStyle.YesNo Or MsgBoxStyle.Question,
                              My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     ClickOkTicketSuccessivo = True
@@ -449,7 +449,7 @@ Public Class FormModificaChiamata300
         'se prosegue perde i dati appena inseriti
         If OggettoModificaChiamata.OggettoModificato Then
             If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire,
-                          MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question,
+                          MsgBoxStyle.YesNo Or MsgBoxStyle.Question,
                           My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
