@@ -101,7 +101,7 @@ Public Class FormModificaChiamata302
             If OggettoModificaChiamata.OggettoModificato = True Then
                 ' Answering Yes discards the edits, so the flag and Applica are reset before the
                 ' next call is loaded.
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ProseguiConSpostamento = True
                     OggettoModificaChiamata.OggettoModificato = False
                     ButtonApplica.Enabled = False
@@ -137,7 +137,7 @@ Public Class FormModificaChiamata302
         ' once row 9 is selected.
         If GrigliaChiamate.SelectedRows(0).Index < GrigliaChiamate.Rows.Count - 1 Then
             If OggettoModificaChiamata.OggettoModificato = True Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ProseguiConSpostamento = True
                     OggettoModificaChiamata.OggettoModificato = False
                     ButtonApplica.Enabled = False
@@ -363,7 +363,7 @@ Public Class FormModificaChiamata302
     ''' </summary>
     Private Sub FormModificaChiamata_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If OggettoModificaChiamata.OggettoModificato = True Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
