@@ -104,7 +104,7 @@ Public Class FormModificaFornitore350
 
             ' Only Yes lets the close go ahead. Any other answer keeps the dialog open with the
             ' edits intact.
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
@@ -281,7 +281,7 @@ Public Class FormModificaFornitore350
             'check sw modificati
             If SwValoriModificati_internal = True Then
                 'devo segnalare che è stato modificato il valore
-                SegnalaAllOperatore = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
+                SegnalaAllOperatore = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
                 If SegnalaAllOperatore = MsgBoxResult.Yes Then
                     Esegui = True
                     ' The flag is cleared and Apply disabled before reloading, so the next
@@ -339,7 +339,7 @@ Public Class FormModificaFornitore350
             'ho comunque bisogno di un check sw modificati
             If SwValoriModificati_internal = True Then
                 'devo segnalare che è stato modificato il valore
-                SegnalaAllOperatore = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
+                SegnalaAllOperatore = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
                 If SegnalaAllOperatore = MsgBoxResult.Yes Then
                     Esegui = True
 
