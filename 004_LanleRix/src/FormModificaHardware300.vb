@@ -1199,7 +1199,7 @@ Public Class FormModificaHardware300
         'e si disconnette dall'oggetto
 
         If ValoriModificati = True Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
@@ -1249,7 +1249,7 @@ Public Class FormModificaHardware300
             'Chiede all'utente se procedere,
             'e si disconnette dall'oggetto
             If ValoriModificati = True Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     Continua = True
                     ' Answering Yes discards the edits. The flag and Apply are reset here so that
                     ' the record loaded next starts clean.
@@ -1378,7 +1378,7 @@ Public Class FormModificaHardware300
             'Chiede all'utente se procedere,
             'e si disconnette dall'oggetto
             If ValoriModificati = True Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     Continua = True
                     ' Answering Yes discards the edits, and the next record starts clean with
                     ' Apply disabled.
