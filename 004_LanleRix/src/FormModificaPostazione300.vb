@@ -46,7 +46,7 @@ Public Class FormModificaPostazione300
     ''' </summary>
     Private Sub FormModificaPostazione_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If SwValoriModificati Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
@@ -299,7 +299,7 @@ Public Class FormModificaPostazione300
         ' nothing there.
         If Indice > 0 Then
             If SwValoriModificati Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     SwContinua = True
                     SwValoriModificati = False
                     ButtonApplica.Enabled = False
@@ -439,7 +439,7 @@ Public Class FormModificaPostazione300
         ' button works up to index 3.
         If Indice < GrigliaPostazioni.Rows.Count - 1 Then
             If SwValoriModificati Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     SwContinua = True
                     SwValoriModificati = False
                     ButtonApplica.Enabled = False
