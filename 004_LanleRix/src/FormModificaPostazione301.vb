@@ -262,7 +262,7 @@ Public Class FormModificaPostazione301
     ''' </summary>
     Private Sub FormProprietàPostazione301_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If OggettoProprietàPostazione301.SwValoriModificati = True Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
@@ -461,7 +461,7 @@ Public Class FormModificaPostazione301
         ' selected row.
         If IndiceRigaSelezionata < GrigliaPostazioni.Rows.Count - 1 Then
             If OggettoProprietàPostazione301.SwValoriModificati = True Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ValoriOK = True
                     OggettoProprietàPostazione301.SwValoriModificati = False
                     ButtonApplica.Enabled = False
@@ -591,7 +591,7 @@ Public Class FormModificaPostazione301
         ' Tag rules apply.
         If IndiceRigaSelezionata > 0 Then
             If OggettoProprietàPostazione301.SwValoriModificati = True Then
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ValoriOK = True
                     OggettoProprietàPostazione301.SwValoriModificati = False
                     ButtonApplica.Enabled = False
