@@ -322,7 +322,7 @@ Partial Public Class FormOpzioni
         ' Only unsaved edits bring up the confirmation. Answering No cancels the close and leaves
         ' the dialog open with its current values.
         If ValoriModificati_internal Then
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
