@@ -104,7 +104,7 @@ Public Class FormProprietàContratto350
         If SwValoriModificati_internal = True Then
             If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati + ". " + _
                        My.Resources.Chiudendo_la_finestra_le_modifiche_saranno_perdute + ". " + _
-                       My.Resources.Vuoi_proseguire, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                       My.Resources.Vuoi_proseguire, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
