@@ -764,7 +764,7 @@ Public Class FormSchedaHardware300
 
             Dim Risposta As MsgBoxResult
 
-            Risposta = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Proseguendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Risposta = MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Proseguendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
 
             If Risposta = MsgBoxResult.Yes Then
                 e.Cancel = False
