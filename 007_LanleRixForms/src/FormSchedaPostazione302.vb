@@ -259,7 +259,7 @@ Public Class FormSchedaPostazione302
         'verifica che non siano stati modificati valori 
         If OggettoProprietàPostazione302.SwValoriModificati Then
             'chiede conferma dell'uscita senza salvare i valori
-            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                 'toglie solo l'abilitazione alle modifiche
                 e.Cancel = False
             Else
