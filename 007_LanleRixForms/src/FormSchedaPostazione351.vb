@@ -160,7 +160,7 @@ Public Class FormSchedaPostazione351
         ' Runs on every close path, including Annulla, Esc and OK. Answering Yes discards the
         ' edits.
         If SwValoriModificati_internal Then
-            If MsgBox(My.Resources.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione) = MsgBoxResult.Yes Then
+            If MsgBox(My.Resources.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione) = MsgBoxResult.Yes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
