@@ -578,7 +578,7 @@ Public Class FormProprietàOrganizzazione250
     Private Sub ButtonChiudi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonChiudi.Click
 
         If SwAlmenoUnValoreModificato = True Then
-            If MsgBox(My.Resources.Esistono_delle_modifiche_all_organizzazione_che_non_sono_state_salvate_Premere_Annulla_per_tornare_indietro_oppure_OK_per_confermare_l_abbandono, MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Ok Then
+            If MsgBox(My.Resources.Esistono_delle_modifiche_all_organizzazione_che_non_sono_state_salvate_Premere_Annulla_per_tornare_indietro_oppure_OK_per_confermare_l_abbandono, MsgBoxStyle.OkCancel + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Ok Then
                 Me.Close()
             End If
         Else
