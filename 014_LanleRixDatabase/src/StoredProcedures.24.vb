@@ -1157,7 +1157,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                         QProgressivoLP = 18
                                                                                                                                                         Try
-                                                                                                                                                            Cmd.ExecuteNonQuery()
+                                                                                                                                                            If DataLavorazioneCorrente <> AAA_Funzioni_Visual_Basic.DATA_DUMMY Then Cmd.ExecuteNonQuery()
                                                                                                                                                         Catch Err As Exception
                                                                                                                                                             'status: eccezione nella esecuzione della query
                                                                                                                                                             SwTornaSubito = True
