@@ -1119,7 +1119,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                         Contatore = 18
                                                                                                                                                         Try
-                                                                                                                                                            Comando.ExecuteNonQuery()
+                                                                                                                                                            If DataLavorazioneCorrente <> AAA_Funzioni_Visual_Basic.DATA_DUMMY Then Comando.ExecuteNonQuery()
                                                                                                                                                         Catch ex As Exception
                                                                                                                                                             SwInterrompi = True
                                                                                                                                                             StringaErrore = "[" & pCodice.ToString() & " - " & Right("0000" & Contatore.ToString(), 4) & "] - " & ex.Message
