@@ -1393,7 +1393,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                         Try
 
                                                                                                                                                             'Eseguo la query
-                                                                                                                                                            Cmd.ExecuteNonQuery()
+                                                                                                                                                            If AppoggioDataLavorazioneCorrente <> DATA_DUMMY Then Cmd.ExecuteNonQuery()
 
                                                                                                                                                         Catch ex As Exception
 
