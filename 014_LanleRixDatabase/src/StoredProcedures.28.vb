@@ -477,10 +477,10 @@ Partial Public Class StoredProcedures
                                                                                         End With
 
                                                                                         ' The dependent ticket is suspended only when
-                                                                                        ' nothing else still keeps it depending. Only an
-                                                                                        ' exception from this call marks failure; the values
-                                                                                        ' it returns in @Ritorno and @StringaErrore are not
-                                                                                        ' read here.
+                                                                                        ' nothing else still keeps it depending. An
+                                                                                        ' exception or a negative @Ritorno marks failure, with
+                                                                                        ' @StringaErrore as the message when no exception
+                                                                                        ' came.
                                                                                         If SwOk = False Then
                                                                                             sqlCmd = New SqlClient.SqlCommand("SPChiamataSospendi", sqlConn)
                                                                                             sqlCmd.CommandType = CommandType.StoredProcedure
@@ -547,6 +547,11 @@ Partial Public Class StoredProcedures
                                                                                                 StringaErrore = "[" & TipoProceduraCorrente.ToString & " - " & Right("0000" & StatoSubProc.ToString, 4) & "] - " & SqlEx.Message
                                                                                                 PipeSQL.Send(StringaErrore.ToString)
                                                                                             End Try
+                                                                                            If SwErrore = False AndAlso CInt(ParamRitorno.Value) < 0 Then
+                                                                                                SwErrore = True
+                                                                                                StringaErrore = "[" & TipoProceduraCorrente.ToString & " - " & Right("0000" & StatoSubProc.ToString, 4) & "] - " & ParamStringaErrore.Value.ToString
+                                                                                                PipeSQL.Send(StringaErrore.ToString)
+                                                                                            End If
                                                                                         End If
 
                                                                                         ' The work logs are written only when the text is
