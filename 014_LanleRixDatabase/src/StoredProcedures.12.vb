@@ -838,7 +838,7 @@ Partial Public Class StoredProcedures
                                                                                                                             End If
 
                                                                                                                             If Not SwFatalError Then
-                                                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                                                                     ' A note that is empty or only spaces is not stored.
                                                                                                                                     ' SIDUnico gets a new Guid for every inserted note.
                                                                                                                                     StringaQuery = "insert into StoricoChiamateWorkLog" & _
