@@ -1171,7 +1171,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                             ' Blank or whitespace-only text writes no work log
                                                                                                                                                             ' row.
-                                                                                                                                                            If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                                            If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                                                                                                 StringaSQL = "insert into StoricoChiamateWorkLog"
                                                                                                                                                                 StringaSQL += " (SIDOrganizzazione,"
