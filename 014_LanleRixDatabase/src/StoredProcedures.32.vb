@@ -494,7 +494,7 @@ Partial Public Class StoredProcedures
                                                                             '
                                                                             ' Inserisce il workinfo di uscita dalla condivisione
                                                                             '
-                                                                            If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                            If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                 ComandoSQL = "insert into StoricoChiamateWorkLog"
                                                                                 ComandoSQL = ComandoSQL & " (SIDOrganizzazione,"
                                                                                 ComandoSQL = ComandoSQL & " SIDTipoChiamata,"
