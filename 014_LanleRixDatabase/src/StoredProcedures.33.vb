@@ -466,7 +466,7 @@ Partial Public Class StoredProcedures
                                                                                 '--- Se ha messo del testo lo registro nella workinfo
                                                                                 '---
 
-                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                     '---
                                                                                     '--- Scrivo l'operazione di modifica nella workinfo
