@@ -653,7 +653,7 @@ Partial Public Class StoredProcedures
                                                                                                             If Not EsitoTest Then
                                                                                                                 ' A note that is empty or only whitespace writes no
                                                                                                                 ' work-log row. Start and stop go ahead without it.
-                                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                                                     TestoComando = "insert into StoricoChiamateWorkLog"
                                                                                                                     TestoComando &= " (SIDOrganizzazione,"
                                                                                                                     TestoComando &= " SIDTipoChiamata,"
