@@ -790,7 +790,7 @@ Partial Public Class StoredProcedures
                                                                                                                 ' not blank. The free text is the only value passed
                                                                                                                 ' as a command parameter; the other values are built
                                                                                                                 ' into the SQL text.
-                                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                                                     StringaSQL = "insert into StoricoChiamateWorkLog"
                                                                                                                     StringaSQL = StringaSQL & " (SIDOrganizzazione,"
