@@ -311,7 +311,7 @@ Partial Public Class StoredProcedures
 
 									' A non-blank work note is required here (-387), so the same
 									' test further down always holds.
-									If TestoWorkinfo.ToString().Trim() <> "" Then
+									If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString().Trim() <> "" Then
 
 										' Reset so that a missing row leaves it different from the
 										' parameter, which ends in -5.
@@ -851,7 +851,7 @@ Partial Public Class StoredProcedures
 
 																							If Errore = False Then
 
-																								If TestoWorkinfo.ToString().Trim() <> "" Then
+																								If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString().Trim() <> "" Then
 
 																									Comando1 = "insert into StoricoChiamateWorkLog" & _
 																												" (SIDOrganizzazione," & _
