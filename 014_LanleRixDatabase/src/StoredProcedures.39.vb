@@ -269,7 +269,7 @@ Partial Public Class StoredProcedures
                                 If Not SwSistemaInAggiornamento Then
 
                                     'Non è in aggiornamento if start
-                                    If TestoWorkinfo.ToString.Trim <> "" Then
+                                    If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                         ' Reset so that a missing Organizzazioni row fails the
                                         ' comparison below and gives -5.
                                         SIDOrganizzazioneLetta = GUID_NULLO
@@ -702,7 +702,7 @@ Partial Public Class StoredProcedures
 
                                                                                             If TracciatoGenerato = False Then
                                                                                                 'workInfo
-                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                                     stringa = "insert into StoricoChiamateWorkLog"
                                                                                                     stringa = stringa & " (SIDOrganizzazione,"
                                                                                                     stringa = stringa & " SIDTipoChiamata,"
