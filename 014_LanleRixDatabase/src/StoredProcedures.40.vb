@@ -764,7 +764,7 @@ Partial Public Class StoredProcedures
 																																							' back below.
 																																							If Not SwErroreSelectTabellaAttivita Then
 																																								REM Scrivo il testo gobale se presente
-																																								If TestoWorkinfo.ToString.Trim <> "" Then
+																																								If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 																																									' The work log is written only when the text is not
 																																									' blank after trimming. The text itself is stored
 																																									' untrimmed.
@@ -1096,7 +1096,7 @@ Partial Public Class StoredProcedures
 																																				' The work-log text is written before the
 																																				' reactivation or change of type. If a later step
 																																				' fails, the rollback removes it as well.
-																																				If TestoWorkinfo.ToString.Trim <> "" Then
+																																				If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 																																					TestoQuery = "insert into StoricoChiamateWorkLog"
 																																					TestoQuery = TestoQuery & " (SIDOrganizzazione,"
 																																					TestoQuery = TestoQuery & " SIDTipoChiamata,"
