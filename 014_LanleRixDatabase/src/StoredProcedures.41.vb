@@ -1000,7 +1000,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                             If UscitaLavorazioneEseguita = False Then
                                                                                                                                                                 ' A work-log row is written only when the text is
                                                                                                                                                                 ' not blank after trimming.
-                                                                                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                                                                                                     StringaSQL = "insert into StoricoChiamateWorkLog"
                                                                                                                                                                     StringaSQL &= " (SIDOrganizzazione,"
                                                                                                                                                                     StringaSQL &= " SIDTipoChiamata,"
@@ -1362,7 +1362,7 @@ Partial Public Class StoredProcedures
                                                                                                                                             If OrganizzazioneTicketServerSospensione.Trim.ToUpper = NomeServer.Trim.ToUpper Then
                                                                                                                                                 ' Resume and change of reason write the work-log row
                                                                                                                                                 ' first, before the ticket row is touched.
-                                                                                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
                                                                                                                                                     StringaSQL = "insert into StoricoChiamateWorkLog"
                                                                                                                                                     StringaSQL &= " (SIDOrganizzazione,"
                                                                                                                                                     StringaSQL &= " SIDTipoChiamata,"
