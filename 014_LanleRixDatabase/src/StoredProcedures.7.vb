@@ -342,7 +342,7 @@ Partial Public Class StoredProcedures
 																			If SID_Risultato = GUID_NULLO Or SID_Risultato = SIDDocumento Then
 
 																				' INSERIMENTO
-																				If TestoWorkinfo.ToString.Trim <> "" Then
+																				If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 																					S_P_SQL_Batch = "insert into StoricoChiamateWorkLog"
 																					S_P_SQL_Batch += " (SIDOrganizzazione,"
 																					S_P_SQL_Batch += " SIDTipoChiamata,"
