@@ -468,7 +468,7 @@ Partial Public Class StoredProcedures
                                                                                 ' The work-log note is written first, in the same
                                                                                 ' transaction, so any later failure also undoes it.
                                                                                 ' Blank text writes no note.
-                                                                                If TestoWorkinfo.ToString.Trim <> "" Then
+                                                                                If Not TestoWorkinfo.IsNull AndAlso TestoWorkinfo.ToString.Trim <> "" Then
 
                                                                                     QUERY_INSERT = "insert into StoricoChiamateWorkLog"
                                                                                     QUERY_INSERT &= " (SIDOrganizzazione,"
