@@ -453,6 +453,7 @@ Partial Public Class StoredProcedures
       ' rollback is skipped then.
       StringaErrore = "[" & TipoProced.ToString & " - 0000 - LP: " & Right("0000" & NumLinea.ToString, 4) & "] - " & ExcErr0.Message
       pipe.Send(StringaErrore.ToString)
+      If Not Rec Is Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
       If Not DBTransaction Is Nothing Then
         DBTransaction.Rollback()
       End If
