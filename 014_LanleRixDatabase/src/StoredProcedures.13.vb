@@ -1040,6 +1040,7 @@ Partial Public Class StoredProcedures
             ' unexpected exception apart from a failed command.
             StringaErrore = "[" & NomeSP.ToString & " - 0000 - LP: " & Right("0000" & ContaScorrimento.ToString, 4) & "] - " & ex.Message
             PipeMsg.Send(StringaErrore.ToString)
+            If Not Reader Is Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
             ' Transazione is Nothing when the failure came before BeginTransaction, for example
             ' while opening the connection, so the rollback is guarded.
             If Not Transazione Is Nothing Then
