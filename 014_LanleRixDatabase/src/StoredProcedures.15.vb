@@ -435,6 +435,7 @@ Partial Public Class StoredProcedures
 
             pipe.Send(StringaErrore.ToString)
 
+            If Not dataReader Is Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
             ' LocalTask is Nothing when the failure happened before BeginTransaction, for example
             ' while opening the connection.
             If Not LocalTask Is Nothing Then
