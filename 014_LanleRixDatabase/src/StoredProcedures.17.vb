@@ -337,6 +337,7 @@ Partial Public Class StoredProcedures
             ' reading the call.
             StringaErrore = "[" & ProceduraCorrente.ToString & " - 0000 - LP: " & Right("0000" & ValoreRitornoProcedura.ToString, 4) & "] - " & ex.Message
             Pipe.Send(StringaErrore.ToString)
+            If Not SqlDtr_Com Is Nothing AndAlso Not SqlDtr_Com.IsClosed Then SqlDtr_Com.Close()
             ' Trans is Nothing when the failure came before BeginTransaction, for example if Open
             ' failed.
             If Not Trans Is Nothing Then Trans.Rollback()
