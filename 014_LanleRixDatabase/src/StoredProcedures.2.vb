@@ -2061,6 +2061,7 @@ Partial Public Class StoredProcedures
         Catch ex As Exception
             StringaErrore = "[" & THIS_PROC.ToString & " - 0000 - LP: " & Right("0000" & Rit.ToString, 4) & "] - " & ex.Message
             pipe.Send(StringaErrore.ToString)
+            If Not MyReader Is Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
             If Not cnTran Is Nothing Then
                 cnTran.Rollback()
             End If
