@@ -774,6 +774,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TipoProc.ToString & " - 0000 - LP: " & Microsoft.VisualBasic.Right("0000" & DbgCurrentLineProcedure.ToString, 4) & "] - " & t9999.Message
             PipeMessaggi.Send(StringaErrore.ToString)
 
+            If Not LetturaSql Is Nothing AndAlso Not LetturaSql.IsClosed Then LetturaSql.Close()
             ' TransazioneSql is still Nothing when the failure happens before BeginTransaction,
             ' for example while opening the connection.
             If Not TransazioneSql Is Nothing Then
