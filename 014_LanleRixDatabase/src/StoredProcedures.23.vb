@@ -1073,6 +1073,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
         ' 0009] - ..." points to a failure while the ticket row was being read.
         StringaErrore = "[" & TipoProc.ToString & " - 0000 - LP: " & Right("0000" & StatoErrore.ToString, 4) & "] - " & ex.Message
         Pipe.Send(StringaErrore.ToString)
+        If Not DatiLetti Is Nothing AndAlso Not DatiLetti.IsClosed Then DatiLetti.Close()
         ' Tran is still Nothing when the failure happens before BeginTransaction, for example
         ' while opening the connection.
         If Tran IsNot Nothing Then Tran.Rollback()
