@@ -1832,6 +1832,7 @@ Partial Public Class StoredProcedures
 
             pipe.Send(StringaErrore.ToString)
 
+            If Not rdr Is Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             ' Transazione is Nothing when the exception came before BeginTransaction, for
             ' example from Conn.Open or from the date calculation.
             If Not Transazione Is Nothing Then
