@@ -2022,6 +2022,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & Tipo.ToString & " - 0000 - LP: " & Microsoft.VisualBasic.Right("0000" & LP.ToString, 4) & "] - " & ex.Message
             mySrvPipe.Send(StringaErrore.ToString)
 
+            If Not Dr Is Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
             ' Tran is Nothing only when the failure happens before BeginTransaction, for example
             ' while opening the context connection.
             If Not Tran Is Nothing Then Tran.Rollback()
