@@ -739,6 +739,7 @@ Partial Public Class StoredProcedures
                             " - LP: " & Right("0000" & i.ToString, 4) & "] - " & _
                             ex.Message
             pipe.Send(StringaErrore.ToString)
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             If Not IsNothing(tr) Then
                 tr.Rollback()
             End If
