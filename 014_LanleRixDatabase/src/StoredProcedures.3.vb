@@ -1861,6 +1861,7 @@ Partial Public Class StoredProcedures
         Catch exGenerale As Exception
             StringaErrore = "[" + ProceduraCorrente.ToString + " - 0000 - LP: " + Right("0000" + NumeroCorrente.ToString, 4) + "] - " + exGenerale.Message
             ncPipe.Send(StringaErrore.ToString)
+            If Not SQLDRCursore Is Nothing AndAlso Not SQLDRCursore.IsClosed Then SQLDRCursore.Close()
             If SQLDbTransaction IsNot Nothing Then
                 SQLDbTransaction.Rollback()
             End If
