@@ -1965,6 +1965,7 @@ Partial Public Class StoredProcedures
          ' followed by the exception text.
          StringaErrore = "[" & TipoProceduraCorrente.ToString & " - 0000 - LP: " & Right("0000" & ProcessID.ToString, 4) & "] - " & ex.Message
          PipeSql.Send(StringaErrore.ToString)
+         If Not LetturaDati Is Nothing AndAlso Not LetturaDati.IsClosed Then LetturaDati.Close()
          ' tran is still Nothing when the failure happened before BeginTransaction, for instance
          ' while opening the connection.
          If Not tran Is Nothing Then
