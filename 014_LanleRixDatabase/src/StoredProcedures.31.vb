@@ -1806,6 +1806,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" + ProceduraCorrente.ToString() + " - 0000 - LP: " + Right("0000" + versCorrente.ToString(), 4) + "] - " + ex.Message
             pipe.Send(StringaErrore.ToString())
 
+            If Not drLocale Is Nothing AndAlso Not drLocale.IsClosed Then drLocale.Close()
             ' transazioneLocale is Nothing when the failure happens before BeginTransaction,
             ' for example when the context connection cannot be opened.
             If transazioneLocale IsNot Nothing Then
