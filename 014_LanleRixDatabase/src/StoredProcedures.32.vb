@@ -674,6 +674,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & NomeProcedura.ToString & " - 0000 - LP: " & Right("0000" & PassoCorrente.ToString, 4) & "] - " & ex.Message
             Pipe.Send(StringaErrore.ToString)
 
+            If Not Reader Is Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
             ' The rollback is attempted only when a transaction was begun, which is never the
             ' case on the rights-test path or when Open fails.
             If Not (TS Is Nothing) Then
