@@ -687,6 +687,7 @@ Partial Public Class StoredProcedures
             ' messages above, while still showing the last step reached.
             StringaErrore = "[" & NomeSP.ToString & " - 0000 - LP: " & Right("0000" & LineaProgramma.ToString, 4) & "] - " & ex.Message
             pipe.Send(StringaErrore.ToString)
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             ' Transazione is Nothing when the failure happens before BeginTransaction, for example
             ' while opening the connection.
             If Not Transazione Is Nothing Then
