@@ -1476,6 +1476,7 @@ Partial Public Class StoredProcedures
 
 			Pipe1.Send(StringaErrore.ToString())
 
+			If Not ReaderLocale Is Nothing AndAlso Not ReaderLocale.IsClosed Then ReaderLocale.Close()
 			If Not Transazione Is Nothing Then
 
 				Transazione.Rollback()
