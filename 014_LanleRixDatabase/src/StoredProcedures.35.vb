@@ -1045,6 +1045,7 @@ Partial Public Class StoredProcedures
             ' run.
             StringaErrore = "[" & ProceduraCorrente.ToString & " - 0000 - LP: " & Right("0000" & CampoAperto.ToString, 4) & "] - " & Ex.Message
             Pipeline.Send(StringaErrore.ToString)
+            If Not Cursore Is Nothing AndAlso Not Cursore.IsClosed Then Cursore.Close()
             ' Transazione is Nothing when the failure happened before BeginTransaction, for
             ' example while opening the connection.
             If Not Transazione Is Nothing Then
