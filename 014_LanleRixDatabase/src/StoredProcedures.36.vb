@@ -935,6 +935,7 @@ Partial Public Class StoredProcedures
             ' handling the overlap count.
             StringaErrore = "[" & TipoProceduraCorrente.ToString & " - " & "0000" & " - LP: " & Right("0000" & [Step].ToString, 4) & "] - " & ex.Message
             MyPipe.Send(StringaErrore.ToString)
+            If Not MyReader Is Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
             ' The transaction exists only once the connection has been opened, so an earlier
             ' failure, such as a null period date, has nothing to roll back.
             If Not NewTransaction Is Nothing Then
