@@ -1251,6 +1251,7 @@ Partial Public Class StoredProcedures
 
             Call MyPipe.Send(StringaErrore.ToString)
 
+            If Not RdrT Is Nothing AndAlso Not RdrT.IsClosed Then RdrT.Close()
             If Tran IsNot Nothing Then
                 Tran.Rollback()
             End If
