@@ -1687,6 +1687,7 @@ Partial Public Class StoredProcedures
 
 			If Not Trn Is Nothing Then
 
+				If Not Reader Is Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
 				Trn.Rollback()
 
 			End If
