@@ -1290,6 +1290,7 @@ Partial Public Class StoredProcedures
             ' reading the ticket row gives "[SPChiamataRiapri - 0000 - LP: 0006] - message".
             StringaErrore = "[" & Tipo.ToString & " - 0000 - LP: " & Right("0000" & Step_word.ToString, 4) & "] - " & ex.Message
             oPipe.Send(StringaErrore.ToString)
+            If Not rLoc Is Nothing AndAlso Not rLoc.IsClosed Then rLoc.Close()
             ' Nothing when the exception came before BeginTransaction, such as from Open.
             If TransLocale IsNot Nothing Then
                 TransLocale.Rollback()
