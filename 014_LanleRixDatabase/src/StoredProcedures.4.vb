@@ -1617,6 +1617,7 @@ Partial Public Class StoredProcedures
         Catch ex As Exception
             StringaErrore = "[" & NomeProcedura.ToString & " - 0000 - LP: " & Right("0000" & ProgressivoPassoLogica.ToString, 4) & "] - " & ex.Message
             MyPipe.Send(StringaErrore.ToString)
+            If Not InternalRecordSet Is Nothing AndAlso Not InternalRecordSet.IsClosed Then InternalRecordSet.Close()
             If Not transazione Is Nothing Then
                 transazione.Rollback()
             End If
