@@ -1652,6 +1652,7 @@ Partial Public Class StoredProcedures
 			' step 12 can be told apart from one before any step ran.
 			StringaErrore = "[" & TipoProceduraRichiamatore.ToString & " - 0000 - LP: " & (Right("0000" & Passo.ToString, 4)) & "] - " & ex.Message
 			OggettoPipe.Send(StringaErrore.ToString)
+			If Not LetturaComando Is Nothing AndAlso Not LetturaComando.IsClosed Then LetturaComando.Close()
 			' Tran is Nothing only if the failure happened before BeginTransaction, for example
 			' while opening the connection.
 			If Not Tran Is Nothing Then
