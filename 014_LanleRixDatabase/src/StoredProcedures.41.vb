@@ -2007,6 +2007,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TM.ToString & " - 0000 - LP: " & Right("0000" & IDLavorazione.ToString, 4) & "] - " & ex.Message
             ContextConnection.Send(StringaErrore.ToString)
 
+            If Not sr Is Nothing AndAlso Not sr.IsClosed Then sr.Close()
             ' An exception thrown before BeginTransaction leaves Tran as Nothing; in that case
             ' there is nothing to roll back.
             If Not Tran Is Nothing Then
