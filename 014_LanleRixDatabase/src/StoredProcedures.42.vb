@@ -804,6 +804,7 @@ Partial Public Class StoredProcedures
             ' failure during step 6 gives "[SPChiamataValuta - 0000 - LP: 0006] - <message>".
             StringaErrore = "[" & mytipoprocedura.ToString & " - 0000 - LP: " & Right("0000" & i.ToString, 4) & "] - " & Errore.Message
             objPipe.Send(StringaErrore.ToString)
+            If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             ' mytran is Nothing when the failure happened before BeginTransaction, such as in
             ' myConn.Open.
             If Not (mytran Is Nothing) Then
