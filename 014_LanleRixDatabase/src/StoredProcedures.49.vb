@@ -660,6 +660,7 @@ Partial Public Class StoredProcedures
             ' 0009] - <message>".
             StringaErrore = "[" & gT.ToString() & " - 0000 - LP: " & Right("0000" & lLastPosition.ToString, 4) & "] - " & exS.Message
             lPipeM.Send(StringaErrore.ToString)
+            If Not lDR Is Nothing AndAlso Not lDR.IsClosed Then lDR.Close()
             ' lnTrans is still Nothing if Open or BeginTransaction threw, so a rollback is tried
             ' only once a transaction exists.
             If Not lnTrans Is Nothing Then
