@@ -2320,6 +2320,7 @@ Partial Public Class StoredProcedures
             ' The outer handler reports the last step number reached after "LP:", for example
             ' "[SPBrariDexHardwareCreaOModifica - 0000 - LP: 0016] - message".
             PipeMessaggi.Send(StringaErrore.ToString)
+            If Not Mydrd Is Nothing AndAlso Not Mydrd.IsClosed Then Mydrd.Close()
             ' The transaction exists only if execution got past opening it.
             If MyTransaction IsNot Nothing Then
                 MyTransaction.Rollback()
