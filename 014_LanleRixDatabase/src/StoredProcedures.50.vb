@@ -570,6 +570,7 @@ Partial Public Class StoredProcedures
             ' LastParameter.
             StringaErrore = ("[" & TipoProcedura.ToString & " - " & "0000" & " - LP: " & Right("0000" & LastParameter.ToString, 4) & "] - " & ex.Message)
             SPPipe.Send(StringaErrore.ToString)
+            If Not Rec Is Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
             ' Trn is still Nothing if the failure happened before BeginTransaction, for example
             ' while opening the connection. In that case there is nothing to roll back.
             If Not Trn Is Nothing Then Trn.Rollback()
