@@ -569,6 +569,7 @@ Partial Public Class StoredProcedures
       ' guarded steps can be told apart: "[procedure - 0000 - LP: 0009] - text".
       StringaErrore = "[" & ThisPrdName.ToString() & " - " & "0000" & " - LP: " & Right("0000" & LivelloProtezione.ToString(), 4) & "] - " & errExcp.Message
       pipe.Send(StringaErrore.ToString())
+      If Not rdrCRSR Is Nothing AndAlso Not rdrCRSR.IsClosed Then rdrCRSR.Close()
       ' The transaction is Nothing when the failure came before BeginTransaction, for example
       ' while opening the connection.
       If trnCRSR IsNot Nothing Then
