@@ -690,6 +690,7 @@ Partial Public Class StoredProcedures
             ' step 7 shows "LP: 0007".
             StringaErrore = "[" & ThisPrcName.ToString & " - 0000" & " - LP: " & Right("0000" & LineaProgrammaErrore.ToString, 4) & "] - " & ex.Message
             sqlPipe.Send(StringaErrore.ToString)
+            If Not sqlRdr Is Nothing AndAlso Not sqlRdr.IsClosed Then sqlRdr.Close()
             ' tr is Nothing when the failure happens before BeginTransaction, for example if
             ' Open fails.
             If Not tr Is Nothing Then
