@@ -33,6 +33,7 @@ Partial Public Class StoredProcedures
         ' Records the last step reached, so an error message shows where it failed. It stays 0 if
         ' the connection or transaction could not be opened.
         Dim LivelloAnnidamento As Short = 0
+        Dim oDataReader As SqlDataReader = Nothing
 
         Dim VetoreAutorizzazioni(85) As Byte
         Dim NomeLogico As String = ""
@@ -61,7 +62,6 @@ Partial Public Class StoredProcedures
 
             Dim IDStoredProcedure As String = ""
             Dim Query As String
-            Dim oDataReader As SqlDataReader = Nothing
             Dim oSqlParameter As SqlParameter
             Dim OutputValue As Integer
             Dim StoredError As Boolean
@@ -566,6 +566,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & NomeSP.ToString() & " - 0000 - LP: " & Right("0000" & LivelloAnnidamento.ToString(), 4) & "] - " & ExceptionSQL.Message()
             oSqlPipe.Send(StringaErrore.ToString())
 
+            If Not oDataReader Is Nothing AndAlso Not oDataReader.IsClosed Then oDataReader.Close()
             ' The transaction is Nothing when the failure came before BeginTransaction, for
             ' example while opening the connection, so there is nothing to roll back.
             If Not oSqlTransaction Is Nothing Then
