@@ -665,6 +665,7 @@ Partial Public Class StoredProcedures
             ' execution got.
             StringaErrore = "[" & EProcedura.ToString & " - 0000 - LP: " & Microsoft.VisualBasic.Right("0000" & Lp.ToString, 4) & "] - " & ex.Message
             Pipe.Send(StringaErrore.ToString)
+            If Not Reader Is Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
             ' Trans is Nothing when the exception comes before BeginTransaction, for example
             ' from Conn.Open, and then there is nothing to roll back.
             If Not Trans Is Nothing Then
