@@ -493,6 +493,7 @@ Public Shared Sub SPTipoProblema1RimuoviGruppoSupportoAutorizzatoAssegnazione(<O
       ' the last step reached.
       StringaErrore = "[" & TipoProceduraCorrente.ToString & " - 0000 - LP: " & Right("0000" & LivelloProfondità.ToString, 4) & "] - " & ex.Message
       CartaServizi.Send(StringaErrore.ToString)
+      If Not myDataReader Is Nothing AndAlso Not myDataReader.IsClosed Then myDataReader.Close()
       ' The transaction is still Nothing if opening the connection or starting the transaction
       ' failed.
       If Not (mySqlTransaction Is Nothing) Then
