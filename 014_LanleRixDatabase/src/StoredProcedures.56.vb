@@ -729,6 +729,7 @@ Partial Public Class StoredProcedures
 
             Contesto.Send(StringaErrore.ToString)
 
+            If Not TReader Is Nothing AndAlso Not TReader.IsClosed Then TReader.Close()
             ' An exception before BeginTransaction, such as on Open, leaves Transazione as
             ' Nothing, so there is nothing to roll back.
             If Transazione Is Nothing = False Then
