@@ -623,6 +623,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & CodAzione.ToString & " - 0000 - LP: " & Right("0000" & CStr(Passo), 4) & "] - " & ex.Message
             SqlPipeL.Send(StringaErrore.ToString)
 
+            If Not MyReader Is Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
             ' If the exception came before BeginTransaction, Transazione is Nothing and there is
             ' nothing to roll back.
             If Not Transazione Is Nothing Then
