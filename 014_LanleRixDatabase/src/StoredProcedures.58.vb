@@ -1035,6 +1035,7 @@ Partial Public Class StoredProcedures
             ' LP: 0003] - " followed by the exception text.
             StringaErrore = "[" & TipoProc.ToString & " - " & "0000" & " - " & "LP: " & Right("0000" & CStr(i), 4) & "] - " & Errori.Message
             pipe.Send(StringaErrore.ToString)
+            If Not rd Is Nothing AndAlso Not rd.IsClosed Then rd.Close()
             ' tr is still Nothing if the failure happened before BeginTransaction, for example
             ' while opening the connection. In that case there is nothing to roll back.
             If Not tr Is Nothing Then tr.Rollback()
