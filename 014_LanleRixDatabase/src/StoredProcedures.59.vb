@@ -1164,6 +1164,7 @@ Partial Public Class StoredProcedures
             ' conversion at 165 appears as "0000 - LP: 0003".
             StringaErrore = "[" & TipoProcedura.ToString & " - 0000 - LP: " & Right("0000" & LP.ToString, 4) & "] - " & ex.Message
             myPipe.Send(StringaErrore.ToString)
+            If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             ' The transaction is Nothing when the failure happened before BeginTransaction, for
             ' example while opening the connection. In that case there is nothing to roll back.
             If Not IsNothing(TransazioneSQLExec) Then TransazioneSQLExec.Rollback()
