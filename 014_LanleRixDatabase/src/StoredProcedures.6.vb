@@ -476,6 +476,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TipoProc.ToString & " - 0000 - LP: " & Strings.Right("0000" & PassoSQL.ToString, 4) & "] - " & ex.Message
             Pipe.Send(StringaErrore.ToString)
 
+            If Not Dr Is Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
             ' Tr is still Nothing if the failure came before BeginTransaction, for example in the
             ' mask arithmetic or in Conn.Open.
             If Tr Is Nothing = False Then
@@ -892,6 +893,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TipoProc.ToString & " - 0000 - LP: " & Strings.Right("0000" & PassoSQL.ToString, 4) & "] - " & ex.Message
             Pipe.Send(StringaErrore.ToString)
 
+            If Not Dr Is Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
             ' Tr stays Nothing if the failure happened before BeginTransaction.
             If Tr Is Nothing = False Then
                 Tr.Rollback()
