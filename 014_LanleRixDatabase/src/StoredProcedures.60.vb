@@ -2020,6 +2020,7 @@ Partial Public Class StoredProcedures
             'Ritorna un messaggio e dei risultati
             'Spedisce un messaggio Pipe;
             Pipe.Send(StringaErrore.ToString())
+            If Not drLocal Is Nothing AndAlso Not drLocal.IsClosed Then drLocal.Close()
             ' tr is still Nothing when the failure came before BeginTransaction, for example in
             ' Dbc.Open. Rolling back only when tr exists keeps this handler from raising a
             ' NullReferenceException of its own.
