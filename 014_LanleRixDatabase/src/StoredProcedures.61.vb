@@ -542,6 +542,7 @@ Partial Public Class StoredProcedures
             ' Write the string to the pipe.
             tPipe.Send(StringaErrore.ToString)
 
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
             ' The transaction exists only if the failure came after BeginTransaction. Earlier
             ' failures have nothing to roll back.
             If Not Transazione Is Nothing Then
@@ -876,6 +877,7 @@ ExitHandler:
             ' Write the string to the pipe.
             tPipe.Send(StringaErrore.ToString)
 
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
             ' Rollback is attempted only if BeginTransaction was reached before the exception.
             If Not Transazione Is Nothing Then
                 Transazione.Rollback()
