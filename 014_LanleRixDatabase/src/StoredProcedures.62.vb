@@ -529,6 +529,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" + Tipo.ToString + " - 0000 - LP: " + Right("0000" & lPuntoDiErrore.ToString, 4) + "] - " + Errore.Message
             myPipe.Send(StringaErrore.ToString)
 
+            If Not DBReader Is Nothing AndAlso Not DBReader.IsClosed Then DBReader.Close()
             '*** ABORT TRANSAZIONE
             If Not Transazione Is Nothing Then Transazione.Rollback()
             ' This is the same -1 used for step failures, so Ritorno alone does not tell the two
