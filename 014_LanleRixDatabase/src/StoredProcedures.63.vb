@@ -660,6 +660,7 @@ Partial Public Class StoredProcedures
                                                 Errore.Message)
             pipe1.Send(StringaErrore.ToString)
 
+            If Not dr1 Is Nothing AndAlso Not dr1.IsClosed Then dr1.Close()
             ' tr is still Nothing when the failure came before BeginTransaction, e.g. while
             ' opening the connection.
             If Not tr Is Nothing Then
