@@ -306,6 +306,7 @@ Partial Public Class StoredProcedures
       ' connection. SQLTran may still be unset then, hence the Nothing check.
       StringaErrore = "[" & NomeStoredProcedure.ToString & " - " & "0000" & " - LP: " & Right("0000" & CStr(LP), 4) & "] - " & ex.Message
       PD.Send(StringaErrore.ToString)
+      If Not SQLReader Is Nothing AndAlso Not SQLReader.IsClosed Then SQLReader.Close()
       If Not (SQLTran Is Nothing) Then SQLTran.Rollback()
       Ritorno = -1
     End Try
@@ -546,6 +547,7 @@ Partial Public Class StoredProcedures
     Catch ex As Exception
       StringaErrore = "[" & NomeStoredProcedure.ToString & " - " & "0000" & " - LP: " & Right("0000" & CStr(LP), 4) & "] - " & ex.Message
       PD.Send(StringaErrore.ToString)
+      If Not SQLReader Is Nothing AndAlso Not SQLReader.IsClosed Then SQLReader.Close()
       If Not (SQLTran Is Nothing) Then SQLTran.Rollback()
       Ritorno = -1
     End Try
