@@ -462,6 +462,7 @@ Partial Public Class StoredProcedures
       StringaErrore = "[" & TipoOggetto.ToString() & " - " & "0000 - LP: " & Microsoft.VisualBasic.Right("0000" & LinePoint.ToString, 4) & "] - " & ex.Message
       Pipe.Send(StringaErrore.ToString)
 
+      If Not Lettore Is Nothing AndAlso Not Lettore.IsClosed Then Lettore.Close()
       ' An exception raised before BeginTransaction leaves Tx as Nothing, so there is nothing to
       ' roll back.
       If Not (Tx Is Nothing) Then
