@@ -420,6 +420,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TipoProceduraChiamante.ToString & " - 0000 - LP: " & Right("0000" & ProgressivoCorsoComando.ToString, 4) & "] - " & Errore.Message
             Pipe.Send(StringaErrore.ToString)
 
+            If Not CWLettore Is Nothing AndAlso Not CWLettore.IsClosed Then CWLettore.Close()
             ' The transaction is Nothing if the failure happened before BeginTransaction, so
             ' there is nothing to roll back.
             If TransazioneGenerale IsNot Nothing Then
