@@ -621,6 +621,7 @@ Partial Public Class StoredProcedures
 			' It rolls back only if a transaction was opened.
 			StringaErrore = "[" & TSK.ToString() & " - " & "0000" & " - LP: " & Right("0000" & NumeroStep.ToString(), 4) & "] - " & ex.Message
 			Pipes.Send(StringaErrore.ToString)
+			If Not DR Is Nothing AndAlso Not DR.IsClosed Then DR.Close()
 			If Not (TrnSQL Is Nothing) Then
 				TrnSQL.Rollback()
 			End If
