@@ -890,6 +890,7 @@ Partial Public Class StoredProcedures
             StringaErrore = "[" & TIPO_PROCEDURA.ToString & " - 0000 - LP: " & Right("0000" & NumeroStep.ToString, 4) & "] - " & ex.Message
             SQLServerPipe.Send(StringaErrore.ToString)
 
+            If Not READER Is Nothing AndAlso Not READER.IsClosed Then READER.Close()
             ' TRN is Nothing only when the failure happened before BeginTransaction, for example
             ' in Open.
             If Not TRN Is Nothing Then
