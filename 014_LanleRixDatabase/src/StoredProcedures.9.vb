@@ -824,6 +824,7 @@ Partial Public Class StoredProcedures
 
                 ' rollback
 
+                If Not MyReader Is Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
                 TransazioneInCorso.Rollback()
 
             End If
