@@ -291,6 +291,7 @@ Partial Public Class StoredProcedures
             ' BeginTransaction, for example in cnn.Open. Rollback is then skipped.
             StringaErrore = "[" & TipoProc.ToString() & " - 0000 - LP: " & Right("0000" & LastParagraph.ToString, 4) & "] - " & ex.Message
             pipe.Send(StringaErrore.ToString)
+            If Not rdr Is Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             If TransazioneLocale IsNot Nothing Then
                 TransazioneLocale.Rollback()
             End If
@@ -489,6 +490,7 @@ Partial Public Class StoredProcedures
             ' last step reached before the unexpected exception.
             StringaErrore = "[" & TipoProc.ToString() & " - 0000 - LP: " & Right("0000" & LastParagraph.ToString, 4) & "] - " & ex.Message
             pipe.Send(StringaErrore.ToString)
+            If Not rdr Is Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             If TransazioneLocale IsNot Nothing Then
                 TransazioneLocale.Rollback()
             End If
