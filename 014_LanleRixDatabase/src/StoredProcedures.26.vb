@@ -1326,7 +1326,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                 If SwInterrompi = False Then
                                                                                                                                                                                     ' On a first assignment, the date is logged as going
                                                                                                                                                                                     ' from DATA_DUMMY to this call's timestamp.
-                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
+                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY And Not Funzioni_di_conversione.BinaryToString(SIDOperatoreAssegnato) = "00" Then
 
                                                                                                                                                                                         Query = FunzioniLogModifiche.StringaModificaChiamataData(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoDataPrimaAssegnazione, CType(AAA_Funzioni_Visual_Basic.DATA_DUMMY, DateTime), DataOperazione)
 
@@ -1346,7 +1346,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                 End If
 
                                                                                                                                                                                 If SwInterrompi = False Then
-                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
+                                                                                                                                                                                    If DataPrimaAssegnazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY And Not Funzioni_di_conversione.BinaryToString(SIDOperatoreAssegnato) = "00" Then
 
                                                                                                                                                                                         ' On a first assignment, the first assigner is
                                                                                                                                                                                         ' logged as going from the stored value to the
