@@ -743,6 +743,7 @@ Partial Public Class StoredProcedures
                                                                                                                         Stringa = Stringa & " set DataApprovazione = " & TimeToSQLString(Adesso) & ","
                                                                                                                         Stringa = Stringa & "   SIDOperatoreApprovazione = " & Funzioni_di_conversione.BinaryToSQLString(SIDUtenteB) & ","
                                                                                                                         Stringa = Stringa & "   SwChiamataApprovata = 0,"
+                                                                                                                        Stringa = Stringa & "   DataModifica = " & TimeToSQLString(Adesso) & ","
                                                                                                                         Stringa = Stringa & "   DataChiusura = " & TimeToSQLString(Adesso) & ","
                                                                                                                         Stringa = Stringa & "   SIDOperatoreChiusura = " & Funzioni_di_conversione.BinaryToSQLString(SIDUtenteB) & ","
                                                                                                                         Stringa = Stringa & "   SIDTipoSoluzione1 = '" & SIDTipoSoluzione1.ToString() & "',"
