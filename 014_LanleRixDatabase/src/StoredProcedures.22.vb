@@ -421,6 +421,7 @@ Partial Public Class StoredProcedures
                                                                             CampoSelect = CampoSelect & " set DataApprovazione = " & TimeToSQLString(DataOra) & ","
                                                                             CampoSelect = CampoSelect & "   SIDOperatoreApprovazione = " & BinaryToSQLString(SqlSID) & ","
                                                                             CampoSelect = CampoSelect & "   SwChiamataApprovata = 1,"
+                                                                            CampoSelect = CampoSelect & "   DataModifica = " & TimeToSQLString(DataOra) & ","
                                                                             CampoSelect = CampoSelect & "   UltimoProgressivoModifica = " & UltimoProgressivoModifica
                                                                             CampoSelect = CampoSelect & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                                                                             CampoSelect = CampoSelect & "   and SIDTipoChiamata = '" & SIDTipoChiamata.ToString & "'"
