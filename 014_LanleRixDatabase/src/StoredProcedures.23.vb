@@ -619,6 +619,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
                                                                                                                 Sql = Sql & " set DataApprovazione = " & Funzioni_di_conversione.TimeToSQLString(DataAttuale) & ","
                                                                                                                 Sql = Sql & "   SIDOperatoreApprovazione = " & Funzioni_di_conversione.BinaryToSQLString(SidLogin) & ","
                                                                                                                 Sql = Sql & "   SwChiamataApprovata = 0,"
+                                                                                                                Sql = Sql & "   DataModifica = " & Funzioni_di_conversione.TimeToSQLString(DataAttuale) & ","
                                                                                                                 Sql = Sql & "   DataChiusura = " & Funzioni_di_conversione.TimeToSQLString(DataAttuale) & ","
                                                                                                                 Sql = Sql & "   SIDOperatoreChiusura = " & Funzioni_di_conversione.BinaryToSQLString(SidLogin) & ","
                                                                                                                 Sql = Sql & "   SIDTipoSoluzione1 = '" & SIDTipoSoluzione1.ToString() & "',"
