@@ -108,6 +108,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
         ' closure dates, the end of the work period and every log row, so all of them carry
         ' exactly the same value.
         DataAttuale = DateTime.Now
+        If NoteSoluzione.IsNull Then NoteSoluzione = ""
         ' Despite the variable name, this value is built from the day of the month. On the 15th it
         ' is (15 * MOLTIPLICATORE) Mod DIVISORE1. It is sent to LX001 as @I_P01.
         AnnoAttualeModificato = (DatePart(DateInterval.Day, DataAttuale) * MOLTIPLICATORE) Mod DIVISORE1
