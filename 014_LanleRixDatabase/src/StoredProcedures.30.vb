@@ -173,7 +173,7 @@ Partial Public Class StoredProcedures
             GiornoRiferimento = (DatePart(DateInterval.Day, DataCorrente) * MOLTIPLICATORE) Mod DIVISORE1
             MeseRiferimento = (DatePart(DateInterval.Month, DataCorrente) * MOLTIPLICATORE) Mod DIVISORE2
 
-            NoteSoluzione = NoteSoluzione.ToString()
+            If NoteSoluzione.IsNull Then NoteSoluzione = ""
 
             ' Apertura della connessione locale
             conn = New SqlConnection("context connection=true")
