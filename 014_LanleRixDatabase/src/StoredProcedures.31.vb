@@ -158,9 +158,9 @@ Partial Public Class StoredProcedures
             CodiceGiorno = (DatePart(DateInterval.Day, DataCorrente) * MOLTIPLICATORE) Mod DIVISORE1
             CodiceMese = (DatePart(DateInterval.Month, DataCorrente) * MOLTIPLICATORE) Mod DIVISORE2
 
-            ' From here on NoteSoluzione is never SQL null. SqlString.ToString turns a null
-            ' into the text "Null", and that text is what gets compared, stored and logged.
-            NoteSoluzione = NoteSoluzione.ToString()
+            ' From here on NoteSoluzione is never SQL null. A null becomes an empty
+            ' text, and that text is what gets compared, stored and logged.
+            If NoteSoluzione.IsNull Then NoteSoluzione = ""
 
             'Apertura della connessione al database locale
             connessioneLocale = New SqlConnection("context connection=true")
