@@ -10,16 +10,17 @@ Public Class Issue46ContrattiBacklogChiamateTest
 
     Private Const Server As String = "np:nessuno"
 
-    ' A field or property of the object, whichever class of its chain declares it.
-    Private Shared Function Membro(Oggetto As Object, Nome As String) As Object
+    ' A field or property of the object, whichever class of its chain declares it; Nothing if none.
+    Friend Shared Function Membro(Oggetto As Object, Nome As String) As Object
         Dim Tipo = Oggetto.GetType()
-        Do
+        Do While Tipo IsNot Nothing
             Dim Campo = Tipo.GetField(Nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
             If Campo IsNot Nothing Then Return Campo.GetValue(Oggetto)
             Dim Proprieta = Tipo.GetProperty(Nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
             If Proprieta IsNot Nothing Then Return Proprieta.GetValue(Oggetto)
             Tipo = Tipo.BaseType
         Loop
+        Return Nothing
     End Function
 
     Private Shared Sub Imposta(Oggetto As Object, Nome As String, Valore As Object)

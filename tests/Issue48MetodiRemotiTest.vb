@@ -125,11 +125,7 @@ Public Class Issue48MetodiRemotiTest
     ' The inventory script writes each network card's WMI values escaped for its XML attributes.
     <Xunit.Fact>
     Public Sub LoScriptCodificaIValoriWmiDelleSchedeDiRete()
-        Dim Flusso As New System.IO.MemoryStream
-        Using Scrittore As New System.IO.StreamWriter(Flusso)
-            Call New LanleRixCon.MetodiRemoti.Metodi().GeneraScriptKixtartComuneXML(Scrittore)
-        End Using
-        Dim Righe As String() = System.Text.Encoding.UTF8.GetString(Flusso.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.None)
+        Dim Righe As String() = Part013LanleRixConTest.RigheScriptComuneXML()
         Xunit.Assert.DoesNotContain(Righe, Function(R) R.Contains("$Apici + $RecordWMI."))
     End Sub
 

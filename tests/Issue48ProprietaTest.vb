@@ -9,19 +9,6 @@ Public Class Issue48ProprietaTest
 
     Private Const Server As String = "np:nessuno"
 
-    ' A field or property of the object, whichever class of its chain declares it; Nothing if none.
-    Private Shared Function Membro(Oggetto As Object, Nome As String) As Object
-        Dim Tipo = Oggetto.GetType()
-        Do While Tipo IsNot Nothing
-            Dim Campo = Tipo.GetField(Nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            If Campo IsNot Nothing Then Return Campo.GetValue(Oggetto)
-            Dim Proprieta = Tipo.GetProperty(Nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            If Proprieta IsNot Nothing Then Return Proprieta.GetValue(Oggetto)
-            Tipo = Tipo.BaseType
-        Loop
-        Return Nothing
-    End Function
-
     ' The dialog as its ShowDialogConDati leaves it for the buttons: server, database and timeout.
     Private Shared Function Dialogo(Tipo As Type) As Form
         Dim Finestra = DirectCast(Activator.CreateInstance(Tipo), Form)
@@ -46,7 +33,7 @@ Public Class Issue48ProprietaTest
     <Xunit.InlineData(GetType(LanleRix.Struttura.FormProprietàDriverClass))>
     Public Sub OKSenzaIconaChiedeUnImmagine(Tipo As Type)
         Using Finestra = Dialogo(Tipo)
-            DirectCast(Membro(Finestra, "TextBoxEstensioneFile"), TextBox)?.AppendText("TXT")
+            DirectCast(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "TextBoxEstensioneFile"), TextBox)?.AppendText("TXT")
             Dim Viste = FinestreDiProva.Modali(Sub() Clic(Finestra, "ButtonOK_Click"))
             Xunit.Assert.Contains(Viste, Function(Nome) Nome.Contains("MessageBox"))
         End Using
@@ -58,7 +45,7 @@ Public Class Issue48ProprietaTest
     <Xunit.InlineData(GetType(LanleRix.Struttura.FormProprietàEMailServer350))>
     Public Sub OKConPortaOltre32767LoDice(Tipo As Type)
         Using Finestra = Dialogo(Tipo)
-            DirectCast(Membro(Finestra, "NumericUpDownSMTPPort"), NumericUpDown).Value = 40000
+            DirectCast(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "NumericUpDownSMTPPort"), NumericUpDown).Value = 40000
             Dim Viste = FinestreDiProva.Modali(Sub() Clic(Finestra, "ButtonOK_Click"))
             Xunit.Assert.Equal(1, Viste.Count)
         End Using
@@ -69,7 +56,7 @@ Public Class Issue48ProprietaTest
     Public Sub ChiamateSenzaFornitoreNonSalvaIValoriNonLetti()
         Using Finestra As New LanleRix.Struttura.FormProprietàOrganizzazioneImpostaChiamateSenzaFornitoreEContratto
             FinestreDiProva.Modali(Sub() Finestra.ShowDialogConDati(Server, "LanleRix", 1, Guid.NewGuid))
-            Xunit.Assert.False(DirectCast(Membro(Finestra, "ButtonOK"), Button).Enabled)
+            Xunit.Assert.False(DirectCast(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "ButtonOK"), Button).Enabled)
         End Using
     End Sub
 

@@ -166,13 +166,18 @@ Public Class Part013LanleRixConTest
         Xunit.Assert.Equal(LanleRixCon.MetodiRemoti.ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_FALLITO, M.LeggiScriptShare(0, Share))
     End Sub
 
-    <Xunit.Fact>
-    Public Sub IlCorpoDelloScriptKiXtartApreIlFileXmlDellaPostazione()
+    ' The lines of the KiXtart script body that every connector's inventory shares.
+    Friend Shared Function RigheScriptComuneXML() As String()
         Dim Flusso As New System.IO.MemoryStream
         Using Scrittore As New System.IO.StreamWriter(Flusso)
             Call New LanleRixCon.MetodiRemoti.Metodi().GeneraScriptKixtartComuneXML(Scrittore)
         End Using
-        Dim Righe As String() = System.Text.Encoding.UTF8.GetString(Flusso.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.None)
+        Return System.Text.Encoding.UTF8.GetString(Flusso.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.None)
+    End Function
+
+    <Xunit.Fact>
+    Public Sub IlCorpoDelloScriptKiXtartApreIlFileXmlDellaPostazione()
+        Dim Righe As String() = RigheScriptComuneXML()
         Xunit.Assert.Equal("OPEN(1, ""$ReteOutput\$Workstation.xml"", 0)", Righe(0))
     End Sub
 
