@@ -895,27 +895,35 @@ Partial Public Class StoredProcedures
                                                                                                                                     End If
 
                                                                                                                                 Else
+                                                                                                                                    SQLDbTransaction.Rollback()
                                                                                                                                     Ritorno = -1
                                                                                                                                 End If
                                                                                                                             Else
+                                                                                                                                SQLDbTransaction.Rollback()
                                                                                                                                 Ritorno = -1
                                                                                                                             End If
                                                                                                                         Else
+                                                                                                                            SQLDbTransaction.Rollback()
                                                                                                                             Ritorno = -1
                                                                                                                         End If
                                                                                                                     Else
+                                                                                                                        SQLDbTransaction.Rollback()
                                                                                                                         Ritorno = -1
                                                                                                                     End If
                                                                                                                 Else
+                                                                                                                    SQLDbTransaction.Rollback()
                                                                                                                     Ritorno = -1
                                                                                                                 End If
                                                                                                             Else
+                                                                                                                SQLDbTransaction.Rollback()
                                                                                                                 Ritorno = -1
                                                                                                             End If
                                                                                                         Else
+                                                                                                            SQLDbTransaction.Rollback()
                                                                                                             Ritorno = -1
                                                                                                         End If
                                                                                                     Else
+                                                                                                        SQLDbTransaction.Rollback()
                                                                                                         Ritorno = -1
                                                                                                     End If
 
@@ -1866,6 +1874,10 @@ Partial Public Class StoredProcedures
                 SQLDbTransaction.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If SQLDbConnection IsNot Nothing Then
+                SQLDbConnection.Dispose()
+            End If
         End Try
 
     End Sub
