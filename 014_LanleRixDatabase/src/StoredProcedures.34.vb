@@ -46,7 +46,7 @@ Partial Public Class StoredProcedures
 
 		Dim DataOdierna As DateTime
 		Dim Comando As SqlCommand
-		Dim Connessione As SqlConnection
+		Dim Connessione As SqlConnection = Nothing
 
 		Dim SwInAggiornamento As Boolean
 
@@ -202,8 +202,8 @@ Partial Public Class StoredProcedures
 			End If
 
 			' Now is read once. The same instant is the upper limit for the period's end, the
-			' bound for the call's last DataModifica, the new DataModifica, the first-processing
-			' date, and the source of the LX001 values.
+			' bound for the call's last DataModifica, the new DataModifica and
+			' the source of the LX001 values.
 			DataOdierna = Now
 			Offset = CType(DatePart(DateInterval.Day, DataOdierna) * MOLTIPLICATORE Mod DIVISORE1, Int32)
 			Numero = CType(DatePart(DateInterval.Month, DataOdierna) * MOLTIPLICATORE Mod DIVISORE2, Int32)
@@ -1029,11 +1029,10 @@ Partial Public Class StoredProcedures
 																																			strSql &= "   SIDOperatoreModifica = " & BinaryToSQLString(SIDMioOperatore_Binary) & ","
 
 																																			' DataPrimaLavorazione is set only when it was null,
-																																			' and it takes the current time rather than the
-																																			' period's start.
+																																			' and it takes the period's start.
 																																			If DataPrimaLavorazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
 
-																																				strSql &= "   DataPrimaLavorazione = " & TimeToSQLString(DataOdierna) & ","
+																																				strSql &= "   DataPrimaLavorazione = " & TimeToSQLString(DataInizioLavorazione) & ","
 
 																																			End If
 
@@ -1146,6 +1145,8 @@ Partial Public Class StoredProcedures
 																																							End Try
 
 																																						Else
+
+																																							SwManager_Rollback = True
 
 																																							Ritorno = New SqlInt32(-1)
 
@@ -1484,6 +1485,14 @@ Partial Public Class StoredProcedures
 			End If
 
 			Ritorno = New SqlInt32(-1)
+
+		Finally
+
+			If Not Connessione Is Nothing Then
+
+				Connessione.Dispose()
+
+			End If
 
 		End Try
 
