@@ -676,11 +676,11 @@ Partial Public Class StoredProcedures
                                                                                                                                             SQL = SQL + " set DataModifica = " & TimeToSQLString(Calendario) & ","
                                                                                                                                             SQL = SQL + "   SIDOperatoreModifica = " & BinaryToSQLString(SerialeSIDOperatoreModifica) & ","
                                                                                                                                             ' DataPrimaLavorazione is only filled when the
-                                                                                                                                            ' ticket had none, and it receives Calendario rather
-                                                                                                                                            ' than the period's start. An existing value is
+                                                                                                                                            ' ticket had none, and it receives the period's
+                                                                                                                                            ' start. An existing value is
                                                                                                                                             ' never overwritten.
                                                                                                                                             If PrimaDataLavorazione = DATA_DUMMY Then
-                                                                                                                                                SQL = SQL + "   DataPrimaLavorazione = " & TimeToSQLString(Calendario) & ","
+                                                                                                                                                SQL = SQL + "   DataPrimaLavorazione = " & TimeToSQLString(DataInizioLavorazione) & ","
                                                                                                                                             End If
                                                                                                                                             SQL = SQL + "   UltimoProgressivoModifica = " & UltimoProgressivoModifica.ToString & ","
                                                                                                                                             SQL = SQL + "   UltimoProgressivoLavorazione = " & UltimoProgressivoLavorazione.ToString
@@ -747,7 +747,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                                 Try
                                                                                                                                                                     MyCommand.ExecuteNonQuery()
                                                                                                                                                                 Catch ex As Exception
-                                                                                                                                                                    ' This is the only place ModificaInBasso becomes
+                                                                                                                                                                    ' This is one of the places ModificaInBasso becomes
                                                                                                                                                                     ' True. It makes the code below roll back the
                                                                                                                                                                     ' period, the ticket update and the log entry, and
                                                                                                                                                                     ' skip the notification.
@@ -757,10 +757,12 @@ Partial Public Class StoredProcedures
                                                                                                                                                                     MyPipe.Send(StringaErrore.ToString)
                                                                                                                                                                 End Try
                                                                                                                                                             Else
+                                                                                                                                                                ModificaInBasso = True
                                                                                                                                                                 Ritorno = -1
                                                                                                                                                             End If
                                                                                                                                                         End If
                                                                                                                                                     Else
+                                                                                                                                                        ModificaInBasso = True
                                                                                                                                                         Ritorno = -94
                                                                                                                                                     End If
                                                                                                                                                 End If
