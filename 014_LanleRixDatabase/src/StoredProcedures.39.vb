@@ -31,7 +31,7 @@ Partial Public Class StoredProcedures
         ' also passed to LX001 as @I_P03.
         Dim Tipo As TipoProcedura = TipoProcedura.SPChiamataRiapri 'da modificare ad ogni nuova stored
         Dim CDP As SqlClient.SqlCommand = Nothing
-        Dim ConnessioneLocale As SqlClient.SqlConnection
+        Dim ConnessioneLocale As SqlClient.SqlConnection = Nothing
         Dim TransLocale As SqlClient.SqlTransaction = Nothing
         ' A single reader variable is reused. Each reader is closed in its With block before
         ' the next command runs.
@@ -305,9 +305,9 @@ Partial Public Class StoredProcedures
                                                     Contatore += 1
                                                     HomeServer = .GetString(1).Trim.ToUpper
                                                     Contatore += 1
-                                                    TicketServerModifica = .GetString(1).Trim.ToUpper
+                                                    TicketServerModifica = .GetString(Contatore).Trim.ToUpper
                                                     Contatore += 1
-                                                    TicketServerSospensione = .GetString(1).Trim.ToUpper
+                                                    TicketServerSospensione = .GetString(Contatore).Trim.ToUpper
                                                     Contatore += 1
                                                     AttivaLogChiamate = .GetBoolean(Contatore)
                                                     Contatore += 1
@@ -1296,6 +1296,10 @@ Partial Public Class StoredProcedures
                 TransLocale.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If ConnessioneLocale IsNot Nothing Then
+                ConnessioneLocale.Close()
+            End If
         End Try
         '************************* FINE ROUTINE ******************************
 
