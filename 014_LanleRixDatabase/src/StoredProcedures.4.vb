@@ -183,7 +183,7 @@ Partial Public Class StoredProcedures
             SwSIDPostazioneManager = RicercaStringaDaMainXMLObject(MainXMLObject, NomeCampoManagerDescrizionePostazione, ManagerDescrizionePostazione)
             SwManagerDominioWorkgroup = RicercaStringaDaMainXMLObject(MainXMLObject, NomeCampoManagerDominioWorkgroup, ManagerDominioWorkgroup)
             SwManagerNomeUtente = RicercaStringaDaMainXMLObject(MainXMLObject, NomeCampoManagerNomeUtente, ManagerNomeUtente)
-            SwManagerMatricolaAziendale = RicercaStringaDaMainXMLObject(MainXMLObject, NomeCampoMatricolaAziendalePostazione, ManagerMatricolaAziendale)
+            SwManagerMatricolaAziendale = RicercaStringaDaMainXMLObject(MainXMLObject, NomeCampoManagerMatricolaAziendale, ManagerMatricolaAziendale)
 
             DominioWorkgroupPostazione = Left(DominioWorkgroupPostazione.ToString(), 100)
             NomeUtentePostazione = Left(NomeUtentePostazione.ToString(), 64)
@@ -519,13 +519,17 @@ Partial Public Class StoredProcedures
                                                             If LimitePostazioniNuoveInIngresso < 0 Then
                                                                 LimitePostazioniNuoveInIngresso = 0
                                                             End If
-                                                            If SIDPostazioneTrovata = GUID_NULLO Then
+                                                            If SwPostazioneInTransito = True Then
                                                                 SQLQuery = "select dbo.LX012('" & SIDOrganizzazioneLimite.ToString & "',"
                                                                 SQLQuery = SQLQuery & SwCreaPostazioniNuoveInIngresso.ToSqlByte.ToString & ","
                                                                 SQLQuery = SQLQuery & LimitePostazioniNuoveInIngresso.ToString & ","
                                                                 SQLQuery = SQLQuery & " '" & FormattaStringaPerQuerySQL(DominioWorkGroupLimite.ToString) & "',"
                                                                 SQLQuery = SQLQuery & UniquenessType.ToString & ","
                                                                 SQLQuery = SQLQuery & " '" & FormattaStringaPerQuerySQL(MainXMLObject.Value) & "')"
+                                                                If SIDPostazioneTrovata <> GUID_NULLO Then
+                                                                    ' Postazione già associata: aggiornamento per puntatore diretto SIDPostazione
+                                                                    SQLQuery = "select 17"
+                                                                End If
 
                                                                 mySqlCommand = New SqlCommand(SQLQuery, TempConnessione)
                                                                 mySqlCommand.Transaction = transazione
@@ -1200,7 +1204,7 @@ Partial Public Class StoredProcedures
                                                                                                                 If ErroreSql = False Then
                                                                                                                     ' Campo Matricola Aziendale
                                                                                                                     SwErroreEliminazioneLogContemporanei = False
-                                                                                                                    If MatricolaAziendaleDBAssociata.ToString.Trim <> MatricolaAziendale.ToString.Trim Then
+                                                                                                                    If SwMatricolaAziendale = True AndAlso MatricolaAziendaleDBAssociata.ToString.Trim <> MatricolaAziendale.ToString.Trim Then
                                                                                                                         SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                   CodiceCampoModificatoInPostazione.CampoMatricolaAziendale,
                                                                                                                                                                   MatricolaAziendaleDBAssociata.ToString, MatricolaAziendale.ToString)
@@ -1220,7 +1224,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' Prefisso
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If PrefissoPostazioneDBAssociato.ToString.Trim <> PrefissoPostazione.ToString.Trim Then
+                                                                                                                        If SwPrefisso = True AndAlso PrefissoPostazioneDBAssociato.ToString.Trim <> PrefissoPostazione.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoPrefisso,
                                                                                                                                                                       PrefissoPostazioneDBAssociato.ToString, PrefissoPostazione.ToString)
@@ -1241,7 +1245,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' DescrizionePostazione
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If DescrizionePostazioneDBAssociata.ToString.Trim <> DescrizionePostazione.ToString.Trim Then
+                                                                                                                        If SwDescrizionePostazione = True AndAlso DescrizionePostazioneDBAssociata.ToString.Trim <> DescrizionePostazione.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoDescrizionePostazione,
                                                                                                                                                                       DescrizionePostazioneDBAssociata.ToString, DescrizionePostazione.ToString)
@@ -1262,7 +1266,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' Ruolo
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If RuoloPostazioneDBAssociato.ToString.Trim <> RuoloPostazione.ToString.Trim Then
+                                                                                                                        If SwRuolo = True AndAlso RuoloPostazioneDBAssociato.ToString.Trim <> RuoloPostazione.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoRuolo,
                                                                                                                                                                       RuoloPostazioneDBAssociato.ToString, RuoloPostazione.ToString)
@@ -1283,7 +1287,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' UtenteDominioDBAssociato
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If BinaryToSQLString(UtenteDominioDBAssociato) <> BinaryToSQLString(DominioWorkGroupOperatore) Then
+                                                                                                                        If UtenteDominioWorkgroup <> "" AndAlso BinaryToSQLString(UtenteDominioDBAssociato) <> BinaryToSQLString(DominioWorkGroupOperatore) Then
                                                                                                                             SQLQuery = StringaModificaPostazioneVarbinary(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                           CodiceCampoModificatoInPostazione.CampoUtenteDominioAssociato,
                                                                                                                                                                           UtenteDominioDBAssociato, DominioWorkGroupOperatore)
@@ -1304,7 +1308,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' Telefono
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoPostazioneDBAssociato.ToString.Trim <> TelefonoUtente.ToString.Trim Then
+                                                                                                                        If SwTelefono = True AndAlso TelefonoPostazioneDBAssociato.ToString.Trim <> TelefonoUtente.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefono,
                                                                                                                                                                       TelefonoPostazioneDBAssociato.ToString, TelefonoUtente.ToString)
@@ -1325,7 +1329,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' Telefono2
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoPostazione2DBAssociato.ToString.Trim <> TelefonoUtente2.ToString.Trim Then
+                                                                                                                        If SwTelefono2 = True AndAlso TelefonoPostazione2DBAssociato.ToString.Trim <> TelefonoUtente2.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefono2,
                                                                                                                                                                       TelefonoPostazione2DBAssociato.ToString, TelefonoUtente2.ToString)
@@ -1346,7 +1350,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' TelefonoMobile
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoMobilePostazioneDBAssociato.ToString.Trim <> TelefonoMobileUtente.ToString.Trim Then
+                                                                                                                        If SwTelefonoMobile = True AndAlso TelefonoMobilePostazioneDBAssociato.ToString.Trim <> TelefonoMobileUtente.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefonoMobile,
                                                                                                                                                                       TelefonoMobilePostazioneDBAssociato.ToString, TelefonoMobileUtente.ToString)
@@ -1367,7 +1371,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' TelefonoFax
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoFaxPostazioneDBAssociato.ToString.Trim <> TelefonoFaxUtente.ToString.Trim Then
+                                                                                                                        If SwTelefonoFax = True AndAlso TelefonoFaxPostazioneDBAssociato.ToString.Trim <> TelefonoFaxUtente.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefonoFax,
                                                                                                                                                                       TelefonoFaxPostazioneDBAssociato.ToString, TelefonoFaxUtente.ToString)
@@ -1388,7 +1392,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' TelefonoAbitazione
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoAbitazione1DBAssociato.ToString.Trim <> TelefonoAbitazione.ToString.Trim Then
+                                                                                                                        If SwTelefonoAbitazione = True AndAlso TelefonoAbitazione1DBAssociato.ToString.Trim <> TelefonoAbitazione.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefonoAbitazione,
                                                                                                                                                                       TelefonoAbitazione1DBAssociato.ToString, TelefonoAbitazione.ToString)
@@ -1409,7 +1413,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' TelefonoAbitazione2
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If TelefonoAbitazione2DBAssociato.ToString.Trim <> TelefonoAbitazione2.ToString.Trim Then
+                                                                                                                        If SwTelefonoAbitazione2 = True AndAlso TelefonoAbitazione2DBAssociato.ToString.Trim <> TelefonoAbitazione2.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoTelefonoAbitazione2,
                                                                                                                                                                       TelefonoAbitazione2DBAssociato.ToString, TelefonoAbitazione2.ToString)
@@ -1430,7 +1434,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' EMail
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If EMailDBAssociata.ToString.Trim <> eMailUtente.ToString.Trim Then
+                                                                                                                        If SwEMail = True AndAlso EMailDBAssociata.ToString.Trim <> eMailUtente.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoEMail,
                                                                                                                                                                       EMailDBAssociata.ToString, eMailUtente.ToString)
@@ -1451,7 +1455,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                     ' Dipartimento
                                                                                                                     If SwErroreEliminazioneLogContemporanei = False Then
-                                                                                                                        If DipartimentoPostazioneDBAssociato.ToString.Trim <> DipartimentoUtente.ToString.Trim Then
+                                                                                                                        If SwDipartimento = True AndAlso DipartimentoPostazioneDBAssociato.ToString.Trim <> DipartimentoUtente.ToString.Trim Then
                                                                                                                             SQLQuery = StringaModificaPostazioneTesto(SIDOrganizzazionePostazione, SIDPostazioneTrovata, UltimoProgressivoModificaDBAssociato,
                                                                                                                                                                       CodiceCampoModificatoInPostazione.CampoDipartimento,
                                                                                                                                                                       DipartimentoPostazioneDBAssociato.ToString, DipartimentoUtente.ToString)
@@ -1552,6 +1556,7 @@ Partial Public Class StoredProcedures
                                                                         Ritorno = -1
                                                                     End If
                                                                 Else
+                                                                    transazione.Rollback()
                                                                     Ritorno = -1
                                                                 End If
                                                             Else
