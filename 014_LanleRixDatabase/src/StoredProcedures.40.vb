@@ -428,9 +428,10 @@ Partial Public Class StoredProcedures
 																	' A ticket with a closing date is refused with -87.
 																	If DataChiusura = DATA_DUMMY Then
 																		' A ticket without a support supplier is refused
-																		' here with -121, before any of the supplier or
-																		' contract checks below.
-																		If SIDFornitoreSupportoTemporaneo <> GUID_NULLO Then
+																		' here with -121, unless the organisation allows
+																		' suspending such tickets, before any of the
+																		' supplier or contract checks below.
+																		If SIDFornitoreSupportoTemporaneo <> GUID_NULLO Or ChiamateSenzaFornitoreEContrattoConsentiSospensioneChiamate Then
 																			'
 																			' Verifico se la chiamata ha un supporto esterno
 																			'
@@ -800,6 +801,7 @@ Partial Public Class StoredProcedures
 																																										CommandoSql.ExecuteNonQuery()
 																																									Catch ex As Exception
 																																										SwErrore = CBool(1)
+																																										Ritorno = -1
 																																										StringaErrore = "[" & TipoProceduraRichiamatore.ToString & " - " & (Right("0000" & Passo.ToString, 4)) & "] - " & ex.Message
 																																										OggettoPipe.Send(StringaErrore.ToString)
 																																									End Try
@@ -835,6 +837,7 @@ Partial Public Class StoredProcedures
 																																													CommandoSql.ExecuteNonQuery()
 																																												Catch ex As Exception
 																																													SwErrore = CBool(1)
+																																													Ritorno = -1
 																																													StringaErrore = "[" & TipoProceduraRichiamatore.ToString & " - " & (Right("0000" & Passo.ToString, 4)) & "] - " & ex.Message
 																																													OggettoPipe.Send(StringaErrore.ToString)
 																																												End Try
@@ -1262,6 +1265,7 @@ Partial Public Class StoredProcedures
 																																												CommandoSql.ExecuteNonQuery()
 																																											Catch ex As Exception
 																																												SwErrore = CBool(1)
+																																												Ritorno = -1
 																																												StringaErrore = "[" & TipoProceduraRichiamatore.ToString & " - " & (Right("0000" & Passo.ToString, 4)) & "] - " & ex.Message
 																																												OggettoPipe.Send(StringaErrore.ToString)
 																																											End Try
@@ -1461,7 +1465,6 @@ Partial Public Class StoredProcedures
 																																												End Try
 																																											End If
 																																										Else
-																																											Tran.Rollback()
 																																											Ritorno = -1
 																																										End If
 																																									Else
