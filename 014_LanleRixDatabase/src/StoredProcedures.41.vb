@@ -1652,6 +1652,8 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                                 Else
                                                                                                                                                                     Tran.Rollback()
+
+                                                                                                                                                                    Ritorno = -1
                                                                                                                                                                 End If
                                                                                                                                                             Else
                                                                                                                                                                 Tran.Rollback()
@@ -1767,8 +1769,6 @@ Partial Public Class StoredProcedures
                                                                                                                                                                                 End Try
                                                                                                                                                                             End If
                                                                                                                                                                         Else
-                                                                                                                                                                            Tran.Rollback()
-
                                                                                                                                                                             Ritorno = -1
                                                                                                                                                                         End If
                                                                                                                                                                     Else
