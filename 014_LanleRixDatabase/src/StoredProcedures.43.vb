@@ -702,6 +702,7 @@ Partial Public Class StoredProcedures
                                                                                                             Case TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
                                                                                                                 Errore = True
                                                                                                                 Ritorno = -256
+                                                                                                                Exit For
                                                                                                             Case TipoOggettoChiamata.OGGETTO_HARDWARE
                                                                                                                 ' For hardware, either the hardware-object or the
                                                                                                                 ' hardware-article authorization is enough. Only
@@ -942,10 +943,8 @@ Partial Public Class StoredProcedures
                                                                                                                 & "0013" & ")"
                                                                                                 Pipe.Send(StringaErrore.ToString())
                                                                                             End Try
-                                                                                            ' A failed insert ends the operation loop. Errore
-                                                                                            ' also stays set from a failure in the jump loop of
-                                                                                            ' the previous row, so this test ends the loop in
-                                                                                            ' that case too.
+                                                                                            ' A failed insert ends the operation loop. A failure
+                                                                                            ' in the jump loop ends it right after that loop.
                                                                                             If Errore = True Then
                                                                                                 Exit For
                                                                                             End If
@@ -975,16 +974,13 @@ Partial Public Class StoredProcedures
                                                                                                 NumeroRigaGoToErrata = NumeroRigaGoTo
                                                                                                 'Registrazione della riga di destinazione nella lista delle goto
                                                                                                 RigaGoToTrovata = False
-                                                                                                ' A target that matches an existing entry marks that
-                                                                                                ' entry confirmed. A target not seen before is added
-                                                                                                ' with False, and it stays unconfirmed unless it is
-                                                                                                ' matched again later in the loop.
+                                                                                                ' A target that matches an existing entry leaves that
+                                                                                                ' entry as it is. A target not seen before is added
+                                                                                                ' with False, and it stays unconfirmed unless an
+                                                                                                ' operation with that number is read later in the loop.
                                                                                                 For Each RigaGoTo As OperazioneGoTo In ListaGoTo
                                                                                                     If RigaGoTo.NumeroRiga = NumeroRigaGoTo Then
                                                                                                         RigaGoToTrovata = True
-                                                                                                        If RigaGoTo.SwOperazioneConfermata = False Then
-                                                                                                            RigaGoTo.ConfermaOperazione()
-                                                                                                        End If
                                                                                                     End If
                                                                                                 Next
                                                                                                 If RigaGoToTrovata = False Then
@@ -1080,10 +1076,14 @@ Partial Public Class StoredProcedures
                                                                                                     Exit For
                                                                                                 End If
                                                                                             Next 'ColonnaXMLRigaGoTo
+                                                                                            If Errore = True Then
+                                                                                                Exit For
+                                                                                            End If
                                                                                         Next 'RigaXMLOperazione
                                                                                         '
                                                                                         'Verifica che tutte le righe di destinazione delle goto esistano
                                                                                         ErroreGoTo = False
+                                                                                        If Errore = False Then
                                                                                         ' Scan after the loop: any entry still unconfirmed
                                                                                         ' produces -254. NumeroRigaErrata is overwritten
                                                                                         ' with the number of the last unconfirmed entry
@@ -1099,6 +1099,7 @@ Partial Public Class StoredProcedures
                                                                                         If ErroreGoTo = True Then
                                                                                             Errore = True
                                                                                             Ritorno = -254
+                                                                                        End If
                                                                                         End If
                                                                                         If Errore = False Then
                                                                                             '
