@@ -70,6 +70,8 @@ Partial Public Class StoredProcedures
 
         Connessione = New SqlClient.SqlConnection("context connection=true")
 
+        Try
+
         Connessione.Open()
 
         ' Every query and delete below joins this one transaction. Each command must have its
@@ -516,6 +518,13 @@ Partial Public Class StoredProcedures
             Ritorno =  - 1
 
         End If
+
+        Finally
+            If Lettore IsNot Nothing AndAlso Not Lettore.IsClosed Then
+                Lettore.Close()
+            End If
+            Connessione.Dispose()
+        End Try
 
     End Sub
 
