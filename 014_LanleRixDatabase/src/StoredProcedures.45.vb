@@ -49,6 +49,9 @@ Partial Public Class StoredProcedures
         CodiceGiorno = (DatePart(DateInterval.Day, dataCorrente) * MOLTIPLICATORE) Mod DIVISORE1
         CodiceMese = (DatePart(DateInterval.Month, dataCorrente) * MOLTIPLICATORE) Mod DIVISORE2
 
+        ' A NULL description or note is stored as an empty text, which the readers expect.
+        If DescrizioneTipoPianoOperativo1.IsNull Then DescrizioneTipoPianoOperativo1 = ""
+        If NoteTipoPianoOperativo1.IsNull Then NoteTipoPianoOperativo1 = ""
         ' Caps the description at 100 characters before it is used in either the insert or the
         ' update.
         DescrizioneTipoPianoOperativo1 = Left(DescrizioneTipoPianoOperativo1.ToString, 100)
