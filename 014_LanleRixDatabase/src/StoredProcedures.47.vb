@@ -406,6 +406,10 @@ Partial Public Class StoredProcedures
             Ritorno = -1
         End If
 
+        If CC IsNot Nothing Then CC.Dispose()
+        CNN.Close()
+        CNN.Dispose()
+
     End Sub
 
 End Class
