@@ -224,11 +224,9 @@ Partial Public Class StoredProcedures
         '-------------
         If uscita = False Then
             Try
-                ' FirstChild is the first node of any kind, so the list element must come first in
-                ' the XML. An XML declaration or a comment in front of it becomes NodoPrincipale.
-                ' It has no child nodes, so the loop below finds no operations and a version is
-                ' saved with no operations.
-                NodoPrincipale = DocumentoXML.FirstChild()
+                ' DocumentElement is the root element of the XML, so an XML declaration or a
+                ' comment in front of the list element is not taken as NodoPrincipale.
+                NodoPrincipale = DocumentoXML.DocumentElement
             Catch ex As Exception
                 uscita = True
                 StringaErrore = ex.Message & " (" & Me_TipoOperazione.ToString & " - 0002)"
@@ -617,6 +615,8 @@ Partial Public Class StoredProcedures
                                                                                                     uscita = True
                                                                                                     Ritorno = -256
 
+                                                                                                    Exit For
+
                                                                                                 Case TipoOggettoChiamata.OGGETTO_HARDWARE
                                                                                                     ' Hardware passes with either the specific hardware
                                                                                                     ' permission or the default hardware permission.
@@ -911,6 +911,10 @@ Partial Public Class StoredProcedures
                                                                                 '-----------------------------------
                                                                                 NodoListaOperazioniGoTo = NodoScorriListaOperazioni.ChildNodes(0)
 
+                                                                                If NodoListaOperazioniGoTo Is Nothing Then
+                                                                                    Continue For
+                                                                                End If
+
                                                                                 For Each NodoScorriListaOperazioniGoTo As XmlNode In NodoListaOperazioniGoTo.ChildNodes
 
                                                                                     '---------------
@@ -1029,6 +1033,10 @@ Partial Public Class StoredProcedures
                                                                                         Exit For
                                                                                     End If
                                                                                 Next
+
+                                                                                If uscita = True Then
+                                                                                    Exit For
+                                                                                End If
                                                                             Next
                                                                             '----------------------------------
 
@@ -1299,7 +1307,7 @@ Partial Public Class StoredProcedures
                     Ritorno = -1
                 End If
             Else
-                ' FirstChild failed. No connection has been opened yet, so there is no rollback.
+                ' Reading the root element failed. No connection has been opened yet, so there is no rollback.
                 Ritorno = -1
             End If
         Else
