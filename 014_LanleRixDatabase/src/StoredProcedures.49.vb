@@ -46,7 +46,7 @@ Partial Public Class StoredProcedures
         Dim lstrQuery As String
         Dim lId As String
         '
-        Dim lConnessione As SqlConnection
+        Dim lConnessione As SqlConnection = Nothing
         Dim lcmd As SqlCommand = Nothing
         Dim lDR As SqlDataReader = Nothing
         Dim lParam As SqlParameter
@@ -667,6 +667,10 @@ Partial Public Class StoredProcedures
                 lnTrans.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not lConnessione Is Nothing Then
+                lConnessione.Dispose()
+            End If
         End Try
     End Sub
 End Class
