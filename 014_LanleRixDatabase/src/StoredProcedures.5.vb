@@ -1098,27 +1098,35 @@ Partial Public Class StoredProcedures
                                                                                                                                         Ritorno = 19
                                                                                                                                     End If
                                                                                                                                 Else
+                                                                                                                                    MyTransaction.Rollback()
                                                                                                                                     Ritorno = -1
                                                                                                                                 End If
                                                                                                                             Else
+                                                                                                                                MyTransaction.Rollback()
                                                                                                                                 Ritorno = -1
                                                                                                                             End If
                                                                                                                         Else
+                                                                                                                            MyTransaction.Rollback()
                                                                                                                             Ritorno = -1
                                                                                                                         End If
                                                                                                                     Else
+                                                                                                                        MyTransaction.Rollback()
                                                                                                                         Ritorno = -1
                                                                                                                     End If
                                                                                                                 Else
+                                                                                                                    MyTransaction.Rollback()
                                                                                                                     Ritorno = -1
                                                                                                                 End If
                                                                                                             Else
+                                                                                                                MyTransaction.Rollback()
                                                                                                                 Ritorno = -1
                                                                                                             End If
                                                                                                         Else
+                                                                                                            MyTransaction.Rollback()
                                                                                                             Ritorno = -1
                                                                                                         End If
                                                                                                     Else
+                                                                                                        MyTransaction.Rollback()
                                                                                                         Ritorno = -1
                                                                                                     End If
                                                                                                 Else
@@ -2327,6 +2335,10 @@ Partial Public Class StoredProcedures
             End If
             ' Any unexpected exception, such as a typed getter meeting NULL, ends here with -1.
             Ritorno = -1
+        Finally
+            If Cn IsNot Nothing Then
+                Cn.Dispose()
+            End If
         End Try
 
     End Sub
