@@ -575,6 +575,8 @@ Partial Public Class StoredProcedures
             ' while opening the connection. In that case there is nothing to roll back.
             If Not Trn Is Nothing Then Trn.Rollback()
             Ritorno = -1
+        Finally
+            If Not Cnt Is Nothing Then Cnt.Dispose()
         End Try
 
     End Sub
