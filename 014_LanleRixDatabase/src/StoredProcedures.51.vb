@@ -19,7 +19,7 @@ Partial Public Class StoredProcedures
 
     Dim cmdCRSR As SqlClient.SqlCommand = Nothing
     Dim rdrCRSR As SqlClient.SqlDataReader = Nothing
-    Dim cnnCRSR As SqlClient.SqlConnection
+    Dim cnnCRSR As SqlClient.SqlConnection = Nothing
     Dim pipe As SqlPipe = SqlContext.Pipe
 
     Dim txtSQL As String
@@ -577,6 +577,10 @@ Partial Public Class StoredProcedures
       End If
       Ritorno = -1
 
+    Finally
+      If cnnCRSR IsNot Nothing Then
+        cnnCRSR.Close()
+      End If
     End Try
   End Sub
 
