@@ -30,6 +30,7 @@ Partial Public Class StoredProcedures
         Dim oSqlCommand As SqlCommand = Nothing
         Dim oSqlPipe As SqlPipe = SqlContext.Pipe
         Dim oSqlTransaction As SqlTransaction = Nothing
+        Dim oSqlConnection As SqlConnection = Nothing
         ' Records the last step reached, so an error message shows where it failed. It stays 0 if
         ' the connection or transaction could not be opened.
         Dim LivelloAnnidamento As Short = 0
@@ -70,7 +71,7 @@ Partial Public Class StoredProcedures
 
             ' The context connection runs in the caller's session, so every command below must be
             ' given oSqlTransaction.
-            Dim oSqlConnection As New SqlConnection("context connection=true")
+            oSqlConnection = New SqlConnection("context connection=true")
             oSqlConnection.Open()
             oSqlTransaction = oSqlConnection.BeginTransaction
 
@@ -574,6 +575,10 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not oSqlConnection Is Nothing Then
+                oSqlConnection.Dispose()
+            End If
         End Try
     End Sub
 End Class
