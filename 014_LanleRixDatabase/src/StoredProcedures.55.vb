@@ -17,7 +17,7 @@ Public Shared Sub SPTipoProblema1RimuoviGruppoSupportoAutorizzatoAssegnazione(<O
     Dim mySqlTransaction As SqlTransaction = Nothing
     Dim TipoProceduraCorrente As TipoProcedura = TipoProcedura.SPTipoProblema1RimuoviGruppoSupportoAutorizzatoAssegnazione
     Dim mySqlCommand As SqlCommand
-    Dim mySqlConnection As SqlConnection
+    Dim mySqlConnection As SqlConnection = Nothing
     Dim DataProcedura As DateTime
     Dim HomeServer As String
     Dim ProtezioneInScrittura, ParamI_P01, ParamI_P02 As SqlParameter
@@ -500,6 +500,10 @@ Public Shared Sub SPTipoProblema1RimuoviGruppoSupportoAutorizzatoAssegnazione(<O
         mySqlTransaction.Rollback()
       End If
       Ritorno = -1
+    Finally
+      If Not (mySqlConnection Is Nothing) Then
+        mySqlConnection.Close()
+      End If
     End Try
   End Sub
 
