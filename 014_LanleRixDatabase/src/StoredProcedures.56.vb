@@ -623,7 +623,7 @@ Partial Public Class StoredProcedures
                                                                                 ' Rollback
                                                                                 Transazione.Rollback()
 
-                                                                                Ritorno = 1
+                                                                                Ritorno = -1
                                                                             End If
                                                                         Else
                                                                             ' Rollback
