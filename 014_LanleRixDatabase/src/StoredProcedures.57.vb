@@ -631,6 +631,10 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not CNT Is Nothing Then
+                CNT.Close()
+            End If
         End Try
     End Sub
 End Class
