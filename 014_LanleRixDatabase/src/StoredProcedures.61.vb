@@ -551,6 +551,10 @@ Partial Public Class StoredProcedures
 
             Ritorno = -1
 
+        Finally
+            If Not Connessione Is Nothing Then
+                Connessione.Dispose()
+            End If
         End Try
 
 ExitHandler:
@@ -885,6 +889,10 @@ ExitHandler:
 
             Ritorno = -1
 
+        Finally
+            If Not Connessione Is Nothing Then
+                Connessione.Dispose()
+            End If
         End Try
 
 ExitHandler:
