@@ -536,6 +536,8 @@ Partial Public Class StoredProcedures
             ' apart; StringaErrore does.
             Ritorno = -1
 
+        Finally
+            If Not DBConn Is Nothing Then DBConn.Close()
         End Try
 
     End Sub
