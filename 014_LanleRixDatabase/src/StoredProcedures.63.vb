@@ -669,6 +669,12 @@ Partial Public Class StoredProcedures
 
             Ritorno = New SqlInt32(-1)
 
+        Finally
+
+            If Not cn Is Nothing Then
+                cn.Close()
+            End If
+
         End Try
 
     End Sub
