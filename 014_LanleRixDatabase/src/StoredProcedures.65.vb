@@ -471,6 +471,12 @@ Partial Public Class StoredProcedures
 
       Ritorno = -1
 
+    Finally
+
+      If Not (Connessione Is Nothing) Then
+        Connessione.Close()
+      End If
+
     End Try
 
 
