@@ -35,7 +35,7 @@ Partial Public Class StoredProcedures
                 TipoProcedura.SPModuloStampaPaginaElimina
 
         Dim CWComando As SqlCommand
-        Dim CWConnessione As SqlConnection
+        Dim CWConnessione As SqlConnection = Nothing
         Dim DataOdierna As Date
         Dim ParCW As SqlParameter
         Dim ParIO1 As SqlParameter
@@ -427,6 +427,10 @@ Partial Public Class StoredProcedures
                 TransazioneGenerale.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If CWConnessione IsNot Nothing Then
+                CWConnessione.Dispose()
+            End If
         End Try
     End Sub
 #End Region
