@@ -557,7 +557,7 @@ Partial Public Class StoredProcedures
 																	' Only the statuses listed here set a code. Any
 																	' other status leaves Ritorno as it was.
 																	Select Case SID_StatusChiamata
-																		Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA
+																		Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_APPROVATA, StatusChiamata.CHIUSA_APPROVATA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_NON_APPROVATA
 																			Ritorno = -87
 																		Case StatusChiamata.ANNULLATA
 																			Ritorno = -362
@@ -626,6 +626,10 @@ Partial Public Class StoredProcedures
 				TrnSQL.Rollback()
 			End If
 			Ritorno = -1
+		Finally
+			If Not (CN Is Nothing) Then
+				CN.Dispose()
+			End If
 		End Try
 	End Sub
 #End Region
