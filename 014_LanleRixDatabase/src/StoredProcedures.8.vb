@@ -26,7 +26,7 @@ Partial Public Class StoredProcedures
         Dim QUERY_UPDATE As String
 
         Dim CMD As SqlCommand = Nothing
-        Dim CNMS As SqlConnection
+        Dim CNMS As SqlConnection = Nothing
         Dim TRN As SqlTransaction = Nothing
 
         Dim READER As SqlDataReader = Nothing
@@ -772,7 +772,7 @@ Partial Public Class StoredProcedures
                                                                     TRN.Rollback()
 
                                                                     Select Case CMG
-                                                                        Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_APPROVATA, StatusChiamata.CHIUSA_NON_APPROVATA
+                                                                        Case StatusChiamata.CHIUSA, StatusChiamata.CHIUSA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_APPROVATA, StatusChiamata.CHIUSA_APPROVATA_IN_ATTESA_DI_VALUTAZIONE, StatusChiamata.CHIUSA_NON_APPROVATA
                                                                             Ritorno = -87
                                                                         Case StatusChiamata.ANNULLATA
                                                                             Ritorno = -362
@@ -899,6 +899,10 @@ Partial Public Class StoredProcedures
 
             Ritorno = -1
 
+        Finally
+            If Not CNMS Is Nothing Then
+                CNMS.Close()
+            End If
         End Try
 
     End Sub
