@@ -64,7 +64,7 @@ Partial Public Class StoredProcedures
         Dim MySqlPipe As SqlPipe = SqlContext.Pipe
 
         Dim MyCommand As SqlCommand = Nothing
-        Dim MyConnection As SqlConnection
+        Dim MyConnection As SqlConnection = Nothing
 
         Dim Anno As Integer
 
@@ -831,6 +831,14 @@ Partial Public Class StoredProcedures
 
             ' -1 for any exception not trapped by a step.
             Ritorno = -1
+
+        Finally
+
+            If MyConnection IsNot Nothing Then
+
+                MyConnection.Dispose()
+
+            End If
 
         End Try
 
