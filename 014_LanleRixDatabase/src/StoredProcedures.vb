@@ -296,6 +296,10 @@ Partial Public Class StoredProcedures
                 TransazioneLocale.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If cnn IsNot Nothing Then
+                cnn.Dispose()
+            End If
         End Try
     End Sub
     '
@@ -495,6 +499,10 @@ Partial Public Class StoredProcedures
                 TransazioneLocale.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If cnn IsNot Nothing Then
+                cnn.Dispose()
+            End If
         End Try
     End Sub
 
