@@ -85,6 +85,7 @@ Partial Public Class UserDefinedFunctions
         ' The context connection runs in the caller's session and allows only one open reader at a
         ' time. Each reader is therefore closed before the next command runs.
         cnConnection = New SqlConnection("context connection=true")
+        Try
         cnConnection.Open()
 
         ' With no supplier, the call's stored DataScadenzaAttività is returned as it is, or
@@ -463,6 +464,7 @@ Partial Public Class UserDefinedFunctions
                                                                     If DataNuova < DataMassima Then
                                                                         DataNuova = OraInizio
                                                                         DataMassima = DataNuova
+                                                                        j = 0
                                                                     End If
                                                                     If DataNuova < OraInizio Then
                                                                         DataNuova = OraInizio
@@ -481,6 +483,8 @@ Partial Public Class UserDefinedFunctions
                                                                         DataMassima = DateAdd(DateInterval.Minute, MinutiFix, DataMassima)
                                                                         MinutiFix = 0
                                                                     End If
+                                                                ElseIf i = NumPeriodiDiCopertura - 1 Then
+                                                                    SettimanaSuccessiva = True
                                                                 End If
                                                             ElseIf i = NumPeriodiDiCopertura - 1 Then
                                                                 SettimanaSuccessiva = True
@@ -537,6 +541,9 @@ Partial Public Class UserDefinedFunctions
             ValoreDiRitorno = SqlDateTime.MinValue
         End If
         Return ValoreDiRitorno
+        Finally
+            cnConnection.Dispose()
+        End Try
     End Function
 
 #End Region
