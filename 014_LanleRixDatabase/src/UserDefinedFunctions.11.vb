@@ -93,6 +93,7 @@ Partial Public Class UserDefinedFunctions
         lErrorFound = False
         '
         lConnection = New SqlClient.SqlConnection("context connection=true")
+        Try
         lConnection.Open()
         '
         If SIDFornitore = GUID_NULLO Then
@@ -579,6 +580,8 @@ Partial Public Class UserDefinedFunctions
                                                                         lDataOraCorrente = DateAdd(DateInterval.Minute, lOreFix, lDataOraCorrente)
                                                                         lOreFix = 0
                                                                     End If
+                                                                ElseIf lIndex = lNumeroRecord - 1 Then
+                                                                    lDoveCoperturaMancante = True
                                                                 End If
                                                             ElseIf lIndex = lNumeroRecord - 1 Then
                                                                 lDoveCoperturaMancante = True
@@ -630,6 +633,10 @@ Partial Public Class UserDefinedFunctions
         Else
             FNDateFixLimitNoSuspension = SqlTypes.SqlDateTime.MinValue
         End If
+        Finally
+            If lReader IsNot Nothing Then lReader.Close()
+            lConnection.Dispose()
+        End Try
     End Function
 
     ''' <summary>
@@ -677,6 +684,7 @@ Partial Public Class UserDefinedFunctions
         lDataChiusura = SqlTypes.SqlDateTime.MinValue
 
         lConnection = New SqlClient.SqlConnection("context connection=true")
+        Try
         lConnection.Open()
 
         ' All three nested functions get the caller's DataApertura as a literal, while their other
@@ -764,6 +772,10 @@ Partial Public Class UserDefinedFunctions
         Else
             lDateValue = SqlTypes.SqlDateTime.MinValue
         End If
+        Finally
+            If lReader IsNot Nothing Then lReader.Close()
+            lConnection.Dispose()
+        End Try
 
         Return lDateValue
 
