@@ -42,6 +42,7 @@ Partial Public Class UserDefinedFunctions
         Dim ErrType As Boolean = False
 
         Connessione2.Open()
+        Try
 
         Dim SavedNumber As Integer
 
@@ -345,6 +346,10 @@ Partial Public Class UserDefinedFunctions
                                                         SavedMinutiFix = 0
                                                     End If
 
+                                                Else
+                                                    If I = MaxPeriodi_Apertura - 1 Then
+                                                        bk_NuovaSettimana = True
+                                                    End If
                                                 End If
                                             Else
                                                 If I = MaxPeriodi_Apertura - 1 Then
@@ -414,6 +419,11 @@ Partial Public Class UserDefinedFunctions
         Else
             FNDateOpen = NoTime
         End If
+
+        Finally
+            If lettore IsNot Nothing Then lettore.Close()
+            Connessione2.Dispose()
+        End Try
 
     End Function
 
