@@ -83,6 +83,7 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
     ' The context connection runs inside the calling session and transaction.
     Connection = New SqlConnection("context connection=true")
     Connection.Open()
+    Try
 
     ' Without a supplier only the stored DataScadenzaAttività matters. With one, a fixed value is
     ' selected instead, and that result is later replaced by the computed deadline or by an early
@@ -505,6 +506,8 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                                     DataOrarioDiCalcolo = DateAdd(DateInterval.Minute, Minuti, DataOrarioDiCalcolo)
                                                                     Minuti = 0
                                                                 End If
+                                                            ElseIf i = Ryr - 1 Then
+                                                                CiSonoPeriodiDiCopertura = True
                                                             End If
                                                         ElseIf i = Ryr - 1 Then
                                                             CiSonoPeriodiDiCopertura = True
@@ -560,6 +563,9 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
         Return SqlDateTime.MinValue
     End If
     Return DataResultApp
+    Finally
+        Connection.Dispose()
+    End Try
 End Function
 #End Region
 End Class
