@@ -71,6 +71,7 @@ Partial Public Class UserDefinedFunctions
         ' function declares DataAccessKind.Read. It allows one open reader at a time, so every
         ' reader is closed before the next command runs.
         Connessione.Open()
+        Try
         '
         If SIDFornitore = AAA_Funzioni_Visual_Basic.GUID_NULLO Then
             ' With a null supplier GUID the call's stored deadline is read and returned as it is,
@@ -523,6 +524,7 @@ Partial Public Class UserDefinedFunctions
                                                                         ' start in the later week.
                                                                         DataOraLimiteValida = InizioIntervallo
                                                                         DataOraCorrente = DataOraLimiteValida
+                                                                        Shift = 0
                                                                     End If
                                                                     '
                                                                     If DataOraLimiteValida < InizioIntervallo Then
@@ -562,6 +564,8 @@ Partial Public Class UserDefinedFunctions
                                                                         ' terminare il ciclo (0 sarà il valore finale di MinutiResponse)
                                                                         MinutiResponse = 0
                                                                     End If
+                                                                ElseIf (i = QuantiPeriodiDiCopertura - 1) Then
+                                                                    EndPriority = True
                                                                 End If
                                                             ElseIf (i = QuantiPeriodiDiCopertura - 1) Then
                                                                 ' The last row was passed over without consuming, so
@@ -620,6 +624,9 @@ Partial Public Class UserDefinedFunctions
         Else
             ris = SqlDateTime.MinValue
         End If
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return ris
     End Function
