@@ -68,6 +68,7 @@ Partial Public Class UserDefinedFunctions
         ' below is closed before the next ExecuteReader.
         SqlConn = New SqlConnection("context connection=true")
         SqlConn.Open()
+        Try
 
 
         ' With a supplier the deadline is recomputed below, so a constant is selected instead of
@@ -227,6 +228,7 @@ Partial Public Class UserDefinedFunctions
                                     Errore = True
                                 End Try
 
+                                If Not Errore Then
                                 With TelComm
                                     If .HasRows Then
                                         NumeroSequenza = 0
@@ -277,6 +279,7 @@ Partial Public Class UserDefinedFunctions
                                         .Close()
                                     End If
                                 End With
+                                End If
 
                             End If
 
@@ -666,6 +669,10 @@ Partial Public Class UserDefinedFunctions
                                                                         TempoDiLavorazione = 0
                                                                     End If
 
+                                                                Else
+                                                                    If NumeroSequenza = (GiorniNelPeriodoDiCopertura - 1) Then
+                                                                        PeriodoDiCoperturaIncorsoDiValutazione = True
+                                                                    End If
                                                                 End If
 
                                                             Else
@@ -744,6 +751,10 @@ Partial Public Class UserDefinedFunctions
         Else
             RetVal = SqlDateTime.MinValue
         End If
+
+        Finally
+            SqlConn.Close()
+        End Try
 
         Return RetVal
 
