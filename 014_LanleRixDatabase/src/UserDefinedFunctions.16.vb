@@ -213,6 +213,7 @@ Partial Public Class UserDefinedFunctions
                                     If .HasRows Then
                                         Cnt = 0
                                         While .Read
+                                            SospensioneFineAperta = False
 
                                             Try
                                                 TimeInizio = .GetDateTime(0)
@@ -232,11 +233,10 @@ Partial Public Class UserDefinedFunctions
                                             If PrimaVolta Then
                                                 ' A suspension without DataRiattivazione is kept as
                                                 ' a zero-length period at its own start. The flag is
-                                                ' cleared before the next row is read.
+                                                ' cleared when the next row is read.
                                                 If Not SospensioneFineAperta Then
                                                     mRecordPeriodiSospensione(Cnt) = New RecordPeriodoDiSospensione(TimeInizio, TimeFine)
                                                 Else
-                                                    SospensioneFineAperta = False
                                                     mRecordPeriodiSospensione(Cnt) = New RecordPeriodoDiSospensione(TimeInizio, TimeInizio)
                                                 End If
                                             Else
@@ -571,6 +571,8 @@ Partial Public Class UserDefinedFunctions
                                                                             DateAdd(DateInterval.Minute, Minuti_Copertura, NextMatchingDataTime)
                                                                         Minuti_Copertura = 0
                                                                     End If
+                                                                ElseIf Cnt = (NumeroPeriodiCopertura - 1) Then
+                                                                    ContinueLoop = True
                                                                 End If
                                                             Else
 
@@ -636,6 +638,8 @@ Partial Public Class UserDefinedFunctions
         Else
             DataLimite = SqlDateTime.MinValue
         End If
+
+        ConnLocale.Close()
 
         Return DataLimite
 
