@@ -701,6 +701,8 @@ Partial Public Class UserDefinedFunctions
             End With
         End If
 
+        Conn.Close()
+
         Return (CType(Ritorno, SqlString))
 
     End Function
@@ -768,6 +770,8 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+
+        Conn.Close()
 
         Return Ritorno
 
