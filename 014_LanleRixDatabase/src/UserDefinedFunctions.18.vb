@@ -486,6 +486,7 @@ Partial Public Class UserDefinedFunctions
         objCnt = New SqlConnection("context connection=true")
         objCnt.Open()
 
+        Try
         If SIDTipoPianoOperativo1 <> GUID_NULLO Then
             L_SQL = "select SwConsentiAperturaAllUsers"
             L_SQL = L_SQL & " from TipiPianoOperativo1"
@@ -569,6 +570,9 @@ Partial Public Class UserDefinedFunctions
 
         ' With level 2 or 3 set to GUID_NULLO, the last level read decides the result.
         Return LSwConsentiApertura
+        Finally
+            objCnt.Close()
+        End Try
 
     End Function
 
@@ -681,6 +685,7 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+        objCnt.Close()
         Return LSwDisabled
 
     End Function
