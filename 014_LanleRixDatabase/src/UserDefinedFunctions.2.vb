@@ -66,6 +66,7 @@ Partial Public Class UserDefinedFunctions
             End With
         End If
 
+        objSQLConnessione.Close()
         FNPostazioneContenutaInServizioEnterprise = Trovato
     End Function
 
@@ -87,7 +88,7 @@ Partial Public Class UserDefinedFunctions
         Dim comando As String = ""
         Dim errore As Boolean = False
         Dim strSIDHardware As Guid = GUID_NULLO
-        Dim objScadenzaGaranzia As Date = DateTime.MinValue
+        Dim objScadenzaGaranzia As Date = SqlDateTime.MinValue.Value
 
         objSQLConnessione = New SqlConnection("context connection=true")
         objSQLConnessione.Open()
@@ -109,20 +110,24 @@ Partial Public Class UserDefinedFunctions
         End Try
         If errore = False Then
             With objDbReaderHardware
-                If .HasRows = True Then
-                    .Read()
-                    ' Column 0 of this query is SIDOrganizzazione, not SIDHardware. The variable
-                    ' only marks that a row was read, and the test below relies on that.
-                    strSIDHardware = .GetGuid(0)
-                    ' A NULL DataDecorrenzaGaranzia or DurataGaranziaMesi makes GetDateTime or
-                    ' GetByte throw. Nothing here catches it, so the error reaches the calling
-                    ' statement. GetByte also needs the column to be tinyint.
-                    objDataDecorrenzaGaranzia = .GetDateTime(1)
-                    objDurataGaranza = .GetByte(2)
-                End If
-                .Close()
+                Try
+                    If .HasRows = True Then
+                        .Read()
+                        ' Column 0 of this query is SIDOrganizzazione, not SIDHardware. The variable
+                        ' only marks that a row was read, and the test below relies on that.
+                        strSIDHardware = .GetGuid(0)
+                        ' A NULL DataDecorrenzaGaranzia or DurataGaranziaMesi makes GetDateTime or
+                        ' GetByte throw. Nothing here catches it, so the error reaches the calling
+                        ' statement. GetByte also needs the column to be tinyint.
+                        objDataDecorrenzaGaranzia = .GetDateTime(1)
+                        objDurataGaranza = .GetByte(2)
+                    End If
+                Finally
+                    .Close()
+                    objSQLConnessione.Close()
+                End Try
             End With
-            ' Without a matching row the result stays DateTime.MinValue and no month arithmetic
+            ' Without a matching row the result stays SqlDateTime.MinValue and no month arithmetic
             ' runs.
             If strSIDHardware <> GUID_NULLO Then
                 ' DateAdd keeps the day of the month where it can and moves to the month's last
@@ -133,6 +138,7 @@ Partial Public Class UserDefinedFunctions
                 objScadenzaGaranzia = DateAdd(DateInterval.Month, objDurataGaranza, objDataDecorrenzaGaranzia)
             End If
         End If
+        objSQLConnessione.Close()
         FNWarrantyExpiration = objScadenzaGaranzia
     End Function
 
@@ -188,6 +194,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNHardwareLastChange = objLastChange
     End Function
 
@@ -240,6 +247,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNHardwareFirstMove = objLastMove
     End Function
 
@@ -296,6 +304,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNHardwareFirstMoveOperator = objOperatore
     End Function
 
@@ -347,6 +356,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNHardwareLastMove = objLastMove
     End Function
 
@@ -398,6 +408,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNHardwareLastMoveOperator = objOperatore
     End Function
 
@@ -449,6 +460,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNWorkstationFirstMove = objLastMove
     End Function
 
@@ -499,6 +511,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNWorkstationFirstMoveOperator = objOperatore
     End Function
 
@@ -550,6 +563,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNWorkstationLastMove = objLastMove
     End Function
 
@@ -600,6 +614,7 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+        objSQLConnessione.Close()
         FNWorkstationLastMoveOperator = objOperatore
     End Function
 
