@@ -41,6 +41,7 @@ Partial Public Class UserDefinedFunctions
         ' queries.
         cnConnection = New SqlConnection("context connection=true")
         cnConnection.Open()
+        Try
 
         ' verifico se il tipo problema e' utilizzabile con fornitore e contratto
         strQuery = "select dbo.FNTipoProblemaAutorizzazionePerUtilizzoConFornitoreEContratto(@SIDOrganizzazione,"
@@ -83,6 +84,7 @@ Partial Public Class UserDefinedFunctions
                ' A level equal to AAA_Funzioni_Visual_Basic.GUID_NULLO counts as not filled
                ' in, and no query is made for it.
                If SIDTipoProblema1 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
+                    sbRitorno = False
                     ' verifico se esiste una autorizzazione sul TipoProblema1
                     strQuery = "select SwAutorizzaFornitoreEContrattoPredefinitiSuOggetto"
                     strQuery += " from TipiProblema1"
@@ -193,6 +195,10 @@ Partial Public Class UserDefinedFunctions
         ' This is the value of the deepest level reached. It is true only when every filled
         ' level up to the first unfilled one is true.
         Return sbRitorno
+        Finally
+            If sdrReader IsNot Nothing Then sdrReader.Close()
+            cnConnection.Dispose()
+        End Try
 
     End Function
 
@@ -213,6 +219,7 @@ Partial Public Class UserDefinedFunctions
 
         cnConnection = New SqlConnection("context connection=true")
         cnConnection.Open()
+        Try
 
         ' Without a filled level 1 there is nothing to authorise, so sbRitorno keeps its
         ' initial false.
@@ -318,6 +325,9 @@ Partial Public Class UserDefinedFunctions
         ' This is the flag of the deepest filled level, provided every level above it was
         ' true.
         Return sbRitorno
+        Finally
+            cnConnection.Dispose()
+        End Try
 
     End Function
 
@@ -338,6 +348,7 @@ Public Shared Function FNTipoProblemaAutorizzazionePerUtilizzoSenzaFornitoreECon
 
         cnConnection = New SqlConnection("context connection=true")
         cnConnection.Open()
+        Try
 
         ' An unfilled level 1 gives false with no query made.
         If SIDTipoProblema1 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
@@ -438,6 +449,9 @@ Public Shared Function FNTipoProblemaAutorizzazionePerUtilizzoSenzaFornitoreECon
         ' The result is false when the walk stops on a false or missing level, and otherwise
         ' it is the flag of the last level read.
         Return sbRitorno
+        Finally
+            cnConnection.Dispose()
+        End Try
 
     End Function
 
