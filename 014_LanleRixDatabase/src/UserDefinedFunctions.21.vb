@@ -39,6 +39,7 @@ Partial Public Class UserDefinedFunctions
         ' The context connection runs inside the calling statement's session and transaction. It
         ' needs DataAccessKind.Read on the attribute to be allowed to query.
         connessione = New SqlConnection("context connection=true")
+        Try
         connessione.Open()
 
         '************************************************************************************************************
@@ -132,6 +133,7 @@ Partial Public Class UserDefinedFunctions
                     ' The context connection allows only one open reader at a time, so each reader
                     ' must be closed before the next level's command runs on the same connection.
                     .Close()
+                    comando.Dispose()
                 End With
 
                 '************************************************************************************************************
@@ -177,6 +179,7 @@ Partial Public Class UserDefinedFunctions
                             lettore = comando.ExecuteReader()
                         Catch ex As Exception
                             problema = True
+                            tipoProblemaFornitoreAutorizzato = False
                         End Try
 
                         If problema = False Then
@@ -213,6 +216,7 @@ Partial Public Class UserDefinedFunctions
                                 End If
 
                                 .Close()
+                                comando.Dispose()
                             End With
                         End If
                     End If
@@ -258,6 +262,7 @@ Partial Public Class UserDefinedFunctions
                                 lettore = comando.ExecuteReader()
                             Catch ex As Exception
                                 problema = True
+                                tipoProblemaFornitoreAutorizzato = False
                             End Try
 
                             If problema = False Then
@@ -302,9 +307,13 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
-        ' False means at least one supplied level has no matching authorization row, or the level
-        ' 1 query failed.
+        ' False means at least one supplied level has no matching authorization row, or one of
+        ' the queries failed.
         Return tipoProblemaFornitoreAutorizzato
+        Finally
+            If comando IsNot Nothing Then comando.Dispose()
+            connessione.Dispose()
+        End Try
     End Function
 
 End Class
