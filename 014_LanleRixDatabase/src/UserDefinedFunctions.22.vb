@@ -55,6 +55,7 @@ Partial Public Class UserDefinedFunctions
 			' caller's session and data.
 			objConnection = New SqlConnection("context connection=true")
 			objConnection.Open()
+			Try
 
 			' The first check covers the problem type, supplier and contract through the database
 			' function. The coverage is checked only in the level tables below.
@@ -153,6 +154,7 @@ Partial Public Class UserDefinedFunctions
 							objDataReader = objCommand.ExecuteReader()
 						Catch ex As System.Exception
 							flgBoolean = True
+							sqlReturnValue = False
 						End Try
 
 						If flgBoolean = False Then
@@ -262,6 +264,7 @@ Partial Public Class UserDefinedFunctions
 										objDataReader = objCommand.ExecuteReader()
 									Catch ex As System.Exception
 										flgBoolean = True
+										sqlReturnValue = False
 									End Try
 
 									If flgBoolean = False Then
@@ -359,6 +362,7 @@ Partial Public Class UserDefinedFunctions
 											objDataReader = objCommand.ExecuteReader()
 										Catch ex As System.Exception
 											flgBoolean = True
+											sqlReturnValue = False
 										End Try
 
 										If flgBoolean = False Then
@@ -409,6 +413,9 @@ Partial Public Class UserDefinedFunctions
 					End If
 				End If
 			End If
+			Finally
+				objConnection.Close()
+			End Try
 		End If
 
 		Return sqlReturnValue
