@@ -49,6 +49,7 @@ Partial Public Class UserDefinedFunctions
             ' is closed before the next command is built.
             CnsWCF = New SqlConnection("context connection=true")
             CnsWCF.Open()
+            Try
             ' The supplier/contract rule is checked first by the SQL function. The priority tables
             ' below are read only when it returns True. If it throws or returns no row, the result
             ' stays False.
@@ -293,6 +294,9 @@ Partial Public Class UserDefinedFunctions
                     End If
                 End If
             End If
+            Finally
+                CnsWCF.Dispose()
+            End Try
         End If
 
         ' True means that the supplier/contract function and every supplied level found a matching
@@ -332,6 +336,7 @@ Partial Public Class UserDefinedFunctions
 
         CnsWCF = New SqlConnection("context connection=true")
         CnsWCF.Open()
+        Try
         ' The closure rule acts as a gate. If it throws, returns no row or returns False,
         ' swAutorizzato stays False and the result is False.
         SQL = "select dbo.FNTipoProblemaAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura('" & SIDOrganizzazione.ToString & "',"
@@ -427,6 +432,9 @@ Partial Public Class UserDefinedFunctions
                 End If
             End If
         End If
+        Finally
+            CnsWCF.Dispose()
+        End Try
 
         ' False is also returned when the first query or a level query fails before its flag is
         ' read.
