@@ -33,7 +33,7 @@ Partial Public Class UserDefinedFunctions
 
         ' The context connection runs inside the caller's session and transaction. Reading through
         ' it requires the DataAccessKind.Read setting on the SqlFunction attribute.
-        Dim SqlConnection1 As New SqlClient.SqlConnection("context connection=true")
+        Using SqlConnection1 As New SqlClient.SqlConnection("context connection=true")
 
         SqlConnection1.Open()
 
@@ -182,6 +182,7 @@ Partial Public Class UserDefinedFunctions
         ' The value is False when level 1 is GUID_NULLO, when any query fails, or when any visited
         ' level has no row or a False flag.
         Return ResultSw
+        End Using
     End Function
 
     ' -----------------------------------------------------------------------------------------------------
@@ -211,7 +212,7 @@ Partial Public Class UserDefinedFunctions
         SwErrore = False
         SwAutorizzaPerGruppoSupportoPredefinitoAlMomentoAssegnazione = False
 
-        Dim SqlConnection1 As New SqlClient.SqlConnection("context connection=true")
+        Using SqlConnection1 As New SqlClient.SqlConnection("context connection=true")
 
         SqlConnection1.Open()
 
@@ -336,7 +337,7 @@ Partial Public Class UserDefinedFunctions
                                 '-------------------
                                 ' Lettura terzo livello
                                 '-------------------
-                                If SIDTipoProblema3 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
+                                If ResultSw = True AndAlso SIDTipoProblema3 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
                                     '-------------------
                                     ' Lettura tipo problema 3
                                     '-------------------
@@ -384,6 +385,7 @@ Partial Public Class UserDefinedFunctions
         ' The value is False when assignment authorisation is off, even if the closure flags in
         ' the tables are True.
         Return ResultSw
+        End Using
     End Function
 
 
