@@ -227,6 +227,7 @@ Partial Public Class UserDefinedFunctions
                         objReader = OBJCommand.ExecuteReader()
                     Catch exc As Exception
                         ErroreDB = True
+                        Risultato = False
                     End Try
                     If ErroreDB = False Then
                         With objReader
@@ -320,6 +321,7 @@ Partial Public Class UserDefinedFunctions
                         objReader = OBJCommand.ExecuteReader()
                     Catch exc As Exception
                         ErroreDB = True
+                        Risultato = False
                     End Try
                     If ErroreDB = True Then
                         GoTo FineFN
@@ -370,6 +372,10 @@ Partial Public Class UserDefinedFunctions
 
 ' Every exit passes through here and returns Risultato as it stands at that moment.
 FineFN:
+
+        If cn IsNot Nothing Then
+            cn.Close()
+        End If
 
         Return Risultato
 
