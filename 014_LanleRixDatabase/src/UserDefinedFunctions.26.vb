@@ -41,6 +41,7 @@ Partial Public Class UserDefinedFunctions
     Else
       'Si connette al database corrente
       SqlCnt = New SqlConnection("context connection=true")
+      Try
 
       '*************** Apre la connessione al database
       SqlCnt.Open()
@@ -208,6 +209,7 @@ Partial Public Class UserDefinedFunctions
                 SDRLeggi = SQLRiga.ExecuteReader()
               Catch ex As Exception
                 TipoGruppoSupportoFound = True
+                Ris = False
               End Try
 
               If TipoGruppoSupportoFound = False Then
@@ -316,6 +318,7 @@ Partial Public Class UserDefinedFunctions
                   SDRLeggi = SQLRiga.ExecuteReader()
                 Catch ex As Exception
                   TipoGruppoSupportoFound = True
+                  Ris = False
                 End Try
 
                 If TipoGruppoSupportoFound = False Then
@@ -378,6 +381,10 @@ Partial Public Class UserDefinedFunctions
         End If
 
       End If
+
+      Finally
+        SqlCnt.Dispose()
+      End Try
 
     End If
 
