@@ -37,6 +37,7 @@ Public Shared Function FNTipoProblemaGruppoSupportoAutorizzatoChiusura(ByVal SID
 		' The context connection reuses the session of the calling statement, which needs
 		' DataAccessKind.Read on the attribute; no login or connection string is needed.
 		aConnection.Open()
+		Try
 			
 		'----------------------------------------------------------------------------------------------------
 		'crea lo statement
@@ -250,6 +251,7 @@ Public Shared Function FNTipoProblemaGruppoSupportoAutorizzatoChiusura(ByVal SID
 									aDataReader = aCommand.ExecuteReader
 								Catch ex As Exception
 									isError = True
+									nResult = False
 								End Try
 									
 								If isError = False Then
@@ -358,6 +360,7 @@ Public Shared Function FNTipoProblemaGruppoSupportoAutorizzatoChiusura(ByVal SID
 									aDataReader = aCommand.ExecuteReader
 								Catch ex As Exception
 									isError = True
+									nResult = False
 								End Try
 								If isError = False Then
 									With aDataReader
@@ -400,6 +403,9 @@ Public Shared Function FNTipoProblemaGruppoSupportoAutorizzatoChiusura(ByVal SID
 				End If
 			End If
 		End If
+		Finally
+			aConnection.Close()
+		End Try
 			
 	End If
 
@@ -476,6 +482,8 @@ Public Shared Function FNTipoProblemaOperatoreAutorizzatoApprovazione(ByVal SIDO
 		End If
 	End If
 
+	aConnection.Close()
+
 	Return nResult
 
 End Function
@@ -541,6 +549,8 @@ Public Shared Function FNTipoProblemaOperatoreAutorizzatoAssegnazione(ByVal SIDO
 			nResult = True
 		End If
 	End If
+
+	aConnection.Close()
 
 	Return nResult
 
