@@ -330,6 +330,9 @@ Partial Public Class UserDefinedFunctions
                 If SIDTipoProblema1 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
 
                     'creazione SqlCommand
+                    'impostazione valore restituito
+                    blSwAutorizzatoPerOggettiHardware = False
+
                     strSQL = "select SwAutorizzatoPerOggettiHardwareConsentiAperturaAllUsers"
                     strSQL += " from TipiProblema1"
                     strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -521,6 +524,9 @@ Partial Public Class UserDefinedFunctions
                 If SIDTipoProblema1 <> AAA_Funzioni_Visual_Basic.GUID_NULLO Then
 
                     'creazione SqlCommand
+                    'impostazione valore restituito
+                    blSwAutorizzatoPerOggettiHardware = False
+
                     strSQL = "select SwAutorizzatoPerOggettiHardwareConsentiAperturaSelfService"
                     strSQL += " from TipiProblema1"
                     strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
