@@ -60,7 +60,7 @@ Partial Public Class UserDefinedFunctions
             'controllo nei tipi hardware abilitati
 
             'apro la connessione
-            Dim sqlCn As New SqlClient.SqlConnection("context connection=true")
+            Using sqlCn As New SqlClient.SqlConnection("context connection=true")
             ' The context connection runs inside the calling session, so these queries see the
             ' caller's data and transaction without a separate login.
             sqlCn.Open()
@@ -336,6 +336,7 @@ Partial Public Class UserDefinedFunctions
                     End If
                 End If
             End If
+            End Using
         End If
         'restituisco il risultato
         Return Autorizzazione
@@ -382,7 +383,7 @@ Partial Public Class UserDefinedFunctions
             'controllo nei tipi postazione abilitati
 
             'apro la connessione
-            Dim sqlCn As New SqlClient.SqlConnection("context connection=true")
+            Using sqlCn As New SqlClient.SqlConnection("context connection=true")
             ' The context connection runs inside the calling session, so these queries see the
             ' caller's data and transaction without a separate login.
             sqlCn.Open()
@@ -664,6 +665,7 @@ Partial Public Class UserDefinedFunctions
                     End If
                 End If
             End If
+            End Using
         End If
         'restituisco il risultato
         Return Autorizzazione
