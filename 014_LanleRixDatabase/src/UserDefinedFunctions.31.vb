@@ -62,6 +62,7 @@ Partial Public Class UserDefinedFunctions
         ' connection.
         myConnection = New System.Data.SqlClient.SqlConnection("context connection=true")
         myConnection.Open()
+        Try
 
         '
         ' *****************************************************************************************************
@@ -348,6 +349,10 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+        Finally
+            myConnection.Dispose()
+        End Try
+
     End Function
 
     ''' <summary>
@@ -382,6 +387,7 @@ Partial Public Class UserDefinedFunctions
         ' VERIFICA TIPO PROBLEMA LIVELLO 1 AUTORIZZATO PER SERVIZI ENTERPRISE SU CHIAMATA
         ' *****************************************************************************************************
         '
+        Try
         If SIDTipoProblema1 <> GUID_NULLO Then
             ' Only the first row's flag is used. With no row the result stays False.
             SQL = "select SwAutorizzatoPerServiziEnterprise"
@@ -510,6 +516,10 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+        Finally
+            myConnection.Dispose()
+        End Try
+
     End Function
 
 
@@ -545,6 +555,7 @@ Partial Public Class UserDefinedFunctions
         ' VERIFICA TIPO PROBLEMA AUTORIZZATO PER SERVIZI ENTERPRISE SU CHIAMATA PER APERTURA SELF SERVICE
         ' *****************************************************************************************************
         '
+        Try
         SQL = "select dbo.FNTipoProblemaAutorizzazionePerServiziEnterpriseConsentiAperturaSelfService('" & SIDOrganizzazione.ToString & "',"
         ' The self-service helper receives all three levels, GUID_NULLO included, and decides for
         ' the full path in one call.
@@ -588,9 +599,9 @@ Partial Public Class UserDefinedFunctions
                 ' *****************************************************************************************************
                 '
                 SQL = "select SwAutorizzatoPerServiziEnterpriseConsentiAperturaAllUsers"
-                ' The result is not cleared before this query, unlike levels 2 and 3. If
-                ' TipiProblema1 has no row, or this query throws, the True from the self-service
-                ' check stands.
+                ' The result is cleared before this query, as at levels 2 and 3. If
+                ' TipiProblema1 has no row, or this query throws, the level denies.
+                FNTipoProblemaAutorizzazionePerServiziEnterpriseConsentiAperturaAllUsers = False
                 SQL = SQL & " from TipiProblema1"
                 SQL = SQL & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 SQL = SQL & "   and SIDTipoProblema1 = '" & SIDTipoProblema1.ToString & "'"
@@ -710,6 +721,10 @@ Partial Public Class UserDefinedFunctions
                 End If
             End If
         End If
+
+        Finally
+            myConnection.Dispose()
+        End Try
 
     End Function
 
