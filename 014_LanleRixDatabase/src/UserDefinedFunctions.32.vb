@@ -65,6 +65,10 @@ Partial Public Class UserDefinedFunctions
                 ' the level 2 branch.
                 If SIDTipoProblema1 <> GUID_NULLO Then
 
+                    ' Reset before the read, so a missing TipiProblema1 row or a failed query
+                    ' gives False.
+                    SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = False
+
                     QRY = "select SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService"
                     QRY = QRY & " from TipiProblema1"
                     QRY = QRY & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -164,6 +168,8 @@ Partial Public Class UserDefinedFunctions
             End If
 
         End If
+
+        cn.Close()
 
         Return SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService
 
@@ -375,6 +381,8 @@ Partial Public Class UserDefinedFunctions
             End If
 
         End If
+
+        cn.Close()
 
         ' True only if every set level passed, or if level 1 was unset.
         Return SwOK
