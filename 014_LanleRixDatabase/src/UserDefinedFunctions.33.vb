@@ -60,6 +60,7 @@ Partial Public Class UserDefinedFunctions
             ' which is why each reader is closed before the next command runs.
             connection = New SqlConnection("context connection=true")
             connection.Open()
+            Try
 
             ' 2) Guid del tipo problema1 seguito da guid di productor
             If SIDTipoProblema1 <> GUID_NULLO Then
@@ -222,6 +223,7 @@ Partial Public Class UserDefinedFunctions
                             reader = cmd.ExecuteReader()
                         Catch eX1 As Exception
                             ex = eX1
+                            retValue = False
                             fExceptionRaised = True
                         End Try
                         If Not fExceptionRaised Then
@@ -324,6 +326,7 @@ Partial Public Class UserDefinedFunctions
                                 reader = cmd.ExecuteReader()
                             Catch eX2 As Exception
                                 ex = eX2
+                                retValue = False
                                 fExceptionRaised = True
                             End Try
                             If Not fExceptionRaised Then
@@ -377,6 +380,9 @@ Partial Public Class UserDefinedFunctions
                     End If
                 End If
             End If
+            Finally
+                connection.Close()
+            End Try
         End If
 
         ' Returns False whenever a given level has no matching rule row. Returns True when level 1
@@ -542,6 +548,7 @@ Partial Public Class UserDefinedFunctions
                     End If
                 End If
             End If
+            connection.Close()
         End If
 
         ' True when level 1 is empty, or when every given level has at least one matching rule;
