@@ -43,6 +43,7 @@ Partial Public Class UserDefinedFunctions
         ' DataAccessKind.Read on the attribute above.
         conTABELLA = New System.Data.SqlClient.SqlConnection("context connection=true")
         conTABELLA.Open()
+        Try
 
         ' ###########################################################################
         ' Verifico se è ammessa la cancellazione di quel determinatao tipo problema...
@@ -284,6 +285,7 @@ Partial Public Class UserDefinedFunctions
                                 rstTABELLA = cmdTABELLA.ExecuteReader()
                             Catch ex As Exception
                                 erroreSQL = True
+                                rtnValue = False
                             End Try
 
                             If Not erroreSQL Then
@@ -428,6 +430,7 @@ Partial Public Class UserDefinedFunctions
                                     rstTABELLA = cmdTABELLA.ExecuteReader()
                                 Catch ex As Exception
                                     erroreSQL = True
+                                    rtnValue = False
                                 End Try
 
                                 If Not erroreSQL Then
@@ -500,6 +503,10 @@ Partial Public Class UserDefinedFunctions
                 End If
             End If
         End If
+
+        Finally
+            conTABELLA.Close()
+        End Try
 
         ' The result is never SqlBoolean.Null, because rtnValue only ever holds True or False.
         FNTipoProblemaTipoSoluzioneAutorizzatoChiusura = rtnValue
