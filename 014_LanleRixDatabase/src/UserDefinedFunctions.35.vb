@@ -57,6 +57,7 @@ Partial Public Class UserDefinedFunctions
     ' The context connection runs inside the caller's session, so the queries see the same
     ' transaction and data as the calling statement.
     SqlConnection.Open()
+    Try
 
     ' L'informazione la rileviamo SOLO se il Tipo di Soluzione (SIDTipoSoluzione1) è selezionato
     If SIDTipoSoluzione1 <> GUID_SISTEMA Then
@@ -471,6 +472,10 @@ Partial Public Class UserDefinedFunctions
 
     End If
 
+    Finally
+      SqlConnection.Close()
+    End Try
+
     ' The result is False when SIDTipoSoluzione1 equals GUID_SISTEMA or when the level 1 query
     ' fails. It is True at once when SIDTipoProblema1 is GUID_NULLO. Otherwise it is the outcome
     ' of the last level checked.
@@ -518,6 +523,7 @@ Partial Public Class UserDefinedFunctions
     ' Apertura della connessione
     SqlConnection = New SqlConnection("context connection=true")
     SqlConnection.Open()
+    Try
 
     ' With no level 1 problem type there is nothing to restrict, so every suspension type is
     ' allowed.
@@ -668,6 +674,10 @@ Partial Public Class UserDefinedFunctions
         End If
       End If
     End If
+
+    Finally
+      SqlConnection.Close()
+    End Try
 
     ' The result is False when any checked level has no matching row or its query fails. A
     ' GUID_NULLO level stops the descent with the result reached so far.
