@@ -911,10 +911,10 @@ fine:
                End With
             End If
 
-fine:
-            foConnection.Close()
-
          End If
+
+fine:
+      foConnection.Close()
 
       Return fbImmagine
 
