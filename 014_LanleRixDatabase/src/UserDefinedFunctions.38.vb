@@ -337,7 +337,7 @@ Partial Public Class UserDefinedFunctions
             Case CodiciErrore.ERRORE_126_Il_ticket_non_esiste_oppure_non_è_stato_assegnato_oppure_è_già_stato_chiuso
                 Ris = "ERRORE_126_Il_ticket_non_esiste_oppure_non_è_stato_assegnato_oppure_è_già_stato_chiuso"
             Case CodiciErrore.ERRORE_127_La_data_corrente_è_precedente_a_quella_dell_ultima_modifica_del_ticket
-                Ris = "La_data_corrente_è_precedente_a_quella_dell_ultima_modifica_della_chiamata"
+                Ris = "ERRORE_127_La_data_corrente_è_precedente_a_quella_dell_ultima_modifica_del_ticket"
             Case CodiciErrore.ERRORE_129_Il_server_delegato_per_fornire_il_numero_univoco_di_sospensione_del_ticket_non_è_il_server_corrente
                 Ris = "ERRORE_129_Il_server_delegato_per_fornire_il_numero_univoco_di_sospensione_del_ticket_non_è_il_server_corrente"
             Case CodiciErrore.ERRORE_130_Il_ticket_non_è_sospeso
