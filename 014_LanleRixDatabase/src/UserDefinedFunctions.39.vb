@@ -116,7 +116,7 @@ Partial Public Class UserDefinedFunctions
             LX_Param_Object_IMEI = "IMEI"
             LX_Param_Object_MSISDN = "MSISDN"
 
-            DominioWorkGroupLimite = Left(UCase(DominioWorkGroupLimite.ToString.Trim), 100)
+            DominioWorkGroupLimite = If(DominioWorkGroupLimite.IsNull, "", Left(UCase(DominioWorkGroupLimite.ToString.Trim), 100))
 
             SwTros_Param_Object_Name_TrovatoNelMainXML = Funzioni_XML.RicercaStringaDaMainXMLObject(MainXMLObject, LX_Param_Object_Name, LT_Param_User_Group)
             SwTros_Param_User_Group_TrovatoNelMainXML = Funzioni_XML.RicercaStringaDaMainXMLObject(MainXMLObject, LX_Param_Domain_WorkGroup, LT_Param_Object_Name)
@@ -134,6 +134,7 @@ Partial Public Class UserDefinedFunctions
             LT_Param_Object_MSISDN = Trim(Left(LT_Param_Object_MSISDN.ToString, 20))
 
             Cnt = New SqlClient.SqlConnection("context connection=true")
+            Try
             Cnt.Open()
 
             'cerco prima di tutto il servername da usare in caso per accedere in distribuito 
@@ -148,7 +149,7 @@ Partial Public Class UserDefinedFunctions
             Catch ex As Exception
 
                 SwFound = True
-                SP.Send(ex.Message)
+                If SP IsNot Nothing Then SP.Send(ex.Message)
 
             End Try
 
@@ -220,7 +221,7 @@ Partial Public Class UserDefinedFunctions
                         Catch ex As Exception
 
                             SwFound = True
-                            SP.Send(ex.Message)
+                            If SP IsNot Nothing Then SP.Send(ex.Message)
 
                         End Try
 
@@ -284,7 +285,7 @@ Partial Public Class UserDefinedFunctions
                                 Catch ex As Exception
 
                                     SwFound = True
-                                    SP.Send(ex.Message)
+                                    If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                 End Try
 
@@ -348,7 +349,7 @@ Partial Public Class UserDefinedFunctions
                                                     Catch ex As Exception
 
                                                         SwFound = True
-                                                        SP.Send(ex.Message)
+                                                        If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                                     End Try
 
@@ -419,7 +420,7 @@ Partial Public Class UserDefinedFunctions
                                             Catch ex As Exception
 
                                                 SwFound = True
-                                                SP.Send(ex.Message)
+                                                If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                             End Try
 
@@ -470,7 +471,7 @@ Partial Public Class UserDefinedFunctions
                                                         Catch ex As Exception
 
                                                             SwFound = True
-                                                            SP.Send(ex.Message)
+                                                            If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                                         End Try
 
@@ -562,6 +563,10 @@ Partial Public Class UserDefinedFunctions
             End If
 
             Return LO_Result_Action
+
+            Finally
+                Cnt.Dispose()
+            End Try
 
         End Function
 
@@ -690,7 +695,7 @@ Partial Public Class UserDefinedFunctions
 
             LO_Result_Action = 0
 
-            DominioWorkGroupLimite = Left(UCase(DominioWorkGroupLimite.ToString.Trim), 100)
+            DominioWorkGroupLimite = If(DominioWorkGroupLimite.IsNull, "", Left(UCase(DominioWorkGroupLimite.ToString.Trim), 100))
 
             '--------------------------------------------------
             SwTros_Domain_WorkGroup_TrovatoNelMainXML = Funzioni_XML.RicercaStringaDaMainXMLObject(MainXMLObject, LX_Param_Domain_WorkGroup, LT_Param_Domain_WorkGroup)
@@ -708,6 +713,7 @@ Partial Public Class UserDefinedFunctions
             LT_Param_Work_Station_Inventory_Code = Left(LT_Param_Work_Station_Inventory_Code.ToString, 20).Trim
 
             Cnt = New SqlClient.SqlConnection("context connection=true")
+            Try
             Cnt.Open()
 
 
@@ -724,7 +730,7 @@ Partial Public Class UserDefinedFunctions
             Catch ex As Exception
 
                 SwFound = True
-                SP.Send(ex.Message)
+                If SP IsNot Nothing Then SP.Send(ex.Message)
 
             End Try
 
@@ -777,7 +783,7 @@ Partial Public Class UserDefinedFunctions
                         Catch ex As Exception
 
                             SwFound = True
-                            SP.Send(ex.Message)
+                            If SP IsNot Nothing Then SP.Send(ex.Message)
 
                         End Try
 
@@ -874,7 +880,7 @@ Partial Public Class UserDefinedFunctions
                             Catch ex As Exception
 
                                 SwFound = True
-                                SP.Send(ex.Message)
+                                If SP IsNot Nothing Then SP.Send(ex.Message)
 
                             End Try
 
@@ -947,7 +953,7 @@ Partial Public Class UserDefinedFunctions
                                     Catch ex As Exception
 
                                         SwFound = True
-                                        SP.Send(ex.Message)
+                                        If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                     End Try
 
@@ -1008,7 +1014,7 @@ Partial Public Class UserDefinedFunctions
                                                         Catch ex As Exception
 
                                                             SwFound = True
-                                                            SP.Send(ex.Message)
+                                                            If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                                         End Try
 
@@ -1077,7 +1083,7 @@ Partial Public Class UserDefinedFunctions
                                                 Catch ex As Exception
 
                                                     SwFound = True
-                                                    SP.Send(ex.Message)
+                                                    If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                                 End Try
 
@@ -1143,7 +1149,7 @@ Partial Public Class UserDefinedFunctions
                                                             Catch ex As Exception
 
                                                                 SwFound = True
-                                                                SP.Send(ex.Message)
+                                                                If SP IsNot Nothing Then SP.Send(ex.Message)
 
                                                             End Try
 
@@ -1252,6 +1258,10 @@ Partial Public Class UserDefinedFunctions
             End If
 
             Return LO_Result_Action
+
+            Finally
+                Cnt.Dispose()
+            End Try
 
         End Function
 
