@@ -25,9 +25,9 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns Postazioni.SIDFlag3Postazione for the workstation a ticket refers to. The ticket
         ' is identified by organization, call type, reference year and call number. Tickets about
-        ' an enterprise service or hardware item, tickets with no object, a missing ticket and a
-        ' failed query all give GUID_NULLO. That value is returned as an ordinary non-null GUID,
-        ' never SQL NULL.
+        ' an enterprise service or hardware item, tickets with no object and a missing ticket all
+        ' give GUID_NULLO. That value is returned as an ordinary non-null GUID, never SQL NULL.
+        ' A failed query raises an error.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -71,10 +71,11 @@ Partial Public Class UserDefinedFunctions
         Try
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
-            ' The exception is dropped and only Errore records it. Reader stays Nothing, so every
+            ' Errore records the failure and the exception is rethrown. Reader stays Nothing, so every
             ' later step must test Errore before touching Reader. A query error therefore reaches
-            ' the caller as the same GUID_NULLO as "no owner".
+            ' the caller as an error, not as the GUID_NULLO of "no owner".
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -97,8 +98,8 @@ Partial Public Class UserDefinedFunctions
                 End If
                 ' The reader must be closed before the next command runs. The context connection
                 ' allows only one open reader at a time. If this reader stayed open, the second
-                ' ExecuteReader would throw, the Catch would set Errore, and the function would
-                ' silently return GUID_NULLO.
+                ' ExecuteReader would throw, the Catch would set Errore and rethrow, and the
+                ' function would fail.
                 .Close()
                 '
             End With
@@ -144,6 +145,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -163,8 +165,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Nothing
                         '
                     Else
-                        ' Leaving the Select here keeps SIDRitorno at GUID_NULLO, the same result
-                        ' as a missing workstation.
+                        ' Not reached: a failed workstation query raises an error.
                         Exit Select
                     End If
                     '
@@ -205,8 +206,8 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns SIDFlag1ServizioEnterprise from SEGruppiDiServiziServiziEnterprise for the
         ' enterprise service a ticket refers to. Workstation and hardware tickets, tickets with no
-        ' object, a missing ticket and a failed query give GUID_NULLO. Ticket lookup and error
-        ' handling follow FNTicketObjectFlag3Postazione.
+        ' object, a missing ticket and a failed query give GUID_NULLO. Ticket lookup follows
+        ' FNTicketObjectFlag3Postazione.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -661,7 +662,8 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns the SIDContratto of whatever the ticket refers to: the enterprise service, the
         ' workstation or the hardware item, each read from its own table. Tickets with no object,
-        ' a missing ticket, a missing linked row and a failed query give GUID_NULLO.
+        ' a missing ticket, a missing linked row and a failed service or workstation query give
+        ' GUID_NULLO; a failed ticket or hardware query raises an error.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -698,6 +700,7 @@ Partial Public Class UserDefinedFunctions
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -847,6 +850,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
