@@ -77,6 +77,7 @@ Partial Public Class UserDefinedFunctions
             ErrCatturato = True
         End Try
 
+        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -84,7 +85,7 @@ Partial Public Class UserDefinedFunctions
                     ' match more than one row, which row comes first is unspecified.
                     .Read()
                     ' GetByte requires TipoOggetto to be tinyint. A NULL in either column throws
-                    ' here, outside the Try, and the error reaches the caller.
+                    ' here, outside any Catch, and the error reaches the caller.
                     TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
                     SIDOggetto = .GetGuid(1)
                 End If
@@ -205,9 +206,12 @@ Partial Public Class UserDefinedFunctions
 SR_ERRORE:
 SR_FINE:
 
+        Finally
+            If (DR IsNot Nothing) AndAlso (DR.IsClosed = False) Then DR.Close()
         ' Every path through the labels reaches this Close, so the context connection is released
         ' before returning.
-        SQLconnection1.Close()
+            SQLconnection1.Close()
+        End Try
 
         ' GUID_NULLO is returned as a value, not as SQL NULL. Callers cannot tell "not found",
         ' "query failed" and "no group" apart.
@@ -280,12 +284,13 @@ SR_FINE:
             ErrCatturato = True
         End Try
 
+        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
                     .Read()
                     ' Same rule as in FNTicketObjectTipoGruppoSupporto2: a NULL in either column
-                    ' throws here, outside the Try.
+                    ' throws here, outside any Catch.
                     TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
                     SIDOggetto = .GetGuid(1)
                 End If
@@ -375,7 +380,10 @@ SR_FINE:
 SR_ERRORE:
 SR_FINE:
 
-        SQLconnection1.Close()
+        Finally
+            If (DR IsNot Nothing) AndAlso (DR.IsClosed = False) Then DR.Close()
+            SQLconnection1.Close()
+        End Try
 
         Return CType(SIDPostazioneArea, SqlGuid)
 
@@ -441,11 +449,12 @@ SR_FINE:
             ErrCatturato = True
         End Try
 
+        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
                     .Read()
-                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside the Try.
+                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside any Catch.
                     TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
                     SIDOggetto = .GetGuid(1)
                 End If
@@ -534,7 +543,10 @@ SR_FINE:
 SR_ERRORE:
 SR_FINE:
 
-        SQLconnection1.Close()
+        Finally
+            If (DR IsNot Nothing) AndAlso (DR.IsClosed = False) Then DR.Close()
+            SQLconnection1.Close()
+        End Try
 
         Return CType(SIDPostazioneBuilding, SqlGuid)
 
@@ -600,11 +612,12 @@ SR_FINE:
             ErrCatturato = True
         End Try
 
+        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
                     .Read()
-                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside the Try.
+                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside any Catch.
                     TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
                     SIDOggetto = .GetGuid(1)
                 End If
@@ -692,7 +705,10 @@ SR_FINE:
 SR_ERRORE:
 SR_FINE:
 
-        SQLconnection1.Close()
+        Finally
+            If (DR IsNot Nothing) AndAlso (DR.IsClosed = False) Then DR.Close()
+            SQLconnection1.Close()
+        End Try
 
         Return CType(SIDPostazionePiano, SqlGuid)
 
@@ -759,11 +775,12 @@ SR_FINE:
             ErrCatturato = True
         End Try
 
+        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
                     .Read()
-                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside the Try.
+                    ' A NULL in TipoOggetto or SIDOggetto throws here, outside any Catch.
                     TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
                     SIDOggetto = .GetGuid(1)
                 End If
@@ -820,7 +837,10 @@ SR_FINE:
 SR_ERRORE:
 SR_FINE:
 
-        SQLconnection1.Close()
+        Finally
+            If (DR IsNot Nothing) AndAlso (DR.IsClosed = False) Then DR.Close()
+            SQLconnection1.Close()
+        End Try
 
         ' As in the other functions, every failure or missing row comes back as GUID_NULLO, not
         ' SQL NULL.
