@@ -188,6 +188,9 @@ Partial Public Class UserDefinedFunctions
         End If
 
 
+        'Chiude la connessione
+        cnCurr.Close()
+
         Return SIDOggetto
 
     End Function
@@ -269,6 +272,9 @@ Partial Public Class UserDefinedFunctions
                         strSQL = "select count(*) from Hardware"
                         strSQL = strSQL & " where SIDOrganizzazione = @SIDOrganizzazione"
                         strSQL = strSQL & "   and SIDHardware = @SIDOggetto"
+                    Case Else
+                        ' No table to check for this object kind, so the count is zero.
+                        strSQL = "select 0"
                 End Select
 
                 cmdTemp = New SqlCommand(strSQL, cnCurr)
@@ -305,6 +311,9 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+
+        'Chiude la connessione
+        cnCurr.Close()
 
         Return Result
 
@@ -367,6 +376,9 @@ Partial Public Class UserDefinedFunctions
             End With
         End If
 
+
+        'Chiude la connessione
+        cnCurr.Close()
 
         Return TipoOggetto
 
