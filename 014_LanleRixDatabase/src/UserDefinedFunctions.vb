@@ -99,7 +99,7 @@ Partial Public Class UserDefinedFunctions
             ' errore is never reset. After a failure here the second query still runs, but its
             ' result is ignored and the function returns False.
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -154,7 +154,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -238,6 +238,8 @@ Partial Public Class UserDefinedFunctions
 
         End If
 
+        ConnessioneSQL.Close()
+
         Return autorizzato
 
     End Function
@@ -317,7 +319,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -435,7 +437,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -565,7 +567,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -594,11 +596,10 @@ Partial Public Class UserDefinedFunctions
         End If
 
         ' L'oggetto deve essere sbloccato
-        If Not DomandeBlocco = DateTime.MaxValue Then
+        If Not errore AndAlso Not DomandeBlocco = DateTime.MaxValue Then
             ' Any value other than MaxValue counts as blocked, whether the date is past or
-            ' future. A failed query leaves DomandeBlocco at its default MinValue, so here a
-            ' failure reports the user as disapproved, while every other function in this
-            ' class returns False on failure.
+            ' future. A failed query returns False, as every other function in this class
+            ' does on failure.
             disapprovato = True
         Else
             disapprovato = False
@@ -688,7 +689,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
@@ -796,7 +797,7 @@ Partial Public Class UserDefinedFunctions
             SQLDR = SQLCmd.ExecuteReader
         Catch Eccezione
             errore = True
-            Pipe.Send(Eccezione.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(Eccezione.Message)
         End Try
 
         If Not errore Then
