@@ -48,6 +48,7 @@ Public Class ConnectorMethods
     ''' updates.
     ''' </summary>
     Private Shared SwUpdateServiceStatusIsRunning_internal As Boolean = False
+    Private Shared ReadOnly UpdateServiceStatusLock_internal As New Object
     'ReadOnlyConfiguration
     Private Shared ReadOnlyConfiguration_internal As ReadOnlyConfiguration
 #End Region
@@ -722,7 +723,14 @@ Public Class ConnectorMethods
         Dim ObjectsCopied As Int64
         Try
             'Procedura di aggiornamento
-            If Not SwUpdateServiceStatusIsRunning_internal Then
+            Dim SwCanStartUpdate As Boolean
+            SyncLock UpdateServiceStatusLock_internal
+                SwCanStartUpdate = Not SwUpdateServiceStatusIsRunning_internal
+                If SwCanStartUpdate AndAlso Metadata_internal IsNot Nothing AndAlso Metadata_internal.ISConnectorInstalled Then
+                    SwUpdateServiceStatusIsRunning_internal = True
+                End If
+            End SyncLock
+            If SwCanStartUpdate Then
                 'Verifica che Metadata non sia Missing
                 If Metadata_internal IsNot Nothing Then
                     ' Both the installed check and the running flag are on this branch only, so an
@@ -928,6 +936,7 @@ Public Class ConnectorMethods
                 ObjectsCopied += 1
             End If
         Catch ex As Exception
+            ObjectsCopied = -1
             LogString = My.Resources.Errore_riscontrato_durante_la_procedura_di_aggiornamento_incrementale + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + ex.Message
             LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
         End Try
@@ -1004,6 +1013,7 @@ Public Class ConnectorMethods
                 ObjectsCopied += 1
             End If
         Catch ex As Exception
+            ObjectsCopied = -1
             LogString = My.Resources.Errore_riscontrato_durante_la_procedura_di_aggiornamento_completo + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + ex.Message
             LanleRixEventLog_internal.WriteRow(CONNECTOR_GUID, EventLogRowType.CRITICAL, LogString, EventLogWriteType.WRITE_ALWAYS)
         End Try
@@ -1115,7 +1125,7 @@ Public Class ConnectorMethods
                     LogString += "[" + HardwareObject.SerialNumber + "]"
                 End If
                 If HardwareObject.Matricola.Trim <> "" Then
-                    LogString += "[" + HardwareObject.IMEI + "]"
+                    LogString += "[" + HardwareObject.Matricola + "]"
                 End If
                 If HardwareObject.UUID <> DUMMY_GUID Then
                     LogString += "[" + HardwareObject.UUID.ToString + "]"
@@ -1497,6 +1507,7 @@ Public Class ConnectorMethods
             ' run is refused.
             Me.IsTaskRunning(TaskCode) = True
 
+            Try
             Select Case TaskCode
                 Case ReadOnlyConfiguration.Task_Code.TASK_0
                     Call RunTask00(TaskCode)
@@ -1525,8 +1536,10 @@ Public Class ConnectorMethods
             ' LastTaskRunTime was captured on entry, so after the run the recorded last run time
             ' is the start of this run, not its end.
             Me.TaskLastRunTime(TaskCode) = LastTaskRunTime
-            ' Cleared only after the RunTask routine returns. There is no Try in this method.
+            Finally
+            ' Cleared in Finally, so it is reset even when the RunTask routine throws.
             Me.IsTaskRunning(TaskCode) = False
+            End Try
         End If
     End Sub
 
