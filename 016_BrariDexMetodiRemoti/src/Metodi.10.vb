@@ -103,6 +103,7 @@ Partial Public Class Metodi
                 SleepThreadTO = VALORE_MINIMO_SLEEPTHREAD_TIME_OUT
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             ' Only the ConnectionTimeOut read sets ErroreRilevato, so this outcome depends on
             ' that value alone.
@@ -170,6 +171,7 @@ Partial Public Class Metodi
                 ConnectionTO = VALORE_MINIMO_CONNECTION_TIME_OUT
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
 
             If ErroreRilevato = False Then
@@ -230,10 +232,11 @@ Partial Public Class Metodi
                 ErroreRilevato = True
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             If ErroreRilevato = False Then
 
-                If VO.Build Mod 100 <> 0 Then
+                If VO.Build > 0 AndAlso VO.Build Mod 100 <> 0 Then
                     VF = New Version(VO.Major, VO.Minor, VO.Build \ 100, VO.Build Mod 100)
                 Else
                     VF = New Version(VO.Major, VO.Minor, VO.Build \ 100)
@@ -295,6 +298,7 @@ Partial Public Class Metodi
                 ErroreRilevato = True
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             ' Once the key is open, retention is never below one day. A missing value reads as
             ' 0 and becomes 1, and a negative value also becomes 1.
@@ -366,6 +370,7 @@ Partial Public Class Metodi
                 DefaultCulture = New CultureInfo("en-US")
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             If ErroreRilevato = False Then
 
@@ -439,6 +444,7 @@ Partial Public Class Metodi
                 ErroreEvento = True
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             If ErroreEvento = False Then
 
@@ -509,6 +515,7 @@ Partial Public Class Metodi
                 ErroreRilevato = True
 
             End Try
+            If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
             If ErroreRilevato = False Then
 
@@ -629,6 +636,7 @@ Partial Public Class Metodi
                     ErroreEvento = True
 
                 End Try
+                If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
                 If ErroreEvento = False Then
 
@@ -719,6 +727,7 @@ Partial Public Class Metodi
                     ErroreEvento = True
 
                 End Try
+                If RegistryKeyApplications IsNot Nothing Then RegistryKeyApplications.Close()
 
                 If ErroreEvento = False Then
 
@@ -814,6 +823,7 @@ Partial Public Class Metodi
                     ACSwDom = False
 
                 End Try
+                RegistryKeyApplications.Close()
 
             Else
 
