@@ -68,6 +68,7 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
                     Else
                         ' When no log culture was returned, the thread falls back to Italian so
                         ' that resource strings and formats still resolve.
+                        LinguaLogEventi = New Globalization.CultureInfo("it-IT")
                         System.Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("it-IT")
                         System.Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
                     End If
@@ -146,6 +147,7 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
                         End Try
 
                         If Not AccessoServerLanleRix Then
+                            Try
 
                             ' RALBETOData is expected to hold a single row. Only the first row is
                             ' read.
@@ -221,7 +223,10 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
 
                             End If
 
-                            ConnRALBETO.Close()
+                            Finally
+                                If DrAnag IsNot Nothing Then DrAnag.Close()
+                                ConnRALBETO.Close()
+                            End Try
                         End If
 
                     Else
