@@ -49,7 +49,7 @@ Partial Public Class Metodi
         ' before the list query runs.
         Dim SQLDataReaderRALBETO As SqlDataReader = Nothing
         Dim SQLSelectRALBETO As String = ""
-        Dim SQLConnRALBETODettaglio As SqlConnection
+        Dim SQLConnRALBETODettaglio As SqlConnection = Nothing
         Dim SQLCommandRALBETODettaglio As SqlCommand
         ' Reused by every detail block; each block closes it before the next block runs.
         Dim SQLDataReaderRALBETODettaglio As SqlDataReader = Nothing
@@ -411,10 +411,10 @@ Partial Public Class Metodi
                                                     If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                         ' In MAC mode the MAC query has not run yet for this
                                                         ' machine. The text therefore holds the MAC value
-                                                        ' the new OggettoHardware starts with, not the
-                                                        ' address read further down. This same text is
-                                                        ' passed to ScriviRitardoQuery for every detail
-                                                        ' query of the machine.
+                                                        ' the new OggettoHardware starts with; it is built
+                                                        ' again once the MAC query has read the address.
+                                                        ' This text is passed to ScriviRitardoQuery for
+                                                        ' every detail query of the machine.
                                                         DescrizioneMacchina = "[" & ObjMacchinaComputer.DominioWorkgroup & "\" & ObjMacchinaComputer.NomeNetBIOS & "]"
                                                     Else
                                                         DescrizioneMacchina = "[" & ObjMacchinaComputer.IndirizzoMAC & ":" & ObjMacchinaComputer.NomeNetBIOS & "]"
@@ -1270,6 +1270,9 @@ Partial Public Class Metodi
                                                                                 ' "AABBCCDDEEFF". As with the IP address, only the
                                                                                 ' last row read is kept.
                                                                                 ObjMacchinaComputer.IndirizzoMAC = EliminaCarattere(ObjMacchinaComputer.IndirizzoMAC, ":")
+                                                                                If TipoAggiornamento <> TipoAggiornamento.AGGIORNA_NET_BIOS Then
+                                                                                    DescrizioneMacchina = "[" & ObjMacchinaComputer.IndirizzoMAC & ":" & ObjMacchinaComputer.NomeNetBIOS & "]"
+                                                                                End If
                                                                             End While
                                                                         End If
                                                                         .Close()
@@ -1424,6 +1427,7 @@ Partial Public Class Metodi
                                                                     With SQLDataReaderRALBETODettaglio
                                                                         If .HasRows Then
                                                                             While .Read()
+                                                                                SwDettaglioErrore = False
                                                                                 Try
                                                                                     ' A NULL card name sets the error flag and the row
                                                                                     ' is not added as an interface. A NULL MAC or IP
@@ -1544,6 +1548,9 @@ Partial Public Class Metodi
                                 ' exception came before the first detail query, the text is empty.
                                 MessaggioErrore = "Stop at: " & SQLSelectRALBETODettaglio
                                 Me.LogEventi.ScriviRigaLog(BrariDex.Trace.TipoTrace.TRACE_NO, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
+                                'Chiude la seconda connessione al database RALBETO
+                                If SQLConnRALBETODettaglio IsNot Nothing Then SQLConnRALBETODettaglio.Close()
+                                StatoServizioEsecuzioneAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                             End Try
                         Else
 
@@ -1568,13 +1575,14 @@ Partial Public Class Metodi
             MessaggioErrore = My.Resources.Resources.Il_processo_di_aggiornamento_è_terminato_inaspettatamente_durante_la_procedura_EseguiAggiornamentoRALBETO20_con_l_errore & ": " & ExcGenerale.Message & "."
             ' This is the only log line in the method that uses TRACE_SEMPRE.
             Me.LogEventi.ScriviRigaLog(BrariDex.Trace.TipoTrace.TRACE_SEMPRE, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
-            StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
+            StatoServizioEsecuzioneAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
 
         'Azzera la percentuale di avanzamento
         PercentualeEsecuzioneServizioAggiornamento = 0
         ' StatoServizioEsecuzioneAggiornamento is assigned only in the catch blocks for the main
-        ' RALBETO connection and for the count and list queries. When none of these fails, the
+        ' RALBETO connection, for the count and list queries, and for an unexpected error in the
+        ' machine loop or in the whole procedure. When none of these fails, the
         ' function returns the zero value of ReturnGestioneEsecuzioneServizio, whatever the number
         ' of per-machine errors.
         Return StatoServizioEsecuzioneAggiornamento
