@@ -1440,13 +1440,12 @@ Partial Public Class Metodi
                                                                     '  del computer
                                                                     With Record2
                                                                         If .HasRows Then
+                                                                            Do While Record2.Read
                                                                             ' Crea un oggetto e lo popola per
                                                                             '  poi accodarlo alla struttura  che dovrà rappresentare
                                                                             '  il computer
                                                                             OggettoComponenteHW = New LanleRix.StoredProcedures.OggettoHardwareComponenteHardware
                                                                             OggettoComponenteHW.DriverClass = "SCSIADAPTER"
-
-                                                                            Do While Record2.Read
 
                                                                                 ' Informazioni di base utili alla correlazione dei dati
                                                                                 Try
@@ -1732,6 +1731,9 @@ Partial Public Class Metodi
                                                                                 End Try
                                                                                 ' Anche se il dato è un valore esadecimale, elimina i carattreri ":"
                                                                                 OggettoRecord.IndirizzoMAC = EliminaCarattere(OggettoRecord.IndirizzoMAC, ":")
+                                                                                If TipoAggiornamento <> BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS Then
+                                                                                    DescrizioneIntervento = "[" & OggettoRecord.IndirizzoMAC & ":" & OggettoRecord.NomeNetBIOS & "]"
+                                                                                End If
                                                                             Loop
                                                                         End If
                                                                         .Close()
@@ -1895,9 +1897,10 @@ Partial Public Class Metodi
                                                                             ' Per ogni record letto inserisce una scheda di rete e la
                                                                             '  interfaccia di rete
                                                                             Do While Record2.Read
+                                                                                ErroreRecuperoDati = False
                                                                                 Try
                                                                                     ' A card name that cannot be read sets the block's
-                                                                                    ' error flag and logs a critical line. MAC and IP
+                                                                                    ' error flag for its own row and logs a critical line. MAC and IP
                                                                                     ' failures below fall back to empty strings without
                                                                                     ' logging.
                                                                                     NomeScheda = Trim(Record2.GetString(0))
@@ -2031,6 +2034,8 @@ Partial Public Class Metodi
                                 ' built yet, only the prefix is logged.
                                 FineSegnalazioneErrori = "Stop at: " & StringaQuery2
                                 Me.LogEventi.ScriviRigaLog(1, TipoRigaLog.TIPO_CRITICAL, FineSegnalazioneErrori, TipoOggettoRigaLog.NESSUN_OGGETTO, "", True)
+                                If Connessione2 IsNot Nothing Then Connessione2.Close()
+                                Risultato = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                             End Try
                         Else
                             ' Se non ha computer da aggiornare registra il termine del processo
@@ -2054,13 +2059,14 @@ Partial Public Class Metodi
             FineSegnalazioneErrori = My.Resources.Il_processo_di_aggiornamento_è_terminato_inaspettatamente_durante_la_procedura_EseguiAggiornamentoRALBETO25_con_l_errore & ": " & ex.Message & "."
             Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, FineSegnalazioneErrori, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             Me.StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
+            Risultato = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
 
         ' Reset on every path that reaches the end, so a finished or interrupted run both leave
         ' progress at 0.
         Me.PercentualeEsecuzioneServizioAggiornamento = 0
 
-        ' Risultato is assigned only on the run-ending failure branches inside the Try. Every
+        ' Risultato is assigned only on the run-ending failure branches and in the handlers. Every
         ' other path returns the default value of ReturnGestioneEsecuzioneServizio.
         Return Risultato
     End Function
