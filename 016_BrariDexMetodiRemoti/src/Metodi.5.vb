@@ -413,6 +413,7 @@ Partial Public Class Metodi
                                                     ' written.
                                                     ConnessioneBrariDex = New SqlConnection(SP.StringaConnessioneAsincrona(NomeServerRALBETO, NomeDataBaseRALBETO))
 
+                                                    erroreConnessioneOggetto = False
                                                     Try
                                                         ConnessioneBrariDex.Open()
                                                     Catch ex As Exception
@@ -2021,6 +2022,9 @@ Partial Public Class Metodi
                                                                                 ' MAC-based unique ID therefore rely on this form,
                                                                                 ' not on the one in the table.
                                                                                 objOggettoHardware.IndirizzoMAC = EliminaCarattere(objOggettoHardware.IndirizzoMAC, ":")
+                                                                                If TipoAggiornamento <> TipoAggiornamento.AGGIORNA_NET_BIOS Then
+                                                                                    RALBETOUniqueID = "[" & objOggettoHardware.IndirizzoMAC & ":" & objOggettoHardware.NomeNetBIOS & "]"
+                                                                                End If
 
                                                                             End While
                                                                         End If
@@ -2211,14 +2215,13 @@ Partial Public Class Metodi
                                                                         If .HasRows Then
                                                                             While .read()
 
+                                                                                ciSonoStatiErroriOggetto = False
                                                                                 Try
                                                                                     DescrizioneNome = Trim(.GetString(0))
                                                                                 Catch ex As Exception
                                                                                     ' A NULL interface name sets the section's error
-                                                                                    ' flag, and nothing clears it between rows. From
-                                                                                    ' that row on, no further interface of this machine
-                                                                                    ' is added, although the remaining rows are still
-                                                                                    ' read.
+                                                                                    ' flag for its own row only: the flag is reset for
+                                                                                    ' every row.
                                                                                     ciSonoStatiErroriOggetto = True
                                                                                     DescrizioneNome = ""
                                                                                     ErrorMessage = My.Resources.BeginExecuteReader_fallito_durante_il_recupero_della_lista_delle_interfacce_per_il_computer & " '" & objOggettoHardware.NomeNetBIOS & "'. " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & ex.Message & "."
@@ -2329,7 +2332,7 @@ Partial Public Class Metodi
 
                                                                 'Se è la query è andata in time-out segnala quale macchina non è stata aggiornata
                                                                 ErrorMessage = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto_con_indirizzo_MAC &
-                                                                                        " [" & objOggettoHardware.IndirizzoMAC & " " & My.Resources.non_verrà_aggiornato_in_LanleRix
+                                                                                        " [" & objOggettoHardware.IndirizzoMAC & "] " & My.Resources.non_verrà_aggiornato_in_LanleRix
 
                                                             End If
 
@@ -2378,6 +2381,10 @@ Partial Public Class Metodi
                                 ErrorMessage = "Stop at: " & ultimaQueryEseguita
                                 LogEventi.ScriviRigaLog(1, TipoRigaLog.TIPO_CRITICAL, ErrorMessage, TipoOggettoRigaLog.NESSUN_OGGETTO, "", True)
 
+                                ' Closing the per-machine connection also closes any reader still open on it.
+                                If ConnessioneBrariDex IsNot Nothing Then ConnessioneBrariDex.Close()
+                                EseguiAggiornamentoRALBETO40 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
+
                             End Try
 
                         Else 'NONE DA AGGIORNARE (NON CI SONO OGGETTI DA AGGIORNARE)
@@ -2409,9 +2416,10 @@ Partial Public Class Metodi
             ' VersioneRidottaDatabase or from the code that reads and writes the last-run time.
             ErrorMessage = My.Resources.Il_processo_di_aggiornamento_è_terminato_inaspettatamente_durante_la_procedura_EseguiAggiornamentoRALBETO40_con_l_errore & ": " & ex.Message & "."
             LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, ErrorMessage, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
-            ' This handler records the failure in StatoServizioAggiornamento and leaves the
-            ' function result unassigned.
+            ' This handler records the failure in StatoServizioAggiornamento and in the
+            ' function result.
             StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
+            EseguiAggiornamentoRALBETO40 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
 
         ' The progress value is reset on every exit path that reaches this line. It reads 0 both
