@@ -11,16 +11,18 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
 
 
 
-        ' Only looks for a '.' anywhere in the text: True at the first one found, False for an
+        ' True only for four dot-separated decimal parts, each from 0 to 255. False for an
         ' empty or Nothing string.
         IsIPv4 = False
 
-        For x = 1 To Len(StringaIP)
-            If Mid(StringaIP, x, 1) = "." Then
-                IsIPv4 = True
-                Exit For
-            End If
+        If StringaIP Is Nothing Then Exit Function
+        Dim Parti() As String = StringaIP.Split("."c)
+        If Parti.Length <> 4 Then Exit Function
+        For Each Parte As String In Parti
+            Dim Valore As Integer
+            If Parte.Length = 0 OrElse Parte.Length > 3 OrElse Not Integer.TryParse(Parte, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, Valore) OrElse Valore > 255 Then Exit Function
         Next
+        IsIPv4 = True
 
     End Function
 
@@ -355,6 +357,7 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
         End Try
 
         If Not SwErrore Then
+            Try
             Select Case TipoAggiornamento
                 Case TipoAggiornamento.AGGIORNA_NET_BIOS
                     ' The identifiers needed for the component calls are read back from Hardware
@@ -513,7 +516,9 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
                 StringaMessaggio = My.Resources.Resources.Impossibile_aggiornare_i_componenti_hardware_e_software_Il_sistema_ha_risposto_con_il_messaggio & ": " & StringaErrore & "."
                 LogEventi.ScriviRigaLog(3, TipoRigaLog.TIPO_CRITICAL, StringaMessaggio, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             End If
-            CN.Close()
+            Finally
+                CN.Close()
+            End Try
 
         Else
             StringaMessaggio = My.Resources.Resources.Impossibile_aggiornare_i_componenti_hardware_e_software_Il_sistema_ha_risposto_con_il_messaggio & ": " & StringaErrore & "."
