@@ -541,6 +541,7 @@ Partial Public Class Metodi
             Catch Ex
                 ErroreScrittura = True
             End Try
+            If ChiavelLMBrariDex IsNot Nothing Then ChiavelLMBrariDex.Close()
 
             If ErroreScrittura = False Then
                 ImpostaTipoLogging = ReturnGestioneTipoLogging.MODIFICA_TIPO_LOGGING_ESEGUITA
@@ -601,6 +602,7 @@ Partial Public Class Metodi
             Catch Ex
                 ErroreScrittura = True
             End Try
+            If ChiavelLMBrariDex IsNot Nothing Then ChiavelLMBrariDex.Close()
 
             If ErroreScrittura = False Then
                 ImpostaInformazioniAvanzate20 = ReturnGestioneInformazioniAvanzate.MODIFICA_INFORMAZIONI_ESEGUITA
@@ -647,6 +649,7 @@ Partial Public Class Metodi
             Catch Ex
                 ErroreScrittura = True
             End Try
+            If ChiavelLMBrariDex IsNot Nothing Then ChiavelLMBrariDex.Close()
 
             If ErroreScrittura = False Then
                 ImpostaInformazioniAvanzate = ReturnGestioneInformazioniAvanzate.MODIFICA_INFORMAZIONI_ESEGUITA
