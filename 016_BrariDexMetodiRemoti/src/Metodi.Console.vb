@@ -17,7 +17,7 @@ Partial Public Class Metodi
         Dim Letto As Boolean = False
 
         Try
-            Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, False)
+            Using RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex_Aggiornamento, False)
             If RegistryKeyApplications IsNot Nothing Then
                 AIAbilitato = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_AIAbilitato), Boolean)
                 Temporaneo = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_AIOraInizio), String)
@@ -31,6 +31,7 @@ Partial Public Class Metodi
                 AISwDom = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_AISwDom), Boolean)
                 Letto = True
             End If
+            End Using
         Catch ex As Exception
             Letto = False
         End Try
@@ -82,6 +83,8 @@ Partial Public Class Metodi
             RegistryKeyApplications.SetValue(REGISTRY_VALUE_DominioWorkgroupLimite, If(DominioWorkGroupLimite, ""))
         Catch ex As Exception
             Return ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_FALLITA
+        Finally
+            RegistryKeyApplications.Close()
         End Try
         Return ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA
 
@@ -123,6 +126,8 @@ Partial Public Class Metodi
             DominioWorkGroupLimite = CType(RegistryKeyApplications.GetValue(REGISTRY_VALUE_DominioWorkgroupLimite, ""), String)
         Catch ex As Exception
             Return ReturnGestioneTipoAggiornamento.LETTURA_TIPO_AGGIORNAMENTO_FALLITA
+        Finally
+            RegistryKeyApplications.Close()
         End Try
         Return ReturnGestioneTipoAggiornamento.LETTURA_TIPO_AGGIORNAMENTO_ESEGUITA
 
@@ -137,12 +142,13 @@ Partial Public Class Metodi
         Dim ChiaviRegistro As New LanleRix.Registry.ChiaviRegistro
 
         Try
-            Dim RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
+            Using RegistryKeyApplications As Microsoft.Win32.RegistryKey = ChiaviRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, False)
             If RegistryKeyApplications IsNot Nothing Then
                 Server = CStr(RegistryKeyApplications.GetValue(REGISTRY_VALUE_NomeServerLanleRix))
                 DataBase = CStr(RegistryKeyApplications.GetValue(REGISTRY_VALUE_NomeDataBaseLanleRix))
                 ConnectionTimeOut = CShort(RegistryKeyApplications.GetValue(REGISTRY_VALUE_ConnectionTimeOut))
             End If
+            End Using
         Catch ex As Exception
             Return False
         End Try
