@@ -290,6 +290,7 @@ Partial Public Class Metodi
             End Try
 
             If Errore = False Then
+                Try
 
                 'Costruisce la query per la lettura della versione di RALBETO
                 StringaQuery = "Select ThisSiteCode, ThisSiteName, RALBETOVersion,"
@@ -350,8 +351,10 @@ Partial Public Class Metodi
 
                 End If
 
-                'Chiude la connessione
-                cn.Close()
+                Finally
+                    'Chiude la connessione, e con essa il reader
+                    cn.Close()
+                End Try
 
             Else
 
@@ -415,6 +418,7 @@ Partial Public Class Metodi
             End Try
 
             If Errore = False Then
+                Try
 
                 'Costruisce la query per la lettura della versione di RALBETO
                 StringaQuery = "Select ThisSiteCode, ThisSiteName, RALBETOVersion, RALBETOBuildNumber, RALBETOMinBuildNumber"
@@ -464,8 +468,10 @@ Partial Public Class Metodi
 
                 End If
 
-                'Chiude la connessione
-                cn.Close()
+                Finally
+                    'Chiude la connessione, e con essa il reader
+                    cn.Close()
+                End Try
 
             Else
 
