@@ -141,6 +141,7 @@ Partial Public Class Metodi
             End Try
 
             If Not ErroreConnessione Then
+                Try
 
                 Select Case TipoAggiornamento
 
@@ -319,7 +320,9 @@ Partial Public Class Metodi
 
                 End If
 
-                Connessione.Close()
+                Finally
+                    Connessione.Close()
+                End Try
 
 
             Else
