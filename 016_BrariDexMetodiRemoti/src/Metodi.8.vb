@@ -175,6 +175,7 @@ Partial Public Class Metodi
             'Se non ci sono errori devo scrivere gli hard-software
             '*************************************************************
             If Not bolErrore Then
+                Try
                 '*************************************************************
                 'Cerco l'oggetto
                 '*************************************************************
@@ -405,7 +406,9 @@ Partial Public Class Metodi
                 '*************************************************************
                 'Chiudo la connessione
                 '*************************************************************
-                SQLConnectionMaster.Close()
+                Finally
+                    SQLConnectionMaster.Close()
+                End Try
 
             Else
                 '*************************************************************
