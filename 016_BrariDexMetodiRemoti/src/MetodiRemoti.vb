@@ -1988,6 +1988,9 @@ Partial Public Class Metodi
                                                                             ' passed through EliminaCarattere with ":". A NULL
                                                                             ' value is passed in as "".
                                                                             OggettoHardware.IndirizzoMAC = EliminaCarattere(OggettoHardware.IndirizzoMAC, ":")
+                                                                            If TipoAggiornamento <> TipoAggiornamento.AGGIORNA_NET_BIOS Then
+                                                                                DescrizioneOggetto = "[" & OggettoHardware.IndirizzoMAC & ":" & OggettoHardware.NomeNetBIOS & "]"
+                                                                            End If
                                                                         End While
                                                                     End If
                                                                     .Close()
@@ -2336,7 +2339,7 @@ Partial Public Class Metodi
                                                         If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                                                             Info_Aux = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto & " [" & OggettoHardware.DominioWorkgroup & "\" & OggettoHardware.NomeNetBIOS & "] " & My.Resources.non_verrà_aggiornato_in_LanleRix
                                                         Else
-                                                            Info_Aux = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto_con_indirizzo_MAC & " [" & OggettoHardware.IndirizzoMAC & " " & My.Resources.non_verrà_aggiornato_in_LanleRix
+                                                            Info_Aux = My.Resources.Chiusura_inattesa_della_connessione_a_RALBETO_SCCM_L_oggetto_con_indirizzo_MAC & " [" & OggettoHardware.IndirizzoMAC & "] " & My.Resources.non_verrà_aggiornato_in_LanleRix
                                                         End If
                                                         LogEventi.ScriviRigaLog(1, TipoRigaLog.TIPO_CRITICAL, Info_Aux, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
 
@@ -2381,6 +2384,9 @@ Partial Public Class Metodi
                                 ' that query.
                                 Info_Aux = "Stop at: " & QueryDataTable2
                                 LogEventi.ScriviRigaLog(1, TipoRigaLog.TIPO_CRITICAL, Info_Aux, TipoOggettoRigaLog.NESSUN_OGGETTO, "", True)
+                                ' Closing the per-machine connection also closes any reader still open on it.
+                                If ConnessioneRALBETO2 IsNot Nothing Then ConnessioneRALBETO2.Close()
+                                EseguiAggiornamentoRALBETO50 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                             End Try
 
                         Else
