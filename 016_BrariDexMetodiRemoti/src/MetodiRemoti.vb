@@ -13,7 +13,7 @@ Partial Public Class Metodi
     ''' machine for the detail queries. A failed detail query is logged and leaves its fields at
     ''' their fallback values, and the machine is still sent to LanleRix as long as the second
     ''' connection is open. The return value is set to SERVIZIO_INTERROTTO_INASPETTATAMENTE on a
-    ''' connection failure or a failure of the count or list query.
+    ''' connection failure, a failure of the count or list query, or an unexpected error.
     ''' </summary>
     Public Function EseguiAggiornamentoRALBETO50(ByVal NomeServerLanleRix As String, ByVal NomeDataBaseLanleRix As String, ByVal ConnectionTimeOut As Short, ByVal AsyncQueryTimeOut As Short, ByVal SleepThreadTimeOut As Short, ByVal NomeServerRALBETO As String, ByVal NomeDataBaseRALBETO As String, ByVal TipoEsecuzioneAggiornamento As EsecuzioneTipoAggiornamento, ByVal TipoAggiornamento As TipoAggiornamento, ByVal SIDOrganizzazioneLimite As System.Guid, ByVal SwCreaMacchineNuoveInCarico As Boolean, ByVal LimiteMacchineNuoveInCarico As Integer, ByVal DominioWorkGroupLimite As String, ByVal FORMATO_DATA_ORA_LUNGA As String) As ReturnGestioneEsecuzioneServizio
 
@@ -2417,6 +2417,7 @@ Partial Public Class Metodi
             LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, Info_Aux, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             ' This handler records the interruption in StatoServizioAggiornamento.
             StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
+            EseguiAggiornamentoRALBETO50 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
 
         ' This sits after the Try, so the progress value goes back to 0 on every way out of the
