@@ -2236,11 +2236,10 @@ Partial Public Class Metodi
                                                                         While .Read
 
                                                                             ' A NULL or unreadable card name sets
-                                                                            ' ErroreQueryRALBETO2, and nothing inside this loop sets
-                                                                            ' it back. From that row on, no interface of this
-                                                                            ' machine is added, including rows that come later
-                                                                            ' with a valid name. MAC and IP read errors do not
+                                                                            ' ErroreQueryRALBETO2 for its own row only: the flag is
+                                                                            ' reset for every row. MAC and IP read errors do not
                                                                             ' touch the flag and just give empty strings.
+                                                                            ErroreQueryRALBETO2 = False
                                                                             Try
                                                                                 INTERFACCIA_NOME = Trim(.GetString(0))
                                                                             Catch Eccezione As Exception
