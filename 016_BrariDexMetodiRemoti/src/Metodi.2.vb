@@ -4,6 +4,8 @@ Imports LanleRix.StoredProcedures
 
 Partial Public Class Metodi : Inherits MarshalByRefObject
 
+    ' Makes the check and the raising of SwServizioAggiornamentoInEsecuzione one step for concurrent calls.
+    Private Shared ReadOnly BloccoServizioAggiornamento As New Object
 
     ''' <summary>
     ''' OneWay means the remoting caller does not wait and gets no exceptions back, so the outcome
@@ -52,9 +54,12 @@ Partial Public Class Metodi : Inherits MarshalByRefObject
         Try
             ' A call made while a run is already active does no work. It only reports
             ' SERVIZIO_IN_ESECUZIONE (see the Else branch).
-            If Not SwServizioAggiornamentoInEsecuzione Then
-
+            Dim SwAvviaAggiornamento As Boolean
+            SyncLock BloccoServizioAggiornamento
+                SwAvviaAggiornamento = Not SwServizioAggiornamentoInEsecuzione
                 SwServizioAggiornamentoInEsecuzione = True
+            End SyncLock
+            If SwAvviaAggiornamento Then
 
                 ' If the configuration cannot be read, only the Windows event log is written,
                 ' because LogEventi needs the connection strings read here.
