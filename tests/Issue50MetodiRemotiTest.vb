@@ -1,0 +1,34 @@
+''' <summary>
+''' Issue 50 (016 BrariDex.MetodiRemoti): the connector's remote methods on its settings under HKLM
+''' Software\GarbeVo\Connettori\BrariDex (Mono's emulated registry) and on the data it copies.
+''' Each test starts and ends without the BrariDex key.
+''' </summary>
+Public Class Issue50MetodiRemotiTest
+    Implements IDisposable
+
+    Private Const CHIAVE_BRARIDEX As String = "GarbeVo\Connettori\BrariDex"
+
+    Public Sub New()
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
+    End Sub
+
+    ' A product version stored with major and minor only is read as that version, not as an exception.
+    <Xunit.Fact>
+    Public Sub VersioneProdottoConSoliMajorEMinorVieneLetta()
+        Using Chiave = SoftwareChiaviRegistro().CreateSubKey(CHIAVE_BRARIDEX)
+            Chiave.SetValue("ProductVersion", "3.5")
+        End Using
+        Xunit.Assert.Equal(New Version(3, 5, 0), New BrariDex.MetodiRemoti.Metodi().VersioneConnettore())
+    End Sub
+
+    ' A dotted host name is not an IPv4 address: the copy keeps it out of the IPv4 field.
+    <Xunit.Fact>
+    Public Sub NomeHostConPuntiNonEUnIPv4()
+        Xunit.Assert.False(New BrariDex.MetodiRemoti.Metodi().IsIPv4("srv01.garbevo.local"))
+    End Sub
+
+End Class
