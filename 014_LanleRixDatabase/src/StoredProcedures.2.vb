@@ -936,27 +936,35 @@ Partial Public Class StoredProcedures
                                                                                                                                         Ritorno = 19
                                                                                                                                     End If
                                                                                                                                 Else
+                                                                                                                                    cnTran.Rollback()
                                                                                                                                     Ritorno = -1
                                                                                                                                 End If
                                                                                                                             Else
+                                                                                                                                cnTran.Rollback()
                                                                                                                                 Ritorno = -1
                                                                                                                             End If
                                                                                                                         Else
+                                                                                                                            cnTran.Rollback()
                                                                                                                             Ritorno = -1
                                                                                                                         End If
                                                                                                                     Else
+                                                                                                                        cnTran.Rollback()
                                                                                                                         Ritorno = -1
                                                                                                                     End If
                                                                                                                 Else
+                                                                                                                    cnTran.Rollback()
                                                                                                                     Ritorno = -1
                                                                                                                 End If
                                                                                                             Else
+                                                                                                                cnTran.Rollback()
                                                                                                                 Ritorno = -1
                                                                                                             End If
                                                                                                         Else
+                                                                                                            cnTran.Rollback()
                                                                                                             Ritorno = -1
                                                                                                         End If
                                                                                                     Else
+                                                                                                        cnTran.Rollback()
                                                                                                         Ritorno = -1
                                                                                                     End If
                                                                                                 Else
