@@ -485,6 +485,10 @@ Partial Public Class StoredProcedures
 
             Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
 
+        Finally
+            If Not Conn Is Nothing Then
+                Conn.Dispose()
+            End If
         End Try
 
     End Sub
@@ -901,6 +905,10 @@ Partial Public Class StoredProcedures
 
             Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
 
+        Finally
+            If Not Conn Is Nothing Then
+                Conn.Dispose()
+            End If
         End Try
 
     End Sub
