@@ -1049,6 +1049,10 @@ Partial Public Class StoredProcedures
             ' Every unexpected exception ends as -1, whichever step it came from. ContaScorrimento
             ' in the message is the only pointer to the step.
             Ritorno = -1
+        Finally
+            If Not CNSQL Is Nothing Then
+                CNSQL.Dispose()
+            End If
         End Try
     End Sub
 End Class
