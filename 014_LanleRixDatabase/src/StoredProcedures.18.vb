@@ -461,6 +461,10 @@ Partial Public Class StoredProcedures
 
             ' Messaggio di errore in caso di errore della Stored
             Ritorno = -1
+        Finally
+            If Not Connessione Is Nothing Then
+                Connessione.Dispose()
+            End If
         End Try
 
     End Sub
