@@ -1627,6 +1627,10 @@ Partial Public Class StoredProcedures
                 transazione.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not TempConnessione Is Nothing Then
+                TempConnessione.Dispose()
+            End If
         End Try
     End Sub
 End Class
