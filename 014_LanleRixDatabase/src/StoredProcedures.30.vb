@@ -29,7 +29,7 @@ Partial Public Class StoredProcedures
       Dim TipoProceduraCorrente As TipoProcedura = TipoProcedura.SPChiamataChiudi
 
       Dim cmd As SqlCommand
-      Dim conn As SqlConnection
+      Dim conn As SqlConnection = Nothing
       Dim tran As SqlTransaction
       ' DataCorrente is taken once. The closure date, the modification date, the end of the work
       ' period and all log rows of this call therefore carry the same timestamp.
@@ -374,7 +374,7 @@ Partial Public Class StoredProcedures
 
                                        ' Campo TicketServerModifica
                                        Contatore += 1
-                                       ServerModifica = .GetString(1).Trim().ToUpper
+                                       ServerModifica = .GetString(Contatore).Trim().ToUpper
 
                                        ' Campo: AttivaLogChiamate
                                        Contatore += 1
@@ -1198,6 +1198,7 @@ Partial Public Class StoredProcedures
                                                                                                                         cmd.ExecuteNonQuery()
                                                                                                                      Catch ExCmd As Exception
                                                                                                                         NessunErrore = False
+                                                                                                                        Ritorno = -1
                                                                                                                         StringaErrore = "[" & TipoProceduraCorrente.ToString & " - " & Right("0000" & ProcessID.ToString, 4) & "] - " & ExCmd.Message
                                                                                                                         PipeSql.Send(StringaErrore.ToString)
                                                                                                                      End Try
@@ -1975,6 +1976,8 @@ Partial Public Class StoredProcedures
          ' Any exception reaching this handler ends with -1, whatever code had been set before.
          Ritorno = -1
 
+      Finally
+         If Not conn Is Nothing Then conn.Dispose()
       End Try
    End Sub
 End Class
