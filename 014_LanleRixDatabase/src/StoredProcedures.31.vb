@@ -1044,6 +1044,7 @@ Partial Public Class StoredProcedures
                                                                                                                                                             comandoLocale.ExecuteNonQuery()
                                                                                                                                                         Catch ex As Exception
                                                                                                                                                             SwOperazioneRiuscita = False
+                                                                                                                                                            Ritorno = -1
                                                                                                                                                             StringaErrore = "[" + ProceduraCorrente.ToString() + " - " + Right("0000" + versCorrente.ToString(), 4) + "] - " + ex.Message
                                                                                                                                                             pipe.Send(StringaErrore.ToString())
                                                                                                                                                         End Try
