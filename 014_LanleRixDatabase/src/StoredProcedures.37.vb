@@ -1031,7 +1031,7 @@ Partial Public Class StoredProcedures
                                                                                                                                 Else
                                                                                                                                     StringaSQL = FunzioniLogModifiche.StringaModificaChiamataData(SIDOrganizzazione, CType(SIDTipoChiamata, Guid), CType(AnnoRiferimento, Short), CType(NumeroChiamata, Integer),
                                                                                                                                         UltimoProgressivoModificaTmp, CodiceCampoModificatoInChiamata.CampoDataLavorazioneCorrente,
-                                                                                                                                        DataOdierna, DATA_DUMMY)
+                                                                                                                                        DataLavCorrTmp, DATA_DUMMY)
                                                                                                                                 End If
                                                                                                                                 ComT = New SqlClient.SqlCommand(StringaSQL, CnT)
                                                                                                                                 ComT.Transaction = Tran
