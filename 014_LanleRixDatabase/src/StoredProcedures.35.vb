@@ -875,7 +875,7 @@ Partial Public Class StoredProcedures
                                                                                                                                     TestoComando = FunzioniLogModifiche.StringaModificaChiamataData( _
                                                                                                                                                         SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, _
                                                                                                                                                         NumeroChiamata, CorrenteProgressivoModifica, CodiceCampoModificatoInChiamata.CampoDataLavorazioneCorrente, _
-                                                                                                                                                        TimeStampOperazione, DATA_DUMMY _
+                                                                                                                                                        CorrenteDataLavorazioneCorrente, DATA_DUMMY _
                                                                                                                                                     )
                                                                                                                                 End If
                                                                                                                                 Cmd = New SqlCommand(TestoComando, Connessione)
