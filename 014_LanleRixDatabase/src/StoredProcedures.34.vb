@@ -1081,8 +1081,8 @@ Partial Public Class StoredProcedures
 																																					' A log row and its field-change entry are written
 																																					' only when this is the call's first processing
 																																					' period and TicketServerModifica is this server. A
-																																					' different TicketServerModifica sets -94, which the
-																																					' mail step below replaces.
+																																					' different TicketServerModifica sets -94 and rolls
+																																					' everything back.
 																																					If DataPrimaLavorazione = AAA_Funzioni_Visual_Basic.DATA_DUMMY Then
 
 																																						strSql = " insert into StoricoChiamateLogModifiche"
@@ -1155,6 +1155,8 @@ Partial Public Class StoredProcedures
 																																					End If
 
 																																				Else
+
+																																					SwManager_Rollback = True
 
 																																					Ritorno = New SqlInt32(-94)
 
