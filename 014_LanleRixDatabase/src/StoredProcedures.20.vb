@@ -55,7 +55,7 @@ Partial Public Class StoredProcedures
         Dim StatoChiamataCalcolato As StatusChiamata
         Dim NumeroRecord As Integer = 0
         Dim Pipe As SqlPipe = SqlContext.Pipe
-        Dim MyConn As SqlConnection
+        Dim MyConn As SqlConnection = Nothing
         Dim MyTrans As SqlTransaction = Nothing
         Dim Comando As Data.SqlClient.SqlCommand = Nothing
         Dim Reader As SqlDataReader = Nothing
@@ -898,6 +898,8 @@ Partial Public Class StoredProcedures
             If Not Reader Is Nothing Then Reader.Close()
             If Not MyTrans Is Nothing Then MyTrans.Rollback()
 
+        Finally
+            If Not MyConn Is Nothing Then MyConn.Dispose()
         End Try
 
     End Sub
