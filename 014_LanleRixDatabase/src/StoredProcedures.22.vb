@@ -31,7 +31,7 @@ Partial Public Class StoredProcedures
         Dim TransazioneSql As SqlTransaction = Nothing
         Dim TipoProc As TipoProcedura = TipoProcedura.SPChiamataMiaApprova
         Dim ComandoSQL As SqlCommand
-        Dim ConnessioneDB As SqlConnection
+        Dim ConnessioneDB As SqlConnection = Nothing
         Dim DataOra As DateTime
         Dim HomeServer As String
         Dim WSQRitorno As Integer
@@ -782,6 +782,8 @@ Partial Public Class StoredProcedures
                 TransazioneSql.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not ConnessioneDB Is Nothing Then ConnessioneDB.Dispose()
         End Try
     End Sub
 End Class
