@@ -28,7 +28,7 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
     ' TipoProc names the procedure in every error message and is sent to LX001 as @I_P03.
     Dim TipoProc As TipoProcedura = TipoProcedura.SPChiamataMiaDisapprovaEChiudi
 
-    Dim Cn As SqlConnection
+    Dim Cn As SqlConnection = Nothing
 
     Dim Sql As String = ""
     Dim Cmd As SqlCommand = Nothing
@@ -1080,6 +1080,8 @@ Public Shared Sub SPChiamataMiaDisapprovaEChiudi(<Out()> ByRef Ritorno As SqlInt
         ' while opening the connection.
         If Tran IsNot Nothing Then Tran.Rollback()
         Ritorno = -1
+    Finally
+        If Not Cn Is Nothing Then Cn.Dispose()
     End Try
 End Sub
 
