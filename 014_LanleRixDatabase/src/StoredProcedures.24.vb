@@ -45,7 +45,7 @@ Partial Public Class StoredProcedures
         Dim TipoProceduraLocale As TipoProcedura = TipoProcedura.SPChiamataAssegnaNelMioGruppo
 
         Dim Cmd As SqlCommand
-        Dim Conn As SqlConnection
+        Dim Conn As SqlConnection = Nothing
         Dim DataLettura As DateTime
         Dim SQLServerInstance As String
         Dim Count As Integer
@@ -1840,6 +1840,8 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = System.Data.SqlTypes.SqlInt32.Zero - 1
+        Finally
+            If Not Conn Is Nothing Then Conn.Dispose()
         End Try
     End Sub
 
