@@ -26,7 +26,7 @@ Partial Public Class StoredProcedures
         Dim Tipo As TipoProcedura = TipoProcedura.SPChiamataAssegnaAMe
 
         Dim Cm As SqlCommand
-        Dim Cn As SqlConnection
+        Dim Cn As SqlConnection = Nothing
         '
         Dim Tran As SqlTransaction
         '
@@ -2029,6 +2029,8 @@ Partial Public Class StoredProcedures
 
             Ritorno = -1
 
+        Finally
+            If Not Cn Is Nothing Then Cn.Dispose()
         End Try
 
     End Sub
