@@ -27,7 +27,7 @@ Partial Public Class StoredProcedures
         Dim pCodice As TipoProcedura = TipoProcedura.SPChiamataMiaAssegnaAdAltroOperatoreNelMioGruppo
 
         Dim Comando As SqlCommand
-        Dim Connessione As SqlConnection
+        Dim Connessione As SqlConnection = Nothing
         Dim tran As SqlTransaction = Nothing
         Dim DataOperazione As DateTime
         Dim HomeServer As String = ""
@@ -1843,6 +1843,8 @@ Partial Public Class StoredProcedures
 
             Ritorno = -1
 
+        Finally
+            If Not Connessione Is Nothing Then Connessione.Dispose()
         End Try
 
     End Sub
