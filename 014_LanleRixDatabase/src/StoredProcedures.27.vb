@@ -17,7 +17,7 @@ Partial Public Class StoredProcedures
         'Dichiarazione variabili
         Dim NomeProcedura As TipoProcedura = TipoProcedura.SPChiamataAssegna
         Dim Cmd As SqlCommand = Nothing
-        Dim Cnn As SqlConnection
+        Dim Cnn As SqlConnection = Nothing
         Dim Trn As SqlTransaction
         Dim Rdr As SqlDataReader = Nothing
         Dim DataOdierna As Date
@@ -2391,6 +2391,8 @@ Partial Public Class StoredProcedures
             'Imposto il parametro di ritorno
             Ritorno = -1
 
+        Finally
+            If Not Cnn Is Nothing Then Cnn.Dispose()
         End Try
 
     End Sub
