@@ -82,7 +82,7 @@ Partial Public Class StoredProcedures
         Dim ParamGenericoV As SqlClient.SqlParameter
         Dim PipeSQL As SqlPipe = SqlContext.Pipe
         Dim sqlCmd As SqlClient.SqlCommand = Nothing
-        Dim sqlConn As SqlClient.SqlConnection
+        Dim sqlConn As SqlClient.SqlConnection = Nothing
         Dim sqlTrans As SqlClient.SqlTransaction
         Dim sqlReader As SqlClient.SqlDataReader = Nothing
         Dim Q1, Q2, Q3 As String
@@ -746,6 +746,8 @@ Partial Public Class StoredProcedures
             If sqlTrans Is Nothing = False Then sqlTrans.Rollback()
 
             Ritorno = -1
+        Finally
+            If Not sqlConn Is Nothing Then sqlConn.Dispose()
         End Try
 
 Uscita:
