@@ -33,7 +33,7 @@ Partial Public Class StoredProcedures
         ' Its ToString prefixes every error message, and its value is sent to LX001 as @I_P03.
         Dim TipoProcedura As TipoProcedura = TipoProcedura.SPChiamataRimuoviChiamataMiaDipendente
         Dim cm As SqlCommand
-        Dim cn As SqlConnection
+        Dim cn As SqlConnection = Nothing
         Dim DataJob As Date
         Dim NomeOrganizzazione As String
         Dim min As Integer
@@ -744,6 +744,8 @@ Partial Public Class StoredProcedures
                 tr.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not cn Is Nothing Then cn.Dispose()
         End Try
 
         '</CORPO STORED PROCEDURE>
