@@ -17,7 +17,7 @@ Partial Public Class StoredProcedures
         Dim AnnoRiferimentoDipendente As Short
         Dim ProceduraCorrente As TipoProcedura = TipoProcedura.SPChiamataMiaChiudi
         Dim comandoLocale As SqlCommand
-        Dim connessioneLocale As SqlConnection
+        Dim connessioneLocale As SqlConnection = Nothing
         Dim DataCorrente As DateTime
         Dim transazioneLocale As SqlTransaction
         Dim drLocale As SqlDataReader
@@ -1816,6 +1816,8 @@ Partial Public Class StoredProcedures
             ' ritorno con errore generico "-1": si e' verificato un errore di caricamento dei
             ' dati necessari sul database o i dati non sono coerenti
             Ritorno = -1
+        Finally
+            If Not connessioneLocale Is Nothing Then connessioneLocale.Dispose()
         End Try
 
     End Sub
