@@ -31,7 +31,7 @@ Partial Public Class StoredProcedures
         ' Ritorno = 6       RIMOZIONE CONDIVISIONE ESEGUITA CON SUCCESSO
         '***************************************************************************
 
-        Dim Conn As SqlConnection
+        Dim Conn As SqlConnection = Nothing
         Dim Comm As SqlCommand
         Dim Reader As SqlDataReader = Nothing
         Dim TS As SqlTransaction = Nothing
@@ -682,6 +682,8 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not Conn Is Nothing Then Conn.Dispose()
         End Try
 
     End Sub
