@@ -28,7 +28,7 @@ Partial Public Class StoredProcedures
         ' "0003".
         Dim LineaProgramma As Short = 0
 
-        Dim conn As SqlClient.SqlConnection
+        Dim conn As SqlClient.SqlConnection = Nothing
 
         Dim cmd As SqlClient.SqlCommand = Nothing
         Dim Transazione As SqlTransaction = Nothing
@@ -694,6 +694,8 @@ Partial Public Class StoredProcedures
                 Transazione.Rollback()
             End If
             Ritorno = -1%
+        Finally
+            If Not conn Is Nothing Then conn.Dispose()
         End Try
 
     End Sub
