@@ -38,7 +38,7 @@ Partial Public Class StoredProcedures
         Dim SwConsentiLavorazioneChiamateMultiplaTicket As Boolean
         Dim ProceduraCorrente As TipoProcedura = TipoProcedura.SPChiamataLavora
         Dim Cmd As SqlCommand
-        Dim Connessione As SqlConnection
+        Dim Connessione As SqlConnection = Nothing
         Dim SwConsentiLavorazioneChiamateMultiplaContratto As Boolean
         Dim TimeStampOperazione As Date
         Dim DurataLavorazione As TimeSpan
@@ -1052,6 +1052,8 @@ Partial Public Class StoredProcedures
                 Transazione.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not Connessione Is Nothing Then Connessione.Dispose()
         End Try
 
     End Sub
