@@ -42,7 +42,7 @@ Partial Public Class StoredProcedures
         Dim ChiamateSenzaFornitoreEContrattoConsentiLavorazioneChiamateMultipla As Boolean = False
         Dim TipoProceduraCorrente As TipoProcedura = TipoProcedura.SPChiamataMiaInserisciMinutiLavorati
         Dim MyCommand As SqlClient.SqlCommand
-        Dim MyConnection As SqlClient.SqlConnection
+        Dim MyConnection As SqlClient.SqlConnection = Nothing
         Dim ConsentiInserimentoManualeMinutiLavoratiMinutiMax As Short = 0
         Dim ConsentiInserimentoManualeMinutiLavorati As Boolean = False
         Dim Swt_ConsentiLavorazioneChiamateMultipla As Boolean = False
@@ -944,6 +944,8 @@ Partial Public Class StoredProcedures
                 NewTransaction.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not MyConnection Is Nothing Then MyConnection.Dispose()
         End Try
 ExitProcedure:
         Exit Sub
