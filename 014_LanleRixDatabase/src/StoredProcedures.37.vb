@@ -49,7 +49,7 @@ Partial Public Class StoredProcedures
         Dim Tran As SqlTransaction = Nothing
 
         Dim Ritorno2 As Integer = 2
-        Dim CnT As SqlConnection
+        Dim CnT As SqlConnection = Nothing
         Dim ComT As SqlCommand
         Dim RdrT As SqlClient.SqlDataReader
         Dim TipoProc As TipoProcedura = TipoProcedura.SPChiamataMiaLavora
@@ -1257,6 +1257,8 @@ Partial Public Class StoredProcedures
             End If
             Ritorno = MENO_UNO
 
+        Finally
+            If Not CnT Is Nothing Then CnT.Dispose()
         End Try
     End Sub
 End Class
