@@ -22,7 +22,7 @@ Partial Public Class StoredProcedures
 		ByVal SwPublic As SqlBoolean)
 
 		Dim Comando As SqlCommand
-		Dim Cnt As SqlConnection
+		Dim Cnt As SqlConnection = Nothing
 		Dim Trn As SqlTransaction = Nothing
 
 		Dim Param As SqlParameter
@@ -1694,6 +1694,8 @@ Partial Public Class StoredProcedures
 
 			Ritorno = -1
 
+		Finally
+			If Not Cnt Is Nothing Then Cnt.Dispose()
 		End Try
 
 	End Sub
