@@ -585,9 +585,10 @@ Partial Public Class StoredProcedures
                                                                     If DataChiusura = DATA_DUMMY Then
 
                                                                         ' A ticket whose supplier is GUID_NULLO is refused
-                                                                        ' here with -121, before any supplier or contract
-                                                                        ' lookup.
-                                                                        If SIDFornitoreTicketAttuale <> GUID_NULLO Then
+                                                                        ' here with -121, unless the organisation allows
+                                                                        ' suspending such tickets, before any supplier or
+                                                                        ' contract lookup.
+                                                                        If SIDFornitoreTicketAttuale <> GUID_NULLO Or ChiamateSenzaFornitoreEContrattoConsentiSospensioneChiamate = True Then
 
                                                                             ' A ticket that dbo.FNIsTicketActivelyDepending
                                                                             ' reports as depending is refused with -120.
@@ -1084,6 +1085,7 @@ Partial Public Class StoredProcedures
 
                                                                                                                                                                                 Catch ex As Exception
                                                                                                                                                                                     Errore = True
+                                                                                                                                                                                    Ritorno = -1
                                                                                                                                                                                     StringaErrore = "[" & TM.ToString & " - " & Right("0000" & IDLavorazione.ToString, 4) & "] - " & ex.Message
                                                                                                                                                                                     ContextConnection.Send(StringaErrore.ToString)
                                                                                                                                                                                 End Try
