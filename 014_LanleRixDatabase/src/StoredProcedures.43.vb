@@ -206,9 +206,10 @@ Partial Public Class StoredProcedures
             If Errore = False Then
                 '
                 Try
-                    ' Operations are read from the child nodes of the document's first child, so
-                    ' that node must be the list element. Each of its children is one operation.
-                    RootXML = docXML.FirstChild
+                    ' Operations are read from the child nodes of the document's root element, so an
+                    ' XML declaration or a comment in front of it is not taken as the list element.
+                    ' Each of its children is one operation.
+                    RootXML = docXML.DocumentElement
                 Catch ex As Exception
                     Errore = True
                     StringaErrore = ex.Message & " (" & TipoProc.ToString() & " - " _
@@ -951,6 +952,9 @@ Partial Public Class StoredProcedures
                                                                                             '
                                                                                             'Lettura delle goto dell'operazione
                                                                                             RigaXMLGoTo = RigaXMLOperazione.ChildNodes(0)
+                                                                                            If RigaXMLGoTo Is Nothing Then
+                                                                                                Continue For
+                                                                                            End If
                                                                                             For Each ColonnaXMLRigaGoTo As XmlNode In RigaXMLGoTo.ChildNodes
                                                                                                 ' Each jump element supplies a target row and up to
                                                                                                 ' three solution-type levels.
