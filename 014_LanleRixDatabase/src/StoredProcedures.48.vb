@@ -939,9 +939,6 @@ Partial Public Class StoredProcedures
                                                                                     For Each OperazioneGoTo_Letta As OperazioneGoTo In ListaOperazioniGoTo
                                                                                         If OperazioneGoTo_Letta.NumeroRiga = NumeroRigaGoTo Then
                                                                                             RigaEsistente = True
-                                                                                            If OperazioneGoTo_Letta.SwOperazioneConfermata = False Then
-                                                                                                OperazioneGoTo_Letta.ConfermaOperazione()
-                                                                                            End If
                                                                                         End If
                                                                                     Next
 
@@ -1051,6 +1048,7 @@ Partial Public Class StoredProcedures
                                                                             ' if operations 1 and 2 have follow-ups to 2 and 5,
                                                                             ' row 5 is never confirmed and the whole version is
                                                                             ' rolled back.
+                                                                            If uscita = False Then
                                                                             NumeroRigaGoToErrata = 0
 
                                                                             For Each OperazioneGoTo_Letta As OperazioneGoTo In ListaOperazioniGoTo
@@ -1068,6 +1066,7 @@ Partial Public Class StoredProcedures
                                                                                 '----------------------------------
                                                                                 uscita = True
                                                                                 Ritorno = -254
+                                                                            End If
                                                                             End If
 
                                                                             '--------------------------
