@@ -258,7 +258,7 @@ Partial Public Class StoredProcedures
                                                     ' already trimmed and upper-cased.
                                                     HomeServer = .GetString(1).Trim.ToUpper
                                                     x = x + 1
-                                                    lastLoginName = .GetString(1).Trim.ToUpper
+                                                    lastLoginName = .GetString(x).Trim.ToUpper
                                                     x = x + 1
                                                     ' Columns from index 3 onward are read by position,
                                                     ' so the order must match the select list above.
@@ -486,7 +486,7 @@ Partial Public Class StoredProcedures
                                                                                     myCmd.Transaction = mytran
                                                                                     ' Size -1 maps to nvarchar(max), which matches the
                                                                                     ' SqlFacet(MaxSize:=-1) on the input.
-                                                                                    myCmd.Parameters.Add("@NoteValutazione", SqlDbType.NVarChar, -1).Value = NoteValutazione.ToString
+                                                                                    myCmd.Parameters.Add("@NoteValutazione", SqlDbType.NVarChar, -1).Value = If(NoteValutazione.IsNull, "", NoteValutazione.Value)
                                                                                     i = 8
                                                                                     Try
                                                                                         myCmd.ExecuteNonQuery()
@@ -661,7 +661,7 @@ Partial Public Class StoredProcedures
 
                                                                                                 If Not ErroreApertura Then
                                                                                                     ' Inseriamo la modifica del testo delle note
-                                                                                                    strsql = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoNoteValutazione, "", NoteValutazione.ToString)
+                                                                                                    strsql = FunzioniLogModifiche.StringaModificaChiamataTesto(SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata, UltimoProgressivoModifica, CodiceCampoModificatoInChiamata.CampoNoteValutazione, "", If(NoteValutazione.IsNull, "", NoteValutazione.Value))
                                                                                                     myCmd = New SqlCommand(strsql, myConn)
                                                                                                     myCmd.Transaction = mytran
                                                                                                     i = 16
