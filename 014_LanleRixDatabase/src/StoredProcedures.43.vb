@@ -940,6 +940,7 @@ Partial Public Class StoredProcedures
                                                                                                 Comando.ExecuteNonQuery()
                                                                                             Catch ex As Exception
                                                                                                 Errore = True
+                                                                                                Ritorno = -1
                                                                                                 StringaErrore = ex.Message & " (" & TipoProc.ToString() & " - " _
                                                                                                                 & "0013" & ")"
                                                                                                 Pipe.Send(StringaErrore.ToString())
@@ -1072,6 +1073,7 @@ Partial Public Class StoredProcedures
                                                                                                     Comando.ExecuteNonQuery()
                                                                                                 Catch ex As Exception
                                                                                                     Errore = True
+                                                                                                    Ritorno = -1
                                                                                                     StringaErrore = ex.Message & " (" & TipoProc.ToString() & " - " _
                                                                                                                     & "0014" & ")"
                                                                                                     Pipe.Send(StringaErrore.ToString())
