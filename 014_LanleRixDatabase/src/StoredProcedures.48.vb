@@ -896,6 +896,7 @@ Partial Public Class StoredProcedures
                                                                                     cmd.ExecuteNonQuery()
                                                                                 Catch ex As Exception
                                                                                     uscita = True
+                                                                                    Ritorno = -1
                                                                                     StringaErrore = ex.Message & " (" & Me_TipoOperazione.ToString & " - 0010)"
                                                                                     pipe.Send(StringaErrore.ToString)
                                                                                 End Try
@@ -1022,6 +1023,7 @@ Partial Public Class StoredProcedures
                                                                                         cmd.ExecuteNonQuery()
                                                                                     Catch ex As Exception
                                                                                         uscita = True
+                                                                                        Ritorno = -1
                                                                                         StringaErrore = ex.Message & " (" & Me_TipoOperazione.ToString & " - 0011)"
                                                                                         pipe.Send(StringaErrore.ToString)
                                                                                     End Try
