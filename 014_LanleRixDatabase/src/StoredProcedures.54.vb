@@ -21,7 +21,7 @@ Partial Public Class StoredProcedures
         ' Lp marks the step being executed and is embedded in every error text. Each new step
         ' sets it before its command runs, so the text names the step that failed.
         Dim Lp As Int16 = 0
-        Dim Conn As SqlClient.SqlConnection
+        Dim Conn As SqlClient.SqlConnection = Nothing
         Dim Trans As SqlClient.SqlTransaction = Nothing
         Dim Pipe As SqlPipe = SqlContext.Pipe
         Dim Reader As SqlClient.SqlDataReader = Nothing
@@ -672,6 +672,10 @@ Partial Public Class StoredProcedures
                 Trans.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not Conn Is Nothing Then
+                Conn.Close()
+            End If
         End Try
 
     End Sub
