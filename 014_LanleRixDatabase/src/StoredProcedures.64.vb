@@ -37,7 +37,7 @@ Partial Public Class StoredProcedures
     Dim SQLTran As SqlTransaction
     Dim SQLStringValori As String
     Dim SQLCmd As SqlCommand = Nothing
-    Dim SQLCnn As SqlConnection
+    Dim SQLCnn As SqlConnection = Nothing
 
     Dim Data As Date
 
@@ -309,6 +309,8 @@ Partial Public Class StoredProcedures
       If Not SQLReader Is Nothing AndAlso Not SQLReader.IsClosed Then SQLReader.Close()
       If Not (SQLTran Is Nothing) Then SQLTran.Rollback()
       Ritorno = -1
+    Finally
+      If Not (SQLCnn Is Nothing) Then SQLCnn.Close()
     End Try
   End Sub
 
@@ -326,7 +328,7 @@ Partial Public Class StoredProcedures
     Dim SQLString As String
     Dim SQLTran As SqlTransaction
     Dim SQLCmd As SqlCommand = Nothing
-    Dim SQLCnn As SqlConnection
+    Dim SQLCnn As SqlConnection = Nothing
 
     Dim Data As Date
 
@@ -483,9 +485,8 @@ Partial Public Class StoredProcedures
                   ' Eliminazione record su ConfigurazioneMailPostaInviata
                   '-----------------------------------------------------------------------------------------------------------------
                   SQLString = "delete from ConfigurazioneMailPostaInviata"
-                  ' A value that matches no case leaves ClausolaWhere as Nothing. It concatenates
-                  ' as an empty string, so the delete then covers the whole table, just as Tutti
-                  ' does.
+                  ' A value that matches no case gets a where clause that matches no row, so
+                  ' nothing is deleted.
                   Select Case CByte(TipoMessaggiDaEliminare)
                     Case TipoMessaggioPostaInviata.TUTTI_I_MESSAGGI
                       ClausolaWhere = ""
@@ -497,6 +498,8 @@ Partial Public Class StoredProcedures
                       ' Trimming makes a blank error string count as no error. A NULL
                       ' StringaErrore makes the comparison unknown, so those rows are kept.
                       ClausolaWhere = " where SwMessaggioInviato = 0 and ltrim(rtrim(StringaErrore)) <> ''"
+                    Case Else
+                      ClausolaWhere = " where 1 = 0"
                   End Select
                   SQLString += ClausolaWhere
                   SQLCmd = New SqlCommand(SQLString, SQLCnn)
@@ -550,6 +553,8 @@ Partial Public Class StoredProcedures
       If Not SQLReader Is Nothing AndAlso Not SQLReader.IsClosed Then SQLReader.Close()
       If Not (SQLTran Is Nothing) Then SQLTran.Rollback()
       Ritorno = -1
+    Finally
+      If Not (SQLCnn Is Nothing) Then SQLCnn.Close()
     End Try
   End Sub
 
