@@ -23,7 +23,7 @@ Partial Public Class StoredProcedures
         Const ThisPrcName As TipoProcedura = TipoProcedura.SPTipoProblema1RimuoviFornitoreContrattoTipoPrioritàAutorizzato
 
         Dim cmd As SqlCommand
-        Dim sqlCnt As SqlConnection
+        Dim sqlCnt As SqlConnection = Nothing
         Dim DTEsecuzione As Date
         Dim Param1 As SqlParameter
         Dim Param2 As SqlParameter
@@ -699,6 +699,10 @@ Partial Public Class StoredProcedures
             ' Every unexpected exception reports -1. The detail is only in StringaErrore and
             ' in the message sent to the pipe.
             Ritorno = -1
+        Finally
+            If Not sqlCnt Is Nothing Then
+                sqlCnt.Close()
+            End If
         End Try
     End Sub
 
