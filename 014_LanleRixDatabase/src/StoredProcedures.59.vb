@@ -50,7 +50,7 @@ Partial Public Class StoredProcedures
         Dim TransazioneSQLExec As SqlClient.SqlTransaction = Nothing
         Dim TipoProcedura As TipoProcedura = TipoProcedura.SPTipoProblema2CreaOModifica
         Dim CMDSQLExec As SqlClient.SqlCommand = Nothing
-        Dim ConnessioneSQLExec As SqlClient.SqlConnection
+        Dim ConnessioneSQLExec As SqlClient.SqlConnection = Nothing
         Dim DataOraAttuale As Date
         Dim NomeCampo As String = ""
         Dim LP As Int16 = 0
@@ -1169,6 +1169,10 @@ Partial Public Class StoredProcedures
             ' example while opening the connection. In that case there is nothing to roll back.
             If Not IsNothing(TransazioneSQLExec) Then TransazioneSQLExec.Rollback()
             Ritorno = CodiciErrore.ERRORE_001_Errori_durante_l_esecuzione_del_comando
+        Finally
+            If Not ConnessioneSQLExec Is Nothing Then
+                ConnessioneSQLExec.Close()
+            End If
         End Try
     End Sub
 
