@@ -42,7 +42,7 @@ Partial Public Class StoredProcedures
         Dim Procedura As TipoProcedura = TipoProcedura.SPTipoProblema2RimuoviGruppoSupportoAutorizzatoAssegnazione
 
         Dim TComm As SqlCommand
-        Dim TConn As SqlConnection
+        Dim TConn As SqlConnection = Nothing
         Dim DataCorrente As Date
         Dim HomeServer As String
         Dim Param1, Param2, Param3 As SqlParameter
@@ -737,6 +737,10 @@ Partial Public Class StoredProcedures
             End If
 
             Ritorno = -1
+        Finally
+            If Not TConn Is Nothing Then
+                TConn.Close()
+            End If
         End Try
     End Sub
 
