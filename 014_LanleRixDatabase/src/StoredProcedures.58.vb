@@ -51,7 +51,7 @@ Partial Public Class StoredProcedures
         ' sent to LX001 as @I_P03.
         Dim TipoProc As TipoProcedura = TipoProcedura.SPTipoProblema1CreaOModifica
         Dim Errore As Boolean
-        Dim cn As SqlClient.SqlConnection, cm As SqlClient.SqlCommand = Nothing, rd As SqlClient.SqlDataReader = Nothing, prm As SqlClient.SqlParameter
+        Dim cn As SqlClient.SqlConnection = Nothing, cm As SqlClient.SqlCommand = Nothing, rd As SqlClient.SqlDataReader = Nothing, prm As SqlClient.SqlParameter
         Dim tr As SqlClient.SqlTransaction
 
         Dim token As String
@@ -1043,6 +1043,8 @@ Partial Public Class StoredProcedures
             ' message text tells the two apart.
             Ritorno = -1
 
+        Finally
+            If Not cn Is Nothing Then cn.Close()
         End Try
 
     End Sub
