@@ -66,7 +66,7 @@ Partial Public Class StoredProcedures
         Const ThisPrc As TipoProcedura = TipoProcedura.SPTipoProblema3CreaOModifica
 
         Dim Cmd As SqlCommand
-        Dim Dbc As SqlConnection
+        Dim Dbc As SqlConnection = Nothing
         Dim dt As DateTime
         Dim strSql As String
         Dim intRetVal As Integer
@@ -2026,6 +2026,8 @@ Partial Public Class StoredProcedures
             ' NullReferenceException of its own.
             If Not tr Is Nothing Then tr.Rollback()
             Ritorno = -1
+        Finally
+            If Not Dbc Is Nothing Then Dbc.Close()
         End Try
     End Sub
 End Class
