@@ -349,6 +349,8 @@ Partial Public Class UserDefinedFunctions
             autorizzato = False
         End If
 
+        ConnessioneSQL.Close()
+
         Return autorizzato
 
     End Function
@@ -487,6 +489,8 @@ Partial Public Class UserDefinedFunctions
 
         End If
 
+        ConnessioneSQL.Close()
+
         Return autorizzato
 
     End Function
@@ -605,6 +609,8 @@ Partial Public Class UserDefinedFunctions
             disapprovato = False
         End If
 
+        ConnessioneSQL.Close()
+
         Return disapprovato
 
     End Function
@@ -713,6 +719,8 @@ Partial Public Class UserDefinedFunctions
             ret = False
         End If
 
+        ConnessioneSQL.Close()
+
         Return ret
 
     End Function
@@ -819,6 +827,8 @@ Partial Public Class UserDefinedFunctions
 
         End If
 
+        ConnessioneSQL.Close()
+
         Return ret
 
     End Function
@@ -914,6 +924,8 @@ Partial Public Class UserDefinedFunctions
             End With
         End If
 
+        ConnessioneSQL.Close()
+
         Return ret
 
     End Function
@@ -1003,6 +1015,8 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+
+        ConnessioneSQL.Close()
 
         Return ret
 
@@ -1098,6 +1112,8 @@ Partial Public Class UserDefinedFunctions
             End With
         End If
 
+        ConnessioneSQL.Close()
+
         Return ret
 
     End Function
@@ -1192,6 +1208,8 @@ Partial Public Class UserDefinedFunctions
                 .Close()
             End With
         End If
+
+        ConnessioneSQL.Close()
 
         Return ret
 
