@@ -106,7 +106,7 @@ Partial Public Class UserDefinedFunctions
             objDbReaderHardware = objSQLComando.ExecuteReader
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objDbReaderHardware
@@ -178,7 +178,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -188,7 +188,7 @@ Partial Public Class UserDefinedFunctions
                         ' A NULL ProgressivoModifica throws here. The catch keeps the result at 0.
                         objLastChange = .GetInt32(0)
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -232,7 +232,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -241,7 +241,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objLastMove = .GetDateTime(0)
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -287,7 +287,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -298,7 +298,7 @@ Partial Public Class UserDefinedFunctions
                         ' throws. The catch leaves the default array in place.
                         objOperatore = CType(.GetValue(0), Byte())
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -341,7 +341,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -350,7 +350,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objLastMove = .GetDateTime(0)
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -393,7 +393,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -402,7 +402,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objOperatore = CType(.GetValue(0), Byte())
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -445,7 +445,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -454,7 +454,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objLastMove = .GetDateTime(0)
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -496,7 +496,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -505,7 +505,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objOperatore = CType(.GetValue(0), Byte())
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -548,7 +548,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -557,7 +557,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objLastMove = .GetDateTime(0)
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
@@ -599,7 +599,7 @@ Partial Public Class UserDefinedFunctions
             objSQLDbReader = objSQLComando.ExecuteReader()
         Catch ex As Exception
             errore = True
-            objPipe.Send(ex.Message)
+            If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
         End Try
         If errore = False Then
             With objSQLDbReader
@@ -608,7 +608,7 @@ Partial Public Class UserDefinedFunctions
                     Try
                         objOperatore = CType(.GetValue(0), Byte())
                     Catch ex As Exception
-                        objPipe.Send(ex.Message)
+                        If objPipe IsNot Nothing Then objPipe.Send(ex.Message)
                     End Try
                 End If
                 .Close()
