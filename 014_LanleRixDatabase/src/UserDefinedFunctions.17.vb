@@ -756,7 +756,7 @@ Partial Public Class UserDefinedFunctions
             ' On a failed query, the error text is sent through the pipe and the function returns
             ' 0, the same value as no open tickets.
             Errore = True
-            Pipe.Send(ex.Message)
+            If Pipe IsNot Nothing Then Pipe.Send(ex.Message)
         End Try
 
         If Not Errore Then
