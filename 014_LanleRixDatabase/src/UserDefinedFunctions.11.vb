@@ -557,6 +557,7 @@ Partial Public Class UserDefinedFunctions
                                                                     If lDataOraIntervento < lDataOraCorrente Then
                                                                         lDataOraIntervento = lOraInizioPeriodo
                                                                         lDataOraCorrente = lDataOraIntervento
+                                                                        lNWeek = 0
                                                                     End If
                                                                     ' If the call was opened before the period, counting
                                                                     ' starts at the period start. If it was opened
