@@ -477,6 +477,7 @@ Public Shared Function FNDateResponseLimit(ByVal SIDOrganizzazione As SqlGuid, _
                                                                 If DataScadenzaEffettiva < DataOrarioDiCalcolo Then
                                                                     DataScadenzaEffettiva = OraInizio
                                                                     DataOrarioDiCalcolo = DataScadenzaEffettiva
+                                                                    Contatore = 0
                                                                 End If
 
                                                                 ' If the start instant is before the window opens,
