@@ -617,6 +617,7 @@ Partial Public Class UserDefinedFunctions
                                                                     If DataInProcessazione < DataRitornata Then
                                                                         DataInProcessazione = InizioLavorazione
                                                                         DataRitornata = DataInProcessazione
+                                                                        SettimaneTrascorse = 0
                                                                     End If
                                                                     If DataInProcessazione < InizioLavorazione Then
                                                                         DataInProcessazione = InizioLavorazione
