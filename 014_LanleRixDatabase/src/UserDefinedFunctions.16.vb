@@ -541,6 +541,7 @@ Partial Public Class UserDefinedFunctions
                                                                     If DataPeriodoCorrente < NextMatchingDataTime Then
                                                                         DataPeriodoCorrente = OraInizio
                                                                         NextMatchingDataTime = DataPeriodoCorrente
+                                                                        NumeroSettimana = 0
                                                                     End If
 
                                                                     ' An opening before the period start is moved up to
