@@ -209,6 +209,7 @@ Partial Public Class UserDefinedFunctions
                                     ErroreLocale = True
                                 End Try
 
+                                If Not ErroreLocale Then
                                 With RdrLocale
                                     If .HasRows Then
                                         Cnt = 0
@@ -249,6 +250,7 @@ Partial Public Class UserDefinedFunctions
                                         .Close()
                                     End If
                                 End With
+                                End If
                             End If
 
                             ' If the flag is still set here, the ticket counts as suspended with
