@@ -206,8 +206,8 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns SIDFlag1ServizioEnterprise from SEGruppiDiServiziServiziEnterprise for the
         ' enterprise service a ticket refers to. Workstation and hardware tickets, tickets with no
-        ' object, a missing ticket and a failed query give GUID_NULLO. Ticket lookup follows
-        ' FNTicketObjectFlag3Postazione.
+        ' object and a missing ticket give GUID_NULLO; a failed query raises an error. Ticket
+        ' lookup follows FNTicketObjectFlag3Postazione.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -244,6 +244,7 @@ Partial Public Class UserDefinedFunctions
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -296,6 +297,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -315,7 +317,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Nothing
                         '
                     Else
-                        ' A failed second query leaves SIDRitorno at GUID_NULLO.
+                        ' Not reached: a failed second query raises an error.
                         Exit Select
                     End If
 
@@ -398,6 +400,7 @@ Partial Public Class UserDefinedFunctions
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -410,7 +413,7 @@ Partial Public Class UserDefinedFunctions
                     '
                 End If
                 ' Must close before the next command on the context connection, or the second
-                ' query fails into Errore.
+                ' query fails and raises an error.
                 .Close()
                 '
             End With
@@ -447,6 +450,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -547,6 +551,7 @@ Partial Public Class UserDefinedFunctions
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -559,7 +564,7 @@ Partial Public Class UserDefinedFunctions
                     '
                 End If
                 ' Must close before the next command on the context connection, or the second
-                ' query fails into Errore.
+                ' query fails and raises an error.
                 .Close()
                 '
             End With
@@ -596,6 +601,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -662,8 +668,8 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns the SIDContratto of whatever the ticket refers to: the enterprise service, the
         ' workstation or the hardware item, each read from its own table. Tickets with no object,
-        ' a missing ticket, a missing linked row and a failed service or workstation query give
-        ' GUID_NULLO; a failed ticket or hardware query raises an error.
+        ' a missing ticket and a missing linked row give GUID_NULLO; a failed query raises an
+        ' error.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -750,6 +756,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -800,6 +807,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -904,7 +912,7 @@ Partial Public Class UserDefinedFunctions
         Dim Comando As SqlClient.SqlCommand = Nothing
         ' Returns the SIDFornitoreSupporto of whatever the ticket refers to: the enterprise
         ' service, the workstation or the hardware item. Tickets with no object, a missing ticket,
-        ' a missing linked row and a failed query give GUID_NULLO.
+        ' and a missing linked row give GUID_NULLO; a failed query raises an error.
         Dim Connessione As SqlClient.SqlConnection
         Dim Reader As SqlClient.SqlDataReader = Nothing
         Dim StringaComando As String = ""
@@ -941,6 +949,7 @@ Partial Public Class UserDefinedFunctions
             Reader = Comando.ExecuteReader()
         Catch E1 As Exception
             Errore = True
+            Throw
         End Try
         '
         If Not Errore Then
@@ -990,6 +999,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -1041,6 +1051,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
@@ -1091,6 +1102,7 @@ Partial Public Class UserDefinedFunctions
                         Reader = Comando.ExecuteReader()
                     Catch E1 As Exception
                         Errore = True
+                        Throw
                     End Try
                     '
                     If Not Errore Then
