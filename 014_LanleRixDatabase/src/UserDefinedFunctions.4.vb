@@ -11,9 +11,9 @@ Partial Public Class UserDefinedFunctions
 	''' <summary>
 	''' Returns SIDCentroSubSubCosto of the object the ticket refers to. The source table is chosen
 	''' by the ticket's TipoOggetto: enterprise-service group, workstation or hardware. The result
-	''' is GUID_NULLO, never SQL NULL, when the ticket is missing, its type has no branch, the
-	''' object row is missing or a query fails. DataAccessKind.Read is required so the function may
-	''' query through the context connection.
+	''' is GUID_NULLO, never SQL NULL, when the ticket is missing, its type has no branch or the
+	''' object row is missing; a failed query raises an error. DataAccessKind.Read is required so
+	''' the function may query through the context connection.
 	''' </summary>
 	<SqlFunction(DataAccess:=DataAccessKind.Read)> _
 	Public Shared Function FNTicketObjectCentroSubSubCosto( _
@@ -52,12 +52,12 @@ Partial Public Class UserDefinedFunctions
 		Cmd.Parameters.AddWithValue("@SIDTipoChiamata", SIDTipoChiamata)
 		Cmd.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento)
 		Cmd.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata)
-		' A failed query is not raised to the caller. It only sets TrovatoErrore, which skips
-		' every later step and leaves GUID_NULLO as the result.
+		' A failed query sets TrovatoErrore and is raised to the caller.
 		Try
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -109,6 +109,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -147,6 +148,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -185,6 +187,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -252,6 +255,7 @@ Partial Public Class UserDefinedFunctions
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -302,6 +306,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -366,6 +371,7 @@ Partial Public Class UserDefinedFunctions
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -410,6 +416,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -474,6 +481,7 @@ Partial Public Class UserDefinedFunctions
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -517,6 +525,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -582,6 +591,7 @@ Partial Public Class UserDefinedFunctions
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -628,6 +638,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
@@ -697,6 +708,7 @@ Partial Public Class UserDefinedFunctions
 			Reader = Cmd.ExecuteReader()
 		Catch ex As Exception
 			TrovatoErrore = True
+			Throw
 		End Try
 
 		If Not TrovatoErrore Then
@@ -738,6 +750,7 @@ Partial Public Class UserDefinedFunctions
 
 					Catch ex As Exception
 						TrovatoErrore = True
+						Throw
 					End Try
 
 					If Not TrovatoErrore Then
