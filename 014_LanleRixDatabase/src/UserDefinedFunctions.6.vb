@@ -9,9 +9,9 @@ Partial Public Class UserDefinedFunctions
 	''' <summary>
 	''' Returns the coverage (SIDCopertura) of the item a ticket concerns. The ticket is keyed by
 	''' organization, ticket type, year and number. The result is GUID_NULLO when the ticket is
-	''' missing, its object type is not handled below, the item row is missing, or either query
-	''' fails. DataAccessKind.Read is required for the context connection to be allowed to run
-	''' queries.
+	''' missing, its object type is not handled below or the item row is missing; a failed query
+	''' raises an error. DataAccessKind.Read is required for the context connection to be allowed
+	''' to run queries.
 	''' </summary>
 	<SqlFunction(DataAccess:=DataAccessKind.Read)> _
 	Public Shared Function FNTicketObjectTipoCopertura(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As SqlTypes.SqlGuid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -25,8 +25,7 @@ Partial Public Class UserDefinedFunctions
 		Dim drLetturaSQL As SqlDataReader = Nothing
 		Dim strSQL As String = ""
 
-		' Set when a query fails. Every later step checks it, so a failure anywhere ends with
-		' GUID_NULLO rather than raising to the caller.
+		' Set when a query fails, just before the error is raised to the caller.
 		Dim boErrore As Boolean = False
 		' Stays at this value when no ticket row is found, so the Select Case below matches no
 		' branch.
@@ -52,12 +51,12 @@ Partial Public Class UserDefinedFunctions
 		cmdLetturaSql.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento)
 		cmdLetturaSql.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata)
 
-		' Any exception is caught and only recorded in boErrore. The caller never sees why the
-		' lookup failed.
+		' Any exception is recorded in boErrore and raised to the caller.
 		Try
 			drLetturaSQL = cmdLetturaSql.ExecuteReader
 		Catch ex As Exception
 			boErrore = True
+			Throw
 		End Try
 		If boErrore = False Then
 			With drLetturaSQL
@@ -102,6 +101,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					' On failure the read is skipped. drLetturaSQL is Nothing here, so touching it
 					' would raise.
@@ -140,6 +140,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -174,6 +175,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -190,8 +192,7 @@ Partial Public Class UserDefinedFunctions
 
 		End If
 
-		' This is reached on both the success and the caught-failure paths. An exception raised
-		' outside the Try blocks skips it.
+		' This is reached on the success path. An exception, a failed query included, skips it.
 		cnContesto.Close()
 
 		' The Guid widens implicitly to SqlGuid, so this function returns GUID_NULLO instead of
@@ -203,7 +204,7 @@ Partial Public Class UserDefinedFunctions
 	''' <summary>
 	''' Same steps and rules as FNTicketObjectTipoCopertura, but this returns SIDPriorità from the
 	''' matched service, workstation or hardware row. The result is GUID_NULLO on a missing ticket,
-	''' an unhandled type, a missing item or a failed query.
+	''' an unhandled type or a missing item; a failed query raises an error.
 	''' </summary>
 	<SqlFunction(DataAccess:=DataAccessKind.Read)> _
 	Public Shared Function FNTicketObjectTipoPriorità(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As SqlTypes.SqlGuid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -240,6 +241,7 @@ Partial Public Class UserDefinedFunctions
 			drLetturaSQL = cmdLetturaSql.ExecuteReader
 		Catch ex As Exception
 			boErrore = True
+			Throw
 		End Try
 		If boErrore = False Then
 			With drLetturaSQL
@@ -278,6 +280,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -311,6 +314,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -343,6 +347,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -367,7 +372,7 @@ Partial Public Class UserDefinedFunctions
 
 	''' <summary>
 	''' Same steps and rules as FNTicketObjectTipoCopertura, but this returns SIDGruppoSupporto.
-	''' Empty results and caught failures give GUID_NULLO.
+	''' Empty results give GUID_NULLO; a failed query raises an error.
 	''' </summary>
 	<SqlFunction(DataAccess:=DataAccessKind.Read)> _
 	Public Shared Function FNTicketObjectGruppoSupporto(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As SqlTypes.SqlGuid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -404,6 +409,7 @@ Partial Public Class UserDefinedFunctions
 			drLetturaSQL = cmdLetturaSql.ExecuteReader
 		Catch ex As Exception
 			boErrore = True
+			Throw
 		End Try
 		If boErrore = False Then
 			With drLetturaSQL
@@ -442,6 +448,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -475,6 +482,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -507,6 +515,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -531,8 +540,8 @@ Partial Public Class UserDefinedFunctions
 
 	''' <summary>
 	''' Same steps and rules as FNTicketObjectTipoCopertura, but this returns the
-	''' SIDTipoGruppoSupporto1 column of the matched item. Empty results and caught failures give
-	''' GUID_NULLO.
+	''' SIDTipoGruppoSupporto1 column of the matched item. Empty results give GUID_NULLO; a failed
+	''' query raises an error.
 	''' </summary>
 	<SqlFunction(DataAccess:=DataAccessKind.Read)> _
 	Public Shared Function FNTicketObjectTipoGruppoSupporto1(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As SqlTypes.SqlGuid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -569,6 +578,7 @@ Partial Public Class UserDefinedFunctions
 			drLetturaSQL = cmdLetturaSql.ExecuteReader
 		Catch ex As Exception
 			boErrore = True
+			Throw
 		End Try
 		If boErrore = False Then
 			With drLetturaSQL
@@ -607,6 +617,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -640,6 +651,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
@@ -672,6 +684,7 @@ Partial Public Class UserDefinedFunctions
 						drLetturaSQL = cmdLetturaSql.ExecuteReader
 					Catch ex As Exception
 						boErrore = True
+						Throw
 					End Try
 					If boErrore = True Then Exit Select
 
