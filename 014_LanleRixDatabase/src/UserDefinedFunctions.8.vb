@@ -8,9 +8,9 @@ Partial Public Class UserDefinedFunctions
     ''' <summary>
     ''' Returns the room of the ticket's object. For a workstation this is its own SIDRoom. For
     ''' a hardware item it is the SIDRoom of the workstation the item is assigned to. A ticket
-    ''' is identified by organization, ticket type, year and number. Enterprise services,
-    ''' unknown tickets and failed queries return the empty identifier. DataAccessKind.Read is
-    ''' what lets the function read tables through the context connection.
+    ''' is identified by organization, ticket type, year and number. Enterprise services and
+    ''' unknown tickets return the empty identifier; a failed query raises an error.
+    ''' DataAccessKind.Read is what lets the function read tables through the context connection.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectPositionRoom(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -45,13 +45,14 @@ Partial Public Class UserDefinedFunctions
         ' This first query only tells which kind of object the ticket is about. The branch
         ' chosen below decides which table is joined next.
         AggiungiParametriChiamata(Comando, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
-        ' A failed query is not rethrown. The flag skips the remaining lookups and the caller
-        ' gets the empty identifier, the same value as "nothing applies".
+        ' A failed query sets the flag and is rethrown, so the caller never takes it for the
+        ' empty identifier of "nothing applies".
         Try
             Reader = Comando.ExecuteReader
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -101,6 +102,7 @@ Partial Public Class UserDefinedFunctions
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     ' Jumps past the Select so the connection is still closed. The result is
                     ' the same as the If Not used in the hardware case.
@@ -139,6 +141,7 @@ Partial Public Class UserDefinedFunctions
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If Not AnErrorOccurred Then
                         With Reader
@@ -160,8 +163,7 @@ EndFunction:
         Connessione.Close()
 
         ' The Guid widens to SqlGuid here, so this function never returns SQL NULL. A missing
-        ' ticket, an object type with no room and a failed query all return the empty
-        ' identifier.
+        ' ticket and an object type with no room return the empty identifier.
         Return Risultato
 
 
@@ -170,8 +172,8 @@ EndFunction:
     ''' <summary>
     ''' Returns the site of the ticket's object, following the same paths as
     ''' FNTicketObjectPositionRoom but reading SIDSito. For example, a ticket about hardware
-    ''' assigned to workstation P returns P's SIDSito. Enterprise services, unknown tickets and
-    ''' failed queries return the empty identifier.
+    ''' assigned to workstation P returns P's SIDSito. Enterprise services and unknown tickets
+    ''' return the empty identifier; a failed query raises an error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectPositionSito(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -207,6 +209,7 @@ EndFunction:
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -244,6 +247,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If AnErrorOccurred Then GoTo EndFunction
                     With Reader
@@ -277,6 +281,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If Not AnErrorOccurred Then
                         With Reader
@@ -305,7 +310,7 @@ EndFunction:
     ''' <summary>
     ''' Returns the service group linked to the ticket's enterprise service. Workstations and
     ''' hardware have no service group here, so they return the empty identifier, as do unknown
-    ''' tickets and failed queries.
+    ''' tickets; a failed query raises an error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectGruppoDiServizi(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -341,6 +346,7 @@ EndFunction:
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -375,6 +381,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If AnErrorOccurred Then GoTo EndFunction
                     With Reader
@@ -408,8 +415,8 @@ EndFunction:
 
     ''' <summary>
     ''' Returns the hardware model of the ticket's hardware item, read straight from the
-    ''' Hardware row with no workstation involved. Every other object type, an unknown ticket
-    ''' and a failed query return the empty identifier.
+    ''' Hardware row with no workstation involved. Every other object type and an unknown ticket
+    ''' return the empty identifier; a failed query raises an error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectModelloHardware(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -445,6 +452,7 @@ EndFunction:
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -486,6 +494,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If Not AnErrorOccurred Then
                         With Reader
@@ -513,7 +522,8 @@ EndFunction:
 
     ''' <summary>
     ''' Returns the manufacturer of the ticket's hardware item, from the Hardware row. Other
-    ''' object types, unknown tickets and failed queries return the empty identifier.
+    ''' object types and unknown tickets return the empty identifier; a failed query raises an
+    ''' error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectProduttoreHardware(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -549,6 +559,7 @@ EndFunction:
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -591,6 +602,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If Not AnErrorOccurred Then
                         With Reader
@@ -618,7 +630,8 @@ EndFunction:
 
     ''' <summary>
     ''' Returns the hardware type of the ticket's hardware item, from the Hardware row. Other
-    ''' object types, unknown tickets and failed queries return the empty identifier.
+    ''' object types and unknown tickets return the empty identifier; a failed query raises an
+    ''' error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectTipoHardware(ByVal SIDOrganizzazione As SqlTypes.SqlGuid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As SqlTypes.SqlInt16, ByVal NumeroChiamata As SqlTypes.SqlInt32) As SqlTypes.SqlGuid
@@ -654,6 +667,7 @@ EndFunction:
         Catch ex As Exception
             errore = ex
             AnErrorOccurred = True
+            Throw
         End Try
         If Not AnErrorOccurred Then
             With Reader
@@ -695,6 +709,7 @@ EndFunction:
                     Catch ex As Exception
                         errore = ex
                         AnErrorOccurred = True
+                        Throw
                     End Try
                     If Not AnErrorOccurred Then
                         With Reader
