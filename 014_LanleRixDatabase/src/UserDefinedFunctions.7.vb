@@ -27,7 +27,8 @@ Partial Public Class UserDefinedFunctions
 
         ' Returns the second-level support group type of the ticket's object, read from the
         ' enterprise service's group row, the workstation or the hardware item. A missing ticket,
-        ' an unhandled object type, a failed query or a missing join row all give GUID_NULLO.
+        ' an unhandled object type or a missing join row give GUID_NULLO; a failed query raises
+        ' an error.
         Dim CMD As SqlClient.SqlCommand = Nothing
         Dim DR As SqlClient.SqlDataReader = Nothing
         Dim StrSQL As String = ""
@@ -35,8 +36,8 @@ Partial Public Class UserDefinedFunctions
         '---------------------
         Dim ErrCatturato As Boolean = False
 
-        ' Stays at this default when the ticket row is missing or the first query fails, so none
-        ' of the branches below match.
+        ' Stays at this default when the ticket row is missing, so none of the branches below
+        ' match.
         Dim TipoOggetto As TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         Dim SIDOggetto As Guid = GUID_NULLO
         '---------------------
@@ -52,6 +53,7 @@ Partial Public Class UserDefinedFunctions
         ' The context connection runs inside the calling session and allows only one open reader
         ' at a time. That is why every reader is closed before the next command runs.
         SQLconnection1.Open()
+        Try
 
         '======================================================
         'SELEZIONE TIPO OGGETTO E ID OGGETTO CESRCATO     
@@ -70,14 +72,13 @@ Partial Public Class UserDefinedFunctions
         CMD.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento)
         CMD.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata)
         Try
-            ' Errors are swallowed here. The flag skips the rest and the function returns
-            ' GUID_NULLO instead of raising.
+            ' Errors are raised to the caller, never returned as GUID_NULLO.
             DR = CMD.ExecuteReader()
         Catch Err As System.Exception
             ErrCatturato = True
+            Throw
         End Try
 
-        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -118,6 +119,7 @@ Partial Public Class UserDefinedFunctions
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 ' Jumping to SR_FINE still passes through the connection Close.
                 If (ErrCatturato = True) Then GoTo SR_FINE
@@ -154,6 +156,7 @@ Partial Public Class UserDefinedFunctions
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = True) Then GoTo SR_FINE
                 With DR
@@ -187,6 +190,7 @@ Partial Public Class UserDefinedFunctions
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 ' Same effect as the GoTo in the other branches: on error the reader is never used
                 ' and control falls through to SR_FINE.
@@ -213,8 +217,8 @@ SR_FINE:
             SQLconnection1.Close()
         End Try
 
-        ' GUID_NULLO is returned as a value, not as SQL NULL. Callers cannot tell "not found",
-        ' "query failed" and "no group" apart.
+        ' GUID_NULLO is returned as a value, not as SQL NULL. Callers cannot tell "not found"
+        ' and "no group" apart; a failed query raises an error.
         Return CType(SIDGruppoSupporto2, SqlGuid)
 
     End Function
@@ -246,8 +250,7 @@ SR_FINE:
         '---------------------
         Dim ErrCatturato As Boolean = False
 
-        ' Stays at this default when the ticket row is missing or the query fails, so the result
-        ' is GUID_NULLO.
+        ' Stays at this default when the ticket row is missing, so the result is GUID_NULLO.
         Dim TipoOggetto As TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
         Dim SIDOggetto As Guid = GUID_NULLO
         '---------------------
@@ -262,6 +265,7 @@ SR_FINE:
         SQLConnection1 = New SqlConnection("context connection=true")
         SQLconnection1.Open()
 
+        Try
         '======================================================
         'SELEZIONE TIPO OGGETTO E ID OGGETTO CESRCATO     
         StrSQL = "select TipoOggetto, SIDOggetto"
@@ -282,9 +286,9 @@ SR_FINE:
             DR = CMD.ExecuteReader()
         Catch Err As System.Exception
             ErrCatturato = True
+            Throw
         End Try
 
-        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -324,6 +328,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = True) Then GoTo SR_FINE
                 With DR
@@ -363,6 +368,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = False) Then
                     With DR
@@ -430,6 +436,7 @@ SR_FINE:
         SQLconnection1.Open()
 
         '======================================================
+        Try
         'SELEZIONE TIPO OGGETTO E ID OGGETTO CESRCATO     
         StrSQL = "select TipoOggetto, SIDOggetto"
         StrSQL &= " from StoricoChiamate"
@@ -447,9 +454,9 @@ SR_FINE:
             DR = CMD.ExecuteReader()
         Catch Err As System.Exception
             ErrCatturato = True
+            Throw
         End Try
 
-        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -486,6 +493,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = True) Then GoTo SR_FINE
                 With DR
@@ -526,6 +534,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = False) Then
                     With DR
@@ -594,6 +603,7 @@ SR_FINE:
 
         '======================================================
         'SELEZIONE TIPO OGGETTO E ID OGGETTO CESRCATO     
+        Try
         StrSQL = "select TipoOggetto, SIDOggetto"
         StrSQL &= " from StoricoChiamate"
         StrSQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -610,9 +620,9 @@ SR_FINE:
             DR = CMD.ExecuteReader()
         Catch Err As System.Exception
             ErrCatturato = True
+            Throw
         End Try
 
-        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -649,6 +659,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = True) Then GoTo SR_FINE
                 With DR
@@ -688,6 +699,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = False) Then
                     With DR
@@ -758,6 +770,7 @@ SR_FINE:
         '======================================================
         'SELEZIONE TIPO OGGETTO E ID OGGETTO CESRCATO     
         StrSQL = "select TipoOggetto, SIDOggetto"
+        Try
         StrSQL &= " from StoricoChiamate"
         StrSQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
         StrSQL &= "   and SIDTipoChiamata = @SIDTipoChiamata"
@@ -773,9 +786,9 @@ SR_FINE:
             DR = CMD.ExecuteReader()
         Catch Err As System.Exception
             ErrCatturato = True
+            Throw
         End Try
 
-        Try
         If (ErrCatturato = False) Then
             With DR
                 If (.HasRows = True) Then
@@ -820,6 +833,7 @@ SR_FINE:
                     DR = CMD.ExecuteReader()
                 Catch Err As System.Exception
                     ErrCatturato = True
+                    Throw
                 End Try
                 If (ErrCatturato = False) Then
                     With DR
@@ -842,8 +856,8 @@ SR_FINE:
             SQLconnection1.Close()
         End Try
 
-        ' As in the other functions, every failure or missing row comes back as GUID_NULLO, not
-        ' SQL NULL.
+        ' As in the other functions, every missing row comes back as GUID_NULLO, not SQL NULL,
+        ' and a failed query raises an error.
         Return CType(SIDPosizionePostazione, SqlGuid)
 
     End Function
