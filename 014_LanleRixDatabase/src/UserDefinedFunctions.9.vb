@@ -14,7 +14,7 @@ Partial Public Class UserDefinedFunctions
     ''' <summary>
     ''' Returns the workstation type of the ticket's linked object when that object is a
     ''' workstation. In every other case it returns GUID_NULLO: another object kind, no linked
-    ''' object, no matching ticket, or a failed query.
+    ''' object or no matching ticket. A failed query raises an error.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> Public Shared Function FNTicketObjectTipoPostazione(ByVal SIDOrganizzazione As SqlGuid, ByVal SIDTipoChiamata As Guid, ByVal AnnoRiferimento As SqlInt16, ByVal NumeroChiamata As SqlInt32) As SqlGuid
 
@@ -53,12 +53,12 @@ Partial Public Class UserDefinedFunctions
         cmdTemp.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata)
 
         Try
-            ' A failing query is not passed on to the caller. The function goes on and returns its
-            ' default value.
+            ' A failing query is passed on to the caller.
             rdrData = cmdTemp.ExecuteReader
         Catch exc As Exception
 
             Errore = True
+            Throw
         End Try
 
         If Not Errore Then
@@ -106,6 +106,7 @@ Partial Public Class UserDefinedFunctions
                     Catch exc As Exception
 
                         Errore = True
+                        Throw
                     End Try
 
                     If Not Errore Then
@@ -138,8 +139,8 @@ Partial Public Class UserDefinedFunctions
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObject(ByVal SIDOrganizzazione As SqlGuid, ByVal SIDTipoChiamata As SqlGuid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As SqlGuid
 
-        ' Returns the identifier of the ticket's linked object. A missing ticket and a failed
-        ' query both give GUID_NULLO, the same value as a ticket with nothing linked.
+        ' Returns the identifier of the ticket's linked object. A missing ticket gives GUID_NULLO,
+        ' the same value as a ticket with nothing linked; a failed query raises an error.
         Dim SIDOggetto As SqlGuid = GUID_NULLO
 
         Dim cmdTemp As SqlCommand = Nothing
@@ -175,6 +176,7 @@ Partial Public Class UserDefinedFunctions
 
             Errore = True
             MessaggioErrore = exc.Message
+            Throw
         End Try
 
         If Not Errore Then
@@ -203,7 +205,7 @@ Partial Public Class UserDefinedFunctions
 
         ' Returns True only when the ticket is found, its object identifier is not GUID_NULLO, and
         ' the table that matches the object kind holds at least one row with that identifier. A
-        ' missing ticket or a failed query gives False.
+        ' missing ticket gives False; a failed query raises an error.
         Dim Result As SqlBoolean = False
 
         Dim TipoOggetto As TipoOggettoChiamata = TipoOggettoChiamata.OGGETTO_PREDEFINITO_O_NESSUNO
@@ -242,6 +244,7 @@ Partial Public Class UserDefinedFunctions
 
             Errore = True
             MessaggioErrore = exc.Message
+            Throw
         End Try
 
         If Not Errore Then
@@ -290,6 +293,7 @@ Partial Public Class UserDefinedFunctions
 
                     Errore = True
                     MessaggioErrore = exc.Message
+                    Throw
                 End Try
 
                 If Not Errore Then
@@ -325,8 +329,8 @@ Partial Public Class UserDefinedFunctions
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNTicketObjectType(ByVal SIDOrganizzazione As SqlGuid, ByVal SIDTipoChiamata As SqlGuid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer) As SqlByte
 
-        ' Returns the object kind stored on the ticket as a raw byte. A missing ticket or a failed
-        ' query gives 0, which cannot be told apart from a stored 0.
+        ' Returns the object kind stored on the ticket as a raw byte. A missing ticket gives 0,
+        ' which cannot be told apart from a stored 0; a failed query raises an error.
         Dim TipoOggetto As Byte = 0
         Dim cmdTemp As SqlCommand = Nothing
 
@@ -361,6 +365,7 @@ Partial Public Class UserDefinedFunctions
 
             Errore = True
             MessaggioErrore = exc.Message
+            Throw
         End Try
 
         If Not Errore Then
