@@ -36,6 +36,7 @@ Partial Public Class UserDefinedFunctions
 		' queries read data as the calling statement sees it.
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -206,7 +207,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		' Risultato is a Guid that always holds a value, so the caller never receives NULL. T-SQL
 		' callers must compare against GUID_NULLO rather than test IS NULL.
@@ -237,6 +240,7 @@ Partial Public Class UserDefinedFunctions
 
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -325,7 +329,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		Return CType(Risultato, SqlGuid)
 	End Function
@@ -353,6 +359,7 @@ Partial Public Class UserDefinedFunctions
 
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -435,7 +442,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		Return CType(Risultato, SqlGuid)
 	End Function
@@ -463,6 +472,7 @@ Partial Public Class UserDefinedFunctions
 
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -544,7 +554,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		Return CType(Risultato, SqlGuid)
 	End Function
@@ -573,6 +585,7 @@ Partial Public Class UserDefinedFunctions
 
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -662,7 +675,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		Return CType(Risultato, SqlGuid)
 	End Function
@@ -690,6 +705,7 @@ Partial Public Class UserDefinedFunctions
 
 		Connection = New SqlConnection("context connection=true")
 		Connection.Open()
+		Try
 
 		' Tipo Oggetto Storico Chiamate
 		SQL = "select TipoOggetto, SIDOggetto"
@@ -773,7 +789,9 @@ Partial Public Class UserDefinedFunctions
 			End Select
 		End If
 
-		Connection.Close()
+		Finally
+			Connection.Close()
+		End Try
 
 		Return CType(Risultato, SqlGuid)
 	End Function
