@@ -43,6 +43,7 @@ Partial Public Class UserDefinedFunctions
         ' see the caller's uncommitted changes. Data access through it is permitted only because
         ' the attribute declares DataAccessKind.Read.
         Connessione.Open()
+        Try
         '
 
 
@@ -186,7 +187,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
@@ -218,6 +221,7 @@ Partial Public Class UserDefinedFunctions
         '
         Connessione = New SqlClient.SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '
 
 
@@ -345,7 +349,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
@@ -376,6 +382,7 @@ Partial Public Class UserDefinedFunctions
         '
         Connessione = New SqlClient.SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '
 
 
@@ -496,7 +503,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
@@ -527,6 +536,7 @@ Partial Public Class UserDefinedFunctions
         '
         Connessione = New SqlClient.SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '
 
 
@@ -648,7 +658,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
@@ -680,6 +692,7 @@ Partial Public Class UserDefinedFunctions
         '
         Connessione = New SqlClient.SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '
 
 
@@ -892,7 +905,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
@@ -923,6 +938,7 @@ Partial Public Class UserDefinedFunctions
         '
         Connessione = New SqlClient.SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '
 
 
@@ -1135,7 +1151,9 @@ Partial Public Class UserDefinedFunctions
         End If
         '
         '
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
         '
         Return SIDRitorno
         '
