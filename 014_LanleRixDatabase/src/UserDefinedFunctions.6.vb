@@ -36,6 +36,7 @@ Partial Public Class UserDefinedFunctions
 		' credentials or server to configure.
 		cnContesto = New SqlConnection("context connection=true")
 		cnContesto.Open()
+		Try
 
 		' A null argument is sent as SQL NULL. The equality test then matches no row, so the
 		' result is GUID_NULLO.
@@ -192,8 +193,10 @@ Partial Public Class UserDefinedFunctions
 
 		End If
 
-		' This is reached on the success path. An exception, a failed query included, skips it.
-		cnContesto.Close()
+		Finally
+			' Reached on every path, a raised error included.
+			cnContesto.Close()
+		End Try
 
 		' The Guid widens implicitly to SqlGuid, so this function returns GUID_NULLO instead of
 		' SQL NULL when nothing is found.
@@ -224,6 +227,7 @@ Partial Public Class UserDefinedFunctions
 
 		cnContesto = New SqlConnection("context connection=true")
 		cnContesto.Open()
+		Try
 
 		strSQL = "select TipoOggetto, SIDOggetto"
 		strSQL &= " from StoricoChiamate"
@@ -364,7 +368,9 @@ Partial Public Class UserDefinedFunctions
 
 		End If
 
-		cnContesto.Close()
+		Finally
+			cnContesto.Close()
+		End Try
 
 		Return returnValue
 
@@ -392,6 +398,7 @@ Partial Public Class UserDefinedFunctions
 
 		cnContesto = New SqlConnection("context connection=true")
 		cnContesto.Open()
+		Try
 
 		strSQL = "select TipoOggetto, SIDOggetto"
 		strSQL &= " from StoricoChiamate"
@@ -532,7 +539,9 @@ Partial Public Class UserDefinedFunctions
 
 		End If
 
-		cnContesto.Close()
+		Finally
+			cnContesto.Close()
+		End Try
 
 		Return returnValue
 
@@ -561,6 +570,7 @@ Partial Public Class UserDefinedFunctions
 
 		cnContesto = New SqlConnection("context connection=true")
 		cnContesto.Open()
+		Try
 
 		strSQL = "select TipoOggetto, SIDOggetto"
 		strSQL &= " from StoricoChiamate"
@@ -701,7 +711,9 @@ Partial Public Class UserDefinedFunctions
 
 		End If
 
-		cnContesto.Close()
+		Finally
+			cnContesto.Close()
+		End Try
 
 		Return returnValue
 
