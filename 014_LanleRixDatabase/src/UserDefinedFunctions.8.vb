@@ -32,6 +32,7 @@ Partial Public Class UserDefinedFunctions
         ' The context connection runs on the caller's own connection and session, so these
         ' queries see the same data the calling statement sees.
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -160,7 +161,9 @@ Partial Public Class UserDefinedFunctions
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         ' The Guid widens to SqlGuid here, so this function never returns SQL NULL. A missing
         ' ticket and an object type with no room return the empty identifier.
@@ -193,6 +196,7 @@ EndFunction:
         'crea e apre una connessione 
         Connessione = New SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -300,7 +304,9 @@ EndFunction:
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         Return Risultato
 
@@ -330,6 +336,7 @@ EndFunction:
         'crea e apre una connessione 
         Connessione = New SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -406,7 +413,9 @@ EndFunction:
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         Return Risultato
 
@@ -436,6 +445,7 @@ EndFunction:
         'crea e apre una connessione 
         Connessione = New SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -513,7 +523,9 @@ EndFunction:
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         Return Risultato
 
@@ -543,6 +555,7 @@ EndFunction:
         'crea e apre una connessione 
         Connessione = New SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -621,7 +634,9 @@ EndFunction:
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         Return Risultato
 
@@ -651,6 +666,7 @@ EndFunction:
         'crea e apre una connessione 
         Connessione = New SqlConnection("context connection=true")
         Connessione.Open()
+        Try
         '------------------------------------------------------------------------------
 
 
@@ -728,7 +744,9 @@ EndFunction:
 EndFunction:
         '------------------------------------------------------------------------------
         'chiude la connessione
-        Connessione.Close()
+        Finally
+            Connessione.Close()
+        End Try
 
         Return Risultato
 
