@@ -38,6 +38,7 @@ Partial Public Class UserDefinedFunctions
         ' The context connection runs on the caller's own connection and transaction. Reading
         ' through it is what DataAccessKind.Read permits.
         cnCurr.Open()
+        Try
 
         strSQL = "select TipoOggetto, SIDOggetto"
         strSQL = strSQL & " from StoricoChiamate"
@@ -127,7 +128,9 @@ Partial Public Class UserDefinedFunctions
 
 
         'Chiude la connessione
-        cnCurr.Close()
+        Finally
+            cnCurr.Close()
+        End Try
 
         Return SIDTipoPostazione
 
@@ -156,6 +159,7 @@ Partial Public Class UserDefinedFunctions
         cnCurr = New SqlConnection("context connection=true")
 
         cnCurr.Open()
+        Try
 
         strSQL = "select SIDOggetto"
         strSQL = strSQL & " from StoricoChiamate"
@@ -191,7 +195,9 @@ Partial Public Class UserDefinedFunctions
 
 
         'Chiude la connessione
-        cnCurr.Close()
+        Finally
+            cnCurr.Close()
+        End Try
 
         Return SIDOggetto
 
@@ -224,6 +230,7 @@ Partial Public Class UserDefinedFunctions
         cnCurr = New SqlConnection("context connection=true")
 
         cnCurr.Open()
+        Try
 
         strSQL = "select TipoOggetto, SIDOggetto"
         strSQL = strSQL & " from StoricoChiamate"
@@ -317,7 +324,9 @@ Partial Public Class UserDefinedFunctions
 
 
         'Chiude la connessione
-        cnCurr.Close()
+        Finally
+            cnCurr.Close()
+        End Try
 
         Return Result
 
@@ -345,6 +354,7 @@ Partial Public Class UserDefinedFunctions
         cnCurr = New SqlConnection("context connection=true")
 
         cnCurr.Open()
+        Try
 
         strSQL = "select TipoOggetto"
         strSQL = strSQL & " from StoricoChiamate"
@@ -383,7 +393,9 @@ Partial Public Class UserDefinedFunctions
 
 
         'Chiude la connessione
-        cnCurr.Close()
+        Finally
+            cnCurr.Close()
+        End Try
 
         Return TipoOggetto
 
