@@ -107,6 +107,7 @@ Partial Public Class UserDefinedFunctions
                         DtrDati = CmdSql.ExecuteReader()
                     Catch errore As Exception
                         Sw = True
+                        swOK = False
                     End Try
                     If Not Sw Then
                         With DtrDati
@@ -181,9 +182,10 @@ Partial Public Class UserDefinedFunctions
                                     DtrDati = CmdSql.ExecuteReader()
                                 Catch errore As Exception
                                     Sw = True
+                                    swOK = False
                                 End Try
-                                ' If the level-2 query throws, swOK keeps the level-1 value. Sw
-                                ' stays set, so the level-3 result is not read either.
+                                ' If the level-2 query throws, swOK is cleared. Sw stays set, so
+                                ' the level-3 result is not read either.
                                 If Not Sw Then
                                     With DtrDati
                                         If .HasRows = True Then
@@ -255,9 +257,9 @@ Partial Public Class UserDefinedFunctions
                                     DtrDati = CmdSql.ExecuteReader()
                                 Catch errore As Exception
                                     Sw = True
+                                    swOK = False
                                 End Try
-                                ' If this query throws, swOK keeps the result of the last level
-                                ' that was read.
+                                ' If this query throws, swOK is cleared, so the result is False.
                                 If Not Sw Then
                                     With DtrDati
                                         If .HasRows = True Then
