@@ -95,6 +95,7 @@ Partial Public Class UserDefinedFunctions
 
         End If
 
+        cnlocal.Close()
 
     End Function
 
@@ -260,6 +261,7 @@ Partial Public Class UserDefinedFunctions
         'impostazione valore di ritorno
         FNTipoProblemaAutorizzazionePerOggettiHardware = blSwAutorizzatoPerOggettiHardware
 
+        cnlocal.Close()
 
     End Function
 
@@ -457,6 +459,7 @@ Partial Public Class UserDefinedFunctions
         'impostazione valore di ritorno
         FNTipoProblemaAutorizzazionePerOggettiHardwareConsentiAperturaAllUsers = blSwAutorizzatoPerOggettiHardware
 
+        cnlocal.Close()
 
     End Function
 
@@ -649,6 +652,7 @@ Partial Public Class UserDefinedFunctions
         'impostazione valore di ritorno
         FNTipoProblemaAutorizzazionePerOggettiHardwareConsentiAperturaSelfService = blSwAutorizzatoPerOggettiHardware
 
+        cnlocal.Close()
 
     End Function
 
