@@ -258,6 +258,7 @@ Partial Public Class UserDefinedFunctions
 
               Catch oExcept As Exception
                 Errore = True
+                TrovatoTipoProblema = False
 
               End Try
 
@@ -393,6 +394,7 @@ Partial Public Class UserDefinedFunctions
 
                 Catch oExcept As Exception
                   Errore = True
+                  TrovatoTipoProblema = False
 
                 End Try
 
@@ -476,7 +478,7 @@ Partial Public Class UserDefinedFunctions
       SqlConnection.Close()
     End Try
 
-    ' The result is False when SIDTipoSoluzione1 equals GUID_SISTEMA or when the level 1 query
+    ' The result is False when SIDTipoSoluzione1 equals GUID_SISTEMA or when a level query
     ' fails. It is True at once when SIDTipoProblema1 is GUID_NULLO. Otherwise it is the outcome
     ' of the last level checked.
     FNTipoProblemaTipoSoluzioneAutorizzatoDisapprovazione = TrovatoTipoProblema
