@@ -162,6 +162,8 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+        myConnection.Close()
+
         '------------------------------------------------------------------------------------
         ' Ritorno il risultato
         '------------------------------------------------------------------------------------
@@ -305,6 +307,8 @@ Partial Public Class UserDefinedFunctions
             End If
         End If
 
+        myConnection.Close()
+
         '------------------------------------------------------------------------------------
         ' Ritorno il risultato
         '------------------------------------------------------------------------------------
@@ -381,6 +385,7 @@ Partial Public Class UserDefinedFunctions
                 '-------------------------------------------------------------------
                 ' Verifica Primo livello
                 '-------------------------------------------------------------------
+                Return_Value = False
                 szSQL = "select SwAutorizzatoPerPostazioniConsentiAperturaAllUsers"
                 szSQL = szSQL & " from TipiProblema1"
                 szSQL = szSQL & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -483,6 +488,8 @@ Partial Public Class UserDefinedFunctions
             End If
 
         End If
+
+        myConnection.Close()
 
         '------------------------------------------------------------------------------------
         ' Ritorno il risultato
@@ -680,6 +687,8 @@ Partial Public Class UserDefinedFunctions
 
         End If
 
+        myConnection.Close()
+
         '------------------------------------------------------------------------------------
         ' Ritorno il risultato
         '------------------------------------------------------------------------------------
@@ -818,6 +827,8 @@ Partial Public Class UserDefinedFunctions
                 End If
             End If
         End If
+
+        myConnection.Close()
 
         '------------------------------------------------------------------------------------
         ' Ritorno il risultato
