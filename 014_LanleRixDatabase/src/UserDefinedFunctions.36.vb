@@ -72,6 +72,8 @@ Partial Public Class UserDefinedFunctions
             xRet = False
         End If
 
+        xConnection.Close()
+
         Return xRet
     End Function
 
@@ -134,6 +136,8 @@ Partial Public Class UserDefinedFunctions
             xRet = False
         End If
 
+        xConnection.Close()
+
         Return xRet
     End Function
 
@@ -193,6 +197,8 @@ Partial Public Class UserDefinedFunctions
         Else
             xRet = False
         End If
+
+        xConnection.Close()
 
         Return xRet
     End Function
@@ -486,7 +492,7 @@ Partial Public Class UserDefinedFunctions
                 xReader = xCommand.ExecuteReader()
             Catch ex As Exception
                 xDisattivato = True
-                xPipe.Send(ex.Message)
+                If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
             End Try
 
             If Not xDisattivato Then
@@ -525,7 +531,7 @@ Partial Public Class UserDefinedFunctions
                     xReader = xCommand.ExecuteReader()
                 Catch ex As Exception
                     xDisattivato = True
-                    xPipe.Send(ex.Message)
+                    If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
                 End Try
 
                 If Not xDisattivato Then
@@ -562,7 +568,7 @@ Partial Public Class UserDefinedFunctions
                         xReader = xCommand.ExecuteReader()
                     Catch ex As Exception
                         xDisattivato = True
-                        xPipe.Send(ex.Message)
+                        If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
                     End Try
 
                     If Not xDisattivato Then
@@ -606,7 +612,7 @@ Partial Public Class UserDefinedFunctions
                 ' Once any query in this function fails, xDisattivato stays True and no later
                 ' reader is read. The value reached before the failure is returned.
                 xDisattivato = True
-                xPipe.Send(ex.Message)
+                If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
             End Try
 
             ' Only the rows for this object type decide the result; the TUTTI pass does not carry
@@ -649,7 +655,7 @@ Partial Public Class UserDefinedFunctions
                     xReader = xCommand.ExecuteReader()
                 Catch ex As Exception
                     xDisattivato = True
-                    xPipe.Send(ex.Message)
+                    If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
                 End Try
 
                 If Not xDisattivato Then
@@ -688,7 +694,7 @@ Partial Public Class UserDefinedFunctions
                         xReader = xCommand.ExecuteReader()
                     Catch ex As Exception
                         xDisattivato = True
-                        xPipe.Send(ex.Message)
+                        If xPipe IsNot Nothing Then xPipe.Send(ex.Message)
                     End Try
 
                     If Not xDisattivato Then
@@ -711,6 +717,8 @@ Partial Public Class UserDefinedFunctions
                 End If
             End If
         End If
+
+        xConnection.Close()
 
         Return xSwSovrascriviInferiori
     End Function
