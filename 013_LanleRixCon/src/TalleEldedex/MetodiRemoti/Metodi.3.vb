@@ -301,7 +301,7 @@ Partial Public Class Metodi
                 Chiave.Close()
             End If
             If Not Errore Then
-                If VersioneRegistry.Build Mod 100 <> 0 Then
+                If VersioneRegistry.Build > 0 AndAlso VersioneRegistry.Build Mod 100 <> 0 Then
                     VersioneRisultato = New Version(VersioneRegistry.Major, VersioneRegistry.Minor, VersioneRegistry.Build \ 100, VersioneRegistry.Build Mod 100)
                 Else
                     VersioneRisultato = New Version(VersioneRegistry.Major, VersioneRegistry.Minor, VersioneRegistry.Build \ 100)
