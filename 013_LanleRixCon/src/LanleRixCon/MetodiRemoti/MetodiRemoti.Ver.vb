@@ -9,6 +9,12 @@ Namespace LanleRixCon.MetodiRemoti
         Inherits MarshalByRefObject
 
         ''' <summary>
+        ''' Guards the check and the setting of SwServizioAggiornamentoInEsecuzione, so that two
+        ''' requests arriving together cannot both start a run.
+        ''' </summary>
+        Private Shared ReadOnly BloccoServizioAggiornamento As New Object
+
+        ''' <summary>
         ''' Marked OneWay, so a remoting caller gets control back at once, gets no return value and
         ''' never sees an exception thrown here. The outcome of a run is visible only through
         ''' StatoServizioAggiornamento, PercentualeEsecuzioneServizioAggiornamento, FileXMLCorrente
@@ -82,8 +88,12 @@ Namespace LanleRixCon.MetodiRemoti
 
             Try
 
-                If Not (Me.SwServizioAggiornamentoInEsecuzione) Then
+                Dim SwAvviaAggiornamento As Boolean
+                SyncLock BloccoServizioAggiornamento
+                    SwAvviaAggiornamento = Not (Me.SwServizioAggiornamentoInEsecuzione)
                     Me.SwServizioAggiornamentoInEsecuzione = True
+                End SyncLock
+                If SwAvviaAggiornamento Then
                     'leggo le informazioni salvate sul registry
                     If Not (oCR.LeggiChiaveLMGarbevoConnettoriLanleRixCon(Server, Database, Autenticazione, Porta, Pacchetto, Cultura)) Then
                         'se non riesco a leggere i valori nel registry aggiorno l'event log e poi esco
