@@ -102,8 +102,12 @@ Partial Public Class Metodi
             ' Only one run at a time. While the flag is set, a new request just reports
             ' SERVIZIO_IN_ESECUZIONE and returns without touching any file. The flag is cleared at
             ' the end of a normal run and in the outer Catch.
-            If SwServizioAggiornamentoInEsecuzione = False Then
+            Dim SwAvviaAggiornamento As Boolean
+            SyncLock BloccoServizioAggiornamento
+                SwAvviaAggiornamento = (SwServizioAggiornamentoInEsecuzione = False)
                 SwServizioAggiornamentoInEsecuzione = True
+            End SyncLock
+            If SwAvviaAggiornamento Then
                 'Leggo i parametri di configurazione diretti del connettore e imposto le informazioni riguardanti connessione e log eventi
                 If ChiaviRegistro.LeggiChiaveLMGarbevoConnettoriLanleRixCon(ServerName, DbName, CommandTimeOut, SqlAuthentication, TipoConnessione, CultureParam) = False Then
                     ' When the settings can't be read, only the Windows event log is written,
