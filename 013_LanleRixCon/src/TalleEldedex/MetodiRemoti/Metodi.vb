@@ -359,6 +359,7 @@ Partial Public Class Metodi
                     TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             End Try
             If Not ErroreDBStringaConnessione Then
+                Try
                 If TipoAggiornamento = TipoAggiornamento.AGGIORNA_MAC_ADDRESS Then
                     ' PrefissoStringa tags every later component message with the MAC address in
                     ' this mode, or with domain\name below.
@@ -516,9 +517,11 @@ Partial Public Class Metodi
                     StringaLog = NomeFileTesto + "->" + PrefissoStringa + My.Resources.Impossibile_eseguire_il_comando_Impossibile_aggiornare_i_componenti_hardware_e_software_Il_sistema_ha_risposto_con_il_messaggio + ": " + TestoErroreDB + "."
                     LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 End If
-                ' The connection is closed on this path whether or not the query succeeded. When
-                ' the open failed there is nothing to close.
-                SqlConnessione.Close()
+                ' The connection is closed on this path whether or not the query succeeded, also
+                ' when a component entry throws. When the open failed there is nothing to close.
+                Finally
+                    SqlConnessione.Close()
+                End Try
             Else
                 StringaLog = NomeFileTesto + "->" + PrefissoStringa + My.Resources.Impossibile_connettersi_al_server_SQL_Impossibile_aggiornare_i_componenti_hardware_e_software_Il_sistema_ha_risposto_con_il_messaggio + ": " + TestoErroreDB + "."
                 LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
