@@ -249,6 +249,7 @@ Partial Public Class Metodi
             End Try
 
             If Not ErroreConnessione Then
+                Try
                 Select Case TipoAggiornamento
                     Case LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
                         'Recuperare il GUID dell'oggetto appena creato e salvato.
@@ -402,8 +403,10 @@ Partial Public Class Metodi
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 End If
                 ' The reader was closed above, so closing the connection here releases everything
-                ' opened in this branch.
-                Connessione.Close()
+                ' opened in this branch, also when a component entry throws.
+                Finally
+                    Connessione.Close()
+                End Try
             Else
                 ' The connection error text was already logged when Open failed. This line ties
                 ' the failure to the file and the machine.
