@@ -111,6 +111,7 @@ Partial Public Class Metodi
             ' The record is searched again with the same key and limits, because its organisation
             ' and record GUIDs are needed to replace its components.
             If Not SWErrore Then
+                Try
                 If TipoAggiornamento = TipoAggiornamento.AGGIORNA_NET_BIOS Then
                     ' This prefix is placed in front of every component log line, so the lines
                     ' identify the computer by the same key used in the search.
@@ -266,7 +267,9 @@ Partial Public Class Metodi
                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_CRITICAL, StringaLog, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
                 End If
                 'chiude la connessione
-                Connessione.Close()
+                Finally
+                    Connessione.Close()
+                End Try
             Else
                 'chiusura dovuta ad errore di connessione
                 StringaLog = NomeFileTesto & "->" & LabelOggetto & My.Resources.Impossibile_connettersi_al_server_SQL_Impossibile_aggiornare_i_componenti_hardware_e_software_Il_sistema_ha_risposto_con_il_messaggio & ": " & DescrizioneErrore & "."
