@@ -5,11 +5,17 @@ Namespace LanleRixCon.MetodiRemoti
     Partial Public Class Metodi
 
         ''' <summary>
-        ''' True when the text holds a '.', which tells an IPv4 address from an IPv6 one (as in the
-        ''' BrariDex connector's IsIPv4). False for an empty or Nothing string.
+        ''' True only for four dot-separated decimal parts, each from 0 to 255 (as in the BrariDex
+        ''' connector's IsIPv4). False for an empty or Nothing string.
         ''' </summary>
         Private Function IsIPv4(ByVal StringaIP As String) As Boolean
-            Return InStr(StringaIP, ".") > 0
+            Dim Parti() As String = If(StringaIP, "").Split("."c)
+            If Parti.Length <> 4 Then Return False
+            For Each Parte As String In Parti
+                Dim Valore As Integer
+                If Parte.Length = 0 OrElse Parte.Length > 3 OrElse Not Integer.TryParse(Parte, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, Valore) OrElse Valore > 255 Then Return False
+            Next
+            Return True
         End Function
 
         ''' <summary>
@@ -165,12 +171,13 @@ Namespace LanleRixCon.MetodiRemoti
         Public Function LeggiChiaveConnettorePerDisinstallazione(ByRef Server As String, ByRef DataBase As String, ByRef ConnectionTimeOut As Short) As Boolean
             Dim GestoreRegistro As New LanleRix.Registry.ChiaviRegistro
             Try
-                Dim Chiave As Microsoft.Win32.RegistryKey = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
+                Using Chiave As Microsoft.Win32.RegistryKey = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, False)
                 If Chiave IsNot Nothing Then
                     Server = CStr(Chiave.GetValue(REGISTRY_VALUE_NomeServerLanleRix))
                     DataBase = CStr(Chiave.GetValue(REGISTRY_VALUE_NomeDataBaseLanleRix))
                     ConnectionTimeOut = CShort(Chiave.GetValue(REGISTRY_VALUE_ConnectionTimeOut))
                 End If
+                End Using
             Catch ex As Exception
                 Return False
             End Try
