@@ -93,6 +93,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErroreScrittura = True
             End Try
+            If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
             If Not SwErroreScrittura Then
                 'VALORE RESTITUITO IN CASO DI SUCCESSO
                 Return ReturnGestioneTipoAggiornamento.MODIFICA_TIPO_AGGIORNAMENTO_ESEGUITA
@@ -161,6 +162,7 @@ Partial Public Class Metodi
             Me.DescrizioneErroreMetodo = ex.Message
         End Try
         If Not SwErrore Then
+            Try
             'LETTURA DEL VALORE DELLA CHIAVE DI REGISTRO RELATIVA AL TIPO AGGIORNAMENTO
             'SELEZIONE DEL VALORE TROVATO NEL REGISTRO
             Try
@@ -250,6 +252,9 @@ Partial Public Class Metodi
             Else
                 Return ReturnGestioneTipoAggiornamento.LETTURA_TIPO_AGGIORNAMENTO_FALLITA
             End If
+            Finally
+                If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
+            End Try
         Else
             Return ReturnGestioneTipoAggiornamento.LETTURA_CHIAVE_CONNETTORE_FALLITA
         End If
@@ -305,6 +310,7 @@ Partial Public Class Metodi
             Me.DescrizioneErroreMetodo = ex.Message
         End Try
         If Not SwErrore Then
+            Try
             'LETTURA DEL VALORE DELLA CHIAVE DI REGISTRO RELATIVA AL TIPO AGGIORNAMENTO
             'SELEZIONE DEL VALORE TROVATO NEL REGISTRO
             Try
@@ -393,6 +399,9 @@ Partial Public Class Metodi
             Else
                 Return ReturnGestioneTipoAggiornamento.LETTURA_TIPO_AGGIORNAMENTO_FALLITA
             End If
+            Finally
+                If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
+            End Try
         Else
             Return ReturnGestioneTipoAggiornamento.LETTURA_CHIAVE_CONNETTORE_FALLITA
         End If
@@ -445,6 +454,7 @@ Partial Public Class Metodi
             Catch ex As Exception
                 SwErrore = True
             End Try
+            If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
             If Not SwErrore Then
                 Return ReturnGestioneDataShare.ELIMINAZIONE_VALORE_DATASHARE_ESEGUITA
             Else
@@ -494,6 +504,7 @@ Partial Public Class Metodi
             End Try
             If Not SwErrore Then
                 Try
+                Try
                     DefaultDataShare = KeyLanleRixConnector.GetValue(Me.REGISTRY_VALUE_DefaultDataShare)
                 Catch ex As Exception
                     ' "" is set only when GetValue throws, for example when the connector key is
@@ -506,6 +517,10 @@ Partial Public Class Metodi
                 Else
                     Return ReturnGestioneDataShare.LETTURA_VALORE_DEFAULT_DATASHARE_FALLITA
                 End If
+                Finally
+                    If KeyLanleRixConDataShares IsNot Nothing Then KeyLanleRixConDataShares.Close()
+                    If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
+                End Try
             Else
                 Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
@@ -556,6 +571,7 @@ Partial Public Class Metodi
             End Try
             If Not SwErrore Then
                 Try
+                Try
                     KeyLanleRixConDataShares.DeleteValue(StringaShareDaEliminare, True)
                 Catch ex As Exception
                     SwErrore = True
@@ -598,6 +614,10 @@ Partial Public Class Metodi
                 Else
                     Return ReturnGestioneDataShare.ELIMINAZIONE_VALORE_DATASHARE_FALLITA
                 End If
+                Finally
+                    If KeyLanleRixConDataShares IsNot Nothing Then KeyLanleRixConDataShares.Close()
+                    If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
+                End Try
             Else
                 Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
@@ -663,6 +683,7 @@ Partial Public Class Metodi
                 DescrizioneErroreMetodo = ex.Message
             End Try
             If Not SwErrore Then
+                Try
                 ' Only this method reports a missing DataShares key on its own, as
                 ' CHIAVE_DATASHARES_NON_PRESENTE.
                 If Not KeyLanleRixConDataShares Is Nothing Then
@@ -759,6 +780,10 @@ Partial Public Class Metodi
                 Else
                     Return ReturnGestioneDataShare.CHIAVE_DATASHARES_NON_PRESENTE
                 End If
+                Finally
+                    If KeyLanleRixConDataShares IsNot Nothing Then KeyLanleRixConDataShares.Close()
+                    If KeyLanleRixConnector IsNot Nothing Then KeyLanleRixConnector.Close()
+                End Try
             Else
                 Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
