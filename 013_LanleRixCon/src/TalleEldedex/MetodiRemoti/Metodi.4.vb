@@ -64,6 +64,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
         End Try
+        Try
 
         ' Only the DataShares key is checked for Nothing. A missing root key makes the default
         ' read fall back to "" and any later default update report failure.
@@ -182,6 +183,10 @@ Partial Public Class Metodi
             End If
         End If
 
+        Finally
+            If RegKey_TalleEldedex_DataShares IsNot Nothing Then RegKey_TalleEldedex_DataShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -233,6 +238,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
         End Try
+        Try
 
         'Se  non presente crea la chiave DATA SHARES
         If RegKey_TalleEldedex_DataShares Is Nothing Then
@@ -299,6 +305,10 @@ Partial Public Class Metodi
         Else
             Return ReturnGestioneDataShare.VALORE_DATASHARE_GIA_PRESENTE
         End If
+        Finally
+            If RegKey_TalleEldedex_DataShares IsNot Nothing Then RegKey_TalleEldedex_DataShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -346,6 +356,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
         End Try
+        Try
 
         'Se  non presente crea la chiave DATA SHARES
         If RegKey_TalleEldedex_DataShares Is Nothing Then
@@ -421,6 +432,10 @@ Partial Public Class Metodi
         Else
             Return ReturnGestioneDataShare.VALORE_DATASHARE_GIA_PRESENTE
         End If
+        Finally
+            If RegKey_TalleEldedex_DataShares IsNot Nothing Then RegKey_TalleEldedex_DataShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -460,6 +475,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
         End Try
+        Try
 
         'Legge il valore della share
         Try
@@ -475,6 +491,10 @@ Partial Public Class Metodi
             Return ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_FALLITA
         End If
 
+        Finally
+            If RegKey_TalleEldedex_DataShares IsNot Nothing Then RegKey_TalleEldedex_DataShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -514,6 +534,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneDataShare.LETTURA_CHIAVE_DATASHARES_FALLITA
         End Try
+        Try
 
         'Legge la Share di default dal Registry
         Try
@@ -545,6 +566,10 @@ Partial Public Class Metodi
             Return ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_FALLITA
         End If
 
+        Finally
+            If RegKey_TalleEldedex_DataShares IsNot Nothing Then RegKey_TalleEldedex_DataShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -571,6 +596,7 @@ Partial Public Class Metodi
             SwErrore = True
             Return ReturnGestioneScriptShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
         End Try
+        Try
 
         'CANCELLA IL VALORE PRECEDENTE
         Try
@@ -587,6 +613,9 @@ Partial Public Class Metodi
             Return ReturnGestioneScriptShare.ELIMINAZIONE_VALORE_SCRIPTSHARE_ESEGUITO
         End If
 
+        Finally
+            If RegKey_TalleEldedex_ScriptShares IsNot Nothing Then RegKey_TalleEldedex_ScriptShares.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -632,6 +661,7 @@ Partial Public Class Metodi
             Dim Log As String = ex.Message
             Return ReturnGestioneScriptShare.LETTURA_CHIAVE_SCRIPTSHARES_FALLITA
         End Try
+        Try
 
         If RegKey_TalleEldedex_ScriptShares Is Nothing Then
             Return ReturnGestioneScriptShare.CHIAVE_SCRIPTSHARES_NON_PRESENTE
@@ -708,6 +738,10 @@ Partial Public Class Metodi
 
             End If
         End If
+        Finally
+            If RegKey_TalleEldedex_ScriptShares IsNot Nothing Then RegKey_TalleEldedex_ScriptShares.Close()
+            If RegKey_TalleEldedex IsNot Nothing Then RegKey_TalleEldedex.Close()
+        End Try
     End Function
 
 
