@@ -141,6 +141,8 @@ Namespace LanleRixCon.MetodiRemoti
                 EsitoScrittura = ReturnGestioneScriptShare.LETTURA_CHIAVE_CONNETTORE_FALLITA
             End If
 
+            If ChiaveStrutturaScriptShare IsNot Nothing Then ChiaveStrutturaScriptShare.Close()
+            If ChiaveStrutturaConnettori IsNot Nothing Then ChiaveStrutturaConnettori.Close()
             Return EsitoScrittura
 
         End Function
@@ -208,6 +210,8 @@ Namespace LanleRixCon.MetodiRemoti
             End If
 
 
+            If ChiaveStrutturaScriptShare IsNot Nothing Then ChiaveStrutturaScriptShare.Close()
+            If ChiaveStrutturaConnettori IsNot Nothing Then ChiaveStrutturaConnettori.Close()
             Return EsitoScrittura
 
         End Function
@@ -316,6 +320,7 @@ Namespace LanleRixCon.MetodiRemoti
                 EsitoScrittura = ReturnGestioneSiti.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
 
+            If ChiaveStrutturaDataShare IsNot Nothing Then ChiaveStrutturaDataShare.Close()
             Return EsitoScrittura
 
         End Function
@@ -378,6 +383,7 @@ Namespace LanleRixCon.MetodiRemoti
                 EsitoLettura = ReturnGestioneSiti.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
 
+            If ChiaveStrutturaDataShare IsNot Nothing Then ChiaveStrutturaDataShare.Close()
             Return EsitoLettura
 
         End Function
@@ -517,6 +523,7 @@ Namespace LanleRixCon.MetodiRemoti
                 EsitoScrittura = ReturnGestioneSiti.LETTURA_CHIAVE_DATASHARES_FALLITA
             End If
 
+            If ChiaveStrutturaDataShare IsNot Nothing Then ChiaveStrutturaDataShare.Close()
             Return EsitoScrittura
 
         End Function
@@ -695,6 +702,7 @@ Namespace LanleRixCon.MetodiRemoti
             End If
 
 
+            If ChiaveStrutturaDataShare IsNot Nothing Then ChiaveStrutturaDataShare.Close()
             Return EsitoScrittura
 
         End Function
