@@ -1,19 +1,22 @@
 ''' <summary>
-''' Issue 50 (016 BrariDex.MetodiRemoti): the connector's remote methods on its settings under HKLM
-''' Software\GarbeVo\Connettori\BrariDex (Mono's emulated registry) and on the data it copies.
-''' Each test starts and ends without the BrariDex key.
+''' Issue 50 (016 BrariDex.MetodiRemoti, and 013 LanleRixCon.MetodiRemoti mended like it): the
+''' connectors' remote methods on their settings under HKLM Software\GarbeVo\Connettori (Mono's
+''' emulated registry) and on the data they copy. Each test starts and ends without the two keys.
 ''' </summary>
 Public Class Issue50MetodiRemotiTest
     Implements IDisposable
 
     Private Const CHIAVE_BRARIDEX As String = "GarbeVo\Connettori\BrariDex"
+    Private Const CHIAVE_LANLERIXCON As String = "GarbeVo\Connettori\LanleRixCon"
 
     Public Sub New()
         SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_LANLERIXCON, False)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_BRARIDEX, False)
+        SoftwareChiaviRegistro().DeleteSubKeyTree(CHIAVE_LANLERIXCON, False)
     End Sub
 
     ' A product version stored with major and minor only is read as that version, not as an exception.
@@ -23,6 +26,15 @@ Public Class Issue50MetodiRemotiTest
             Chiave.SetValue("ProductVersion", "3.5")
         End Using
         Xunit.Assert.Equal(New Version(3, 5, 0), New BrariDex.MetodiRemoti.Metodi().VersioneConnettore())
+    End Sub
+
+    ' The same version under 013's key, read by the LanleRixCon update run's version check.
+    <Xunit.Fact>
+    Public Sub VersioneConnettoreLanleRixConConDueSoleParti()
+        Using Chiave = SoftwareChiaviRegistro().CreateSubKey(CHIAVE_LANLERIXCON)
+            Chiave.SetValue("ProductVersion", "3.5")
+        End Using
+        Xunit.Assert.Equal(New Version(3, 5, 0), New LanleRixCon.MetodiRemoti.Metodi().LeggiVersioneTalleEldedexDaRegistry())
     End Sub
 
     ' A dotted host name is not an IPv4 address: the copy keeps it out of the IPv4 field.
