@@ -22,7 +22,7 @@ Partial Public Class StoredProcedures
 	<Microsoft.SqlServer.Server.SqlProcedure> _
 	Public Shared Sub SPChiamataMiaSospendi(<Out()> ByRef Ritorno As SqlInt32, <Out()> ByRef StringaErrore As SqlString, ByVal SwTestaDirittiEsecuzione As SqlBoolean, ByVal SIDOrganizzazione As SqlGuid, ByVal SIDTipoChiamata As SqlGuid, ByVal AnnoRiferimento As SqlInt16, ByVal NumeroChiamata As SqlInt32, ByVal SIDSospensione As SqlGuid, <Microsoft.SqlServer.Server.SqlFacet(MaxSize:=-1)> ByVal TestoWorkinfo As SqlString, ByVal SwPublic As SqlBoolean)
 		Dim TipoProceduraRichiamatore As TipoProcedura = TipoProcedura.SPChiamataMiaSospendi
-		Dim LiveConnection As SqlConnection
+		Dim LiveConnection As SqlConnection = Nothing
 		Dim CommandoSql As SqlCommand = Nothing
 		Dim LetturaComando As SqlDataReader = Nothing
 		Dim OggettoPipe As SqlPipe = SqlContext.Pipe
@@ -1662,6 +1662,8 @@ Partial Public Class StoredProcedures
 				Tran.Rollback()
 			End If
 			Ritorno = -1
+		Finally
+			If Not LiveConnection Is Nothing Then LiveConnection.Dispose()
 		End Try
 	End Sub
 End Class
