@@ -38,7 +38,7 @@ Partial Public Class StoredProcedures
         Dim sc As SqlCommand = Nothing
         Dim sr As SqlDataReader = Nothing
         Dim SqlPar As SqlParameter
-        Dim conn As SqlConnection
+        Dim conn As SqlConnection = Nothing
         ' Tran starts as Nothing so the outer handler can tell whether a transaction was begun
         ' before it tries to roll back.
         Dim Tran As SqlTransaction = Nothing
@@ -2020,6 +2020,8 @@ Partial Public Class StoredProcedures
             ' business checks above.
             Ritorno = -1
 
+        Finally
+            If Not conn Is Nothing Then conn.Dispose()
         End Try
 
 ' Only the permission test jumps here; every other path ends at the Try blocks above.
