@@ -19,6 +19,7 @@ Partial Public Class StoredProcedures
         ' The same value names the procedure in every error text and is passed to LX001 as @I_P03.
         Dim mytipoprocedura As TipoProcedura = TipoProcedura.SPChiamataValuta
         Dim mytran As SqlTransaction
+        Dim myConn As SqlConnection = Nothing
         Dim strsql As String
         Dim myReader As SqlDataReader = Nothing
         Dim myCmd As SqlCommand = Nothing
@@ -94,7 +95,7 @@ Partial Public Class StoredProcedures
                 End If
 
                 ' Apertura connessione
-                Dim myConn As SqlConnection = New SqlConnection("context connection=true")
+                myConn = New SqlConnection("context connection=true")
                 ' The context connection runs inside the caller's session, so original_login() and
                 ' @@servername below describe the caller and this server.
                 myConn.Open()
@@ -811,6 +812,8 @@ Partial Public Class StoredProcedures
                 mytran.Rollback()
             End If
             Ritorno = -1
+        Finally
+            If Not myConn Is Nothing Then myConn.Dispose()
         End Try
     End Sub
 End Class
