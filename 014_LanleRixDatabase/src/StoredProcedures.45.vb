@@ -378,6 +378,7 @@ Partial Public Class StoredProcedures
             Trans.Rollback()
             Ritorno = -1
         End If
+        sConn.Dispose()
     End Sub
 
 End Class
