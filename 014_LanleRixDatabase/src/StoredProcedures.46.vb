@@ -465,6 +465,7 @@ Partial Public Class StoredProcedures
             cmdTrans.Rollback()
             Ritorno = -1
         End If
+        cmdConnection.Dispose()
 #End Region
 
 #End Region 'StoredProcedure
