@@ -220,6 +220,7 @@ Partial Public Class StoredProcedures
                 If Errore = False Then
                     '
                     Connessione = New SqlConnection("context connection=true")
+                    Try
                     'Apertura effettiva della connessione
                     Connessione.Open()
                     ' The transaction starts before the first read, so the configuration,
@@ -1216,6 +1217,9 @@ Partial Public Class StoredProcedures
                         TranConfigurazione.Rollback()
                         Ritorno = -1
                     End If
+                    Finally
+                        Connessione.Dispose()
+                    End Try
                 Else
                     'Caso del documento XML di input errato.
                     Ritorno = -1
