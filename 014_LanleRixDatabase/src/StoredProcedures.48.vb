@@ -240,6 +240,7 @@ Partial Public Class StoredProcedures
                 ' The context connection runs inside the calling session. All reads and writes
                 ' below share the single local transaction Tran.
                 cn = New SqlConnection("context connection=true")
+                Try
                 cn.Open()
 
                 '********************************************
@@ -1307,6 +1308,9 @@ Partial Public Class StoredProcedures
 
                     Ritorno = -1
                 End If
+                Finally
+                    cn.Dispose()
+                End Try
             Else
                 ' Reading the root element failed. No connection has been opened yet, so there is no rollback.
                 Ritorno = -1
