@@ -520,7 +520,9 @@ Partial Public Class Metodi
             ' SetValue calls below then fail, so the result is MODIFICA_TIPO_LOGGING_FALLITA.
             ' Only an exception here, such as denied write access, yields
             ' LETTURA_CHIAVE_CONNETTORE_FALLITA.
-            ChiavelLMBrariDex = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            Using ChiaveBase As RegistryKey = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True)
+                ChiavelLMBrariDex = ChiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            End Using
         Catch Ex
             Errore = True
         End Try
@@ -580,7 +582,9 @@ Partial Public Class Metodi
         Try
             ' As in ImpostaTipoLogging, a missing key gives Nothing here and shows up as
             ' MODIFICA_INFORMAZIONI_FALLITA from the writes below.
-            ChiavelLMBrariDex = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            Using ChiaveBase As RegistryKey = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True)
+                ChiavelLMBrariDex = ChiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            End Using
         Catch Ex
             Errore = True
         End Try
@@ -642,7 +646,9 @@ Partial Public Class Metodi
         Try
             ' A missing key gives Nothing here and shows up as MODIFICA_INFORMAZIONI_FALLITA
             ' from the write below, not as LETTURA_CHIAVE_CONNETTORE_FALLITA.
-            ChiavelLMBrariDex = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            Using ChiaveBase As RegistryKey = ChiaveLM.ChiaveLocalMachineSoftware32Bit(True)
+                ChiavelLMBrariDex = ChiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_BrariDex, True)
+            End Using
         Catch Ex
             Errore = True
         End Try
