@@ -239,7 +239,9 @@ Partial Public Class Metodi
             ' If the key does not exist, OpenSubKey returns Nothing without throwing. The error
             ' then surfaces at SetValue and is reported as a failed write, not as a failed key
             ' read.
-            Chiave = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            Using ChiaveBase As RegistryKey = GestoreRegistro.ChiaveLocalMachineSoftware32Bit(True)
+                Chiave = ChiaveBase.OpenSubKey(REGISTRY_KEY_LM_GarbeVo_Connettori_LanleRixCon, True)
+            End Using
         Catch ex As Exception
             ErroreApertura = True
         End Try
