@@ -487,9 +487,9 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                     ' The flag skips both the DoEvents wait and EndExecuteReader. The connection
                     ' opened above is still closed further down.
                     SwErroreCaricamentoDati_internal = True
-                    ' This failure is reported on the spot, while failures of Open and
-                    ' EndExecuteReader are reported by the message box at the end.
-                    MsgBox(ecc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    ' Like failures of Open and EndExecuteReader, this failure is reported by
+                    ' the message box at the end.
+                    MessaggioErroreCaricamentoDati_internal = ecc.Message
                 End Try
 
                 'Sempre che non vi siano problemi con l'avvio della richiesta Asincrona, prosegue col caricamento.
