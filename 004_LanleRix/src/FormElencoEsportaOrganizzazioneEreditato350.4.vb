@@ -837,7 +837,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.DefaultCellStyle.Format = ""
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        ColonnaOggettoHardware_VersioneSistemaOperativo_internal.HeaderText = My.Resources.Modello
+        ColonnaOggettoHardware_VersioneSistemaOperativo_internal.HeaderText = My.Resources.Versione
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.Name = NOME_COLONNA_HARDWARE_VERSIONE_SISTEMA_OPERATIVO
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.Visible = True
         ColonnaOggettoHardware_VersioneSistemaOperativo_internal.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
