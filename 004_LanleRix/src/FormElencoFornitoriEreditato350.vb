@@ -1085,7 +1085,7 @@ Public Class FormElencoFornitoriEreditato350
                                             OggettoFornitore.SitoWeb = .GetString(IndiceColonna).Trim
                                         Case IndiceColonnaTabellaFornitori.NOTE_FORNITORE
                                             IndiceColonna += 1
-                                            OggettoFornitore.NoteFornitore = .GetString(IndiceColonna).ToString
+                                            OggettoFornitore.NoteFornitore = .GetString(IndiceColonna).Trim
                                         Case IndiceColonnaTabellaFornitori.LOGIN_OPERATORE_MODIFICA, _
                                              IndiceColonnaTabellaFornitori.DATA_MODIFICA
                                             If SwPrimaVoltaDataModifica = True Then
@@ -1138,8 +1138,12 @@ Public Class FormElencoFornitoriEreditato350
                         End If
                         .Close()
                     End With
+                Else
+                    MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
                 cn.Close()
+            Else
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
         End If
 
@@ -1331,6 +1335,7 @@ Public Class FormElencoFornitoriEreditato350
                 MenuStripFornitoriColonneLayoutApplica.Enabled = False
                 MenuStripFornitoriColonneLayoutElimina.Enabled = False
             End If
+            RegistryKeyLayoutTabellaFornitori.Close()
         Else
             MenuStripFornitoriColonneLayoutApplica.Enabled = False
             MenuStripFornitoriColonneLayoutElimina.Enabled = False
@@ -1370,6 +1375,11 @@ Public Class FormElencoFornitoriEreditato350
     Private Sub MenuLayoutApplica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim NomeLayout As String = sender.text
+
+        If SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+            MsgBox(My.Resources.Il_form_corrente_già_impegnato_nel_caricamento_di_una_query_Se_si_desidera_caricare_un_altra_query_occorre_prima_interrompere_il_caricamento_corrente_chiudendo_il_form, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Exit Sub
+        End If
 
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             TabellaFornitori_internal.LeggiChiaveMostraColonne(NomeLayout)
@@ -1545,7 +1555,7 @@ Public Class FormElencoFornitoriEreditato350
         End If
 
         LeggiRigaTabellaFornitori(GrigliaDatiVB.SelectedRows(0).Index)
-        NomeAllegato = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_FORNITORI, True, StringaFromSQL_internal, _
+        NomeAllegato = ModuliComuni_internal.SalvaQueryXMLPerAllegatoMail350(NomeServer_internal, NomeDataBase_internal, VersioneDataBase_internal, ModuliComuni.TipoQuerySQL.ELENCO_FORNITORI, SwSelectWithDistinct_internal, StringaFromSQL_internal, _
                                                                           StringaJoinSQL_internal, StringaWhereSQL_internal, "", "", "", _
                                                                           "", "", "", _
                                                                           "", "", "", False, False, GUID_NULLO, GUID_NULLO, _
