@@ -248,6 +248,7 @@ Public Class FormElencoGestioneColonne
                 ' visible.
                 Try
                     Me.DataGridViewColonneTabella.Rows(0).Selected = True
+                    Me.DataGridViewColonneTabella.CurrentCell = Nothing
                     Me.DataGridViewColonneTabella.Rows(indice).Visible = False
                 Catch ex1 As Exception
                     Try
