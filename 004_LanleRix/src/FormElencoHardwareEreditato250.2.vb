@@ -422,11 +422,12 @@ Partial Public Class FormElencoHardwareEreditato250
 
                 Catch ex As Exception
 
-                    ' This failure shows its own message box here. CaricamentoECountFallito stays
-                    ' False, so no second message appears at the end.
+                    ' This failure sets both flags, so the message is shown once at the end
+                    ' and the form is not opened.
                     ConnessioneFallita = True
+                    CaricamentoECountFallito = True
 
-                    MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                    MessaggioErrore = ex.Message
 
                 End Try
                 If ConnessioneFallita = False Then
