@@ -50,6 +50,7 @@ Partial Public Class FormElencoHardwareEreditato250
             Catch Er
                 SwErrore = True
                 MessaggioErrore = Er.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
