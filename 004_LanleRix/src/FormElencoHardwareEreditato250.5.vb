@@ -58,11 +58,11 @@ Partial Public Class FormElencoHardwareEreditato250
             Try
                 SQLCn.Open()
             Catch ex As Exception
-                ' Errore is a VB local and starts False. When Open fails, the query is
-                ' skipped, but the cell painting below still runs on the form's current field
-                ' values.
+                ' Errore is a VB local and starts False. When Open fails, the query and the
+                ' cell painting below are both skipped, so the row keeps its current cells.
                 Errore = True
                 Buffer = ex.Message 'Questo buffer puo' essere settato con una messagebox nella DEBUG LOGGING MODE
+                Exit Sub
             End Try
 
             If Not Errore Then
@@ -117,7 +117,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     SQLDtr = SQLCmd.ExecuteReader()
                 Catch ex As Exception
                     ' When ExecuteReader fails nothing is read. The connection is still closed
-                    ' below and the row is repainted from the current field values.
+                    ' below and the row is then left unpainted.
                     SwErroreLetturaDB = True
                     Buffer = ex.Message 'Questo buffer puo' essere settato con una messagebox nella DEBUG LOGGING MODE
                 End Try
@@ -240,6 +240,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' Runs after both a successful and a failed ExecuteReader, so the connection
                 ' opened above is closed on both of these paths.
                 SQLCn.Close()
+                If SwErroreLetturaDB Then Exit Sub
             End If
 
             ' Every block below follows one pattern. A cell is written only if its column is
@@ -832,10 +833,10 @@ Partial Public Class FormElencoHardwareEreditato250
                 CellaRigaCorrente = Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, NumeroRiga)
                 CellaRigaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Me.Note)
                 If CellaRigaCorrente.Value <> Me.Note Then
-                    CellaRigaCorrente.Value = Me.Note
+                    CellaRigaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Me.Note)
                     Exit Sub
                 Else
-                    CellaRigaCorrente.Value = ""
+                    CellaRigaCorrente.Value = Me.Note
                 End If
             End If
 
