@@ -1480,11 +1480,6 @@ Partial Public Class FormElencoHardwareEreditato250
                                                 IndiceNuovaRiga)
             ' (peso: M, REM, VM, AM, ok!)
             CellaCorrente.Value = NormalizzaCampoFreeText(Note)
-            If CellaCorrente.Value <> Note Then
-                CellaCorrente.Value = Note
-            Else
-                CellaCorrente.Value = ""
-            End If
         End If 'Note
         '_____________________________________________________________________________________________________
         ' (peso: M, REM, VM, AM, ok!)
