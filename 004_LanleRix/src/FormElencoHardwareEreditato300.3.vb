@@ -64,6 +64,7 @@ Partial Public Class FormElencoHardwareEreditato300
             Catch ex As Exception
                 EsistonoErrori = True
                 MessaggioErrore = ex.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             ' If Open fails, the whole load is skipped and the grid stays empty.
@@ -92,8 +93,8 @@ Partial Public Class FormElencoHardwareEreditato300
                     MessaggioErrore = ex.Message
                 End Try
 
-                ' A failed count leaves EsisteErrore_1 set, so the data query still runs, but its
-                ' rows are skipped and the count error is shown instead.
+                ' A failed count shows its error and clears EsisteErrore_1, so the data query still
+                ' runs and its rows are loaded.
                 If EsisteErrore_1 = False Then
 
                     ' The reader must be closed before the next command runs on the same
@@ -121,6 +122,9 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' Ho finito il conteggio, chiudo il canale del database
                         .Close()
                     End With
+                Else
+                    MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    EsisteErrore_1 = False
                 End If
 
 
