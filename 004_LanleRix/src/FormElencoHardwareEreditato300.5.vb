@@ -431,9 +431,9 @@ Partial Public Class FormElencoHardwareEreditato300
                     Case Else
                         Sorgente = ""
                         ' The workstation lookup used depends on the database schema version:
-                        ' 3.0.0 or later selects the first call, anything earlier selects the
-                        ' second.
-                        Select Case VersioneDataBase_internal >= New System.Version(3, 0, 0)
+                        ' 3.0.0 or earlier selects the first call, 3.0.1 or later (where
+                        ' workstations have the container flag) selects the second.
+                        Select Case VersioneDataBase_internal <= New System.Version(3, 0, 0)
                             Case True
                                 If LeggiDescrizionePostazione250(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, Sorgente, SIDOrganizzazione, SIDPostazione) = True Then
                                     CellaImmaginerTesto.Style.ForeColor = Color.Black
@@ -788,11 +788,6 @@ Partial Public Class FormElencoHardwareEreditato300
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.NOTE).SwMostraColonna = True Then
                 Cella = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, NumeroRiga), DataGridViewCell)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
-                If Cella.Value <> Note Then
-                    Cella.Value = Note
-                Else
-                    Cella.Value = ""
-                End If
             End If
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).SwMostraColonna = True Then
                 Cella = CType(GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno(IndiceColonnaTabellaHardware.DEPRECATO_INDIRIZZO_IPV6).NomeColonna)).Index, NumeroRiga), DataGridViewCell)
@@ -851,6 +846,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     End If
                 Else
                     Cella.Value = ""
+                    Cella.Style.BackColor = SystemColors.Window
                 End If
             End If
             If TabellaHardwareInterno(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).SwMostraColonna = True Then
