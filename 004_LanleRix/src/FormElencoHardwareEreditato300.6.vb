@@ -294,7 +294,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' compared with 3.0.0. Only LeggiDescrizionePostazione301 is given
                     ' SwPostazioneContenitore, and that flag chooses between the plain and the
                     ' container icon.
-                    If Me.VersioneDataBase_internal >= New Version(3, 0, 0) Then
+                    If Me.VersioneDataBase_internal <= New Version(3, 0, 0) Then
                         If FunzioniTabelle.LeggiDescrizionePostazione250(Me.NomeServer_internal, Me.NomeDataBase_internal, ConnectionTimeOut_internal, StringaDescrizione, SIDOrganizzazione, SIDPostazione) = True Then
 
                             CellaImmagine.Style.ForeColor = Color.Black
@@ -932,9 +932,9 @@ Partial Public Class FormElencoHardwareEreditato300
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
 
                 If Cella.Value <> Note Then
-                    Cella.Value = Note
+                    Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
                 Else
-                    Cella.Value = ""
+                    Cella.Value = Note
 
                 End If
 
