@@ -20,9 +20,11 @@ Partial Public Class FormElencoHardwareEreditato300
             Exit Sub
         End If
 
-        ' The record is read from the first selected row rather than from e.RowIndex. This assumes
-        ' the double-clicked row is already the selected one.
-        Dim punt As PuntatoreOggettoHardware = CType(GrigliaDatiVB.SelectedRows(0).Tag, PuntatoreOggettoHardware)
+        ' The record is read from the double-clicked row, e.RowIndex, made the only selected one,
+        ' since the edit window refreshes and moves from the first selected row.
+        GrigliaDatiVB.ClearSelection()
+        GrigliaDatiVB.Rows(e.RowIndex).Selected = True
+        Dim punt As PuntatoreOggettoHardware = CType(GrigliaDatiVB.Rows(e.RowIndex).Tag, PuntatoreOggettoHardware)
         ' Kept on the form so later menu commands and the remote-control lookup act on this
         ' record.
         SIDHardware = punt.SIDHardware
@@ -169,7 +171,7 @@ Partial Public Class FormElencoHardwareEreditato300
             MenuStripHardwareTrovaAccessori.Enabled = True
             ' Databases at or below version 3.0.0 keep the entry for a specific station type
             ' disabled, as the existing comment notes.
-            If (VersioneDataBase_internal <= New Version(3, 0, 0)) Then
+            If (VersioneDataBase_internal <= New Version(3, 0, 0, 0)) Then
                 ' Nella versione 3.0.0.0 questa funzione non esiste ancora
                 MenuStripHardwareTrovaAccessoriInPostazioniDiTipoSpecifico.Enabled = False
             Else
@@ -347,6 +349,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' array must hold at least 12 entries. A slot appears only when its executable
                 ' path is not blank after trimming and the entry is not marked deleted. Its image
                 ' is decoded from the stored stream again on every opening.
+                If MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(0).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -362,6 +365,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione02.Text = ModuloInizio.ArrayControlliRemoti_public(1).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(1).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -377,6 +381,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione03.Text = ModuloInizio.ArrayControlliRemoti_public(2).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(2).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -392,6 +397,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione04.Text = ModuloInizio.ArrayControlliRemoti_public(3).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(3).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -407,6 +413,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione05.Text = ModuloInizio.ArrayControlliRemoti_public(4).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(4).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -422,6 +429,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione06.Text = ModuloInizio.ArrayControlliRemoti_public(5).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(5).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -437,6 +445,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione07.Text = ModuloInizio.ArrayControlliRemoti_public(6).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione07.Visible = True
@@ -451,6 +460,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione08.Text = ModuloInizio.ArrayControlliRemoti_public(7).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(7).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -466,6 +476,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione09.Text = ModuloInizio.ArrayControlliRemoti_public(8).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(8).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -481,6 +492,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione10.Text = ModuloInizio.ArrayControlliRemoti_public(9).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(9).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -496,6 +508,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione11.Text = ModuloInizio.ArrayControlliRemoti_public(10).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(10).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -511,6 +524,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione12.Text = ModuloInizio.ArrayControlliRemoti_public(11).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(11).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
@@ -576,6 +590,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 MenuStripHardwareLayoutApplica.Enabled = False
                 MenuStripHardwareLayoutElimina.Enabled = False
             End If
+            TabellaOpzioni.Close()
 
         Else
             MenuStripHardwareLayoutApplica.Enabled = False
