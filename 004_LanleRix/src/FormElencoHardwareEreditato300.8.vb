@@ -138,6 +138,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     ' submenu reload are skipped.
                     MsgBox(ErroreEliminazione.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End Try
+                RegistryKeyLayout.Close()
             End If
             If ErroreRilevato = False Then
                 MsgBox(My.Resources.Resources.Il_layout_è_stato_correttamente_eliminato, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
@@ -731,7 +732,7 @@ Partial Public Class FormElencoHardwareEreditato300
         'del numero di record nella pagina scorrevole
         'Espressione SQL
         'Minimale
-        Me.StringaCountSQL_internal = "Select count(*) as NumeroRecord"
+        StringaSQLBaseVuota = "Select count(*) as NumeroRecord"
         StringaSQLBaseVuota = StringaSQLBaseVuota & " from StoricoTrasferimenti"
         'Svolge la query normale
         'e quella di conteggio numero di record
