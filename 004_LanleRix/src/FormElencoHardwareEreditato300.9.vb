@@ -70,6 +70,8 @@ Partial Public Class FormElencoHardwareEreditato300
                             Risposta = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già + " " + CStr(NumeroChiamateAperte) + " " + My.Resources.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Resources.Attenzione)
                         End If
                 End Select
+            Else
+                Risposta = DialogResult.No
             End If
             If Risposta = DialogResult.Yes Then
                 FinestraMDIMain_global.Cursor = Cursors.WaitCursor
