@@ -54,8 +54,8 @@ Partial Public Class FormElencoHardwareEreditato302
         ConnessioneSQLServer = New SqlConnection(Parametri.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
 
         Try
-            ' If the open fails, everything up to the final flag reset is skipped and the grid
-            ' stays empty.
+            ' If the open fails, the loading is skipped, the grid stays empty and the error is
+            ' shown.
             ConnessioneSQLServer.Open()
         Catch ex As Exception
             SwErrore = True
@@ -385,6 +385,9 @@ Partial Public Class FormElencoHardwareEreditato302
                 ' the card again.
                 SwMostraSchedaAutomatica = False
             End If
+        Else
+            ' mostra errore connessione
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
         ' This is reached on every path except the early refusal above, which never set the
