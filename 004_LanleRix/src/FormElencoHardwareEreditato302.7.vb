@@ -22,7 +22,7 @@ Partial Public Class FormElencoHardwareEreditato302
   'menu p/s layout
 
   ''' <summary>
-  ''' Opens the edit dialog for the item in the selected row. Header double-clicks, where RowIndex
+  ''' Opens the edit dialog for the item in the clicked row. Header double-clicks, where RowIndex
   ''' is -1, are ignored.
   ''' </summary>
   Public Overrides Sub EseguiGrigliaDatiVBCellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
@@ -34,9 +34,12 @@ Partial Public Class FormElencoHardwareEreditato302
 
       Dim myPuntatoreOggettoHardware As PuntatoreOggettoHardware
 
-      ' This takes the first selected row, not the row that was clicked. It assumes at least one
-      ' row is selected and that every row's Tag holds a PuntatoreOggettoHardware.
-      myPuntatoreOggettoHardware = Me.GrigliaDatiVB.SelectedRows(0).Tag
+      ' This takes the row that was clicked and makes it the only selected one, since the edit
+      ' dialog refreshes and moves from the first selected row. It assumes that every row's Tag
+      ' holds a PuntatoreOggettoHardware.
+      Me.GrigliaDatiVB.ClearSelection()
+      Me.GrigliaDatiVB.Rows(e.RowIndex).Selected = True
+      myPuntatoreOggettoHardware = Me.GrigliaDatiVB.Rows(e.RowIndex).Tag
       MostraOggettoHardware(myPuntatoreOggettoHardware.SIDHardware)
 
     End If
