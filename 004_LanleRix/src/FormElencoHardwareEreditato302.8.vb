@@ -97,6 +97,7 @@ Partial Public Class FormElencoHardwareEreditato302
                         ' Image.FromStream needs its stream to stay open for as long as the image
                         ' is used, so ImmagineMemoryStream must not be disposed while this menu
                         ' item shows the image.
+                        If Me.MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
                         Me.MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione01.Visible = True
                         I = I + 1
@@ -298,6 +299,7 @@ Partial Public Class FormElencoHardwareEreditato302
         ' disabled instead of being left with stale entries.
         If WriteRK Is Nothing = False Then
             Valori = WriteRK.GetSubKeyNames
+            WriteRK.Close()
 
             If Valori.Length > 0 Then
                 MenuStripHardwareLayoutApplica.Enabled = True
@@ -397,6 +399,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     Errore = True
                     MsgBox(Ecc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                SubKeyLayout.Close()
             End If
 
             If Errore = False Then
