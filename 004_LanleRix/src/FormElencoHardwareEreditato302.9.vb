@@ -508,6 +508,8 @@ Partial Public Class FormElencoHardwareEreditato302
                             End If
 
                     End Select
+                Else
+                    Risposta = Windows.Forms.DialogResult.No
                 End If
 
                 If Risposta = Windows.Forms.DialogResult.Yes Then
