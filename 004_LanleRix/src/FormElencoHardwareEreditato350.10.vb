@@ -124,12 +124,12 @@ Partial Public Class FormElencoHardwareEreditato350
                             If contaChiamateGiàAperteOggetto = 1 Then
                                 MessaggioAvviso = CType(MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & "! " & _
                                                           My.Resources.Resources.Vuoi_procedere_ugualmente, _
-                                                              MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, _
+                                                              MsgBoxStyle.YesNo + MsgBoxStyle.Question, _
                                                               My.Resources.Resources.Attenzione), System.Windows.Forms.DialogResult)
                             Else
                                 MessaggioAvviso = CType(MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già & " " & contaChiamateGiàAperteOggetto & " " & My.Resources.Resources.Ticket_aperti.ToLower & "! " & _
                                                           My.Resources.Resources.Vuoi_procedere_ugualmente, _
-                                                              MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, _
+                                                              MsgBoxStyle.YesNo + MsgBoxStyle.Question, _
                                                               My.Resources.Resources.Attenzione), System.Windows.Forms.DialogResult)
                             End If
 
