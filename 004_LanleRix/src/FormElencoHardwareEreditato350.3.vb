@@ -276,7 +276,7 @@ Partial Public Class FormElencoHardwareEreditato350
             Me.MenuStripHardwareTrovaAccessori.Enabled = False
             Me.MenuStripHardwareTrovaAccessoriInPostazioniDiTipoSpecifico.Enabled = False
             Me.MenuStripHardwareTrovaAccessoriOvunque.Enabled = False
-            Me.MenuStripHardwareEstrai.Enabled = True
+            Me.MenuStripHardwareEstrai.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
 
             Me.MenuStripHardwareControlloRemoto.Enabled = False
             Me.MenuStripHardwareControlloRemotoTelnet.Enabled = False
@@ -317,12 +317,12 @@ Partial Public Class FormElencoHardwareEreditato350
             Me.MenuStripHardwareColonneLayoutApplica.Enabled = True
             Me.MenuStripHardwareColonneLayoutElimina.Enabled = True
 
-            Me.MenuStripHardwareTrasferisci.Enabled = True
-            Me.MenuStripHardwareScarica.Enabled = True
+            Me.MenuStripHardwareTrasferisci.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
+            Me.MenuStripHardwareScarica.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
             Me.MenuStripHardwareListaTrasferimenti.Enabled = False
 
-            Me.MenuStripHardwareApriChiamata.Enabled = True
-            Me.MenuStripHardwareElimina.Enabled = True
+            Me.MenuStripHardwareApriChiamata.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
+            Me.MenuStripHardwareElimina.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
 
         End If
 
