@@ -1292,7 +1292,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
                 Cella.Value = OggettoHardwareCorrente.NoteFlag1Hardware
             Else
-                Cella.Value = ""
+                Cella.Value = OggettoHardwareCorrente.NoteFlag1Hardware
             End If
         End If
 
@@ -1331,7 +1331,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
                 Cella.Value = OggettoHardwareCorrente.NoteFlag2Hardware
             Else
-                Cella.Value = ""
+                Cella.Value = OggettoHardwareCorrente.NoteFlag2Hardware
             End If
         End If
 
@@ -1370,7 +1370,7 @@ Partial Public Class FormElencoHardwareEreditato350
             If Cella.Value <> OggettoHardwareCorrente.NoteFlag3Hardware Then
                 Cella.Value = OggettoHardwareCorrente.NoteFlag3Hardware
             Else
-                Cella.Value = ""
+                Cella.Value = OggettoHardwareCorrente.NoteFlag3Hardware
             End If
         End If
 
