@@ -391,6 +391,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' ErrorOccurred gates each later step. A failed Open or ExecuteReader keeps its
             ' message in RispostaMessaggio for the final message box.
             If ErrorOccurred = False Then
+                Try
                 SqlQuery = "Select SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware"
                 SqlQuery = SqlQuery + " from Hardware"
                 SqlQuery = SqlQuery + " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -465,7 +466,10 @@ Partial Public Class FormElencoHardwareEreditato351
                 Else
                     MsgBox(RispostaMessaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
-                SqlConnection.Close()
+                Finally
+                    If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                    SqlConnection.Close()
+                End Try
             Else
                 MsgBox(RispostaMessaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
