@@ -28,11 +28,13 @@ Partial Public Class FormElencoHardwareEreditato351
 
         ' RowIndex is -1 for a double-click on the column header, which opens nothing.
         If e.RowIndex >= 0 Then
-            ' Reads the item from SelectedRows(0), not from e.RowIndex, so at least one row must
-            ' be selected when the double-click arrives, and the item opened is the first entry of
-            ' SelectedRows. Every row's Tag must hold a PuntatoreOggettoHardware; any other object
-            ' fails the conversion, and Nothing fails on the property access.
-            Dim PuntatoreOggettoHardware As StoredProcedures.PuntatoreOggettoHardware = GrigliaDatiVB.SelectedRows(0).Tag
+            ' Reads the item from the double-clicked row, e.RowIndex, and makes it the only
+            ' selected row, since the edit form refreshes and moves from SelectedRows(0). Every
+            ' row's Tag must hold a PuntatoreOggettoHardware; any other object fails the
+            ' conversion, and Nothing fails on the property access.
+            GrigliaDatiVB.ClearSelection()
+            GrigliaDatiVB.Rows(e.RowIndex).Selected = True
+            Dim PuntatoreOggettoHardware As StoredProcedures.PuntatoreOggettoHardware = GrigliaDatiVB.Rows(e.RowIndex).Tag
             MostraOggettoHardware(PuntatoreOggettoHardware.SIDOrganizzazione, PuntatoreOggettoHardware.SIDHardware)
         End If
 
