@@ -373,10 +373,10 @@ Partial Public Class FormElencoHardwareEreditato351
         Me.MenuStripHardwareElimina.Name = "MenuStripHardwareElimina"
         resources.ApplyResources(Me.MenuStripHardwareElimina, "MenuStripHardwareElimina")
         '
-        'FormElencoHardwareEreditato350
+        'FormElencoHardwareEreditato351
         '
         resources.ApplyResources(Me, "$this")
-        Me.Name = "FormElencoHardwareEreditato350"
+        Me.Name = "FormElencoHardwareEreditato351"
         Me.ContextMenuStripHardware.ResumeLayout(False)
         Me.ResumeLayout(False)
 
