@@ -72,6 +72,7 @@ Partial Public Class FormElencoHardwareEreditato351
             End Try
 
             If ErroreConnessione = False Then
+                Try
                 comando = New SqlCommand(StringaQuerySQL_internal, Connessione)
                 res = Nothing
                 Try
@@ -547,9 +548,12 @@ Partial Public Class FormElencoHardwareEreditato351
                 Else
                     'c'è stato un errore durante la lettura del DataReader
                 End If
-                ' Reached only when Open succeeded. When Open fails there is no open
-                ' connection to close.
-                Connessione.Close()
+                Finally
+                    If res IsNot Nothing Then res.Close()
+                    ' Reached only when Open succeeded. When Open fails there is no open
+                    ' connection to close.
+                    Connessione.Close()
+                End Try
             End If
         End If
     End Sub
