@@ -94,7 +94,7 @@ Partial Public Class FormElencoHardwareEreditato351
                         ' GDI+ keeps reading from the source stream for the image's whole
                         ' lifetime, so ImmagineMemoryStream must stay open while the menu item
                         ' uses the image.
-                        MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione01, ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione01.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -103,7 +103,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione02.Text = ArrayControlliRemoti_public(1).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ArrayControlliRemoti_public(1).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione02, ArrayControlliRemoti_public(1).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione02.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -112,7 +112,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione03.Text = ArrayControlliRemoti_public(2).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ArrayControlliRemoti_public(2).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione03, ArrayControlliRemoti_public(2).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione03.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -121,7 +121,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione04.Text = ArrayControlliRemoti_public(3).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ArrayControlliRemoti_public(3).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione04, ArrayControlliRemoti_public(3).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione04.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -130,7 +130,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione05.Text = ArrayControlliRemoti_public(4).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ArrayControlliRemoti_public(4).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione05, ArrayControlliRemoti_public(4).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione05.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -140,7 +140,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione06.Text = ArrayControlliRemoti_public(5).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ArrayControlliRemoti_public(5).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione06, ArrayControlliRemoti_public(5).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione06.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -149,7 +149,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione07.Text = ArrayControlliRemoti_public(6).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ArrayControlliRemoti_public(6).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione07, ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione07.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -158,7 +158,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione08.Text = ArrayControlliRemoti_public(7).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ArrayControlliRemoti_public(7).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione08, ArrayControlliRemoti_public(7).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione08.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -167,7 +167,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione09.Text = ArrayControlliRemoti_public(8).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ArrayControlliRemoti_public(8).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione09, ArrayControlliRemoti_public(8).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione09.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -176,7 +176,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                     If Trim(ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione10.Text = ArrayControlliRemoti_public(9).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ArrayControlliRemoti_public(9).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione10, ArrayControlliRemoti_public(9).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione10.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -184,7 +184,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     End If
                     If Trim(ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione11.Text = ArrayControlliRemoti_public(10).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ArrayControlliRemoti_public(10).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione11, ArrayControlliRemoti_public(10).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione11.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -192,7 +192,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     End If
                     If Trim(ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione12.Text = ArrayControlliRemoti_public(11).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ArrayControlliRemoti_public(11).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione12, ArrayControlliRemoti_public(11).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione12.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -200,7 +200,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     End If
                     If Trim(ArrayControlliRemoti_public(12).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(12).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione13.Text = ArrayControlliRemoti_public(12).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione13.Image = Image.FromStream(ArrayControlliRemoti_public(12).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione13, ArrayControlliRemoti_public(12).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione13.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -208,7 +208,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     End If
                     If Trim(ArrayControlliRemoti_public(13).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(13).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione14.Text = ArrayControlliRemoti_public(13).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione14.Image = Image.FromStream(ArrayControlliRemoti_public(13).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione14, ArrayControlliRemoti_public(13).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione14.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -216,7 +216,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     End If
                     If Trim(ArrayControlliRemoti_public(14).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(14).OggettoEliminato = False Then
                         MenuStripHardwareControlloRemotoConnessione15.Text = ArrayControlliRemoti_public(14).TitoloControllo
-                        MenuStripHardwareControlloRemotoConnessione15.Image = Image.FromStream(ArrayControlliRemoti_public(14).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione15, ArrayControlliRemoti_public(14).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione15.Visible = True
                         NumeroConnessioneRemota = NumeroConnessioneRemota + 1
                     Else
@@ -294,6 +294,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
             'Verifico se ci sono delle chiavi salvate
             ElementiRegistro = RegistroWindows.GetSubKeyNames()
+            RegistroWindows.Close()
             If ElementiRegistro.Length > 0 Then
 
                 'Abilito i pulsanti di applicazione
@@ -394,6 +395,7 @@ Partial Public Class FormElencoHardwareEreditato351
                     ErroreEliminazione = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                RegistroWindows.Close()
             End If
 
             If ErroreEliminazione = False Then
@@ -410,6 +412,7 @@ Partial Public Class FormElencoHardwareEreditato351
         Dim PuntatoreOggFisico As LanleRix.StoredProcedures.PuntatoreOggettoHardware
 
         'Ricavare l'oggetto che ha provocato l'apertura della finestra
+        If GrigliaDatiVB.SelectedRows.Count = 0 Then Exit Sub
         PuntatoreOggFisico = GrigliaDatiVB.SelectedRows(0).Tag
 
         MostraOggettoHardware(PuntatoreOggFisico.SIDOrganizzazione, PuntatoreOggFisico.SIDHardware)
@@ -427,6 +430,12 @@ Partial Public Class FormElencoHardwareEreditato351
         FormModificaHardware.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, TipoQuerySQL_internal, SIDOrganizzazione, SIDHardware, GrigliaDatiVB, Me)
         ModuloInizio.FinestraMDIMain_global.Cursor = System.Windows.Forms.Cursors.Default
 
+    End Sub
+
+    Private Sub SostituisciImmagineMenu(ByVal Voce As ToolStripMenuItem, ByVal Flusso As System.IO.Stream)
+        Dim ImmaginePrecedente As Image = Voce.Image
+        Voce.Image = Image.FromStream(Flusso)
+        If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
     End Sub
 
 End Class
