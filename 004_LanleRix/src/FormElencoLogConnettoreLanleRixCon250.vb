@@ -189,7 +189,9 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
         Catch ex As Exception
             SwErroreConnessione = True
+            SwErroreRecord = True
             DescrizioneErrore = ex.Message
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         End Try
 
@@ -230,6 +232,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
                 Catch ex As Exception
                     SwErroreRecord = True
                     DescrizioneErrore = ex.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                 End Try
 
@@ -265,7 +268,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
 
         End If
 
-        ' Only a failure in EndExecuteReader yields -1. When Open or BeginExecuteReader fails, the
+        ' A failure in Open or EndExecuteReader yields -1. When BeginExecuteReader fails, the
         ' function returns the default 0 instead.
         If SwErroreRecord = False Then
             Return NumeroRec
@@ -315,6 +318,7 @@ Public Class FormElencoLogConnettoreLanleRixCon250
             Catch ex As Exception
                 SwErroreConnessione = True
                 DescrizioneErrore = ex.Message
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -925,6 +929,8 @@ Public Class FormElencoLogConnettoreLanleRixCon250
         Me.NumeroRecord = Me.CalcolaNumeroRecord()
 
         If Me.NumeroRecord <> -1 Then
+            Me.ProgressBarCaricamentoDati.Maximum = NumeroRecord
+            Me.ProgressBarMaximumSalvato = NumeroRecord
             Me.CaricaTabellaLogAsincrona()
 
         End If
@@ -957,6 +963,8 @@ Public Class FormElencoLogConnettoreLanleRixCon250
             Me.NumeroRecord = Me.CalcolaNumeroRecord()
 
             If Me.NumeroRecord <> -1 Then
+                Me.ProgressBarCaricamentoDati.Maximum = NumeroRecord
+                Me.ProgressBarMaximumSalvato = NumeroRecord
                 Me.CaricaTabellaLogAsincrona()
 
             End If
