@@ -147,6 +147,7 @@ Public Class FormElencoLogConnettoreOpen
         Catch E As Exception
             SwErrore = True
             DescrizioneErrore = E.Message
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
 
         If Not SwErrore Then
@@ -197,7 +198,7 @@ Public Class FormElencoLogConnettoreOpen
             Return NumeroRighe
         Else
             ' -1 means the connection, the command start or the result fetch failed. Callers treat
-            ' -1 as "do not load". Only a failure to start the command shows a message.
+            ' -1 as "do not load". A failed open or command start shows a message.
             Return -1
         End If
 
@@ -238,6 +239,7 @@ Public Class FormElencoLogConnettoreOpen
             Catch E As Exception
                 SwErrore = True
                 DescrizioneErrore = E.Message
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -554,6 +556,7 @@ Public Class FormElencoLogConnettoreOpen
         NumeroRecord_internal = CalcolaNumeroRecord()
 
         If NumeroRecord_internal <> -1 Then
+            ProgressBarMaximumSalvato_internal = NumeroRecord_internal
             CaricaTabellaLogAsincrona()
         End If
     End Sub
@@ -589,6 +592,7 @@ Public Class FormElencoLogConnettoreOpen
             NumeroRecord_internal = CalcolaNumeroRecord()
 
             If NumeroRecord_internal <> -1 Then
+                ProgressBarMaximumSalvato_internal = NumeroRecord_internal
                 CaricaTabellaLogAsincrona()
             End If
 
