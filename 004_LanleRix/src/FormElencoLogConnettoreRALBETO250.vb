@@ -185,7 +185,9 @@ Public Class FormElencoLogConnettoreRALBETO250
             Conn.Open()
         Catch ex As Exception
             Errore = True
+            ErroreOccorso = True
             DescrizioneErrore = ex.Message
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End Try
 
         If Errore = False Then
@@ -198,6 +200,7 @@ Public Class FormElencoLogConnettoreRALBETO250
 
             Catch ex As Exception
                 Errore = True
+                ErroreOccorso = True
                 MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End Try
 
@@ -214,6 +217,7 @@ Public Class FormElencoLogConnettoreRALBETO250
                 Catch ex As Exception
                     ErroreOccorso = True
                     DescrizioneErrore = ex.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                 End Try
 
                 If ErroreOccorso = False Then
@@ -283,6 +287,7 @@ Public Class FormElencoLogConnettoreRALBETO250
                 Errore = True
                 ErroreOccorso = True
                 DescrizioneErrore = ex.Message
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
