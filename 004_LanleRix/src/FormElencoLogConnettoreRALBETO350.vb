@@ -201,6 +201,7 @@ Public Class FormElencoLogConnettoreRALBETO350
         Catch ex As Exception
             ErroreImpostazioneComando = True
             MessaggioErrore = ex.Message
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         '
         Dim ar As IAsyncResult
@@ -255,7 +256,7 @@ Public Class FormElencoLogConnettoreRALBETO350
             '
         End If
         '
-        If Errore = True Then
+        If Errore = True Or ErroreImpostazioneComando = True Then
             ' Callers treat -1 as failure. ShowNoDialogConDati then does not show the form, and
             ' the menu handlers skip reloading.
             Return -1
@@ -479,6 +480,11 @@ Public Class FormElencoLogConnettoreRALBETO350
                 End If
                 '
                 ClockLogGriglia.Stop()
+                '
+            Else
+                '
+                Me.Text = TitoloFinestra_internal
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 '
             End If
             ' FINE TEST DI CONNESSIONE AL DATABASE
@@ -725,6 +731,7 @@ Public Class FormElencoLogConnettoreRALBETO350
         '
         If NumeroRecord <> -1 Then
             '
+            ProgressBarMaximumSalvato = NumeroRecord
             CaricaTabellaLogAsincrona()
             '
         End If
@@ -760,6 +767,7 @@ Public Class FormElencoLogConnettoreRALBETO350
             '
             If NumeroRecord <> -1 Then
                 '
+                ProgressBarMaximumSalvato = NumeroRecord
                 CaricaTabellaLogAsincrona()
                 '
             End If
