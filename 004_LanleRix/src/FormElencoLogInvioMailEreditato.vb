@@ -110,6 +110,8 @@ Public Class FormElencoLogInvioMailEreditato
     Catch ex As Exception
       ErroreSuDB = True
       MsgErrore = ex.Message
+      MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+      Return -1
     End Try
 
     If ErroreSuDB = False Then
@@ -135,6 +137,7 @@ Public Class FormElencoLogInvioMailEreditato
         Catch ex As Exception
           ErroreSuLetturaSQL = True
           MsgErrore = ex.Message
+          MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If ErroreSuLetturaSQL = False Then
@@ -158,7 +161,7 @@ Public Class FormElencoLogInvioMailEreditato
       Connessione.Close()
     End If
 
-    ' -1 is returned only when EndExecuteReader fails. The caller then refuses to show the window.
+    ' -1 is returned when the connection cannot be opened or EndExecuteReader fails. The caller then refuses to show the window.
     If ErroreSuLetturaSQL = False Then
       Return NumRecord
     Else
@@ -194,6 +197,7 @@ Public Class FormElencoLogInvioMailEreditato
       Catch ex As Exception
         ErroreSuDB = True
         MsgErrore = ex.Message
+        MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
       End Try
 
       If ErroreSuDB = False Then
