@@ -530,6 +530,8 @@ Public Class FormElencoPostaInviataEreditato
                 End If
 
                 watch.Stop()
+            Else
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             ' Cleared on every path that set it, including query errors, so a later refresh can
