@@ -102,6 +102,7 @@ Public Class FormElencoPostazioniEreditato250
     ''' </summary>
     Private SwRichiestaChiusuraForm As Boolean = False
     Private SwMostraSchedaAutomatica As Boolean = False
+    Private SwErroreLetturaRiga As Boolean = False
 
     Private TabellaPostazioniInterno As TabellaPostazioni
 
@@ -227,7 +228,7 @@ Public Class FormElencoPostazioniEreditato250
                     RisultatoAsync = Comando.BeginExecuteReader()
                 Catch exc As Exception
                     IsExecutionError = True
-                    MsgBox(exc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    MessaggioErrore = exc.Message
                 End Try
 
                 If IsExecutionError = False Then
@@ -280,7 +281,7 @@ Public Class FormElencoPostazioniEreditato250
 
             End If
 
-            If IsExecutionCountError = False Then
+            If IsExecutionError = False AndAlso IsExecutionCountError = False Then
                 Me.Show()
                 Return True
             Else
@@ -1127,6 +1128,8 @@ Public Class FormElencoPostazioniEreditato250
         Dim DescrizionePiano As String = ""
         Dim DescrizioneRoom As String = ""
 
+        Me.SwErroreLetturaRiga = False
+
         If NumeroRiga >= 0 Then
 
             ' The Tag is read late-bound, so it must be a PuntatoreOggettoPostazione.
@@ -1208,6 +1211,12 @@ Public Class FormElencoPostazioniEreditato250
 
                 ConnessioneADatabase.Close()
 
+            End If
+
+            If IsReadError Or IsExecutionError Then
+                Me.SwErroreLetturaRiga = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Exit Sub
             End If
 
             If Me.TabellaPostazioniInterno.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
@@ -1724,6 +1733,8 @@ Public Class FormElencoPostazioniEreditato250
 
             End If
 
+            ChiaveLayouts.Close()
+
         Else
 
             Me.MenuStripPostazioniLayoutApplica.Enabled = False
@@ -1804,6 +1815,7 @@ Public Class FormElencoPostazioniEreditato250
                     IsExecutionError = True
                     MsgBox(exc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                ChiaveLayouts.Close()
             End If
 
             If IsExecutionError = False Then
@@ -1834,6 +1846,7 @@ Public Class FormElencoPostazioniEreditato250
         ' The row is re-read so the area, site, building, floor and room fields belong to the
         ' selected row. Otherwise those fields hold whichever row was read last.
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+        If Me.SwErroreLetturaRiga Then Exit Sub
 
         If FinestraMDIMain_global.ToolStripButtonStruttura.Checked = False Then
             FinestraMDIMain_global.MostraStrutturaRichiestaDaFinestraMDIClient()
@@ -2024,6 +2037,7 @@ Public Class FormElencoPostazioniEreditato250
             ' while the structure tree needs the full path. It is read again afterwards so the
             ' grid shows the new location.
             Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+            If Me.SwErroreLetturaRiga Then Exit Sub
 
             Application.DoEvents()
 
@@ -2067,7 +2081,7 @@ Public Class FormElencoPostazioniEreditato250
             'Esegue il programma in sequenza delle postazioni
             If SIDPianoDestinazione <> GUID_NULLO Then
                 If MsgBox(My.Resources.Confermi_il_trasferimento_delle_postazioni, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-                    FormTrasferisciPostazioniMultipleLog.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, Me.VersioneDataBase_internal, ElencoPostazioniOrdinato, Me.SIDOrganizzazione, SIDOrganizzazioneDestinazione, SIDAreaDestinazione, SIDSitoDestinazione, SIDBuildingDestinazione, SIDPianoDestinazione, Me.ProgressBarCaricamentoDati)
+                    FormTrasferisciPostazioniMultipleLog.ShowDialogConDati(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.ConnectionTimeOut_internal, Me.VersioneDataBase_internal, ElencoPostazioniOrdinato, SIDOrganizzazionePrimaPostazione, SIDOrganizzazioneDestinazione, SIDAreaDestinazione, SIDSitoDestinazione, SIDBuildingDestinazione, SIDPianoDestinazione, Me.ProgressBarCaricamentoDati)
                     ' The grid is reloaded so the moved rows show their new locations.
                     Me.CaricaTabellaPostazioniAsincrona()
                 End If
@@ -2090,6 +2104,7 @@ Public Class FormElencoPostazioniEreditato250
         ' Reading the row first fills the full location path the structure tree needs to find the
         ' workstation.
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+        If Me.SwErroreLetturaRiga Then Exit Sub
 
         If FinestraMDIMain_global.ToolStripButtonStruttura.Checked = False Then
             FinestraMDIMain_global.MostraStrutturaRichiestaDaFinestraMDIClient()
