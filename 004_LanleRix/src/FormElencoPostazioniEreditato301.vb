@@ -278,10 +278,10 @@ Public Class FormElencoPostazioniEreditato301
 
             End If
 
-            ' The result and the Show call depend only on ErroreLetturaDati. A failed open or
-            ' BeginExecuteReader still shows the form and returns True. A failed
-            ' BeginExecuteReader has already shown its own message.
-            If Not ErroreLetturaDati Then
+            ' The result and the Show call depend on ErroreLetturaDati and ErroreApertura. A failed
+            ' BeginExecuteReader still shows the form and returns True, and has already shown its
+            ' own message.
+            If Not ErroreLetturaDati And Not ErroreApertura Then
 
                 Me.Show()
 
@@ -401,6 +401,9 @@ Public Class FormElencoPostazioniEreditato301
 
                 ErroreApertura = True
                 DescrizioneErrore = ex.Message
+                MsgBox(DescrizioneErrore, _
+                       MsgBoxStyle.Critical, _
+                       My.Resources.Attenzione)
 
             End Try
 
@@ -2225,6 +2228,7 @@ Public Class FormElencoPostazioniEreditato301
         If RegistroSwitchSpia IsNot Nothing Then
 
             Dim layouts() As String = RegistroSwitchSpia.GetSubKeyNames()
+            RegistroSwitchSpia.Close()
 
             If layouts.Length > 0 Then
 
@@ -2316,12 +2320,13 @@ Public Class FormElencoPostazioniEreditato301
 
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayoutSelezionato)
-            TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayoutSelezionato)
-            ' This header rebuild runs before the load's busy check. If a load is already running,
-            ' the columns change but CaricaTabellaPostazioniAsincrona shows its message and does
-            ' not reload.
-            AggiungiTestataTabellaPostazioni()
+            ' If a load is already running, the layout is not read and the columns do not change.
+            ' CaricaTabellaPostazioniAsincrona then shows its message and does not reload.
+            If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
+                TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayoutSelezionato)
+                TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayoutSelezionato)
+                AggiungiTestataTabellaPostazioni()
+            End If
             CaricaTabellaPostazioniAsincrona()
 
         End If
@@ -2354,6 +2359,8 @@ Public Class FormElencoPostazioniEreditato301
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                 End Try
+
+                chiave.Close()
 
             End If
 
@@ -2680,7 +2687,7 @@ Public Class FormElencoPostazioniEreditato301
                     If MsgBox(My.Resources.Confermi_il_trasferimento_delle_postazioni, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                         FormTrasferimentiPostazioniMultipleLog250.ShowDialogConDati(Me.NomeServer, Me.NomeDatabase, Me.ConnectionTimeOut_internal, Me.VersioneDataBase_internal, ListaPostazioni, _
-                                                                              Me.SIDOrganizzazione, SIDOrganizzazioneDest, SIDAreaDest, SIDSitoDest, SIDBuildingDest, SIDPianoDest, Me.ProgressBarCaricamentoDati)
+                                                                              SIDOrganizzazioneSorgente, SIDOrganizzazioneDest, SIDAreaDest, SIDSitoDest, SIDBuildingDest, SIDPianoDest, Me.ProgressBarCaricamentoDati)
 
                         Me.CaricaTabellaPostazioniAsincrona()
 
