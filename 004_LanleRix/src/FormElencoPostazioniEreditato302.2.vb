@@ -358,11 +358,11 @@ Partial Public Class FormElencoPostazioniEreditato302
             'FINE MODIFICHE
 
             'Mostra il form in modalità NOT DIALOG
-            If SwErroreLetturaDati = False Then
+            If SwErroreCaricamentoDati = False And SwErroreLetturaDati = False Then
                 Me.Show()
                 Return True
             Else
-                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                If StringaErrore <> "" Then MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Return False
             End If
 
@@ -470,6 +470,7 @@ Partial Public Class FormElencoPostazioniEreditato302
             Catch ex As Exception
                 SwErroreCaricamentoDati = True
                 StringaErrore = ex.Message
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErroreCaricamentoDati = False Then
