@@ -82,6 +82,7 @@ Partial Class FormElencoPostazioniEreditato302
           ErroreDataReader = True
           DescrizioneOggetto = ex.Message
         End Try
+        Try
         If Not ErroreDataReader Then
           With Rs
             ' Only the first row is read, since the two keys in the where clause are expected to
@@ -176,9 +177,12 @@ Partial Class FormElencoPostazioniEreditato302
             .Close()
           End With
         End If
+        Finally
+        If Rs IsNot Nothing Then Rs.Close()
         ' The connection is closed before the columns are filled. The lookups below receive the
         ' server and database names and Connessione_sp, not this connection.
         Conn.Close()
+        End Try
       End If
 
       '
