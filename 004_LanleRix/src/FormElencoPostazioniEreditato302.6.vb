@@ -228,6 +228,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 MenuStripPostazioniLayoutApplica.Enabled = False
                 MenuStripPostazioniLayoutElimina.Enabled = False
             End If
+            reg.Close()
         Else
             MenuStripPostazioniLayoutApplica.Enabled = False
             MenuStripPostazioniLayoutElimina.Enabled = False
@@ -296,6 +297,8 @@ Partial Public Class FormElencoPostazioniEreditato302
                 Catch ex As Exception
                     Errore = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                Finally
+                    reg.Close()
                 End Try
             End If
 
