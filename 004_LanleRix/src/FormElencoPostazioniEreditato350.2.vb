@@ -29,6 +29,7 @@ Partial Public Class FormElencoPostazioniEreditato350
     Dim SwPrimaVoltaAccodamentoCentroCosto As Boolean = True
     Dim SwPrimaVoltaAccodamentoFornitoreSupporto As Boolean = True
     Dim SwPrimaVoltaAccodamentoTipoGruppoSupporto As Boolean = True
+    Dim SwPrimaVoltaAccodamentoDescrizionePostazione As Boolean = True
     '
     If Me.SwSelectWithDistinct_internal = True Then
       '
@@ -50,7 +51,7 @@ Partial Public Class FormElencoPostazioniEreditato350
     For i = Me.TabellaPostazioni_internal.PRIMA_COLONNA To Me.TabellaPostazioni_internal.ULTIMA_COLONNA
       ' Null entries and hidden columns add nothing. The select therefore carries only the fields
       ' behind the columns on show, and with no visible column it keeps just the three base
-      ' fields.
+      ' fields (plus the ordering field when distinct is on).
       If Me.TabellaPostazioni_internal.ColonnaPerOrdine(i) IsNot Nothing AndAlso Me.TabellaPostazioni_internal.ColonnaPerOrdine(i).SwMostraColonna = True Then
         ' i is a display position only. The field to add is chosen by the column's IndiceColonna,
         ' so reordering columns changes the order of the appended fields but not which fields are
@@ -71,6 +72,7 @@ Partial Public Class FormElencoPostazioniEreditato350
           Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_ROOM
             'Nessuna query da accodare
           Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE, IndiceColonnaTabellaPostazioni.TIPO_POSTAZIONE
+            SwPrimaVoltaAccodamentoDescrizionePostazione = False
             Me.StringaQuerySQL_internal += ", Postazioni.DescrizionePostazione, Postazioni.SIDTipoPostazione"
           Case IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA, IndiceColonnaTabellaPostazioni.DATA_MODIFICA
             ' The modification date and the operator login always travel together, whichever of
@@ -172,6 +174,10 @@ Partial Public Class FormElencoPostazioniEreditato350
         End Select
       End If
     Next i
+    '
+    If Me.SwSelectWithDistinct_internal = True AndAlso SwPrimaVoltaAccodamentoDescrizionePostazione = True Then
+      Me.StringaQuerySQL_internal += ", Postazioni.DescrizionePostazione"
+    End If
     '
   End Sub
 
