@@ -121,7 +121,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                         IAsyn350 = sCmd350.BeginExecuteReader()
                     Catch ex350 As Exception
                         SwErrore350 = True
-                        MsgBox(ex350.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                        MessaggioErrore350 = ex350.Message
                     End Try
 
                     If Not SwErrore350 Then
