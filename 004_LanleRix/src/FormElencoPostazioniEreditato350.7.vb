@@ -35,6 +35,7 @@ Partial Public Class FormElencoPostazioniEreditato350
                     Errore = True
                     MsgBox(eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                registro.Close()
             End If
             If Errore = False Then
                 MsgBox(My.Resources.Il_layout_è_stato_correttamente_eliminato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
@@ -189,12 +190,19 @@ Partial Public Class FormElencoPostazioniEreditato350
             If FormMDIChildX.Handle = sender.tag Then
                 For Numerator = 0 To FormMDIChildX.GrigliaDatiVB.Rows.Count - 1
                     PuntatoreP = FormMDIChildX.GrigliaDatiVB.Rows(Numerator).Tag
-                    MountSelectWhere = MountSelectWhere & " or (Postazioni.SIDOrganizzazione = " & "'" & PuntatoreP.SIDOrganizzazione.ToString & "'"
+                    If MountSelectWhere = "" Then
+                        MountSelectWhere = " where (Postazioni.SIDOrganizzazione = " & "'" & PuntatoreP.SIDOrganizzazione.ToString & "'"
+                    Else
+                        MountSelectWhere = MountSelectWhere & " or (Postazioni.SIDOrganizzazione = " & "'" & PuntatoreP.SIDOrganizzazione.ToString & "'"
+                    End If
                     MountSelectWhere = MountSelectWhere & "       and Postazioni.SIDPostazione = " & "'" & PuntatoreP.SIDPostazione.ToString & "')"
                 Next Numerator
             End If
         Next
         '//Integrazione
+        If MountSelectWhere = "" Then
+            MountSelectWhere = " where 1 = 0"
+        End If
         If FormElencoPostazioniX.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ChiaviRegistro_public.ConnectionTimeOut, False, StringaFromSQL_internal, StringaJoinSQL_internal, MountSelectWhere, ProgressBarCaricamentoDati_internal, My.Resources.Elenco_postazioni & " (" & My.Resources.Unione.ToLower() & ")", PuntatoreAsset_internal, False) = True Then
             Application.DoEvents()
             FormElencoPostazioniX.CaricaTabellaPostazioniAsincrona()
