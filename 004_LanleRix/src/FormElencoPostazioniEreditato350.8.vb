@@ -139,7 +139,7 @@ Partial Public Class FormElencoPostazioniEreditato350
 
             End If
 
-        Else
+        ElseIf ci > 1 Then
 
             PuntatoreOggettoPostazioneRiga = GrigliaDatiVB.SelectedRows(0).Tag
 
