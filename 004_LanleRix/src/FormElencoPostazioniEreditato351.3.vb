@@ -22,6 +22,8 @@ Partial Public Class FormElencoPostazioniEreditato351
 
         Dim SwTipoGruppoSupporto As Boolean
 
+        Dim SwDescrizionePostazione As Boolean
+
         ' Inizializza gli switch
 
         SwDescrizioneData = True
@@ -31,6 +33,8 @@ Partial Public Class FormElencoPostazioniEreditato351
         SwUtenteFornitoreSupporto = True
 
         SwTipoGruppoSupporto = True
+
+        SwDescrizionePostazione = True
 
         If Me.SwSelectWithDistinct_internal Then
             ' With distinct, the count uses distinct workstation SIDs so that the record count
@@ -74,6 +78,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                         ' description and the type SID.
                         Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE, _
                              IndiceColonnaTabellaPostazioni.TIPO_POSTAZIONE
+                            SwDescrizionePostazione = False
                             StringaQuerySQL_internal &= ", Postazioni.DescrizionePostazione, " & _
                                                   "Postazioni.SIDTipoPostazione"
 
@@ -228,6 +233,11 @@ Partial Public Class FormElencoPostazioniEreditato351
             End If
 
         Next
+
+        ' With distinct, every order-by field must be in the select list.
+        If Me.SwSelectWithDistinct_internal AndAlso SwDescrizionePostazione Then
+            StringaQuerySQL_internal &= ", Postazioni.DescrizionePostazione"
+        End If
 
     End Sub
 
