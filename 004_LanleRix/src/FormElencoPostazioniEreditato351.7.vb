@@ -566,6 +566,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 MenuStripPostazioniColonneLayoutApplica.Enabled = False
                 MenuStripPostazioniColonneLayoutElimina.Enabled = False
             End If
+            key.Close()
         Else
             MenuStripPostazioniColonneLayoutApplica.Enabled = False
             MenuStripPostazioniColonneLayoutElimina.Enabled = False
