@@ -83,6 +83,8 @@ Partial Public Class FormElencoPostazioniEreditato351
                            My.Resources.Attenzione)
                 End Try
 
+                ChiaveLayouts.Close()
+
             End If
 
 
@@ -358,11 +360,11 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                     PuntatoreOggettoPostazione = CType(MdiChildren.GrigliaDatiVB.Rows(Contatore).Tag, PuntatoreOggettoPostazione)
 
-                    ' These rows are appended only with " or", so the clause relies on the
-                    ' loop above having written the " where" prefix from this window's rows. A
+                    ' These rows are appended with " or", or with the " where" prefix when this
+                    ' window's grid wrote no term above. A
                     ' workstation that sits in both lists just adds a repeated OR term; a
                     ' database row matching several terms is still returned once.
-                    StringaWhereSQL = StringaWhereSQL & " or (Postazioni.SIDOrganizzazione = '" & PuntatoreOggettoPostazione.SIDOrganizzazione.ToString & "'"
+                    StringaWhereSQL = StringaWhereSQL & If(StringaWhereSQL = "", " where (", " or (") & "Postazioni.SIDOrganizzazione = '" & PuntatoreOggettoPostazione.SIDOrganizzazione.ToString & "'"
                     StringaWhereSQL = StringaWhereSQL & "       and Postazioni.SIDPostazione = '" & PuntatoreOggettoPostazione.SIDPostazione.ToString & "')"
 
 
