@@ -26,7 +26,8 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
 
         If SwSelectWithDistinct_internal Then
-            ' Here the count gives one per distinct SIDServizioEnterprise. The select below
+            ' Here the count gives one per distinct SIDServizioEnterprise, or one per distinct
+            ' service and group pair when the group column is shown. The select below
             ' applies distinct to the whole row of selected columns.
             StringaCountSQL_internal = "Select count(distinct SEGruppiDiServiziServiziEnterprise.SIDServizioEnterprise) as NumeroRecord"
 
@@ -64,6 +65,9 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                                 SwComputerUtilizzatoInViewDaLavorareAggiornatoDallUtente = False
 
                                 StringaQuerySQL_internal &= ", SEGruppiDiServiziServiziEnterprise.SIDGruppoDiServizi"
+                                If SwSelectWithDistinct_internal Then
+                                    StringaCountSQL_internal = "Select count(distinct cast(SEGruppiDiServiziServiziEnterprise.SIDServizioEnterprise as varchar(50)) + '|' + isnull(cast(SEGruppiDiServiziServiziEnterprise.SIDGruppoDiServizi as varchar(50)), '')) as NumeroRecord"
+                                End If
                             End If
                         Case IndiceColonnaTabellaServiziEnterprise.DESCRIZIONE_SERVIZIO_ENTERPRISE
                             StringaQuerySQL_internal &= ", SEGruppiDiServiziServiziEnterprise.DescrizioneServizioEnterprise"
