@@ -81,7 +81,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
 
                 'Attesa della risposta del server 
                 Application.DoEvents() '(v.2.0.50727)
-                Do Until IAsyncResult.IsCompleted
+                Do Until IAsyncResult.IsCompleted Or SwRichiestaChiusuraForm_internal = True
                     'Do non ha scadenza temporale: l'utente deve poter sempre interrompere l'esecuzione 
                     'della query dalla chiusura del form ChiusuraFormInAttesaDati 
                     Application.DoEvents() '(v.2.0.50727)
@@ -91,12 +91,12 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                 Try
                     ' EndExecuteReader raises any error the server returned for the count query.
                     ' It is turned into SwErrore and shown by the outer message box.
-                    Reader = Comando.EndExecuteReader(IAsyncResult) '(v.2.0.50727)
+                    If SwRichiestaChiusuraForm_internal = False Then Reader = Comando.EndExecuteReader(IAsyncResult) '(v.2.0.50727)
                 Catch ex As Exception
                     SwErrore = True
                     ErroreDescrizione = ex.Message
                 End Try
-                If SwErrore = False Then
+                If SwErrore = False AndAlso SwRichiestaChiusuraForm_internal = False Then
                     'Apre il reader ed assegna il numero di righe alla barra di caricamento
                     With Reader
                         If .HasRows = True Then
@@ -439,7 +439,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                         'Messaggio di errore 
                         MsgBox(ErroreDescrizione, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
-                Else
+                ElseIf SwErrore = True Then
                     'Messaggio di errore 
                     MsgBox(ErroreDescrizione, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
