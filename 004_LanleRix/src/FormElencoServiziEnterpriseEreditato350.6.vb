@@ -47,9 +47,10 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                 sqlConnection1.Open()
             Catch ex1 As Exception
                 ' trovato is set on failure here, which skips the rest. The grid row keeps its old
-                ' values and the error is not shown.
+                ' values and the error is shown in a message.
                 trovato = True
                 Dim MsgErrore As String = ex1.Message
+                MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not trovato Then
@@ -62,12 +63,14 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                 Catch ex1 As Exception
                     trovato = True
                     Dim MsgErrore As String = ex1.Message
+                    MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If Not trovato Then
                     With dmrLettura
                         ' With no rows, for example when the service no longer exists, the grid
                         ' row is left unchanged. Only the first returned row is used.
+                        Try
                         If .HasRows Then
                             .Read()
                             swPrimaVolta0 = True
@@ -265,8 +268,11 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                             Call AggiungiOModificaRigaTabellaServiziEnterprise(NumeroRiga, OSE)
 
                         End If
+                        Finally
                         ' The reader is closed before the connection is closed.
                         .Close()
+                        sqlConnection1.Close()
+                        End Try
                     End With
                 End If
                 sqlConnection1.Close()
