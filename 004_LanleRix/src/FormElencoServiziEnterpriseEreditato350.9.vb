@@ -82,9 +82,9 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                     ' *       or (SEGruppiDiServiziServiziEnterprise.SIDOrganizzazione = '123'
                     ' *               and SEGruppiDiServiziServiziEnterprise.SIDServizioEnterprise = '123)
                     ' ******************************************************************************************
-                    StringaUnioneSQL += " or (SEGruppiDiServiziServiziEnterprise.SIDOrganizzazione = '" + PuntatoreOggettoServizioEnterprise.SIDOrganizzazione.ToString + "'"
-                    ' These terms always begin with "or", so they extend the where clause opened
-                    ' by the first loop over this grid rather than starting one.
+                    StringaUnioneSQL += If(StringaUnioneSQL = "", " where (", " or (") + "SEGruppiDiServiziServiziEnterprise.SIDOrganizzazione = '" + PuntatoreOggettoServizioEnterprise.SIDOrganizzazione.ToString + "'"
+                    ' These terms begin with "or" and extend the where clause opened by the first
+                    ' loop over this grid; when that grid has no rows, the first term opens it.
                     StringaUnioneSQL += "       and SEGruppiDiServiziServiziEnterprise.SIDServizioEnterprise = '" + PuntatoreOggettoServizioEnterprise.SIDServizioEnterprise.ToString + "'" + ")"
                 Next
             End If
@@ -338,7 +338,7 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                 ' reason; nothing is opened.
                 Exit Sub
             End If
-        Else
+        ElseIf Y > 1 Then
 
             ' ***************************************************************************
             ' apertura multipla 
