@@ -164,7 +164,9 @@ Public Class FormElencoTemplateMailEreditato
 
     Public Overrides Sub EseguiGrigliaDatiVBCellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         MyBase.EseguiGrigliaDatiVBCellMouseDoubleClick(sender, e)
-        ModelloModifica()
+        If e.RowIndex >= 0 Then
+            ModelloModifica()
+        End If
     End Sub
 
     Public Overrides Sub EseguiGrigliaDatiVBMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
