@@ -205,12 +205,13 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                 MessaggioErrore = ex.Message
             End Try
 
-            ' A failure here does not set SwErroreGenerale. Only the primary connection decides
-            ' whether loading starts.
+            ' A failure here also sets SwErroreGenerale, because the per-row lookups need this
+            ' connection.
             Try
                 ConessioneSqlSecondaria.Open()
             Catch ex As Exception
-                MessaggioErrore = ex.Message
+                If SwErroreGenerale = False Then MessaggioErrore = ex.Message
+                SwErroreGenerale = True
             End Try
 
             If SwErroreGenerale = False Then
@@ -246,7 +247,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                         MyDataReader = ComandoSql.EndExecuteReader(RisultatoQuery)
                     Catch ex As Exception
                         SwErroreGenerale = True
-                        SqlTemp = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End Try
 
                     If SwErroreGenerale = False Then
@@ -474,12 +475,20 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                     GrigliaDatiVB.AutoResizeColumns()
                     ' The final title is the caller's title followed by the number of rows
                     ' actually added, not the counted total.
-                    Text = TitoloFinestra_internal & " (" & NumeroTotaleRecord & " " & My.Resources.Elementi.ToLower & ")"
+                    If SwErroreGenerale = False Then
+                        Text = TitoloFinestra_internal & " (" & NumeroTotaleRecord & " " & My.Resources.Elementi.ToLower & ")"
+                    Else
+                        Text = TitoloFinestra_internal
+                    End If
 
                     ProgressBarCaricamentoDati_internal.Visible = False
                 End If
 
                 MyTimeGrigliaDati.Stop()
+            Else
+                ConessioneSql.Close()
+                ConessioneSqlSecondaria.Close()
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             ' This is reached on every path where loading started, including a failed primary
