@@ -153,7 +153,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                 Else
 
                     ' An invalid site is painted red like the other levels.
-                    cellaControllo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
+                    cellaControllo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO_VIETATO)
                     cellaControllo.Style.ForeColor = System.Drawing.Color.Red
 
                 End If
@@ -464,7 +464,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
 
                 Else
 
-                    cellaControllo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
+                    cellaControllo.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
                     cellaControllo.Style.ForeColor = System.Drawing.Color.Red
 
                 End If
