@@ -134,6 +134,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                 MenuStripTrasferimentiHardwareLayoutApplica.Enabled = False
                 MenuStripTrasferimentiHardwareLayoutElimina.Enabled = False
             End If
+            ChiaveLayout.Close()
         Else
             'non abbiamo neanche la chiave Layouts e quindi nessun layout
             MenuStripTrasferimentiHardwareLayoutApplica.Enabled = False
@@ -212,6 +213,7 @@ Partial Public Class FormElencoTrasferimentiHardwareEreditato
                     Errore = True
                     MsgBox(Eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                ChiaveLayouts.Close()
             Else
                 'semplicemente non esiste la chiave di layout, quindi non ho niente da cancellare
             End If
