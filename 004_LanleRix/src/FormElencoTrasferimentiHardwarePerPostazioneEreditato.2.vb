@@ -168,9 +168,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
     Private Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         'Si controlla se era stato precedentemente eseguito un'inizializzazione del controllo.
         If Not (SwControlloInizializzato_internal) Then
-            ' The flag is set before the rest of the block runs, so if a later step throws, the
-            ' setup is not attempted again on the next call.
-            SwControlloInizializzato_internal = True 'Abilita l'utilizzo del Controllo.
+            ' The flag is set only after the rest of the block runs, so if a step throws, the
+            ' setup is attempted again on the next call.
 
             'Assegnazione del tipo di query gestita dal Controllo.
             Me.TipoQuerySQL_internal = TipoQuerySQL.ELENCO_TRASFERIMENTI_OGGETTO_HARDWARE_PER_POSTAZIONE
@@ -189,6 +188,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             ' The configuration is read only on the first call, against the first server and
             ' database passed in.
             Me.ConfigurazioneLanleRix_internal = LogiXSP_internal.LX002_DatabaseLeggiConfigurazioneApplicazioneVirtuale(NomeServer, NomeDatabase)
+
+            SwControlloInizializzato_internal = True 'Abilita l'utilizzo del Controllo.
         End If
     End Sub
 
@@ -263,7 +264,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                     EventoAsincronoQueryCount = MyCommand.BeginExecuteReader
                 Catch ex As Exception
                     SwErroreCaricamentoQuey = True
-                    MsgBox(ex.Message, vbCritical, My.Resources.Attenzione)
+                    MessaggioErroreCaricamentoQuery = ex.Message
 
                 End Try
 
