@@ -67,6 +67,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
         Catch ex As Exception
             SwErrore = True
             StringaErrore = ex.Message
+            MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         Try
@@ -75,8 +76,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             StringaErrore = ex.Message
         End Try
 
-        ' If the main connection failed to open, nothing is loaded, and only the busy flag is
-        ' reset at the end.
+        ' If the main connection failed to open, nothing is loaded, the second connection is
+        ' closed and the busy flag is reset at the end.
         If SwErrore = False Then
             'Elaborazione accesso al DataBase
             'apre una connessione dati in lettura
@@ -221,14 +222,16 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                                             Loop
 
                                             'esegue la query
-                                            Try
-                                                Dtr1 = Cmd1.EndExecuteReader(ar)
-                                            Catch ex As Exception
-                                                SwErroreDtr1 = True
-                                                StringaErrore = ex.Message
-                                            End Try
+                                            If SwRichiestaChiusuraForm_internal = False Then
+                                                Try
+                                                    Dtr1 = Cmd1.EndExecuteReader(ar)
+                                                Catch ex As Exception
+                                                    SwErroreDtr1 = True
+                                                    StringaErrore = ex.Message
+                                                End Try
+                                            End If
 
-                                            If SwErroreDtr1 = False Then
+                                            If SwErroreDtr1 = False And SwRichiestaChiusuraForm_internal = False Then
                                                 With Dtr1
                                                     If .HasRows = True Then
                                                         .Read()
@@ -261,7 +264,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                                                         Text = My.Resources.Elenco_di_trasferimenti_di_oggetti_per_postazione_di_lavoro & " - " & My.Resources.Caricamento_in_corso & " (" & TempoStr & ")"
                                                     End If
                                                 End If
-                                            Else
+                                            ElseIf SwErroreDtr1 = True Then
                                                 ' Because SwErroreDtr1 is now True, the read loop
                                                 ' ends after this message.
                                                 MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -296,6 +299,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
             'ID 5256
             TimeGetTrasferimenti.Stop()
 
+        Else
+            Conn1.Close()
         End If
 
         ' Cleared so that the next load is accepted by the guard at the start.
