@@ -156,6 +156,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
       End With
     End If
 
+    CNSQL.Dispose()
+
     Return SIDTipoHardware
 
   End Function
@@ -245,6 +247,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
         .Close()
       End With
     End If
+
+    CNSQL.Dispose()
 
     Return CorrispondenzaTrovata
 
