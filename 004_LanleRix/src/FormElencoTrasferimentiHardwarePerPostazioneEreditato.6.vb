@@ -169,7 +169,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_SITO_DA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
                         Else
-                            DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
+                            DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_SITO_VIETATO)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Red
                         End If
                         DataGridViewImageAndTextCell.Testo = StrTemp1
@@ -367,7 +367,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                             DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_TRASFERIMENTI_AREA_A)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Black
                         Else
-                            DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
+                            DataGridViewImageAndTextCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_AREA_VIETATA)
                             DataGridViewImageAndTextCell.Style.ForeColor = Color.Red
                         End If
                         DataGridViewImageAndTextCell.Testo = StrTemp1
