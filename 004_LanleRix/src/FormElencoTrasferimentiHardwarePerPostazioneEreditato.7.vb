@@ -193,6 +193,7 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                 MenuStripTrasferimentiHardwarePerPostazioneLayoutApplica.Enabled = False
                 MenuStripTrasferimentiHardwarePerPostazioneLayoutElimina.Enabled = False
             End If
+            ChiaveLayouts.Close()
         Else
             'Se non ci sono layouts per inizializzare il menù delle modifiche dei layout
             'lo disabilito.
@@ -273,6 +274,8 @@ Partial Public Class FormElencoTrasferimentiHardwarePerPostazioneEreditato
                 Catch ex As Exception
                     ErroreCancellazioneChiave = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Finally
+                    ChiaveLayouts.Close()
                 End Try
             End If
             If ErroreCancellazioneChiave = False Then
