@@ -287,7 +287,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
             ConnessioneSecondariaSQLServer = New SqlConnection(LanleRixClient.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
 
             ' Both opens are attempted. If both fail, the second message replaces the first, and
-            ' nothing below runs.
+            ' the load below is skipped.
             Try
                 ConnessioneSQLServer.Open()
             Catch ex As Exception
@@ -398,6 +398,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                                         AsyncCallBackReaderSecondario = ComandoSecondarioSQL.BeginExecuteReader
 
                                         While AsyncCallBackReaderSecondario.IsCompleted = False And SwRichiestaChiusuraForm = False
+                                            System.Windows.Forms.Application.DoEvents()
                                         End While
 
                                         If Not SwRichiestaChiusuraForm Then
@@ -510,6 +511,8 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                             End If
                             .Close()
                         End With
+                    Else
+                        MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End If
                 ' Both connections are closed whether the load finished, failed or was stopped by
@@ -525,6 +528,10 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                     ProgressBarCaricamentoDati.Visible = False
                 End If
                 Stopwatch.Stop()
+            Else
+                ConnessioneSQLServer.Close()
+                ConnessioneSecondariaSQLServer.Close()
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
             ' The flag is reset on every path, including failed opens, so a later load is allowed.
             SwCaricamentoGrigliaDatiInEsecuzione_internal = False
@@ -1215,6 +1222,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                 MenuStripTrasferimentiPostazioneLayoutApplica.Enabled = False
                 MenuStripTrasferimentiPostazioneLayoutElimina.Enabled = False
             End If
+            LayoutKey.Close()
         Else
             'disabilita le voci di menu per applicazione e cancellazione
             MenuStripTrasferimentiPostazioneLayoutApplica.Enabled = False
@@ -1244,15 +1252,17 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
     End Sub
     ''' <summary>
     ''' Loads the named layout into the table, rebuilds the columns and reloads. If a load is
-    ''' already running, the reload is refused, but the table already holds the new layout.
+    ''' already running, the layout is not applied and the reload is refused.
     ''' </summary>
     Public Sub MenuLayoutApplica_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim NomeLayout As String = sender.text
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-            Me.TabellaTrasferimentiPostazione.LeggiChiaveMostraColonne(NomeLayout)
-            Me.TabellaTrasferimentiPostazione.LeggiChiaveOrdineColonne(NomeLayout)
+            If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+                Me.TabellaTrasferimentiPostazione.LeggiChiaveMostraColonne(NomeLayout)
+                Me.TabellaTrasferimentiPostazione.LeggiChiaveOrdineColonne(NomeLayout)
 
-            AggiungiTestataTabellaTrasferimentiPostazione()
+                AggiungiTestataTabellaTrasferimentiPostazione()
+            End If
             CaricaTabellaTrasferimentiPostazioneAsincrona()
         End If
     End Sub
@@ -1273,6 +1283,7 @@ Public Class FormElencoTrasferimentiPostazioneEreditato
                     Errore = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                LayoutKey.Close()
             End If
             If Not Errore Then
                 MsgBox(My.Resources.Il_layout_è_stato_correttamente_eliminato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
