@@ -155,12 +155,12 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             If SwErrore = False Then
                 ComandoSQL = New SqlClient.SqlCommand(StringaCountSQL_internal, ConnessioneSQL)
                 Try
-                    ' A failure to start the count query is reported at once. The message box at
-                    ' the end then shows MessaggioErrore, which is still empty on this path.
+                    ' A failure to start the count query is kept in MessaggioErrore and shown by
+                    ' the message box at the end.
                     IndiceAsincrono = ComandoSQL.BeginExecuteReader()
                 Catch exc As Exception
                     SwErrore = True
-                    MsgBox(exc.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    MessaggioErrore = exc.Message
                 End Try
 
                 If SwErrore = False Then
@@ -522,6 +522,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                             End If
                             .Close()
                         End With
+                    Else
+                        MsgBox(MessaggioErroreQuery, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End If
 
@@ -538,6 +540,9 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     ProgressBarCaricamentoDati_internal.Visible = False
                 End If
                 Cronometro.Stop()
+            Else
+                ConnessioneSQLRoom.Close()
+                MsgBox(MessaggioErroreQuery, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             ' Cleared on every path, including a failed open of the main connection, so the next
@@ -959,6 +964,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
 
         End If
 
+        ConnessioneSQL.Close()
+
         CercaPostazione = SwTrovato
 
     End Function
@@ -1014,12 +1021,12 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
 
             ' Cells are filled only for columns marked as shown. Hidden columns exist in the grid
             ' but stay empty, so making a column visible needs a reload.
-            If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
+            If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
 
                 ' Columns are looked up by the upper-cased NomeColonna.
                 ' AggiungiTestataTabellaTrasferimentiPostazioniPerRoom names them with UCase, and
                 ' both places must keep the same rule.
-                ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, i)
+                ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ORGANIZZAZIONE).NomeColonna)).Index, i)
                 StringaTesto = ""
                 ' When the organization is not found, its cell still gets whatever text the lookup
                 ' left, drawn in red with the forbidden icon.
@@ -1039,9 +1046,9 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             ' fields, and exit rows fill only the exit columns from the destination fields.
             ' Together they make one row per stay.
             If SIDRoomCorrente_internal = SIDRoomA_internal Then
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_POSTAZIONE).SwMostraColonna Then
 
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, i)
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_POSTAZIONE).NomeColonna)).Index, i)
                     ' The icon index and StringaPostazioneCorrente both come from the
                     ' CercaPostazione call on this Icone instance. The call must come before
                     ' StringaPostazioneCorrente is read.
@@ -1050,8 +1057,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
 
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_INGRESSO).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_INGRESSO).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_INGRESSO).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_INGRESSO).NomeColonna)).Index, i)
                     ' An origin area equal to GUID_SISTEMA has no place in the structure. The cell
                     ' then shows a bold Ingresso or Uscita marker instead of a location name.
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
@@ -1082,15 +1089,15 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_INGRESSO).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_INGRESSO).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_INGRESSO).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_SITO_DA)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
-                            ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_AREA_VIETATA)
+                            ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_SITO_VIETATO)
                             ColonnaDescrizione.Style.ForeColor = Color.Red
                         End If
                         ColonnaDescrizione.Testo = StringaTesto
@@ -1110,8 +1117,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_INGRESSO).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_INGRESSO).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_INGRESSO).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal) Then
@@ -1138,8 +1145,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_INGRESSO).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_INGRESSO).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_INGRESSO).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal) Then
@@ -1166,8 +1173,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_INGRESSO).NomeColonna)).Index, i)
                     If SIDAreaDa_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaDa_internal, SIDSitoDa_internal, SIDBuildingDa_internal, SIDPianoDa_internal, SIDRoomDa_internal) Then
@@ -1194,33 +1201,33 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_INGRESSO).SwMostraColonna Then
-                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_INGRESSO).NomeColonna)).Index, i).Value = CausaleTrasferimento_internal
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_INGRESSO).SwMostraColonna Then
+                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_INGRESSO).NomeColonna)).Index, i).Value = CausaleTrasferimento_internal
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_INGRESSO).SwMostraColonna Then
-                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_INGRESSO).NomeColonna)).Index, i).Value = LoginOperatoreModifica_internal
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_INGRESSO).SwMostraColonna Then
+                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_INGRESSO).NomeColonna)).Index, i).Value = LoginOperatoreModifica_internal
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_INGRESSO).SwMostraColonna Then
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_INGRESSO).SwMostraColonna Then
                     ' A DateTime compared with Nothing means its default value. In that case the
                     ' date cell is left empty instead of showing that default.
                     If DataModifica_internal <> Nothing Then
-                        GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_INGRESSO).NomeColonna)).Index, i).Value = DataModifica_internal
+                        GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_INGRESSO).NomeColonna)).Index, i).Value = DataModifica_internal
                     End If
                 End If
             Else
                 ' Exit branch: the row already exists and already holds the entry cells. Only the
                 ' exit columns are written, from the destination fields.
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_USCITA).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_USCITA).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_USCITA).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_AREA_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneArea(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal) Then
                             ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_TRASFERIMENTI_AREA_A)
                             ColonnaDescrizione.Style.ForeColor = Color.Black
                         Else
-                            ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_POSTAZIONE_VIETATA)
+                            ColonnaDescrizione.Immagine = IconaHardware.ImageListDinamica.Images.Item(IconaHardware.IMMAGINE_AREA_VIETATA)
                             ColonnaDescrizione.Style.ForeColor = Color.Red
                         End If
                         ColonnaDescrizione.Testo = StringaTesto
@@ -1240,8 +1247,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_USCITA).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_USCITA).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_USCITA).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_SITO_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneSito(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal) Then
@@ -1268,8 +1275,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_USCITA).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_USCITA).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_USCITA).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_BUILDING_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneBuilding(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal) Then
@@ -1296,8 +1303,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_USCITA).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_USCITA).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_USCITA).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_PIANO_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizionePiano(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal) Then
@@ -1324,8 +1331,8 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA).SwMostraColonna Then
-                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA).NomeColonna)).Index, i)
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA).SwMostraColonna Then
+                    ColonnaDescrizione = GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DESCRIZIONE_ROOM_USCITA).NomeColonna)).Index, i)
                     If SIDAreaA_internal <> GUID_SISTEMA Then
                         StringaTesto = ""
                         If FunzioniTabelle.LeggiDescrizioneRoom(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, StringaTesto, SIDOrganizzazione_internal, SIDAreaA_internal, SIDSitoA_internal, SIDBuildingA_internal, SIDPianoA_internal, SIDRoomA_internal) Then
@@ -1352,17 +1359,17 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                     End If
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_USCITA).SwMostraColonna Then
-                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_USCITA).NomeColonna)).Index, i).Value = CausaleTrasferimento_internal
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_USCITA).SwMostraColonna Then
+                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.CAUSALE_USCITA).NomeColonna)).Index, i).Value = CausaleTrasferimento_internal
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_USCITA).SwMostraColonna Then
-                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_USCITA).NomeColonna)).Index, i).Value = LoginOperatoreModifica_internal
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_USCITA).SwMostraColonna Then
+                    GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.LOGIN_OPERATORE_USCITA).NomeColonna)).Index, i).Value = LoginOperatoreModifica_internal
                 End If
 
-                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_USCITA).SwMostraColonna Then
+                If TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_USCITA).SwMostraColonna Then
                     If DataModifica_internal <> Nothing Then
-                        GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerOrdine(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_USCITA).NomeColonna)).Index, i).Value = DataModifica_internal
+                        GrigliaDatiVB.Item(GrigliaDatiVB.Columns.Item(UCase(TabellaTrasferimentiPostazioniPerRoom_internal.ColonnaPerIndice(IndiceColonnaTabellaTrasferimentiPostazioniPerRoom.DATA_USCITA).NomeColonna)).Index, i).Value = DataModifica_internal
                     End If
                 End If
             End If
@@ -1546,6 +1553,7 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
                 MenuStripTrasferimentiPostazioniPerRoomLayoutApplica.Enabled = False
                 MenuStripTrasferimentiPostazioniPerRoomLayoutElimina.Enabled = False
             End If
+            RegCorrente.Close()
         Else
             MenuStripTrasferimentiPostazioniPerRoomLayoutApplica.Enabled = False
             MenuStripTrasferimentiPostazioniPerRoomLayoutElimina.Enabled = False
@@ -1592,9 +1600,11 @@ Public Class FormElencoTrasferimentiPostazioniPerRoomEreditato
             TabellaTrasferimentiPostazioniPerRoom_internal.LeggiChiaveMostraColonne(NomeLayout)
             TabellaTrasferimentiPostazioniPerRoom_internal.LeggiChiaveOrdineColonne(NomeLayout)
 
-            ' Headers are rebuilt from the layout at once, and the load then rebuilds them again
-            ' and fills the rows.
-            AggiungiTestataTabellaTrasferimentiPostazioniPerRoom()
+            ' Headers are rebuilt from the layout at once when no load is running, and the load
+            ' then rebuilds them again and fills the rows.
+            If SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
+                AggiungiTestataTabellaTrasferimentiPostazioniPerRoom()
+            End If
             CaricaTabellaTrasferimentiPostazioniPerRoomAsincrona()
         End If
     End Sub
