@@ -20,11 +20,11 @@ Partial Class FormElencoValutazioneEreditato
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormElencoSLAEreditato))
         Me.SuspendLayout()
         '
-        'FormElencoSLAEreditato
+        'FormElencoValutazioneEreditato
         '
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Name = "FormElencoSLAEreditato"
+        Me.Name = "FormElencoValutazioneEreditato"
         Me.ResumeLayout(False)
 
     End Sub
