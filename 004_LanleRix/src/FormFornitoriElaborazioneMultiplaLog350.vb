@@ -255,6 +255,7 @@ Public Class FormFornitoriElaborazioneMultiplaLog350
         ' While this flag is set, closing asks for confirmation. It is cleared only after the
         ' loop, so the end message appears whether the run completed or was stopped.
         SwElaborazioneInCorso_internal = True
+        SwRichiestaStopElaborazione_internal = False
         Me.Cursor = Cursors.WaitCursor
 
         ' *** Imposta la progress bar per l'esecuzione
