@@ -383,11 +383,13 @@ Partial Public Class FormGestioneConnettoriLegacy
     ''' value "PercorsoAggiornamenti", opened read-only. A missing key gives an empty string.
     ''' </summary>
     Public Function LeggiPercorsoAggiornamentiAutomatici() As String
-        Dim ChiaveRegistro As Microsoft.Win32.RegistryKey
+        Dim ChiaveRegistro As Microsoft.Win32.RegistryKey = Nothing
+        Dim ChiaveBase As Microsoft.Win32.RegistryKey = Nothing
         Dim PercorsoAggiornamentiAutomatici As String = ""
 
         Try
-            ChiaveRegistro = ModuloInizio.ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("GarbeVo\LanleRixNet", False)
+            ChiaveBase = ModuloInizio.ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False)
+            ChiaveRegistro = ChiaveBase.OpenSubKey("GarbeVo\LanleRixNet", False)
             If Not ChiaveRegistro Is Nothing Then
                 PercorsoAggiornamentiAutomatici = CStr(ChiaveRegistro.GetValue("PercorsoAggiornamenti"))
             End If
@@ -395,6 +397,9 @@ Partial Public Class FormGestioneConnettoriLegacy
             ' Any exception while opening or reading, such as denied access, also yields an empty
             ' string.
             PercorsoAggiornamentiAutomatici = ""
+        Finally
+            If ChiaveRegistro IsNot Nothing Then ChiaveRegistro.Close()
+            If ChiaveBase IsNot Nothing Then ChiaveBase.Close()
         End Try
 
         Return PercorsoAggiornamentiAutomatici
