@@ -658,6 +658,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     'lo invio alla rimozione
                     If Not Me.LanciaMSIEXEC(StringaComandoDisinstallazione) Then
                         MsgBox(My.Resources.Resources.La_disinstallazione_di_LanleRix_Connector_è_fallita, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                        EsitoDisinstallazionePacchetto = False
                     End If
 
                 Else
@@ -687,14 +688,14 @@ Partial Public Class FormGestioneConnettoriLegacy
                     'lo invio alla rimozione
                     If Not Me.LanciaMSIEXEC(StringaComandoDisinstallazione) Then
                         MsgBox(My.Resources.Resources.La_disinstallazione_di_LanleRix_Connector_per_Microsoft_SCCM_è_fallita, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                        EsitoDisinstallazionePacchetto = False
                     End If
 
                 Else
                     EsitoDisinstallazionePacchetto = False
                 End If
 
-            ' No service is stopped for this product before its uninstall, so the result for it
-            ' stays True.
+            ' No service is stopped for this product before its uninstall.
             Case Prodotto.LanleRixWebConnector
 
                 'mando un messaggio sullo stato del form
@@ -713,9 +714,10 @@ Partial Public Class FormGestioneConnettoriLegacy
                 'lo invio alla rimozione
                 If Not Me.LanciaMSIEXEC(StringaComandoDisinstallazione) Then
                     MsgBox(My.Resources.Resources.La_disinstallazione_di_LanleRix_Web_Connector_è_fallita, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    EsitoDisinstallazionePacchetto = False
                 End If
 
-            ' As with the Web connector, no service is stopped first and the result stays True.
+            ' As with the Web connector, no service is stopped first.
             Case Prodotto.LanleRixPortalConnector
 
                 'mando un messaggio sullo stato del form
@@ -734,6 +736,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                 'lo invio alla rimozione
                 If Not Me.LanciaMSIEXEC(StringaComandoDisinstallazione) Then
                     MsgBox(My.Resources.Resources.La_disinstallazione_di_LanleRix_Portal_Connector_è_fallita, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    EsitoDisinstallazionePacchetto = False
                 End If
 
         End Select
