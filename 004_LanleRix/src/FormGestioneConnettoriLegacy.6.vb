@@ -357,6 +357,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
         End If
+        serverManager.Dispose()
         Return Not SwErrore
     End Function
 
@@ -382,6 +383,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             Catch ex As Exception
                 SwNonEsisteChiave = True
             End Try
+            If ChiaveConnettore IsNot Nothing Then ChiaveConnettore.Close()
 
             If Not SwNonEsisteChiave Then
                 Percorso = Home
@@ -417,6 +419,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             Catch ex As Exception
                 SwNonEsisteChiave = True
             End Try
+            If ChiaveConnettore IsNot Nothing Then ChiaveConnettore.Close()
 
             If Not SwNonEsisteChiave Then
                 Percorso = Home
@@ -530,6 +533,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                 Else
                     Esito = False
                 End If
+                ChiaveConnettore.Close()
             End If
         Else
             Esito = False

@@ -9,6 +9,7 @@
 
 ''' <summary>The IIS server: its sites, its application pools and applicationHost.config.</summary>
 Public Class ServerManager
+    Implements IDisposable
 
     Public ReadOnly Property Sites As New SiteCollection
     Public ReadOnly Property ApplicationPools As New ApplicationPoolCollection
@@ -21,6 +22,10 @@ Public Class ServerManager
 
     ''' <summary>The changes already live in this instance; there is no IIS to write them to.</summary>
     Public Sub CommitChanges()
+    End Sub
+
+    ''' <summary>Nothing is held open here: the configuration lives in this instance.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
     End Sub
 
 End Class
