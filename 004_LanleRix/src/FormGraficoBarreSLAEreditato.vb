@@ -62,6 +62,7 @@ Public Class FormGraficoBarreSLAEreditato
         Dim NumeroTicketInCodaInizio(GrigliaBarre_internal.Rows.Count - 1), NumeroTicket, NumeroTicketInCodaFine As Integer
 
         Dim sla_obiettivo, ticket_lavorati, ticket_in_tempo, ticket_fuori_tempo, ticket_sospesi As Integer
+        Dim obiettivo_raggiunto As Boolean = True
 
         ' Clearing first makes a redraw start from empty collections; re-adding the fixed names
         ' "AreaDisegno" and "Legenda" to a non-empty collection would fail on the duplicate name.
@@ -133,6 +134,7 @@ Public Class FormGraficoBarreSLAEreditato
             ticket_in_tempo = GrigliaBarre_internal.Rows(i).Cells(3).Value
             ticket_fuori_tempo = GrigliaBarre_internal.Rows(i).Cells(4).Value
             ticket_sospesi = GrigliaBarre_internal.Rows(i).Cells(5).Value
+            If sla_obiettivo > ticket_in_tempo Then obiettivo_raggiunto = False
 
             ' Each grid row yields three points per series, a zero on either side of the real
             ' value, so each row's bars form a group separated by empty slots. Example: a 2-row
@@ -220,10 +222,9 @@ Public Class FormGraficoBarreSLAEreditato
         SottotitoloGraficoSLA_internal = Grafico.Titles.Add(My.Resources.SLA)
         SottotitoloGraficoSLA_internal.Name = "SottotitoloSLA"
 
-        ' After the loop these two variables hold the last grid row's values, so the met/not-met
-        ' subtitle reflects that row only. With an empty grid both stay 0 and the target counts as
-        ' met.
-        If sla_obiettivo <= ticket_in_tempo Then
+        ' The met/not-met subtitle reports the target as met only if every grid row met it. With
+        ' an empty grid the target counts as met.
+        If obiettivo_raggiunto Then
             SottotitoloGraficoSLA_internal.Text = My.Resources.Obiettivo_SLA_raggiunto
             SottotitoloGraficoSLA_internal.ForeColor = Color.Blue
         Else
