@@ -334,6 +334,7 @@ Inherits FormMDIChildGenerico
             Catch exc As Exception
                 TempMadreCheSqlException = True
                 TempMessaggioErroreMadre = exc.Message
+                MsgBox(TempMessaggioErroreMadre, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not TempMadreCheSqlException Then 'La madre non ha generato errori
@@ -618,8 +619,10 @@ Inherits FormMDIChildGenerico
 
             'Selezione dell'elemento
             GrigliaDatiVB.ClearSelection()
-            GrigliaDatiVB.Item(TempHitTestInfo.ColumnIndex, TempHitTestInfo.RowIndex).OwningRow.Selected = True
-            GrigliaDatiVB.CurrentCell = GrigliaDatiVB(TempHitTestInfo.ColumnIndex, TempHitTestInfo.RowIndex)
+            GrigliaDatiVB.Rows(TempHitTestInfo.RowIndex).Selected = True
+            If TempHitTestInfo.ColumnIndex >= 0 Then
+                GrigliaDatiVB.CurrentCell = GrigliaDatiVB(TempHitTestInfo.ColumnIndex, TempHitTestInfo.RowIndex)
+            End If
 
             ' Add and remove are enabled only when the list belongs to a single system. Those
             ' actions use SIDHardwareCorrente.
@@ -1161,6 +1164,7 @@ Inherits FormMDIChildGenerico
                 Catch exc As Exception
                     TempMadreCheSqlException = True
                     TempMessaggioErroreMadre = exc.Message
+                    MsgBox(TempMessaggioErroreMadre, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If Not TempMadreCheSqlException Then 'La madre non ha generato errori
