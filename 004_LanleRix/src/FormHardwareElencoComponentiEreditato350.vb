@@ -604,6 +604,11 @@ Public Class FormHardwareElencoComponentiEreditato350
                 MyWatch.Stop()
             End If
 
+            'Visualizza l'eventuale messaggio di errore
+            If (SwErroreLetturaDB AndAlso Not String.IsNullOrEmpty(StringaErrore)) Then
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
+
             'Fine della procedura di caricamento ed impostazione della procedura a non impegnata
             SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
@@ -752,9 +757,9 @@ Public Class FormHardwareElencoComponentiEreditato350
             'Deseleziona le altre linee in griglia dato
             GrigliaDatiVB.ClearSelection()
             'Seleziona la linea corrente
-            GrigliaDatiVB(MyDataGridResults.ColumnIndex, MyDataGridResults.RowIndex).OwningRow.Selected = True
+            GrigliaDatiVB(Math.Max(MyDataGridResults.ColumnIndex, 0), MyDataGridResults.RowIndex).OwningRow.Selected = True
             'Posiziona la riga corrente sulla nuova riga attivata
-            GrigliaDatiVB.CurrentCell = GrigliaDatiVB(MyDataGridResults.ColumnIndex, MyDataGridResults.RowIndex)
+            GrigliaDatiVB.CurrentCell = GrigliaDatiVB(Math.Max(MyDataGridResults.ColumnIndex, 0), MyDataGridResults.RowIndex)
 
             MenuStripComponentiMostraElementi.Enabled = True
             If (SwIsHardware_internal) Then
