@@ -121,6 +121,7 @@ Public Class FormHardwareElencoSistemiEreditato250
                 Sqlconnessione.Open()
             Catch ExceptionSQL As Exception
                 SwErrore = True
+                SwErroreCount = True
                 MessaggioErrore = ExceptionSQL.Message
             End Try
             If SwErrore = False Then
@@ -280,6 +281,7 @@ Public Class FormHardwareElencoSistemiEreditato250
             Catch ExceptionSQL As Exception
                 SwErrore = True
                 Dim MessaggioErroreSQL As String = ExceptionSQL.Message
+                MsgBox(MessaggioErroreSQL, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
@@ -334,6 +336,7 @@ Public Class FormHardwareElencoSistemiEreditato250
                         Catch ExceptionSQL As Exception
                             SwErroreConteggio = True
                             Dim MessaggioErroreSQL As String = ExceptionSQL.Message
+                            MsgBox(MessaggioErroreSQL, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         If SwErroreConteggio = False Then
@@ -569,8 +572,10 @@ Public Class FormHardwareElencoSistemiEreditato250
         ' headers or empty space gives RowIndex -1 and disables "show elements".
         If PuntoPiùInformazioni.RowIndex >= 0 Then
             GrigliaDatiVB.ClearSelection()
-            GrigliaDatiVB(PuntoPiùInformazioni.ColumnIndex, PuntoPiùInformazioni.RowIndex).OwningRow.Selected = True
-            GrigliaDatiVB.CurrentCell = GrigliaDatiVB(PuntoPiùInformazioni.ColumnIndex, PuntoPiùInformazioni.RowIndex)
+            GrigliaDatiVB.Rows(PuntoPiùInformazioni.RowIndex).Selected = True
+            If PuntoPiùInformazioni.ColumnIndex >= 0 Then
+                GrigliaDatiVB.CurrentCell = GrigliaDatiVB(PuntoPiùInformazioni.ColumnIndex, PuntoPiùInformazioni.RowIndex)
+            End If
             MenuStripSistemiHardwareMostraElementi.Enabled = True
         Else
             MenuStripSistemiHardwareMostraElementi.Enabled = False
