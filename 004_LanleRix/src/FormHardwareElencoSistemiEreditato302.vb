@@ -105,6 +105,7 @@ Public Class FormHardwareElencoSistemiEreditato302
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
+                SwErrore2 = True
                 MessaggiosqlServer = ex.Message
             End Try
 
@@ -172,8 +173,8 @@ Public Class FormHardwareElencoSistemiEreditato302
 
             End If
 
-            ' Only a failure in EndExecuteReader keeps the form hidden and returns False. Failures
-            ' at Open and BeginExecuteReader set SwErrore only.
+            ' A failure at Open or in EndExecuteReader keeps the form hidden and returns False. A
+            ' failure at BeginExecuteReader sets SwErrore only.
             If Not SwErrore2 Then
 
                 MyBase.Show()
@@ -276,6 +277,7 @@ Public Class FormHardwareElencoSistemiEreditato302
             Catch ex As Exception
                 SwErrore = True
                 Messaggiosql = ex.Message
+                MsgBox(Messaggiosql, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -333,6 +335,7 @@ Public Class FormHardwareElencoSistemiEreditato302
                         Catch ex As Exception
                             SwErrore2 = True
                             Messaggiosql = ex.Message
+                            MsgBox(Messaggiosql, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                         End Try
 
