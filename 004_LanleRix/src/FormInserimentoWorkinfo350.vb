@@ -7,6 +7,7 @@ Public Class FormInserimentoWorkinfo350
         Me.CheckBoxSwPublic.Enabled = Not BloccaSwPublic
         Me.CheckBoxSwPublic.Checked = SwPublic
 
+        ValoreRitorno_internal = False
         ShowDialog()
         ' Read even after a cancel, since the closed dialog is only hidden and its controls keep
         ' their values. The return value tells whether OK was pressed.
