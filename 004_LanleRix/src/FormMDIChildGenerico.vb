@@ -248,10 +248,18 @@ Public Class FormMDIChildGenerico
                                                             MsgBox(Ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                                                         End Try
                                                     ' In the last column, cell types other than the two
-                                                    ' matched above are written as an empty field, with
-                                                    ' neither tooltip nor value.
+                                                    ' matched above write their tooltip or value, as in
+                                                    ' the other columns.
                                                     Case Else
-                                                        StringaScrittura = ""
+                                                        If Trim(Campo.ToolTipText) <> "" Then
+                                                            StringaScrittura = TogliCaratteriNonValidi(Campo.ToolTipText.ToString)
+                                                        Else
+                                                            Try
+                                                                StringaScrittura = TogliCaratteriNonValidi(Campo.Value.ToString)
+                                                            Catch Ex As Exception
+                                                                StringaScrittura = ""
+                                                            End Try
+                                                        End If
                                                         Try
                                                             MyStreamWriterFileTestoDataSet.Write(StringaScrittura)
                                                         Catch Ex As Exception
@@ -291,6 +299,13 @@ Public Class FormMDIChildGenerico
                                 ModuloInizio.FinestraMDIMain_global.ProgressBarCaricamentoDati.Visible = False
                                 ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
 
+                            Else
+                                Try
+                                    MyStreamWriterFileTestoDataSet.Close()
+                                Catch Ex As Exception
+                                End Try
+                                ModuloInizio.FinestraMDIMain_global.ProgressBarCaricamentoDati.Visible = False
+                                ModuloInizio.FinestraMDIMain_global.Cursor = Cursors.Default
                             End If
 
                         End If
