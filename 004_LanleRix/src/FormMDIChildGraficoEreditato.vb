@@ -94,6 +94,7 @@ Public Class FormMDIChildGraficoEreditato
         Buffer = New System.IO.MemoryStream
 
         Grafico.SaveImage(Buffer, System.Drawing.Imaging.ImageFormat.Bmp)
+        Buffer.Position = 0
         Dim GraficoCopiato As Bitmap
 
         ' The Bitmap is read from the stream, so the stream must stay open while the Bitmap is in
