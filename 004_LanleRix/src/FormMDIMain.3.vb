@@ -106,9 +106,9 @@ Partial Public Class FormMDIMain
     If PercorsoAggiornamentiAutomatici_global.Trim <> "" Then
       ' Year, month and day are joined without padding, so the query changes every day and each
       ' day asks for a fresh URL. For example, month 3 and day 5 add "35" after the year.
-      PercorsoAggiornamentiAutomatici_global += "/versioni2.xml?" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString
+      Dim PercorsoFileVersioni As String = PercorsoAggiornamentiAutomatici_global & "/versioni2.xml?" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString
       Try
-        Stringa = Client.DownloadString(PercorsoAggiornamentiAutomatici_global)
+        Stringa = Client.DownloadString(PercorsoFileVersioni)
       Catch Eccezione As Exception
         MsgBox(Eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         EsitoOperazioneError = True
@@ -259,9 +259,9 @@ Partial Public Class FormMDIMain
     System.Windows.Forms.Application.DoEvents()
 
     If PercorsoAggiornamentiAutomatici_global.Trim <> "" Then
-      PercorsoAggiornamentiAutomatici_global += "/versioni2.xml?" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString
+      Dim PercorsoFileVersioni As String = PercorsoAggiornamentiAutomatici_global & "/versioni2.xml?" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString
       Try
-        Stringa = Client.DownloadString(PercorsoAggiornamentiAutomatici_global)
+        Stringa = Client.DownloadString(PercorsoFileVersioni)
       Catch Eccezione As Exception
         MsgBox(Eccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         EsitoOperazioneError = True
