@@ -469,7 +469,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, False, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
+        If Form.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Application.DoEvents()
 
@@ -495,7 +495,7 @@ Partial Public Class FormMDIMain
 
         Form.MdiParent = FinestraMDIMain_global
 
-        If Form.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, False, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, _
+        If Form.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, _
                                     ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) = True Then
 
             Application.DoEvents()
