@@ -30,7 +30,7 @@ Partial Public Class FormMDIMain
     Private Sub Asset1_RichiestaQueryContratti350(ByVal VersioneDatabase As Version, ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SwSelectWithDistinct As Boolean, ByVal StringaFromSQL As String, ByVal StringaJoinSQL As String, ByVal StringaWhereSQL As String, ByVal TitoloFinestra As String) Handles Asset1.RichiestaQueryContratti350
         Dim Finestra As New FormElencoContrattiEreditato350
         Finestra.MdiParent = ModuloInizio.FinestraMDIMain_global
-        If Finestra.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, False, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) Then
+        If Finestra.ShowNoDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, ProgressBarCaricamentoDati, TitoloFinestra, Asset1, False) Then
             ' Runs pending messages so the new window and the progress bar paint before the load
             ' starts. Queued clicks also run here, so another request can open a window in
             ' between.
