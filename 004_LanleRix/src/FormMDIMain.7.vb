@@ -88,7 +88,7 @@ Partial Public Class FormMDIMain
         Dim Finestra As New FormSoftwareElencoApplicazioniEreditato350
 
         Finestra.MdiParent = ModuloInizio.FinestraMDIMain_global
-        If Finestra.ShowNoDialogConDati(TipoQuery, Server, DataBase, ConnTimeOut, False, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, _
+        If Finestra.ShowNoDialogConDati(TipoQuery, Server, DataBase, ConnTimeOut, SwSelectWithDistinct, StringaFromSQL, StringaJoinSQL, StringaWhereSQL, _
         ProgressBarCaricamentoDati, TitoloFinestra, SwIncludiScarico, SwIsHardware, StringaFromSQLMostraElementi, StringaJoinSQLMostraElementi, _
         StringaWhereSQLMostraElementi, SIDOrganizzazione, SIDHardware) = True Then
             Finestra.CaricaTabellaSoftwareAsincrona()
