@@ -177,6 +177,8 @@ Public Class FormModificaChiamata250
                 ' The editor is reloaded and refreshed with the new key, so later saves target the
                 ' ticket now shown.
                 OggettoModificaChiamata.RefreshChiamata()
+                Me.OggettoModificato = False
+                Me.ButtonApplica.Enabled = False
             End If
         End If
     End Sub
@@ -209,6 +211,8 @@ Public Class FormModificaChiamata250
 
                 OggettoModificaChiamata.CaricaDati(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut, Me.SIDOrganizzazione, Me.AnnoRiferimento, Me.NumeroChiamata, Me.ProgressBarCaricamentoDati)
                 OggettoModificaChiamata.RefreshChiamata()
+                Me.OggettoModificato = False
+                Me.ButtonApplica.Enabled = False
             End If
         End If
     End Sub
