@@ -320,12 +320,14 @@ Public Class FormModificaChiamata300
     End Sub
 
     ''' <summary>
-    ''' Only year and number are taken over from the control. Inside this handler the parameter
-    ''' named SIDOrganizzazione hides the field of the same name, so the field keeps its value. The
-    ''' Short and Integer parameters widen into the Int32 and Int64 fields without loss.
+    ''' Organisation, year and number are taken over from the control. Inside this handler the
+    ''' parameter named SIDOrganizzazione hides the field of the same name, so the field is reached
+    ''' through Me. The Short and Integer parameters widen into the Int32 and Int64 fields without
+    ''' loss.
     ''' </summary>
     Private Sub OggettoModificaChiamata_SpostamentoSuAltraChiamataDaGenealogiaChiamate(SIDOrganizzazione As Guid, NuovoAnnoRiferimento As Short, NuovoNumeroChiamata As Integer) Handles OggettoModificaChiamata.SpostamentoSuAltraChiamataDaGenealogiaChiamate
 
+        Me.SIDOrganizzazione = SIDOrganizzazione
         NumeroChiamata = NuovoNumeroChiamata
         AnnoRiferimento = NuovoAnnoRiferimento
 
