@@ -252,11 +252,12 @@ Public Class FormModificaChiamata302
     End Sub
 
     ''' <summary>
-    ''' The SIDOrganizzazione parameter hides the field of the same name, so only the year and
-    ''' number change here and the form keeps its current organisation. Short and Integer widen into
+    ''' The SIDOrganizzazione parameter hides the field of the same name, so the field is set
+    ''' through Me together with the year and number. Short and Integer widen into
     ''' the Integer and Long fields.
     ''' </summary>
     Private Sub OggettoModificaChiamata_SpostamentoSuAltraChiamataDaGenealogiaChiamate(ByVal SIDOrganizzazione As Guid, ByVal NuovoAnnoRiferimento As Short, ByVal NuovoNumeroChiamata As Integer) Handles OggettoModificaChiamata.SpostamentoSuAltraChiamataDaGenealogiaChiamate
+        Me.SIDOrganizzazione = SIDOrganizzazione
         NumeroChiamata = NuovoNumeroChiamata
         AnnoRiferimento = NuovoAnnoRiferimento
     End Sub
