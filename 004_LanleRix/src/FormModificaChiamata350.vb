@@ -15,6 +15,7 @@ Public Class FormModificaChiamata350
     ''' </summary>
     Private SwControlloInizializzato_internal As Boolean = False
     Private SwValoriModificati_internal As Boolean = False
+    Private SwTicketSalvato_internal As Boolean = False
     Private NomeServer_internal As String
     Private NomeDataBase_internal As String
     Private ConnectionTimeOut_internal As Short
@@ -48,6 +49,7 @@ Public Class FormModificaChiamata350
 
     Public Function ShowDialogConDati(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As Guid, ByVal SIDTipoChiamata As Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer, ByRef Griglia As DataGridView, ByRef FinestraElenco As FormElencoChiamateEreditato350) As Boolean
         InizializzaControllo(NomeServer, NomeDataBase, ConnectionTimeOut)
+        SwTicketSalvato_internal = False
         Me.SIDOrganizzazione_internal = SIDOrganizzazione
         Me.SIDTipoChiamata_internal = SIDTipoChiamata
         Me.AnnoRiferimento_internal = AnnoRiferimento
@@ -70,6 +72,7 @@ Public Class FormModificaChiamata350
         ' control.
         ControlloModificaChiamata.CaricaDati(NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
         Me.ShowDialog()
+        Return SwTicketSalvato_internal
 
     End Function
 
@@ -253,6 +256,7 @@ Public Class FormModificaChiamata350
             ControlloModificaChiamata.OggettoModificato = False
             ' Cleared before Close so FormClosing does not ask about changes that were just saved.
             SwValoriModificati_internal = False
+            SwTicketSalvato_internal = True
 
             'h Aggiorna griglia com'è...
             If FinestraElencoTicket350_internal IsNot Nothing Then
@@ -266,6 +270,7 @@ Public Class FormModificaChiamata350
     Private Sub ButtonApplica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonApplica.Click
 
         If ControlloModificaChiamata.SPChiamataModifica Then
+            SwTicketSalvato_internal = True
             ControlloModificaChiamata.OggettoModificato = False
             SwValoriModificati_internal = False
 
