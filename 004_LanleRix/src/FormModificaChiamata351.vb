@@ -15,6 +15,7 @@ Public Class FormModificaChiamata351
     ''' before dropping edits.
     ''' </summary>
     Private SwValoriModificati_internal As Boolean = False
+    Private SwChiamataSalvata_internal As Boolean = False
     Private NomeServer_internal As String
     Private NomeDataBase_internal As String
     Private ConnectionTimeOut_internal As Short
@@ -54,6 +55,7 @@ Public Class FormModificaChiamata351
 
         ' Carico le interfacce esterne per aprirle come parametri
         InizializzaControllo(NomeServer, NomeDataBase, ConnectionTimeOut)
+        SwChiamataSalvata_internal = False
 
         'memorizzo gli identificativi della chiamata da visualizzare
         SIDOrganizzazione_internal = SIDOrganizzazione
@@ -83,6 +85,8 @@ Public Class FormModificaChiamata351
 
         ' Visualizzo il form
         Me.ShowDialog()
+
+        Return SwChiamataSalvata_internal
 
     End Function
 
@@ -348,6 +352,7 @@ Public Class FormModificaChiamata351
             ' Cleared before Me.Close so FormClosing does not ask about changes that were just
             ' saved. If SPChiamataModifica returns False, the dialog stays open with its changes.
             SwValoriModificati_internal = False
+            SwChiamataSalvata_internal = True
             'se ho salvato i dati
             If FinestraElencoTicket351_internal IsNot Nothing Then
                 ' Refreshes the list row at the current selection. Navigation keeps that selection
@@ -368,6 +373,7 @@ Public Class FormModificaChiamata351
         ' salvo i dati
         If ControlloModificaChiamata.SPChiamataModifica() = True Then
             'se ho salvato i dati
+            SwChiamataSalvata_internal = True
             ControlloModificaChiamata.OggettoModificato = False
             SwValoriModificati_internal = False
             If FinestraElencoTicket351_internal IsNot Nothing Then
