@@ -194,7 +194,7 @@ Public Class FormModificaContratto350
         If FinestraMDIMain_global.ToolStripButtonStruttura.Checked = False Then
             FinestraMDIMain_global.MostraStrutturaRichiestaDaFinestraMDIClient()
         End If
-        Me.PuntatoreStruttura_internal.Focus()
+        If Me.PuntatoreStruttura_internal IsNot Nothing Then Me.PuntatoreStruttura_internal.Focus()
 
         ' Controllo se sono caricate aree afferenti a questo server/db
         If PuntatoreNodo Is Nothing Then
@@ -272,6 +272,10 @@ Public Class FormModificaContratto350
                                                                SIDFornitore, SIDContratto_internal)
                     Me.Text = My.Resources.Proprietà_del_contratto & " " & Me.OggettoProprietàContratto350.DescrizioneContratto
                 Else
+                    Me.GrigliaFornitori_internal.Rows(IndiceRigaAttuale).Selected = True
+                    Me.GrigliaFornitori_internal.Rows(IndiceRigaAttuale + 1).Selected = False
+                    SIDOrganizzazione_internal = Me.OggettoProprietàContratto350.SIDOrganizzazione
+                    SIDContratto_internal = Me.OggettoProprietàContratto350.SIDContratto
                     ' Uscita con messaggio di errore
                     MsgBox(Errore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
@@ -320,6 +324,10 @@ Public Class FormModificaContratto350
                                                                SIDFornitore, SIDContratto_internal)
                     Me.Text = My.Resources.Proprietà_del_contratto & " " & Me.OggettoProprietàContratto350.DescrizioneContratto
                 Else
+                    Me.GrigliaFornitori_internal.Rows(IndiceRigaAttuale).Selected = True
+                    Me.GrigliaFornitori_internal.Rows(IndiceRigaAttuale - 1).Selected = False
+                    SIDOrganizzazione_internal = Me.OggettoProprietàContratto350.SIDOrganizzazione
+                    SIDContratto_internal = Me.OggettoProprietàContratto350.SIDContratto
                     ' Uscita con messaggio di errore
                     MsgBox(Errore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
