@@ -393,6 +393,7 @@ Public Class FormElencoPostazioniEreditato250
 
                 IsExecutionError = True
                 ErrorMessage = exc.Message
+                MsgBox(ErrorMessage, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -1785,12 +1786,14 @@ Public Class FormElencoPostazioniEreditato250
 
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            Me.TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayout)
-            Me.TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayout)
-
             ' The named layout's visibility and order are read, the header is rebuilt and the rows
-            ' are reloaded, because rows fill only visible columns.
-            Me.AggiungiTestataTabellaPostazioni()
+            ' are reloaded, because rows fill only visible columns. While a load is running the
+            ' columns stay, and the load refuses the reload with its message.
+            If Me.SwCaricamentoGrigliaDatiInEsecuzione_internal = False Then
+                Me.TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayout)
+                Me.TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayout)
+                Me.AggiungiTestataTabellaPostazioni()
+            End If
             Me.CaricaTabellaPostazioniAsincrona()
 
         End If
