@@ -131,6 +131,7 @@ Partial Public Class FormElencoPostazioniEreditato300
     ''' so that DoEvents-driven loading stops touching a closing form.
     ''' </summary>
     Private SwRichiestaChiusuraForm As Boolean = False
+    Private SwErroreLetturaRiga As Boolean = False
 
     ''' <summary>
     ''' Column layout for the grid: order, visibility, names and headings. A new instance is created
@@ -243,7 +244,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                     SwErroreAsincrono = True
 
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    MessaggioErroreAsincrono = ex.Message
 
                 End Try
 
@@ -306,9 +307,9 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
-            ' Only a failure in EndExecuteReader makes this call return False and show the stored
-            ' message.
-            If (Not SwErroreConValoreCount) Then
+            ' A failed open, BeginExecuteReader or EndExecuteReader makes this call return False
+            ' and show the stored message.
+            If (Not SwErroreAsincrono) And (Not SwErroreConValoreCount) Then
 
                 Show()
 
@@ -435,6 +436,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 SwErroreAsincrono = True
                 MessaggioErroreAsincrono = ex.Message
+                MsgBox(MessaggioErroreAsincrono, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -1303,6 +1305,8 @@ Partial Public Class FormElencoPostazioniEreditato300
         Dim Cella As DataGridViewCell
         Dim CellaImageText As DataGridViewImageAndTextCell
 
+        SwErroreLetturaRiga = False
+
         If NumeroRiga >= 0 Then
 
             With GrigliaDatiVB.Rows(NumeroRiga)
@@ -1400,6 +1404,12 @@ Partial Public Class FormElencoPostazioniEreditato300
 
                 connessione.Close()
 
+            End If
+
+            If ErrorePresente Then
+                SwErroreLetturaRiga = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Exit Sub
             End If
 
             With TabellaPostazioniInterno
@@ -1985,6 +1995,8 @@ Partial Public Class FormElencoPostazioniEreditato300
 
             End If
 
+            CurrentUserKey.Close()
+
         Else
 
             MenuStripPostazioniLayoutApplica.Enabled = False
@@ -2039,12 +2051,14 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayout)
-            TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayout)
-
             ' The grid cells must be refilled for the new columns, so the rows are reloaded. The
-            ' load rebuilds the header again before filling.
-            AggiungiTestataTabellaPostazioni()
+            ' load rebuilds the header again before filling. While a load is running the columns
+            ' stay, and the load refuses the reload with its message.
+            If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+                TabellaPostazioniInterno.LeggiChiaveMostraColonne(NomeLayout)
+                TabellaPostazioniInterno.LeggiChiaveOrdineColonne(NomeLayout)
+                AggiungiTestataTabellaPostazioni()
+            End If
 
             CaricaTabellaPostazioniAsincrona()
 
@@ -2076,6 +2090,8 @@ Partial Public Class FormElencoPostazioniEreditato300
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                 End Try
+
+                LayoutChiave.Close()
 
             End If
 
@@ -2114,6 +2130,7 @@ Partial Public Class FormElencoPostazioniEreditato300
 
         ' The row is re-read first so the hierarchy GUIDs used for the tree search are current.
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
+        If SwErroreLetturaRiga Then Exit Sub
 
         Try
 
@@ -2311,6 +2328,7 @@ Partial Public Class FormElencoPostazioniEreditato300
         If NumeroPostazioniTrasferibili = 1 Then
 
             LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
+            If SwErroreLetturaRiga Then Exit Sub
 
             Application.DoEvents()
 
@@ -2393,6 +2411,7 @@ Partial Public Class FormElencoPostazioniEreditato300
         ' Delete is enabled only with exactly one selected row. The row is re-read so the tree
         ' receives the current full path.
         LeggiRigaTabellaPostazioni(GrigliaDatiVB.SelectedRows(0).Index)
+        If SwErroreLetturaRiga Then Exit Sub
 
         Application.DoEvents()
 
