@@ -97,6 +97,7 @@ Public Class FormElencoPostazioniEreditato301
     ''' and reading.
     ''' </summary>
     Private SwRichiestaChiusuraForm As Boolean = False
+    Private SwErroreLetturaRiga As Boolean = False
 
     Private TabellaPostazioniInterno As TabellaPostazioni
 
@@ -215,9 +216,7 @@ Public Class FormElencoPostazioniEreditato301
                 Catch ex As Exception
 
                     ErroreQuery = True
-                    MsgBox(ex.Message, _
-                           MsgBoxStyle.Critical, _
-                           My.Resources.Attenzione)
+                    DescrizioneErrore = ex.Message
 
                 End Try
 
@@ -278,10 +277,9 @@ Public Class FormElencoPostazioniEreditato301
 
             End If
 
-            ' The result and the Show call depend on ErroreLetturaDati and ErroreApertura. A failed
-            ' BeginExecuteReader still shows the form and returns True, and has already shown its
-            ' own message.
-            If Not ErroreLetturaDati And Not ErroreApertura Then
+            ' A failed open, BeginExecuteReader or EndExecuteReader shows its message and
+            ' returns False without showing the form.
+            If Not ErroreLetturaDati And Not ErroreApertura And Not ErroreQuery Then
 
                 Me.Show()
 
@@ -1501,6 +1499,8 @@ Public Class FormElencoPostazioniEreditato301
         Dim StringaSQL As String
         Dim LSP As New StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
+        Me.SwErroreLetturaRiga = False
+
         If NumeroRiga >= 0 Then
 
             With Me.GrigliaDatiVB.Rows(NumeroRiga)
@@ -1558,9 +1558,9 @@ Public Class FormElencoPostazioniEreditato301
 
                     With DataReader
 
-                        ' If no row matches, or the open or query fails, only the two SIDs from
-                        ' the Tag are updated. All other fields keep what the previous read left,
-                        ' and the cells below are rewritten from those values.
+                        ' If no row matches, only the two SIDs from the Tag are updated. All
+                        ' other fields keep what the previous read left, and the cells below are
+                        ' rewritten from those values.
                         If .HasRows Then
 
                             .Read()
@@ -1631,6 +1631,12 @@ Public Class FormElencoPostazioniEreditato301
 
                 Connessione.Close()
 
+            End If
+
+            If ErroreApertura Or ErroreQuery Then
+                Me.SwErroreLetturaRiga = True
+                MsgBox(Descrizione, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Exit Sub
             End If
 
             If TabellaPostazioniInterno.ColonnaPerIndice(IndiceColonnaTabellaPostazioni.DESCRIZIONE_ORGANIZZAZIONE).SwMostraColonna Then
@@ -2405,6 +2411,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim ErroreCaricamentoPrimoLivelloAlberoStruttura As Boolean = False
 
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+        If Me.SwErroreLetturaRiga Then Exit Sub
 
         Try
 
@@ -2631,6 +2638,7 @@ Public Class FormElencoPostazioniEreditato301
         If numPostazioni = 1 Then
 
             Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+            If Me.SwErroreLetturaRiga Then Exit Sub
 
             Application.DoEvents()
 
@@ -2716,6 +2724,7 @@ Public Class FormElencoPostazioniEreditato301
         Dim Eliminato As Boolean
 
         Me.LeggiRigaTabellaPostazioni(Me.GrigliaDatiVB.SelectedRows(0).Index)
+        If Me.SwErroreLetturaRiga Then Exit Sub
 
         Application.DoEvents()
 
