@@ -269,10 +269,13 @@ Partial Public Class FormElencoPostazioniEreditato302
 
         If MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             ' Both keys are read before the header is rebuilt and the data reloaded, so the new
-            ' header follows the applied layout.
-            TabellaPostazioniInterno.LeggiChiaveMostraColonne(Nome)
-            TabellaPostazioniInterno.LeggiChiaveOrdineColonne(Nome)
-            AggiungiTestataTabellaPostazioni()
+            ' header follows the applied layout. While a load is running the columns stay, and the
+            ' load refuses the reload with its message.
+            If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+                TabellaPostazioniInterno.LeggiChiaveMostraColonne(Nome)
+                TabellaPostazioniInterno.LeggiChiaveOrdineColonne(Nome)
+                AggiungiTestataTabellaPostazioni()
+            End If
             CaricaTabellaPostazioniAsincrona()
         End If
     End Sub
