@@ -735,6 +735,8 @@ Partial Public Class FormElencoPostazioniEreditato350
                 MenuStripPostazioniColonneLayoutElimina.Enabled = False
             End If
 
+            ChiaveLayout.Close()
+
         Else
 
             'la chiave non esiste
@@ -784,12 +786,16 @@ Partial Public Class FormElencoPostazioniEreditato350
         ' Confirming makes the layout the current one for this table, not just a preview.
         If (MsgBox(My.Resources.Confermi_l_applicazione_di_questo_layout_come_predefinito, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton1 Or MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes) Then
 
-            'applica il layout
-            TabellaPostazioni_internal.LeggiChiaveMostraColonne(NomeLayout)
-            TabellaPostazioni_internal.LeggiChiaveOrdineColonne(NomeLayout)
+            ' While a load is running the layout and the columns stay, and the load refuses the
+            ' reload with its message.
+            If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+                'applica il layout
+                TabellaPostazioni_internal.LeggiChiaveMostraColonne(NomeLayout)
+                TabellaPostazioni_internal.LeggiChiaveOrdineColonne(NomeLayout)
 
-            'reimposta le colonne e ricarica la griglia con i nuovi parametri
-            AggiungiTestataTabellaPostazioni()
+                'reimposta le colonne e ricarica la griglia con i nuovi parametri
+                AggiungiTestataTabellaPostazioni()
+            End If
             CaricaTabellaPostazioniAsincrona()
 
 
