@@ -40,12 +40,15 @@ Partial Public Class FormElencoPostazioniEreditato351
         If RispostaMsgBox = MsgBoxResult.Yes Then
 
             ' Column visibility and column order are both read for the chosen layout before
-            ' the header is rebuilt from them. Only after that are the rows reloaded.
-            TabellaPostazioni_internal.LeggiChiaveMostraColonne(NomeLayout)
+            ' the header is rebuilt from them. Only after that are the rows reloaded. While a
+            ' load is running they stay, and the load refuses the reload with its message.
+            If Not SwCaricamentoGrigliaDatiInEsecuzione_internal Then
+                TabellaPostazioni_internal.LeggiChiaveMostraColonne(NomeLayout)
 
-            TabellaPostazioni_internal.LeggiChiaveOrdineColonne(NomeLayout)
+                TabellaPostazioni_internal.LeggiChiaveOrdineColonne(NomeLayout)
 
-            AggiungiTestataTabellaPostazioni()
+                AggiungiTestataTabellaPostazioni()
+            End If
             CaricaTabellaPostazioniAsincrona()
 
         End If
@@ -373,6 +376,9 @@ Partial Public Class FormElencoPostazioniEreditato351
             End If
 
         Next
+
+        ' Two empty lists merge into an empty one, not into every workstation.
+        If StringaWhereSQL = "" Then StringaWhereSQL = " where 1 = 0"
 
         If ElencoPostazioni.ShowNoDialogConDati(NomeServer_internal,
                                                 NomeDataBase_internal,
