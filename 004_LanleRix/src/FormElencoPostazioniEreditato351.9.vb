@@ -131,7 +131,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                 MsgBox(TestoErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 Return
             End If
-        Else
+        ElseIf TotaleRigheSelezionate > 1 Then
 
             '
             ' Lavorare per cicli
