@@ -665,6 +665,7 @@ Public Class FormElencoLogConnettoreRALBETO250
         NumeroRecord = CalcolaNumeroRecord()
 
         If NumeroRecord <> -1 Then
+            ProgressBarMaximumSalvato = NumeroRecord
             CaricaTabellaLogAsincrona()
         End If
     End Sub
@@ -705,6 +706,7 @@ Public Class FormElencoLogConnettoreRALBETO250
             NumeroRecord = CalcolaNumeroRecord()
 
             If NumeroRecord <> -1 Then
+                ProgressBarMaximumSalvato = NumeroRecord
                 CaricaTabellaLogAsincrona()
             End If
         End If
