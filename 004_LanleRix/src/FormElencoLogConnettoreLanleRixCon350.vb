@@ -147,7 +147,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
     End Sub
 
     ''' <summary>
-    ''' Returns -1 only when EndExecuteReader throws. A failed Open or BeginExecuteReader returns 0,
+    ''' Returns -1 when Open or EndExecuteReader throws. A failed BeginExecuteReader returns 0,
     ''' and an empty result also returns 0. The count query must return an Int32 in its first
     ''' column.
     ''' </summary>
@@ -166,7 +166,9 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             Connessione.Open()
         Catch exc As Exception
             Errore = True
+            ErroreReader = True
             DescrizioneErrore = exc.Message
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
 
         If Not (Errore) Then
@@ -193,6 +195,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
                 Catch exc As Exception
                     ErroreReader = True
                     DescrizioneErrore = exc.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 End Try
 
                 If Not (ErroreReader) Then
@@ -249,6 +252,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             Catch exc As Exception
                 Errore = True
                 DescrizioneErrore = exc.Message
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End Try
 
             If Not (Errore) Then
@@ -667,8 +671,7 @@ Public Class FormElencoLogConnettoreLanleRixCon350
     End Sub
 
     Private Sub MenuStripLanleRixConAggiorna_Click(sender As System.Object, e As System.EventArgs) Handles MenuStripLanleRixConAggiorna.Click
-        ' Only NumeroRecord is refreshed here. The bar keeps the range saved in
-        ' ProgressBarMaximumSalvato when the form was shown.
+        ' The new count also becomes the saved range of the bar before reloading.
         ValoreRitornoLetturaTipoLogging = LeggiTipoLoggingConnettoreLanleRix(TipoLogging, GUIDConnettoreInterno, NomeServer_internal, NomeDataBase_internal, NomeServerConnettore)
 
         If ValoreRitornoLetturaTipoLogging = LanleRixCon.MetodiRemoti.ReturnGestioneTipoLogging.LETTURA_TIPO_LOGGING_ESEGUITA Then
@@ -689,6 +692,8 @@ Public Class FormElencoLogConnettoreLanleRixCon350
         NumeroRecord = CalcolaNumeroRecord()
         ' If a load is already running, CaricaTabellaLogAsincrona only shows the busy message.
         If NumeroRecord <> -1 Then
+            ProgressBarCaricamentoDati.Maximum = NumeroRecord
+            ProgressBarMaximumSalvato = NumeroRecord
             CaricaTabellaLogAsincrona()
         End If
     End Sub
@@ -716,6 +721,8 @@ Public Class FormElencoLogConnettoreLanleRixCon350
             NumeroRecord = CalcolaNumeroRecord()
             ' The list is reloaded whether or not the delete succeeded.
             If NumeroRecord <> -1 Then
+                ProgressBarCaricamentoDati.Maximum = NumeroRecord
+                ProgressBarMaximumSalvato = NumeroRecord
                 CaricaTabellaLogAsincrona()
             End If
         End If
