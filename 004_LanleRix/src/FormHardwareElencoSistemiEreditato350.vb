@@ -229,10 +229,11 @@ Public Class FormHardwareElencoSistemiEreditato350
             Try
                 Connessione.Open()
             Catch ex As Exception
-                ' An open failure is not shown. The grid stays empty, the title is unchanged and
+                ' An open failure is shown. The grid stays empty, the title is unchanged and
                 ' only the busy flag is cleared.
                 SwErrore = True
                 Dim Finto As String = ex.Message
+                MsgBox(Finto, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If SwErrore = False Then
                 'Crea il comando condiviso(non lo apre per evitare conflitti)
@@ -255,6 +256,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                     Catch ex As Exception
                         SwErrore = True
                         Dim Finto As String = ex.Message
+                        MsgBox(Finto, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End Try
 
                     If SwErrore = False Then
@@ -323,6 +325,7 @@ Public Class FormHardwareElencoSistemiEreditato350
                                     Catch ex As Exception
                                         SwErrore = True
                                         Dim Finto As String = ex.Message
+                                        MsgBox(Finto, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                     End Try
 
                                     If SwErrore = False Then
