@@ -8,6 +8,7 @@ Public Class FormInserimentoWorkinfo350
     Public Function ShowDialogConDati(ByRef TestoWorkInfo As String, ByRef SwPublic As Boolean, ByVal BloccaSwPublic As Boolean) As Boolean
         CheckBoxSwPublic.Enabled = Not BloccaSwPublic
         CheckBoxSwPublic.Checked = SwPublic
+        ValoreRitorno_internal = False
         Me.ShowDialog()
         ' Text and public flag are written back even on cancel; only the return value says whether
         ' to use them. The incoming text is never shown, since Load clears the box.
