@@ -233,7 +233,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
           CantataPerResult = Cmd.BeginExecuteReader
         Catch ex As Exception
           ErraoreRiscontrato = True
-          MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+          MessaggioErrore = ex.Message
         End Try
 
         ' DoEvents keeps the window responsive while the count query runs.
@@ -287,7 +287,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
 
       End If 'ErraoreRiscontrato
 
-      If ErraoreRiscontrato2 = False Then
+      If ErraoreRiscontrato = False And ErraoreRiscontrato2 = False Then
 
         Me.Text = TitoloFinestra_internal & " (... " & My.Resources.lettura_dei_dati_in_corso & ")"
 
@@ -434,17 +434,20 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
           ' The stopwatch starts after the query is submitted, so the time in the title covers
           ' both the wait for the query and the reading of rows.
           StpWch.Start()
+          Dim UltimoAggiornamentoTitolo As Long = 0
 
           ' This loop is the only wait for the query. It ends when the reader is ready, or when
           ' EseguiClosing, raised from inside one of the DoEvents calls, sets the closing flag.
           While CantataPerResult.IsCompleted = False And SwRichiestaChiusuraForm = False
-            If StpWch.ElapsedMilliseconds Mod 500 = 0 Then
+            If StpWch.ElapsedMilliseconds - UltimoAggiornamentoTitolo >= 500 Then
+              UltimoAggiornamentoTitolo = StpWch.ElapsedMilliseconds
               ' This uses the same mm:ss formatting as the row loop, so hours are not shown.
               DurataTempo = Strings.Right("00" & StpWch.Elapsed.Minutes, 2)
               DurataTempo = DurataTempo & ":" & Strings.Right("00" & StpWch.Elapsed.Seconds, 2)
               Text = My.Resources.Elenco_hardware_per_esportazione & " - " & My.Resources.Caricamento_in_corso & " (" & DurataTempo & ")"
-              Application.DoEvents()
             End If
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(10)
 
           End While
 
