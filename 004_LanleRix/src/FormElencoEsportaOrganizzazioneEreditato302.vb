@@ -280,8 +280,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             '   creo la connessione al database
             cnn = New SqlConnection(sp.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
             Try
-                ' An open failure only sets SwErrore and keeps the message in ErrMsg. The count
-                ' block is skipped, and flow continues to the return decision below.
+                ' An open failure sets SwErrore and SwErroreSqlDataReader and keeps the message in
+                ' ErrMsg. The count block is skipped, and flow continues to the return decision below.
                 cnn.Open()
             Catch excp As Exception
                 SwErrore = True
@@ -2483,7 +2483,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                                                 ByVal SIDOrganizzazione As System.Guid, _
                                                 ByVal SIDCentroCosto As System.Guid) As String
 
-        ' Stays "" when ExecuteReader fails, so the cell shows empty in that case.
+        ' Holds the exception message when ExecuteReader fails, so the cell shows it in that case.
         Dim DescrizioneLetta As String = ""
         Dim cnn As SqlConnection
         Dim cmm As SqlCommand
@@ -2529,7 +2529,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     sdr = cmm.ExecuteReader
                 Catch excp As Exception
                     SwErrore = True
-                    DescrizioneCentroCosto = excp.Message
+                    DescrizioneLetta = excp.Message
                 End Try
                 If Not SwErrore Then
                     With sdr
@@ -2539,7 +2539,13 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             .Read()
                             ' The same Trim as in the main loop, so lookup text and query text are
                             ' formatted alike.
-                            DescrizioneLetta = Trim(.GetString(0))
+                            Try
+                                DescrizioneLetta = Trim(.GetString(0))
+                            Catch excp As Exception
+                                .Close()
+                                cnn.Close()
+                                Throw
+                            End Try
                         Else
                             ' No match falls back to the id's text, so the cell still shows which
                             ' cost centre was referenced.
@@ -2612,7 +2618,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     sdr = cmm.ExecuteReader
                 Catch excp As Exception
                     SwErrore = True
-                    DescrizioneCentroSubCosto = excp.Message
+                    DescrizioneLetta = excp.Message
                 End Try
                 If Not SwErrore Then
                     With sdr
@@ -2621,7 +2627,13 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             .Read()
                             ' The first row returned is used. A NULL description here throws from
                             ' GetString and stops the load loop.
-                            DescrizioneLetta = Trim(.GetString(0))
+                            Try
+                                DescrizioneLetta = Trim(.GetString(0))
+                            Catch excp As Exception
+                                .Close()
+                                cnn.Close()
+                                Throw
+                            End Try
                         Else
                             ' No match returns the sub id's text.
                             DescrizioneLetta = SIDCentroSubCosto.ToString
@@ -2694,14 +2706,20 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     sdr = cmm.ExecuteReader
                 Catch excp As Exception
                     SwErrore = True
-                    DescrizioneCentroSubSubCosto = excp.Message
+                    DescrizioneLetta = excp.Message
                 End Try
                 If Not SwErrore Then
                     With sdr
                         If .HasRows = True Then
                             '   riempio la variabile stringa con il primo campo del record/i letto/i
                             .Read()
-                            DescrizioneLetta = Trim(.GetString(0))
+                            Try
+                                DescrizioneLetta = Trim(.GetString(0))
+                            Catch excp As Exception
+                                .Close()
+                                cnn.Close()
+                                Throw
+                            End Try
                         Else
                             ' No match returns the third-level id's text.
                             DescrizioneLetta = SIDCentroSubSubCosto.ToString
