@@ -161,7 +161,8 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                     AsyncResult = SqlCommandQuery.BeginExecuteReader
                 Catch ex As Exception
                     SwErrore = True
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    SwErroreCount = True
+                    Messaggio = ex.Message
                 End Try
                 If Not SwErrore Then
                     System.Windows.Forms.Application.DoEvents()
@@ -321,13 +322,14 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                     ' The stopwatch keeps running while rows are read, so the time shown in the
                     ' title covers both the query wait and the reading.
                     Tempo.Start()
+                    Dim UltimoAggiornamentoTitolo As Long = 0
                     ' The loop ends either when the query completes or when closing is requested.
                     Do While Not AsyncResult.IsCompleted And Not SwRichiestaChiusuraForm
-                        ' The title and the message pump are updated only on polls where
-                        ' ElapsedMilliseconds is an exact multiple of 500. The loop checks
-                        ' IsCompleted and the close flag on every pass, so closing the form still
-                        ' ends the wait.
-                        If Tempo.ElapsedMilliseconds Mod 500 = 0 Then
+                        ' The title is updated every 500 ms and messages are pumped on every
+                        ' pass. The loop checks IsCompleted and the close flag on every pass, so
+                        ' closing the form still ends the wait.
+                        If Tempo.ElapsedMilliseconds - UltimoAggiornamentoTitolo >= 500 Then
+                            UltimoAggiornamentoTitolo = Tempo.ElapsedMilliseconds
                             ' Stopwatch.Elapsed.Minutes is only the minutes part, from 0 to 59,
                             ' and hours are not shown. For example, 125 s gives "02:05" and 3 725
                             ' s (1 h 2 min 5 s) also gives "02:05". Right("00" & n, 2) pads to two
@@ -335,8 +337,9 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
                             StringaAppoggio = Strings.Right("00" & Tempo.Elapsed.Minutes, 2)
                             StringaAppoggio = StringaAppoggio & ":" & Strings.Right("00" & Tempo.Elapsed.Seconds, 2)
                             Text = My.Resources.Elenco_hardware_per_esportazione & " - " & My.Resources.Caricamento_in_corso & " (" & StringaAppoggio & ")"
-                            System.Windows.Forms.Application.DoEvents()
                         End If
+                        System.Windows.Forms.Application.DoEvents()
+                        System.Threading.Thread.Sleep(10)
 
                     Loop
 
@@ -1014,7 +1017,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             .DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
             .DefaultCellStyle.Format = ""
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            .HeaderText = My.Resources.Modello
+            .HeaderText = My.Resources.Versione
             .Name = "VersioneSistemaOperativo"
             .Visible = True
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -1236,18 +1239,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' string comparison gives the same result as comparing the Guid values directly.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneArea
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ' Font and colour are set explicitly on every row, so each row's style depends
                 ' only on its own data and not on any earlier row.
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1255,16 +1258,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneSito").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneSito
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1272,16 +1275,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneBuilding").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneBuilding
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1289,16 +1292,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePiano").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePiano
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1306,16 +1309,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneRoom").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneRoom
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1323,16 +1326,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePostazione").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePostazione
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1348,7 +1351,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' leaves all three blank, and the cell keeps the column's default style.
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneTipoHardware
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1357,7 +1360,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneProduttore").Index, IndiceRigaInserita)
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneProduttore
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1366,7 +1369,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneModello").Index, IndiceRigaInserita)
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneModello
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1377,7 +1380,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' cost centre blanks all three, whatever the sub-level descriptions hold.
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroCosto
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1386,7 +1389,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCentroSubCosto").Index, IndiceRigaInserita)
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubCosto
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1395,7 +1398,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCentroSubSubCosto").Index, IndiceRigaInserita)
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubSubCosto
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1404,7 +1407,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneContratto").Index, IndiceRigaInserita)
             If SIDContratto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneContratto
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1413,7 +1416,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePriorità").Index, IndiceRigaInserita)
             If SIDPriorità <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizionePriorità
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1422,7 +1425,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCopertura").Index, IndiceRigaInserita)
             If SIDCopertura <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCopertura
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1431,7 +1434,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneFornitore").Index, IndiceRigaInserita)
             If SIDFornitore <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneFornitore
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1440,7 +1443,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneGruppoSupporto").Index, IndiceRigaInserita)
             If SIDGruppoSupporto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneGruppoSupporto
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1572,5 +1575,22 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             Text = My.Resources.Export_organizzazione
         End If
     End Sub
+
+    Private FontCellaGriglia_internal As Font
+    Private FontBaseCellaGriglia_internal As Font
+
+    ''' <summary>
+    ''' Returns the grid font with the given style added, reusing one shared instance
+    ''' instead of creating a new font for every cell.
+    ''' </summary>
+    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
+        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
+        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
+            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
+            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
+        End If
+        Return FontCellaGriglia_internal
+    End Function
 
 End Class
