@@ -226,10 +226,11 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                     ' message queue pumping while it runs.
                     EseguireEvento = ComandoSQL.BeginExecuteReader()
                 Catch ex As Exception
-                    ' A query that fails to start is reported right away, and the count read below
-                    ' is skipped.
+                    ' A query that fails to start is reported by the message box further down, and
+                    ' the count read below is skipped.
                     swErroreConnessione = True
-                    Call MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    swErroreLetture = True
+                    MsgErrore = ex.Message
                 End Try
                 '-------------------------------------------------------------------------------------------
                 If Not swErroreConnessione Then
@@ -425,23 +426,23 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                     'Avvio Timer
                     '-------------------------------------------------------------------------------------------
                     Cronometro.Start()
+                    Dim UltimoAggiornamentoTitolo As Long = 0
                     '-------------------------------------------------------------------------------------------
                     While Not EseguireEvento.IsCompleted And Not SwRichiestaChiusuraForm
                         '-------------------------------------------------------------------------------------------
-                        If Cronometro.ElapsedMilliseconds Mod 500 = 0 Then 'ogni 1/2 secondi
+                        If Cronometro.ElapsedMilliseconds - UltimoAggiornamentoTitolo >= 500 Then 'ogni 1/2 secondi
+                            UltimoAggiornamentoTitolo = Cronometro.ElapsedMilliseconds
                             ' The elapsed time is shown as minutes and seconds. Right("00" & n, 2)
                             ' pads each part to two digits, so 7 becomes "007" and then "07",
                             ' while 12 becomes "0012" and then "12". Elapsed.Minutes only runs
                             ' from 0 to 59, so after 65 minutes the text reads 05 again. The title
-                            ' is refreshed, and DoEvents is called, only on passes where the
-                            ' elapsed milliseconds are an exact multiple of 500 at the moment of
-                            ' the test.
+                            ' is refreshed every 500 ms; DoEvents runs on every pass.
                             MSSecondi = Microsoft.VisualBasic.Right("00" & Cronometro.Elapsed.Minutes, 2)
                             MSSecondi = MSSecondi & ":" & Microsoft.VisualBasic.Right("00" & Cronometro.Elapsed.Seconds, 2)
                             Text = My.Resources.Resources.Elenco_hardware_per_esportazione & " - " & My.Resources.Resources.Caricamento_in_corso & " (" & MSSecondi & ")" 'Aggiorno solo ogni 1/2 secondi altrimenti la finestra è sommersa di istanze costringendomi a fare altri application.doevents() che rallentano il caricamento
-                            '-----------------------------------------------------------------------------------
-                            Call Application.DoEvents()
                         End If
+                        Call Application.DoEvents()
+                        System.Threading.Thread.Sleep(10)
                         '-------------------------------------------------------------------------------------------
                     End While
                     '-------------------------------------------------------------------------------------------
@@ -1263,7 +1264,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Format = ""
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        ColonnaVersioneSistemaOperativo.HeaderText = My.Resources.Resources.Modello
+        ColonnaVersioneSistemaOperativo.HeaderText = My.Resources.Resources.Versione
         ColonnaVersioneSistemaOperativo.Name = "VersioneSistemaOperativo"
         ColonnaVersioneSistemaOperativo.Visible = True
         ColonnaVersioneSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -1500,18 +1501,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' directly.
                 CellaGriglia.Value = DescrizioneArea
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1523,18 +1524,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneSito
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1546,18 +1547,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneBuilding
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1569,18 +1570,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePiano
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1592,18 +1593,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneRoom
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1615,18 +1616,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePostazione
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1664,7 +1665,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' GUID_SISTEMA, all three are left empty and receive no cell style.
                 CellaGriglia.Value = DescrizioneTipoHardware
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1677,7 +1678,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDTipoHardware = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneProduttore
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1690,7 +1691,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDTipoHardware = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneModello
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1717,7 +1718,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' sub-sub-cost levels have no GUID of their own in the record.
                 CellaGriglia.Value = DescrizioneCentroCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1730,7 +1731,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCentroCosto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1743,7 +1744,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCentroCosto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubSubCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1758,7 +1759,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' according to their own GUID.
                 CellaGriglia.Value = DescrizioneContratto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1771,7 +1772,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDPriorità = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizionePriorità
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1784,7 +1785,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCopertura = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCopertura
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1797,7 +1798,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDFornitore = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneFornitore
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1810,7 +1811,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDGruppoSupporto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneGruppoSupporto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -2044,5 +2045,22 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
     End Sub
 #End Region
 
+
+    Private FontCellaGriglia_internal As Font
+    Private FontBaseCellaGriglia_internal As Font
+
+    ''' <summary>
+    ''' Returns the grid font with the given style added, reusing one shared instance
+    ''' instead of creating a new font for every cell.
+    ''' </summary>
+    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
+        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
+        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
+            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
+            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
+        End If
+        Return FontCellaGriglia_internal
+    End Function
 
 End Class
