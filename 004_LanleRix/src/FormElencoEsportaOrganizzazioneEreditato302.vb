@@ -248,7 +248,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
 
         Dim SwErrore As Boolean
         ' Returns True and shows the form once the count has been read. The return value depends
-        ' only on SwErroreSqlDataReader (an open or EndExecuteReader failure) and on the in-progress guard
+        ' only on SwErroreSqlDataReader (an open, start or EndExecuteReader failure) and on the in-progress guard
         ' below. If a load is already running, it shows a message and returns False without
         ' touching stored settings.
         Dim ErrMsg As String = ""
@@ -297,9 +297,10 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     IAsyncResult = cmm.BeginExecuteReader   'l'avvio asincrono
                 Catch excp As Exception
                     SwErrore = True
-                    ' A failure to start the command is reported here straight away, not through
-                    ' ErrMsg.
-                    MsgBox(excp.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    ' A failure to start the command is reported through ErrMsg, like an open
+                    ' failure.
+                    SwErroreSqlDataReader = True
+                    ErrMsg = excp.Message
                 End Try
                 If Not SwErrore Then
                     'cicla mentre il comando count impegna il server
@@ -492,15 +493,15 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                     Text = My.Resources.Elenco_hardware_per_esportazione & " - " & My.Resources.Caricamento_in_corso
                     ' avvio la misurazione del tempo di attesa da visualizzare
                     SWervizioStoredProcedure.Start()
+                    Dim UltimoAggiornamentoTitolo As Long = 0
                     ' gestisco una condizione che puo' verificarsi causa crash del server (vedi p.es. un'istruzione dimenticata in VB)
                     ' ... mentre la stored precedure lavora ...
                     While Not IAsyncResult.IsCompleted And Not SwRichiestaChiusuraForm
-                        ' The title and DoEvents run only on iterations where the sampled
-                        ' millisecond count is an exact multiple of 500, such as 1000 or 1500 but
-                        ' not 1501. Other iterations just re-check the two flags. A close request
-                        ' can only be seen after a DoEvents, because EseguiClosing runs on this
-                        ' same thread.
-                        If (SWervizioStoredProcedure.ElapsedMilliseconds Mod 500) = 0 Then
+                        ' The title changes every 500 ms and DoEvents runs on every iteration. A
+                        ' close request can only be seen after a DoEvents, because EseguiClosing
+                        ' runs on this same thread.
+                        If SWervizioStoredProcedure.ElapsedMilliseconds - UltimoAggiornamentoTitolo >= 500 Then
+                            UltimoAggiornamentoTitolo = SWervizioStoredProcedure.ElapsedMilliseconds
                             ' Two-digit minutes: 7 becomes "007", and the rightmost two give "07".
                             ' Elapsed.Minutes excludes hours, so 1 h 05 min shows as 05.
                             ElapsedTimeToString = Strings.Right("00" & CStr(SWervizioStoredProcedure.Elapsed.Minutes), 2)
@@ -509,10 +510,11 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             ElapsedTimeToString = ElapsedTimeToString & ":" & Strings.Right("00" & CStr(SWervizioStoredProcedure.Elapsed.Seconds), 2)
                             ' ... informo l'utente sullo stato di avanzamento (e sul buon funzionamento ...)
                             Text = My.Resources.Elenco_hardware_per_esportazione & " - " & My.Resources.Caricamento_in_corso & " (" & ElapsedTimeToString & ")"
-                            ' The message pump that lets EseguiClosing, repaints and other events
-                            ' run while the server is still working.
-                            System.Windows.Forms.Application.DoEvents()
                         End If
+                        ' The message pump that lets EseguiClosing, repaints and other events
+                        ' run while the server is still working.
+                        System.Windows.Forms.Application.DoEvents()
+                        System.Threading.Thread.Sleep(10)
                     End While
                     '   se la chiusura non è stata richiesta
                     If Not SwRichiestaChiusuraForm Then
@@ -1548,7 +1550,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Format = ""
         ColonnaVersioneSistemaOperativo.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        ColonnaVersioneSistemaOperativo.HeaderText = My.Resources.Modello
+        ColonnaVersioneSistemaOperativo.HeaderText = My.Resources.Versione
         ColonnaVersioneSistemaOperativo.Name = "VersioneSistemaOperativo"
         ColonnaVersioneSistemaOperativo.Visible = True
         ColonnaVersioneSistemaOperativo.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -1921,7 +1923,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Guid values. The normal location text shows only when the area is not GUID_SISTEMA.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneArea
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ' For an area equal to GUID_SISTEMA, a workstation equal to GUID_POSTAZIONE_CARICO
@@ -1929,13 +1931,13 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' in bold red.
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ' The same three-way rule is repeated for area, site, building, floor, room
                     ' and workstation. A change to one block needs the same change in all six.
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1946,16 +1948,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the site cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneSito
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1966,16 +1968,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the building cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneBuilding
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1986,16 +1988,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the floor cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizionePiano
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2006,16 +2008,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the room cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneRoom
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2027,16 +2029,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' shows its workstation name.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizionePostazione
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2084,7 +2086,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' Each lookup opens and closes its own connection. A row with both cost-centre
                 ' sets defined makes six round trips, so 1000 such rows make 6000.
                 ValoreCella.Value = LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2096,7 +2098,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' GUID_SISTEMA sub level shows the "second level not defined" text from the lookup.
             If Me.SIDCentroCostoPostazione <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione, SIDCentroSubCostoPostazione)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2108,7 +2110,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' from the lookup.
             If Me.SIDCentroCostoPostazione <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione, SIDCentroSubCostoPostazione, SIDCentroSubSubCostoPostazione)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2148,7 +2150,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' GUID_SISTEMA blanks all three, even if the model text is not empty.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneTipoHardware
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2159,7 +2161,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Gated on SIDTipoHardware, the same id used for the type cell.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneProduttore
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2170,7 +2172,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Gated on SIDTipoHardware, the same id used for the type cell.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneModello
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2190,7 +2192,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' workstation ones, using ordinals 33 to 35.
             If Me.SIDCentroCosto <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2202,7 +2204,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' Passes all three ids so the sub level is looked up under its parent. The same
                 ' sub id under another parent matches nothing and shows the id text.
                 ValoreCella.Value = LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2212,7 +2214,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneCentroSubSubCosto.Index, Indice)
             If Me.SIDCentroCosto <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto)
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2225,7 +2227,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' 46 is not GUID_SISTEMA.
             If Me.SIDContratto <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneContratto
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2235,7 +2237,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizionePriorità.Index, Indice)
             If Me.SIDPriorità <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizionePriorità
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2245,7 +2247,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneCopertura.Index, Indice)
             If Me.SIDCopertura <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneCopertura
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2255,7 +2257,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneFornitore.Index, Indice)
             If Me.SIDFornitore <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneFornitore
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2265,7 +2267,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneGruppoSupporto.Index, Indice)
             If Me.SIDGruppoSupporto <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneGruppoSupporto
-                ValoreCella.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2755,5 +2757,22 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
         ' final row-count texts.
         If TitoloFinestra_internal = "" Then Text = My.Resources.Export_organizzazione
     End Sub
+
+    Private FontCellaGriglia_internal As Font
+    Private FontBaseCellaGriglia_internal As Font
+
+    ''' <summary>
+    ''' Returns the grid font with the given style added, reusing one shared instance
+    ''' instead of creating a new font for every cell.
+    ''' </summary>
+    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
+        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
+        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
+            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
+            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
+        End If
+        Return FontCellaGriglia_internal
+    End Function
 
 End Class
