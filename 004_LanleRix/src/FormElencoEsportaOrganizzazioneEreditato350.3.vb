@@ -88,12 +88,13 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                 'Durante l'esecuzione del processo verifica che non sia stata premuta la richiesta di terminazione della query. In tal caso interrompe il processo
                 Dim Secondi As String
                 Dim Minuti As String
+                Dim UltimoAggiornamentoTitolo As Long = 0
                 ' The command has no timeout, so this loop ends only when the query completes or
-                ' the form asks to close. Messages are pumped only when ElapsedMilliseconds is an
-                ' exact multiple of 500, for example 500, 1000 or 1500. On every other pass the
-                ' loop spins without yielding.
+                ' the form asks to close. Messages are pumped on every pass, and the title is
+                ' refreshed every 500 ms.
                 Do While ProcessoAsincrono.IsCompleted = False And SwRichiestaChiusuraForm_internal = False
-                    If Cronometro.ElapsedMilliseconds Mod 500 = 0 Then
+                    If Cronometro.ElapsedMilliseconds - UltimoAggiornamentoTitolo >= 500 Then
+                        UltimoAggiornamentoTitolo = Cronometro.ElapsedMilliseconds
                         ' Elapsed.Minutes is only the minutes part, 0 to 59, so after an hour the
                         ' display starts over: 1 h 5 min 7 s shows "05:07". Right("00" & n, 2)
                         ' pads to two digits, for example 7 becomes "007" and then "07".
@@ -101,8 +102,9 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                         Secondi = Strings.Right("00" & CType(Cronometro.Elapsed.Seconds, String), 2)
                         Durata = Minuti + ":" + Secondi
                         Me.Text = My.Resources.Elenco_hardware_per_esportazione + " - " + My.Resources.Caricamento_in_corso + " (" + Durata + ")"
-                        Application.DoEvents()
                     End If
+                    Application.DoEvents()
+                    System.Threading.Thread.Sleep(10)
                 Loop
 
                 ' After a close request the reader is never taken, and everything down to the
