@@ -281,12 +281,12 @@ Partial Public Class FormElencoHardwareEreditato302
         Me.MenuStripHardwareLayoutApplica.Enabled = True
         Me.MenuStripHardwareLayoutElimina.Enabled = True
 
-        Me.MenuStripHardwareTrasferisci.Enabled = True
-        Me.MenuStripHardwareScarica.Enabled = True
+        Me.MenuStripHardwareTrasferisci.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
+        Me.MenuStripHardwareScarica.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
 
         Me.MenuStripHardwareListaTrasferimenti.Enabled = False
 
-        Me.MenuStripHardwareApriChiamata.Enabled = True
+        Me.MenuStripHardwareApriChiamata.Enabled = (Me.GrigliaDatiVB.SelectedRows.Count > 1)
 
         Me.MenuStripHardwareElimina.Enabled = False
 
