@@ -205,9 +205,9 @@ Partial Public Class FormElencoHardwareEreditato351
                 MenuStripHardwareTrovaAccessoriInPostazioniDiTipoSpecifico.Enabled = False
                 MenuStripHardwareTrovaAccessoriOvunque.Enabled = False
                 ' Unlike the other item commands, Estrai, Trasferisci, Scarica, ApriChiamata and
-                ' Elimina stay enabled when the selection is not a single row; ListaTrasferimenti
-                ' does not.
-                MenuStripHardwareEstrai.Enabled = True
+                ' Elimina stay enabled when several rows are selected; ListaTrasferimenti does
+                ' not.
+                MenuStripHardwareEstrai.Enabled = (GrigliaDatiVB.SelectedRows.Count > 1)
                 MenuStripHardwareControlloRemoto.Enabled = False
                 MenuStripHardwareControlloRemotoTelnet.Enabled = False
                 MenuStripHardwareControlloRemotoHTTP.Enabled = False
@@ -243,11 +243,11 @@ Partial Public Class FormElencoHardwareEreditato351
                 MenuStripHardwareColonneLayoutSalva.Enabled = True
                 MenuStripHardwareColonneLayoutApplica.Enabled = True
                 MenuStripHardwareColonneLayoutElimina.Enabled = True
-                MenuStripHardwareTrasferisci.Enabled = True
-                MenuStripHardwareScarica.Enabled = True
+                MenuStripHardwareTrasferisci.Enabled = (GrigliaDatiVB.SelectedRows.Count > 1)
+                MenuStripHardwareScarica.Enabled = (GrigliaDatiVB.SelectedRows.Count > 1)
                 MenuStripHardwareListaTrasferimenti.Enabled = False
-                MenuStripHardwareApriChiamata.Enabled = True
-                MenuStripHardwareElimina.Enabled = True
+                MenuStripHardwareApriChiamata.Enabled = (GrigliaDatiVB.SelectedRows.Count > 1)
+                MenuStripHardwareElimina.Enabled = (GrigliaDatiVB.SelectedRows.Count > 1)
 
             End If
 
