@@ -70,9 +70,9 @@ Partial Public Class FormElencoHardwareEreditato351
                             ' CInt turns the MsgBoxResult into the matching DialogResult value.
                             ' Yes is 6 and No is 7 in both enumerations, so the comparison with
                             ' DialogResult.Yes below holds.
-                            RispostaMessageBox = CInt(MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione))
+                            RispostaMessageBox = CInt(MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione))
                         Else
-                            RispostaMessageBox = CInt(MsgBox(My.Resources.L_oggetto_selezionato_ha_già + " " + CStr(ChiamateGiàAperte) + " " + My.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione))
+                            RispostaMessageBox = CInt(MsgBox(My.Resources.L_oggetto_selezionato_ha_già + " " + CStr(ChiamateGiàAperte) + " " + My.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione))
                         End If
                 End Select
                 If (RispostaMessageBox = Windows.Forms.DialogResult.Yes) Then
