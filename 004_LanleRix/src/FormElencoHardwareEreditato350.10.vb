@@ -651,6 +651,7 @@ Partial Public Class FormElencoHardwareEreditato350
             '----------------------------------------------------------------------------------------------------
             ' Legge i SID dell'hardware 
             If Not SwErrore Then
+                Try
 
                 ' Reads the type, producer and model of the selected item, the three keys the
                 ' accessory query below filters on.
@@ -767,7 +768,10 @@ Partial Public Class FormElencoHardwareEreditato350
 
                 '---------------------------------------------------------------------------------------
                 ' Chiude la connessione al database
-                ConnessioneUnica.Close()
+                Finally
+                    If Reader IsNot Nothing Then Reader.Close()
+                    ConnessioneUnica.Close()
+                End Try
 
             Else
                 ' Caso Errore
