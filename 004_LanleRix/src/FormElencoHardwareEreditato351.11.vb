@@ -54,6 +54,7 @@ Partial Public Class FormElencoHardwareEreditato351
         End Try
 
         If Not Errore Then
+            Try
             StringaSQL = "Select SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware"
             StringaSQL += " from Hardware"
             StringaSQL += " where SIDOrganizzazione = '" & PuntatoreOggettoHardware_temp.SIDOrganizzazione.ToString & "'"
@@ -138,8 +139,11 @@ Partial Public Class FormElencoHardwareEreditato351
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
-            ' Closed on every path where the open succeeded, including a device not found.
-            StringaConnessioneSQL.Close()
+            Finally
+                If Reader IsNot Nothing Then Reader.Close()
+                ' Closed on every path where the open succeeded, including a device not found.
+                StringaConnessioneSQL.Close()
+            End Try
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
