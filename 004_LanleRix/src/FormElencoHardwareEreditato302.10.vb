@@ -219,6 +219,7 @@ Partial Public Class FormElencoHardwareEreditato302
             ' The lookup runs on the connection opened here. Everything up to the Close below
             ' shares it.
             If Not Errore Then
+                Try
                 Query_SQL = "Select SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware"
                 Query_SQL = Query_SQL & " from Hardware"
                 Query_SQL = Query_SQL & " where SIDOrganizzazione = '" & PuntatoreHardwareOggettoCorrente.SIDOrganizzazione.ToString & "'"
@@ -345,9 +346,12 @@ Partial Public Class FormElencoHardwareEreditato302
                 Else
                     MsgBox(DescErrore, vbCritical, My.Resources.Resources.Attenzione)
                 End If
-                ' This is reached whenever Open succeeded, including when the reader failed or the
-                ' device was not found.
-                Connessione.Close()
+                Finally
+                    If Dr IsNot Nothing Then Dr.Close()
+                    ' This is reached whenever Open succeeded, including when the reader failed or the
+                    ' device was not found.
+                    Connessione.Close()
+                End Try
             Else
                 ' This branch runs only when Open failed. No connection was opened, so there is
                 ' nothing to close.
@@ -402,6 +406,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 DescErrore = exception.Message
             End Try
             If Not Errore Then
+                Try
                 Query_SQL = "Select SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware"
                 Query_SQL = Query_SQL & " from Hardware"
                 Query_SQL = Query_SQL & " where SIDOrganizzazione = '" & PuntatoreHardwareOggettoCorrente.SIDOrganizzazione.ToString & "'"
@@ -518,9 +523,12 @@ Partial Public Class FormElencoHardwareEreditato302
                 Else
                     MsgBox(DescErrore, vbCritical, My.Resources.Resources.Attenzione)
                 End If
-                ' This is reached after a successful Open, whether the search ran, was cancelled,
-                ' or the device was not found.
-                Connessione.Close()
+                Finally
+                    If Dr IsNot Nothing Then Dr.Close()
+                    ' This is reached after a successful Open, whether the search ran, was cancelled,
+                    ' or the device was not found.
+                    Connessione.Close()
+                End Try
             Else
                 MsgBox(DescErrore, vbCritical, My.Resources.Resources.Attenzione)
             End If
