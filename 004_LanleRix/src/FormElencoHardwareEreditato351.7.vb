@@ -882,6 +882,7 @@ Partial Public Class FormElencoHardwareEreditato351
 
                 Else
                     CellaCorrente.Value = ""
+                    CellaCorrente.Style.BackColor = System.Drawing.SystemColors.Window
                 End If
             End If
 
@@ -966,7 +967,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag1Hardware Then
                     CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag1Hardware
                 Else
-                    CellaCorrente.Value = ""
+                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag1Hardware
                 End If
             End If
 
@@ -991,7 +992,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag2Hardware Then
                     CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag2Hardware
                 Else
-                    CellaCorrente.Value = ""
+                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag2Hardware
                 End If
             End If
 
@@ -1016,7 +1017,7 @@ Partial Public Class FormElencoHardwareEreditato351
                 If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag3Hardware Then
                     CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag3Hardware
                 Else
-                    CellaCorrente.Value = ""
+                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag3Hardware
                 End If
             End If
 
