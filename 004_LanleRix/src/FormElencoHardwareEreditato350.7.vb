@@ -1171,6 +1171,7 @@ Partial Public Class FormElencoHardwareEreditato350
                 End If
             Else
                 Cella.Value = ""
+                Cella.Style.BackColor = System.Drawing.SystemColors.Window
             End If
         End If
         If TabellaHardware_internal(IndiceColonnaTabellaHardware.LOGIN_OPERATORE_CREAZIONE).SwMostraColonna = True Then
