@@ -77,8 +77,8 @@ Partial Public Class FormElencoHardwareEreditato302
                             MioSP.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
 
 
-        ' A failed open only sets SwErrore. The query is then skipped, but the update of the grid
-        ' cells after this block still runs.
+        ' A failed open only sets SwErrore. The query and the update of the grid cells after this
+        ' block are then skipped.
         Try
             ConnessioneSQL.Open()
         Catch ExceptionConnessioneSQL As Exception
@@ -86,8 +86,8 @@ Partial Public Class FormElencoHardwareEreditato302
             ExceptionConnessioneSQL.Message.ToString()
         End Try
 
-        ' When the open or the query fails, or no row matches, nothing here stops the display code
-        ' below. It runs with only the two keys taken from the row's Tag.
+        ' When the open or the query fails the row keeps its cells. When no row matches, the
+        ' display code below runs with only the two keys taken from the row's Tag.
         If SwErrore = False Then
 
             ' This select list and the positional reads after .Read() must stay in step. SIDArea
@@ -454,6 +454,7 @@ Partial Public Class FormElencoHardwareEreditato302
             ConnessioneSQL.Close()
 
         End If
+        If SwErrore Then Exit Sub
 
 
         'Scrive i dati sulla riga.
@@ -1942,6 +1943,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     End If
                 Else
                     Cella.Value = ""
+                    Cella.Style.BackColor = System.Drawing.SystemColors.Window
                 End If
 
             End If
@@ -2094,7 +2096,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If Cella.Value <> OggettoHardware.NoteFlag1Hardware Then
                     Cella.Value = OggettoHardware.NoteFlag1Hardware
                 Else
-                    Cella.Value = ""
+                    Cella.Value = OggettoHardware.NoteFlag1Hardware
                 End If
 
             End If
@@ -2147,7 +2149,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If Cella.Value <> OggettoHardware.NoteFlag2Hardware Then
                     Cella.Value = OggettoHardware.NoteFlag2Hardware
                 Else
-                    Cella.Value = ""
+                    Cella.Value = OggettoHardware.NoteFlag2Hardware
                 End If
 
             End If
@@ -2200,7 +2202,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 If Cella.Value <> OggettoHardware.NoteFlag3Hardware Then
                     Cella.Value = OggettoHardware.NoteFlag3Hardware
                 Else
-                    Cella.Value = ""
+                    Cella.Value = OggettoHardware.NoteFlag3Hardware
                 End If
 
             End If
