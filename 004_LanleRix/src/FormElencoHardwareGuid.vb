@@ -68,6 +68,7 @@ Partial Public Class FormElencoHardwareEreditato350
 
 
             If SwErrore = False Then
+                Try
                 'Trovo SIDTipoHW e Produttore per hw
                 Stringa = "Select SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware"
                 Stringa = String.Concat(Stringa, " from Hardware")
@@ -182,7 +183,10 @@ Partial Public Class FormElencoHardwareEreditato350
 
                 End If
 
-                DBSqlConnection.Close()
+                Finally
+                    If DBSqlDataReader IsNot Nothing Then DBSqlDataReader.Close()
+                    DBSqlConnection.Close()
+                End Try
             Else
                 'errore db
                 'annullo op
