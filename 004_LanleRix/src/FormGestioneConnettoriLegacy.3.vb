@@ -153,15 +153,15 @@ Partial Public Class FormGestioneConnettoriLegacy
         ' --------------------------------------------------------
         If ModuloInizio.PercorsoAggiornamentiAutomatici_global.Trim <> "" Then
             ' The query string changes with the date. Month and day are not zero-padded, so month
-            ' 1 day 12 and month 11 day 2 both add "112" after the year. The global itself is
-            ' overwritten with the full address.
-            ModuloInizio.PercorsoAggiornamentiAutomatici_global = ModuloInizio.PercorsoAggiornamentiAutomatici_global + "/versioni2.xml?" + System.DateTime.Today.Year.ToString + System.DateTime.Today.Month.ToString + System.DateTime.Today.Day.ToString
+            ' 1 day 12 and month 11 day 2 both add "112" after the year. The global itself keeps
+            ' the base address.
+            Dim PercorsoFileVersioni As String = ModuloInizio.PercorsoAggiornamentiAutomatici_global + "/versioni2.xml?" + System.DateTime.Today.Year.ToString + System.DateTime.Today.Month.ToString + System.DateTime.Today.Day.ToString
 
             Try
                 ' DownloadString is synchronous, so the form does not respond until the server
                 ' answers or the request fails. Any failure, including an HTTP error status, is
                 ' shown and then handled as no connection below.
-                RispostaPHP = IstanzaClientWeb_internal.DownloadString(ModuloInizio.PercorsoAggiornamentiAutomatici_global)
+                RispostaPHP = IstanzaClientWeb_internal.DownloadString(PercorsoFileVersioni)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 UscitaConErrore = True
