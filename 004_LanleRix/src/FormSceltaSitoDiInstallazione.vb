@@ -253,6 +253,7 @@ Public Class FormSceltaSitoDiInstallazione
             ArrayListSiti.Add(New SitoWeb(StringaNome, NumeroSito))
             SortedListSiti.Add(NumeroSito, New SitoWeb(StringaNome, NumeroSito))
         Next
+        ServerManager.Dispose()
 
         If I = 0 Then
             MsgBox(My.Resources.Nessun_sito_trovato, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -310,6 +311,7 @@ Public Class FormSceltaSitoDiInstallazione
                 ArrayListPool.Add(New PoolDiApplicazioni(Nome, Nome & " (" & VersioneFramework & "/" & ManagedPipelineMode & ")"))
             End If
         Next
+        ServerManager.Dispose()
 
         If I = 0 Then
             MsgBox(My.Resources.Su_questo_computer_non_sono_presenti_pool_di_applicazioni_compatibili_con_questa_versione_di_LanleRix_Web_Connector_È_necessario_crearne_almeno_uno_per_poter_proseguire, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
@@ -411,6 +413,7 @@ Public Class FormSceltaSitoDiInstallazione
                 Call CaricaListaPool(NomePool, StringaVersioneFrameworkDelPool_internal)
             End If
         End If
+        SM.Dispose()
     End Sub
 
     Private Sub RadioButtonWindowsAuthentication_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonWindowsAuthentication.CheckedChanged
