@@ -15,9 +15,12 @@ Partial Public Class FormElencoHardwareEreditato250
         ' Clicks on the header row give -1 and open nothing.
         If e.RowIndex >= 0 Then
             Dim Puntatore250 As PuntatoreOggettoHardware
-            ' Takes the object from the first selected row. Every data row's Tag must hold a
-            ' PuntatoreOggettoHardware for this assignment to succeed.
-            Puntatore250 = GrigliaDatiVB.SelectedRows(0).Tag
+            ' Takes the object from the double-clicked row, made the only selected one since the
+            ' dialog refreshes and moves from the first selected row. Every data row's Tag must
+            ' hold a PuntatoreOggettoHardware for this assignment to succeed.
+            GrigliaDatiVB.ClearSelection()
+            GrigliaDatiVB.Rows(e.RowIndex).Selected = True
+            Puntatore250 = GrigliaDatiVB.Rows(e.RowIndex).Tag
             'Global
             SIDHardware = Puntatore250.SIDHardware
             SIDOrganizzazione = Puntatore250.SIDOrganizzazione
@@ -325,6 +328,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 MenuStripHardwareControlloRemotoConnessione01.Text = ArrayControlliRemoti_public(0).TitoloControllo
                 ' The icon is built from the entry's stored image stream, so that stream must hold
                 ' a readable image.
+                If MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione01.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -334,6 +338,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione02.Text = ArrayControlliRemoti_public(1).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ArrayControlliRemoti_public(1).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione02.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -343,6 +348,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione03.Text = ArrayControlliRemoti_public(2).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ArrayControlliRemoti_public(2).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione03.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -352,6 +358,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione04.Text = ArrayControlliRemoti_public(3).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ArrayControlliRemoti_public(3).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione04.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -361,6 +368,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione05.Text = ArrayControlliRemoti_public(4).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ArrayControlliRemoti_public(4).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione05.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -370,6 +378,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione06.Text = ArrayControlliRemoti_public(5).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ArrayControlliRemoti_public(5).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione06.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -379,6 +388,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione07.Text = ArrayControlliRemoti_public(6).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione07.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -388,6 +398,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione08.Text = ArrayControlliRemoti_public(7).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ArrayControlliRemoti_public(7).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione08.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -397,6 +408,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione09.Text = ArrayControlliRemoti_public(8).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ArrayControlliRemoti_public(8).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione09.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -406,6 +418,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione10.Text = ArrayControlliRemoti_public(9).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ArrayControlliRemoti_public(9).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione10.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -415,6 +428,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione11.Text = ArrayControlliRemoti_public(10).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ArrayControlliRemoti_public(10).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione11.Visible = True
                 NumeroControlliRemotiAttivati += 1
@@ -424,6 +438,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione12.Text = ArrayControlliRemoti_public(11).TitoloControllo
+                If MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
                 MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ArrayControlliRemoti_public(11).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione12.Visible = True
                 NumeroControlliRemotiAttivati = NumeroControlliRemotiAttivati + 1
@@ -482,6 +497,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 MenuStripHardwareLayoutApplica.Enabled = False
                 MenuStripHardwareLayoutElimina.Enabled = False
             End If
+            MiaRegistry.Close()
         Else
             'Non ho nessun layout salvato
             MenuStripHardwareLayoutApplica.Enabled = False
