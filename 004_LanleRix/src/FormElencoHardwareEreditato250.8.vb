@@ -61,6 +61,7 @@ Partial Public Class FormElencoHardwareEreditato250
                     ErroreEliminazione = True
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
+                RegistroElenco.Close()
             End If
             If Not ErroreEliminazione Then
                 MsgBox(My.Resources.Il_layout_è_stato_correttamente_eliminato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
