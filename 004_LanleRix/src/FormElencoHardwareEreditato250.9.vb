@@ -87,6 +87,8 @@ Partial Public Class FormElencoHardwareEreditato250
                             RispostaUtente = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & ChiamateGiàApertePerOggetto & " " & My.Resources.Ticket_aperti.ToLower & "! " & My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione)
                         End If
                 End Select
+            Else
+                RispostaUtente = Windows.Forms.DialogResult.No
             End If
 
             If (RispostaUtente = Windows.Forms.DialogResult.Yes) Then
