@@ -64,10 +64,10 @@ Partial Public Class FormElencoHardwareEreditato300
                 ErroreSQL300 = True
                 Dim Volata As String
                 Volata = Errore.Message
-                Exit Try
+                Exit Sub
             End Try
-            ' When the connection cannot be opened, the query is skipped entirely. The cells are
-            ' still refreshed from the current field values.
+            ' When the connection cannot be opened, the query and the cell refresh below are both
+            ' skipped, so the row keeps its current cells.
             If ErroreSQL300 = False Then
 
                 ' The reader below reads every column by ordinal, from 0 to 60, so this select
@@ -244,6 +244,7 @@ Partial Public Class FormElencoHardwareEreditato300
                     Lettore300 = Nothing
                 End If
                 Connessione300.Close()
+                If ErroreLettura300 Then Exit Sub
 
             End If
 
