@@ -405,6 +405,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 Messaggio = ex.Message
             End Try
             If Not SwErroreLocale Then
+                Try
 
                 'Acquisisco i codici relativi agli oggetti della postazione
 
@@ -552,7 +553,10 @@ Partial Public Class FormElencoHardwareEreditato300
                 Else
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
-                ConnessioneSQL.Close()
+                Finally
+                    If DataReader IsNot Nothing Then DataReader.Close()
+                    ConnessioneSQL.Close()
+                End Try
             Else
                 MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
