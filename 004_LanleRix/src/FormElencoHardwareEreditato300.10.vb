@@ -75,6 +75,7 @@ Partial Public Class FormElencoHardwareEreditato300
             End Try
 
             If Not ErroreSql Then
+                Try
 
                 ' Looks up the type, producer and model of the selected device. Guid.ToString
                 ' yields only hex digits and dashes, so the quoted values cannot break the
@@ -235,7 +236,10 @@ Partial Public Class FormElencoHardwareEreditato300
 
                 ' This point is reached only when Open succeeded, whether the reader failed or
                 ' not. When Open fails, nothing is closed.
-                ConnectionObject.Close()
+                Finally
+                    If ReaderObject IsNot Nothing Then ReaderObject.Close()
+                    ConnectionObject.Close()
+                End Try
             Else
                 MsgBox(ErroreSqlMessage, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
