@@ -79,12 +79,12 @@ Partial Public Class FormElencoHardwareEreditato250
 
                     Case Is > 0
                         If (ChiamateGiàApertePerOggetto = 1) Then
-                            RispostaUtente = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & "! " & My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione)
+                            RispostaUtente = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & "! " & My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
                         Else
                             ' With 3 open tickets the text reads as the "already has" phrase, then
                             ' " 3 ", then the lower-cased "open tickets" phrase, then the
                             ' question.
-                            RispostaUtente = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & ChiamateGiàApertePerOggetto & " " & My.Resources.Ticket_aperti.ToLower & "! " & My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione)
+                            RispostaUtente = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & ChiamateGiàApertePerOggetto & " " & My.Resources.Ticket_aperti.ToLower & "! " & My.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
                         End If
                 End Select
             Else
