@@ -65,9 +65,9 @@ Partial Public Class FormElencoHardwareEreditato300
                             ' DialogResult. The Yes values of the two enums are both 6, so the
                             ' later tests against DialogResult.Yes still hold after the
                             ' implicit conversion.
-                            Risposta = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Resources.Attenzione)
+                            Risposta = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione)
                         Else
-                            Risposta = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già + " " + CStr(NumeroChiamateAperte) + " " + My.Resources.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Resources.Attenzione)
+                            Risposta = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già + " " + CStr(NumeroChiamateAperte) + " " + My.Resources.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione)
                         End If
                 End Select
             Else
