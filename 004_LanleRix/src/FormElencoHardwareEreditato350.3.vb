@@ -23,8 +23,11 @@ Partial Public Class FormElencoHardwareEreditato350
         If e.RowIndex < 0 Then Exit Sub
 
         'recuperare il puntatore dell'hardware selezionato
-
-        Puntatore = CType(Me.GrigliaDatiVB.SelectedRows(0).Tag, LanleRix.StoredProcedures.PuntatoreOggettoHardware)
+        ' The clicked row becomes the only selected one, since the edit dialog refreshes and moves
+        ' from the first selected row.
+        Me.GrigliaDatiVB.ClearSelection()
+        Me.GrigliaDatiVB.Rows(e.RowIndex).Selected = True
+        Puntatore = CType(Me.GrigliaDatiVB.Rows(e.RowIndex).Tag, LanleRix.StoredProcedures.PuntatoreOggettoHardware)
 
         'Qui visualizzare le proprietà dell'oggetto
 
