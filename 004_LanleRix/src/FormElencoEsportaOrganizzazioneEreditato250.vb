@@ -1239,18 +1239,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' string comparison gives the same result as comparing the Guid values directly.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneArea
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 ' Font and colour are set explicitly on every row, so each row's style depends
                 ' only on its own data and not on any earlier row.
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1258,16 +1258,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneSito").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneSito
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1275,16 +1275,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneBuilding").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneBuilding
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1292,16 +1292,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePiano").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePiano
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1309,16 +1309,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneRoom").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneRoom
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1326,16 +1326,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePostazione").Index, IndiceRigaInserita)
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePostazione
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Scarico
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1351,7 +1351,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' leaves all three blank, and the cell keeps the column's default style.
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneTipoHardware
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1360,7 +1360,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneProduttore").Index, IndiceRigaInserita)
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneProduttore
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1369,7 +1369,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneModello").Index, IndiceRigaInserita)
             If SIDTipoHardware <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneModello
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1380,7 +1380,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             ' cost centre blanks all three, whatever the sub-level descriptions hold.
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroCosto
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1389,7 +1389,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCentroSubCosto").Index, IndiceRigaInserita)
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubCosto
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1398,7 +1398,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCentroSubSubCosto").Index, IndiceRigaInserita)
             If SIDCentroCosto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubSubCosto
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1407,7 +1407,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneContratto").Index, IndiceRigaInserita)
             If SIDContratto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneContratto
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1416,7 +1416,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizionePriorità").Index, IndiceRigaInserita)
             If SIDPriorità <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizionePriorità
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1425,7 +1425,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneCopertura").Index, IndiceRigaInserita)
             If SIDCopertura <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCopertura
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1434,7 +1434,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneFornitore").Index, IndiceRigaInserita)
             If SIDFornitore <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneFornitore
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1443,7 +1443,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             CellaGriglia = GrigliaDatiVB.Item(GrigliaDatiVB.Columns("DescrizioneGruppoSupporto").Index, IndiceRigaInserita)
             If SIDGruppoSupporto <> GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneGruppoSupporto
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1575,22 +1575,5 @@ Public Class FormElencoEsportaOrganizzazioneEreditato250
             Text = My.Resources.Export_organizzazione
         End If
     End Sub
-
-    Private FontCellaGriglia_internal As Font
-    Private FontBaseCellaGriglia_internal As Font
-
-    ''' <summary>
-    ''' Returns the grid font with the given style added, reusing one shared instance
-    ''' instead of creating a new font for every cell.
-    ''' </summary>
-    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
-        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
-        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
-            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
-            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
-        End If
-        Return FontCellaGriglia_internal
-    End Function
 
 End Class

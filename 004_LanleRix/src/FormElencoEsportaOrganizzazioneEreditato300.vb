@@ -1501,18 +1501,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' directly.
                 CellaGriglia.Value = DescrizioneArea
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1524,18 +1524,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneSito
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1547,18 +1547,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneBuilding
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1570,18 +1570,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePiano
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1593,18 +1593,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizioneRoom
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1616,18 +1616,18 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDArea.ToString = ModuloInizio.GUID_SISTEMA.ToString Then
                 CellaGriglia.Value = DescrizionePostazione
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = System.Drawing.Color.Black
             Else
                 If SIDPostazione.ToString = ModuloInizio.GUID_POSTAZIONE_CARICO.ToString Then
                     CellaGriglia.Value = ""
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Green
                 Else
                     CellaGriglia.Value = My.Resources.Resources.Scarico
                     '---------------------------------------------------------------------------------------
-                    CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    CellaGriglia.Style.Font = FontCella(FontStyle.Bold)
                     CellaGriglia.Style.ForeColor = Color.Red
                 End If
             End If
@@ -1665,7 +1665,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' GUID_SISTEMA, all three are left empty and receive no cell style.
                 CellaGriglia.Value = DescrizioneTipoHardware
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1678,7 +1678,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDTipoHardware = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneProduttore
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1691,7 +1691,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDTipoHardware = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneModello
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1718,7 +1718,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' sub-sub-cost levels have no GUID of their own in the record.
                 CellaGriglia.Value = DescrizioneCentroCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1731,7 +1731,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCentroCosto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1744,7 +1744,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCentroCosto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCentroSubSubCosto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1759,7 +1759,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
                 ' according to their own GUID.
                 CellaGriglia.Value = DescrizioneContratto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1772,7 +1772,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDPriorità = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizionePriorità
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1785,7 +1785,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDCopertura = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneCopertura
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1798,7 +1798,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDFornitore = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneFornitore
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -1811,7 +1811,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
             If Not SIDGruppoSupporto = ModuloInizio.GUID_SISTEMA Then
                 CellaGriglia.Value = DescrizioneGruppoSupporto
                 '---------------------------------------------------------------------------------------
-                CellaGriglia.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                CellaGriglia.Style.Font = FontCella(FontStyle.Regular)
                 CellaGriglia.Style.ForeColor = Color.Black
             Else
                 CellaGriglia.Value = ""
@@ -2045,22 +2045,5 @@ Public Class FormElencoEsportaOrganizzazioneEreditato300
     End Sub
 #End Region
 
-
-    Private FontCellaGriglia_internal As Font
-    Private FontBaseCellaGriglia_internal As Font
-
-    ''' <summary>
-    ''' Returns the grid font with the given style added, reusing one shared instance
-    ''' instead of creating a new font for every cell.
-    ''' </summary>
-    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
-        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
-        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
-            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
-            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
-        End If
-        Return FontCellaGriglia_internal
-    End Function
 
 End Class

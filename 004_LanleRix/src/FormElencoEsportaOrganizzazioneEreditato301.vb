@@ -1694,16 +1694,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizioneArea
         ' Regular black is set explicitly so that only the two GUID_SISTEMA cases stand out.
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1711,16 +1711,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneSito.Index, RigaCorrente)
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizioneSito
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1728,16 +1728,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneBuilding.Index, RigaCorrente)
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizioneBuilding
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1745,16 +1745,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizionePiano.Index, RigaCorrente)
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizionePiano
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1762,16 +1762,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneRoom.Index, RigaCorrente)
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizioneRoom
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1779,16 +1779,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizionePostazione.Index, RigaCorrente)
       If SIDArea.ToString <> GUID_SISTEMA.ToString Then
         SelCell.Value = DescrizionePostazione
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
           SelCell.Value = ""
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Green
         Else
           SelCell.Value = My.Resources.Scarico
-          SelCell.Style.Font = FontCellaGriglia(FontStyle.Bold)
+          SelCell.Style.Font = FontCella(FontStyle.Bold)
           SelCell.Style.ForeColor = Color.Red
         End If
       End If
@@ -1825,7 +1825,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       ' model notes below are shown regardless.
       If SIDTipoHardware <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneTipoHardware
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1834,7 +1834,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneProduttore.Index, RigaCorrente)
       If SIDTipoHardware <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneProduttore
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1843,7 +1843,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneModello.Index, RigaCorrente)
       If SIDTipoHardware <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneModello
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1859,7 +1859,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       ' SIDCentroCosto alone decides all three cost centre levels.
       If SIDCentroCosto <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneCentroCosto
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1868,7 +1868,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneCentroSubCosto.Index, RigaCorrente)
       If SIDCentroCosto <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneCentroSubCosto
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1877,7 +1877,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneCentroSubSubCosto.Index, RigaCorrente)
       If SIDCentroCosto <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneCentroSubSubCosto
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1886,7 +1886,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneContratto.Index, RigaCorrente)
       If SIDContratto <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneContratto
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1895,7 +1895,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizionePriorità.Index, RigaCorrente)
       If SIDPriorità <> GUID_SISTEMA Then
         SelCell.Value = DescrizionePriorità
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1904,7 +1904,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneCopertura.Index, RigaCorrente)
       If SIDCopertura <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneCopertura
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1913,7 +1913,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneFornitore.Index, RigaCorrente)
       If SIDFornitore <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneFornitore
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -1922,7 +1922,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
       SelCell = GrigliaDatiVB.Item(ColonnaDescrizioneGruppoSupporto.Index, RigaCorrente)
       If SIDGruppoSupporto <> GUID_SISTEMA Then
         SelCell.Value = DescrizioneGruppoSupporto
-        SelCell.Style.Font = FontCellaGriglia(FontStyle.Regular)
+        SelCell.Style.Font = FontCella(FontStyle.Regular)
         SelCell.Style.ForeColor = Color.Black
       Else
         SelCell.Value = ""
@@ -2057,22 +2057,5 @@ Public Class FormElencoEsportaOrganizzazioneEreditato301
     ' later replaces it with its own progress texts.
     If TitoloFinestra_internal = "" Then Me.Text = My.Resources.Export_organizzazione
   End Sub
-
-  Private FontCellaGriglia_internal As Font
-  Private FontBaseCellaGriglia_internal As Font
-
-  ''' <summary>
-  ''' Returns the grid font with the given style added, reusing one shared instance
-  ''' instead of creating a new font for every cell.
-  ''' </summary>
-  Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
-    Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
-    If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-    If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
-      FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
-      FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
-    End If
-    Return FontCellaGriglia_internal
-  End Function
 
 End Class

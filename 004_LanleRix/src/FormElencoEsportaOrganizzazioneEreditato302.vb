@@ -1923,7 +1923,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Guid values. The normal location text shows only when the area is not GUID_SISTEMA.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneArea
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ' For an area equal to GUID_SISTEMA, a workstation equal to GUID_POSTAZIONE_CARICO
@@ -1931,13 +1931,13 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' in bold red.
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ' The same three-way rule is repeated for area, site, building, floor, room
                     ' and workstation. A change to one block needs the same change in all six.
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1948,16 +1948,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the site cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneSito
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1968,16 +1968,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the building cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneBuilding
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -1988,16 +1988,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the floor cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizionePiano
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2008,16 +2008,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Repeats the area rule for the room cell.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizioneRoom
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2029,16 +2029,16 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' shows its workstation name.
             If SIDArea.ToString <> GUID_SISTEMA.ToString Then
                 ValoreCella.Value = DescrizionePostazione
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione.ToString = GUID_POSTAZIONE_CARICO.ToString Then
                     ValoreCella.Value = ""
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Green
                 Else
                     ValoreCella.Value = My.Resources.Scarico
-                    ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    ValoreCella.Style.Font = FontCella(FontStyle.Bold)
                     ValoreCella.Style.ForeColor = Color.Red
                 End If
 
@@ -2086,7 +2086,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' Each lookup opens and closes its own connection. A row with both cost-centre
                 ' sets defined makes six round trips, so 1000 such rows make 6000.
                 ValoreCella.Value = LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2098,7 +2098,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' GUID_SISTEMA sub level shows the "second level not defined" text from the lookup.
             If Me.SIDCentroCostoPostazione <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione, SIDCentroSubCostoPostazione)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2110,7 +2110,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' from the lookup.
             If Me.SIDCentroCostoPostazione <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCostoPostazione, SIDCentroSubCostoPostazione, SIDCentroSubSubCostoPostazione)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2150,7 +2150,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' GUID_SISTEMA blanks all three, even if the model text is not empty.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneTipoHardware
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2161,7 +2161,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Gated on SIDTipoHardware, the same id used for the type cell.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneProduttore
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2172,7 +2172,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' Gated on SIDTipoHardware, the same id used for the type cell.
             If Me.SIDTipoHardware <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneModello
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2192,7 +2192,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' workstation ones, using ordinals 33 to 35.
             If Me.SIDCentroCosto <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2204,7 +2204,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                 ' Passes all three ids so the sub level is looked up under its parent. The same
                 ' sub id under another parent matches nothing and shows the id text.
                 ValoreCella.Value = LeggiDescrizioneCentroSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2214,7 +2214,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneCentroSubSubCosto.Index, Indice)
             If Me.SIDCentroCosto <> GUID_SISTEMA Then
                 ValoreCella.Value = LeggiDescrizioneCentroSubSubCosto(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto)
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2227,7 +2227,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ' 46 is not GUID_SISTEMA.
             If Me.SIDContratto <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneContratto
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2237,7 +2237,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizionePriorità.Index, Indice)
             If Me.SIDPriorità <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizionePriorità
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2247,7 +2247,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneCopertura.Index, Indice)
             If Me.SIDCopertura <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneCopertura
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2257,7 +2257,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneFornitore.Index, Indice)
             If Me.SIDFornitore <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneFornitore
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2267,7 +2267,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             ValoreCella = GrigliaDatiVB.Item(ColonnaDescrizioneGruppoSupporto.Index, Indice)
             If Me.SIDGruppoSupporto <> GUID_SISTEMA Then
                 ValoreCella.Value = DescrizioneGruppoSupporto
-                ValoreCella.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                ValoreCella.Style.Font = FontCella(FontStyle.Regular)
                 ValoreCella.Style.ForeColor = Color.Black
             Else
                 ValoreCella.Value = ""
@@ -2757,22 +2757,5 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
         ' final row-count texts.
         If TitoloFinestra_internal = "" Then Text = My.Resources.Export_organizzazione
     End Sub
-
-    Private FontCellaGriglia_internal As Font
-    Private FontBaseCellaGriglia_internal As Font
-
-    ''' <summary>
-    ''' Returns the grid font with the given style added, reusing one shared instance
-    ''' instead of creating a new font for every cell.
-    ''' </summary>
-    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
-        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
-        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
-            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
-            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
-        End If
-        Return FontCellaGriglia_internal
-    End Function
 
 End Class

@@ -29,16 +29,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
                 Colonna.Value = DescrizioneArea_internal
                 ' FontStyle.Regular is zero, so OR-ing it keeps the grid font's own style
                 ' unchanged; only the placeholder branches add Bold.
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -46,16 +46,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_SITO_DESCRIZIONE, NumeroRiga)
             If SIDArea_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneSito_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -63,16 +63,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_BUILDING_DESCRIZIONE, NumeroRiga)
             If SIDArea_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneBuilding_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -80,16 +80,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_PIANO_DESCRIZIONE, NumeroRiga)
             If SIDArea_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizionePiano_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -97,16 +97,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_ROOM_DESCRIZIONE, NumeroRiga)
             If SIDArea_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneRoom_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -119,16 +119,16 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE, NumeroRiga)
             If SIDArea_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizionePostazione_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 If SIDPostazione_internal = GUID_POSTAZIONE_CARICO Then
                     Colonna.Value = ""
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Green
                 Else
                     Colonna.Value = My.Resources.Scarico
-                    Colonna.Style.Font = FontCellaGriglia(FontStyle.Bold)
+                    Colonna.Style.Font = FontCella(FontStyle.Bold)
                     Colonna.Style.ForeColor = Color.Red
                 End If
             End If
@@ -167,7 +167,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             ' it is.
             If SIDCentroCostoPostazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneCentroCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -176,7 +176,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_CENTRO_SUB_COSTO, NumeroRiga)
             If SIDCentroCostoPostazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneCentroSubCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -185,7 +185,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_CENTRO_SUB_SUB_COSTO, NumeroRiga)
             If SIDCentroCostoPostazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneCentroSubSubCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -201,22 +201,22 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             ' and are always written, in regular black.
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_FORNITORE_SUPPORTO, NumeroRiga)
             Colonna.Value = Postazione_DescrizioneFornitoreSupporto_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_CONTRATTO, NumeroRiga)
             Colonna.Value = Postazione_DescrizioneContratto_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_PRIORITA, NumeroRiga)
             Colonna.Value = Postazione_DescrizionePriorità_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_COPERTURA, NumeroRiga)
             Colonna.Value = Postazione_DescrizioneCopertura_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             ' Here each of the two workstation group-type columns and the group column is
@@ -225,7 +225,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1, NumeroRiga)
             If SIDTipoGruppoSupporto1Postazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneTipoGruppoSupporto1_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -234,7 +234,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2, NumeroRiga)
             If SIDTipoGruppoSupporto2Postazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneTipoGruppoSupporto2_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -243,7 +243,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_POSTAZIONE_DESCRIZIONE_GRUPPO_SUPPORTO, NumeroRiga)
             If SIDGruppoSupportoPostazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = PostazioneDescrizioneGruppoSupporto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -254,7 +254,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_FLAG1_POSTAZIONE_DESCRIZIONE, NumeroRiga)
             If SIDFlag1Postazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag1Postazione_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -266,7 +266,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_FLAG2_POSTAZIONE_DESCRIZIONE, NumeroRiga)
             If SIDFlag2Postazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag2Postazione_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -278,7 +278,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_FLAG3_POSTAZIONE_DESCRIZIONE, NumeroRiga)
             If SIDFlag3Postazione_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag3Postazione_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -296,7 +296,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             ' description is present.
             If SIDTipoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneTipoHardware_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -305,7 +305,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_PRODUTTORE_DESCRIZIONE, NumeroRiga)
             If SIDTipoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneProduttore_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -314,7 +314,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_MODELLO_DESCRIZIONE, NumeroRiga)
             If SIDTipoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneModello_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -333,7 +333,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_CENTRO_COSTO, NumeroRiga)
             If SIDCentroCostoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneCentroCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -342,7 +342,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_CENTRO_SUB_COSTO, NumeroRiga)
             If SIDCentroCostoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneCentroSubCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -351,7 +351,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_CENTRO_SUB_SUB_COSTO, NumeroRiga)
             If SIDCentroCostoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneCentroSubSubCosto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -362,7 +362,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_FORNITORE_SUPPORTO, NumeroRiga)
             If OggettoHardware_SIDFornitoreSupporto_internal <> GUID_SISTEMA Then
                 Colonna.Value = OggettoHardware_DescrizioneFornitoreSupporto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -370,17 +370,17 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_CONTRATTO, NumeroRiga)
             Colonna.Value = OggettoHardware_DescrizioneContratto_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_PRIORITA, NumeroRiga)
             Colonna.Value = OggettoHardware_DescrizionePriorità_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_COPERTURA, NumeroRiga)
             Colonna.Value = OggettoHardware_DescrizioneCopertura_internal
-            Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+            Colonna.Style.Font = FontCella(FontStyle.Regular)
             Colonna.Style.ForeColor = Color.Black
 
             ' All three hardware support-group columns, both group types included, are gated
@@ -389,7 +389,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1, NumeroRiga)
             If SIDGruppoSupportoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneTipoGruppoSupporto1_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -398,7 +398,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2, NumeroRiga)
             If SIDGruppoSupportoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneTipoGruppoSupporto2_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -407,7 +407,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_GRUPPO_SUPPORTO, NumeroRiga)
             If SIDGruppoSupportoHardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = HardwareDescrizioneGruppoSupporto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -418,7 +418,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             ' supplier.
             If OggettoHardware_SIDFornitoreAcquisto_internal <> GUID_SISTEMA Then
                 Colonna.Value = OggettoHardware_DescrizioneFornitoreAcquisto_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -547,7 +547,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             ' below it are always written.
             If SIDFlag1Hardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag1Hardware_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -559,7 +559,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_FLAG2, NumeroRiga)
             If SIDFlag2Hardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag2Hardware_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -571,7 +571,7 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             Colonna = GrigliaDatiVB.Item(NOME_COLONNA_HARDWARE_DESCRIZIONE_FLAG3, NumeroRiga)
             If SIDFlag3Hardware_internal <> GUID_SISTEMA Then
                 Colonna.Value = DescrizioneFlag3Hardware_internal
-                Colonna.Style.Font = FontCellaGriglia(FontStyle.Regular)
+                Colonna.Style.Font = FontCella(FontStyle.Regular)
                 Colonna.Style.ForeColor = Color.Black
             Else
                 Colonna.Value = ""
@@ -596,22 +596,5 @@ Partial Public Class FormElencoEsportaOrganizzazioneEreditato350
             End If
         End If
     End Sub
-
-    Private FontCellaGriglia_internal As Font
-    Private FontBaseCellaGriglia_internal As Font
-
-    ''' <summary>
-    ''' Returns the grid font with the given style added, reusing one shared instance
-    ''' instead of creating a new font for every cell.
-    ''' </summary>
-    Private Function FontCellaGriglia(ByVal Stile As FontStyle) As Font
-        Dim StileFont As FontStyle = GrigliaDatiVB.Font.Style Or Stile
-        If StileFont = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
-        If FontCellaGriglia_internal Is Nothing OrElse FontBaseCellaGriglia_internal IsNot GrigliaDatiVB.Font OrElse FontCellaGriglia_internal.Style <> StileFont Then
-            FontBaseCellaGriglia_internal = GrigliaDatiVB.Font
-            FontCellaGriglia_internal = New Font(GrigliaDatiVB.Font, StileFont)
-        End If
-        Return FontCellaGriglia_internal
-    End Function
 
 End Class

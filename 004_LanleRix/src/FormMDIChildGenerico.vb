@@ -423,4 +423,16 @@ Public Class FormMDIChildGenerico
             Cursor = Cursors.WaitCursor
         End If
     End Sub
+    ''' <summary>The grid's font with Stile added, for the cells of the list windows: one font is kept and
+    ''' made again only when the grid's font or the style asked for changes, not one per cell.</summary>
+    Protected Function FontCella(ByVal Stile As Drawing.FontStyle) As Drawing.Font
+        If (GrigliaDatiVB.Font.Style Or Stile) = GrigliaDatiVB.Font.Style Then Return GrigliaDatiVB.Font
+        If FontCellaCache Is Nothing OrElse FontCellaBase IsNot GrigliaDatiVB.Font OrElse FontCellaCache.Style <> (GrigliaDatiVB.Font.Style Or Stile) Then
+            FontCellaCache = New Drawing.Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or Stile)
+            FontCellaBase = GrigliaDatiVB.Font
+        End If
+        Return FontCellaCache
+    End Function
+    Private FontCellaCache As Drawing.Font
+    Private FontCellaBase As Drawing.Font
 End Class
