@@ -20,6 +20,12 @@ Public Class FormElencoChiamateEreditatoGenerico
 End Class
 Public Class FormElencoHardwareEreditatoGenerico
     Inherits FormMDIChildGenerico
+    ''' <summary>Gives a context-menu item the image in Flusso and disposes the image it had.</summary>
+    Protected Sub SostituisciImmagineMenu(ByVal Voce As ToolStripMenuItem, ByVal Flusso As System.IO.Stream)
+        Dim ImmaginePrecedente As Drawing.Image = Voce.Image
+        Voce.Image = Drawing.Image.FromStream(Flusso)
+        If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
+    End Sub
     Public Overridable Sub AggiungiTestataTabellaHardware()
     End Sub
     Public Overridable Sub CaricaTabellaHardwareAsincrona()

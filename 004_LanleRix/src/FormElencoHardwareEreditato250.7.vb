@@ -328,8 +328,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 MenuStripHardwareControlloRemotoConnessione01.Text = ArrayControlliRemoti_public(0).TitoloControllo
                 ' The icon is built from the entry's stored image stream, so that stream must hold
                 ' a readable image.
-                If MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione01, ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione01.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -338,8 +337,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione02.Text = ArrayControlliRemoti_public(1).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ArrayControlliRemoti_public(1).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione02, ArrayControlliRemoti_public(1).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione02.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -348,8 +346,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione03.Text = ArrayControlliRemoti_public(2).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ArrayControlliRemoti_public(2).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione03, ArrayControlliRemoti_public(2).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione03.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -358,8 +355,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione04.Text = ArrayControlliRemoti_public(3).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ArrayControlliRemoti_public(3).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione04, ArrayControlliRemoti_public(3).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione04.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -368,8 +364,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione05.Text = ArrayControlliRemoti_public(4).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ArrayControlliRemoti_public(4).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione05, ArrayControlliRemoti_public(4).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione05.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -378,8 +373,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione06.Text = ArrayControlliRemoti_public(5).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ArrayControlliRemoti_public(5).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione06, ArrayControlliRemoti_public(5).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione06.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -388,8 +382,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione07.Text = ArrayControlliRemoti_public(6).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ArrayControlliRemoti_public(6).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione07, ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione07.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -398,8 +391,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione08.Text = ArrayControlliRemoti_public(7).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ArrayControlliRemoti_public(7).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione08, ArrayControlliRemoti_public(7).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione08.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -408,8 +400,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione09.Text = ArrayControlliRemoti_public(8).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ArrayControlliRemoti_public(8).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione09, ArrayControlliRemoti_public(8).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione09.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -418,8 +409,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione10.Text = ArrayControlliRemoti_public(9).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ArrayControlliRemoti_public(9).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione10, ArrayControlliRemoti_public(9).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione10.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -428,8 +418,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione11.Text = ArrayControlliRemoti_public(10).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ArrayControlliRemoti_public(10).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione11, ArrayControlliRemoti_public(10).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione11.Visible = True
                 NumeroControlliRemotiAttivati += 1
             Else
@@ -438,8 +427,7 @@ Partial Public Class FormElencoHardwareEreditato250
             If Trim(ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                 'Ho trovato il protocollo, aggiungo al menu 
                 MenuStripHardwareControlloRemotoConnessione12.Text = ArrayControlliRemoti_public(11).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ArrayControlliRemoti_public(11).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione12, ArrayControlliRemoti_public(11).ImmagineMemoryStream)
                 MenuStripHardwareControlloRemotoConnessione12.Visible = True
                 NumeroControlliRemotiAttivati = NumeroControlliRemotiAttivati + 1
             Else

@@ -349,8 +349,7 @@ Partial Public Class FormElencoHardwareEreditato300
                 ' array must hold at least 12 entries. A slot appears only when its executable
                 ' path is not blank after trimming and the entry is not marked deleted. Its image
                 ' is decoded from the stored stream again on every opening.
-                If MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(0).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione01, ModuloInizio.ArrayControlliRemoti_public(0).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione01.Visible = True
@@ -365,8 +364,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione02.Text = ModuloInizio.ArrayControlliRemoti_public(1).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(1).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione02, ModuloInizio.ArrayControlliRemoti_public(1).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione02.Visible = True
@@ -381,8 +379,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione03.Text = ModuloInizio.ArrayControlliRemoti_public(2).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(2).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione03, ModuloInizio.ArrayControlliRemoti_public(2).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione03.Visible = True
@@ -397,8 +394,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione04.Text = ModuloInizio.ArrayControlliRemoti_public(3).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(3).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione04, ModuloInizio.ArrayControlliRemoti_public(3).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione04.Visible = True
@@ -413,8 +409,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione05.Text = ModuloInizio.ArrayControlliRemoti_public(4).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(4).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione05, ModuloInizio.ArrayControlliRemoti_public(4).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione05.Visible = True
@@ -429,8 +424,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione06.Text = ModuloInizio.ArrayControlliRemoti_public(5).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(5).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione06, ModuloInizio.ArrayControlliRemoti_public(5).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione06.Visible = True
@@ -445,8 +439,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione07.Text = ModuloInizio.ArrayControlliRemoti_public(6).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(6).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione07, ModuloInizio.ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione07.Visible = True
 
@@ -460,8 +453,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione08.Text = ModuloInizio.ArrayControlliRemoti_public(7).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(7).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione08, ModuloInizio.ArrayControlliRemoti_public(7).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione08.Visible = True
@@ -476,8 +468,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione09.Text = ModuloInizio.ArrayControlliRemoti_public(8).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(8).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione09, ModuloInizio.ArrayControlliRemoti_public(8).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione09.Visible = True
@@ -492,8 +483,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione10.Text = ModuloInizio.ArrayControlliRemoti_public(9).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(9).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione10, ModuloInizio.ArrayControlliRemoti_public(9).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione10.Visible = True
@@ -508,8 +498,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione11.Text = ModuloInizio.ArrayControlliRemoti_public(10).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(10).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione11, ModuloInizio.ArrayControlliRemoti_public(10).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione11.Visible = True
@@ -524,8 +513,7 @@ Partial Public Class FormElencoHardwareEreditato300
             If Trim(ModuloInizio.ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ModuloInizio.ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                 'Assegnamento della voce
                 MenuStripHardwareControlloRemotoConnessione12.Text = ModuloInizio.ArrayControlliRemoti_public(11).TitoloControllo
-                If MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
-                MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ModuloInizio.ArrayControlliRemoti_public(11).ImmagineMemoryStream)
+                SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione12, ModuloInizio.ArrayControlliRemoti_public(11).ImmagineMemoryStream)
 
                 'Abilitazione della voce nel menu
                 MenuStripHardwareControlloRemotoConnessione12.Visible = True

@@ -97,8 +97,7 @@ Partial Public Class FormElencoHardwareEreditato302
                         ' Image.FromStream needs its stream to stay open for as long as the image
                         ' is used, so ImmagineMemoryStream must not be disposed while this menu
                         ' item shows the image.
-                        If Me.MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione01.Image = Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione01, ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione01.Visible = True
                         I = I + 1
                     Else
@@ -109,8 +108,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 2
                     If Trim(ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(1).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione02.Text = ArrayControlliRemoti_public(1).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione02.Image = Image.FromStream(ArrayControlliRemoti_public(1).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione02, ArrayControlliRemoti_public(1).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione02.Visible = True
                         I = I + 1
                     Else
@@ -121,8 +119,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 3
                     If Trim(ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(2).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione03.Text = ArrayControlliRemoti_public(2).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione03.Image = Image.FromStream(ArrayControlliRemoti_public(2).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione03, ArrayControlliRemoti_public(2).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione03.Visible = True
                         I = I + 1
                     Else
@@ -133,8 +130,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 4
                     If Trim(ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(3).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione04.Text = ArrayControlliRemoti_public(3).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione04.Image = Image.FromStream(ArrayControlliRemoti_public(3).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione04, ArrayControlliRemoti_public(3).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione04.Visible = True
                         I = I + 1
                     Else
@@ -145,8 +141,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 5
                     If Trim(ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(4).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione05.Text = ArrayControlliRemoti_public(4).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione05.Image = Image.FromStream(ArrayControlliRemoti_public(4).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione05, ArrayControlliRemoti_public(4).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione05.Visible = True
                         I = I + 1
                     Else
@@ -157,8 +152,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 6
                     If Trim(ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(5).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione06.Text = ArrayControlliRemoti_public(5).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione06.Image = Image.FromStream(ArrayControlliRemoti_public(5).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione06, ArrayControlliRemoti_public(5).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione06.Visible = True
                         I = I + 1
                     Else
@@ -169,8 +163,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 7
                     If Trim(ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(6).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione07.Text = ArrayControlliRemoti_public(6).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione07.Image = Image.FromStream(ArrayControlliRemoti_public(6).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione07, ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione07.Visible = True
                         I = I + 1
                     Else
@@ -181,8 +174,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 8
                     If Trim(ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(7).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione08.Text = ArrayControlliRemoti_public(7).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione08.Image = Image.FromStream(ArrayControlliRemoti_public(7).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione08, ArrayControlliRemoti_public(7).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione08.Visible = True
                         I = I + 1
                     Else
@@ -193,8 +185,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 9
                     If Trim(ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(8).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione09.Text = ArrayControlliRemoti_public(8).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione09.Image = Image.FromStream(ArrayControlliRemoti_public(8).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione09, ArrayControlliRemoti_public(8).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione09.Visible = True
                         I = I + 1
                     Else
@@ -205,8 +196,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 10
                     If Trim(ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(9).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione10.Text = ArrayControlliRemoti_public(9).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione10.Image = Image.FromStream(ArrayControlliRemoti_public(9).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione10, ArrayControlliRemoti_public(9).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione10.Visible = True
                         I = I + 1
                     Else
@@ -217,8 +207,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 11
                     If Trim(ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(10).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione11.Text = ArrayControlliRemoti_public(10).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione11.Image = Image.FromStream(ArrayControlliRemoti_public(10).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione11, ArrayControlliRemoti_public(10).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione11.Visible = True
                         I = I + 1
                     Else
@@ -229,8 +218,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 12
                     If Trim(ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(11).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione12.Text = ArrayControlliRemoti_public(11).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione12.Image = Image.FromStream(ArrayControlliRemoti_public(11).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione12, ArrayControlliRemoti_public(11).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione12.Visible = True
                         I = I + 1
                     Else
@@ -241,8 +229,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 13
                     If Trim(ArrayControlliRemoti_public(12).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(12).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione13.Text = ArrayControlliRemoti_public(12).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione13.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione13.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione13.Image = Image.FromStream(ArrayControlliRemoti_public(12).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione13, ArrayControlliRemoti_public(12).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione13.Visible = True
                         I = I + 1
                     Else
@@ -253,8 +240,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 14
                     If Trim(ArrayControlliRemoti_public(13).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(13).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione14.Text = ArrayControlliRemoti_public(13).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione14.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione14.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione14.Image = Image.FromStream(ArrayControlliRemoti_public(13).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione14, ArrayControlliRemoti_public(13).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione14.Visible = True
                         I = I + 1
                     Else
@@ -265,8 +251,7 @@ Partial Public Class FormElencoHardwareEreditato302
                     'CONNETTORE 15
                     If Trim(ArrayControlliRemoti_public(14).PercorsoEseguibile) <> "" And ArrayControlliRemoti_public(14).OggettoEliminato = False Then
                         Me.MenuStripHardwareControlloRemotoConnessione15.Text = ArrayControlliRemoti_public(14).TitoloControllo
-                        If Me.MenuStripHardwareControlloRemotoConnessione15.Image IsNot Nothing Then Me.MenuStripHardwareControlloRemotoConnessione15.Image.Dispose()
-                        Me.MenuStripHardwareControlloRemotoConnessione15.Image = Image.FromStream(ArrayControlliRemoti_public(14).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(Me.MenuStripHardwareControlloRemotoConnessione15, ArrayControlliRemoti_public(14).ImmagineMemoryStream)
                         Me.MenuStripHardwareControlloRemotoConnessione15.Visible = True
                         I = I + 1
                     Else

@@ -76,9 +76,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     ' deleted. VB Trim returns "" for Nothing, so a missing path hides the slot.
                     If Trim(ArrayControlliRemoti_public(0).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(0).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione01.Text = ArrayControlliRemoti_public(0).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione01.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione01.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione01.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(0).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione01, ArrayControlliRemoti_public(0).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione01.Visible = True
                         g += 1S
                     Else
@@ -86,9 +84,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(1).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(1).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione02.Text = ArrayControlliRemoti_public(1).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione02.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione02.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione02.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(1).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione02, ArrayControlliRemoti_public(1).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione02.Visible = True
                         g += 1S
                     Else
@@ -96,9 +92,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(2).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(2).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione03.Text = ArrayControlliRemoti_public(2).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione03.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione03.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione03.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(2).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione03, ArrayControlliRemoti_public(2).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione03.Visible = True
                         g += 1S
                     Else
@@ -106,9 +100,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(3).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(3).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione04.Text = ArrayControlliRemoti_public(3).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione04.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione04.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione04.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(3).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione04, ArrayControlliRemoti_public(3).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione04.Visible = True
                         g += 1S
                     Else
@@ -116,9 +108,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(4).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(4).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione05.Text = ArrayControlliRemoti_public(4).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione05.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione05.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione05.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(4).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione05, ArrayControlliRemoti_public(4).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione05.Visible = True
                         g += 1S
                     Else
@@ -126,9 +116,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(5).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(5).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione06.Text = ArrayControlliRemoti_public(5).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione06.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione06.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione06.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(5).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione06, ArrayControlliRemoti_public(5).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione06.Visible = True
                         g += 1S
                     Else
@@ -136,9 +124,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(6).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(6).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione07.Text = ArrayControlliRemoti_public(6).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione07.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione07.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione07.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(6).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione07, ArrayControlliRemoti_public(6).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione07.Visible = True
                         g += 1S
                     Else
@@ -146,9 +132,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(7).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(7).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione08.Text = ArrayControlliRemoti_public(7).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione08.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione08.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione08.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(7).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione08, ArrayControlliRemoti_public(7).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione08.Visible = True
                         g += 1S
                     Else
@@ -156,9 +140,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(8).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(8).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione09.Text = ArrayControlliRemoti_public(8).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione09.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione09.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione09.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(8).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione09, ArrayControlliRemoti_public(8).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione09.Visible = True
                         g += 1S
                     Else
@@ -166,9 +148,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(9).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(9).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione10.Text = ArrayControlliRemoti_public(9).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione10.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione10.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione10.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(9).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione10, ArrayControlliRemoti_public(9).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione10.Visible = True
                         g += 1S
                     Else
@@ -176,9 +156,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(10).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(10).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione11.Text = ArrayControlliRemoti_public(10).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione11.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione11.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione11.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(10).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione11, ArrayControlliRemoti_public(10).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione11.Visible = True
                         g += 1S
                     Else
@@ -186,9 +164,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(11).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(11).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione12.Text = ArrayControlliRemoti_public(11).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione12.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione12.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione12.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(11).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione12, ArrayControlliRemoti_public(11).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione12.Visible = True
                         g += 1S
                     Else
@@ -196,9 +172,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(12).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(12).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione13.Text = ArrayControlliRemoti_public(12).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione13.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione13.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione13.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(12).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione13, ArrayControlliRemoti_public(12).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione13.Visible = True
                         g += 1S
                     Else
@@ -206,9 +180,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(13).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(13).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione14.Text = ArrayControlliRemoti_public(13).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione14.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione14.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione14.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(13).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione14, ArrayControlliRemoti_public(13).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione14.Visible = True
                         g += 1S
                     Else
@@ -216,9 +188,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     End If
                     If Trim(ArrayControlliRemoti_public(14).PercorsoEseguibile) <> "" And Not ArrayControlliRemoti_public(14).OggettoEliminato Then
                         MenuStripHardwareControlloRemotoConnessione15.Text = ArrayControlliRemoti_public(14).TitoloControllo
-                        If MenuStripHardwareControlloRemotoConnessione15.Image IsNot Nothing Then MenuStripHardwareControlloRemotoConnessione15.Image.Dispose()
-                        MenuStripHardwareControlloRemotoConnessione15.Image =
-                            Image.FromStream(ArrayControlliRemoti_public(14).ImmagineMemoryStream)
+                        SostituisciImmagineMenu(MenuStripHardwareControlloRemotoConnessione15, ArrayControlliRemoti_public(14).ImmagineMemoryStream)
                         MenuStripHardwareControlloRemotoConnessione15.Visible = True
                         g += 1S
                     Else

@@ -432,10 +432,4 @@ Partial Public Class FormElencoHardwareEreditato351
 
     End Sub
 
-    Private Sub SostituisciImmagineMenu(ByVal Voce As ToolStripMenuItem, ByVal Flusso As System.IO.Stream)
-        Dim ImmaginePrecedente As Image = Voce.Image
-        Voce.Image = Image.FromStream(Flusso)
-        If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
-    End Sub
-
 End Class
