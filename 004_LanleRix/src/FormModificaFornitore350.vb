@@ -86,6 +86,7 @@ Public Class FormModificaFornitore350
         ' Cleared after CaricaDati, so a ValoriModificati raised while the control loads does not
         ' count as a user edit.
         SwValoriModificati_internal = False
+        ButtonApplica.Enabled = False
 
         Me.ShowDialog()
 
@@ -310,6 +311,8 @@ Public Class FormModificaFornitore350
                 SIDFornitore_internal = ATagPuntatoreFornitore.SIDFornitore
 
                 OggettoProprietàFornitore350.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDFornitore_internal)
+                SwValoriModificati_internal = False
+                ButtonApplica.Enabled = False
                 Me.Text = My.Resources.Proprietà_del_fornitore & " " & OggettoProprietàFornitore350.DescrizioneFornitore
             End If
         End If
@@ -367,6 +370,8 @@ Public Class FormModificaFornitore350
                 SIDFornitore_internal = ATagPuntatoreFornitore.SIDFornitore
 
                 OggettoProprietàFornitore350.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDFornitore_internal)
+                SwValoriModificati_internal = False
+                ButtonApplica.Enabled = False
                 Me.Text = My.Resources.Proprietà_del_fornitore & " " & OggettoProprietàFornitore350.DescrizioneFornitore
             End If
         End If
