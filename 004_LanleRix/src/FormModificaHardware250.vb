@@ -411,6 +411,7 @@ Public Class FormModificaHardware250
         ' funzione di caricamento della form
         ' localizza i controlli sulla form
         GlobalizzaControlli()
+        Me.Text = OggettoModificaHardware250.StringaHardwareEstesa
         ' disattiva i flag di stato
         ValoriModificati = False
         OggettoModificato = False
@@ -1085,6 +1086,8 @@ Public Class FormModificaHardware250
         Dim TrovatoHardware As Boolean = False ' serve a controllare se l'hardware richiesto e' effettivamente
         ' presente nel database
         Dim IndiceRigaPrecedente As Integer ' serve a contenere l'indice della riga precedente
+        Dim SIDHardwareCorrente As Guid = SIDHardware
+        Dim SIDOrganizzazioneCorrente As Guid = SIDOrganizzazione
         Dim CF As New StoredProcedures.SP(ConnectionTimeOut)
         Dim PuntatoreHardware As StoredProcedures.PuntatoreOggettoHardware ' serve per leggere i valori
         ' relativi all'hardware della riga precedente della griglia
@@ -1128,8 +1131,8 @@ Public Class FormModificaHardware250
                 ' above throws.
                 SIDHardware = PuntatoreHardware.SIDHardware
                 ' The organization comes from the row pointer first, and the location query below
-                ' replaces it when the item is found. If the item is not found, the pointer's
-                ' value is kept.
+                ' replaces it when the item is found. If the item is not found, the previous
+                ' item, organization and row selection are restored.
                 SIDOrganizzazione = PuntatoreHardware.SIDOrganizzazione
 
                 ConnessioneSQL = New SqlClient.SqlConnection(CF.StringaConnessione(NomeServer, NomeDataBase))
@@ -1207,6 +1210,15 @@ Public Class FormModificaHardware250
                     ' loaded item while the dialog is already visible.
                     OggettoModificaHardware250.RefreshHardware()
 
+                Else
+
+                    GrigliaHardware.Rows(IndiceRigaPrecedente).Selected = True
+                    GrigliaHardware.Rows(IndiceRigaPrecedente - 1).Selected = False
+                    SIDHardware = SIDHardwareCorrente
+                    SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile,
+                        MsgBoxStyle.Critical, My.Resources.Attenzione)
+
                 End If
 
             End If
@@ -1224,6 +1236,8 @@ Public Class FormModificaHardware250
         Dim TrovatoHardware As Boolean = False ' serve a controllare se l'hardware richiesto e' effettivamente
         ' presente nel database
         Dim IndiceRigaSuccessiva As Integer ' serve a contenere l'indice della riga corrente
+        Dim SIDHardwareCorrente As Guid = SIDHardware
+        Dim SIDOrganizzazioneCorrente As Guid = SIDOrganizzazione
         Dim CF As New StoredProcedures.SP(ConnectionTimeOut)
         Dim PuntatoreHardware As StoredProcedures.PuntatoreOggettoHardware ' serve per leggere i valori
         ' relativi all'hardware della riga successiva della griglia
@@ -1335,6 +1349,15 @@ Public Class FormModificaHardware250
                     Me.Text = OggettoModificaHardware250.StringaHardwareEstesa
 
                     OggettoModificaHardware250.RefreshHardware()
+
+                Else
+
+                    GrigliaHardware.Rows(IndiceRigaSuccessiva).Selected = True
+                    GrigliaHardware.Rows(IndiceRigaSuccessiva + 1).Selected = False
+                    SIDHardware = SIDHardwareCorrente
+                    SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile,
+                        MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                 End If
 
