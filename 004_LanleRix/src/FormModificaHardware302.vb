@@ -274,9 +274,8 @@ Public Class FormModificaHardware302
         ConnectionTimeOut = ConnTimeOut
         VersioneDataBase = VersioneDB
         Dim oSp As New SP(ConnectionTimeOut)
-        ' Unlike the other overload, this one also disables the change log button for version
-        ' exactly 3.0.0.
-        If VersioneDataBase <= New Version(3, 0, 0) Then
+        ' As in the other overload, the change log button is disabled below 3.0.0.
+        If VersioneDataBase < New Version(3, 0, 0) Then
             ButtonLogModifiche.Enabled = False
         End If
 
@@ -498,6 +497,8 @@ Public Class FormModificaHardware302
 
                 ' Every grid row's Tag must hold a PuntatoreOggettoHardware, otherwise this cast
                 ' fails.
+                Dim SIDHardwareCorrente As Guid = Me.SIDHardware
+                Dim SIDOrganizzazioneCorrente As Guid = Me.SIDOrganizzazione
                 OggettoHardwareSelezionato = CType(Me.GrigliaHardware_internal.Rows(Riga - 1).Tag, PuntatoreOggettoHardware)
                 Me.SIDHardware = OggettoHardwareSelezionato.SIDHardware
                 ' Provisional value, overwritten below by the organization returned by the
@@ -505,6 +506,8 @@ Public Class FormModificaHardware302
                 Me.SIDOrganizzazione = OggettoHardwareSelezionato.SIDOrganizzazione
 
                 ConnessioneSQL = New SqlConnection(oSp.StringaConnessione(NomeServer, NomeDataBase))
+                ErroreConnessioneSQL = False
+                ErroreComandoSQL = False
 
                 Try
                     ConnessioneSQL.Open()
@@ -555,11 +558,17 @@ Public Class FormModificaHardware302
                     ConnessioneSQL.Close()
                 End If
 
-                ' On a lookup failure the grid selection has already moved, but the control and
-                ' title still show the previous item and no message appears.
+                ' On a lookup failure the grid selection and the item are set back to the
+                ' previous item and a message appears.
                 If TrovatoOggetto Then
                     Me.ControlloModificaHardware.CaricaDati(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut, Me.VersioneDataBase, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano, Me.SIDRoom, Me.SIDPostazione, Me.SIDHardware)
                     Me.Text = ControlloModificaHardware.StringaHardwareEstesa
+                Else
+                    GrigliaHardware_internal.Rows(Riga).Selected = True
+                    GrigliaHardware_internal.Rows(Riga - 1).Selected = False
+                    Me.SIDHardware = SIDHardwareCorrente
+                    Me.SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
         End If
@@ -608,11 +617,15 @@ Public Class FormModificaHardware302
                 ' Same order as going back: select the new row first, then clear the old one.
                 GrigliaHardware_internal.Rows(Riga).Selected = False
 
+                Dim SIDHardwareCorrente As Guid = Me.SIDHardware
+                Dim SIDOrganizzazioneCorrente As Guid = Me.SIDOrganizzazione
                 OggettoHardwareSelezionato = CType(Me.GrigliaHardware_internal.Rows(Riga + 1).Tag, PuntatoreOggettoHardware)
                 Me.SIDHardware = OggettoHardwareSelezionato.SIDHardware
                 Me.SIDOrganizzazione = OggettoHardwareSelezionato.SIDOrganizzazione
 
                 ConnessioneSQL = New SqlConnection(oSp.StringaConnessione(NomeServer, NomeDataBase))
+                ErroreConnessioneSQL = False
+                ErroreComandoSQL = False
 
                 Try
                     ConnessioneSQL.Open()
@@ -666,6 +679,12 @@ Public Class FormModificaHardware302
                 If TrovatoOggetto Then
                     Me.ControlloModificaHardware.CaricaDati(Me.NomeServer, Me.NomeDataBase, Me.ConnectionTimeOut, Me.VersioneDataBase, Me.SIDOrganizzazione, Me.SIDArea, Me.SIDSito, Me.SIDBuilding, Me.SIDPiano, Me.SIDRoom, Me.SIDPostazione, Me.SIDHardware)
                     Me.Text = ControlloModificaHardware.StringaHardwareEstesa
+                Else
+                    GrigliaHardware_internal.Rows(Riga).Selected = True
+                    GrigliaHardware_internal.Rows(Riga + 1).Selected = False
+                    Me.SIDHardware = SIDHardwareCorrente
+                    Me.SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
         End If
