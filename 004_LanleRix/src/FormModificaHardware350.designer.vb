@@ -22,8 +22,9 @@ Partial Class FormModificaHardware350
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormModificaHardware350))
-        Me.ImageListBottoni = New System.Windows.Forms.ImageList()
+        Me.ImageListBottoni = New System.Windows.Forms.ImageList(Me.components)
         Me.ButtonLogModifiche = New System.Windows.Forms.Button()
         Me.ButtonSalva = New System.Windows.Forms.Button()
         Me.ButtonAllegaEInvia = New System.Windows.Forms.Button()
