@@ -252,6 +252,8 @@ Public Class FormModificaHardware350
         ' intact.
         If ControlloOggettoHardware350.SPHardwareCreaOModifica = True Then
 
+            SwOggettoModificato_internal = True
+
             If FinestraElencoHardware_internal IsNot Nothing Then
 
                 ' Rereads the list row at the current grid index so the parent list shows the
@@ -271,6 +273,8 @@ Public Class FormModificaHardware350
 
         ' Same save as OK, but the dialog stays open for further edits or navigation.
         If ControlloOggettoHardware350.SPHardwareCreaOModifica = True Then
+
+            SwOggettoModificato_internal = True
 
             If FinestraElencoHardware_internal IsNot Nothing Then
 
