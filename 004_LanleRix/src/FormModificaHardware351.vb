@@ -202,6 +202,7 @@ Public Class FormModificaHardware351
     'Modifica Hardware
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         If ControlloOggettoHardware351.SPHardwareCreaOModifica Then
+            SwOggettoModificato_internal = True
             ' Rereads the selected grid row from the database so the list shows the saved values
             ' before the form closes.
             If FinestraElencoHardware_internal IsNot Nothing Then FinestraElencoHardware_internal.LeggiRigaTabellaHardware(GrigliaHardware_internal.SelectedRows(0).Index)
@@ -212,6 +213,7 @@ Public Class FormModificaHardware351
     'Modifica Hardware
     Private Sub ButtonApplica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonApplica.Click
         If ControlloOggettoHardware351.SPHardwareCreaOModifica Then
+            SwOggettoModificato_internal = True
             If FinestraElencoHardware_internal IsNot Nothing Then FinestraElencoHardware_internal.LeggiRigaTabellaHardware(GrigliaHardware_internal.SelectedRows(0).Index)
         End If
     End Sub
@@ -246,6 +248,8 @@ Public Class FormModificaHardware351
                 GrigliaHardware_internal.Rows(NumeroRiga - 1).Selected = True
                 GrigliaHardware_internal.Rows(NumeroRiga).Selected = False
                 'Identifica il Puntatore 
+                Dim SIDHardwarePrecedente As Guid = SIDHardware_internal
+                Dim SIDOrganizzazionePrecedente As Guid = SIDOrganizzazione_internal
                 Dim PuntatoreHardware As LanleRix.StoredProcedures.PuntatoreOggettoHardware = CType(GrigliaHardware_internal.Rows(NumeroRiga - 1).Tag, LanleRix.StoredProcedures.PuntatoreOggettoHardware)
                 SIDHardware_internal = PuntatoreHardware.SIDHardware
                 SIDOrganizzazione_internal = PuntatoreHardware.SIDOrganizzazione
@@ -256,6 +260,10 @@ Public Class FormModificaHardware351
                     Me.Text = ControlloOggettoHardware351.DescrizioneOggettoHardwareEstesa
                 Else
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    GrigliaHardware_internal.Rows(NumeroRiga).Selected = True
+                    GrigliaHardware_internal.Rows(NumeroRiga - 1).Selected = False
+                    SIDHardware_internal = SIDHardwarePrecedente
+                    SIDOrganizzazione_internal = SIDOrganizzazionePrecedente
                 End If
             End If
             Cursor = Cursors.Default
@@ -292,6 +300,8 @@ Public Class FormModificaHardware351
                 GrigliaHardware_internal.Rows(NumeroRiga + 1).Selected = True
                 GrigliaHardware_internal.Rows(NumeroRiga).Selected = False
                 'Identifica il Puntatore 
+                Dim SIDHardwarePrecedente As Guid = SIDHardware_internal
+                Dim SIDOrganizzazionePrecedente As Guid = SIDOrganizzazione_internal
                 Dim PuntatoreHardware As LanleRix.StoredProcedures.PuntatoreOggettoHardware = CType(GrigliaHardware_internal.Rows(NumeroRiga + 1).Tag, LanleRix.StoredProcedures.PuntatoreOggettoHardware)
                 SIDHardware_internal = PuntatoreHardware.SIDHardware
                 SIDOrganizzazione_internal = PuntatoreHardware.SIDOrganizzazione
@@ -302,6 +312,10 @@ Public Class FormModificaHardware351
                     Me.Text = ControlloOggettoHardware351.DescrizioneOggettoHardwareEstesa
                 Else
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    GrigliaHardware_internal.Rows(NumeroRiga).Selected = True
+                    GrigliaHardware_internal.Rows(NumeroRiga + 1).Selected = False
+                    SIDHardware_internal = SIDHardwarePrecedente
+                    SIDOrganizzazione_internal = SIDOrganizzazionePrecedente
                 End If
             End If
             Cursor = Cursors.Default
