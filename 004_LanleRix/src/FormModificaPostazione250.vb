@@ -78,7 +78,7 @@ Public Class FormModificaPostazione250
         Dim stringaErrore As String = ""
         Dim StringaSQL As String = ""
 
-        Dim Naviga As New SP(ConnectionTimeOut)
+        Dim Naviga As New SP(ConnTimeOut)
         Dim ValoreRitornato As Boolean = False
 
         SwFinestraInCaricamento = True
@@ -221,7 +221,6 @@ Public Class FormModificaPostazione250
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click
         ' The designer gives this button DialogResult Cancel, so clicking it closes the form. The
         ' Closing handler still asks first if there are unsaved edits.
-        ValoreRitorno = False
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
@@ -342,9 +341,13 @@ Public Class FormModificaPostazione250
                             ButtonApplica.Enabled = False
                             .Close()
                         End With
+                    Else
+                        RipristinaRigaSelezionata(IndiceRigaSelezionata, IndiceRigaSelezionata - 1, stringaErrore)
                     End If
 
                     Connessione.Close()
+                Else
+                    RipristinaRigaSelezionata(IndiceRigaSelezionata, IndiceRigaSelezionata - 1, stringaErrore)
                 End If
             End If
         End If
@@ -450,9 +453,13 @@ Public Class FormModificaPostazione250
                             ButtonApplica.Enabled = False
                             .Close()
                         End With
+                    Else
+                        RipristinaRigaSelezionata(IndiceRigaSelezionata, IndiceRigaSelezionata + 1, stringaErrore)
                     End If
 
                     Connessione.Close()
+                Else
+                    RipristinaRigaSelezionata(IndiceRigaSelezionata, IndiceRigaSelezionata + 1, stringaErrore)
                 End If
             End If
         End If
@@ -537,7 +544,7 @@ Public Class FormModificaPostazione250
         NaviGa.SPPostazioneCreaOModifica(NomeServer, NomeDataBase,
                     False,
                     SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione,
-                    False, False, GUID_POSTAZIONE_PREDEFINITA,
+                    False, False, GUID_NULLO,
                     "", "",
                     DescrizionePostazione, "",
                     False, "", Nothing, Telefono, "", "", "", "", "",
@@ -568,6 +575,22 @@ Public Class FormModificaPostazione250
             SwValoriModificati = True
             ButtonApplica.Enabled = True
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the read error and puts the selection and keys back on the row still displayed.
+    ''' </summary>
+    Private Sub RipristinaRigaSelezionata(ByVal IndiceRiga As Integer, ByVal IndiceRigaNuova As Integer, ByVal Messaggio As String)
+        Dim Puntatore As PuntatoreOggettoPostazione
+
+        MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
+
+        GrigliaPostazioni.Rows(IndiceRiga).Selected = True
+        GrigliaPostazioni.Rows(IndiceRigaNuova).Selected = False
+
+        Puntatore = GrigliaPostazioni.Rows(IndiceRiga).Tag
+        SIDOrganizzazione = Puntatore.SIDOrganizzazione
+        SIDPostazione = Puntatore.SIDPostazione
     End Sub
 
     ''' <summary>
