@@ -82,7 +82,7 @@ Public Class FormModificaPostazione300
         'Variabile che indica se i dati sono stati letti
         Dim SwDatiLetti As Boolean = False
         'Variabili per SP
-        Dim SPLocale As New LanleRix.StoredProcedures.SP(ConnectionTimeOut)
+        Dim SPLocale As New LanleRix.StoredProcedures.SP(ConnTimeOut)
 
         'Blocco la gestione delle modifiche
         SwFinestraInCaricamento = True
@@ -274,7 +274,7 @@ Public Class FormModificaPostazione300
 
     ''' <summary>
     ''' Moves to the previous grid row and loads it in place. A connection or query error leaves the
-    ''' current record and the boxes as they are, with no message.
+    ''' current record and the boxes as they are, and shows the error.
     ''' </summary>
     Private Sub ButtonIndietro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonIndietro.Click
         'Variabili per connessione a SQL Server
@@ -409,6 +409,15 @@ Public Class FormModificaPostazione300
                 Else
                     'Errore nell'apertura della connessione
                 End If
+                If SwErrore Then
+                    'Ripristino la riga di partenza
+                    MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    GrigliaPostazioni.Rows.Item(Indice).Selected = True
+                    GrigliaPostazioni.Rows.Item(Indice - 1).Selected = False
+                    PuntatoreOggetto = GrigliaPostazioni.Rows.Item(Indice).Tag()
+                    SIDOrganizzazione = PuntatoreOggetto.SIDOrganizzazione
+                    SIDPostazione = PuntatoreOggetto.SIDPostazione
+                End If
             End If
         End If
     End Sub
@@ -541,6 +550,15 @@ Public Class FormModificaPostazione300
                     SqlConnection1.Close()
                 Else
                     'Errore nell'apertura della connessione
+                End If
+                If SwErrore Then
+                    'Ripristino la riga di partenza
+                    MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    GrigliaPostazioni.Rows.Item(Indice).Selected = True
+                    GrigliaPostazioni.Rows.Item(Indice + 1).Selected = False
+                    PuntatoreOggetto = GrigliaPostazioni.Rows.Item(Indice).Tag()
+                    SIDOrganizzazione = PuntatoreOggetto.SIDOrganizzazione
+                    SIDPostazione = PuntatoreOggetto.SIDPostazione
                 End If
             End If
         End If
