@@ -212,9 +212,11 @@ Public Class FormModificaPostazione301
         Dim OrdineTabulazione As Integer = 0
 
         ' Load is raised inside ShowDialog, after ShowDialogConDati has put the workstation
-        ' description into the title. This call replaces that title with the bare caption.
+        ' description into the title. This call replaces that title with the bare caption, so the
+        ' full title is set again right after it.
         ' Navigation and abandoned edits set the full title again.
         GlobalizzaControlli()
+        Text = My.Resources.Proprietà_postazione + " " + OggettoProprietàPostazione301.DescrizionePostazione
 
         OggettoProprietàPostazione301.TabIndex = OrdineTabulazione
         OrdineTabulazione += 1
@@ -495,6 +497,7 @@ Public Class FormModificaPostazione301
                 Catch ExcErr As Exception
                     SwErrore = True
                     Dim DescrizioneErrore As String = ExcErr.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If SwErrore = False Then
@@ -511,6 +514,7 @@ Public Class FormModificaPostazione301
                     Catch ExcErr As Exception
                         SwErrore = True
                         Dim DescrizioneErrore As String = ExcErr.Message
+                        MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End Try
 
                     If SwErrore = False Then
@@ -540,6 +544,13 @@ Public Class FormModificaPostazione301
                     End If
 
                     ConnessioneDB.Close()
+                End If
+
+                If SwTrovato = False Then
+                    GrigliaPostazioni.Rows(IndiceRigaSelezionata).Selected = True
+                    GrigliaPostazioni.Rows(IndiceRigaSelezionata + 1).Selected = False
+                    SIDOrganizzazione = OggettoProprietàPostazione301.SIDOrganizzazione
+                    SIDPostazione = OggettoProprietàPostazione301.SIDPostazione
                 End If
 
                 ' Carica i dati della postazione
@@ -621,6 +632,7 @@ Public Class FormModificaPostazione301
                 Catch ExcErr As Exception
                     SwErrore = True
                     Dim DescrizioneErrore As String = ExcErr.Message
+                    MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If SwErrore = False Then
@@ -637,6 +649,7 @@ Public Class FormModificaPostazione301
                     Catch ExcErr As Exception
                         SwErrore = True
                         Dim DescrizioneErrore As String = ExcErr.Message
+                        MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End Try
 
                     If SwErrore = False Then
@@ -663,6 +676,13 @@ Public Class FormModificaPostazione301
                     End If
 
                     ConnessioneDB.Close()
+                End If
+
+                If SwTrovato = False Then
+                    GrigliaPostazioni.Rows(IndiceRigaSelezionata).Selected = True
+                    GrigliaPostazioni.Rows(IndiceRigaSelezionata - 1).Selected = False
+                    SIDOrganizzazione = OggettoProprietàPostazione301.SIDOrganizzazione
+                    SIDPostazione = OggettoProprietàPostazione301.SIDPostazione
                 End If
 
                 ' Carica i dati della postazione
