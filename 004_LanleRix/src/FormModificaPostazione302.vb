@@ -621,6 +621,19 @@ Public Class FormModificaPostazione302
 
             End If
 
+            If ErroreTrovato Then
+
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+
+                'ripristino la selezione e le chiavi del record visualizzato
+                GrigliaPostazioni.Rows(NumeroRiga).Selected = True
+                GrigliaPostazioni.Rows(NumeroRiga + 1).Selected = False
+
+                Me.SIDOrganizzazione = OggettoProprietàPostazione302.SIDOrganizzazione
+                Me.SIDPostazione = OggettoProprietàPostazione302.SIDPostazione
+
+            End If
+
         End If
 
     End Sub
@@ -679,11 +692,12 @@ Public Class FormModificaPostazione302
             'in questo modo upcasto al tipo SqlConnection l'oggetto ritornato da StringaConnessione()
             Dim Connessione_DB As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Dim ErroreTrovato As Boolean = False
+            Dim DescrizioneErrore As String = ""
             Try
                 Connessione_DB.Open()
             Catch ex As Exception
                 ErroreTrovato = True
-                Dim DescrizioneErrore As String = ex.Message
+                DescrizioneErrore = ex.Message
             End Try
             If ErroreTrovato = False Then
 
@@ -704,7 +718,7 @@ Public Class FormModificaPostazione302
                     Lettore = Comando.ExecuteReader
                 Catch ex As Exception
                     ErroreTrovato = True
-                    Dim DescrizioneErrore As String = ex.Message
+                    DescrizioneErrore = ex.Message
                 End Try
                 If ErroreTrovato = False Then
 
@@ -760,6 +774,19 @@ Public Class FormModificaPostazione302
                 OggettoProprietàPostazione302.CaricaControlli()
 
                 Text = My.Resources.Resources.Proprietà_postazione & " " & OggettoProprietàPostazione302.DescrizionePostazione
+
+            End If
+
+            If ErroreTrovato Then
+
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+
+                'ripristino la selezione e le chiavi del record visualizzato
+                GrigliaPostazioni.Rows(NumeroRiga).Selected = True
+                GrigliaPostazioni.Rows(NumeroRiga - 1).Selected = False
+
+                Me.SIDOrganizzazione = OggettoProprietàPostazione302.SIDOrganizzazione
+                Me.SIDPostazione = OggettoProprietàPostazione302.SIDPostazione
 
             End If
 
