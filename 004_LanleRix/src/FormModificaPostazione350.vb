@@ -333,6 +333,10 @@ Public Class FormModificaPostazione350
                     ' workstation.
                     Me.Text = Proprietà_postazione & " " & OggettoProprietàPostazione350.DescrizionePostazione
                 Else
+                    ' Torna alla postazione ancora mostrata dal controllo
+                    GrigliaPostazioni_internal.Rows(IndiceRigaCorrente).Selected = True
+                    GrigliaPostazioni_internal.Rows(IndiceRigaCorrente + 1).Selected = False
+                    RipristinaSIDDaControllo()
                     MsgBox(Errore, MsgBoxStyle.Critical, Attenzione)
                 End If
             End If
@@ -380,11 +384,28 @@ Public Class FormModificaPostazione350
                     OggettoProprietàPostazione350.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDArea_internal, SIDSito_internal, SIDBuilding_internal, SIDPiano_internal, SIDRoom_internal, SIDPostazione_internal)
                     Me.Text = Proprietà_postazione & " " & OggettoProprietàPostazione350.DescrizionePostazione
                 Else
+                    ' Torna alla postazione ancora mostrata dal controllo
+                    GrigliaPostazioni_internal.Rows(IndiceRigaCorrente).Selected = True
+                    GrigliaPostazioni_internal.Rows(IndiceRigaCorrente - 1).Selected = False
+                    RipristinaSIDDaControllo()
                     MsgBox(Errore, MsgBoxStyle.Critical, Attenzione)
                 End If
             End If
         End If
         AbilitaDisabilitaBottoniSpostamento()
+    End Sub
+
+    ' Riallinea i SID della maschera a quelli della postazione caricata nel controllo
+    Private Sub RipristinaSIDDaControllo()
+        With OggettoProprietàPostazione350
+            SIDOrganizzazione_internal = .SIDOrganizzazione
+            SIDPostazione_internal = .SIDPostazione
+            SIDArea_internal = .SIDArea
+            SIDSito_internal = .SIDSito
+            SIDBuilding_internal = .SIDBuilding
+            SIDPiano_internal = .SIDPiano
+            SIDRoom_internal = .SIDRoom
+        End With
     End Sub
 
     ' Disabilita i bottoni per lo spostamento
