@@ -278,9 +278,22 @@ Public Class FormModificaPostazione351
                 If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDPostazione_internal, SIDArea_internal, SIDSito_internal, SIDBuilding_internal, SIDPiano_internal, SIDRoom_internal, Messaggio) Then
                     'Carica parametri nel controllo usercontroll
                     OggettoProprietàPostazione351.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDArea_internal, SIDSito_internal, SIDBuilding_internal, SIDPiano_internal, SIDRoom_internal, SIDPostazione_internal)
+                    SwValoriModificati_internal = False
+                    ButtonApplica.Enabled = False
                     ' The title is updated here because the Shown handler runs only once.
                     Me.Text = My.Resources.Proprietà_postazione & " " & OggettoProprietàPostazione351.DescrizionePostazione
                 Else
+                    GrigliaPostazioni_internal.Rows(Riga).Selected = True
+                    GrigliaPostazioni_internal.Rows(Riga + 1).Selected = False
+                    With OggettoProprietàPostazione351
+                        SIDOrganizzazione_internal = .SIDOrganizzazione
+                        SIDArea_internal = .SIDArea
+                        SIDSito_internal = .SIDSito
+                        SIDBuilding_internal = .SIDBuilding
+                        SIDPiano_internal = .SIDPiano
+                        SIDRoom_internal = .SIDRoom
+                        SIDPostazione_internal = .SIDPostazione
+                    End With
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
@@ -321,8 +334,21 @@ Public Class FormModificaPostazione351
                 If ModuliComuni_internal.LeggiPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDPostazione_internal, SIDArea_internal, SIDSito_internal, SIDBuilding_internal, SIDPiano_internal, SIDRoom_internal, Messaggio) Then
                     'Carica parametri nel controllo usercontroll
                     OggettoProprietàPostazione351.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, SIDArea_internal, SIDSito_internal, SIDBuilding_internal, SIDPiano_internal, SIDRoom_internal, SIDPostazione_internal)
+                    SwValoriModificati_internal = False
+                    ButtonApplica.Enabled = False
                     Me.Text = My.Resources.Proprietà_postazione & " " & OggettoProprietàPostazione351.DescrizionePostazione
                 Else
+                    GrigliaPostazioni_internal.Rows(Riga).Selected = True
+                    GrigliaPostazioni_internal.Rows(Riga - 1).Selected = False
+                    With OggettoProprietàPostazione351
+                        SIDOrganizzazione_internal = .SIDOrganizzazione
+                        SIDArea_internal = .SIDArea
+                        SIDSito_internal = .SIDSito
+                        SIDBuilding_internal = .SIDBuilding
+                        SIDPiano_internal = .SIDPiano
+                        SIDRoom_internal = .SIDRoom
+                        SIDPostazione_internal = .SIDPostazione
+                    End With
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
