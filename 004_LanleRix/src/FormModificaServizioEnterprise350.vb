@@ -347,6 +347,12 @@ Public Class FormModificaServizioEnterprise350
                 Else
                     MsgBox(MessaggioErroreSp, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
+                    GrigliaServiziEnterprise_internal.Rows(NumeroRigaCorrente).Selected = True
+                    GrigliaServiziEnterprise_internal.Rows(NumeroRigaCorrente + 1).Selected = False
+                    SIDOrganizzazione_internal = OggettoProprietàServizioEnterprise350.SIDOrganizzazione
+                    SIDGruppoDiServizi_internal = OggettoProprietàServizioEnterprise350.SIDGruppoDiServizi
+                    SIDServizioEnterprise_internal = OggettoProprietàServizioEnterprise350.SIDServizioEnterprise
+
                 End If
             End If
 
@@ -407,6 +413,12 @@ Public Class FormModificaServizioEnterprise350
 
                 Else
                     MsgBox(MessaggioErroreSp, MsgBoxStyle.Critical, My.Resources.Attenzione)
+
+                    GrigliaServiziEnterprise_internal.Rows(NumeroRigaCorrente).Selected = True
+                    GrigliaServiziEnterprise_internal.Rows(NumeroRigaCorrente - 1).Selected = False
+                    SIDOrganizzazione_internal = OggettoProprietàServizioEnterprise350.SIDOrganizzazione
+                    SIDGruppoDiServizi_internal = OggettoProprietàServizioEnterprise350.SIDGruppoDiServizi
+                    SIDServizioEnterprise_internal = OggettoProprietàServizioEnterprise350.SIDServizioEnterprise
 
                 End If
 
