@@ -187,6 +187,7 @@ Public Class FormNuovaChiamataMultipla302
                                              SIDFlag2, NoteFlag2, _
                                              SIDFlag3, NoteFlag3, _
                                              ProgressBarCaricamentoDati)
+            apricamultipla.Dispose()
         End If
 
     End Sub
