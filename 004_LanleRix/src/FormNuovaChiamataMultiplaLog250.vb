@@ -486,6 +486,7 @@ Public Class FormNuovaChiamataMultiplaLog250
                 Dim MessaggioErrore As String = ex.Message
             End Try
 
+            Try
             If Not ErroreDBDirected Then
 
                 With DataReaderSqlClient
@@ -497,11 +498,11 @@ Public Class FormNuovaChiamataMultiplaLog250
                         .Read()
 
                         'Recupero i dati della postazione.
-                        DescrizioneContatto = Trim(.GetString(0))
+                        DescrizioneContatto = Trim(Convert.ToString(.GetValue(0)))
                         ' Ordinals follow the select order: 0 description, 1 chosen phone, 2
                         ' e-mail.
-                        TelefonoContatto = Trim(.GetString(1))
-                        EMailContatto = Trim(.GetString(2))
+                        TelefonoContatto = Trim(Convert.ToString(.GetValue(1)))
+                        EMailContatto = Trim(Convert.ToString(.GetValue(2)))
 
                         AnswerBool = True
 
@@ -513,8 +514,12 @@ Public Class FormNuovaChiamataMultiplaLog250
                 End With
             End If
 
+            Finally
+            If DataReaderSqlClient IsNot Nothing Then DataReaderSqlClient.Close()
+            CommandSqlClient.Dispose()
             'Chiudo ed elimino la connessione.
             ConnessioneSqlClient.Close()
+            End Try
 
         End If
 
