@@ -385,20 +385,25 @@ Public Class FormNuovaChiamataMultiplaLog300
                 DescrizioneErrore = ex.Message
             End Try
             If Not SwErrore Then
-                With Reader
-                    ' Only the first matching row is read. The join on organization and
-                    ' workstation decides which row that is.
-                    If .HasRows Then
-                        .Read()
-                        ' GetString raises an exception on a NULL value, so all three columns must
-                        ' be non-NULL for a contact to be returned.
-                        DescrizioneContatto = Trim(.GetString(0))
-                        TelefonoContatto = Trim(.GetString(1))
-                        EMailContatto = Trim(.GetString(2))
-                        SwContattoTrovato = True
-                        .Close()
-                    End If
-                End With
+                Try
+                    With Reader
+                        ' Only the first matching row is read. The join on organization and
+                        ' workstation decides which row that is.
+                        If .HasRows Then
+                            .Read()
+                            ' GetString raises an exception on a NULL value, so all three columns must
+                            ' be non-NULL for a contact to be returned.
+                            DescrizioneContatto = Trim(.GetString(0))
+                            TelefonoContatto = Trim(.GetString(1))
+                            EMailContatto = Trim(.GetString(2))
+                            SwContattoTrovato = True
+                            .Close()
+                        End If
+                    End With
+                Catch ex As Exception
+                    SwErrore = True
+                    DescrizioneErrore = ex.Message
+                End Try
             End If
             ' Reached only when the connection opened, whether the query succeeded or not.
             Connessione.Close()
@@ -764,9 +769,9 @@ Public Class FormNuovaChiamataMultiplaLog300
         'Inserimento di tutti i numeri di chiamata di possibile interesse.
         '-------------------------------------------------------------------
         For Indice = 0 To Me.ListaChiamateAperte.Count - 1
-            ' Keys are looked up as the strings "0" to Count - 1, the same form used when the
-            ' tickets were added during load.
-            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.Item(Indice.ToString), StoredProcedures.PuntatoreOggettoTicket)
+            ' Tickets are read by position, because the keys are hardware indexes and may have
+            ' gaps when an open failed during load.
+            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.GetByIndex(Indice), StoredProcedures.PuntatoreOggettoTicket)
             If Indice = 0 Then
                 ' The first ticket opens the where clause and each later one adds an "or" group.
                 ' For two tickets: where (org = 'A' and year = Y and number = 15) or (org = 'B'
@@ -795,7 +800,7 @@ Public Class FormNuovaChiamataMultiplaLog300
         SqlStoricoChiamate &= SqlWhereStoricoChiamate & SqlOrderByStoricoChiamate
 
         For Indice = 0 To Me.ListaChiamateAperte.Count - 1
-            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.Item(Indice.ToString), StoredProcedures.PuntatoreOggettoTicket)
+            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.GetByIndex(Indice), StoredProcedures.PuntatoreOggettoTicket)
             If Indice = 0 Then
                 SqlWhereVWNonAssegnateEAssegnateAMe = " where (VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & OggettoChiamataAperta.SIDOrganizzazione.ToString & "'"
                 SqlWhereVWNonAssegnateEAssegnateAMe &= "  and VWStoricoChiamateNonAssegnateEAssegnateAMe.AnnoRiferimento = " & OggettoChiamataAperta.AnnoRiferimento
@@ -820,7 +825,7 @@ Public Class FormNuovaChiamataMultiplaLog300
         SqlVWNonAssegnateEAssegnateAMe &= SqlWhereVWNonAssegnateEAssegnateAMe & SqlOrderByVWNonAssegnateEAssegnateAMe
 
         For Indice = 0 To Me.ListaChiamateAperte.Count - 1
-            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.Item(Indice.ToString), StoredProcedures.PuntatoreOggettoTicket)
+            OggettoChiamataAperta = CType(Me.ListaChiamateAperte.GetByIndex(Indice), StoredProcedures.PuntatoreOggettoTicket)
             If Indice = 0 Then
                 SqlWhereVWAssegnateAMe = " where (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & OggettoChiamataAperta.SIDOrganizzazione.ToString & "'"
                 SqlWhereVWAssegnateAMe &= "  and VWStoricoChiamateAssegnateAMe.AnnoRiferimento = " & OggettoChiamataAperta.AnnoRiferimento
