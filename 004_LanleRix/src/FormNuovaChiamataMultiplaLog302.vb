@@ -390,9 +390,9 @@ Public Class FormNuovaChiamataMultiplaLog302
                         .Read()
 
                         ' Trim removes padding from the fixed values before they go on the ticket.
-                        DescrizioneContatto = Trim(.GetString(0))
-                        TelefonoContatto = Trim(.GetString(1))
-                        EMailContatto = Trim(.GetString(2))
+                        DescrizioneContatto = If(.IsDBNull(0), "", Trim(.GetString(0)))
+                        TelefonoContatto = If(.IsDBNull(1), "", Trim(.GetString(1)))
+                        EMailContatto = If(.IsDBNull(2), "", Trim(.GetString(2)))
 
                         SwTrovato = True
 
@@ -773,7 +773,7 @@ Public Class FormNuovaChiamataMultiplaLog302
         ' tickets the clause stays empty and the queries have no filter.
         For Indice = 0 To ListaChiamateAperte.Count - 1
 
-            OggettoTicketAperto = ListaChiamateAperte(Indice.ToString)
+            OggettoTicketAperto = ListaChiamateAperte.GetByIndex(Indice)
 
             If Indice = 0 Then
                 ' The Guid goes into the text in quotes. Year and number are numeric and go in
@@ -804,7 +804,7 @@ Public Class FormNuovaChiamataMultiplaLog302
 
         For Indice = 0 To ListaChiamateAperte.Count - 1
 
-            OggettoTicketAperto = ListaChiamateAperte(Indice.ToString)
+            OggettoTicketAperto = ListaChiamateAperte.GetByIndex(Indice)
 
             If Indice = 0 Then
                 RigaAssegnataProfessionistaClausoleWhere = " where (VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & OggettoTicketAperto.SIDOrganizzazione.ToString() & "'"
@@ -830,7 +830,7 @@ Public Class FormNuovaChiamataMultiplaLog302
 
         For Indice = 0 To ListaChiamateAperte.Count - 1
 
-            OggettoTicketAperto = ListaChiamateAperte(Indice.ToString)
+            OggettoTicketAperto = ListaChiamateAperte.GetByIndex(Indice)
 
             If Indice = 0 Then
                 RigaAssegnateAMeClausoleWhere = " where (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & OggettoTicketAperto.SIDOrganizzazione.ToString() & "'"
