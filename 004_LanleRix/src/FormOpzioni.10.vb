@@ -257,10 +257,11 @@ Partial Public Class FormOpzioni
         ComboBoxGraficiLegendaNomeFont.SelectedItem = New Font(ChiaviRegistro_internal.GraficiLegendaFontName, 8).FontFamily.Name
         SwGraficiDatiInCaricamento_internal = False
 
+        UpDownGraficiLegendaDimensioneFont.Minimum = ChiaviRegistro_internal.GraficiLegendaFontSize_MinValue
+        UpDownGraficiLegendaDimensioneFont.Maximum = ChiaviRegistro_internal.GraficiLegendaFontSize_MaxValue
         Try
-            ' No Minimum or Maximum is set for this control here, so the range comes from the
-            ' form's own settings. The fallback in the Catch is unguarded and throws too if
-            ' _MinValue lies outside that range.
+            ' Minimum and Maximum come from the saved settings just above, so the fallback in the
+            ' Catch is always within range.
             UpDownGraficiLegendaDimensioneFont.Value = CDec(ChiaviRegistro_internal.GraficiLegendaFontSize)
         Catch ex As Exception
             UpDownGraficiLegendaDimensioneFont.Value = ChiaviRegistro_internal.GraficiLegendaFontSize_MinValue
