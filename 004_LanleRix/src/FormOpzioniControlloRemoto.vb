@@ -143,6 +143,7 @@ Public Class FormOpzioniControlloRemoto
             objImmagine = Image.FromFile(objOpenFileDialog.FileName)
             ' Only 32x32 images are accepted; any other size leaves the current icon in place.
             If objImmagine.Height <> 32 Or objImmagine.Width <> 32 Then
+                objImmagine.Dispose()
                 MsgBox(My.Resources.Formato_immagine_non_valido_Caricare_una_immagine_32x32, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 Exit Sub
             End If
