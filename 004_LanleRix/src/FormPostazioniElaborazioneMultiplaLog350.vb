@@ -65,6 +65,7 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
         ' The close button stays disabled until Shown finishes the run, so it cannot end the
         ' dialog mid-batch.
         ButtonChiudi.Enabled = False
+        SwRichiestaStopElaborazione_internal = False
         ' ShowDialog blocks until the form closes, and the whole batch runs inside the Shown
         ' handler, so the chosen operation has fully run, or been stopped, by the time this call
         ' returns.
@@ -302,7 +303,7 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
                         ProgressBarEsecuzioneOperazioni.Value = Cont
                     Else
                         'AGGIUNGO UNA RIGA DI ERRORE
-                        AggiungiRigaTabellaMessaggi(KeyPerDescrizioneLog, Icone_internal.IMMAGINE_INGRESSO, TipoRigaLog.RIGA_ERRORE, CodiceSIDHex, MessaggioTraceUscita)
+                        AggiungiRigaTabellaMessaggi(KeyPerDescrizioneLog, Icone_internal.IMMAGINE_INGRESSO, TipoRigaLog.RIGA_ERRORE, My.Resources.Trasferimento_postazione, CodiceSIDHex)
                     End If
                 Next
 
@@ -313,6 +314,9 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
                 SwElaborazioneInCorso_internal = False
             End If
         End If
+
+        FinestraSpostamentoOggetto.Dispose()
+        FinestraSelezioneOrg.Dispose()
 
         MsgBox(My.Resources.Il_processo_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
     End Sub
@@ -373,7 +377,7 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
                     ProgressBarEsecuzioneOperazioni.Value = Cont
                 Else
                     'AGGIUNGO UNA RIGA DI ERRORE
-                    AggiungiRigaTabellaMessaggi(KeyPerDescrizioneLog, Icone_internal.IMMAGINE_USCITA, TipoRigaLog.RIGA_ERRORE, CodiceSIDHex, MessaggioTraceUscita)
+                    AggiungiRigaTabellaMessaggi(KeyPerDescrizioneLog, Icone_internal.IMMAGINE_USCITA, TipoRigaLog.RIGA_ERRORE, My.Resources.Dismissione_postazione, CodiceSIDHex)
                 End If
 
 
@@ -385,6 +389,8 @@ Partial Public Class FormPostazioniElaborazioneMultiplaLog350
 
             SwElaborazioneInCorso_internal = False
         End If
+
+        FinestraSpostamentoOggetto.Dispose()
 
         MsgBox(My.Resources.Il_processo_è_terminato, MsgBoxStyle.Information, My.Resources.Attenzione)
     End Sub
