@@ -11,8 +11,8 @@ Imports LanleRix.ImageControls
 ''' </summary>
 Public Class FormProprietàEMailServer350ListaModelliFiltra
     ''' <summary>
-    ''' Outcome of the dialog, set by the two buttons. Closing the window any other way leaves it
-    ''' unchanged, which is False on a new instance.
+    ''' Outcome of the dialog, set by the two buttons. It is set to False before each show, so
+    ''' closing the window any other way leaves it False.
     ''' </summary>
     Private ValoreRitorno_internal As Boolean = False
     Private SwControlloInizializzato_internal As Boolean = False
@@ -132,6 +132,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
         ' from the first call.
         SwControlloInCaricamento_internal = False
 
+        ValoreRitorno_internal = False
         Me.ShowDialog()
 
         ' Only a Filtra close writes the ByRef arguments; on cancel or any other close they keep
@@ -258,6 +259,7 @@ Public Class FormProprietàEMailServer350ListaModelliFiltra
 
         Indice = 0
         Indice1 = 0
+        Me.ImageComboBoxTipoEvento.Clear()
         ' Every underlying value from 0 to 33 is tried. The two endpoints are skipped, and values
         ' without a Case add nothing. Only the NuovoOggetto and NuovaPostazione cases add items
         ' regardless of edition; every other case needs a non-base emulated edition. List order
