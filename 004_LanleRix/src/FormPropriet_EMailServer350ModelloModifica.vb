@@ -30,13 +30,14 @@ Public Class FormProprietàEMailServer350ModelloModifica
         InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
         ' Re-enabled because ValoriSalvati disables it after a save.
         ButtonSalvaEChiudi.Enabled = True
+        ValoreRitorno_internal = False
         TipoEvento_internal = TipoEvento
         TipoInvio_internal = TipoInvio
         TipoOggetto_internal = TipoOggetto
         ControlloMailFormAvanzato.CaricaDati(NomeServer, NomeDatabase, ConnectionTimeOut, TipoEvento, TipoInvio, TipoOggetto, SIDOrganizzazione, SIDFornitore, SIDContratto)
         ShowDialog()
         ' True if any save succeeded while the dialog was open, even if the user then pressed
-        ' Chiudi. The flag is never reset, so a later call on the same instance also returns True.
+        ' Chiudi. The flag is reset at each call, so only saves made during this call count.
         Return ValoreRitorno_internal
     End Function
 
