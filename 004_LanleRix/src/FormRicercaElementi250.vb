@@ -186,7 +186,7 @@ Public Class FormRicercaElementi250
                                          ByRef StringaQueryChiamateFallBackSoloMie As String) As TipoRicerca
 
         'Inizializzazione della finestra
-        InizializzaFinestra(NodoStruttura.Tag.NomeServer, NodoStruttura.Tag.NomeDataBase, ConnectionTimeOut_internal)
+        InizializzaFinestra(NodoStruttura.Tag.NomeServer, NodoStruttura.Tag.NomeDataBase, ConnTimeOut)
         ' NodoStruttura.Tag is typed Object, so NomeServer, NomeDataBase and the seven SID members
         ' are resolved by late binding at run time. The Tag of any node passed in must expose all
         ' of them, or the call fails with a run-time exception before the dialog appears.
@@ -219,12 +219,15 @@ Public Class FormRicercaElementi250
                                                          SIDPostazioneAmbito_internal)
 
         'Visualizzazione della dialog per la ricerca
+        StringaCountSQLRitorno = ""
+        StringaQuerySQLRitorno = ""
         Me.ShowDialog()
 
         ' ShowDialog blocks until the dialog is closed by Me.Close in ButtonOK_Click, by the
         ' cancel button or by the window's close box. Only then are the fields copied into the
-        ' ByRef arguments. The close box runs neither click handler, so in that case the strings
-        ' and TipoQueryRicerca keep whatever they held before.
+        ' ByRef arguments. The close box runs neither click handler, so in that case the main
+        ' strings stay empty and PREMUTO_ANNULLA is returned.
+        If StringaQuerySQLRitorno = "" Then TipoQueryRicerca = TipoRicerca.PREMUTO_ANNULLA
         StringaCountSQL = StringaCountSQLRitorno
         StringaQuerySQL = StringaQuerySQLRitorno
 
@@ -1207,6 +1210,8 @@ Public Class FormRicercaElementi250
                         End If
                     End If
 
+                    If StringaWhereSQL = "" Then Exit Sub
+
                     'Query SQL per il conteggio dei record della ricerca
                     StringaCountSQLRitorno = "Select count(*) as NumeroRecord"
                     ' The count and the listing share the same from, joins and where. That way the
@@ -1291,7 +1296,7 @@ Public Class FormRicercaElementi250
                     TipoQueryRicerca = TipoRicerca.RICERCA_POSTAZIONE
 
                     'Stringa della clausola Where
-                    StringaWhereSQL &= " DescrizionePostazione like '%" & LogiXSP.FormattaStringaPerQuerySQL(Trim(TextBoxDescrizionePostazione.Text)) & "%'"
+                    StringaWhereSQL = " DescrizionePostazione like '%" & LogiXSP.FormattaStringaPerQuerySQL(Trim(TextBoxDescrizionePostazione.Text)) & "%'"
                     ' The workstation search always excludes rows whose SIDArea is GUID_SISTEMA,
                     ' joined to the description match with a fixed "and". OP is not used because
                     ' there is a single user field.
@@ -1368,6 +1373,8 @@ Public Class FormRicercaElementi250
                             StringaWhereSQL &= " NoteGuasto like '%" & LogiXSP.FormattaStringaPerQuerySQL(Trim(TextBoxNoteGuasto.Text)) & "%'"
                         End If
                     End If
+
+                    If StringaWhereSQL = "" Then Exit Sub
 
                     'Query SQL per il conteggio dei record della ricerca
                     StringaCountSQLRitorno = "Select count(*) as NumeroRecord"
@@ -1661,7 +1668,11 @@ Public Class FormRicercaElementi250
 
             Case 1
 
-                TextBoxDescrizionePostazione.Focus()
+                If TabControlRicerca.SelectedTab Is TabPageChiamate Then
+                    TextBoxNumeroChiamata.Focus()
+                Else
+                    TextBoxDescrizionePostazione.Focus()
+                End If
 
             Case 2
 
