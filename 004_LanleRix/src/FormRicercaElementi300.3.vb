@@ -95,7 +95,7 @@ Partial Public Class FormRicercaElementi300
                         .Read()
                         ' Only the first matching row is read and any others are ignored; with
                         ' no ORDER BY, which row comes first is up to the server.
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ' An unknown identifier is not treated as an error: no message box
                         ' appears and the not-found resource text is returned instead.
@@ -166,7 +166,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
@@ -233,7 +233,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
@@ -304,7 +304,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
@@ -379,7 +379,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
@@ -456,7 +456,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
@@ -536,7 +536,7 @@ Partial Public Class FormRicercaElementi300
                 With myReader
                     If .HasRows Then
                         .Read()
-                        ReturnValue = Trim(.GetString(0))
+                        ReturnValue = Trim(.GetValue(0).ToString)
                     Else
                         ReturnValue = My.Resources.NON_TROVATO
                     End If
