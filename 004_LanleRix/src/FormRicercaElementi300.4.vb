@@ -237,6 +237,8 @@ Partial Public Class FormRicercaElementi300
 							End If
 						End If
 
+						If StringaWhereSQL <> "" Then
+
 
 						'Stringa select COUNT
 						StringaCountSQLRitorno = "Select count(*) as NumeroRecord"
@@ -319,6 +321,9 @@ Partial Public Class FormRicercaElementi300
 						' The form closes only after every string for this tab is built; every
 						' other path leaves it open.
 						Me.Close()
+						Else
+							MsgBox(My.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+						End If
 					Else
 						MsgBox(My.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 					End If
@@ -338,9 +343,9 @@ Partial Public Class FormRicercaElementi300
 								' suser_sid turns the typed login name into a SID on the server,
 								' and that SID is compared with the stored one. The name has
 								' already been checked through IsUserAD.
-								StringaWhereSQL = StringaWhereSQL & ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & LSP.FormattaStringaPerQuerySQL(TextBoxUtenteDominioAssociato.Text) & "')"
+								StringaWhereSQL = StringaWhereSQL & ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & LSP.FormattaStringaPerQuerySQL(Trim(TextBoxUtenteDominioAssociato.Text)) & "')"
 							Else
-								StringaWhereSQL = StringaWhereSQL & " SIDUtenteDominioAssociato = suser_sid('" & LSP.FormattaStringaPerQuerySQL(TextBoxUtenteDominioAssociato.Text) & "')"
+								StringaWhereSQL = StringaWhereSQL & " SIDUtenteDominioAssociato = suser_sid('" & LSP.FormattaStringaPerQuerySQL(Trim(TextBoxUtenteDominioAssociato.Text)) & "')"
 							End If
 						End If
 
@@ -369,7 +374,7 @@ Partial Public Class FormRicercaElementi300
 						End If
 
 						'Non deve visualizzare le postazioni di sistema
-						StringaWhereSQL = StringaWhereSQL & "   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
+						StringaWhereSQL = "(" & StringaWhereSQL & ")   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
 
 
 						'Stringa select COUNT
@@ -436,6 +441,8 @@ Partial Public Class FormRicercaElementi300
 								StringaWhereSQL = StringaWhereSQL & " NoteGuasto like '%" & LSP.FormattaStringaPerQuerySQL(Trim(TextBoxNoteGuasto.Text)) & "%'"
 							End If
 						End If
+
+						If StringaWhereSQL <> "" Then
 
 
 						'Stringa select COUNT
@@ -685,6 +692,9 @@ Partial Public Class FormRicercaElementi300
 						StringaQueryChiamateFallBackSoloMieRitorno = StringaQueryChiamateFallBackSoloMieRitorno & "   VWStoricoChiamateAssegnateAMe.NumeroChiamata"
 
 						Me.Close()
+						Else
+							MsgBox(My.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+						End If
 					Else
 						MsgBox(My.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 					End If
