@@ -66,6 +66,7 @@ Partial Public Class FormRicercaElementi301
 
                 If Not Errore Then
                     With Lettore
+                      Try
                         If .HasRows Then
                             ' Only the first matching row is read; any further rows are ignored.
                             .Read()
@@ -73,7 +74,12 @@ Partial Public Class FormRicercaElementi301
                         Else
                             Risultato = My.Resources.NON_TROVATO
                         End If
+                      Catch ex As Exception
+                        Risultato = ex.Message
+                        MsgBox(Risultato, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                      Finally
                         .Close()
+                      End Try
                     End With
                 End If
                 ' Reached only when Open succeeded, so Close never runs on an unopened connection.
