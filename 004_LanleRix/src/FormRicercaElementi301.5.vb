@@ -298,6 +298,10 @@ Partial Public Class FormRicercaElementi301
                             End If
                         End If
 
+                        If StringaWhereSQL = "" Then
+                            Exit Select
+                        End If
+
                         'Adesso inizializzo la query di count da restituire e che ha il compito di effettuare
                         'la ricerca esclusivamente per il count dei record che rispondono ai criteri di ricerca.
                         '##MODIFY28042010 (Inizio)
@@ -430,10 +434,10 @@ Partial Public Class FormRicercaElementi301
                         If Trim(TextBoxUtenteDominioAssociato.Text) <> "" Then
                             If StringaWhereSQL <> "" Then
                                 '##MODIFY29072009 (Inizio) Aggiunta del filtry di ricerca
-                                StringaWhereSQL &= ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & Replace(Me.TextBoxUtenteDominioAssociato.Text, "'", "''") & "')"
+                                StringaWhereSQL &= ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & Replace(Trim(Me.TextBoxUtenteDominioAssociato.Text), "'", "''") & "')"
                                 '#MODIFY29072009 (Fine)
                             Else
-                                StringaWhereSQL &= " SIDUtenteDominioAssociato = suser_sid('" & Replace(Me.TextBoxUtenteDominioAssociato.Text, "'", "''") & "')"
+                                StringaWhereSQL &= " SIDUtenteDominioAssociato = suser_sid('" & Replace(Trim(Me.TextBoxUtenteDominioAssociato.Text), "'", "''") & "')"
                             End If
                         End If
 
@@ -502,7 +506,7 @@ Partial Public Class FormRicercaElementi301
                         End If
 
                         'Elimino le postazioni interne di sistema\appoggio\raccolta di nessun interesse per l'utente.
-                        StringaWhereSQL &= "   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
+                        StringaWhereSQL = "(" & StringaWhereSQL & ")   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
 
                         'Adesso inizializzo la query di count da restituire e che ha il compito di effettuare
                         'la ricerca esclusivamente per il count dei record che rispondono ai criteri di ricerca.
@@ -583,6 +587,10 @@ Partial Public Class FormRicercaElementi301
                             Else
                                 StringaWhereSQL &= " NoteGuasto like '%" & ProcSP.FormattaStringaPerQuerySQL(Trim(Me.TextBoxNoteGuasto.Text)) & "%'"
                             End If
+                        End If
+
+                        If StringaWhereSQL = "" Then
+                            Exit Select
                         End If
 
                         'Adesso inizializzo la query di count da restituire e che ha il compito di effettuare
