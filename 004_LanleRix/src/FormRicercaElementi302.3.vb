@@ -186,6 +186,8 @@ Partial Public Class FormRicercaElementi302
 
         TextBoxDescrizionePostazione.TabIndex = i
         i += 1
+        ComboBoxTipoRicercaUtenteDominioAssociato.TabIndex = i
+        i += 1
         TextBoxUtenteDominioAssociato.TabIndex = i
         i += 1
         ComboBoxTipoRicercaTelefono.TabIndex = i
