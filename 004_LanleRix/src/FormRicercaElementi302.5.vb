@@ -183,6 +183,10 @@ Partial Public Class FormRicercaElementi302
                                 StringaWhereSQL &= " MSISDN like '%" & SP.FormattaStringaPerQuerySQL(Trim(TextBoxMSISDN.Text)) & "%'"
                             End If
                         End If
+                        If StringaWhereSQL = "" Then
+                            MsgBox(My.Resources.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
+                            Exit Sub
+                        End If
 
                         'Compone le query
                         'Query per count
@@ -271,9 +275,9 @@ Partial Public Class FormRicercaElementi302
                             'Scrive l'utente di dominio cercato come SID in modo da velocizzare la query
                             'e renderla indipendente dal nome dell'utente
                             If StringaWhereSQL <> "" Then
-                                StringaWhereSQL &= ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & Replace(TextBoxUtenteDominioAssociato.Text, "'", "''") & "')"
+                                StringaWhereSQL &= ComboBoxTipoRicercaUtenteDominioAssociato.SelectedItem & " SIDUtenteDominioAssociato = suser_sid('" & Replace(Trim(TextBoxUtenteDominioAssociato.Text), "'", "''") & "')"
                             Else
-                                StringaWhereSQL &= " SIDUtenteDominioAssociato = suser_sid('" & Replace(TextBoxUtenteDominioAssociato.Text, "'", "''") & "')"
+                                StringaWhereSQL &= " SIDUtenteDominioAssociato = suser_sid('" & Replace(Trim(TextBoxUtenteDominioAssociato.Text), "'", "''") & "')"
                             End If
                         End If
                         If Trim(TextBoxTelefono.Text) <> "" Then
@@ -332,7 +336,7 @@ Partial Public Class FormRicercaElementi302
                                 StringaWhereSQL &= " NotePostazione like '%" & SP.FormattaStringaPerQuerySQL(Trim(TextBoxNotePostazione.Text)) & "%'"
                             End If
                         End If
-                        StringaWhereSQL &= "   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
+                        StringaWhereSQL = "(" & StringaWhereSQL & ")   and SIDArea <> '" & GUID_SISTEMA.ToString & "'"
 
                         'Compone le query
                         'Query per count
@@ -388,6 +392,10 @@ Partial Public Class FormRicercaElementi302
                             Else
                                 StringaWhereSQL &= " NoteGuasto like '%" & SP.FormattaStringaPerQuerySQL(Trim(TextBoxNoteGuasto.Text)) & "%'"
                             End If
+                        End If
+                        If StringaWhereSQL = "" Then
+                            MsgBox(My.Resources.Resources.Inserire_almeno_un_valore_per_eseguire_la_ricerca, MsgBoxStyle.Exclamation, My.Resources.Resources.Attenzione)
+                            Exit Sub
                         End If
 
                         'Compone le query
