@@ -383,7 +383,7 @@ Partial Public Class FormRicercaElementi350
     Dim StringaAmbito As String = ""
 
     If SIDOrganizzazioneAmbito_internal <> GUID_NULLO Then
-      StringaAmbito &= " StoricoChiamate.SIDOrganizzazione = '" & SIDOrganizzazioneAmbito_internal.ToString() & "'"
+      StringaAmbito &= " VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" & SIDOrganizzazioneAmbito_internal.ToString() & "'"
       If SIDGruppoDiServiziAmbito_internal <> GUID_NULLO Then
         StringaAmbito &= "   and dbo.FNTicketObjectGruppoDiServizi(VWListOfTicketsAssignedToMe.SIDOrganizzazione,"
         StringaAmbito &= "                                         VWListOfTicketsAssignedToMe.SIDTipoChiamata,"
