@@ -345,7 +345,7 @@ Partial Public Class FormRicercaElementi350
                 (Note_internal.Trim() <> "") Or _
                 (PartNumber_internal.Trim() <> "") Or _
                 (UUID_internal <> ModuloInizio.GUID_NULLO) Or _
-                (IMEI_internal <> "") Then
+                (IMEI_internal.Trim() <> "") Then
 
                 ComboBoxTipoRicercaIMEI2.Enabled = True
             Else
