@@ -557,14 +557,22 @@ Partial Public Class FormRicercaElementi350
         ' Val reads only the leading numeric part of the text, so "12ab" gives 12 and text
         ' with no leading number gives 0, which is treated as empty. CInt rounds halves to
         ' even, so "2.5" gives 2.
-        NumeroChiamata_internal = CInt(Val(TextBoxNumeroChiamata.Text))
+        Try
+            NumeroChiamata_internal = CInt(Val(TextBoxNumeroChiamata.Text))
+        Catch ex As OverflowException
+            NumeroChiamata_internal = 0
+        End Try
         ImpostaCampiTicket()
     End Sub
 
     Private Sub TextBoxAnnoRiferimento_TextChanged(sender As Object, e As EventArgs) Handles TextBoxAnnoRiferimento.TextChanged
         ' Parsed the same way as the call number. A year typed as text with no leading digits
         ' becomes 0 and counts as not filled.
-        AnnoRiferimento_internal = CShort(Val(TextBoxAnnoRiferimento.Text))
+        Try
+            AnnoRiferimento_internal = CShort(Val(TextBoxAnnoRiferimento.Text))
+        Catch ex As OverflowException
+            AnnoRiferimento_internal = 0
+        End Try
         ImpostaCampiTicket()
     End Sub
 
