@@ -88,7 +88,7 @@ Partial Public Class FormRicercaElementi351
 
             If SitoWebFornitore_internal.Trim <> "" Then
                 If StringaWhereDatiRicerca <> "" Then
-                    StringaWhereDatiRicerca &= ComboBoxTipoRicercaEmailFornitore.SelectedItem &
+                    StringaWhereDatiRicerca &= ComboBoxTipoRicercaSitoWebFornitore.SelectedItem &
                         " Fornitori.SitoWeb like '%" &
                         LogiXSP_internal.FormattaStringaPerQuerySQL(SitoWebFornitore_internal) &
                         "%'"
