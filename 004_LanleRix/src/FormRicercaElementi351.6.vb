@@ -161,6 +161,7 @@ Partial Public Class FormRicercaElementi351
       TextBoxDescrizionePostazione.TabIndex = indice : indice += 1
 
       'Utente associato (dominio)
+      ComboBoxTipoRicercaUtenteDominioAssociato.TabIndex = indice : indice += 1
       TextBoxUtenteDominioAssociato.TabIndex = indice : indice += 1
 
       'Telefono
