@@ -484,8 +484,12 @@ Partial Public Class FormRicercaElementi351
     Private Sub TextBoxNumeroChiamata_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBoxNumeroChiamata.TextChanged
         ' Val reads only the leading numeric part and skips spaces, so "12abc" gives 12 and an
         ' empty or non-numeric box gives 0, which the ticket checks treat as not filled. A number
-        ' beyond the Integer range makes CInt raise OverflowException from this handler.
-        NumeroChiamata_internal = CInt(Val(TextBoxNumeroChiamata.Text))
+        ' beyond the Integer range is stored as 0 as well.
+        Try
+            NumeroChiamata_internal = CInt(Val(TextBoxNumeroChiamata.Text))
+        Catch ex As OverflowException
+            NumeroChiamata_internal = 0
+        End Try
         ImpostaCampiTicket()
 
 
@@ -493,9 +497,13 @@ Partial Public Class FormRicercaElementi351
 
     Private Sub TextBoxAnnoRiferimento_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBoxAnnoRiferimento.TextChanged
         ' The same Val rule applies here. CShort limits the year to -32768..32767, so "2024" is
-        ' stored as 2024 and "40000" raises OverflowException. Val("2024.6") gives 2024.6, which
+        ' stored as 2024 and "40000", being out of range, is stored as 0. Val("2024.6") gives 2024.6, which
         ' CShort rounds to 2025.
-        AnnoRiferimento_internal = CShort(Val(TextBoxAnnoRiferimento.Text))
+        Try
+            AnnoRiferimento_internal = CShort(Val(TextBoxAnnoRiferimento.Text))
+        Catch ex As OverflowException
+            AnnoRiferimento_internal = 0S
+        End Try
         ImpostaCampiTicket()
 
     End Sub
