@@ -451,6 +451,7 @@ Public Class FormServiziElencoServiziEreditato350
 
                 'SEGNALO L'ERRORE SE IL FORM NON è IN CHIUSURA O NON LO DEVO IGNORARE
                 stringaErrore = EccezioneAperturaRS.Message
+                MsgBox(stringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
             End Try
 
@@ -505,6 +506,7 @@ Public Class FormServiziElencoServiziEreditato350
 
                         'SEGNALO L'ERRORE SE IL FORM NON è IN CHIUSURA O NON LO DEVO IGNORARE
                         stringaErrore = exceptionRs.Message
+                        MsgBox(stringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                     End Try
 
@@ -629,6 +631,7 @@ Public Class FormServiziElencoServiziEreditato350
 
                                         'SEGNALO L'ERRORE SE IL FORM NON è IN CHIUSURA O NON LO DEVO IGNORARE
                                         stringaErrore = exceptionRs.Message
+                                        MsgBox(stringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                                     End Try
 
