@@ -112,6 +112,7 @@ Public Class FormSoftwareAggiungiApplicazione350
                 MsgBox(ErrMessage, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                 ' If the query fails the combo is disabled, but a description can still be saved.
                 Me.ImageComboSoftwareProvider.Enabled = False
+                Conn.Close()
             End If
         Else
             MsgBox(ErrMessage, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
