@@ -155,7 +155,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                     ResultLocal = ComandoDataReaderLocal.BeginExecuteReader()
                 Catch excp As System.Exception
                     SwErrore = True
-                    MsgBox(excp.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    ErrMessage = excp.Message
                 End Try
 
                 If Not SwErrore Then
@@ -202,7 +202,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
 
 
 
-            If Not SwErroreCount Then
+            If Not SwErrore AndAlso Not SwErroreCount Then
 
                 Me.Show()
 
@@ -294,6 +294,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
             Catch excp As System.Exception
                 SwErrore = True
                 ErrMessage = excp.Message
+                MsgBox(ErrMessage, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -345,6 +346,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato250
                         Catch excp As System.Exception
                             SwErroreEnd = True
                             ErrMessage = excp.Message
+                            MsgBox(ErrMessage, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         If Not SwErroreEnd Then
