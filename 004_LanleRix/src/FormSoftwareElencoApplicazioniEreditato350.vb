@@ -272,13 +272,13 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
 
             ' Inizia creando l'oggetto Connection al database
             SQLConn = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessioneAsincrona(NomeServer_internal, NomeDataBase_internal))
-            ' A failed open sets the error flag without showing a message. The load then ends with
+            ' A failed open sets the error flag and shows the message. The load then ends with
             ' an empty grid, and the in-progress flag is cleared at the end.
             Try
                 SQLConn.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim TestoErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
@@ -307,7 +307,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                         RS = SQLCmd.EndExecuteReader(IAsync)
                     Catch ex As Exception
                         SwErrore = True
-                        Dim TestoErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                     End Try
 
                     If SwErrore = False Then
@@ -387,7 +387,7 @@ Public Class FormSoftwareElencoApplicazioniEreditato350
                                         RS = SQLCmd.EndExecuteReader(IAsync)
                                     Catch ex As Exception
                                         SwErrore = True
-                                        Dim TestoErrore = ex.Message
+                                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                                     End Try
 
                                     If SwErrore = False Then
