@@ -87,6 +87,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                 Cn.Open()
             Catch ExceptionError As Exception
                 CerrnCount = True
+                CerrSQL = True
                 MessErrnCount = ExceptionError.Message
             End Try
 
@@ -141,8 +142,8 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
                 End If
                 Cn.Close()
             End If
-            ' Shows the form and returns True unless EndExecuteReader raised; in that case its
-            ' message is shown and False is returned. The caller starts the actual load separately
+            ' Shows the form and returns True unless opening the connection or EndExecuteReader
+            ' raised; in that case its message is shown and False is returned. The caller starts the actual load separately
             ' with CaricaTabellaSistemiOperativiAsincrona.
             If CerrSQL = False Then
                 Me.Show()
@@ -363,6 +364,10 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
             CH.Stop()
         End If
 
+        If MessErrSQL <> "" Then
+            MsgBox(MessErrSQL, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+        End If
+
         SwCaricamentoGrigliaDatiInEsecuzione_internal = False
 
     End Sub
@@ -509,7 +514,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato250
         Dim OggettoS As OggettoSistemaOperativo
         Dim OggettoSP As SP = New SP(ConnectionTimeOut_internal)
 
-        If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
+        If GrigliaDatiVB.SelectedRows.Count > 0 AndAlso GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
             OggettoS = GrigliaDatiVB.SelectedRows(0).Tag
             ' The list can be long; answering No leaves without building any query.
             If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
