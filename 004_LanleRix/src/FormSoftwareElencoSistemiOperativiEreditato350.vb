@@ -219,6 +219,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                 ConnessioneAsincrona.Open()
             Catch ex As Exception
                 SwErrore = True
+                MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If SwErrore = False Then
@@ -252,6 +253,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                         ReadAsincrono = CommandoAsincrono.EndExecuteReader(MyAsyncResult)
                     Catch ex As Exception
                         SwErrore = True
+                        MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End Try
 
                     If SwErrore = False Then
@@ -326,6 +328,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
                                         ReadAsincrono = CommandoAsincrono.EndExecuteReader(MyAsyncResult)
                                     Catch ex As Exception
                                         SwErrore = True
+                                        MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
                                     End Try
 
                                     If SwErrore = False Then
