@@ -61,6 +61,7 @@ Public Class FormTicketAssegnazioneElaborazioneMultipla350
                                               Nothing)
 
         ControlloSelezioneOperatore.Renderizza()
+        ValoreRitorno_internal = False
         Me.ShowDialog()
 
         ' The ByRef outputs are overwritten whatever the outcome, so callers should check the
