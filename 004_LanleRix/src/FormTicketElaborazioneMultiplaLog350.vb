@@ -13,7 +13,7 @@ Public Class FormTicketElaborazioneMultiplaLog350
     ''' </summary>
     Private SwElaborazioneInCorso_internal As Boolean = False
     ''' <summary>
-    ''' Set only by FormClosing and read at the start of each loop pass.
+    ''' Raised only by FormClosing, cleared before each showing, and read at the start of each loop pass.
     ''' </summary>
     Private SwRichiestaStopElaborazione_internal As Boolean = False
 
@@ -73,6 +73,7 @@ Public Class FormTicketElaborazioneMultiplaLog350
 
         TipoElaborazioneMultiplaTicket_internal = TipoElaborazioneMultiplaTicket
         ListaOggettiTicket_internal = ListaOggettiTicket
+        SwRichiestaStopElaborazione_internal = False
 
         ' Disabled until Shown has finished the batch. Enter and Escape are both mapped to this
         ' button, so they cannot close the dialog mid-run. The window's close box still can,
