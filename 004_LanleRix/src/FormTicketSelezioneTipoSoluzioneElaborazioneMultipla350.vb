@@ -56,6 +56,7 @@ Public Class FormTicketSelezioneTipoSoluzioneElaborazioneMultipla350
     End Sub
     Public Function ShowDialogConDati(NomeServer As String, NomeDatabase As String, ConnectionTimeOut As Short, SIDOrganizzazione As System.Guid, ByRef SIDTipoSoluzione1Selezionato As System.Guid, ByRef SIDTipoSoluzione2Selezionato As System.Guid, ByRef SIDTipoSoluzione3Selezionato As System.Guid) As Boolean
         InizializzaFinestra(NomeServer, NomeDatabase, ConnectionTimeOut)
+        ValoreRitorno_internal = False
 
         ControlloSelezioneTipoSoluzione.CaricaDati(LanleRix.Forms.TipoConfigurazioneControllo.ENABLED, False, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO)
         Call Me.ControlloSelezioneTipoSoluzione.Renderizza()
