@@ -58,6 +58,7 @@ Public Class FormTicketSelezioneTipoSospensioneElaborazioneMultipla350
     ControlloSelezioneTipoSospensione.Renderizza()
 
     ' The ShowDialog result is not used because Close() makes it Cancel even after Seleziona.
+    ValoreRitorno_internal = False
     Me.ShowDialog()
 
     ' Copied out whatever the outcome. Nothing here disables Seleziona, so a True result does not
