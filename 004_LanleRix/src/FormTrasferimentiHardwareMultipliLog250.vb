@@ -173,7 +173,7 @@ Public Class FormTrasferimentiHardwareMultipliLog250
         'definizione delle colonne della tabella messaggi
         AggiungiTestataTabellaMessaggi()
         'barra del caricamento della pagina
-        ProgressBarCaricamentoDati.Maximum = ListaSIDHardware.Count - 1
+        ProgressBarCaricamentoDati.Maximum = Math.Max(0, ListaSIDHardware.Count - 1)
         ProgressBarCaricamentoDati.Value = 0
         ProgressBarCaricamentoDati.Visible = True
         Dim Indice As Integer = 0
