@@ -125,10 +125,10 @@ Public Class FormTrasferimentiHardwareMultipliLog350
 
         ' Everything assigned above must be set before this call, because Load reads those fields
         ' and runs all the transfers while ShowDialog is starting.
-        ShowDialog()
-
         ' IMPOSTO L'ATTENZIONE
-        Me.ButtonChiudi.Select()
+        Me.ActiveControl = Me.ButtonChiudi
+
+        ShowDialog()
 
     End Sub
     ''' <summary>
