@@ -391,6 +391,7 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
       DescrizioneErroreSQL = exc.Message
     End Try
 
+    Try
     If Not Errore Then
       ' Databases up to 3.0.0 are queried without the Contenitore column, so their workstations
       ' always get the plain icon.
@@ -410,6 +411,7 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
           Errore = True
         End Try
 
+        If Not Errore Then
         With DataReaderSQL
           If .HasRows Then
             .Read()
@@ -419,6 +421,9 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
             DescrizionePostazione = My.Resources.La_postazione_selezionata_non_esiste
           End If
         End With
+        Else
+          DescrizionePostazione = DescrizioneErroreSQL
+        End If
       Else
         StringaSQL = "Select Contenitore, DescrizionePostazione"
         StringaSQL = StringaSQL & " from Postazioni"
@@ -433,6 +438,7 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
           Errore = True
         End Try
 
+        If Not Errore Then
         With DataReaderSQL
           If .HasRows Then
             .Read()
@@ -444,6 +450,10 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
             DescrizionePostazione = My.Resources.La_postazione_selezionata_non_esiste
           End If
         End With
+        Else
+          isContenitore = False
+          DescrizionePostazione = DescrizioneErroreSQL
+        End If
       End If
 
       Connessione.Close()
@@ -451,6 +461,9 @@ Public Class FormTrasferimentiPostazioniMultipleLog250
       isContenitore = False
       DescrizionePostazione = DescrizioneErroreSQL
     End If
+    Finally
+      Connessione.Dispose()
+    End Try
 
     Return isContenitore
   End Function
