@@ -464,7 +464,7 @@ Public Class FormTrasferimentiPostazioniMultipleLog350
                 If Me.LeggiDatiPostazione301(SIDOrganizzazione,
                                              SIDPostazione,
                                              DescrizionePostazione,
-                                             Contenitore) = True Then
+                                             Contenitore) = True AndAlso Contenitore = True Then
 
                     ' ...inserisco l'immagine...
                     Cella.Immagine = IconeHardwareDinamicheLocale.ImageListDinamica.Images.Item(IconeHardwareDinamicheLocale.IMMAGINE_POSTAZIONE_CONTENITORE)
