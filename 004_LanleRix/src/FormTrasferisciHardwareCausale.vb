@@ -26,7 +26,6 @@ Public Class FormTrasferisciHardwareCausale
 
 		' Replaces the designer background colour with the standard system colour at run time.
 		LabelCausaleTrasferimento.BackColor = System.Drawing.SystemColors.Control
-		TextBoxCausaleTrasferimento.Text = ""
 
 		Dim I As Int32 = 0
 
