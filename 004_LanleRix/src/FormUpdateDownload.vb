@@ -257,7 +257,7 @@ Public Class FormUpdateDownload
 
     End Sub
 
-    Private Sub DownloadTerminato()
+    Private Sub DownloadTerminato(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
         Dim CarVirgoletta As String = Chr(34)
 
         Try
@@ -268,7 +268,7 @@ Public Class FormUpdateDownload
 
         End Try
 
-        If SwAggiornamentoScaricatoCompletamente_internal = True Then
+        If SwAggiornamentoScaricatoCompletamente_internal = True AndAlso e.Error Is Nothing Then
             'AVVIO DEL PROGRAMMA NELLA FASE DI POST GET:
             PercorsoFileLocaleScaricato_internal = CarVirgoletta & PercorsoFileLocaleScaricato_internal & CarVirgoletta
             ComandoInstallazioneFinale_internal = "msiexec /i " & PercorsoFileLocaleScaricato_internal
