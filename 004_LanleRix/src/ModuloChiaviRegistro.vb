@@ -15,11 +15,13 @@ Module ModuloChiaviRegistro
 
         Try
             'In questo modo controllo la keycopy, settata in caricamento dati e quindi scrivo sempre dentro la chiave a cui punta !!
-            ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False)
+            ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False).Close()
 
             ChiaveLocalMachine = ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False)
             Chiave = ChiaveLocalMachine.OpenSubKey("GarbeVo\LanleRixNet", False)
             If Not Chiave Is Nothing Then PercorsoAggiornamenti = Chiave.GetValue("PercorsoAggiornamenti")
+            If Not Chiave Is Nothing Then Chiave.Close()
+            ChiaveLocalMachine.Close()
         Catch Eccezione As Exception
             ' Any failure while opening the key returns an empty path instead of raising an error.
             PercorsoAggiornamenti = ""
@@ -40,6 +42,12 @@ Module ModuloChiaviRegistro
 
         ChiaveLocalMachine = Microsoft.Win32.Registry.LocalMachine
         ChiaveGarbeVo = ChiaviRegistro_public.ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("GarbeVo\")
+
+        If ChiaveGarbeVo Is Nothing Then
+            GuidTrovato = New Guid(ModuloInizio.GUID_NULLO.ToString)
+            VersioneTrovata = ModuloInizio.VersioneRicalcolata(New Version(0, 0, 0))
+            Return False
+        End If
 
         Select Case ProdottoDaCercare
 
@@ -183,6 +191,9 @@ Module ModuloChiaviRegistro
 
         End Select
 
+        If Not Chiave Is Nothing Then Chiave.Close()
+        ChiaveGarbeVo.Close()
+
         ' VersioneRicalcolata is applied on every path, including the 0.0.0 fallback.
         VersioneTrovata = ModuloInizio.VersioneRicalcolata(VersioneTrovata)
 
@@ -235,6 +246,7 @@ Module ModuloChiaviRegistro
                     ChiaveRemoteControl.SetValue("StringaParametriSendKeys" & Right("000" & CStr(i), 3), "", Microsoft.Win32.RegistryValueKind.String)
                 End If
             Next i
+            ChiaveRemoteControl.Close()
             E.Close()
         End If
 
@@ -397,6 +409,7 @@ Module ModuloChiaviRegistro
 
                 EConnessioni.Close()
             End If
+            E.Close()
         End If
 
         If SwEsecuzioneASeguitoDragAndDrop = False Then
@@ -569,7 +582,7 @@ Module ModuloChiaviRegistro
 
         Dim XmlReader As XmlTextReader
         Dim Nodo As XmlNode
-        Dim CurrentUser As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        Dim CurrentUser As Microsoft.Win32.RegistryKey = Nothing
         Dim ChiaveConnessioni As Microsoft.Win32.RegistryKey
         Dim VersioneMinimaFile As Version
         Dim SwVersioneDatabaseCorretto As Boolean = True
@@ -578,6 +591,7 @@ Module ModuloChiaviRegistro
 
         ' A path that does not exist is ignored without any message.
         If System.IO.File.Exists(PercorsoENomeFile) = True Then
+            CurrentUser = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GarbeVo")
             XmlReader = New XmlTextReader(PercorsoENomeFile)
             ' With no resolver, DTDs and external entities named in the file are not fetched.
             XmlReader.XmlResolver = Nothing
@@ -631,13 +645,15 @@ Module ModuloChiaviRegistro
                                     ' imported values are written, so the tree is empty at this
                                     ' point. Passing True suppresses the "create a database"
                                     ' prompt, and passing False skips licence checks.
-                                    ' The reload opens and closes Connessioni too (under Mono that spoils every other handle of it).
+                                    ' The reload opens and closes GarbeVo and Connessioni too (under Mono that spoils every other handle of it).
                                     ChiaveConnessioni.Close()
+                                    CurrentUser.Close()
                                     LeggiChiaveCurrentUserGarbeVoConnessioniECaricaAlberoStruttura(FinestraMDIMain_global.Asset1, True, False)
+                                    CurrentUser = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GarbeVo")
                                     ChiaveConnessioni = CurrentUser.OpenSubKey("Connessioni", True)
                                     i = 0
                                     For Each FiglioConnessioni As Xml.XmlNode In FiglioOggetto.ChildNodes
-                                        If UCase(FiglioConnessioni.Name) = "CONNESSIONE" Then
+                                        If UCase(FiglioConnessioni.Name) = "CONNESSIONE" AndAlso FiglioConnessioni.Attributes("NomeServer") IsNot Nothing AndAlso FiglioConnessioni.Attributes("NomeDataBase") IsNot Nothing Then
                                             ' Indexes count only CONNESSIONE children, starting
                                             ' from 0, which keeps numbering contiguous as the
                                             ' reading loop requires.
