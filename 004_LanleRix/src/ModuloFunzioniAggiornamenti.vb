@@ -39,6 +39,8 @@ Module ModuloFunzioniAggiornamenti
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 ErroreLettura = True
+            Finally
+                WCliente.Dispose()
             End Try
 
 
@@ -78,7 +80,11 @@ Module ModuloFunzioniAggiornamenti
                                 Dim NodoGruppi As System.Xml.XmlNode
 
                                 ' Ne legge il contenuto
-                                NodoGruppi = documento.ReadNode(TestoFileXML)
+                                Try
+                                    NodoGruppi = documento.ReadNode(TestoFileXML)
+                                Catch ex As Exception
+                                    Exit Do
+                                End Try
 
                                 ' Cicla per ogni nodo 
                                 For Each infogruppi As System.Xml.XmlNode In NodoGruppi.ChildNodes
