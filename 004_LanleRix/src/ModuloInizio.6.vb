@@ -384,7 +384,12 @@ Partial Module ModuloInizio
                 If UCase(oXmlReader.Name) = "OGGETTO" Then
                     ' ReadNode takes the whole element and leaves the reader past it. Only its
                     ' attributes are used, and child nodes are ignored.
-                    oNode = New XmlDocument().ReadNode(oXmlReader)
+                    Try
+                        oNode = New XmlDocument().ReadNode(oXmlReader)
+                    Catch ex As Exception
+                        MsgBox(My.Resources.Errore_durante_l_apertura_del_file_Il_sistema_ha_risposto_con_il_messaggio & " " & ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Exit Do
+                    End Try
                     Try
                         VersioneMinimaLanleRixRichiesta = New System.Version(oNode.Attributes.Item("VersioneMinima").Value.ToString)
                     Catch ex As Exception
@@ -415,8 +420,8 @@ Partial Module ModuloInizio
                             ' Every case reads NomeServer, NomeDataBase and SIDOrganizzazione plus
                             ' one type-specific SID. Values go straight into the ByRef outputs.
                             ' When an attribute further down is missing or malformed, the outputs
-                            ' set before it keep their new values, and the return value still
-                            ' holds the type code.
+                            ' set before it keep their new values, and the return value is set
+                            ' back to 0.
                             Select Case RestituisciOggettoLXO_local
 
                                 Case TipiOggettoXML.CHIAMATA
@@ -444,6 +449,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                                 Case TipiOggettoXML.POSTAZIONE
@@ -455,6 +461,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                                 Case TipiOggettoXML.HARDWARE
@@ -466,6 +473,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                                 Case TipiOggettoXML.SERVIZIO_ENTERPRISE
@@ -477,6 +485,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                                 Case TipiOggettoXML.FORNITORE
@@ -488,6 +497,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                                 Case TipiOggettoXML.CONTRATTO
@@ -499,6 +509,7 @@ Partial Module ModuloInizio
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
+                                        RestituisciOggettoLXO_local = 0
                                     End Try
 
                             End Select
