@@ -47,6 +47,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
@@ -107,6 +108,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             If ErroreIncontrato = False Then
                 'Controllo che sia presente la dll'
@@ -156,6 +158,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
@@ -213,6 +216,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
@@ -271,6 +275,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
@@ -287,7 +292,7 @@ Module Modulo_funzioni_IIS
 
             Else
                 'Errore nel controllo
-                Return True
+                Return False
             End If
 
         Else
@@ -328,6 +333,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
@@ -385,6 +391,7 @@ Module Modulo_funzioni_IIS
                 'Non trovo la chiave
                 ErroreIncontrato = True
             End Try
+            If Sotto_chiave_registro IsNot Nothing Then Sotto_chiave_registro.Close()
 
             'Cerco i possibili errori
             If ErroreIncontrato = False Then
