@@ -32,6 +32,7 @@ Public Class TabellaChiamateChiuse
         ABCD_Sottochiave = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaChiamateChiuse\Layouts\" & NomeLayout, False)
         If Not ABCD_Sottochiave Is Nothing Then
             LayoutGiàPresente = True
+            ABCD_Sottochiave.Close()
         End If
     End Function
     Public Sub ScriviChiaveMostraColonne(NomeLayout As String)
@@ -160,6 +161,9 @@ Public Class TabellaChiamateChiuse
                 End If
             Next
             ScriviChiaveMostraColonne("")
+            ChiaveTabellaChiamateChiuse.Close()
+            ChiaveTabelle.Close()
+            ChiaveSoftware.Close()
         Else
             For NumeroColonna = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' A missing value reads as Nothing, and CBool turns it into False, so a column
@@ -180,6 +184,8 @@ Public Class TabellaChiamateChiuse
         End If
     End Sub
     Public Sub LeggiChiaveOrdineColonne(NomeLayout As String)
+        Dim ChiaveSoftware As Microsoft.Win32.RegistryKey
+        Dim ChiaveTabelle As Microsoft.Win32.RegistryKey
         Dim ChiaveTabellaChiamateChiuse As Microsoft.Win32.RegistryKey
         Dim ChiaveOrdineColonne As Microsoft.Win32.RegistryKey
         Dim NomeChiave As String
@@ -191,7 +197,9 @@ Public Class TabellaChiamateChiuse
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
 
-        ChiaveTabellaChiamateChiuse = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True).OpenSubKey("Tabelle", True).OpenSubKey("TabellaChiamateChiuse", True)
+        ChiaveSoftware = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
+        ChiaveTabelle = ChiaveSoftware.OpenSubKey("Tabelle", True)
+        ChiaveTabellaChiamateChiuse = ChiaveTabelle.OpenSubKey("TabellaChiamateChiuse", True)
         NomeLayout = Trim(NomeLayout)
         If NomeLayout = "" Then
             ChiaveOrdineColonne = ChiaveTabellaChiamateChiuse.OpenSubKey("OrdineColonne", False)
@@ -269,6 +277,10 @@ Public Class TabellaChiamateChiuse
                 ScriviChiaveOrdineColonne("")
             End If
         End If
+        If ChiaveOrdineColonne IsNot Nothing Then ChiaveOrdineColonne.Close()
+        ChiaveTabellaChiamateChiuse.Close()
+        ChiaveTabelle.Close()
+        ChiaveSoftware.Close()
     End Sub
     ''' <summary>
     ''' Returns 0 on an empty list, so the first appended column then gets order 1.
