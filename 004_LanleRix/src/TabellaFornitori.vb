@@ -193,6 +193,7 @@ Public Class TabellaFornitori
         RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaFornitori\Layouts\" & NomeLayout, False)
         If RegKey IsNot Nothing Then
             Trovato = True
+            RegKey.Close()
         End If
         Return Trovato
     End Function
@@ -317,6 +318,9 @@ Public Class TabellaFornitori
             ' The defaults are saved at once, under the default view even when a named layout
             ' was asked for.
             ScriviChiaveMostraColonne("")
+            RegKey3.Close()
+            RegKey2.Close()
+            RegKey1.Close()
         Else
             For Indice As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' A missing value reads as Nothing, which CBool turns into False, so a column
@@ -416,6 +420,10 @@ Public Class TabellaFornitori
             ' As with visibility, a loaded named layout is also saved as the default order.
             If NomeLayout <> "" Then ScriviChiaveOrdineColonne("")
         End If
+        If RegKey4 IsNot Nothing Then RegKey4.Close()
+        RegKey3.Close()
+        RegKey2.Close()
+        RegKey1.Close()
     End Sub
 
     ''' <summary>
