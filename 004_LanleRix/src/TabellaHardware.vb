@@ -55,6 +55,7 @@ Public Class TabellaHardware
             SwGiaPresente = False
         Else
             SwGiaPresente = True
+            ChiaveLayout1.Close()
         End If
 
         Return SwGiaPresente
@@ -214,6 +215,9 @@ Public Class TabellaHardware
                     ListaColonne_internal.ToArray()(Index).SwMostraColonna = True
                 End If
             Next
+            ChiaveTabellaHardware.Close()
+            ChiaveTabelle.Close()
+            ChiaveGarbeVo.Close()
             Call ScriviChiaveMostraColonne("")
         Else
             For Index = PRIMA_COLONNA To ULTIMA_COLONNA
@@ -242,6 +246,7 @@ Public Class TabellaHardware
         Dim StringaNomeChiave As String
         Dim StringaNomeColonna As String
         Dim SwErroreExternal As Boolean = False
+        Dim ChiaveTabelle As RegistryKey
 
         SortedListNomiColonna_internal.Clear()
         SortedListOrdiniColonna_internal.Clear()
@@ -249,7 +254,9 @@ Public Class TabellaHardware
         ChiaveGarbeVo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo", True)
         ' Tabelle must already exist here, which the constructor's earlier visibility read
         ' ensures.
-        ChiaveTabellaHardware = ChiaveGarbeVo.OpenSubKey("Tabelle", True).OpenSubKey("TabellaHardware", True)
+        ChiaveTabelle = ChiaveGarbeVo.OpenSubKey("Tabelle", True)
+        ChiaveTabellaHardware = ChiaveTabelle.OpenSubKey("TabellaHardware", True)
+        ChiaveTabelle.Close()
         If ChiaveTabellaHardware Is Nothing Then
             ChiaveTabellaHardware = ChiaveGarbeVo.CreateSubKey("TabellaHardware")
         End If
@@ -267,6 +274,8 @@ Public Class TabellaHardware
                 ' the default.
                 ListaColonne_internal.ToArray()(Index).ForzaOrdineColonna(Index)
             Next
+            ChiaveTabellaHardware.Close()
+            ChiaveGarbeVo.Close()
             Call ScriviChiaveOrdineColonne("")
         Else
             For Index = PRIMA_COLONNA To ULTIMA_COLONNA
