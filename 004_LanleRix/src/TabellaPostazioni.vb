@@ -54,7 +54,7 @@ Public Class TabellaPostazioni
     Public Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
         LayoutGiàPresente = False
         Dim appKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaPostazioni\Layouts\" & NomeLayout, False)
-        If Not appKey Is Nothing Then LayoutGiàPresente = True
+        If Not appKey Is Nothing Then LayoutGiàPresente = True : appKey.Close()
     End Function
 
     Public Sub ScriviChiaveMostraColonne(ByVal NomeLayout As String)
@@ -176,6 +176,9 @@ Public Class TabellaPostazioni
             Next
             ' Scrive queste informazioni sul registro
             ScriviChiaveMostraColonne("")
+            TabellaPostazioniKey.Close()
+            TabelleKey.Close()
+            appKey.Close()
         Else
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
                 ' CBool of a missing value (Nothing) is False, so a column absent from the key
@@ -212,6 +215,9 @@ Public Class TabellaPostazioni
         Else
             ordineColonneKey = tabellaPostazioniKey.OpenSubKey("Layouts" & Chr(92) & NomeLayout & "\OrdineColonne", False)
         End If
+        tabellaPostazioniKey.Close()
+        TabelleKey.Close()
+        appKey.Close()
         Dim Indice As Integer
         Dim Chiave As String
         Dim NomeColonna As String
@@ -264,6 +270,7 @@ Public Class TabellaPostazioni
                 End If
             End If
         Next
+        ordineColonneKey.Close()
         For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
             If Not (ColonnaPerIndice(Indice).SwColonnaProcessata) Then
                 ' A column named in no valid slot goes after the highest order read.
