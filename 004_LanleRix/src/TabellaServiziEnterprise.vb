@@ -44,7 +44,9 @@ Public Class TabellaServiziEnterprise
     Public Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
         Dim Valore As Boolean = False
         ' Only checks that the key exists; the contents of the layout are not checked.
-        If Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaServiziEnterprise\Layouts\" & NomeLayout, False) IsNot Nothing Then
+        Dim LayoutKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaServiziEnterprise\Layouts\" & NomeLayout, False)
+        If LayoutKey IsNot Nothing Then
+            LayoutKey.Close()
             Valore = True
         End If
         Return Valore
@@ -206,6 +208,10 @@ Public Class TabellaServiziEnterprise
                 End If
             Next
 
+            LayoutRegKey.Close()
+            SharedTableRegKey.Close()
+            SharedRegKey.Close()
+
             ScriviChiaveMostraColonne()
 
         Else
@@ -350,6 +356,12 @@ Public Class TabellaServiziEnterprise
             Next
 
         End If
+
+        ' Keys are closed from child to parent.
+        If OrdineColonneRegKey IsNot Nothing Then OrdineColonneRegKey.Close()
+        LayoutRegKey.Close()
+        SharedTableRegKey.Close()
+        SharedRegKey.Close()
 
         ' Loading a named layout also saves its order as the current order.
         If NomeLayout <> "" Then
