@@ -50,7 +50,7 @@ Public Class TabellaTrasferimentiHardware
 		' The name is not trimmed here, while the save methods trim it. An empty name tests
 		' for the Layouts key itself.
 		Dim ChiaveLayout As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardware\Layouts\" & NomeLayout, False)
-		If ChiaveLayout IsNot Nothing Then Esito = True
+		If ChiaveLayout IsNot Nothing Then Esito = True : ChiaveLayout.Close()
 		Return Esito
 	End Function
 
@@ -173,6 +173,9 @@ Public Class TabellaTrasferimentiHardware
 			Next
 			'Ora scrivo la chiave nel registry
 			ScriviChiaveMostraColonne("")
+			RegTabella.Close()
+			RegTabelle.Close()
+			RegSoftware.Close()
 		Else
 			'leggo la chiave esistente e ci ricavo lo stato
 			For Ciclo As IndiceColonnaTabellaTrasferimentiHardware = PRIMA_COLONNA To ULTIMA_COLONNA
@@ -222,6 +225,9 @@ Public Class TabellaTrasferimentiHardware
 			Next
 			'Ora scrivo le chiavi sul registro
 			ScriviChiaveOrdineColonne("")
+			RegTabella.Close()
+			RegTabelle.Close()
+			RegSoftware.Close()
 		Else
 			'Prima di scorrere la sequenza di colonne memorizzata, foriamo la proprietà SwColonnaProcessata a false in modo di poter verificare che
 			'ogni colonna della tabella compaia almeno una volta.
