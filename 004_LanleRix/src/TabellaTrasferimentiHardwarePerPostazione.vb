@@ -42,6 +42,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         Dim KEY_CU As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiHardwarePerPostazione\Layouts\" & NomeLayout, False)
         If KEY_CU IsNot Nothing Then
             LayoutGiàPresente = True
+            KEY_CU.Close()
         End If
 
     End Function
@@ -174,6 +175,9 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                     ListaColonneInterno.ToArray()(Indice).SwMostraColonna = True
                 End If
             Next
+            KEY_Tab_Tab.Close()
+            KEY_Tab.Close()
+            KEY_CU.Close()
             ScriviChiaveMostraColonne("")
         Else
             For Indice = PRIMA_COLONNA To ULTIMA_COLONNA
@@ -232,6 +236,9 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
         Else
             KEY_OrdineColonna = KEY_Tab_Tab.OpenSubKey("Layouts\" & NomeLayout & "\OrdineColonne", False)
         End If
+        KEY_Tab_Tab.Close()
+        KEY_Tab.Close()
+        KEY_CU.Close()
 
         ' With no saved order, every column takes its own index and this is saved as the default.
         ' Exit Sub skips the copy below, since the save already did it.
@@ -302,6 +309,7 @@ Public Class TabellaTrasferimentiHardwarePerPostazione
                     ImpostaOrdineInizialeColonnaPerIndice(Indice, Indice)
                 End Try
             Next
+            KEY_OrdineColonna.Close()
 
         End If
 
