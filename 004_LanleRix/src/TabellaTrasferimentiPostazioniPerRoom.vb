@@ -26,6 +26,7 @@ Function LayoutGiàPresente(ByVal NomeLayout As String) As Boolean
     Dim tKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GarbeVo\Tabelle\TabellaTrasferimentiPostazioniPerRoom\Layouts\" & NomeLayout, False)
     If Not tKey Is Nothing Then
         LayoutGiàPresente = True
+        tKey.Close()
     End If
 End Function
 Sub ScriviChiaveMostraColonne(ByVal NomeLayout As String)
@@ -139,6 +140,9 @@ Sub LeggiChiaveMostraColonne(ByVal NomeLayout As String)
             End If
         Next
         ScriviChiaveMostraColonne("")
+        mKeyTabellaTrasferimentiPostazioniPerRoom.Close()
+        mKeyTabelle.Close()
+        mRegistro.Close()
     Else
         Dim ValoreLetto As Boolean
         For i As Integer = PRIMA_COLONNA To ULTIMA_COLONNA
@@ -240,6 +244,12 @@ Sub LeggiChiaveOrdineColonne(ByVal NomeLayout As String)
             ScriviChiaveOrdineColonne("")
         End If
     End If
+    If Not mKey Is Nothing Then
+        mKey.Close()
+    End If
+    mKeyTabellaTrasferimentiPostazioniPerRoom.Close()
+    mKeyTabelle.Close()
+    mRegistro.Close()
 End Sub
 ''' <summary>
 ''' Returns 0 when the list is empty, so the first appended column then gets slot 1.
