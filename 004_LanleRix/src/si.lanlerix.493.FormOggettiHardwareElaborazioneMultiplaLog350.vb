@@ -83,6 +83,7 @@ Public Class FormOggettiHardwareElaborazioneMultiplaLog350
 
         TipoElaborazioneMultiplaOggettiHardware_internal = TipoElaborazioneMultiplaOggettoHardware
         ListaOggettiHardware_internal = ListaOggettiHardware
+        SwRichiestaStopElaborazione_internal = False
 
         ' Disabled so the button cannot dismiss the dialog before Shown has run the job. Shown
         ' enables it again at the end.
@@ -401,7 +402,7 @@ Public Class FormOggettiHardwareElaborazioneMultiplaLog350
 
                     Else
 
-                        AggiungiRigaTabellaMessaggi(StringaDescrizioneLog, Icone_internal.IMMAGINE_CARICO, TipoRigaLog.RIGA_ERRORE, DescrizioneLog, StringaEsito)
+                        AggiungiRigaTabellaMessaggi(StringaDescrizioneLog, Icone_internal.IMMAGINE_CARICO, TipoRigaLog.RIGA_ERRORE, My.Resources.Trasferimento_oggetto, DescrizioneLog)
 
                     End If
 
@@ -514,7 +515,7 @@ Public Class FormOggettiHardwareElaborazioneMultiplaLog350
 
                 Else
 
-                    AggiungiRigaTabellaMessaggi(StringaDescrizioneLog, Icone_internal.IMMAGINE_SCARICO, TipoRigaLog.RIGA_ERRORE, DescrizioneLog, StringaEsito)
+                    AggiungiRigaTabellaMessaggi(StringaDescrizioneLog, Icone_internal.IMMAGINE_SCARICO, TipoRigaLog.RIGA_ERRORE, My.Resources.Scaricamento_oggetto, DescrizioneLog)
 
                 End If
 
