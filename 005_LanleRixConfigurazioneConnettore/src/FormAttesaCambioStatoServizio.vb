@@ -174,11 +174,16 @@ Public Class FormAttesaCambioStatoServizio
                 'qui il servizio non è in esecuzione e non è chiaro come si comporterà
                 While (ServizioInterno.Status <> ServiceControllerStatus.Running And (TempoTrascorso < TempoMassimo) And ErroreOccorso = False)
                     'se il servizio ha stato stopped proviamo ad avviarlo
-                    If ServizioInterno.Status = ServiceControllerStatus.Stopped Then
+                    If ServizioInterno.Status = ServiceControllerStatus.Stopped Or _
+                        ServizioInterno.Status = ServiceControllerStatus.Paused Then
                         Try
-                            ' Start is sent only from Stopped. A Paused or pending service gets no
-                            ' command and is only waited on.
-                            ServizioInterno.Start()
+                            ' Start is sent from Stopped and Continue from Paused. A pending
+                            ' service gets no command and is only waited on.
+                            If ServizioInterno.Status = ServiceControllerStatus.Stopped Then
+                                ServizioInterno.Start()
+                            Else
+                                ServizioInterno.Continue()
+                            End If
                         Catch ex As Exception
                             ErroreOccorso = True
                             MessaggioErrore = ex.Message
