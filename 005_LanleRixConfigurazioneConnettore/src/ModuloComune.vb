@@ -29,6 +29,7 @@ Module ModuloComune
             Catch ex As Exception
                 trovatoErrore = True
             End Try
+            If RegLanleRixCon IsNot Nothing Then RegLanleRixCon.Close()
             If Not trovatoErrore Then
                 If VersioneConnettore.Build Mod 100 <> 0 Then
                     VersioneConnettoreFinale = New Version(VersioneConnettore.Major, VersioneConnettore.Minor, CInt(VersioneConnettore.Build \ 100), VersioneConnettore.Build Mod 100)
@@ -100,9 +101,9 @@ Module ModuloComune
         Try
             ChiaveDipendenze = ChiaveServiceDiSistema.OpenSubKey(SottoChiaveSistema, True)
             If ChiaveDipendenze IsNot Nothing Then
-                ' DeleteValue throws when the value is absent. The empty Catch turns that, and any
-                ' access error from opening with write access, into a silent no-op.
-                ChiaveDipendenze.DeleteValue("DependOnService")
+                ' DeleteValue does not throw when the value is absent. The empty Catch turns any
+                ' access error from opening with write access into a silent no-op.
+                ChiaveDipendenze.DeleteValue("DependOnService", False)
             End If
             ChiaveDipendenze.Close()
         Catch ex As Exception
@@ -566,6 +567,7 @@ Module ModuloComune
                 StringaDescrizioneConnessione = ex.Message
             End Try
 
+            Try
             If Not ConnessioneOk Then
                 With RALBETODataReader
                     ' Only the first row of RALBETOData is used. Its columns are read without NULL
@@ -619,7 +621,9 @@ Module ModuloComune
                     MsgBox(StringaDescrizioneConnessione, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
-            RALBETOConnection.Close()
+            Finally
+                RALBETOConnection.Close()
+            End Try
         Else
             If SwMostraPrompt Then
                 MsgBox(StringaDescrizioneConnessione, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -660,6 +664,7 @@ Module ModuloComune
                 StringaDiErrore = ex.Message
             End Try
 
+            Try
             If Not ConnessioneErrore Then
                 With ReaderLanleRix
                     If .HasRows Then
@@ -673,7 +678,9 @@ Module ModuloComune
             Else
                 MsgBox(StringaDiErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
-            ConnessioneLanleRix.Close()
+            Finally
+                ConnessioneLanleRix.Close()
+            End Try
         Else
             MsgBox(StringaDiErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
