@@ -65,10 +65,10 @@ Public Class Aggiorna25
         ' views).
         Dim NumeroTotalePassi As Short = 0
         Dim Ciclo As Integer
-        ' The previous version is the current one with Build lowered by one and no revision; for
-        ' 3.2.4 it is 3.2.3. It is passed to the script, create and table steps as the version
-        ' being upgraded from.
-        Dim VersionePrecedente As New Version(VersioneCorrente.Major, VersioneCorrente.Minor, VersioneCorrente.Build - 1)
+        ' The previous version is the current one with Build lowered by one, never below 0, and no
+        ' revision; for 3.2.4 it is 3.2.3. It is passed to the script, create and table steps as
+        ' the version being upgraded from.
+        Dim VersionePrecedente As New Version(VersioneCorrente.Major, VersioneCorrente.Minor, Math.Max(VersioneCorrente.Build - 1, 0))
 
         'Mi ricavo il path originale dove era residente la versione originale dell'assembly
         Dim PercorsoAssemblyCorrente As String = ""
