@@ -96,7 +96,7 @@ Public Class BackupRestore
             ProgressBarStatoSingoloUpdate.Maximum = EseguiRestore(True)
             ProgressBarStatoSingoloUpdate.Show()
 
-            LabelAggiornamentoParzialeInterno.Text = My.Resources.Backup_del_database
+            LabelAggiornamentoParzialeInterno.Text = My.Resources.Ripristino_del_database
             SwStatoErrore = EseguiPassoDropConnections(IndicePasso, SwStatoErrore)
 
             VisualizzaUltimaRigaDataGridView()
@@ -272,9 +272,11 @@ Public Class BackupRestore
                 End If
             Else
                 ModificaRigaEsitoNegativo(RigaTabella, My.Resources.NON_ESEGUITO)
+                SwStatoErrore = True
             End If
         Else
             ModificaRigaEsitoNegativo(RigaTabella, My.Resources.NON_ESEGUITO)
+            SwStatoErrore = SwStatoErrorePrecedente
         End If
 
         Return SwStatoErrore
@@ -298,6 +300,7 @@ Public Class BackupRestore
                 End If
             Else
                 ModificaRigaEsitoNegativo(RigaTabella, My.Resources.NON_ESEGUITO)
+                SwStatoErrore = True
             End If
         Else
             ModificaRigaEsitoNegativo(RigaTabella, My.Resources.NON_ESEGUITO)
