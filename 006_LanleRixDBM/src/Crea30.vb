@@ -331,7 +331,7 @@ Public Class Crea30
 
       ' SwStatoErrorePrecedente has gone through the drop step, which keeps it True after any
       ' failure.
-      If SwStatoErrorePrecedente = True Then
+      If SwStatoErrorePrecedente = True Or Trim(PercorsoAssemblyInterno) = "" Then
         MsgBox(My.Resources.Errori_riscontrati_durante_la_creazione_del_database,
                MsgBoxStyle.Critical,
                My.Resources.Attenzione)
