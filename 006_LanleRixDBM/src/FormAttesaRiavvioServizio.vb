@@ -7,6 +7,7 @@ Public Class FormAttesaRiavvioServizio
     Private ServizioInterno As ServiceController
     Private ValoreRitorno As Boolean = False
     Private StatoServizioDaAttendere As TipoAzioneServizio
+    Private TitoloImpostato As Boolean = False
 
 
     Public Function ShowDialogConDati(ByVal NomeServizio As String, ByVal TipoAzione As TipoAzioneServizio, ByRef Servizio As ServiceController) As Boolean
@@ -17,8 +18,10 @@ Public Class FormAttesaRiavvioServizio
         Select Case TipoAzione
             Case TipoAzioneServizio.ARRESTA
                 Me.Text = My.Resources.Resources.Attendere_l_arresto_del_servizio + " " + NomeServizio + " ..."
+                TitoloImpostato = True
             Case TipoAzioneServizio.AVVIA
                 Me.Text = My.Resources.Resources.Attendere_l_avvio_del_servizio + " " + NomeServizio + " ..."
+                TitoloImpostato = True
         End Select
 
         ' ShowDialog blocks until Close, so ValoreRitorno stays False on cancel and is True only
@@ -40,7 +43,9 @@ Public Class FormAttesaRiavvioServizio
 
     Public Sub GlobalizzaControlli()
 
-        Me.Text = My.Resources.Resources.Attendere_il_riavvio_del_servizio + " ..."
+        If Not TitoloImpostato Then
+            Me.Text = My.Resources.Resources.Attendere_il_riavvio_del_servizio + " ..."
+        End If
         Me.ButtonAnnulla.Text = My.Resources.Resources.Annulla
 
     End Sub
