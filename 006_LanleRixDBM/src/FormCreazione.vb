@@ -941,6 +941,7 @@ Public Class FormCreazione
             'apre lo stream di output
             ComandoWriteFileDiLog = New System.IO.StreamWriter(StreamFilePerOutput)
 
+            Try
             If Not (ComandoWriteFileDiLog Is Nothing) Then
 
                 ' scrive il contenuto del datagrid nello stream di output
@@ -968,10 +969,12 @@ Public Class FormCreazione
                 ComandoWriteFileDiLog.Close()
                 MsgBox(My.Resources.File_salvato_correttamente, MsgBoxStyle.Information, My.Resources.Salvataggio_elenco)
 
+            End If
+            Finally
+                ComandoWriteFileDiLog.Close()
                 DataGridViewElencoComandi.Height = 143
                 ProgressBarStatoInstallazione.Visible = False
-
-            End If
+            End Try
 
 
         End If
