@@ -309,9 +309,11 @@ Public Class FormUpgrade
         Dim SP As SP
 
         'Istanza la stored procedure necessaria
-        If IstanzaCorrente.SwConnessioneTrusted Then
-            ' Precondition: IstanzaCorrente must already be set by the connection panel's Next
-            ' step, because SP is built from it on every Back press.
+        If IstanzaCorrente Is Nothing Then
+            SP = Nothing
+        ElseIf IstanzaCorrente.SwConnessioneTrusted Then
+            ' SP is built from IstanzaCorrente on every Back press once the connection panel's
+            ' Next step has set it.
             SP = New StoredProcedures.SP(IstanzaCorrente.NomeServerCompleto, TextBoxNomeDataBase.Text, ConnectionTimeOut)
         Else
             SP = New StoredProcedures.SP(IstanzaCorrente.NomeServerCompleto, TextBoxNomeDataBase.Text, ConnectionTimeOut, IstanzaCorrente.NomeUtenteSQL, IstanzaCorrente.PasswordUtenteSQL)
