@@ -276,7 +276,7 @@ Public Class AlberoOperazioniGoTo
     End Sub
 
     ''' <summary>
-    ''' Only the displayed text changes; the node's Tag is not touched.
+    ''' The displayed text and the stored description change; the code in the node's Tag is not touched.
     ''' </summary>
     Public Sub EseguiRinominaOperazione(ByVal CodiceOperazione As Integer, ByVal NuovaDescrizioneOperazione As String)
         'Cerco il Node della'Operazione
@@ -286,6 +286,7 @@ Public Class AlberoOperazioniGoTo
                 'Cerco l'uscita che mi interessa
                 If NodeGoTo.Tag.CodiceOperazioneGoTo = CodiceOperazione Then
                     NodeGoTo.Text = CodiceOperazione & " - " & NuovaDescrizioneOperazione
+                    NodeGoTo.Tag.DescrizioneNodoBackup = NuovaDescrizioneOperazione
                 End If
             Next
         Next
