@@ -220,6 +220,8 @@ Public Class AppartenenzaARuolo
 
                 End With
 
+            Else ' Avverte di esserci stato un errore in esecuzione
+                MsgBox(MessaggioErroreDatabase, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             ' Adatta la larghezza delle colonne
@@ -332,8 +334,8 @@ Public Class AppartenenzaARuolo
 
         If infoVoceRightClick.RowIndex >= 0 Then
             GrigliaDatiMembri.ClearSelection()
-            GrigliaDatiMembri.Item(infoVoceRightClick.ColumnIndex, infoVoceRightClick.RowIndex).OwningRow.Selected = True
-            GrigliaDatiMembri.CurrentCell = GrigliaDatiMembri.Item(infoVoceRightClick.ColumnIndex, infoVoceRightClick.RowIndex)
+            GrigliaDatiMembri.Rows(infoVoceRightClick.RowIndex).Selected = True
+            GrigliaDatiMembri.CurrentCell = GrigliaDatiMembri.Item(Math.Max(infoVoceRightClick.ColumnIndex, 0), infoVoceRightClick.RowIndex)
             If GrigliaDatiMembri.Rows.Count > 0 Then
                 ToolStripMenuItemAggiungi.Visible = True
                 ToolStripMenuItemRimuovi.Visible = True
@@ -432,7 +434,8 @@ Public Class AppartenenzaARuolo
         Dim NomeMembroDaEliminare As String
 
         ' Prende il nome del membro da eliminare
-        NomeMembroDaEliminare = GrigliaDatiMembri.CurrentRow.Cells(0).Tag
+        Dim RigaMembroDaEliminare As DataGridViewRow = GrigliaDatiMembri.CurrentRow
+        NomeMembroDaEliminare = RigaMembroDaEliminare.Cells(0).Tag
 
         ' Vede se confermare la rimozione del membro
         If MsgBox(My.Resources.Vuoi_rimuovere_l_oggetto & " '" & NomeMembroDaEliminare & "' " & My.Resources.dal_database, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
@@ -474,7 +477,7 @@ Public Class AppartenenzaARuolo
                     MsgBox(My.Resources.Elemento_rimosso_correttamente, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, My.Resources.Attenzione)
 
                     ' Rimuove la riga della tabella
-                    GrigliaDatiMembri.Rows.RemoveAt(GrigliaDatiMembri.SelectedRows(0).Index)
+                    GrigliaDatiMembri.Rows.Remove(RigaMembroDaEliminare)
 
                 Else ' Avverte di esserci stato un errore in esecuzione
                     MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
