@@ -147,9 +147,8 @@ Public Class FormModificaHardware300
         ConnectionTimeOut = ConnTimeOut
         VersioneDataBase = VersioneDB
         SP = New StoredProcedures.SP(ConnectionTimeOut)
-        ' This test is less-than-or-equal, so 3.0.0 itself also disables the change log button
-        ' here, while 3.0.1 keeps it enabled.
-        If VersioneDataBase <= New Version(3, 0, 0) Then
+        ' As in the other overload, the change log button is disabled below 3.0.0.
+        If VersioneDataBase < New Version(3, 0, 0) Then
             ButtonLogModifiche.Enabled = False
         End If
         SIDHardware = Hardware
@@ -1273,6 +1272,8 @@ Public Class FormModificaHardware300
                 Dim PuntatoreOggettoHW As PuntatoreOggettoHardware
                 ' Every grid row must carry a PuntatoreOggettoHardware in its Tag. The record to
                 ' show is taken from that Tag, not from the cell values.
+                Dim SIDHardwareCorrente As Guid = SIDHardware
+                Dim SIDOrganizzazioneCorrente As Guid = SIDOrganizzazione
                 PuntatoreOggettoHW = CType(GrigliaHardware.Rows(NuovoIndice - 1).Tag, PuntatoreOggettoHardware)
                 SIDHardware = PuntatoreOggettoHW.SIDHardware
                 ' This organization value is replaced by the one read from Postazioni below when
@@ -1282,6 +1283,8 @@ Public Class FormModificaHardware300
                 'Apre la connessione al db
                 '--------------------------------------------------------
                 ConnessioneSQL = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+                ErroreConnessioneSQL = False
+                ErroreComandoSQL = False
                 ' If the open fails, HardwareCaricato stays False and CaricaDati is not called for
                 ' the new row.
                 Try
@@ -1349,6 +1352,12 @@ Public Class FormModificaHardware300
                     ' refreshed.
                     Me.Text = OggettoModificaHardware300.StringaHardwareEstesa
                     OggettoModificaHardware300.RefreshHardware()
+                Else
+                    GrigliaHardware.Rows(NuovoIndice).Selected = True
+                    GrigliaHardware.Rows(NuovoIndice - 1).Selected = False
+                    SIDHardware = SIDHardwareCorrente
+                    SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
                 '--------------------------------------------------------
             End If
@@ -1402,6 +1411,8 @@ Public Class FormModificaHardware300
                 Dim PuntatoreOggettoHW As PuntatoreOggettoHardware
                 ' The next row's Tag must hold a PuntatoreOggettoHardware, and it supplies the
                 ' record to load.
+                Dim SIDHardwareCorrente As Guid = SIDHardware
+                Dim SIDOrganizzazioneCorrente As Guid = SIDOrganizzazione
                 PuntatoreOggettoHW = CType(GrigliaHardware.Rows(NuovoIndice + 1).Tag, PuntatoreOggettoHardware)
                 SIDHardware = PuntatoreOggettoHW.SIDHardware
                 SIDOrganizzazione = PuntatoreOggettoHW.SIDOrganizzazione
@@ -1409,6 +1420,8 @@ Public Class FormModificaHardware300
                 'Apre la connessione al db
                 '--------------------------------------------------------
                 ConnessioneSQL = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+                ErroreConnessioneSQL = False
+                ErroreComandoSQL = False
                 Try
                     ConnessioneSQL.Open()
                 Catch Errore As Exception
@@ -1472,6 +1485,12 @@ Public Class FormModificaHardware300
                     OggettoModificaHardware300.CaricaDati(NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, SIDHardware)
                     Me.Text = OggettoModificaHardware300.StringaHardwareEstesa
                     OggettoModificaHardware300.RefreshHardware()
+                Else
+                    GrigliaHardware.Rows(NuovoIndice).Selected = True
+                    GrigliaHardware.Rows(NuovoIndice + 1).Selected = False
+                    SIDHardware = SIDHardwareCorrente
+                    SIDOrganizzazione = SIDOrganizzazioneCorrente
+                    MsgBox(My.Resources.L_oggetto_richiesto_non_è_stato_trovato_È_possibile_che_sia_stato_rimosso_nel_frattempo_da_un_altro_utente_oppure_che_il_server_non_sia_momentaneamente_disponibile, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
                 '--------------------------------------------------------
             End If
