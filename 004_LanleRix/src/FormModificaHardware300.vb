@@ -344,6 +344,7 @@ Public Class FormModificaHardware300
         Dim Indice As Integer
 
         GlobalizzaControlli()
+        Me.Text = OggettoModificaHardware300.StringaHardwareEstesa
 
         ' Both flags start False each time the dialog loads, so a form instance shown again does
         ' not carry over an earlier dirty state or result.
