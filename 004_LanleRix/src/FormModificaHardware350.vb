@@ -329,6 +329,8 @@ Public Class FormModificaHardware350
 
                 ' Each grid row's Tag must hold a PuntatoreOggettoHardware. Another type makes
                 ' CType throw, and an empty Tag fails on the next line.
+                Dim SIDHardwarePrecedente As Guid = SIDHardware_internal
+                Dim SIDOrganizzazionePrecedente As Guid = SIDOrganizzazione_internal
                 Dim oggetto As PuntatoreOggettoHardware = CType(GrigliaHardware_internal.Rows(IndiceRiga - 1).Tag, PuntatoreOggettoHardware)
 
                 SIDHardware_internal = oggetto.SIDHardware
@@ -342,6 +344,10 @@ Public Class FormModificaHardware350
                 Else
 
                     MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    GrigliaHardware_internal.Rows(IndiceRiga).Selected = True
+                    GrigliaHardware_internal.Rows(IndiceRiga - 1).Selected = False
+                    SIDHardware_internal = SIDHardwarePrecedente
+                    SIDOrganizzazione_internal = SIDOrganizzazionePrecedente
 
                 End If
 
@@ -395,6 +401,8 @@ Public Class FormModificaHardware350
                 GrigliaHardware_internal.Rows(IndiceRiga + 1).Selected = True
                 GrigliaHardware_internal.Rows(IndiceRiga).Selected = False
 
+                Dim SIDHardwarePrecedente As Guid = SIDHardware_internal
+                Dim SIDOrganizzazionePrecedente As Guid = SIDOrganizzazione_internal
                 Dim oggetto As PuntatoreOggettoHardware = CType(GrigliaHardware_internal.Rows(IndiceRiga + 1).Tag, PuntatoreOggettoHardware)
 
                 SIDHardware_internal = oggetto.SIDHardware
@@ -409,6 +417,10 @@ Public Class FormModificaHardware350
                 Else
 
                     MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                    GrigliaHardware_internal.Rows(IndiceRiga).Selected = True
+                    GrigliaHardware_internal.Rows(IndiceRiga + 1).Selected = False
+                    SIDHardware_internal = SIDHardwarePrecedente
+                    SIDOrganizzazione_internal = SIDOrganizzazionePrecedente
 
                 End If
 
