@@ -715,9 +715,8 @@ Public Class FormModificaPostazione301
         Dim ContenitoreCreaModificaPostazione As New XElement("CustomValues")
 
         With OggettoProprietàPostazione301
-            ' ButtonOK passes GUID_POSTAZIONE_PREDEFINITA where ButtonApplica passes GUID_NULLO in
-            ' the same position. Every other argument is the same, so keep the two calls in step
-            ' when the procedure signature changes.
+            ' ButtonApplica passes the same arguments, so keep the two calls in step when the
+            ' procedure signature changes.
             LogiXSP_internal.SPPostazioneCreaOModifica(NomeServer_internal, _
                                                        NomeDataBase_internal, _
                                                        False, _
@@ -809,7 +808,7 @@ Public Class FormModificaPostazione301
                                                        .SIDPostazione, _
                                                        CBool(.Contenitore), _
                                                        False, _
-                                                       GUID_NULLO, _
+                                                       GUID_POSTAZIONE_PREDEFINITA, _
                                                        "", _
                                                        "", _
                                                        .DescrizionePostazione, _
