@@ -239,6 +239,7 @@ Public Class FormNuovaChiamataMultipla250
 										   Me.SIDFlag2, Me.NoteFlag2, _
 										   Me.SIDFlag3, Me.NoteFlag3, _
 										   Me.ProgressBarCaricamentoDati)
+			frmAperturaChiamataLog250.Dispose()
 		End If
 
 	End Sub
