@@ -208,6 +208,7 @@ Public Class FormNuovaChiamataMultipla300
                                                    SIDGruppoSupporto, SwAssegnaChiamataDopoApertura, SIDOperatoreDaAssegnare, _
                                                    SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3, _
                                                    ProgressBarCaricamentoDati)
+            FormConfermaChiamata.Dispose()
         End If
     End Sub
 
