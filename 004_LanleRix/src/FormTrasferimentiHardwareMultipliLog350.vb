@@ -289,7 +289,7 @@ Public Class FormTrasferimentiHardwareMultipliLog350
         AggiungiTestataTabellaMessaggi()
 
         ' Setto la barra di progresso
-        ProgressBarCaricamentoDati_internal.Maximum = ListaSIDHardware_internal.Count - 1
+        ProgressBarCaricamentoDati_internal.Maximum = Math.Max(0, ListaSIDHardware_internal.Count - 1)
         ' Value takes the item index, so the last item reaches Maximum. Example: 5 items give
         ' Maximum 4 and values 0 to 4.
         ProgressBarCaricamentoDati_internal.Value = 0
