@@ -58,8 +58,8 @@ Public Class FormTrasferimentiHardwareMultipliLog250
         CausaleTrasferimentoComune = CausaleTrasferimento
         ProgressBarCaricamentoDati = ProgressBarCaricamento
         'visualizzo la finestra
+        Me.ActiveControl = ButtonChiudi
         Me.ShowDialog()
-        ButtonChiudi.Select()
     End Sub
     Function RecuperaValoriProvenienzaSingoloOggetto(ByVal Organizzazione As Guid, _
                                                      ByRef Area As Guid, _
