@@ -113,6 +113,7 @@ Partial Public Class FormRicercaElementi301
       '
       ' postazione
       TextBoxDescrizionePostazione.TabIndex = TabIndex : TabIndex = TabIndex + 1
+      ComboBoxTipoRicercaUtenteDominioAssociato.TabIndex = TabIndex : TabIndex = TabIndex + 1
       TextBoxUtenteDominioAssociato.TabIndex = TabIndex : TabIndex = TabIndex + 1
       ComboBoxTipoRicercaTelefono.TabIndex = TabIndex : TabIndex = TabIndex + 1
       TextBoxTelefono.TabIndex = TabIndex : TabIndex = TabIndex + 1
