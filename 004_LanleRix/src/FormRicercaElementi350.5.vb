@@ -227,6 +227,8 @@ Partial Public Class FormRicercaElementi350
         i += 1
         TextBoxDescrizionePostazione.TabIndex = i
         i += 1
+        ComboBoxTipoRicercaUtenteDominioAssociato.TabIndex = i
+        i += 1
         TextBoxUtenteDominioAssociato.TabIndex = i
         i += 1
         ComboBoxTipoRicercaTelefono.TabIndex = i
