@@ -89,7 +89,7 @@ Partial Public Class FormRicercaElementi350
       End If
       If SitoWebFornitore_internal.Trim <> "" Then
         If StringaWhereDaAnalizzare <> "" Then
-          StringaWhereDaAnalizzare &= ComboBoxTipoRicercaEmailFornitore.SelectedItem &
+          StringaWhereDaAnalizzare &= ComboBoxTipoRicercaSitoWebFornitore.SelectedItem &
             " Fornitori.SitoWeb like '%" &
             LogiXSP_internal.FormattaStringaPerQuerySQL(SitoWebFornitore_internal) & "%'"
         Else
