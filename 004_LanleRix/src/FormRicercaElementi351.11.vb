@@ -598,7 +598,7 @@ Partial Public Class FormRicercaElementi351
 
         If SIDOrganizzazioneAmbito_internal <> GUID_NULLO Then
 
-            StringaSQL &= " StoricoChiamate.SIDOrganizzazione = '" &
+            StringaSQL &= " VWListOfTicketsAssignedToMe.SIDOrganizzazione = '" &
                 SIDOrganizzazioneAmbito_internal.ToString & "'"
 
             If SIDGruppoDiServiziAmbito_internal <> GUID_NULLO Then
