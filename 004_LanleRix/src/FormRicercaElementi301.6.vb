@@ -28,7 +28,7 @@ Partial Public Class FormRicercaElementi301
             Case 0
                 TextBoxNomeNetBIOS.Focus()
             Case 1
-                TextBoxDescrizionePostazione.Focus()
+                If TabControlRicerca.SelectedTab Is TabPageChiamate Then TextBoxNumeroChiamata.Focus() Else TextBoxDescrizionePostazione.Focus()
             Case 2
                 TextBoxNumeroChiamata.Focus()
         End Select
