@@ -62,7 +62,7 @@ Partial Public Class FormRicercaElementi302
                 ' without clicking.
                 TextBoxNomeNetBIOS.Focus()
             Case 1 'Per postazione
-                TextBoxDescrizionePostazione.Focus()
+                If TabControlRicerca.SelectedTab Is TabPageChiamate Then TextBoxNumeroChiamata.Focus() Else TextBoxDescrizionePostazione.Focus()
             Case 2 'Per numero di linea
                 TextBoxNumeroChiamata.Focus()
         End Select
