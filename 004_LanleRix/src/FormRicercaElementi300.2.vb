@@ -57,6 +57,7 @@ Partial Public Class FormRicercaElementi300
 
         ' This is modal, so the copies below run only after the form has closed.
         Me.ShowDialog()
+        If StringaQuerySQLRitorno = "" Then TipoQueryRicerca = TipoRicerca.PREMUTO_ANNULLA
 
         ' The Ritorno fields are passed back as they stand when the dialog returns.
         StringaCountSQL = StringaCountSQLRitorno
