@@ -79,6 +79,7 @@ Partial Public Class FormRicercaElementi301
         ' This blocks until the form closes. The result fields are only read after that, so they
         ' must be set before the form closes.
         Me.ShowDialog()
+        If StringaQuerySQLRitorno = "" Then TipoQueryRicerca = TipoRicerca.PREMUTO_ANNULLA
 
         ' These are copied whether or not a search was confirmed. Fields never set come back as
         ' Nothing.
