@@ -72,6 +72,7 @@ Partial Public Class FormRicercaElementi302
         ' This blocks until the form closes. The return fields hold whatever the form set before
         ' closing.
         ShowDialog()
+        If StringaQuerySQLRitorno = "" Then TipoQueryRicerca = TipoRicerca.PREMUTO_ANNULLA
 
         StringaCountSQL = StringaCountSQLRitorno
         StringaQuerySQL = StringaQuerySQLRitorno
