@@ -168,6 +168,7 @@ Partial Public Class FormRicercaElementi350
 
             'Per ultimo mostro la finestra di ricerca
             Me.ShowDialog()
+            If StringaFromSQL_internal = "" Then TipoQueryRicerca_internal = TipoRicerca.PREMUTO_ANNULLA
 
             'leggo tutti i parametri di ricerca dell'ultima query
             SwSelectWithDistinct = SwSelectWithDistinct_internal
