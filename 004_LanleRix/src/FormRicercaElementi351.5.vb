@@ -205,6 +205,7 @@ Partial Public Class FormRicercaElementi351
         ' the ByRef strings and SwSelectWithDistinct keep the caller's values.
         If TipoQueryRicerca_internal <> TipoRicerca.PREMUTO_ANNULLA Then
             ShowDialog()
+            If StringaFromSQL_internal = "" Then TipoQueryRicerca_internal = TipoRicerca.PREMUTO_ANNULLA
             ' These are read only after ShowDialog returns, so they hold whatever the dialog left.
             ' A string the dialog never set comes back as Nothing.
             SwSelectWithDistinct = SwSelectWithDistinct_internal
