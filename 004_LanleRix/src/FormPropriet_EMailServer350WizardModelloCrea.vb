@@ -50,6 +50,7 @@ Public Class FormProprietàEMailServer350WizardModelloCrea
         ' This is reset after CaricaDati, so any ValoriModificati raised while loading does not
         ' trigger the discard warning.
         SwValoriModificati_internal = False
+        ValoreRitorno_internal = False
         Me.ShowDialog()
 
         ' This is True only after a successful create. Annulla or the title bar return False.
