@@ -590,7 +590,7 @@ Public Class FormSoftwareElencoSistemiOperativiEreditato350
         Dim OggettoSP As New StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' Relies on the row selection made in EseguiGrigliaDatiVBMouseDown.
-        If GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
+        If GrigliaDatiVB.SelectedRows.Count > 0 AndAlso GrigliaDatiVB.SelectedRows(0).Index >= 0 Then
             OggSistemaOperativo = GrigliaDatiVB.SelectedRows(0).Tag
 
             Dim SwEsecuzioneConfermataDalClientELunga As MsgBoxResult = MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
