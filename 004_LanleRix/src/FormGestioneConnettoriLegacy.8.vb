@@ -370,7 +370,7 @@ Partial Public Class FormGestioneConnettoriLegacy
     ''' <summary>
     ''' Metodo che controlla se il download è terminato e se tutto è andato a buon fine. Controlli e operazioni di pulizia vengono svolti all'interno del metodo
     ''' </summary>
-    Private Sub DownloadTerminato()
+    Private Sub DownloadTerminato(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
 
         If Not SwDownloadCorrenteTerminato_internal Then
 
@@ -384,7 +384,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno                           'azzeriamo la variabile
 
             'verifichiamo come è andato lo scaricamento
-            If SwPacchettoScaricatoCompletamente_internal Then
+            If SwPacchettoScaricatoCompletamente_internal AndAlso e.Error Is Nothing Then
                 SwPacchettoScaricatoCorrettamente_internal = True
                 Exit Sub
             End If
