@@ -130,7 +130,7 @@ Public Class FormSceltaSitoDiInstallazione
         Catch ex As Exception
             NumeroSitoSelezionato = 1
         End Try
-        NomeSitoSelezionato = Sito.Nome
+        If Sito IsNot Nothing Then NomeSitoSelezionato = Sito.Nome
         PoolSelezionato = ComboBoxListaPoolDiApplicazioni.SelectedValue
         SwAnonymousAuthentication = RadioButtonAnonymousAuthentication.Checked
         SwAbilitaCambioPassword = CheckBoxAttivaCambioPassword.Checked
