@@ -1967,9 +1967,9 @@ Partial Public Class FormElencoHardwareEreditato302
                              NumeroRiga)
 
                 ' The creation date is checked against SqlDateTime.MinValue, 1 January 1753,
-                ' instead of DATA_DUMMY as the other dates are. The conversion goes through
-                ' SqlDateTime so the two values can be compared.
-                If CType(OggettoHardware.DataCreazione, SqlDateTime) <> SqlDateTime.MinValue Then
+                ' instead of DATA_DUMMY as the other dates are. The comparison uses
+                ' SqlDateTime.MinValue.Value, so an unset date is not written either.
+                If OggettoHardware.DataCreazione > SqlDateTime.MinValue.Value Then
                     Cella.Value = OggettoHardware.DataCreazione
                 End If
             End If
