@@ -325,7 +325,7 @@ Public Class Crea35
 
         ' In a real run, SwEsito True means the last step attempted failed and every step after it
         ' was skipped.
-        If SwEsito Then
+        If SwEsito Or PercorsoAssembly_internal.Trim = "" Then
             ' Eseguita con errore
             MsgBox(My.Resources.Errori_riscontrati_durante_la_creazione_del_database, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ' As in Crea30, a failed run returns 0, which FormCreazione reads as "not created".
