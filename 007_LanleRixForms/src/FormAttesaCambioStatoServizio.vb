@@ -203,11 +203,11 @@ Public Class FormAttesaCambioStatoServizio
                 'verifico e eseguo un ciclo solo se non è avviato e non ci siano esauriti i tentativi previsti di reset e se non è avvenuto un errore
                 While (ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running) And (TempoPassato < TempoMassimo) And (Not ErroreOccorso)
                     'verifico se va avviato o se va semplicemente atteso l'avvio
-                    If ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
+                    If ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Stopped Or ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Paused Then
                         'eseguo un tentativo di avvio del servizio
                         Try
                             'lancio l'avvio non aspetto per gestire il timeout
-                            ServizioInterno.Start()
+                            If ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Paused Then ServizioInterno.Continue() Else ServizioInterno.Start()
                         Catch ex As Exception
                             ' An exception from Start ends the operation with an error message and
                             ' no retry.
