@@ -391,7 +391,7 @@ Partial Module ModuloInizio
                         Exit Do
                     End Try
                     Try
-                        VersioneMinimaLanleRixRichiesta = New System.Version(oNode.Attributes.Item("VersioneMinima").Value.ToString)
+                        VersioneMinimaLanleRixRichiesta = New System.Version(oNode.Attributes("VersioneMinima").Value.ToString)
                     Catch ex As Exception
                         SwMinVersionOK = False
                         MsgBox(My.Resources.Il_valore_Versione_DataBase_non_è_stato_trovato_Il_file_non_può_essere_letto_da_questa_versione_di_LanleRix_Console, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -405,7 +405,7 @@ Partial Module ModuloInizio
                                 ' CByte turns the text into a number in 0..255. Text such as "abc"
                                 ' or "300" throws and the element is abandoned. A number that
                                 ' matches no Case below is still returned, with no output filled.
-                                RestituisciOggettoLXO_local = CByte(oNode.Attributes.Item("TipoOggetto").Value)
+                                RestituisciOggettoLXO_local = CByte(oNode.Attributes("TipoOggetto").Value)
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                 SwMinVersionOK = False
@@ -429,14 +429,14 @@ Partial Module ModuloInizio
                                         ' A missing attribute makes Item return Nothing and .Value
                                         ' throw, which lands in the Catch below. A value that is
                                         ' not a GUID string throws in New Guid.
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
                                         Try
                                             ' SIDTipoChiamata is optional. When it is missing or
                                             ' malformed it falls back to GUID_SISTEMA instead of
                                             ' rejecting the call object.
-                                            SIDTipoChiamata = New Guid(oNode.Attributes.Item("SIDTipoChiamata").Value)
+                                            SIDTipoChiamata = New Guid(oNode.Attributes("SIDTipoChiamata").Value)
                                         Catch ex As Exception
                                             SIDTipoChiamata = GUID_SISTEMA
                                         End Try
@@ -444,8 +444,8 @@ Partial Module ModuloInizio
                                         ' Int16 (at most 32767) and NumeroChiamata must fit Int32,
                                         ' otherwise the conversion throws and the element is
                                         ' rejected.
-                                        AnnoRiferimento = oNode.Attributes.Item("AnnoRiferimento").Value
-                                        NumeroChiamata = oNode.Attributes.Item("NumeroChiamata").Value
+                                        AnnoRiferimento = oNode.Attributes("AnnoRiferimento").Value
+                                        NumeroChiamata = oNode.Attributes("NumeroChiamata").Value
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
@@ -454,10 +454,10 @@ Partial Module ModuloInizio
 
                                 Case TipiOggettoXML.POSTAZIONE
                                     Try
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
-                                        SIDPostazione = New Guid(oNode.Attributes.Item("SIDPostazione").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
+                                        SIDPostazione = New Guid(oNode.Attributes("SIDPostazione").Value)
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
@@ -466,10 +466,10 @@ Partial Module ModuloInizio
 
                                 Case TipiOggettoXML.HARDWARE
                                     Try
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
-                                        SIDHardware = New Guid(oNode.Attributes.Item("SIDHardware").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
+                                        SIDHardware = New Guid(oNode.Attributes("SIDHardware").Value)
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
@@ -478,10 +478,10 @@ Partial Module ModuloInizio
 
                                 Case TipiOggettoXML.SERVIZIO_ENTERPRISE
                                     Try
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
-                                        SIDServizioEnterprise = New Guid(oNode.Attributes.Item("SIDServizioEnterprise").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
+                                        SIDServizioEnterprise = New Guid(oNode.Attributes("SIDServizioEnterprise").Value)
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
@@ -490,10 +490,10 @@ Partial Module ModuloInizio
 
                                 Case TipiOggettoXML.FORNITORE
                                     Try
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
-                                        SIDFornitore = New Guid(oNode.Attributes.Item("SIDFornitore").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
+                                        SIDFornitore = New Guid(oNode.Attributes("SIDFornitore").Value)
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False
@@ -502,10 +502,10 @@ Partial Module ModuloInizio
 
                                 Case TipiOggettoXML.CONTRATTO
                                     Try
-                                        NomeServer = oNode.Attributes.Item("NomeServer").Value
-                                        NomeDataBase = oNode.Attributes.Item("NomeDataBase").Value
-                                        SIDOrganizzazione = New Guid(oNode.Attributes.Item("SIDOrganizzazione").Value)
-                                        SIDContratto = New Guid(oNode.Attributes.Item("SIDContratto").Value)
+                                        NomeServer = oNode.Attributes("NomeServer").Value
+                                        NomeDataBase = oNode.Attributes("NomeDataBase").Value
+                                        SIDOrganizzazione = New Guid(oNode.Attributes("SIDOrganizzazione").Value)
+                                        SIDContratto = New Guid(oNode.Attributes("SIDContratto").Value)
                                     Catch ex As Exception
                                         MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                         SwMinVersionOK = False

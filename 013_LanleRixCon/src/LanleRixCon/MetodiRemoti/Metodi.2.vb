@@ -401,7 +401,7 @@ Partial Public Class Metodi
                                                                         ' The field gets the default in the Catch plus a log
                                                                         ' line. A value that doesn't convert to the target
                                                                         ' type ends in the same Catch.
-                                                                        oggetto.AnnoRilevazione = Nodo.Item("Data").Attributes.Item("Anno").Value
+                                                                        oggetto.AnnoRilevazione = Nodo.Item("Data").Attributes("Anno").Value
                                                                     Catch exc As Exception
                                                                         ' Defaults for an unreadable date are year 1800,
                                                                         ' month 1, day 1, and the current time for the hour.
@@ -411,7 +411,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Mese
                                                                     Try
-                                                                        oggetto.MeseRilevazione = Nodo.Item("Data").Attributes.Item("Mese").Value
+                                                                        oggetto.MeseRilevazione = Nodo.Item("Data").Attributes("Mese").Value
                                                                     Catch exc As Exception
                                                                         oggetto.MeseRilevazione = 1
                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Data & "->" & My.Resources.Mese & ": (" & exc.Message & ")"
@@ -419,7 +419,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Giorno
                                                                     Try
-                                                                        oggetto.GiornoRilevazione = Nodo.Item("Data").Attributes.Item("Giorno").Value
+                                                                        oggetto.GiornoRilevazione = Nodo.Item("Data").Attributes("Giorno").Value
                                                                     Catch exc As Exception
                                                                         oggetto.GiornoRilevazione = 1
                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Data & "->" & My.Resources.Giorno & ": (" & exc.Message & ")"
@@ -427,7 +427,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Ora
                                                                     Try
-                                                                        oggetto.OraRilevazione = Nodo.Item("Data").Attributes.Item("Ora").Value
+                                                                        oggetto.OraRilevazione = Nodo.Item("Data").Attributes("Ora").Value
                                                                     Catch exc As Exception
                                                                         oggetto.OraRilevazione = Now
                                                                         RigaLogCorrente = NomeFileCorrente & "->" & My.Resources.Data & "->" & My.Resources.Ora & ": (" & exc.Message & ")"
@@ -534,8 +534,8 @@ Partial Public Class Metodi
                                                                                 ' to the outer Catch, which ends the whole run,
                                                                                 ' including the remaining files and shares, and
                                                                                 ' hands this file to SpostaFileIlleggibile.
-                                                                                NomeInterfaccia = NodoScheda.Attributes.Item("Description").Value
-                                                                                IndirizzoMAC = NodoScheda.Attributes.Item("MACAddress").Value
+                                                                                NomeInterfaccia = NodoScheda.Attributes("Description").Value
+                                                                                IndirizzoMAC = NodoScheda.Attributes("MACAddress").Value
                                                                                 ' The machine MAC is the first non-blank MAC among
                                                                                 ' the cards, in file order.
                                                                                 If Trim(oggetto.IndirizzoMAC) = "" Then oggetto.IndirizzoMAC = IndirizzoMAC
@@ -832,7 +832,7 @@ Partial Public Class Metodi
                                                                     'Inserisco nodo WMI_Win32_ComputerSystemProduct
                                                                     'Inserisco UUID
                                                                     Try
-                                                                        oggetto.UUID = New Guid(Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes.Item("UUID").Value)
+                                                                        oggetto.UUID = New Guid(Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes("UUID").Value)
                                                                     Catch exc As Exception
                                                                         oggetto.UUID = New Guid("00000000-0000-0000-0000-000000000000")
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->UUID: (" & exc.Message & ")"
@@ -840,7 +840,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Inserisco Vendor
                                                                     Try
-                                                                        oggetto.DescrizioneProduttore = Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes.Item("Vendor").Value
+                                                                        oggetto.DescrizioneProduttore = Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes("Vendor").Value
                                                                     Catch exc As Exception
                                                                         oggetto.DescrizioneProduttore = ""
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->Vendor: (" & exc.Message & ")"
@@ -848,7 +848,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Inserisco Name
                                                                     Try
-                                                                        oggetto.DescrizioneModello = Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes.Item("Name").Value
+                                                                        oggetto.DescrizioneModello = Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes("Name").Value
                                                                     Catch exc As Exception
                                                                         oggetto.DescrizioneModello = ""
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->Name: (" & exc.Message & ")"
@@ -856,7 +856,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Inserisco Serial Number
                                                                     Try
-                                                                        oggetto.SerialNumber = Nodo.Item("WMI_Win32_SystemEnclosure").Attributes.Item("SerialNumber").Value
+                                                                        oggetto.SerialNumber = Nodo.Item("WMI_Win32_SystemEnclosure").Attributes("SerialNumber").Value
                                                                     Catch exc As Exception
                                                                         oggetto.SerialNumber = ""
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->SerialNumber: (" & exc.Message & ")"
@@ -864,7 +864,7 @@ Partial Public Class Metodi
                                                                     End Try
                                                                     'Inserisco Asset Tag
                                                                     Try
-                                                                        oggetto.Matricola = Nodo.Item("WMI_Win32_SystemEnclosure").Attributes.Item("SMBIOSAssetTag").Value
+                                                                        oggetto.Matricola = Nodo.Item("WMI_Win32_SystemEnclosure").Attributes("SMBIOSAssetTag").Value
                                                                     Catch exc As Exception
                                                                         oggetto.Matricola = ""
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->AssetTag: (" & exc.Message & ")"
@@ -890,7 +890,7 @@ Partial Public Class Metodi
                                                                                 profilo = New OggettoHardwareProfiloLocale()
                                                                                 'Inserisco il nome profilo
                                                                                 Try
-                                                                                    profilo.NomeProfilo = Nodo1.Attributes.Item("NomeProfilo").Value
+                                                                                    profilo.NomeProfilo = Nodo1.Attributes("NomeProfilo").Value
                                                                                 Catch exc As Exception
                                                                                     profilo.NomeProfilo = ""
                                                                                 End Try
@@ -924,55 +924,55 @@ Partial Public Class Metodi
                                                                                 discoFisico = New OggettoHardwareDiscoFisico()
                                                                                 'Inserisco il deviceid di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.DeviceID = Nodo1.Attributes.Item("DeviceID").Value
+                                                                                    discoFisico.DeviceID = Nodo1.Attributes("DeviceID").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.DeviceID = ""
                                                                                 End Try
                                                                                 'Inserisco il caption di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.Caption = Nodo1.Attributes.Item("Caption").Value
+                                                                                    discoFisico.Caption = Nodo1.Attributes("Caption").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.Caption = ""
                                                                                 End Try
                                                                                 'Inserisco l'interfacciatype di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.InterfaceType = Nodo1.Attributes.Item("InterfaceType").Value
+                                                                                    discoFisico.InterfaceType = Nodo1.Attributes("InterfaceType").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.InterfaceType = ""
                                                                                 End Try
                                                                                 'Inserisco il mediatype di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.MediaType = Nodo1.Attributes.Item("MediaType").Value
+                                                                                    discoFisico.MediaType = Nodo1.Attributes("MediaType").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.MediaType = ""
                                                                                 End Try
                                                                                 'Inserisco la firmwarerevision di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.FirmwareRevision = Nodo1.Attributes.Item("FirmwareRevision").Value
+                                                                                    discoFisico.FirmwareRevision = Nodo1.Attributes("FirmwareRevision").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.FirmwareRevision = ""
                                                                                 End Try
                                                                                 'Inserisco il produttore di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.Manufacturer = Nodo1.Attributes.Item("Manufacturer").Value
+                                                                                    discoFisico.Manufacturer = Nodo1.Attributes("Manufacturer").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.Manufacturer = ""
                                                                                 End Try
                                                                                 'Inserisco il modello di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.Model = Nodo1.Attributes.Item("Model").Value
+                                                                                    discoFisico.Model = Nodo1.Attributes("Model").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.Model = ""
                                                                                 End Try
                                                                                 'Inserisco il serialnumber di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.SerialNumber = Nodo1.Attributes.Item("SerialNumber").Value
+                                                                                    discoFisico.SerialNumber = Nodo1.Attributes("SerialNumber").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.SerialNumber = ""
                                                                                 End Try
                                                                                 'Inserisco la size di un disco fisico
                                                                                 Try
-                                                                                    discoFisico.Size = Nodo1.Attributes.Item("Size").Value
+                                                                                    discoFisico.Size = Nodo1.Attributes("Size").Value
                                                                                 Catch exc As Exception
                                                                                     discoFisico.Size = 0
                                                                                 End Try
@@ -1006,49 +1006,49 @@ Partial Public Class Metodi
                                                                                 discoLogico = New OggettoHardwareDiscoLogico()
                                                                                 'Inserisco il deviceid di un disco logico
                                                                                 Try
-                                                                                    discoLogico.DeviceID = Nodo1.Attributes.Item("DeviceID").Value
+                                                                                    discoLogico.DeviceID = Nodo1.Attributes("DeviceID").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.DeviceID = ""
                                                                                 End Try
                                                                                 'Inserisco la descrizione di un disco logico
                                                                                 Try
-                                                                                    discoLogico.Description = Nodo1.Attributes.Item("Description").Value
+                                                                                    discoLogico.Description = Nodo1.Attributes("Description").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.Description = ""
                                                                                 End Try
                                                                                 'Inserisco il filesystem di un disco logico
                                                                                 Try
-                                                                                    discoLogico.FileSystem = Nodo1.Attributes.Item("FileSystem").Value
+                                                                                    discoLogico.FileSystem = Nodo1.Attributes("FileSystem").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.FileSystem = ""
                                                                                 End Try
                                                                                 'Inserisco la size di un disco logico
                                                                                 Try
-                                                                                    discoLogico.Size = Nodo1.Attributes.Item("Size").Value
+                                                                                    discoLogico.Size = Nodo1.Attributes("Size").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.Size = 0
                                                                                 End Try
                                                                                 'Inserisco il freespace di un disco logico
                                                                                 Try
-                                                                                    discoLogico.FreeSpace = Nodo1.Attributes.Item("FreeSpace").Value
+                                                                                    discoLogico.FreeSpace = Nodo1.Attributes("FreeSpace").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.FreeSpace = 0
                                                                                 End Try
                                                                                 'Inserisco il providername di un disco logico
                                                                                 Try
-                                                                                    discoLogico.ProviderName = Nodo1.Attributes.Item("ProviderName").Value
+                                                                                    discoLogico.ProviderName = Nodo1.Attributes("ProviderName").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.ProviderName = ""
                                                                                 End Try
                                                                                 'Inserisco il volumeserialnumber di un disco logico
                                                                                 Try
-                                                                                    discoLogico.VolumeSerialNumber = Nodo1.Attributes.Item("VolumeSerialNumber").Value
+                                                                                    discoLogico.VolumeSerialNumber = Nodo1.Attributes("VolumeSerialNumber").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.VolumeSerialNumber = ""
                                                                                 End Try
                                                                                 'Inserisco il volumename di un disco logico
                                                                                 Try
-                                                                                    discoLogico.VolumeName = Nodo1.Attributes.Item("VolumeName").Value
+                                                                                    discoLogico.VolumeName = Nodo1.Attributes("VolumeName").Value
                                                                                 Catch exc As Exception
                                                                                     discoLogico.VolumeName = ""
                                                                                 End Try
@@ -1083,25 +1083,25 @@ Partial Public Class Metodi
                                                                                 servizio = New OggettoHardwareServizioDemone()
                                                                                 'Inserisco il servicename del servizio
                                                                                 Try
-                                                                                    servizio.ServiceName = Trim(Nodo1.Attributes.Item("Name").Value)
+                                                                                    servizio.ServiceName = Trim(Nodo1.Attributes("Name").Value)
                                                                                 Catch exc As Exception
                                                                                     servizio.ServiceName = ""
                                                                                 End Try
                                                                                 'Inserisco il displayname del servizio
                                                                                 Try
-                                                                                    servizio.DisplayName = Trim(Nodo1.Attributes.Item("DisplayName").Value)
+                                                                                    servizio.DisplayName = Trim(Nodo1.Attributes("DisplayName").Value)
                                                                                 Catch exc As Exception
                                                                                     servizio.DisplayName = ""
                                                                                 End Try
                                                                                 'Inserisco la starttype del servizio
                                                                                 Try
-                                                                                    servizio.StartMode = Trim(Nodo1.Attributes.Item("StartMode").Value)
+                                                                                    servizio.StartMode = Trim(Nodo1.Attributes("StartMode").Value)
                                                                                 Catch exc As Exception
                                                                                     servizio.StartMode = ""
                                                                                 End Try
                                                                                 'Inserisco la startname del servizio
                                                                                 Try
-                                                                                    servizio.StartName = Trim(Nodo1.Attributes.Item("StartName").Value)
+                                                                                    servizio.StartName = Trim(Nodo1.Attributes("StartName").Value)
                                                                                 Catch exc As Exception
                                                                                     servizio.StartName = ""
                                                                                 End Try
@@ -1135,7 +1135,7 @@ Partial Public Class Metodi
                                                                                     ' SoftwareProvider and the element text are
                                                                                     ' non-blank. The optional attributes are read only
                                                                                     ' for kept entries.
-                                                                                    applicazione.SoftwareProvider = Trim(Nodo1.Attributes.Item("SoftwareProvider").Value)
+                                                                                    applicazione.SoftwareProvider = Trim(Nodo1.Attributes("SoftwareProvider").Value)
                                                                                 Catch exc As Exception
                                                                                     applicazione.SoftwareProvider = ""
                                                                                 End Try
@@ -1150,7 +1150,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sull'aggiornamento
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("Aggiornamento").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("Aggiornamento").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1170,7 +1170,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sul componente di sistema
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("SystemComponent").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("SystemComponent").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1186,7 +1186,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sulla displayversion
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("DisplayVersion").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("DisplayVersion").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1198,7 +1198,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sul publisher
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("Publisher").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("Publisher").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1210,7 +1210,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sull'installdate
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("InstallDate").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("InstallDate").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1224,7 +1224,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sul versionmajor
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("VersionMajor").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("VersionMajor").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1239,7 +1239,7 @@ Partial Public Class Metodi
                                                                                     'Verifico se abbiamo l'informazione sul versionminor
                                                                                     SwErroreAttributoOpzionale = False
                                                                                     Try
-                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes.Item("VersionMinor").Value)
+                                                                                        StringaAttributoOpzionale = Trim(Nodo1.Attributes("VersionMinor").Value)
                                                                                     Catch exc As Exception
                                                                                         SwErroreAttributoOpzionale = True
                                                                                     End Try
@@ -1301,7 +1301,7 @@ Partial Public Class Metodi
                                                                                 moduloHardware = New OggettoHardwareComponenteHardware()
                                                                                 'Inserisco tipo.
                                                                                 Try
-                                                                                    moduloHardware.DriverClass = Nodo1.Attributes.Item("DriverClass").Value
+                                                                                    moduloHardware.DriverClass = Nodo1.Attributes("DriverClass").Value
                                                                                 Catch exc As Exception
                                                                                     moduloHardware.DriverClass = ""
                                                                                 End Try
