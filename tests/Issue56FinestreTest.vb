@@ -3,7 +3,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' 004 LanleRix, issue 56: Mostra elementi of the operating system lists with no row selected, the
-''' transfer reason given to its dialog, and the console update whose download fails.
+''' transfer reason given to its dialog, the console update whose download fails, and the mail body of the
+''' template dialogs.
 ''' </summary>
 Public Class Issue56FinestreTest
 
@@ -57,6 +58,16 @@ Public Class Issue56FinestreTest
             Registro.SetValue(Nothing, Prima)
             IO.File.Delete(File)
         End Try
+    End Sub
+
+    ' The mail body control of the template dialogs loads a subject and body, through the token class it
+    ' now creates, instead of failing on a token class that was never made.
+    <Xunit.Fact>
+    Public Sub CorpoMailCaricaOggettoETesto()
+        Using Corpo As New LanleRix.Forms.MailForm350CorpoMail
+            Corpo.CaricaDatiIniziali(CType(0, LanleRix.StoredProcedures.MailTipoEvento), CType(0, LanleRix.StoredProcedures.TipoOggettoChiamata), CType(0, LanleRix.StoredProcedures.MailTipoInvio), "", "", "", "Oggetto", "Testo", False, False)
+            Xunit.Assert.Equal("Oggetto", Corpo.Controls.Find("TextBoxOggettoMessaggio", True)(0).Text)
+        End Using
     End Sub
 
 End Class

@@ -9,7 +9,7 @@ Partial Public Class MailForm350CorpoMail
     Dim TipoOggettoCorrente_internal As TipoOggettoChiamata
     Dim TipoInvioCorrente_internal As MailTipoInvio
     Dim SwControlloInCaricamento_internal As Boolean
-    Dim LogiXSP_MailTokenP35_Globalizzati_internal As MailToken35_Globalizzati
+    Dim LogiXSP_MailTokenP35_Globalizzati_internal As New MailToken35_Globalizzati
 
     Public Sub CaricaDatiIniziali(TipoEvento As MailTipoEvento, TipoOggetto As TipoOggettoChiamata, TipoInvio As MailTipoInvio, IndirizzoTO As String, IndirizzoCC As String, IndirizzoCCN As String, OggettoMessaggio As String, CorpoMessaggio As String, InviaComeHTML As Boolean, SwControlloReadonly As Boolean)
 
