@@ -2541,13 +2541,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             .Read()
                             ' The same Trim as in the main loop, so lookup text and query text are
                             ' formatted alike.
-                            Try
-                                DescrizioneLetta = Trim(.GetString(0))
-                            Catch excp As Exception
-                                .Close()
-                                cnn.Close()
-                                Throw
-                            End Try
+                            DescrizioneLetta = DescrizioneRigaLetta(sdr, cnn)
                         Else
                             ' No match falls back to the id's text, so the cell still shows which
                             ' cost centre was referenced.
@@ -2564,6 +2558,21 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
             Return DescrizioneLetta
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' The trimmed description of the row the reader stands on, for the three cost-centre lookups.
+    ''' A NULL description throws: the reader and the connection are closed first, and the error
+    ''' goes up to the load loop.
+    ''' </summary>
+    Private Function DescrizioneRigaLetta(ByVal sdr As SqlDataReader, ByVal cnn As SqlConnection) As String
+        Try
+            Return Trim(sdr.GetString(0))
+        Catch excp As Exception
+            sdr.Close()
+            cnn.Close()
+            Throw
+        End Try
     End Function
 
     ''' <summary>
@@ -2629,13 +2638,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                             .Read()
                             ' The first row returned is used. A NULL description here throws from
                             ' GetString and stops the load loop.
-                            Try
-                                DescrizioneLetta = Trim(.GetString(0))
-                            Catch excp As Exception
-                                .Close()
-                                cnn.Close()
-                                Throw
-                            End Try
+                            DescrizioneLetta = DescrizioneRigaLetta(sdr, cnn)
                         Else
                             ' No match returns the sub id's text.
                             DescrizioneLetta = SIDCentroSubCosto.ToString
@@ -2715,13 +2718,7 @@ Public Class FormElencoEsportaOrganizzazioneEreditato302
                         If .HasRows = True Then
                             '   riempio la variabile stringa con il primo campo del record/i letto/i
                             .Read()
-                            Try
-                                DescrizioneLetta = Trim(.GetString(0))
-                            Catch excp As Exception
-                                .Close()
-                                cnn.Close()
-                                Throw
-                            End Try
+                            DescrizioneLetta = DescrizioneRigaLetta(sdr, cnn)
                         Else
                             ' No match returns the third-level id's text.
                             DescrizioneLetta = SIDCentroSubSubCosto.ToString
