@@ -204,12 +204,13 @@ Partial Public Class ApriChiamata250
                         If (AnnoRiferimentoCorrente < DatePart(DateInterval.Year, Date.Today)) And ModificaAnnoRiferimentoAutomaticamente = False Then
                             MsgBox(My.Resources.Attenzione_l_anno_di_riferimento_per_le_chiamate_di_assistenza_di_questa_organizzazione_è_ancora_il & " " & CStr(AnnoRiferimentoCorrente) & ". " & My.Resources.Si_consiglia_di_modificare_questo_valore_prima_di_proseguire, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
-                        .Close()
                     End If
+                    .Close()
                 End With
             End If
 
             'Passo 1 : Lettura degli attributi dell'hardware
+            ErroreRilevatoFacoltativo = False
             Query = "Select DescrizioneHardware, SIDPostazione, NomeNetBIOS, DataDecorrenzaGaranzia,"
             Query = Query & " DurataGaranziaMesi, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware,"
             Query = Query & " SIDContratto, SIDPriorità, SIDCopertura, SIDGruppoSupporto"
@@ -267,8 +268,8 @@ Partial Public Class ApriChiamata250
                         If DataScadenzaGaranzia > Date.Today And SwAvvisaSeOggettoInGaranzia = True Then
                             MsgBox(My.Resources.Oggetto_hardware_in_garanzia_fino_a & " " & Format$(DataScadenzaGaranzia, FormatoDataLunga), MsgBoxStyle.Information, My.Resources.Attenzione)
                         End If
-                        .Close()
                     End If
+                    .Close()
                 End With
             End If
 
@@ -304,13 +305,13 @@ Partial Public Class ApriChiamata250
                         SIDRoom = .GetGuid(5)
                         Telefono = Trim(.GetString(6))
                         EMail = Trim(.GetString(7))
-                        .Close()
 
                         'settaggio automatico delle informazioni di riferimento del contatto
                         TextBoxNomeContatto.Text = DescrizionePostazione
                         TextBoxTelefonoContatto.Text = Telefono
                         TextBoxEMailContatto.Text = EMail
                     End If
+                    .Close()
                 End With
             Else
                 'Se si è venute a creare condizioni in cui la postazione non è accessibile in lettura, significa
@@ -480,6 +481,7 @@ Partial Public Class ApriChiamata250
 
                 Connessione.Close()
             Else 'SE LA POSTAZIONE E' VIETATA
+                Connessione.Close()
                 'Se accesso vietato, la descrizione viene sostituita dalla dicitura NON_RECUPERABILE
                 DescrizioneArea = My.Resources.non_recuperabile
                 DescrizioneSito = My.Resources.non_recuperabile
@@ -906,6 +908,7 @@ Partial Public Class ApriChiamata250
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
             Query = Query & "   and SIDFlag1 <> '" & GUID_SISTEMA.ToString & "'"
             Query = Query & " order by DescrizioneFlag1"
+            ErroreRilevatoFacoltativo = False
             Dim ComandoTipiFlag1 As New sqlClient.sqlCommand(Query, Connessione)
             Dim MieInfoTipiFlag1 As sqlClient.sqlDataReader
             Try
@@ -954,6 +957,7 @@ Partial Public Class ApriChiamata250
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
             Query = Query & "   and SIDFlag2 <> '" & GUID_SISTEMA.ToString & "'"
             Query = Query & " order by DescrizioneFlag2"
+            ErroreRilevatoFacoltativo = False
             Dim ComandoTipiFlag2 As New sqlClient.sqlCommand(Query, Connessione)
             Dim MieInfoTipiFlag2 As sqlClient.sqlDataReader
             Try
@@ -1003,6 +1007,7 @@ Partial Public Class ApriChiamata250
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
             Query = Query & "   and SIDFlag3 <> '" & GUID_SISTEMA.ToString & "'"
             Query = Query & " order by DescrizioneFlag3"
+            ErroreRilevatoFacoltativo = False
             Dim ComandoTipiFlag3 As New sqlClient.sqlCommand(Query, Connessione)
             Dim MieInfoTipiFlag3 As sqlClient.sqlDataReader
             Try
@@ -1242,6 +1247,7 @@ Partial Public Class ApriChiamata250
                             MinutiResponse = MinutiResponseLetto
                             MinutiFix = MinutiFixLetto
                         End If
+                        IndiceRiga = IndiceRiga + 1
                     End If
                     .Close()
                 End With
@@ -1263,7 +1269,6 @@ Partial Public Class ApriChiamata250
 
 
             If ErroreRilevatoFacoltativo = False Then
-                IndiceRiga = IndiceRiga + 1
                 'Tutte le priorità
                 Query = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
                 Query = Query & " from ContrattiTipiPriorità"
@@ -1358,6 +1363,7 @@ Partial Public Class ApriChiamata250
                         If SIDCoperturaLetta = SIDCopertura Then
                             Seleziona = IndiceRiga
                         End If
+                        IndiceRiga = IndiceRiga + 1
                     End If
                     .Close()
                 End With
@@ -1373,7 +1379,6 @@ Partial Public Class ApriChiamata250
             End If
 
             If ErroreRilevatoFacoltativo = False Then
-                IndiceRiga = IndiceRiga + 1
                 'Tutte le coperture
                 Query = "Select SIDCopertura, DescrizioneCopertura"
                 Query = Query & " from ContrattiTipiCopertura"
@@ -1711,7 +1716,7 @@ Partial Public Class ApriChiamata250
                     Dim IconaVietata As New ImageControls.ImageControlItem
                     IconaVietata.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA_VIETATA)
                     SIDPriorità = GUID_NULLO
-                    IconaVietata.Text = SIDPriorità.ToString
+                    IconaVietata.Text = My.Resources.ACCESSO_NEGATO
                     IconaVietata.Tag = SIDPriorità
                     ImageComboTipiPriorità.AddItem(IconaVietata)
                     ImageComboTipiPriorità.Enabled = False
@@ -1902,6 +1907,9 @@ Partial Public Class ApriChiamata250
                             ' Call counts are read only when the second connection opened.
                             If ErroreOperazione = False Then
 
+                                ErroreLetturaChiamate = False
+                                ChiamateAperte = 0
+                                ChiamateSospese = 0
                                 'Compongo la query di ricerca con la quale verifico il numero di chiamate aperte dall'operatore
                                 Query2 = "Select count(*) as ChiamateAssegnateAperte"
                                 Query2 = Query2 & " from StoricoChiamate"
@@ -1932,6 +1940,7 @@ Partial Public Class ApriChiamata250
                                     End With
                                 End If
 
+                                ErroreLetturaChiamate = False
                                 'Compongo la query di ricerca con la quale verifico il numero di chiamate sospese dall'operatore
                                 Query2 = "Select count(*) as ChiamateAssegnateSospese"
                                 Query2 = Query2 & " from StoricoChiamate"
@@ -2087,7 +2096,9 @@ Partial Public Class ApriChiamata250
             End Try
             If ErroreRilevatoFacoltativo = False Then
                 'Azzero il controbox reimpostando l'immagine originale
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With Riga
                     If .HasRows = True Then
@@ -2133,7 +2144,9 @@ Partial Public Class ApriChiamata250
                 ' A denied read also locks the coverage choice, so the operator cannot pick a
                 ' coverage whose periods cannot be shown.
                 ImageComboTipiCopertura.Enabled = False
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascostoVietato.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
             End If
 
             'Chiudo la connessione
@@ -2364,7 +2377,9 @@ Partial Public Class ApriChiamata250
                     IconaVietata.Text = My.Resources.ACCESSO_NEGATO
                     IconaVietata.Tag = SIDContratto
                     ImageComboContratti.AddItem(IconaVietata)
-                    ImageComboContratti.SelectedIndex = 0
+                    FinestraInCaricamento = True
+                    ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+                    FinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
 
                     'Poichè non ho potuto cambiare contratto, non posso cambiare priorità. Reimposto
