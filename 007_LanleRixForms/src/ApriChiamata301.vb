@@ -264,14 +264,15 @@ Partial Public Class ApriChiamata301
             MsgBox(My.Resources.Attenzione_l_anno_di_riferimento_per_le_chiamate_di_assistenza_di_questa_organizzazione_è_ancora_il & " " & AnnoRiferimentoCorrente & ". " & My.Resources.Si_consiglia_di_modificare_questo_valore_prima_di_proseguire, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
           End If
 
-          .Close()
         End If
+        .Close()
       End With
     End If
 
     ' --------------------------------
     ' Punto 2: Descrizione Hardware + Postazione Hardware
     ' --------------------------------
+    OperazioneNonRiuscita = False
     Sql = "Select DescrizioneHardware, SIDPostazione, NomeNetBIOS, DataDecorrenzaGaranzia,"
     Sql = Sql & " DurataGaranziaMesi, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware,"
     Sql = Sql & " SIDContratto, SIDPriorità, SIDCopertura, SIDGruppoSupporto"
@@ -332,8 +333,8 @@ Partial Public Class ApriChiamata301
             MsgBox(My.Resources.Oggetto_hardware_in_garanzia_fino_a & " " & Format(DataGaranzia, FormatoDataOraLunga), MsgBoxStyle.Information, My.Resources.Attenzione)
           End If
 
-          .Close()
         End If
+        .Close()
       End With
     End If
 
@@ -423,6 +424,7 @@ Partial Public Class ApriChiamata301
           ' which empties the phone box and unlocks it for typing.
           ComboBoxTelefonoContatto.SelectedIndex = 0
         End If
+        .Close()
       End With
     Else
       ' Blocco qua la possibilità di apertura della scheda
@@ -437,7 +439,7 @@ Partial Public Class ApriChiamata301
       SIDRoom = GUID_NULLO
       TextBoxNomeContatto.Text = ""
       TextBoxTelefonoContatto.Text = ""
-      ComboBoxTelefonoContatto.SelectedIndex = 1
+      ComboBoxTelefonoContatto.SelectedIndex = -1
       TextBoxEMailContatto.Text = ""
     End If
 
@@ -468,8 +470,8 @@ Partial Public Class ApriChiamata301
             .Read()
 
             DescrizioneArea = Trim(.GetString(0))
-            .Close()
           End If
+          .Close()
         End With
       Else
         ' A level that cannot be read is marked as denied. The tree shows it in red with the
@@ -505,8 +507,8 @@ Partial Public Class ApriChiamata301
             .Read()
 
             DescrizioneSito = Trim(.GetString(0))
-            .Close()
           End If
+          .Close()
         End With
       Else
         SwAccessoNegatoSito = True
@@ -539,8 +541,8 @@ Partial Public Class ApriChiamata301
             .Read()
 
             DescrizioneBuilding = Trim(.GetString(0))
-            .Close()
           End If
+          .Close()
         End With
       Else
         SwAccessoNegatoBuilding = True
@@ -574,8 +576,8 @@ Partial Public Class ApriChiamata301
             .Read()
 
             DescrizionePiano = Trim(.GetString(0))
-            .Close()
           End If
+          .Close()
         End With
       Else
         SwAccessoNegatoPiano = True
@@ -610,8 +612,8 @@ Partial Public Class ApriChiamata301
             .Read()
 
             DescrizioneRoom = Trim(.GetString(0))
-            .Close()
           End If
+          .Close()
         End With
       Else
         SwAccessoNegatoRoom = True
@@ -626,6 +628,7 @@ Partial Public Class ApriChiamata301
       DescrizioneBuilding = My.Resources.non_recuperabile
       DescrizionePiano = My.Resources.non_recuperabile
       DescrizioneRoom = My.Resources.non_recuperabile
+      Connessione.Close()
     End If
 
     ' --------------------------------
@@ -1050,6 +1053,7 @@ Partial Public Class ApriChiamata301
     ImageControlItem.Tag = GUID_SISTEMA
     ImageComboTipiFlag1.AddItem(ImageControlItem)
 
+    OperazioneNonRiuscita = False
     Sql = "Select SIDFlag1, DescrizioneFlag1"
     Sql = Sql & " from TipiFlag1"
     Sql = Sql & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1110,6 +1114,7 @@ Partial Public Class ApriChiamata301
     ImageControlItem.Tag = GUID_SISTEMA
     ImageComboTipiFlag2.AddItem(ImageControlItem)
 
+    OperazioneNonRiuscita = False
     Sql = "Select SIDFlag2, DescrizioneFlag2"
     Sql = Sql & " from TipiFlag2"
     Sql = Sql & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1167,6 +1172,7 @@ Partial Public Class ApriChiamata301
     ImageControlItem.Tag = GUID_SISTEMA
     ImageComboTipiFlag3.AddItem(ImageControlItem)
 
+    OperazioneNonRiuscita = False
     Sql = "Select SIDFlag3, DescrizioneFlag3"
     Sql = Sql & " from TipiFlag3"
     Sql = Sql & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -2225,6 +2231,10 @@ Partial Public Class ApriChiamata301
 
               DescrizioneOperatore = Trim(.GetString(2))
 
+              OperazioneOperatoriNonRiuscita = False
+              ChiamateAperte = 0
+              ChiamateSospese = 0
+
               If Not ConnessioneOperatoriNonRiuscita Then
 
                 ' PARTE DI CALCOLO PER IL CONTEGGIO DELLE CHIAMATE ASSEGNATE AD OGNI OPERATORE
@@ -2264,6 +2274,7 @@ Partial Public Class ApriChiamata301
                 End If
 
                 ' PARTE DI CALCOLO PER IL CONTEGGIO DELLE CHIAMATE SOSPESE
+                OperazioneOperatoriNonRiuscita = False
                 SqlOperatori = "Select count(*) as ChiamateAssegnateSospese"
                 SqlOperatori = SqlOperatori & " from StoricoChiamate"
                 SqlOperatori = SqlOperatori & " where suser_sname(SIDOperatoreAssegnato) = @LoginOperatore"
@@ -2449,7 +2460,9 @@ Partial Public Class ApriChiamata301
       If OperazioneNonRiuscita = False Then
 
         ' Modificando l'offset iniziale si cambia l'immagine-base che verrà disegnata
+        Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
         PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+        If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
         ' Every redraw starts from a fresh clone of the hidden blank calendar, so bars from a
         ' previous coverage never remain. The two hidden template images are never drawn on.
@@ -2791,6 +2804,8 @@ Partial Public Class ApriChiamata301
           LabelTipoContratto.ForeColor = Color.Red
 
           ' Per riportare questo ComboBox nella condizione in cui era entrato, mostro il logo seguito da questa negazione di accesso
+          FinestraInCaricamento = True
+          ImageComboContratti.Clear()
           ImageControlItem = New LanleRix.ImageControls.ImageControlItem
           ImageControlItem.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_CONTRATTO_VIETATO)
           ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
@@ -2799,6 +2814,7 @@ Partial Public Class ApriChiamata301
 
           ' Nella prossima istruzione evito di raddoppiare il messaggio che appare, il ComboBox ha un solo elemento, che è errato
           ImageComboContratti.SelectedIndex = 0
+          FinestraInCaricamento = False
           ImageComboContratti.Enabled = False
 
           ' Mostra l'Icona ACCESSO_NEGATO più la livello di priorità "nullo"
