@@ -217,8 +217,8 @@ Partial Public Class ApriChiamata302
                         If AnnoRiferimentoCorrente < DatePart(DateInterval.Year, Date.Today) And Not ModificaAnnoRiferimentoAutomaticamente Then
                             MsgBox(My.Resources.Attenzione_l_anno_di_riferimento_per_le_chiamate_di_assistenza_di_questa_organizzazione_è_ancora_il & " " & AnnoRiferimentoCorrente & ". " & My.Resources.Si_consiglia_di_modificare_questo_valore_prima_di_proseguire, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
-                        .Close()
                     End If
+                    .Close()
                 End With
             End If
 
@@ -362,7 +362,9 @@ Partial Public Class ApriChiamata302
                 SIDRoom = GUID_NULLO
                 TextBoxNomeContatto.Text = ""
                 TextBoxTelefonoContatto.Text = ""
-                ComboBoxTelefonoContatto.SelectedIndex = 1
+                ComboBoxTelefonoContatto.Items.Clear()
+                ComboBoxTelefonoContatto.Items.Add(My.Resources.Nuovo_numero)
+                ComboBoxTelefonoContatto.SelectedIndex = 0
                 TextBoxEMailContatto.Text = ""
             End If
 
@@ -514,6 +516,7 @@ Partial Public Class ApriChiamata302
                 DescrizioneBuilding = My.Resources.non_recuperabile
                 DescrizionePiano = My.Resources.non_recuperabile
                 DescrizioneRoom = My.Resources.non_recuperabile
+                Connessione.Close()
             End If
 
             'Caricamento degli elementi fisici nel TreeView
@@ -1669,9 +1672,13 @@ Partial Public Class ApriChiamata302
                     NuovoItem = New LanleRix.ImageControls.ImageControlItem
                     NuovoItem.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PRIORITA_VIETATA)
                     SIDPriorità = GUID_NULLO
-                    NuovoItem.Text = SIDPriorità.ToString
+                    NuovoItem.Text = My.Resources.ACCESSO_NEGATO
                     NuovoItem.Tag = SIDPriorità
+                    ImageComboTipiPriorità.Clear()
                     ImageComboTipiPriorità.AddItem(NuovoItem)
+                    FinestraInCaricamento = True
+                    ImageComboTipiPriorità.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboTipiPriorità.Enabled = False
                     MinutiResponse = 0
                     MinutiFix = 0
@@ -1835,7 +1842,10 @@ Partial Public Class ApriChiamata302
 
 
                             ' Recupero delle chiamate aperte dall'operatore
+                            ChiamateAssegnateAperte = 0
+                            ChiamateAssegnateSospese = 0
                             If Not ErroreFataleChiamate Then
+                                ErroreQueryChiamate = False
                                 QueryChiamate = "Select count(*) as ChiamateAssegnateAperte"
                                 QueryChiamate &= " from StoricoChiamate"
                                 ' Calls are matched to the operator by login name, through the
@@ -1865,6 +1875,7 @@ Partial Public Class ApriChiamata302
                                 End If
 
                                 ' Recupero delle chiamate sospese dall'operatore
+                                ErroreQueryChiamate = False
                                 QueryChiamate = "Select count(*) as ChiamateAssegnateSospese"
                                 QueryChiamate &= " from StoricoChiamate"
                                 QueryChiamate &= " where suser_sname(SIDOperatoreAssegnato) = @LoginOperatore"
