@@ -254,8 +254,8 @@ Public Class ApriChiamataMultipla250
                         If AnnoRiferimentoCorrente < DatePart(DateInterval.Year, Date.Today) And Not ModificaAnnoRiferimentoAutomaticamente Then
                             MsgBox(My.Resources.Attenzione_l_anno_di_riferimento_per_le_chiamate_di_assistenza_di_questa_organizzazione_è_ancora_il & " " & AnnoRiferimentoCorrente & ". " & My.Resources.Si_consiglia_di_modificare_questo_valore_prima_di_proseguire, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
-                        .Close()
                     End If
+                    .Close()
                 End With
             End If
 
@@ -292,6 +292,7 @@ Public Class ApriChiamataMultipla250
                 NodoOrganizzazione.Nodes.Add(NodoOggetto)
                 NodoOrganizzazione.Expand()
             Next
+            cn.Close()
         End If
 
     End Sub
@@ -761,7 +762,7 @@ Public Class ApriChiamataMultipla250
                     With dr
                         If .HasRows() Then
                             Do While .Read()
-                                SIDContratto = .GetGuid(0)
+                                Dim SIDContrattoLetto As Guid = .GetGuid(0)
                                 DescrizioneContratto = .GetString(1).Trim
                                 TipoContratto = .GetByte(2)
                                 DataScadenzaContratto = .GetDateTime(3)
@@ -770,7 +771,7 @@ Public Class ApriChiamataMultipla250
                                 Record = New LanleRix.ImageControls.ImageControlItem
                                 Record.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_CONTRATTO)
                                 Record.Text = DescrizioneContratto
-                                Record.Tag = SIDContratto
+                                Record.Tag = SIDContrattoLetto
                                 ImageComboContratti.AddItem(Record)
                                 IndiceRecord += 1
                             Loop
@@ -892,7 +893,7 @@ Public Class ApriChiamataMultipla250
                 strSQL = "Select SIDPriorità, DescrizionePriorità"
                 strSQL += " from ContrattiTipiPriorità"
                 strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                strSQL += "   and SIDContratto = '" & SIDContratto.ToString & "'"
+                strSQL += "   and SIDContratto = '" & GUID_SISTEMA.ToString & "'"
                 strSQL += "   and SIDPriorità <> '" & GUID_SISTEMA.ToString & "'"
                 strSQL += " order by DescrizionePriorità"
                 cm = New SqlCommand(strSQL, cn)
@@ -906,12 +907,12 @@ Public Class ApriChiamataMultipla250
                     With dr
                         If .HasRows() Then
                             Do While .Read()
-                                SIDPriorità = .GetGuid(0)
+                                Dim SIDPrioritàLetta As Guid = .GetGuid(0)
                                 DescrizionePriorità = .GetString(1).Trim
                                 Record = New LanleRix.ImageControls.ImageControlItem
                                 Record.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA)
                                 Record.Text = DescrizionePriorità
-                                Record.Tag = SIDPriorità
+                                Record.Tag = SIDPrioritàLetta
                                 ImageComboTipiPriorità.AddItem(Record)
                                 IndicePriorità += 1
                             Loop
@@ -1005,12 +1006,12 @@ Public Class ApriChiamataMultipla250
                     With dr
                         If .HasRows() Then
                             Do While .Read()
-                                SIDCopertura = .GetGuid(0)
+                                Dim SIDCoperturaLetta As Guid = .GetGuid(0)
                                 DescrizioneCopertura = .GetString(1).Trim
                                 Record = New LanleRix.ImageControls.ImageControlItem
                                 Record.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_COPERTURA)
                                 Record.Text = DescrizioneCopertura
-                                Record.Tag = SIDCopertura
+                                Record.Tag = SIDCoperturaLetta
                                 ImageComboTipiCopertura.AddItem(Record)
                                 IndiceRecord_Coperture += 1
                             Loop
@@ -1034,6 +1035,11 @@ Public Class ApriChiamataMultipla250
             ' Reset so a failed coverage read does not deny the support groups. The chart drawn
             ' next is the default coverage of the default contract.
             SwErrore = False
+
+            'Contratto, priorità e copertura iniziali
+            SIDContrattoIniziale = SIDContratto
+            SIDPrioritàIniziale = SIDPriorità
+            SIDCoperturaIniziale = SIDCopertura
 
             'Disegno del grafico della copertura
             DisegnaGrafico(SIDOrganizzazione, GUID_SISTEMA, GUID_SISTEMA)
@@ -1177,13 +1183,17 @@ Public Class ApriChiamataMultipla250
                         .Close()
                     End With
                 Else
+                    ImageComboTipiPriorità.Clear()
                     Dim Record As LanleRix.ImageControls.ImageControlItem
                     Record = New LanleRix.ImageControls.ImageControlItem
                     Record.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA_VIETATA)
                     SIDPriorità = GUID_NULLO
-                    Record.Text = SIDPriorità.ToString
+                    Record.Text = My.Resources.ACCESSO_NEGATO
                     Record.Tag = SIDPriorità
                     ImageComboTipiPriorità.AddItem(Record)
+                    SwFinestraInCaricamento = True
+                    ImageComboTipiPriorità.SelectedIndex = 0
+                    SwFinestraInCaricamento = False
                     ImageComboTipiPriorità.Enabled = False
                     MinutiResponse = 0
                     MinutiFix = 0
@@ -1382,10 +1392,11 @@ Public Class ApriChiamataMultipla250
                                 End Try
                                 DescrizioneOperatore = .GetString(2).Trim
 
-                                Dim NumeroChiamateAperteAssegnate As Long
-                                Dim NumeroChiamateSospeseAssegnate As Long
+                                Dim NumeroChiamateAperteAssegnate As Long = 0
+                                Dim NumeroChiamateSospeseAssegnate As Long = 0
                                 'Estrazione del carico di lavoro corrente assegnato all'operatore (via login)
                                 If Not SwErrore1 Then
+                                    SwErrore2 = False
                                     'Ricerca delle chiamate assegnate aperte
                                     strSQL = "Select count(*) as ChiamateAssegnateAperte"
                                     ' A call counts as open once it has an assignment date and no
@@ -1416,6 +1427,7 @@ Public Class ApriChiamataMultipla250
                                     End If
 
                                     'Ricerca delle chiamate assegnate sospese
+                                    SwErrore2 = False
                                     strSQL = "Select count(*) as ChiamateAssegnateSospese"
                                     ' Suspended means a suspension date and no closing date. Such
                                     ' a call can appear in both counts.
@@ -1966,12 +1978,15 @@ Public Class ApriChiamataMultipla250
                     LabelTipoContratto.ForeColor = Color.Red
 
                     'Aggiunta dell'unica voce ACCESSO NEGATO nell'elenco contratti
+                    ImageComboContratti.Clear()
                     Dim RecordContratto = New LanleRix.ImageControls.ImageControlItem
                     RecordContratto.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_CONTRATTO_VIETATO)
                     RecordContratto.Text = My.Resources.ACCESSO_NEGATO
                     RecordContratto.Tag = SIDContratto
                     ImageComboContratti.AddItem(RecordContratto)
+                    SwFinestraInCaricamento = True
                     ImageComboContratti.SelectedIndex = 0
+                    SwFinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
 
                     'Aggiunta dell'unica voce ACCESSO NEGATO nell'elenco delle priorità
