@@ -230,8 +230,8 @@ Public Class ApriChiamataMultipla302
                                 My.Resources.Attenzione _
                                )
                         End If
-                        .Close()
                     End If
+                    .Close()
                 End With
             End If
 
@@ -261,6 +261,8 @@ Public Class ApriChiamataMultipla302
                 NodoOrganizzazione.Nodes.Add(NodoHardware)
                 NodoOrganizzazione.Expand()
             Next
+
+            ConnessioneDB.Close()
 
         End If
 
@@ -539,6 +541,7 @@ Public Class ApriChiamataMultipla302
             ControlloImmagine.Tag = GUID_SISTEMA
             ImageComboTipiFlag1.AddItem(ControlloImmagine)
 
+            ErroreCaricamentoDatiIniziali = False
             Comandazza = "Select SIDFlag1, DescrizioneFlag1"
             Comandazza = Comandazza & " from TipiFlag1"
             Comandazza = Comandazza & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -554,9 +557,8 @@ Public Class ApriChiamataMultipla302
                 Dim MessaggioErrore As String = ExcErr.Message
             End Try
 
-            ' ErroreCaricamentoDatiIniziali is not reset between sections. If the fault types
-            ' failed, this section and the following ones up to the contracts also show
-            ' ACCESSO_NEGATO, whatever their own query returned.
+            ' ErroreCaricamentoDatiIniziali is reset at the start of each section, so a section
+            ' shows ACCESSO_NEGATO only when its own query fails.
             If Not ErroreCaricamentoDatiIniziali Then
                 With DataReader
                     If .HasRows Then
@@ -594,6 +596,7 @@ Public Class ApriChiamataMultipla302
             ControlloImmagine.Tag = GUID_SISTEMA
             ImageComboTipiFlag2.AddItem(ControlloImmagine)
 
+            ErroreCaricamentoDatiIniziali = False
             Comandazza = "Select SIDFlag2, DescrizioneFlag2"
             Comandazza = Comandazza & " from TipiFlag2"
             Comandazza = Comandazza & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -644,6 +647,7 @@ Public Class ApriChiamataMultipla302
             ControlloImmagine.Tag = GUID_SISTEMA
             ImageComboTipiFlag3.AddItem(ControlloImmagine)
 
+            ErroreCaricamentoDatiIniziali = False
             Comandazza = "Select SIDFlag3, DescrizioneFlag3"
             Comandazza = Comandazza & " from TipiFlag3"
             Comandazza = Comandazza & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -688,6 +692,7 @@ Public Class ApriChiamataMultipla302
             '*************************************************************
             '* CONTRATTI
             '*************************************************************
+            ErroreCaricamentoDatiIniziali = False
             PuntatoreOperatore = 0
             PosizioneOperatore = 0
 
@@ -825,6 +830,7 @@ Public Class ApriChiamataMultipla302
             '* PRIORITA'
             '*************************************************************
             ErroreCaricamentoDatiIniziali = False
+            ImageComboTipiPriorità.Clear()
             PuntatoreOperatore = 0
             PosizioneOperatore = 0
 
@@ -934,6 +940,7 @@ Public Class ApriChiamataMultipla302
             '* COPERTURA
             '*************************************************************
             ErroreCaricamentoDatiIniziali = False
+            ImageComboTipiCopertura.Clear()
             PuntatoreOperatore = 0
             PosizioneOperatore = 0
 
@@ -1178,9 +1185,13 @@ Public Class ApriChiamataMultipla302
                     ' On a failed query, the public SIDPriorità becomes GUID_NULLO and the combo
                     ' is disabled.
                     SIDPriorità = GUID_NULLO
-                    ControlloImmaginePriorità.Text = SIDPriorità.ToString
+                    ControlloImmaginePriorità.Text = My.Resources.ACCESSO_NEGATO
                     ControlloImmaginePriorità.Tag = SIDPriorità
+                    SwFinestraInCaricamento = True
+                    ImageComboTipiPriorità.Clear()
                     ImageComboTipiPriorità.AddItem(ControlloImmaginePriorità)
+                    ImageComboTipiPriorità.SelectedIndex = 0
+                    SwFinestraInCaricamento = False
                     ImageComboTipiPriorità.Enabled = False
                     MinutiResponse = 0
                     MinutiFix = 0
@@ -1500,6 +1511,12 @@ Public Class ApriChiamataMultipla302
                                                         ChiamateAssegnateAperte, _
                                                         ChiamateAssegnateSospese _
                                                       )
+                            If ErroreDB Then
+                                Cella = GridOperatori(GridOperatori.Columns("ChiamateAperte").Index, UltimaRiga)
+                                Cella.Value = My.Resources.ACCESSO_NEGATO
+                                Cella = GridOperatori(GridOperatori.Columns("ChiamateSospese").Index, UltimaRiga)
+                                Cella.Value = My.Resources.ACCESSO_NEGATO
+                            End If
                         End While
                     Else
                         SwAssegnaChiamataDopoApertura = False
