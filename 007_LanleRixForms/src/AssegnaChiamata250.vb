@@ -601,7 +601,7 @@ Public Class AssegnaChiamata250
                                         DescrizioneErrore2 = ex.Message
                                     End Try
 
-                                    Dim CountChiamateAperte As Long
+                                    Dim CountChiamateAperte As Long = 0
                                     If Not ErroreAperturaDataBase2 Then
                                         'Carico i dati nella tabella
 
@@ -623,6 +623,7 @@ Public Class AssegnaChiamata250
                                     StrSQL &= " and DataChiusura is null"
                                     StrSQL &= " and DataSospensione is not null"
 
+                                    ErroreAperturaDataBase2 = False
                                     ComandoSQL2 = New SqlClient.SqlCommand(StrSQL, DBConn2)
                                     ComandoSQL2.Parameters.AddWithValue("@LoginOperatore", LoginOperatore)
                                     Try
@@ -632,7 +633,7 @@ Public Class AssegnaChiamata250
                                         DescrizioneErrore2 = ex.Message
                                     End Try
 
-                                    Dim CountChiamateSospese As Long
+                                    Dim CountChiamateSospese As Long = 0
                                     If Not ErroreAperturaDataBase2 Then
                                         'Carico i dati nella tabella
 
