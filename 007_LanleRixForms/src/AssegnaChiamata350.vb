@@ -345,7 +345,7 @@ Public Class AssegnaChiamata350
         ' The login column is drawn in the grid's font plus bold, and the other columns keep the
         ' grid's own style.
         ColonnaLoginOperatore_internal.DefaultCellStyle.Font = New Font(GridOperatori.Font, GridOperatori.Font.Style Or FontStyle.Bold)
-        ColonnaLoginOperatore_internal.HeaderText = My.Resources.Operatore
+        ColonnaLoginOperatore_internal.HeaderText = My.Resources.Login
         ColonnaLoginOperatore_internal.Name = NOME_COLONNA_LOGIN_OPERATORE
         ColonnaLoginOperatore_internal.Visible = True
         ' The order of the Add calls is the order in which the columns are shown.
@@ -354,7 +354,7 @@ Public Class AssegnaChiamata350
         ' Descrizione Operatore
         ColonnaDescrizioneOperatore_internal.ValueType = "".GetType
         ColonnaDescrizioneOperatore_internal.DefaultCellStyle.Font = New Font(GridOperatori.Font, GridOperatori.Font.Style Or FontStyle.Regular)
-        ColonnaDescrizioneOperatore_internal.HeaderText = My.Resources.Login
+        ColonnaDescrizioneOperatore_internal.HeaderText = My.Resources.Operatore
         ColonnaDescrizioneOperatore_internal.Name = NOME_COLONNA_DESCRIZIONE_OPERATORE
         ColonnaDescrizioneOperatore_internal.Visible = True
         GridOperatori.Columns.Add(ColonnaDescrizioneOperatore_internal)
@@ -515,7 +515,7 @@ Public Class AssegnaChiamata350
                                     DescrizioneOperatore = .GetString(IndiceColonna).Trim
                                     '
                                     ' Conta il numero di chiamate aperte
-                                    Dim NumeroChiamateAssegnateAperte As Integer
+                                    Dim NumeroChiamateAssegnateAperte As Integer = 0
                                     '
                                     VerificaConnessioneGroupBy = False
                                     '
@@ -563,7 +563,8 @@ Public Class AssegnaChiamata350
                                     End If
                                     '
                                     ' Conta il numero di chiamate sospese
-                                    Dim NumeroChiamateAssegnateSospese As Integer
+                                    Dim NumeroChiamateAssegnateSospese As Integer = 0
+                                    VerificaConnessioneGroupBy = False
                                     '
                                     ' Tabella delle chiamate assegnate Sospese
                                     StringaSQL = "Select count(*) as ChiamateAssegnateSospese"
@@ -604,7 +605,8 @@ Public Class AssegnaChiamata350
                                     End If
                                     '
                                     ' Conta il numero di chiamate In Lavorazione
-                                    Dim NumeroChiamateAssegnateInLavorazione As Integer
+                                    Dim NumeroChiamateAssegnateInLavorazione As Integer = 0
+                                    VerificaConnessioneGroupBy = False
                                     '
                                     ' Tabella delle chiamate assegnate In Lavorazione
                                     StringaSQL = "Select count(*) as ChiamateAssegnateInLavorazione"
@@ -745,13 +747,14 @@ Public Class AssegnaChiamata350
         Dim FormInserimentoWI As New FormInserimentoWorkinfo350
         Dim Workinfo As String = ""
         Dim WorkinfoPrivato As Boolean = False
+        Dim SIDOperatoreSelezionato() As Byte = Nothing
         '
         ' Carica il SID dell'operatore selezionato
         Try
             ' The row Tag holds the operator SID set while the grid was filled. CurrentRow is
             ' Nothing when the grid has no rows, and the exception that follows is reported as no
             ' operator selected.
-            SIDOperatoreAssegnato_internal = CType(GridOperatori.CurrentRow.Tag, Byte())
+            SIDOperatoreSelezionato = CType(GridOperatori.CurrentRow.Tag, Byte())
         Catch Ex As Exception
             MsgBox(My.Resources.Operatore_non_selezionato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
             Errore = True
@@ -782,13 +785,14 @@ Public Class AssegnaChiamata350
                                                                                 SIDTipoGruppoSupporto2Selezionato, _
                                                                                 SIDGruppoSupportoSelezionato, _
                                                                                 GUID_NULLO, _
-                                                                                SIDOperatoreAssegnato_internal, _
+                                                                                SIDOperatoreSelezionato, _
                                                                                 Workinfo, _
                                                                                 WorkinfoPrivato)
                 '
                 Cursor = Cursors.Default
                 '
                 If Not LogiXSP_internal.ErroreProcedura Then
+                    SIDOperatoreAssegnato_internal = SIDOperatoreSelezionato
                     ' Handlers run before the confirmation message box appears.
                     RaiseEvent ValoriSalvati()
                     '
