@@ -40,7 +40,7 @@ Public Class ChiudiChiamata250
 
         Dim Connessione As SqlConnection
         Dim Comando As SqlCommand
-        Dim Reader As SqlDataReader
+        Dim Reader As SqlDataReader = Nothing
         Dim blnErrore As Boolean
         Dim blnNoRowError As Boolean
         Dim MessaggioErrore As String = ""
@@ -80,6 +80,7 @@ Public Class ChiudiChiamata250
         ' If the connection cannot be opened, every query is skipped. The combo stays empty, so
         ' the check at the end still shows the no-repair-type warning.
         If Not blnErrore Then
+            Try
 
             'Carico la descrizione dell'organizzazione a cui afferisce questa chiamata, facendo riferimento al suo SID
             SQLStr = "Select DescrizioneOrganizzazione"
@@ -280,6 +281,10 @@ Public Class ChiudiChiamata250
                 Me.TextBoxNoteRiparazione.Enabled = False
             End If
             Connessione.Close()
+            Finally
+                If Reader IsNot Nothing Then Reader.Close()
+                Connessione.Close()
+            End Try
         Else
             'il database non è al momento in linea 
         End If
