@@ -224,6 +224,8 @@ Public Class ChiudiChiamata350
     ControlloSelezioneTipoSoluzione.Renderizza()
 
     SwControlloInCaricamento_internal = False
+
+    Return True
   End Function
 
 
