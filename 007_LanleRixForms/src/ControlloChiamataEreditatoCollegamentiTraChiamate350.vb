@@ -289,7 +289,7 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
             _Err = True
         End Try
 
-        If (Not _Err) AndAlso DataGridViewChiamatePrincipali.CurrentRow.Index >= 0 Then
+        If (Not _Err) AndAlso DataGridViewChiamatePrincipali.CurrentRow.Index >= 0 AndAlso ChiamataPrincipale IsNot Nothing Then
 
             ' Because of AndAlso, the work-info dialog opens only after the operator answers Yes,
             ' and the link is removed only if both return true. The procedure receives whatever
@@ -362,7 +362,7 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
             _Err = True
         End Try
 
-        If (Not _Err) AndAlso DataGridViewChiamateDipendenti.CurrentRow.Index >= 0 Then
+        If (Not _Err) AndAlso DataGridViewChiamateDipendenti.CurrentRow.Index >= 0 AndAlso ChiamataDipendente IsNot Nothing Then
 
             ' The confirmation comes first and the work-info dialog second. Both must succeed
             ' before anything is written.
@@ -492,13 +492,16 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
         Catch ex As Exception
             _Err = True
             _MsgErr = ex.Message
+            DataGridViewChiamatePrincipali.Rows.Clear()
+            MsgBox(_MsgErr, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If Not _Err Then
 
-            ' Rows are cleared only after the connection opens. If Open fails, the grid keeps its
-            ' previous rows and no message is shown.
+            ' Rows are cleared here after the connection opens. If Open fails, the grid is
+            ' cleared and the error is shown in a message.
             DataGridViewChiamatePrincipali.Rows.Clear()
+            DataGridViewChiamatePrincipali.DefaultCellStyle.SelectionBackColor = SystemColors.Highlight
 
             ' Both grids read StoricoChiamateChiamateDipendenti. Here the current ticket is
             ' matched on the ...ChiamataDipendente columns and the principal-side key is selected,
@@ -720,12 +723,15 @@ Public Class ControlloChiamataEreditatoCollegamentiTraChiamate350
         Catch ex As Exception
             _Err = True
             _MsgErr = ex.Message
+            DataGridViewChiamateDipendenti.Rows.Clear()
+            MsgBox(_MsgErr, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If Not _Err Then
 
-            ' The rows are cleared only after a successful Open, as in the principal loader.
+            ' The rows are cleared here after a successful Open, as in the principal loader.
             DataGridViewChiamateDipendenti.Rows.Clear()
+            DataGridViewChiamateDipendenti.DefaultCellStyle.SelectionBackColor = SystemColors.Highlight
 
             ' This mirrors the principal query. The current ticket is matched on the principal key
             ' columns and the dependent-side key is selected, so each row is a ticket that depends
