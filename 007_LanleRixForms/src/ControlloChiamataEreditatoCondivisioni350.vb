@@ -28,6 +28,7 @@ Public Class ControlloChiamataEreditatoCondivisioni350
         SIDTipoChiamata_inherited = SIDTipoChiamata
         AnnoRiferimento_inherited = AnnoRiferimento
         NumeroChiamata_inherited = NumeroChiamata
+        SwControlloInizializzato_inherited = True
 
         'inizializzo l'elenco delle condivisioni della chiamata corrente
         ElencoCondivisioniChiamata.CaricaDatiChiamata(NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazione, SIDTipoChiamata, AnnoRiferimento, NumeroChiamata)
@@ -77,7 +78,6 @@ Public Class ControlloChiamataEreditatoCondivisioni350
             Exit Sub
         End If
 
-        SwControlloInizializzato_inherited = True
         If Not SwControlloInizializzato_inherited Then
             LabelControlloNonInizializzato.Visible = True
             Exit Sub
