@@ -358,10 +358,11 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
                         End Try
                         IndiceCampoCorrente += 1
                         Try
-                            ' A NULL image arrives as DBNull, so the cast throws and the exception
-                            ' is ignored.
+                            ' A NULL image arrives as DBNull, so the cast throws and the image
+                            ' is cleared.
                             ArrayImmagineUtente_internal = CType(.GetValue(IndiceCampoCorrente), Byte())
                         Catch ex As Exception
+                            ArrayImmagineUtente_internal = Nothing
                         End Try
 
 
@@ -376,6 +377,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
                 SqlSTRConn.Close()
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                SqlSTRConn.Close()
             End If
         End If
 
