@@ -396,6 +396,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
             MessaggioErroreLocale = ex.Message
         End Try
 
+        Try
         If SwErroreLocale = False Then
 
             With SqlDataReader
@@ -459,7 +460,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
                     Try
                         Me.ArrayImmagineUtente_internal = CType(.GetValue(Campo), Byte())
                     Catch ex As Exception
-
+                        Me.ArrayImmagineUtente_internal = Nothing
                     End Try
 
                 Else
@@ -479,6 +480,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
             MsgBox(MessaggioErroreLocale, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+            SqlConnessioneCompleta.Close()
+        End Try
 
     End Sub
 
