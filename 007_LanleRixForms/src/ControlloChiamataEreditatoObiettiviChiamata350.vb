@@ -184,13 +184,14 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
         '
         SQLCnt = New SqlConnection(LogiXSP_inherited.StringaConnessione(NomeServer_inherited, NomeDatabase_inherited))
         ' If the connection cannot be opened, SwErroreComando skips the query and every date stays
-        ' DATA_DUMMY. The cells are still reset and evaluated from those defaults below.
+        ' DATA_DUMMY. The failure is reported and the cells are left as they were.
         Try
             SQLCnt.Open()
         Catch ex As Exception
             SwErroreComando = True
             Dim myerror As String
             myerror = ex.Message
+            MsgBox(myerror)
         End Try
         '
         If Not SwErroreComando Then
@@ -250,6 +251,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                 SwErroreComando = True
                 Dim myerror As String
                 myerror = ex.Message
+                MsgBox(myerror)
             End Try
             '
             If Not SwErroreComando Then
@@ -279,6 +281,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                     SwErroreComando = True
                     Dim myerror As String
                     myerror = ex.Message
+                    MsgBox(myerror)
                 End Try
 
                 If Not SwErroreComando Then
@@ -364,6 +367,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
             End If
         End If
         '--------------------------------------------------------------------------------------------------------------------------------------------------------------
+        If SwErroreComando Then Exit Sub
         'inizializza i controlli
         LabelDataPrimaAssegnazione.ForeColor = COLORE_NORMALE
         LabelDataPrimaLavorazione.ForeColor = COLORE_NORMALE
@@ -777,10 +781,18 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
 
     Private Sub ChiamataNonApprovata_ControllaChiusura(ByVal DataChiusura As Date,
                                                ByVal DataFixLimiteNoSuspension As Date)
-        LabelScadenzaChiusura.Text = Format(DataFixLimiteNoSuspension, FormatoDataOraBreve_inherited)
+        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+            LabelScadenzaChiusura.Text = My.Resources.Non_approvato.ToUpper()
+        Else
+            LabelScadenzaChiusura.Text = Format(DataFixLimiteNoSuspension, FormatoDataOraBreve_inherited)
+        End If
         LabelScadenzaChiusura.ForeColor = Drawing.Color.DarkGray
         '
-        LabelDataChiusura.Text = Format(DataChiusura, FormatoDataOraBreve_inherited)
+        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+            LabelDataChiusura.Text = My.Resources.Non_approvato.ToUpper()
+        Else
+            LabelDataChiusura.Text = Format(DataChiusura, FormatoDataOraBreve_inherited)
+        End If
         LabelDataChiusura.ForeColor = Drawing.Color.DarkGray
         '
         LabelStatoObiettivoChiusura.Text = My.Resources.Non_approvato.ToUpper()
