@@ -321,6 +321,7 @@ Public Class ControlloChiamataEreditatoOggetto350
         Dim TipoOggettoSelezionatoFormSceltaTipoOggettoDaSelezionare As TipoOggettoChiamata
         Dim FormSelezionaOggettoAutorizzatoInChiamata As FormSelezionaOggettoAutorizzatoInChiamata350 = New FormSelezionaOggettoAutorizzatoInChiamata350
         Dim SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata As Guid
+        Dim TipoOggettoPrecedente As TipoOggettoChiamata = Me.TipoOggettoSelezionato_internal
 
         TipoOggettoSelezionatoFormSceltaTipoOggettoDaSelezionare = FormSceltaTipoOggettoDaSelezionare.ShowDialogConDati(ConfigurazioneLanleRix_inherited)
 
@@ -333,9 +334,9 @@ Public Class ControlloChiamataEreditatoOggetto350
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_HARDWARE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
-                ' Cancelling the object dialog returns GUID_NULLO and ends here, but the type set
-                ' just above is kept with the previous object ID.
-                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Exit Sub
+                ' Cancelling the object dialog returns GUID_NULLO and ends here, and the type set
+                ' just above goes back to the one paired with the previous object ID.
+                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente : Exit Sub
 
                 'Inserimento delle variazioni di stato per il timeline
                 Me.EseguiEventoClasseBaseValoriModificati()
@@ -350,6 +351,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     Me.RenderizzaControllo()
                 Else
                     MsgBox(My.Resources.L_oggetto_hardware_selezionato_non_è_autorizzato_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
             Case TipoOggettoChiamata.POSTAZIONE
@@ -359,7 +361,7 @@ Public Class ControlloChiamataEreditatoOggetto350
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_POSTAZIONE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
-                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Exit Sub
+                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente : Exit Sub
 
                 'Inserimento delle variazioni di stato per il timeline
                 Me.EseguiEventoClasseBaseValoriModificati()
@@ -371,6 +373,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     Me.RenderizzaControllo()
                 Else
                     MsgBox(My.Resources.La_postazione_selezionata_non_è_autorizzata_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
             Case TipoOggettoChiamata.SERVIZIO_ENTERPRISE
@@ -380,7 +383,7 @@ Public Class ControlloChiamataEreditatoOggetto350
 
                 'Scelta dell'oggetto
                 SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = FormSelezionaOggettoAutorizzatoInChiamata.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_SERVIZIO_ENTERPRISE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
-                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Exit Sub
+                If SIDOggettoSelezionatoFormSelezionaOggettoAutorizzatoInChiamata = GUID_NULLO Then Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente : Exit Sub
 
                 'Inserimento delle variazioni di stato per il timeline
                 Me.EseguiEventoClasseBaseValoriModificati()
@@ -392,6 +395,7 @@ Public Class ControlloChiamataEreditatoOggetto350
                     Me.RenderizzaControllo()
                 Else
                     MsgBox(My.Resources.Il_servizio_enterprise_selezionato_non_è_autorizzato_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
         End Select
