@@ -135,13 +135,6 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                 '// Render Variabili modificate
                 '// Render Dati caricati da DB
 
-                Me.CaricaComboBoxServiziAccessori()
-
-                Me.CaricaTabellaServiziAccessori()
-
-                ' Cleared after the load so that later renders do not query the database again.
-                Me.SwControlloDaAggiornare = False
-
                 '// Render Abilitazioni
                 Select Case Me.StatusChiamata_inherited
                     ' Editing is allowed only in these three ticket states. In every other state
@@ -161,6 +154,13 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                         Me.GridServiziAccessori.Enabled = False
 
                 End Select
+
+                Me.CaricaComboBoxServiziAccessori()
+
+                Me.CaricaTabellaServiziAccessori()
+
+                ' Cleared after the load so that later renders do not query the database again.
+                Me.SwControlloDaAggiornare = False
 
             End If
 
@@ -420,6 +420,7 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
             If Not SwErrore Then
 
                 With Reader
+                    Try
 
                     If .HasRows Then
                         Dim SIDServizioAccessorio As System.Guid
@@ -457,7 +458,10 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
 
                     End If
 
-                    .Close()
+                    Finally
+                        .Close()
+                        Connessione.Close()
+                    End Try
 
                 End With
 
