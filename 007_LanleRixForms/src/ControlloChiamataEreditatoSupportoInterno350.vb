@@ -428,6 +428,8 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
                 Else
                     LabelDataAssegnazione.Text = ""
                 End If
+            Else
+                AzzeraAssegnazionePerErrore(DescrizioneErrore)
             End If
             ' Reset so the description lookup starts clean. Whether that lookup runs depends only
             ' on the assignment date.
@@ -529,6 +531,8 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
                 LabelDescrizioneOperatoreAssegnato.Text = ""
             End If
             Connessione.Close()
+        Else
+            AzzeraAssegnazionePerErrore(DescrizioneErrore)
         End If
         ' The assigned flag depends only on the date. ModificaStatoLavorazione refuses to start or
         ' stop work while it is false, and the group-change warning picks its message from it.
@@ -537,6 +541,18 @@ Public Class ControlloChiamataEreditatoSupportoInterno350
         Else
             SwChiamataAssegnata_internal = False
         End If
+    End Sub
+    Private Sub AzzeraAssegnazionePerErrore(ByVal DescrizioneErrore As String)
+        If SwStoppaMessaggiDiErroreSuccessivi_internal = False Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            SwStoppaMessaggiDiErroreSuccessivi_internal = True
+        End If
+        DataAssegnazioneCorrente_internal = DATA_DUMMY
+        LoginOperatoreAssegnazione_internal = ""
+        LoginOperatoreAssegnato_internal = ""
+        LabelLoginOperatoreAssegnazione.Text = ""
+        LabelDataAssegnazione.Text = ""
+        LabelDescrizioneOperatoreAssegnato.Text = ""
     End Sub
     Private Sub CaricaStatoApprovazioneDaDatabase()
         Dim Connessione As SqlConnection
