@@ -371,7 +371,7 @@ Public Class ControlloChiamataEreditatoTipoProblema351
 
     End Sub
 
-    Private Sub ControlloOggettoChiamata_ValoriModificati()
+    Private Sub ControlloOggettoChiamata_ValoriModificati() Handles ControlloOggettoChiamata.ValoriModificati
 
         If Me.SwControlloInCaricamento_inherited = False Then
             'Propaga l'evento che indica che i valori sul controllo sono stati modificati.
