@@ -308,6 +308,13 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
                         Else
                             LoginOperatoreChiusura_internal = ""
                         End If
+                    Else
+                        SIDTipoSoluzione1Iniziale_internal = GUID_NULLO
+                        SIDTipoSoluzione2Iniziale_internal = GUID_NULLO
+                        SIDTipoSoluzione3Iniziale_internal = GUID_NULLO
+                        TextBoxNoteSoluzione.Text = ""
+                        DataChiusura_internal = DATA_DUMMY
+                        LoginOperatoreChiusura_internal = ""
                     End If
 
                     .Close()
@@ -467,7 +474,7 @@ Public Class ControlloChiamataEreditatoTipoSoluzione350
                 TrackBarPercentualeCompletamento.Value = 95
             End If
             'allineo il valore al tick inferiore
-            TrackBarPercentualeCompletamento.Value = TrackBarPercentualeCompletamento.Value \ TrackBarPercentualeCompletamento.TickFrequency * TrackBarPercentualeCompletamento.TickFrequency
+            TrackBarPercentualeCompletamento.Value = (TrackBarPercentualeCompletamento.Value \ TrackBarPercentualeCompletamento.TickFrequency) * TrackBarPercentualeCompletamento.TickFrequency
         End If
     End Sub
     Private Sub TrackBarPercentualeCompletamento_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarPercentualeCompletamento.ValueChanged
