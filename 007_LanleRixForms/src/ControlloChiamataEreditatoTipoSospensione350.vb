@@ -50,7 +50,7 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
         ' This forces RenderizzaControllo to query the database instead of returning early.
         SwControlloDaAggiornare_inherited = True
 
-        ' The flag is reset here because the combo load only ever sets it to True.
+        ' The flag is reset here and again at the start of the combo load.
         SwAlmenoUnTipoSospensioneAutorizzato_internal = False
 
         SIDOrganizzazione_inherited = SIDOrganizzazione
@@ -216,6 +216,8 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
         Dim IndiceSospensioneSelezionato As Integer = -1
         Dim IndiceOperatore As Integer = 0
 
+        SwAlmenoUnTipoSospensioneAutorizzato_internal = False
+
 
         '******************************************
         ' Open connection to the database 
@@ -367,8 +369,8 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
                                 If SospensioneAutorizzata Then
                                     ' Only non-system types set this flag, so a ticket whose only
                                     ' authorized type is the system one cannot be suspended from
-                                    ' the button. This method never sets the flag back to False;
-                                    ' CaricaDati does.
+                                    ' the button. The flag is set back to False at the start of
+                                    ' this method.
                                     SwAlmenoUnTipoSospensioneAutorizzato_internal = True
                                     Immagine.Image = Icone_inherited.ImageListDinamica.Images(Icone_inherited.ImageListDinamica.Images.IndexOfKey(Icone_inherited.IMMAGINE_SOSPENSIONE))
                                 Else
@@ -592,6 +594,10 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
                         LoginOperatoreSospensione_internal = ""
                     End If
 
+                Else
+                    SIDSospensioneSelezionato_internal = GUID_NULLO
+                    DataSospensioneCorrente_internal = DATA_DUMMY
+                    LoginOperatoreSospensione_internal = ""
                 End If
 
                 .Close()
