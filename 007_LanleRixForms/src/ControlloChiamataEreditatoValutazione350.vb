@@ -99,8 +99,8 @@ Public Class ControlloChiamataEreditatoValutazione350
             MessaggioErrore = ex.Message
         End Try
 
-        ' If the connection cannot be opened, no message is shown and the panel keeps its previous
-        ' contents.
+        ' If the connection cannot be opened, the error message is shown and the panel keeps its
+        ' previous contents.
         If SwErrore = False Then
             ' The three select lists must stay identical in column order, because the reader below
             ' takes each value by position: 0 is DataChiusura, 5 is the operator login, and 6 and
@@ -172,8 +172,8 @@ Public Class ControlloChiamataEreditatoValutazione350
                 With SqlDtr
                     Dim i As Integer
 
-                    ' If no row matches, the _internal fields keep the values from the previous
-                    ' load, and the panel is drawn from those values.
+                    ' If no row matches, the _internal fields are reset to their empty values, and
+                    ' the panel is drawn from those values.
                     If .HasRows Then
                         .Read()
 
@@ -230,6 +230,15 @@ Public Class ControlloChiamataEreditatoValutazione350
 
                         i = i + 1
                         IsTicketMissingEvaluation_internal = .GetBoolean(i)
+                    Else
+                        DataChiusura_internal = DATA_DUMMY
+                        SIDFornitoreSupporto_internal = GUID_NULLO
+                        Valutazione_internal = 0
+                        TextBoxNoteValutazione.Text = ""
+                        DataValutazione_internal = DATA_DUMMY
+                        LoginOperatoreValutazione_internal = ""
+                        IsTicketEvaluable_internal = False
+                        IsTicketMissingEvaluation_internal = False
                     End If
 
                     .Close()
@@ -299,6 +308,8 @@ Public Class ControlloChiamataEreditatoValutazione350
 
             ' The connection is closed only on the branch where it was opened.
             SqlCnt.Close()
+        Else
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
     End Sub
