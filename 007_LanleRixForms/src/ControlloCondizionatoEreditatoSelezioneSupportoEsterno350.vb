@@ -169,9 +169,16 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
         SIDTipoProblema1_inherited = SIDTipoProblema1
         SIDTipoProblema2_inherited = SIDTipoProblema2
         SIDTipoProblema3_inherited = SIDTipoProblema3
+        SwStoppaMessaggiDiErroreSuccessivi_internal = False
         ' Setting this flag back to True makes the four Selezionato properties return the stored
         ' initial SIDs instead of the combo selections. The checks below compare those stored
         ' values, and a replacement SID written by one check is the value the next check reads.
+        If Not SwControlloMaiRenderizzato_inherited Then
+            SIDFornitoreSupportoSelezionatoIniziale_internal = SIDFornitoreSupportoSelezionato
+            SIDContrattoSelezionatoIniziale_internal = SIDContrattoSelezionato
+            SIDPrioritàSelezionatoIniziale_internal = SIDPrioritàSelezionato
+            SIDCoperturaSelezionatoIniziale_internal = SIDCoperturaSelezionato
+        End If
         SwControlloMaiRenderizzato_inherited = True
 
         ModuliComuni_inherited.LeggiAutorizzazioniFornitoreEContrattoTipoProblema350(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited,
@@ -454,6 +461,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
         End Try
 
         If Not SwErrore Then
+            Try
             ' Items are cleared only after the connection has opened. If Open fails, the previous
             ' items stay in the combo and only the error message is shown.
             ImageComboBoxFornitoriSupporto.Clear()
@@ -671,7 +679,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
                 ImageComboBoxFornitoriSupporto.AddItem(ImageControlItem)
                 ImageComboBoxFornitoriSupporto.SelectedIndex = 0
             End If
-            Conn.Close()
+            Finally
+                If Dtr IsNot Nothing AndAlso Not Dtr.IsClosed Then Dtr.Close()
+                Conn.Close()
+            End Try
         End If
 
         ' Errors are reported only when the caller asked for messages, and no selection rule is
@@ -1772,7 +1783,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
     ''' formatting added.
     ''' </summary>
     Private Sub VisualizzaValoriTipoPriorità(SIDFornitore As System.Guid, SIDContratto As System.Guid, SIDPriorità As System.Guid)
-        If ImageComboBoxTipiPriorità.SelectedItem IsNot Nothing Then
+        If ImageComboBoxTipiPriorità.SelectedItem IsNot Nothing AndAlso ImageComboBoxTipiPriorità.SelectedItem.Tag IsNot Nothing Then
             Dim OggettoTipoPriorità As OggettoContrattoTipoPriorità350 = ImageComboBoxTipiPriorità.SelectedItem.Tag
             LabelMinutiResponse.Text = OggettoTipoPriorità.MinutiResponse
             LabelMinutiStartProcessing.Text = OggettoTipoPriorità.MinutiStartProcessing
@@ -2552,6 +2563,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
                 End If
             Else
 
+                SwRet = False
                 If Not SwStoppaMessaggiDiErroreSuccessivi_internal Then
                     If SwMostraMessaggi Then
                         MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_coperture_utilizzabili, vbCritical + vbOKOnly, My.Resources.Attenzione)
@@ -2652,6 +2664,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
 
             Try
                 OggettoPriorità = ImageComboBoxTipiPriorità.SelectedItem.Tag
+                If OggettoPriorità Is Nothing Then OggettoPriorità = New OggettoContrattoTipoPriorità350(GUID_NULLO, GUID_NULLO, GUID_NULLO, 0, 0, 0)
             Catch ex As Exception
                 OggettoPriorità = New OggettoContrattoTipoPriorità350(GUID_NULLO, GUID_NULLO, GUID_NULLO, 0, 0, 0)
             End Try
