@@ -1006,7 +1006,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
         Dim MinutiFix As Short = 0
         Dim SwTipoPrioritàAutorizzatoPerUtilizzoConTipoProblema As Boolean = False
         Dim NuovoImageControlItem As ImageControlItem
-        Dim IndexToSelect As Integer = 0
+        Dim IndexToSelect As Integer = -1
         Dim Index As Integer = 0
         Dim SwElementoDaVisualizzare As Boolean = False
         Dim I As Integer
@@ -1250,7 +1250,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
         Dim SwTipoCoperturaAutorizzatoPerUtilizzoConTipoProblema As Boolean = False
         Dim SwElementoDaVisualizzare As Boolean = False
         Dim NuovoImageControlItem As ImageControlItem
-        Dim IndexToSelect As Integer = 0
+        Dim IndexToSelect As Integer = -1
         Dim Index As Integer = 0
         Dim I As Integer
 
@@ -1525,7 +1525,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
             End Try
             If SwErrore Then
                 SwErrore = False
-                Cmd = New SqlCommand(CondizioneRing, Cn)
+                Cmd = New SqlCommand(CondizioneSQL, Cn)
 
                 Try
                     Rd = Cmd.ExecuteReader()
@@ -1535,7 +1535,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
                 End Try
                 If SwErrore Then
                     SwErrore = False
-                    Cmd = New SqlCommand(CondizioneBlue, Cn)
+                    Cmd = New SqlCommand(CondizioneSQL, Cn)
 
                     Try
                         Rd = Cmd.ExecuteReader()
@@ -1602,6 +1602,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
 
             Cn.Close()
 
+        End If
+
+        If SwErrore Then
+            If SwMostraMessaggiErrore_inherited Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         End If
 
     End Sub
@@ -2382,6 +2388,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
                     End If
                 End If
             Else
+                ControllaSIDCoperturaAutorizzatoPerNuovoTipoProblema = False
                 If SwStoppaMessaggiDiErroreSuccessivi_internal = False Then
                     If SwMostraMessaggi Then
                         MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_coperture_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -2407,7 +2414,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
 
         If SwControlloMaiRenderizzato_inherited Then
             SwControlloMaiRenderizzato_inherited = False
-            CaricaControlli_Livello1(SIDFornitoreSupportoSelezionatoIniziale_internal, SIDContrattoSelezionatoIniziale_internal, SIDPrioritàSelezionato, SIDCoperturaSelezionato)
+            CaricaControlli_Livello1(SIDFornitoreSupportoSelezionatoIniziale_internal, SIDContrattoSelezionatoIniziale_internal, SIDPrioritàSelezionatoIniziale_internal, SIDCoperturaSelezionatoIniziale_internal)
         Else
             CaricaControlli_Livello1(SIDFornitoreSupportoSelezionato, SIDContrattoSelezionato, SIDPrioritàSelezionato, SIDCoperturaSelezionato)
         End If
