@@ -293,9 +293,11 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
     ''' </summary>
     Public Sub CambiaTipoSelezioneGruppoSupporto(ByVal TipoSelezioneControllo As TipoAutorizzazioneGruppoSupporto)
 
-        ' With this flag set, the three Selezionato reads below and the comparison after the
-        ' reload both return the stored starting ids, not the lists.
-        Me.SwControlloMaiRenderizzato_inherited = True
+        ' During a load the reload is deferred, so the flag is set and the next Renderizza uses
+        ' the stored starting ids. Otherwise the reads below and after the reload use the lists.
+        If Me.SwControlloInCaricamento_inherited = True Then
+            Me.SwControlloMaiRenderizzato_inherited = True
+        End If
 
         Me.TipoSelezioneControllo_internal = TipoSelezioneControllo
 
@@ -1899,6 +1901,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
             If SwErrore = False Then
 
+                Try
                 With Dr
 
                     ' When no row matches the ticket, the problem type, starting ids, object type
@@ -1940,6 +1943,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
                     .Close()
 
                 End With
+                Finally
+                    Dr.Close()
+                    Cn.Close()
+                End Try
 
 
                 ' Runs only after the ticket row is read, because it needs the problem type ids
@@ -1972,6 +1979,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
             Cn.Close()
 
+        End If
+
+        If SwErrore = True Then
+            If Me.SwMostraMessaggiErrore_inherited = True Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         End If
 
     End Sub
