@@ -113,6 +113,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
 
         If SwControlloInCaricamento_inherited = False Then
             SwControlloModificatoMaNonSalvato_inherited = True
+            SwControlloMaiRenderizzato_inherited = False
             CaricaControlli_Livello1(GUID_NULLO, GUID_NULLO, GUID_NULLO, Nothing)
 
             'Se i valori dopo il ricaricamento sono variati, esegue gli eventi change
@@ -138,6 +139,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
         SIDTipoProblema2_inherited = SIDTipoProblema2
         SIDTipoProblema3_inherited = SIDTipoProblema3
         SwControlloMaiRenderizzato_inherited = True
+        SwStoppaMessaggiDiErroreSuccessivi_internal = False
 
         'Rileva i dati per il controllo del supporto
         '--------------------------------------------------------------------
@@ -222,8 +224,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
         '-------------------------------------------------------------------------
         If SwControlloInCaricamento_inherited = False Then
             SwControlloModificatoMaNonSalvato_inherited = True
-            ControllaValorizzazioneControllo()
-            ControllaVisualizzazioneControllo()
+            CaricaControlli_Livello4(SIDTipoGruppoSupporto1Selezionato, SIDTipoGruppoSupporto2Selezionato, SIDGruppoSupportoSelezionato, Nothing)
 
             'Esegue l'evento
             '-------------------------------------------------------------------------------
@@ -1342,6 +1343,11 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
             '------------------------------------------------------------------------------------------------------
             ConnessioneDB.Close()
         End If
+        If SwErrore = True Then
+            If SwMostraMessaggiErrore_inherited = True Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
+        End If
     End Sub
     Friend Overrides Sub ControllaValorizzazioneControllo()
         'Ottiene gli elementi utilizzati nei controlli
@@ -1357,22 +1363,22 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
             Case TipoConfigurazioneControllo.ENABLED
                 'Abilita i controlli
                 '-------------------------------------------------------
-                If ImageComboBoxTipiGruppoSupporto1.SelectedItem IsNot Nothing Then
+                If ImageComboBoxTipiGruppoSupporto1.SelectedItem IsNot Nothing Or SwConsentiComboBoxVuoti_inherited = True Then
                     ImageComboBoxTipiGruppoSupporto1.Enabled = True
                 Else
                     ImageComboBoxTipiGruppoSupporto1.Enabled = False
                 End If
-                If ImageComboBoxTipiGruppoSupporto2.SelectedItem IsNot Nothing Then
+                If ImageComboBoxTipiGruppoSupporto2.SelectedItem IsNot Nothing Or SwConsentiComboBoxVuoti_inherited = True Then
                     ImageComboBoxTipiGruppoSupporto2.Enabled = True
                 Else
                     ImageComboBoxTipiGruppoSupporto2.Enabled = False
                 End If
-                If ImageComboBoxGruppiSupporto.SelectedItem IsNot Nothing Then
+                If ImageComboBoxGruppiSupporto.SelectedItem IsNot Nothing Or SwConsentiComboBoxVuoti_inherited = True Then
                     ImageComboBoxGruppiSupporto.Enabled = True
                 Else
                     ImageComboBoxGruppiSupporto.Enabled = False
                 End If
-                If ImageComboBoxOperatori.SelectedItem IsNot Nothing Then
+                If ImageComboBoxOperatori.SelectedItem IsNot Nothing Or SwConsentiComboBoxVuoti_inherited = True Then
                     ImageComboBoxOperatori.Enabled = True
                 Else
                     ImageComboBoxOperatori.Enabled = False
@@ -1435,7 +1441,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
             Istruzioni = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1,"
             If SIDTipoProblema1_inherited <> GUID_NULLO Then
                 'Caso con selezione gruppo di supporto specifico da tipo problema
-                Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1463,7 +1469,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                         .Read()
                         SIDTipoGruppoSupporto1 = .GetGuid(0)
                         DescrizioneTipoGruppoSupporto1 = .GetString(1).Trim
-                        If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                        If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                      SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1PredefinitoSuOggetto_internal) Then
                             If SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1Selezionato Then
                                 SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1482,7 +1488,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                 '--------------------------------------------------------------------------------------------------------
                 Istruzioni = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1,"
                 If SIDTipoProblema1_inherited <> GUID_NULLO Then
-                    Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                    Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1513,7 +1519,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                             Do While .Read()
                                 SIDTipoGruppoSupporto1 = .GetGuid(0)
                                 DescrizioneTipoGruppoSupporto1 = .GetString(1).Trim
-                                If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                                If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                              SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1PredefinitoSuOggetto_internal) Then
                                     If SIDTipoGruppoSupporto1 = SIDTipoGruppoSupporto1Selezionato Then
                                         SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1550,8 +1556,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                                     MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
                         SIDTipoGruppoSupporto1SelezionatoIniziale_internal = SIDTipoGruppoSupporto1GruppoSupportoPredefinito
+                        SwStoppaMessaggiDiErroreSuccessivi_internal = False
                         ControllaSIDTipoGruppoSupporto2AutorizzatoPerNuovoTipoProblema(False)
                         ControllaSIDGruppoSupportoAutorizzatoPerNuovoTipoProblema(False)
+                        SwStoppaMessaggiDiErroreSuccessivi_internal = True
                     End If
                 End If
             Else
@@ -1603,7 +1611,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
             Istruzioni = "Select SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2,"
             If SIDTipoProblema1_inherited <> GUID_NULLO Then
                 'Caso con selezione gruppo di supporto specifico da tipo problema
-                Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1633,7 +1641,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                             .GetGuid(0)
                             SIDTipoGruppoSupporto2 = .GetGuid(1)
                             DescrizioneTipoGruppoSupporto2 = .GetString(2).Trim
-                            If .GetBoolean(3) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                            If .GetBoolean(3) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                          SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2PredefinitoSuOggetto_internal) Then
                                 If SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2Selezionato Then
                                     SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1653,7 +1661,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                 '--------------------------------------------------------------------------------------------------------
                 Istruzioni = "Select SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2,"
                 If SIDTipoProblema1_inherited <> GUID_NULLO Then
-                    Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                    Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1686,7 +1694,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                                 .GetGuid(0)
                                 SIDTipoGruppoSupporto2 = .GetGuid(1)
                                 DescrizioneTipoGruppoSupporto2 = .GetString(2).Trim
-                                If .GetBoolean(3) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                                If .GetBoolean(3) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                              SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2PredefinitoSuOggetto_internal) Then
                                     If SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2Selezionato Then
                                         SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1723,7 +1731,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                                     MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                         End If
                         SIDTipoGruppoSupporto2SelezionatoIniziale_internal = SIDTipoGruppoSupporto2GruppoSupportoPredefinito
+                        SwStoppaMessaggiDiErroreSuccessivi_internal = False
                         ControllaSIDGruppoSupportoAutorizzatoPerNuovoTipoProblema(True)
+                        SwStoppaMessaggiDiErroreSuccessivi_internal = True
                     End If
                 End If
             Else
@@ -1775,7 +1785,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
             Istruzioni = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto,"
             If SIDTipoProblema1_inherited <> GUID_NULLO Then
                 'Caso con selezione gruppo di supporto specifico da tipo problema
-                Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                 Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1805,7 +1815,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                         .Read()
                         SIDGruppoSupporto = .GetGuid(0)
                         DescrizioneGruppoSupporto = .GetString(1).Trim
-                        If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                        If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                      SIDGruppoSupporto = SIDGruppoSupportoPredefinitoSuOggetto_internal) Then
                             If SIDGruppoSupporto = SIDGruppoSupportoSelezionato Then
                                 SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1825,7 +1835,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                 Istruzioni = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto,"
                 If SIDTipoProblema1_inherited <> GUID_NULLO Then
                     'Caso con selezione gruppo di supporto specifico da tipo problema
-                    Istruzioni &= "   dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione('" & SIDOrganizzazione_inherited.ToString & "',"
+                    Istruzioni &= "   " & NomeFunzioneAutorizzazioneGruppoSupporto() & "('" & SIDOrganizzazione_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema1_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema2_inherited.ToString & "',"
                     Istruzioni &= "         '" & SIDTipoProblema3_inherited.ToString & "',"
@@ -1858,7 +1868,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
                             Do While .Read()
                                 SIDGruppoSupporto = .GetGuid(0)
                                 DescrizioneGruppoSupporto = .GetString(1).Trim
-                                If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And _
+                                If .GetBoolean(2) = True Or (SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() = True And _
                                                              SIDGruppoSupporto = SIDGruppoSupportoPredefinitoSuOggetto_internal) Then
                                     If SIDGruppoSupporto = SIDGruppoSupportoSelezionato Then
                                         SwSelezioneGruppoSupportoPredefinitoSuOggetto = True
@@ -1912,6 +1922,26 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
         '---------------------------------
         Return Esito
 
+    End Function
+    Private Function NomeFunzioneAutorizzazioneGruppoSupporto() As String
+        Select Case TipoSelezioneControllo_internal
+            Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
+                Return "dbo.FNTipoProblemaGruppoSupportoAutorizzatoChiusura"
+            Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
+                Return "dbo.FNTipoProblemaGruppoSupportoAutorizzatoApprovazione"
+            Case Else
+                Return "dbo.FNTipoProblemaGruppoSupportoAutorizzatoAssegnazione"
+        End Select
+    End Function
+    Private Function SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoCorrente() As Boolean
+        Select Case TipoSelezioneControllo_internal
+            Case TipoAutorizzazioneGruppoSupporto.CHIUSURA
+                Return SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAChiusura_internal
+            Case TipoAutorizzazioneGruppoSupporto.APPROVAZIONE
+                Return SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAApprovazione_internal
+            Case Else
+                Return SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal
+        End Select
     End Function
 
 #Region "Metodi custom"
