@@ -1219,7 +1219,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
 
             ' Tag is an Object, so the notes member is resolved by late binding, and each
             ' selectable item must carry an OggettoTipoSoluzione.
-            TextBoxNoteTipoSoluzione1.Text = ImageComboBoxTipiSoluzione1.SelectedItem.Tag.NoteTipoSoluzione1
+            TextBoxNoteTipoSoluzione1.Text = If(ImageComboBoxTipiSoluzione1.SelectedItem.Tag Is Nothing, "", ImageComboBoxTipiSoluzione1.SelectedItem.Tag.NoteTipoSoluzione1)
 
         Else
             TextBoxNoteTipoSoluzione1.Text = ""
@@ -1231,7 +1231,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
 
         If ImageComboBoxTipiSoluzione2.SelectedItem IsNot Nothing Then
 
-            TextBoxNoteTipoSoluzione2.Text = ImageComboBoxTipiSoluzione2.SelectedItem.Tag.NoteTipoSoluzione2
+            TextBoxNoteTipoSoluzione2.Text = If(ImageComboBoxTipiSoluzione2.SelectedItem.Tag Is Nothing, "", ImageComboBoxTipiSoluzione2.SelectedItem.Tag.NoteTipoSoluzione2)
 
         Else
             TextBoxNoteTipoSoluzione2.Text = ""
@@ -1243,7 +1243,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
 
         If ImageComboBoxTipiSoluzione3.SelectedItem IsNot Nothing Then
 
-            TextBoxNoteTipoSoluzione3.Text = ImageComboBoxTipiSoluzione3.SelectedItem.Tag.NoteTipoSoluzione3
+            TextBoxNoteTipoSoluzione3.Text = If(ImageComboBoxTipiSoluzione3.SelectedItem.Tag Is Nothing, "", ImageComboBoxTipiSoluzione3.SelectedItem.Tag.NoteTipoSoluzione3)
 
         Else
             TextBoxNoteTipoSoluzione3.Text = ""
@@ -1596,7 +1596,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
                 Ris = False
                 If Not SwStoppaMessaggiDiErroreSuccessivi_internal Then
                     If SwMostraMessaggi Then
-                        MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_gruppi_di_supporto_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_tipi_di_soluzione_di_terzo_livello_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                     SwStoppaMessaggiDiErroreSuccessivi_internal = True
                 End If
@@ -1624,6 +1624,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
             Catch myException As Exception
                 OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
+            If OggettoTipoSoluzioneSelezionato Is Nothing Then
+                OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
+            End If
             ' While the control has never been rendered the stored initial SID is returned,
             ' because the combos are still empty.
             If SwControlloMaiRenderizzato_inherited Then
@@ -1644,6 +1647,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
             Catch myException As Exception
                 OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
+            If OggettoTipoSoluzioneSelezionato Is Nothing Then
+                OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
+            End If
             If SwControlloMaiRenderizzato_inherited Then
                 Ris = SIDTipoSoluzione2SelezionatoIniziale_internal
             Else
@@ -1662,6 +1668,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350
             Catch myException As Exception
                 OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
+            If OggettoTipoSoluzioneSelezionato Is Nothing Then
+                OggettoTipoSoluzioneSelezionato = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
+            End If
             If SwControlloMaiRenderizzato_inherited Then
                 Ris = SIDTipoSoluzione3SelezionatoIniziale_internal
             Else
