@@ -1150,7 +1150,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
             SQLString = "Select SIDTipoSoluzione1, DescrizioneTipoSoluzione1,"
             'if problema non nothing ##########################################
             If SIDTipoProblema1_inherited <> GUID_NULLO Then
-                SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoDisapprovazione(@SIDOrganizzazione,"
+                Select Case Me.TipoAutorizzazioneTipoSoluzione_internal
+                    Case TipoAutorizzazioneTipoSoluzione.CHIUSURA
+                        SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoChiusura(@SIDOrganizzazione,"
+                    Case TipoAutorizzazioneTipoSoluzione.DISAPPROVAZIONE
+                        SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoDisapprovazione(@SIDOrganizzazione,"
+                End Select
                 SQLString = SQLString & "         @SIDTipoProblema1,"
                 SQLString = SQLString & "         @SIDTipoProblema2,"
                 SQLString = SQLString & "         @SIDTipoProblema3,"
@@ -1258,7 +1263,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
             SQLString = "Select SIDTipoSoluzione1, SIDTipoSoluzione2, DescrizioneTipoSoluzione2,"
             'if problema non nothing ##########################################
             If SIDTipoProblema1_inherited <> GUID_NULLO Then
-                SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoDisapprovazione(@SIDOrganizzazione,"
+                Select Case Me.TipoAutorizzazioneTipoSoluzione_internal
+                    Case TipoAutorizzazioneTipoSoluzione.CHIUSURA
+                        SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoChiusura(@SIDOrganizzazione,"
+                    Case TipoAutorizzazioneTipoSoluzione.DISAPPROVAZIONE
+                        SQLString = SQLString & "   dbo.FNTipoProblemaTipoSoluzioneAutorizzatoDisapprovazione(@SIDOrganizzazione,"
+                End Select
                 SQLString = SQLString & "         @SIDTipoProblema1,"
                 SQLString = SQLString & "         @SIDTipoProblema2,"
                 SQLString = SQLString & "         @SIDTipoProblema3,"
@@ -1435,7 +1445,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
             SwAutorizzazioneOK = False 'resetto a false in modo tale da poter essere obbligato ad avvisare
             If SwStoppaMessaggiDiErroreSuccessivi_internal = False Then
                 If SwMostraMessaggi = True Then
-                    MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_gruppi_di_supporto_utilizzabili, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    Select Case Me.TipoAutorizzazioneTipoSoluzione_internal
+                        Case TipoAutorizzazioneTipoSoluzione.CHIUSURA
+                            MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_tipi_di_soluzione_di_terzo_livello_utilizzabili_per_la_chiusura_del_ticket, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Case TipoAutorizzazioneTipoSoluzione.DISAPPROVAZIONE
+                            MsgBox(My.Resources.Il_tipo_di_problema_selezionato_non_ha_tipi_di_soluzione_di_terzo_livello_utilizzabili_per_la_disapprovazione_del_ticket, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    End Select
                 End If
                 SwStoppaMessaggiDiErroreSuccessivi_internal = True
             End If
@@ -1485,6 +1500,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
             ' therefore reads as GUID_NULLO.
             Try
                 MyOggettoTipoSoluzione = CType(Me.ImageComboBoxTipiSoluzione1.SelectedItem.Tag, OggettoTipoSoluzione)
+                If MyOggettoTipoSoluzione Is Nothing Then MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1515,6 +1531,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
 
             Try
                 MyOggettoTipoSoluzione = CType(Me.ImageComboBoxTipiSoluzione2.SelectedItem.Tag, OggettoTipoSoluzione)
+                If MyOggettoTipoSoluzione Is Nothing Then MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1540,6 +1557,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSoluzione350_light
 
             Try
                 MyOggettoTipoSoluzione = CType(Me.ImageComboBoxTipiSoluzione3.SelectedItem.Tag, OggettoTipoSoluzione)
+                If MyOggettoTipoSoluzione Is Nothing Then MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 MyOggettoTipoSoluzione = New OggettoTipoSoluzione(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
