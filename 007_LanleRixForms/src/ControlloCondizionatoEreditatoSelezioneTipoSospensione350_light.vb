@@ -87,8 +87,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSospensione350_light
         SIDTipoProblema1_inherited = SIDTipoProblema1
         SIDTipoProblema2_inherited = SIDTipoProblema2
         SIDTipoProblema3_inherited = SIDTipoProblema3
-        ' Setting this makes SIDSospensioneSelezionato return the initial SID again, and makes the
-        ' next Renderizza preselect that SID rather than the current choice.
+        ' The current choice becomes the initial SID. Setting the flag makes SIDSospensioneSelezionato
+        ' return it, and makes the next Renderizza preselect it.
+        Me.SIDSospensioneSelezionatoIniziale_internal = SIDSospensioneSelezionato
         SwControlloMaiRenderizzato_inherited = True
 
         ' When the new problem types leave no usable type, the combo is emptied and the control is
@@ -434,9 +435,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneTipoSospensione350_light
     Friend Overrides Sub ControllaVisualizzazioneControllo()
         Select Case TipoConfigurazioneControlloCorrente_inherited
             Case TipoConfigurazioneControllo.ENABLED
-                ' In ENABLED mode the combo is enabled only when an item is selected. An empty
-                ' list, or a load that leaves SelectedIndex at -1, keeps it disabled.
-                If ImageComboBoxTipiSospensione.SelectedItem IsNot Nothing Then
+                ' In ENABLED mode the combo is enabled only when it holds items. An empty
+                ' list keeps it disabled.
+                If ImageComboBoxTipiSospensione.Items.Count > 0 Then
                     ImageComboBoxTipiSospensione.Enabled = True
                 Else
                     ImageComboBoxTipiSospensione.Enabled = False
