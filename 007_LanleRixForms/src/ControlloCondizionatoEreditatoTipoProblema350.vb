@@ -990,7 +990,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
 #End Region
 
     Private Sub VisualizzaValoriTipoProblema1()
-        If ImageComboBoxTipiProblema1.SelectedItem IsNot Nothing Then
+        If ImageComboBoxTipiProblema1.SelectedItem IsNot Nothing AndAlso ImageComboBoxTipiProblema1.SelectedItem.Tag IsNot Nothing Then
             ' Tag is read late-bound, so the selected item must carry an OggettoTipoProblema for
             ' the notes to be found.
             TextBoxNoteTipoProblema1.Text = ImageComboBoxTipiProblema1.SelectedItem.Tag.NoteTipoProblema1
@@ -1000,7 +1000,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
     End Sub
 
     Private Sub VisualizzaValoriTipoProblema2()
-        If ImageComboBoxTipiProblema2.SelectedItem IsNot Nothing Then
+        If ImageComboBoxTipiProblema2.SelectedItem IsNot Nothing AndAlso ImageComboBoxTipiProblema2.SelectedItem.Tag IsNot Nothing Then
             TextBoxNoteTipoProblema2.Text = ImageComboBoxTipiProblema2.SelectedItem.Tag.NoteTipoProblema2
         Else
             TextBoxNoteTipoProblema2.Text = ""
@@ -1008,7 +1008,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
     End Sub
 
     Private Sub VisualizzaValoriTipoProblema3()
-        If ImageComboBoxTipiProblema3.SelectedItem IsNot Nothing Then
+        If ImageComboBoxTipiProblema3.SelectedItem IsNot Nothing AndAlso ImageComboBoxTipiProblema3.SelectedItem.Tag IsNot Nothing Then
             TextBoxNoteTipoProblema3.Text = ImageComboBoxTipiProblema3.SelectedItem.Tag.NoteTipoProblema3
         Else
             TextBoxNoteTipoProblema3.Text = ""
@@ -1053,6 +1053,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
 
             Try
                 OggettoTipoProblema = CType(ImageComboBoxTipiProblema1.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoTipoProblema Is Nothing Then OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch exception As Exception
                 OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1076,6 +1077,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
 
             Try
                 OggettoTipoProblema = CType(ImageComboBoxTipiProblema2.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoTipoProblema Is Nothing Then OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch exception As Exception
                 OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1099,6 +1101,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350
 
             Try
                 OggettoTipoProblema = CType(ImageComboBoxTipiProblema3.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoTipoProblema Is Nothing Then OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch exception As Exception
                 OggettoTipoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
