@@ -1404,6 +1404,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350_Light
 
             Try
                 OggettoProblema = CType(ImageComboBoxTipiProblema1.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoProblema Is Nothing Then OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1430,6 +1431,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350_Light
 
             Try
                 OggettoProblema = CType(ImageComboBoxTipiProblema2.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoProblema Is Nothing Then OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
@@ -1456,6 +1458,7 @@ Public Class ControlloCondizionatoEreditatoTipoProblema350_Light
 
             Try
                 OggettoProblema = CType(ImageComboBoxTipiProblema3.SelectedItem.Tag, OggettoTipoProblema)
+                If OggettoProblema Is Nothing Then OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             Catch ex As Exception
                 OggettoProblema = New OggettoTipoProblema(GUID_NULLO, GUID_NULLO, GUID_NULLO, "", "", "", "", "", "")
             End Try
