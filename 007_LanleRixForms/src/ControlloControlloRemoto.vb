@@ -439,27 +439,33 @@ Public Class ControlloControlloRemoto
             End Try
 
             If Not ErroreRilevato Then
-                With myReader
-                    ' Only the first row is read. GetString throws on NULL, so both columns must
-                    ' be non-null.
-                    If .HasRows Then
-                        .Read()
-                        Dim Pos As Integer = 0
-                        NomeNetBIOS_internal = .GetString(Pos).Trim
-                        Pos += 1
-                        IndirizzoIP = .GetString(Pos).Trim
-                        ' Blank addresses are skipped, so an empty column leaves the list empty
-                        ' and only the name can enable the buttons.
-                        If IndirizzoIP.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIP, IndirizzoIP)
-                    End If
-                End With
-                myReader.Close()
-                myReader = Nothing
+                Try
+                    With myReader
+                        ' Only the first row is read. GetString throws on NULL, so both columns must
+                        ' be non-null.
+                        If .HasRows Then
+                            .Read()
+                            Dim Pos As Integer = 0
+                            NomeNetBIOS_internal = .GetString(Pos).Trim
+                            Pos += 1
+                            IndirizzoIP = .GetString(Pos).Trim
+                            ' Blank addresses are skipped, so an empty column leaves the list empty
+                            ' and only the name can enable the buttons.
+                            If IndirizzoIP.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIP, IndirizzoIP)
+                        End If
+                    End With
+                Finally
+                    myReader.Close()
+                    myReader = Nothing
+                    MyConnection.Close()
+                End Try
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             MyConnection.Close()
+        Else
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         '-------------------------------------------------------------------
 
@@ -516,29 +522,35 @@ Public Class ControlloControlloRemoto
             End Try
 
             If Not ErroreRilevato Then
-                With myReader
-                    ' Only the first row is read. GetString throws on NULL, so all three columns
-                    ' must be non-null.
-                    If .HasRows Then
-                        .Read()
-                        Dim Pos As Integer = 0
-                        NomeNetBIOS_internal = .GetString(Pos).Trim
-                        Pos += 1
-                        IndirizzoIPv4 = .GetString(Pos).Trim
-                        Pos += 1
-                        IndirizzoIPv6 = .GetString(Pos).Trim
-                        If IndirizzoIPv4.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIPv4, IndirizzoIPv4)
-                        ' Add throws if the IPv6 text equals the IPv4 text.
-                        If IndirizzoIPv6.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIPv6, IndirizzoIPv6)
-                    End If
-                End With
-                myReader.Close()
-                myReader = Nothing
+                Try
+                    With myReader
+                        ' Only the first row is read. GetString throws on NULL, so all three columns
+                        ' must be non-null.
+                        If .HasRows Then
+                            .Read()
+                            Dim Pos As Integer = 0
+                            NomeNetBIOS_internal = .GetString(Pos).Trim
+                            Pos += 1
+                            IndirizzoIPv4 = .GetString(Pos).Trim
+                            Pos += 1
+                            IndirizzoIPv6 = .GetString(Pos).Trim
+                            If IndirizzoIPv4.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIPv4, IndirizzoIPv4)
+                            ' Add throws if the IPv6 text equals the IPv4 text.
+                            If IndirizzoIPv6.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIPv6, IndirizzoIPv6)
+                        End If
+                    End With
+                Finally
+                    myReader.Close()
+                    myReader = Nothing
+                    MyConnection.Close()
+                End Try
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
 
             MyConnection.Close()
+        Else
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         '-------------------------------------------------------------------
 
@@ -593,14 +605,20 @@ Public Class ControlloControlloRemoto
             End Try
 
             If Not ErroreRilevato Then
-                With myReader
-                    If .HasRows Then
-                        .Read()
-                        ' Only the first row is read, and the column must be non-null for
-                        ' GetString.
-                        NomeNetBIOS_internal = .GetString(0).Trim
-                    End If
-                End With
+                Try
+                    With myReader
+                        If .HasRows Then
+                            .Read()
+                            ' Only the first row is read, and the column must be non-null for
+                            ' GetString.
+                            NomeNetBIOS_internal = .GetString(0).Trim
+                        End If
+                    End With
+                Catch
+                    myReader.Close()
+                    MyConnection.Close()
+                    Throw
+                End Try
                 ' The first reader must be closed before the second ExecuteReader on this
                 ' connection. Without multiple active result sets, a connection allows only one
                 ' open reader.
@@ -653,6 +671,8 @@ Public Class ControlloControlloRemoto
             End If
 
             MyConnection.Close()
+        Else
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         '-------------------------------------------------------------------
 
@@ -747,80 +767,80 @@ Public Class ControlloControlloRemoto
                 ButtonFTP.Enabled = True
                 ButtonPing.Enabled = True
 
-                ' Here a slot is enabled when its path is not blank.
-                If Trim(ArrayControlliRemoti_internal(0).PercorsoEseguibile) = "" Then
+                ' Here a slot is enabled when its path is not blank and it is not marked deleted.
+                If Trim(ArrayControlliRemoti_internal(0).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(0).OggettoEliminato = True Then
                     ButtonControlloRemoto01.Enabled = False
                 Else
                     ButtonControlloRemoto01.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(1).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(1).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(1).OggettoEliminato = True Then
                     ButtonControlloRemoto02.Enabled = False
                 Else
                     ButtonControlloRemoto02.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(2).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(2).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(2).OggettoEliminato = True Then
                     ButtonControlloRemoto03.Enabled = False
                 Else
                     ButtonControlloRemoto03.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(3).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(3).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(3).OggettoEliminato = True Then
                     ButtonControlloRemoto04.Enabled = False
                 Else
                     ButtonControlloRemoto04.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(4).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(4).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(4).OggettoEliminato = True Then
                     ButtonControlloRemoto05.Enabled = False
                 Else
                     ButtonControlloRemoto05.Enabled = True
                 End If
 
-                If Trim(ArrayControlliRemoti_internal(5).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(5).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(5).OggettoEliminato = True Then
                     ButtonControlloRemoto06.Enabled = False
                 Else
                     ButtonControlloRemoto06.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(6).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(6).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(6).OggettoEliminato = True Then
                     ButtonControlloRemoto07.Enabled = False
                 Else
                     ButtonControlloRemoto07.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(7).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(7).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(7).OggettoEliminato = True Then
                     ButtonControlloRemoto08.Enabled = False
                 Else
                     ButtonControlloRemoto08.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(8).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(8).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(8).OggettoEliminato = True Then
                     ButtonControlloRemoto09.Enabled = False
                 Else
                     ButtonControlloRemoto09.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(9).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(9).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(9).OggettoEliminato = True Then
                     ButtonControlloRemoto10.Enabled = False
                 Else
                     ButtonControlloRemoto10.Enabled = True
                 End If
 
-                If Trim(ArrayControlliRemoti_internal(10).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(10).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(10).OggettoEliminato = True Then
                     ButtonControlloRemoto11.Enabled = False
                 Else
                     ButtonControlloRemoto11.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(11).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(11).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(11).OggettoEliminato = True Then
                     ButtonControlloRemoto12.Enabled = False
                 Else
                     ButtonControlloRemoto12.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(12).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(12).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(12).OggettoEliminato = True Then
                     ButtonControlloRemoto13.Enabled = False
                 Else
                     ButtonControlloRemoto13.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(13).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(13).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(13).OggettoEliminato = True Then
                     ButtonControlloRemoto14.Enabled = False
                 Else
                     ButtonControlloRemoto14.Enabled = True
                 End If
-                If Trim(ArrayControlliRemoti_internal(14).PercorsoEseguibile) = "" Then
+                If Trim(ArrayControlliRemoti_internal(14).PercorsoEseguibile) = "" Or ArrayControlliRemoti_internal(14).OggettoEliminato = True Then
                     ButtonControlloRemoto15.Enabled = False
                 Else
                     ButtonControlloRemoto15.Enabled = True
