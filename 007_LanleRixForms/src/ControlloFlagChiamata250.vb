@@ -19,8 +19,8 @@ Public Class ControlloFlagChiamata250
     Dim SIDOrganizzazione_internal As Guid = GUID_NULLO
 
     ''' <summary>
-    ''' Starts as GUID_SISTEMA, the Tag of the "undefined" item. A first CaricaDati call that passes
-    ''' GUID_SISTEMA therefore does not count as a change and does not load this list.
+    ''' Starts as GUID_SISTEMA, the Tag of the "undefined" item. The first CaricaDati call always
+    ''' loads this list, whatever value it passes.
     ''' </summary>
     Dim SIDFlag1Selezionato_internal As Guid = GUID_SISTEMA
     Dim SIDFlag2Selezionato_internal As Guid = GUID_SISTEMA
@@ -77,6 +77,8 @@ Public Class ControlloFlagChiamata250
                           ByVal SIDFlag3Selezionato As Guid, _
                           ByVal NoteFlag3 As String)
 
+        Dim SwPrimoCaricamento As Boolean = Not SwControlloInizializzato_internal
+
         InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
 
         SwControlloScrivibile_internal = SwControlloScrivibile
@@ -88,9 +90,9 @@ Public Class ControlloFlagChiamata250
         ' stay before it is reset.
         SwControlloInCaricamento_internal = True
 
-        ' A list is requeried only when the value is empty or differs from the one already held.
-        ' Reloading the same record keeps the current items and makes no database call.
-        If SIDFlag1Selezionato = GUID_NULLO Or SIDFlag1Selezionato_internal <> SIDFlag1Selezionato Then
+        ' A list is requeried on the first call, or when the value is empty or differs from the one
+        ' already held. Reloading the same record keeps the current items and makes no database call.
+        If SwPrimoCaricamento Or SIDFlag1Selezionato = GUID_NULLO Or SIDFlag1Selezionato_internal <> SIDFlag1Selezionato Then
             If SIDFlag1Selezionato = GUID_NULLO Then
                 SIDFlag1Selezionato_internal = GUID_SISTEMA
             Else
@@ -98,7 +100,7 @@ Public Class ControlloFlagChiamata250
             End If
             CaricaTipiFlag1(SIDFlag1Selezionato_internal)
         End If
-        If SIDFlag2Selezionato = GUID_NULLO Or SIDFlag2Selezionato_internal <> SIDFlag2Selezionato Then
+        If SwPrimoCaricamento Or SIDFlag2Selezionato = GUID_NULLO Or SIDFlag2Selezionato_internal <> SIDFlag2Selezionato Then
             If SIDFlag2Selezionato = GUID_NULLO Then
                 SIDFlag2Selezionato_internal = GUID_SISTEMA
             Else
@@ -106,7 +108,7 @@ Public Class ControlloFlagChiamata250
             End If
             CaricaTipiFlag2(SIDFlag2Selezionato)
         End If
-        If SIDFlag3Selezionato = GUID_NULLO Or SIDFlag3Selezionato_internal <> SIDFlag3Selezionato Then
+        If SwPrimoCaricamento Or SIDFlag3Selezionato = GUID_NULLO Or SIDFlag3Selezionato_internal <> SIDFlag3Selezionato Then
             If SIDFlag3Selezionato = GUID_NULLO Then
                 SIDFlag3Selezionato_internal = GUID_SISTEMA
             Else
