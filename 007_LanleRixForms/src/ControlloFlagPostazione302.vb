@@ -74,7 +74,7 @@ Public Class ControlloFlagPostazione302
     End Sub
 
     ''' <summary>
-    ''' Stores the connection settings, reloads the changed flag lists, fills the notes, and only
+    ''' Stores the connection settings, reloads the flag lists, fills the notes, and only
     ''' then sets the combos' Enabled state from SwControlloScrivibile.
     ''' </summary>
     Public Sub CaricaDati(ByVal SwControlloScrivibile As Boolean, ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short, ByVal SIDOrganizzazione As System.Guid, _
@@ -90,22 +90,14 @@ Public Class ControlloFlagPostazione302
         ' Set before any combo or notes box is filled, so the SelectedIndexChanged and TextChanged
         ' events fired by loading neither raise ValoriModificati nor overwrite the held SIDs.
         SwControlloInCaricamento_internal = True
-        ' The list is queried only when the passed SID differs from the one held. A later call
-        ' with the same SID keeps the combo's items and selection even if server, database or
-        ' organization changed. The fields start as GUID_SISTEMA, so a first call passing
-        ' GUID_SISTEMA runs no query for that flag.
-        If SIDFlag1PostazioneSelezionato_internal <> SIDFlag1PostazioneSelezionato Then
-            SIDFlag1PostazioneSelezionato_internal = SIDFlag1PostazioneSelezionato
-            CaricaTipiFlag1Postazione(SIDFlag1PostazioneSelezionato)
-        End If
-        If SIDFlag2PostazioneSelezionato_internal <> SIDFlag2PostazioneSelezionato Then
-            SIDFlag2PostazioneSelezionato_internal = SIDFlag2PostazioneSelezionato
-            CaricaTipiFlag2Postazione(SIDFlag2PostazioneSelezionato)
-        End If
-        If SIDFlag3PostazioneSelezionato_internal <> SIDFlag3PostazioneSelezionato Then
-            SIDFlag3PostazioneSelezionato_internal = SIDFlag3PostazioneSelezionato
-            CaricaTipiFlag3Postazione(SIDFlag3PostazioneSelezionato)
-        End If
+        ' Each list is queried on every call, so the combos follow the current server, database
+        ' and organization.
+        SIDFlag1PostazioneSelezionato_internal = SIDFlag1PostazioneSelezionato
+        Dim SwFlag1Caricato As Boolean = CaricaTipiFlag1Postazione(SIDFlag1PostazioneSelezionato)
+        SIDFlag2PostazioneSelezionato_internal = SIDFlag2PostazioneSelezionato
+        Dim SwFlag2Caricato As Boolean = CaricaTipiFlag2Postazione(SIDFlag2PostazioneSelezionato)
+        SIDFlag3PostazioneSelezionato_internal = SIDFlag3PostazioneSelezionato
+        Dim SwFlag3Caricato As Boolean = CaricaTipiFlag3Postazione(SIDFlag3PostazioneSelezionato)
 
         ' Written while the loading flag is on, so the notes' TextChanged raises nothing.
         TextBoxNoteFlag1Postazione.Text = NoteFlag1Postazione
@@ -115,11 +107,11 @@ Public Class ControlloFlagPostazione302
         ' Cleared only after all three combos and notes are filled; from here on every user edit
         ' raises ValoriModificati.
         SwControlloInCaricamento_internal = False
-        ' Runs after the loads, so writability decides the final Enabled state, replacing the True
-        ' or False that each CaricaTipi call set.
-        ImageComboFlag1Postazione.Enabled = SwControlloScrivibile_internal
-        ImageComboFlag2Postazione.Enabled = SwControlloScrivibile_internal
-        ImageComboFlag3Postazione.Enabled = SwControlloScrivibile_internal
+        ' Runs after the loads, so writability and each CaricaTipi result decide the final
+        ' Enabled state.
+        ImageComboFlag1Postazione.Enabled = SwControlloScrivibile_internal AndAlso SwFlag1Caricato
+        ImageComboFlag2Postazione.Enabled = SwControlloScrivibile_internal AndAlso SwFlag2Caricato
+        ImageComboFlag3Postazione.Enabled = SwControlloScrivibile_internal AndAlso SwFlag3Caricato
     End Sub
 
     ''' <summary>
