@@ -20,6 +20,9 @@ Public Class ControlloFlagServizioEnterprise302
     Private SIDFlag1ServizioEnterpriseSelezionato_internal As Guid = GUID_SISTEMA
     Private SIDFlag2ServizioEnterpriseSelezionato_internal As Guid = GUID_SISTEMA
     Private SIDFlag3ServizioEnterpriseSelezionato_internal As Guid = GUID_SISTEMA
+    Private SwFlag1Caricato_internal As Boolean = False
+    Private SwFlag2Caricato_internal As Boolean = False
+    Private SwFlag3Caricato_internal As Boolean = False
     Private Icone_internal As New LanleRix.IconeHardware.Icone
 
     Private Sub ControlloCentroCosto250_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -85,22 +88,22 @@ Public Class ControlloFlagServizioEnterprise302
         ' neither raises ValoriModificati nor overwrites the stored SIDs.
         SwControlloInCaricamento_internal = True
 
-        ' The list is reloaded only when the incoming SID differs from the stored one. An equal
-        ' SID leaves the current items and selection untouched, even if the organisation or
-        ' connection details passed in have changed.
-        If SIDFlag1ServizioEnterpriseSelezionato_internal <> SIDFlag1ServizioEnterpriseSelezionato Then
+        ' The list is reloaded when it has not been loaded successfully yet or when the incoming
+        ' SID differs from the stored one. Otherwise an equal SID leaves the current items and
+        ' selection untouched, even if the organisation or connection details passed in have changed.
+        If Not SwFlag1Caricato_internal OrElse SIDFlag1ServizioEnterpriseSelezionato_internal <> SIDFlag1ServizioEnterpriseSelezionato Then
             SIDFlag1ServizioEnterpriseSelezionato_internal = SIDFlag1ServizioEnterpriseSelezionato
-            CaricaTipiFlag1ServizioEnterprise(SIDFlag1ServizioEnterpriseSelezionato)
+            SwFlag1Caricato_internal = CaricaTipiFlag1ServizioEnterprise(SIDFlag1ServizioEnterpriseSelezionato)
         End If
 
-        If SIDFlag2ServizioEnterpriseSelezionato_internal <> SIDFlag2ServizioEnterpriseSelezionato Then
+        If Not SwFlag2Caricato_internal OrElse SIDFlag2ServizioEnterpriseSelezionato_internal <> SIDFlag2ServizioEnterpriseSelezionato Then
             SIDFlag2ServizioEnterpriseSelezionato_internal = SIDFlag2ServizioEnterpriseSelezionato
-            CaricaTipiFlag2ServizioEnterprise(SIDFlag2ServizioEnterpriseSelezionato)
+            SwFlag2Caricato_internal = CaricaTipiFlag2ServizioEnterprise(SIDFlag2ServizioEnterpriseSelezionato)
         End If
 
-        If SIDFlag3ServizioEnterpriseSelezionato_internal <> SIDFlag3ServizioEnterpriseSelezionato Then
+        If Not SwFlag3Caricato_internal OrElse SIDFlag3ServizioEnterpriseSelezionato_internal <> SIDFlag3ServizioEnterpriseSelezionato Then
             SIDFlag3ServizioEnterpriseSelezionato_internal = SIDFlag3ServizioEnterpriseSelezionato
-            CaricaTipiFlag3ServizioEnterprise(SIDFlag3ServizioEnterpriseSelezionato)
+            SwFlag3Caricato_internal = CaricaTipiFlag3ServizioEnterprise(SIDFlag3ServizioEnterpriseSelezionato)
         End If
 
         TextBoxNoteFlag1ServizioEnterprise.Text = NoteFlag1ServizioEnterprise
@@ -111,11 +114,11 @@ Public Class ControlloFlagServizioEnterprise302
         ' TextChanged.
         SwControlloInCaricamento_internal = False
 
-        ' Must stay after the loaders: a successful load sets Enabled = True, so writability is
-        ' applied last to have the final say. Only the combos follow this flag.
-        ImageComboFlag1ServizioEnterprise.Enabled = SwControlloScrivibile_internal
-        ImageComboFlag2ServizioEnterprise.Enabled = SwControlloScrivibile_internal
-        ImageComboFlag3ServizioEnterprise.Enabled = SwControlloScrivibile_internal
+        ' Must stay after the loaders: a successful load sets Enabled = True, so writability and
+        ' the load result are applied last to have the final say. Only the combos follow this flag.
+        ImageComboFlag1ServizioEnterprise.Enabled = SwControlloScrivibile_internal AndAlso SwFlag1Caricato_internal
+        ImageComboFlag2ServizioEnterprise.Enabled = SwControlloScrivibile_internal AndAlso SwFlag2Caricato_internal
+        ImageComboFlag3ServizioEnterprise.Enabled = SwControlloScrivibile_internal AndAlso SwFlag3Caricato_internal
     End Sub
 
 
