@@ -149,8 +149,8 @@ Public Class ControlloOggettoGenericoEreditatoSceltaPostazione350
             swErrore = True
             Dim MessaggioErrore As String = ex.Message
         End Try
-        ' The combo is cleared only once the connection is open. If opening fails, the previous
-        ' item and button state stay on screen.
+        ' The combo is cleared only once the connection is open. If opening fails, the denied-access
+        ' item is shown instead.
         If swErrore = False Then
             ' Resetta la combo della postazione selezionata
             ImageComboBoxPostazioneSelezionata.Clear()
@@ -220,6 +220,16 @@ Public Class ControlloOggettoGenericoEreditatoSceltaPostazione350
             End If
             ' Reached only when the connection opened.
             cn.Close()
+        Else
+            ' In caso di errore inserisce il ritorno postazione vietata
+            ImageComboBoxPostazioneSelezionata.Clear()
+            CILPostazione = New ImageControlItem
+            CILPostazione.Image = Icone_inherited.ImageListDinamica.Images.Item(Icone_inherited.IMMAGINE_POSTAZIONE_VIETATA)
+            CILPostazione.Text = My.Resources.ACCESSO_NEGATO
+            ImageComboBoxPostazioneSelezionata.AddItem(CILPostazione)
+            ImageComboBoxPostazioneSelezionata.SelectedIndex = 0
+            ImageComboBoxPostazioneSelezionata.Enabled = False
+            ButtonRimuoviPostazioneSelezionata.Enabled = False
         End If
     End Sub
 
@@ -272,13 +282,17 @@ Public Class ControlloOggettoGenericoEreditatoSceltaPostazione350
                     .Close()
                 End With
             Else
-                ' A failed query also resets the levels to GUID_NULLO. A failed connection leaves
-                ' the earlier values untouched.
+                ' A failed query also resets the levels to GUID_NULLO, as does a failed
+                ' connection.
                 SIDCentroCosto_internal = GUID_NULLO
                 SIDCentroSubCosto_internal = GUID_NULLO
                 SIDCentroSubSubCosto_internal = GUID_NULLO
             End If
             cn.Close()
+        Else
+            SIDCentroCosto_internal = GUID_NULLO
+            SIDCentroSubCosto_internal = GUID_NULLO
+            SIDCentroSubSubCosto_internal = GUID_NULLO
         End If
     End Sub
 
