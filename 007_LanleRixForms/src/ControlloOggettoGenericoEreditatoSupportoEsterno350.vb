@@ -1050,12 +1050,13 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
         SQLDBConnection = New SqlConnection(LogiXSP_inherited.StringaConnessione(NomeServer_inherited, NomeDatabase_inherited))
 
         Try
-            ' If the connection fails, nothing is updated, and LabelTipoContratto keeps whatever
-            ' text it had before.
+            ' If the connection fails, an error message is shown and LabelTipoContratto is
+            ' cleared.
             SQLDBConnection.Open()
         Catch ExceptionSQL As Exception
             Errore = True
-            Dim StringaErrore = ExceptionSQL.Message
+            MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            LabelTipoContratto.Text = ""
         End Try
 
         If Not Errore Then
@@ -1075,7 +1076,7 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
                 SQLDBDataReader = SQLDBCommand.ExecuteReader()
             Catch ExceptionSQL As Exception
                 Errore = True
-                Dim StringaErrore = ExceptionSQL.Message
+                MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not Errore Then
@@ -1102,7 +1103,7 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
                     .Close()
                 End With
             Else
-                ' When the query fails, the contract is shown as having no expiry.
+                ' When the query fails, the values are reset and the label is cleared below.
                 TipoContratto = TipoContrattoAssistenza.SENZA_SCADENZA
                 DataScadenza = DATA_DUMMY
                 NumeroTicketUsati = 0
@@ -1143,6 +1144,10 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
 
             End Select
 
+            If Errore Then
+                LabelTipoContratto.Text = ""
+            End If
+
             SQLDBConnection.Close()
         End If
     End Sub
@@ -1172,7 +1177,10 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
             SQLDBConnection.Open()
         Catch ExceptionSQL As Exception
             Errore = True
-            Dim StringaErrore = ExceptionSQL.Message
+            MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            LabelMinutiResponse.Text = ""
+            LabelMinutiStartProcessing.Text = ""
+            LabelMinutiFix.Text = ""
         End Try
 
         If Not Errore Then
@@ -1194,7 +1202,7 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
                 SQLDBDataReader = SQLDBCommand.ExecuteReader()
             Catch ExceptionSQL As Exception
                 Errore = True
-                Dim StringaErrore = ExceptionSQL.Message
+                MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not Errore Then
@@ -1221,11 +1229,17 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
                 MinutiFix = 0
             End If
 
-            ' Short values are converted to text implicitly. If the connection fails, none of the
-            ' three labels is updated and they keep their previous values.
+            ' Short values are converted to text implicitly. If the connection or the query fails,
+            ' the three labels are cleared.
             LabelMinutiResponse.Text = MinutiResponse
             LabelMinutiStartProcessing.Text = MinutiStartProcessing
             LabelMinutiFix.Text = MinutiFix
+
+            If Errore Then
+                LabelMinutiResponse.Text = ""
+                LabelMinutiStartProcessing.Text = ""
+                LabelMinutiFix.Text = ""
+            End If
 
             SQLDBConnection.Close()
         End If
