@@ -152,7 +152,7 @@ Partial Public Class ControlloOggettoHardware250
                     ' survives even though the list could not be read.
                     ImageControlItem.Tag = SIDTipoHardware
                     ImageComboTipiHardware.AddItem(ImageControlItem)
-                    ImageComboTipiHardware.SelectedIndex = 0
+                    ImageComboTipiHardware.SelectedIndex = Contatore
                     ImageComboTipiHardware.Enabled = False
                 End If
 
@@ -355,7 +355,7 @@ Partial Public Class ControlloOggettoHardware250
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageControlItem.Tag = SIDFornitore
                     ImageComboFornitori.AddItem(ImageControlItem)
-                    ImageComboFornitori.SelectedIndex = 0
+                    ImageComboFornitori.SelectedIndex = Contatore
                     ImageComboFornitori.Enabled = False
                 End If
 
@@ -425,7 +425,7 @@ Partial Public Class ControlloOggettoHardware250
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageControlItem.Tag = SIDGruppoSupporto
                     ImageComboGruppiSupporto.AddItem(ImageControlItem)
-                    ImageComboGruppiSupporto.SelectedIndex = 0
+                    ImageComboGruppiSupporto.SelectedIndex = Contatore
                     ImageComboGruppiSupporto.Enabled = False
                 End If
 
@@ -486,6 +486,7 @@ Partial Public Class ControlloOggettoHardware250
                                 Me.NumeroTicketUsati = NumeroTicketUsati
                                 Me.NumeroTicketMax = NumeroTicketMax
                             End If
+                            Contatore += 1
                         End If
                         .Close()
 
@@ -498,8 +499,8 @@ Partial Public Class ControlloOggettoHardware250
                     ImageComboContratti.AddItem(ImageControlItem)
                     ImageComboContratti.SelectedIndex = 0
                     ImageComboContratti.Enabled = False
+                    Contatore += 1
                 End If
-                Contatore += 1
 
                 ' The second contract query returns the same columns as the first, without the
                 ' GUID_SISTEMA row and in description order. Contract details are copied only from
@@ -650,6 +651,7 @@ Partial Public Class ControlloOggettoHardware250
                                 Me.MinutiResponse = MinutiResponse
                                 Me.MinutiFix = MinutiFix
                             End If
+                            Contatore += 1
                         End If
                         .Close()
                     End With
@@ -664,8 +666,8 @@ Partial Public Class ControlloOggettoHardware250
                     ImageComboTipiPriorità.AddItem(ImageControlItem)
                     ImageComboTipiPriorità.SelectedIndex = 0
                     ImageComboTipiPriorità.Enabled = False
+                    Contatore += 1
                 End If
-                Contatore += 1
 
                 ' The remaining priorities for the same contract follow the system one in
                 ' description order. A match copies its response and fix minutes into the member
@@ -773,6 +775,7 @@ Partial Public Class ControlloOggettoHardware250
                             If SIDCoperturaSelezionata.ToString = SIDCopertura.ToString Then
                                 ImageComboTipiCopertura.SelectedIndex = Contatore
                             End If
+                            Contatore += 1
 
                         End If
                         .Close()
@@ -789,8 +792,8 @@ Partial Public Class ControlloOggettoHardware250
                     ImageComboTipiCopertura.AddItem(ImageControlItem)
                     ImageComboTipiCopertura.SelectedIndex = 0
                     ImageComboTipiCopertura.Enabled = False
+                    Contatore += 1
                 End If
-                Contatore += 1
 
                 ' The remaining coverages follow the system one in description order.
                 StringaSQL = "Select SIDCopertura, DescrizioneCopertura"
