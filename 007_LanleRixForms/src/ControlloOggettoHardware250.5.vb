@@ -312,8 +312,11 @@ Partial Public Class ControlloOggettoHardware250
                 ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                 ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
                 ElementoImageListControlItem.Tag = SIDContratto
+                FinestraInCaricamento = True
+                ImageComboContratti.Clear()
                 ImageComboContratti.AddItem(ElementoImageListControlItem)
                 ImageComboContratti.SelectedIndex = 0
+                FinestraInCaricamento = False
                 ImageComboContratti.Enabled = False
 
 
@@ -666,6 +669,40 @@ Partial Public Class ControlloOggettoHardware250
                 End If
             End If
             ConnessioneDB.Close()
+        Else
+            With Me
+                .SIDContratto = SIDContrattoIniziale
+                .SIDPriorità = SIDPrioritàIniziale
+                .SIDCopertura = SIDCoperturaIniziale
+            End With
+
+            LabelTipoContratto.Text = My.Resources.Resources.ACCESSO_NEGATO
+            LabelTipoContratto.ForeColor = Color.Red
+
+            ElementoImageListControlItem = New ImageControls.ImageControlItem
+            ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+            ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+            ElementoImageListControlItem.Tag = SIDContratto
+            FinestraInCaricamento = True
+            ImageComboContratti.Clear()
+            ImageComboContratti.AddItem(ElementoImageListControlItem)
+            ImageComboContratti.SelectedIndex = 0
+            FinestraInCaricamento = False
+            ImageComboContratti.Enabled = False
+
+            ElementoImageListControlItem = New ImageControls.ImageControlItem
+            ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+            ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+            ElementoImageListControlItem.Tag = SIDPriorità
+            ImageComboTipiPriorità.AddItem(ElementoImageListControlItem)
+            ImageComboTipiPriorità.Enabled = False
+
+            ElementoImageListControlItem = New ImageControls.ImageControlItem
+            ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+            ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+            ElementoImageListControlItem.Tag = SIDCopertura
+            ImageComboTipiCopertura.AddItem(ElementoImageListControlItem)
+            ImageComboTipiCopertura.Enabled = False
         End If
 
         ' Index 0 is the system priority and the system coverage whenever those rows exist,
