@@ -68,7 +68,7 @@ Partial Public Class ControlloOggettoHardware250
         ' Controlla se deve inserire almeno la descrizione e il nome netbios dell'oggetto
         If Trim(CalcoloStringaHardwareEstesa) = "" Then
             CalcoloStringaHardwareEstesa = DescrizioneOggetto
-        Else
+        ElseIf DescrizioneOggetto <> "" Then
             CalcoloStringaHardwareEstesa = CalcoloStringaHardwareEstesa & " " & DescrizioneOggetto
         End If
 
@@ -336,6 +336,28 @@ Partial Public Class ControlloOggettoHardware250
                 ' Chiude la connessione
                 SqlConnection.Close()
 
+            Else
+
+                ' Ripristina la situazione iniziale sul combo
+                Me.SIDCentroCosto = Me.SIDCentroCostoIniziale
+                Me.SIDCentroSubCosto = Me.SIDCentroSubCostoIniziale
+                Me.SIDCentroSubSubCosto = Me.SIDCentroSubSubCostoIniziale
+                Me.FinestraInCaricamento = True
+                For Indice = 0 To ImageComboCentriCosto.Items.Count - 1
+                    If ImageComboCentriCosto.Items.Item(Indice).Tag.ToString = Me.SIDCentroCosto.ToString Then
+                        ImageComboCentriCosto.SelectedIndex = Indice
+                    End If
+                Next Indice
+                ControlloCentroSubCosto = New ImageControls.ImageControlItem()
+                ControlloCentroSubCosto.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                ControlloCentroSubCosto.Text = My.Resources.ACCESSO_NEGATO
+                ControlloCentroSubCosto.Tag = Me.SIDCentroSubCosto
+                ImageComboCentriSubCosto.AddItem(ControlloCentroSubCosto)
+                ImageComboCentriSubCosto.SelectedIndex = 0
+                Me.FinestraInCaricamento = False
+                ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Enabled = False
+
             End If
 
             ' Modifica i valori
@@ -476,6 +498,7 @@ Partial Public Class ControlloOggettoHardware250
                     ControlloCentroSubCosto.Tag = Me.SIDCentroSubSubCosto
                     ImageComboCentriSubSubCosto.AddItem(ControlloCentroSubCosto)
                     ImageComboCentriSubSubCosto.SelectedIndex = 0
+                    Me.FinestraInCaricamento = False
 
                     ImageComboCentriCosto.Enabled = False
                     ImageComboCentriSubCosto.Enabled = False
