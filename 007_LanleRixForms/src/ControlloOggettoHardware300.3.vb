@@ -386,7 +386,11 @@ Partial Public Class ControlloOggettoHardware300
                         TextBoxNote.Text = Note
 
                         TextBoxOperatoreUltimaModifica.Text = DescrizioneOperatoreModifica
-                        TextBoxDataModifica.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+                        If DataModifica <> DATA_DUMMY Then
+                            TextBoxDataModifica.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+                        Else
+                            TextBoxDataModifica.Text = "---"
+                        End If
 
                         ' Operator and date are shown only when the creation date was not NULL.
                         ' Otherwise both boxes show "---".
@@ -417,6 +421,7 @@ Partial Public Class ControlloOggettoHardware300
                         Esito = True
                     Else
                         .Close()
+                        RecordSetVuoto = True
 
                         ' The keys include the workstation, so an item moved to another
                         ' workstation also ends up here.
