@@ -1118,6 +1118,9 @@ Partial Public Class ControlloOggettoHardware300
         Comando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
         Comando.Parameters.AddWithValue("@SIDHardware", SIDHardware)
         Try
+            Connessione = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Connessione.Open()
+            Comando.Connection = Connessione
             OggettoSQL = Comando.ExecuteReader()
         Catch ex As Exception
             ErroreSQL = True
@@ -1130,11 +1133,14 @@ Partial Public Class ControlloOggettoHardware300
 
                     .Read()
                     DescrizioneProduttoreRilevata = (Trim(.GetString(0)))
-                    DescrizioneModello = (Trim(.GetString(1)))
+                    DescrizioneModelloRilevata = (Trim(.GetString(1)))
 
                 End If
+
+                .Close()
             End With
         End If
+        If Connessione IsNot Nothing Then Connessione.Close()
 
         ' Enabled only when HaAccessori returns True. It receives the stored type, producer and
         ' model, not the current combo selections.
