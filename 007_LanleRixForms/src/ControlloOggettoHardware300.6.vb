@@ -418,9 +418,11 @@ Partial Public Class ControlloOggettoHardware300
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                     ImageControlItem.Tag = Me.SIDContratto
                     Me.ImageComboContratti.AddItem(ImageControlItem)
-                    ' Unlike the restore loops, this SelectedIndex change is made without raising
-                    ' FinestraInCaricamento.
-                    Me.ImageComboContratti.SelectedIndex = 0
+                    ' Like the restore loops, this SelectedIndex change is made with
+                    ' FinestraInCaricamento raised.
+                    Me.FinestraInCaricamento = True
+                    Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
+                    Me.FinestraInCaricamento = False
                     Me.ImageComboContratti.Enabled = False
                     '--
                     Me.ImageComboTipiPriorità.Clear()
@@ -797,6 +799,39 @@ Partial Public Class ControlloOggettoHardware300
                 End If
                 '--
                 sqlConnessione.Close()
+                '--
+            Else
+                '--
+                Me.SIDContratto = Me.SIDContrattoIniziale
+                Me.SIDPriorità = Me.SIDPrioritàIniziale
+                Me.SIDCopertura = Me.SIDCoperturaIniziale
+                '--
+                Me.LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+                Me.LabelTipoContratto.ForeColor = Color.Red
+                '--
+                ImageControlItem = New LanleRix.ImageControls.ImageControlItem
+                ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageControlItem.Tag = Me.SIDContratto
+                Me.ImageComboContratti.AddItem(ImageControlItem)
+                Me.FinestraInCaricamento = True
+                Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
+                Me.FinestraInCaricamento = False
+                Me.ImageComboContratti.Enabled = False
+                '--
+                ImageControlItem = New LanleRix.ImageControls.ImageControlItem
+                ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageControlItem.Tag = Me.SIDPriorità
+                Me.ImageComboTipiPriorità.AddItem(ImageControlItem)
+                Me.ImageComboTipiPriorità.Enabled = False
+                '--
+                ImageControlItem = New LanleRix.ImageControls.ImageControlItem
+                ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageControlItem.Tag = Me.SIDCopertura
+                Me.ImageComboTipiCopertura.AddItem(ImageControlItem)
+                Me.ImageComboTipiCopertura.Enabled = False
                 '--
             End If
             '--
