@@ -53,7 +53,7 @@ Partial Public Class ControlloOggettoHardware300
         ' may be "".
         If Trim(stringa_hardware_estesa) = "" Then
             stringa_hardware_estesa = stringa_hardware
-        Else
+        ElseIf stringa_hardware <> "" Then
             stringa_hardware_estesa = stringa_hardware_estesa & " " & stringa_hardware
         End If
 
@@ -76,8 +76,8 @@ Partial Public Class ControlloOggettoHardware300
             Dim ErroreSQL As Boolean
             Dim DBException As Exception
 
-            ' A new connection is opened for each change. If Open fails, the lists cleared above
-            ' stay empty and enabled, and ModificaValori still runs.
+            ' A new connection is opened for each change. If Open fails, the same handling as a
+            ' failed query is applied, and ModificaValori still runs.
             DBConnectionLettura = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Try
                 DBConnectionLettura.Open()
@@ -141,6 +141,19 @@ Partial Public Class ControlloOggettoHardware300
                 LabelMinutiFix1.Text = MinutiFix
 
                 DBConnectionLettura.Close()
+            Else
+                Dim Immagine As New ImageControlItem
+                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                SIDPriorità = GUID_NULLO
+                Immagine.Text = SIDPriorità.ToString
+                Immagine.Tag = SIDPriorità
+                ImageComboTipiPriorità.AddItem(Immagine)
+                ImageComboTipiPriorità.Enabled = False
+
+                MinutiResponse = 0
+                MinutiFix = 0
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
             End If
 
             ModificaValori()
@@ -251,15 +264,14 @@ Partial Public Class ControlloOggettoHardware300
                     SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
                     ' While this flag is True every SelectedIndexChanged handler in this control
                     ' returns at once. Setting it here keeps the programmatic reselection below
-                    ' from re-entering this handler and running the query again. It must be reset
-                    ' to False straight after the loop.
+                    ' from re-entering this handler and running the query again. It is reset to
+                    ' False once the denied sub-centre item is selected.
                     FinestraInCaricamento = True
                     For Indice7 As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
                         If ImageComboCentriCosto.Items(Indice7).Tag.ToString = SIDCentroCosto.ToString Then
                             ImageComboCentriCosto.SelectedIndex = Indice7
                         End If
                     Next
-                    FinestraInCaricamento = False
 
                     Dim Immagine As New ImageControlItem
                     Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
@@ -269,6 +281,7 @@ Partial Public Class ControlloOggettoHardware300
                     Immagine.Tag = SIDCentroSubCosto
                     ImageComboCentriSubCosto.AddItem(Immagine)
                     ImageComboCentriSubCosto.SelectedIndex = 0
+                    FinestraInCaricamento = False
 
                     ' Both combos are locked so the user cannot pick another cost centre whose
                     ' sub-centres would also be unreadable.
@@ -277,6 +290,27 @@ Partial Public Class ControlloOggettoHardware300
                 End If
 
                 DBConnectionLettura.Close()
+            Else
+                SIDCentroCosto = SIDCentroCostoIniziale
+                SIDCentroSubCosto = SIDCentroSubCostoIniziale
+                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+                FinestraInCaricamento = True
+                For Indice7 As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
+                    If ImageComboCentriCosto.Items(Indice7).Tag.ToString = SIDCentroCosto.ToString Then
+                        ImageComboCentriCosto.SelectedIndex = Indice7
+                    End If
+                Next
+
+                Dim Immagine As New ImageControlItem
+                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                Immagine.Text = My.Resources.ACCESSO_NEGATO
+                Immagine.Tag = SIDCentroSubCosto
+                ImageComboCentriSubCosto.AddItem(Immagine)
+                ImageComboCentriSubCosto.SelectedIndex = 0
+                FinestraInCaricamento = False
+
+                ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Enabled = False
             End If
 
             ModificaValori()
@@ -526,6 +560,28 @@ Partial Public Class ControlloOggettoHardware300
                 End If
 
                 DBConnectionLettura.Close()
+            Else
+                SIDTipoHardware = SIDTipoHardwareIniziale
+                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+                SIDModelloHardware = SIDModelloHardwareIniziale
+
+                FinestraInCaricamento = True
+                For Indice7 As Integer = 0 To ImageComboTipiHardware.Items.Count - 1
+                    If ImageComboTipiHardware.Items(Indice7).Tag.ToString = SIDTipoHardware.ToString Then
+                        ImageComboTipiHardware.SelectedIndex = Indice7
+                    End If
+                Next
+
+                Dim Immagine As New ImageControlItem
+                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                Immagine.Text = My.Resources.ACCESSO_NEGATO
+                Immagine.Tag = SIDProduttoreHardware
+                ImageComboProduttoriHardware.AddItem(Immagine)
+                ImageComboProduttoriHardware.SelectedIndex = 0
+                FinestraInCaricamento = False
+
+                ImageComboTipiHardware.Enabled = False
+                ImageComboProduttoriHardware.Enabled = False
             End If
 
             ModificaValori()
