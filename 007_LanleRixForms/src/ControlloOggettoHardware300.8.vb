@@ -112,9 +112,8 @@ Partial Public Class ControlloOggettoHardware300
                     SIDModelloHardware = SIDModelloHardwareIniziale
 
                     ' This is set before the combos change below, so their
-                    ' SelectedIndexChanged handlers skip their work. This method never resets
-                    ' it, so after a denied lookup every handler here that checks
-                    ' FinestraInCaricamento stops recording edits.
+                    ' SelectedIndexChanged handlers skip their work. It is cleared again
+                    ' once the combos are locked.
                     FinestraInCaricamento = True
 
                     For i = 0 To ImageComboTipiHardware.Items.Count - 1
@@ -150,9 +149,46 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboProduttoriHardware.Enabled = False
                     ImageComboModelliHardware.Enabled = False
 
+                    FinestraInCaricamento = False
+
                 End If
 
                 MyConnection.Close()
+
+            Else
+
+                SIDTipoHardware = SIDTipoHardwareIniziale
+                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+                SIDModelloHardware = SIDModelloHardwareIniziale
+
+                FinestraInCaricamento = True
+
+                For i = 0 To ImageComboTipiHardware.Items.Count - 1
+                    If ImageComboTipiHardware.Items(i).Tag.ToString = SIDTipoHardware.ToString Then
+                        ImageComboTipiHardware.SelectedIndex = i
+                    End If
+                Next i
+
+                ImageComboProduttoriHardware.Clear()
+                MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
+                MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                MioImageControlItem.Tag = SIDProduttoreHardware
+                ImageComboProduttoriHardware.AddItem(MioImageControlItem)
+                ImageComboProduttoriHardware.SelectedIndex = 0
+
+                MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
+                MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                MioImageControlItem.Tag = SIDModelloHardware
+                ImageComboModelliHardware.AddItem(MioImageControlItem)
+                ImageComboModelliHardware.SelectedIndex = 0
+
+                ImageComboTipiHardware.Enabled = False
+                ImageComboProduttoriHardware.Enabled = False
+                ImageComboModelliHardware.Enabled = False
+
+                FinestraInCaricamento = False
 
             End If
 
@@ -215,6 +251,7 @@ Partial Public Class ControlloOggettoHardware300
 
                 If ErroreQuery = False Then
                     With MyDataReader
+                        Try
                         ' Only the first row is used.
                         If .HasRows = True Then
 
@@ -232,7 +269,10 @@ Partial Public Class ControlloOggettoHardware300
 
                         End If
 
+                        Finally
                         .Close()
+                        MyConnection.Close()
+                        End Try
 
                     End With
                 Else
