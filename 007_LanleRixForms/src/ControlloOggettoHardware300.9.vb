@@ -84,8 +84,8 @@ Partial Public Class ControlloOggettoHardware300
         Dim MySP As LanleRix.StoredProcedures.SP
         MySP = New LanleRix.StoredProcedures.SP(ConnTimeOut)
         Dim Connessione As SqlClient.SqlConnection
-        ' The connection string is built from the control's stored server and database names.
-        Connessione = New SqlClient.SqlConnection(MySP.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
+        ' The connection string is built from the server and database names passed in.
+        Connessione = New SqlClient.SqlConnection(MySP.StringaConnessione(Server, DataBase))
         Dim Comando As SqlClient.SqlCommand
         Dim Lettore As SqlClient.SqlDataReader = Nothing
         Dim Errore As Boolean
@@ -109,10 +109,10 @@ Partial Public Class ControlloOggettoHardware300
             SQLQuery &= "   and SIDModelloHardware = @SIDModelloHardware"
 
             Comando = New SqlClient.SqlCommand(SQLQuery, Connessione)
-            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Me.SIDOrganizzazione)
-            Comando.Parameters.AddWithValue("@SIDTipoHardware", Me.SIDTipoHardware)
-            Comando.Parameters.AddWithValue("@SIDProduttoreHardware", Me.SIDProduttoreHardware)
-            Comando.Parameters.AddWithValue("@SIDModelloHardware", Me.SIDModelloHardware)
+            Comando.Parameters.AddWithValue("@SIDOrganizzazione", Organizzazione)
+            Comando.Parameters.AddWithValue("@SIDTipoHardware", TipoHardware)
+            Comando.Parameters.AddWithValue("@SIDProduttoreHardware", ProduttoreHardware)
+            Comando.Parameters.AddWithValue("@SIDModelloHardware", ModelloHardware)
             Try
                 Lettore = Comando.ExecuteReader
             Catch eccez As Exception
@@ -138,9 +138,12 @@ Partial Public Class ControlloOggettoHardware300
             Else
                 MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End If
+            Comando.Dispose()
         Else
             MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End If
+
+        Connessione.Dispose()
 
         Return result
 
