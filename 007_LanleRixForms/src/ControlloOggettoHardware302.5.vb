@@ -373,7 +373,7 @@ Partial Public Class ControlloOggettoHardware302
         ImageComboProprietario.TabIndex = TabIndex : TabIndex += 1
         ButtonSfogliaPostazioneProprietario.TabIndex = TabIndex : TabIndex += 1
         ButtonCancellaProprietario.TabIndex = TabIndex : TabIndex += 1
-        CheckBoxEreditaCentriCostoDaProprietario.TabIndex = TabIndex
+        CheckBoxEreditaCentriCostoDaProprietario.TabIndex = TabIndex : TabIndex += 1
         ImageComboCentriCosto.TabIndex = TabIndex : TabIndex += 1
         ImageComboCentriSubCosto.TabIndex = TabIndex : TabIndex += 1
         ImageComboCentriSubSubCosto.TabIndex = TabIndex : TabIndex += 1
