@@ -359,6 +359,7 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboCentriSubCosto.AddItem(NodoCentroCosto)
                     ImageComboCentriSubCosto.SelectedIndex = 0
                     ImageComboCentriSubCosto.Enabled = False
+                    ImageComboCentriSubSubCosto.Clear()
                     ImageComboCentriSubSubCosto.AddItem(NodoCentroCosto)
                     ImageComboCentriSubSubCosto.SelectedIndex = 0
                     ImageComboCentriSubSubCosto.Enabled = False
@@ -377,12 +378,15 @@ Partial Public Class ControlloOggettoHardware302
                 NodoCentroCosto.Text = My.Resources.ACCESSO_NEGATO
                 ' When the first-level query fails, all three lists show the access-denied item
                 ' and are disabled.
+                ImageComboCentriCosto.Clear()
                 ImageComboCentriCosto.AddItem(NodoCentroCosto)
                 ImageComboCentriCosto.SelectedIndex = 0
                 ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Clear()
                 ImageComboCentriSubCosto.AddItem(NodoCentroCosto)
                 ImageComboCentriSubCosto.SelectedIndex = 0
                 ImageComboCentriSubCosto.Enabled = False
+                ImageComboCentriSubSubCosto.Clear()
                 ImageComboCentriSubSubCosto.AddItem(NodoCentroCosto)
                 ImageComboCentriSubSubCosto.SelectedIndex = 0
                 ImageComboCentriSubSubCosto.Enabled = False
