@@ -453,6 +453,8 @@ Public Class ControlloOggettoHardware350
 
         End Try
 
+        Try
+
         If Not Errore Then
 
             With DR_CS
@@ -730,7 +732,13 @@ Public Class ControlloOggettoHardware350
 
         End If
 
-        SwControlloInCaricamento_internal = False
+        Finally
+
+            If DR_CS IsNot Nothing Then DR_CS.Close()
+            CS.Close()
+            SwControlloInCaricamento_internal = False
+
+        End Try
 
     End Sub
 
@@ -817,6 +825,8 @@ Public Class ControlloOggettoHardware350
             CS.Close()
 
         Else
+
+            CS.Close()
 
             SIDCentroCostoPostazione_internal = ModuloFunzioni.GUID_NULLO
             SIDCentroSubCostoPostazione_internal = ModuloFunzioni.GUID_NULLO
@@ -1809,6 +1819,8 @@ Public Class ControlloOggettoHardware350
                 ControlloOggettoHardwareTipoHardware350.ControlloDaRenderizzare = True
 
             Case TAB_PAGE_DATI_TECNICI
+
+                ControlloOggettoHardwareDatiTecnici350.ControlloDaRenderizzare = True
 
             Case TAB_PAGE_DATI_ECONOMICI
 
