@@ -362,6 +362,7 @@ Public Class ControlloOggettoHardware351
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If SwErrore = False Then
             With Reader
                 ' Only the first row is read. Organisation plus item id is expected to select at
@@ -545,11 +546,16 @@ Public Class ControlloOggettoHardware351
         Else
             ' If opening the connection or running the query fails, the exception text is shown.
             ' The control then ends in the same reset, disabled state as for a missing row.
+            Connessione.Close()
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             Call ResettaDatiControllo()
             Call DisabilitaSottocontrolli()
         End If
-        SwControlloInCaricamento_internal = False
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            Connessione.Close()
+            SwControlloInCaricamento_internal = False
+        End Try
 
     End Sub
 
@@ -612,6 +618,7 @@ Public Class ControlloOggettoHardware351
             End With
             Connessione.Close()
         Else
+            Connessione.Close()
             SIDCentroCostoPostazione_internal = GUID_NULLO
             SIDCentroSubCostoPostazione_internal = GUID_NULLO
             SIDCentroSubSubCostoPostazione_internal = GUID_NULLO
@@ -625,8 +632,11 @@ Public Class ControlloOggettoHardware351
         ' Defaults for a new item: lookup fields start at GUID_SISTEMA, while the owner
         ' workstation and both UUIDs start at GUID_NULLO. Automatic update, support and both
         ' inheritance flags start enabled.
+        Dim SwInCaricamento As Boolean = SwControlloInCaricamento_internal
         AttivaAggiornamentoAutomatico_internal = True
+        SwControlloInCaricamento_internal = True
         TextBoxDescrizioneHardware.Text = My.Resources.Nuovo_oggetto_hardware
+        SwControlloInCaricamento_internal = SwInCaricamento
         NomeNetBIOS_internal = ""
         DominioWorkgroup_internal = ""
         DataUltimoAggiornamentoAutomatico_internal = DATA_DUMMY
@@ -1704,6 +1714,7 @@ Public Class ControlloOggettoHardware351
             Case TAB_PAGE_MODELLO
                 ControlloOggettoHardwareTipoHardware350.ControlloDaRenderizzare = True
             Case TAB_PAGE_DATI_TECNICI
+                ControlloOggettoHardwareDatiTecnici350.ControlloDaRenderizzare = True
             Case TAB_PAGE_DATI_ECONOMICI
                 ControlloOggettoHardwareDatiEconomici350.ControlloDaRenderizzare = True
             Case TAB_PAGE_CENTRI_DI_COSTO
