@@ -454,7 +454,7 @@ Public Class ControlloOggettoHardwareEreditatoDatiTecnici350
         End If
     End Sub
 
-    Private Sub TextBoxPasswordBIOS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxPasswordBIOS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxPasswordBIOS.TextChanged
         If SwControlloInCaricamento_inherited = False Then
             Call EseguiEventoClasseBase_ValoriModificati()
         End If
