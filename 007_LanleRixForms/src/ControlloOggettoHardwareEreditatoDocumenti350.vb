@@ -7,6 +7,7 @@ Public Class ControlloOggettoHardwareEreditatoDocumenti350
 #Region "Variabili private"
 
     Private SIDHardware_internal As System.Guid
+    Private SwDisabilitatoSenzaOggetto_internal As Boolean
 
 #End Region
 
@@ -40,6 +41,12 @@ Public Class ControlloOggettoHardwareEreditatoDocumenti350
             ' With an empty identifier there are no documents to show or attach, so the panel is
             ' disabled.
             Me.ControlloAbilitato = False
+            Me.SwDisabilitatoSenzaOggetto_internal = True
+        ElseIf Me.SwDisabilitatoSenzaOggetto_internal Then
+            ' Only the disabling done above for an empty identifier is undone; a container that
+            ' disabled the panel (failed load) keeps it disabled.
+            Me.ControlloAbilitato = True
+            Me.SwDisabilitatoSenzaOggetto_internal = False
         End If
 
         ' This must be cleared before the deferred render below, which sets and clears the flag
