@@ -72,12 +72,12 @@ Partial Class ControlloOggettoHardwareEreditatoFlag350
         '
         Me.TableLayoutPanel1.ColumnCount = 1
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1Hardware, 1, 2)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1Hardware, 1, 3)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2Hardware, 1, 6)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2Hardware, 1, 7)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3Hardware, 1, 10)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3Hardware, 1, 11)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1Hardware, 0, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1Hardware, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2Hardware, 0, 6)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2Hardware, 0, 7)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3Hardware, 0, 10)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3Hardware, 0, 11)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag1, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag2, 0, 5)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag3, 0, 9)
