@@ -202,6 +202,7 @@ Public Class ControlloOggettoHardwareEreditatoFlag350
 
         'Inizializza la combobox Flag1Hardware.
         ImageComboBoxFlag1Hardware.Clear()
+        ImageComboBoxFlag1Hardware.Enabled = True
 
         'Inserisce la voce standard di sistema.
         ControlloImmagine = New ImageControls.ImageControlItem
@@ -378,6 +379,7 @@ Public Class ControlloOggettoHardwareEreditatoFlag350
 
         'Inizializza la combobox Flag2Hardware.
         ImageComboBoxFlag2Hardware.Clear()
+        ImageComboBoxFlag2Hardware.Enabled = True
 
         'Inserisce la voce standard di sistema.
         ControlloImmagine = New ImageControls.ImageControlItem
@@ -533,6 +535,7 @@ Public Class ControlloOggettoHardwareEreditatoFlag350
 
         'Inizializza la combobox Flag3Hardware.
         ImageComboBoxFlag3Hardware.Clear()
+        ImageComboBoxFlag3Hardware.Enabled = True
 
         'Inserisce la voce standard di sistema.
         ControlloImmagine = New ImageControls.ImageControlItem
