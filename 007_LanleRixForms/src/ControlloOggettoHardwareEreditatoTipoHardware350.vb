@@ -364,7 +364,7 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
     ''' Rebuilds the producer list for one type. Unlike the type list, there is no fixed "not
     ''' defined" entry; a row whose SID is GUID_SISTEMA shows the localised text instead of its
     ''' description. A query failure shows the error here. If the connection cannot be opened, the
-    ''' old items stay, the list is disabled and no message is shown.
+    ''' list is emptied and disabled, and the error is shown.
     ''' </summary>
     Public Function CaricaComboBoxProduttoriHardware(ByVal SIDTipoHardwareSelezionato As Guid, _
                                                      ByVal SIDProduttoreHardwareSelezionato As Guid) As Boolean
@@ -387,6 +387,8 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
         Catch Errore As Exception
             SwErroreAccessoConnessione = True
             ErroreAccessoConnessione = Errore.Message
+            Me.ImageComboBoxProduttoriHardware.Clear()
+            MsgBox(ErroreAccessoConnessione, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If SwErroreAccessoConnessione = False Then
             'CARICAMENTO PRODUTTORI HARDWARE
