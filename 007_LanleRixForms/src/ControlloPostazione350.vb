@@ -23,8 +23,8 @@ Public Class ControlloPostazione350
 
 #Region "Dichiarazione delle variabili"
     ''' <summary>
-    ''' The flag starts True and is only cleared at the end of CaricaDatiControllo. Until a record
-    ''' has been read once, no ValoriModificati from the subcontrols is passed on.
+    ''' The flag starts True and is cleared at the end of CaricaDatiControllo, or once the defaults
+    ''' of a new workstation are loaded. Until then, no ValoriModificati from the subcontrols is passed on.
     ''' </summary>
     Private SwControlloInCaricamento_internal As Boolean = True
     Private SwControlloInizializzato_internal As Boolean = False
@@ -143,8 +143,10 @@ Public Class ControlloPostazione350
         ' GUID_NULLO stands for a new workstation. No query is run, the fields take their default
         ' values, and the subcontrols are still loaded so that they show those defaults.
         If Me.SIDPostazione_internal = GUID_NULLO Then
+            SwControlloInCaricamento_internal = True
             ResettaDatiControllo()
             CaricaDatiSottocontrolli()
+            SwControlloInCaricamento_internal = False
             Exit Sub
         End If
 
@@ -342,6 +344,7 @@ Public Class ControlloPostazione350
             LanleRixErrore = True
             LanleRixDescrizioneErrore = ex.Message
         End Try
+        Try
         If LanleRixErrore = False Then
             With LanleRixDataReader
                 ' Only the first row is read. SIDOrganizzazione together with SIDPostazione is
@@ -388,10 +391,11 @@ Public Class ControlloPostazione350
                     End Try
                     Count += 1
                     ' A NULL image comes back as DBNull, which cannot be assigned to a Byte array.
-                    ' The exception is swallowed and the field keeps the value it already held.
+                    ' The exception is swallowed and the field is cleared.
                     Try
                         Me.ArrayImmagineUtente_internal = .GetValue(Count)
                     Catch ex As Exception
+                        Me.ArrayImmagineUtente_internal = Nothing
                     End Try
                     Count += 1
                     Me.NotePostazione_internal = .GetString(Count).Trim
@@ -464,6 +468,10 @@ Public Class ControlloPostazione350
             ResettaDatiControllo()
             DisabilitaSottocontrolli()
         End If
+        Finally
+            If LanleRixDataReader IsNot Nothing Then LanleRixDataReader.Close()
+            LanleRixConnection.Close()
+        End Try
 
         'NOTA FINALE:
         'La renderizzazione completa del controllo viene lasciata ai sottocontrolli e alla gestione dell'evento ValoriModificati che sarà gestito nei metodi che lo generano
