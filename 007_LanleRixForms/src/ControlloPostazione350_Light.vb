@@ -485,12 +485,13 @@ Public Class ControlloPostazione350_Light
         Dim FormSfogliaPostazioneContatto As New FormRicercaPostazione
         Dim RMSfogliaPostazionePostazioneContatto As DialogResult = DialogResult.Yes
 
-        ' The dialog's result replaces the stored SID before the check. If the result is
-        ' GUID_NULLO, the previous SID is lost, the panel is not reloaded and ValoriModificati is
-        ' not raised.
-        SIDPostazione_internal = FormSfogliaPostazioneContatto.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal)
+        ' The dialog's result replaces the stored SID only when it is not GUID_NULLO. If the
+        ' result is GUID_NULLO, the previous SID is kept, the panel is not reloaded and
+        ' ValoriModificati is not raised.
+        Dim NuovoSIDPostazione As Guid = FormSfogliaPostazioneContatto.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal)
 
-        If SIDPostazione_internal <> GUID_NULLO Then
+        If NuovoSIDPostazione <> GUID_NULLO Then
+            SIDPostazione_internal = NuovoSIDPostazione
             ' The event is raised after the reload, so handlers reading the properties see the new
             ' workstation.
             CaricaControlli()
