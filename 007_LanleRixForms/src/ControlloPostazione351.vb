@@ -301,10 +301,11 @@ Public Class ControlloPostazione351
 
                     Try
                         ' A NULL image comes back as DBNull, which cannot be assigned to Byte().
-                        ' The empty Catch swallows that error, so ArrayImmagineUtente_internal
-                        ' keeps whatever value it already had.
+                        ' The Catch handles that error by clearing ArrayImmagineUtente_internal,
+                        ' so no image from an earlier record is kept.
                         ArrayImmagineUtente_internal = .GetValue(iResultColumn)
                     Catch ex As Exception
+                        ArrayImmagineUtente_internal = Nothing
                     End Try
                     iResultColumn += 1
 
@@ -396,6 +397,7 @@ Public Class ControlloPostazione351
             ' Reached only when both the open and the query succeeded.
             SqlConnection.Close()
         Else
+            SqlConnection.Close()
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             ResettaDatiControllo()
             DisabilitaSottocontrolli()
@@ -427,6 +429,7 @@ Public Class ControlloPostazione351
         Dipartimento_internal = ""
         SwPostazionePredefinita_internal = False
         LoginUtenteDominioAssociato_internal = ""
+        ArrayImmagineUtente_internal = Nothing
 
         NotePostazione_internal = ""
 
@@ -477,6 +480,7 @@ Public Class ControlloPostazione351
         ControlloPostazionePostazioniAssistite350.ControlloDaRenderizzare = False
         ControlloPostazionePostazioniAssistenti350.ControlloDaRenderizzare = False
         ControlloPostazioneDocumenti350.ControlloDaRenderizzare = False
+        ControlloOggettoGenericoNote350.ControlloDaRenderizzare = False
     End Sub
 
     ''' <summary>
@@ -492,6 +496,7 @@ Public Class ControlloPostazione351
         ControlloPostazionePostazioniAssistite350.ControlloAbilitato = False
         ControlloPostazionePostazioniAssistenti350.ControlloAbilitato = False
         ControlloPostazioneDocumenti350.ControlloAbilitato = False
+        ControlloOggettoGenericoNote350.ControlloAbilitato = False
     End Sub
 
     ''' <summary>
