@@ -351,7 +351,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageControlItem.Tag = Me.SIDTipoPostazioneCorrente
                 Me.ImageComboBoxTipoPostazione.AddItem(ImageControlItem)
-                Me.ImageComboBoxTipoPostazione.SelectedIndex = 0
+                Me.ImageComboBoxTipoPostazione.SelectedIndex = 1
                 Me.ImageComboBoxTipoPostazione.Enabled = False
             End If
 
@@ -366,7 +366,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
             ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
             ImageControlItem.Tag = Me.SIDTipoPostazioneCorrente
             Me.ImageComboBoxTipoPostazione.AddItem(ImageControlItem)
-            Me.ImageComboBoxTipoPostazione.SelectedIndex = 0
+            Me.ImageComboBoxTipoPostazione.SelectedIndex = 1
             Me.ImageComboBoxTipoPostazione.Enabled = False
         End If
 
@@ -409,7 +409,12 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
         If OpenFileDialogWindowsForm.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             ' The chosen file stays locked for as long as this Image is in use.
-            NuovaImmagine = Image.FromFile(OpenFileDialogWindowsForm.FileName)
+            Try
+                NuovaImmagine = Image.FromFile(OpenFileDialogWindowsForm.FileName)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End Try
             PictureBoxImmagineUtente.Image = NuovaImmagine
             ' Reported without checking the loading flag, because only a user click reaches here.
             EseguiEventoClasseBase_ValoriModificati()
