@@ -83,6 +83,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
         ' is never left empty.
         Try
             ms.Write(ArrayImmagineUtente, 0, ArrayImmagineUtente.Length)
+            ms.Position = 0
             Me.PictureBoxImmagineUtente.Image = Image.FromStream(ms)
         Catch ex As Exception
             Me.PictureBoxImmagineUtente.Image = Me.PictureBoxNascostaImmagineUtentePredefinito.Image
@@ -370,6 +371,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
                 Dim Messaggio = Ex.Message
             End Try
             If SwErrore = False Then
+                Try
                 With dr
                     If .HasRows = True Then
                         Do While .Read
@@ -390,6 +392,10 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    cn.Close()
+                End Try
             Else
                 ' If the query fails, the exception text is dropped. A placeholder item carrying
                 ' the loaded type's GUID is added and the combo is disabled, so the user cannot
@@ -399,7 +405,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
                 ic.Text = My.Resources.Resources.ACCESSO_NEGATO
                 ic.Tag = Me.SIDTipoPostazione_internal
                 ImageComboBoxTipoPostazione.AddItem(ic)
-                ImageComboBoxTipoPostazione.SelectedIndex = 0
+                ImageComboBoxTipoPostazione.SelectedIndex = 1
                 ImageComboBoxTipoPostazione.Enabled = False
             End If
             cn.Close()
@@ -410,7 +416,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
             ic.Text = My.Resources.Resources.ACCESSO_NEGATO
             ic.Tag = Me.SIDTipoPostazione_internal
             ImageComboBoxTipoPostazione.AddItem(ic)
-            ImageComboBoxTipoPostazione.SelectedIndex = 0
+            ImageComboBoxTipoPostazione.SelectedIndex = 1
             ImageComboBoxTipoPostazione.Enabled = False
         End If
 
@@ -479,7 +485,12 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
         If ofd.ShowDialog() = DialogResult.OK Then
             ' A photo chosen by the user always counts as an edit. No loading check is needed
             ' because this runs only on a click.
-            Dim imm As Image = Image.FromFile(ofd.FileName)
+            Dim imm As Image
+            Try
+                imm = Image.FromFile(ofd.FileName)
+            Catch ex As Exception
+                Exit Sub
+            End Try
             Me.PictureBoxImmagineUtente.Image = imm
             EseguiEventoClasseBase_ValoriModificati()
         End If
