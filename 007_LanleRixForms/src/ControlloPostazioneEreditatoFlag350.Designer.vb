@@ -64,12 +64,12 @@ Partial Class ControlloPostazioneEreditatoFlag350
         'TableLayoutPanel1
         Me.TableLayoutPanel1.ColumnCount = 1
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1Postazione, 1, 2)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1Postazione, 1, 3)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2Postazione, 1, 6)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2Postazione, 1, 7)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3Postazione, 1, 10)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3Postazione, 1, 11)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1Postazione, 0, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1Postazione, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2Postazione, 0, 6)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2Postazione, 0, 7)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3Postazione, 0, 10)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3Postazione, 0, 11)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag1, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag2, 0, 5)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag3, 0, 9)
