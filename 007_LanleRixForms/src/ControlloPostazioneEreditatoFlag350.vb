@@ -141,6 +141,7 @@ Public Class ControlloPostazioneEreditatoFlag350
 
         '*** *** ***
         ImageComboBoxFlag1Postazione.Clear()
+        ImageComboBoxFlag1Postazione.Enabled = True
 
         '*** *** ***
         FlagPostazioneItem = New ImageControlItem()
@@ -272,6 +273,7 @@ Public Class ControlloPostazioneEreditatoFlag350
 
         '*** *** ***
         ImageComboBoxFlag2Postazione.Clear()
+        ImageComboBoxFlag2Postazione.Enabled = True
 
         '*** *** ***
         FlagPostazioneItem = New ImageControlItem()
@@ -389,6 +391,7 @@ Public Class ControlloPostazioneEreditatoFlag350
 
         '*** *** ***
         ImageComboBoxFlag3Postazione.Clear()
+        ImageComboBoxFlag3Postazione.Enabled = True
 
         '*** *** ***
         FlagPostazioneItem = New ImageControlItem()
