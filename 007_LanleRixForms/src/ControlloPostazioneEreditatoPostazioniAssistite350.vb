@@ -168,6 +168,7 @@ Public Class ControlloPostazioneEreditatoPostazioniAssistite350
                 ' The column is rebuilt before any row is added, because the row code finds the
                 ' cell by the column name.
                 AggiungiTestataTabellaPostazioniAssistite()
+                Try
                 With res
                     ' With no rows, the grid keeps only the header and stays enabled.
                     If .HasRows Then
@@ -181,8 +182,11 @@ Public Class ControlloPostazioneEreditatoPostazioniAssistite350
                         Loop
                     End If
                 End With
+                Finally
                 res.Close()
                 res = Nothing
+                cn.Close()
+                End Try
             Else
                 AggiungiTestataTabellaPostazioniAssistiteAccessoNegato(DescrizioneErrore)
             End If
