@@ -384,6 +384,7 @@ Public Class ControlloServizioEnterprise302
             End With
             MyConn.Close()
         Else
+            MyConn.Close()
             MsgBox(ErrMessage, MsgBoxStyle.Critical, My.Resources.Attenzione)
             Me.DescrizioneServizioEnterprise = ""
             Me.NoteServizioEnterprise = ""
@@ -681,6 +682,10 @@ Public Class ControlloServizioEnterprise302
         Dim index As Integer
 
         Dim SP As New SP(Me.ConnectionTimeOut)
+
+        Me.SIDContrattoIniziale = Me.SIDContratto
+        Me.SIDPrioritàIniziale = Me.SIDPriorità
+        Me.SIDCoperturaIniziale = Me.SIDCopertura
 
         MyConn = New SqlConnection(SP.StringaConnessione(Me.NomeServer, Me.NomeDataBase))
         Try
@@ -1828,8 +1833,11 @@ Public Class ControlloServizioEnterprise302
                     ItemContratto.Image = Me.Icone.ImageListDinamica.Images(Me.Icone.IMMAGINE_CONTRATTO_VIETATO)
                     ItemContratto.Text = My.Resources.ACCESSO_NEGATO
                     ItemContratto.Tag = Me.SIDContratto
+                    Me.FinestraInCaricamento = True
+                    Me.ImageComboContratti.Clear()
                     Me.ImageComboContratti.AddItem(ItemContratto)
                     Me.ImageComboContratti.SelectedIndex = 0
+                    Me.FinestraInCaricamento = False
                     Me.ImageComboContratti.Enabled = False
 
                     Me.ImageComboTipiPriorità.Clear()
