@@ -105,13 +105,16 @@ Public Class ControlloServizioEnterprise350
         SIDOrganizzazione_internal = SIDOrganizzazione
         SIDGruppoDiServizi_internal = SIDGruppoDiServizi
         SIDServizioEnterprise_internal = SIDServizioEnterprise
+        AbilitaSottocontrolli()
 
         ' GUID_NULLO as the service key means a new record, so defaults are used instead of a
         ' database read.
         If SIDServizioEnterprise_internal = GUID_NULLO Then
             'Servizio enterprise nuovo
+            SwControlloInCaricamento_internal = True
             ResettaDatiControllo()
             CaricaDatiSottocontrolli()
+            SwControlloInCaricamento_internal = False
         Else
             CaricaDatiControllo()
             CaricaDatiSottocontrolli()
@@ -433,6 +436,7 @@ Public Class ControlloServizioEnterprise350
         Else
             ' Reached when either the open or ExecuteReader fails. The data are reset and editing
             ' is disabled.
+            Cn.Close()
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ResettaDatiControllo()
             DisabilitaSottocontrolli()
@@ -504,7 +508,8 @@ Public Class ControlloServizioEnterprise350
     End Sub
 
     ''' <summary>
-    ''' No code in this class sets ControlloAbilitato back to True; the designer value is True.
+    ''' AbilitaSottocontrolli sets ControlloAbilitato back to True at each CaricaDati; the designer
+    ''' value is True.
     ''' </summary>
     Private Sub DisabilitaSottocontrolli()
         ControlloServizioEnterpriseDatiRentador350.ControlloAbilitato = False
@@ -516,6 +521,18 @@ Public Class ControlloServizioEnterprise350
         ControlloServizioEnterpriseFlag350.ControlloAbilitato = False
         ControlloServizioEnterpriseDocumenti350.ControlloAbilitato = False
         ControlloServizioEnterpriseDocumentiPubblici350.ControlloAbilitato = False
+    End Sub
+
+    Private Sub AbilitaSottocontrolli()
+        ControlloServizioEnterpriseDatiRentador350.ControlloAbilitato = True
+        ControlloGenericoSceltaPostazioneProprietario350.ControlloAbilitato = True
+        ControlloGenericoCentriDiCosto350.ControlloAbilitato = True
+        ControlloGenericoNote350.ControlloAbilitato = True
+        ControlloGenericoSupportoInterno350.ControlloAbilitato = True
+        ControlloGenericoSupportoEsterno350.ControlloAbilitato = True
+        ControlloServizioEnterpriseFlag350.ControlloAbilitato = True
+        ControlloServizioEnterpriseDocumenti350.ControlloAbilitato = True
+        ControlloServizioEnterpriseDocumentiPubblici350.ControlloAbilitato = True
     End Sub
 
     Private Sub CaricaDatiSottocontrolli()
