@@ -183,23 +183,30 @@ Public Class ControlloServizioEnterpriseEreditatoDatiRentador350
         'Selezione file icona
         Dim OpenFileDialogSelezioneIcona As New System.Windows.Forms.OpenFileDialog
 
-        'Se non siamo in fase di caricamento segnalo la modifica dei valori
-        If Not SwControlloInCaricamento_inherited Then EseguiEventoClasseBase_ValoriModificati()
-
         With OpenFileDialogSelezioneIcona
             .DefaultExt = "png"
             .Filter = My.Resources.File_di_tipo_immagine & " (*.PNG)|*.PNG;|" & My.Resources.Tutti_i_file & " (*.*)|*.*"
             .FilterIndex = 1
             .RestoreDirectory = True
             If .ShowDialog = DialogResult.OK Then
-                Dim Immagine As Image = Image.FromFile(.FileName)
+                Dim Immagine As Image = Nothing
+                Try
+                    Immagine = Image.FromFile(.FileName)
+                Catch Ecc As Exception
+                    'In caso di errore l'icona resta quella attuale
+                    Exit Sub
+                End Try
                 ' Only images of exactly 16x16 are accepted. Any other size keeps the current
                 ' icon.
                 If Immagine.Height <> 16 Or Immagine.Width <> 16 Then
+                    Immagine.Dispose()
                     MsgBox(My.Resources.Le_dimensioni_dell_immagine_non_sono_corrette & ". " & My.Resources.Si_prega_di_caricare_un_immagine_in_formato_16x16 & ".", MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                     Exit Sub
                 End If
                 ButtonSfogliaIcona.Image = Immagine
+
+                'Se non siamo in fase di caricamento segnalo la modifica dei valori
+                If Not SwControlloInCaricamento_inherited Then EseguiEventoClasseBase_ValoriModificati()
             End If
         End With
     End Sub
