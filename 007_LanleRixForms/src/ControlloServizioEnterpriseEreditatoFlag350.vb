@@ -158,6 +158,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
         Dim NumeroElemento As Integer = 0
 
         ImageComboBoxFlag1ServizioEnterprise.Clear()
+        ImageComboBoxFlag1ServizioEnterprise.Enabled = True
 
         'Inserisce il tipo Flag1ServizioEnterprise "Indefinito"
         Item = New ImageControlItem
@@ -253,7 +254,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
                 ' SIDFlag1ServizioEnterpriseSelezionato still returns the original value.
                 Item.Tag = SIDFlag1ServizioEnterpriseSelezionato_internal
                 ImageComboBoxFlag1ServizioEnterprise.AddItem(Item)
-                ImageComboBoxFlag1ServizioEnterprise.SelectedIndex = 0
+                ImageComboBoxFlag1ServizioEnterprise.SelectedIndex = 1
                 ImageComboBoxFlag1ServizioEnterprise.Enabled = False
             End If
 
@@ -266,7 +267,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
             Item.Text = My.Resources.Resources.ACCESSO_NEGATO
             Item.Tag = SIDFlag1ServizioEnterpriseSelezionato_internal
             ImageComboBoxFlag1ServizioEnterprise.AddItem(Item)
-            ImageComboBoxFlag1ServizioEnterprise.SelectedIndex = 0
+            ImageComboBoxFlag1ServizioEnterprise.SelectedIndex = 1
             ImageComboBoxFlag1ServizioEnterprise.Enabled = False
         End If
     End Sub
@@ -288,6 +289,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
         Dim NumeroElemento As Integer = 0
 
         ImageComboBoxFlag2ServizioEnterprise.Clear()
+        ImageComboBoxFlag2ServizioEnterprise.Enabled = True
 
         'Inserisce il tipo Flag2ServizioEnterprise "Indefinito"
         Item = New ImageControlItem
@@ -366,7 +368,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
                 Item.Text = My.Resources.Resources.ACCESSO_NEGATO
                 Item.Tag = SIDFlag2ServizioEnterpriseSelezionato_internal
                 ImageComboBoxFlag2ServizioEnterprise.AddItem(Item)
-                ImageComboBoxFlag2ServizioEnterprise.SelectedIndex = 0
+                ImageComboBoxFlag2ServizioEnterprise.SelectedIndex = 1
                 ImageComboBoxFlag2ServizioEnterprise.Enabled = False
             End If
 
@@ -378,7 +380,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
             Item.Text = My.Resources.Resources.ACCESSO_NEGATO
             Item.Tag = SIDFlag2ServizioEnterpriseSelezionato_internal
             ImageComboBoxFlag2ServizioEnterprise.AddItem(Item)
-            ImageComboBoxFlag2ServizioEnterprise.SelectedIndex = 0
+            ImageComboBoxFlag2ServizioEnterprise.SelectedIndex = 1
             ImageComboBoxFlag2ServizioEnterprise.Enabled = False
         End If
     End Sub
@@ -400,6 +402,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
         Dim NumeroElemento As Integer = 0
 
         ImageComboBoxFlag3ServizioEnterprise.Clear()
+        ImageComboBoxFlag3ServizioEnterprise.Enabled = True
 
         'Inserisce il tipo Flag3ServizioEnterprise "Indefinito"
         Item = New ImageControlItem
@@ -478,7 +481,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
                 Item.Text = My.Resources.Resources.ACCESSO_NEGATO
                 Item.Tag = SIDFlag3ServizioEnterpriseSelezionato_internal
                 ImageComboBoxFlag3ServizioEnterprise.AddItem(Item)
-                ImageComboBoxFlag3ServizioEnterprise.SelectedIndex = 0
+                ImageComboBoxFlag3ServizioEnterprise.SelectedIndex = 1
                 ImageComboBoxFlag3ServizioEnterprise.Enabled = False
             End If
 
@@ -490,7 +493,7 @@ Public Class ControlloServizioEnterpriseEreditatoFlag350
             Item.Text = My.Resources.Resources.ACCESSO_NEGATO
             Item.Tag = SIDFlag3ServizioEnterpriseSelezionato_internal
             ImageComboBoxFlag3ServizioEnterprise.AddItem(Item)
-            ImageComboBoxFlag3ServizioEnterprise.SelectedIndex = 0
+            ImageComboBoxFlag3ServizioEnterprise.SelectedIndex = 1
             ImageComboBoxFlag3ServizioEnterprise.Enabled = False
         End If
     End Sub
