@@ -340,6 +340,8 @@ Public Class ControlloTaskConnettoreOpen
 
         End If
 
+        FormSetupConnettoreOpen.Dispose()
+
     End Sub
 
     Private Sub ButtonEsegui_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEsegui.Click
