@@ -350,8 +350,8 @@ Partial Public Class ApriChiamata250
                             ' A query that succeeds but returns no row leaves the description
                             ' unchanged, and that level is not marked as denied.
                             DescrizioneArea = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     'Se l'accesso viene negato, l'area viene segnata come vietata
@@ -380,8 +380,8 @@ Partial Public Class ApriChiamata250
                         If .HasRows = True Then
                             .Read()
                             DescrizioneSito = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     'Se l'accesso viene negato, il sito viene segnato come vietato
@@ -409,8 +409,8 @@ Partial Public Class ApriChiamata250
                         If .HasRows = True Then
                             .Read()
                             DescrizioneBuilding = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     'Se l'accesso viene negato, il building viene segnato come vietato
@@ -439,8 +439,8 @@ Partial Public Class ApriChiamata250
                         If .HasRows = True Then
                             .Read()
                             DescrizionePiano = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     'Se l'accesso viene negato, il piano viene segnato come vietato
@@ -470,8 +470,8 @@ Partial Public Class ApriChiamata250
                         If .HasRows = True Then
                             .Read()
                             DescrizioneRoom = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     'Se l'accesso viene negato, la stanza viene segnata come vietata
@@ -1718,7 +1718,11 @@ Partial Public Class ApriChiamata250
                     SIDPriorità = GUID_NULLO
                     IconaVietata.Text = My.Resources.ACCESSO_NEGATO
                     IconaVietata.Tag = SIDPriorità
+                    FinestraInCaricamento = True
+                    ImageComboTipiPriorità.Clear()
                     ImageComboTipiPriorità.AddItem(IconaVietata)
+                    ImageComboTipiPriorità.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboTipiPriorità.Enabled = False
                     MinutiResponse = 0
                     MinutiFix = 0
