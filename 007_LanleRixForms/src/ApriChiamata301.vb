@@ -1465,6 +1465,7 @@ Partial Public Class ApriChiamata301
             MinutiFix = T_MinutiFix
 
           End If
+          NumeroRecord = NumeroRecord + 1
         End If
 
         .Close()
@@ -1485,7 +1486,6 @@ Partial Public Class ApriChiamata301
     End If
 
     If OperazioneNonRiuscita = False Then
-      NumeroRecord = NumeroRecord + 1
 
       ' Aggiungo gli altri contrattì
       Sql = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
@@ -1609,6 +1609,7 @@ Partial Public Class ApriChiamata301
             ' Qualora il Copertura di Hardware sia lo stesso Copertura Core
             IndiceContratto = NumeroRecord
           End If
+          NumeroRecord = NumeroRecord + 1
         End If
 
         .Close()
@@ -1626,7 +1627,6 @@ Partial Public Class ApriChiamata301
     End If
 
     If OperazioneNonRiuscita = False Then
-      NumeroRecord = NumeroRecord + 1
 
       ' Aggiungo gli altri contrattì
       Sql = "Select SIDCopertura, DescrizioneCopertura"
@@ -2022,13 +2022,17 @@ Partial Public Class ApriChiamata301
           ' In caso di mismatch, visto che si tratta di edit non livelli, semplicemente metto il livello
           '  di priorità precedente ed aggiusto i dati
           ImageControlItem = New LanleRix.ImageControls.ImageControlItem
-          ' On a failed read, the priority becomes GUID_NULLO, an entry showing that Guid as text
-          ' is appended, and the combo is locked.
+          ' On a failed read, the priority becomes GUID_NULLO, the list is left with only the
+          ' access-denied entry, and the combo is locked.
           ImageControlItem.Image = Icone.ImageListDinamica.Images.Item(Icone.IMMAGINE_PRIORITA_VIETATA)
           SIDPriorità = GUID_NULLO
-          ImageControlItem.Text = SIDPriorità.ToString
+          ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
           ImageControlItem.Tag = SIDPriorità
+          FinestraInCaricamento = True
+          ImageComboTipiPriorità.Clear()
           ImageComboTipiPriorità.AddItem(ImageControlItem)
+          ImageComboTipiPriorità.SelectedIndex = 0
+          FinestraInCaricamento = False
           ImageComboTipiPriorità.Enabled = False
           MinutiResponse = 0
           MinutiFix = 0
