@@ -223,6 +223,7 @@ Partial Public Class ApriChiamata302
             End If
 
             ' Recupero dei dati dell'Hardware
+            ErroreComando = False
             Query = "Select DescrizioneHardware, SIDPostazione, NomeNetBIOS, DataDecorrenzaGaranzia," & _
                     " DurataGaranziaMesi, SIDTipoHardware, SIDProduttoreHardware, SIDModelloHardware," & _
                     " SIDContratto, SIDPriorità, SIDCopertura, SIDGruppoSupporto" & _
@@ -281,10 +282,9 @@ Partial Public Class ApriChiamata302
                         If Date.Compare(DataGaranzia, Date.Today) > 0 And SwAvvisaSeOggettoInGaranzia Then
                             MsgBox(My.Resources.Oggetto_hardware_in_garanzia_fino_a & " " & Format(DataGaranzia, FormatoDataOraLunga), MsgBoxStyle.Information, My.Resources.Attenzione)
                         End If
-
-                        ' Termine della Lettura
-                        .Close()
                     End If
+                    ' Termine della Lettura
+                    .Close()
                 End With
             End If
             ' These initial values are what the contract handler restores when a later read fails.
@@ -323,7 +323,6 @@ Partial Public Class ApriChiamata302
                         TelefonoAbitazione = Trim(.GetString(10))
                         TelefonoAbitazione2 = Trim(.GetString(11))
                         EMail = Trim(.GetString(12))
-                        .Close()
 
                         ' Visualizzazione delle variabili
                         TextBoxNomeContatto.Text = DescrizionePostazione
@@ -348,6 +347,7 @@ Partial Public Class ApriChiamata302
                         ' manual phone box.
                         ComboBoxTelefonoContatto.SelectedIndex = 0
                     End If
+                    .Close()
                 End With
             Else
                 ' When the workstation cannot be read, it is shown as denied, its location IDs are
@@ -387,8 +387,8 @@ Partial Public Class ApriChiamata302
                         If .HasRows Then
                             .Read()
                             DescrizioneArea = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     AreaInibita = True
@@ -416,8 +416,8 @@ Partial Public Class ApriChiamata302
                         If .HasRows Then
                             .Read()
                             DescrizioneSito = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     SitoInibito = True
@@ -443,8 +443,8 @@ Partial Public Class ApriChiamata302
                         If .HasRows Then
                             .Read()
                             DescrizioneBuilding = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     BuildingInibito = True
@@ -471,8 +471,8 @@ Partial Public Class ApriChiamata302
                         If .HasRows Then
                             .Read()
                             DescrizionePiano = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     PianoInibito = True
@@ -500,8 +500,8 @@ Partial Public Class ApriChiamata302
                         If .HasRows Then
                             .Read()
                             DescrizioneRoom = Trim(.GetString(0))
-                            .Close()
                         End If
+                        .Close()
                     End With
                 Else
                     RoomInibito = True
@@ -903,6 +903,7 @@ Partial Public Class ApriChiamata302
             ImageComboTipiFlag1.AddItem(NuovoItem)
 
             ' Recupero dei dati del Tipo Flag1
+            ErroreComando = False
             Query = "Select SIDFlag1, DescrizioneFlag1"
             Query = Query & " from TipiFlag1"
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -954,6 +955,7 @@ Partial Public Class ApriChiamata302
             ImageComboTipiFlag2.AddItem(NuovoItem)
 
             ' Recupero dei dati del Tipo Flag2
+            ErroreComando = False
             Query = "Select SIDFlag2, DescrizioneFlag2"
             Query = Query & " from TipiFlag2"
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1003,6 +1005,7 @@ Partial Public Class ApriChiamata302
             ImageComboTipiFlag3.AddItem(NuovoItem)
 
             ' Recupero dei dati del Tipo Flag3
+            ErroreComando = False
             Query = "Select SIDFlag3, DescrizioneFlag3"
             Query = Query & " from TipiFlag3"
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1236,6 +1239,7 @@ Partial Public Class ApriChiamata302
                             MinutiResponse = MinutiMassimiResponse
                             MinutiFix = MinutiMassimiFix
                         End If
+                        Contatore += 1
                     End If
                     .Close()
                 End With
@@ -1252,7 +1256,6 @@ Partial Public Class ApriChiamata302
             End If
             If Not ErroreComando Then
                 ' Definizione del corretto testo della Scadenza Priorità
-                Contatore += 1
 
                 ' Recupero dei dati delle Priorità
                 Query = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
@@ -1343,6 +1346,7 @@ Partial Public Class ApriChiamata302
                         If Copertura = SIDCopertura Then
                             PosizioneNelCombo = Contatore
                         End If
+                        Contatore += 1
                     End If
                     .Close()
                 End With
@@ -1358,7 +1362,6 @@ Partial Public Class ApriChiamata302
 
             If Not ErroreComando Then
                 ' Definizione del corretto testo della Scadenza Copertura
-                Contatore += 1
 
                 ' Recupero dei dati delle Coperture
                 Query = "Select SIDCopertura, DescrizioneCopertura"
@@ -2011,7 +2014,9 @@ Partial Public Class ApriChiamata302
             If Not ErroreComando Then
 
                 ' Cancellazione del grafico precedente
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 With Lettore
                     If .HasRows Then
                         Do While .Read
@@ -2058,7 +2063,9 @@ Partial Public Class ApriChiamata302
                 ' When the periods cannot be read, the forbidden calendar image is shown and the
                 ' coverage choice is locked.
                 ImageComboTipiCopertura.Enabled = False
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascostoVietato.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
             End If
 
             ' Chiusura delle connessioni
@@ -2317,7 +2324,9 @@ Partial Public Class ApriChiamata302
                     NuovoItem.Text = My.Resources.ACCESSO_NEGATO
                     NuovoItem.Tag = SIDContratto
                     ImageComboContratti.AddItem(NuovoItem)
-                    ImageComboContratti.SelectedIndex = 0
+                    FinestraInCaricamento = True
+                    ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+                    FinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
                     ImageComboTipiPriorità.Clear()
                     NuovoItem = New LanleRix.ImageControls.ImageControlItem
