@@ -1212,7 +1212,7 @@ Partial Public Class ApriChiamata302
             Query = Query & " from ContrattiTipiPriorità"
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
             Query = Query & "   and SIDContratto = '" & SIDContratto.ToString & "'"
-            Query = Query & "   and SIDPriorità = '" & SIDContratto.ToString & "'"
+            Query = Query & "   and SIDPriorità = '" & GUID_SISTEMA.ToString & "'"
             Comando = New SqlCommand(Query, Connessione)
             Try
                 Lettore = Comando.ExecuteReader
@@ -1323,7 +1323,7 @@ Partial Public Class ApriChiamata302
             Query = Query & " from ContrattiTipiCopertura"
             Query = Query & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
             Query = Query & "   and SIDContratto = '" & SIDContratto.ToString & "'"
-            Query = Query & "   and SIDCopertura = '" & SIDContratto.ToString & "'"
+            Query = Query & "   and SIDCopertura = '" & GUID_SISTEMA.ToString & "'"
             Comando = New SqlCommand(Query, Connessione)
             Try
                 Lettore = Comando.ExecuteReader
