@@ -729,6 +729,7 @@ Public Class AssegnaChiamata250
         Dim SPObj As New LanleRix.StoredProcedures.SP(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal)
 
         Dim ErroreChiamata As Boolean = False
+        Dim SIDOperatoreSelezionato As Guid = GUID_NULLO
 
         ' The group is taken from the combo as it stands, which can differ from the group the
         ' ticket currently has.
@@ -737,7 +738,7 @@ Public Class AssegnaChiamata250
         Try
             ' CurrentRow is Nothing when the grid has no rows, and reading Tag then throws. In
             ' that case nothing is sent, and the function returns the default False.
-            SIDOperatoreAssegnato_internal = GridOperatori.CurrentRow.Tag
+            SIDOperatoreSelezionato = GridOperatori.CurrentRow.Tag
         Catch ex As Exception
             MsgBox(My.Resources.Operatore_non_selezionato, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
 
@@ -752,10 +753,11 @@ Public Class AssegnaChiamata250
                                     False, SIDOrganizzazione_internal, _
                                     GUID_NULLO, CShort(AnnoRiferimento_internal), CInt(NumeroChiamata_internal), _
                                     GUID_NULLO, GUID_NULLO, _
-                                    SIDGruppoSupportoAssegnato_internal, SIDOperatoreAssegnato_internal, Nothing, "", False)
+                                    SIDGruppoSupportoAssegnato_internal, SIDOperatoreSelezionato, Nothing, "", False)
 
             If Not SPObj.ErroreProcedura Then
                 'Non c'è stato errore nella procedura Store
+                SIDOperatoreAssegnato_internal = SIDOperatoreSelezionato
                 If Not SwChiamataAssegnata_internal Then
                     MsgBox(My.Resources.La_chiamata_è_stata_assegnata_correttamente, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
                 Else
