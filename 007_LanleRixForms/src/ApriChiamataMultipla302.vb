@@ -905,12 +905,12 @@ Public Class ApriChiamataMultipla302
                     With DataReader
                         If .HasRows Then
                             While .Read()
-                                SIDPriorità = .GetGuid(0)
+                                Dim SIDPrioritàLetta As Guid = .GetGuid(0)
                                 DescrizionePriorità = Trim(.GetString(1))
                                 Dim ControlloImmaginePriorità As ImageControlItem = New ImageControlItem
                                 ControlloImmaginePriorità.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_PRIORITA)
                                 ControlloImmaginePriorità.Text = DescrizionePriorità
-                                ControlloImmaginePriorità.Tag = SIDPriorità
+                                ControlloImmaginePriorità.Tag = SIDPrioritàLetta
                                 ImageComboTipiPriorità.AddItem(ControlloImmaginePriorità)
                                 PosizioneOperatore += 1
                             End While
@@ -1007,12 +1007,12 @@ Public Class ApriChiamataMultipla302
                     With DataReader
                         If .HasRows Then
                             While .Read()
-                                SIDCopertura = .GetGuid(0)
+                                Dim SIDCoperturaLetta As Guid = .GetGuid(0)
                                 DescrizioneCopertura = Trim(.GetString(1))
                                 Dim ControlloImmagineCopertura As ImageControlItem = New ImageControlItem
                                 ControlloImmagineCopertura.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_COPERTURA)
                                 ControlloImmagineCopertura.Text = DescrizioneCopertura
-                                ControlloImmagineCopertura.Tag = SIDCopertura
+                                ControlloImmagineCopertura.Tag = SIDCoperturaLetta
                                 ImageComboTipiCopertura.AddItem(ControlloImmagineCopertura)
                                 PosizioneOperatore += 1
                             End While
