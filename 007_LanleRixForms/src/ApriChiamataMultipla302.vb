@@ -1990,8 +1990,11 @@ Public Class ApriChiamataMultipla302
                 ControlloImmagine.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_CONTRATTO_VIETATO)
                 ControlloImmagine.Text = My.Resources.ACCESSO_NEGATO
                 ControlloImmagine.Tag = SIDContratto
+                ImageComboContratti.Clear()
                 ImageComboContratti.AddItem(ControlloImmagine)
+                RemoveHandler ImageComboContratti.SelectedIndexChanged, AddressOf ImageComboContratti_SelectedIndexChanged
                 ImageComboContratti.SelectedIndex = 0
+                AddHandler ImageComboContratti.SelectedIndexChanged, AddressOf ImageComboContratti_SelectedIndexChanged
                 ImageComboContratti.Enabled = False
 
                 ImageComboTipiPriorità.Clear()
