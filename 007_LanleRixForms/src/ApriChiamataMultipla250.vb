@@ -557,6 +557,7 @@ Public Class ApriChiamataMultipla250
             ImageComboTipiFlag1.AddItem(Record)
 
             'Flag1 successivi
+            SwErrore = False
             strSQL = "Select SIDFlag1, DescrizioneFlag1"
             strSQL += " from TipiFlag1"
             strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -606,6 +607,7 @@ Public Class ApriChiamataMultipla250
             ImageComboTipiFlag2.AddItem(Record)
 
             'Flag2 successivi
+            SwErrore = False
             strSQL = "Select SIDFlag2, DescrizioneFlag2"
             strSQL += " from TipiFlag2"
             strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -653,6 +655,7 @@ Public Class ApriChiamataMultipla250
             ImageComboTipiFlag3.AddItem(Record)
 
             'Flag3 successivi
+            SwErrore = False
             strSQL = "Select SIDFlag3, DescrizioneFlag3"
             strSQL += " from TipiFlag3"
             strSQL += " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -695,6 +698,7 @@ Public Class ApriChiamataMultipla250
             Dim IndiceContratto As Integer = 0
 
             'Contratto di default
+            SwErrore = False
             strSQL = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
             strSQL += " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
             strSQL += " from Contratti"
