@@ -331,6 +331,7 @@ Public Class ControlloChiamataEreditatoOggetto351
         '################
         Dim FormSceltaCategoria As New FormSceltaTipoOggettoDaSelezionare350
         Dim CategoriaScelta As TipoOggettoChiamata
+        Dim TipoOggettoPrecedente As TipoOggettoChiamata = Me.TipoOggettoSelezionato_internal
 
         '################
         ' Carico categorie di oggetto
@@ -363,8 +364,11 @@ Public Class ControlloChiamataEreditatoOggetto351
                         ' Informo l'utente che l'oggetto hardware non è autorizzato per il tipo di problema corrente
                         '####################
                         MsgBox(My.Resources.L_oggetto_hardware_selezionato_non_è_autorizzato_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
 
                     End If
+                Else
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
             Case StoredProcedures.TipoOggettoChiamata.POSTAZIONE
@@ -385,8 +389,11 @@ Public Class ControlloChiamataEreditatoOggetto351
                         ' Informo l'utente che la postazione non è autorizzata per il tipo di problema corrente
                         '####################
                         MsgBox(My.Resources.La_postazione_selezionata_non_è_autorizzata_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
 
                     End If
+                Else
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
             Case StoredProcedures.TipoOggettoChiamata.SERVIZIO_ENTERPRISE
@@ -407,17 +414,22 @@ Public Class ControlloChiamataEreditatoOggetto351
                         ' Informo l'utente che il servizio enterprise non è autorizzato per il tipo di problema corrente
                         '####################
                         MsgBox(My.Resources.Il_servizio_enterprise_selezionato_non_è_autorizzato_per_il_tipo_di_problema_corrente, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
 
                     End If
+                Else
+                    Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
                 End If
 
             Case StoredProcedures.TipoOggettoChiamata.FORNITORE
                 Me.TipoOggettoSelezionato_internal = StoredProcedures.TipoOggettoChiamata.FORNITORE
                 Dim SIDFornitoreScelto As Guid = FormSelezionaOggetto.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_FORNITORE, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
+                If SIDFornitoreScelto = GUID_NULLO Then Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
 
             Case StoredProcedures.TipoOggettoChiamata.CONTRATTO
                 Me.TipoOggettoSelezionato_internal = StoredProcedures.TipoOggettoChiamata.CONTRATTO
                 Dim SIDContrattoScelto As Guid = FormSelezionaOggetto.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, TipoRicerca.CERCA_CONTRATTO, Me.SIDOrganizzazione_inherited, Me.SIDTipoProblema1_internal, Me.SIDTipoProblema2_internal, Me.SIDTipoProblema3_internal)
+                If SIDContrattoScelto = GUID_NULLO Then Me.TipoOggettoSelezionato_internal = TipoOggettoPrecedente
 
         End Select
 
