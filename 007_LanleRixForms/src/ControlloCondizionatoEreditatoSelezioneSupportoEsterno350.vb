@@ -1038,7 +1038,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
 
         Dim ImageControlItem As ImageControls.ImageControlItem
 
-        Dim IndiceDaSelezionare As Integer = 0
+        Dim IndiceDaSelezionare As Integer = -1
         Dim IndexTipoPrioritàDaSelezionare As Integer = 0
 
         Conn = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(NomeServer_inherited, NomeDatabase_inherited))
@@ -1298,7 +1298,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350
 
         Dim ImageControlItem As ImageControls.ImageControlItem
 
-        Dim IndiceDaSelezionare As Integer = 0
+        Dim IndiceDaSelezionare As Integer = -1
         Dim IndexTipoCoperturaDaSelezionare As Integer = 0
 
         Conn = New SqlClient.SqlConnection(LogiXSP_inherited.StringaConnessione(NomeServer_inherited, NomeDatabase_inherited))
