@@ -188,10 +188,17 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
         SIDTipoProblema1_inherited = SIDTipoProblema1
         SIDTipoProblema2_inherited = SIDTipoProblema2
         SIDTipoProblema3_inherited = SIDTipoProblema3
+        SwStoppaMessaggiDiErroreSuccessivi_internal = False
         ' This sets the never-rendered flag again on purpose. While it is True, the four
         ' Selezionato properties return the stored initial SIDs rather than the combo contents, so
         ' the checks below compare those SIDs against the new problem type. When a check replaces
         ' an initial SID, the next check in the cascade sees the replacement.
+        If Not SwControlloMaiRenderizzato_inherited Then
+            SIDFornitoreSupportoSelezionatoIniziale_internal = SIDFornitoreSupportoSelezionato
+            SIDContrattoSelezionatoIniziale_internal = SIDContrattoSelezionato
+            SIDPrioritàSelezionatoIniziale_internal = SIDPrioritàSelezionato
+            SIDCoperturaSelezionatoIniziale_internal = SIDCoperturaSelezionato
+        End If
         SwControlloMaiRenderizzato_inherited = True
 
         ' The authorisations and the object defaults are read before any check. Every check and
