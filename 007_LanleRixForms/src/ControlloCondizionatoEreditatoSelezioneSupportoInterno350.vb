@@ -190,7 +190,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         SIDTipoGruppoSupport2SelezionatoIniziale = Me.SIDTipoGruppoSupporto2Selezionato
         SIDGruppoSupporto = Me.SIDGruppoSupportoSelezionato
 
-        SwControlloMaiRenderizzato_inherited = True
+        If SwControlloInCaricamento_inherited Then
+            SwControlloMaiRenderizzato_inherited = True
+        End If
 
         If Not SwControlloInCaricamento_inherited Then
 
@@ -1488,6 +1490,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
 
             If Not SwErrore Then
 
+                Try
                 With DBDataReader
                     ' With no matching row, every field keeps its previous value. The
                     ' authorization flags and object defaults below are still read with those
@@ -1520,6 +1523,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                     End If
                     .Close()
                 End With
+                Finally
+                    DBDataReader.Close()
+                    DBConnection.Close()
+                End Try
 
                 'Leggo le autorizzazioni del tipo di gruppo di supporto sul tipo di problema
                 ModuliComuni_inherited.LeggiAutorizzazioniGruppoSupportoTipoProblema350(Me.NomeServer_inherited, _
@@ -1546,6 +1553,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                Me.SIDGruppoSupportoPredefinitoSuOggetto)
             End If
             DBConnection.Close()
+        End If
+
+        If SwErrore Then
+            If SwMostraMessaggiErrore_inherited Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         End If
 
     End Sub
