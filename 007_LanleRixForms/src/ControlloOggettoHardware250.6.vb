@@ -317,7 +317,6 @@ Partial Public Class ControlloOggettoHardware250
                             ImageComboCentriCosto.SelectedIndex = Indice
                         End If
                     Next Indice
-                    Me.FinestraInCaricamento = False
                     ControlloCentroSubCosto = New ImageControls.ImageControlItem()
                     ControlloCentroSubCosto.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
                     ControlloCentroSubCosto.Text = My.Resources.ACCESSO_NEGATO
@@ -326,6 +325,7 @@ Partial Public Class ControlloOggettoHardware250
                     ControlloCentroSubCosto.Tag = Me.SIDCentroSubCosto
                     ImageComboCentriSubCosto.AddItem(ControlloCentroSubCosto)
                     ImageComboCentriSubCosto.SelectedIndex = 0
+                    Me.FinestraInCaricamento = False
                     ' The combos are disabled so the user cannot make another selection that
                     ' reruns the failing query.
                     ImageComboCentriCosto.Enabled = False
