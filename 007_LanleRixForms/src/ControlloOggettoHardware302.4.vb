@@ -581,7 +581,11 @@ Partial Public Class ControlloOggettoHardware302
             TextBoxNote.Text = Note
 
             TextBoxOperatoreUltimaModifica.Text = DescrizioneOperatoreModifica
-            TextBoxDataModifica.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+            If DataModifica <> DATA_DUMMY Then
+              TextBoxDataModifica.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+            Else
+              TextBoxDataModifica.Text = "---"
+            End If
 
             ' Operator and creation date are shown as "---" when the creation date was NULL.
             If DataCreazione <> SqlDateTime.MinValue Then
@@ -626,6 +630,7 @@ Partial Public Class ControlloOggettoHardware302
             ' If no row matches, the message is shown and FunzioneEseguita stays False. The
             ' description lookups below still run with whatever the SID fields hold.
             .Close()
+            IncrementoNumeroProblemi = True
             MsgBox(My.Resources.L_oggetto_selezionato_è_stato_eliminato_o_trasferito_in_altra_postazione, MsgBoxStyle.Critical, My.Resources.Attenzione)
           End If
         End With
