@@ -239,7 +239,11 @@ Partial Public Class ControlloOggettoHardware250
 
                         TextBoxNote.Text = Note
                         LabelDescrizioneOperatoreModifica1.Text = DescrizioneOperatoreModifica
-                        LabelDataModifica1.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+                        If DataModifica <> DATA_DUMMY Then
+                            LabelDataModifica1.Text = Format(DataModifica, FormatoDataOraLunga_internal)
+                        Else
+                            LabelDataModifica1.Text = "---"
+                        End If
 
                         SIDTipoHardwareIniziale = SIDTipoHardware
                         SIDProduttoreHardwareIniziale = SIDProduttoreHardware
