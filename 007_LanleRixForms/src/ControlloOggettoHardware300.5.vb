@@ -132,7 +132,7 @@ Partial Public Class ControlloOggettoHardware300
                     ' type, and the value survives even though the list could not be read.
                     ImageComboIcona.Tag = SIDTipoHardware
                     ImageComboTipiHardware.AddItem(ImageComboIcona)
-                    ImageComboTipiHardware.SelectedIndex = 0
+                    ImageComboTipiHardware.SelectedIndex = IndiceLista
                     ImageComboTipiHardware.Enabled = False
 
                 End If
@@ -339,7 +339,7 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboIcona.Text = My.Resources.ACCESSO_NEGATO
                     ImageComboIcona.Tag = SIDFornitore
                     ImageComboFornitori.AddItem(ImageComboIcona)
-                    ImageComboFornitori.SelectedIndex = 0
+                    ImageComboFornitori.SelectedIndex = IndiceLista
                     ImageComboFornitori.Enabled = False
 
                 End If
@@ -408,7 +408,7 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboIcona.Text = My.Resources.ACCESSO_NEGATO
                     ImageComboIcona.Tag = SIDGruppoSupporto
                     ImageComboGruppiSupporto.AddItem(ImageComboIcona)
-                    ImageComboGruppiSupporto.SelectedIndex = 0
+                    ImageComboGruppiSupporto.SelectedIndex = IndiceLista
                     ImageComboGruppiSupporto.Enabled = False
 
                 End If
@@ -470,6 +470,7 @@ Partial Public Class ControlloOggettoHardware300
                                 Me.NumeroTicketMax = NumeroTicketMax
 
                             End If
+                            IndiceLista += 1
 
                         End If
 
@@ -487,13 +488,10 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboContratti.AddItem(ImageComboIcona)
                     ImageComboContratti.SelectedIndex = 0
                     ImageComboContratti.Enabled = False
+                    IndiceLista += 1
 
                 End If
 
-                ' Index 0 is reserved for the system contract read above, and this step runs
-                ' whether or not that row was returned. The sorted contracts below start at index
-                ' 1.
-                IndiceLista += 1
                 StringaSQL = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
                 StringaSQL += " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
                 StringaSQL += " from Contratti"
@@ -660,6 +658,7 @@ Partial Public Class ControlloOggettoHardware300
                                 Me.MinutiResponse = MinutiResponse
                                 Me.MinutiFix = MinutiFix
                             End If
+                            IndiceLista += 1
 
                         End If
 
@@ -677,12 +676,9 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboTipiPriorità.AddItem(ImageComboIcona)
                     ImageComboTipiPriorità.SelectedIndex = 0
                     ImageComboTipiPriorità.Enabled = False
+                    IndiceLista += 1
 
                 End If
-
-                ' Index 0 is reserved for the system priority whether or not it was read; the
-                ' sorted priorities follow from 1.
-                IndiceLista += 1
 
                 StringaSQL = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
                 StringaSQL += " from ContrattiTipiPriorità"
@@ -798,6 +794,7 @@ Partial Public Class ControlloOggettoHardware300
                                 ImageComboTipiCopertura.SelectedIndex = IndiceLista
 
                             End If
+                            IndiceLista += 1
 
                         End If
 
@@ -815,12 +812,9 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboTipiCopertura.AddItem(ImageComboIcona)
                     ImageComboTipiCopertura.SelectedIndex = 0
                     ImageComboTipiCopertura.Enabled = False
+                    IndiceLista += 1
 
                 End If
-
-                ' Index 0 is reserved for the system coverage whether or not it was read; the
-                ' sorted coverages follow from 1.
-                IndiceLista += 1
 
                 StringaSQL = "Select SIDCopertura, DescrizioneCopertura"
                 StringaSQL += " from ContrattiTipiCopertura"
