@@ -164,7 +164,7 @@ Partial Public Class ControlloOggettoHardware302
                     ImageControlItemLocale.Tag = SIDTipoHardware
 
                     ImageComboTipiHardware.AddItem(ImageControlItemLocale)
-                    ImageComboTipiHardware.SelectedIndex = 0
+                    ImageComboTipiHardware.SelectedIndex = CicloLocale
 
                     ImageComboTipiHardware.Enabled = False
 
@@ -367,7 +367,7 @@ Partial Public Class ControlloOggettoHardware302
                     ImageControlItemLocale.Tag = SIDFornitore
 
                     ImageComboFornitori.AddItem(ImageControlItemLocale)
-                    ImageComboFornitori.SelectedIndex = 0
+                    ImageComboFornitori.SelectedIndex = CicloLocale
 
                     ImageComboFornitori.Enabled = False
 
@@ -445,7 +445,7 @@ Partial Public Class ControlloOggettoHardware302
                     ImageControlItemLocale.Tag = SIDGruppoSupporto
 
                     ImageComboGruppiSupporto.AddItem(ImageControlItemLocale)
-                    ImageComboGruppiSupporto.SelectedIndex = 0
+                    ImageComboGruppiSupporto.SelectedIndex = CicloLocale
 
                     ImageComboGruppiSupporto.Enabled = False
 
@@ -521,6 +521,7 @@ Partial Public Class ControlloOggettoHardware302
                                 NumeroTicketMax = NumeroTicketMaxLocale
 
                             End If
+                            CicloLocale += 1
 
                         End If
 
@@ -539,13 +540,9 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboContratti.SelectedIndex = 0
 
                     ImageComboContratti.Enabled = False
+                    CicloLocale += 1
 
                 End If
-
-                ' Slot 0 is counted as taken whether or not the system row was found, so the
-                ' indices used for selection below assume the system row (or the access-denied
-                ' entry) was added first.
-                CicloLocale += 1
 
                 StringaSQL = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
                 StringaSQL += " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
@@ -718,6 +715,7 @@ Partial Public Class ControlloOggettoHardware302
                                 MinutiResponse = MinutiResponseLocale
                                 MinutiFix = MinutiFixLocale
                             End If
+                            CicloLocale += 1
 
                         End If
 
@@ -737,13 +735,12 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboTipiPriorità.SelectedIndex = 0
 
                     ImageComboTipiPriorità.Enabled = False
+                    CicloLocale += 1
 
                 End If
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
-
-                CicloLocale += 1
 
                 StringaSQL = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
                 StringaSQL += " from ContrattiTipiPriorità"
@@ -867,6 +864,7 @@ Partial Public Class ControlloOggettoHardware302
                             If (SIDCoperturaLocale = SIDCopertura) Then
                                 ImageComboTipiCopertura.SelectedIndex = CicloLocale
                             End If
+                            CicloLocale += 1
 
                         End If
 
@@ -886,13 +884,12 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboTipiCopertura.SelectedIndex = 0
 
                     ImageComboTipiCopertura.Enabled = False
+                    CicloLocale += 1
 
                 End If
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
-
-                CicloLocale += 1
 
                 StringaSQL = "Select SIDCopertura, DescrizioneCopertura"
                 StringaSQL += " from ContrattiTipiCopertura"
