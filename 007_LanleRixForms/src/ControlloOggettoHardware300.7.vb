@@ -546,7 +546,6 @@ Partial Public Class ControlloOggettoHardware300
                             ImageComboTipiHardware.SelectedIndex = Indice7
                         End If
                     Next
-                    FinestraInCaricamento = False
 
                     Dim Immagine As New ImageControlItem
                     Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -554,6 +553,7 @@ Partial Public Class ControlloOggettoHardware300
                     Immagine.Tag = SIDProduttoreHardware
                     ImageComboProduttoriHardware.AddItem(Immagine)
                     ImageComboProduttoriHardware.SelectedIndex = 0
+                    FinestraInCaricamento = False
 
                     ImageComboTipiHardware.Enabled = False
                     ImageComboProduttoriHardware.Enabled = False
