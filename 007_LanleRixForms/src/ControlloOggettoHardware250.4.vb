@@ -1052,6 +1052,7 @@ Partial Public Class ControlloOggettoHardware250
                     ImageControlItem.Image = _
                         Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO))
                     ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+                    ImageComboCentriCosto.Clear()
                     ImageComboCentriCosto.AddItem(ImageControlItem)
                     ImageComboCentriCosto.SelectedIndex = 0
                     ImageComboCentriCosto.Enabled = False
