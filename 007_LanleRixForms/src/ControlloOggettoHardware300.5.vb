@@ -1072,6 +1072,7 @@ Partial Public Class ControlloOggettoHardware300
                     ImageComboIcona = New ImageControls.ImageControlItem()
                     ImageComboIcona.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO))
                     ImageComboIcona.Text = My.Resources.ACCESSO_NEGATO
+                    ImageComboCentriCosto.Clear()
                     ImageComboCentriCosto.AddItem(ImageComboIcona)
                     ImageComboCentriCosto.SelectedIndex = 0
                     ImageComboCentriCosto.Enabled = False
