@@ -843,8 +843,11 @@ Public Class ControlloOggettoHardware350
     ''' </summary>
     Private Sub ResettaDatiControllo()
 
+        Dim SwInCaricamento As Boolean = SwControlloInCaricamento_internal
         AttivaAggiornamentoAutomatico_internal = True
+        SwControlloInCaricamento_internal = True
         TextBoxDescrizioneHardware.Text = My.Resources.Nuovo_oggetto_hardware
+        SwControlloInCaricamento_internal = SwInCaricamento
         NomeNetBIOS_internal = ""
         DominioWorkgroup_internal = ""
         DataUltimoAggiornamentoAutomatico_internal = ModuloFunzioni.DATA_DUMMY
