@@ -483,6 +483,8 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
         Catch Errore As Exception
             SwErroreAccessoConnessione = True
             ErroreAccessoConnessione = Errore.Message
+            Me.ImageComboBoxModelliHardware.Clear()
+            MsgBox(ErroreAccessoConnessione, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If SwErroreAccessoConnessione = False Then
             'CARICAMENTO MODELLI HARDWARE
