@@ -105,8 +105,8 @@ Partial Public Class ControlloOggettoHardware250
                 Dim MessaggioErrore As String = ex.Message
             End Try
 
-            ' If the connection fails, nothing is queried and the minute labels keep their
-            ' previous values, but ModificaValori still runs.
+            ' If the connection fails, it is handled as a failed lookup, and ModificaValori still
+            ' runs.
             If ErroreConnessione = False Then
 
                 ' Carica il tempo di risposta e il tempo di fix correnti
@@ -167,6 +167,20 @@ Partial Public Class ControlloOggettoHardware250
 
                 ' Chiude la connessione
                 SqlConnection.Close()
+
+            Else
+
+                ControlloPriorità = New ImageControls.ImageControlItem()
+                ControlloPriorità.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                Me.SIDPriorità = GUID_NULLO
+                ControlloPriorità.Text = Me.SIDPriorità.ToString
+                ControlloPriorità.Tag = Me.SIDPriorità
+                ImageComboTipiPriorità.AddItem(ControlloPriorità)
+                ImageComboTipiPriorità.Enabled = False
+                Me.MinutiResponse = 0
+                Me.MinutiFix = 0
+                Me.LabelMinutiResponse1.Text = Me.MinutiResponse
+                Me.LabelMinutiFix1.Text = Me.MinutiFix
 
             End If
 
@@ -643,19 +657,40 @@ Partial Public Class ControlloOggettoHardware250
                             ImageComboTipiHardware.SelectedIndex = Indice
                         End If
                     Next Indice
-                    Me.FinestraInCaricamento = False
                     ControlloProduttoreHardware = New ImageControls.ImageControlItem()
                     ControlloProduttoreHardware.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                     ControlloProduttoreHardware.Text = My.Resources.ACCESSO_NEGATO
                     ControlloProduttoreHardware.Tag = Me.SIDProduttoreHardware
                     ImageComboProduttoriHardware.AddItem(ControlloProduttoreHardware)
                     ImageComboProduttoriHardware.SelectedIndex = 0
+                    Me.FinestraInCaricamento = False
                     ImageComboTipiHardware.Enabled = False
                     ImageComboProduttoriHardware.Enabled = False
                 End If
 
                 ' Chiude la connessione
                 SqlConnection.Close()
+
+            Else
+
+                Me.SIDTipoHardware = Me.SIDTipoHardwareIniziale
+                Me.SIDProduttoreHardware = Me.SIDProduttoreHardwareIniziale
+                Me.SIDModelloHardware = Me.SIDModelloHardwareIniziale
+                Me.FinestraInCaricamento = True
+                For Indice = 0 To ImageComboTipiHardware.Items.Count - 1
+                    If ImageComboTipiHardware.Items.Item(Indice).Tag.ToString = Me.SIDTipoHardware.ToString Then
+                        ImageComboTipiHardware.SelectedIndex = Indice
+                    End If
+                Next Indice
+                ControlloProduttoreHardware = New ImageControls.ImageControlItem()
+                ControlloProduttoreHardware.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                ControlloProduttoreHardware.Text = My.Resources.ACCESSO_NEGATO
+                ControlloProduttoreHardware.Tag = Me.SIDProduttoreHardware
+                ImageComboProduttoriHardware.AddItem(ControlloProduttoreHardware)
+                ImageComboProduttoriHardware.SelectedIndex = 0
+                Me.FinestraInCaricamento = False
+                ImageComboTipiHardware.Enabled = False
+                ImageComboProduttoriHardware.Enabled = False
 
             End If
 
