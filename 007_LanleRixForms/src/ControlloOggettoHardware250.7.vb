@@ -35,8 +35,8 @@ Partial Public Class ControlloOggettoHardware250
       SIDTipoHardware = ImageComboTipiHardware.SelectedItem.Tag
       SIDProduttoreHardware = ImageComboProduttoriHardware.SelectedItem.Tag
 
-      ' The list is emptied before the connection opens, so if Open fails the model combo stays
-      ' empty but enabled, and ModificaValori still runs.
+      ' The list is emptied before the connection opens; if Open fails, the same handling as a
+      ' failed query is applied, and ModificaValori still runs.
       ImageComboModelliHardware.Clear()
       ImageComboModelliHardware.Enabled = True
 
@@ -170,9 +170,40 @@ Partial Public Class ControlloOggettoHardware250
           ImageComboProduttoriHardware.Enabled = False
           ImageComboModelliHardware.Enabled = False
 
+          FinestraInCaricamento = False
+
         End If
 
         ConnectionSQL.Close()
+
+      Else
+
+        SIDTipoHardware = SIDTipoHardwareIniziale
+        SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+        SIDModelloHardware = SIDModelloHardwareIniziale
+        FinestraInCaricamento = True
+        For I = 0 To ImageComboTipiHardware.Items.Count - 1
+          If ImageComboTipiHardware.Items(I).Tag.ToString = SIDTipoHardware.ToString Then
+            ImageComboTipiHardware.SelectedIndex = I
+          End If
+        Next I
+        ImageComboProduttoriHardware.Clear()
+        Dim miaLinea As New ImageControlItem
+        miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        miaLinea.Text = My.Resources.ACCESSO_NEGATO
+        miaLinea.Tag = SIDProduttoreHardware
+        ImageComboProduttoriHardware.AddItem(miaLinea)
+        ImageComboProduttoriHardware.SelectedIndex = 0
+        miaLinea = New ImageControlItem
+        miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        miaLinea.Text = My.Resources.ACCESSO_NEGATO
+        miaLinea.Tag = SIDModelloHardware
+        ImageComboModelliHardware.AddItem(miaLinea)
+        ImageComboModelliHardware.SelectedIndex = 0
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
+        ImageComboModelliHardware.Enabled = False
+        FinestraInCaricamento = False
 
       End If
 
