@@ -437,10 +437,6 @@ Partial Public Class ControlloOggettoHardware302
 
                     Next
 
-                    ' From here the guard is off again, so any selection event raised by the
-                    ' second-level combo below is not suppressed.
-                    FinestraInCaricamento = False
-
                     ImageItem = New ImageControlItem()
                     ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
                     ImageItem.Text = My.Resources.ACCESSO_NEGATO
@@ -451,6 +447,10 @@ Partial Public Class ControlloOggettoHardware302
 
                     ImageComboCentriSubCosto.SelectedIndex = 0
 
+                    ' The guard is lowered only once the denied second-level item is selected, so
+                    ' the second-level handler does not query again.
+                    FinestraInCaricamento = False
+
                     ' The first two levels are locked so the GUID_SISTEMA values cannot be
                     ' replaced by a new pick.
                     ImageComboCentriCosto.Enabled = False
@@ -459,6 +459,27 @@ Partial Public Class ControlloOggettoHardware302
                 End If
 
                 AziendaC.Close()
+
+            Else
+
+                SIDCentroCosto = SIDCentroCostoIniziale
+                SIDCentroSubCosto = SIDCentroSubCostoIniziale
+                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+                FinestraInCaricamento = True
+                For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
+                    If ImageComboCentriCosto.Items(Cont).Tag.ToString = SIDCentroCosto.ToString Then
+                        ImageComboCentriCosto.SelectedIndex = Cont
+                    End If
+                Next
+                ImageItem = New ImageControlItem()
+                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                ImageItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageItem.Tag = SIDCentroSubCosto
+                ImageComboCentriSubCosto.AddItem(ImageItem)
+                ImageComboCentriSubCosto.SelectedIndex = 0
+                FinestraInCaricamento = False
+                ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Enabled = False
 
             End If
 
@@ -621,6 +642,7 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboCentriSubSubCosto.AddItem(ImageItem)
 
                     ImageComboCentriSubSubCosto.SelectedIndex = 0
+                    FinestraInCaricamento = False
 
                     ' All three levels are locked on GUID_SISTEMA.
                     ImageComboCentriCosto.Enabled = False
@@ -674,7 +696,7 @@ Partial Public Class ControlloOggettoHardware302
         ImageComboTipiPriorità.Enabled = True
         ImageComboTipiCopertura.Enabled = True
 
-        ' If Open fails, the lists stay cleared and the label keeps its previous text.
+        ' If Open fails, the loaded contract, priority and coverage are restored and locked.
         Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim ErroreConnessione As Boolean
 
@@ -779,7 +801,9 @@ Partial Public Class ControlloOggettoHardware302
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageControlItem.Tag = Me.SIDContratto
                 ImageComboContratti.AddItem(ImageControlItem)
-                ImageComboContratti.SelectedIndex = 0
+                Me.FinestraInCaricamento = True
+                ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+                Me.FinestraInCaricamento = False
                 ImageComboContratti.Enabled = False
 
                 ImageComboTipiPriorità.Clear()
@@ -1147,6 +1171,37 @@ Partial Public Class ControlloOggettoHardware302
             End If
 
             Connessione.Close()
+        Else
+            Me.SIDContratto = SIDContrattoIniziale
+            Me.SIDPriorità = SIDPrioritàIniziale
+            Me.SIDCopertura = SIDCoperturaIniziale
+
+            LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+            LabelTipoContratto.ForeColor = Color.Red
+
+            Dim ImageControlItem As New ImageControlItem
+            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDContratto
+            ImageComboContratti.AddItem(ImageControlItem)
+            Me.FinestraInCaricamento = True
+            ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+            Me.FinestraInCaricamento = False
+            ImageComboContratti.Enabled = False
+
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDPriorità
+            ImageComboTipiPriorità.AddItem(ImageControlItem)
+            ImageComboTipiPriorità.Enabled = False
+
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDCopertura
+            ImageComboTipiCopertura.AddItem(ImageControlItem)
+            ImageComboTipiCopertura.Enabled = False
         End If
 
         ' Index 0 is the default entry that was added first, or the access-denied entry after a
@@ -1348,8 +1403,7 @@ Partial Public Class ControlloOggettoHardware302
 
             Catch ex As Exception
 
-                ' On a failed open, the refill and the whole error branch are skipped. The model
-                ' list stays empty but enabled, and SIDModelloHardware keeps its previous value.
+                ' On a failed open, the loaded type, producer and model are restored and locked.
                 ErroreConnessioneAD = True
 
                 Dim Errore As String
@@ -1444,8 +1498,8 @@ Partial Public Class ControlloOggettoHardware302
                     SIDModelloHardware = GUID_SISTEMA
 
                     ' Raised before the type selection is moved, so the combos' handlers return at
-                    ' once instead of running their own queries. This method leaves it True on
-                    ' return.
+                    ' once instead of running their own queries. It is lowered once the combos are
+                    ' locked.
                     FinestraInCaricamento = True
 
                     ' Matches on the string form of each tag. If no item carries GUID_SISTEMA, the
@@ -1488,11 +1542,42 @@ Partial Public Class ControlloOggettoHardware302
                     ImageComboProduttoriHardware.Enabled = False
                     ImageComboModelliHardware.Enabled = False
 
+                    FinestraInCaricamento = False
+
                 End If
 
                 ' Reached only when the connection opened. The reader has already been closed on
                 ' the success path.
                 AziendaC.Close()
+
+            Else
+
+                SIDTipoHardware = SIDTipoHardwareIniziale
+                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+                SIDModelloHardware = SIDModelloHardwareIniziale
+                FinestraInCaricamento = True
+                For Cont = 0 To ImageComboTipiHardware.Items.Count - 1
+                    If ImageComboTipiHardware.Items(Cont).Tag.ToString = SIDTipoHardware.ToString Then
+                        ImageComboTipiHardware.SelectedIndex = Cont
+                    End If
+                Next
+                ImageComboProduttoriHardware.Clear()
+                ImageItem = New ImageControlItem()
+                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                ImageItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageItem.Tag = SIDProduttoreHardware
+                ImageComboProduttoriHardware.AddItem(ImageItem)
+                ImageComboProduttoriHardware.SelectedIndex = 0
+                ImageItem = New ImageControlItem()
+                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                ImageItem.Text = My.Resources.ACCESSO_NEGATO
+                ImageItem.Tag = SIDModelloHardware
+                ImageComboModelliHardware.AddItem(ImageItem)
+                ImageComboModelliHardware.SelectedIndex = 0
+                ImageComboTipiHardware.Enabled = False
+                ImageComboProduttoriHardware.Enabled = False
+                ImageComboModelliHardware.Enabled = False
+                FinestraInCaricamento = False
 
             End If
 
@@ -1656,7 +1741,6 @@ Partial Public Class ControlloOggettoHardware302
                             ImageComboTipiHardware.SelectedIndex = Gruppo
                         End If
                     Next
-                    FinestraInCaricamento = False
                     ' The access-denied item is tagged with GUID_SISTEMA, and both combos are then
                     ' disabled, so the user cannot pick another type or manufacturer on this
                     ' screen.
@@ -1668,12 +1752,34 @@ Partial Public Class ControlloOggettoHardware302
                     End With
                     ImageComboProduttoriHardware.AddItem(NuovoElemento)
                     ImageComboProduttoriHardware.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboTipiHardware.Enabled = False
                     ImageComboProduttoriHardware.Enabled = False
                 End If
 
                 'Chiudo la connessione
                 ConnessioneAlServer.Close()
+            Else
+                SIDTipoHardware = SIDTipoHardwareIniziale
+                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+                SIDModelloHardware = SIDModelloHardwareIniziale
+                FinestraInCaricamento = True
+                For Gruppo = 0 To ImageComboTipiHardware.Items.Count - 1
+                    If ImageComboTipiHardware.Items(Gruppo).Tag.ToString = SIDTipoHardware.ToString Then
+                        ImageComboTipiHardware.SelectedIndex = Gruppo
+                    End If
+                Next
+                NuovoElemento = New ImageControlItem
+                With NuovoElemento
+                    .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                    .Text = My.Resources.ACCESSO_NEGATO
+                    .Tag = SIDProduttoreHardware
+                End With
+                ImageComboProduttoriHardware.AddItem(NuovoElemento)
+                ImageComboProduttoriHardware.SelectedIndex = 0
+                FinestraInCaricamento = False
+                ImageComboTipiHardware.Enabled = False
+                ImageComboProduttoriHardware.Enabled = False
             End If
         End If
 
@@ -1711,8 +1817,7 @@ Partial Public Class ControlloOggettoHardware302
             Try
                 ConnessioneAlServer.Open()
             Catch Ex As Exception
-                ' A failed connection skips everything else, so the labels keep their previous
-                ' values.
+                ' A failed connection is handled as a failed lookup.
                 ErroreConnessione = True
                 Dim MiaStringa As String = Ex.Message
             End Try
@@ -1769,6 +1874,20 @@ Partial Public Class ControlloOggettoHardware302
 
                 'Chiudo la connessione
                 ConnessioneAlServer.Close()
+            Else
+                NuovoElemento = New ImageControlItem
+                With NuovoElemento
+                    .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                    SIDPriorità = GUID_NULLO
+                    .Text = SIDPriorità.ToString
+                    .Tag = SIDPriorità
+                End With
+                ImageComboTipiPriorità.AddItem(NuovoElemento)
+                ImageComboTipiPriorità.Enabled = False
+                MinutiResponse = 0
+                MinutiFix = 0
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
             End If
         End If
 
