@@ -1292,6 +1292,7 @@ Partial Public Class ControlloOggettoHardware302
                 If ErroreDatareader = False Then
 
                     With AziendaRD
+                        Try
 
                         If .HasRows() = True Then
                             'C'e' almeno un Record...
@@ -1311,7 +1312,10 @@ Partial Public Class ControlloOggettoHardware302
 
                         End If
 
+                        Finally
                         .Close()
+                        AziendaC.Close()
+                        End Try
 
                     End With
 
