@@ -232,6 +232,7 @@ Public Class ControlloPostazione351
         End Try
 
         If Not SwErroreLettura Then
+            Try
             With SqlDataReader
                 ' Only the first row is read. The WHERE clause narrows the match to one
                 ' organization and one SIDPostazione.
@@ -394,8 +395,11 @@ Public Class ControlloPostazione351
                 End If
                 .Close()
             End With
-            ' Reached only when both the open and the query succeeded.
-            SqlConnection.Close()
+            Finally
+                SqlDataReader.Close()
+                ' Reached only when both the open and the query succeeded.
+                SqlConnection.Close()
+            End Try
         Else
             SqlConnection.Close()
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -576,8 +580,10 @@ Public Class ControlloPostazione351
         SIDPostazione_internal = SIDPostazione
 
         If SIDPostazione_internal = GUID_NULLO Then
+            SwControlloInCaricamento_internal = True
             ResettaDatiControllo()
             CaricaDatiSottocontrolli()
+            SwControlloInCaricamento_internal = False
         Else
             CaricaDatiControllo()
             CaricaDatiSottocontrolli()
