@@ -500,6 +500,7 @@ Public Class ControlloPostazione350
         Me.EMail_internal = ""
         Me.Dipartimento_internal = ""
         Me.LoginUtenteDominioAssociato_internal = ""
+        Me.ArrayImmagineUtente_internal = Nothing
         Me.NotePostazione_internal = ""
         Me.SIDFlag1Postazione_internal = GUID_SISTEMA
         Me.NoteFlag1Postazione_internal = ""
