@@ -42,6 +42,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
             ' The stream is left open because an Image made by FromStream needs its stream while
             ' it lives.
             MemoryStreamImage.Write(ArrayImmagineUtente, 0, ArrayImmagineUtente.Length)
+            MemoryStreamImage.Position = 0
             Me.PictureBoxImmagineUtente.Image = Drawing.Image.FromStream(MemoryStreamImage)
             ' se non è un'immagine valida allora usa quella di default in memoria
         Catch ex As Exception
@@ -322,6 +323,7 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
             End Try
 
             If Not SwErroreAperturaConnessione Then
+                Try
                 With SqlDataReaderLanleRix
                     If .HasRows Then
                         While .Read
@@ -341,6 +343,10 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
                     End If
                     .Close()
                 End With
+                Finally
+                    SqlDataReaderLanleRix.Close()
+                    SqlConnectionLanleRix.Close()
+                End Try
 
             Else
 
