@@ -240,7 +240,7 @@ Public Class ControlloPostazioneEreditatoFlag350
                 FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
                 FlagPostazioneItem.Tag = SIDFlag1PostazioneSelezionato_internal
                 ImageComboBoxFlag1Postazione.AddItem(FlagPostazioneItem)
-                ImageComboBoxFlag1Postazione.SelectedIndex = 0
+                ImageComboBoxFlag1Postazione.SelectedIndex = 1
                 ImageComboBoxFlag1Postazione.Enabled = False
             End If
 
@@ -254,7 +254,7 @@ Public Class ControlloPostazioneEreditatoFlag350
             FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
             FlagPostazioneItem.Tag = SIDFlag1PostazioneSelezionato_internal
             ImageComboBoxFlag1Postazione.AddItem(FlagPostazioneItem)
-            ImageComboBoxFlag1Postazione.SelectedIndex = 0
+            ImageComboBoxFlag1Postazione.SelectedIndex = 1
             ImageComboBoxFlag1Postazione.Enabled = False
         End If
     End Sub
@@ -360,7 +360,7 @@ Public Class ControlloPostazioneEreditatoFlag350
                 FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
                 FlagPostazioneItem.Tag = SIDFlag2PostazioneSelezionato_internal
                 ImageComboBoxFlag2Postazione.AddItem(FlagPostazioneItem)
-                ImageComboBoxFlag2Postazione.SelectedIndex = 0
+                ImageComboBoxFlag2Postazione.SelectedIndex = 1
                 ImageComboBoxFlag2Postazione.Enabled = False
             End If
 
@@ -372,7 +372,7 @@ Public Class ControlloPostazioneEreditatoFlag350
             FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
             FlagPostazioneItem.Tag = SIDFlag2PostazioneSelezionato_internal
             ImageComboBoxFlag2Postazione.AddItem(FlagPostazioneItem)
-            ImageComboBoxFlag2Postazione.SelectedIndex = 0
+            ImageComboBoxFlag2Postazione.SelectedIndex = 1
             ImageComboBoxFlag2Postazione.Enabled = False
         End If
     End Sub
@@ -478,7 +478,7 @@ Public Class ControlloPostazioneEreditatoFlag350
                 FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
                 FlagPostazioneItem.Tag = SIDFlag3PostazioneSelezionato_internal
                 ImageComboBoxFlag3Postazione.AddItem(FlagPostazioneItem)
-                ImageComboBoxFlag3Postazione.SelectedIndex = 0
+                ImageComboBoxFlag3Postazione.SelectedIndex = 1
                 ImageComboBoxFlag3Postazione.Enabled = False
             End If
 
@@ -490,7 +490,7 @@ Public Class ControlloPostazioneEreditatoFlag350
             FlagPostazioneItem.Text = My.Resources.ACCESSO_NEGATO
             FlagPostazioneItem.Tag = SIDFlag3PostazioneSelezionato_internal
             ImageComboBoxFlag3Postazione.AddItem(FlagPostazioneItem)
-            ImageComboBoxFlag3Postazione.SelectedIndex = 0
+            ImageComboBoxFlag3Postazione.SelectedIndex = 1
             ImageComboBoxFlag3Postazione.Enabled = False
         End If
     End Sub
