@@ -76,12 +76,12 @@ Partial Class ControlloServizioEnterpriseEreditatoFlag350
         '
         Me.TableLayoutPanel1.ColumnCount = 1
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1ServizioEnterprise, 1, 2)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1, 1, 3)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2ServizioEnterprise, 1, 6)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2, 1, 7)
-        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3ServizioEnterprise, 1, 10)
-        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3, 1, 11)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag1ServizioEnterprise, 0, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag1, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag2ServizioEnterprise, 0, 6)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag2, 0, 7)
+        Me.TableLayoutPanel1.Controls.Add(Me.ImageComboBoxFlag3ServizioEnterprise, 0, 10)
+        Me.TableLayoutPanel1.Controls.Add(Me.TextBoxNoteFlag3, 0, 11)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag1, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelDescrizioneFlag2, 0, 5)
         Me.TableLayoutPanel1.Controls.Add(Me.LabelFlag3, 0, 9)
