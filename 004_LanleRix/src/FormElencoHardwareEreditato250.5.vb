@@ -832,12 +832,6 @@ Partial Public Class FormElencoHardwareEreditato250
             If Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.NOTE).SwMostraColonna Then
                 CellaRigaCorrente = Me.GrigliaDatiVB(Me.GrigliaDatiVB.Columns(UCase(Me.TabellaHardwareInterno(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, NumeroRiga)
                 CellaRigaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Me.Note)
-                If CellaRigaCorrente.Value <> Me.Note Then
-                    CellaRigaCorrente.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Me.Note)
-                    Exit Sub
-                Else
-                    CellaRigaCorrente.Value = Me.Note
-                End If
             End If
 
         End If

@@ -931,13 +931,6 @@ Partial Public Class FormElencoHardwareEreditato300
                 Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaHardwareInterno.ColonnaPerIndice(IndiceColonnaTabellaHardware.NOTE).NomeColonna)).Index, Indice)
                 Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
 
-                If Cella.Value <> Note Then
-                    Cella.Value = ModuloFunzioniStringa.NormalizzaCampoFreeText(Note)
-                Else
-                    Cella.Value = Note
-
-                End If
-
             End If
 
             'DEPRECATO INDIRIZZO IPv6
