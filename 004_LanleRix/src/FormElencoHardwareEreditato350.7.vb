@@ -1289,12 +1289,7 @@ Partial Public Class FormElencoHardwareEreditato350
             Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(CType(TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE),
                   ColonnaTabellaHardware).NomeColonna)).Index, NumeroRiga)
 
-            If Cella.Value <> OggettoHardwareCorrente.NoteFlag1Hardware Then
-
-                Cella.Value = OggettoHardwareCorrente.NoteFlag1Hardware
-            Else
-                Cella.Value = OggettoHardwareCorrente.NoteFlag1Hardware
-            End If
+            Cella.Value = OggettoHardwareCorrente.NoteFlag1Hardware
         End If
 
         If TabellaHardware_internal(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE).SwMostraColonna = True Then
@@ -1328,12 +1323,7 @@ Partial Public Class FormElencoHardwareEreditato350
             '63) Note 
             Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(CType(TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE),
                  ColonnaTabellaHardware).NomeColonna)).Index, NumeroRiga)
-            If Cella.Value <> OggettoHardwareCorrente.NoteFlag2Hardware Then
-
-                Cella.Value = OggettoHardwareCorrente.NoteFlag2Hardware
-            Else
-                Cella.Value = OggettoHardwareCorrente.NoteFlag2Hardware
-            End If
+            Cella.Value = OggettoHardwareCorrente.NoteFlag2Hardware
         End If
 
         If TabellaHardware_internal(IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE).SwMostraColonna = True Then
@@ -1368,11 +1358,7 @@ Partial Public Class FormElencoHardwareEreditato350
             Cella = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(CType(TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE),
                  ColonnaTabellaHardware).NomeColonna)).Index, NumeroRiga)
 
-            If Cella.Value <> OggettoHardwareCorrente.NoteFlag3Hardware Then
-                Cella.Value = OggettoHardwareCorrente.NoteFlag3Hardware
-            Else
-                Cella.Value = OggettoHardwareCorrente.NoteFlag3Hardware
-            End If
+            Cella.Value = OggettoHardwareCorrente.NoteFlag3Hardware
         End If
 
         If TabellaHardware_internal(IndiceColonnaTabellaHardware.EREDITA_PROPRIETARIO_DA_POSTAZIONE).SwMostraColonna = True Then

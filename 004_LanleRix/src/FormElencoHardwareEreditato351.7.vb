@@ -964,11 +964,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' NOTE FLAG1 HARDWARE
             If Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE).SwMostraColonna = True Then
                 CellaCorrente = Me.GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE).NomeColonna)).Index, NumeroRiga)
-                If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag1Hardware Then
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag1Hardware
-                Else
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag1Hardware
-                End If
+                CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag1Hardware
             End If
 
             ' DESCRIZIONE FLAG2 HARDWARE
@@ -989,11 +985,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' NOTE FLAG2 HARDWARE
             If Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE).SwMostraColonna = True Then
                 CellaCorrente = Me.GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE).NomeColonna)).Index, NumeroRiga)
-                If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag2Hardware Then
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag2Hardware
-                Else
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag2Hardware
-                End If
+                CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag2Hardware
             End If
 
             ' DESCRIZIONE FLAG3 HARDWARE
@@ -1014,11 +1006,7 @@ Partial Public Class FormElencoHardwareEreditato351
             ' NOTE FLAG3 HARDWARE
             If Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE).SwMostraColonna = True Then
                 CellaCorrente = Me.GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(Me.TabellaHardware_internal(IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE).NomeColonna)).Index, NumeroRiga)
-                If CellaCorrente.Value <> OggettoHardwareCorrente.NoteFlag3Hardware Then
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag3Hardware
-                Else
-                    CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag3Hardware
-                End If
+                CellaCorrente.Value = OggettoHardwareCorrente.NoteFlag3Hardware
             End If
 
             ' EREDITA PROPRIETARIO DA POSTAZIONE

@@ -2093,11 +2093,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 Cella = Me.GrigliaDatiVB( _
                              GrigliaDatiVB.Columns(Strings.UCase(.NomeColonna)).Index, _
                              NumeroRiga)
-                If Cella.Value <> OggettoHardware.NoteFlag1Hardware Then
-                    Cella.Value = OggettoHardware.NoteFlag1Hardware
-                Else
-                    Cella.Value = OggettoHardware.NoteFlag1Hardware
-                End If
+                Cella.Value = OggettoHardware.NoteFlag1Hardware
 
             End If
         End With
@@ -2146,11 +2142,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 Cella = Me.GrigliaDatiVB( _
                              GrigliaDatiVB.Columns(Strings.UCase(.NomeColonna)).Index, _
                              NumeroRiga)
-                If Cella.Value <> OggettoHardware.NoteFlag2Hardware Then
-                    Cella.Value = OggettoHardware.NoteFlag2Hardware
-                Else
-                    Cella.Value = OggettoHardware.NoteFlag2Hardware
-                End If
+                Cella.Value = OggettoHardware.NoteFlag2Hardware
 
             End If
         End With
@@ -2199,11 +2191,7 @@ Partial Public Class FormElencoHardwareEreditato302
                 Cella = Me.GrigliaDatiVB( _
                              GrigliaDatiVB.Columns(Strings.UCase(.NomeColonna)).Index, _
                              NumeroRiga)
-                If Cella.Value <> OggettoHardware.NoteFlag3Hardware Then
-                    Cella.Value = OggettoHardware.NoteFlag3Hardware
-                Else
-                    Cella.Value = OggettoHardware.NoteFlag3Hardware
-                End If
+                Cella.Value = OggettoHardware.NoteFlag3Hardware
 
             End If
         End With
