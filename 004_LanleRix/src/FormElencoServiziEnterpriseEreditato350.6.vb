@@ -274,8 +274,9 @@ Partial Public Class FormElencoServiziEnterpriseEreditato350
                         sqlConnection1.Close()
                         End Try
                     End With
+                Else
+                    sqlConnection1.Close()
                 End If
-                sqlConnection1.Close()
             End If
 
         End If
