@@ -293,7 +293,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                     AsyncRes = NewCmndConnAsync.BeginExecuteReader()
                 Catch ex As Exception
                     SwErroreCaricamentoDati = True
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    StringaErrore = ex.Message
                 End Try
 
                 If SwErroreCaricamentoDati = False Then
@@ -362,7 +362,7 @@ Partial Public Class FormElencoPostazioniEreditato302
                 Me.Show()
                 Return True
             Else
-                If StringaErrore <> "" Then MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 Return False
             End If
 
