@@ -285,15 +285,7 @@ Public Class FormModificaPostazione351
                 Else
                     GrigliaPostazioni_internal.Rows(Riga).Selected = True
                     GrigliaPostazioni_internal.Rows(Riga + 1).Selected = False
-                    With OggettoProprietàPostazione351
-                        SIDOrganizzazione_internal = .SIDOrganizzazione
-                        SIDArea_internal = .SIDArea
-                        SIDSito_internal = .SIDSito
-                        SIDBuilding_internal = .SIDBuilding
-                        SIDPiano_internal = .SIDPiano
-                        SIDRoom_internal = .SIDRoom
-                        SIDPostazione_internal = .SIDPostazione
-                    End With
+                    RipristinaSIDDaControllo()
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
@@ -340,20 +332,25 @@ Public Class FormModificaPostazione351
                 Else
                     GrigliaPostazioni_internal.Rows(Riga).Selected = True
                     GrigliaPostazioni_internal.Rows(Riga - 1).Selected = False
-                    With OggettoProprietàPostazione351
-                        SIDOrganizzazione_internal = .SIDOrganizzazione
-                        SIDArea_internal = .SIDArea
-                        SIDSito_internal = .SIDSito
-                        SIDBuilding_internal = .SIDBuilding
-                        SIDPiano_internal = .SIDPiano
-                        SIDRoom_internal = .SIDRoom
-                        SIDPostazione_internal = .SIDPostazione
-                    End With
+                    RipristinaSIDDaControllo()
                     MsgBox(Messaggio, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
             End If
         End If
         AbilitaDisabilitaBottoniSpostamento()
+    End Sub
+
+    ' Riallinea i SID della maschera a quelli della postazione caricata nel controllo
+    Private Sub RipristinaSIDDaControllo()
+        With OggettoProprietàPostazione351
+            SIDOrganizzazione_internal = .SIDOrganizzazione
+            SIDArea_internal = .SIDArea
+            SIDSito_internal = .SIDSito
+            SIDBuilding_internal = .SIDBuilding
+            SIDPiano_internal = .SIDPiano
+            SIDRoom_internal = .SIDRoom
+            SIDPostazione_internal = .SIDPostazione
+        End With
     End Sub
 
     Private Sub DisabilitaBottoniSpostamento()
