@@ -506,9 +506,6 @@ Public Class FormNuovaChiamataMultiplaLog250
 
                         AnswerBool = True
 
-                        'Chiudo il data reader.
-                        .Close()
-
                     End If
 
                 End With
