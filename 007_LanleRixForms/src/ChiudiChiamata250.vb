@@ -280,7 +280,6 @@ Public Class ChiudiChiamata250
                 Me.ImageComboTipiRiparazione.Enabled = False
                 Me.TextBoxNoteRiparazione.Enabled = False
             End If
-            Connessione.Close()
             Finally
                 If Reader IsNot Nothing Then Reader.Close()
                 Connessione.Close()
