@@ -473,7 +473,6 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
             ' The reader is closed before its connection.
             SqlDataReader.Close()
             SqlDataReader = Nothing
-            SqlConnessioneCompleta.Close()
 
         Else
 
