@@ -454,11 +454,13 @@ Public Class ControlloControlloRemoto
                             If IndirizzoIP.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIP, IndirizzoIP)
                         End If
                     End With
-                Finally
+                Catch
                     myReader.Close()
-                    myReader = Nothing
                     MyConnection.Close()
+                    Throw
                 End Try
+                myReader.Close()
+                myReader = Nothing
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
@@ -539,11 +541,13 @@ Public Class ControlloControlloRemoto
                             If IndirizzoIPv6.Trim <> "" Then Sorted_ListaIP_internal.Add(IndirizzoIPv6, IndirizzoIPv6)
                         End If
                     End With
-                Finally
+                Catch
                     myReader.Close()
-                    myReader = Nothing
                     MyConnection.Close()
+                    Throw
                 End Try
+                myReader.Close()
+                myReader = Nothing
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
