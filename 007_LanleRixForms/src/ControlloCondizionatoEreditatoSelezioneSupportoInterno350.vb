@@ -1521,7 +1521,6 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                         End Try
 
                     End If
-                    .Close()
                 End With
                 Finally
                     DBDataReader.Close()
