@@ -1940,8 +1940,6 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                     End If
 
-                    .Close()
-
                 End With
                 Finally
                     Dr.Close()
