@@ -460,9 +460,7 @@ Public Class ControlloPostazione350
                     ResettaDatiControllo()
                     DisabilitaSottocontrolli()
                 End If
-                .Close()
             End With        'Relativo al LanleRixDataReader
-            LanleRixConnection.Close()
         Else
             MsgBox(LanleRixDescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ResettaDatiControllo()
