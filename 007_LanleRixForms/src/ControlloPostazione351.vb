@@ -393,7 +393,6 @@ Public Class ControlloPostazione351
                     ResettaDatiControllo()
                     DisabilitaSottocontrolli()
                 End If
-                .Close()
             End With
             Finally
                 SqlDataReader.Close()
