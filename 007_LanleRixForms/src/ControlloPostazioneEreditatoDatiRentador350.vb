@@ -341,7 +341,6 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
                             c_posizione = c_posizione + 1
                         End While
                     End If
-                    .Close()
                 End With
                 Finally
                     SqlDataReaderLanleRix.Close()
