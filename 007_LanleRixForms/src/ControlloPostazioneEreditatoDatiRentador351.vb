@@ -390,7 +390,6 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
                             i = i + 1
                         Loop
                     End If
-                    .Close()
                 End With
                 Finally
                     dr.Close()
