@@ -81,7 +81,6 @@ Partial Public Class ControlloOggettoHardware250
     ''' ContrattiTipiPriorità and shows them in the two labels.
     ''' </summary>
     Private Sub ImageComboTipiPriorità_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageComboTipiPriorità.SelectedIndexChanged
-        Dim ControlloPriorità As ImageControls.ImageControlItem
         Dim SqlConnection As SqlConnection
         Dim SqlCommand As SqlCommand
         Dim SqlDataReader As SqlDataReader = Nothing
@@ -149,18 +148,7 @@ Partial Public Class ControlloOggettoHardware250
                         .Close()
                     End With
                 Else
-                    ' When the lookup fails, a forbidden-priority item tagged GUID_NULLO is added
-                    ' and the combo is disabled. SIDPriorità ends as GUID_NULLO and both minute
-                    ' values end as 0.
-                    ControlloPriorità = New ImageControls.ImageControlItem()
-                    ControlloPriorità.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                    Me.SIDPriorità = GUID_NULLO
-                    ControlloPriorità.Text = Me.SIDPriorità.ToString
-                    ControlloPriorità.Tag = Me.SIDPriorità
-                    ImageComboTipiPriorità.AddItem(ControlloPriorità)
-                    ImageComboTipiPriorità.Enabled = False
-                    Me.MinutiResponse = 0
-                    Me.MinutiFix = 0
+                    ImpostaPrioritàNegata()
                 End If
                 Me.LabelMinutiResponse1.Text = Me.MinutiResponse
                 Me.LabelMinutiFix1.Text = Me.MinutiFix
@@ -170,15 +158,7 @@ Partial Public Class ControlloOggettoHardware250
 
             Else
 
-                ControlloPriorità = New ImageControls.ImageControlItem()
-                ControlloPriorità.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                Me.SIDPriorità = GUID_NULLO
-                ControlloPriorità.Text = Me.SIDPriorità.ToString
-                ControlloPriorità.Tag = Me.SIDPriorità
-                ImageComboTipiPriorità.AddItem(ControlloPriorità)
-                ImageComboTipiPriorità.Enabled = False
-                Me.MinutiResponse = 0
-                Me.MinutiFix = 0
+                ImpostaPrioritàNegata()
                 Me.LabelMinutiResponse1.Text = Me.MinutiResponse
                 Me.LabelMinutiFix1.Text = Me.MinutiFix
 
@@ -189,6 +169,26 @@ Partial Public Class ControlloOggettoHardware250
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Adds the forbidden-priority item after a failed priority lookup or connection.
+    ''' </summary>
+    Private Sub ImpostaPrioritàNegata()
+        Dim ControlloPriorità As ImageControls.ImageControlItem
+
+        ' When the lookup fails, a forbidden-priority item tagged GUID_NULLO is added
+        ' and the combo is disabled. SIDPriorità ends as GUID_NULLO and both minute
+        ' values end as 0.
+        ControlloPriorità = New ImageControls.ImageControlItem()
+        ControlloPriorità.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+        Me.SIDPriorità = GUID_NULLO
+        ControlloPriorità.Text = Me.SIDPriorità.ToString
+        ControlloPriorità.Tag = Me.SIDPriorità
+        ImageComboTipiPriorità.AddItem(ControlloPriorità)
+        ImageComboTipiPriorità.Enabled = False
+        Me.MinutiResponse = 0
+        Me.MinutiFix = 0
     End Sub
 
     ''' <summary>
@@ -223,7 +223,6 @@ Partial Public Class ControlloOggettoHardware250
         Dim SqlConnection As SqlConnection
         Dim SqlCommand As SqlCommand
         Dim SIDEstratto As Guid
-        Dim Indice As Integer
         Dim ControlloCentroSubCosto As ImageControls.ImageControlItem
 
         If Me.FinestraInCaricamento = False Then
@@ -314,36 +313,7 @@ Partial Public Class ControlloOggettoHardware250
                     End With
                 Else
 
-                    ' Ripristina la situazione iniziale sul combo
-                    Me.SIDCentroCosto = Me.SIDCentroCostoIniziale
-                    Me.SIDCentroSubCosto = Me.SIDCentroSubCostoIniziale
-                    Me.SIDCentroSubSubCosto = Me.SIDCentroSubSubCostoIniziale
-
-                    ' FinestraInCaricamento is raised so that the SelectedIndex assignment in the
-                    ' loop below makes this handler return at its guard instead of querying again
-                    ' and recursing.
-                    Me.FinestraInCaricamento = True
-                    For Indice = 0 To ImageComboCentriCosto.Items.Count - 1
-                        ' Tag is an Object, so both sides are compared as Guid strings. The loop
-                        ' does not stop at the first match, so with duplicate tags the last
-                        ' matching index stays selected.
-                        If ImageComboCentriCosto.Items.Item(Indice).Tag.ToString = Me.SIDCentroCosto.ToString Then
-                            ImageComboCentriCosto.SelectedIndex = Indice
-                        End If
-                    Next Indice
-                    ControlloCentroSubCosto = New ImageControls.ImageControlItem()
-                    ControlloCentroSubCosto.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                    ControlloCentroSubCosto.Text = My.Resources.ACCESSO_NEGATO
-                    ' The access-denied entry is tagged with the restored SID. Reading
-                    ' SelectedItem.Tag therefore still yields the initial value, not Nothing.
-                    ControlloCentroSubCosto.Tag = Me.SIDCentroSubCosto
-                    ImageComboCentriSubCosto.AddItem(ControlloCentroSubCosto)
-                    ImageComboCentriSubCosto.SelectedIndex = 0
-                    Me.FinestraInCaricamento = False
-                    ' The combos are disabled so the user cannot make another selection that
-                    ' reruns the failing query.
-                    ImageComboCentriCosto.Enabled = False
-                    ImageComboCentriSubCosto.Enabled = False
+                    RipristinaCentroCostoIniziale()
 
                 End If
 
@@ -352,25 +322,7 @@ Partial Public Class ControlloOggettoHardware250
 
             Else
 
-                ' Ripristina la situazione iniziale sul combo
-                Me.SIDCentroCosto = Me.SIDCentroCostoIniziale
-                Me.SIDCentroSubCosto = Me.SIDCentroSubCostoIniziale
-                Me.SIDCentroSubSubCosto = Me.SIDCentroSubSubCostoIniziale
-                Me.FinestraInCaricamento = True
-                For Indice = 0 To ImageComboCentriCosto.Items.Count - 1
-                    If ImageComboCentriCosto.Items.Item(Indice).Tag.ToString = Me.SIDCentroCosto.ToString Then
-                        ImageComboCentriCosto.SelectedIndex = Indice
-                    End If
-                Next Indice
-                ControlloCentroSubCosto = New ImageControls.ImageControlItem()
-                ControlloCentroSubCosto.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                ControlloCentroSubCosto.Text = My.Resources.ACCESSO_NEGATO
-                ControlloCentroSubCosto.Tag = Me.SIDCentroSubCosto
-                ImageComboCentriSubCosto.AddItem(ControlloCentroSubCosto)
-                ImageComboCentriSubCosto.SelectedIndex = 0
-                Me.FinestraInCaricamento = False
-                ImageComboCentriCosto.Enabled = False
-                ImageComboCentriSubCosto.Enabled = False
+                RipristinaCentroCostoIniziale()
 
             End If
 
@@ -379,6 +331,45 @@ Partial Public Class ControlloOggettoHardware250
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Restores and locks the loaded cost centre after a failed sub-centre lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaCentroCostoIniziale()
+        Dim Indice As Integer
+        Dim ControlloCentroSubCosto As ImageControls.ImageControlItem
+
+        ' Ripristina la situazione iniziale sul combo
+        Me.SIDCentroCosto = Me.SIDCentroCostoIniziale
+        Me.SIDCentroSubCosto = Me.SIDCentroSubCostoIniziale
+        Me.SIDCentroSubSubCosto = Me.SIDCentroSubSubCostoIniziale
+
+        ' FinestraInCaricamento is raised so that the SelectedIndex assignment in the
+        ' loop below makes this handler return at its guard instead of querying again
+        ' and recursing.
+        Me.FinestraInCaricamento = True
+        For Indice = 0 To ImageComboCentriCosto.Items.Count - 1
+            ' Tag is an Object, so both sides are compared as Guid strings. The loop
+            ' does not stop at the first match, so with duplicate tags the last
+            ' matching index stays selected.
+            If ImageComboCentriCosto.Items.Item(Indice).Tag.ToString = Me.SIDCentroCosto.ToString Then
+                ImageComboCentriCosto.SelectedIndex = Indice
+            End If
+        Next Indice
+        ControlloCentroSubCosto = New ImageControls.ImageControlItem()
+        ControlloCentroSubCosto.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+        ControlloCentroSubCosto.Text = My.Resources.ACCESSO_NEGATO
+        ' The access-denied entry is tagged with the restored SID. Reading
+        ' SelectedItem.Tag therefore still yields the initial value, not Nothing.
+        ControlloCentroSubCosto.Tag = Me.SIDCentroSubCosto
+        ImageComboCentriSubCosto.AddItem(ControlloCentroSubCosto)
+        ImageComboCentriSubCosto.SelectedIndex = 0
+        Me.FinestraInCaricamento = False
+        ' The combos are disabled so the user cannot make another selection that
+        ' reruns the failing query.
+        ImageComboCentriCosto.Enabled = False
+        ImageComboCentriSubCosto.Enabled = False
     End Sub
 
     ''' <summary>
@@ -559,7 +550,6 @@ Partial Public Class ControlloOggettoHardware250
         Dim SqlConnection As SqlConnection
         Dim SqlCommand As SqlCommand
         Dim SIDEstratto As Guid
-        Dim Indice As Integer
         Dim ControlloProduttoreHardware As ImageControls.ImageControlItem
 
         If Me.FinestraInCaricamento = False Then
@@ -644,28 +634,7 @@ Partial Public Class ControlloOggettoHardware250
                     End With
                 Else
 
-                    ' Ripristina la situazione iniziale sul combo
-                    Me.SIDTipoHardware = Me.SIDTipoHardwareIniziale
-                    Me.SIDProduttoreHardware = Me.SIDProduttoreHardwareIniziale
-                    Me.SIDModelloHardware = Me.SIDModelloHardwareIniziale
-
-                    ' The flag suppresses this handler while the initial hardware type is
-                    ' reselected. Only the producer combo receives the access-denied entry.
-                    Me.FinestraInCaricamento = True
-                    For Indice = 0 To ImageComboTipiHardware.Items.Count - 1
-                        If ImageComboTipiHardware.Items.Item(Indice).Tag.ToString = Me.SIDTipoHardware.ToString Then
-                            ImageComboTipiHardware.SelectedIndex = Indice
-                        End If
-                    Next Indice
-                    ControlloProduttoreHardware = New ImageControls.ImageControlItem()
-                    ControlloProduttoreHardware.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    ControlloProduttoreHardware.Text = My.Resources.ACCESSO_NEGATO
-                    ControlloProduttoreHardware.Tag = Me.SIDProduttoreHardware
-                    ImageComboProduttoriHardware.AddItem(ControlloProduttoreHardware)
-                    ImageComboProduttoriHardware.SelectedIndex = 0
-                    Me.FinestraInCaricamento = False
-                    ImageComboTipiHardware.Enabled = False
-                    ImageComboProduttoriHardware.Enabled = False
+                    RipristinaTipoHardwareIniziale()
                 End If
 
                 ' Chiude la connessione
@@ -673,24 +642,7 @@ Partial Public Class ControlloOggettoHardware250
 
             Else
 
-                Me.SIDTipoHardware = Me.SIDTipoHardwareIniziale
-                Me.SIDProduttoreHardware = Me.SIDProduttoreHardwareIniziale
-                Me.SIDModelloHardware = Me.SIDModelloHardwareIniziale
-                Me.FinestraInCaricamento = True
-                For Indice = 0 To ImageComboTipiHardware.Items.Count - 1
-                    If ImageComboTipiHardware.Items.Item(Indice).Tag.ToString = Me.SIDTipoHardware.ToString Then
-                        ImageComboTipiHardware.SelectedIndex = Indice
-                    End If
-                Next Indice
-                ControlloProduttoreHardware = New ImageControls.ImageControlItem()
-                ControlloProduttoreHardware.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                ControlloProduttoreHardware.Text = My.Resources.ACCESSO_NEGATO
-                ControlloProduttoreHardware.Tag = Me.SIDProduttoreHardware
-                ImageComboProduttoriHardware.AddItem(ControlloProduttoreHardware)
-                ImageComboProduttoriHardware.SelectedIndex = 0
-                Me.FinestraInCaricamento = False
-                ImageComboTipiHardware.Enabled = False
-                ImageComboProduttoriHardware.Enabled = False
+                RipristinaTipoHardwareIniziale()
 
             End If
 
@@ -699,6 +651,37 @@ Partial Public Class ControlloOggettoHardware250
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Restores and locks the loaded hardware type after a failed producer lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaTipoHardwareIniziale()
+        Dim Indice As Integer
+        Dim ControlloProduttoreHardware As ImageControls.ImageControlItem
+
+        ' Ripristina la situazione iniziale sul combo
+        Me.SIDTipoHardware = Me.SIDTipoHardwareIniziale
+        Me.SIDProduttoreHardware = Me.SIDProduttoreHardwareIniziale
+        Me.SIDModelloHardware = Me.SIDModelloHardwareIniziale
+
+        ' The flag suppresses this handler while the initial hardware type is
+        ' reselected. Only the producer combo receives the access-denied entry.
+        Me.FinestraInCaricamento = True
+        For Indice = 0 To ImageComboTipiHardware.Items.Count - 1
+            If ImageComboTipiHardware.Items.Item(Indice).Tag.ToString = Me.SIDTipoHardware.ToString Then
+                ImageComboTipiHardware.SelectedIndex = Indice
+            End If
+        Next Indice
+        ControlloProduttoreHardware = New ImageControls.ImageControlItem()
+        ControlloProduttoreHardware.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        ControlloProduttoreHardware.Text = My.Resources.ACCESSO_NEGATO
+        ControlloProduttoreHardware.Tag = Me.SIDProduttoreHardware
+        ImageComboProduttoriHardware.AddItem(ControlloProduttoreHardware)
+        ImageComboProduttoriHardware.SelectedIndex = 0
+        Me.FinestraInCaricamento = False
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
     End Sub
 
 End Class
