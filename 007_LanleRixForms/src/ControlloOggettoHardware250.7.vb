@@ -24,7 +24,6 @@ Partial Public Class ControlloOggettoHardware250
     Dim CommandSQL As SqlCommand
 
     Dim ConnectionSQL As SqlConnection
-    Dim I As Integer
 
     Dim Errore, ErroreRilevato As Boolean
     Dim SIDModelloHardwareLetto As Guid
@@ -126,51 +125,7 @@ Partial Public Class ControlloOggettoHardware250
 
         Else
 
-          ' The query failed, so the three IDs go back to their loaded values and the record is
-          ' reported unchanged in type, manufacturer and model.
-          SIDTipoHardware = SIDTipoHardwareIniziale
-          SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-          SIDModelloHardware = SIDModelloHardwareIniziale
-
-          ' Set before reselecting, so the index changes below do not run the guarded handler
-          ' bodies and do not start another model query.
-          FinestraInCaricamento = True
-
-          For I = 0 To ImageComboTipiHardware.Items.Count - 1
-
-            ' Tag is an Object, so the GUIDs are compared through their string form.
-            If ImageComboTipiHardware.Items(I).Tag.ToString = SIDTipoHardware.ToString Then
-
-              ImageComboTipiHardware.SelectedIndex = I
-
-            End If
-
-          Next I
-
-          ImageComboProduttoriHardware.Clear()
-          Dim miaLinea As ImageControlItem
-          miaLinea = New ImageControlItem
-          miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-          miaLinea.Text = My.Resources.ACCESSO_NEGATO
-          ' Each placeholder carries the restored ID as Tag, so any later read of SelectedItem.Tag
-          ' still returns the loaded value even though the list could not be read.
-          miaLinea.Tag = SIDProduttoreHardware
-          ImageComboProduttoriHardware.AddItem(miaLinea)
-          ImageComboProduttoriHardware.SelectedIndex = 0
-
-          miaLinea = New ImageControlItem
-          miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-          miaLinea.Text = My.Resources.ACCESSO_NEGATO
-          miaLinea.Tag = SIDModelloHardware
-          ImageComboModelliHardware.AddItem(miaLinea)
-          ImageComboModelliHardware.SelectedIndex = 0
-
-          ' All three combos are locked so no further change can be attempted without the lists.
-          ImageComboTipiHardware.Enabled = False
-          ImageComboProduttoriHardware.Enabled = False
-          ImageComboModelliHardware.Enabled = False
-
-          FinestraInCaricamento = False
+          RipristinaTipoProduttoreIniziali()
 
         End If
 
@@ -178,32 +133,7 @@ Partial Public Class ControlloOggettoHardware250
 
       Else
 
-        SIDTipoHardware = SIDTipoHardwareIniziale
-        SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-        SIDModelloHardware = SIDModelloHardwareIniziale
-        FinestraInCaricamento = True
-        For I = 0 To ImageComboTipiHardware.Items.Count - 1
-          If ImageComboTipiHardware.Items(I).Tag.ToString = SIDTipoHardware.ToString Then
-            ImageComboTipiHardware.SelectedIndex = I
-          End If
-        Next I
-        ImageComboProduttoriHardware.Clear()
-        Dim miaLinea As New ImageControlItem
-        miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-        miaLinea.Text = My.Resources.ACCESSO_NEGATO
-        miaLinea.Tag = SIDProduttoreHardware
-        ImageComboProduttoriHardware.AddItem(miaLinea)
-        ImageComboProduttoriHardware.SelectedIndex = 0
-        miaLinea = New ImageControlItem
-        miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-        miaLinea.Text = My.Resources.ACCESSO_NEGATO
-        miaLinea.Tag = SIDModelloHardware
-        ImageComboModelliHardware.AddItem(miaLinea)
-        ImageComboModelliHardware.SelectedIndex = 0
-        ImageComboTipiHardware.Enabled = False
-        ImageComboProduttoriHardware.Enabled = False
-        ImageComboModelliHardware.Enabled = False
-        FinestraInCaricamento = False
+        RipristinaTipoProduttoreIniziali()
 
       End If
 
@@ -211,6 +141,60 @@ Partial Public Class ControlloOggettoHardware250
 
     End If
 
+  End Sub
+
+  ''' <summary>
+  ''' Restores and locks the loaded type, manufacturer and model after a failed model lookup or
+  ''' connection.
+  ''' </summary>
+  Private Sub RipristinaTipoProduttoreIniziali()
+    Dim I As Integer
+
+    ' The query failed, so the three IDs go back to their loaded values and the record is
+    ' reported unchanged in type, manufacturer and model.
+    SIDTipoHardware = SIDTipoHardwareIniziale
+    SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+    SIDModelloHardware = SIDModelloHardwareIniziale
+
+    ' Set before reselecting, so the index changes below do not run the guarded handler
+    ' bodies and do not start another model query.
+    FinestraInCaricamento = True
+
+    For I = 0 To ImageComboTipiHardware.Items.Count - 1
+
+      ' Tag is an Object, so the GUIDs are compared through their string form.
+      If ImageComboTipiHardware.Items(I).Tag.ToString = SIDTipoHardware.ToString Then
+
+        ImageComboTipiHardware.SelectedIndex = I
+
+      End If
+
+    Next I
+
+    ImageComboProduttoriHardware.Clear()
+    Dim miaLinea As ImageControlItem
+    miaLinea = New ImageControlItem
+    miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+    miaLinea.Text = My.Resources.ACCESSO_NEGATO
+    ' Each placeholder carries the restored ID as Tag, so any later read of SelectedItem.Tag
+    ' still returns the loaded value even though the list could not be read.
+    miaLinea.Tag = SIDProduttoreHardware
+    ImageComboProduttoriHardware.AddItem(miaLinea)
+    ImageComboProduttoriHardware.SelectedIndex = 0
+
+    miaLinea = New ImageControlItem
+    miaLinea.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+    miaLinea.Text = My.Resources.ACCESSO_NEGATO
+    miaLinea.Tag = SIDModelloHardware
+    ImageComboModelliHardware.AddItem(miaLinea)
+    ImageComboModelliHardware.SelectedIndex = 0
+
+    ' All three combos are locked so no further change can be attempted without the lists.
+    ImageComboTipiHardware.Enabled = False
+    ImageComboProduttoriHardware.Enabled = False
+    ImageComboModelliHardware.Enabled = False
+
+    FinestraInCaricamento = False
   End Sub
 
   Private Sub ImageComboModelliHardware_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ImageComboModelliHardware.SelectedIndexChanged
