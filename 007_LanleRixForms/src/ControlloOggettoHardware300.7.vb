@@ -120,19 +120,7 @@ Partial Public Class ControlloOggettoHardware300
                         .Close()
                     End With
                 Else
-                    ' On query failure, an item with the forbidden-priority icon and tag
-                    ' GUID_NULLO is appended, the priority field is cleared, and the combo is
-                    ' locked.
-                    Dim Immagine As New ImageControlItem
-                    Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                    SIDPriorità = GUID_NULLO
-                    Immagine.Text = SIDPriorità.ToString
-                    Immagine.Tag = SIDPriorità
-                    ImageComboTipiPriorità.AddItem(Immagine)
-                    ImageComboTipiPriorità.Enabled = False
-
-                    MinutiResponse = 0
-                    MinutiFix = 0
+                    ImpostaPrioritàNegata()
                 End If
 
                 ' The Integer minutes are converted implicitly to the label text, for example 240
@@ -142,22 +130,32 @@ Partial Public Class ControlloOggettoHardware300
 
                 DBConnectionLettura.Close()
             Else
-                Dim Immagine As New ImageControlItem
-                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                SIDPriorità = GUID_NULLO
-                Immagine.Text = SIDPriorità.ToString
-                Immagine.Tag = SIDPriorità
-                ImageComboTipiPriorità.AddItem(Immagine)
-                ImageComboTipiPriorità.Enabled = False
-
-                MinutiResponse = 0
-                MinutiFix = 0
+                ImpostaPrioritàNegata()
                 LabelMinutiResponse1.Text = MinutiResponse
                 LabelMinutiFix1.Text = MinutiFix
             End If
 
             ModificaValori()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the forbidden-priority item after a failed priority lookup or connection.
+    ''' </summary>
+    Private Sub ImpostaPrioritàNegata()
+        ' On query failure, an item with the forbidden-priority icon and tag
+        ' GUID_NULLO is appended, the priority field is cleared, and the combo is
+        ' locked.
+        Dim Immagine As New ImageControlItem
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+        SIDPriorità = GUID_NULLO
+        Immagine.Text = SIDPriorità.ToString
+        Immagine.Tag = SIDPriorità
+        ImageComboTipiPriorità.AddItem(Immagine)
+        ImageComboTipiPriorità.Enabled = False
+
+        MinutiResponse = 0
+        MinutiFix = 0
     End Sub
 
     Private Sub ImageComboTipiCopertura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboTipiCopertura.Load
@@ -256,65 +254,53 @@ Partial Public Class ControlloOggettoHardware300
                     End With
                 Else
 
-                    ' The query failed after the connection opened. All three cost-centre levels
-                    ' are restored to the values captured as initial, instead of staying on the
-                    ' choice that could not be listed.
-                    SIDCentroCosto = SIDCentroCostoIniziale
-                    SIDCentroSubCosto = SIDCentroSubCostoIniziale
-                    SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                    ' While this flag is True every SelectedIndexChanged handler in this control
-                    ' returns at once. Setting it here keeps the programmatic reselection below
-                    ' from re-entering this handler and running the query again. It is reset to
-                    ' False once the denied sub-centre item is selected.
-                    FinestraInCaricamento = True
-                    For Indice7 As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
-                        If ImageComboCentriCosto.Items(Indice7).Tag.ToString = SIDCentroCosto.ToString Then
-                            ImageComboCentriCosto.SelectedIndex = Indice7
-                        End If
-                    Next
-
-                    Dim Immagine As New ImageControlItem
-                    Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                    Immagine.Text = My.Resources.ACCESSO_NEGATO
-                    ' The tag keeps the restored initial sub-centre SID. The item shows only an
-                    ' access-denied text, but the saved value does not change.
-                    Immagine.Tag = SIDCentroSubCosto
-                    ImageComboCentriSubCosto.AddItem(Immagine)
-                    ImageComboCentriSubCosto.SelectedIndex = 0
-                    FinestraInCaricamento = False
-
-                    ' Both combos are locked so the user cannot pick another cost centre whose
-                    ' sub-centres would also be unreadable.
-                    ImageComboCentriCosto.Enabled = False
-                    ImageComboCentriSubCosto.Enabled = False
+                    RipristinaCentroCostoIniziale()
                 End If
 
                 DBConnectionLettura.Close()
             Else
-                SIDCentroCosto = SIDCentroCostoIniziale
-                SIDCentroSubCosto = SIDCentroSubCostoIniziale
-                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                FinestraInCaricamento = True
-                For Indice7 As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
-                    If ImageComboCentriCosto.Items(Indice7).Tag.ToString = SIDCentroCosto.ToString Then
-                        ImageComboCentriCosto.SelectedIndex = Indice7
-                    End If
-                Next
-
-                Dim Immagine As New ImageControlItem
-                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                Immagine.Text = My.Resources.ACCESSO_NEGATO
-                Immagine.Tag = SIDCentroSubCosto
-                ImageComboCentriSubCosto.AddItem(Immagine)
-                ImageComboCentriSubCosto.SelectedIndex = 0
-                FinestraInCaricamento = False
-
-                ImageComboCentriCosto.Enabled = False
-                ImageComboCentriSubCosto.Enabled = False
+                RipristinaCentroCostoIniziale()
             End If
 
             ModificaValori()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Restores and locks the loaded cost centre after a failed sub-centre lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaCentroCostoIniziale()
+        ' The query failed after the connection opened. All three cost-centre levels
+        ' are restored to the values captured as initial, instead of staying on the
+        ' choice that could not be listed.
+        SIDCentroCosto = SIDCentroCostoIniziale
+        SIDCentroSubCosto = SIDCentroSubCostoIniziale
+        SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+        ' While this flag is True every SelectedIndexChanged handler in this control
+        ' returns at once. Setting it here keeps the programmatic reselection below
+        ' from re-entering this handler and running the query again. It is reset to
+        ' False once the denied sub-centre item is selected.
+        FinestraInCaricamento = True
+        For Indice7 As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
+            If ImageComboCentriCosto.Items(Indice7).Tag.ToString = SIDCentroCosto.ToString Then
+                ImageComboCentriCosto.SelectedIndex = Indice7
+            End If
+        Next
+
+        Dim Immagine As New ImageControlItem
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+        Immagine.Text = My.Resources.ACCESSO_NEGATO
+        ' The tag keeps the restored initial sub-centre SID. The item shows only an
+        ' access-denied text, but the saved value does not change.
+        Immagine.Tag = SIDCentroSubCosto
+        ImageComboCentriSubCosto.AddItem(Immagine)
+        ImageComboCentriSubCosto.SelectedIndex = 0
+        FinestraInCaricamento = False
+
+        ' Both combos are locked so the user cannot pick another cost centre whose
+        ' sub-centres would also be unreadable.
+        ImageComboCentriCosto.Enabled = False
+        ImageComboCentriSubCosto.Enabled = False
     End Sub
 
     Private Sub ImageComboCentriSubCosto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboCentriSubCosto.Load
@@ -530,62 +516,49 @@ Partial Public Class ControlloOggettoHardware300
                         .Close()
                     End With
                 Else
-                    ' Same fallback as for cost centres. Type, producer and model go back to their
-                    ' initial SIDs, and the denied producer item carries the initial producer SID
-                    ' as its tag.
-                    SIDTipoHardware = SIDTipoHardwareIniziale
-                    SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-                    SIDModelloHardware = SIDModelloHardwareIniziale
-
-                    ' Suppresses this handler while the original hardware type is reselected.
-                    ' Without it, setting SelectedIndex would clear the producers again and repeat
-                    ' the failing query.
-                    FinestraInCaricamento = True
-                    For Indice7 As Integer = 0 To ImageComboTipiHardware.Items.Count - 1
-                        If ImageComboTipiHardware.Items(Indice7).Tag.ToString = SIDTipoHardware.ToString Then
-                            ImageComboTipiHardware.SelectedIndex = Indice7
-                        End If
-                    Next
-
-                    Dim Immagine As New ImageControlItem
-                    Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    Immagine.Text = My.Resources.ACCESSO_NEGATO
-                    Immagine.Tag = SIDProduttoreHardware
-                    ImageComboProduttoriHardware.AddItem(Immagine)
-                    ImageComboProduttoriHardware.SelectedIndex = 0
-                    FinestraInCaricamento = False
-
-                    ImageComboTipiHardware.Enabled = False
-                    ImageComboProduttoriHardware.Enabled = False
+                    RipristinaTipoHardwareIniziale()
                 End If
 
                 DBConnectionLettura.Close()
             Else
-                SIDTipoHardware = SIDTipoHardwareIniziale
-                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-                SIDModelloHardware = SIDModelloHardwareIniziale
-
-                FinestraInCaricamento = True
-                For Indice7 As Integer = 0 To ImageComboTipiHardware.Items.Count - 1
-                    If ImageComboTipiHardware.Items(Indice7).Tag.ToString = SIDTipoHardware.ToString Then
-                        ImageComboTipiHardware.SelectedIndex = Indice7
-                    End If
-                Next
-
-                Dim Immagine As New ImageControlItem
-                Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                Immagine.Text = My.Resources.ACCESSO_NEGATO
-                Immagine.Tag = SIDProduttoreHardware
-                ImageComboProduttoriHardware.AddItem(Immagine)
-                ImageComboProduttoriHardware.SelectedIndex = 0
-                FinestraInCaricamento = False
-
-                ImageComboTipiHardware.Enabled = False
-                ImageComboProduttoriHardware.Enabled = False
+                RipristinaTipoHardwareIniziale()
             End If
 
             ModificaValori()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Restores and locks the loaded hardware type after a failed producer lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaTipoHardwareIniziale()
+        ' Same fallback as for cost centres. Type, producer and model go back to their
+        ' initial SIDs, and the denied producer item carries the initial producer SID
+        ' as its tag.
+        SIDTipoHardware = SIDTipoHardwareIniziale
+        SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+        SIDModelloHardware = SIDModelloHardwareIniziale
+
+        ' Suppresses this handler while the original hardware type is reselected.
+        ' Without it, setting SelectedIndex would clear the producers again and repeat
+        ' the failing query.
+        FinestraInCaricamento = True
+        For Indice7 As Integer = 0 To ImageComboTipiHardware.Items.Count - 1
+            If ImageComboTipiHardware.Items(Indice7).Tag.ToString = SIDTipoHardware.ToString Then
+                ImageComboTipiHardware.SelectedIndex = Indice7
+            End If
+        Next
+
+        Dim Immagine As New ImageControlItem
+        Immagine.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        Immagine.Text = My.Resources.ACCESSO_NEGATO
+        Immagine.Tag = SIDProduttoreHardware
+        ImageComboProduttoriHardware.AddItem(Immagine)
+        ImageComboProduttoriHardware.SelectedIndex = 0
+        FinestraInCaricamento = False
+
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
     End Sub
 
     Private Sub ImageComboProduttoriHardware_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboProduttoriHardware.Load
