@@ -14,7 +14,6 @@ Partial Public Class ControlloOggettoHardware300
         Dim ErroreQuery As Boolean
         Dim MioImageControlItem As LanleRix.ImageControls.ImageControlItem
         Dim GUIDModelloHardware As Guid
-        Dim i As Integer
 
         ' While the control is being filled, selection changes come from code, not the user.
         ' No models are reloaded and nothing is marked as changed.
@@ -104,52 +103,7 @@ Partial Public Class ControlloOggettoHardware300
                     End With
                 Else
 
-                    ' A failed model query is treated as denied access. Type, producer and
-                    ' model go back to the values the control was loaded with, so a denied
-                    ' lookup never changes the stored identifiers.
-                    SIDTipoHardware = SIDTipoHardwareIniziale
-                    SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-                    SIDModelloHardware = SIDModelloHardwareIniziale
-
-                    ' This is set before the combos change below, so their
-                    ' SelectedIndexChanged handlers skip their work. It is cleared again
-                    ' once the combos are locked.
-                    FinestraInCaricamento = True
-
-                    For i = 0 To ImageComboTipiHardware.Items.Count - 1
-                        ' Tag is an Object holding a Guid, so both sides are compared in
-                        ' string form.
-                        If ImageComboTipiHardware.Items(i).Tag.ToString = SIDTipoHardware.ToString Then
-                            ImageComboTipiHardware.SelectedIndex = i
-                        End If
-                    Next i
-
-                    ImageComboProduttoriHardware.Clear()
-                    MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                    MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                    ' The single placeholder carries the initial producer GUID, so later reads
-                    ' of SelectedItem.Tag still return the original value.
-                    MioImageControlItem.Tag = SIDProduttoreHardware
-                    ImageComboProduttoriHardware.AddItem(MioImageControlItem)
-                    ImageComboProduttoriHardware.SelectedIndex = 0
-
-                    MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                    MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                    ' The model placeholder likewise carries the initial model GUID as its
-                    ' Tag.
-                    MioImageControlItem.Tag = SIDModelloHardware
-                    ImageComboModelliHardware.AddItem(MioImageControlItem)
-                    ImageComboModelliHardware.SelectedIndex = 0
-
-                    ' All three combos are locked so a new selection cannot replace the
-                    ' placeholders.
-                    ImageComboTipiHardware.Enabled = False
-                    ImageComboProduttoriHardware.Enabled = False
-                    ImageComboModelliHardware.Enabled = False
-
-                    FinestraInCaricamento = False
+                    RipristinaTipoProduttoreIniziali()
 
                 End If
 
@@ -157,38 +111,7 @@ Partial Public Class ControlloOggettoHardware300
 
             Else
 
-                SIDTipoHardware = SIDTipoHardwareIniziale
-                SIDProduttoreHardware = SIDProduttoreHardwareIniziale
-                SIDModelloHardware = SIDModelloHardwareIniziale
-
-                FinestraInCaricamento = True
-
-                For i = 0 To ImageComboTipiHardware.Items.Count - 1
-                    If ImageComboTipiHardware.Items(i).Tag.ToString = SIDTipoHardware.ToString Then
-                        ImageComboTipiHardware.SelectedIndex = i
-                    End If
-                Next i
-
-                ImageComboProduttoriHardware.Clear()
-                MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                MioImageControlItem.Tag = SIDProduttoreHardware
-                ImageComboProduttoriHardware.AddItem(MioImageControlItem)
-                ImageComboProduttoriHardware.SelectedIndex = 0
-
-                MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                MioImageControlItem.Tag = SIDModelloHardware
-                ImageComboModelliHardware.AddItem(MioImageControlItem)
-                ImageComboModelliHardware.SelectedIndex = 0
-
-                ImageComboTipiHardware.Enabled = False
-                ImageComboProduttoriHardware.Enabled = False
-                ImageComboModelliHardware.Enabled = False
-
-                FinestraInCaricamento = False
+                RipristinaTipoProduttoreIniziali()
 
             End If
 
@@ -196,6 +119,62 @@ Partial Public Class ControlloOggettoHardware300
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Restores and locks the loaded type, producer and model after a failed model lookup or
+    ''' connection.
+    ''' </summary>
+    Private Sub RipristinaTipoProduttoreIniziali()
+        Dim MioImageControlItem As LanleRix.ImageControls.ImageControlItem
+        Dim i As Integer
+
+        ' A failed model query is treated as denied access. Type, producer and
+        ' model go back to the values the control was loaded with, so a denied
+        ' lookup never changes the stored identifiers.
+        SIDTipoHardware = SIDTipoHardwareIniziale
+        SIDProduttoreHardware = SIDProduttoreHardwareIniziale
+        SIDModelloHardware = SIDModelloHardwareIniziale
+
+        ' This is set before the combos change below, so their
+        ' SelectedIndexChanged handlers skip their work. It is cleared again
+        ' once the combos are locked.
+        FinestraInCaricamento = True
+
+        For i = 0 To ImageComboTipiHardware.Items.Count - 1
+            ' Tag is an Object holding a Guid, so both sides are compared in
+            ' string form.
+            If ImageComboTipiHardware.Items(i).Tag.ToString = SIDTipoHardware.ToString Then
+                ImageComboTipiHardware.SelectedIndex = i
+            End If
+        Next i
+
+        ImageComboProduttoriHardware.Clear()
+        MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
+        MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+        ' The single placeholder carries the initial producer GUID, so later reads
+        ' of SelectedItem.Tag still return the original value.
+        MioImageControlItem.Tag = SIDProduttoreHardware
+        ImageComboProduttoriHardware.AddItem(MioImageControlItem)
+        ImageComboProduttoriHardware.SelectedIndex = 0
+
+        MioImageControlItem = New LanleRix.ImageControls.ImageControlItem
+        MioImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        MioImageControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+        ' The model placeholder likewise carries the initial model GUID as its
+        ' Tag.
+        MioImageControlItem.Tag = SIDModelloHardware
+        ImageComboModelliHardware.AddItem(MioImageControlItem)
+        ImageComboModelliHardware.SelectedIndex = 0
+
+        ' All three combos are locked so a new selection cannot replace the
+        ' placeholders.
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
+        ImageComboModelliHardware.Enabled = False
+
+        FinestraInCaricamento = False
     End Sub
 
     Private Sub ImageComboModelliHardware_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboModelliHardware.Load
