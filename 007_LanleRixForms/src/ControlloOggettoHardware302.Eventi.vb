@@ -311,7 +311,6 @@ Partial Public Class ControlloOggettoHardware302
         Dim ErroreConnessioneAD As Boolean
         Dim ErroreDatareader As Boolean
 
-        Dim Cont As Integer
 
         Dim SIDCentroC As Guid
         Dim ImageItem As ImageControlItem
@@ -423,38 +422,7 @@ Partial Public Class ControlloOggettoHardware302
                     SIDCentroSubCosto = GUID_SISTEMA
                     SIDCentroSubSubCosto = GUID_SISTEMA
 
-                    ' Raised only while the first-level selection is moved, so that handler does
-                    ' not clear and query again. It is set back to False right after.
-                    FinestraInCaricamento = True
-
-                    For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
-
-                        If ImageComboCentriCosto.Items(Cont).Tag.ToString = SIDCentroCosto.ToString Then
-
-                            ImageComboCentriCosto.SelectedIndex = Cont
-
-                        End If
-
-                    Next
-
-                    ImageItem = New ImageControlItem()
-                    ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                    ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                    ' Tagged GUID_SISTEMA, matching the values set just above.
-                    ImageItem.Tag = SIDCentroSubCosto
-
-                    ImageComboCentriSubCosto.AddItem(ImageItem)
-
-                    ImageComboCentriSubCosto.SelectedIndex = 0
-
-                    ' The guard is lowered only once the denied second-level item is selected, so
-                    ' the second-level handler does not query again.
-                    FinestraInCaricamento = False
-
-                    ' The first two levels are locked so the GUID_SISTEMA values cannot be
-                    ' replaced by a new pick.
-                    ImageComboCentriCosto.Enabled = False
-                    ImageComboCentriSubCosto.Enabled = False
+                    BloccaCentroCostoNegato()
 
                 End If
 
@@ -465,27 +433,55 @@ Partial Public Class ControlloOggettoHardware302
                 SIDCentroCosto = SIDCentroCostoIniziale
                 SIDCentroSubCosto = SIDCentroSubCostoIniziale
                 SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                FinestraInCaricamento = True
-                For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
-                    If ImageComboCentriCosto.Items(Cont).Tag.ToString = SIDCentroCosto.ToString Then
-                        ImageComboCentriCosto.SelectedIndex = Cont
-                    End If
-                Next
-                ImageItem = New ImageControlItem()
-                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                ImageItem.Tag = SIDCentroSubCosto
-                ImageComboCentriSubCosto.AddItem(ImageItem)
-                ImageComboCentriSubCosto.SelectedIndex = 0
-                FinestraInCaricamento = False
-                ImageComboCentriCosto.Enabled = False
-                ImageComboCentriSubCosto.Enabled = False
+                BloccaCentroCostoNegato()
 
             End If
 
         End If
 
         ModificaValori()
+    End Sub
+
+    ''' <summary>
+    ''' Reselects the cost centre held in SIDCentroCosto, shows the denied sub-centre item and locks
+    ''' both combos, after a failed sub-centre lookup or connection.
+    ''' </summary>
+    Private Sub BloccaCentroCostoNegato()
+        Dim Cont As Integer
+        Dim ImageItem As ImageControlItem
+
+        ' Raised only while the first-level selection is moved, so that handler does
+        ' not clear and query again. It is set back to False right after.
+        FinestraInCaricamento = True
+
+        For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
+
+            If ImageComboCentriCosto.Items(Cont).Tag.ToString = SIDCentroCosto.ToString Then
+
+                ImageComboCentriCosto.SelectedIndex = Cont
+
+            End If
+
+        Next
+
+        ImageItem = New ImageControlItem()
+        ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+        ImageItem.Text = My.Resources.ACCESSO_NEGATO
+        ' Tagged GUID_SISTEMA, matching the values set just above.
+        ImageItem.Tag = SIDCentroSubCosto
+
+        ImageComboCentriSubCosto.AddItem(ImageItem)
+
+        ImageComboCentriSubCosto.SelectedIndex = 0
+
+        ' The guard is lowered only once the denied second-level item is selected, so
+        ' the second-level handler does not query again.
+        FinestraInCaricamento = False
+
+        ' The first two levels are locked so the GUID_SISTEMA values cannot be
+        ' replaced by a new pick.
+        ImageComboCentriCosto.Enabled = False
+        ImageComboCentriSubCosto.Enabled = False
     End Sub
 
     Private Sub ImageComboCentriSubCosto_Load(sender As Object, e As EventArgs) Handles ImageComboCentriSubCosto.Load
@@ -1383,7 +1379,6 @@ Partial Public Class ControlloOggettoHardware302
         Dim ErroreConnessioneAD As Boolean
         Dim ErroreDatareader As Boolean
 
-        Dim Cont As Integer
 
         Dim SIDModello As Guid
         Dim ImageItem As ImageControlItem
@@ -1501,52 +1496,7 @@ Partial Public Class ControlloOggettoHardware302
                     SIDProduttoreHardware = GUID_SISTEMA
                     SIDModelloHardware = GUID_SISTEMA
 
-                    ' Raised before the type selection is moved, so the combos' handlers return at
-                    ' once instead of running their own queries. It is lowered once the combos are
-                    ' locked.
-                    FinestraInCaricamento = True
-
-                    ' Matches on the string form of each tag. If no item carries GUID_SISTEMA, the
-                    ' type selection is left as it was.
-                    For Cont = 0 To ImageComboTipiHardware.Items.Count - 1
-
-                        If ImageComboTipiHardware.Items(Cont).Tag.ToString = SIDTipoHardware.ToString Then
-
-                            ImageComboTipiHardware.SelectedIndex = Cont
-
-                        End If
-
-                    Next
-
-                    ' The producer list is replaced by a single access-denied item tagged
-                    ' GUID_SISTEMA. The user then cannot pick a producer that the reader refused.
-                    ImageComboProduttoriHardware.Clear()
-
-                    ImageItem = New ImageControlItem()
-                    ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                    ImageItem.Tag = SIDProduttoreHardware
-
-                    ImageComboProduttoriHardware.AddItem(ImageItem)
-
-                    ImageComboProduttoriHardware.SelectedIndex = 0
-
-                    ImageItem = New ImageControlItem()
-                    ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                    ImageItem.Tag = SIDModelloHardware
-
-                    ImageComboModelliHardware.AddItem(ImageItem)
-
-                    ImageComboModelliHardware.SelectedIndex = 0
-
-                    ' All three hardware combos are locked, so the GUID_SISTEMA values set above
-                    ' stay in place.
-                    ImageComboTipiHardware.Enabled = False
-                    ImageComboProduttoriHardware.Enabled = False
-                    ImageComboModelliHardware.Enabled = False
-
-                    FinestraInCaricamento = False
+                    BloccaTipoProduttoreNegati()
 
                 End If
 
@@ -1559,35 +1509,69 @@ Partial Public Class ControlloOggettoHardware302
                 SIDTipoHardware = SIDTipoHardwareIniziale
                 SIDProduttoreHardware = SIDProduttoreHardwareIniziale
                 SIDModelloHardware = SIDModelloHardwareIniziale
-                FinestraInCaricamento = True
-                For Cont = 0 To ImageComboTipiHardware.Items.Count - 1
-                    If ImageComboTipiHardware.Items(Cont).Tag.ToString = SIDTipoHardware.ToString Then
-                        ImageComboTipiHardware.SelectedIndex = Cont
-                    End If
-                Next
-                ImageComboProduttoriHardware.Clear()
-                ImageItem = New ImageControlItem()
-                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                ImageItem.Tag = SIDProduttoreHardware
-                ImageComboProduttoriHardware.AddItem(ImageItem)
-                ImageComboProduttoriHardware.SelectedIndex = 0
-                ImageItem = New ImageControlItem()
-                ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                ImageItem.Text = My.Resources.ACCESSO_NEGATO
-                ImageItem.Tag = SIDModelloHardware
-                ImageComboModelliHardware.AddItem(ImageItem)
-                ImageComboModelliHardware.SelectedIndex = 0
-                ImageComboTipiHardware.Enabled = False
-                ImageComboProduttoriHardware.Enabled = False
-                ImageComboModelliHardware.Enabled = False
-                FinestraInCaricamento = False
+                BloccaTipoProduttoreNegati()
 
             End If
 
         End If
 
         ModificaValori()
+    End Sub
+
+    ''' <summary>
+    ''' Reselects the type held in SIDTipoHardware, shows the denied producer and model items and
+    ''' locks the three combos, after a failed model lookup or connection.
+    ''' </summary>
+    Private Sub BloccaTipoProduttoreNegati()
+        Dim Cont As Integer
+        Dim ImageItem As ImageControlItem
+
+        ' Raised before the type selection is moved, so the combos' handlers return at
+        ' once instead of running their own queries. It is lowered once the combos are
+        ' locked.
+        FinestraInCaricamento = True
+
+        ' Matches on the string form of each tag. If no item carries GUID_SISTEMA, the
+        ' type selection is left as it was.
+        For Cont = 0 To ImageComboTipiHardware.Items.Count - 1
+
+            If ImageComboTipiHardware.Items(Cont).Tag.ToString = SIDTipoHardware.ToString Then
+
+                ImageComboTipiHardware.SelectedIndex = Cont
+
+            End If
+
+        Next
+
+        ' The producer list is replaced by a single access-denied item tagged
+        ' GUID_SISTEMA. The user then cannot pick a producer that the reader refused.
+        ImageComboProduttoriHardware.Clear()
+
+        ImageItem = New ImageControlItem()
+        ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        ImageItem.Text = My.Resources.ACCESSO_NEGATO
+        ImageItem.Tag = SIDProduttoreHardware
+
+        ImageComboProduttoriHardware.AddItem(ImageItem)
+
+        ImageComboProduttoriHardware.SelectedIndex = 0
+
+        ImageItem = New ImageControlItem()
+        ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+        ImageItem.Text = My.Resources.ACCESSO_NEGATO
+        ImageItem.Tag = SIDModelloHardware
+
+        ImageComboModelliHardware.AddItem(ImageItem)
+
+        ImageComboModelliHardware.SelectedIndex = 0
+
+        ' All three hardware combos are locked, so the GUID_SISTEMA values set above
+        ' stay in place.
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
+        ImageComboModelliHardware.Enabled = False
+
+        FinestraInCaricamento = False
     End Sub
 
     Private Sub ImageComboTipiCopertura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboTipiCopertura.Load
@@ -1651,7 +1635,6 @@ Partial Public Class ControlloOggettoHardware302
         Dim ConnessioneAlServer As SqlClient.SqlConnection
         Dim RecordsetDati As SqlClient.SqlDataReader
         Dim Comando As SqlClient.SqlCommand
-        Dim Gruppo As Integer
         Dim ErroreConnessione As Boolean
         Dim ErroreComando As Boolean
         Dim SIDTestoComboProduttore As Guid
@@ -1739,26 +1722,7 @@ Partial Public Class ControlloOggettoHardware302
                     SIDTipoHardware = GUID_SISTEMA
                     SIDProduttoreHardware = GUID_SISTEMA
                     SIDModelloHardware = GUID_SISTEMA
-                    FinestraInCaricamento = True
-                    For Gruppo = 0 To ImageComboTipiHardware.Items.Count - 1
-                        If ImageComboTipiHardware.Items(Gruppo).Tag.ToString = SIDTipoHardware.ToString Then
-                            ImageComboTipiHardware.SelectedIndex = Gruppo
-                        End If
-                    Next
-                    ' The access-denied item is tagged with GUID_SISTEMA, and both combos are then
-                    ' disabled, so the user cannot pick another type or manufacturer on this
-                    ' screen.
-                    NuovoElemento = New ImageControlItem
-                    With NuovoElemento
-                        .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                        .Text = My.Resources.ACCESSO_NEGATO
-                        .Tag = SIDProduttoreHardware
-                    End With
-                    ImageComboProduttoriHardware.AddItem(NuovoElemento)
-                    ImageComboProduttoriHardware.SelectedIndex = 0
-                    FinestraInCaricamento = False
-                    ImageComboTipiHardware.Enabled = False
-                    ImageComboProduttoriHardware.Enabled = False
+                    BloccaTipoHardwareNegato()
                 End If
 
                 'Chiudo la connessione
@@ -1767,27 +1731,41 @@ Partial Public Class ControlloOggettoHardware302
                 SIDTipoHardware = SIDTipoHardwareIniziale
                 SIDProduttoreHardware = SIDProduttoreHardwareIniziale
                 SIDModelloHardware = SIDModelloHardwareIniziale
-                FinestraInCaricamento = True
-                For Gruppo = 0 To ImageComboTipiHardware.Items.Count - 1
-                    If ImageComboTipiHardware.Items(Gruppo).Tag.ToString = SIDTipoHardware.ToString Then
-                        ImageComboTipiHardware.SelectedIndex = Gruppo
-                    End If
-                Next
-                NuovoElemento = New ImageControlItem
-                With NuovoElemento
-                    .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
-                    .Text = My.Resources.ACCESSO_NEGATO
-                    .Tag = SIDProduttoreHardware
-                End With
-                ImageComboProduttoriHardware.AddItem(NuovoElemento)
-                ImageComboProduttoriHardware.SelectedIndex = 0
-                FinestraInCaricamento = False
-                ImageComboTipiHardware.Enabled = False
-                ImageComboProduttoriHardware.Enabled = False
+                BloccaTipoHardwareNegato()
             End If
         End If
 
         ModificaValori()
+    End Sub
+
+    ''' <summary>
+    ''' Reselects the type held in SIDTipoHardware, shows the denied producer item and locks both
+    ''' combos, after a failed producer lookup or connection.
+    ''' </summary>
+    Private Sub BloccaTipoHardwareNegato()
+        Dim Gruppo As Integer
+        Dim NuovoElemento As ImageControlItem
+
+        FinestraInCaricamento = True
+        For Gruppo = 0 To ImageComboTipiHardware.Items.Count - 1
+            If ImageComboTipiHardware.Items(Gruppo).Tag.ToString = SIDTipoHardware.ToString Then
+                ImageComboTipiHardware.SelectedIndex = Gruppo
+            End If
+        Next
+        ' The access-denied item is tagged with GUID_SISTEMA, and both combos are then
+        ' disabled, so the user cannot pick another type or manufacturer on this
+        ' screen.
+        NuovoElemento = New ImageControlItem
+        With NuovoElemento
+            .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+            .Text = My.Resources.ACCESSO_NEGATO
+            .Tag = SIDProduttoreHardware
+        End With
+        ImageComboProduttoriHardware.AddItem(NuovoElemento)
+        ImageComboProduttoriHardware.SelectedIndex = 0
+        FinestraInCaricamento = False
+        ImageComboTipiHardware.Enabled = False
+        ImageComboProduttoriHardware.Enabled = False
     End Sub
 
     Private Sub ImageComboTipiPriorità_Load(sender As Object, e As EventArgs) Handles ImageComboTipiPriorità.Load
@@ -1807,7 +1785,6 @@ Partial Public Class ControlloOggettoHardware302
         Dim ErroreConnessione As Boolean
         Dim ErroreComando As Boolean
 
-        Dim NuovoElemento As ImageControlItem
 
         If FinestraInCaricamento = False Then
 
@@ -1857,18 +1834,7 @@ Partial Public Class ControlloOggettoHardware302
                     End With
                 Else
 
-                    NuovoElemento = New ImageControlItem
-                    With NuovoElemento
-                        .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                        SIDPriorità = GUID_NULLO
-                        .Text = SIDPriorità.ToString
-                        .Tag = SIDPriorità
-                    End With
-                    ImageComboTipiPriorità.AddItem(NuovoElemento)
-                    ImageComboTipiPriorità.Enabled = False
-
-                    MinutiResponse = 0
-                    MinutiFix = 0
+                    ImpostaPrioritàNegata()
 
                 End If
 
@@ -1879,23 +1845,33 @@ Partial Public Class ControlloOggettoHardware302
                 'Chiudo la connessione
                 ConnessioneAlServer.Close()
             Else
-                NuovoElemento = New ImageControlItem
-                With NuovoElemento
-                    .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
-                    SIDPriorità = GUID_NULLO
-                    .Text = SIDPriorità.ToString
-                    .Tag = SIDPriorità
-                End With
-                ImageComboTipiPriorità.AddItem(NuovoElemento)
-                ImageComboTipiPriorità.Enabled = False
-                MinutiResponse = 0
-                MinutiFix = 0
+                ImpostaPrioritàNegata()
                 LabelMinutiResponse1.Text = MinutiResponse
                 LabelMinutiFix1.Text = MinutiFix
             End If
         End If
 
         ModificaValori()
+    End Sub
+
+    ''' <summary>
+    ''' Adds the forbidden-priority item after a failed priority lookup or connection.
+    ''' </summary>
+    Private Sub ImpostaPrioritàNegata()
+        Dim NuovoElemento As ImageControlItem
+
+        NuovoElemento = New ImageControlItem
+        With NuovoElemento
+            .Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+            SIDPriorità = GUID_NULLO
+            .Text = SIDPriorità.ToString
+            .Tag = SIDPriorità
+        End With
+        ImageComboTipiPriorità.AddItem(NuovoElemento)
+        ImageComboTipiPriorità.Enabled = False
+
+        MinutiResponse = 0
+        MinutiFix = 0
     End Sub
 
     Private Sub TextBoxDescrizioneHardware_TextChanged(sender As Object, e As EventArgs) Handles TextBoxDescrizioneHardware.TextChanged
