@@ -297,27 +297,9 @@ Partial Public Class ControlloOggettoHardware250
                     LetturaDB = Nothing
                 End With
             Else
-                ' The contract read failed, so the SIDs held at load time are restored. Each combo
-                ' then shows a single disabled access-denied entry.
-                With Me
-                    .SIDContratto = SIDContrattoIniziale
-                    .SIDPriorità = SIDPrioritàIniziale
-                    .SIDCopertura = SIDCoperturaIniziale
-                End With
-
-                LabelTipoContratto.Text = My.Resources.Resources.ACCESSO_NEGATO
-                LabelTipoContratto.ForeColor = Color.Red
-
-                ElementoImageListControlItem = New ImageControls.ImageControlItem
-                ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-                ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                ElementoImageListControlItem.Tag = SIDContratto
-                FinestraInCaricamento = True
-                ImageComboContratti.Clear()
-                ImageComboContratti.AddItem(ElementoImageListControlItem)
-                ImageComboContratti.SelectedIndex = 0
-                FinestraInCaricamento = False
-                ImageComboContratti.Enabled = False
+                ' The contract read failed: each combo then shows a single disabled access-denied
+                ' entry.
+                RipristinaContrattoIniziale()
 
 
                 ImageComboTipiPriorità.Clear()
@@ -670,25 +652,7 @@ Partial Public Class ControlloOggettoHardware250
             End If
             ConnessioneDB.Close()
         Else
-            With Me
-                .SIDContratto = SIDContrattoIniziale
-                .SIDPriorità = SIDPrioritàIniziale
-                .SIDCopertura = SIDCoperturaIniziale
-            End With
-
-            LabelTipoContratto.Text = My.Resources.Resources.ACCESSO_NEGATO
-            LabelTipoContratto.ForeColor = Color.Red
-
-            ElementoImageListControlItem = New ImageControls.ImageControlItem
-            ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-            ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
-            ElementoImageListControlItem.Tag = SIDContratto
-            FinestraInCaricamento = True
-            ImageComboContratti.Clear()
-            ImageComboContratti.AddItem(ElementoImageListControlItem)
-            ImageComboContratti.SelectedIndex = 0
-            FinestraInCaricamento = False
-            ImageComboContratti.Enabled = False
+            RipristinaContrattoIniziale()
 
             ElementoImageListControlItem = New ImageControls.ImageControlItem
             ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
@@ -711,6 +675,35 @@ Partial Public Class ControlloOggettoHardware250
         ImageComboTipiCopertura.SelectedIndex = 0
         ModificaValori()
 
+    End Sub
+
+    ''' <summary>
+    ''' Restores the loaded contract, priority and coverage SIDs and shows the denied contract item,
+    ''' locked, after a failed contract lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaContrattoIniziale()
+        Dim ElementoImageListControlItem As LanleRix.ImageControls.ImageControlItem
+
+        ' The contract read failed, so the SIDs held at load time are restored.
+        With Me
+            .SIDContratto = SIDContrattoIniziale
+            .SIDPriorità = SIDPrioritàIniziale
+            .SIDCopertura = SIDCoperturaIniziale
+        End With
+
+        LabelTipoContratto.Text = My.Resources.Resources.ACCESSO_NEGATO
+        LabelTipoContratto.ForeColor = Color.Red
+
+        ElementoImageListControlItem = New ImageControls.ImageControlItem
+        ElementoImageListControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+        ElementoImageListControlItem.Text = My.Resources.Resources.ACCESSO_NEGATO
+        ElementoImageListControlItem.Tag = SIDContratto
+        FinestraInCaricamento = True
+        ImageComboContratti.Clear()
+        ImageComboContratti.AddItem(ElementoImageListControlItem)
+        ImageComboContratti.SelectedIndex = 0
+        FinestraInCaricamento = False
+        ImageComboContratti.Enabled = False
     End Sub
     ''' <summary>
     ''' StringaHardwareEstesa is recomputed before the event is raised, so handlers read the updated
