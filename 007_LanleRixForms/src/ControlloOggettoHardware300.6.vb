@@ -406,24 +406,7 @@ Partial Public Class ControlloOggettoHardware300
 
                 Else
                     '--
-                    Me.SIDContratto = Me.SIDContrattoIniziale
-                    Me.SIDPriorità = Me.SIDPrioritàIniziale
-                    Me.SIDCopertura = Me.SIDCoperturaIniziale
-                    '--
-                    Me.LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
-                    Me.LabelTipoContratto.ForeColor = Color.Red
-                    '--
-                    ImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                    ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-                    ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
-                    ImageControlItem.Tag = Me.SIDContratto
-                    Me.ImageComboContratti.AddItem(ImageControlItem)
-                    ' Like the restore loops, this SelectedIndex change is made with
-                    ' FinestraInCaricamento raised.
-                    Me.FinestraInCaricamento = True
-                    Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
-                    Me.FinestraInCaricamento = False
-                    Me.ImageComboContratti.Enabled = False
+                    RipristinaContrattoIniziale()
                     '--
                     Me.ImageComboTipiPriorità.Clear()
                     ImageControlItem = New LanleRix.ImageControls.ImageControlItem
@@ -802,22 +785,7 @@ Partial Public Class ControlloOggettoHardware300
                 '--
             Else
                 '--
-                Me.SIDContratto = Me.SIDContrattoIniziale
-                Me.SIDPriorità = Me.SIDPrioritàIniziale
-                Me.SIDCopertura = Me.SIDCoperturaIniziale
-                '--
-                Me.LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
-                Me.LabelTipoContratto.ForeColor = Color.Red
-                '--
-                ImageControlItem = New LanleRix.ImageControls.ImageControlItem
-                ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
-                ImageControlItem.Tag = Me.SIDContratto
-                Me.ImageComboContratti.AddItem(ImageControlItem)
-                Me.FinestraInCaricamento = True
-                Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
-                Me.FinestraInCaricamento = False
-                Me.ImageComboContratti.Enabled = False
+                RipristinaContrattoIniziale()
                 '--
                 ImageControlItem = New LanleRix.ImageControls.ImageControlItem
                 ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
@@ -844,6 +812,33 @@ Partial Public Class ControlloOggettoHardware300
         End If
         '--
 
+    End Sub
+
+    ''' <summary>
+    ''' Restores the loaded contract, priority and coverage SIDs and shows the denied contract item,
+    ''' locked, after a failed contract lookup or connection.
+    ''' </summary>
+    Private Sub RipristinaContrattoIniziale()
+        Dim ImageControlItem As LanleRix.ImageControls.ImageControlItem
+
+        Me.SIDContratto = Me.SIDContrattoIniziale
+        Me.SIDPriorità = Me.SIDPrioritàIniziale
+        Me.SIDCopertura = Me.SIDCoperturaIniziale
+        '--
+        Me.LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+        Me.LabelTipoContratto.ForeColor = Color.Red
+        '--
+        ImageControlItem = New LanleRix.ImageControls.ImageControlItem
+        ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+        ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+        ImageControlItem.Tag = Me.SIDContratto
+        Me.ImageComboContratti.AddItem(ImageControlItem)
+        ' Like the restore loops, this SelectedIndex change is made with
+        ' FinestraInCaricamento raised.
+        Me.FinestraInCaricamento = True
+        Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
+        Me.FinestraInCaricamento = False
+        Me.ImageComboContratti.Enabled = False
     End Sub
     '--
     Private Sub ModificaValori()
