@@ -546,7 +546,6 @@ Public Class ControlloOggettoHardware351
         Else
             ' If opening the connection or running the query fails, the exception text is shown.
             ' The control then ends in the same reset, disabled state as for a missing row.
-            Connessione.Close()
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             Call ResettaDatiControllo()
             Call DisabilitaSottocontrolli()
