@@ -10,12 +10,22 @@ Friend Module FinestreDiProva
     ''' <summary>Runs Azione while a timer answers each modal window it opens (message boxes too) with
     ''' Risposta; returns the names of the windows it answered.</summary>
     Function Modali(Azione As Action, Optional Risposta As DialogResult = DialogResult.Cancel) As List(Of String)
+        Return Rispondi(Azione, Function(F) F.GetType().Name, Sub(F) F.DialogResult = Risposta)
+    End Function
+
+    ''' <summary>Runs Azione, closing each message box it opens; returns their texts (Mono keeps them in msgbox_text).</summary>
+    Function Messaggi(Azione As Action) As List(Of String)
+        Return Rispondi(Azione, Function(F) CStr(F.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(F)), Sub(F) F.Close())
+    End Function
+
+    ' Runs Azione while a timer notes each modal window it opens (Nota) and ends it (Chiudi); returns the notes.
+    Private Function Rispondi(Azione As Action, Nota As Func(Of Form, String), Chiudi As Action(Of Form)) As List(Of String)
         Dim Viste As New List(Of String), Gestite As New List(Of Form)
         Using Orologio As New Timer With {.Interval = 100}
             AddHandler Orologio.Tick, Sub()
                                           For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
-                                              Gestite.Add(F) : Viste.Add(F.GetType().Name)
-                                              F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))
+                                              Gestite.Add(F) : Viste.Add(Nota(F))
+                                              F.BeginInvoke(New MethodInvoker(Sub() Chiudi(F)))
                                           Next
                                       End Sub
             Orologio.Start()

@@ -8,23 +8,6 @@ Imports LanleRix.StoredProcedures
 ''' </summary>
 Public Class Issue56ConnettoreDBMFormsTest
 
-    ''' <summary>Runs Azione, closing each message box it opens; returns their texts (Mono keeps them in msgbox_text).</summary>
-    Private Shared Function Messaggi(Azione As Action) As List(Of String)
-        Dim Testi As New List(Of String), Gestite As New List(Of Form)
-        Using Orologio As New Timer With {.Interval = 100}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
-                                              Gestite.Add(F)
-                                              Testi.Add(CStr(F.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(F)))
-                                              F.BeginInvoke(New MethodInvoker(AddressOf F.Close))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            Azione()
-        End Using
-        Return Testi
-    End Function
-
     Private Shared Function Griglia() As DataGridView
         Dim G As New DataGridView
         G.Columns.Add("Passo", "Passo") : G.Columns.Add("Esito", "Esito") : G.Columns.Add("Note", "Note")
