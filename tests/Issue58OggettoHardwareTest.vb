@@ -166,19 +166,12 @@ Public Class Issue58OggettoHardwareTest
     <Xunit.Fact>
     Public Sub NuovoOggettoNonRisultaModificato()
         For Each Card As UserControl In {New ControlloOggettoHardware350, New ControlloOggettoHardware351}
-            Dim Modifiche = 0
-            Card.GetType().GetEvent("ValoriModificati").AddEventHandler(Card, [Delegate].CreateDelegate(Card.GetType().GetEvent("ValoriModificati").EventHandlerType, New Contatore With {.Azione = Sub() Modifiche += 1}, "Conta"))
+            Dim Sollevati = Eventi(Card)
             Invoca(Card, "ResettaDatiControllo")
+            Dim Modifiche = Sollevati.Where(Function(N) N = "ValoriModificati").Count()
             Xunit.Assert.Equal(0, Modifiche)
             Card.Dispose()
         Next
     End Sub
-
-    Private Class Contatore
-        Public Azione As Action
-        Public Sub Conta()
-            Azione()
-        End Sub
-    End Class
 
 End Class
