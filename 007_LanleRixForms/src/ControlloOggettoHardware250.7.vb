@@ -150,7 +150,7 @@ Partial Public Class ControlloOggettoHardware250
   Private Sub RipristinaTipoProduttoreIniziali()
     Dim I As Integer
 
-    ' The query failed, so the three IDs go back to their loaded values and the record is
+    ' The three IDs go back to their loaded values and the record is
     ' reported unchanged in type, manufacturer and model.
     SIDTipoHardware = SIDTipoHardwareIniziale
     SIDProduttoreHardware = SIDProduttoreHardwareIniziale

@@ -270,7 +270,7 @@ Partial Public Class ControlloOggettoHardware300
     ''' Restores and locks the loaded cost centre after a failed sub-centre lookup or connection.
     ''' </summary>
     Private Sub RipristinaCentroCostoIniziale()
-        ' The query failed after the connection opened. All three cost-centre levels
+        ' All three cost-centre levels
         ' are restored to the values captured as initial, instead of staying on the
         ' choice that could not be listed.
         SIDCentroCosto = SIDCentroCostoIniziale

@@ -451,7 +451,7 @@ Partial Public Class ControlloOggettoHardware302
         Dim ImageItem As ImageControlItem
 
         ' Raised only while the first-level selection is moved, so that handler does
-        ' not clear and query again. It is set back to False right after.
+        ' not clear and query again. It is set back to False below.
         FinestraInCaricamento = True
 
         For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
@@ -467,7 +467,7 @@ Partial Public Class ControlloOggettoHardware302
         ImageItem = New ImageControlItem()
         ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
         ImageItem.Text = My.Resources.ACCESSO_NEGATO
-        ' Tagged GUID_SISTEMA, matching the values set just above.
+        ' Tagged with the sub-centre the caller set.
         ImageItem.Tag = SIDCentroSubCosto
 
         ImageComboCentriSubCosto.AddItem(ImageItem)
@@ -478,7 +478,7 @@ Partial Public Class ControlloOggettoHardware302
         ' the second-level handler does not query again.
         FinestraInCaricamento = False
 
-        ' The first two levels are locked so the GUID_SISTEMA values cannot be
+        ' The first two levels are locked so the values the caller set cannot be
         ' replaced by a new pick.
         ImageComboCentriCosto.Enabled = False
         ImageComboCentriSubCosto.Enabled = False
