@@ -7,8 +7,8 @@ Public Class ControlloTipoHardware300
 
     ''' <summary>
     ''' While True, the three SelectedIndexChanged handlers return at once, so they neither raise
-    ''' ValoriModificati nor reload the lists below. CaricaDati sets it only around the accessory,
-    ''' document and detected-data steps.
+    ''' ValoriModificati nor reload the lists below. CaricaDati sets it around the list loads and the
+    ''' accessory, document and detected-data steps.
     ''' </summary>
     Private SwControlloInCaricamento_internal As Boolean = False
     Private SwControlloScrivibile_internal As Boolean = False
@@ -115,6 +115,18 @@ Public Class ControlloTipoHardware300
 
         Me.SIDOrganizzazione_internal = SIDOrganizzazione
 
+        Me.SwControlloInCaricamento_internal = True
+
+        If Me.SwControlloScrivibile_internal Then
+
+            Me.ImageComboTipiHardware.Enabled = True
+            Me.ImageComboProduttoriHardware.Enabled = True
+            Me.ImageComboModelliHardware.Enabled = True
+
+            Me.ElencoDocumentiModelloHardware.Enabled = True
+
+        End If
+
         ' Checked from the top level down. A new type reloads all three lists and the model
         ' values, a new manufacturer reloads manufacturers and models, and a new model reloads
         ' only models. Example: same type and manufacturer with a different model skips the first
@@ -127,22 +139,26 @@ Public Class ControlloTipoHardware300
 
             Me.CaricaTipiHardware(Me.SIDTipoHardwareSelezionato_internal)
 
-            Me.CaricaProduttoriHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal)
+            If Me.CaricaProduttoriHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal) Then
 
-            Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+                Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
 
-            Me.CaricaValoriModelloHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+                Me.CaricaValoriModelloHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+
+            End If
 
         ElseIf Me.SIDProduttoreHardwareSelezionato_internal <> SIDProduttoreHardwareSelezionato Then
 
             Me.SIDProduttoreHardwareSelezionato_internal = SIDProduttoreHardwareSelezionato
             Me.SIDModelloHardwareSelezionato_internal = SIDModelloHardwareSelezionato
 
-            Me.CaricaProduttoriHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal)
+            If Me.CaricaProduttoriHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal) Then
 
-            Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+                Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
 
-            Me.CaricaValoriModelloHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+                Me.CaricaValoriModelloHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal)
+
+            End If
 
         ElseIf Me.SIDModelloHardwareSelezionato_internal <> SIDModelloHardwareSelezionato Then
 
@@ -180,8 +196,8 @@ Public Class ControlloTipoHardware300
         Me.SwControlloInCaricamento_internal = False
 
         ' Done after the loads because each successful Carica* sets its combo's Enabled to True,
-        ' so disabling earlier would be undone. Nothing here sets them back to True when
-        ' SwControlloScrivibile is True; only a successful reload of a list does.
+        ' so disabling earlier would be undone. When SwControlloScrivibile is True they are
+        ' enabled before the loads instead.
         If Not Me.SwControlloScrivibile_internal Then
 
             Me.ImageComboTipiHardware.Enabled = False
@@ -386,6 +402,14 @@ Public Class ControlloTipoHardware300
             MessaggioErrore = ex.Message
         End Try
 
+        If Errore Then
+
+            Me.ImageComboProduttoriHardware.Enabled = False
+
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+
+        End If
+
         If Not Errore Then
 
             Me.ImageComboProduttoriHardware.Clear()
@@ -448,7 +472,7 @@ Public Class ControlloTipoHardware300
             Else
 
                 ' On query failure the combo holds only the access-denied row and is disabled. If
-                ' Cn.Open fails instead, nothing in the list changes.
+                ' Cn.Open fails instead, the list keeps its rows but is disabled.
                 Item = New ImageControlItem
                 Item.Image = Me.Icone_internal.ImageListDinamica.Images(Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO))
                 Item.Text = My.Resources.ACCESSO_NEGATO
@@ -476,8 +500,8 @@ Public Class ControlloTipoHardware300
 
     ''' <summary>
     ''' Rebuilds the model list for one type and manufacturer. It selects the requested model, or
-    ''' the first one when SIDModelloHardwareSelezionato is GUID_NULLO. Images and failures follow
-    ''' the rules of CaricaProduttoriHardware; a query failure also clears the part number and
+    ''' the first one when SIDModelloHardwareSelezionato is GUID_NULLO. Images and query failures
+    ''' follow the rules of CaricaProduttoriHardware; a query failure also clears the part number and
     ''' notes.
     ''' </summary>
     Public Function CaricaModelliHardware(ByVal SIDTipoHardwareSelezionato As Guid, ByVal SIDProduttoreHardwareSelezionato As Guid, ByVal SIDModelloHardwareSelezionato As Guid) As Boolean
@@ -607,8 +631,8 @@ Public Class ControlloTipoHardware300
 
     ''' <summary>
     ''' Reads the part number and notes of one model into PartNumber_internal and
-    ''' NoteModello_internal and shows them. When the connection cannot be opened, neither the
-    ''' fields nor the text boxes change.
+    ''' NoteModello_internal and shows them. When the connection cannot be opened, both are cleared
+    ''' and the error is shown.
     ''' </summary>
     Public Sub CaricaValoriModelloHardware(ByVal SIDTipoHardwareSelezionato As Guid, ByVal SIDProduttoreHardwareSelezionato As Guid, ByVal SIDModelloHardwareSelezionato As Guid)
 
@@ -635,6 +659,18 @@ Public Class ControlloTipoHardware300
             Errore = True
             MessaggioErrore = ex.Message
         End Try
+
+        If Errore Then
+
+            Me.PartNumber_internal = ""
+            Me.NoteModello_internal = ""
+
+            Me.TextBoxPartNumber.Text = Me.PartNumber_internal
+            Me.TextBoxNoteModello.Text = Me.NoteModello_internal
+
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+
+        End If
 
         If Not Errore Then
 
@@ -716,7 +752,11 @@ Public Class ControlloTipoHardware300
 
         If Me.CaricaProduttoriHardware(Me.SIDTipoHardwareSelezionato_internal, ModuloFunzioni.GUID_NULLO) Then
 
-            Me.SIDProduttoreHardwareSelezionato_internal = Me.ImageComboProduttoriHardware.SelectedItem.Tag
+            If Me.ImageComboProduttoriHardware.SelectedItem IsNot Nothing Then
+                Me.SIDProduttoreHardwareSelezionato_internal = Me.ImageComboProduttoriHardware.SelectedItem.Tag
+            Else
+                Me.SIDProduttoreHardwareSelezionato_internal = ModuloFunzioni.GUID_NULLO
+            End If
 
             Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, ModuloFunzioni.GUID_NULLO)
 
@@ -742,7 +782,11 @@ Public Class ControlloTipoHardware300
 
         If Me.CaricaModelliHardware(Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, ModuloFunzioni.GUID_NULLO) Then
 
-            Me.SIDModelloHardwareSelezionato_internal = Me.ImageComboModelliHardware.SelectedItem.Tag
+            If Me.ImageComboModelliHardware.SelectedItem IsNot Nothing Then
+                Me.SIDModelloHardwareSelezionato_internal = Me.ImageComboModelliHardware.SelectedItem.Tag
+            Else
+                Me.SIDModelloHardwareSelezionato_internal = ModuloFunzioni.GUID_NULLO
+            End If
 
         End If
 
