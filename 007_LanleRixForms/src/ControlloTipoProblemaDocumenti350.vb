@@ -85,8 +85,8 @@ Public Class ControlloTipoProblemaDocumenti350
                     MsgBox("Render! " & Me.Name)
                 End If
 
-                ' Only the three MODIFICA levels load documents. Every other action, including the
-                ' read-only ones, leaves the list unloaded here.
+                ' The three MODIFICA levels and the read-only modes load documents. Every other action
+                ' leaves the list unloaded here.
                 Select Case TipoAzioneControllo_inherited
 
                     Case TipoAzioneControllo.MODIFICA_LIVELLO_1
@@ -100,6 +100,16 @@ Public Class ControlloTipoProblemaDocumenti350
                     Case TipoAzioneControllo.MODIFICA_LIVELLO_3
 
                         ElencoDocumentiTipoProblema.CaricaDocumentiTipoProblema3(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited)
+
+                    Case TipoAzioneControllo.VISUALIZZA, TipoAzioneControllo.VISUALIZZA_REPORT, TipoAzioneControllo.REPORT
+
+                        If SIDTipoProblema2_inherited = GUID_NULLO Then
+                            ElencoDocumentiTipoProblema.CaricaDocumentiTipoProblema1(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited)
+                        ElseIf SIDTipoProblema3_inherited = GUID_NULLO Then
+                            ElencoDocumentiTipoProblema.CaricaDocumentiTipoProblema2(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited)
+                        Else
+                            ElencoDocumentiTipoProblema.CaricaDocumentiTipoProblema3(NomeServer_inherited, NomeDatabase_inherited, ConnectionTimeOut_inherited, SIDOrganizzazione_inherited, SIDTipoProblema1_inherited, SIDTipoProblema2_inherited, SIDTipoProblema3_inherited)
+                        End If
 
                 End Select
 
