@@ -78,14 +78,15 @@ Public Class ControlloTipoProblemaGenerale350
 
         '###################################################################################################################################
         '###################################################################################################################################
+        Me.SwControlloInCaricamento_internal = True
         Select Case Me.TipoAzioneControllo_inherited
             ' New problem types start with every box ticked, the enterprise ones only in the
             ' SistemaInformativoAziendale configuration. ControllaStatoCheckbox below then unticks
             ' and locks any whose inheritance flag is False. Example: a workstation box ticked
             ' here with SwAutorizzazionePerPostazioniEreditata False ends up unticked and
-            ' disabled. The loading flag is not set while these lines run. So each assignment that
-            ' changes a box runs its CheckedChanged handler, which raises the modified event and
-            ' runs ControllaStatoCheckbox.
+            ' disabled. The loading flag is set while these lines run, so a box change here does
+            ' not raise the modified event or run ControllaStatoCheckbox from its handler.
+            ' ControllaStatoCheckbox below clears the flag on exit.
             Case TipoAzioneControllo.CREA_LIVELLO_1, TipoAzioneControllo.CREA_LIVELLO_2, TipoAzioneControllo.CREA_LIVELLO_3
                 ' Outside this configuration the enterprise boxes stay unticked, and
                 ' ControllaStatoCheckbox disables their whole group.
