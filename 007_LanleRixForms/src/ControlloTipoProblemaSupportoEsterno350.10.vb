@@ -46,6 +46,9 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         If Not Errore Then
             ' Children are cleared only once the connection is open. A failed open leaves the
             ' previous subtree visible unchanged.
+            For Each NodoFiglio As TreeNode In NodoPadre.Nodes
+                If NodoFiglio.NodeFont IsNot Nothing AndAlso NodoFiglio.NodeFont IsNot TreeViewFornitoriContrattiAutorizzati.Font Then NodoFiglio.NodeFont.Dispose()
+            Next
             NodoPadre.Nodes.Clear()
 
             'CERCA PRIMA IL CONTRATTO NULLO, SE C'è...
