@@ -44,6 +44,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         ' Children are cleared only after the connection has opened, so a failed Open leaves the
         ' node's previous children in place.
         If Not ErroreLocale Then
+            Try
 
 
             '************ Creazione del nodo generico ******************'
@@ -217,9 +218,12 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             End If
 
-            ' This is reached after a query failure too, because failures only set ErroreLocale.
-            ' Each call opens and closes its own connection.
-            ConnessioneLocale.Close()
+            Finally
+                ' This is reached after a query failure too, because failures only set ErroreLocale.
+                ' Each call opens and closes its own connection.
+                If Riga IsNot Nothing Then Riga.Close()
+                ConnessioneLocale.Close()
+            End Try
         End If
 
     End Sub
@@ -255,6 +259,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         ' Children are cleared only after Open succeeds, so a connection failure leaves the
         ' existing coverage nodes as they were.
         If Not ErroreLocale Then
+            Try
 
 
             '************ Creazione del nodo generico ******************'
@@ -416,8 +421,11 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             End If
 
-            ' This also runs after a failed query, since each failure only sets ErroreLocale.
-            ConnessioneLocale.Close()
+            Finally
+                ' This also runs after a failed query, since each failure only sets ErroreLocale.
+                If Riga IsNot Nothing Then Riga.Close()
+                ConnessioneLocale.Close()
+            End Try
         End If
 
     End Sub
