@@ -35,6 +35,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Not Errore Then
+            Try
 
             ' **************************************
             ' AGGIUNGE I GRUPPI SUPPORTO1 AL DI SOPRA DELL'OGGETTO GENITORE
@@ -258,9 +259,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
-            ' This runs whenever the connection opened, even if a later query failed, because it
-            ' sits outside the inner Errore checks.
+            Finally
+            ' This runs whenever the connection opened, even if a later query failed or a row
+            ' could not be read, because it sits in the Finally block.
+            If Lettore IsNot Nothing Then Lettore.Close()
             ConnessioneDB.Close()
+            End Try
         End If
     End Sub
 
