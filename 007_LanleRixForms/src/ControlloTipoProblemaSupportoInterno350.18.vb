@@ -42,6 +42,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         'Lettura Informazioni
         '--------------------------------
         If Errore = False Then
+            Try
             'Dati
             NodoPadre.Nodes.Clear()
             ' Only the presence of a row with SIDTipoGruppoSupporto2 = GUID_NULLO matters here. It
@@ -216,8 +217,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
+            If MyDR IsNot Nothing AndAlso Not MyDR.IsClosed Then MyDR.Close()
             'Chiusura Connessione al Database
             MyConnessione.Close()
+            End Try
         End If
 
     End Sub
