@@ -50,6 +50,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         If ErroreGenerico = True Then Exit Sub
 
 
+        Try
         ' The clear happens only after the connection has opened.
         NodoPadre.Nodes.Clear()
 
@@ -243,7 +244,9 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             .Close()
         End With
 
-        ConnessioneDB.Close()
+        Finally
+            ConnessioneDB.Close()
+        End Try
     End Sub
 
 
