@@ -316,6 +316,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             Case Else
 
         End Select
+        pForm.Dispose()
 
 
     End Sub
