@@ -38,6 +38,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Errore = False Then
+            Try
 
             ' Clearing happens only after the connection opens. If Open fails, the old child nodes
             ' stay in place and nothing is reloaded.
@@ -255,9 +256,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
             End If
 
+            Finally
             ' This is reached whenever Open succeeded, even if a later query failed, because a
             ' failed query only sets Errore and skips the remaining steps.
+            If newSqlDataReader IsNot Nothing Then newSqlDataReader.Close()
             newSqlConnection.Close()
+            End Try
 
         End If
 
@@ -303,6 +307,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Errore = False Then
+            Try
 
             NodoPadre.Nodes.Clear()
 
@@ -520,7 +525,10 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
             End If
 
+            Finally
+            If newSqlDataReader IsNot Nothing Then newSqlDataReader.Close()
             newSqlConnection.Close()
+            End Try
 
         End If
 
