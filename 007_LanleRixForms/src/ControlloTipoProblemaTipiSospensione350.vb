@@ -639,7 +639,7 @@ Public Class ControlloTipoProblemaTipiSospensione350
                 SintassiSQL += "   dbo.FNTipoProblemaTipoSospensioneAutorizzato(@SIDOrganizzazione,"
                 SintassiSQL += "         @SIDTipoProblema1,"
                 SintassiSQL += "         @SIDTipoProblema2,"
-                SintassiSQL += "         @GuidNullo,"
+                SintassiSQL += "         @SIDTipoProblema3,"
                 SintassiSQL += "         TipiProblema3TipiSospensioneAutorizzati.SIDSospensione)"
                 SintassiSQL += " from TipiProblema3TipiSospensioneAutorizzati"
                 SintassiSQL += " inner join TipiSospensione"
