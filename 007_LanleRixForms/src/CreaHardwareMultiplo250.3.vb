@@ -69,7 +69,9 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
             If wExceptionO = False Then
                 ' The bars are drawn straight into this bitmap, so cloning keeps the
                 ' PictureBoxGraficoNascosto image untouched.
+                Dim wImmagineVecchia As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+                If wImmagineVecchia IsNot Nothing AndAlso wImmagineVecchia IsNot PictureBoxGraficoNascosto.Image AndAlso wImmagineVecchia IsNot PictureBoxGraficoNascostoVietato.Image Then wImmagineVecchia.Dispose()
                 With LetturaSQL
                     If .HasRows Then
                         Do While .Read
@@ -81,9 +83,9 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
                             wPixelMinutiInizio = wGiornoOraInizio.Hour * 60 + wGiornoOraInizio.Minute
                             wPixelMinuti = wGiornoOraFine.Hour * 60 + wGiornoOraFine.Minute
                             ' The test compares whole DateTime values, so an end at 00:00 becomes
-                            ' 1440 only when it carries a later date than the start; the bar then
-                            ' reaches the bottom, y 83.
-                            If wGiornoOraFine > wGiornoOraInizio And wPixelMinuti = 0 Then wPixelMinuti = 1440 'CAPITA SE ORA INIZIO MAGGIORE DI ORA FINE MAGARI PER CERNEREA
+                            ' 1440 whenever it differs from the start, on the same date or a later
+                            ' one; the bar then reaches the bottom, y 83.
+                            If wGiornoOraFine <> wGiornoOraInizio And wPixelMinuti = 0 Then wPixelMinuti = 1440 'CAPITA SE ORA INIZIO MAGGIORE DI ORA FINE MAGARI PER CERNEREA
                             wPixelMinutiInizio = CSng(wPixelMinutiInizio * wGiornoDecimali + wOraMinutiAssoluti)
                             wPixelMinuti = CSng(wPixelMinuti * wGiornoDecimali + wOraMinutiAssoluti)
                             ' GiornoDellaSettimana is taken as 1-based: day 1 gives x 43 to 54 and
@@ -214,8 +216,8 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
 
             ConnessioneSQL = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
-            ' When Open fails no query runs, so the status label keeps its previous text and both
-            ' combos stay empty.
+            ' When Open fails no query runs; the error is shown, the initial SIDs come back and
+            ' both combos get an access-denied item.
             Try
                 ConnessioneSQL.Open()
             Catch Err As Exception
@@ -295,8 +297,11 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
                     IndiceItemC.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                     IndiceItemC.Text = My.Resources.ACCESSO_NEGATO
                     IndiceItemC.Tag = SIDContratto
+                    FinestraInCaricamento = True
+                    ImageComboContratti.Clear()
                     ImageComboContratti.AddItem(IndiceItemC)
                     ImageComboContratti.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
 
                     ImageComboTipiPriorità.Clear()
@@ -628,6 +633,40 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
                 'SYSTEM STATE
                 ConnessioneSQL.Close()
 
+            Else
+                MsgBox(wMsg, MsgBoxStyle.Critical)
+                SIDContratto = SIDContrattoIniziale
+                SIDPriorità = SIDPrioritàIniziale
+                SIDCopertura = SIDCoperturaIniziale
+                LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+                LabelTipoContratto.ForeColor = Color.Red
+
+                FinestraInCaricamento = True
+
+                For IndiceComboContratti = 0 To ImageComboContratti.Items.Count - 1
+                    If ImageComboContratti.Items(IndiceComboContratti).Tag.ToString = SIDContratto.ToString Then
+                        ImageComboContratti.SelectedIndex = IndiceComboContratti
+                    End If
+                Next
+
+                FinestraInCaricamento = False
+
+                IndiceItemC = New ImageControlItem
+                IndiceItemC.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                IndiceItemC.Text = My.Resources.ACCESSO_NEGATO
+                IndiceItemC.Tag = SIDPriorità
+                ImageComboTipiPriorità.AddItem(IndiceItemC)
+                ImageComboTipiPriorità.Enabled = False
+                MinutiResponse = 0
+                MinutiFix = 0
+
+                IndiceItemC = New ImageControlItem
+                IndiceItemC.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+                IndiceItemC.Text = My.Resources.ACCESSO_NEGATO
+                IndiceItemC.Tag = SIDCopertura
+                ImageComboTipiCopertura.AddItem(IndiceItemC)
+                ImageComboTipiCopertura.Enabled = False
+                ImageComboContratti.Enabled = False
             End If
 
             ' Both combos end on item 0: the system entry when one was found, otherwise the first
