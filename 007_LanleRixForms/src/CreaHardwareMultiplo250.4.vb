@@ -476,6 +476,11 @@ Partial Public Class CreaHardwareMultiplo250
       MessaggioErrore = ex.Message
     End Try
     If Errore Then
+      MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+      ImageComboProduttoriHardware.Enabled = False
+      ImageComboModelliHardware.Enabled = False
+      SIDProduttoreHardware = GUID_NULLO
+      SIDModelloHardware = GUID_NULLO
       Exit Sub
     End If
 
@@ -712,6 +717,7 @@ Partial Public Class CreaHardwareMultiplo250
         ImageComboTipiHardware.Enabled = False
         ImageComboProduttoriHardware.Enabled = False
         ImageComboModelliHardware.Enabled = False
+        FinestraInCaricamento = False
       End If
       CNLocale.Close()
     End If
