@@ -98,6 +98,9 @@ Partial Public Class CreaHardwareMultiplo250
                     ' ExConnessione: Oggetto errore
                     ErroreDB = True
                     Dim Errore As String = ExConnessione.Message
+                    MsgBox(Errore, vbOKOnly + vbExclamation, My.Resources.Resources.Attenzione)
+                    SIDCentroSubCosto = ModuloFunzioni.GUID_NULLO
+                    SIDCentroSubSubCosto = ModuloFunzioni.GUID_NULLO
                 End Try
                 If Not ErroreDB Then
 
@@ -182,7 +185,7 @@ Partial Public Class CreaHardwareMultiplo250
                         SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
                         ' The flag is raised while the cost centre is reselected, so this handler
                         ' does not run again for the programmatic change and does not query once
-                        ' more; it is lowered straight after.
+                        ' more; it is lowered once the access-denied entry has been selected.
                         FinestraInCaricamento = True
                         ' Tags are Object, so they are compared as Guid strings. If no entry
                         ' matches, the selection is left as it is; if several match, the last one
@@ -193,7 +196,6 @@ Partial Public Class CreaHardwareMultiplo250
                                 ImageComboCentriCosto.SelectedIndex = Indice
                             End If
                         Next
-                        FinestraInCaricamento = False
                         Dim Voce As New ImageControlItem
                         Voce.Image = Icone_internal.ImageListDinamica.Images.Item _
                             (Icone_internal.ImageListDinamica.Images.IndexOfKey _
@@ -202,6 +204,7 @@ Partial Public Class CreaHardwareMultiplo250
                         Voce.Tag = SIDCentroSubCosto
                         ImageComboCentriSubCosto.AddItem(Voce)
                         ImageComboCentriSubCosto.SelectedIndex = 0
+                        FinestraInCaricamento = False
                         ' After a denial both upper combos are disabled, so the user cannot pick
                         ' again and start another query that would be refused.
                         ImageComboCentriCosto.Enabled = False
@@ -287,6 +290,8 @@ Partial Public Class CreaHardwareMultiplo250
                     ' ExConnessione: Oggetto errore
                     ErroreDB = True
                     Dim Errore As String = ExConnessione.Message
+                    MsgBox(Errore, vbOKOnly + vbExclamation, My.Resources.Resources.Attenzione)
+                    SIDCentroSubSubCosto = ModuloFunzioni.GUID_NULLO
                 End Try
                 If Not ErroreDB Then
 
@@ -378,6 +383,7 @@ Partial Public Class CreaHardwareMultiplo250
                         Voce.Tag = SIDCentroSubSubCosto
                         ImageComboCentriSubSubCosto.AddItem(Voce)
                         ImageComboCentriSubSubCosto.SelectedIndex = 0
+                        FinestraInCaricamento = False
                         ImageComboCentriCosto.Enabled = False
                         ImageComboCentriSubCosto.Enabled = False
                         ImageComboCentriSubSubCosto.Enabled = False
