@@ -20,12 +20,13 @@ Partial Public Class CreaHardwareMultiplo300
 
         FinestraInCaricamento = True
 
+        Try
         If ConnectionTimeOut_internal >= 0 And NomeServer_internal <> "" And NomeDataBase_internal <> "" Then
 
             Dim Connessione As New SqlConnection(SP300.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Dim Errore As Boolean
             Dim Comando As SqlCommand
-            Dim RecordSet As SqlDataReader
+            Dim RecordSet As SqlDataReader = Nothing
             Dim SIDLocale As Guid
             Dim SIDContrattoPerComboContratto As Guid
             Dim SIDPrioritàPerImageComboTipiPriorità As Guid
@@ -39,6 +40,8 @@ Partial Public Class CreaHardwareMultiplo300
             Dim MinutiFixLocale As Integer
             Dim ImageItem As ImageControlItem
             Dim TempIndex As Integer
+
+            Try
 
             Try
 
@@ -115,8 +118,8 @@ Partial Public Class CreaHardwareMultiplo300
 
                                 ' Column ordinals follow the SELECT list. GetString and GetGuid
                                 ' throw on a NULL value. These reads sit outside the Try, so such
-                                ' a row ends the whole method. FinestraInCaricamento then stays
-                                ' True and the connection stays open.
+                                ' a row ends the whole method. The reader and connection are still
+                                ' released and FinestraInCaricamento is cleared.
                                 SIDLocale = .GetGuid(0)
                                 DescrizioneTipoHardware = .GetString(1)
                                 TipoIcona = Icone_internal.CodiceIconaDinamicaPerSIDTipoHardware(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDLocale)
@@ -1019,6 +1022,11 @@ Partial Public Class CreaHardwareMultiplo300
 
             End If
 
+            Finally
+                If RecordSet IsNot Nothing Then RecordSet.Close()
+                Connessione.Dispose()
+            End Try
+
 
         End If
 
@@ -1043,9 +1051,11 @@ Partial Public Class CreaHardwareMultiplo300
 
         End If
 
-        ' Cleared last, after the configuration changes, and only when no exception has left the
+        Finally
+        ' Cleared last, after the configuration changes, and also when an exception leaves the
         ' method.
         FinestraInCaricamento = False
+        End Try
 
     End Sub
 
