@@ -74,7 +74,9 @@ Partial Public Class CreaHardwareMultiplo300
                 ' Each drawing starts from a clone of the blank chart. That way bars from a
                 ' previous contract do not remain, and SetPixel never writes into the template
                 ' held by PictureBoxGraficoNascosto.
+                Dim ImmaginePrecedente As System.Drawing.Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With Cursore
                     If .HasRows Then
@@ -305,12 +307,15 @@ Partial Public Class CreaHardwareMultiplo300
                     LabelTipoContratto.ForeColor = System.Drawing.Color.Red
 
                     '--- contratto
+                    FinestraInCaricamento = True
+                    ImageComboContratti.Clear()
                     Immagine = New ImageControls.ImageControlItem
                     Immagine.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
                     Immagine.Text = My.Resources.ACCESSO_NEGATO
                     Immagine.Tag = SIDContratto
                     ImageComboContratti.AddItem(Immagine)
                     ImageComboContratti.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
 
                     '--- Priorita
@@ -645,6 +650,40 @@ Partial Public Class CreaHardwareMultiplo300
                 End If
 
                 Connessione.Close()
+            Else
+                SIDContratto = SIDContrattoIniziale
+                SIDPriorità = SIDPrioritàIniziale
+                SIDCopertura = SIDCoperturaIniziale
+
+                LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+                LabelTipoContratto.ForeColor = System.Drawing.Color.Red
+
+                FinestraInCaricamento = True
+                For Indice = 0 To ImageComboContratti.Items.Count - 1
+                    If ImageComboContratti.Items.Item(Indice).Tag.ToString = SIDContratto.ToString Then
+                        ImageComboContratti.SelectedIndex = Indice
+                    End If
+                Next
+                FinestraInCaricamento = False
+
+                Immagine = New ImageControls.ImageControlItem
+                Immagine.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+                Immagine.Text = My.Resources.ACCESSO_NEGATO
+                Immagine.Tag = SIDPriorità
+                ImageComboTipiPriorità.AddItem(Immagine)
+                ImageComboTipiPriorità.Enabled = False
+                MinutiResponse = 0
+                MinutiFix = 0
+
+                Immagine = New ImageControls.ImageControlItem
+                Immagine.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+                Immagine.Text = My.Resources.ACCESSO_NEGATO
+                Immagine.Tag = SIDCopertura
+                ImageComboTipiCopertura.AddItem(Immagine)
+                ImageComboTipiCopertura.Enabled = False
+
+                'Per evitare che ancora mi possa cambiare il contratto
+                ImageComboContratti.Enabled = False
             End If
             ' Index 0 is the GUID_SISTEMA entry when the contract has one; otherwise it is the
             ' first entry by description.
