@@ -26,10 +26,15 @@ Partial Public Class CreaHardwareMultiplo300
             Catch ex As Exception
                 ErroreDB = True
                 Dim msgErrore As String = ex.Message
+                MsgBox(msgErrore, vbCritical, My.Resources.Resources.Attenzione)
+                MinutiResponse = 0
+                MinutiFix = 0
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
             End Try
 
-            ' If the connection cannot be opened, nothing is read and the labels keep their
-            ' previous values.
+            ' If the connection cannot be opened, nothing is read and both times are shown
+            ' as 0.
             If Not ErroreDB Then
                 StringaSQL = "Select MinutiResponse, MinutiFix"
                 StringaSQL += " from ContrattiTipiPriorità"
@@ -192,11 +197,11 @@ Partial Public Class CreaHardwareMultiplo300
     Private Sub TextBoxUUID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxUUID.TextChanged
         If Not FinestraInCaricamento Then
             Try
-                ' While the text is not a complete GUID the constructor throws and UUID keeps its
-                ' last parsed value. An empty box therefore does not reset it.
+                ' While the text is not a complete GUID the constructor throws and UUID is reset
+                ' to the empty GUID. An empty box therefore resets it as well.
                 UUID = New Guid(Trim(TextBoxUUID.Text))
             Catch ex As Exception
-
+                UUID = Guid.Empty
             End Try
         End If
     End Sub
@@ -410,7 +415,7 @@ Partial Public Class CreaHardwareMultiplo300
             TextBoxUUID.Text = ""
 
             ' The fields are also reset directly because the TextChanged handlers skip while
-            ' FinestraInCaricamento is true. The UUID handler also ignores empty text, so clearing
+            ' FinestraInCaricamento is true. The UUID handler is skipped then as well, so clearing
             ' the box alone would leave the old UUID.
             NomeNetBIOSInterno = ""
             IndirizzoMACInterno = ""
@@ -452,6 +457,9 @@ Partial Public Class CreaHardwareMultiplo300
             Catch ex As Exception
                 ErroreDB = True
                 Dim msgErrore As String = ex.Message
+                MsgBox(msgErrore, vbCritical, My.Resources.Resources.Attenzione)
+                SIDProduttoreHardware = GUID_NULLO
+                SIDModelloHardware = GUID_NULLO
             End Try
 
             If Not ErroreDB Then
