@@ -31,7 +31,7 @@ Partial Public Class CreaHardwareMultiplo300
         ImageComboModelliHardware.Clear()
         ImageComboModelliHardware.Enabled = True
         ' A new connection is made for each selection. If Open fails, the models list stays
-        ' cleared and empty and no ID is changed.
+        ' cleared and empty, it is locked, and the model ID becomes GUID_NULLO.
         SP = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
         Errore = False
@@ -126,11 +126,15 @@ Partial Public Class CreaHardwareMultiplo300
                 ImageComboTipiHardware.Enabled = False
                 ImageComboProduttoriHardware.Enabled = False
                 ImageComboModelliHardware.Enabled = False
+                FinestraInCaricamento = False
             End If
 
             ' This runs only when Open succeeded. The reader was closed above or never opened.
             SP.Close()
 
+        Else
+            ImageComboModelliHardware.Enabled = False
+            SIDModelloHardware = GUID_NULLO
         End If
 
     End Sub
@@ -204,6 +208,9 @@ Partial Public Class CreaHardwareMultiplo300
                     NoteModello = ""
                 End If
                 SP.Close()
+            Else
+                PartNumber = ""
+                NoteModello = ""
             End If
         End If
 
@@ -455,6 +462,7 @@ Partial Public Class CreaHardwareMultiplo300
                     ImageComboCentriCosto.Enabled = False
                     ImageComboCentriSubCosto.Enabled = False
                     ImageComboCentriSubSubCosto.Enabled = False
+                    FinestraInCaricamento = False
 
                 End If
                 SP.Close()
