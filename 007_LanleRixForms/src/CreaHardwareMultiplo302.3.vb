@@ -229,9 +229,10 @@ Partial Public Class CreaHardwareMultiplo302
                             PaginaWidth = .GetInt32(2)
                             PaginaHeight = .GetInt32(3)
                         Else
-                            ' A missing template only shows this message; errore stays False, so
-                            ' the function still returns True and PaginaWidth and PaginaHeight
-                            ' keep whatever values they held before.
+                            ' A missing template shows this message and sets errore, so the
+                            ' function returns False and PaginaWidth and PaginaHeight are not
+                            ' relied upon.
+                            errore = True
                             MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                         End If
                         .Close()
