@@ -453,17 +453,21 @@ Partial Class CreaHardwareMultiplo302
 
                 ' With no matching row, the three cost-centre fields keep whatever values they had
                 ' before this call. If several rows match, the last one read wins.
-                If rdr.HasRows = True Then
-                    While rdr.Read
-                        ' GetGuid throws on a NULL column, so all three cost-centre columns must
-                        ' hold a value for this row.
-                        SIDCentroCostoPostazione = rdr.GetGuid(0)
-                        SIDCentroSubCostoPostazione = rdr.GetGuid(1)
-                        SIDCentroSubSubCostoPostazione = rdr.GetGuid(2)
-                    End While
-                End If
-                rdr.Close()
-                rdr = Nothing
+                Try
+                    If rdr.HasRows = True Then
+                        While rdr.Read
+                            ' GetGuid throws on a NULL column, so all three cost-centre columns must
+                            ' hold a value for this row.
+                            SIDCentroCostoPostazione = rdr.GetGuid(0)
+                            SIDCentroSubCostoPostazione = rdr.GetGuid(1)
+                            SIDCentroSubSubCostoPostazione = rdr.GetGuid(2)
+                        End While
+                    End If
+                Finally
+                    rdr.Close()
+                    rdr = Nothing
+                    Connessione.Close()
+                End Try
 
             Else
                 ' Fallback on read failure: GUID_SISTEMA for cost and sub-sub-cost, GUID_NULLO for
