@@ -52,6 +52,7 @@ Partial Public Class CreaHardwareMultiplo302
             ErroreDB = True
         End Try
         If ErroreDB = False Then
+            Try
             ' Devo caricare i centri di costo legati al proprietario SIDPostazioneProprietario
             StringaSQL = "Select SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto"
             StringaSQL = StringaSQL & " from Postazioni"
@@ -265,6 +266,7 @@ Partial Public Class CreaHardwareMultiplo302
                     ImageComboCentriSubCosto.Enabled = False
 
                     ' The same item instance is added to both combos.
+                    ImageComboCentriSubSubCosto.Clear()
                     ImageComboCentriSubSubCosto.AddItem(ItemImageCombo)
                     ImageComboCentriSubSubCosto.SelectedIndex = 0
                     ImageComboCentriSubSubCosto.Enabled = False
@@ -274,20 +276,25 @@ Partial Public Class CreaHardwareMultiplo302
                 ItemImageCombo = New ImageControlItem
                 ItemImageCombo.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO))
                 ItemImageCombo.Text = My.Resources.ACCESSO_NEGATO
+                ImageComboCentriCosto.Clear()
                 ImageComboCentriCosto.AddItem(ItemImageCombo)
                 ImageComboCentriCosto.SelectedIndex = 0
                 ImageComboCentriCosto.Enabled = False
 
                 ' One item instance is shared by all three combos here.
+                ImageComboCentriSubCosto.Clear()
                 ImageComboCentriSubCosto.AddItem(ItemImageCombo)
                 ImageComboCentriSubCosto.SelectedIndex = 0
                 ImageComboCentriSubCosto.Enabled = False
 
+                ImageComboCentriSubSubCosto.Clear()
                 ImageComboCentriSubSubCosto.AddItem(ItemImageCombo)
                 ImageComboCentriSubSubCosto.SelectedIndex = 0
                 ImageComboCentriSubSubCosto.Enabled = False
             End If
+            Finally
             Conn.Close()
+            End Try
         Else
             SIDCentroCostoPostazione = GUID_SISTEMA
             SIDCentroSubCostoPostazione = GUID_NULLO
