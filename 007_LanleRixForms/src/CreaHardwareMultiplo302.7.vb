@@ -75,7 +75,9 @@ Partial Public Class CreaHardwareMultiplo302
                 ' The chart starts from a copy of the hidden template on every call, so boxes from
                 ' the previous contract are discarded and the template itself is never drawn on.
                 ' With no rows, the empty grid is shown.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing AndAlso ImmaginePrecedente IsNot PictureBoxGraficoNascosto.Image AndAlso ImmaginePrecedente IsNot PictureBoxGraficoNascostoVietato.Image Then ImmaginePrecedente.Dispose()
 
                 With Lettore
                     If .HasRows Then
@@ -320,7 +322,9 @@ Partial Public Class CreaHardwareMultiplo302
                 ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                 ImageControlItem.Tag = Me.SIDContratto
                 ImageComboContratti.AddItem(ImageControlItem)
-                ImageComboContratti.SelectedIndex = 0
+                Me.FinestraInCaricamento = True
+                ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+                Me.FinestraInCaricamento = False
                 ImageComboContratti.Enabled = False
 
                 ImageComboTipiPriorità.Clear()
