@@ -81,7 +81,11 @@ Partial Public Class CreaHardwareMultiplo302
                         .Text = SIDPriorità.ToString
                         .Tag = SIDPriorità
                     End With
+                    FinestraInCaricamento = True
+                    ImageComboTipiPriorità.Clear()
                     ImageComboTipiPriorità.AddItem(NuovoElemento)
+                    ImageComboTipiPriorità.SelectedIndex = 0
+                    FinestraInCaricamento = False
                     ImageComboTipiPriorità.Enabled = False
 
                     MinutiResponse = 0
@@ -508,6 +512,11 @@ Partial Public Class CreaHardwareMultiplo302
             Catch Ex As Exception
                 ErroreConnessione = True
                 Dim MiaStringa As String = Ex.Message
+                ImageComboProduttoriHardware.Enabled = False
+                ImageComboModelliHardware.Enabled = False
+                SIDProduttoreHardware = GUID_NULLO
+                SIDModelloHardware = GUID_NULLO
+                MsgBox(Ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If ErroreConnessione = False Then
 
