@@ -44,8 +44,10 @@ Partial Public Class CreaHardwareMultiplo302
             Catch ex As Exception
 
                 ' On a failed open, the refill and the whole error branch are skipped. The model
-                ' list stays empty but enabled, and SIDModelloHardware keeps its previous value.
+                ' list stays empty and is disabled, and SIDModelloHardware is set to GUID_SISTEMA.
                 ErroreConnessioneAD = True
+                ImageComboModelliHardware.Enabled = False
+                SIDModelloHardware = GUID_SISTEMA
 
                 Dim Errore As String
 
@@ -265,10 +267,9 @@ Partial Public Class CreaHardwareMultiplo302
 
                             .Read()
 
-                            ' Both columns must be non-NULL strings, since GetString does not
-                            ' accept DBNull.
-                            PartNumber = Trim(.GetString(0))
-                            NoteModello = Trim(.GetString(1))
+                            ' A NULL column is read as an empty string.
+                            PartNumber = Trim(.GetValue(0).ToString)
+                            NoteModello = Trim(.GetValue(1).ToString)
 
                         Else
                             'Non c'e' nemmeno un Record...
@@ -447,8 +448,9 @@ Partial Public Class CreaHardwareMultiplo302
                     SIDCentroSubCosto = GUID_SISTEMA
                     SIDCentroSubSubCosto = GUID_SISTEMA
 
-                    ' Raised only while the first-level selection is moved, so that handler does
-                    ' not clear and query again. It is set back to False right after.
+                    ' Raised while the first-level selection is moved and the second level is
+                    ' refilled, so neither handler clears and queries again. It is set back to
+                    ' False right after.
                     FinestraInCaricamento = True
 
                     For Cont = 0 To ImageComboCentriCosto.Items.Count - 1
@@ -461,10 +463,6 @@ Partial Public Class CreaHardwareMultiplo302
 
                     Next
 
-                    ' From here the guard is off again, so any selection event raised by the
-                    ' second-level combo below is not suppressed.
-                    FinestraInCaricamento = False
-
                     ImageItem = New ImageControlItem()
                     ImageItem.Image = Icone_internal.ImageListDinamica.Images.Item(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
                     ImageItem.Text = My.Resources.ACCESSO_NEGATO
@@ -474,6 +472,9 @@ Partial Public Class CreaHardwareMultiplo302
                     ImageComboCentriSubCosto.AddItem(ImageItem)
 
                     ImageComboCentriSubCosto.SelectedIndex = 0
+
+                    ' From here the guard is off again.
+                    FinestraInCaricamento = False
 
                     ' The first two levels are locked so the GUID_SISTEMA values cannot be
                     ' replaced by a new pick.
