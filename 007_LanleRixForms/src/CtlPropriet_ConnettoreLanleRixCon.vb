@@ -185,11 +185,15 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         If SwConsoleOnLine Then
             Me.Cursor = Cursors.WaitCursor
             If Not OggettoRemoto Is Nothing Then
-                If OggettoRemoto.GeneraScriptKiXtart() Then
-                    MsgBox(My.Resources.Gli_script_KiXtart_sono_stati_generati_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
-                Else
-                    MsgBox(My.Resources.Errori_riscontrati_durante_la_generazione_degli_script_Fare_riferimento_al_log_del_connettore_per_avere_maggiori_informazioni, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                End If
+                Try
+                    If OggettoRemoto.GeneraScriptKiXtart() Then
+                        MsgBox(My.Resources.Gli_script_KiXtart_sono_stati_generati_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
+                    Else
+                        MsgBox(My.Resources.Errori_riscontrati_durante_la_generazione_degli_script_Fare_riferimento_al_log_del_connettore_per_avere_maggiori_informazioni, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    End If
+                Catch EEccezione As Exception
+                    MsgBox(My.Resources.Problemi_di_comunicazione_con_il_servizio_di_aggiornamento_Il_comando_di_esecuzione_del_servizio_non_è_stato_inviato & ": " & EEccezione.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                End Try
             Else
                 MsgBox(My.Resources.Problemi_di_comunicazione_con_il_servizio_di_aggiornamento_Il_comando_di_esecuzione_del_servizio_non_è_stato_inviato, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
