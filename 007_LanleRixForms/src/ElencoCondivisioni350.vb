@@ -413,6 +413,7 @@ Public Class ElencoCondivisioni350
                 StringaSql &= "   on StoricoChiamateCondivisioni.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 StringaSql &= "   and StoricoChiamateCondivisioni.SIDPostazione = Postazioni.SIDPostazione"
                 StringaSql &= " where StoricoChiamateCondivisioni.SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSql &= "   and StoricoChiamateCondivisioni.SIDTipoChiamata = @SIDTipoChiamata"
                 StringaSql &= "   and StoricoChiamateCondivisioni.AnnoRiferimento = @AnnoRiferimento"
                 StringaSql &= "   and StoricoChiamateCondivisioni.NumeroChiamata = @NumeroChiamata"
                 StringaSql &= " order by Postazioni.DescrizionePostazione"
@@ -426,6 +427,7 @@ Public Class ElencoCondivisioni350
                 StringaSqlTicketsAssignedToMyGroups &= "   on VWListOfTicketsAssignedToMyGroupsShares.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 StringaSqlTicketsAssignedToMyGroups &= "   and VWListOfTicketsAssignedToMyGroupsShares.SIDPostazione = Postazioni.SIDPostazione"
                 StringaSqlTicketsAssignedToMyGroups &= " where VWListOfTicketsAssignedToMyGroupsShares.SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSqlTicketsAssignedToMyGroups &= "   and VWListOfTicketsAssignedToMyGroupsShares.SIDTipoChiamata = @SIDTipoChiamata"
                 StringaSqlTicketsAssignedToMyGroups &= "   and VWListOfTicketsAssignedToMyGroupsShares.AnnoRiferimento = @AnnoRiferimento"
                 StringaSqlTicketsAssignedToMyGroups &= "   and VWListOfTicketsAssignedToMyGroupsShares.NumeroChiamata = @NumeroChiamata"
                 StringaSqlTicketsAssignedToMyGroups &= " order by Postazioni.DescrizionePostazione"
@@ -440,12 +442,14 @@ Public Class ElencoCondivisioni350
                 StringaSqlTicketsAssignedToMe &= "   on VWListOfTicketsAssignedToMeShares.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 StringaSqlTicketsAssignedToMe &= "   and VWListOfTicketsAssignedToMeShares.SIDPostazione = Postazioni.SIDPostazione"
                 StringaSqlTicketsAssignedToMe &= " where VWListOfTicketsAssignedToMeShares.SIDOrganizzazione = @SIDOrganizzazione"
+                StringaSqlTicketsAssignedToMe &= "   and VWListOfTicketsAssignedToMeShares.SIDTipoChiamata = @SIDTipoChiamata"
                 StringaSqlTicketsAssignedToMe &= "   and VWListOfTicketsAssignedToMeShares.AnnoRiferimento = @AnnoRiferimento"
                 StringaSqlTicketsAssignedToMe &= "   and VWListOfTicketsAssignedToMeShares.NumeroChiamata = @NumeroChiamata"
                 StringaSqlTicketsAssignedToMe &= " order by Postazioni.DescrizionePostazione"
 
                 Cmd = New SqlCommand(StringaSql, Conn)
                 Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
+                Cmd.Parameters.AddWithValue("@SIDTipoChiamata", SIDTipoChiamata_internal)
                 Cmd.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento_internal)
                 Cmd.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata_internal)
                 Try
@@ -460,6 +464,7 @@ Public Class ElencoCondivisioni350
                     SwErrore = False
                     Cmd = New SqlCommand(StringaSqlTicketsAssignedToMyGroups, Conn)
                     Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
+                    Cmd.Parameters.AddWithValue("@SIDTipoChiamata", SIDTipoChiamata_internal)
                     Cmd.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento_internal)
                     Cmd.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata_internal)
                     Try
@@ -473,6 +478,7 @@ Public Class ElencoCondivisioni350
                         SwErrore = False
                         Cmd = New SqlCommand(StringaSqlTicketsAssignedToMe, Conn)
                         Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
+                        Cmd.Parameters.AddWithValue("@SIDTipoChiamata", SIDTipoChiamata_internal)
                         Cmd.Parameters.AddWithValue("@AnnoRiferimento", AnnoRiferimento_internal)
                         Cmd.Parameters.AddWithValue("@NumeroChiamata", NumeroChiamata_internal)
                         Try
@@ -557,8 +563,7 @@ Public Class ElencoCondivisioni350
             AggiungiTestataTabellaCondivisioni()
             'Apro la connessione
             Conn = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-            ' When the connection cannot be opened, the grid keeps only the empty header and no
-            ' message is shown.
+            ' When the connection cannot be opened, the grid shows the error row instead.
             Try
                 Conn.Open()
             Catch ex As Exception
@@ -578,9 +583,10 @@ Public Class ElencoCondivisioni350
                     Cmd = New SqlCommand(StringaSql, Conn)
                     Cmd.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
                     Cmd.Parameters.AddWithValue("@SIDPostazione", SIDPostazione)
+                    SwErrore = False
                     Try
-                        ' After a failed lookup SwErrore stays True for the rest of the loop. That
-                        ' share and every one after it are left out of the grid.
+                        ' A failed lookup leaves only that share out of the grid, and its error
+                        ' is shown.
                         Reader = Cmd.ExecuteReader()
                     Catch ex As Exception
                         MessaggioErrore = ex.Message
@@ -603,10 +609,14 @@ Public Class ElencoCondivisioni350
                         End With
                         ' Operator and date come from the cache entry, not from the database.
                         AggiungiRigaTabellaCondivisioni(SIDPostazione, SIDTipoPostazione, DescrizionePostazione, DescrizioneOperatore, DataModifica)
+                    Else
+                        MsgBox(MessaggioErrore, vbCritical + vbOKOnly, My.Resources.Attenzione)
                     End If
                 Next Condivisione
                 'Chiudo la connessione
                 Conn.Close()
+            Else
+                AggiungiTestataAccessoNegato(MessaggioErrore)
             End If
         Else
             MsgBox(My.Resources.Il_tipo_della_lista_è_errato, vbCritical + vbOKOnly, My.Resources.Attenzione)
