@@ -35,7 +35,7 @@ Public Class FormAggiungiElementiAlRuolo
         Dim NuovoImageElement As ImageControlItem
         Dim Icone As New Icone
 
-        Dim StoredProcedures As New SP(ConnectionTimeOut)
+        Dim StoredProcedures As New SP(ConnTimeOut)
 
         'Inizializzazione variabili
         NomeElemento = ""
