@@ -92,17 +92,17 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 		If SIDTipoProblema2 = GUID_NULLO Then
 			' tempo 1
 			If CaricaFornitoriPerTipoProblema1() Then
-				Me.ShowDialog()
+				ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
 			End If
 		ElseIf SIDTipoProblema3 = GUID_NULLO Then
 			' tempo 2
 			If CaricaFornitoriPerTipoProblema2() Then
-				Me.ShowDialog()
+				ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
 			End If
 		Else
 			' tempo 3
 			If CaricaFornitoriPerTipoProblema3() Then
-				Me.ShowDialog()
+				ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
 			End If
 		End If
 	End Function
@@ -273,6 +273,9 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
+			If SwErrore Then
+				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+			End If
 		Else
 			' This message is reached only when the connection could not be opened.
 			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -446,6 +449,7 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 
 		' A failed contract load disables OK, so a pair from a partial list cannot be saved.
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboContratti.Enabled = False
 			ButtonOK.Enabled = False
 		Else
@@ -626,6 +630,9 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
+			If SwErrore Then
+				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+			End If
 		Else
 			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
@@ -807,6 +814,7 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 		End If
 
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboContratti.Enabled = False
 			ButtonOK.Enabled = False
 		Else
@@ -970,6 +978,9 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
+			If SwErrore Then
+				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+			End If
 		Else
 			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
@@ -1150,6 +1161,7 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 		End If
 
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboContratti.Enabled = False
 			ButtonOK.Enabled = False
 		Else
@@ -1199,6 +1211,7 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		Else
 			MsgBox(My.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, My.Resources.Attenzione)
+			Me.DialogResult = System.Windows.Forms.DialogResult.OK
 			Me.Close()
 		End If
 	End Sub
