@@ -175,6 +175,8 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
                 End If
             End If
         End If
+
+        Return Me.DialogResult = DialogResult.OK
     End Function
 
     Private Sub FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -781,6 +783,7 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
                    vbInformation,
                    My.Resources.Attenzione)
 
+            Me.DialogResult = DialogResult.OK
             Me.Close()
         End If
     End Sub
