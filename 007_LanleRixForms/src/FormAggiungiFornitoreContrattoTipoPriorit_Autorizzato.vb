@@ -402,6 +402,7 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             ' The connection is closed here after both readers, on every path where Open
             ' succeeded.
             SQLConnessione.Close()
+            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
@@ -611,6 +612,7 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             End If
 
             SQLConnessione.Close()
+            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
@@ -818,6 +820,7 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             End If
 
             SQLConnessione.Close()
+            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
