@@ -428,7 +428,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAperturaDigitazione
                         SIDGruppoSupporto = .GetGuid(I) : I += 1
                         DescrizioneGruppoSupporto = Trim(.GetString(I)) : I += 1
 
-                        If Not .GetBoolean(I) Then
+                        If .GetBoolean(I) Then
                             'Aggiunta del GRUPPO PREDEFINITO
                             Dim OggettoGruppoSupporto2 As New OggettoGruppoSupporto(GUID_SISTEMA, _
                                                                                     GUID_SISTEMA, _
@@ -469,8 +469,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAperturaDigitazione
                 StringaSQL += "    and GruppiSupporto.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
                 StringaSQL += "    and GruppiSupporto.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
                 StringaSQL += "  where GruppiSupporto.SIDOrganizzazione = '" & SIDOrganizzazione_internal.ToString & "'"
-                StringaSQL += "    and TipiGruppoSupporto1.SIDTipoGruppoSupporto1 = '" & SIDTipoGruppoSupporto1.ToString & "'"
-                StringaSQL += "    and TipiGruppoSupporto2.SIDTipoGruppoSupporto2 = '" & SIDTipoGruppoSupporto2.ToString & "'"
+                StringaSQL += "    and TipiGruppoSupporto1.SIDTipoGruppoSupporto1 <> '" & GUID_SISTEMA.ToString & "'"
+                StringaSQL += "    and TipiGruppoSupporto2.SIDTipoGruppoSupporto2 <> '" & GUID_SISTEMA.ToString & "'"
                 StringaSQL += "    and GruppiSupporto.SIDGruppoSupporto <> '" & GUID_SISTEMA.ToString & "'"
                 StringaSQL += "  order by TipiGruppoSupporto1.DescrizioneTipoGruppoSupporto1, TipiGruppoSupporto2.DescrizioneTipoGruppoSupporto2, GruppiSupporto.DescrizioneGruppoSupporto"
 
@@ -659,9 +659,9 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAperturaDigitazione
                 StringaSQL += "  dbo.FNTipoProblemaGruppoSupportoAutorizzatoAperturaEreditato('" & SIDOrganizzazione_internal.ToString & "',"
                 StringaSQL += "        '" & SIDTipoProblema1_internal.ToString & "',"
                 StringaSQL += "        '" & SIDTipoProblema2_internal.ToString & "',"
-                StringaSQL += "        '" & GUID_SISTEMA.ToString & "',"
-                StringaSQL += "        '" & GUID_SISTEMA.ToString & "',"
-                StringaSQL += "        '" & GUID_SISTEMA.ToString & "')"
+                StringaSQL += "        TipiGruppoSupporto1.SIDTipoGruppoSupporto1,"
+                StringaSQL += "        TipiGruppoSupporto2.SIDTipoGruppoSupporto2,"
+                StringaSQL += "        GruppiSupporto.SIDGruppoSupporto)"
                 StringaSQL += "  from GruppiSupporto"
                 StringaSQL += "  inner join TipiGruppoSupporto1"
                 StringaSQL += "    on (GruppiSupporto.SIDOrganizzazione = TipiGruppoSupporto1.SIDOrganizzazione"
