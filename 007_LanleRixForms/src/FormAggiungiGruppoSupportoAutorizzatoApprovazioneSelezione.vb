@@ -34,6 +34,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' </summary>
     Dim SIDTipoGruppoSupporto1Selezionato As Guid = GUID_NULLO
     Dim SIDTipoGruppoSupporto2Selezionato As Guid = GUID_NULLO
+    Dim SwGruppoSupportoAggiunto As Boolean = False
 
     Dim Icone As LanleRix.IconeHardware.Icone
     ''' <summary>
@@ -83,6 +84,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
         InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
         ''Memorizzo il SID dell'organizzazione
         Me.SIDOrganizzazione = SIDOrganizzazione
+        SwGruppoSupportoAggiunto = False
         Me.SIDTipoProblema1 = SIDTipoProblema1
         Me.SIDTipoProblema2 = SIDTipoProblema2
         Me.SIDTipoProblema3 = SIDTipoProblema3
@@ -127,6 +129,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 End If
             End If
         End If
+        Return SwGruppoSupportoAggiunto
 
     End Function
 
@@ -186,8 +189,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' Fills the first combo for a problem at level 1. The list is, in order: index 0 "all groups
     ''' authorized for closing" with GUID_NULLO at every level; then the system type marked
     ''' "(Predefinito)" if it is authorized; then the other authorized types sorted by description.
-    ''' Returns False on any failure and then disables all three combos and clears the notes. Only a
-    ''' failed Open shows a message box; a failed query does not.
+    ''' Returns False on any failure and then disables all three combos and clears the notes. A
+    ''' failed Open or a failed query shows a message box.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto1PerTipoProblema1() As Boolean
         Dim Connessione As SqlConnection
@@ -384,9 +387,10 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         Else
-            ' Reached only when Open failed. Query failures set SwErrore without any message.
+            ' Reached only when Open failed.
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
@@ -872,8 +876,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' Fills the first combo for a problem at level 2. The layout is the same as
     ''' CaricaTipiGruppoSupporto1PerTipoProblema1, but every row carries two authorization results,
     ''' and only rows that pass both are listed. The "all" entry reads "all elements authorized for
-    ''' the parent object" and has GUID_NULLO at every level. Only a failed Open shows a message
-    ''' box.
+    ''' the parent object" and has GUID_NULLO at every level. A failed Open or a failed query
+    ''' shows a message box.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto1PerTipoProblema2() As Boolean
         Dim Connessione As SqlConnection
@@ -1063,6 +1067,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         Else
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -1590,6 +1595,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
         If LogiXSP.ErroreProcedura Then
             MsgBox(LogiXSP.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
+            SwGruppoSupportoAggiunto = True
             MsgBox(My.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
             ' The form closes only after a successful call.
             Me.Close()
@@ -1600,8 +1606,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' <summary>
     ''' Fills the first combo for a problem at level 3. The layout is the same as the level-2
     ''' loader, including both authorization columns and the "all elements authorized for the parent
-    ''' object" entry at index 0. The closing function receives all three problem types. Only a
-    ''' failed Open shows a message box.
+    ''' object" entry at index 0. The closing function receives all three problem types. A failed
+    ''' Open or a failed query shows a message box.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto1PerTipoProblema3() As Boolean
         Dim Connessione As SqlConnection
@@ -1787,6 +1793,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         Else
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
