@@ -25,6 +25,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
     Private SIDTipoProblema3_internal As Guid = GUID_NULLO
     Private SIDTipoGruppoSupporto1Selezionato_internal As Guid = GUID_NULLO
     Private SIDTipoGruppoSupporto2Selezionato_internal As Guid = GUID_NULLO
+    Private SwGruppoAggiunto_internal As Boolean = False
     ''' <summary>
     ''' Icone_internal and LogiXSP_internal stay Nothing until InizializzaControllo runs, so the
     ''' Public loaders can be used only after ShowDialogConDati has been called.
@@ -63,6 +64,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
 
         ' Imposta le variabili di classe con i parametri ricevuti
+        SwGruppoAggiunto_internal = False
         SIDOrganizzazione_internal = SIDOrganizzazione
         ' Callers pass GUID_NULLO for the levels below the problem type being edited.
         ' SIDTipoProblema3 is looked at only when SIDTipoProblema2 is set.
@@ -104,6 +106,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             End If
         End If
 
+        Return SwGruppoAggiunto_internal
     End Function
 
 
@@ -2241,6 +2244,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
         If LogiXSP_internal.ErroreProcedura = True Then
             MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         Else
+            SwGruppoAggiunto_internal = True
             MsgBox(My.Resources.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.Information, My.Resources.Resources.Attenzione)
             ' This handler closes the form only after a confirmed save. Annulla, or Esc through
             ' CancelButton, closes through its DialogResult without saving.
