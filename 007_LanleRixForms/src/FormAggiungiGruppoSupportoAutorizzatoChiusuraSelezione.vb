@@ -38,6 +38,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
     ''' </summary>
     Private SIDTipoGruppoSupporto1Selezionato As Guid = GUID_NULLO
     Private SIDTipoGruppoSupporto2Selezionato As Guid = GUID_NULLO
+    Private SwTipoGruppoSupporto2Bloccato As Boolean = False
 
     Private Icone As LanleRix.IconeHardware.Icone
     Private LogiXSP As StoredProcedures.SP
@@ -95,6 +96,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
         ' locked.
         If (SwTipoGruppoSupporto1Bloccato) Then ImageComboTipiGruppoSupporto1.Enabled = False
         Me.SIDTipoGruppoSupporto2Selezionato = SIDTipoGruppoSupporto2Selezionato
+        Me.SwTipoGruppoSupporto2Bloccato = SwTipoGruppoSupporto2Bloccato
 
         If (SwTipoGruppoSupporto2Bloccato) Then ImageComboTipiGruppoSupporto2.Enabled = False
         ' The problem level is read from two fields, in this order. If SIDTipoProblema2 is
@@ -106,19 +108,23 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
         ' one level and saved for another.
         If (SIDTipoProblema2 = GUID_NULLO) Then
             ' If the first-level load fails the dialog is not shown at all. The user sees a
-            ' message only when the connection could not be opened.
+            ' message when the connection could not be opened or a query failed.
             If (CaricaTipiGruppoSupporto1PerTipoProblema1()) Then
                 Me.ShowDialog()
+                Return True
             End If
         ElseIf (SIDTipoProblema3 = GUID_NULLO) Then
             If (CaricaTipiGruppoSupporto1PerTipoProblema2()) Then
                 Me.ShowDialog()
+                Return True
             End If
         Else
             If (CaricaTipiGruppoSupporto1PerTipoProblema3()) Then
                 Me.ShowDialog()
+                Return True
             End If
         End If
+        Return False
     End Function
 
     ''' <summary>
@@ -372,9 +378,10 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
             ' This is reached both on success and after a failed ExecuteReader. In that case no
             ' reader was opened, so only the connection needs closing.
             Cn.Close()
+            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
-            ' Only a failed Open reaches this message. A failed query sets Errore without any
-            ' message. It only disables the lists below, and then ShowDialogConDati does not open
+            ' Only a failed Open reaches this message. A failed query shows its message above.
+            ' Either error disables the lists below, and then ShowDialogConDati does not open
             ' the dialog.
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
@@ -406,8 +413,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
     ''' <summary>
     ''' This refills the second-level list under the given first-level id, for a first-level problem
     ''' type. The list is: "all below this level" at 0, then the GUID_SISTEMA row if cleared for
-    ''' assignment, then the rest sorted by description. Errors show no message; they disable the
-    ''' lower combos and the OK button. The return value is ignored by the handler that calls this.
+    ''' assignment, then the rest sorted by description. Errors disable the lower combos and the OK
+    ''' button. The return value is ignored by the handler that calls this.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto2PerTipiProblema1(ByVal SIDTipoGruppoSupporto1 As Guid) As Boolean
         Dim Cn As SqlConnection
@@ -476,14 +483,14 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 ItemSelezionato = ContaItems
             End If
 
-            ' In the lower-level loaders a failed Open shows no message. It only sets Errore, and
-            ' the lists below are disabled.
+            ' In the lower-level loaders a failed Open or query shows its message, sets Errore,
+            ' and the lists below are disabled.
             Cn = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
             Try
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 ' This uses the same two-query pattern as the first-level list: the system row
@@ -505,7 +512,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -569,7 +576,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
@@ -623,6 +630,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             ' The selection set here is what the second-level SelectedIndexChanged handler reads
             ' to build the group list.
             If (ItemSelezionato <> -1) Then
@@ -698,7 +706,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 Istruzione = "select SIDGruppoSupporto, DescrizioneGruppoSupporto, NoteGruppoSupporto,"
@@ -718,7 +726,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -780,7 +788,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
@@ -842,7 +850,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
     ''' This is the first-level type list for a second-level problem type. The layout is the same as
     ''' the first-level version, but each row needs both the assignment and the closing check. The
     ''' leading entry uses the "all elements cleared for the parent" text. As in the first-level
-    ''' version, only a failed Open shows a message, and the combo is not cleared first.
+    ''' version, a failed Open or query shows a message, and the combo is not cleared first.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto1PerTipoProblema2() As Boolean
         Dim Cn As SqlConnection
@@ -1031,6 +1039,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 End If
             End If
             Cn.Close()
+            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
@@ -1125,7 +1134,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 ' Column 3 is the assignment check and column 4 the closing check; both must be
@@ -1153,7 +1162,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -1224,7 +1233,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
@@ -1279,6 +1288,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             If (ItemSelezionato <> -1) Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = ItemSelezionato
             Else
@@ -1349,7 +1359,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 Istruzione = "select SIDGruppoSupporto, DescrizioneGruppoSupporto, NoteGruppoSupporto,"
@@ -1376,7 +1386,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -1445,7 +1455,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
@@ -1757,6 +1767,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 End If
             End If
             Cn.Close()
+            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
@@ -1850,7 +1861,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 ' Column 3 is the assignment check and column 4 the closing check; the reads below
@@ -1878,7 +1889,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -1948,7 +1959,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
@@ -2003,6 +2014,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             If (ItemSelezionato <> -1) Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = ItemSelezionato
             Else
@@ -2072,7 +2084,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Cn.Open()
             Catch e As Exception
                 Errore = True
-                Dim DescrizioneErrore As String = e.Message
+                MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If (Not Errore) Then
                 Istruzione = "select SIDGruppoSupporto, DescrizioneGruppoSupporto, NoteGruppoSupporto,"
@@ -2099,7 +2111,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 Try
                     Dr = Cmd.ExecuteReader
                 Catch e As Exception
-                    Dim DescrizioneErrore As String = e.Message
+                    MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     Errore = True
                 End Try
                 If (Not Errore) Then
@@ -2167,7 +2179,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                     Try
                         Dr = Cmd.ExecuteReader
                     Catch e As Exception
-                        Dim DescrizioneErrore As String = e.Message
+                        MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Errore = True
                     End Try
                     If (Not Errore) Then
