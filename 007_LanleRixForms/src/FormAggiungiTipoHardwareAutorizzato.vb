@@ -73,7 +73,7 @@ Public Class FormAggiungiTipoHardwareAutorizzato
             'Siamo al  livello 1
             If CaricaTipiHardwarePerTipoProblema1() Then
                 'La procedura di caricamento ha funzionato correttamente
-                Me.ShowDialog()
+                ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
             End If
 
         ElseIf SIDTipoProblema3 = GUID_NULLO Then
@@ -81,7 +81,7 @@ Public Class FormAggiungiTipoHardwareAutorizzato
             'Siamo al  livello 2
             If CaricaTipiHardwarePerTipoProblema2() Then
                 'La procedura di caricamento ha funzionato correttamente
-                Me.ShowDialog()
+                ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
             End If
 
         Else
@@ -89,7 +89,7 @@ Public Class FormAggiungiTipoHardwareAutorizzato
             'Siamo al  livello 3
             If CaricaTipiHardwarePerTipoProblema3() Then
                 'La procedura di caricamento ha funzionato correttamente
-                Me.ShowDialog()
+                ShowDialogConDati = (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK)
             End If
 
         End If
@@ -332,9 +332,12 @@ Public Class FormAggiungiTipoHardwareAutorizzato
             End If
             ' Reached only when Open succeeded, whether or not a query failed.
             Connessione.Close()
+            If ErroreProcedura Then
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
-            ' Only a failed Open produces a message here. A failed query sets ErroreProcedura and
-            ' leads only to the disabling below.
+            ' Only a failed Open produces a message here. A failed query is reported above and
+            ' leads to the disabling below.
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
@@ -920,8 +923,11 @@ Public Class FormAggiungiTipoHardwareAutorizzato
                 End If
             End If
             Connessione.Close()
+            If ErroreProcedura Then
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
-            ' As at level 1, only a failed Open is reported with a message box.
+            ' As at level 1, a failed Open is reported here and a failed query above.
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
@@ -1397,7 +1403,8 @@ Public Class FormAggiungiTipoHardwareAutorizzato
         Else
             MsgBox(My.Resources.L_oggetto_è_stato_aggiunto_correttamente, _
                    MsgBoxStyle.Information, My.Resources.Attenzione)
-            ' The form is closed directly, without setting DialogResult.
+            ' DialogResult is set before closing, so the entry point can report the save.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         End If
 
@@ -1576,6 +1583,9 @@ Public Class FormAggiungiTipoHardwareAutorizzato
                 End If
             End If
             Connessione.Close()
+            If ErroreProcedura Then
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
 
         Else
             ' Only a failed Open is reported here.
