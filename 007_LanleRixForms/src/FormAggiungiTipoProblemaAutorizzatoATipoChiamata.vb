@@ -44,6 +44,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
         End If
 
         SIDTipoProblema2Selezionato_internal = SIDTipoProblema2Selezionato
+        SwTipoProblema2Bloccato_internal = SwTipoProblema2Bloccato
         If SwTipoProblema2Bloccato Then
             ImageComboTipiProblema2.Enabled = False
         End If
@@ -57,8 +58,9 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
         ' SelectedIndexChanged handlers (level 1 loads level 2, level 2 loads level 3). So the
         ' lists are filled before ShowDialog raises the Load event.
         If CaricaTipiProblema1PerTipoChiamata() Then
-            Me.ShowDialog()
+            Return Me.ShowDialog() = System.Windows.Forms.DialogResult.OK
         End If
+        Return False
     End Function
 
     ''' <summary>
@@ -191,6 +193,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not Errore Then
@@ -281,7 +284,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
         Dim DBRead As SqlDataReader = Nothing
 
         Dim Errore As Boolean = False
-        Dim MessaggioErrore As String
+        Dim MessaggioErrore As String = ""
         Dim SQLString As String
 
         Dim IndiceSelezionato As Integer = -1
@@ -437,7 +440,11 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             TextBoxNoteTipoProblema2.Text = ""
             TextBoxNoteTipoProblema3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
+            ImageComboTipiProblema2.Enabled = Not SwTipoProblema2Bloccato_internal
             ' Same fallback as level 1: a preselection not found under this parent selects "all".
             If IndiceSelezionato <> -1 Then
                 ImageComboTipiProblema2.SelectedIndex = IndiceSelezionato
@@ -460,7 +467,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
         Dim DBRead As SqlDataReader = Nothing
 
         Dim Errore As Boolean = False
-        Dim MessaggioErrore As String
+        Dim MessaggioErrore As String = ""
         Dim SQLString As String
 
         Dim SIDTipoProblema3Letto As Guid
@@ -593,6 +600,9 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             ImageComboTipiProblema3.Enabled = False
             TextBoxNoteTipoProblema3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             ImageComboTipiProblema3.SelectedIndex = 0
             ' Both are re-enabled here because an earlier failed load may have disabled them.
@@ -627,6 +637,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             MsgBox(LogiXSP_internal.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         Else
             MsgBox(My.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         End If
     End Sub
@@ -696,6 +707,7 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
     Private SIDTipoChiamata_internal As Guid = GUID_NULLO
     Private SIDTipoProblema1Selezionato_internal As Guid = GUID_NULLO
     Private SIDTipoProblema2Selezionato_internal As Guid = GUID_NULLO
+    Private SwTipoProblema2Bloccato_internal As Boolean = False
 
     Private Icone_internal As Icone
     Private LogiXSP_internal As SP
