@@ -19,6 +19,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
     ''' </summary>
     Private SIDTipoSoluzione1Selezionato_internal As Guid = GUID_NULLO
     Private SIDTipoSoluzione2Selezionato_internal As Guid = GUID_NULLO
+    Private SwTipoSoluzione2Bloccato_internal As Boolean = False
     ''' <summary>
     ''' Created in ShowDialogConDati; every loader reads it, so no loader may run before that call.
     ''' </summary>
@@ -53,6 +54,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             ImageComboTipiSoluzione1.Enabled = False
         End If
         SIDTipoSoluzione2Selezionato_internal = SIDTipoSoluzione2Selezionato
+        SwTipoSoluzione2Bloccato_internal = SwTipoSoluzione2Bloccato
         If SwTipoSoluzione2Bloccato Then
             ImageComboTipiSoluzione2.Enabled = False
         End If
@@ -69,17 +71,20 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
                 ' The dialog opens only when combo 1 loaded without error; otherwise the method
                 ' returns without showing anything.
                 ShowDialog()
+                ShowDialogConDati = True
             End If
         Else
             If SIDTipoProblema3 = GUID_NULLO Then
                 ' NUOVO TIPO DI PROBLEMA DI SECONDO LIVELLO
                 If CaricaTipiSoluzione1PerTipoProblema2() Then
                     ShowDialog()
+                    ShowDialogConDati = True
                 End If
             Else
                 ' NUOVO TIPO DI PROBLEMA DI TERZO LIVELLO
                 If CaricaTipiSoluzione1PerTipoProblema3() Then
                     ShowDialog()
+                    ShowDialogConDati = True
                 End If
             End If
         End If
@@ -184,6 +189,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -222,8 +228,8 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             ConnessioneDB.Close()
 
         Else
-            ' Only a failed Open reaches this message. A failed query sets Errore after this
-            ' branch and still disables the combos below without a message.
+            ' Only a failed Open reaches this message. A failed query shows its message where it
+            ' is caught and still disables the combos below.
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         ' On failure all three combos are disabled and the notes are cleared. ShowDialogConDati
@@ -266,6 +272,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
         ' Combo 3 depends on combo 2, so both are emptied before combo 2 is rebuilt.
         ImageComboTipiSoluzione2.Items.Clear()
         ImageComboTipiSoluzione3.Items.Clear()
+        ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
         ' Combo 1's "all" entry carries GUID_NULLO as SIDTipoSoluzione1. Combo 2 then gets only
         ' its "all below" entry and the database is not touched.
         If SIDTipoSoluzione1 = GUID_NULLO Then
@@ -524,6 +531,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -588,6 +596,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
     ''' </summary>
     Public Function CaricaTipiSoluzione2PerTipiProblema2(ByVal SIDTipoSoluzione1 As Guid) As Boolean
         ' TipoProblema di Secondo livello
+        ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
         Dim Errore As Boolean = False
         Dim DescrizioneErrore As String = ""
         Dim NomeTabella As String = ""
@@ -868,6 +877,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
+                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -925,6 +935,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
     ''' </summary>
     Public Function CaricaTipiSoluzione2PerTipiProblema3(ByVal SIDTipoSoluzione1 As Guid) As Boolean
         ' TipoProblema di terzo livello
+        ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
         Dim Errore As Boolean = False
         Dim DescrizioneErrore As String = ""
         Dim NomeTabella As String = ""
