@@ -28,6 +28,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
 
    Private SIDTipoSoluzione1Selezionato_internal As Guid = GUID_NULLO
    Private SIDTipoSoluzione2Selezionato_internal As Guid = GUID_NULLO
+   Private SwTipoSoluzione2Bloccato_internal As Boolean = False
 
    Private Icone_internal As Icone
    Private LogiXSP_internal As SP
@@ -69,6 +70,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
         ' This value is checked on every reload of list 2. After the user changes level 1, this
         ' SID is selected again if it appears under the new parent; otherwise item 0 is selected.
         SIDTipoSoluzione2Selezionato_internal = SIDTipoSoluzione2Selezionato
+        SwTipoSoluzione2Bloccato_internal = SwTipoSoluzione2Bloccato
         If SwTipoSoluzione2Bloccato Then
             ImageComboTipiSoluzione2.Enabled = False
         End If
@@ -88,18 +90,19 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             If CaricaTipiSoluzione1PerTipoProblema1() Then
                 ' Load runs when the form is first shown. By then the lists are already filled, so
                 ' the resource texts and the tab order are applied afterwards.
-                ShowDialog()
+                Return ShowDialog() = DialogResult.OK
             End If
         ElseIf SIDTipoProblema3 = GUID_NULLO Then
             If CaricaTipiSoluzione1PerTipoProblema2() Then
-                ShowDialog()
+                Return ShowDialog() = DialogResult.OK
             End If
         Else
             If CaricaTipiSoluzione1PerTipoProblema3() Then
-                ShowDialog()
+                Return ShowDialog() = DialogResult.OK
             End If
         End If
 
+        Return False
     End Function
 
     Private Sub FormAggiungiTipoSoluzioneAutorizzato_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -231,6 +234,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -277,8 +281,8 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ' The reader is always closed before the connection.
             cn.Close()
         Else
-            ' Only a failed Open reaches this message box. A failed ExecuteReader sets Errore with
-            ' no message and only disables the lists.
+            ' Only a failed Open reaches this message box. A failed ExecuteReader shows its own
+            ' message where it is caught and disables the lists.
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
@@ -468,6 +472,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ' The level-3 list was cleared above and nothing in it is selected. OK is disabled so
             ' ButtonOK_Click never reads SelectedItem of an empty combo.
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             If Indice <> -1 Then
                 ' Setting the index loads list 3 through the level-2 handler.
@@ -475,6 +482,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Else
                 ImageComboTipiSoluzione2.SelectedIndex = 0
             End If
+            ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
 
         End If
 
@@ -618,6 +626,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ImageComboTipiSoluzione3.Enabled = False
             TextBoxNoteTipoSoluzione3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             ' List 3 has no preselection and always starts on item 0. Selecting it fills the
             ' level-3 notes.
@@ -717,6 +728,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -961,12 +973,16 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             TextBoxNoteTipoSoluzione2.Text = ""
             TextBoxNoteTipoSoluzione3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             If Indice <> -1 Then
                 ImageComboTipiSoluzione2.SelectedIndex = Indice
             Else
                 ImageComboTipiSoluzione2.SelectedIndex = 0
             End If
+            ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
         End If
 
         Return Not Errore
@@ -1122,6 +1138,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ImageComboTipiSoluzione3.Enabled = False
             TextBoxNoteTipoSoluzione3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             ImageComboTipiSoluzione3.SelectedIndex = 0
             ImageComboTipiSoluzione3.Enabled = True
@@ -1213,6 +1232,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -1446,12 +1466,16 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             TextBoxNoteTipoSoluzione2.Text = ""
             TextBoxNoteTipoSoluzione3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             If Indice <> -1 Then
                 ImageComboTipiSoluzione2.SelectedIndex = Indice
             Else
                 ImageComboTipiSoluzione2.SelectedIndex = 0
             End If
+            ImageComboTipiSoluzione2.Enabled = Not SwTipoSoluzione2Bloccato_internal
         End If
 
         Return Not Errore
@@ -1606,6 +1630,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ImageComboTipiSoluzione3.Enabled = False
             TextBoxNoteTipoSoluzione3.Text = ""
             ButtonOK.Enabled = False
+            If MessaggioErrore <> "" Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
         Else
             ImageComboTipiSoluzione3.SelectedIndex = 0
             ImageComboTipiSoluzione3.Enabled = True
@@ -1660,6 +1687,7 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
         MsgBox(My.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
 
 
+        Me.DialogResult = DialogResult.OK
         Close()
     End Sub
 
