@@ -73,6 +73,7 @@ Public Class FormAggiungiTipoSospensioneAutorizzato
                 ' opens with that entry selected even when the query returned no rows.
                 Me.ImageComboBoxTipiSospensione.SelectedIndex = 0
                 MyBase.ShowDialog()
+                Return True
             End If
         Else
             If SIDTipoProblema3 = GUID_NULLO Then
@@ -80,15 +81,18 @@ Public Class FormAggiungiTipoSospensioneAutorizzato
                 If CaricaListaElementiDaApprovareTipoProblema2() Then
                     Me.ImageComboBoxTipiSospensione.SelectedIndex = 0
                     MyBase.ShowDialog()
+                    Return True
                 End If
             Else
                 'LISTA PROPRIETA IDENTIFICA IL TIPO PROBLEMA 3
                 If CaricaListaElementiDaApprovareTipoProblema3() Then
                     Me.ImageComboBoxTipiSospensione.SelectedIndex = 0
                     MyBase.ShowDialog()
+                    Return True
                 End If
             End If
         End If
+        Return False
     End Function
     
     Private Sub FormAggiungiTipoSospensioneAutorizzato_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
