@@ -151,7 +151,7 @@ Partial Class FormAlberoAmministratoriGlobali
         '
         'LabelAmministratoreAutorizzato
         '
-        Me.LabelAmministratoreAutorizzato.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.LabelAmministratoreAutorizzato.BackColor = System.Drawing.SystemColors.Window
         Me.LabelAmministratoreAutorizzato.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
         Me.LabelAmministratoreAutorizzato.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.LabelAmministratoreAutorizzato.Location = New System.Drawing.Point(32, 8)
