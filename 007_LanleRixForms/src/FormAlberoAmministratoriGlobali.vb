@@ -214,6 +214,7 @@ Public Class FormAlberoAmministratoriGlobali
         ' Runs on every mouse press, before the context menu opens, so the menu reflects the node
         ' under the pointer.
         MenuStripNuovo.Enabled = True
+        MenuStripApprova.Enabled = False
         MenuStripElimina.Enabled = False
         MenuStripProprietà.Enabled = False
 
@@ -303,7 +304,7 @@ Public Class FormAlberoAmministratoriGlobali
         ' not on the expand glyph or the empty part of the row.
         If e.Node.Bounds.X <= e.Location.X And e.Node.Bounds.X + e.Node.Bounds.Width >= e.Location.X And e.Node.Bounds.Y <= e.Location.Y And e.Node.Bounds.Y + e.Node.Bounds.Height >= e.Location.Y Then
             OggettoHardwareAmministratoreLocale = CType(e.Node.Tag, OggettoHardwareAmministratoreLocale)
-            FrmProprietà.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, OggettoHardwareAmministratoreLocale.SIDOrganizzazione, OggettoHardwareAmministratoreLocale.NomeDominio, OggettoHardwareAmministratoreLocale.NomeUtente)
+            If OggettoHardwareAmministratoreLocale IsNot Nothing Then FrmProprietà.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut, OggettoHardwareAmministratoreLocale.SIDOrganizzazione, OggettoHardwareAmministratoreLocale.NomeDominio, OggettoHardwareAmministratoreLocale.NomeUtente)
         End If
     End Sub
 
