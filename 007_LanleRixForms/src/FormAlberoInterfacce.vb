@@ -68,6 +68,7 @@ Public Class FormAlberoInterfacce
         '...............................................................................................................
         'imposta la descrizione della macchina
         StringaIdentificativo_internal = LogiXSP_internal.LeggiDescrizioneHardwareEstesa(NomeServer, NomeDataBase, SIDOrganizzazione, SIDHardware)
+        TreeViewAlberoInterfacce.Nodes.Clear()
         '...............................................................................................................
         CaricaInterfacce()
         '...............................................................................................................
@@ -264,6 +265,9 @@ Public Class FormAlberoInterfacce
 
         End If
 
+        If Reader IsNot Nothing Then Reader.Close()
+        Connessione.Close()
+
         ' Returns False when opening the connection or running the query failed; the error has
         ' already been shown. ShowDialogConDati ignores this value and shows the window anyway.
         Return Not SwErrore
@@ -383,6 +387,9 @@ Public Class FormAlberoInterfacce
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         End If
+
+        If Reader IsNot Nothing Then Reader.Close()
+        Connessione.Close()
 
         Return Not SwErrore
     End Function
@@ -537,7 +544,7 @@ Public Class FormAlberoInterfacce
                 '.......................................................................................................
                 Dim FormInterfacciaProprietà As New FormInterfacciaProprietà
                 ' The edit starts from the values stored in the node's Tag, and these locals then
-                ' build the new label. The Tag itself is not updated here.
+                ' build the new label. The Tag is rebuilt from them when the edit is confirmed.
                 DescrizioneInterfaccia = MyNodo.DescrizioneInterfaccia
                 MACAddress = MyNodo.MACAddress
                 If FormInterfacciaProprietà.ShowDialogConDati(False, _
@@ -556,6 +563,12 @@ Public Class FormAlberoInterfacce
                         ' built at load time.
                         NodoPadre.Text = DescrizioneInterfaccia & " (MAC: " & MACAddress & ") (" & My.Resources.MANUALE & ")"
                     End If
+                    NodoPadre.Tag = New NodoAlberoInterfacce(TipoNodoAlberoInterfacce.INTERFACCIA, _
+                                                             MyNodo.SwAggiornamentoAutomatico, _
+                                                             MyNodo.SIDInterfaccia, _
+                                                             DescrizioneInterfaccia, _
+                                                             MACAddress, _
+                                                             MyNodo.IndirizzoIP)
                     '...................................................................................................
                 End If
                 '.......................................................................................................
@@ -578,6 +591,12 @@ Public Class FormAlberoInterfacce
                     ' The manual label is rebuilt whether the dialog was confirmed or cancelled.
                     NodoPadre.Text = IndirizzoIP & " (" & My.Resources.MANUALE & ")"
                 End If
+                NodoPadre.Tag = New NodoAlberoInterfacce(TipoNodoAlberoInterfacce.INDIRIZZO_IP, _
+                                                         MyNodo.SwAggiornamentoAutomatico, _
+                                                         MyNodo.SIDInterfaccia, _
+                                                         "", _
+                                                         "", _
+                                                         IndirizzoIP)
                 '.......................................................................................................
         End Select
     End Sub
