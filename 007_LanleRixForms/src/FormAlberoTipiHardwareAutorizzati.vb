@@ -3031,6 +3031,8 @@ Public Class FormAlberoTipiHardwareAutorizzati
 
         End Select
 
+        nFormTipiPostazioneAutorizzati.Dispose()
+
     End Sub
 
     ''' <summary>
