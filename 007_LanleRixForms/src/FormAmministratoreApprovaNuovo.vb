@@ -53,6 +53,7 @@ Public Class FormAmministratoreApprovaNuovo
     ''' </summary>
     Public Function ShowDialogConDati(ByVal GlobalAdmin As Boolean, ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal ConnectionTimeOut As Int16, ByVal SIDOrganizzazione As Guid, ByVal SIDHardware As Guid, ByVal NomeDominio As String, ByVal NomeOggetto As String) As Boolean
         Call InizializzaControllo(NomeServer, NomeDataBase, ConnectionTimeOut)
+        Me.ValoreRitorno = False
         Me.GlobalAdmin = GlobalAdmin
 
         '*** sid organizzazione, hardware
@@ -85,8 +86,11 @@ Public Class FormAmministratoreApprovaNuovo
         Else
             ' A blank object name means a new object is typed in. It starts as local, with the
             ' domain box locked until the domain radio is chosen.
+            Me.RadioButtonOggettoLocale.Enabled = True
+            Me.RadioButtonOggettoDiDominio.Enabled = True
             Me.RadioButtonOggettoLocale.Checked = True
             Me.TextBoxNomeDominio.ReadOnly = True
+            Me.TextBoxNomeOggetto.ReadOnly = False
             Me.TextBoxNomeDominio.Text = ""
             Me.TextBoxNomeOggetto.Text = ""
             Me.TextBoxNoteApprovazione.Text = ""
