@@ -59,6 +59,9 @@ Public Class FormAmministratoreDisapprova
             TextBoxNoteDisapprovazione.Text = ""
         Else
             RadioButtonOggettoLocale.Checked = True
+            RadioButtonOggettoLocale.Enabled = True
+            RadioButtonOggettoDiDominio.Enabled = True
+            TextBoxNomeOggetto.ReadOnly = False
             TextBoxNomeDominio.ReadOnly = True
             TextBoxNomeDominio.Text = ""
             TextBoxNomeOggetto.Text = ""
@@ -68,6 +71,7 @@ Public Class FormAmministratoreDisapprova
         ' Setting Checked and Text above fires the change handlers, which raise this flag.
         ' Resetting it here means closing an untouched dialog does not ask for confirmation.
         SwValoriModificati_internal = False
+        ValoreRitorno_internal = False
         Me.ShowDialog()
         Return Me.ValoreRitorno_internal
     End Function
