@@ -29,6 +29,7 @@ Public Class FormApprovazioneChiamata350
         ByVal SIDTipoChiamata As Guid, ByVal AnnoRiferimento As Int16, ByVal NumeroChiamata As Int32) As Boolean
 
         Me.InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
+        ValoreRitorno_internal = False
 
         SIDOrganizzazione_internal = SIDOrganizzazione
         SIDTipoChiamata_internal = SIDTipoChiamata
