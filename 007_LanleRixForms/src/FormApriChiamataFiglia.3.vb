@@ -40,6 +40,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		' Errore is never reset in this method, so if the first query fails the second pass also
 		' takes its Else branch and the combo ends with only the access-denied entry. If the
@@ -196,6 +197,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
 			Stringa = "Select SIDFlag1, DescrizioneFlag1"
@@ -338,6 +340,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
 			Stringa = "Select SIDFlag2, DescrizioneFlag2"
@@ -469,6 +472,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
 			Stringa = "Select SIDFlag3, DescrizioneFlag3"
@@ -600,6 +604,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
 			Stringa = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
@@ -732,6 +737,7 @@ Partial Public Class FormApriChiamataFiglia
 		Catch exconnessione As Exception
 			Errore = True
 			MessaggioErrore = exconnessione.Message
+			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
 			Stringa = "Select SIDContratto, DescrizioneContratto, TipoContratto, DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
