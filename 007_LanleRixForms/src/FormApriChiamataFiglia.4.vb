@@ -39,6 +39,7 @@ Partial Public Class FormApriChiamataFiglia
       Dim DescErrore As String = Ex.Message
     End Try
     If Errore = False Then
+      Try
 
       ' Dapprima carico priorità consentite
       StringaSql = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
@@ -75,8 +76,8 @@ Partial Public Class FormApriChiamataFiglia
               ' This selects the system row. The second query below may move the selection to the
               ' requested priority.
               ImageComboTipiPriorità.SelectedIndex = Contatore
-              LabelMinutiFix1.Text = MinutiResponse
-              LabelMinutiResponse1.Text = MinutiFix
+              LabelMinutiFix1.Text = MinutiFix
+              LabelMinutiResponse1.Text = MinutiResponse
               Contatore += 1
             Loop
           End If
@@ -132,8 +133,8 @@ Partial Public Class FormApriChiamataFiglia
               ' the selection made by the first query stays.
               If GuidTemp1 = SIDPrioritàSelezionata Then
                 ImageComboTipiPriorità.SelectedIndex = Contatore
-                LabelMinutiResponse1.Text = MinutiFix
-                LabelMinutiFix1.Text = MinutiResponse
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
               End If
               Contatore += 1
             Loop
@@ -150,7 +151,10 @@ Partial Public Class FormApriChiamataFiglia
         ImageComboTipiPriorità.SelectedIndex = 0
       End If
 
-      Conn.Close()
+      Finally
+        If Rec IsNot Nothing Then Rec.Close()
+        Conn.Close()
+      End Try
     End If
 
   End Sub
@@ -181,6 +185,7 @@ Partial Public Class FormApriChiamataFiglia
       Dim DescErrore As String = Ex.Message
     End Try
     If Errore = False Then
+      Try
 
       ' Dapprima carico tipi di copertura consentite
       StringaSql = "Select SIDCopertura, DescrizioneCopertura"
@@ -281,7 +286,10 @@ Partial Public Class FormApriChiamataFiglia
         ImageComboTipiCopertura.SelectedIndex = 0
       End If
 
-      Conn.Close()
+      Finally
+        If Rec IsNot Nothing Then Rec.Close()
+        Conn.Close()
+      End Try
     End If
 
   End Sub
