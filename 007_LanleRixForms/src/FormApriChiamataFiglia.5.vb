@@ -254,6 +254,7 @@ Partial Public Class FormApriChiamataFiglia
             ' When this connection cannot be opened, the whole operator query is skipped. The grid
             ' is left with no rows.
             ImpossibileLeggereGruppiSupporto = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
 
             With ex
                 .Message.ToString()
@@ -275,6 +276,7 @@ Partial Public Class FormApriChiamataFiglia
             ' When this connection cannot be opened, operators are still listed, but the count
             ' queries are skipped.
             ImpossibileContareChiamateAperteAssegnate = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
 
             With ex
                 .Message.ToString()
@@ -367,6 +369,7 @@ Partial Public Class FormApriChiamataFiglia
                                 ' reader still holds the first one.
                                 ComandoContaChiamateAperteAssegnate = New SqlCommand(SelectSqlContaChiamateAperteAssegnate, ConnessioneContaChiamateAperteAssegnate)
                                 ComandoContaChiamateAperteAssegnate.Parameters.AddWithValue("@LoginOperatore", NTLoginOperatore)
+                                ImpossibileLeggereConteggioChiamate = False
 
                                 Try
 
@@ -418,6 +421,7 @@ Partial Public Class FormApriChiamataFiglia
                                 ' free only because the reader was closed above.
                                 ComandoContaChiamateAperteAssegnate = New SqlCommand(SelectSqlContaChiamateAperteAssegnate, ConnessioneContaChiamateAperteAssegnate)
                                 ComandoContaChiamateAperteAssegnate.Parameters.AddWithValue("@LoginOperatore", NTLoginOperatore)
+                                ImpossibileLeggereConteggioChiamate = False
 
                                 Try
 
@@ -484,6 +488,7 @@ Partial Public Class FormApriChiamataFiglia
                                     IndiceNuovaRiga _
                                 ).Value = NTLoginOperatore
 
+                                If ImpossibileContareChiamateAperteAssegnate = False Then
                                 GridOperatori.Item( _
                                     GridOperatori.Columns.Item("ChiamateAperte").Index, _
                                     IndiceNuovaRiga _
@@ -493,6 +498,7 @@ Partial Public Class FormApriChiamataFiglia
                                     GridOperatori.Columns.Item("ChiamateSospese").Index, _
                                     IndiceNuovaRiga _
                                 ).Value = NumeroChiamateSospeseAssegnate
+                                End If
 
                                 ' The row's Tag keeps the operator's SID, the only identifier of
                                 ' the operator not shown in the grid.
