@@ -66,6 +66,8 @@ Partial Public Class FormApriChiamataFiglia
             Continua = True
             Dim Messaggio As String
             Messaggio = Errore.Message
+            Me.LabelTipoContratto.Text = Messaggio
+            Me.LabelTipoContratto.ForeColor = System.Drawing.Color.Red
         End Try
         If Continua = False Then
             '
@@ -121,7 +123,9 @@ Partial Public Class FormApriChiamataFiglia
                 IMGCItem.Text = My.Resources.ACCESSO_NEGATO
                 IMGCItem.Tag = Me.SIDContratto
                 Me.ImageComboContratti.AddItem(IMGCItem)
-                Me.ImageComboContratti.SelectedIndex = 0
+                Me.SwFinestraInCaricamento = True
+                Me.ImageComboContratti.SelectedIndex = Me.ImageComboContratti.Items.Count - 1
+                Me.SwFinestraInCaricamento = False
                 Me.ImageComboContratti.Enabled = False
                 'Scrivo in ImageComboTipiPriorità
                 Me.ImageComboTipiPriorità.Clear()
@@ -177,8 +181,7 @@ Partial Public Class FormApriChiamataFiglia
                             Me.SIDPriorità = .GetGuid(0)
                             Me.DescrizionePriorità = Trim(.GetString(1))
                             ' The columns are read as 16-bit integers. If the GUID_SISTEMA row is
-                            ' missing, the minutes keep the values of the previously selected
-                            ' contract.
+                            ' missing, the minutes are set to zero.
                             Me.MinutiResponse = .GetInt16(2)
                             Me.MinutiFix = .GetInt16(3)
 
@@ -189,6 +192,10 @@ Partial Public Class FormApriChiamataFiglia
                             IMGCItem.Tag = Me.SIDPriorità
                             Me.ImageComboTipiPriorità.AddItem(IMGCItem)
 
+                        Else
+                            Me.SIDPriorità = System.Guid.Empty
+                            Me.MinutiResponse = 0
+                            Me.MinutiFix = 0
                         End If
                         .Close()
                     End With
@@ -604,7 +611,9 @@ Partial Public Class FormApriChiamataFiglia
             End Try
             If Continua = False Then
                 'Aggiorno ciotola grafica
+                Dim ImmaginePrecedente As Image = Me.PictureBoxGrafico.Image
                 Me.PictureBoxGrafico.Image = CType(Me.PictureBoxGraficoNascosto.Image.Clone, Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 'Lettura dati periodi vietati
                 With DRDati
