@@ -32,8 +32,8 @@ Partial Public Class FormApriChiamataFiglia
             Me.SIDPriorità = Me.ImageComboTipiPriorità.SelectedItem.Tag
             MiaConnessione = New System.Data.SqlClient.SqlConnection(Me.LogiXSP_internal.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
 
-            ' If the connection cannot open, the error is not shown. MinutiResponse, MinutiFix and
-            ' both labels keep their previous values.
+            ' If the connection cannot open, the error is shown and MinutiResponse, MinutiFix and
+            ' both labels are reset to zero.
             Try
 
                 MiaConnessione.Open()
@@ -42,6 +42,11 @@ Partial Public Class FormApriChiamataFiglia
 
                 SwAvvenutoErrore = True
                 Messaggio = ex.Message
+                MessageBox.Show(Messaggio, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.MinutiResponse = 0
+                Me.MinutiFix = 0
+                Me.LabelMinutiResponse1.Text = Me.MinutiResponse
+                Me.LabelMinutiFix1.Text = Me.MinutiFix
 
             End Try
 
