@@ -255,7 +255,7 @@ Public Class FormConnettoreOpenPianificazioneTask
         End If
         ' CaricaDati only supplies the data. Renderizza must follow for the control to show it,
         ' and the same pair is used for every composite control here.
-        ControlloSelezioneGruppoSupporto.CaricaDati(TipoConfigurazioneControllo.ENABLED, True, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazioneDaSelezionare, SIDTipoGruppoSupporto1DaSelezionare, SIDTipoGruppoSupporto2DaSelezionare, SIDGruppoSupportoDaSelezionare)
+        ControlloSelezioneGruppoSupporto.CaricaDati(TipoConfigurazioneControllo.ENABLED, True, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazioneSelezionato, SIDTipoGruppoSupporto1DaSelezionare, SIDTipoGruppoSupporto2DaSelezionare, SIDGruppoSupportoDaSelezionare)
         ControlloSelezioneGruppoSupporto.Renderizza()
 
         'Carico le informazioni per il supporto esterno
@@ -266,7 +266,7 @@ Public Class FormConnettoreOpenPianificazioneTask
         Else
             CheckBoxAssegnaAFornitoreEContrattoPredefiniti.Checked = False
         End If
-        ControlloSelezioneFornitoreEContratto.CaricaDati(TipoConfigurazioneControllo.ENABLED, True, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazioneDaSelezionare, SIDFornitoreSupportoDaSelezionare, SIDContrattoDaSelezionare, SIDPrioritàDaSelezionare, SIDCoperturaDaSelezionare)
+        ControlloSelezioneFornitoreEContratto.CaricaDati(TipoConfigurazioneControllo.ENABLED, True, False, NomeServer, NomeDatabase, ConnectionTimeOut, SIDOrganizzazioneSelezionato, SIDFornitoreSupportoDaSelezionare, SIDContrattoDaSelezionare, SIDPrioritàDaSelezionare, SIDCoperturaDaSelezionare)
         ControlloSelezioneFornitoreEContratto.Renderizza()
 
         'Aggiorno la visualizzazione dei controlli
