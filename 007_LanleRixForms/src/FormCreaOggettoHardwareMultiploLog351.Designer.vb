@@ -22,7 +22,7 @@ Partial Class FormCreaOggettoHardwareMultiploLog351
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormCreaOggettoHardwareMultiploLog350))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormCreaOggettoHardwareMultiploLog351))
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.ButtonChiudi = New System.Windows.Forms.Button()
         Me.GrigliaDatiVB = New System.Windows.Forms.DataGridView()
