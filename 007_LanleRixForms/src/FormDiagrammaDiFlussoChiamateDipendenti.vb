@@ -127,6 +127,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
         Dim NumeroChiamata As Integer
         Dim StatoChiamata As StatusChiamata
         Dim IndiceCampo As Integer
+        Dim ChiamateDaEspandere As New List(Of OggettoChiamata350)
 
         SQLConnection = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -155,6 +156,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
+                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -194,16 +196,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                                 Me.ListaRelazioniGiàProcessate.Add(OggettoRelazione)
                                 Me.ControlloDiagrammaDiFlussoAutomatico.AggiungiRelazioneFraChiamate(OggettoRelazione)
 
-                                ' The recursion runs while this reader and its connection are
-                                ' still open. Every level of depth therefore holds one more open
-                                ' connection.
-                                If HaChiamatePrincipali(ChiamataDipendente) Then
-                                    CaricaChiamatePrincipali(ChiamataDipendente)
-                                End If
-
-                                If HaChiamateDipendenti(ChiamataDipendente) Then
-                                    CaricaChiamateDipendenti(ChiamataDipendente)
-                                End If
+                                ' The expansion is deferred until this reader and its connection
+                                ' are closed, so deeper levels do not hold extra open connections.
+                                ChiamateDaEspandere.Add(ChiamataDipendente)
 
                             End If
 
@@ -221,6 +216,16 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
 
         End If
+
+        For Each ChiamataEspansa As OggettoChiamata350 In ChiamateDaEspandere
+            If HaChiamatePrincipali(ChiamataEspansa) Then
+                CaricaChiamatePrincipali(ChiamataEspansa)
+            End If
+
+            If HaChiamateDipendenti(ChiamataEspansa) Then
+                CaricaChiamateDipendenti(ChiamataEspansa)
+            End If
+        Next
 
     End Sub
 
@@ -243,6 +248,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
         Dim NumeroChiamata As Integer
         Dim StatoChiamata As StatusChiamata = 0
         Dim IndiceCampo As Integer
+        Dim ChiamateDaEspandere As New List(Of OggettoChiamata350)
 
         SQLConnection = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
         Try
@@ -271,6 +277,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
+                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -305,13 +312,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                                 Me.ListaRelazioniGiàProcessate.Add(OggettoRelazione)
                                 Me.ControlloDiagrammaDiFlussoAutomatico.AggiungiRelazioneFraChiamate(OggettoRelazione)
 
-                                If HaChiamatePrincipali(ChiamataPrincipale) Then
-                                    CaricaChiamatePrincipali(ChiamataPrincipale)
-                                End If
-
-                                If HaChiamateDipendenti(ChiamataPrincipale) Then
-                                    CaricaChiamateDipendenti(ChiamataPrincipale)
-                                End If
+                                ChiamateDaEspandere.Add(ChiamataPrincipale)
 
                             End If
 
@@ -329,6 +330,16 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
 
         End If
+
+        For Each ChiamataEspansa As OggettoChiamata350 In ChiamateDaEspandere
+            If HaChiamatePrincipali(ChiamataEspansa) Then
+                CaricaChiamatePrincipali(ChiamataEspansa)
+            End If
+
+            If HaChiamateDipendenti(ChiamataEspansa) Then
+                CaricaChiamateDipendenti(ChiamataEspansa)
+            End If
+        Next
 
     End Sub
 
@@ -374,6 +385,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
+                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -446,6 +458,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
+                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -476,8 +489,8 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
     End Function
 
     ''' <summary>
-    ''' Two relations count as the same when both ends match on AnnoRiferimento and NumeroChiamata.
-    ''' SIDTipoChiamata and the status are not compared, and a relation is not matched against its
+    ''' Two relations count as the same when both ends match on SIDTipoChiamata, AnnoRiferimento
+    ''' and NumeroChiamata. The status is not compared, and a relation is not matched against its
     ''' reverse.
     ''' </summary>
     Private Function RelazioneGiàProcessata(OggettoRelazioneCorrente As OggettoRelazioneFraChiamate) As Boolean
@@ -486,7 +499,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
         For Each OggettoRelazione As OggettoRelazioneFraChiamate In Me.ListaRelazioniGiàProcessate
 
-            If OggettoRelazione.ChiamataPrincipale.AnnoRiferimento = OggettoRelazioneCorrente.ChiamataPrincipale.AnnoRiferimento And _
+            If OggettoRelazione.ChiamataPrincipale.SIDTipoChiamata = OggettoRelazioneCorrente.ChiamataPrincipale.SIDTipoChiamata And _
+                OggettoRelazione.ChiamataDipendente.SIDTipoChiamata = OggettoRelazioneCorrente.ChiamataDipendente.SIDTipoChiamata And _
+                OggettoRelazione.ChiamataPrincipale.AnnoRiferimento = OggettoRelazioneCorrente.ChiamataPrincipale.AnnoRiferimento And _
                 OggettoRelazione.ChiamataPrincipale.NumeroChiamata = OggettoRelazioneCorrente.ChiamataPrincipale.NumeroChiamata And _
                 OggettoRelazione.ChiamataDipendente.AnnoRiferimento = OggettoRelazioneCorrente.ChiamataDipendente.AnnoRiferimento And _
                 OggettoRelazione.ChiamataDipendente.NumeroChiamata = OggettoRelazioneCorrente.ChiamataDipendente.NumeroChiamata Then
