@@ -9,7 +9,7 @@ Public Class FormDisinstallaInstallaConnettore
     Private IstanzaClientWeb As WebClient
     Private ConnettoreCorrente As OpenConnector
     Private SwProcessoInstallazioneModuloInEsecuzione As Boolean = False
-    Private ValoreRitorno As Boolean = True
+    Private ValoreRitorno As Boolean = False
     Private Metadati As Metadata
     Private LanleRixKey As ChiaviRegistro
     Private SwPacchettoEliminatoCorrettamente As Boolean = True
@@ -226,6 +226,7 @@ Public Class FormDisinstallaInstallaConnettore
         FileAzione = "/x " & CodiceProdotto & " /quiet /norestart"
         FileAzione = FileAzione & " /L*vx " & VIRGOLETTE & PercorsoInstallazioneLanleRixConsole & "\logs\" & ConnettoreCorrente.InstallDirectory & "_uninstall.log" & VIRGOLETTE
         If Not LanciaMSIEXEC(FileAzione) Then
+            Errore = False
             MsgBox(My.Resources.La_disinstallazione_del_connettore_è_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         Return Errore
@@ -245,6 +246,7 @@ Public Class FormDisinstallaInstallaConnettore
         FileAzione = FileAzione & " TARGETDIR=" & VIRGOLETTE & PercorsoInstallazionePacchetti & "\" & ConnettoreCorrente.InstallDirectory & VIRGOLETTE
         FileAzione = FileAzione & " /L*vx " & VIRGOLETTE & PercorsoInstallazioneLanleRixConsole & "logs\" & ConnettoreCorrente.InstallDirectory & "_install.log" & VIRGOLETTE
         If Not LanciaMSIEXEC(FileAzione) Then
+            Errore = False
             MsgBox(My.Resources.L_installazione_del_connettore_è_fallita, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         Return Errore
@@ -255,7 +257,8 @@ Public Class FormDisinstallaInstallaConnettore
         Dim ProcessoInstallazione As New Process
         '######################################################################################
         ProcessoInstallazione.EnableRaisingEvents = True
-        AddHandler ProcessoInstallazione.Exited, AddressOf ProcessoInstallazioneTerminato
+        Dim GestoreTerminazione As EventHandler = AddressOf ProcessoInstallazioneTerminato
+        AddHandler ProcessoInstallazione.Exited, GestoreTerminazione
         ProcessoInstallazione.StartInfo.FileName = "msiexec.exe"
         ProcessoInstallazione.StartInfo.CreateNoWindow = False
         ProcessoInstallazione.StartInfo.Arguments = StringaArgomenti
@@ -264,12 +267,15 @@ Public Class FormDisinstallaInstallaConnettore
             ProcessoInstallazione.Start()
         Catch ex As Exception
             SwOperazioneEseguitaCorrettamente = False
+            SwProcessoInstallazioneModuloInEsecuzione = False
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         While SwProcessoInstallazioneModuloInEsecuzione
             System.Windows.Forms.Application.DoEvents()
         End While
+        RemoveHandler ProcessoInstallazione.Exited, GestoreTerminazione
+        ProcessoInstallazione.Dispose()
         Return SwOperazioneEseguitaCorrettamente
     End Function
     Public Sub ProcessoInstallazioneTerminato()
@@ -316,7 +322,7 @@ Public Class FormDisinstallaInstallaConnettore
                     DatiScaricatiCorrettamente = False
                 End If
             End If
-            While DatiScaricatiCorrettamente
+            While DatiScaricatiCorrettamente And SwPacchettoInFaseDiScaricamento
                 Try
                     Dim DatiScarciati() As Byte
                     DatiScarciati = File.ReadAllBytes(PercorsoFileLocale)
@@ -332,7 +338,7 @@ Public Class FormDisinstallaInstallaConnettore
             End While
         End If
 
-        SwPacchettoScaricatoCorrettamente = True
+        SwPacchettoScaricatoCorrettamente = SwPacchettoScaricatoCorrettamente And SwPacchettoEliminatoCorrettamente
         Return SwPacchettoScaricatoCorrettamente
     End Function
     Public Function RestituisciDirectoryPerIlDownload(ByRef PercorsoDirectory As String) As Boolean
@@ -393,7 +399,7 @@ Public Class FormDisinstallaInstallaConnettore
             RispostaWeb.Close()
             NomeFilePacchettoCorrentementeInDownload = LocalAddress
             SwPacchettoInFaseDiScaricamento = True
-            AddHandler IstanzaClientWeb.DownloadFileCompleted, AddressOf DownloadTerminato
+            AddHandler IstanzaClientWeb.DownloadFileCompleted, AddressOf DownloadTerminatoConEsito
             AddHandler IstanzaClientWeb.DownloadProgressChanged, AddressOf DownloadInCorso
             IstanzaClientWeb.DownloadFileAsync(Riferimento, LocalAddress)
         End If
@@ -402,6 +408,11 @@ Public Class FormDisinstallaInstallaConnettore
     Private Sub DownloadInCorso(sender As Object, e As DownloadProgressChangedEventArgs)
         ProgressBarScaricamento.Value = e.ProgressPercentage
         System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    Private Sub DownloadTerminatoConEsito(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
+        If e.Error IsNot Nothing Then SwPacchettoScaricatoCompletamente = False
+        Call DownloadTerminato()
     End Sub
 
     Private Sub DownloadTerminato()
