@@ -41,13 +41,19 @@ Public Class FormIndirizzoIPProprietà
         If Me.SwIndirizzoIPAutomatico Then
             Me.TextBoxIndirizzoIP.ReadOnly = True
             Me.ButtonOK.Enabled = False
+        Else
+            Me.TextBoxIndirizzoIP.ReadOnly = False
+            Me.ButtonOK.Enabled = True
         End If
+
+        Me.SwIndirizzoIPModificato = False
+        Me.ValoreRitorno = False
 
         'Visualizza il form
         ShowDialog()
 
         If Me.SwIndirizzoIPModificato Then
-            IndirizzoIP = Me.TextBoxIndirizzoIP.Text
+            IndirizzoIP = Trim(Me.TextBoxIndirizzoIP.Text)
         End If
 
         ShowDialogConDati = Me.ValoreRitorno
