@@ -168,7 +168,7 @@ Public Class FormInserimentoPeriodoLavorazioneManuale
                 DifferenzaOre = Delta.Hours
                 DifferenzaGiorni = Delta.Days
                 '
-                If DifferenzaMinuti > 0 Then
+                If DifferenzaMinuti > 0 OrElse (DifferenzaOre = 0 AndAlso DifferenzaGiorni = 0) Then
                     Intervallo = DateInterval.Minute
                 ElseIf DifferenzaOre > 0 Then
                     Intervallo = DateInterval.Hour
@@ -253,13 +253,13 @@ Public Class FormInserimentoPeriodoLavorazioneManuale
             If DataOraFine < DataOraInizio Then
                 MsgBox(My.Resources.La_data_finale_non_può_precedere_la_data_iniziale,
                        MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal)
-                ' In both cases the end is set equal to the start, so after a rejected nudge the
-                ' two pickers hold the same value.
-                .CalendarioPersonalizzatoDataOraFine.Valore = .CalendarioPersonalizzatoDataOraInizio.Valore
+                ' In both cases the end is set one minute after the start, so after a rejected
+                ' nudge the end follows the start.
+                .CalendarioPersonalizzatoDataOraFine.Valore = DateAdd(DateInterval.Minute, 1, .CalendarioPersonalizzatoDataOraInizio.Valore)
             ElseIf DataOraFine = DataOraInizio Then
                 MsgBox(My.Resources.La_data_finale_non_può_essere_uguale_alla_data_iniziale,
                        MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal)
-                .CalendarioPersonalizzatoDataOraFine.Valore = .CalendarioPersonalizzatoDataOraInizio.Valore
+                .CalendarioPersonalizzatoDataOraFine.Valore = DateAdd(DateInterval.Minute, 1, .CalendarioPersonalizzatoDataOraInizio.Valore)
             End If
         End With
     End Sub
