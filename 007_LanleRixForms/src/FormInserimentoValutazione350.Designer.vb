@@ -103,7 +103,7 @@ Partial Class FormInserimentoValutazione350
     'ButtonHelp
     '
     Me.ButtonHelp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-    Me.ButtonHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+    Me.ButtonHelp.DialogResult = System.Windows.Forms.DialogResult.None
     Me.ButtonHelp.Location = New System.Drawing.Point(8, 272)
     Me.ButtonHelp.Name = "ButtonHelp"
     Me.ButtonHelp.Size = New System.Drawing.Size(32, 24)

@@ -162,8 +162,7 @@ Public Class FormInserimentoValutazione350
   End Sub
 
   ''' <summary>
-  ''' The designer gives this button DialogResult.Cancel, so on the modal dialog a click also closes
-  ''' the form once the help is opened.
+  ''' Opens the help page on rating a call; the dialog stays open with what was entered.
   ''' </summary>
   Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 
