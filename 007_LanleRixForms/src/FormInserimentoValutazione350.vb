@@ -50,6 +50,7 @@ Public Class FormInserimentoValutazione350
     ControlloValutazioneChiamata.CaricaDati(0, True, False)
 
     'apro la maschera
+    ValoreRitorno_internal = True
     Me.ShowDialog()
 
     ' ValoreRitorno_internal holds the procedure's error flag from the save attempt, so the result
