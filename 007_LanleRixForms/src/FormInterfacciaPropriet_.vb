@@ -45,7 +45,14 @@ Public Class FormInterfacciaProprietà
             Me.TextBoxDescrizioneInterfaccia.ReadOnly = True
             Me.TextBoxMACAddress.ReadOnly = True
             Me.ButtonOK.Enabled = False
+        Else
+            Me.TextBoxDescrizioneInterfaccia.ReadOnly = False
+            Me.TextBoxMACAddress.ReadOnly = False
+            Me.ButtonOK.Enabled = True
         End If
+
+        Me.SwInterfacciaModificata = False
+        Me.ValoreRitorno = False
 
         'Visualizza il form
         ShowDialog()
