@@ -532,6 +532,10 @@ Public Class FormListaAggiungiServizioEnterpriseEreditato
             ' passed.
             SIDElementoPadre = GUID_NULLO
         Else
+            If ImageComboBoxElementi.SelectedItem Is Nothing Then
+                MsgBox(My.Resources.Selezionare_un_elemento, MsgBoxStyle.Exclamation, My.Resources.Attenzione)
+                Exit Sub
+            End If
             SIDElementoPadre = CType(ImageComboBoxElementi.SelectedItem.Tag, Guid)
         End If
 
