@@ -56,7 +56,7 @@ Public Class FormListaPostazioniAutorizzate
                                  ByVal SIDTipoProblema1 As System.Guid,
                                  ByVal SIDTipoProblema2 As System.Guid,
                                  ByVal SIDTipoProblema3 As System.Guid)
-        LogiXSP_internal = New SP(ConnectionTimeOut_internal)
+        LogiXSP_internal = New SP(ConnectionTimeOut)
         NomeServer_internal = NomeServer
         NomeDatabase_internal = NomeDatabase
         ConnectionTimeOut_internal = ConnectionTimeOut
