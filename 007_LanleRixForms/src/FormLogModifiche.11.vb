@@ -57,14 +57,14 @@ Partial Public Class FormLogModifiche
 
         Dim p_as_Boolean_ErroreConnessione As Boolean
 
-        ' A failed Open is swallowed. The method then returns only the date and operator header,
-        ' with no field list, and does not signal the failure to the caller.
+        ' A failed Open is not rethrown. The method then returns the date and operator header,
+        ' with no field list, followed by the error message.
         Try
             p_as_SqlClient_SqlConnection.Open()
         Catch p_as_Exception As Exception
             p_as_Boolean_ErroreConnessione = True
 
-            Dim dummy As String = p_as_Exception.Message()
+            p_as_String_Ritorno &= "<font color=""red"">" & System.Net.WebUtility.HtmlEncode(p_as_Exception.Message()) & "</font><br />"
         End Try
 
         If p_as_Boolean_ErroreConnessione = False Then
@@ -89,13 +89,13 @@ Partial Public Class FormLogModifiche
             Dim p_as_Boolean_ErroreLettura As Boolean
 
             ' A query failure is handled like a connection failure: the header is returned without
-            ' a list.
+            ' a list, followed by the error message.
             Try
                 p_as_SqlClient_SqlDataReader = p_as_SqlClient_SqlCommand.ExecuteReader
             Catch p_as_Exception As Exception
                 p_as_Boolean_ErroreLettura = True
 
-                Dim dummy As String = p_as_Exception.Message()
+                p_as_String_Ritorno &= "<font color=""red"">" & System.Net.WebUtility.HtmlEncode(p_as_Exception.Message()) & "</font><br />"
             End Try
 
             If p_as_Boolean_ErroreLettura = False Then
@@ -203,6 +203,8 @@ Partial Public Class FormLogModifiche
                 End With
             End If
         End If
+
+        p_as_SqlClient_SqlConnection.Dispose()
 
         Return p_as_String_Ritorno
     End Function
