@@ -39,8 +39,8 @@ Partial Public Class FormLogModifiche
         ' Inizio_Vecchio_2 ends the strike-through and adds the localized connecting word
         ' before the highlighted new value.
         Dim Inizio_Vecchio_1 As String = "<del><font color=""gray"">"
-        Dim Inizio_Vecchio_2 As String = "</del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower() & "&nbsp;<font color=""maroon""><strong>"
-        Dim Fine_Vecchio As String = "</strong></font>"
+        Dim Inizio_Vecchio_2 As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower() & "&nbsp;<font color=""maroon""><strong>"
+        Dim Fine_Vecchio As String = "</strong></font></font>"
 
         ' The raw codes are kept before encoding because the description lookups need the
         ' value exactly as stored. Passing the encoded text would change any code that
