@@ -21,6 +21,9 @@ Partial Public Class FormLogModifiche
         Dim DelStart As String = "<del><font color=""gray"">"
         Dim DelEnd As String = "</del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "&nbsp;<font color=""maroon""><strong>"
         Dim InsEnd As String = "</strong></font>"
+        ' Il testo libero va nell'HTML codificato; il segnaposto dei valori nulli resta markup.
+        If ValoreStringaVecchio <> StringaNulla_internal Then ValoreStringaVecchio = System.Net.WebUtility.HtmlEncode(ValoreStringaVecchio)
+        If ValoreStringaNuovo <> StringaNulla_internal Then ValoreStringaNuovo = System.Net.WebUtility.HtmlEncode(ValoreStringaNuovo)
 
         Select Case CodiceCampoModificato
 
@@ -107,8 +110,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInHardware350.FORNITORE_SUPPORTO
                 CampoModificato = My.Resources.Fornitore_supporto & " " & My.Resources.da & " " & DelStart
-                CampoModificato = CampoModificato & RecuperaDescrizioneContratto(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelEnd
-                CampoModificato = CampoModificato & RecuperaDescrizioneContratto(SIDOrganizzazione_internal, ValoreStringaNuovo) & InsEnd
+                CampoModificato = CampoModificato & RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, ValoreStringaVecchio) & DelEnd
+                CampoModificato = CampoModificato & RecuperaDescrizioneFornitore(SIDOrganizzazione_internal, ValoreStringaNuovo) & InsEnd
 
             Case CodiceCampoModificatoInHardware350.CONTRATTO
                 CampoModificato = My.Resources.Contratto & " " & My.Resources.da & " " & DelStart
