@@ -235,9 +235,9 @@ Partial Public Class FormLogModifiche
                   End If
 
                   NumeroModificheCaricate += 1
-                  ' A Value above Maximum throws, so the rows read here must not exceed the two
-                  ' counts taken earlier.
-                  ProgressBarCaricamentoDati.Value = NumeroModificheCaricate
+                  ' A Value above Maximum throws, so the value is capped at the range set from the
+                  ' two counts taken earlier.
+                  ProgressBarCaricamentoDati.Value = Math.Min(NumeroModificheCaricate, ProgressBarCaricamentoDati.Maximum)
                 End While
               Else
                 sb.Append("<font face=" & Chr(34) & "verdana" & Chr(34) & " size=" & Chr(34) & "2" & Chr(34) & ">")
@@ -256,6 +256,8 @@ Partial Public Class FormLogModifiche
         End If
       End If
     End If
+
+    DBCn.Dispose()
 
     ' Error paths also reach this point, with sb empty or holding only the title, so the browser
     ' gets that content.
@@ -441,6 +443,8 @@ Partial Public Class FormLogModifiche
         End With
       End If
     End If
+
+    DBCn.Dispose()
 
     ' On a connection or query error HtmlSospensioni is still empty, so the browser shows an empty
     ' page.
