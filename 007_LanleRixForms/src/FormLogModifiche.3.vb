@@ -223,7 +223,7 @@ Partial Public Class FormLogModifiche
                                     Risultato.Append("</li>")
 
                                     ContaModifiche += 1
-                                    ProgressBarCaricamentoDati.Value = ContaModifiche
+                                    ProgressBarCaricamentoDati.Value = Math.Min(ContaModifiche, ProgressBarCaricamentoDati.Maximum)
 
                                 Loop
 
@@ -298,6 +298,7 @@ Partial Public Class FormLogModifiche
         If Not SwRichiestaChiusuraForm_internal Then OggettoBrowser.Navigate(ModuliComuni_internal.SalvaOggettoHTMLPerElencoModifiche(Risultato, ModuliComuni_internal.GenerateRandomString(12) & ".htm"))
         ProgressBarCaricamentoDati.Visible = False
         Me.Cursor = Cursors.Default
+        CnLog.Dispose()
 
     End Sub
 
@@ -533,6 +534,7 @@ Partial Public Class FormLogModifiche
         If Not SwRichiestaChiusuraForm_internal Then OggettoBrowser.Navigate(ModuliComuni_internal.SalvaOggettoHTMLPerElencoModifiche(Risultato, ModuliComuni_internal.GenerateRandomString(12) & ".htm"))
         ProgressBarCaricamentoDati.Visible = False
         Me.Cursor = Cursors.Default
+        CnLog.Dispose()
 
     End Sub
 
