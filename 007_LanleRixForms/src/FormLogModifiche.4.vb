@@ -153,7 +153,7 @@ Partial Public Class FormLogModifiche
                                     ' totaleModificheEffettuate counts rows actually read, so the
                                     ' bar reaches Maximum exactly when the row count matches the
                                     ' earlier count.
-                                    ProgressBarCaricamentoDati.Value = totaleModificheEffettuate
+                                    ProgressBarCaricamentoDati.Value = Math.Min(totaleModificheEffettuate, ProgressBarCaricamentoDati.Maximum)
                                     '
                                 Loop
                                 '
@@ -189,6 +189,7 @@ Partial Public Class FormLogModifiche
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         '
+        SQLConn.Dispose()
         If Not SwRichiestaChiusuraForm_internal Then
             ' This is also reached when the open or a query failed. In that case AllRecordsHTML is
             ' still empty, and an empty page is saved and shown. The file name is 12 random
@@ -324,7 +325,7 @@ Partial Public Class FormLogModifiche
                                     '
                                     AllRecordsHTML.Append(RecuperaStringaHTMLModificaPostazione351(SIDOrganizzazione_internal, SIDPostazione_internal, ProgressivoModifica, DataModifica, Operatore))
                                     totaleModificheEffettuate += 1
-                                    ProgressBarCaricamentoDati.Value = totaleModificheEffettuate
+                                    ProgressBarCaricamentoDati.Value = Math.Min(totaleModificheEffettuate, ProgressBarCaricamentoDati.Maximum)
                                     '
                                 Loop
                                 '
@@ -365,6 +366,7 @@ Partial Public Class FormLogModifiche
         '###########################################################################################
         '
         Cursor = Cursors.Default
+        SQLConn.Dispose()
         '
     End Sub
 
@@ -469,6 +471,7 @@ Partial Public Class FormLogModifiche
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         '
+        SQLConn.Dispose()
         OggettoBrowser.DocumentText = OutPut
         '
         '###########################################################################################
@@ -601,7 +604,7 @@ Partial Public Class FormLogModifiche
                                     '
                                     AllRecordsHTML.Append(RecuperaStringaHTMLModificaHardware350(SIDOrganizzazione_internal, SIDHardware_internal, ProgressivoModifica, DataModifica, Operatore))
                                     totaleModificheEffettuate += 1
-                                    ProgressBarCaricamentoDati.Value = totaleModificheEffettuate
+                                    ProgressBarCaricamentoDati.Value = Math.Min(totaleModificheEffettuate, ProgressBarCaricamentoDati.Maximum)
                                     '
                                 Loop
                                 '
@@ -644,6 +647,7 @@ Partial Public Class FormLogModifiche
         '###########################################################################################
         '
         Cursor = Cursors.Default
+        SQLConn.Dispose()
 
     End Sub
 
