@@ -212,6 +212,8 @@ Partial Public Class FormLogModifiche
     Me.ProgressBarCaricamentoDati.Visible = False
     Me.Cursor = Cursors.Default
 
+    ConnessioneDB.Dispose()
+
   End Sub
 
   ''' <summary>
@@ -447,6 +449,7 @@ Partial Public Class FormLogModifiche
             End With
 
             ' --- ULTIMO STATO
+            If Contatore > 0 Then
             TempoStatoPrecedente = Date.Now - DataPrecedente
 
             ' --- COMPLETAMENTO
@@ -465,6 +468,7 @@ Partial Public Class FormLogModifiche
             End If
             ErrStr.Append("<li>" & My.Resources.Tempo_trascorso & ":&nbsp;<font face=""verdana"" size=""2"" color=""maroon""><strong>" & ChiaviRegistro_internal.StringaIntervalloTempoGlobalizzato(TempoStatoPrecedente) & "</strong></font></li>")
             ErrStr.Append("</ul>")
+            End If
 
           Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -496,6 +500,8 @@ Partial Public Class FormLogModifiche
     ' --- VALORI FINALI
     Me.ProgressBarCaricamentoDati.Visible = False
     Me.Cursor = Cursors.Default
+
+    ConnessioneDB.Dispose()
 
   End Sub
 
@@ -628,6 +634,12 @@ Partial Public Class FormLogModifiche
 
       End If
 
+    End If
+
+    ConnessioneDB.Dispose()
+
+    If Errore = True Then
+      StringaRitorno &= "<font size=""2"" face=""verdana"" color=""red"">" & System.Net.WebUtility.HtmlEncode(MessaggioErrore) & "</font><br />"
     End If
 
     RecuperaStringaHTMLModificaChiamata250 = StringaRitorno
