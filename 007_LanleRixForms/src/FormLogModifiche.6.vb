@@ -99,7 +99,10 @@ Partial Public Class FormLogModifiche
             Errore = True
             MessaggioErrore = ex.Message
         End Try
-        If Errore Then Return StringaHTML
+        If Errore Then
+            ConnessioneDB.Close()
+            Return StringaHTML
+        End If
 
         With SqlDR
 
