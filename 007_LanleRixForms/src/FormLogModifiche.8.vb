@@ -78,12 +78,16 @@ Partial Public Class FormLogModifiche
                         With SQLDR
                             ' Only the first row is read, so any further matches for the same
                             ' organization and id are ignored. With no rows, Stringa stays "".
-                            If .HasRows Then
-                                .Read()
-                                ' Trim strips leading and trailing spaces, so "  Rete  "
-                                ' becomes "Rete".
-                                Stringa = Trim(.GetString(0))
-                            End If
+                            Try
+                                If .HasRows Then
+                                    .Read()
+                                    ' Trim strips leading and trailing spaces, so "  Rete  "
+                                    ' becomes "Rete".
+                                    Stringa = Trim(.GetString(0))
+                                End If
+                            Catch ex As Exception
+                                Stringa = ex.Message
+                            End Try
 
                             ' The reader is closed before the connection below, because the
                             ' connection is still in use while the reader is open.
@@ -179,10 +183,14 @@ Partial Public Class FormLogModifiche
                     If Not Errore Then
 
                         With SQLDR
-                            If .HasRows Then
-                                .Read()
-                                Stringa = Trim(.GetString(0))
-                            End If
+                            Try
+                                If .HasRows Then
+                                    .Read()
+                                    Stringa = Trim(.GetString(0))
+                                End If
+                            Catch ex As Exception
+                                Stringa = ex.Message
+                            End Try
 
                             .Close()
 
@@ -271,10 +279,14 @@ Partial Public Class FormLogModifiche
                     If Not Errore Then
 
                         With SQLDR
-                            If .HasRows Then
-                                .Read()
-                                Stringa = Trim(.GetString(0))
-                            End If
+                            Try
+                                If .HasRows Then
+                                    .Read()
+                                    Stringa = Trim(.GetString(0))
+                                End If
+                            Catch ex As Exception
+                                Stringa = ex.Message
+                            End Try
 
                             .Close()
 
@@ -319,9 +331,9 @@ Partial Public Class FormLogModifiche
         Dim separatore As String = "<del><font color=""gray"">"
         ' Closes the strike-through, then writes the lowercased My.Resources.A text in black
         ' before opening the bold maroon new value. For old "x" and new "y" the tail is:
-        ' <del><font color="gray">x</del>&nbsp;<font color="black">…&nbsp;<font
+        ' <del><font color="gray">x</font></del>&nbsp;<font color="black">…</font>&nbsp;<font
         ' color="maroon"><strong>y</strong></font>
-        Dim separatore1 As String = "</del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "&nbsp;<font color=""maroon""><strong>"
+        Dim separatore1 As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "</font>&nbsp;<font color=""maroon""><strong>"
         ' Closes only the bold and the innermost font that holds the new value.
         Dim separatore2 As String = "</strong></font>"
 
