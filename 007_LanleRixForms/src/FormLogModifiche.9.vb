@@ -614,7 +614,7 @@ Partial Public Class FormLogModifiche
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataRiapertura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data riapertura)
-				DescrizioneCampo = My.Resources.Data_valutazione & " " & My.Resources.da & " " & DelPrefix
+				DescrizioneCampo = My.Resources.Data & " " & My.Resources.Riapertura.ToLower & " " & My.Resources.da & " " & DelPrefix
 				If ValoreDataVecchio <> SqlDateTime.MinValue Then
 					DescrizioneCampo = DescrizioneCampo & Format(ValoreDataVecchio, FormatoDataOraLunga_internal) & DelSuffix
 				Else
