@@ -137,6 +137,7 @@ Partial Public Class FormLogModifiche
         TipoElenco_internal = TipoElencoModifiche.LOG_MODIFICHE_POSTAZIONE
 
         ToolStripButtonCancellaModifiche.Enabled = True
+        ToolStripButtonAggiungi.Enabled = False
 
         'Compone la lista delle modifiche sull'oggetto
         CaricaDatiModifichePostazione()
@@ -437,6 +438,8 @@ Partial Public Class FormLogModifiche
         Else
             MsgBox(ErroreInApertura, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
+
+        Connessione.Dispose()
 
         'Aggiorna il WebBrowser
         OggettoBrowser.DocumentText = HTMLElenco
