@@ -165,6 +165,7 @@ Public Class FormModificaHardware300Accessori
         Else
             MsgBox(strErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
+        SQLConn.Dispose()
     End Sub
 
 #End Region
