@@ -204,6 +204,7 @@ Public Class FormProprietàAmministratoreLocale
         End Try
 
         If SwErroreDatabase = False Then
+            Try
 
             ' --- Predispone la stringa per la selezione dei dati dal database
             StringaSelezione = "Select AggiornamentoAutomatico, Note, suser_sname(SIDOperatoreApprovazione), DataApprovazione, DataScadenzaApprovazione,"
@@ -446,8 +447,11 @@ Public Class FormProprietàAmministratoreLocale
 
             End If
 
-            ' --- Chiude il database
-            SqlConnectionSQLCon.Close()
+            Finally
+                ' --- Chiude il database
+                If SqlDataReaderLettoreDati IsNot Nothing Then SqlDataReaderLettoreDati.Close()
+                SqlConnectionSQLCon.Close()
+            End Try
 
         Else
             ' --- Emette il messaggio di errore
