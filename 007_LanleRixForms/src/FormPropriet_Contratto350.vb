@@ -51,8 +51,8 @@ Public Class FormProprietàContratto350
         ' description.
         ControlloProprietàContratto350.CaricaDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, SIDFornitore, SIDContratto)
 
-        ' An empty supplier identifier selects the creation title.
-        If SIDFornitore = ModuloFunzioni.GUID_NULLO Then
+        ' An empty contract identifier selects the creation title.
+        If SIDContratto = ModuloFunzioni.GUID_NULLO Then
             Me.Text = My.Resources.Creazione_di_un_nuovo_contratto
         Else
             Me.Text = My.Resources.Proprietà_del_contratto + " " + ControlloProprietàContratto350.DescrizioneContratto
@@ -76,7 +76,7 @@ Public Class FormProprietàContratto350
 
         ProgressivoTab = 0
 
-        ControlloProprietàContratto350.TabIndex = ProgressivoTab : ProgressivoTab = 0
+        ControlloProprietàContratto350.TabIndex = ProgressivoTab : ProgressivoTab += 1
 
         ButtonOK.TabIndex = ProgressivoTab : ProgressivoTab += 1
         ButtonAnnulla.TabIndex = ProgressivoTab
@@ -88,8 +88,7 @@ Public Class FormProprietàContratto350
     End Sub
 
     Public Sub GlobalizzaControlli()
-        'Globalizzo il Form
-        Me.Text = My.Resources.Proprietà_del_contratto
+        ' The title is left to ShowDialogConDati, which sets it before ShowDialog and so before Load.
         '
         ButtonOK.Text = My.Resources.OK
         ButtonAnnulla.Text = My.Resources.Annulla
