@@ -87,6 +87,7 @@ Public Class FormProprietàEMailServer350ModelloSalvaCome350
                                                     TipoInvioSelezionato, TipoOggettoSelezionato, SIDOrganizzazioneSelezionato, _
                                                     SIDFornitoreSelezionato, SIDContrattoSelezionato)
 
+    ValoreRitorno_internal = False
     Me.ShowDialog()
 
     'carico i valori ritornati
