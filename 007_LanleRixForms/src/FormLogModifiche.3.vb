@@ -475,7 +475,7 @@ Partial Public Class FormLogModifiche
                                     End If
 
                                     ContaModifiche += 1
-                                    ProgressBarCaricamentoDati.Value = ContaModifiche
+                                    ProgressBarCaricamentoDati.Value = Math.Min(ContaModifiche, ProgressBarCaricamentoDati.Maximum)
 
                                 Loop
 
