@@ -169,7 +169,7 @@ Partial Public Class FormLogModifiche
                   ErrStr.Append("<div style=""font-family:verdana; font-size:10px"">" & System.Net.WebUtility.HtmlEncode(TestoWorkinfo) & "</div>")
 
                   Contatore += 1
-                  ProgressBarCaricamentoDati.Value = Contatore
+                  ProgressBarCaricamentoDati.Value = Math.Min(Contatore, ProgressBarCaricamentoDati.Maximum)
 
                 Loop
 
@@ -435,7 +435,7 @@ Partial Public Class FormLogModifiche
                   End If
 
                   Contatore += 1
-                  ProgressBarCaricamentoDati.Value = Contatore
+                  ProgressBarCaricamentoDati.Value = Math.Min(Contatore, ProgressBarCaricamentoDati.Maximum)
 
                 Loop
 
