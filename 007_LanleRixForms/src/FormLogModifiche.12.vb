@@ -16,7 +16,7 @@ Partial Public Class FormLogModifiche
                                                      ByVal DataVecchia As DateTime, ByVal DataNuova As DateTime) As String
         Dim NomeCampoModificato As String = ""
         Dim strDa As String = "<del><font color=""gray"">"
-        Dim strA As String = "</del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower() & "&nbsp;<font color=""maroon""><strong>"
+        Dim strA As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower() & "</font>&nbsp;<font color=""maroon""><strong>"
         Dim strFine As String = "</strong></font>"
         ' Il testo libero va nell'HTML codificato; il segnaposto dei valori nulli resta markup.
         If StringaVecchia <> StringaNulla_internal Then StringaVecchia = System.Net.WebUtility.HtmlEncode(StringaVecchia)
