@@ -39,7 +39,7 @@ Partial Public Class FormLogModifiche
 		' that EndSuffix later closes. Because of this, every case must append the old value
 		' followed by DelSuffix, then the new value followed by EndSuffix. Swapping the suffixes
 		' would strike through the new value instead of the old one.
-		Dim DelSuffix As String = "</del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "&nbsp;<font color=""maroon""><strong>"
+		Dim DelSuffix As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "</font>&nbsp;<font color=""maroon""><strong>"
 		' Closes the bold and the styling opened for the new value at the end of DelSuffix. It is
 		' appended only after the new value.
 		Dim EndSuffix As String = "</strong></font>"
