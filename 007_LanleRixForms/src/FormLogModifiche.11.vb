@@ -225,9 +225,9 @@ Partial Public Class FormLogModifiche
         Dim p_as_String_Inizio As String = "<del><font color=""gray"">"
         ' Placed between the old and new value. It closes the strike-through and inserts the
         ' lowercased text of resource A before switching to bold maroon for the new value.
-        Dim p_as_String_Ponte As String = "</del>&nbsp;" &
+        Dim p_as_String_Ponte As String = "</font></del>&nbsp;" &
                                           "<font color=""black"">" &
-                                          My.Resources.A.ToLower & "&nbsp;" &
+                                          My.Resources.A.ToLower & "</font>&nbsp;" &
                                           "<font color=""maroon""><strong>"
         Dim p_as_String_Fine As String = "</strong></font>"
 
