@@ -23,6 +23,7 @@ Inherits _ControlloTipoProblemaGenerico350
         Me.SwUtilizzabileConFornitoreEContrattoEreditato = SwUtilizzabileConFornitoreEContrattoEreditato
         Me.SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato = SwAutorizzaFornitoreEContrattoPredefinitiSuOggettoEreditato
 
+        SwControlloInCaricamento_internal = True
         Select Case TipoAzioneControllo_inherited
             Case TipoAzioneControllo.CREA_LIVELLO_1, TipoAzioneControllo.CREA_LIVELLO_2, TipoAzioneControllo.CREA_LIVELLO_3
                 'Pagina di creazione di un nuovo tipo di problema
