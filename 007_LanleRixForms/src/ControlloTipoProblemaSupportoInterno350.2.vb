@@ -37,6 +37,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
         ' - crea nuovo
         ' - modifica
 
+        Me.SwControlloInCaricamento_internal = True
         Select Case Me.TipoAzioneControllo
 
             ' Create mode defaults: approval not required, assignment and closure on,
@@ -95,6 +96,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
 
             ' The radio choice is applied after ControllaStatoCheckbox has already run for this
             ' load.
+            Me.SwControlloInCaricamento_internal = True
             If SwSelezionaGruppoSupportoPredefinitoSuOggettoPerAperturaChiamata Then
 
                 Me.RadioButtonUsaGruppoSupportoPredefinitoSuOggettoPerAperturaChiamata.Checked = True
@@ -104,6 +106,7 @@ Partial Class ControlloTipoProblemaSupportoInterno350
                 Me.RadioButtonUsaGruppoSupportoSelezionatoPerAperturaChiamata.Checked = True
 
             End If
+            Me.ControllaStatoCheckbox()
 
             ' The selector is loaded with the assignment authorization type and then rendered
             ' immediately. Its rendering does not depend on SwControlloDaRenderizzare.
