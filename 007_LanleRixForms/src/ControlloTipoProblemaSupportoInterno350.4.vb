@@ -96,6 +96,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
 
         End Select
+        FormCorrente.Dispose()
     End Sub
 
     ''' <summary>
@@ -282,6 +283,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     CaricaTipiProblema3GruppiSupportoAutorizzatiApprovazioneGruppiSupporto(NodoAlberoStrutturaSelezionato)
                 End If
         End Select
+        FormCorrente.Dispose()
     End Sub
 
 #End Region
