@@ -556,8 +556,8 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
     ''' <summary>
     ''' Fills the part number and notes for one model. If no row matches, both boxes keep their
     ''' previous text. Both columns must be non-NULL, because SqlDataReader.GetString throws on a
-    ''' NULL value. A failed query clears the boxes; a failed connection leaves them untouched.
-    ''' Neither case shows a message.
+    ''' NULL value. A failed query clears the boxes; a failed connection clears them too and shows
+    ''' the error.
     ''' </summary>
     Public Sub CaricaValoriModelloHardware(ByVal SIDTipoHardwareSelezionato As Guid, _
                                            ByVal SIDProduttoreHardwareSelezionato As Guid, _
@@ -612,6 +612,10 @@ Public Class ControlloOggettoHardwareEreditatoTipoHardware350
                 Me.TextBoxNoteModello.Text = ""
             End If
             LocalSQLConnectionDB.Close()
+        Else
+            Me.TextBoxPartNumber.Text = ""
+            Me.TextBoxNoteModello.Text = ""
+            MsgBox(ErroreAccessoConnessione, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
     End Sub
     Public ReadOnly Property SIDTipoHardware() As Guid
