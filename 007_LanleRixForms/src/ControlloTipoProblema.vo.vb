@@ -40,6 +40,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
       MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
     End Try
     If Not ErroreConnessione Then
+      Try
       ' Children are cleared only once the connection is open, so a failed open leaves the
       ' previous nodes in place.
       NodoPadre.Nodes.Clear()
@@ -226,8 +227,11 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
           End If
         End If
       End If
+      Finally
       ' Runs whether or not a query failed, as long as the connection had opened.
+      If DataReader IsNot Nothing Then DataReader.Close()
       Connessione.Close()
+      End Try
     End If
 
   End Sub
