@@ -52,6 +52,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         End Try
 
         If Not Errore Then
+            Try
 
             ' Children are cleared before any query runs, so if a later query fails the node is
             ' left empty rather than showing stale entries.
@@ -321,9 +322,12 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                 End If
             End If
 
+            Finally
             ' This is reached whenever the connection opened, even if one of the queries failed,
             ' because each failure only skips the steps after it.
+            If DataReader IsNot Nothing Then DataReader.Close()
             ConnessioneDB.Close()
+            End Try
         End If
 
     End Sub
