@@ -34,6 +34,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If SwErroreGrave = False Then
+            Try
             ' Children are cleared only after the connection opens, so a failed open leaves the
             ' existing children unchanged.
             NodoPadre.Nodes.Clear()
@@ -215,9 +216,12 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     End If
                 End If
             End If
+            Finally
             ' This is also reached after any query failure, so the connection is closed whenever
             ' it was opened.
+            If ReaderSQL IsNot Nothing Then ReaderSQL.Close()
             ConnectionSQL.Close()
+            End Try
         End If
     End Sub
 
