@@ -60,6 +60,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         End Try
 
         If ErroreSQL = False Then
+            Try
 
             ' Children are cleared only after the connection opens. A reload therefore replaces
             ' the previous nodes instead of duplicating them, and on a connection failure the old
@@ -245,9 +246,12 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             End If
 
+            Finally
             ' This is reached after any query failure too, because ErroreSQL only skips the later
             ' queries. The connection is closed whenever it was opened.
+            If SQLDataReader1 IsNot Nothing Then SQLDataReader1.Close()
             SQLConnection1.Close()
+            End Try
 
         End If
 
@@ -288,6 +292,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         End Try
 
         If ErroreSQL = False Then
+            Try
 
             NodoPadre.Nodes.Clear()
 
@@ -540,7 +545,10 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
 
             End If
 
+            Finally
+            If SQLDataReader1 IsNot Nothing Then SQLDataReader1.Close()
             SQLConnection1.Close()
+            End Try
 
         End If
 
