@@ -40,6 +40,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
     ' Any failure shows a message box and sets Errore. Every later step then stops, but the nodes
     ' already added stay in the tree.
     If Errore = False Then
+      Try
 
       ' The tree is cleared only after the connection has opened, so a failed open keeps the old
       ' nodes.
@@ -216,8 +217,11 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
         End If
       End If
 
+      Finally
       ' Runs whenever the open succeeded, including after a later query failed.
+      If Reader IsNot Nothing Then Reader.Close()
       Connessione.Close()
+      End Try
 
     End If
 
