@@ -44,6 +44,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
             MsgBox(exSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If bolErrore = False Then
+            Try
 
             ' The old children are cleared only after the connection has opened, so a connection
             ' failure never empties the branch.
@@ -291,10 +292,13 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     End If
                 End If
             End If
+            Finally
             ' This is reached whenever the connection opened, even if a query failed, because the
             ' nested checks only skip the later queries. The connection is therefore closed on
             ' those paths too.
+            If sqlDR IsNot Nothing Then sqlDR.Close()
             sqlConn.Close()
+            End Try
         End If
     End Sub
 #End Region
