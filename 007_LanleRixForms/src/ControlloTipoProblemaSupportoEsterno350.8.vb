@@ -61,6 +61,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If (ErroreComando = False) Then
+            Try
             ' Children are cleared only once the connection is open, so a failed connection leaves
             ' the previous list on screen.
             NodoPadre.Nodes.Clear()
@@ -275,10 +276,13 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                 End If
             End If
 
+            Finally
             ' This line is reached after a failed query as well, because the check that leads here
-            ' is made only once. The connection is therefore closed whenever it was opened, unless
-            ' an exception escapes the reading code.
+            ' is made only once. The connection is therefore closed whenever it was opened, also
+            ' when an exception escapes the reading code.
+            If Reader IsNot Nothing Then Reader.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
