@@ -35,6 +35,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
         If Not ErroreAccessoDatabase Then
+            Try
             ' The children are cleared only after the connection opens, so a failed open leaves
             ' the existing nodes in place.
             NodoPadre.Nodes.Clear()
@@ -208,7 +209,10 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     End If
                 End If
             End If
+            Finally
+            If DataReaderLocale IsNot Nothing Then DataReaderLocale.Close()
             ConnessioneDatabase.Close()
+            End Try
         End If
 
 
