@@ -37,6 +37,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' The existing children are cleared only once the connection has opened. If opening fails,
         ' the message is shown and the node keeps its old children.
         If (ErroreLettura = False) Then
+            Try
             ' ELIMINA I NODI FIGLI DEL NODO PADRE
             NodoPadre.Nodes.Clear()
 
@@ -268,9 +269,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' This is reached only when the connection opened. It also runs after a failed query,
             ' because the failure checks are nested inside this block.
+            If Lettore IsNot Nothing Then Lettore.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
