@@ -36,6 +36,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' children stay in place. If a later query fails, the tree holds only what was added
         ' before the failure.
         If errore = False Then
+            Try
             ' tipi gruppo di lavoro per il gruppo di assegnazione predefinito dell'organizzazione
             NodoPadre.Nodes.Clear()
 
@@ -215,9 +216,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' This runs even when one of the three queries failed, because it sits outside the
             ' inner error checks.
+            If rdrLocale IsNot Nothing Then rdrLocale.Close()
             cnLocale.Close()
+            End Try
         End If
     End Sub
 
@@ -245,6 +249,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
         ' This is the same rule as level 1. Children are cleared only after the connection opens.
         If errore = False Then
+            Try
             ' tipi gruppo di lavoro per il gruppo di assegnazione predefinito dell'organizzazione
             NodoPadre.Nodes.Clear()
 
@@ -425,9 +430,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
-            ' This is reached whenever Open succeeded, even if a query failed. An exception thrown
-            ' while reading rows skips it.
+            Finally
+            ' This is reached whenever Open succeeded, even if a query failed or an exception was
+            ' thrown while reading rows.
+            If rdrLocale IsNot Nothing Then rdrLocale.Close()
             cnLocale.Close()
+            End Try
         End If
     End Sub
 
