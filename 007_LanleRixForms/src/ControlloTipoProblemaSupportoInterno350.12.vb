@@ -50,6 +50,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Not GoErrore Then
+            Try
             ' Children are cleared only after the connection opens. When the connection fails,
             ' the existing nodes stay as they were.
             NodoPadre.Nodes.Clear()
@@ -269,10 +270,13 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             ' This Close runs whenever the connection opened, even if a later query failed,
             ' because it sits outside the inner error checks. An early failure leaves the tree
             ' cleared and only partly filled.
+            If SqlDRDati IsNot Nothing Then SqlDRDati.Close()
             SqlConnectionDB.Close()
+            End Try
         End If
     End Sub
 
