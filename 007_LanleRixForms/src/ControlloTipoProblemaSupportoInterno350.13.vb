@@ -49,6 +49,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         End If
 
+        Try
         ' Old children are removed only after the connection has opened, so a failed open leaves
         ' the previous subtree untouched. After this point, any error leaves a partly rebuilt list
         ' under NodoPadre.
@@ -280,9 +281,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         End With
 
+        Finally
         ' Closed only after every child load has returned. Those loads open and close their own
         ' connections.
+        If MyReader IsNot Nothing Then MyReader.Close()
         MyConnection.Close()
+        End Try
 
     End Sub
 
@@ -335,6 +339,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         End If
 
+        Try
         NodoPadre.Nodes.Clear()
 
         'innanzitutto l'opzione "tutti"
@@ -562,9 +567,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         End With
 
+        Finally
         ' As at the first level, this closes only after all child loads under the new nodes have
         ' finished.
+        If MyReader IsNot Nothing Then MyReader.Close()
         MyConnection.Close()
+        End Try
 
     End Sub
 
