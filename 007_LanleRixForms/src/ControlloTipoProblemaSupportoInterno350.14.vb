@@ -44,6 +44,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' The existing children are cleared only after the connection has opened. If Open
         ' fails, the tree keeps its old nodes and only the message box is shown.
         If Not Errore Then
+            Try
             ' preparazione del datareader 
             NodoPadre.Nodes.Clear()
             ' This query only tests whether a row exists whose SIDGruppoSupporto is
@@ -252,9 +253,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             ' This runs whenever Open succeeded, including when one of the queries failed, so
             ' the connection is not left open on those paths.
+            If DataReader IsNot Nothing Then DataReader.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
