@@ -49,6 +49,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Not (Errore) Then
+            Try
             ' The children are cleared only after the connection has opened, so a failed open
             ' leaves the previous children in place.
             NodoPadre.Nodes.Clear()
@@ -266,9 +267,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             ' This is reached even when one of the later queries failed, so the connection is
             ' closed in that case too.
+            If DR IsNot Nothing Then DR.Close()
             MyConnClienti.Close()
+            End Try
         End If
     End Sub
 
