@@ -37,6 +37,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' The tree is cleared only after the connection opens, so a failed open leaves the old
         ' nodes in place.
         If Not ErroreLettura Then
+            Try
             ' Clearing first keeps repeated calls from adding duplicate entries.
             NodoPadre.Nodes.Clear()
 
@@ -252,8 +253,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             ' The connection is closed only here, once all three readers have been handled.
+            If MieReaderSql IsNot Nothing Then MieReaderSql.Close()
             SqlConn.Close()
+            End Try
         End If
     End Sub
 
