@@ -44,6 +44,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
         '---------------------------------------------------------------------------------------
         If Not ErroreA Then
+            Try
             '---------------------------------------------------------------------------------------
             'Pulisce il nodo padre
             NodoPadre.Nodes.Clear()
@@ -269,9 +270,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' The close runs only on the path where Open succeeded, so a failed Open leaves
             ' nothing to close.
+            If DataReader IsNot Nothing Then DataReader.Close()
             Connessione.Close()
+            End Try
         End If
         '-----------------------------------------------------------------------------------------------------------
     End Sub
