@@ -47,6 +47,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
         If Not ErroreDB Then
+            Try
             ' Children are cleared only after the connection opens, so a failed Open leaves the
             ' previous tree as it was.
             NodoPadre.Nodes.Clear()
@@ -248,9 +249,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' This line is reached even after a failed query, so the connection is closed whenever
             ' it was opened.
+            If Lettore IsNot Nothing Then Lettore.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
