@@ -37,6 +37,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If Not Errore Then
+            Try
             'aggiorna il treenode
             NodoPadre.Nodes.Clear()
             MyQuery = "select SIDTipoGruppoSupporto2"
@@ -234,8 +235,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             'chiusura connessioni
+            If RISex IsNot Nothing Then RISex.Close()
             ConnessioneFlotta.Close()
+            End Try
         End If
     End Sub
 
