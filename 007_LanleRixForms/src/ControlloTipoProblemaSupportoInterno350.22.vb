@@ -36,6 +36,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If Not ErroreCaricamento Then
+            Try
 
             ' Children are cleared only after the connection has opened, so a failed load never
             ' leaves the node empty because of the connection.
@@ -233,8 +234,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' This line is reached whenever the open succeeded, even if one of the queries failed.
+            If DataReader IsNot Nothing Then DataReader.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
