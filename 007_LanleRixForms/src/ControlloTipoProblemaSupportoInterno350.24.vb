@@ -41,6 +41,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             MsgBox(ex.Message, CType((MsgBoxStyle.OkOnly + MsgBoxStyle.Critical), MsgBoxStyle), My.Resources.Attenzione)
         End Try
         If Not Errore Then
+            Try
 
             ' Clearing happens only after the connection opens. So a failed open leaves the old
             ' children in place, and a reload does not duplicate nodes.
@@ -252,8 +253,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             'Chiusura della connessione
+            If dr IsNot Nothing Then dr.Close()
             cn.Close()
+            End Try
         End If
     End Sub
 
