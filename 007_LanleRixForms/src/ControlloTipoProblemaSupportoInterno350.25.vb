@@ -53,6 +53,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' Existing children are cleared only after the connection has opened, so a connection
         ' failure leaves the old tree visible.
         If MyErrore = False Then
+            Try
 
             'rimuove tutte le opzioni presenti nella treeview
             NodoPadre.Nodes.Clear()
@@ -315,10 +316,13 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
             End If
 
+            Finally
             ' The connection is closed whenever it opened, even after a failed query. Exceptions
-            ' raised while reading rows are not caught here and reach the caller before this line
+            ' raised while reading rows are not caught here and reach the caller after this line
             ' runs.
+            If MySqlDataReader IsNot Nothing Then MySqlDataReader.Close()
             MySqlConnection.Close()
+            End Try
 
         End If
 
