@@ -255,6 +255,7 @@ Inherits _ControlloTipoProblemaGenerico350
             MsgBox(e.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If Errore = False Then
+            Try
             ' Children are cleared only after the connection opens. If the open fails, the
             ' existing subtree stays as it was.
             NodoPadre.Nodes.Clear()
@@ -383,8 +384,11 @@ Inherits _ControlloTipoProblemaGenerico350
                     End If
                 End If
             End If
+            Finally
             'Chiudo la connessione
+            If DataReader IsNot Nothing Then DataReader.Close()
             ConnessioneDB.Close()
+            End Try
         End If
     End Sub
 
