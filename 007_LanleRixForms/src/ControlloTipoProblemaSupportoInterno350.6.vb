@@ -37,6 +37,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If ErroreLettura = False Then
+            Try
             ' Cleared only after the connection opened, so a failed open leaves the existing
             ' children in place. A successful reload never duplicates nodes.
             NodoPadre.Nodes.Clear()
@@ -202,9 +203,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
             ' Reached whenever Open succeeded, even if one of the queries failed and the remaining
             ' ones were skipped.
+            If Reader IsNot Nothing Then Reader.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
@@ -236,6 +240,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If ErroreLettura = False Then
+            Try
             NodoPadre.Nodes.Clear()
 
             Stringa = "select SIDGruppoSupporto"
@@ -396,7 +401,10 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                     End If
                 End If
             End If
+            Finally
+            If Reader IsNot Nothing Then Reader.Close()
             Connessione.Close()
+            End Try
         End If
     End Sub
 
