@@ -40,6 +40,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
             MsgBox(Errore.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End Try
         If Not ErroreVerificato Then
+            Try
             ' Children are cleared only after the connection opens, so if the connection fails the
             ' node keeps its old children and no query runs.
             NodoPadre.Nodes.Clear()
@@ -258,9 +259,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
+            Finally
             ' Reached whenever the open succeeded, including after a failed ExecuteReader, because
             ' those failures only set ErroreVerificato and skip the later steps.
+            If RecordSet IsNot Nothing Then RecordSet.Close()
             ConnessioneDB.Close()
+            End Try
         End If
     End Sub
 
