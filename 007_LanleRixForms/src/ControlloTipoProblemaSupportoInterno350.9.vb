@@ -49,6 +49,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         'Se la connessione ha avuto successo
         If Not Errore = True Then
+            Try
 
             'Rimuovo eventuali nodi del TreeView
             NodoPadre.Nodes.Clear()
@@ -299,8 +300,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
             End If
 
+            Finally
             'Chiudo la connessione
+            If ListaRecord IsNot Nothing Then ListaRecord.Close()
             Connessione.Close()
+            End Try
 
         End If
 
@@ -347,6 +351,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         'Se la connessione ha avuto successo
         If Not Errore = True Then
+            Try
 
             'Rimuovo eventuali nodi del TreeView
             NodoPadre.Nodes.Clear()
@@ -598,8 +603,11 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
             End If
 
+            Finally
             'Chiudo la connessione
+            If ListaRecord IsNot Nothing Then ListaRecord.Close()
             Connessione.Close()
+            End Try
 
         End If
 
