@@ -2118,7 +2118,7 @@ Partial Public Class ApriChiamata250
                             Minuti2 = (Ora2.Hour * 60) + Ora2.Minute
                             ' An end of 00:00 that is later than the start means the end of the
                             ' day, so it becomes 1440 and the bar reaches the bottom margin at 83.
-                            If (Ora2 > Ora1) And Minuti2 = 0 Then
+                            If (Ora2 <> Ora1) And Minuti2 = 0 Then
                                 Minuti2 = 1440
                             End If
                             ' For 480 minutes: 480 × 68 / 1440 + 15 ≈ 37.67, which CLng rounds to
