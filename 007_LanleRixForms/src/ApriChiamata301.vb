@@ -2489,7 +2489,7 @@ Partial Public Class ApriChiamata301
 
               ' OraFine > OraInizio compares the full DateTime values. An end read as 00:00 is
               ' therefore stretched to minute 1440 only when its date is later than the start's.
-              If (OraFine > OraInizio) And (FloatOraFine = 0) Then
+              If (OraFine <> OraInizio) And (FloatOraFine = 0) Then
                 ' Qualora l'Orario sia full-day, qualora cioè coinvolga più di una mezza voce,
                 ' sistemo l'orario massimo
                 FloatOraFine = 1440
