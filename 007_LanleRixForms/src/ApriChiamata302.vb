@@ -2032,7 +2032,7 @@ Partial Public Class ApriChiamata302
                             ' 00:00 is read as 1440, the bottom of the day. The comparison uses
                             ' the full DateTime, so this only applies when the stored end value is
                             ' later than the stored start value, not just later in the day.
-                            If Date.Compare(OraFine, OraInizio) > 0 And MinutiFine = 0 Then
+                            If Date.Compare(OraFine, OraInizio) <> 0 And MinutiFine = 0 Then
                                 MinutiFine = 1440
                             End If
                             OffsetX = MinutiInizio * ScalaX + Offset
