@@ -1643,7 +1643,7 @@ Public Class ApriChiamataMultipla250
                             ' to the end of the day. It becomes 1440 (row 83) instead of 0, which
                             ' would draw the block from the start row up to row 15. Equal start
                             ' and end at 00:00 stay at 0.
-                            If OraFineBlocco > OraInizioBlocco And MinutiFine = 0 Then
+                            If OraFineBlocco <> OraInizioBlocco And MinutiFine = 0 Then
                                 MinutiFine = 1440
                             End If
 
