@@ -1656,7 +1656,7 @@ Public Class ApriChiamataMultipla302
                             ' running up to midnight. It becomes 1440 minutes, so the bar reaches
                             ' the bottom of the day instead of collapsing to the top. An end of
                             ' 00:00 equal to the start stays 0.
-                            If OraFine > OraInizio And Fine = 0 Then
+                            If OraFine <> OraInizio And Fine = 0 Then
                                 Fine = 1440
                             End If
 
