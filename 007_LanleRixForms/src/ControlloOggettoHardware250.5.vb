@@ -102,7 +102,7 @@ Partial Public Class ControlloOggettoHardware250
                             ' An end time of 00:00 that lies after the start is taken as 24:00
                             ' (1440 minutes), so a period running to midnight reaches the bottom
                             ' of the grid instead of collapsing onto the top row.
-                            If DatoOraFine > DatoOraInizio And OraFine = 0 Then OraFine = 1440
+                            If DatoOraFine <> DatoOraInizio And OraFine = 0 Then OraFine = 1440
 
                             OraInizio = OraInizio * DimensioneMinuto + DimensioneOra
                             OraFine = OraFine * DimensioneMinuto + DimensioneOra
