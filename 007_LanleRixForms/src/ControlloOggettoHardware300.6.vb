@@ -120,7 +120,7 @@ Partial Public Class ControlloOggettoHardware300
                             ' when the stored end is later than the start as a full DateTime, date
                             ' part included. Otherwise it stays 0, maps to the top of the band,
                             ' and the rectangle runs from the start upward.
-                            If OraFine > OraInizio And TempoInCalcolo2 = 0 Then
+                            If OraFine <> OraInizio And TempoInCalcolo2 = 0 Then
                                 TempoInCalcolo2 = 1439 + 1
                             End If
                             '--
