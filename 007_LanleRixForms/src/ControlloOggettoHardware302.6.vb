@@ -660,7 +660,7 @@ Partial Public Class ControlloOggettoHardware302
                             ' row 83 instead of collapsing back to the top. For example 18:00 to
                             ' 00:00 becomes minutes 1080 to 1440, rows 66 to 83. The comparison
                             ' uses the full date and time values read from the row.
-                            If (OraFine > OraInizio) And MinutiOraFine = 0 Then
+                            If (OraFine <> OraInizio) And MinutiOraFine = 0 Then
                                 MinutiOraFine = 1440
                             End If
 
