@@ -2338,7 +2338,7 @@ Public Class ControlloServizioEnterprise302
                             ' this only happens when the end carries a later date than the start.
                             ' An end of 00:00 on the same date as an 18:00 start stays at minute
                             ' 0.
-                            If OraFine > OraInizio And Fine = 0 Then
+                            If OraFine <> OraInizio And Fine = 0 Then
                                 Fine = MINUTI_IN_UN_GIORNO
                             End If
 
