@@ -90,11 +90,11 @@ Partial Public Class CreaHardwareMultiplo300
                             MinutoGrafico = OraFine.Hour * 60 + OraFine.Minute
 
 
-                            ' An end of 00:00 counts as the end of the day (minute 1440) only when
-                            ' the stored end value is later than the start, which means it falls
-                            ' on a later date. For example, 22:00 to 00:00 of the next day gives a
-                            ' bar from 22:00 down to row 83.
-                            If OraFine > OraInizio And MinutoGrafico = 0 Then
+                            ' An end of 00:00 counts as the end of the day (minute 1440) whenever
+                            ' the stored end value differs from the start, on the same date or a
+                            ' later one. For example, 22:00 to 00:00 gives a bar from 22:00 down
+                            ' to row 83.
+                            If OraFine <> OraInizio And MinutoGrafico = 0 Then
                                 MinutoGrafico = 24 * 60
                             End If
 
