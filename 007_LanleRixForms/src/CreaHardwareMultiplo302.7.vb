@@ -90,10 +90,10 @@ Partial Public Class CreaHardwareMultiplo302
                             ' ignored. For example, 09:30 gives 570.
                             MinutiZero = OraInizio.Hour * 60 + OraInizio.Minute
                             MinutiTempo = OraFine.Hour * 60 + OraFine.Minute
-                            ' An end of 00:00 becomes 1440 only when the full end DateTime is
-                            ' later than the start, so the box reaches row 83. An end of 00:00
-                            ' that is not later than the start stays 0 and maps to row 15.
-                            If OraFine > OraInizio And MinutiTempo = 0 Then MinutiTempo = 1440
+                            ' An end of 00:00 becomes 1440 whenever the full end DateTime differs
+                            ' from the start, so the box reaches row 83. An end of 00:00 equal to
+                            ' the start stays 0 and maps to row 15.
+                            If OraFine <> OraInizio And MinutiTempo = 0 Then MinutiTempo = 1440
 
                             ' Example: 09:00 to 18:00 gives 540*68/1440+15 = 40.5 and
                             ' 1080*68/1440+15 = 66. These values become whole pixels when assigned
