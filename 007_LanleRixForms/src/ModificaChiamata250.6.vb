@@ -1047,7 +1047,7 @@ Partial Public Class ModificaChiamata250
                             MinutiFine = PeriodoDataFine.Hour * 60 + PeriodoDataFine.Minute
 
                             ' Verifica se l'ora di fine corrisponde alla mezzanotte
-                            If PeriodoDataFine > PeriodoDataInizio And MinutiFine = 0 Then
+                            If PeriodoDataFine <> PeriodoDataInizio And MinutiFine = 0 Then
 
                                 ' Assegnazione della mezzanotte
                                 MinutiFine = 24 * 60
