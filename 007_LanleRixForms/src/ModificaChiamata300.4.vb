@@ -908,7 +908,7 @@ Partial Public Class ModificaChiamata300
                             ' Such an end becomes 1440 minutes, so the bar reaches pixel 83
                             ' instead of collapsing to the top. An end of 00:00 that is not after
                             ' the start stays at 0.
-                            If (AOra > DaOra) And (TimeStampFineInFlottanteScalato = 0) Then
+                            If (AOra <> DaOra) And (TimeStampFineInFlottanteScalato = 0) Then
                                 TimeStampFineInFlottanteScalato = 1440
                             End If
 
