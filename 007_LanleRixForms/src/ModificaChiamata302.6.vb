@@ -765,7 +765,7 @@ Partial Public Class ModificaChiamata302
                             ' A 00:00 end can only be greater than the start when it falls on a
                             ' later date, so that case is drawn to the bottom at 1440 minutes. A
                             ' 00:00 end on the same date as the start stays at 0.
-                            If OraFine > OraInizio And IntervalloTempoZeroX = 0 Then
+                            If OraFine <> OraInizio And IntervalloTempoZeroX = 0 Then
                                 IntervalloTempoZeroX = 1440
                             End If
 
