@@ -638,7 +638,7 @@ Partial Public Class ModificaPostazione302
                             ' whole Date values, so this applies only when OraFine carries a later
                             ' date than OraInizio. A 00:00 end on the same date as the start stays
                             ' at minute 0.
-                            If OraFine > OraInizio And MinutiDelGiornoFine = 0 Then MinutiDelGiornoFine = 24 * 60
+                            If OraFine <> OraInizio And MinutiDelGiornoFine = 0 Then MinutiDelGiornoFine = 24 * 60
 
                             ' From here the two variables hold pixel rows, not minutes. For
                             ' example, 08:00 is 480 × 0.0472 + 15 ≈ 37.67, which CLng rounds to
