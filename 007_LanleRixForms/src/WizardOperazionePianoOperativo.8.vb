@@ -589,7 +589,7 @@ Partial Public Class WizardOperazionePianoOperativo
                             Dim Int32_OraInizio As Single = OraInizio.Hour * 60 + OraInizio.Minute
                             OraFinePosizione = OraFine.Hour * 60 + OraFine.Minute
                             ' se minore della precedente ma slitta al giorno dopo allora è 1440
-                            If OraFine > OraInizio And OraFinePosizione = 0 Then
+                            If OraFine <> OraInizio And OraFinePosizione = 0 Then
                                 OraFinePosizione = 1440
                             End If
                             ' Worked example: a period from 08:00 to 18:00 gives 480 * 0.0472 + 15
