@@ -352,6 +352,7 @@ Partial Public Class ControlloOggettoHardware250
                         PaginaWidth = Lettore.GetInt32(2)
                         PaginaHeight = Lettore.GetInt32(3)
                     Else
+                        SwErrore = True
                         MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
                 End Using
