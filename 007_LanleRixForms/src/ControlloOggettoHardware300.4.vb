@@ -152,6 +152,7 @@ Partial Public Class ControlloOggettoHardware300
                             PaginaWidth = .GetInt32(2)
                             PaginaHeight = .GetInt32(3)
                         Else
+                            SwErrore = True
                             MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End If
                         .Close()
