@@ -201,8 +201,9 @@ Partial Public Class ControlloOggettoHardware302
                             Me.PaginaWidth = .GetInt32(2)
                             Me.PaginaHeight = .GetInt32(3)
                         Else
-                            ' A template with no ModuliStampa row only shows this message.
-                            ' Errore stays unset here, so the function still returns True.
+                            ' A template with no ModuliStampa row shows this message and sets
+                            ' Errore, so the function returns False.
+                            Errore = True
                             MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, _
                                      MsgBoxStyle.Critical, _
                                      My.Resources.Attenzione)
