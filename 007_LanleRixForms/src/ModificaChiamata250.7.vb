@@ -166,9 +166,9 @@ Partial Public Class ModificaChiamata250
 
                         Else
 
-                            ' A form that is not found is reported only by this message. The
-                            ' function's result reflects connection and query errors only, and the
-                            ' page size keeps its previous values.
+                            ' A form that is not found is reported by this message and makes the
+                            ' function return False.
+                            blnErrore = True
                             MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                         End If
