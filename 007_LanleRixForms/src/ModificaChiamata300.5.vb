@@ -155,8 +155,9 @@ Partial Public Class ModificaChiamata300
                             Me.PaginaWidth = .GetInt32(2)
                             Me.PaginaHeight = .GetInt32(3)
                         Else
-                            ' When the form row is missing the user is warned, but the function
-                            ' still returns True and the previous page size is kept.
+                            ' When the form row is missing the user is warned and the function
+                            ' returns False.
+                            Errore = True
                             MsgBox(My.Resources.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
                         End If
                     End With
