@@ -139,6 +139,7 @@ Partial Public Class ModificaChiamata302
                             PaginaWidth = .GetInt32(2)
                             PaginaHeight = .GetInt32(3)
                         Else
+                            InErrore = True
                             MsgBox(My.Resources.Il_modulo_specificato_non_è_stato_trovato_nel_database, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End If
 
