@@ -141,8 +141,8 @@ Partial Public Class CreaHardwareMultiplo302
                     SIDModelloHardware = GUID_SISTEMA
 
                     ' Raised before the type selection is moved, so the combos' handlers return at
-                    ' once instead of running their own queries. This method leaves it True on
-                    ' return.
+                    ' once instead of running their own queries. It is lowered once the combos
+                    ' are locked.
                     FinestraInCaricamento = True
 
                     ' Matches on the string form of each tag. If no item carries GUID_SISTEMA, the
@@ -184,6 +184,7 @@ Partial Public Class CreaHardwareMultiplo302
                     ImageComboTipiHardware.Enabled = False
                     ImageComboProduttoriHardware.Enabled = False
                     ImageComboModelliHardware.Enabled = False
+                    FinestraInCaricamento = False
 
                 End If
 
