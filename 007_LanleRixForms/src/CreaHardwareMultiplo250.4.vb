@@ -629,6 +629,8 @@ Partial Public Class CreaHardwareMultiplo250
         MessaggioErrore = ex.Message
       End Try
       If Errore Then
+        ImageComboModelliHardware.Enabled = False
+        SIDModelloHardware = GUID_NULLO
         Exit Sub
       End If
 
