@@ -40,8 +40,7 @@ Partial Public Class CreaHardwareMultiplo250
     ' OTTIENE I DATI DI RESPONSE E FIX DALLA PRIORITA'
     '-------------------------------------------------------------------
     CNLocale = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
-    ' If the connection cannot be opened, the handler leaves without touching the labels, so they
-    ' keep their previous values.
+    ' If the connection cannot be opened, the error is shown and both times are shown as 0.
     Errore = False
     Try
       CNLocale.Open()
@@ -50,6 +49,11 @@ Partial Public Class CreaHardwareMultiplo250
       MessaggioErrore = ex.Message
     End Try
     If Errore Then
+      MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+      MinutiResponse = 0
+      MinutiFix = 0
+      LabelMinutiResponse1.Text = MinutiResponse
+      LabelMinutiFix1.Text = MinutiFix
       Exit Sub
     End If
 
