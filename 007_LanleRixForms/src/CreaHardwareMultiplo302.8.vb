@@ -37,10 +37,15 @@ Partial Public Class CreaHardwareMultiplo302
             Try
                 ConnessioneAlServer.Open()
             Catch Ex As Exception
-                ' A failed connection skips everything else, so the labels keep their previous
-                ' values.
+                ' A failed connection skips everything else; the error is shown and both times
+                ' are shown as 0.
                 ErroreConnessione = True
                 Dim MiaStringa As String = Ex.Message
+                MsgBox(MiaStringa, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                MinutiResponse = 0
+                MinutiFix = 0
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
             End Try
             If ErroreConnessione = False Then
 
