@@ -217,7 +217,7 @@ Partial Public Class CreaHardwareMultiplo302
         ImageComboTipiPriorità.Enabled = True
         ImageComboTipiCopertura.Enabled = True
 
-        ' If Open fails, the lists stay cleared and the label keeps its previous text.
+        ' If Open fails, the control is switched to the access-denied state below.
         Dim Connessione As New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim ErroreConnessione As Boolean
 
@@ -692,6 +692,39 @@ Partial Public Class CreaHardwareMultiplo302
             End If
 
             Connessione.Close()
+        Else
+            Me.SIDContratto = GUID_SISTEMA
+            Me.SIDPriorità = GUID_SISTEMA
+            Me.SIDCopertura = GUID_SISTEMA
+
+            LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+            LabelTipoContratto.ForeColor = Color.Red
+
+            Me.FinestraInCaricamento = True
+            For Ciclo As Integer = 0 To ImageComboContratti.Items.Count - 1
+                If ImageComboContratti.Items(Ciclo).Tag.ToString = Me.SIDContratto.ToString Then
+                    ImageComboContratti.SelectedIndex = Ciclo
+                End If
+            Next
+            Me.FinestraInCaricamento = False
+
+            Dim ImageControlItem As New ImageControlItem
+            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDPriorità
+            ImageComboTipiPriorità.AddItem(ImageControlItem)
+            ImageComboTipiPriorità.Enabled = False
+            MinutiResponse = 0
+            MinutiFix = 0
+
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDCopertura
+            ImageComboTipiCopertura.AddItem(ImageControlItem)
+            ImageComboTipiCopertura.Enabled = False
+
+            Me.ImageComboContratti.Enabled = False
         End If
 
         ' Index 0 is the default entry that was added first, or the access-denied entry after a
