@@ -35,6 +35,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     Dim SIDTipoGruppoSupporto1Selezionato As Guid = GUID_NULLO
     Dim SIDTipoGruppoSupporto2Selezionato As Guid = GUID_NULLO
     Dim SwGruppoSupportoAggiunto As Boolean = False
+    Dim SwTipoGruppoSupporto2Bloccato As Boolean = False
 
     Dim Icone As LanleRix.IconeHardware.Icone
     ''' <summary>
@@ -89,15 +90,17 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
         Me.SIDTipoProblema2 = SIDTipoProblema2
         Me.SIDTipoProblema3 = SIDTipoProblema3
         Me.SIDTipoGruppoSupporto1Selezionato = SIDTipoGruppoSupporto1Selezionato
-        ' A locked combo is still filled and preselected; it is only disabled. No loader ever sets
-        ' Enabled back to True on the two type combos, so a lock lasts as long as the form. If the
+        ' A locked combo is still filled and preselected; it is only disabled. No loader sets
+        ' Enabled back to True on a locked type combo, so a lock lasts as long as the form. If the
         ' preselected SID is not in the loaded list, the locked combo stays on the "all" entry and
         ' the user cannot change it.
         If SwTipoGruppoSupporto1Bloccato Then
             Me.ImageComboTipiGruppoSupporto1.Enabled = False
         End If
         Me.SIDTipoGruppoSupporto2Selezionato = SIDTipoGruppoSupporto2Selezionato
-        ' Same locking rule as the first combo: disabled only, never re-enabled by the loaders.
+        Me.SwTipoGruppoSupporto2Bloccato = SwTipoGruppoSupporto2Bloccato
+        ' Same locking rule as the first combo: disabled only, and a good load re-enables it only
+        ' when it is not locked.
         If SwTipoGruppoSupporto2Bloccato Then
             Me.ImageComboTipiGruppoSupporto2.Enabled = False
         End If
@@ -424,7 +427,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' GUID_NULLO ("all" at level 1) only "all below this level" is listed and the database is not
     ''' opened. Otherwise the order is index 0 "all", the system type 2, then the sorted rest, built
     ''' like the first combo. Errors disable the type-2 combo, the group combo and OK, clear their
-    ''' notes, and show no message.
+    ''' notes, and show the error.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto2PerTipiProblema1(ByVal SIDTipoGruppoSupporto1 As Guid) As Boolean
         Dim Connessione As SqlConnection
@@ -491,13 +494,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
             Connessione = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
             ''Apro la connessione con il database
             Try
-                ' A failed Open sets SwErrore and skips both queries. The error text is kept only
-                ' in a local variable and is not shown.
+                ' A failed Open sets SwErrore, shows its message and skips both queries.
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim DescrizioneErrore As String
-                DescrizioneErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -522,8 +523,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Try
                     DataReader = Comando.ExecuteReader()
                 Catch ex As Exception
-                    Dim DescrizioneErrore As String
-                    DescrizioneErrore = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwErrore = True
                 End Try
                 If Not SwErrore Then
@@ -583,8 +583,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                     Try
                         DataReader = Comando.ExecuteReader()
                     Catch ex As Exception
-                        Dim DescrizioneErrore As String
-                        DescrizioneErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
@@ -644,6 +643,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
             ' load (CaricaGruppiSupporto...) sets ButtonOK.Enabled back to True.
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             If Not (IndexSelezionato = -1) Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = IndexSelezionato
             Else
@@ -661,7 +661,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' has no preselection: on success index 0 is always selected, and both the combo and OK are
     ''' enabled again, which undoes the disabling left by an earlier failed load. When type 2 is
     ''' GUID_NULLO, only the "all" entry is listed and no query runs, so OK stays usable for an
-    ''' "all" choice. Errors disable the combo and OK and show no message.
+    ''' "all" choice. Errors disable the combo and OK and show the error.
     ''' </summary>
     Public Function CaricaGruppiSupportoPerTipiProblema1(ByVal SIDTipoGruppoSupporto1 As Guid, ByVal SIDTipoGruppoSupporto2 As Guid) As Boolean
         Dim Connessione As SqlConnection
@@ -720,8 +720,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim DescrizioneErrore As String
-                DescrizioneErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -746,8 +745,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Try
                     DataReader = Comando.ExecuteReader()
                 Catch ex As Exception
-                    Dim DescrizioneErrore As String
-                    DescrizioneErrore = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwErrore = True
                 End Try
                 If Not SwErrore Then
@@ -805,8 +803,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                     Try
                         DataReader = Comando.ExecuteReader()
                     Catch ex As Exception
-                        Dim DescrizioneErrore As String
-                        DescrizioneErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
@@ -1163,8 +1160,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim DescrizioneErrore As String
-                DescrizioneErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not SwErrore Then
                 ''Verifica se il gruppo di supporto generico &egrave autorizzato
@@ -1193,8 +1189,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Try
                     DataReader = Comando.ExecuteReader()
                 Catch ex As Exception
-                    Dim DescrizioneErrore As String
-                    DescrizioneErrore = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwErrore = True
                 End Try
                 If Not SwErrore Then
@@ -1261,8 +1256,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                     Try
                         DataReader = Comando.ExecuteReader()
                     Catch ex As Exception
-                        Dim DescrizioneErrore As String
-                        DescrizioneErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
@@ -1323,6 +1317,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             If Not (IndexSelezionato = -1) Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = IndexSelezionato
             Else
@@ -1543,6 +1538,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
         ''Se c'&egrave un errore bloccare i controlli
         If SwErrore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ''Disabilito i controlli
             ImageComboGruppiSupporto.Enabled = False
             ''Svuoto le note
@@ -1824,7 +1820,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
     ''' Fills the type-2 combo for a problem at level 3 from the chosen type-1 SID. Its behaviour is
     ''' the same as the type-2 loaders for levels 1 and 2: both lower combos are cleared, "all" sits
     ''' at index 0, the system type comes next and the sorted rest follows, and errors disable the
-    ''' combos and OK without a message.
+    ''' combos and OK and show the error.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto2PerTipiProblema3(ByVal SIDTipoGruppoSupporto1 As Guid) As Boolean
         Dim Connessione As SqlConnection
@@ -1888,8 +1884,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim DescrizioneErrore As String
-                DescrizioneErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not SwErrore Then
                 ''Verifica se il gruppo di supporto generico &egrave autorizzato
@@ -1917,8 +1912,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Try
                     DataReader = Comando.ExecuteReader()
                 Catch ex As Exception
-                    Dim DescrizioneErrore As String
-                    DescrizioneErrore = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwErrore = True
                 End Try
                 If Not SwErrore Then
@@ -1985,8 +1979,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                     Try
                         DataReader = Comando.ExecuteReader()
                     Catch ex As Exception
-                        Dim DescrizioneErrore As String
-                        DescrizioneErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
@@ -2047,6 +2040,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato
             If Not (IndexSelezionato = -1) Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = IndexSelezionato
             Else
@@ -2118,8 +2112,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim DescrizioneErrore As String
-                DescrizioneErrore = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not SwErrore Then
                 ''Verifica se il gruppo di supporto generico &egrave autorizzato
@@ -2148,8 +2141,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                 Try
                     DataReader = Comando.ExecuteReader()
                 Catch ex As Exception
-                    Dim DescrizioneErrore As String
-                    DescrizioneErrore = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwErrore = True
                 End Try
                 If Not SwErrore Then
@@ -2214,8 +2206,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
                     Try
                         DataReader = Comando.ExecuteReader()
                     Catch ex As Exception
-                        Dim DescrizioneErrore As String
-                        DescrizioneErrore = ex.Message
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         SwErrore = True
                     End Try
                     If Not SwErrore Then
