@@ -180,8 +180,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Apre la connessione
         Try
-            ' A failed Open is the only failure that reaches the message box below. A failed query
-            ' just sets SwErrore, and in either case the caller skips ShowDialog.
+            ' A failed Open or a failed query shows its message below, and in either case the
+            ' caller skips ShowDialog.
             Connessione.Open()
         Catch ex As Exception
             SwErrore = True
@@ -356,6 +356,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             ' Closed only when Open succeeded. On the normal path both readers are already closed
             ' by now.
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         Else
             ' Visualizza un messaggio di errore
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -1026,6 +1027,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             End If
 
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         Else
             ' Visualizza un messaggio di errore
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -1704,6 +1706,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             End If
 
             Connessione.Close()
+            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         Else
             ' Visualizza un messaggio di errore
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
