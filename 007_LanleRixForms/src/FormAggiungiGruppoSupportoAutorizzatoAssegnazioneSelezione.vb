@@ -26,6 +26,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
     Private SIDTipoGruppoSupporto1Selezionato_internal As Guid = GUID_NULLO
     Private SIDTipoGruppoSupporto2Selezionato_internal As Guid = GUID_NULLO
     Private SwGruppoAggiunto_internal As Boolean = False
+    Private SwTipoGruppoSupporto2Bloccato_internal As Boolean = False
     ''' <summary>
     ''' Icone_internal and LogiXSP_internal stay Nothing until InizializzaControllo runs, so the
     ''' Public loaders can be used only after ShowDialogConDati has been called.
@@ -79,6 +80,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             ImageComboTipiGruppoSupporto1.Enabled = False
         End If
         SIDTipoGruppoSupporto2Selezionato_internal = SIDTipoGruppoSupporto2Selezionato
+        SwTipoGruppoSupporto2Bloccato_internal = SwTipoGruppoSupporto2Bloccato
         If SwTipoGruppoSupporto2Bloccato = True Then
             ImageComboTipiGruppoSupporto2.Enabled = False
         End If
@@ -393,7 +395,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
     ''' <summary>
     ''' Reloads the second-level combo for a level-1 problem type after the first-level choice
     ''' changes, and clears the group combo. On failure it returns False with the lower combos and
-    ''' OK disabled; no message box is shown.
+    ''' OK disabled, and its message is shown.
     ''' </summary>
     Public Function CaricaTipiGruppoSupporto2PerTipiProblema1(ByVal SIDTipoGruppoSupporto1 As Guid) As Boolean
         Dim Connessione As SqlConnection
@@ -470,8 +472,8 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
             ' Apre la connessione
             Try
-                ' On failure no message box is shown here; the lower controls and OK are disabled
-                ' in the closing step.
+                ' On failure the message is shown and the lower controls and OK are disabled in
+                ' the closing step.
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
@@ -601,6 +603,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ' A failure here leaves no group to choose, so OK is disabled too. It is enabled again
             ' only by a later successful group load.
             ImageComboTipiGruppoSupporto2.Enabled = False
@@ -609,6 +612,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato_internal
             If IndiceSelezionato <> -1 Then
                 ' Through ImageComboTipiGruppoSupporto2_SelectedIndexChanged this selection loads
                 ' the group combo, and that load is what re-enables OK.
@@ -815,6 +819,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ImageComboGruppiSupporto.Enabled = False
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
@@ -1282,12 +1287,14 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ImageComboTipiGruppoSupporto2.Enabled = False
             ImageComboGruppiSupporto.Enabled = False
             TextBoxNoteTipoGruppoSupporto2.Text = ""
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato_internal
             If IndiceSelezionato <> -1 Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = IndiceSelezionato
             Else
@@ -1510,6 +1517,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ImageComboGruppiSupporto.Enabled = False
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
@@ -1957,12 +1965,14 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ImageComboTipiGruppoSupporto2.Enabled = False
             ImageComboGruppiSupporto.Enabled = False
             TextBoxNoteTipoGruppoSupporto2.Text = ""
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
         Else
+            ImageComboTipiGruppoSupporto2.Enabled = Not SwTipoGruppoSupporto2Bloccato_internal
             If IndiceSelezionato <> -1 Then
                 ImageComboTipiGruppoSupporto2.SelectedIndex = IndiceSelezionato
             Else
@@ -2181,6 +2191,7 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ImageComboGruppiSupporto.Enabled = False
             TextBoxNoteGruppoSupporto.Text = ""
             ButtonOK.Enabled = False
