@@ -364,9 +364,10 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             ' The connection is closed only on this path, because it was never opened when Open
             ' failed.
             SQLConnection.Close()
+            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
         Else
-            ' Only a failed connection reaches this message. A failed query is reported only
-            ' through the disabled combo and the False return.
+            ' Only a failed connection reaches this message. A failed query shows its message
+            ' above.
             MsgBox(DescrizioneErrore,
                    vbCritical,
                    My.Resources.Attenzione)
@@ -543,6 +544,7 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             End If
 
             SQLConnection.Close()
+            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
         Else
             MsgBox(DescrizioneErrore,
                    vbCritical,
@@ -710,6 +712,7 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             End If
 
             SQLConnection.Close()
+            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
         Else
             MsgBox(DescrizioneErrore,
                    vbCritical,
