@@ -191,6 +191,7 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
 
         End If
 
+        Return Me.DialogResult = DialogResult.OK
     End Function
 
     Private Sub FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -888,6 +889,7 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             MsgBox(My.Resources.Resources.L_oggetto_è_stato_aggiunto_correttamente, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
             ' The form closes only after a successful save. After an error it stays open so the
             ' operator can choose again or cancel.
+            Me.DialogResult = DialogResult.OK
             Me.Close()
         End If
 
