@@ -37,6 +37,7 @@ Partial Public Class FormApriChiamataFiglia
     Catch Ex As Exception
       Errore = True
       Dim DescErrore As String = Ex.Message
+      System.Windows.Forms.MessageBox.Show(DescErrore)
     End Try
     If Errore = False Then
       Try
@@ -183,6 +184,7 @@ Partial Public Class FormApriChiamataFiglia
     Catch Ex As Exception
       Errore = True
       Dim DescErrore As String = Ex.Message
+      System.Windows.Forms.MessageBox.Show(DescErrore)
     End Try
     If Errore = False Then
       Try
