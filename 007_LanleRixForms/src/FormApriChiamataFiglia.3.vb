@@ -47,6 +47,7 @@ Partial Public Class FormApriChiamataFiglia
 		' connection cannot be opened, nothing is added and the combo stays empty, with no
 		' access-denied entry.
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDGuasto, DescrizioneGuasto"
 			Stringa += " from TipiGuasto"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -71,8 +72,8 @@ Partial Public Class FormApriChiamataFiglia
 					If .HasRows = True Then
 						Do While .Read = True
 							SIDGuasto = .GetGuid(0)
-							' GetString throws on a NULL description, and this read is outside any
-							' Try, so the exception reaches the caller. Trim drops surrounding
+							' GetString throws on a NULL description. The exception reaches the
+							' caller after the Finally below closes the connection. Trim drops surrounding
 							' spaces, so " Rete " shows as "Rete". DescrizioneGuasto is the form
 							' field, so after loading it holds the last description read.
 							DescrizioneGuasto = Trim(.GetString(1))
@@ -161,9 +162,11 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboTipiGuasto.AddItem(ItemGuasto)
 				ImageComboTipiGuasto.SelectedIndex = 0
 			End If
-			' Close is reached only when Open succeeded. Both readers have been closed by now
-			' unless a query failed.
-			Connessione.Close()
+			' Close is reached only when Open succeeded, also when a row cannot be read.
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
@@ -200,6 +203,7 @@ Partial Public Class FormApriChiamataFiglia
 			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDFlag1, DescrizioneFlag1"
 			Stringa += " from TipiFlag1"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -307,7 +311,10 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboTipiFlag1.AddItem(ItemFlag1)
 				ImageComboTipiFlag1.SelectedIndex = 0
 			End If
-			Connessione.Close()
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
@@ -343,6 +350,7 @@ Partial Public Class FormApriChiamataFiglia
 			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDFlag2, DescrizioneFlag2"
 			Stringa += " from TipiFlag2"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -439,7 +447,10 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboTipiFlag2.AddItem(ItemFlag2)
 				ImageComboTipiFlag2.SelectedIndex = 0
 			End If
-			Connessione.Close()
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
@@ -475,6 +486,7 @@ Partial Public Class FormApriChiamataFiglia
 			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDFlag3, DescrizioneFlag3"
 			Stringa += " from TipiFlag3"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -571,7 +583,10 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboTipiFlag3.AddItem(ItemFlag3)
 				ImageComboTipiFlag3.SelectedIndex = 0
 			End If
-			Connessione.Close()
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
@@ -607,6 +622,7 @@ Partial Public Class FormApriChiamataFiglia
 			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
 			Stringa += " from GruppiSupporto"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -703,7 +719,10 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboGruppiSupporto.AddItem(ItemGruppoSupporto)
 				ImageComboGruppiSupporto.SelectedIndex = 0
 			End If
-			Connessione.Close()
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
@@ -740,6 +759,7 @@ Partial Public Class FormApriChiamataFiglia
 			System.Windows.Forms.MessageBox.Show(MessaggioErrore)
 		End Try
 		If Errore = False Then
+			Try
 			Stringa = "Select SIDContratto, DescrizioneContratto, TipoContratto, DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
 			Stringa += " from Contratti"
 			Stringa += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -866,7 +886,10 @@ Partial Public Class FormApriChiamataFiglia
 				ImageComboContratti.AddItem(ItemBusiness)
 				ImageComboContratti.SelectedIndex = 0
 			End If
-			Connessione.Close()
+			Finally
+				If Reader IsNot Nothing Then Reader.Close()
+				Connessione.Close()
+			End Try
 		End If
 
 	End Sub
