@@ -285,6 +285,7 @@ Partial Public Class FormApriChiamataFiglia
         End Try
         '###########################################################################################################
 
+        Try
         If ImpossibileLeggereGruppiSupporto = False Then
 
             ' suser_sname turns the stored Windows SID into a login name. It yields NULL when the
@@ -553,10 +554,12 @@ Partial Public Class FormApriChiamataFiglia
         NuovaColonnaChiamateAperteAssegnate.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
         NuovaColonnaChiamateSospeseAssegnate.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
 
-        ' Both connections are closed here. They are opened on every selection, so each call
-        ' releases its own pair.
-        ConnessioneGruppiSupporto.Close()
-        ConnessioneContaChiamateAperteAssegnate.Close()
+        Finally
+            ' Both connections are closed here, also when a row cannot be read. They are opened
+            ' on every selection, so each call releases its own pair.
+            ConnessioneGruppiSupporto.Close()
+            ConnessioneContaChiamateAperteAssegnate.Close()
+        End Try
 
 
     End Sub
