@@ -70,6 +70,7 @@ Partial Public Class FormApriChiamataFiglia
             Me.LabelTipoContratto.ForeColor = System.Drawing.Color.Red
         End Try
         If Continua = False Then
+            Try
             '
             '   Leggo i dati del contratto
             '
@@ -480,8 +481,10 @@ Partial Public Class FormApriChiamataFiglia
 
             End If
 
-            'Chiudo la connessione
-            CNDati.Close()
+            Finally
+                'Chiudo la connessione
+                CNDati.Close()
+            End Try
         End If
 
         ' Index 0 is the GUID_SISTEMA entry when one was found, or the access-denied item after a
@@ -574,6 +577,7 @@ Partial Public Class FormApriChiamataFiglia
         End Try
 
         If Continua = False Then
+            Try
             'Scrivo in p_GiornoInizio e p_GiornoFine variabili comuni.
             p_GiornoInizio = 15
             p_GiornoFine = 83
@@ -667,8 +671,10 @@ Partial Public Class FormApriChiamataFiglia
                 Me.PictureBoxGrafico.Image = CType(Me.PictureBoxGraficoNascostoVietato.Image.Clone, Image)
             End If
 
-            'Chiudo la connessione
-            CNDati.Close()
+            Finally
+                'Chiudo la connessione
+                CNDati.Close()
+            End Try
         End If
 
     End Sub
