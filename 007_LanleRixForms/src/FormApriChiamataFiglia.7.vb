@@ -51,6 +51,7 @@ Partial Public Class FormApriChiamataFiglia
             End Try
 
             If Not (SwAvvenutoErrore) Then
+                Try
 
                 MiaQuery = "Select MinutiResponse, MinutiFix"
                 MiaQuery = MiaQuery & " from ContrattiTipiPriorità"
@@ -124,9 +125,11 @@ Partial Public Class FormApriChiamataFiglia
                 Me.LabelMinutiResponse1.Text = Me.MinutiResponse
                 Me.LabelMinutiFix1.Text = Me.MinutiFix
 
-                ' The connection is closed on every path where it opened, including a failed
-                ' query.
-                MiaConnessione.Close()
+                Finally
+                    ' The connection is closed on every path where it opened, including a failed
+                    ' query or row.
+                    MiaConnessione.Close()
+                End Try
 
             End If
 
