@@ -72,13 +72,13 @@ Public Class FormAssegnazioneChiamata350
     ' Must follow CaricaDati, since the status comes from the loaded call. Statuses not listed
     ' leave the caption unchanged.
     Select Case ControlloAssegnazione.StatusChiamata
-      Case StatusChiamata.Aperta, StatusChiamata.CHIUSA, StatusChiamata.APERTA_SOSPESA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO                      'Assegnazione chiamata sotto gestione utenze o gruppi
+      Case StatusChiamata.APERTA, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, StatusChiamata.APERTA_APPROVATA                      'Assegnazione chiamata sotto gestione utenze o gruppi
         ButtonAssegna.Text = My.Resources.Assegna
 
-      Case StatusChiamata.APERTA, StatusChiamata.APERTA
+      Case StatusChiamata.APERTA_ASSEGNATA, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA, StatusChiamata.APERTA_APPROVATA_ASSEGNATA
         ButtonAssegna.Text = My.Resources.Riassegna
 
-      Case StatusChiamata.INDEFINITO, StatusChiamata.APERTA, StatusChiamata.APERTA, StatusChiamata.CHIUSA, StatusChiamata.INDEFINITO, StatusChiamata.INDEFINITO       'Assegnazione chiamata sotto gestione processi scaduti
+      Case StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_APPROVATA_ASSEGNATA_IN_LAVORAZIONE, StatusChiamata.APERTA_SOSPESA, StatusChiamata.APERTA_ASSEGNATA_SOSPESA, StatusChiamata.APERTA_SOSPESA_AMMINISTRATIVAMENTE       'Assegnazione chiamata sotto gestione processi scaduti
         ButtonAssegna.Text = My.Resources.Assegna
     End Select
 
