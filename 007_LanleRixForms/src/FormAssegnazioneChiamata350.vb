@@ -127,7 +127,10 @@ Public Class FormAssegnazioneChiamata350
   Public Sub GlobalizzaControlli()
 
     Text = My.Resources.Assegnazione_chiamata
-    ButtonAssegna.Text = My.Resources.Assegna
+    ' Load runs after ShowDialogConDati chose the caption: a reassignment keeps its Riassegna.
+    If ButtonAssegna.Text <> My.Resources.Riassegna Then
+      ButtonAssegna.Text = My.Resources.Assegna
+    End If
     ButtonAnnulla.Text = My.Resources.Annulla
 
   End Sub
