@@ -10,6 +10,7 @@ Public Class FormAttesaCambioStatoServizio
     Private ValoreRitornoInterno As Boolean = False
     Private TipoAttesaInterno As TipoAttesaCambioStatoServizio
     Private ServizioInterno As ServiceController
+    Private AnnullatoInterno As Boolean = False
     'funzioni di gestione
     ''' <summary>
     ''' Apre la form e automaticamente esegue le operazioni richieste. L'esito delle operazioni viene restituito
@@ -89,7 +90,7 @@ Public Class FormAttesaCambioStatoServizio
             If ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
                 'ho il servizio che non è arrestato
                 'verifico e eseguo un ciclo solo se non è arrestato e non ci siano esauriti i tentativi previsti di reset e se non è avvenuto un errore
-                While (ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Stopped) And (TempoPassato < TempoMassimo) And (Not ErroreOccorso)
+                While (ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Stopped) And (TempoPassato < TempoMassimo) And (Not ErroreOccorso) And (Not AnnullatoInterno)
                     'verifico se va arrestato o se va semplicemente atteso l'arresto
                     If (ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Running) Or (ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Paused) Then
                         'eseguo un tentativo di arresto del servizio
@@ -128,7 +129,11 @@ Public Class FormAttesaCambioStatoServizio
                 End While
 
                 'lo stato finale del servizio è arrestato o meno
-                If ErroreOccorso = False Then
+                If AnnullatoInterno AndAlso ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
+                    'l'utente ha interrotto l'attesa
+                    ValoreDaRestituire = False
+                    ContinuaCiclo = False
+                ElseIf ErroreOccorso = False Then
                     'non si è verificato un errore durante l'esecuzione
                     If ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
                         'lo stato finale non è arrestato
@@ -201,7 +206,7 @@ Public Class FormAttesaCambioStatoServizio
             If ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running Then
                 'se il servizio è in uno stato intermedio
                 'verifico e eseguo un ciclo solo se non è avviato e non ci siano esauriti i tentativi previsti di reset e se non è avvenuto un errore
-                While (ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running) And (TempoPassato < TempoMassimo) And (Not ErroreOccorso)
+                While (ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running) And (TempoPassato < TempoMassimo) And (Not ErroreOccorso) And (Not AnnullatoInterno)
                     'verifico se va avviato o se va semplicemente atteso l'avvio
                     If ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Stopped Or ServizioInterno.Status = ServiceProcess.ServiceControllerStatus.Paused Then
                         'eseguo un tentativo di avvio del servizio
@@ -236,7 +241,11 @@ Public Class FormAttesaCambioStatoServizio
                 End While
 
                 'lo stato finale del servizio è avviato o meno
-                If ErroreOccorso = False Then
+                If AnnullatoInterno AndAlso ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+                    'l'utente ha interrotto l'attesa
+                    ValoreDaRestituire = False
+                    ContinuaCiclo = False
+                ElseIf ErroreOccorso = False Then
                     'non si è verificato un errore durante l'esecuzione
                     If ServizioInterno.Status <> ServiceProcess.ServiceControllerStatus.Running Then
                         'lo stato finale non è avviato
@@ -303,6 +312,7 @@ Public Class FormAttesaCambioStatoServizio
     ''' Clicks reach this handler only while DoEvents is pumping messages inside the wait loops.
     ''' </summary>
     Private Sub ButtonChiudi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonChiudi.Click
-        Me.Close()
+        'interrompo l'attesa, la form viene chiusa da EseguiAttesa
+        AnnullatoInterno = True
     End Sub
 End Class
