@@ -11,6 +11,7 @@ Public Class FormAttesaCambioStatoServizio
     Private ValoreRitornoInterno As Boolean = False
     Private TipoAttesaInterno As TipoAttesaCambioStatoServizio
     Private ServizioInterno As ServiceProcess.ServiceController
+    Private AnnullatoInterno As Boolean = False
 
 
     ''' <summary>
@@ -72,7 +73,7 @@ Public Class FormAttesaCambioStatoServizio
             'continuiamo l'attesa fino a quando il servizio non viene arrestato
             If ServizioInterno.Status <> ServiceControllerStatus.Stopped Then
                 'qui il servizio non è arrestato e non è chiaro come si comporterà
-                While (ServizioInterno.Status <> ServiceControllerStatus.Stopped And (TempoTrascorso < TempoMassimo) And ErroreOccorso = False)
+                While (ServizioInterno.Status <> ServiceControllerStatus.Stopped And (TempoTrascorso < TempoMassimo) And ErroreOccorso = False And Not AnnullatoInterno)
                     'se il servizio ha stato running o paused proviamo a fermarlo
                     If ServizioInterno.Status = ServiceControllerStatus.Running Or _
                         ServizioInterno.Status = ServiceControllerStatus.Paused Then
@@ -107,7 +108,11 @@ Public Class FormAttesaCambioStatoServizio
                 End While
                 'se non è stato segnalato un errore durante l'attesa verifichiamo lo stato e richiediamo
                 'all'utente se vuole o meno continuare 
-                If ErroreOccorso = False Then
+                If AnnullatoInterno AndAlso ServizioInterno.Status <> ServiceControllerStatus.Stopped Then
+                    'l'utente ha interrotto l'attesa
+                    ProcessoRiuscito = False
+                    ElaboraServizio = False
+                ElseIf ErroreOccorso = False Then
                     If ServizioInterno.Status = ServiceControllerStatus.Stopped Then
                         ProcessoRiuscito = True
                         ElaboraServizio = False
@@ -172,7 +177,7 @@ Public Class FormAttesaCambioStatoServizio
             'continuiamo l'attesa fino a quando il servizio non viene avviato
             If ServizioInterno.Status <> ServiceControllerStatus.Running Then
                 'qui il servizio non è in esecuzione e non è chiaro come si comporterà
-                While (ServizioInterno.Status <> ServiceControllerStatus.Running And (TempoTrascorso < TempoMassimo) And ErroreOccorso = False)
+                While (ServizioInterno.Status <> ServiceControllerStatus.Running And (TempoTrascorso < TempoMassimo) And ErroreOccorso = False And Not AnnullatoInterno)
                     'se il servizio ha stato stopped proviamo ad avviarlo
                     If ServizioInterno.Status = ServiceControllerStatus.Stopped Or _
                         ServizioInterno.Status = ServiceControllerStatus.Paused Then
@@ -204,7 +209,11 @@ Public Class FormAttesaCambioStatoServizio
                 End While
                 'se non è stato segnalato un errore durante l'attesa verifichiamo lo stato e richiediamo
                 'all'utente se vuole o meno continuare 
-                If ErroreOccorso = False Then
+                If AnnullatoInterno AndAlso ServizioInterno.Status <> ServiceControllerStatus.Running Then
+                    'l'utente ha interrotto l'attesa
+                    ProcessoRiuscito = False
+                    ElaboraServizio = False
+                ElseIf ErroreOccorso = False Then
                     If ServizioInterno.Status = ServiceControllerStatus.Running Then
                         ProcessoRiuscito = True
                         ElaboraServizio = False
@@ -259,7 +268,7 @@ Public Class FormAttesaCambioStatoServizio
     End Sub
 
     Private Sub ButtonChiudi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonChiudi.Click
-        ' Only closes the window. The wait loops read no flag from this button.
-        Me.Close()
+        ' Only asks the wait loops to end; EseguiAttesa then closes the window.
+        AnnullatoInterno = True
     End Sub
 End Class
