@@ -1622,7 +1622,9 @@ Public Class ApriChiamataMultipla250
                 ' The chart is redrawn on a fresh copy of the hidden calendar on every call, so
                 ' blocks from the coverage shown before do not remain. The hidden image itself is
                 ' never drawn on.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With dr
                     If .HasRows() Then
