@@ -1634,7 +1634,9 @@ Public Class ApriChiamataMultipla302
                 ' previous coverage never accumulate, and the template itself is never drawn on.
                 ' This needs GlobalizzaControlli to have loaded PictureBoxGraficoNascosto.Image
                 ' first, which Load does before loading data.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With DataReader
                     If .HasRows Then
