@@ -86,7 +86,9 @@ Partial Public Class ControlloOggettoHardware250
             If ErroreEsecuzione = False Then
                 ' Each draw starts from a copy of the hidden template. That clears earlier bars
                 ' and keeps the template itself from being drawn on.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 With LetturaDB
                     If .HasRows Then
                         While .Read
