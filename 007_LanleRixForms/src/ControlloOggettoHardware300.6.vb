@@ -100,7 +100,9 @@ Partial Public Class ControlloOggettoHardware300
             If Versione = False Then
 
                 'Inizializza il grafico
+                Dim ImmaginePrecedente As Image = Me.PictureBoxGrafico.Image
                 Me.PictureBoxGrafico.Image = DirectCast(Me.PictureBoxGraficoNascosto.Image.Clone, System.Drawing.Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 '--
                 '--
                 With sqlLettore
