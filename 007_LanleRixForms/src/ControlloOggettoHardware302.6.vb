@@ -635,7 +635,9 @@ Partial Public Class ControlloOggettoHardware302
                 ' previously shown contract or coverage do not pile up and the template itself is
                 ' never drawn on. The copy is made only when the query succeeded. When the
                 ' connection cannot be opened, the chart keeps whatever it showed before.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 ' Lettura dei periodi e rappresentazione su grafico
                 With LetturaDati
