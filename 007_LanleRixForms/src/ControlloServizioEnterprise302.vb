@@ -2319,7 +2319,9 @@ Public Class ControlloServizioEnterprise302
                 ' Every redraw starts from a new clone of the hidden blank calendar. Bars from the
                 ' previously drawn coverage therefore do not remain. Drawing straight onto the
                 ' hidden template would make them pile up across redraws.
+                Dim ImmaginePrecedente As Image = Me.PictureBoxGrafico.Image
                 Me.PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone()
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 With MyReader
                     If .HasRows Then
                         While .Read()
