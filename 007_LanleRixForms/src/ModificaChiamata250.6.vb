@@ -1019,7 +1019,9 @@ Partial Public Class ModificaChiamata250
             If ErroreLettura = False Then
 
                 ' Azzeramento del grafico
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone()
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
 
                 With DataReader
