@@ -381,7 +381,9 @@ Partial Public Class ModificaChiamata250
 
             ' Restores the graph from an untouched copy before redrawing. The clone keeps the
             ' hidden original intact, so drawings from earlier coverages do not pile up.
+            Dim ImmaginePrecedente As Image = Me.PictureBoxGrafico.Image
             Me.PictureBoxGrafico.Image = CType(Me.PictureBoxGraficoNascosto.Image.Clone, Image)
+            If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
             Me.DisegnaGrafico(Me.SIDOrganizzazione, Me.SIDContratto, Me.SIDCopertura)
 
