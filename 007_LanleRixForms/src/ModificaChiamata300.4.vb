@@ -888,7 +888,9 @@ Partial Public Class ModificaChiamata300
                 ' Each drawing starts from a copy of the hidden background. This wipes the bars of
                 ' a previous contract or coverage, and the template image itself is never drawn
                 ' on.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With ReadGrafico
 
