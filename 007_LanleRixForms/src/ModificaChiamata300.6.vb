@@ -157,7 +157,9 @@ Partial Public Class ModificaChiamata300
 
 
         'carica la grafica del contratto
+        Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
         PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+        If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
         ' The visible image was just replaced with a copy of the hidden base image. The new
         ' coverage is drawn on a clean base instead of over the previous drawing.
         DisegnaGrafico(SIDOrganizzazione, SIDContratto, SIDCopertura)
