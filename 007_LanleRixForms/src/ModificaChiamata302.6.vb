@@ -751,7 +751,9 @@ Partial Public Class ModificaChiamata302
             If Not ErroreInSelezione Then
                 ' Each call starts from a copy of the hidden template. Bars from a previous
                 ' contract or coverage are gone, and the template image itself is not drawn on.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone()
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With Reader
                     If .HasRows Then
