@@ -97,7 +97,9 @@ Partial Public Class ModificaChiamata302
             SIDCopertura = ImageComboTipiCopertura.SelectedItem.Tag
             ' Starting from a copy of the hidden image leaves the hidden one unchanged, so every
             ' redraw begins from the same picture and not from the last chart.
+            Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
             PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone(), System.Drawing.Image)
+            If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
             DisegnaGrafico(SIDOrganizzazione, SIDContratto, SIDCopertura)
             CambiaScadenzeChiamata(DataApertura, DataAssegnazione, DataSospensione, DataChiusura, SIDOrganizzazione, SIDContratto, SIDPriorità, SIDCopertura, SIDHardware_internal, SIDSospensione)
             ModificaValori()
