@@ -621,7 +621,9 @@ Partial Public Class ModificaPostazione302
                 ' Each drawing starts from a clone of the hidden background. This way bars from a
                 ' previously chosen coverage do not pile up, and the template image itself is
                 ' never drawn on.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 With MyDataReader
                     If .HasRows Then
                         While .Read()
