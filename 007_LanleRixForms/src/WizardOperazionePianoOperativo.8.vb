@@ -579,7 +579,9 @@ Partial Public Class WizardOperazionePianoOperativo
                 ' Each drawing starts from a fresh copy of the hidden template, so bars from a
                 ' previously shown coverage do not remain and the template itself is never drawn
                 ' on. DisegnaRettangolo takes a Bitmap, so the template image must be one.
+                Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
                 With Reader
                     If .HasRows Then
                         While .Read()
