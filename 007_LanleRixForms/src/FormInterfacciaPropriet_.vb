@@ -58,8 +58,8 @@ Public Class FormInterfacciaProprietà
         ShowDialog()
 
         If Me.SwInterfacciaModificata Then
-            DescrizioneInterfaccia = Me.TextBoxDescrizioneInterfaccia.Text
-            MACAddress = Me.TextBoxMACAddress.Text
+            DescrizioneInterfaccia = Trim(Me.TextBoxDescrizioneInterfaccia.Text)
+            MACAddress = Trim(Me.TextBoxMACAddress.Text)
         End If
 
         ShowDialogConDati = Me.ValoreRitorno
