@@ -44,6 +44,7 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
         If Not Errore Then
+            Try
             ' Children are cleared only once the connection is open. A failed open leaves the
             ' previous subtree visible unchanged.
             For Each NodoFiglio As TreeNode In NodoPadre.Nodes
@@ -289,9 +290,12 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                     End If
                 End If
             End If
-            ' Reached whenever the open succeeded, even if a later query failed. Readers that
-            ' failed to execute were never opened, so only the connection needs closing.
+            Finally
+            ' Reached whenever the open succeeded, even if a later query failed or a row read threw.
+            ' Readers that failed to execute were never opened.
+            If RecordSet IsNot Nothing Then RecordSet.Close()
             Connessione.Close()
+            End Try
         End If
 
     End Sub
