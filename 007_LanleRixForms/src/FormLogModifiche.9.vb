@@ -673,6 +673,9 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
 
 		End Select
+		' An empty value or operator arrives as the StringaNulla_internal or OperatoreNullo_internal
+		' markup, which the cases above encoded as text like any value: it is put back as markup.
+		DescrizioneCampo = DescrizioneCampo.Replace(WebUtility.HtmlEncode(StringaNulla_internal), StringaNulla_internal).Replace(WebUtility.HtmlEncode(OperatoreNullo_internal), OperatoreNullo_internal)
 		' The fragment is returned without any outer wrapper or line break. Any joining of several
 		' fragments is left to the caller.
 		Return DescrizioneCampo
