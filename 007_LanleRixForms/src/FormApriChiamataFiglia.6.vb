@@ -634,7 +634,7 @@ Partial Public Class FormApriChiamataFiglia
                             ' values is ignored here.
                             p_OraFineJ = t_OraFine.Hour * 60 + t_OraFine.Minute
                             'Correggo LO SCARTO delle 23:50 --> 00:00
-                            If t_OraFine > t_OraInizio And p_OraFineJ = 0 Then p_OraFineJ = 1440
+                            If t_OraFine <> t_OraInizio And p_OraFineJ = 0 Then p_OraFineJ = 1440
 
                             'Calcolo Le coordinate x1,y1,x2,y2
                             'Moltiplico ogni cifra x il valore (in quanti sottomultipli di giorno stanno
