@@ -175,8 +175,6 @@ Public Class ControlloTipoHardware300
 
         Me.FormatoDataLunga_internal = ChiaviRegistro.FormatoDataLunga
 
-        Me.SwControlloInCaricamento_internal = True
-
         If ModuloFunzioni.ModelloHardwareConHaAccessori(Me.NomeServer_internal, Me.NomeDatabase_internal, Me.ConnectionTimeOut_internal, Me.SIDOrganizzazione_internal, Me.SIDTipoHardwareSelezionato_internal, Me.SIDProduttoreHardwareSelezionato_internal, Me.SIDModelloHardwareSelezionato_internal) Then
             Me.ButtonAccessori.Enabled = True
         Else
