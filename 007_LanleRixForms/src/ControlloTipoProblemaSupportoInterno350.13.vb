@@ -73,7 +73,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
@@ -135,7 +134,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
@@ -232,7 +230,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         ' default entries.
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
@@ -361,7 +358,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
@@ -425,7 +421,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
@@ -517,7 +512,6 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
         If bErrore Then
 
-            MyConnection.Close()
             Exit Sub
 
         End If
