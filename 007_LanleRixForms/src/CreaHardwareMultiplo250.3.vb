@@ -71,7 +71,7 @@ Partial Public Class CreaHardwareMultiplo250 ' HWC250
                 ' PictureBoxGraficoNascosto image untouched.
                 Dim wImmagineVecchia As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = CType(PictureBoxGraficoNascosto.Image.Clone, Image)
-                If wImmagineVecchia IsNot Nothing AndAlso wImmagineVecchia IsNot PictureBoxGraficoNascosto.Image AndAlso wImmagineVecchia IsNot PictureBoxGraficoNascostoVietato.Image Then wImmagineVecchia.Dispose()
+                If wImmagineVecchia IsNot Nothing Then wImmagineVecchia.Dispose()
                 With LetturaSQL
                     If .HasRows Then
                         Do While .Read
