@@ -77,7 +77,7 @@ Partial Public Class CreaHardwareMultiplo302
                 ' With no rows, the empty grid is shown.
                 Dim ImmaginePrecedente As Image = PictureBoxGrafico.Image
                 PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone
-                If ImmaginePrecedente IsNot Nothing AndAlso ImmaginePrecedente IsNot PictureBoxGraficoNascosto.Image AndAlso ImmaginePrecedente IsNot PictureBoxGraficoNascostoVietato.Image Then ImmaginePrecedente.Dispose()
+                If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
 
                 With Lettore
                     If .HasRows Then
