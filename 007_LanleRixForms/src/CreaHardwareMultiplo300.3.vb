@@ -1017,9 +1017,6 @@ Partial Public Class CreaHardwareMultiplo300
                 End If
 
 
-                ' Reached only when Open succeeded and no exception escaped a reader loop.
-                Connessione.Close()
-
             End If
 
             Finally
