@@ -476,11 +476,8 @@ Partial Class CreaHardwareMultiplo302
                 SIDCentroCostoPostazione = ModuloFunzioni.GUID_SISTEMA
                 SIDCentroSubCostoPostazione = ModuloFunzioni.GUID_NULLO
                 SIDCentroSubSubCostoPostazione = ModuloFunzioni.GUID_SISTEMA
+                Connessione.Close()
             End If
-
-            ' Close is reached only when Open succeeded; the reader is already closed on the
-            ' success path.
-            Connessione.Close()
 
         Else
             SIDCentroCostoPostazione = ModuloFunzioni.GUID_SISTEMA
