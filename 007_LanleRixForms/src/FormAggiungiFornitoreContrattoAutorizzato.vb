@@ -273,16 +273,11 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
-			If SwErrore Then
-				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
-			End If
-		Else
-			' This message is reached only when the connection could not be opened.
-			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
 
 		' After an error both combos stay disabled and ShowDialogConDati does not show the form.
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboFornitori.Enabled = False
 			ImageComboContratti.Enabled = False
 		Else
@@ -630,14 +625,10 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
-			If SwErrore Then
-				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
-			End If
-		Else
-			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
 
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboFornitori.Enabled = False
 			ImageComboContratti.Enabled = False
 		Else
@@ -978,14 +969,10 @@ Public Class FormAggiungiFornitoreContrattoAutorizzato
 			End If
 
 			SQLConnection.Close()
-			If SwErrore Then
-				MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
-			End If
-		Else
-			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
 
 		If SwErrore Then
+			MsgBox(DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 			ImageComboFornitori.Enabled = False
 			ImageComboContratti.Enabled = False
 		Else
