@@ -364,17 +364,11 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             ' The connection is closed only on this path, because it was never opened when Open
             ' failed.
             SQLConnection.Close()
-            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
-        Else
-            ' Only a failed connection reaches this message. A failed query shows its message
-            ' above.
-            MsgBox(DescrizioneErrore,
-                   vbCritical,
-                   My.Resources.Attenzione)
         End If
 
         ' Index 0 is the "all" entry, so that is the default choice.
         If Errore Then
+            MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
             ImageComboTipiCopertura.Enabled = False
         Else
             ImageComboTipiCopertura.SelectedIndex = 0
@@ -544,14 +538,10 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             End If
 
             SQLConnection.Close()
-            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
-        Else
-            MsgBox(DescrizioneErrore,
-                   vbCritical,
-                   My.Resources.Attenzione)
         End If
 
         If Errore Then
+            MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
             ImageComboTipiCopertura.Enabled = False
         Else
             ImageComboTipiCopertura.SelectedIndex = 0
@@ -712,14 +702,10 @@ Public Class FormAggiungiFornitoreContrattoTipoCoperturaAutorizzato
             End If
 
             SQLConnection.Close()
-            If Errore Then MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
-        Else
-            MsgBox(DescrizioneErrore,
-                   vbCritical,
-                   My.Resources.Attenzione)
         End If
 
         If Errore Then
+            MsgBox(DescrizioneErrore, vbCritical, My.Resources.Attenzione)
             ImageComboTipiCopertura.Enabled = False
         Else
             ImageComboTipiCopertura.SelectedIndex = 0
