@@ -403,13 +403,10 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             ' The connection is closed here after both readers, on every path where Open
             ' succeeded.
             SQLConnessione.Close()
-            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
-
-        Else
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
 
         If Errore Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
             Me.ImageComboTipiPriorità.Enabled = False
         Else
             ' Index 0 always exists because the "all" entry is added before any query. It is
@@ -613,13 +610,10 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             End If
 
             SQLConnessione.Close()
-            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
-
-        Else
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
 
         If Errore Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
             Me.ImageComboTipiPriorità.Enabled = False
         Else
             Me.ImageComboTipiPriorità.SelectedIndex = 0
@@ -821,13 +815,10 @@ Public Class FormAggiungiFornitoreContrattoTipoPrioritàAutorizzato
             End If
 
             SQLConnessione.Close()
-            If Errore Then MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
-
-        Else
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
 
         If Errore Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
             Me.ImageComboTipiPriorità.Enabled = False
         Else
             Me.ImageComboTipiPriorità.SelectedIndex = 0
