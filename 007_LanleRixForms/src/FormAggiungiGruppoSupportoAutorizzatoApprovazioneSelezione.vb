@@ -390,15 +390,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-
-        Else
-            ' Reached only when Open failed.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ''Se c'&egrave un errore bloccare i controlli
         If SwErrore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ''Disabilito i controlli
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
@@ -1064,14 +1060,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ''Se c'&egrave un errore bloccare i controlli
         If SwErrore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ''Disabilito i controlli
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
@@ -1789,14 +1782,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoApprovazioneSelezione
 
             ''Chiudo la connessione con il database
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ''Se c'&egrave un errore bloccare i controlli
         If SwErrore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ''Disabilito i controlli
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
