@@ -358,14 +358,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             ' Closed only when Open succeeded. On the normal path both readers are already closed
             ' by now.
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
-        Else
-            ' Visualizza un messaggio di errore
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End If  ' If SwErrore = False Then
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ' After a failure all three combos are disabled and the notes cleared. ButtonOK is not
             ' touched here, since the caller does not show the dialog when this returns False.
             ImageComboTipiGruppoSupporto1.Enabled = False
@@ -1032,14 +1029,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             End If
 
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
-        Else
-            ' Visualizza un messaggio di errore
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End If  ' If SwErrore = False Then
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ' A first-level failure at level 2 disables everything below. The dialog is not shown,
             ' because ShowDialogConDati sees False.
             ImageComboTipiGruppoSupporto1.Enabled = False
@@ -1714,14 +1708,11 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoAssegnazioneSelezione
             End If
 
             Connessione.Close()
-            If SwErrore Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
-        Else
-            ' Visualizza un messaggio di errore
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End If  ' If SwErrore = False Then
 
         ' Analizzare SwErrore per disabilitare i controlli una volta usciti dal ciclo principale
         If SwErrore = True Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             ' Same failure handling as the other first-level loaders: all combos are disabled and
             ' all notes cleared.
             ImageComboTipiGruppoSupporto1.Enabled = False
