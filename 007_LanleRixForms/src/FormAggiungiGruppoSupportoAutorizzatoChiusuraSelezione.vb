@@ -378,17 +378,12 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
             ' This is reached both on success and after a failed ExecuteReader. In that case no
             ' reader was opened, so only the connection needs closing.
             Cn.Close()
-            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-        Else
-            ' Only a failed Open reaches this message. A failed query shows its message above.
-            ' Either error disables the lists below, and then ShowDialogConDati does not open
-            ' the dialog.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' On error all three combos are disabled and the notes cleared. The caller then skips
         ' ShowDialog, because this function returns False.
         If (Errore) Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
             ImageComboGruppiSupporto.Enabled = False
@@ -1039,12 +1034,10 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 End If
             End If
             Cn.Close()
-            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If (Errore) Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
             ImageComboGruppiSupporto.Enabled = False
@@ -1767,12 +1760,10 @@ Public Class FormAggiungiGruppoSupportoAutorizzatoChiusuraSelezione
                 End If
             End If
             Cn.Close()
-            If (Errore) Then MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If (Errore) Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiGruppoSupporto1.Enabled = False
             ImageComboTipiGruppoSupporto2.Enabled = False
             ImageComboGruppiSupporto.Enabled = False
