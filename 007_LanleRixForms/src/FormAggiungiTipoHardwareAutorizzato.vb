@@ -332,19 +332,13 @@ Public Class FormAggiungiTipoHardwareAutorizzato
             End If
             ' Reached only when Open succeeded, whether or not a query failed.
             Connessione.Close()
-            If ErroreProcedura Then
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-        Else
-            ' Only a failed Open produces a message here. A failed query is reported above and
-            ' leads to the disabling below.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         ' On success, setting SelectedIndex to 0 raises SelectedIndexChanged, which in turn loads
         ' producers and then models. That chain is what fills the two lower combos and sets the OK
         ' button state before the form is shown.
         If ErroreProcedura Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiHardware.Enabled = False
             ImageComboProduttoriHardware.Enabled = False
             ImageComboModelliHardware.Enabled = False
@@ -923,15 +917,10 @@ Public Class FormAggiungiTipoHardwareAutorizzato
                 End If
             End If
             Connessione.Close()
-            If ErroreProcedura Then
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-        Else
-            ' As at level 1, a failed Open is reported here and a failed query above.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If ErroreProcedura Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiHardware.Enabled = False
             ImageComboProduttoriHardware.Enabled = False
             ImageComboModelliHardware.Enabled = False
@@ -1583,16 +1572,10 @@ Public Class FormAggiungiTipoHardwareAutorizzato
                 End If
             End If
             Connessione.Close()
-            If ErroreProcedura Then
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-
-        Else
-            ' Only a failed Open is reported here.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If ErroreProcedura Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiHardware.Enabled = False
             ImageComboProduttoriHardware.Enabled = False
             ImageComboModelliHardware.Enabled = False
