@@ -45,8 +45,6 @@ Partial Public Class FormApriChiamataFiglia
                 MessageBox.Show(Messaggio, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.MinutiResponse = 0
                 Me.MinutiFix = 0
-                Me.LabelMinutiResponse1.Text = Me.MinutiResponse
-                Me.LabelMinutiFix1.Text = Me.MinutiFix
 
             End Try
 
@@ -121,10 +119,6 @@ Partial Public Class FormApriChiamataFiglia
 
                 End If
 
-                ' Labels are refreshed on both the success path and the failure path.
-                Me.LabelMinutiResponse1.Text = Me.MinutiResponse
-                Me.LabelMinutiFix1.Text = Me.MinutiFix
-
                 Finally
                     ' The connection is closed on every path where it opened, including a failed
                     ' query or row.
@@ -132,6 +126,10 @@ Partial Public Class FormApriChiamataFiglia
                 End Try
 
             End If
+
+            ' Labels are refreshed on the success path and on a failed query or connection.
+            Me.LabelMinutiResponse1.Text = Me.MinutiResponse
+            Me.LabelMinutiFix1.Text = Me.MinutiFix
 
         End If
 
