@@ -274,9 +274,9 @@ Partial Public Class FormApriChiamataFiglia
         Catch ex As Exception
 
             ' When this connection cannot be opened, operators are still listed, but the count
-            ' queries are skipped.
+            ' queries are skipped. When the first one failed as well, its message stands for both.
             ImpossibileContareChiamateAperteAssegnate = True
-            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+            If ImpossibileLeggereGruppiSupporto = False Then MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
 
             With ex
                 .Message.ToString()
