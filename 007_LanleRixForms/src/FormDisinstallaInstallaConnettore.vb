@@ -399,7 +399,7 @@ Public Class FormDisinstallaInstallaConnettore
             RispostaWeb.Close()
             NomeFilePacchettoCorrentementeInDownload = LocalAddress
             SwPacchettoInFaseDiScaricamento = True
-            AddHandler IstanzaClientWeb.DownloadFileCompleted, AddressOf DownloadTerminatoConEsito
+            AddHandler IstanzaClientWeb.DownloadFileCompleted, AddressOf DownloadTerminato
             AddHandler IstanzaClientWeb.DownloadProgressChanged, AddressOf DownloadInCorso
             IstanzaClientWeb.DownloadFileAsync(Riferimento, LocalAddress)
         End If
@@ -410,14 +410,10 @@ Public Class FormDisinstallaInstallaConnettore
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-    Private Sub DownloadTerminatoConEsito(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
-        If e.Error IsNot Nothing Then SwPacchettoScaricatoCompletamente = False
-        Call DownloadTerminato()
-    End Sub
-
-    Private Sub DownloadTerminato()
+    Private Sub DownloadTerminato(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
         'qui vado a testare se il file è stato scaricato correttamente
         '#############################################################
+        If e.Error IsNot Nothing Then SwPacchettoScaricatoCompletamente = False
         SwPacchettoInFaseDiScaricamento = False
         If SwPacchettoScaricatoCompletamente Then
             SwPacchettoScaricatoCorrettamente = True
