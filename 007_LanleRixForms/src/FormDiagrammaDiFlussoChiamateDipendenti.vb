@@ -156,7 +156,6 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
-                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -210,9 +209,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
                 End With
 
-                SQLConnection.Close()
-
             End If
+
+            SQLConnection.Close()
 
 
         End If
@@ -277,7 +276,6 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
-                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -324,9 +322,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
                 End With
 
-                SQLConnection.Close()
-
             End If
+
+            SQLConnection.Close()
 
 
         End If
@@ -385,7 +383,6 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
-                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -409,9 +406,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
                 End With
 
-                SQLConnection.Close()
-
             End If
+
+            SQLConnection.Close()
 
         End If
 
@@ -458,7 +455,6 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
                 DataReader = SQLCommand.ExecuteReader()
             Catch ex As Exception
                 SwErrore = True
-                SQLConnection.Close()
                 Dim MyError As String = ex.Message
             End Try
 
@@ -480,9 +476,9 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
                 End With
 
-                SQLConnection.Close()
-
             End If
+
+            SQLConnection.Close()
 
         End If
 
