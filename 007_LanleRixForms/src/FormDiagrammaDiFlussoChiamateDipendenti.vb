@@ -216,15 +216,7 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
         End If
 
-        For Each ChiamataEspansa As OggettoChiamata350 In ChiamateDaEspandere
-            If HaChiamatePrincipali(ChiamataEspansa) Then
-                CaricaChiamatePrincipali(ChiamataEspansa)
-            End If
-
-            If HaChiamateDipendenti(ChiamataEspansa) Then
-                CaricaChiamateDipendenti(ChiamataEspansa)
-            End If
-        Next
+        EspandiChiamate(ChiamateDaEspandere)
 
     End Sub
 
@@ -329,7 +321,16 @@ Public Class FormDiagrammaDiFlussoChiamateDipendenti
 
         End If
 
-        For Each ChiamataEspansa As OggettoChiamata350 In ChiamateDaEspandere
+        EspandiChiamate(ChiamateDaEspandere)
+
+    End Sub
+
+    ''' <summary>
+    ''' Expands each ticket in both directions, once the caller's reader and connection are closed.
+    ''' </summary>
+    Private Sub EspandiChiamate(Chiamate As List(Of OggettoChiamata350))
+
+        For Each ChiamataEspansa As OggettoChiamata350 In Chiamate
             If HaChiamatePrincipali(ChiamataEspansa) Then
                 CaricaChiamatePrincipali(ChiamataEspansa)
             End If
