@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The answering of the modal windows a test's action opens, and the recording of the events a
-''' control raises, shared by the tests that drive the trees' menus.
+''' The answering of the modal windows a test's action opens, the finding of a control by name and
+''' the recording of the events a control raises, shared by the tests that drive the trees' menus.
 ''' </summary>
 Friend Module FinestreDiProva
 
@@ -32,6 +32,11 @@ Friend Module FinestreDiProva
             Azione()
         End Using
         Return Viste
+    End Function
+
+    ''' <summary>The control named Nome anywhere inside Contenitore.</summary>
+    Function Trova(Of T As Control)(Contenitore As Control, Nome As String) As T
+        Return DirectCast(Contenitore.Controls.Find(Nome, True)(0), T)
     End Function
 
     ''' <summary>Records the name of every event the control declares, each time it raises it.</summary>

@@ -38,10 +38,6 @@ Public Class Issue26ChartTest
         Next
     End Sub
 
-    Private Shared Function Trova(Of T As Control)(Contenitore As Control, Nome As String) As T
-        Return DirectCast(Contenitore.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' Message boxes met on the way (closed, so that no test waits on one).
     Private Avvisi As Integer
 

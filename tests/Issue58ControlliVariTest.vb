@@ -11,10 +11,6 @@ Public Class Issue58ControlliVariTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' A device load that cannot reach the database says so instead of only claiming no identifiers.
     <Xunit.Fact>
     Public Sub ControlloRemotoSenzaDatabaseMostraL_Errore()
@@ -32,8 +28,8 @@ Public Class Issue58ControlliVariTest
             Slot.PercorsoEseguibile = "C:\Strumenti\vnc.exe"
             Slot.OggettoEliminato = True
             Remoto.CaricaDatiLegacy("pc01", "10.0.0.1", "")
-            Xunit.Assert.True(C(Of Button)(Remoto, "ButtonTelnet").Enabled)
-            Xunit.Assert.False(C(Of Button)(Remoto, "ButtonControlloRemoto01").Enabled)
+            Xunit.Assert.True(Trova(Of Button)(Remoto, "ButtonTelnet").Enabled)
+            Xunit.Assert.False(Trova(Of Button)(Remoto, "ButtonControlloRemoto01").Enabled)
         End Using
     End Sub
 
@@ -51,7 +47,7 @@ Public Class Issue58ControlliVariTest
     Public Sub SceltaPostazioneSenzaDatabaseNonTieneIDatiVecchi()
         Using Scelta As New ControlloOggettoGenericoEreditatoSceltaPostazione350
             GetType(ControlloOggettoGenericoEreditatoSceltaPostazione350).GetField("SIDCentroCosto_internal", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Scelta, Guid.NewGuid)
-            Dim Combo = C(Of ImageComboBox)(Scelta, "ImageComboBoxPostazioneSelezionata")
+            Dim Combo = Trova(Of ImageComboBox)(Scelta, "ImageComboBoxPostazioneSelezionata")
             Combo.AddItem(New ImageControlItem With {.Text = "PC vecchio"})
             Combo.SelectedIndex = 0
             Scelta.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, "", Guid.NewGuid)
@@ -68,7 +64,7 @@ Public Class Issue58ControlliVariTest
         Using Supporto As New ControlloOggettoGenericoEreditatoSupportoEsterno350
             Supporto.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid)
             For Each Etichetta In {"LabelTipoContratto", "LabelMinutiResponse", "LabelMinutiFix"}
-                C(Of Label)(Supporto, Etichetta).Text = "vecchio"
+                Trova(Of Label)(Supporto, Etichetta).Text = "vecchio"
             Next
             Dim Viste = Modali(Sub()
                                    Supporto.CaricaValoriContratto()
@@ -76,7 +72,7 @@ Public Class Issue58ControlliVariTest
                                End Sub)
             Xunit.Assert.Equal(2, Viste.Count)
             For Each Etichetta In {"LabelTipoContratto", "LabelMinutiResponse", "LabelMinutiFix"}
-                Xunit.Assert.Equal("", C(Of Label)(Supporto, Etichetta).Text)
+                Xunit.Assert.Equal("", Trova(Of Label)(Supporto, Etichetta).Text)
             Next
         End Using
     End Sub

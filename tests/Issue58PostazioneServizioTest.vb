@@ -10,10 +10,6 @@ Public Class Issue58PostazioneServizioTest
 
     Private Shared ReadOnly Org As Guid = Guid.NewGuid(), Sid As Guid = Guid.NewGuid()
 
-    Private Shared Function Trova(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     Private Shared Function Selezionato(Padre As Control, Nome As String) As Guid
         Return CType(Trova(Of ImageComboBox)(Padre, Nome).SelectedItem.Tag, Guid)
     End Function

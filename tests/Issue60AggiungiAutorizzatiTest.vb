@@ -12,17 +12,13 @@ Public Class Issue60AggiungiAutorizzatiTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' A cached share list that cannot reach the database shows the error row, not an empty list.
     <Xunit.Fact>
     Public Sub CondivisioniInCacheSenzaDatabaseMostranoL_Errore()
         Using Elenco As New ElencoCondivisioni350
             Elenco.CaricaDatiCacheOggetti(SERVER, "LanleRix", 5, Guid.NewGuid)
             Elenco.CaricaCondivisioniDaCacheOggetti()
-            Dim Griglia = C(Of DataGridView)(Elenco, "GrigliaDati")
+            Dim Griglia = Trova(Of DataGridView)(Elenco, "GrigliaDati")
             Xunit.Assert.True(Griglia.Columns.Contains("Errore"))
             Xunit.Assert.False(Griglia.Enabled)
         End Using
@@ -39,7 +35,7 @@ Public Class Issue60AggiungiAutorizzatiTest
                                      Dialogo.CaricaFornitoriContrattiPerTipiProblema3(Guid.NewGuid)
                                  End Sub)
             Xunit.Assert.Equal(3, Viste.Count)
-            Xunit.Assert.False(C(Of Button)(Dialogo, "ButtonOK").Enabled)
+            Xunit.Assert.False(Trova(Of Button)(Dialogo, "ButtonOK").Enabled)
         End Using
     End Sub
 
@@ -53,7 +49,7 @@ Public Class Issue60AggiungiAutorizzatiTest
         Using Dialogo = DirectCast(Activator.CreateInstance(Tipo), Form)
             Dim D As Object = Dialogo
             Messaggi(Sub() D.ShowDialogConDati(SERVER, "LanleRix", CShort(5), Guid.NewGuid, Guid.NewGuid, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO, False, ModuloFunzioni.GUID_NULLO, False))
-            Dim Combo = C(Of ImageComboBox)(Dialogo, "ImageComboTipiGruppoSupporto2")
+            Dim Combo = Trova(Of ImageComboBox)(Dialogo, "ImageComboTipiGruppoSupporto2")
             For Each Livello In {"1", "2", "3"}
                 Dim Carica = Tipo.GetMethod("CaricaTipiGruppoSupporto2PerTipiProblema" & Livello)
                 Dim Viste = Messaggi(Sub() Carica.Invoke(Dialogo, New Object() {Guid.NewGuid}))
@@ -83,7 +79,7 @@ Public Class Issue60AggiungiAutorizzatiTest
                 Dim Clic = GetType(ProprietàConnettoreLanleRixCon).GetMethod("ButtonAggiornaScript_Click", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Dim Viste = Messaggi(Sub() Clic.Invoke(Pannello, New Object() {Pannello, EventArgs.Empty}))
                 Xunit.Assert.Equal(1, Viste.Count)
-                Xunit.Assert.True(C(Of Button)(Pannello, "ButtonAggiornaScript").Enabled)
+                Xunit.Assert.True(Trova(Of Button)(Pannello, "ButtonAggiornaScript").Enabled)
                 Xunit.Assert.Equal(Cursors.Default, Pannello.Cursor)
             End Using
         Finally

@@ -12,10 +12,6 @@ Public Class Issue60AggiungiTipiAlberiTest
     Private Const SERVER As String = "np:nessuno"
     Private Const PRIVATO As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     Private Shared Sub Chiama(Oggetto As Object, Metodo As String, ParamArray Argomenti As Object())
         Oggetto.GetType().GetMethod(Metodo, PRIVATO Or BindingFlags.Public).Invoke(Oggetto, Argomenti)
     End Sub
@@ -27,7 +23,7 @@ Public Class Issue60AggiungiTipiAlberiTest
             Messaggi(Sub() Dialogo.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.Empty, False, Guid.Empty, False))
             Xunit.Assert.Equal(1, Messaggi(Sub() Dialogo.CaricaTipiProblema2PerTipiChiamata(Guid.NewGuid)).Count)
             Dialogo.CaricaTipiProblema2PerTipiChiamata(Guid.Empty)
-            Xunit.Assert.True(C(Of Control)(Dialogo, "ImageComboTipiProblema2").Enabled)
+            Xunit.Assert.True(Trova(Of Control)(Dialogo, "ImageComboTipiProblema2").Enabled)
         End Using
     End Sub
 
@@ -38,7 +34,7 @@ Public Class Issue60AggiungiTipiAlberiTest
             Messaggi(Sub() Dialogo.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.Empty, Guid.Empty, Guid.Empty, False, Guid.Empty, False))
             Dialogo.CaricaTipiSoluzione2PerTipiProblema1(Guid.NewGuid)
             Dialogo.CaricaTipiSoluzione2PerTipiProblema1(Guid.Empty)
-            Xunit.Assert.True(C(Of Control)(Dialogo, "ImageComboTipiSoluzione2").Enabled)
+            Xunit.Assert.True(Trova(Of Control)(Dialogo, "ImageComboTipiSoluzione2").Enabled)
         End Using
     End Sub
 
@@ -49,7 +45,7 @@ Public Class Issue60AggiungiTipiAlberiTest
             Messaggi(Sub() Dialogo.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, Guid.Empty, Guid.Empty, False, Guid.Empty, False))
             Xunit.Assert.Equal(1, Messaggi(Sub() Dialogo.CaricaTipiSoluzione2PerTipiProblema2(Guid.NewGuid)).Count)
             Dialogo.CaricaTipiSoluzione2PerTipiProblema2(Guid.Empty)
-            Xunit.Assert.True(C(Of Control)(Dialogo, "ImageComboTipiSoluzione2").Enabled)
+            Xunit.Assert.True(Trova(Of Control)(Dialogo, "ImageComboTipiSoluzione2").Enabled)
         End Using
     End Sub
 
@@ -60,7 +56,7 @@ Public Class Issue60AggiungiTipiAlberiTest
             For Volta = 1 To 2
                 Modali(Sub() Albero.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid))
             Next
-            Xunit.Assert.Equal(1, C(Of TreeView)(Albero, "TreeViewAlberoInterfacce").Nodes.Count)
+            Xunit.Assert.Equal(1, Trova(Of TreeView)(Albero, "TreeViewAlberoInterfacce").Nodes.Count)
         End Using
     End Sub
 
@@ -69,7 +65,7 @@ Public Class Issue60AggiungiTipiAlberiTest
     <Xunit.Fact>
     Public Sub AlberoAmministratoriGlobaliRadiceNonAgisceDaAmministratore()
         Using Albero As New FormAlberoAmministratoriGlobali
-            Dim Tree = C(Of TreeView)(Albero, "TreeViewAlberoAmministratori")
+            Dim Tree = Trova(Of TreeView)(Albero, "TreeViewAlberoAmministratori")
             Dim Radice = Tree.Nodes.Add("Organizzazione")
             Dim Scaduto = Radice.Nodes.Add("DOMINIO\mario")
             Scaduto.Tag = New OggettoHardwareAmministratoreLocale(TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_AUTORIZZATO_E_LOCALE_DISAPPROVATO_NON_RILEVATO, Guid.NewGuid, Guid.Empty, "DOMINIO", "mario")
@@ -95,8 +91,8 @@ Public Class Issue60AggiungiTipiAlberiTest
             Modali(Sub() Disapprova.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.Empty, "DOMINIO", "mario"))
             Modali(Sub() Disapprova.ShowDialogConDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.Empty, "", ""))
             For Each Dialogo As Form In {Approva, Disapprova}
-                Xunit.Assert.False(C(Of TextBox)(Dialogo, "TextBoxNomeOggetto").ReadOnly)
-                Xunit.Assert.True(C(Of RadioButton)(Dialogo, "RadioButtonOggettoDiDominio").Enabled)
+                Xunit.Assert.False(Trova(Of TextBox)(Dialogo, "TextBoxNomeOggetto").ReadOnly)
+                Xunit.Assert.True(Trova(Of RadioButton)(Dialogo, "RadioButtonOggettoDiDominio").Enabled)
             Next
         End Using
     End Sub

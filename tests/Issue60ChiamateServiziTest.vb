@@ -11,10 +11,6 @@ Public Class Issue60ChiamateServiziTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ''' <summary>The wizard as ShowDialogConDati leaves it before it reads the parent ticket.</summary>
     Private Shared Function Figlia() As FormApriChiamataFiglia
         Dim Finestra As New FormApriChiamataFiglia
@@ -50,9 +46,9 @@ Public Class Issue60ChiamateServiziTest
     <Xunit.Fact>
     Public Sub GruppoSupportoSenzaDatabaseMostraL_Errore()
         Using Finestra = Figlia()
-            Dim Viste = Messaggi(Sub() Scegli(C(Of ImageComboBox)(Finestra, "ImageComboGruppiSupporto")))
+            Dim Viste = Messaggi(Sub() Scegli(Trova(Of ImageComboBox)(Finestra, "ImageComboGruppiSupporto")))
             Xunit.Assert.NotEmpty(Viste)
-            Xunit.Assert.Equal(0, C(Of DataGridView)(Finestra, "GridOperatori").Rows.Count)
+            Xunit.Assert.Equal(0, Trova(Of DataGridView)(Finestra, "GridOperatori").Rows.Count)
         End Using
     End Sub
 
@@ -60,9 +56,9 @@ Public Class Issue60ChiamateServiziTest
     <Xunit.Fact>
     Public Sub ContrattoSenzaDatabaseMostraL_ErroreNellEtichetta()
         Using Finestra = Figlia()
-            Dim Etichetta = C(Of Label)(Finestra, "LabelTipoContratto")
+            Dim Etichetta = Trova(Of Label)(Finestra, "LabelTipoContratto")
             Etichetta.Text = "Contratto precedente" : Etichetta.ForeColor = Drawing.Color.Black
-            Scegli(C(Of ImageComboBox)(Finestra, "ImageComboContratti"))
+            Scegli(Trova(Of ImageComboBox)(Finestra, "ImageComboContratti"))
             Xunit.Assert.NotEqual("Contratto precedente", Etichetta.Text)
             Xunit.Assert.Equal(Drawing.Color.Red, Etichetta.ForeColor)
         End Using
@@ -72,12 +68,12 @@ Public Class Issue60ChiamateServiziTest
     <Xunit.Fact>
     Public Sub PrioritaSenzaDatabaseAzzeraIMinuti()
         Using Finestra = Figlia()
-            C(Of Label)(Finestra, "LabelMinutiResponse1").Text = "30"
-            C(Of Label)(Finestra, "LabelMinutiFix1").Text = "240"
-            Dim Viste = Messaggi(Sub() Scegli(C(Of ImageComboBox)(Finestra, "ImageComboTipiPriorità")))
+            Trova(Of Label)(Finestra, "LabelMinutiResponse1").Text = "30"
+            Trova(Of Label)(Finestra, "LabelMinutiFix1").Text = "240"
+            Dim Viste = Messaggi(Sub() Scegli(Trova(Of ImageComboBox)(Finestra, "ImageComboTipiPriorità")))
             Xunit.Assert.Single(Viste)
-            Xunit.Assert.Equal("0", C(Of Label)(Finestra, "LabelMinutiResponse1").Text)
-            Xunit.Assert.Equal("0", C(Of Label)(Finestra, "LabelMinutiFix1").Text)
+            Xunit.Assert.Equal("0", Trova(Of Label)(Finestra, "LabelMinutiResponse1").Text)
+            Xunit.Assert.Equal("0", Trova(Of Label)(Finestra, "LabelMinutiFix1").Text)
         End Using
     End Sub
 
@@ -86,7 +82,7 @@ Public Class Issue60ChiamateServiziTest
     Public Sub AssegnazioneTieneRiassegna()
         Dim Riassegna = CStr(GetType(LanleRix.Forms.FormAssegnazioneChiamata350).Assembly.GetType("LanleRix.Forms.My.Resources.Resources").GetProperty("Riassegna", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
         Using Dialogo As New LanleRix.Forms.FormAssegnazioneChiamata350
-            Dim Pulsante = C(Of Button)(Dialogo, "ButtonAssegna")
+            Dim Pulsante = Trova(Of Button)(Dialogo, "ButtonAssegna")
             Pulsante.Text = Riassegna
             Dialogo.GlobalizzaControlli()
             Xunit.Assert.Equal(Riassegna, Pulsante.Text)
@@ -113,7 +109,7 @@ Public Class Issue60ChiamateServiziTest
             Using Orologio As New Timer With {.Interval = 300}
                 AddHandler Orologio.Tick, Sub()
                                               Orologio.Stop()
-                                              C(Of Button)(Finestra, "ButtonChiudi").PerformClick()
+                                              Trova(Of Button)(Finestra, "ButtonChiudi").PerformClick()
                                           End Sub
                 Orologio.Start()
                 Dim Viste = Modali(Sub()

@@ -10,13 +10,9 @@ Public Class Issue60CreaHardwareMultiploTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' Fills a list while the panel is still loading, so no handler runs yet.
     Private Shared Function Lista(Padre As Control, Nome As String, ParamArray Tag() As Guid) As ImageComboBox
-        Dim Combo = C(Of ImageComboBox)(Padre, Nome)
+        Dim Combo = Trova(Of ImageComboBox)(Padre, Nome)
         For Each Valore In Tag
             Combo.AddItem(New ImageControlItem With {.Text = Valore.ToString, .Tag = Valore})
         Next
@@ -39,7 +35,7 @@ Public Class Issue60CreaHardwareMultiploTest
             Xunit.Assert.Contains("MessageBoxForm", Viste)
             Xunit.Assert.Equal(Guid.Empty, Pannello.SIDContratto)
             Xunit.Assert.Equal(0, Contratti.SelectedIndex)
-            Xunit.Assert.Equal(Drawing.Color.Red, C(Of Label)(Pannello, "LabelTipoContratto").ForeColor)
+            Xunit.Assert.Equal(Drawing.Color.Red, Trova(Of Label)(Pannello, "LabelTipoContratto").ForeColor)
         End Using
     End Sub
 
@@ -66,11 +62,11 @@ Public Class Issue60CreaHardwareMultiploTest
             Lista(Pannello, "ImageComboContratti", Guid.NewGuid)
             Dim Priorita = Lista(Pannello, "ImageComboTipiPriorità", Guid.NewGuid, Guid.NewGuid)
             Carica(Pannello)
-            C(Of Label)(Pannello, "LabelMinutiResponse1").Text = "30"
-            C(Of Label)(Pannello, "LabelMinutiFix1").Text = "240"
+            Trova(Of Label)(Pannello, "LabelMinutiResponse1").Text = "30"
+            Trova(Of Label)(Pannello, "LabelMinutiFix1").Text = "240"
             Xunit.Assert.Contains("MessageBoxForm", Modali(Sub() Priorita.SelectedIndex = 1))
-            Xunit.Assert.Equal("0", C(Of Label)(Pannello, "LabelMinutiResponse1").Text)
-            Xunit.Assert.Equal("0", C(Of Label)(Pannello, "LabelMinutiFix1").Text)
+            Xunit.Assert.Equal("0", Trova(Of Label)(Pannello, "LabelMinutiResponse1").Text)
+            Xunit.Assert.Equal("0", Trova(Of Label)(Pannello, "LabelMinutiFix1").Text)
         End Using
     End Sub
 
@@ -79,7 +75,7 @@ Public Class Issue60CreaHardwareMultiploTest
     Public Sub UUID300SvuotatoNonTieneIlValoreVecchio()
         Using Pannello As New CreaHardwareMultiplo300
             Carica(Pannello)
-            Dim Casella = C(Of TextBox)(Pannello, "TextBoxUUID")
+            Dim Casella = Trova(Of TextBox)(Pannello, "TextBoxUUID")
             Dim Valore = Guid.NewGuid
             Casella.Text = Valore.ToString
             Xunit.Assert.Equal(Valore, Pannello.UUID)
@@ -98,7 +94,7 @@ Public Class Issue60CreaHardwareMultiploTest
             Dim Vecchio = Guid.NewGuid
             Pannello.SIDModelloHardware = Vecchio
             Modali(Sub() Produttori.SelectedIndex = 1)
-            Xunit.Assert.False(C(Of ImageComboBox)(Pannello, "ImageComboModelliHardware").Enabled)
+            Xunit.Assert.False(Trova(Of ImageComboBox)(Pannello, "ImageComboModelliHardware").Enabled)
             Xunit.Assert.NotEqual(Vecchio, Pannello.SIDModelloHardware)
         End Using
     End Sub

@@ -13,13 +13,9 @@ Public Class Issue60FinestreVarieTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' Clicks the named button as a user would, also while its form is not shown.
     Private Shared Sub Premi(Padre As Control, Nome As String)
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C(Of Button)(Padre, Nome), {EventArgs.Empty})
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Trova(Of Button)(Padre, Nome), {EventArgs.Empty})
     End Sub
 
     ' A rating dialog closed without saving does not report a saved rating.
@@ -40,7 +36,7 @@ Public Class Issue60FinestreVarieTest
             Dim Argomenti As Object() = {SERVER, "LanleRix", CShort(5), Guid.NewGuid, Guid.NewGuid, Guid.Empty, ""}
             Modali(Sub() GetType(FormProprietàContratto350).GetMethod("ShowDialogConDati", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Contratto, Argomenti), DialogResult.Yes)
             Xunit.Assert.Equal("Creazione di un nuovo contratto", Contratto.Text)
-            Xunit.Assert.Equal(1, C(Of Button)(Contratto, "ButtonOK").TabIndex)
+            Xunit.Assert.Equal(1, Trova(Of Button)(Contratto, "ButtonOK").TabIndex)
         End Using
     End Sub
 
@@ -49,11 +45,11 @@ Public Class Issue60FinestreVarieTest
     <Xunit.Fact>
     Public Sub PeriodoLavorazioneFineSempreDopoL_Inizio()
         Using Periodo As New FormInserimentoPeriodoLavorazioneManuale
-            Dim Inizio = C(Of CalendarioPersonalizzato)(Periodo, "CalendarioPersonalizzatoDataOraInizio")
-            Dim Fine = C(Of CalendarioPersonalizzato)(Periodo, "CalendarioPersonalizzatoDataOraFine")
+            Dim Inizio = Trova(Of CalendarioPersonalizzato)(Periodo, "CalendarioPersonalizzatoDataOraInizio")
+            Dim Fine = Trova(Of CalendarioPersonalizzato)(Periodo, "CalendarioPersonalizzatoDataOraFine")
             Inizio.Valore = #3/10/2024 9:00:00 AM#
             Fine.Valore = #3/10/2024 9:00:30 AM#
-            Xunit.Assert.Equal("0 minuti", C(Of Label)(Periodo, "LabelDurataDelPeriodo").Text)
+            Xunit.Assert.Equal("0 minuti", Trova(Of Label)(Periodo, "LabelDurataDelPeriodo").Text)
             Fine.Valore = #3/10/2024 9:01:00 AM#
             Dim Testi = Messaggi(Sub() Premi(Periodo, "ButtonSottraiUnMinutoDaDataFinale"))
             Xunit.Assert.Equal(1, Testi.Count)
@@ -65,7 +61,7 @@ Public Class Issue60FinestreVarieTest
     <Xunit.Fact>
     Public Sub ServizioEreditatoSenzaElementoSceltoChiedeDiSceglierlo()
         Using Lista As New FormListaAggiungiServizioEnterpriseEreditato
-            C(Of RadioButton)(Lista, "RadioButtonSelezionaElementoSpecifico").Checked = True
+            Trova(Of RadioButton)(Lista, "RadioButtonSelezionaElementoSpecifico").Checked = True
             Dim Testi = Messaggi(Sub() Premi(Lista, "ButtonOK"))
             Xunit.Assert.Equal({"Selezionare un elemento"}, Testi)
         End Using

@@ -10,10 +10,6 @@ Public Class Issue60TipoHardwareProblemaTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function C(Of T As Control)(Padre As Control, Nome As String) As T
-        Return DirectCast(Padre.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ' A writable load after a read-only one with the same selection makes the lists editable again.
     <Xunit.Fact>
     Public Sub TipoHardwareScrivibileDopoSolaLetturaRiabilitaLeListe()
@@ -24,7 +20,7 @@ Public Class Issue60TipoHardwareProblemaTest
                        Pannello.CaricaDati(True, SERVER, "LanleRix", 5, Guid.NewGuid, Sistema, Sistema, Sistema, "", "")
                    End Sub)
             For Each Nome In {"ImageComboTipiHardware", "ImageComboProduttoriHardware", "ImageComboModelliHardware", "ElencoDocumentiModelloHardware"}
-                Xunit.Assert.True(C(Of Control)(Pannello, Nome).Enabled, Nome)
+                Xunit.Assert.True(Trova(Of Control)(Pannello, Nome).Enabled, Nome)
             Next
         End Using
     End Sub
@@ -35,16 +31,16 @@ Public Class Issue60TipoHardwareProblemaTest
     Public Sub TipoHardwareSenzaConnessioneMostraL_ErroreENonTieneIValoriVecchi()
         Using Pannello As New ControlloTipoHardware300
             Modali(Sub() Pannello.CaricaDati(True, SERVER, "LanleRix", 5, Guid.NewGuid, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA, ModuloFunzioni.GUID_SISTEMA, "", ""))
-            C(Of TextBox)(Pannello, "TextBoxPartNumber").Text = "PN-vecchio"
-            C(Of TextBox)(Pannello, "TextBoxNoteModello").Text = "note vecchie"
+            Trova(Of TextBox)(Pannello, "TextBoxPartNumber").Text = "PN-vecchio"
+            Trova(Of TextBox)(Pannello, "TextBoxNoteModello").Text = "note vecchie"
             Dim Viste = Modali(Sub()
                                    Pannello.CaricaProduttoriHardware(Guid.NewGuid, ModuloFunzioni.GUID_NULLO)
                                    Pannello.CaricaValoriModelloHardware(Guid.NewGuid, Guid.NewGuid, Guid.NewGuid)
                                End Sub)
             Xunit.Assert.Equal(2, Viste.Count)
-            Xunit.Assert.False(C(Of ImageComboBox)(Pannello, "ImageComboProduttoriHardware").Enabled)
-            Xunit.Assert.Equal("", C(Of TextBox)(Pannello, "TextBoxPartNumber").Text)
-            Xunit.Assert.Equal("", C(Of TextBox)(Pannello, "TextBoxNoteModello").Text)
+            Xunit.Assert.False(Trova(Of ImageComboBox)(Pannello, "ImageComboProduttoriHardware").Enabled)
+            Xunit.Assert.Equal("", Trova(Of TextBox)(Pannello, "TextBoxPartNumber").Text)
+            Xunit.Assert.Equal("", Trova(Of TextBox)(Pannello, "TextBoxNoteModello").Text)
         End Using
     End Sub
 
@@ -56,7 +52,7 @@ Public Class Issue60TipoHardwareProblemaTest
                        Pagina.CaricaDati(TipoAzioneControllo.VISUALIZZA, SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO)
                        Pagina.ControlloDaRenderizzare = True
                    End Sub)
-            Xunit.Assert.True(C(Of DataGridView)(Pagina, "GrigliaDati").Columns.Contains("Errore"))
+            Xunit.Assert.True(Trova(Of DataGridView)(Pagina, "GrigliaDati").Columns.Contains("Errore"))
         End Using
     End Sub
 
@@ -68,7 +64,7 @@ Public Class Issue60TipoHardwareProblemaTest
             AddHandler Pagina.ValoriModificati, Sub() Modifiche += 1
             Modali(Sub() Pagina.CaricaDati(TipoAzioneControllo.CREA_LIVELLO_1, SERVER, "LanleRix", 5, Guid.NewGuid, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO,
                                            True, False, True, False, True, False, True, False, True, False, True, False, True, False, True, False, True, False, True, False))
-            Xunit.Assert.True(C(Of CheckBox)(Pagina, "CheckBoxAutorizzatoPerPostazioni").Checked)
+            Xunit.Assert.True(Trova(Of CheckBox)(Pagina, "CheckBoxAutorizzatoPerPostazioni").Checked)
             Xunit.Assert.Equal(0, Modifiche)
         End Using
     End Sub
