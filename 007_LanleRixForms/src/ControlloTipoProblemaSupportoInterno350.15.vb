@@ -299,6 +299,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
         End Try
 
         If Not Errore Then
+            Try
             ' **************************************
             ' AGGIUNGE I GRUPPI SUPPORTO2 AL DI SOPRA DELL'OGGETTO GENITORE
 
@@ -511,8 +512,12 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
 
-            ' This runs whenever the connection opened, even if a later query failed.
+            Finally
+            ' This runs whenever the connection opened, even if a later query failed or a row
+            ' could not be read, because it sits in the Finally block.
+            If Lettore IsNot Nothing Then Lettore.Close()
             ConnessioneDB.Close()
+            End Try
         End If
     End Sub
 
