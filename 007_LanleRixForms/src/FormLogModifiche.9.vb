@@ -176,10 +176,10 @@ Partial Public Class FormLogModifiche
 				DescrizioneCampo = My.Resources.Codice_del_ticket_esterno & " " & My.Resources.da & " " & DelPrefix
 				' Free-text values are HTML-encoded so that characters such as <, > and & typed
 				' into the ticket show as text and do not alter the surrounding markup.
-				' WebUtility.HtmlEncode returns Nothing for Nothing, and & treats Nothing as an
+				' CodificaValore returns Nothing for Nothing, and & treats Nothing as an
 				' empty string, so a missing value leaves nothing between the tags.
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataScadenzaAttività
 				'- Recupero eventuali informazioni su pagina 7 chiamata (DataScadenzaAttivita)
@@ -201,8 +201,8 @@ Partial Public Class FormLogModifiche
 				' The percent sign is appended after encoding. An old value of "40" and a new
 				' value of "75" render as 40% struck through and 75% highlighted. An empty value
 				' renders as a bare "%".
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & "%" & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & "%" & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & "%" & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & "%" & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoProblema1
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Tipo problema di primo livello)
@@ -252,14 +252,14 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoTitoloProblema
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Titolo problema)
 				DescrizioneCampo = My.Resources.Titolo_problema & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoNoteProblema
 				'- Recupero eventuali informazioni su pagina 8 chiamata (Descrizione)
 				DescrizioneCampo = My.Resources.Note_problema & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDPostazioneContatto
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Contatto del ticket)
@@ -281,32 +281,32 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoNome
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Nome nuovo contatto)
 				DescrizioneCampo = My.Resources.Nome_contatto & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoTelefono
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Telefono nuovo contatto)
 				DescrizioneCampo = My.Resources.Telefono_contatto_alternativo & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoEmail
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Indirizzo e-Mail nuovo contatto)
 				DescrizioneCampo = My.Resources.eMail_contatto_alternativo & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoIndirizzo
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Indirizzo nuovo contatto)
 				DescrizioneCampo = My.Resources.Indirizzo_contatto & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoContattoAlternativoNote
 				'- Recupero eventuali informazioni su pagina 9 chiamata (Note nuovo contatto)
 				DescrizioneCampo = My.Resources.Note_contatto & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoGruppoSupporto1
 				'- Recupero eventuali informazioni su pagina 10 chiamata (Tipo gruppo supporto di primo livello )
@@ -352,8 +352,8 @@ Partial Public Class FormLogModifiche
 				' Operator cases read OperatoreVecchio and OperatoreNuovo and ignore the string
 				' and date value parameters. Callers must fill the operator parameters for these
 				' codes. The same holds for every Operatore case below.
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataPrimaAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data prima assegnazione)
@@ -372,8 +372,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatorePrimaAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore prima assegnazione)
 				DescrizioneCampo = My.Resources.Operatore_prima_assegnazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataAssegnazioneCorrente
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data assegnazione corrente)
@@ -392,8 +392,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreAssegnazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore assegnazione corrente)
 				DescrizioneCampo = My.Resources.Operatore_assegnazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataPrimaLavorazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data prima lavorazione)
@@ -412,8 +412,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatorePrimaLavorazione
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Operatore prima lavorazione)
 				DescrizioneCampo = My.Resources.Operatore_prima_lavorazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataLavorazioneCorrente
 				'- Recupero eventuali informazioni su pagina 11 chiamata (Data lavorazione corrente)
@@ -462,14 +462,14 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Operatore sospensione)
 				DescrizioneCampo = My.Resources.Operatore_sospensione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.ELIMINATO_CampoNoteSospensione
 				'- Recupero eventuali informazioni su pagina 12 chiamata (Note sospensione)
 				DescrizioneCampo = My.Resources.Note_sospensione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag1
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag1)
@@ -482,8 +482,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag1
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag1)
 				DescrizioneCampo = My.Resources.Note_Flag1 & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag2
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag2)
@@ -494,8 +494,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag2
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag2)
 				DescrizioneCampo = My.Resources.Note_Flag2 & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDFlag3
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Flag3)
@@ -506,8 +506,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoNoteFlag3
 				'- Recupero eventuali informazioni su pagina 13 chiamata (Note Flag3)
 				DescrizioneCampo = My.Resources.Note_Flag3 & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoSIDTipoSoluzione1
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Tipo soluzione di primo livello )
@@ -557,8 +557,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoNoteSoluzione
 				'- Recupero eventuali informazioni su pagina 14 chiamata (Note soluzione)
 				DescrizioneCampo = My.Resources.Note_soluzione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataChiusura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data chiusura)
@@ -577,8 +577,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreChiusura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore chiusura)
 				DescrizioneCampo = My.Resources.Operatore_chiusura & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data valutazione)
@@ -597,20 +597,20 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore valutazione)
 				DescrizioneCampo = My.Resources.Operatore_valutazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Valutazione)
 				DescrizioneCampo = My.Resources.Valutazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoNoteValutazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Note Valutazione)
 				DescrizioneCampo = My.Resources.Note_valutazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(ValoreStringaNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(ValoreStringaNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataRiapertura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data riapertura)
@@ -629,8 +629,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreRiapertura
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore riapertura)
 				DescrizioneCampo = My.Resources.Operatore_riapertura & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataAnnullamento
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data annullamento)
@@ -649,8 +649,8 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreAnnullamento
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore Annullato)
 				DescrizioneCampo = My.Resources.Operatore_annullamento & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 			Case CodiceCampoModificatoInChiamata350.CampoDataApprovazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Data approvazione)
@@ -669,13 +669,10 @@ Partial Public Class FormLogModifiche
 			Case CodiceCampoModificatoInChiamata350.CampoSIDOperatoreApprovazione
 				'- Recupero eventuali informazioni su pagina 17 chiamata (Operatore approvazione)
 				DescrizioneCampo = My.Resources.Operatore_approvazione & " " & My.Resources.da & " " & DelPrefix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreVecchio) & DelSuffix
-				DescrizioneCampo = DescrizioneCampo & WebUtility.HtmlEncode(OperatoreNuovo) & EndSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreVecchio) & DelSuffix
+				DescrizioneCampo = DescrizioneCampo & CodificaValore(OperatoreNuovo) & EndSuffix
 
 		End Select
-		' An empty value or operator arrives as the StringaNulla_internal or OperatoreNullo_internal
-		' markup, which the cases above encoded as text like any value: it is put back as markup.
-		DescrizioneCampo = DescrizioneCampo.Replace(WebUtility.HtmlEncode(StringaNulla_internal), StringaNulla_internal).Replace(WebUtility.HtmlEncode(OperatoreNullo_internal), OperatoreNullo_internal)
 		' The fragment is returned without any outer wrapper or line break. Any joining of several
 		' fragments is left to the caller.
 		Return DescrizioneCampo

@@ -446,6 +446,18 @@ Partial Public Class FormLogModifiche
     End Sub
 #End Region
 
+#Region "Codifica valori"
+    ''' <summary>
+    ''' A stored value as the change lines put it in the HTML: free text encoded, so that markup
+    ''' typed into it shows as text; the placeholders an empty value or operator arrives as
+    ''' (StringaNulla_internal, OperatoreNullo_internal) kept as the markup they are.
+    ''' </summary>
+    Private Function CodificaValore(ByVal Valore As String) As String
+        If Valore = StringaNulla_internal OrElse Valore = OperatoreNullo_internal Then Return Valore
+        Return System.Net.WebUtility.HtmlEncode(Valore)
+    End Function
+#End Region
+
 #End Region
 
 End Class
