@@ -230,9 +230,8 @@ Partial Public Class FormLogModifiche
                                           My.Resources.A.ToLower & "</font>&nbsp;" &
                                           "<font color=""maroon""><strong>"
         Dim p_as_String_Fine As String = "</strong></font>"
-        ' Free text goes into the HTML encoded; the placeholder for empty values stays markup.
-        If StringaVecchia <> StringaNulla_internal Then StringaVecchia = System.Net.WebUtility.HtmlEncode(StringaVecchia)
-        If StringaNuova <> StringaNulla_internal Then StringaNuova = System.Net.WebUtility.HtmlEncode(StringaNuova)
+        StringaVecchia = CodificaValore(StringaVecchia)
+        StringaNuova = CodificaValore(StringaNuova)
 
         ' Plain-text fields show the stored strings as they are. Coded fields pass both old and
         ' new strings through the same Recupera lookup, using the form's

@@ -18,9 +18,8 @@ Partial Public Class FormLogModifiche
         Dim strDa As String = "<del><font color=""gray"">"
         Dim strA As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower() & "</font>&nbsp;<font color=""maroon""><strong>"
         Dim strFine As String = "</strong></font>"
-        ' Il testo libero va nell'HTML codificato; il segnaposto dei valori nulli resta markup.
-        If StringaVecchia <> StringaNulla_internal Then StringaVecchia = System.Net.WebUtility.HtmlEncode(StringaVecchia)
-        If StringaNuova <> StringaNulla_internal Then StringaNuova = System.Net.WebUtility.HtmlEncode(StringaNuova)
+        StringaVecchia = CodificaValore(StringaVecchia)
+        StringaNuova = CodificaValore(StringaNuova)
         Select Case CodiceCampoModificato
             Case CodiceCampoModificatoInPostazione351.TipoPostazione ' 1
                 NomeCampoModificato = My.Resources.Tipo_postazione & " " & My.Resources.da & " " & strDa

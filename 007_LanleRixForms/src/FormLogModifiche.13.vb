@@ -50,8 +50,8 @@ Partial Public Class FormLogModifiche
         ' Plain text values are encoded once here, so the text cases below must append them
         ' without encoding them again. Lookup cases must not use these encoded values. They
         ' encode the description they get back instead.
-        If StringaVecchia <> StringaNulla_internal Then StringaVecchia = System.Net.WebUtility.HtmlEncode(StringaVecchia)
-        If StringaNuova <> StringaNulla_internal Then StringaNuova = System.Net.WebUtility.HtmlEncode(StringaNuova)
+        StringaVecchia = CodificaValore(StringaVecchia)
+        StringaNuova = CodificaValore(StringaNuova)
 
         Select Case CodiceCampoModificato
 

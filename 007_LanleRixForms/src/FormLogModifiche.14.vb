@@ -21,9 +21,8 @@ Partial Public Class FormLogModifiche
         Dim DelStart As String = "<del><font color=""gray"">"
         Dim DelEnd As String = "</font></del>&nbsp;<font color=""black"">" & My.Resources.A.ToLower & "</font>&nbsp;<font color=""maroon""><strong>"
         Dim InsEnd As String = "</strong></font>"
-        ' Il testo libero va nell'HTML codificato; il segnaposto dei valori nulli resta markup.
-        If ValoreStringaVecchio <> StringaNulla_internal Then ValoreStringaVecchio = System.Net.WebUtility.HtmlEncode(ValoreStringaVecchio)
-        If ValoreStringaNuovo <> StringaNulla_internal Then ValoreStringaNuovo = System.Net.WebUtility.HtmlEncode(ValoreStringaNuovo)
+        ValoreStringaVecchio = CodificaValore(ValoreStringaVecchio)
+        ValoreStringaNuovo = CodificaValore(ValoreStringaNuovo)
 
         Select Case CodiceCampoModificato
 
