@@ -233,7 +233,7 @@ Partial Public Class FormLogModifiche
         StringaVecchia = CodificaValore(StringaVecchia)
         StringaNuova = CodificaValore(StringaNuova)
 
-        ' Plain-text fields show the stored strings as they are. Coded fields pass both old and
+        ' Plain-text fields show the stored strings, encoded above. Coded fields pass both old and
         ' new strings through the same Recupera lookup, using the form's
         ' SIDOrganizzazione_internal rather than a parameter.
         Select Case CodiceCampoModificato
