@@ -100,19 +100,11 @@ Public Class Issue60LogModificheTest
     <Xunit.Fact>
     Public Sub FinestraRiusataPerLaPostazioneSpegneAggiungi()
         ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraLog", Sub()
-            Dim Abilitato As Boolean
-            Using Finestra As New FormLogModifiche, Orologio As New Timer With {.Interval = 200}
-                AddHandler Orologio.Tick, Sub()
-                                              For Each Aperta In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
-                                                  If Aperta Is Finestra Then Abilitato = CType(Finestra.Controls("ToolStripMenu"), ToolStrip).Items("ToolStripButtonAggiungi").Enabled
-                                                  Aperta.Close()
-                                              Next
-                                          End Sub
-                Orologio.Start()
-                Finestra.ShowDialogConDatiElencoWorkinfo(SERVER, "LanleRix", 1, Guid.NewGuid, Guid.NewGuid, 2024, 1)
-                Finestra.ShowDialogConDatiModifichePostazione(SERVER, "LanleRix", 1, Guid.NewGuid, Guid.NewGuid)
+            Using Finestra As New FormLogModifiche
+                Modali(Sub() Finestra.ShowDialogConDatiElencoWorkinfo(SERVER, "LanleRix", 1, Guid.NewGuid, Guid.NewGuid, 2024, 1))
+                Modali(Sub() Finestra.ShowDialogConDatiModifichePostazione(SERVER, "LanleRix", 1, Guid.NewGuid, Guid.NewGuid))
+                Xunit.Assert.False(CType(Finestra.Controls("ToolStripMenu"), ToolStrip).Items("ToolStripButtonAggiungi").Enabled)
             End Using
-            Xunit.Assert.False(Abilitato)
         End Sub)
     End Sub
 
