@@ -65,7 +65,8 @@ Public Class Issue60LogModificheTest
                 Finestra.NomeCampoPostazioneModificato351(CodiceCampoModificatoInPostazione351.Note, Nothing, Nothing, "<b>a & b</b>", Vuoto, Date.MinValue, Date.MinValue),
                 Finestra.NomeCampoHardwareModificato350(CodiceCampoModificatoInHardware350.NOTE, "<b>a & b</b>", Vuoto, Date.MinValue, Date.MinValue),
                 Finestra.NomeCampoPostazioneModificato350(CodiceCampoModificatoInPostazione350.Note, Nothing, Nothing, "<b>a & b</b>", Vuoto),
-                Finestra.NomeCampoChiamataModificato350(CodiceCampoModificatoInChiamata350.CampoCodiceChiamataEsterna, Nothing, Nothing, "<b>a & b</b>", Vuoto, Date.MinValue, Date.MinValue)}
+                Finestra.NomeCampoChiamataModificato350(CodiceCampoModificatoInChiamata350.CampoCodiceChiamataEsterna, Nothing, Nothing, "<b>a & b</b>", Vuoto, Date.MinValue, Date.MinValue),
+                Finestra.NomeCampoChiamataModificato250(CodiceCampoModificatoInChiamata250.CampoNoteGuasto, Nothing, Nothing, "<b>a & b</b>", Vuoto, "", "")}
             For Each Riga In Righe
                 Xunit.Assert.Contains("&lt;b&gt;a &amp; b&lt;/b&gt;", Riga)
                 Xunit.Assert.DoesNotContain("<b>", Riga)

@@ -367,25 +367,25 @@ Partial Public Class FormLogModifiche
             Case CodiceCampoModificatoInChiamata250.CampoNoteGuasto
                 Nome = My.Resources.Note_guasto & " " & My.Resources.da & " " & separatore
                 ' Free-text values are typed by users and end up inside HTML, so they go
-                ' through HtmlEncode. For example, "<b>" is shown as text rather than applied
+                ' through CodificaValore. For example, "<b>" is shown as text rather than applied
                 ' as a tag.
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoNomeContatto
                 Nome = My.Resources.Nome_contatto & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoTelefonoContatto
                 Nome = My.Resources.Telefono_contatto & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoeMailContatto
                 Nome = My.Resources.eMail_contatto & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDFlag1
                 Nome = My.Resources.Flag1 & " " & My.Resources.da & " " & separatore
@@ -394,8 +394,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInChiamata250.CampoNoteFlag1
                 Nome = My.Resources.Note_Flag1 & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDFlag2
                 Nome = My.Resources.Flag2 & " " & My.Resources.da & " " & separatore
@@ -404,8 +404,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInChiamata250.CampoNoteFlag2
                 Nome = My.Resources.Note_Flag2 & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDFlag3
                 Nome = My.Resources.Flag3 & " " & My.Resources.da & " " & separatore
@@ -414,8 +414,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInChiamata250.CampoNoteFlag3
                 Nome = My.Resources.Note_Flag3 & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDGruppoSupporto
                 Nome = My.Resources.Gruppo_supporto & " " & My.Resources.da & " " & separatore
@@ -426,8 +426,8 @@ Partial Public Class FormLogModifiche
                 Nome = My.Resources.Operatore_assegnato & " " & My.Resources.da & " " & separatore
                 ' Only this case uses OperatoreVecchio and OperatoreNuovo. For it,
                 ' StringaVecchia and StringaNuova are not read.
-                Nome &= WebUtility.HtmlEncode(OperatoreVecchio) & separatore1
-                Nome &= WebUtility.HtmlEncode(OperatoreNuovo) & separatore2
+                Nome &= CodificaValore(OperatoreVecchio) & separatore1
+                Nome &= CodificaValore(OperatoreNuovo) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDSospensione
                 Nome = My.Resources.Sospensione & " " & My.Resources.da & " " & separatore
@@ -449,8 +449,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInChiamata250.CampoNoteSospensione
                 Nome = My.Resources.Note_sospensione & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
             Case CodiceCampoModificatoInChiamata250.CampoSIDRiparazione
                 Nome = My.Resources.Riparazione & " " & My.Resources.da & " " & separatore
@@ -470,8 +470,8 @@ Partial Public Class FormLogModifiche
 
             Case CodiceCampoModificatoInChiamata250.CampoNoteRiparazione
                 Nome = My.Resources.Note_riparazione & " " & My.Resources.da & " " & separatore
-                Nome &= WebUtility.HtmlEncode(StringaVecchia) & separatore1
-                Nome &= WebUtility.HtmlEncode(StringaNuova) & separatore2
+                Nome &= CodificaValore(StringaVecchia) & separatore1
+                Nome &= CodificaValore(StringaNuova) & separatore2
 
         End Select
 
