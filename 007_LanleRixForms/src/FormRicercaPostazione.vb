@@ -155,8 +155,7 @@ Public Class FormRicercaPostazione
 
         ' Apro la connessione
         Try
-            ' A failure here skips the query and shows no message. Only reader errors are reported
-            ' below.
+            ' A failure here skips the query and is reported at the end of the function.
             _Connection.Open()
         Catch ex As Exception
             _SwErrore = True
@@ -224,6 +223,7 @@ Public Class FormRicercaPostazione
             If Not _SwErrore Then
 
                 ' Carico la tabella
+                Try
                 With _Dr
 
                     If .HasRows Then
@@ -300,9 +300,12 @@ Public Class FormRicercaPostazione
 
                         Loop
                     End If
-
-                    .Close()
                 End With
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Finally
+                    _Dr.Close()
+                End Try
 
             Else
                 MsgBox(_MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -312,6 +315,8 @@ Public Class FormRicercaPostazione
             ' closed in either case.
             _Connection.Close()
 
+        Else
+            MsgBox(_MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         Return _Counter
@@ -414,6 +419,7 @@ Public Class FormRicercaPostazione
             If Not _SwErrore Then
 
                 ' Carico la tabella
+                Try
                 With _Dr
 
                     If .HasRows Then
@@ -475,9 +481,12 @@ Public Class FormRicercaPostazione
 
                         Loop
                     End If
-
-                    .Close()
                 End With
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Finally
+                    _Dr.Close()
+                End Try
 
             Else
                 MsgBox(_MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -485,6 +494,8 @@ Public Class FormRicercaPostazione
 
             _Connection.Close()
 
+        Else
+            MsgBox(_MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         Return _Counter
