@@ -6,6 +6,7 @@ Public Class FormSceltaIndirizzoConnessioneRemota302
     Public Function ShowDialogConDati(ByVal NomeNetBIOS As String, ByVal IndirizzoIPv4 As String, ByVal IndirizzoIPv6 As String) As TipoConnessioneRemota
         Dim ValoreRitornato As TipoConnessioneRemota = TipoConnessioneRemota.ANNULLA_CONNESSIONE
         ControlloSceltaIndirizzoConnessioneRemota.CaricaDati(NomeNetBIOS, IndirizzoIPv4, IndirizzoIPv6)
+        SwPremutoBottoneOK_internal = False
         Me.ShowDialog()
         ' The flag, not the DialogResult, decides the outcome, so closing with Esc, the title-bar
         ' X or Annulla all yield ANNULLA_CONNESSIONE.
