@@ -432,7 +432,7 @@ Public Class FormSchedaHardware250
                             ' Any count above zero asks the user. Yes keeps the save going, No
                             ' cancels it.
                             If HardwarePresenti > 0 Then
-                                Dim RisposteMsgBox As MsgBoxResult = MsgBox(My.Resources.Confermi_l_eliminazione_del_documento + " '", _
+                                Dim RisposteMsgBox As MsgBoxResult = MsgBox(My.Resources.Il_numero_matricola_dell_oggetto_che_si_sta_cercando_di_inserire_è_già_assegnato_ad_almeno_un_altro_oggetto_È_possibile_visualizzare_questi_altri_oggetti_effettuando_una_ricerca_per_matricola_dal_menù_principale_Vuoi_proseguire, _
                                     MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
                                 ' Lets pending window messages be handled after the message box
                                 ' closes and before the next query runs on the same connection.
