@@ -146,6 +146,7 @@ Public Class FormSchedaPostazione300
                 End With
                 SQLConnection1.Close()
             Else
+                SQLConnection1.Close()
                 MsgBox(SQLMessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 DescrizionePostazione = ""
                 DescrizionePostazioneOriginaria = ""
