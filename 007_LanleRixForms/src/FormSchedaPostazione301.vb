@@ -278,7 +278,7 @@ Public Class FormSchedaPostazione301
     ''''
     Public Sub GlobalizzaControlli()
 
-        Me.Text = My.Resources.Proprietà_postazione
+        Me.Text = My.Resources.Proprietà_postazione & " " & OggettoProprietàPostazione301.DescrizionePostazione
 
         ButtonOK.Text = My.Resources.OK
         ButtonAnnulla.Text = My.Resources.Annulla
