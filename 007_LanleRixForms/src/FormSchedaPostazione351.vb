@@ -202,7 +202,7 @@ Public Class FormSchedaPostazione351
     End Sub
 
     Public Sub GlobalizzaControlli()
-        Me.Text = My.Resources.Resources.Proprietà_postazione
+        Me.Text = My.Resources.Resources.Proprietà_postazione & " " & ControlloProprietàPostazione351.DescrizionePostazione
 
         ButtonOK.Text = My.Resources.Resources.OK
         ButtonAnnulla.Text = My.Resources.Resources.Annulla
@@ -257,11 +257,11 @@ Public Class FormSchedaPostazione351
         Me.Close()
     End Sub
 
-    Private Sub OggettoProprietàPostazione350_ValoriSalvati()
+    Private Sub OggettoProprietàPostazione350_ValoriSalvati() Handles ControlloProprietàPostazione351.ValoriSalvati
         SwValoriModificati_internal = False
     End Sub
 
-    Private Sub OggettoProprietàPostazione350_ValoriModificati()
+    Private Sub OggettoProprietàPostazione350_ValoriModificati() Handles ControlloProprietàPostazione351.ValoriModificati
         SwValoriModificati_internal = True
     End Sub
 
