@@ -40,6 +40,7 @@ Partial Public Class FormSelezionaOggettoAutorizzatoInChiamata350
 
         OggettoSfogliaStruttura.ImpostaRicerca(TipoRicerca, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazione)
 
+        ValoreRitorno_internal = GUID_NULLO
         ShowDialog()
         Return ValoreRitorno_internal
     End Function
