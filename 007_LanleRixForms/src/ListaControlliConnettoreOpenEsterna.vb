@@ -185,6 +185,7 @@ Public Class ListaControlliConnettoreOpenEsterna
         ' Value and Top go back to 0 before hiding, so the content is not left scrolled out of
         ' view with no way back.
         ScrollBarVerticale.Value = 0
+        ScrollBarMaximumImpostabileDaGUI_internal = 0
         ScrollBarVerticale.Hide()
         ControlloListaControlliConnettoreOpenInterna.Top = 0
     End Sub
