@@ -80,7 +80,16 @@ Public Class ListaControlliConnettoreOpenInterna
     Public Sub EliminaTuttiIControlli()
         ' Height and scrollbar events stay unchanged until
         ' RicalcolaEImpostaNuovaAltezzaListaControlliInterna runs.
+        Dim Rimossi(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(Rimossi, 0)
         Me.Controls.Clear()
+        For Each Rimosso As Control In Rimossi
+            Dim Riga As OggettoControlloConnettoreOpen = TryCast(Rimosso, OggettoControlloConnettoreOpen)
+            If Riga IsNot Nothing Then
+                RemoveHandler Riga.ListaConnettoriModificata, AddressOf EseguiEvento_ListaConnettoriModificata
+            End If
+            Rimosso.Dispose()
+        Next
     End Sub
 
     Public ReadOnly Property AltezzaControlloNellaLista() As Integer
