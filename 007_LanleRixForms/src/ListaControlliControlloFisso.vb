@@ -48,6 +48,8 @@ Public Class ListaControlliControlloFisso
         ' from its first item.
         ScrollBarVerticale.Value = 0
 
+        ScrollBarMaximumImpostabileDaGUI_internal = 0
+
         ScrollBarVerticale.Hide()
 
         ControlloListaControlliScorrevole.Top = 0
@@ -155,9 +157,9 @@ Public Class ListaControlliControlloFisso
 
     Private Sub ControlloListaControlliControlloScorrevole_MostraVerticalScrollBar(ByVal AltezzaLista As Integer) Handles ControlloListaControlliScorrevole.ListaControlliControlloScorrevole_MostraVerticalScrollBar
 
-        ' The maximum is the list height minus half the visible height. For example, 400 - 150/2 =
-        ' 325, so the reachable value is 325 - 100 + 1 = 226.
-        ScrollBarVerticale.Maximum = CInt(AltezzaLista - Me.Height / 2)
+        ' The maximum is set so that the reachable value, Maximum - LargeChange + 1, equals the list
+        ' height minus the visible height. For example, 400 - 150 = 250.
+        ScrollBarVerticale.Maximum = AltezzaLista - Me.Height + ScrollBarVerticale.LargeChange - 1
 
         ScrollBarMaximumImpostabileDaGUI_internal = ScrollBarVerticale.Maximum - ScrollBarVerticale.LargeChange + 1
 
