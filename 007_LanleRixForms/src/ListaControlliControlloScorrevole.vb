@@ -99,6 +99,9 @@ Public Class ListaControlliControlloScorrevole
 
         ' This does not recalculate the height or hide the scrollbar. That happens only on the
         ' next add or resize.
+        For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(i).Dispose()
+        Next
         Me.Controls.Clear()
 
     End Sub
