@@ -235,7 +235,7 @@ Public Class ListaOperazioniControlloFisso
             End If
         End If
 
-        If e.Delta < 0 Then
+        If e.Delta < 0 AndAlso ScrollBarVerticale.Visible Then
             If ScrollBarVerticale.Value < ScrollBarVerticale.Maximum - (ScrollBarVerticale.LargeChange * 2) Then
                 ScrollBarVerticale.Value += ScrollBarVerticale.LargeChange
             Else
