@@ -83,6 +83,8 @@ Public Class ListaOperazioniFromControlloScorrevole
                 End If
             Next
             Me.Controls.Remove(ControlloDaRimuovere)
+            ControlloDaRimuovere.Dispose()
+            ControlloRimosso = True
 
             ' Codes above the removed one are decremented so the remaining codes stay contiguous.
             For Each Controllo As ListaOperazioniFromControlloContenuto In Me.Controls
@@ -125,8 +127,15 @@ Public Class ListaOperazioniFromControlloScorrevole
         Next
 
         For Each elemento As ListaOperazioniFromControlloContenuto In ListaControlliDaEliminare
+            For Each Controllo As ListaOperazioniFromControlloContenuto In Me.Controls
+                If Controllo.Top > elemento.Top Then
+                    Controllo.Top = Controllo.Top - elemento.Height
+                End If
+            Next
             Me.Controls.Remove(elemento)
+            elemento.Dispose()
         Next
+        RicalcolaEImpostaNuovaAltezzaListaControlliInterna()
 
     End Sub
 
@@ -183,7 +192,12 @@ Public Class ListaOperazioniFromControlloScorrevole
     ''' be called afterwards to resize.
     ''' </summary>
     Public Sub EliminaTuttiIControlli()
+        Dim ControlliDaEliminare(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(ControlliDaEliminare, 0)
         Me.Controls.Clear()
+        For Each ControlloDaEliminare As Control In ControlliDaEliminare
+            ControlloDaEliminare.Dispose()
+        Next
     End Sub
     Private Sub HANDLER_RichiestaRimozioneCollegamentoOperazioneSenzaRenumber(ByVal CodiceOperazioneFrom As Integer, ByVal SIDTipoSoluzione1OperazioneFrom As Guid, ByVal SIDTipoSoluzione2OperazioneFrom As Guid, ByVal SIDTipoSoluzione3OperazioneFrom As Guid, ByVal CodiceOperazioneGoTo As Integer)
         RaiseEvent RichiestaRimozioneCollegamentoOperazioneSenzaRenumber(CodiceOperazioneFrom, SIDTipoSoluzione1OperazioneFrom, SIDTipoSoluzione2OperazioneFrom, SIDTipoSoluzione3OperazioneFrom, CodiceOperazioneGoTo)
