@@ -52,6 +52,7 @@ Public Class ListaTaskConnettoreOpenEsterna
     ''' </summary>
     Public Sub NascondiScrollBarVerticale()
         Me.ScrollBarVerticale.Value = 0
+        Me.ScrollBarMaximumImpostabileDaGUI_internal = 0
         Me.ScrollBarVerticale.Hide()
 
         Me.ListaTicketConnettoreOpenInterna.Top = 0
