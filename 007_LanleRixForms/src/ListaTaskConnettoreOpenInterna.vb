@@ -120,6 +120,9 @@ Public Class ListaTaskConnettoreOpenInterna
     Public Sub EliminaTuttiIControlli()
         ' Height and scroll bar are not recalculated here. That waits for the next resize or added
         ' panel.
+        For a As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls.Item(a).Dispose()
+        Next
         Me.Controls.Clear()
     End Sub
 
