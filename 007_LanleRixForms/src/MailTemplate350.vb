@@ -315,6 +315,7 @@ Public Class MailTemplate350
             CheckBoxOpzioniSwNonInviare.Checked = SwNonInviare
 
             'in base ai flag abilita o disabilita la modifica dei controlli
+            ControlloCorpoMail.Enabled = True
             AnalizzaDisattivazioneControlli()
 
             'carica i dati del messaggio nel controllo del corpo della mail
@@ -710,6 +711,9 @@ Public Class MailTemplate350
                     RaiseEvent ValoriSalvati()
                 End If
             End If
+
+            'rilascia il Form
+            .Dispose()
         End With
 
         'ritorna il valore richiesto
