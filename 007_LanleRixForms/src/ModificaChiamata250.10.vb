@@ -34,11 +34,13 @@ Partial Public Class ModificaChiamata250
         Catch ex As Exception
             ErroreLogico = True
             Dim MessaggioErrore As String = ex.Message
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            LabelStatoChiamata2.Text = ""
         End Try
 
 
-        ' When the connection fails to open, nothing below runs: the status label and the
-        ' deadlines keep their previous state.
+        ' When the connection fails to open, nothing below runs: the status label is blanked
+        ' and the deadlines keep their previous state.
         If ErroreLogico = False Then
             SQLString1 = "Select DataAssegnazione, DataSospensione, DataChiusura, SIDSospensione"
             SQLString1 = SQLString1 & " from StoricoChiamate"
@@ -116,14 +118,18 @@ Partial Public Class ModificaChiamata250
                         Catch ex As Exception
                             Errore = True
                             Dim MessaggioErrore As String = ex.Message
+                            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                            LabelStatoChiamata2.Text = ""
+                            Connessione.Close()
+                            Exit Sub
                         End Try
                     End If
                 End If
             End If
 
 
-            ' If all four sources fail, no reader is read. The status and deadlines are still
-            ' worked out from the date fields as they stood before this call.
+            ' If all four sources fail, the error is shown and the method returns before the
+            ' status and deadlines are worked out.
             If Errore = False Then
                 With ReaderChiamata
                     If .HasRows = True Then
@@ -526,12 +532,14 @@ Partial Public Class ModificaChiamata250
 
         'Seleziono solo le celle della riga cliccata evitando di triggerare un evento Click (che non mi serve qui)...
         GridServiziAccessori.ClearSelection()
+        Dim ColonnaCella As Integer = PosCella.ColumnIndex
+        If ColonnaCella < 0 Then ColonnaCella = GridServiziAccessori.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index
         ' Selecting the row and setting CurrentCell makes CurrentRow the clicked row. The delete
         ' handler reads the SID from CurrentRow.
-        GridServiziAccessori(PosCella.ColumnIndex, PosCella.RowIndex).OwningRow.Selected = True
+        GridServiziAccessori(ColonnaCella, PosCella.RowIndex).OwningRow.Selected = True
 
         ' The context menu opens only for a right click on a grid that has rows.
-        GridServiziAccessori.CurrentCell = GridServiziAccessori(PosCella.ColumnIndex, PosCella.RowIndex)
+        GridServiziAccessori.CurrentCell = GridServiziAccessori(ColonnaCella, PosCella.RowIndex)
 
         'Se è stato premuto il tasto destro e il grid è pieno...
         If GridServiziAccessori.Rows.Count > 0 And e.Button = System.Windows.Forms.MouseButtons.Right Then
