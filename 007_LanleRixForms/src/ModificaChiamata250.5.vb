@@ -61,9 +61,21 @@ Partial Public Class ModificaChiamata250
             ' A failed open skips every section below, so the panel keeps its previous contents.
             ' Only the document list after the loop is still loaded.
             If MyErr = True Then Exit Do
+            Try
 
             'Generici
             MyErr = False
+            NomeContatto = ""
+            TelefonoContatto = ""
+            EMailContatto = ""
+            NoteGuasto = ""
+            NoteFlag1 = ""
+            NoteFlag2 = ""
+            NoteFlag3 = ""
+            LoginOperatoreApertura = ""
+            LoginOperatoreUltimaModifica = ""
+            DataApertura = Nothing
+            DataUltimaModifica = Nothing
             ' All four queries must keep the same column list in the same order. One set of
             ' ordinal reads (0 to 19) below serves whichever source ran, and the closed-view read
             ' repeats those ordinals.
@@ -159,8 +171,8 @@ Partial Public Class ModificaChiamata250
             End If
 
             ' MyErr is True here only when all four sources threw, and then the call's fields are
-            ' blanked. When the sources ran but none returned the row, the class fields keep the
-            ' values they already held, and those values are shown.
+            ' blanked. When the sources ran but none returned the row, the contact, note, login and
+            ' date fields stay as cleared above.
             If MyErr = False Then
                 With Dr
                     If .HasRows = True Then
@@ -274,6 +286,7 @@ Partial Public Class ModificaChiamata250
             Else
                 TextBoxNomeContatto.Text = ""
                 TextBoxTelefonoContatto.Text = ""
+                TextBoxEMailContatto.Text = ""
                 TextBoxNoteGuasto.Text = ""
                 LabelDataApertura2.Text = ""
                 LabelOperatoreApertura2.Text = ""
@@ -599,7 +612,7 @@ Partial Public Class ModificaChiamata250
             K = 0
             ' The GUID_SISTEMA contract is fetched on its own so that, when present, it sits at
             ' index 0 ahead of the ordered list. The second query excludes it, and K continues
-            ' from 1.
+            ' from the next free index.
             MessaggioErrore2 = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
             MessaggioErrore2 &= " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
             MessaggioErrore2 &= " from Contratti"
@@ -640,6 +653,7 @@ Partial Public Class ModificaChiamata250
                             NumeroTicketUsati = MiNumeroTicketUsati
                             NumeroTicketMax = MiNumeroTicketMax
                         End If
+                        K += 1
                     End If
                     .Close()
                 End With
@@ -654,7 +668,6 @@ Partial Public Class ModificaChiamata250
                 ImageComboContratti.SelectedIndex = 0
             End If
             If MyErr = False Then
-                K += 1
                 MessaggioErrore2 = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
                 MessaggioErrore2 &= " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
                 MessaggioErrore2 &= " from Contratti"
@@ -790,6 +803,7 @@ Partial Public Class ModificaChiamata250
                             MinutiResponse = MiMinutiResponse
                             MinutiFix = MiMinutiFix
                         End If
+                        K += 1
                     End If
                     .Close()
                 End With
@@ -803,7 +817,6 @@ Partial Public Class ModificaChiamata250
                 ImageComboTipiPriorità.Enabled = False
             End If
             If MyErr = False Then
-                K += 1
                 MessaggioErrore2 = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
                 MessaggioErrore2 &= " from ContrattiTipiPriorità"
                 MessaggioErrore2 &= " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -871,7 +884,9 @@ Partial Public Class ModificaChiamata250
             MyErr = False
             ' The chart is reset to a copy of the hidden picture box's image before DisegnaGrafico
             ' is called. Working on a clone leaves the template unchanged for the next load.
+            Dim ImmagineGraficoPrecedente As System.Drawing.Image = PictureBoxGrafico.Image
             PictureBoxGrafico.Image = PictureBoxGraficoNascosto.Image.Clone()
+            If ImmagineGraficoPrecedente IsNot Nothing AndAlso ImmagineGraficoPrecedente IsNot PictureBoxGraficoNascosto.Image Then ImmagineGraficoPrecedente.Dispose()
             ImageComboTipiCopertura.Clear()
             J = 0
             K = 0
@@ -904,6 +919,7 @@ Partial Public Class ModificaChiamata250
                         If MiSIDCopertura.ToString = SIDCopertura.ToString Then
                             J = K
                         End If
+                        K += 1
                     End If
                     .Close()
                 End With
@@ -917,7 +933,6 @@ Partial Public Class ModificaChiamata250
                 ImageComboTipiCopertura.Enabled = False
             End If
             If MyErr = False Then
-                K += 1
                 MessaggioErrore2 = "Select SIDCopertura, DescrizioneCopertura"
                 MessaggioErrore2 &= " from ContrattiTipiCopertura"
                 MessaggioErrore2 &= " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1023,7 +1038,10 @@ Partial Public Class ModificaChiamata250
             MyErr = False
 
             'End
-            Cn.Close()
+            Finally
+                If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
+                Cn.Close()
+            End Try
             CaricaServiziAccessori()
             Exit Do
         Loop
