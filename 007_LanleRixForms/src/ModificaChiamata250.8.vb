@@ -240,6 +240,10 @@ Partial Public Class ModificaChiamata250
 
                         ' The query ran but found no row for the call. Unless the closed-calls
                         ' view was already the source, that view is queried next.
+                        SIDGruppoSupporto = GUID_SISTEMA
+                        DataAssegnazione = DATA_DUMMY
+                        LoginOperatoreAssegnazione = ""
+                        LoginOperatoreAssegnato = ""
                         If Not DatiNonPresentiSuStoricoChiamate Then EsisteSuStoricoChiamate = True
 
                     End If
@@ -480,6 +484,7 @@ Partial Public Class ModificaChiamata250
 
                         Else
 
+                            DescrizioneOperatoreAssegnato = ""
                             If Not DatiNonPresentiSuStoricoChiamate Then EsisteSuStoricoChiamate = True
 
                         End If
