@@ -214,10 +214,16 @@ Partial Public Class ModificaChiamata250
 
                             ' These two reads are not guarded. Whenever the date is set,
                             ' SIDSospensione and NoteSospensione must be non-NULL, or the
-                            ' exception leaves this method.
-                            SIDSospensione = .GetGuid(2)
+                            ' exception leaves this method once reader and connection are closed.
+                            Try
+                                SIDSospensione = .GetGuid(2)
 
-                            NoteSospensione = Trim(.GetString(3))
+                                NoteSospensione = Trim(.GetString(3))
+                            Catch Ex As Exception
+                                .Close()
+                                SQLConnection1.Close()
+                                Throw
+                            End Try
 
                         Else
 
@@ -312,9 +318,15 @@ Partial Public Class ModificaChiamata250
                                         LoginOperatoreSospensione = "---\---"
                                     End Try
 
-                                    SIDSospensione = .GetGuid(2)
+                                    Try
+                                        SIDSospensione = .GetGuid(2)
 
-                                    NoteSospensione = Trim(.GetString(3))
+                                        NoteSospensione = Trim(.GetString(3))
+                                    Catch Ex As Exception
+                                        .Close()
+                                        SQLConnection1.Close()
+                                        Throw
+                                    End Try
 
                                 Else
 
@@ -634,10 +646,16 @@ Partial Public Class ModificaChiamata250
 
                             ' These two reads are not guarded. When the date is set,
                             ' SIDRiparazione and NoteRiparazione must be non-NULL, or the
-                            ' exception leaves this method.
-                            SIDRiparazione = .GetGuid(2)
+                            ' exception leaves this method once reader and connection are closed.
+                            Try
+                                SIDRiparazione = .GetGuid(2)
 
-                            NoteRiparazione = Trim(.GetString(3))
+                                NoteRiparazione = Trim(.GetString(3))
+                            Catch Ex As Exception
+                                .Close()
+                                SQLConnection1.Close()
+                                Throw
+                            End Try
 
                         Else
 
@@ -717,9 +735,15 @@ Partial Public Class ModificaChiamata250
                                         LoginOperatoreChiusura = "---\---"
                                     End Try
 
-                                    SIDRiparazione = .GetGuid(2)
+                                    Try
+                                        SIDRiparazione = .GetGuid(2)
 
-                                    NoteRiparazione = Trim(.GetString(3))
+                                        NoteRiparazione = Trim(.GetString(3))
+                                    Catch Ex As Exception
+                                        .Close()
+                                        SQLConnection1.Close()
+                                        Throw
+                                    End Try
 
                                 Else
 
