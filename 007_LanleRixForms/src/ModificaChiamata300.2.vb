@@ -13,11 +13,9 @@ Partial Public Class ModificaChiamata300
     '******************************************************************************
     Public Sub InizializzaControllo(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal ConnectionTimeOut As Short)
         ' Only the first call does anything. Later calls with a different server, database or
-        ' timeout leave the earlier values in place. The flag is set before the registry and
-        ' database calls below, so if one of them throws, later calls still skip the whole block.
+        ' timeout leave the earlier values in place. The flag is set after the registry and
+        ' database calls below, so if one of them throws, a later call runs the whole block again.
         If SwControlloInizializzato_internal = False Then
-            'controllo inizializzato
-            SwControlloInizializzato_internal = True
             'Registro
             ChiaviRegistro_internal = New ChiaviRegistro
             'SP
@@ -35,6 +33,8 @@ Partial Public Class ModificaChiamata300
             FormatoDataLunga_internal = ChiaviRegistro_internal.Default_FormatoDataLunga
             FormatoDataOraBreve_internal = ChiaviRegistro_internal.Default_FormatoDataOraBreve
             FormatoDataBreve_internal = ChiaviRegistro_internal.Default_FormatoDataBreve
+            'controllo inizializzato
+            SwControlloInizializzato_internal = True
         End If
     End Sub
     ''' <summary>
@@ -85,10 +85,11 @@ Partial Public Class ModificaChiamata300
             ' it also blocks loading.
             CaricaDatiLogiXbase()
             If CaricaDatiGenealogia() = False Then
-                ' Disposing the page removes it from TabControlChiamata for good. Nothing here
-                ' recreates it, so a later refresh that does find genealogy data cannot show the
-                ' tab again.
-                TabPageGenealogia.Dispose()
+                ' The page is only removed from TabControlChiamata, so a later refresh that does
+                ' find genealogy data adds it back.
+                TabControlChiamata.TabPages.Remove(TabPageGenealogia)
+            ElseIf Not TabControlChiamata.TabPages.Contains(TabPageGenealogia) Then
+                TabControlChiamata.TabPages.Add(TabPageGenealogia)
             End If
 
         End If
