@@ -57,6 +57,7 @@ Partial Public Class ModificaChiamata300
         ' showed before and errGrave holds the message. The document list at the end is loaded on
         ' both paths.
         If Not ErroreConnessione Then
+            Try
 
             ' Legge i dati della chiamata da visualizzare
             '--------------------------------------------
@@ -313,8 +314,10 @@ Partial Public Class ModificaChiamata300
                                 Catch ex As Exception
                                     LoginOperatoreUltimaModifica = "---\---"
                                 End Try
-                                .Close()
+                                AnnoRiferimentoChiamataMadre = .GetInt16(20)
+                                NumeroChiamataMadre = .GetInt32(21)
                             End If
+                            .Close()
                         End With
                     End If
                 End If
@@ -358,6 +361,8 @@ Partial Public Class ModificaChiamata300
             Else
                 ' The ticket could not be read from any source. The sections below still run,
                 ' using the SID fields as they stood before this call.
+                NomeContatto = ""
+                TelefonoContatto = ""
                 TextBoxNomeContatto.Text = ""
                 TextBoxTelefonoContatto.Text = ""
                 TextBoxNoteGuasto.Text = ""
@@ -404,12 +409,12 @@ Partial Public Class ModificaChiamata300
                     If .HasRows = True Then
                         .Read()
                         DescrizioneOrganizzazione = Trim(.GetString(0))
-                        .Close()
                     Else
                         ' With no matching organisation row the label shows the SID as text
                         ' instead of staying empty, and the same happens when the query fails.
                         DescrizioneOrganizzazione = SIDOrganizzazione.ToString()
                     End If
+                    .Close()
                 End With
             Else
                 DescrizioneOrganizzazione = SIDOrganizzazione.ToString()
@@ -818,6 +823,7 @@ Partial Public Class ModificaChiamata300
                             NumeroTicketUsati = ticketusati
                             NumeroTicketMax = ticketmax
                         End If
+                        ContaItem = ContaItem + 1
                     End If
                     .Close()
                 End With
@@ -831,9 +837,8 @@ Partial Public Class ModificaChiamata300
                 ImageComboContratti.SelectedIndex = 0
             End If
             If Not (FlagErrore) Then
-                ' The second query's rows are counted from index 1, the slot after the
-                ' GUID_SISTEMA row.
-                ContaItem = ContaItem + 1
+                ' The second query's rows are counted from the slot after the GUID_SISTEMA
+                ' row, or from index 0 when that row is absent.
                 Sql = "Select SIDContratto, DescrizioneContratto, TipoContratto,"
                 Sql = Sql & " DataScadenzaContratto, NumeroTicketUsati, NumeroTicketMax"
                 Sql = Sql & " from Contratti"
@@ -996,6 +1001,7 @@ Partial Public Class ModificaChiamata300
                             MinutiResponse = minresp
                             MinutiFix = minfix
                         End If
+                        ContaItem = ContaItem + 1
                     End If
                     .Close()
                 End With
@@ -1010,7 +1016,6 @@ Partial Public Class ModificaChiamata300
                 ImageComboTipiPriorità.Enabled = False
             End If
             If Not (FlagErrore) Then
-                ContaItem = ContaItem + 1
                 Sql = "Select SIDPriorità, DescrizionePriorità, MinutiResponse, MinutiFix"
                 Sql = Sql & " from ContrattiTipiPriorità"
                 Sql = Sql & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -1132,6 +1137,7 @@ Partial Public Class ModificaChiamata300
                         If sid.ToString() = SIDCopertura.ToString() Then
                             SelezionaItem = ContaItem
                         End If
+                        ContaItem = ContaItem + 1
                     End If
                     .Close()
                 End With
@@ -1146,7 +1152,6 @@ Partial Public Class ModificaChiamata300
                 ImageComboTipiCopertura.Enabled = False
             End If
             If Not (FlagErrore) Then
-                ContaItem = ContaItem + 1
                 Sql = "Select SIDCopertura, DescrizioneCopertura"
                 Sql = Sql & " from ContrattiTipiCopertura"
                 Sql = Sql & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -1278,6 +1283,10 @@ Partial Public Class ModificaChiamata300
             '--------------------------------------
             CaricaServiziAccessori()
 
+            Finally
+                If dati IsNot Nothing Then dati.Close()
+                Connessione.Close()
+            End Try
         End If
 
         ' Carica l'elenco dei documenti della chiamata
