@@ -62,8 +62,8 @@ Partial Public Class ModificaChiamata300
 
         If Not ErroreConnessione Then
 
-            ' Cleared only after the connection has opened. A failed connection leaves the
-            ' previous rows in place.
+            ' Cleared only after the connection has opened. A failed connection shows an
+            ' error row instead.
             GridServiziAccessori.Rows.Clear()
 
             StringaSql = "Select ServiziAccessori.SIDServizioAccessorio, ServiziAccessori.DescrizioneServizioAccessorio,"
@@ -149,6 +149,13 @@ Partial Public Class ModificaChiamata300
                 End With
 
             End If
+
+        Else ' ErroreConnessione
+
+            GridServiziAccessori.Rows.Clear()
+            NumeroRigaGrid = GridServiziAccessori.Rows.Add
+            GridServiziAccessori.Rows(NumeroRigaGrid).Cells("DescrizioneServizio").Value = My.Resources.ACCESSO_NEGATO
+            GridServiziAccessori.Rows(NumeroRigaGrid).Cells("Quantità").Value = StringaErrore
 
         End If
 
@@ -362,6 +369,23 @@ Partial Public Class ModificaChiamata300
 
                             EliminatoPostazione = False
 
+                        Else
+
+                            DescrizioneArea = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneSito = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneBuilding = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizionePiano = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneRoom = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizionePostazione = "... " & My.Resources.non_recuperabile & " ..."
+
+                            SIDArea = GUID_NULLO
+                            SIDSito = GUID_NULLO
+                            SIDBuilding = GUID_NULLO
+                            SIDPiano = GUID_NULLO
+                            SIDRoom = GUID_NULLO
+
+                            EliminatoPostazione = True
+
                         End If
 
                         .Close()
@@ -370,7 +394,6 @@ Partial Public Class ModificaChiamata300
 
                 Else ' ErroreLettura
 
-                    SIDTipoHardware = GUID_NULLO
                     DescrizioneArea = "... " & My.Resources.non_recuperabile & " ..."
                     DescrizioneSito = "... " & My.Resources.non_recuperabile & " ..."
                     DescrizioneBuilding = "... " & My.Resources.non_recuperabile & " ..."
@@ -410,6 +433,11 @@ Partial Public Class ModificaChiamata300
                                 .Read()
                                 DescrizioneArea = Trim(.GetString(0))
                                 EliminatoArea = False
+
+                            Else
+
+                                DescrizioneArea = "... " & My.Resources.non_recuperabile & " ..."
+                                EliminatoArea = True
 
                             End If
 
@@ -456,6 +484,11 @@ Partial Public Class ModificaChiamata300
                                 DescrizioneSito = Trim(.GetString(0))
                                 EliminatoSito = False
 
+                            Else
+
+                                DescrizioneSito = "... " & My.Resources.non_recuperabile & " ..."
+                                EliminatoSito = True
+
                             End If
 
                             .Close()
@@ -498,6 +531,11 @@ Partial Public Class ModificaChiamata300
                                 .Read()
                                 DescrizioneBuilding = Trim(.GetString(0))
                                 EliminatoBuilding = False
+
+                            Else
+
+                                DescrizioneBuilding = "... " & My.Resources.non_recuperabile & " ..."
+                                EliminatoBuilding = True
 
                             End If
 
@@ -543,6 +581,11 @@ Partial Public Class ModificaChiamata300
                                 .Read()
                                 DescrizionePiano = Trim(.GetString(0))
                                 EliminatoPiano = False
+
+                            Else
+
+                                DescrizionePiano = "... " & My.Resources.non_recuperabile & " ..."
+                                EliminatoPiano = True
 
                             End If
 
@@ -590,6 +633,11 @@ Partial Public Class ModificaChiamata300
                                 .Read()
                                 DescrizioneRoom = Trim(.GetString(0))
                                 EliminatoRoom = False
+
+                            Else
+
+                                DescrizioneRoom = "... " & My.Resources.non_recuperabile & " ..."
+                                EliminatoRoom = True
 
                             End If
 
