@@ -244,6 +244,7 @@ Partial Public Class ModificaChiamata300
         End Try
 
         If Not Errore Then
+            Try
             'Caricamento dati
             Sql = "Select AnnoRiferimento"
             Sql = Sql & " from StoricoChiamate"
@@ -479,12 +480,18 @@ Partial Public Class ModificaChiamata300
 
                 End If
 
-                ' Reached once the existence query has run. Failures of the later queries are not
-                ' reported and leave a partial tree, yet the function still returns True.
-                CaricaDatiGenealogia = True
+                ' Reached once the existence query has run. A failure of the later queries is
+                ' reported and makes the function return False, possibly after a partial tree.
+                If Errore Then
+                    MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                End If
+                CaricaDatiGenealogia = Not Errore
             End If
 
-            Cnn.Close()
+            Finally
+                If Rdr IsNot Nothing Then Rdr.Close()
+                Cnn.Close()
+            End Try
         End If
 
     End Function
@@ -585,7 +592,7 @@ Partial Public Class ModificaChiamata300
             Sql = Sql & " where StoricoChiamateChiamateFiglie.SIDOrganizzazione = '" & Me.SIDOrganizzazione.ToString & "'"
             Sql = Sql & "   and StoricoChiamateChiamateFiglie.AnnoRiferimento = " & NodoPadre.Tag.AnnoRiferimento.ToString
             Sql = Sql & "   and StoricoChiamateChiamateFiglie.NumeroChiamata = " & NodoPadre.Tag.NumeroChiamata.ToString
-            Sql = Sql & " order by StoricoChiamateChiamateFiglie.AnnoRiferimento, StoricoChiamateChiamateFiglie.NumeroChiamata"
+            Sql = Sql & " order by StoricoChiamateChiamateFiglie.AnnoRiferimentoChiamataFiglia, StoricoChiamateChiamateFiglie.NumeroChiamataFiglia"
 
             Cmm = New SqlClient.SqlCommand(Sql, Cnn)
             Try
@@ -674,15 +681,16 @@ Partial Public Class ModificaChiamata300
     End Sub
 
     ''' <summary>
-    ''' Climbs mother links until a call whose mother year is 0 is reached. For example, 5 → mother
-    ''' 3 → mother year 0 returns call 3. The mother is queried again in the Else, so each level
-    ''' costs two queries.
+    ''' Climbs mother links until a call whose mother year is 0, or whose mother cannot be loaded,
+    ''' is reached. For example, 5 → mother 3 → mother year 0 returns call 3. The mother is queried
+    ''' again to check that it can be loaded, so each level costs two queries.
     ''' </summary>
     Private Function CaricaPrimaChiamataGenealogia(ByVal OggettoChiamataFiglia As LanleRix.StoredProcedures.OggettoChiamata300) As LanleRix.StoredProcedures.OggettoChiamata300
-        If Me.CaricaChiamataMadre(OggettoChiamataFiglia).AnnoRiferimento = 0 Then
+        Dim Madre As LanleRix.StoredProcedures.OggettoChiamata300 = Me.CaricaChiamataMadre(OggettoChiamataFiglia)
+        If Madre Is Nothing OrElse Madre.AnnoRiferimento = 0 OrElse Me.CaricaChiamataMadre(Madre) Is Nothing Then
             CaricaPrimaChiamataGenealogia = OggettoChiamataFiglia
         Else
-            CaricaPrimaChiamataGenealogia = CaricaPrimaChiamataGenealogia(Me.CaricaChiamataMadre(OggettoChiamataFiglia))
+            CaricaPrimaChiamataGenealogia = CaricaPrimaChiamataGenealogia(Madre)
         End If
     End Function
 
