@@ -87,11 +87,14 @@ Partial Public Class ModificaChiamata300
             ' Impossibile aprire la connessione.
             ErroreGenerico = True
             MessaggioErrore = objException.Message
+            ButtonAssegnaChiamata.Enabled = False
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End Try
 
         ' If the connection cannot be opened, nothing is loaded. The labels keep their
         ' previous text and the combo stays empty.
         If Not ErroreGenerico Then
+            Try
             ' preparo la prima query 
             CommandText1 = "Select SIDGruppoSupporto, DataAssegnazione,"
             CommandText1 = CommandText1 & " suser_sname(StoricoChiamate.SIDOperatoreAssegnazione),"
@@ -589,8 +592,13 @@ Partial Public Class ModificaChiamata300
                 ImageComboGruppiSupporto.SelectedIndex = IndiceGruppoSupportoSelezionato
             End If
 
-            ' Closed only on the normal path through this block.
-            Connessione.Close()
+            Finally
+                ' Closed on every path through this block, with any reader still open.
+                If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then
+                    DataReader.Close()
+                End If
+                Connessione.Close()
+            End Try
         End If
 
     End Sub
