@@ -38,6 +38,7 @@ Partial Public Class ModificaChiamata300
 		' If the connection cannot be opened, the method returns without changing any field or
 		' control.
 		If Not Errore Then
+			Try
 			SelectStr2 = "Select DataSospensione,"
 			SelectStr2 &= " suser_sname(SIDOperatoreSospensione) as LoginOperatoreSospensione,"
 			SelectStr2 &= " SIDSospensione, NoteSospensione"
@@ -267,7 +268,10 @@ Partial Public Class ModificaChiamata300
 					ButtonSospendiChiamata.Enabled = False
 				End If
 			End If
-			myConn.Close()
+			Finally
+				If myReader IsNot Nothing Then myReader.Close()
+				myConn.Close()
+			End Try
 		End If
 	End Sub
 
@@ -299,6 +303,7 @@ Partial Public Class ModificaChiamata300
 			Dim Stringa As String = ex.Message
 		End Try
 		If Not Errore Then
+			Try
 			SelectStr2 = "Select DataChiusura, suser_sname(SIDOperatoreChiusura) as LoginOperatoreChiusura,"
 			SelectStr2 &= " SIDRiparazione, NoteRiparazione"
 			SelectStr2 &= " from StoricoChiamate"
@@ -494,7 +499,10 @@ Partial Public Class ModificaChiamata300
 				ImageComboTipiRiparazione.SelectedIndex = 0
 				ButtonChiudiChiamata.Enabled = False
 			End If
-			myConn.Close()
+			Finally
+				If myReader IsNot Nothing Then myReader.Close()
+				myConn.Close()
+			End Try
 		End If
 	End Sub
 
