@@ -141,9 +141,7 @@ Partial Public Class ModificaChiamata300
 					End Try
 					' Lato MS-SQL
 					If ErroreSuSqLR = False Then
-						' This second read never sets SIDSospensione, so it keeps whatever value
-						' it had before. If this view is also empty, all four fields keep their
-						' previous values.
+						' If this view is also empty, all four fields keep their previous values.
 						With SqlR
 							If .HasRows = True Then
 								.Read()
@@ -161,6 +159,11 @@ Partial Public Class ModificaChiamata300
 									DataChiusura = .GetDateTime(2)
 								Catch
 									DataChiusura = DATA_DUMMY
+								End Try
+								Try
+									SIDSospensione = .GetGuid(3)
+								Catch
+									SIDSospensione = GUID_NULLO
 								End Try
 							End If
 							.Close()
