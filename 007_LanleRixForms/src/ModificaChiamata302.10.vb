@@ -67,6 +67,7 @@ Partial Public Class ModificaChiamata302
         End Try
 
         If KO_Open = False Then
+            Try
 
             Sql02 = "Select DataSospensione,"
             Sql02 += " suser_sname(SIDOperatoreSospensione) as LoginOperatoreSospensione,"
@@ -191,7 +192,7 @@ Partial Public Class ModificaChiamata302
                             Me.SIDSospensione = .GetGuid(2)
                             '#End Region
                             '#Region "Note Sospensione"
-                            Me.NoteSospensione = Trim(.GetString(3))
+                            Me.NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                             '#End Region
 
                         Else
@@ -264,7 +265,7 @@ Partial Public Class ModificaChiamata302
                                     Me.SIDSospensione = .GetGuid(2)
                                     '#End Region
                                     '#Region "Note Sospensione"
-                                    Me.NoteSospensione = Trim(.GetString(3))
+                                    Me.NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                                     '#End Region
 
                                 Else
@@ -410,7 +411,9 @@ Partial Public Class ModificaChiamata302
 
             '#End Region
 
-            Cn.Close()
+            Finally
+                Cn.Close()
+            End Try
 
         End If
 
@@ -464,6 +467,7 @@ Partial Public Class ModificaChiamata302
         ' If Open failed, the labels and the repair list keep their previous contents while the
         ' button stays enabled.
         If KO_Open = False Then
+            Try
 
             Sql02 = "Select DataChiusura, suser_sname(SIDOperatoreChiusura) as LoginOperatoreChiusura,"
             Sql02 += " SIDRiparazione, NoteRiparazione"
@@ -576,7 +580,7 @@ Partial Public Class ModificaChiamata302
                             Me.SIDRiparazione = .GetGuid(2)
                             '#End Region
                             '#Region "Note Chiusura"
-                            Me.NoteRiparazione = Trim(.GetString(3))
+                            Me.NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                             '#End Region
 
                         Else
@@ -646,7 +650,7 @@ Partial Public Class ModificaChiamata302
                                     Me.SIDRiparazione = .GetGuid(2)
                                     '#End Region
                                     '#Region "Note Chiusura"
-                                    Me.NoteRiparazione = Trim(.GetString(3))
+                                    Me.NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                                     '#End Region
 
                                 Else
@@ -773,7 +777,9 @@ Partial Public Class ModificaChiamata302
 
             '#End Region
 
-            Cn.Close()
+            Finally
+                Cn.Close()
+            End Try
 
         End If
 
