@@ -76,6 +76,7 @@ Partial Public Class ModificaChiamata302
 
         ' Apre la connessione al database
         ConnessioneDB = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+        Try
 
         ' Apre il database
         Try
@@ -403,10 +404,14 @@ Partial Public Class ModificaChiamata302
                                     LoginOperatoreUltimaModifica = "---\---"
                                 End Try
 
-                                ' Chiude il datareader
-                                .Close()
+                                ' Carica AnnoRiferimentoChiamataMadre e NumeroChiamataMadre
+                                AnnoRiferimentoChiamataMadre = .GetInt16(20)
+                                NumeroChiamataMadre = .GetInt32(21)
 
                             End If
+
+                            ' Chiude il datareader
+                            .Close()
                         End With
 
                     End If
@@ -477,6 +482,8 @@ Partial Public Class ModificaChiamata302
                 LabelScadenzaChiusura2.Text = ""
                 LabelRispostaScaduta.Text = ""
                 LabelChiusuraScaduta.Text = ""
+                NomeContatto = ""
+                TelefonoContatto = ""
 
             End If
 
@@ -527,6 +534,9 @@ Partial Public Class ModificaChiamata302
                         DescrizioneOrganizzazione = SIDOrganizzazione.ToString
 
                     End If
+
+                    ' Chiude il datareader
+                    .Close()
                 End With
 
             Else
@@ -1713,6 +1723,11 @@ Partial Public Class ModificaChiamata302
             TabControlChiamata.Visible = True
 
         End If
+
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            ConnessioneDB.Close()
+        End Try
 
     End Sub
 
