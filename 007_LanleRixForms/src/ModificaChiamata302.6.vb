@@ -306,9 +306,23 @@ Partial Public Class ModificaChiamata302
                             SIDRoom = .GetGuid(5)
 
                             PostazioneEliminata = False
+                        Else
+                            DescrizioneArea = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneSito = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneBuilding = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizionePiano = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizioneRoom = "... " & My.Resources.non_recuperabile & " ..."
+                            DescrizionePostazione = My.Resources.Eliminato & ": " & SIDPostazione.ToString
 
-                            .Close()
+                            SIDArea = GUID_NULLO
+                            SIDSito = GUID_NULLO
+                            SIDBuilding = GUID_NULLO
+                            SIDPiano = GUID_NULLO
+                            SIDRoom = GUID_NULLO
+
+                            PostazioneEliminata = True
                         End If
+                        .Close()
                     End With
                 Else
                     ' Clearing SIDTipoHardware here changes the icon chosen for the hardware node,
@@ -352,9 +366,11 @@ Partial Public Class ModificaChiamata302
                                 DescrizioneArea = Trim(.GetString(0))
 
                                 AreaEliminata = False
-
-                                .Close()
+                            Else
+                                DescrizioneArea = "... " & My.Resources.non_recuperabile & " ..."
+                                AreaEliminata = True
                             End If
+                            .Close()
                         End With
                     Else
                         DescrizioneArea = My.Resources.ACCESSO_NEGATO
@@ -387,9 +403,11 @@ Partial Public Class ModificaChiamata302
                                 DescrizioneSito = Trim(.GetString(0))
 
                                 SitoEliminato = False
-
-                                .Close()
+                            Else
+                                DescrizioneSito = "... " & My.Resources.non_recuperabile & " ..."
+                                SitoEliminato = True
                             End If
+                            .Close()
                         End With
                     Else
                         DescrizioneSito = My.Resources.ACCESSO_NEGATO
@@ -424,9 +442,11 @@ Partial Public Class ModificaChiamata302
                                 DescrizioneBuilding = Trim(.GetString(0))
 
                                 BuildingEliminato = False
-
-                                .Close()
+                            Else
+                                DescrizioneBuilding = "... " & My.Resources.non_recuperabile & " ..."
+                                BuildingEliminato = True
                             End If
+                            .Close()
                         End With
                     Else
                         DescrizioneBuilding = My.Resources.ACCESSO_NEGATO
@@ -463,9 +483,11 @@ Partial Public Class ModificaChiamata302
                                 DescrizionePiano = Trim(.GetString(0))
 
                                 PianoEliminato = False
-
-                                .Close()
+                            Else
+                                DescrizionePiano = "... " & My.Resources.non_recuperabile & " ..."
+                                PianoEliminato = True
                             End If
+                            .Close()
                         End With
                     Else
                         DescrizionePiano = My.Resources.ACCESSO_NEGATO
@@ -504,9 +526,11 @@ Partial Public Class ModificaChiamata302
                                 DescrizioneRoom = Trim(.GetString(0))
 
                                 RoomEliminata = False
-
-                                .Close()
+                            Else
+                                DescrizioneRoom = "... " & My.Resources.non_recuperabile & " ..."
+                                RoomEliminata = True
                             End If
+                            .Close()
                         End With
                     Else
                         DescrizioneRoom = My.Resources.ACCESSO_NEGATO
