@@ -181,6 +181,7 @@ Partial Public Class ModificaChiamata302
             Catch ECC As Exception
                 Esito = False
             End Try
+            ChiaveLogiXtica.Close()
         Else
             Esito = False
         End If
@@ -610,7 +611,7 @@ Partial Public Class ModificaChiamata302
             CodiceSql = CodiceSql & " where StoricoChiamateChiamateFiglie.SIDOrganizzazione = @SIDOrganizzazione"
             CodiceSql = CodiceSql & "   and StoricoChiamateChiamateFiglie.AnnoRiferimento = @AnnoRiferimento"
             CodiceSql = CodiceSql & "   and StoricoChiamateChiamateFiglie.NumeroChiamata = @NumeroChiamata"
-            CodiceSql = CodiceSql & " order by StoricoChiamateChiamateFiglie.AnnoRiferimento, StoricoChiamateChiamateFiglie.NumeroChiamata"
+            CodiceSql = CodiceSql & " order by StoricoChiamateChiamateFiglie.AnnoRiferimentoChiamataFiglia, StoricoChiamateChiamateFiglie.NumeroChiamataFiglia"
 
             ComandoSQL = New SqlCommand(CodiceSQL, Connessione)
             ComandoSQL.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
