@@ -607,6 +607,10 @@ Partial Public Class ModificaChiamata302
 
                 End With
 
+            Else
+
+                MsgBox(MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+
             End If 'If ConnectionBroken = False Then
 
             ImageComboGruppiSupporto.SelectedIndex = I
@@ -636,6 +640,8 @@ Partial Public Class ModificaChiamata302
             CaricaDatiGenealogia()
 
         End If
+
+        FormSospensioneChiamata.Dispose()
 
     End Sub
 
@@ -719,6 +725,8 @@ Partial Public Class ModificaChiamata302
             CaricaDatiGenealogia()
 
         End If
+
+        FormChiusuraChiamata.Dispose()
 
     End Sub
 
