@@ -1201,6 +1201,7 @@ Public Class ModificaChiamata350
                     ' before.
                     If (StatusChiamata_internal <> NewStatoChiamata) Then
                         'CASO 3: La chiamata era sospesa e ora è stata riaperta
+                        Me.StatusChiamata_internal = NewStatoChiamata
 
                         'invia a tutti i controlli che hanno bisogno di sapere lo stato della chiamata
                         'il nuovo stato della chiamata in modo tale che loro possano aggiornare il proprio
