@@ -1118,6 +1118,7 @@ Public Class ModificaChiamata351
             If Not LogiXSP_internal.ErroreProcedura Then
                 StatoChiamata = LogiXSP_internal.FNTicketStatus(Me.NomeServer_internal, Me.NomeDataBase_internal, Me.SIDOrganizzazione_internal, Me.SIDTipoChiamata_internal, Me.AnnoRiferimento_internal, Me.NumeroChiamata_internal)
                 If Me.StatusChiamata_internal <> StatoChiamata Then
+                    Me.StatusChiamata_internal = StatoChiamata
                     Me.InviaNuovoStatoChiamataAiControlli(StatoChiamata)
                 End If
 
