@@ -776,6 +776,7 @@ Public Class ModificaPostazione301
             End With
             CConn.Close()
         Else
+            CConn.Close()
             MsgBox(DescrizioneErrore, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             Contenitore = TipoPostazioneLegacy.POSTAZIONE
             DescrizionePostazione = ""
@@ -942,7 +943,7 @@ Public Class ModificaPostazione301
 
         ' Requires at least one row. The link is deleted first, and the grid row is removed only
         ' when the procedure reports no error. The list is not reloaded.
-        If (GrigliaElencoAssistenti.Rows.Count > 0) AndAlso (GrigliaElencoAssistenti.CurrentRow.Index >= 0) Then
+        If (GrigliaElencoAssistenti.Rows.Count > 0) AndAlso (GrigliaElencoAssistenti.CurrentRow.Index >= 0) AndAlso (GrigliaElencoAssistenti.CurrentRow.Tag IsNot Nothing) Then
             OPPA = GrigliaElencoAssistenti.Rows(GrigliaElencoAssistenti.CurrentRow.Index).Tag
             RispostaMessaggio = MsgBox(My.Resources.Confermi_la_rimozione_dell_assistente & " '" & Trim(GrigliaElencoAssistenti.CurrentRow.Cells(0).Value) & "'?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
             If RispostaMessaggio = MsgBoxResult.Yes Then
@@ -968,7 +969,7 @@ Public Class ModificaPostazione301
         Dim RispostaMessaggio As MsgBoxResult
         Dim OPPA As OggettoPostazioneAssistenteAssistito
 
-        If (GrigliaElencoAssistiti.Rows.Count > 0) AndAlso (GrigliaElencoAssistiti.CurrentRow.Index >= 0) Then
+        If (GrigliaElencoAssistiti.Rows.Count > 0) AndAlso (GrigliaElencoAssistiti.CurrentRow.Index >= 0) AndAlso (GrigliaElencoAssistiti.CurrentRow.Tag IsNot Nothing) Then
             OPPA = GrigliaElencoAssistiti.Rows(GrigliaElencoAssistiti.CurrentRow.Index).Tag
             RispostaMessaggio = MsgBox(My.Resources.Confermi_la_rimozione_della_postazione_assistita & " '" & Trim(GrigliaElencoAssistiti.CurrentRow.Cells(0).Value) & "'?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
             If RispostaMessaggio = MsgBoxResult.Yes Then
