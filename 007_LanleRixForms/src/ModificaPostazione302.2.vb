@@ -113,6 +113,12 @@ Partial Public Class ModificaPostazione302
 
             TabControlPostazione.TabPages.Remove(TabPageDocumenti)
 
+        Else
+
+            If Not TabControlPostazione.TabPages.Contains(TabPageAssistiti) Then TabControlPostazione.TabPages.Add(TabPageAssistiti)
+            If Not TabControlPostazione.TabPages.Contains(TabPageAssistenti) Then TabControlPostazione.TabPages.Add(TabPageAssistenti)
+            If Not TabControlPostazione.TabPages.Contains(TabPageDocumenti) Then TabControlPostazione.TabPages.Add(TabPageDocumenti)
+
         End If
 
     End Sub
