@@ -358,6 +358,7 @@ Partial Public Class ModificaPostazione302
                 End With
                 SqlCnn.Close()
             Else
+                SqlCnn.Close()
                 MsgBox(StringaErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
                 Contenitore = TipoPostazioneLegacy.POSTAZIONE
