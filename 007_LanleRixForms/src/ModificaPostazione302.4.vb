@@ -223,7 +223,7 @@ Partial Public Class ModificaPostazione302
                 _centrocosto.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO))
                 _centrocosto.Text = My.Resources.ACCESSO_NEGATO
                 ImageComboCentriCosto.AddItem(_centrocosto)
-                ImageComboCentriCosto.SelectedIndex = 0
+                ImageComboCentriCosto.SelectedIndex = i
                 ImageComboCentriCosto.Enabled = False
             End If
             Connessione.Close()
@@ -378,7 +378,7 @@ Partial Public Class ModificaPostazione302
                 _contratto.Text = My.Resources.ACCESSO_NEGATO
                 _contratto.Tag = SIDContratto
                 ImageComboContratti.AddItem(_contratto)
-                ImageComboContratti.SelectedIndex = 0
+                ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
                 ImageComboContratti.Enabled = False
             End If
             ' Scrive il tipo di contratto
@@ -534,7 +534,7 @@ Partial Public Class ModificaPostazione302
                 _priorità.Text = My.Resources.ACCESSO_NEGATO
                 _priorità.Tag = SIDPriorità
                 ImageComboTipiPriorità.AddItem(_priorità)
-                ImageComboTipiPriorità.SelectedIndex = 0
+                ImageComboTipiPriorità.SelectedIndex = ImageComboTipiPriorità.Items.Count - 1
                 ImageComboTipiPriorità.Enabled = False
             End If
             ' Shows the minutes of the priority matching SIDPriorità. If none matched, the values
@@ -638,7 +638,7 @@ Partial Public Class ModificaPostazione302
                 _copertura.Text = My.Resources.ACCESSO_NEGATO
                 _copertura.Tag = SIDCopertura
                 ImageComboTipiCopertura.AddItem(_copertura)
-                ImageComboTipiCopertura.SelectedIndex = 0
+                ImageComboTipiCopertura.SelectedIndex = ImageComboTipiCopertura.Items.Count - 1
                 ImageComboTipiCopertura.Enabled = False
             End If
             ' The chart is drawn from the stored organisation, contract and coverage fields, and
@@ -721,7 +721,7 @@ Partial Public Class ModificaPostazione302
                 ' This item sets no Tag, unlike the contract, priority and coverage access-denied
                 ' items.
                 ImageComboGruppiSupporto.AddItem(_gruppo)
-                ImageComboGruppiSupporto.SelectedIndex = 0
+                ImageComboGruppiSupporto.SelectedIndex = i
                 ImageComboGruppiSupporto.Enabled = False
             End If
             Connessione.Close()
