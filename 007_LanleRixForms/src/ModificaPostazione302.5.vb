@@ -36,8 +36,8 @@ Partial Public Class ModificaPostazione302
          ' Inizializzazione apertura connessione
          '
          ConnessioneSql = New SqlClient.SqlConnection(Me.LogiXSP_internal.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
-         ' If the connection cannot be opened, no combo is touched. The error text is kept only in
-         ' CommandText.
+         ' If the connection cannot be opened, each combo shows only a forbidden-icon entry tagged
+         ' with the record's flag SID. The error text is kept only in CommandText.
          Try
             ' apre la connessione
             ConnessioneSql.Open()
@@ -125,7 +125,7 @@ Partial Public Class ModificaPostazione302
                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                ImageControlItem.Tag = Me.SIDFlag1Postazione
                Me.ImageComboTipiFlag1Postazione.AddItem(ImageControlItem)
-               Me.ImageComboTipiFlag1Postazione.SelectedIndex = 0
+               Me.ImageComboTipiFlag1Postazione.SelectedIndex = Indice
             End If
 
 
@@ -193,7 +193,7 @@ Partial Public Class ModificaPostazione302
                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                ImageControlItem.Tag = Me.SIDFlag2Postazione
                Me.ImageComboTipiFlag2Postazione.AddItem(ImageControlItem)
-               Me.ImageComboTipiFlag2Postazione.SelectedIndex = 0
+               Me.ImageComboTipiFlag2Postazione.SelectedIndex = Indice
             End If
 
 
@@ -264,11 +264,36 @@ Partial Public Class ModificaPostazione302
                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
                ImageControlItem.Tag = Me.SIDFlag3Postazione
                Me.ImageComboTipiFlag3Postazione.AddItem(ImageControlItem)
-               Me.ImageComboTipiFlag3Postazione.SelectedIndex = 0
+               Me.ImageComboTipiFlag3Postazione.SelectedIndex = Indice
             End If
 
             'chiude la connessione 
             Call ConnessioneSql.Close()
+         Else
+            ' connessione non riuscita: ogni combo mostra l'accesso negato con il flag del record
+            ImageComboTipiFlag1Postazione.Clear()
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_FLAG_VIETATO)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDFlag1Postazione
+            Me.ImageComboTipiFlag1Postazione.AddItem(ImageControlItem)
+            Me.ImageComboTipiFlag1Postazione.SelectedIndex = 0
+
+            ImageComboTipiFlag2Postazione.Clear()
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_FLAG_VIETATO)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDFlag2Postazione
+            Me.ImageComboTipiFlag2Postazione.AddItem(ImageControlItem)
+            Me.ImageComboTipiFlag2Postazione.SelectedIndex = 0
+
+            ImageComboTipiFlag3Postazione.Clear()
+            ImageControlItem = New ImageControlItem
+            ImageControlItem.Image = Me.Icone_internal.ImageListDinamica.Images.Item(Me.Icone_internal.IMMAGINE_FLAG_VIETATO)
+            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+            ImageControlItem.Tag = Me.SIDFlag3Postazione
+            Me.ImageComboTipiFlag3Postazione.AddItem(ImageControlItem)
+            Me.ImageComboTipiFlag3Postazione.SelectedIndex = 0
          End If
       End If ' fine connessione
    End Sub
