@@ -362,8 +362,8 @@ Partial Public Class ModificaPostazione302
             ImageComboCentriSubSubCosto.Clear()
             ImageComboCentriSubCosto.Enabled = True
             ImageComboCentriSubSubCosto.Enabled = True
-            ' If the connection cannot be opened, the lower lists stay cleared and enabled with no
-            ' items, and the handler goes straight on to ModificaValori.
+            ' If the connection cannot be opened, the error is shown and the three levels go back
+            ' to their loaded values, with the combos locked on "access denied" entries.
             sqlconnessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Try
                 sqlconnessione.Open()
@@ -452,6 +452,33 @@ Partial Public Class ModificaPostazione302
                     ImageComboCentriSubCosto.Enabled = False
                 End If
                 sqlconnessione.Close()
+            Else
+                MsgBox(messaggioerrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                SIDCentroCosto = SIDCentroCostoIniziale
+                SIDCentroSubCosto = SIDCentroSubCostoIniziale
+                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+                FinestraInCaricamento = True
+                For i = 0 To ImageComboCentriCosto.Items.Count - 1
+                    If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
+                        ImageComboCentriCosto.SelectedIndex = i
+                    End If
+                Next
+                centrosubcostoitem = New ImageControlItem
+                centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                centrosubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                centrosubcostoitem.Tag = SIDCentroSubCosto
+                ImageComboCentriSubCosto.AddItem(centrosubcostoitem)
+                ImageComboCentriSubCosto.SelectedIndex = 0
+                centrosubcostoitem = New ImageControlItem
+                centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
+                centrosubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                centrosubcostoitem.Tag = SIDCentroSubSubCosto
+                ImageComboCentriSubSubCosto.AddItem(centrosubcostoitem)
+                ImageComboCentriSubSubCosto.SelectedIndex = 0
+                FinestraInCaricamento = False
+                ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Enabled = False
+                ImageComboCentriSubSubCosto.Enabled = False
             End If
             ModificaValori()
         End If
@@ -568,8 +595,37 @@ Partial Public Class ModificaPostazione302
                     ImageComboCentriCosto.Enabled = False
                     ImageComboCentriSubCosto.Enabled = False
                     ImageComboCentriSubSubCosto.Enabled = False
+                    FinestraInCaricamento = False
                 End If
                 sqlconnessione.Close()
+            Else
+                MsgBox(messaggioerrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                SIDCentroCosto = SIDCentroCostoIniziale
+                SIDCentroSubCosto = SIDCentroSubCostoIniziale
+                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+                FinestraInCaricamento = True
+                For i = 0 To ImageComboCentriCosto.Items.Count - 1
+                    If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
+                        ImageComboCentriCosto.SelectedIndex = i
+                    End If
+                Next
+                ImageComboCentriSubCosto.Clear()
+                centrosubsubcostoitem = New ImageControlItem
+                centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+                centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                centrosubsubcostoitem.Tag = SIDCentroSubCosto
+                ImageComboCentriSubCosto.AddItem(centrosubsubcostoitem)
+                ImageComboCentriSubCosto.SelectedIndex = 0
+                centrosubsubcostoitem = New ImageControlItem
+                centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
+                centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
+                centrosubsubcostoitem.Tag = SIDCentroSubSubCosto
+                ImageComboCentriSubSubCosto.AddItem(centrosubsubcostoitem)
+                ImageComboCentriSubSubCosto.SelectedIndex = 0
+                ImageComboCentriCosto.Enabled = False
+                ImageComboCentriSubCosto.Enabled = False
+                ImageComboCentriSubSubCosto.Enabled = False
+                FinestraInCaricamento = False
             End If
             ModificaValori()
         End If
