@@ -152,6 +152,7 @@ Public Class MonthPicker
         ' stop there.
         If Year(DataCorrente_internal) > PrimoAnnoPossibile_internal Then
             DataCorrente_internal = DateAdd(DateInterval.Year, -1, DataCorrente_internal)
+            If DataCorrente_internal < PrimaDataPossibile_internal Then DataCorrente_internal = PrimaDataPossibile_internal
             VisualizzaDataCorrente()
         End If
 
