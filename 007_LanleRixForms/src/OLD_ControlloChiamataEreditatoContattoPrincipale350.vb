@@ -121,6 +121,8 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
                                                        SIDOrganizzazione_inherited, _
                                                        TipoRicerca.CERCA_POSTAZIONE)
 
+        FormSelector.Dispose()
+
         'Setta la postazione
         If SIDPostazione <> GUID_NULLO Then
 
@@ -205,6 +207,8 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
             MsgBox(MessaggioErrore, vbCritical Or vbOKOnly, My.Resources.Attenzione)
 
         End If
+
+        PostazioneForm.Dispose()
 
         Me.Cursor = Cursors.Default
 
