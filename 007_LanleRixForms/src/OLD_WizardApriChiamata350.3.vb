@@ -176,14 +176,16 @@ Partial Public Class OLD_WizardApriChiamata350
 
         'Azione protetta
         Try
-            ' A failed open only makes the method return False and the exception message is
-            ' not passed on. Close is not called on this path because the connection never
+            ' A failed open makes the method return False and the exception message is
+            ' exposed through DescrizioneErrore. Close is not called on this path because the connection never
             ' opened.
             ConnessioneDatabase.Open()
         Catch ExceptionApertura As Exception
             'Errore di connessione al database
             SwErroreEsecuzione = True
             Dim MessaggioErrore As String = ExceptionApertura.Message
+            SwErroreProcedura_internal = True
+            StringaDescrizioneErrore_internal = MessaggioErrore
         End Try
 
         'Se non ci sono errori carica i dati del tipo di chiamata
@@ -216,6 +218,8 @@ Partial Public Class OLD_WizardApriChiamata350
                 'Errore di connessione al database
                 SwErroreEsecuzione = True
                 Dim MessaggioErrore As String = ExceptionEsecuzione.Message
+                SwErroreProcedura_internal = True
+                StringaDescrizioneErrore_internal = MessaggioErrore
 
             End Try
 
