@@ -528,7 +528,7 @@ Partial Public Class OLD_WizardApriChiamata350
             ' Focus is moved only when the alternative contact is ticked. Either way the flag is
             ' consumed, so this runs once until AttivaPrimoFocus re-arms it.
             If CheckBoxContattoSpecificaContattoAlternativo.Checked Then
-                CheckBoxContattoSpecificaPostazione.Focus()
+                TextBoxNomeContattoAlternativo.Focus()
             End If
         End If
 
