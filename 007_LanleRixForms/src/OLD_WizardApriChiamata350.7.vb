@@ -315,7 +315,7 @@ Partial Public Class OLD_WizardApriChiamata350
             IComando = New System.Data.SqlClient.SqlCommand(Messaggio, IConnessione)
             ' The GUIDs are passed as string parameters, not concatenated into the SQL text.
             IComando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal.ToString)
-            IComando.Parameters.AddWithValue("@SIDPostazione", SIDPostazioneContatto_internal.ToString)
+            IComando.Parameters.AddWithValue("@SIDPostazione", SIDPostazioneContatto.ToString)
 
             Try
                 IDataReader = IComando.ExecuteReader()
