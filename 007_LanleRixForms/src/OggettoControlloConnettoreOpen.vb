@@ -62,6 +62,7 @@ Public Class OggettoControlloConnettoreOpen
                 ' The stream is never closed, because an Image made from a stream needs that
                 ' stream for as long as the image lives. Any failure keeps the designer image.
                 FlussoImmagine.Write(Metadati_internal.ConnectorImage, 0, Metadati_internal.ConnectorImage.GetLength(0))
+                FlussoImmagine.Position = 0
                 PictureBoxConnettore.Image = Image.FromStream(FlussoImmagine)
             Catch ex As Exception
                 Dim Messaggio As String = ex.Message
@@ -235,7 +236,7 @@ Public Class OggettoControlloConnettoreOpen
                         MsgBoxStyle.Question Or MsgBoxStyle.YesNo, _
                         My.Resources.Attenzione)
 
-        If Risp = MsgBoxResult.Yes Then
+        If Risp = MsgBoxResult.Yes AndAlso Me.ImageComboBoxEseguiAzione.SelectedItem IsNot Nothing Then
             ConnettoreScelto = CType(Me.ImageComboBoxEseguiAzione.SelectedItem.Tag, OpenConnector)
 
             FormGestioneConnettori.ShowDialogConDati(ConnettoreScelto, VersioneInstallata_internal)
