@@ -75,7 +75,7 @@ Public Class OggettoListaDocumenti
             Stringa = Right(Stringa, Len(Stringa) - 2)
         End If
 
-        ReDim Byte_(Int(Len(Stringa) / 2))
+        ReDim Byte_(Int((Len(Stringa) - 1) / 2))
 
         ' Cont_ visits positions 1, 3, 5, so (Cont_ - 1) / 2 is always a whole index 0, 1, 2. With
         ' an odd length the last pair holds one digit.
