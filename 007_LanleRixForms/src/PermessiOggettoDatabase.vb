@@ -202,9 +202,12 @@ Public Class PermessiOggettoDatabase
         Dim CellaCorrente As DataGridViewCell
         Dim ImageCellCorrente As DataGridViewImageCell
 
+        Try
+
         ' Disabled during the load so cell clicks cannot change states while rows are still being
         ' filled.
         GrigliaDatiPermessi.Enabled = False
+        SwRichiestaInterruzioneCaricamento = False
         LabelNomeOggetto.Text = NomeOggetto_internal
 
         Select Case TipoOggetto_internal
@@ -233,7 +236,7 @@ Public Class PermessiOggettoDatabase
             'La connessione è avvenuta, determino il numero di oggetti presenti nel database
             QueryDaEseguire = "select count(*)"
             QueryDaEseguire &= " from sys.objects"
-            QueryDaEseguire &= " where type = 'U' or type = 'PC' or type = 'FS' or type = 'V' and is_ms_shipped = 0"
+            QueryDaEseguire &= " where (type = 'U' or type = 'P' or type = 'PC' or type = 'FN' or type = 'FS' or type = 'V') and is_ms_shipped = 0"
 
             ComandoSQL = New SqlCommand(QueryDaEseguire, ConnessioneSQL)
 
@@ -271,7 +274,7 @@ Public Class PermessiOggettoDatabase
                 'Determino l'elenco delle tabelle, view, store procedure, ecc
                 QueryDaEseguire = "select name, type"
                 QueryDaEseguire &= " from sys.objects"
-                QueryDaEseguire &= " where type = 'U' or type = 'PC' or type = 'FS' or type = 'V' and is_ms_shipped = 0"
+                QueryDaEseguire &= " where (type = 'U' or type = 'P' or type = 'PC' or type = 'FN' or type = 'FS' or type = 'V') and is_ms_shipped = 0"
                 QueryDaEseguire &= " order by name"
                 ComandoSQL = New SqlCommand(QueryDaEseguire, ConnessioneSQL)
 
@@ -311,18 +314,18 @@ Public Class PermessiOggettoDatabase
 
                                 ' Turns the sys.objects type codes into the short codes that
                                 ' ScriviRigaTabellaDiritti and ImpostaDiritti switch on: U becomes
-                                ' T, PC becomes SP, FS becomes F and V stays V. Every branch of
-                                ' the query's filter names one of these four codes, so no other
-                                ' code reaches the grid.
+                                ' T, P and PC become SP, FN and FS become F and V stays V. Every
+                                ' branch of the query's filter names one of these six codes, so no
+                                ' other code reaches the grid.
                                 Select Case TipoTabellaSPFunzioneView
 
                                     Case "U"
                                         TipoTabellaSPFunzioneView = "T"
 
-                                    Case "PC"
+                                    Case "PC", "P"
                                         TipoTabellaSPFunzioneView = "SP"
 
-                                    Case "FS"
+                                    Case "FS", "FN"
                                         TipoTabellaSPFunzioneView = "F"
 
                                     Case "V"
@@ -350,6 +353,10 @@ Public Class PermessiOggettoDatabase
 
                     'Ricerco i permessi su ciascuna tabella
                     For i = 0 To GrigliaDatiPermessi.Rows.Count - 1
+
+                        If SwRichiestaInterruzioneCaricamento = True Then
+                            Exit For
+                        End If
 
                         ' Setting Value above Maximum throws ArgumentOutOfRangeException. The
                         ' empty Catch lets the permission pass carry on instead of stopping on a
@@ -517,6 +524,12 @@ Public Class PermessiOggettoDatabase
 
                     Next
 
+                    ' After a stop the rows, whose permissions were read only in part, are
+                    ' removed so that applying the grid cannot act on them.
+                    If SwRichiestaInterruzioneCaricamento = True Then
+                        GrigliaDatiPermessi.Rows.Clear()
+                    End If
+
                     Me.GrigliaDatiPermessi.AutoResizeColumns()
                     Me.GrigliaDatiPermessi.AutoResizeRows()
 
@@ -538,6 +551,12 @@ Public Class PermessiOggettoDatabase
 
         End If
 
+        Finally
+            ' Also reached when an exception leaves the normal path; Close may run twice.
+            If MyReader IsNot Nothing Then MyReader.Close()
+            If ConnessioneSQL IsNot Nothing Then ConnessioneSQL.Close()
+        End Try
+
     End Sub
 
     ''' <summary>
@@ -556,6 +575,10 @@ Public Class PermessiOggettoDatabase
         Dim ProtectType As String = ""
         Dim CellaCorrente As DataGridViewCell
         Dim ImageCellCorrente As DataGridViewImageCell
+
+        SwRichiestaInterruzioneCaricamento = False
+
+        Try
 
         GrigliaDatiPermessi.Enabled = False
         LabelNomeOggetto.Text = NomeOggetto_internal
@@ -586,7 +609,7 @@ Public Class PermessiOggettoDatabase
             'La connessione è avvenuta, determino il numero di oggetti presenti nel database
             QueryDaEseguire = "select count(*)"
             QueryDaEseguire &= " from sys.objects"
-            QueryDaEseguire &= " where type = 'U' or type = 'PC' or type = 'FS' or type = 'V' and is_ms_shipped = 0"
+            QueryDaEseguire &= " where (type = 'U' or type = 'P' or type = 'PC' or type = 'FN' or type = 'FS' or type = 'V') and is_ms_shipped = 0"
 
             ComandoSQL = New SqlCommand(QueryDaEseguire, ConnessioneSQL)
 
@@ -619,7 +642,7 @@ Public Class PermessiOggettoDatabase
                 'Determino l'elenco delle tabelle, view, store procedure, ecc
                 QueryDaEseguire = "select name, type"
                 QueryDaEseguire &= " from sys.objects"
-                QueryDaEseguire &= " where type = 'U' or type = 'PC' or type = 'FS' or type = 'V' and is_ms_shipped = 0"
+                QueryDaEseguire &= " where (type = 'U' or type = 'P' or type = 'PC' or type = 'FN' or type = 'FS' or type = 'V') and is_ms_shipped = 0"
                 QueryDaEseguire &= " order by name"
                 ComandoSQL = New SqlCommand(QueryDaEseguire, ConnessioneSQL)
 
@@ -651,17 +674,17 @@ Public Class PermessiOggettoDatabase
                                     Application.DoEvents()
                                 End If
 
-                                ' Same mapping as the other load method: U to T, PC to SP, FS to
-                                ' F, V to V.
+                                ' Same mapping as the other load method: U to T, P and PC to SP, FN
+                                ' and FS to F, V to V.
                                 Select Case TipoTabellaSPFunzioneView
 
                                     Case "U"
                                         TipoTabellaSPFunzioneView = "T"
 
-                                    Case "PC"
+                                    Case "PC", "P"
                                         TipoTabellaSPFunzioneView = "SP"
 
-                                    Case "FS"
+                                    Case "FS", "FN"
                                         TipoTabellaSPFunzioneView = "F"
 
                                     Case "V"
@@ -821,6 +844,11 @@ Public Class PermessiOggettoDatabase
 
                                                 CellaCorrente = GrigliaDatiPermessi.Item(GrigliaDatiPermessi.Columns("DirittoViewDefinition").Index, i)
 
+                                            Case Else
+
+                                                ' A permission with no column in the grid is not shown.
+                                                Continue Do
+
                                         End Select
 
                                         ' Holds only because the permission columns are image
@@ -851,12 +879,21 @@ Public Class PermessiOggettoDatabase
                             MyReader.Close()
 
                         Else
-                            ' The next object is still queried after a failure; this row keeps its
-                            ' initial states and the message is dropped.
+                            ' After a failed lookup the message is shown and the load stops; the
+                            ' rows are removed so that states never read cannot be applied.
+                            MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                             SwErrore = False
+                            GrigliaDatiPermessi.Rows.Clear()
+                            Exit For
                         End If
 
                     Next
+
+                    ' After a stop the rows, whose permissions were read only in part, are
+                    ' removed so that applying the grid cannot act on them.
+                    If SwRichiestaInterruzioneCaricamento = True Then
+                        GrigliaDatiPermessi.Rows.Clear()
+                    End If
 
                     Me.GrigliaDatiPermessi.AutoResizeColumns()
                     Me.GrigliaDatiPermessi.AutoResizeRows()
@@ -878,6 +915,12 @@ Public Class PermessiOggettoDatabase
             MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
         End If
+
+        Finally
+            ' Also reached when an exception leaves the normal path; Close may run twice.
+            If MyReader IsNot Nothing Then MyReader.Close()
+            If ConnessioneSQL IsNot Nothing Then ConnessioneSQL.Close()
+        End Try
 
     End Sub
 
@@ -1289,7 +1332,7 @@ Public Class PermessiOggettoDatabase
 
             ' The bar runs from 0 to Rows.Count - 1 with Value set to the row index. Example: 10
             ' rows give a maximum of 9 and values 0 to 9.
-            ProgressBarApplicazioneDiritti.Maximum = GrigliaDatiPermessi.Rows.Count - 1
+            ProgressBarApplicazioneDiritti.Maximum = Math.Max(GrigliaDatiPermessi.Rows.Count - 1, 0)
             ProgressBarApplicazioneDiritti.Value = 0
 
             ' The grid is built with AllowUserToAddRows off, so Rows.Count is exactly the number
