@@ -243,7 +243,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
         End Try
         ' The error flag is shared by all load methods and is never reset. After any earlier
         ' failure, this method returns here without querying, even when the connection opened.
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select DescrizioneBozzaPianoOperativo, TipoOggettoGruppoOggetti, NoteBozzaPianoOperativo,"
@@ -286,9 +289,9 @@ Public Class ProprietàBozzaOVersionePianoOperativo
                 ' GetByte requires a tinyint column; any other type, or a NULL, throws here
                 ' outside any Try.
                 TipoOggettoGruppoOggettiSelezionato_internal = CType(.GetByte(Posizione), TipoOggettoOperazionePianoOperativo)
-                ' Any stored value outside the range OGGETTO_HARDWARE to SERVIZIO_ENTERPRISE is
-                ' shown and kept as OGGETTO_HARDWARE.
-                If TipoOggettoGruppoOggettiSelezionato_internal < TipoOggettoOperazionePianoOperativo.OGGETTO_HARDWARE Or TipoOggettoGruppoOggettiSelezionato_internal > TipoOggettoOperazionePianoOperativo.SERVIZIO_ENTERPRISE Then
+                ' Any stored value outside the range OGGETTO_PREDEFINITO_O_NESSUN_OGGETTO to
+                ' SERVIZIO_ENTERPRISE is shown and kept as OGGETTO_HARDWARE.
+                If TipoOggettoGruppoOggettiSelezionato_internal < TipoOggettoOperazionePianoOperativo.OGGETTO_PREDEFINITO_O_NESSUN_OGGETTO Or TipoOggettoGruppoOggettiSelezionato_internal > TipoOggettoOperazionePianoOperativo.SERVIZIO_ENTERPRISE Then
                     TipoOggettoGruppoOggettiSelezionato_internal = TipoOggettoOperazionePianoOperativo.OGGETTO_HARDWARE
                 End If
                 Posizione += 1
@@ -357,7 +360,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select DescrizioneVersionePianoOperativo, TipoOggettoGruppoOggetti, NoteVersionePianoOperativo,"
@@ -400,7 +406,7 @@ Public Class ProprietàBozzaOVersionePianoOperativo
                 Posizione += 1
                 TipoOggettoGruppoOggettiSelezionato_internal = CType(.GetByte(Posizione), TipoOggettoOperazionePianoOperativo)
                 ' Same clamping as for drafts: out-of-range stored types become OGGETTO_HARDWARE.
-                If TipoOggettoGruppoOggettiSelezionato_internal < TipoOggettoOperazionePianoOperativo.OGGETTO_HARDWARE Or TipoOggettoGruppoOggettiSelezionato_internal > TipoOggettoOperazionePianoOperativo.SERVIZIO_ENTERPRISE Then
+                If TipoOggettoGruppoOggettiSelezionato_internal < TipoOggettoOperazionePianoOperativo.OGGETTO_PREDEFINITO_O_NESSUN_OGGETTO Or TipoOggettoGruppoOggettiSelezionato_internal > TipoOggettoOperazionePianoOperativo.SERVIZIO_ENTERPRISE Then
                     TipoOggettoGruppoOggettiSelezionato_internal = TipoOggettoOperazionePianoOperativo.OGGETTO_HARDWARE
                 End If
                 Posizione += 1
@@ -497,7 +503,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select NumeroRigaOperazione, TitoloOperazione, NoteOperazione, TipoOperazione,"
@@ -687,7 +696,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select NumeroRigaOperazione, TitoloOperazione, NoteOperazione, TipoOperazione,"
@@ -846,7 +858,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select TipiPianoOperativoBozzeOperazioniAzioniSuccessive.NumeroRigaOperazione, TipiPianoOperativoBozzeOperazioniAzioniSuccessive.SIDTipoSoluzione1,"
@@ -943,7 +958,10 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        If SwErroreCaricamentoDati_internal = True Then
+            CnDB.Close()
+            Return False
+        End If
 
         ' Dati generici
         Sql = "select TipiPianoOperativoVersioniOperazioniAzioniSuccessive.NumeroRigaOperazione, TipiPianoOperativoVersioniOperazioniAzioniSuccessive.SIDTipoSoluzione1,"
@@ -1134,7 +1152,7 @@ Public Class ProprietàBozzaOVersionePianoOperativo
                     If SwErrore = False Then
                         MsgBox(My.Resources.La_bozza_è_stata_salvata_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
                     Else
-                        If RigaErrore = -1 Then
+                        If RigaErrore = -1 Or PosizioneErrore = 0 Then
                             MsgBox(Sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         Else
                             MsgBox(My.Resources.Errore_durante_il_salvataggio_della_bozza_alla_riga & " " & RigaErrore & ". " & My.Resources.Il_sistema_ha_restituito_l_errore & ": " & Sp.DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -1221,6 +1239,7 @@ Public Class ProprietàBozzaOVersionePianoOperativo
     ' **
     Public Function BozzaGiàEsistente() As Boolean
         Dim GiàEsistente As Boolean = False
+        Dim SwErrore As Boolean = False
         Dim CnDB As SqlConnection
         Dim Cmd As SqlCommand
         Dim DrLetturaDati As SqlDataReader = Nothing
@@ -1233,12 +1252,13 @@ Public Class ProprietàBozzaOVersionePianoOperativo
             ' Apro la connessione
             CnDB.Open()
         Catch ex As Exception
+            SwErrore = True
             SwErroreCaricamentoDati_internal = True
             StringaErroreCaricamentoDati_internal = ex.Message
         End Try
-        ' False means either that no draft has this name or that the check did not run, because of
-        ' this or an earlier error held in the shared flag.
-        If SwErroreCaricamentoDati_internal = True Then Return False
+        ' True is also returned when the check could not run, so the caller asks before
+        ' overwriting.
+        If SwErrore = True Then Return True
 
         ' Dati generici
         Sql = "select count(*)"
@@ -1258,14 +1278,15 @@ Public Class ProprietàBozzaOVersionePianoOperativo
         Try
             DrLetturaDati = Cmd.ExecuteReader
         Catch ex As Exception
+            SwErrore = True
             SwErroreCaricamentoDati_internal = True
             ' Unlike the load methods, a query failure here is shown at once rather than stored in
             ' StringaErroreCaricamentoDati_internal.
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
-        If SwErroreCaricamentoDati_internal = True Then
+        If SwErrore = True Then
             CnDB.Close()
-            Return False
+            Return True
         End If
 
         With DrLetturaDati
