@@ -151,6 +151,20 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO
                             End Select
                         End If
+                    Else
+                        SIDOrganizzazioneLimite = GUID_NULLO
+
+                        DominioWorkGroupLimite = ""
+
+                        TipoAggiornamento = 0
+
+                        TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
+
+                        GiorniCancellazioneLog = 1
+
+                        VersioneConnettore = New Version(0, 0)
+
+                        ConnectionTimeOutConnettore = 0
                     End If
                 End If
 
