@@ -144,6 +144,8 @@ Partial Public Class ProprietàConnettoreBrariDex
 
                 End If
 
+                MyConnection.Close()
+
             Else
 
                 ImageControlItem = New ImageControlItem
