@@ -44,8 +44,9 @@ Partial Public Class ProprietàConnettoreBrariDex
 
         Catch ex As Exception
             ' Any failure reading the current schedule, including a Nothing OggettoRemoto, ends
-            ' the handler here, without opening the dialog or showing a message.
+            ' the handler here with an error message, without opening the dialog.
             ErroreRecuperaPianificaAggiornamentoIncrementale = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If Not (ErroreRecuperaPianificaAggiornamentoIncrementale) Then
