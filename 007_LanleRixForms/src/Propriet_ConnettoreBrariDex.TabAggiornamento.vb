@@ -218,13 +218,14 @@ Partial Public Class ProprietàConnettoreBrariDex
         Dim SwGiornoDomenica As Boolean = True
 
 
-        ' If the read fails for any reason, the method ends without a message and without showing
+        ' If the read fails for any reason, the error is shown and the method ends without showing
         ' the dialog. A missing OggettoRemoto also ends up here.
         Try
             OggettoRemoto.LeggiAggiornamentoCompleto(PrimaPianificazioneAbil, PrimaPianificazioneData, PrimaPianificazionePeriodicità, SwGiornoLunedi, SwGiornoMartedi, SwGiornoMercoledi, SwGiornoGiovedi, SwGiornoVenerdi, SwGiornoSabato, SwGiornoDomenica)
 
         Catch ex As Exception
             SwErrore = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If Not (SwErrore) Then
