@@ -219,10 +219,11 @@ Partial Public Class ProprietàConnettoreLanleRixCon
 
                         'informazioni sul file dati XML letto la prima volta dalla ConsoleLanleRixCon
                         Try
-                            ' If the current file cannot be read, both labels are hidden. Nothing
-                            ' in this method sets Visible back to True, so after one failed read
-                            ' they stay hidden on later calls even when the read succeeds.
+                            ' If the current file cannot be read, both labels are hidden. A later
+                            ' successful read shows them again.
                             LabelFileDatiCorrente.Text = OggettoRemoto.LeggiFileXMLCorrente
+                            LabelFileDatiCorrente.Visible = True
+                            LabelFileDatiCorrente2.Visible = True
                         Catch ex As Exception
                             LabelFileDatiCorrente.Visible = False
                             LabelFileDatiCorrente2.Visible = False
