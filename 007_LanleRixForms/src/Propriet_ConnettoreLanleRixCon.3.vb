@@ -268,6 +268,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
 
             Connessione = New SqlConnection(stringaconnessione)
             Try
+            Try
                 Connessione.Open()
 
             Catch ex As Exception
@@ -350,6 +351,9 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 CheckBoxInserisciInCarico.Checked = False
 
             End If
+            Finally
+                Connessione.Dispose()
+            End Try
             ' With no limit configured, the load counts as found whatever the rows were. This also
             ' replaces the placeholder selection of the error paths with no selection.
             If SIDOrganizzazioneLimite.ToString = GUID_NULLO.ToString Then
