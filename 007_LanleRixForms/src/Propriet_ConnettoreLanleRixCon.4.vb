@@ -47,8 +47,9 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             OggettoRemoto.LeggiAggiornamentoCompleto(SwImpostato, DataImpostata, FrequenzaImpostata, SwProgrammazioneAttiva, SwAggiornaNetBIOS, SwAggiornaMAC, SwLimitaAdUnaOrganizzazione, SwLimitaAdUnDominio, SwCreaMacchineInCarico, SwInterrompiSeServizioAttivo)
         Catch ex As Exception
             SwGrave = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
-        ' If reading the current settings fails, the handler exits without any message and without
+        ' If reading the current settings fails, the error is shown and the handler exits without
         ' showing the dialog.
         If SwGrave = True Then Exit Sub
 
@@ -165,12 +166,12 @@ Partial Public Class ProprietàConnettoreLanleRixCon
 
                 ' Procede alla disattivazione e riattivazione 
                 Try
-                    ' WaitForStatus is called without a timeout, so it blocks the UI thread until
-                    ' the status is reached. Stop and Start can throw, for example when the
+                    ' WaitForStatus is given a timeout here, so a stop that hangs ends in the
+                    ' catch. Stop and Start can throw, for example when the
                     ' service cannot be controlled, and the catch only sets the flag.
                     ServiceControllerLanleRixCon.Stop()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
@@ -533,7 +534,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 Try
                     ServiceControllerLanleRixCon.Stop()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
