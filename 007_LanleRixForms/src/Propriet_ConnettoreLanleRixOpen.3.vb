@@ -166,25 +166,25 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                             Case ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_SUCCESSO
                                 LabelStatoServizio.Text = My.Resources.COMPLETATO_CORRETTAMENTE
                                 LabelStatoServizio.ForeColor = Color.Black
-                                LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
+                                If Not LabelStatoServizio.Font.Bold Then LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = SystemColors.Control
                                 Call ControlliAttivaSelezionati()
                             Case ReturnGestioneEsecuzioneServizio.SERVIZIO_COMPLETATO_CON_ERRORI
                                 LabelStatoServizio.Text = My.Resources.COMPLETATO_CON_ERRORI
                                 LabelStatoServizio.ForeColor = Color.Black
-                                LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
+                                If Not LabelStatoServizio.Font.Bold Then LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = Color.Yellow
                                 Call ControlliAttivaSelezionati()
                             Case ReturnGestioneEsecuzioneServizio.SERVIZIO_IN_ESECUZIONE
                                 LabelStatoServizio.Text = My.Resources.IN_ESECUZIONE
                                 LabelStatoServizio.ForeColor = Color.Red
-                                LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
+                                If Not LabelStatoServizio.Font.Bold Then LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = SystemColors.Control
                                 Call ControlliDisattivaTutti()
                             Case ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
                                 LabelStatoServizio.Text = My.Resources.INTERROTTO_CON_ERRORI
                                 LabelStatoServizio.ForeColor = Color.Black
-                                LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
+                                If Not LabelStatoServizio.Font.Bold Then LabelStatoServizio.Font = New Font(LabelStatoServizio.Font, FontStyle.Bold)
                                 LabelStatoServizio.BackColor = Color.Red
                                 Call ControlliAttivaSelezionati()
                             Case Else
@@ -371,6 +371,7 @@ ErroreTestConsole:
 
         ' Enables options according to the connector's capability flags. Each CAN_ property is
         ' read from the remote connector.
+        Try
         If Not ConnettoreRemoto_internal Is Nothing Then
 
             ' If the connector supports neither full nor incremental update, the whole update and
@@ -498,6 +499,9 @@ ErroreTestConsole:
             CheckBoxRegistraApplicationLog.Enabled = False
             UpDownGiorniCancellazioneLog.Enabled = False
         End If
+        Catch ex As Exception
+            ControlliDisattivaTutti()
+        End Try
 
     End Sub
 
