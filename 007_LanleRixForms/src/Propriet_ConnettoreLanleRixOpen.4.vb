@@ -91,6 +91,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
 
       'Stabilisco la connessione per tutte le letture che seguono
       RC = New SqlClient.SqlConnection(SPOrg.StringaConnessione(NomeServerLanleRix_internal, NomeDatabaseLanleRix_internal))
+      Try
       ' A failed open is not raised to the caller; it leads to the single, disabled access-denied
       ' item below.
       Try
@@ -185,6 +186,10 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
         CheckBoxInserisciGliOggettiNuoviNellOrganizzazioneSelezionata.Checked = False
 
       End If
+      Finally
+        If Risultato IsNot Nothing Then Risultato.Close()
+        RC.Dispose()
+      End Try
 
       ' This runs after the list is built and overrides any selection made while reading. With no
       ' filter on the connector, the combo is disabled and left without a selection, and adding
