@@ -336,10 +336,11 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
         If SwFinestraInCaricamento = False Then RaiseEvent ValoriModificatiSenzaRiavvio()
     End Sub
 
+    Private ReadOnly TempoMassimoAttesaServizio As TimeSpan = TimeSpan.FromSeconds(30)
+
     ''' <summary>
-    ''' Every command is followed by the one-argument WaitForStatus, which has no time limit.
-    ''' SwTimeOut is therefore set by an exception from the command or the wait, not by elapsed
-    ''' time.
+    ''' Every command is followed by WaitForStatus limited to TempoMassimoAttesaServizio.
+    ''' SwTimeOut is set by an exception from the command or by the wait running out of time.
     ''' </summary>
     Public Sub RiavviaServizio()
         'Invia il messaggio di stop o disabbilita i comandi rilevanti nel contesto in cui il servizio non risponde ai comandi di stop
@@ -368,7 +369,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                     ' Lets the UI process pending messages once before the blocking wait. Nothing
                     ' is repainted while the wait runs.
                     Application.DoEvents()
-                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Stopped)
+                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Stopped, TempoMassimoAttesaServizio)
                 Catch ex As Exception
                     SwTimeOut = True 'tempo di attesa scaduto
                 End Try
@@ -381,7 +382,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                         'Invia il comando di START
                         ServiceControllerDormeNix.Start()
                         Application.DoEvents()
-                        ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running)
+                        ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running, TempoMassimoAttesaServizio)
                     Catch ex As Exception
                         SwTimeOut = True 'tempo di attesa scaduto
                     End Try
@@ -400,7 +401,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                     'Invia il comando di CONTINUAZIONE
                     ServiceControllerDormeNix.Continue()
                     Application.DoEvents()
-                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running, TempoMassimoAttesaServizio)
                 Catch ex As Exception
                     SwTimeOut = True 'tempo di attesa scaduto
                 End Try
@@ -410,7 +411,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                     Try
                         ServiceControllerDormeNix.Stop()
                         Application.DoEvents()
-                        ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Stopped)
+                        ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Stopped, TempoMassimoAttesaServizio)
                     Catch ex As Exception
                         SwTimeOut = True 'tempo di attesa scaduto
                     End Try
@@ -420,7 +421,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                         Try
                             ServiceControllerDormeNix.Start()
                             Application.DoEvents()
-                            ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running)
+                            ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running, TempoMassimoAttesaServizio)
                         Catch ex As Exception
                             SwTimeOut = True 'tempo di attesa scaduto
                         End Try
@@ -437,7 +438,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
                     'Invia il comando di START
                     ServiceControllerDormeNix.Start()
                     Application.DoEvents()
-                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerDormeNix.WaitForStatus(ServiceControllerStatus.Running, TempoMassimoAttesaServizio)
                 Catch ex As Exception
                     SwTimeOut = True 'tempo di attesa scaduto
                 End Try
