@@ -139,6 +139,11 @@ Public Class ProprietàContratto250
       SIDOrganizzazione_internal = SIDOrganizzazione
       SIDContratto_internal = SIDContratto
 
+      TextBoxDescrizioneContratto.Enabled = True
+      RadioButtonContrattoIndeterminato.Enabled = True
+      RadioButtonContrattoAScadenza.Enabled = True
+      RadioButtonContrattoPerTicket.Enabled = True
+
       If SIDContratto_internal <> GUID_NULLO Then
          'Contratto esistente. Necessario caricare i dati dal database
          Risultato = RefreshOggetto()
