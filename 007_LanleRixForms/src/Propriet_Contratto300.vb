@@ -263,6 +263,7 @@ Public Class ProprietàContratto300
             Ritorno = RefreshOggetto()
         Else
             Ritorno = True
+            AbilitaModifica()
             ResettaControllo()
             PopolaControllo()
             ' al caricamento, il controllo viene riempito con un contratto vuoto da creare
@@ -342,6 +343,7 @@ Public Class ProprietàContratto300
                 With DataReader
                     If .HasRows Then
                         .Read()
+                        AbilitaModifica()
                         ProssimoCampo = 0
                         ' Columns are read by position, so the ordinals must follow the select
                         ' list exactly. 0 is the description, 1 the type, 2 the expiry date, 3 and
@@ -1162,6 +1164,27 @@ Public Class ProprietàContratto300
         If Not (FinestraInCaricamento_internal) Then
             RaiseEvent ValoriSalvati()
         End If
+    End Sub
+
+    Private Sub AbilitaModifica()
+        TextBoxDescrizioneContratto.Enabled = True
+        RadioButtonContrattoIndeterminato.Enabled = True
+        RadioButtonContrattoAScadenza.Enabled = True
+        RadioButtonContrattoPerTicket.Enabled = True
+        CalendarioPersonalizzatoDataScadenzaContratto.Enabled = RadioButtonContrattoAScadenza.Checked
+        TextBoxNumeroTicketMax.Enabled = RadioButtonContrattoPerTicket.Checked
+        CheckBoxConsentiRiattivazioneChiamate.Enabled = True
+        CheckBoxConsentiChiamateFiglie.Enabled = CheckBoxConsentiRiattivazioneChiamate.Checked
+        CheckBoxInviaMailAperturaChiamataAUtente.Enabled = True
+        CheckBoxInviaMailAssegnazioneChiamataAUtente.Enabled = True
+        CheckBoxInviaMailAssegnazioneChiamataAOperatore.Enabled = True
+        CheckBoxInviaMailSospensioneRiattivazioneChiamataAUtente.Enabled = True
+        CheckBoxInviaMailSospensioneRiattivazioneChiamataAOperatore.Enabled = True
+        CheckBoxInviaMailChiusuraChiamataAUtente.Enabled = True
+        CheckBoxInviaMailChiusuraChiamataAOperatore.Enabled = True
+        TextBoxFormatoNumerico.Enabled = True
+        TextBoxFormatoData.Enabled = True
+        TextBoxNoteContratto.Enabled = True
     End Sub
 
     Private Function ValidazioneCampi() As Boolean
