@@ -398,8 +398,8 @@ Public Class ProprietàContratto301
 
 
     ''' <summary>
-    ''' Called by the containing form. Stores the ids first, then loads an existing contract or
-    ''' prepares a blank one. Returns RefreshOggetto's result for an existing contract and True for
+    ''' Called by the containing form. Initialises the control, stores the ids, then loads an existing
+    ''' contract or prepares a blank one. Returns RefreshOggetto's result for an existing contract and True for
     ''' a new one. For an existing contract RefreshOggetto has already called SalvaValori, so after
     ''' Load ValoriSalvati is raised twice.
     ''' </summary>
@@ -411,6 +411,8 @@ Public Class ProprietàContratto301
         '  In questo modo si possono inizializzare tutti gli oggetti Controller, poiché
         '  sono i Form a gestire il "Main" del programma
         InizializzaOggetto = False
+
+        InizializzaControllo(NomeServer, NomeDatabase, ConnectionTimeOut)
 
 
         'MEMORIZZO LE INFORMAZIONI SUL CONTRATTO
@@ -1293,7 +1295,7 @@ Public Class ProprietàContratto301
     Private Sub ButtonConfiguraMailAssegnazioneChiamataAOperatore_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonConfiguraMailAssegnazioneChiamataAOperatore.Click
         Dim FormProprieta As New FormProprietàContrattoAvvisiAutomatici300
         Dim TitoloAvviso As String = My.Resources.Avviso_di_assegnazione_chiamata & " (" & My.Resources.Invio_all_operatore.ToLower & ")"
-        Dim IntestatarioAvviso As String = My.Resources.Utente_selezionato
+        Dim IntestatarioAvviso As String = My.Resources.Operatore_assegnato
         Dim EmailUtenteSelezionato As String = ""
         Dim SwEmailUtenteSlezionatoPresente As Boolean = True
         Dim EmailGSSelezionato As String = ""
