@@ -306,10 +306,34 @@ Public Class ProprietàContratto302
         Me.SIDOrganizzazione_internal = SIDOrganizzazione
         Me.SIDContratto_internal = SIDContratto
 
+        ' Editors a missing contract disabled in RefreshOggetto are enabled again for the next load.
+        Me.TextBoxDescrizioneContratto.Enabled = True
+
+        Me.RadioButtonContrattoIndeterminato.Enabled = True
+        Me.RadioButtonContrattoAScadenza.Enabled = True
+        Me.RadioButtonContrattoPerTicket.Enabled = True
+        Me.CheckBoxConsentiRiattivazioneChiamate.Enabled = True
+
+        Me.CheckBoxInviaMailAperturaChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailAperturaChiamataAGruppoSupporto.Enabled = True
+        Me.CheckBoxInviaMailAssegnazioneChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailAssegnazioneChiamataAOperatore.Enabled = True
+        Me.CheckBoxInviaMailSospensioneRiattivazioneChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailSospensioneRiattivazioneChiamataAOperatore.Enabled = True
+        Me.CheckBoxInviaMailChiusuraChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailChiusuraChiamataAOperatore.Enabled = True
+
+        Me.TextBoxFormatoNumerico.Enabled = True
+        Me.TextBoxFormatoData.Enabled = True
+
+        Me.TextBoxNoteContratto.Enabled = True
+
 
         ' GUID_NULLO marks a new contract. Nothing is read from the database and the call counts
         ' as successful.
         If Me.SIDContratto_internal <> GUID_NULLO Then
+            Me.ButtonAggiungiDocumentoAContratto.Enabled = True
+            Me.ButtonEliminaDocumentoDaContratto.Enabled = True
             CaricamentoRiuscito = Me.RefreshOggetto
         Else
             CaricamentoRiuscito = True
@@ -569,8 +593,8 @@ Public Class ProprietàContratto302
                         Me.ResettaControllo()
 
                         ' The description box, the radio buttons, the checkboxes and the format
-                        ' and notes boxes disabled here are not enabled again anywhere in this
-                        ' class. PopolaControllo re-enables only the date picker and the ticket
+                        ' and notes boxes disabled here are enabled again by the next CaricaDati.
+                        ' PopolaControllo re-enables only the date picker and the ticket
                         ' box, according to the contract type.
                         Me.TextBoxDescrizioneContratto.Enabled = False
 
@@ -859,8 +883,8 @@ Public Class ProprietàContratto302
         ' Val reads the leading number and ignores the rest, always with '.' as the decimal
         ' separator. "12abc" gives 12, "" and "abc" give 0, "3.7" gives 4 after CInt rounding, and
         ' "2.5" gives 2 because CInt rounds halves to even. MaxLength 5 keeps plain digits within
-        ' 99999, but an exponent such as "9e99" overflows CInt and throws.
-        Me.NumeroTicketMax_internal = CInt(Val(Me.TextBoxNumeroTicketMax.Text))
+        ' 99999, and an exponent such as "9e99" is held to the Integer range.
+        Me.NumeroTicketMax_internal = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, Val(Me.TextBoxNumeroTicketMax.Text))))
         If Not Me.SwFinestraInCaricamento_internal Then
             Call Me.ModificaValori()
         End If
