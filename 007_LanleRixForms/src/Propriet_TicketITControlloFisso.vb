@@ -274,7 +274,7 @@ Public Class ProprietàTicketITControlloFisso
 
         End If
 
-        If e.Delta < 0 Then  'Rotella verso il basso
+        If e.Delta < 0 AndAlso ScrollBarVerticale.Visible Then  'Rotella verso il basso
 
             If ScrollBarVerticale.Value < ScrollBarVerticale.Maximum - (ScrollBarVerticale.LargeChange * 2) Then
 
