@@ -741,8 +741,8 @@ Public Class ProprietàTipoPianoOperativo
     End Function
 
     ''' <summary>
-    ''' The query reads only description, notes, operator and date; the checkboxes keep whatever
-    ''' state they already have.
+    ''' Loads a level 3 type together with the constraint of its level 2 parent; the stored flag is
+    ''' shown only where the parent leaves it free.
     ''' </summary>
     Public Function CaricaDatiTipoPianoOperativo3() As Boolean
         '++
@@ -777,6 +777,10 @@ Public Class ProprietàTipoPianoOperativo
         If SwErroreCaricamentoDati = False Then
 
             Sql = "select DescrizioneTipoPianoOperativo3,"
+            Sql = Sql & "   dbo.FNTipoPianoOperativoDisattivato(SIDOrganizzazione, SIDTipoPianoOperativo1, SIDTipoPianoOperativo2, '00000000-0000-0000-0000-000000000000'),"
+            Sql = Sql & "   SwDisattivato,"
+            Sql = Sql & "   dbo.FNTipoPianoOperativoConsentiAperturaAllUsers(SIDOrganizzazione, SIDTipoPianoOperativo1, SIDTipoPianoOperativo2, '00000000-0000-0000-0000-000000000000'),"
+            Sql = Sql & "   SwConsentiAperturaAllUsers,"
             Sql = Sql & "   NoteTipoPianoOperativo3, suser_sname(SIDOperatoreModifica), DataModifica"
             Sql = Sql & " from TipiPianoOperativo3"
             Sql = Sql & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -812,6 +816,10 @@ Public Class ProprietàTipoPianoOperativo
 
                         i = 0
                         DescrizioneTipoPianoOperativo_internal = Trim(.GetString(i)) : i += 1
+                        SwDisattivatoEreditato_internal = .GetBoolean(i) : i += 1
+                        SwDisattivato_internal = .GetBoolean(i) : i += 1
+                        SwConsentiAperturaAllUsersEreditato_internal = .GetBoolean(i) : i += 1
+                        SwConsentiAperturaAllUsers_internal = .GetBoolean(i) : i += 1
                         NoteTipoPianoOperativo_internal = Trim(.GetString(i)) : i += 1
                         Try
                             DescrizioneOperatoreModifica_internal = Trim(.GetString(i))
@@ -827,6 +835,22 @@ Public Class ProprietàTipoPianoOperativo
                         End Try
 
                         'popolamento controlli
+                        If Not SwDisattivatoEreditato_internal Then
+                            CheckBoxDisattivato.Checked = SwDisattivato_internal
+                        Else
+                            PictureBoxDisattivatoNonEreditato.Visible = True
+                            CheckBoxDisattivato.Enabled = False
+                            CheckBoxDisattivato.Checked = True
+                        End If
+
+                        If SwConsentiAperturaAllUsersEreditato_internal Then
+                            CheckBoxConsentiAperturaAllUsers.Checked = SwConsentiAperturaAllUsers_internal
+                        Else
+                            PictureBoxConsentiAperturaAllUsersNonEreditato.Visible = True
+                            CheckBoxConsentiAperturaAllUsers.Enabled = False
+                            CheckBoxConsentiAperturaAllUsers.Checked = False
+                        End If
+
                         TextBoxDescrizioneTipoPianoOperativo.Text = DescrizioneTipoPianoOperativo_internal
                         TextBoxNoteTipoPianoOperativo.Text = NoteTipoPianoOperativo_internal
 
@@ -940,8 +964,8 @@ Public Class ProprietàTipoPianoOperativo
 
         End If
 
-        ' The result comes from the procedure object's own error flag, not from SwErroreProcedura.
-        Return Not ProceduraSP.ErroreProcedura
+        ' The result comes from SwErroreProcedura, which also covers an unsupported action.
+        Return Not SwErroreProcedura
 
     End Function
 
