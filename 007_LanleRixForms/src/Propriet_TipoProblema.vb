@@ -801,8 +801,8 @@ Public Class ProprietàTipoProblema
                     .Close()
                 End With
             End If
-            LetturaConnection.Close()
         End If
+        LetturaConnection.Close()
 
         ' True only if neither this call nor any earlier call on this instance has set the error
         ' flag.
@@ -1004,8 +1004,8 @@ Public Class ProprietàTipoProblema
                     .Close()
                 End With
             End If
-            LetturaConnection.Close()
         End If
+        LetturaConnection.Close()
 
         Return Not SwErroreCaricamentoDati_internal
 
@@ -1234,8 +1234,8 @@ Public Class ProprietàTipoProblema
                     .Close()
                 End With
             End If
-            LetturaConnection.Close()
         End If
+        LetturaConnection.Close()
 
         Return Not SwErroreCaricamentoDati_internal
 
@@ -1369,8 +1369,8 @@ Public Class ProprietàTipoProblema
                     .Close()
                 End With
             End If
-            LetturaConnection.Close()
         End If
+        LetturaConnection.Close()
 
         Return Not SwErroreCaricamentoDati_internal
 
@@ -1485,8 +1485,8 @@ Public Class ProprietàTipoProblema
                     .Close()
                 End With
             End If
-            LetturaConnection.Close()
         End If
+        LetturaConnection.Close()
 
         Return Not SwErroreCaricamentoDati_internal
 
@@ -1709,6 +1709,7 @@ Public Class ProprietàTipoProblema
         ControlloSupportoEsterno350.ControlloDaRenderizzare = False
         ControlloTipiSospensione350.ControlloDaRenderizzare = False
         ControlloTipiSoluzioneAutorizzatiChiusura350.ControlloDaRenderizzare = False
+        ControlloTipiSoluzioneAutorizzatiDisapprovazione350.ControlloDaRenderizzare = False
         ControlloDocumenti350.ControlloDaRenderizzare = False
         ControlloNote350.ControlloDaRenderizzare = False
     End Sub
