@@ -38,8 +38,8 @@ Public Class ProprietàTipoSoluzione
     Private DataModifica_internal As DateTime = DATA_DUMMY                  ' data di modifica della soluzione
 
     ''' <summary>
-    ''' Once set to True, nothing in this class sets it back to False. Every later load on the same
-    ''' instance then skips the database and returns the first error message again.
+    ''' CaricaDati sets it back to False at the start of every load, so each load reports only its
+    ''' own error.
     ''' </summary>
     Private SwErroreCaricamentoDati_internal As Boolean = False             ' Switch che regola l'errore nell'immissione
     Private StringaErroreCaricamentoDati_internal As String = ""            ' Stringa che contiene il messaggio di errore in immissione
@@ -112,6 +112,8 @@ Public Class ProprietàTipoSoluzione
         Dim SP_ As SP = New SP(ConnectionTimeOut)                       ' connessione al db server
         '
         TipoAzioneControllo_internal = TipoAzione
+        SwErroreCaricamentoDati_internal = False
+        StringaErroreCaricamentoDati_internal = ""
         '
         ' carica i valori nelle variabili interne per l'update dei parametri
         '
@@ -188,8 +190,8 @@ Public Class ProprietàTipoSoluzione
         RaiseEvent ValoriSalvati()
         '
         SwErroreCaricamentoDati = SwErroreCaricamentoDati_internal                      ' restituisce il parametro 
-        ' These are read from the instance fields, so an error left by an earlier call on this
-        ' instance is reported here again.
+        ' These are read from the instance fields, which are cleared at the start of this
+        ' call.
         StringaErroreCaricamentoDati = StringaErroreCaricamentoDati_internal            ' restituisce il parametro 
         '
         SwControlloInCaricamento_internal = False                                       ' indica che il controllo non è più in caricamento
