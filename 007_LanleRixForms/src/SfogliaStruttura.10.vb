@@ -50,6 +50,7 @@ Partial Public Class SfogliaStruttura
             ConnessioneADB.Open()
         Catch ex As Exception
             Errore = True
+            Risposta = ex.Message
         End Try
 
         If Not Errore Then
@@ -69,6 +70,7 @@ Partial Public Class SfogliaStruttura
             Catch ex As Exception
                 ErroreRisposta = True
             End Try
+            Try
             If Not ErroreRisposta Then
                 With Reader
                     ' With no rows nothing is added and the existing children stay as they are.
@@ -144,7 +146,9 @@ Partial Public Class SfogliaStruttura
                 NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
 
             End If
+            Finally
             ConnessioneADB.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & Risposta, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -208,6 +212,7 @@ Partial Public Class SfogliaStruttura
                 ErroreRisposta = True
                 Risposta = ex.Message
             End Try
+            Try
             If Not ErroreRisposta Then
                 With Reader
                     If .HasRows Then
@@ -272,7 +277,9 @@ Partial Public Class SfogliaStruttura
 
             End If
 
+            Finally
             ConnessioneADB.Close()
+            End Try
 
         Else
             ' The message joins the resource texts with the exception text captured at the failed
@@ -338,6 +345,7 @@ Partial Public Class SfogliaStruttura
                 ErroreRisposta = True
                 Risposta = ex.Message
             End Try
+            Try
             If Not ErroreRisposta Then
                 With Reader
                     If .HasRows Then
@@ -404,7 +412,9 @@ Partial Public Class SfogliaStruttura
 
             End If
 
+            Finally
             ConnessioneADB.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & Risposta, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
