@@ -56,6 +56,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If datConOpen = False Then
+            Try
             'se la connessione viene correttamente aperta allora effettuiamo le select, etc...
             strDescrizioneComando = "Select SIDRoom, DescrizioneRoom"
             strDescrizioneComando = strDescrizioneComando + " from Rooms"
@@ -165,8 +166,10 @@ Partial Public Class SfogliaStruttura
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ROOM_VIETATA)
             End If
 
+            Finally
             ' This runs only after a successful open, whether or not the query succeeded.
             Connessione.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
                + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio _
