@@ -21,6 +21,7 @@ Partial Public Class SfogliaStruttura
 	''' </summary>
 	Private Sub CaricaPostazioni250(ByRef NodoPadre As TreeNode, ByRef NodoEspandi As TreeNode)
 		Dim Cur1 As Long
+		Dim Cur2 As Long
 		Dim NumMaxCur1 As Long
 		Dim NodoCur As New TreeNode
 		Dim NodoCur1 As TreeNode
@@ -152,6 +153,7 @@ Partial Public Class SfogliaStruttura
 				End Try
 				If Errore = False Then
 					With Lettore
+						Try
 						If .HasRows Then
 							Do While .Read()
 								If MostraStato = True Then
@@ -187,7 +189,7 @@ Partial Public Class SfogliaStruttura
 									' node keeps its place and only has its description refreshed.
 									' Nodes added earlier in this same loop are scanned too. There
 									' is no Exit For, so the last match wins.
-									For Cur1 = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+									For Cur2 = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 										' The NULLA placeholders were removed at the top, so every
 										' child reached here is expected to hold a SIDPostazione
 										' to compare.
@@ -197,7 +199,7 @@ Partial Public Class SfogliaStruttura
 											NodoCur.Text = DescPostazione
 										End If
 										NodoCur1 = NodoCur1.NextNode
-									Next Cur1
+									Next Cur2
 									If Trovato = False Then
 										NodoCur = NodoPadre.Nodes.Add(DescPostazione)
 										NodoCur.Tag = New TipoNodo(TipoNodoAlberoStruttura.POSTAZIONE)
@@ -233,6 +235,12 @@ Partial Public Class SfogliaStruttura
 								End If
 							Loop
 						End If
+						Catch
+							Call .Close()
+							Call Connessione.Close()
+							Albero.EndUpdate()
+							Throw
+						End Try
 						Call .Close()
 					End With
 				Else
