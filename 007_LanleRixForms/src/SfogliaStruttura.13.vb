@@ -81,6 +81,7 @@ Partial Public Class SfogliaStruttura
             ' first. Only that row is read below.
             StrComandoSql = StrComandoSql & " order by DescrizionePostazione"
 
+            Try
             ComandoSql = New SqlCommand(StrComandoSql, ConnessioneDB)
             ' Each SID is passed as its string form, so the parameters are sent as text values.
             ComandoSql.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
@@ -202,7 +203,9 @@ Partial Public Class SfogliaStruttura
 
             ' This is reached only when the connection opened. The failure branch never opened
             ' one.
-            ConnessioneDB.Close()
+            Finally
+                ConnessioneDB.Close()
+            End Try
 
         Else
             ' The message reads as: connection error text, ". ", the system-replied text, ": ",
