@@ -28,6 +28,7 @@ Partial Public Class SfogliaStruttura
         '
         Dim i As Long
         Dim IndiceUltimoNodo As Long
+        Dim k As Long
         Dim j As Boolean
         Dim Nodo As New TreeNode
         Dim NodoScorri As TreeNode
@@ -227,7 +228,7 @@ Partial Public Class SfogliaStruttura
                                     ' child is scanned with no early exit, so if two children
                                     ' share the SID, the last one wins. Children whose workstation
                                     ' is no longer returned stay in place.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For k = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Tag is late-bound, so the stored SID is converted to
                                         ' Guid before the comparison.
                                         If CType(NodoScorri.Tag.SIDPostazione, Guid) = SIDPostazione Then
