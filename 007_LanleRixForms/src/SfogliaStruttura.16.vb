@@ -34,6 +34,7 @@ Partial Public Class SfogliaStruttura
         NodoPadre.Tag.NodoAperto = True
 
         Albero.BeginUpdate()
+        Try
 
         ConfigurazioneLanleRixNodoPadre = NodoPadre.Tag.ConfigurazioneLanleRix
 
@@ -257,19 +258,28 @@ Partial Public Class SfogliaStruttura
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
             End If
-            ' The connection is closed only here, on the path where Open succeeded.
+            ' The connection is closed here on the path where Open succeeded. The Finally block
+            ' below also closes it when an error interrupts the load.
             ConnessioneDB.Close()
         Else
             ' Only a failed Open shows a message box. Query failures are shown as red nodes
             ' instead.
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
-        ' The bar is hidden only when this method made it visible.
-        If TrovatiDati = True Then
-            ProgressBarCaricamentoDati.Visible = False
-        End If
-        ' This pairs with BeginUpdate above. Every path reaches it, so the tree starts repainting
-        ' again.
-        Albero.EndUpdate()
+        Finally
+            If Not DatiRecord Is Nothing Then
+                DatiRecord.Close()
+            End If
+            If Not ConnessioneDB Is Nothing Then
+                ConnessioneDB.Close()
+            End If
+            ' The bar is hidden only when this method made it visible.
+            If TrovatiDati = True Then
+                ProgressBarCaricamentoDati.Visible = False
+            End If
+            ' This pairs with BeginUpdate above. Every path reaches it, so the tree starts repainting
+            ' again.
+            Albero.EndUpdate()
+        End Try
     End Sub
 End Class
