@@ -375,7 +375,7 @@ Partial Public Class SfogliaStruttura
                                     NodoArea.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_AREA)
                                     NodoArea.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_AREA)
                                 Else
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCorrente.Tag.SIDArea = SIDArea Then
                                             VerificaPresenzaNodo = True
                                             NodoArea = NodoCorrente
