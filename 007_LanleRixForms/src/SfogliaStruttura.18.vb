@@ -208,7 +208,7 @@ Partial Public Class SfogliaStruttura
                                     ' The scan has no early exit. If two children share a SIDSito,
                                     ' both get the new text and the last one becomes
                                     ' TemporaneoNodo.
-                                    For a = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For b As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' A matching node is reused and only its text is
                                         ' refreshed, so its children and expanded state survive a
                                         ' reload. Children whose site no longer comes back from
@@ -458,7 +458,7 @@ Partial Public Class SfogliaStruttura
                                     TemporaneoNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING)
                                     TemporaneoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING)
                                 Else
-                                    For a = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For b As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by SIDBuilding, so a renamed building
                                         ' updates its existing node in place.
                                         If NodoAttuale.Tag.SIDBuilding = SIDBuilding Then
