@@ -30,6 +30,7 @@ Partial Public Class SfogliaStruttura
         'Variabili locali
         Dim Conf As StoredProcedures.ConfigurazioneLanleRix
         Dim i As Long
+        Dim j As Long
         Dim Inizio As Long
         Dim Fine As Long
 
@@ -209,7 +210,7 @@ Partial Public Class SfogliaStruttura
                                     ' floor keeps its node and its children. The loop does not
                                     ' stop at a match, so with duplicates the last matching node
                                     ' wins.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If SottoNodo.Tag.SIDPiano = SIDPiano Then
                                             EsisteNodo = True
 
