@@ -322,7 +322,7 @@ Partial Public Class SfogliaStruttura
                 Messaggio = ex.Message
             End Try
 
-            ' If the query itself fails, no message is shown and the function returns 0.
+            ' If the query itself fails, a message is shown and the function returns 0.
             If Not (Errore) Then
                 With Righe
                     ' Only the first row is read. When there is no row, the year is 0.
@@ -336,10 +336,15 @@ Partial Public Class SfogliaStruttura
                     End If
                     .Close()
                 End With
+            Else
+                MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto & ". " _
+                       & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
+                       MsgBoxStyle.Critical, _
+                       My.Resources.Attenzione)
             End If
             Connessione.Close()
         Else
-            ' Only a failed connection is reported to the user, and the function then returns 0.
+            ' A failed connection is also reported to the user, and the function then returns 0.
             MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto & ". " _
                    & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
                    MsgBoxStyle.Critical, _
@@ -392,6 +397,11 @@ Partial Public Class SfogliaStruttura
                     End If
                     .Close()
                 End With
+            Else
+                MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_uscita_della_postazione _
+                       & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
+                       MsgBoxStyle.Critical, _
+                       My.Resources.Attenzione)
             End If
             Connessione.Close()
         Else
@@ -470,6 +480,12 @@ Partial Public Class SfogliaStruttura
                         NodoOrganizzazione.Expand()
                     End If
                 End With
+            Else
+                MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
+                       & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio _
+                       & ": " & Messaggio, _
+                       MsgBoxStyle.OkOnly, _
+                       My.Resources.Attenzione)
             End If
             Connessione.Close()
         Else
