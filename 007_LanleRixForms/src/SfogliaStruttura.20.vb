@@ -22,6 +22,7 @@ Partial Public Class SfogliaStruttura
         Dim NodoControllo As TreeNode
 
         Dim Contatore As Long
+        Dim ContatoreNodi As Long
         Dim NumeroNodi As Long
         Dim NodoTrovato As Boolean
 
@@ -44,6 +45,7 @@ Partial Public Class SfogliaStruttura
         ' Paired with EndUpdate at the end of the method; the connection-error branch also falls
         ' through to it.
         Albero.BeginUpdate()
+        Try
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
 
         If NodoPadre.FirstNode IsNot Nothing Then
@@ -196,7 +198,7 @@ Partial Public Class SfogliaStruttura
                                     NodoCorrente.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ROOM)
                                     NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ROOM)
                                 Else
-                                    For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For ContatoreNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by SIDRoom, not by text. A renamed room
                                         ' updates the existing node in place, and its subtree is
                                         ' kept.
@@ -206,7 +208,7 @@ Partial Public Class SfogliaStruttura
                                             NodoCorrente.Text = DescrizioneRoomSql
                                         End If
                                         NodoControllo = NodoControllo.NextNode
-                                    Next Contatore
+                                    Next ContatoreNodi
                                     ' Only rooms not yet in the tree get a new node, so reloading
                                     ' never duplicates a room.
                                     If Not NodoTrovato Then
@@ -268,7 +270,15 @@ Partial Public Class SfogliaStruttura
         If UsaProgressBar Then
             ProgressBarCaricamentoDati.Visible = False
         End If
-        Albero.EndUpdate()
+        Finally
+            If LettoreDatiSql IsNot Nothing AndAlso Not LettoreDatiSql.IsClosed Then
+                LettoreDatiSql.Close()
+            End If
+            If ConnessioneDati IsNot Nothing Then
+                ConnessioneDati.Close()
+            End If
+            Albero.EndUpdate()
+        End Try
     End Sub
 
 End Class
