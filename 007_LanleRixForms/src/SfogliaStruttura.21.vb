@@ -25,7 +25,7 @@ Partial Public Class SfogliaStruttura
         Dim TreeNodeWork As New TreeNode
         Dim TreeNodeScan As TreeNode
         Dim NumeroRecord As Long
-        Dim Indice, I As Long
+        Dim Indice, I, J As Long
         Dim ProgressBarAttiva As Boolean
 
         ' Abilita lo status di nodo aperto.
@@ -206,7 +206,7 @@ Partial Public Class SfogliaStruttura
                                     TreeNodeWork.SelectedImageIndex = TreeNodeWork.Tag.TipoIcona
                                 Else
                                     ' Sfoglio tutti i nodi per capire se am esiste uno identico.
-                                    For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For J = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' There is no exit on a match, so every child with this
                                         ' SIDHardware gets the new text and icon.
                                         If TreeNodeScan.Tag.SIDHardware.ToString = CampoSIDHardware.ToString Then
