@@ -320,10 +320,10 @@ Partial Public Class SfogliaStruttura
         Dim NodoCorrente As New TreeNode
         Dim NodoCorrenteNullo As Boolean = False
 
-        ' Reading Tag throws when SelectedNode is Nothing. The exception only sets
+        ' Tag is read only when a node is selected. An exception only sets
         ' NodoCorrenteNullo, and in that case OK raises no event and shows no message.
         Try
-            Dim temp As System.Object = Albero.SelectedNode.Tag
+            Dim temp As System.Object = If(Albero.SelectedNode IsNot Nothing, Albero.SelectedNode.Tag, Nothing)
         Catch ex As Exception
 
             NodoCorrenteNullo = True
