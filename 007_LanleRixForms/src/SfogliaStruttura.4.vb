@@ -374,7 +374,7 @@ Partial Public Class SfogliaStruttura
                                     NodoFiglio.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                                     NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_APERTA)
                                 Else
-                                    For IndiceNodoScorrimento = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceNodoLetto = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Every existing child is compared by year, so a year that
                                         ' is already shown is refreshed instead of being added
                                         ' again.
