@@ -144,7 +144,7 @@ Partial Public Class SfogliaStruttura
 	''' </summary>
 	Private Sub CaricaGruppiDiServiziEnterprise(ByRef NodoPadre As TreeNode, ByRef NodoEspandi As TreeNode)
 		Dim NodoNuovo As New TreeNode
-		Dim i, M As Long
+		Dim i, M, K As Long
 		Dim ptrAlbero As TreeNode
 
 		' The node is flagged as opened before the connection is tried, so it stays flagged even
@@ -319,7 +319,7 @@ Partial Public Class SfogliaStruttura
 								VoceGruppo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
 								VoceGruppo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
 							Else
-								For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+								For K = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 									If CType(PuntFirstNodoOrg.Tag.SIDGruppoDiServizi, Guid) = SIDGruppoDiServizi Then
 										VoceGruppoPresente = True
 										VoceGruppo = PuntFirstNodoOrg
