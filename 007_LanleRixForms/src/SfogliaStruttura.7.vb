@@ -22,6 +22,7 @@ Partial Public Class SfogliaStruttura
         Dim SIDOrganizzazione, SIDGruppoDiServizi As Guid
         Dim ConfigurazioneLanleRix As ConfigurazioneLanleRix
         Dim NodoCorrente As Integer
+        Dim IndiceFiglio As Integer
         Dim UltimoNodo As Integer
         Dim NumeroDiNodi As Integer
         Dim Aggiorna As Boolean
@@ -179,7 +180,7 @@ Partial Public Class SfogliaStruttura
                                     ' The scan does not stop at a match. The current node becomes
                                     ' Nothing after the last sibling, and the loop ends before it
                                     ' is read again.
-                                    For NodoCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Only service children remain here, because access-denied
                                         ' children were removed above and each one carries only a
                                         ' TipoNodo.
@@ -189,7 +190,7 @@ Partial Public Class SfogliaStruttura
                                             NuovoNodo.Text = Descrizione
                                         End If
                                         NodoCorrenteAlbero = NodoCorrenteAlbero.NextNode
-                                    Next NodoCorrente
+                                    Next IndiceFiglio
                                     If Aggiorna = False Then
                                         NuovoNodo = NodoPadre.Nodes.Add(Descrizione)
                                         NuovoNodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.ServizioEnterprise)
