@@ -21,6 +21,7 @@ Partial Public Class SfogliaStruttura
 
         Dim indice_nodo As Int64
         Dim UltimoIndice As Int64
+        Dim indice_figlio As Int64
 
         Dim ConfigurazioneLanleRix As ConfigurazioneLanleRix
 
@@ -186,7 +187,7 @@ Partial Public Class SfogliaStruttura
                             Else
                                 ' Same matching as for the later suppliers: an existing node for
                                 ' the system supplier is relabelled, not added twice.
-                                For indice_nodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For indice_figlio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                     If NodoProvv.Tag.SIDFornitore = SIDFornitore Then
                                         Valore = True
                                         Nodo = NodoProvv
@@ -298,7 +299,7 @@ Partial Public Class SfogliaStruttura
                                     ' text. Only unmatched suppliers are appended, so on a reload
                                     ' new suppliers go after the old ones rather than in query
                                     ' order.
-                                    For indice_nodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For indice_figlio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoProvv.Tag.SIDFornitore = SIDFornitore Then
                                             Valore = True
                                             Nodo = NodoProvv
@@ -407,6 +408,7 @@ Partial Public Class SfogliaStruttura
             ConnessioneDB.Open()
         Catch ex As Exception
             Errore = True
+            MessaggioErrore = ex.Message
         End Try
         If Not Errore Then
 
