@@ -290,7 +290,7 @@ Partial Public Class SfogliaStruttura
                             Else
 
                                 'Le volte successive, carica solo quelli aggiuntivi
-                                For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For n = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                     'Cerca se il nodo già esiste
                                     If CType(tnNodoCorrente.Tag.SIDContratto, System.Guid) = SIDContratto Then
@@ -377,6 +377,7 @@ Partial Public Class SfogliaStruttura
                 ' the non-default ones sorted by description.
                 sSQL = sSQL & "   and SIDContratto <> '" & SIDFornitore.ToString & "'"
                 sSQL = sSQL & " order by DescrizioneContratto"
+                SwErroreDiConnessione = False
 
                 'Apre il data recordset
                 cmd = New SqlClient.SqlCommand(sSQL, cn)
@@ -442,7 +443,7 @@ Partial Public Class SfogliaStruttura
                                 Else
 
                                     'Le volte successive, carica solo quelli aggiuntivi
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For n = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         'Cerca se il nodo già esiste
                                         If CType(tnNodoCorrente.Tag.SIDContratto, System.Guid) = SIDContratto Then
