@@ -233,6 +233,7 @@ Public Class SfogliaStrutturaPianiOperativi
         Dim ElementoDaAggiungere As New TreeNode
 
         Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix
+        Dim IndiceNodo As Long
         Dim IndiceRecord As Long
         Dim UltimoIndice As Long
         Dim ElementoGiaTrovato As Boolean
@@ -430,7 +431,7 @@ Public Class SfogliaStrutturaPianiOperativi
                                     'anoto i record associati al nodo
                                     UltimoIndice = NodoPadre.LastNode.Index
 
-                                    For IndiceRecord = NodoPadre.FirstNode.Index To UltimoIndice
+                                    For IndiceNodo = NodoPadre.FirstNode.Index To UltimoIndice
 
                                         'Verifico se l'entità è già stata inserita
                                         If NodoElemento.Tag.SIDTipoPianoOperativo1 = SIDTipoPianoOperativo1 Then
@@ -557,6 +558,7 @@ Public Class SfogliaStrutturaPianiOperativi
             DbConn.Open()
         Catch excp As Exception
             WriteMsg = True
+            Errore = excp.Message
         End Try
 
         If WriteMsg = False Then
@@ -680,6 +682,7 @@ Public Class SfogliaStrutturaPianiOperativi
         Dim Sql As String = ""
 
         Dim SIDTipoPianoOperativo2 As System.Guid = ModuloFunzioni.GUID_NULLO
+        Dim IndiceNodo As Long
         Dim DescrizioneEstesaTipoPianoOperativo2 As String = ""
         Dim Numero As Long
         Dim UsaTransactionReadOnly As Boolean
@@ -840,7 +843,7 @@ Public Class SfogliaStrutturaPianiOperativi
                                     'anoto i record associati al nodo
                                     UltimoIndice = NodoPadre.LastNode.Index
 
-                                    For IndiceRecord = NodoPadre.FirstNode.Index To UltimoIndice
+                                    For IndiceNodo = NodoPadre.FirstNode.Index To UltimoIndice
 
                                         'Verifico se l'entità è già stata inserita
                                         If NodoElemento.Tag.SIDTipoPianoOperativo2 = SIDTipoPianoOperativo2 Then
@@ -961,6 +964,7 @@ Public Class SfogliaStrutturaPianiOperativi
             DbConn.Open()
         Catch excp As Exception
             WriteMsg = True
+            Errore = excp.Message
         End Try
 
         If WriteMsg = False Then
@@ -1082,6 +1086,7 @@ Public Class SfogliaStrutturaPianiOperativi
         Dim Sql As String = ""
 
         Dim SIDTipoPianoOperativo3 As System.Guid = ModuloFunzioni.GUID_NULLO
+        Dim IndiceNodo As Long
         Dim DescrizioneEstesaTipoPianoOperativo3 As String = ""
         Dim Numero As Long
         Dim UsaTransactionReadOnly As Boolean
@@ -1247,7 +1252,7 @@ Public Class SfogliaStrutturaPianiOperativi
                                     'anoto i record associati al nodo
                                     UltimoIndice = NodoPadre.LastNode.Index
 
-                                    For IndiceRecord = NodoPadre.FirstNode.Index To UltimoIndice
+                                    For IndiceNodo = NodoPadre.FirstNode.Index To UltimoIndice
 
                                         'Verifico se l'entità è già stata inserita
                                         If NodoElemento.Tag.SIDTipoPianoOperativo3 = SIDTipoPianoOperativo3 Then
@@ -1362,6 +1367,7 @@ Public Class SfogliaStrutturaPianiOperativi
             DbConn.Open()
         Catch excp As Exception
             WriteMsg = True
+            Errore = excp.Message
         End Try
 
         If WriteMsg = False Then
