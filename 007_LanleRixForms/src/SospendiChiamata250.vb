@@ -69,7 +69,7 @@ Public Class SospendiChiamata250
         Dim SIDSospensione As Guid
         Dim DescrizioneOrganizzazione As String
 
-        Dim SPx As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+        Dim SPx As New LanleRix.StoredProcedures.SP(ConnTimeOut)
 
         NomeServer_internal = Server
         NomeDataBase_internal = DataBase
@@ -96,6 +96,7 @@ Public Class SospendiChiamata250
 
         '*** riempio campo Descrizione Organizzazione
         If SwErroreConnection = False Then
+          Try
             SwErroreSelect = False
             MiaSelect = "Select DescrizioneOrganizzazione"
             MiaSelect = MiaSelect & " from Organizzazioni"
@@ -216,6 +217,12 @@ Public Class SospendiChiamata250
                     End If
                     .Close()
                 End With
+            Else
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                LoginOperatoreSospensione_internal = ""
+                DataSospensione_internal = DATA_DUMMY
+                SIDSospensioneOriginale = GUID_NULLO
+                NoteSospensioneOriginali = ""
             End If
 
             '*** riempio campo Operatore Sospensione
@@ -289,14 +296,21 @@ Public Class SospendiChiamata250
             End If
 
             ' Closed only on the path where Open succeeded.
+          Finally
+            If MyReader IsNot Nothing Then MyReader.Close()
             NomeConnessione.Close()
+          End Try
         End If
 
         '*** Se non ci sono tipi sospensioni segnalo errore
         If ImageComboTipiSospensione.Items.Count = 0 Then
             ImageComboTipiSospensione.Enabled = False
             TextBoxNoteSospensione.Enabled = False
-            MsgBox(My.Resources.Non_esistono_tipi_sospensione_validi_per_sospendere_la_chiamata_Occorre_creare_almeno_un_tipo_sospensione, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            If SwErroreConnection = True Then
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Else
+                MsgBox(My.Resources.Non_esistono_tipi_sospensione_validi_per_sospendere_la_chiamata_Occorre_creare_almeno_un_tipo_sospensione, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            End If
             SwErroreNessunTipoSospensione_internal = True
         End If
 
