@@ -223,6 +223,8 @@ Partial Public Class ModificaChiamata250
                 Return True
             Catch ExcSql As Exception
                 Return False
+            Finally
+                rk.Close()
             End Try
 
         Else
@@ -351,12 +353,20 @@ Partial Public Class ModificaChiamata250
 
                 End If
 
-                ' These labels are updated only when the connection opened. Deadlines are still
-                ' recomputed below either way.
+                ' These labels are updated here, or zeroed in the Else branch below when the
+                ' connection fails. Deadlines are still recomputed below either way, and that step
+                ' reports the failure.
                 Me.LabelMinutiResponse1.Text = Me.MinutiResponse
                 Me.LabelMinutiFix1.Text = Me.MinutiFix
 
                 ConnessioneLocale.Close()
+
+            Else
+
+                Me.MinutiResponse = 0
+                Me.MinutiFix = 0
+                Me.LabelMinutiResponse1.Text = Me.MinutiResponse
+                Me.LabelMinutiFix1.Text = Me.MinutiFix
 
             End If
 
@@ -510,7 +520,7 @@ Partial Public Class ModificaChiamata250
 
                 With ReaderLocale
 
-                    ' If the query fails or returns no row, both limits keep Date's default value.
+                    ' If the query returns no row, both limits keep Date's default value.
                     ' That value is displayed, and the statuses below are computed against it.
                     If .HasRows Then
 
@@ -528,6 +538,17 @@ Partial Public Class ModificaChiamata250
 
             ConnessioneLocale.Close()
 
+        End If
+
+        ' On a failed connection or query the error is shown and the labels are blanked, so no
+        ' deadline or status of an earlier computation is left on screen.
+        If blnErrore Then
+            MsgBox(strErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            Me.LabelScadenzaRisposta2.Text = ""
+            Me.LabelScadenzaChiusura2.Text = ""
+            Me.LabelRispostaScaduta.Text = ""
+            Me.LabelChiusuraScaduta.Text = ""
+            Exit Sub
         End If
 
         Me.LabelScadenzaRisposta2.Text = Format(DataResponseLimite, FormatoDataOraLunga_internal)
