@@ -48,8 +48,8 @@ Partial Public Class ModificaChiamata300
 
 #Region " Lettura dei nuovi minuti "
 
-        ' Each handler opens its own connection. If Open fails, the whole block is skipped and the
-        ' previous minutes stay on screen.
+        ' Each handler opens its own connection. If Open fails, the query is skipped and the
+        ' minutes are shown as zero; the deadline step below reports the failure.
         LocalSqlConnection = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
         Try
@@ -129,6 +129,13 @@ Partial Public Class ModificaChiamata300
 
             LocalSqlConnection.Close()
 
+        Else
+
+            MinutiResponse = 0
+            MinutiFix = 0
+            LabelMinutiResponse1.Text = MinutiResponse
+            LabelMinutiFix1.Text = MinutiFix
+
         End If
 
 #End Region
@@ -191,8 +198,8 @@ Partial Public Class ModificaChiamata300
         Dim Errore As Boolean
         Dim MessaggioErrore As String
 
-        ' If the query fails or returns no row, these keep Date's default value, and the labels
-        ' and comparisons below use it.
+        ' If the query returns no row, these keep Date's default value, and the labels and
+        ' comparisons below use it. If it fails, the error is shown and the labels are cleared.
         Dim DataResponseLimiteIpotetica As Date
         Dim DataFixLimiteIpotetica As Date
 
@@ -291,6 +298,17 @@ Partial Public Class ModificaChiamata300
 
             LocalSqlConnection.Close()
 
+        End If
+
+        If Errore Or ErroreLettura Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+            LabelScadenzaRisposta2.Text = ""
+            LabelScadenzaChiusura2.Text = ""
+            LabelRispostaScaduta.Text = ""
+            LabelRispostaScaduta.BackColor = Color.White
+            LabelChiusuraScaduta.Text = ""
+            LabelChiusuraScaduta.BackColor = Color.White
+            Exit Sub
         End If
 
 #End Region
