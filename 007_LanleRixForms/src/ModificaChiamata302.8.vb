@@ -185,12 +185,13 @@ Partial Public Class ModificaChiamata302
             Catch ex As Exception
                 ErroreQuery = True
                 Dim ErrMsg As String = ex.Message
+                MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not ErroreQuery Then
                 With Dati
-                    ' If the connection or query fails, or no row comes back, both limits keep
-                    ' Date's default value and are displayed and compared as such.
+                    ' If no row comes back, both limits keep Date's default value and are
+                    ' displayed and compared as such.
                     If .HasRows Then
                         .Read()
                         DataResponseLimiteIpotetica = .GetDateTime(0)
@@ -201,6 +202,17 @@ Partial Public Class ModificaChiamata302
             End If
 
             Connessione.Close()
+        End If
+
+        ' Without the limits an open call would show year-one deadlines and be marked expired.
+        If (Errore Or ErroreQuery) And DataSospensioneChiamata = ModuloFunzioni.DATA_DUMMY Then
+            LabelScadenzaRisposta2.Text = ""
+            LabelScadenzaChiusura2.Text = ""
+            LabelRispostaScaduta.Text = ""
+            LabelRispostaScaduta.BackColor = Color.White
+            LabelChiusuraScaduta.Text = ""
+            LabelChiusuraScaduta.BackColor = Color.White
+            Exit Sub
         End If
 
         ' DATA_DUMMY marks a date that is not set, so a call without a suspension date is not
