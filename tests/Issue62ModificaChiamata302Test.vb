@@ -1,0 +1,30 @@
+Imports System.Windows.Forms
+Imports LanleRix.Forms
+Imports LanleRix.ImageControls
+
+''' <summary>
+''' Issue 62 (007): the 3.0.2 ticket panel when the deadlines cannot be read (here a server that
+''' fails at once).
+''' </summary>
+Public Class Issue62ModificaChiamata302Test
+
+    ' A priority picked while the database is out of reach leaves an open call without year-one
+    ' deadlines marked expired.
+    <Xunit.Fact>
+    Public Sub PrioritaSenzaDatabaseNonMostraScadenzeDell_AnnoUno()
+        Using Pannello As New ModificaChiamata302
+            Pannello.InizializzaControllo("np:nessuno", "LanleRix", 5)
+            Pannello.DataApertura = Date.Now
+            Pannello.DataAssegnazione = ModuloFunzioni.DATA_DUMMY
+            Pannello.DataSospensione = ModuloFunzioni.DATA_DUMMY
+            Pannello.DataChiusura = ModuloFunzioni.DATA_DUMMY
+            Dim Combo = Trova(Of ImageComboBox)(Pannello, "ImageComboTipiPriorità")
+            Combo.AddItem(New ImageControlItem With {.Text = "Voce", .Tag = Guid.NewGuid})
+            Combo.SelectedIndex = 0
+            Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelScadenzaRisposta2").Text)
+            Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelRispostaScaduta").Text)
+            Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelChiusuraScaduta").Text)
+        End Using
+    End Sub
+
+End Class
