@@ -37,6 +37,7 @@ Partial Public Class ModificaPostazione302
             ' all queries are skipped and the two combos cleared above stay empty.
             Dim MySqlConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
             Try
+            Try
                 MySqlConnection.Open()
             Catch ex As Exception
                 MioErrore = True
@@ -123,7 +124,9 @@ Partial Public Class ModificaPostazione302
                     MyControlItem.Text = My.Resources.ACCESSO_NEGATO
                     MyControlItem.Tag = SIDContratto
                     ImageComboContratti.AddItem(MyControlItem)
-                    ImageComboContratti.SelectedIndex = 0
+                    FinestraInCaricamento = True
+                    ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+                    FinestraInCaricamento = False
                     ImageComboContratti.Enabled = False
 
                     ImageComboTipiPriorità.Clear()
@@ -444,6 +447,9 @@ Partial Public Class ModificaPostazione302
                 MySqlConnection.Close()
 
             End If
+            Finally
+                MySqlConnection.Dispose()
+            End Try
 
             ' Index 0 is the system entry when the contract has one, because it was added before
             ' the sorted list. In the denied case it is the single ACCESSO_NEGATO item.
@@ -475,6 +481,7 @@ Partial Public Class ModificaPostazione302
             SIDPriorità = ImageComboTipiPriorità.SelectedItem.Tag
 
             Dim MySqlConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
+            Try
             Try
                 MySqlConnection.Open()
             Catch ex As Exception
@@ -534,6 +541,9 @@ Partial Public Class ModificaPostazione302
 
                 MySqlConnection.Close()
             End If
+            Finally
+                MySqlConnection.Dispose()
+            End Try
 
             ModificaValori()
 
@@ -572,6 +582,7 @@ Partial Public Class ModificaPostazione302
 
         Dim MySqlConnection = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
         Dim MioErrore As Boolean
+        Try
         Try
             MySqlConnection.Open()
         Catch ex As Exception
@@ -667,6 +678,9 @@ Partial Public Class ModificaPostazione302
             End If
             MySqlConnection.Close()
         End If
+        Finally
+            MySqlConnection.Dispose()
+        End Try
     End Sub
 
 End Class
