@@ -76,7 +76,7 @@ Partial Public Class ModificaPostazione302
         Dim risposta As MsgBoxResult
 
         If GrigliaElencoAssistenti.Rows.Count > 0 Then
-            If GrigliaElencoAssistenti.CurrentRow.Index >= 0 Then
+            If GrigliaElencoAssistenti.CurrentRow.Index >= 0 AndAlso GrigliaElencoAssistenti.CurrentRow.Tag IsNot Nothing Then
                 ' Each grid row carries its OggettoPostazioneAssistenteAssistito in Tag. The cast
                 ' fails if a row has some other Tag.
                 postazioneassistente = CType(GrigliaElencoAssistenti.Rows.Item(GrigliaElencoAssistenti.CurrentRow.Index).Tag, OggettoPostazioneAssistenteAssistito)
@@ -113,7 +113,7 @@ Partial Public Class ModificaPostazione302
         Dim risposta As MsgBoxResult
 
         If GrigliaElencoAssistiti.Rows.Count > 0 Then
-            If GrigliaElencoAssistiti.CurrentRow.Index >= 0 Then
+            If GrigliaElencoAssistiti.CurrentRow.Index >= 0 AndAlso GrigliaElencoAssistiti.CurrentRow.Tag IsNot Nothing Then
                 postazioneassistito = CType(GrigliaElencoAssistiti.Rows.Item(GrigliaElencoAssistiti.CurrentRow.Index).Tag, OggettoPostazioneAssistenteAssistito)
                 risposta = MsgBox(My.Resources.Resources.Confermi_la_rimozione_della_postazione_assistita + " '" & Trim(GrigliaElencoAssistiti.CurrentRow.Cells(0).Value) & "'?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
                 If risposta = MsgBoxResult.Yes Then
