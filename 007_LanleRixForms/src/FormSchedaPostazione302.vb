@@ -246,7 +246,7 @@ Public Class FormSchedaPostazione302
 
     Public Sub GlobalizzaControlli()
         'formatta i testi
-        Me.Text() = My.Resources.Proprietà_postazione
+        Me.Text() = My.Resources.Proprietà_postazione & " " & OggettoProprietàPostazione302.DescrizionePostazione
         ButtonOK.Text = My.Resources.OK
         ButtonAnnulla.Text = My.Resources.Annulla
     End Sub
