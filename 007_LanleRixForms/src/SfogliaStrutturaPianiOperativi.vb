@@ -1594,9 +1594,9 @@ Public Class SfogliaStrutturaPianiOperativi
 
         Try
 
-            ' Reading SelectedNode.Tag throws when no node is selected. The catch turns that into
-            ' Errore, so with nothing selected the click does nothing at all, with no message.
-            Dim tag = Albero.SelectedNode.Tag
+            ' Tag is read only when a node is selected, so with nothing selected the click shows
+            ' the warning below.
+            Dim tag = If(Albero.SelectedNode IsNot Nothing, Albero.SelectedNode.Tag, Nothing)
 
         Catch excp As Exception
             Errore = True
