@@ -101,6 +101,17 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                         AsyncQueryTimeOutConnettore = ASYNC_QUERY_TIME_OUT_MINIMO
                         SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO
                     End If
+                Else
+                    SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
+                    DominioWorkGroupLimite = ""
+                    TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
+                    GiorniCancellazioneLog = 1
+                    PercorsoKiXtart = ""
+                    VersioneConnettore = New Version(0, 0)
+                    SwGeneraScriptPerFloppy = False
+                    SwCaricaAncheApplicazioniDiSistema = False
+                    ConnectionTimeOutConnettore = 0
                 End If
             Else
                 SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
