@@ -339,9 +339,9 @@ Partial Public Class ProprietàConnettoreBrariDex
                         Try
                             ServiceControllerBrariDex.Stop()
                             Application.DoEvents()
-                            ' Blocks until Stopped, so Start is never issued while the stop is
-                            ' still in progress.
-                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                            ' Waits at most 30 seconds for Stopped, so Start is never issued while
+                            ' the stop is still in progress and a hung stop ends in the catch.
+                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                         Catch objException As Exception
                             flErrore = True
                         End Try
