@@ -129,10 +129,9 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     ' Pumps messages between the stop request and the blocking
                                     ' wait, so the form can repaint.
                                     Application.DoEvents()
-                                    ' WaitForStatus without a timeout blocks until the state is
-                                    ' reached. Exceptions from Stop or the wait set the flag
-                                    ' instead of escaping.
-                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                                    ' WaitForStatus gives up after 30 seconds. Exceptions from
+                                    ' Stop or the wait set the flag instead of escaping.
+                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                                 Catch ex As Exception
                                     WaitForStatusError = True
                                 End Try
