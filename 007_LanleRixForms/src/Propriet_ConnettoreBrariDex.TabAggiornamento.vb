@@ -292,14 +292,13 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     MsgBox(My.Resources.Impossibile_riavviare_il_servizio_in_questo_momento, MsgBoxStyle.Critical, My.Resources.Attenzione)
                                 Case ServiceControllerStatus.Running
                                     ' Stop, then Start only if the stop reached Stopped.
-                                    ' WaitForStatus has no timeout here, so the UI thread blocks
-                                    ' until the state is reached. The DoEvents before it lets one
-                                    ' repaint through first.
+                                    ' The wait for Stopped gives up after 30 seconds. The DoEvents
+                                    ' before it lets one repaint through first.
                                     ButtonAvvia.Enabled = False
                                     Try
                                         ServiceControllerBrariDex.Stop()
                                         System.Windows.Forms.Application.DoEvents()
-                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                                     Catch ex As Exception
                                         SwErroreComunicazione = True
                                     End Try
