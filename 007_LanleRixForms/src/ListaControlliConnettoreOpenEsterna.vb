@@ -261,11 +261,9 @@ Public Class ListaControlliConnettoreOpenEsterna
 
     Private Sub ControlloListaControlliConnettoreOpenInterna_MostraVerticalScrollBar(ByVal AltezzaLista As Integer, ByVal AltezzaControllo As Integer) Handles ControlloListaControlliConnettoreOpenInterna.MostraVerticalScrollBar
 
-        ' Me.Height / 2 is a Double and CInt rounds half to even. AltezzaLista 800 with Height 151
-        ' gives 800 - 75.5 = 724.5, which becomes 724.
-        ScrollBarVerticale.Maximum = CInt(AltezzaLista - (Me.Height / 2))
-        ' This is the highest Value the scrollbar itself can reach. With Maximum 725 and
-        ' LargeChange 100 it is 626.
+        ' Maximum is set so that the highest Value the scrollbar itself can reach, Maximum -
+        ' LargeChange + 1, is the list height minus the visible height: 800 - 150 = 650.
+        ScrollBarVerticale.Maximum = AltezzaLista - Me.Height + ScrollBarVerticale.LargeChange - 1
         ScrollBarMaximumImpostabileDaGUI_internal = ScrollBarVerticale.Maximum - ScrollBarVerticale.LargeChange + 1
 
         ScrollBarVerticale.Show()
