@@ -123,9 +123,9 @@ Public Class ListaTaskConnettoreOpenEsterna
     End Sub
 
     Private Sub ListaTicketConnettoreOpenInterna_MostraVerticalScrollBar(ByVal AltezzaLista As Integer, ByVal AltezzaControllo As Integer) Handles ListaTicketConnettoreOpenInterna.MostraVerticalScrollBar
-        ' Example: a list 600 high in a control 150 high gives Maximum 525, and with LargeChange
-        ' 100 the limit below is 426. An odd Height leaves a .5 that CInt rounds to even.
-        Me.ScrollBarVerticale.Maximum = CInt(AltezzaLista - (Me.Height / 2))
+        ' Example: a list 600 high in a control 150 high gives Maximum 549, and with LargeChange
+        ' 100 the limit below is 450, the list height minus the visible height.
+        Me.ScrollBarVerticale.Maximum = AltezzaLista - Me.Height + Me.ScrollBarVerticale.LargeChange - 1
 
         'ADESSACHELOHO IMPOSTATO IL .Maximum possibile dell'oggetto ScrollBarVerticale in relazione 
         'all'AltezzaLista, devo calcolare il valore massimo possibile che sarà impostabile dall'interfaccia
