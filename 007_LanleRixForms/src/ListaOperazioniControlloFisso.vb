@@ -189,13 +189,12 @@ Public Class ListaOperazioniControlloFisso
 
     Private Sub ControlloListaControlliControlloScorrevole_MostraVerticalScrollBar(ByVal AltezzaLista As Integer) Handles ControlloListaControlliScorrevole.ListaControlliControlloScorrevole_MostraVerticalScrollBar
 
-        ' The range runs to the list height minus half the visible panel, so the last items can
-        ' rise to mid-panel. Example: AltezzaLista 1000 and Height 309 give 845.5, which CInt
-        ' rounds to 846.
-        ScrollBarVerticale.Maximum = CInt(AltezzaLista - (Me.Height / 2))
+        ' The reachable value, Maximum - LargeChange + 1, is the list height minus the visible
+        ' height. Example: AltezzaLista 1000 and Height 309 give Maximum 790.
+        ScrollBarVerticale.Maximum = AltezzaLista - Me.Height + ScrollBarVerticale.LargeChange - 1
 
-        ' Recomputed here because Maximum has just changed. Example: Maximum 846 and LargeChange
-        ' 100 give 747.
+        ' Recomputed here because Maximum has just changed. Example: Maximum 790 and LargeChange
+        ' 100 give 691.
         ScrollBarMaximumImpostabileDaGUI_internal = ScrollBarVerticale.Maximum - ScrollBarVerticale.LargeChange + 1
 
         ScrollBarVerticale.Show()
