@@ -89,6 +89,7 @@ Public Class ListaOperazioniFromControlloFisso
 
         ' Value is reset before hiding so the list is not left shifted up while the bar is hidden.
         ScrollBarVerticale.Value = 0
+        ScrollBarMaximumImpostabileDaGUI_internal = 0
         ScrollBarVerticale.Hide()
         ' Puts the list back at the top, matching the value of 0.
         ControlloListaControlliScorrevole.Top = 0
@@ -176,8 +177,8 @@ Public Class ListaOperazioniFromControlloFisso
 
     Private Sub ControlloListaControlliControlloScorrevole_MostraVerticalScrollBar(ByVal AltezzaLista As Integer, ByVal AltezzaControllo As Integer) Handles ControlloListaControlliScorrevole.ListaControlliControlloScorrevole_MostraVerticalScrollBar
 
-        ' The bar's range is the full height of the inner list.
-        ScrollBarVerticale.Maximum = AltezzaLista
+        ' The reachable value, Maximum - LargeChange + 1, is the list height minus the visible height.
+        ScrollBarVerticale.Maximum = AltezzaLista - Me.Height + ScrollBarVerticale.LargeChange - 1
         ' Recomputed here because Maximum has just changed. Without this, the wheel would keep
         ' clamping to the old limit.
         ScrollBarMaximumImpostabileDaGUI_internal = ScrollBarVerticale.Maximum - ScrollBarVerticale.LargeChange + 1
