@@ -376,7 +376,7 @@ Public Class ProprietàContratto250
 
       ' Val reads the leading number and ignores the rest: "12abc" gives 12, and "" or "abc" give
       ' 0. MaxLength 5 limits what can be typed to five characters.
-      NumeroTicketMax_internal = CInt(Val(TextBoxNumeroTicketMax.Text))
+      NumeroTicketMax_internal = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, Val(TextBoxNumeroTicketMax.Text))))
 
       If FinestraInCaricamento_internal = False Then
          ModificaValori()
