@@ -689,7 +689,7 @@ Public Class ProprietàContratto300
     Private Sub TextBoxNumeroTicketMax_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxNumeroTicketMax.TextChanged
         ' Val reads only the leading number, and CInt rounds halves to even. "12abc" gives 12,
         ' empty or non-numeric text gives 0, "2.5" gives 2 and "3.5" gives 4.
-        NumeroTicketMax_internal = CInt(Val(TextBoxNumeroTicketMax.Text))
+        NumeroTicketMax_internal = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, Val(TextBoxNumeroTicketMax.Text))))
         If Not (FinestraInCaricamento_internal) Then ModificaValori()
     End Sub
 
