@@ -1031,7 +1031,7 @@ Public Class ProprietàContratto301
         ' Val reads the leading number and ignores the rest, then CInt rounds half to even. For
         ' example, "12abc" gives 12, "" or "abc" gives 0, "2.5" gives 2 and "3.5" gives 4. The box
         ' accepts at most 5 characters.
-        NumeroTicketMax_internal = CInt(Val(TextBoxNumeroTicketMax.Text))
+        NumeroTicketMax_internal = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, Val(TextBoxNumeroTicketMax.Text))))
         If Not SwFinestraInCaricamento_internal Then
             ModificaValori()
         End If
