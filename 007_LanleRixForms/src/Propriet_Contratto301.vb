@@ -421,6 +421,24 @@ Public Class ProprietàContratto301
         SIDOrganizzazione_internal = SIDOrganizzazione
         SIDContratto_internal = SIDContratto
 
+        ' Editors a missing contract disabled in RefreshOggetto are enabled again for this load.
+        Me.TextBoxDescrizioneContratto.Enabled = True
+        Me.RadioButtonContrattoIndeterminato.Enabled = True
+        Me.RadioButtonContrattoAScadenza.Enabled = True
+        Me.RadioButtonContrattoPerTicket.Enabled = True
+        Me.CheckBoxConsentiRiattivazioneChiamate.Enabled = True
+        Me.CheckBoxInviaMailAperturaChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailAperturaChiamataAGruppoSupporto.Enabled = True
+        Me.CheckBoxInviaMailAssegnazioneChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailAssegnazioneChiamataAOperatore.Enabled = True
+        Me.CheckBoxInviaMailSospensioneRiattivazioneChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailSospensioneRiattivazioneChiamataAOperatore.Enabled = True
+        Me.CheckBoxInviaMailChiusuraChiamataAUtente.Enabled = True
+        Me.CheckBoxInviaMailChiusuraChiamataAOperatore.Enabled = True
+        Me.TextBoxFormatoNumerico.Enabled = True
+        Me.TextBoxFormatoData.Enabled = True
+        Me.TextBoxNoteContratto.Enabled = True
+
         ' GUID_NULLO as contract id means the contract is not yet in the database.
         If SIDContratto_internal <> GUID_NULLO Then
             'Il contratto ESISTE GIA'
