@@ -152,9 +152,8 @@ Public Class ProprietàTipoProblema
     'Errore apertura
     Dim SwErroreCaricamentoDati_internal As Boolean = False
     ''' <summary>
-    ''' Once SwErroreCaricamentoDati_internal becomes True it stays True for the life of the
-    ''' control. Every later load function then skips its query, and CaricaDati keeps handing the
-    ''' first error message back to its caller.
+    ''' CaricaDati clears SwErroreCaricamentoDati_internal at its start. Within one load, once it
+    ''' becomes True every later load function skips its query.
     ''' </summary>
     Dim StringaErroreCaricamentoDati_internal As String = ""
 
@@ -276,6 +275,8 @@ Public Class ProprietàTipoProblema
 
         'Tipo di azione
         TipoAzioneControllo_internal = TipoAzione
+        SwErroreCaricamentoDati_internal = False
+        StringaErroreCaricamentoDati_internal = ""
 
         'Proprietà connessione
         NomeServer_internal = NomeServer
@@ -674,9 +675,8 @@ Public Class ProprietàTipoProblema
 
         End Try
 
-        ' The error flag is only ever set to True in this class, never cleared. After an earlier
-        ' failure on the same instance, this query is skipped and the old message is returned
-        ' again.
+        ' The error flag is cleared only by CaricaDati. After an earlier failure in the same load,
+        ' this query is skipped and the old message is returned again.
         If SwErroreCaricamentoDati_internal = False Then
 
             'Tipo problema
