@@ -3558,7 +3558,7 @@ Public Class FormProprietàDocumento
             Stringa = Strings.Right(Stringa, Len(Stringa) - 2)
         End If
 
-        Dim Result As Byte() = New Byte(CInt(Int(Len(Stringa) / 2))) {}
+        Dim Result As Byte() = New Byte(CInt(Int((Len(Stringa) - 1) / 2))) {}
 
         For TMPCampoHex = 1 To Len(Stringa) Step 2
             Result(CInt((TMPCampoHex - 1) / 2)) = HexToByte(Mid(Stringa, TMPCampoHex, 2))
