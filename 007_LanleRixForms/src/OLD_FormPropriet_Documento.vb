@@ -2899,7 +2899,7 @@ Public Class OLD_FormProprietàDocumento
 
         '0xAB31AF4F
 
-        ReDim Appoggio(Microsoft.VisualBasic.Int(Microsoft.VisualBasic.Len(Stringa) / 2))
+        ReDim Appoggio(Microsoft.VisualBasic.Int((Microsoft.VisualBasic.Len(Stringa) - 1) / 2))
 
         For Pippo = 1 To Microsoft.VisualBasic.Len(Stringa) Step 2
             Appoggio(CInt((Pippo - 1) / 2)) = HexToByte(Microsoft.VisualBasic.Mid(Stringa, Pippo, 2))
