@@ -100,6 +100,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
         ' Returns the GUID of the workstation chosen in the dialog. It becomes the new contact
         ' below.
         SIDPostazioneSelezionata = FormSfogliaChiamate.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
+        FormSfogliaChiamate.Dispose()
         Me.EseguiEventoClasseBaseValoriModificati()
 
 
@@ -147,6 +148,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        FormSchedaPostazione.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 
