@@ -129,6 +129,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
         Dim SIDPostazionelocale As Guid
 
         SIDPostazionelocale = FormSfogliaContattoLocale.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
+        FormSfogliaContattoLocale.Dispose()
 
         ' The base-class change notification runs before the SID is replaced and the panel
         ' reloaded.
@@ -179,6 +180,7 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
 
         End If
 
+        FormSchedaPostazioneLocale.Dispose()
         Me.Cursor = Cursors.Default
 
     End Sub
