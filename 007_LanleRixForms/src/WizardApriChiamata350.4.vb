@@ -137,6 +137,8 @@ Partial Public Class WizardApriChiamata350
             ' False.
             oSwErrore = True
             oMessaggioErrore = oEX.Message
+            SwErroreProcedura_internal = True
+            StringaDescrizioneErrore_internal = oMessaggioErrore
         End Try
 
         'Se non ho errori proseguo
@@ -158,6 +160,8 @@ Partial Public Class WizardApriChiamata350
             Catch oEX As Exception
                 oSwErrore = True
                 oMessaggioErrore = oEX.Message
+                SwErroreProcedura_internal = True
+                StringaDescrizioneErrore_internal = oMessaggioErrore
             End Try
 
             If (Not oSwErrore) Then
