@@ -99,6 +99,8 @@ Partial Public Class WizardApriChiamata351
         Catch ex As Exception
             SwErrore = True
             Dim MessaggioErrore As String = ex.Message
+            SwErroreProcedura_internal = True
+            StringaDescrizioneErrore_internal = MessaggioErrore
         End Try
 
         If SwErrore = False Then
@@ -118,6 +120,8 @@ Partial Public Class WizardApriChiamata351
             Catch ex As Exception
                 SwErrore = True
                 Dim MessaggioErrore As String = ex.Message
+                SwErroreProcedura_internal = True
+                StringaDescrizioneErrore_internal = MessaggioErrore
             End Try
 
             If SwErrore = False Then
