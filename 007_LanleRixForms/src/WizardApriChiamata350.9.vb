@@ -359,9 +359,7 @@ Partial Public Class WizardApriChiamata350
             MyCom = New SqlCommand(SqlIN, MyCon)
             ' Values are passed as SQL parameters, never concatenated into the query text.
             MyCom.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
-            ' Me. picks the form field, not the method argument of the same name, so the query
-            ' looks up the contact workstation stored on the form.
-            MyCom.Parameters.AddWithValue("@SIDPostazione", Me.SIDPostazioneContatto)
+            MyCom.Parameters.AddWithValue("@SIDPostazione", SIDPostazioneContatto)
             Try
                 MyRd = MyCom.ExecuteReader
             Catch ex As Exception
