@@ -351,7 +351,7 @@ Partial Public Class WizardApriChiamata351
             ComandoSql = New SqlClient.SqlCommand(Stringa, ConnessioneSql)
             ' The values go in as parameters and are never concatenated into the command text.
             ComandoSql.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione_internal)
-            ComandoSql.Parameters.AddWithValue("@SIDPostazione", SIDPostazioneContatto_internal)
+            ComandoSql.Parameters.AddWithValue("@SIDPostazione", SIDPostazioneContatto)
 
             Try
                 DataReader = ComandoSql.ExecuteReader()
