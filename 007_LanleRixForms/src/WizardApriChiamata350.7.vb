@@ -350,10 +350,10 @@ Partial Public Class WizardApriChiamata350
         ' Runs on every call, but acts only after AttivaPrimoFocus has reset the flag.
         If Panel01_SwPrimoFocusDaSettare_internal = True Then 'Setta i dati che scateno eventi di impostaGuiControlli
             Panel01_SwPrimoFocusDaSettare_internal = False
-            ' The station checkbox gets the focus only when the alternative contact is the active
+            ' The alternative contact name gets the focus only when the alternative contact is the active
             ' option. Otherwise no focus is set.
             If CheckBoxContattoSpecificaContattoAlternativo.Checked = True Then
-                CheckBoxContattoSpecificaPostazione.Focus()
+                TextBoxNomeContattoAlternativo.Focus()
             End If
         End If
     End Sub
