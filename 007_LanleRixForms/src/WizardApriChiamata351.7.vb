@@ -585,7 +585,7 @@ Partial Public Class WizardApriChiamata351
             ' Focus moves only when the alternative contact is checked. Otherwise focus is left
             ' where it was.
             If CheckBoxContattoSpecificaContattoAlternativo.Checked = True Then
-                CheckBoxContattoSpecificaPostazione.Focus()
+                TextBoxNomeContattoAlternativo.Focus()
             End If
 
         End If ' Panel01_SwPrimoFocusDaSettare_internal
