@@ -99,6 +99,7 @@ Public Class FormSelezionaOggettoInChiamata250
         OggettoSfogliaStruttura.ImpostaRicerca(TipoRicerca, NomeServer, NomeDataBase, ConnectionTimeOut, SIDOrganizzazioneDaSfogliare)
 
         'Visualizza la finestra
+        ValoreRitorno = GUID_NULLO
         ShowDialog()
 
         ' The result is a hardware, workstation, room or enterprise service SID, or GUID_NULLO on
