@@ -8,8 +8,8 @@ Imports LanleRix.ImageControls
 ''' </summary>
 Public Class Issue62ModificaChiamata302Test
 
-    ' A priority picked while the database is out of reach leaves an open call without year-one
-    ' deadlines marked expired.
+    ' A priority picked while the database is out of reach reports it once and leaves an open call
+    ' with no old minutes and no year-one deadlines marked expired.
     <Xunit.Fact>
     Public Sub PrioritaSenzaDatabaseNonMostraScadenzeDell_AnnoUno()
         Using Pannello As New ModificaChiamata302
@@ -20,7 +20,8 @@ Public Class Issue62ModificaChiamata302Test
             Pannello.DataChiusura = ModuloFunzioni.DATA_DUMMY
             Dim Combo = Trova(Of ImageComboBox)(Pannello, "ImageComboTipiPriorità")
             Combo.AddItem(New ImageControlItem With {.Text = "Voce", .Tag = Guid.NewGuid})
-            Combo.SelectedIndex = 0
+            Xunit.Assert.Single(Messaggi(Sub() Combo.SelectedIndex = 0))
+            Xunit.Assert.Equal("0", Trova(Of Label)(Pannello, "LabelMinutiResponse1").Text)
             Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelScadenzaRisposta2").Text)
             Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelRispostaScaduta").Text)
             Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelChiusuraScaduta").Text)

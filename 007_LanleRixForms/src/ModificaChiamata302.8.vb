@@ -80,10 +80,15 @@ Partial Public Class ModificaChiamata302
                 LabelMinutiFix1.Text = MinutiFix
 
                 Connessione.Close()
+            Else
+                MinutiResponse = 0
+                MinutiFix = 0
+                LabelMinutiResponse1.Text = MinutiResponse
+                LabelMinutiFix1.Text = MinutiFix
             End If
 
-            ' This runs even when the connection could not be opened, so the deadlines are
-            ' recomputed while the minute labels keep their previous values.
+            ' This runs even when the connection could not be opened; the deadline step reports
+            ' the failure.
             CambiaScadenzeChiamata(DataApertura, DataAssegnazione, DataSospensione, DataChiusura, SIDOrganizzazione, SIDContratto, SIDPriorità, SIDCopertura, SIDHardware_internal, SIDSospensione)
             ModificaValori()
         End If
@@ -168,6 +173,7 @@ Partial Public Class ModificaChiamata302
         Catch ex As Exception
             Errore = True
             Dim ErrMsg As String = ex.Message
+            MsgBox(ErrMsg, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
         If Not Errore Then
