@@ -648,6 +648,7 @@ Partial Public Class ModificaChiamata250
             CaricaDatiSospensioneChiamata()
             CaricaDatiStatoChiamata()
         End If
+        FormSospensione.Dispose()
     End Sub
 
     ''' <summary>
@@ -661,6 +662,7 @@ Partial Public Class ModificaChiamata250
             CaricaDatiChiusuraChiamata()
             CaricaDatiStatoChiamata()
         End If
+        FormChiusura.Dispose()
     End Sub
 
 End Class
