@@ -621,6 +621,7 @@ Partial Public Class ModificaChiamata300
             Me.CaricaDatiStatoChiamata()
             Me.CaricaDatiGenealogia()
         End If
+        _FormSospensioneChiamata250.Dispose()
     End Sub
 
     ''' <summary>
@@ -700,6 +701,8 @@ Partial Public Class ModificaChiamata300
             Me.CaricaDatiStatoChiamata()
             Me.CaricaDatiGenealogia()
         End If
+
+        _FormChiusuraChiamata250.Dispose()
 
     End Sub
 
