@@ -212,13 +212,13 @@ Partial Public Class ModificaChiamata250
                                 LoginOperatoreSospensione = "---\---"
                             End Try
 
-                            ' These two reads are not guarded. Whenever the date is set,
-                            ' SIDSospensione and NoteSospensione must be non-NULL, or the
+                            ' The GUID read is not guarded. Whenever the date is set,
+                            ' SIDSospensione must be non-NULL (a NULL note reads as ""), or the
                             ' exception leaves this method once reader and connection are closed.
                             Try
                                 SIDSospensione = .GetGuid(2)
 
-                                NoteSospensione = Trim(.GetString(3))
+                                NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                             Catch Ex As Exception
                                 .Close()
                                 SQLConnection1.Close()
@@ -321,7 +321,7 @@ Partial Public Class ModificaChiamata250
                                     Try
                                         SIDSospensione = .GetGuid(2)
 
-                                        NoteSospensione = Trim(.GetString(3))
+                                        NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                                     Catch Ex As Exception
                                         .Close()
                                         SQLConnection1.Close()
@@ -644,13 +644,13 @@ Partial Public Class ModificaChiamata250
                                 LoginOperatoreChiusura = "---\---"
                             End Try
 
-                            ' These two reads are not guarded. When the date is set,
-                            ' SIDRiparazione and NoteRiparazione must be non-NULL, or the
+                            ' The GUID read is not guarded. When the date is set,
+                            ' SIDRiparazione must be non-NULL (a NULL note reads as ""), or the
                             ' exception leaves this method once reader and connection are closed.
                             Try
                                 SIDRiparazione = .GetGuid(2)
 
-                                NoteRiparazione = Trim(.GetString(3))
+                                NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                             Catch Ex As Exception
                                 .Close()
                                 SQLConnection1.Close()
@@ -738,7 +738,7 @@ Partial Public Class ModificaChiamata250
                                     Try
                                         SIDRiparazione = .GetGuid(2)
 
-                                        NoteRiparazione = Trim(.GetString(3))
+                                        NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
                                     Catch Ex As Exception
                                         .Close()
                                         SQLConnection1.Close()
