@@ -134,7 +134,7 @@ Partial Public Class ModificaChiamata300
 								LoginOperatoreSospensione = "---\---"
 							End Try
 							SIDSospensione = .GetGuid(2)
-							NoteSospensione = Trim(.GetString(3))
+							NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 						Else
 							LoginOperatoreSospensione = ""
 							DataSospensione = DATA_DUMMY
@@ -178,7 +178,7 @@ Partial Public Class ModificaChiamata300
 										LoginOperatoreSospensione = "---\---"
 									End Try
 									SIDSospensione = .GetGuid(2)
-									NoteSospensione = Trim(.GetString(3))
+									NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 								Else
 									LoginOperatoreSospensione = ""
 									DataSospensione = DATA_DUMMY
@@ -386,7 +386,7 @@ Partial Public Class ModificaChiamata300
 								LoginOperatoreChiusura = "---\---"
 							End Try
 							SIDRiparazione = .GetGuid(2)
-							NoteRiparazione = Trim(.GetString(3))
+							NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 						Else
 							LoginOperatoreChiusura = ""
 							DataChiusura = DATA_DUMMY
@@ -427,7 +427,7 @@ Partial Public Class ModificaChiamata300
 										LoginOperatoreChiusura = "---\---"
 									End Try
 									SIDRiparazione = .GetGuid(2)
-									NoteRiparazione = Trim(.GetString(3))
+									NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 								Else
 									LoginOperatoreChiusura = ""
 									DataChiusura = DATA_DUMMY
