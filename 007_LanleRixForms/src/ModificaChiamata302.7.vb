@@ -199,8 +199,11 @@ Partial Public Class ModificaChiamata302
         If ConnectionTimeOut_internal > 0 And NomeServer_internal <> "" And NomeDataBase_internal <> "" Then
             CaricaDatiLogiXbase()
             If CaricaDatiGenealogia() = False Then
-                ' Disposing the page removes the genealogy tab when the tree could not be loaded.
-                TabPageGenealogia.Dispose()
+                ' The page is only removed from TabControlChiamata, so a later refresh that does
+                ' find genealogy data adds it back.
+                TabControlChiamata.TabPages.Remove(TabPageGenealogia)
+            ElseIf Not TabControlChiamata.TabPages.Contains(TabPageGenealogia) Then
+                TabControlChiamata.TabPages.Add(TabPageGenealogia)
             End If
         End If
 
@@ -701,19 +704,18 @@ Partial Public Class ModificaChiamata302
     End Sub
 
     ''' <summary>
-    ''' Walks mother links upward until it reaches a call whose mother year is 0, and returns that
-    ''' call. Example: 12/3 has mother 7/3, and 7/3 has mother 0/0, so 12/3 yields 7/3. Every call
-    ''' on the chain must exist in StoricoChiamate and every query must succeed, because a Nothing
-    ''' from CaricaChiamataMadre is dereferenced here. The walk ends only if the mother links
-    ''' contain no cycle.
+    ''' Walks mother links upward until it reaches a call whose mother year is 0, or whose mother
+    ''' cannot be loaded, and returns that call. Example: 12/3 has mother 7/3, and 7/3 has mother
+    ''' 0/0, so 12/3 yields 7/3. The walk ends only if the mother links contain no cycle.
     ''' </summary>
     Private Function CaricaPrimaChiamataGenealogia(ByVal OggettoChiamataFiglia As StoredProcedures.OggettoChiamata300) As StoredProcedures.OggettoChiamata300
         ' CaricaChiamataMadre runs twice per level, and each run opens its own connection, so a
         ' chain of n mothers costs about 2n queries.
-        If CaricaChiamataMadre(OggettoChiamataFiglia).AnnoRiferimento = 0 Then
+        Dim Madre As StoredProcedures.OggettoChiamata300 = CaricaChiamataMadre(OggettoChiamataFiglia)
+        If Madre Is Nothing OrElse Madre.AnnoRiferimento = 0 OrElse CaricaChiamataMadre(Madre) Is Nothing Then
             Return OggettoChiamataFiglia
         Else
-            Return CaricaPrimaChiamataGenealogia(CaricaChiamataMadre(OggettoChiamataFiglia))
+            Return CaricaPrimaChiamataGenealogia(Madre)
         End If
     End Function
 
