@@ -24,11 +24,6 @@ Partial Public Class ModificaChiamata250
     ''' </summary>
     Public Sub InizializzaControllo(NomeServer As String, NomeDatabase As String, ConnectionTimeOut As Int16)
         If Not SwControlloInizializzato_internal Then
-            ' The flag is set before any of the work below. If the version query throws, the
-            ' flag stays True and no later call retries. The fields after that point,
-            ' including the four date formats, stay Nothing.
-            SwControlloInizializzato_internal = True
-
             Me.ChiaviRegistro_internal = New ChiaviRegistro
             ' Built before the version query below, which goes through this object and so uses
             ' the timeout passed in here.
@@ -49,6 +44,8 @@ Partial Public Class ModificaChiamata250
             Me.FormatoDataLunga_internal = Me.ChiaviRegistro_internal.Default_FormatoDataLunga
             Me.FormatoDataOraBreve_internal = Me.ChiaviRegistro_internal.Default_FormatoDataOraBreve
             Me.FormatoDataBreve_internal = Me.ChiaviRegistro_internal.Default_FormatoDataBreve
+            ' Set only after all the work above, so a call that throws part way is retried later.
+            SwControlloInizializzato_internal = True
         End If
     End Sub
 
