@@ -21,10 +21,6 @@ Partial Public Class ModificaChiamata302
         ' CaricaDati, keep the first server, database and timeout and ignore the new arguments.
         If SwControlloInizializzato_internal Then Exit Sub
 
-        ' The flag is set before the steps below, so if one of them throws, the control stays
-        ' marked as initialised and a later call does not run them again.
-        SwControlloInizializzato_internal = True
-
         'Inizializza le variabili di ambiente--------------------------------
         ChiaviRegistro_internal = New LanleRix.Registry.ChiaviRegistro()
         ' The stored-procedure object must exist before the database version is read below, and it
@@ -46,6 +42,9 @@ Partial Public Class ModificaChiamata302
         FormatoDataLunga_internal = ChiaviRegistro_internal.Default_FormatoDataLunga
         FormatoDataOraBreve_internal = ChiaviRegistro_internal.Default_FormatoDataOraBreve
         FormatoDataBreve_internal = ChiaviRegistro_internal.Default_FormatoDataBreve
+
+        ' Set only after all the steps above, so a call that throws part way is retried later.
+        SwControlloInizializzato_internal = True
 
     End Sub
 
