@@ -28,4 +28,16 @@ Public Class Issue62ModificaChiamata302Test
         End Using
     End Sub
 
+    ' A ticket whose genealogy can't be loaded only takes the page off, so a later reload can show it again.
+    <Xunit.Fact>
+    Public Sub GenealogiaTolta_NonDistrutta()
+        Using Pannello As New ModificaChiamata302
+            Dim Pagina = Trova(Of TabPage)(Pannello, "TabPageGenealogia")
+            Pannello.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, 2024, 1)
+            Messaggi(Sub() Pannello.CaricaControlli())
+            Xunit.Assert.DoesNotContain(Pagina, Trova(Of TabControl)(Pannello, "TabControlChiamata").TabPages.Cast(Of TabPage))
+            Xunit.Assert.False(Pagina.IsDisposed)
+        End Using
+    End Sub
+
 End Class
