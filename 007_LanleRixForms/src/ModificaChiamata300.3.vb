@@ -1277,16 +1277,14 @@ Partial Public Class ModificaChiamata300
 
             ' Distrugge la connessione a LogiXbase
             '-------------------------------------
-            Connessione.Close()
-
-            ' Carica l'elenco dei servizi accessori
-            '--------------------------------------
-            CaricaServiziAccessori()
-
             Finally
                 If dati IsNot Nothing Then dati.Close()
                 Connessione.Close()
             End Try
+
+            ' Carica l'elenco dei servizi accessori
+            '--------------------------------------
+            CaricaServiziAccessori()
         End If
 
         ' Carica l'elenco dei documenti della chiamata
