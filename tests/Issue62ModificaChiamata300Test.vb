@@ -11,13 +11,8 @@ Public Class Issue62ModificaChiamata300Test
 
     Private Const SERVER As String = "np:nessuno"
 
-    Private Shared Function Membro(Of T)(Pannello As ModificaChiamata300, Nome As String) As T
-        Return CType(GetType(ModificaChiamata300).GetProperty(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Pannello), T)
-    End Function
-
     ''' <summary>The panel after CaricaDati on a ticket of the unreachable database.</summary>
-    Private Shared Function Caricato() As ModificaChiamata300
-        Dim Pannello As New ModificaChiamata300
+    Private Shared Function Caricato(Pannello As ModificaChiamata300) As ModificaChiamata300
         Dim Barra As New ProgressBar
         Messaggi(Sub() Pannello.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, 2024, 1, Barra))
         Return Pannello
@@ -26,9 +21,10 @@ Public Class Issue62ModificaChiamata300Test
     ' A ticket whose genealogy can't be loaded only takes the page off, so a later ticket can show it again.
     <Xunit.Fact>
     Public Sub GenealogiaTolta_NonDistrutta()
-        Using Pannello = Caricato()
-            Dim Pagina = Membro(Of TabPage)(Pannello, "TabPageGenealogia")
-            Xunit.Assert.DoesNotContain(Pagina, Membro(Of TabControl)(Pannello, "TabControlChiamata").TabPages.Cast(Of TabPage))
+        Using Pannello As New ModificaChiamata300
+            Dim Pagina = Trova(Of TabPage)(Pannello, "TabPageGenealogia")
+            Caricato(Pannello)
+            Xunit.Assert.DoesNotContain(Pagina, Trova(Of TabControl)(Pannello, "TabControlChiamata").TabPages.Cast(Of TabPage))
             Xunit.Assert.False(Pagina.IsDisposed)
         End Using
     End Sub
@@ -37,17 +33,17 @@ Public Class Issue62ModificaChiamata300Test
     ' before and shows no made-up deadline.
     <Xunit.Fact>
     Public Sub PrioritaSenzaDatabaseAzzeraMinutiEScadenze()
-        Using Pannello = Caricato()
-            Membro(Of Label)(Pannello, "LabelMinutiResponse1").Text = "30"
-            Membro(Of Label)(Pannello, "LabelScadenzaRisposta2").Text = "Scadenza precedente"
-            Dim Combo = Membro(Of ImageComboBox)(Pannello, "ImageComboTipiPriorità")
+        Using Pannello = Caricato(New ModificaChiamata300)
+            Trova(Of Label)(Pannello, "LabelMinutiResponse1").Text = "30"
+            Trova(Of Label)(Pannello, "LabelScadenzaRisposta2").Text = "Scadenza precedente"
+            Dim Combo = Trova(Of ImageComboBox)(Pannello, "ImageComboTipiPriorità")
             Dim Viste = Messaggi(Sub()
                                      Combo.AddItem(New ImageControlItem With {.Text = "Alta", .Tag = Guid.NewGuid})
                                      Combo.SelectedIndex = Combo.Items.Count - 1
                                  End Sub)
             Xunit.Assert.Single(Viste)
-            Xunit.Assert.Equal("0", Membro(Of Label)(Pannello, "LabelMinutiResponse1").Text)
-            Xunit.Assert.Equal("", Membro(Of Label)(Pannello, "LabelScadenzaRisposta2").Text)
+            Xunit.Assert.Equal("0", Trova(Of Label)(Pannello, "LabelMinutiResponse1").Text)
+            Xunit.Assert.Equal("", Trova(Of Label)(Pannello, "LabelScadenzaRisposta2").Text)
         End Using
     End Sub
 
@@ -59,7 +55,7 @@ Public Class Issue62ModificaChiamata300Test
             Finestra.Controls.Add(Pannello)
             Finestra.Show()
             Pannello.InizializzaControllo(SERVER, "LanleRix", 5)
-            Dim Griglia = Membro(Of DataGridView)(Pannello, "GridServiziAccessori")
+            Dim Griglia = Trova(Of DataGridView)(Pannello, "GridServiziAccessori")
             Griglia.Rows.Add("Servizio della chiamata precedente", 1, Guid.NewGuid)
             GetType(ModificaChiamata300).GetMethod("CaricaServiziAccessori", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Pannello, Nothing)
             Xunit.Assert.Single(Griglia.Rows)
