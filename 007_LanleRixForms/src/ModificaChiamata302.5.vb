@@ -524,9 +524,6 @@ Partial Public Class ModificaChiamata302
 
                         DescrizioneOrganizzazione = Trim(.GetString(0))
 
-                        ' Chiude il datareader
-                        .Close()
-
                     Else
 
                         ' When no organization row matches, or the query failed, the
