@@ -96,7 +96,7 @@ Public Class SospendiChiamata250
 
         '*** riempio campo Descrizione Organizzazione
         If SwErroreConnection = False Then
-          Try
+            Try
             SwErroreSelect = False
             MiaSelect = "Select DescrizioneOrganizzazione"
             MiaSelect = MiaSelect & " from Organizzazioni"
@@ -296,10 +296,10 @@ Public Class SospendiChiamata250
             End If
 
             ' Closed only on the path where Open succeeded.
-          Finally
-            If MyReader IsNot Nothing Then MyReader.Close()
-            NomeConnessione.Close()
-          End Try
+            Finally
+                If MyReader IsNot Nothing Then MyReader.Close()
+                NomeConnessione.Close()
+            End Try
         End If
 
         '*** Se non ci sono tipi sospensioni segnalo errore
