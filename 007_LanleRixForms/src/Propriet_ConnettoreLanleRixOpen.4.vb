@@ -187,7 +187,7 @@ Partial Public Class ProprietàConnettoreLanleRixOpen
 
       End If
       Finally
-        If Risultato IsNot Nothing Then Risultato.Close()
+        If Risultato IsNot Nothing AndAlso Not Risultato.IsClosed Then Risultato.Close()
         RC.Dispose()
       End Try
 
