@@ -267,10 +267,10 @@ Partial Public Class SfogliaStruttura
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
         Finally
-            If Not DatiRecord Is Nothing Then
+            If Not DatiRecord Is Nothing AndAlso Not DatiRecord.IsClosed Then
                 DatiRecord.Close()
             End If
-            If Not ConnessioneDB Is Nothing Then
+            If Not ConnessioneDB Is Nothing AndAlso ConnessioneDB.State <> ConnectionState.Closed Then
                 ConnessioneDB.Close()
             End If
             ' The bar is hidden only when this method made it visible.
