@@ -274,7 +274,7 @@ Partial Public Class SfogliaStruttura
             If LettoreDatiSql IsNot Nothing AndAlso Not LettoreDatiSql.IsClosed Then
                 LettoreDatiSql.Close()
             End If
-            If ConnessioneDati IsNot Nothing Then
+            If ConnessioneDati IsNot Nothing AndAlso ConnessioneDati.State <> ConnectionState.Closed Then
                 ConnessioneDati.Close()
             End If
             Albero.EndUpdate()
