@@ -336,15 +336,12 @@ Partial Public Class SfogliaStruttura
                     End If
                     .Close()
                 End With
-            Else
-                MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto & ". " _
-                       & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
-                       MsgBoxStyle.Critical, _
-                       My.Resources.Attenzione)
             End If
             Connessione.Close()
-        Else
-            ' A failed connection is also reported to the user, and the function then returns 0.
+        End If
+        If Errore Then
+            ' A failed connection or query is reported to the user once, and the function then
+            ' returns 0.
             MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto & ". " _
                    & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
                    MsgBoxStyle.Critical, _
@@ -397,14 +394,10 @@ Partial Public Class SfogliaStruttura
                     End If
                     .Close()
                 End With
-            Else
-                MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_uscita_della_postazione _
-                       & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
-                       MsgBoxStyle.Critical, _
-                       My.Resources.Attenzione)
             End If
             Connessione.Close()
-        Else
+        End If
+        If Errore Then
             MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_uscita_della_postazione _
                    & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & " " & Messaggio, _
                    MsgBoxStyle.Critical, _
@@ -480,15 +473,10 @@ Partial Public Class SfogliaStruttura
                         NodoOrganizzazione.Expand()
                     End If
                 End With
-            Else
-                MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
-                       & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio _
-                       & ": " & Messaggio, _
-                       MsgBoxStyle.OkOnly, _
-                       My.Resources.Attenzione)
             End If
             Connessione.Close()
-        Else
+        End If
+        If Errore Then
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
                    & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio _
                    & ": " & Messaggio, _
