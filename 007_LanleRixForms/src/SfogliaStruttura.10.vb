@@ -147,7 +147,7 @@ Partial Public Class SfogliaStruttura
 
             End If
             Finally
-            ConnessioneADB.Close()
+                ConnessioneADB.Close()
             End Try
 
         Else
@@ -278,7 +278,7 @@ Partial Public Class SfogliaStruttura
             End If
 
             Finally
-            ConnessioneADB.Close()
+                ConnessioneADB.Close()
             End Try
 
         Else
@@ -413,7 +413,7 @@ Partial Public Class SfogliaStruttura
             End If
 
             Finally
-            ConnessioneADB.Close()
+                ConnessioneADB.Close()
             End Try
 
         Else

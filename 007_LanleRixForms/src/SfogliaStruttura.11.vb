@@ -167,8 +167,8 @@ Partial Public Class SfogliaStruttura
             End If
 
             Finally
-            ' This runs only after a successful open, whether or not the query succeeded.
-            Connessione.Close()
+                ' This runs only after a successful open, whether or not the query succeeded.
+                Connessione.Close()
             End Try
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
