@@ -651,7 +651,7 @@ Public Class ProprietàTipoProblema
     ''' <summary>
     ''' Loads an existing level-1 row: description, 17 own flags, notes and the operator and date
     ''' columns. Returns False when the connection, the query or the key fails, or when an earlier
-    ''' call on this instance has already failed.
+    ''' call since the last CaricaDati has already failed.
     ''' </summary>
     Public Function CaricaDatiTipoProblema1() As Boolean
 
@@ -804,8 +804,8 @@ Public Class ProprietàTipoProblema
         End If
         LetturaConnection.Close()
 
-        ' True only if neither this call nor any earlier call on this instance has set the error
-        ' flag.
+        ' True only if neither this call nor any earlier call since the last CaricaDati has set the
+        ' error flag.
         Return Not SwErroreCaricamentoDati_internal
     End Function
 
