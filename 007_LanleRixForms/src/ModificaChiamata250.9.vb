@@ -76,6 +76,7 @@ Partial Public Class ModificaChiamata250
         End Try
 
         If Not Errore Then
+            Try
 
 
             '##################################################
@@ -214,16 +215,11 @@ Partial Public Class ModificaChiamata250
 
                             ' The GUID read is not guarded. Whenever the date is set,
                             ' SIDSospensione must be non-NULL (a NULL note reads as ""), or the
-                            ' exception leaves this method once reader and connection are closed.
-                            Try
-                                SIDSospensione = .GetGuid(2)
+                            ' exception leaves this method once the Finally below has closed
+                            ' reader and connection.
+                            SIDSospensione = .GetGuid(2)
 
-                                NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
-                            Catch Ex As Exception
-                                .Close()
-                                SQLConnection1.Close()
-                                Throw
-                            End Try
+                            NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 
                         Else
 
@@ -318,15 +314,9 @@ Partial Public Class ModificaChiamata250
                                         LoginOperatoreSospensione = "---\---"
                                     End Try
 
-                                    Try
-                                        SIDSospensione = .GetGuid(2)
+                                    SIDSospensione = .GetGuid(2)
 
-                                        NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
-                                    Catch Ex As Exception
-                                        .Close()
-                                        SQLConnection1.Close()
-                                        Throw
-                                    End Try
+                                    NoteSospensione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 
                                 Else
 
@@ -473,7 +463,10 @@ Partial Public Class ModificaChiamata250
             '##                                              ##
             '##################################################
 
-            SQLConnection1.Close()
+            Finally
+                If SQLDataReader1 IsNot Nothing Then SQLDataReader1.Close()
+                SQLConnection1.Close()
+            End Try
 
         End If
 
@@ -530,6 +523,7 @@ Partial Public Class ModificaChiamata250
         End Try
 
         If Not Errore Then
+            Try
 
             '#################################################################################
             '                                                                                '
@@ -646,16 +640,11 @@ Partial Public Class ModificaChiamata250
 
                             ' The GUID read is not guarded. When the date is set,
                             ' SIDRiparazione must be non-NULL (a NULL note reads as ""), or the
-                            ' exception leaves this method once reader and connection are closed.
-                            Try
-                                SIDRiparazione = .GetGuid(2)
+                            ' exception leaves this method once the Finally below has closed
+                            ' reader and connection.
+                            SIDRiparazione = .GetGuid(2)
 
-                                NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
-                            Catch Ex As Exception
-                                .Close()
-                                SQLConnection1.Close()
-                                Throw
-                            End Try
+                            NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 
                         Else
 
@@ -735,15 +724,9 @@ Partial Public Class ModificaChiamata250
                                         LoginOperatoreChiusura = "---\---"
                                     End Try
 
-                                    Try
-                                        SIDRiparazione = .GetGuid(2)
+                                    SIDRiparazione = .GetGuid(2)
 
-                                        NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
-                                    Catch Ex As Exception
-                                        .Close()
-                                        SQLConnection1.Close()
-                                        Throw
-                                    End Try
+                                    NoteRiparazione = If(.IsDBNull(3), "", Trim(.GetString(3)))
 
                                 Else
 
@@ -875,7 +858,10 @@ Partial Public Class ModificaChiamata250
 
 
             ' Closed only on this path. When Open failed, there is no open connection to close.
-            SQLConnection1.Close()
+            Finally
+                If SQLDataReader1 IsNot Nothing Then SQLDataReader1.Close()
+                SQLConnection1.Close()
+            End Try
 
             '##################################################
 
