@@ -682,16 +682,19 @@ Partial Public Class ModificaChiamata300
 
     ''' <summary>
     ''' Climbs mother links until a call whose mother year is 0, or whose mother cannot be loaded,
-    ''' is reached. For example, 5 → mother 3 → mother year 0 returns call 3. The mother is queried
-    ''' again to check that it can be loaded, so each level costs two queries.
+    ''' is reached. For example, 5 → mother 3 → mother year 0 returns call 3. The query that checks
+    ''' a mother can be loaded also gives the next link, so each level costs one query.
     ''' </summary>
     Private Function CaricaPrimaChiamataGenealogia(ByVal OggettoChiamataFiglia As LanleRix.StoredProcedures.OggettoChiamata300) As LanleRix.StoredProcedures.OggettoChiamata300
-        Dim Madre As LanleRix.StoredProcedures.OggettoChiamata300 = Me.CaricaChiamataMadre(OggettoChiamataFiglia)
-        If Madre Is Nothing OrElse Madre.AnnoRiferimento = 0 OrElse Me.CaricaChiamataMadre(Madre) Is Nothing Then
-            CaricaPrimaChiamataGenealogia = OggettoChiamataFiglia
-        Else
-            CaricaPrimaChiamataGenealogia = CaricaPrimaChiamataGenealogia(Madre)
-        End If
+        Dim Chiamata As LanleRix.StoredProcedures.OggettoChiamata300 = OggettoChiamataFiglia
+        Dim Madre As LanleRix.StoredProcedures.OggettoChiamata300 = Me.CaricaChiamataMadre(Chiamata)
+        Do While Madre IsNot Nothing AndAlso Madre.AnnoRiferimento <> 0
+            Dim MadreDellaMadre As LanleRix.StoredProcedures.OggettoChiamata300 = Me.CaricaChiamataMadre(Madre)
+            If MadreDellaMadre Is Nothing Then Exit Do
+            Chiamata = Madre
+            Madre = MadreDellaMadre
+        Loop
+        CaricaPrimaChiamataGenealogia = Chiamata
     End Function
 
     ''' <summary>

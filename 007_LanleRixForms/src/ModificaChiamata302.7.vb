@@ -709,14 +709,18 @@ Partial Public Class ModificaChiamata302
     ''' 0/0, so 12/3 yields 7/3. The walk ends only if the mother links contain no cycle.
     ''' </summary>
     Private Function CaricaPrimaChiamataGenealogia(ByVal OggettoChiamataFiglia As StoredProcedures.OggettoChiamata300) As StoredProcedures.OggettoChiamata300
-        ' CaricaChiamataMadre runs twice per level, and each run opens its own connection, so a
-        ' chain of n mothers costs about 2n queries.
-        Dim Madre As StoredProcedures.OggettoChiamata300 = CaricaChiamataMadre(OggettoChiamataFiglia)
-        If Madre Is Nothing OrElse Madre.AnnoRiferimento = 0 OrElse CaricaChiamataMadre(Madre) Is Nothing Then
-            Return OggettoChiamataFiglia
-        Else
-            Return CaricaPrimaChiamataGenealogia(Madre)
-        End If
+        ' CaricaChiamataMadre runs once per level: the run that checks a mother can be loaded also
+        ' gives the next link. Each run opens its own connection, so a chain of n mothers costs
+        ' about n queries.
+        Dim Chiamata As StoredProcedures.OggettoChiamata300 = OggettoChiamataFiglia
+        Dim Madre As StoredProcedures.OggettoChiamata300 = CaricaChiamataMadre(Chiamata)
+        Do While Madre IsNot Nothing AndAlso Madre.AnnoRiferimento <> 0
+            Dim MadreDellaMadre As StoredProcedures.OggettoChiamata300 = CaricaChiamataMadre(Madre)
+            If MadreDellaMadre Is Nothing Then Exit Do
+            Chiamata = Madre
+            Madre = MadreDellaMadre
+        Loop
+        Return Chiamata
     End Function
 
     ''' <summary>
