@@ -19,7 +19,7 @@ Public Class Issue58ChiamateTest
     Public Sub Intestazioni350AlPostoGiusto()
         Using Pannello As New LanleRix.Forms.AssegnaChiamata350
             Pannello.CaricaTestataTabellaOperatori()
-            Dim Griglia = DirectCast(Membro(Pannello, "GridOperatori"), DataGridView)
+            Dim Griglia = Trova(Of DataGridView)(Pannello, "GridOperatori")
             Dim Risorse = GetType(LanleRix.Forms.AssegnaChiamata350).Assembly.GetType("LanleRix.Forms.My.Resources.Resources")
             Xunit.Assert.Equal(Risorse.GetProperty("Login", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Griglia.Columns("LoginOperatore").HeaderText)
             Xunit.Assert.Equal(Risorse.GetProperty("Operatore", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Griglia.Columns("DescrizioneOperatore").HeaderText)
@@ -37,7 +37,7 @@ Public Class Issue58ChiamateTest
             If Versione = "250" Then
                 Dim P = DirectCast(Pannello, LanleRix.Forms.AssegnaChiamata250)
                 P.CaricaDati("np:nessuno", "LanleRix", 5, New Version(2, 5, 9), Guid.NewGuid, 2024, 1)
-                DirectCast(Membro(P, "ImageComboGruppiSupporto"), LanleRix.ImageControls.ImageComboBox).AddItem(New LanleRix.ImageControls.ImageControlItem With {.Tag = Guid.NewGuid})
+                Trova(Of LanleRix.ImageControls.ImageComboBox)(P, "ImageComboGruppiSupporto").AddItem(New LanleRix.ImageControls.ImageControlItem With {.Tag = Guid.NewGuid})
                 P.CaricaTestataTabellaOperatori()
                 Scelto = Guid.NewGuid
             Else
@@ -45,10 +45,10 @@ Public Class Issue58ChiamateTest
                 Scelto = New Byte() {1, 5, 0, 0}
             End If
             Dim Prima = Membro(Pannello, "SIDOperatoreAssegnato_internal")
-            Dim Griglia = DirectCast(Membro(Pannello, "GridOperatori"), DataGridView)
+            Dim Griglia = Trova(Of DataGridView)(Pannello, "GridOperatori")
             Finestra.Controls.Add(Pannello)
             Finestra.Show()
-            If Versione = "250" Then DirectCast(Membro(Pannello, "ImageComboGruppiSupporto"), LanleRix.ImageControls.ImageComboBox).SelectedIndex = 0
+            If Versione = "250" Then Trova(Of LanleRix.ImageControls.ImageComboBox)(Pannello, "ImageComboGruppiSupporto").SelectedIndex = 0
             Griglia.Rows(Griglia.Rows.Add()).Tag = Scelto
             Griglia.CurrentCell = Griglia.Rows(0).Cells(0)
             Dim Esito As Boolean = True
