@@ -789,18 +789,7 @@ Partial Public Class ControlloOggettoHardware302
                 Me.SIDPriorità = GUID_SISTEMA
                 Me.SIDCopertura = GUID_SISTEMA
 
-                LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
-                LabelTipoContratto.ForeColor = Color.Red
-
-                ImageControlItem = New ImageControlItem
-                ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-                ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
-                ImageControlItem.Tag = Me.SIDContratto
-                ImageComboContratti.AddItem(ImageControlItem)
-                Me.FinestraInCaricamento = True
-                ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
-                Me.FinestraInCaricamento = False
-                ImageComboContratti.Enabled = False
+                BloccaContrattoNegato()
 
                 ImageComboTipiPriorità.Clear()
                 ImageControlItem = New ImageControlItem
@@ -1172,20 +1161,9 @@ Partial Public Class ControlloOggettoHardware302
             Me.SIDPriorità = SIDPrioritàIniziale
             Me.SIDCopertura = SIDCoperturaIniziale
 
-            LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
-            LabelTipoContratto.ForeColor = Color.Red
+            BloccaContrattoNegato()
 
             Dim ImageControlItem As New ImageControlItem
-            ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
-            ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
-            ImageControlItem.Tag = Me.SIDContratto
-            ImageComboContratti.AddItem(ImageControlItem)
-            Me.FinestraInCaricamento = True
-            ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
-            Me.FinestraInCaricamento = False
-            ImageComboContratti.Enabled = False
-
-            ImageControlItem = New ImageControlItem
             ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
             ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
             ImageControlItem.Tag = Me.SIDPriorità
@@ -1205,6 +1183,26 @@ Partial Public Class ControlloOggettoHardware302
         ImageComboTipiPriorità.SelectedIndex = 0
         ImageComboTipiCopertura.SelectedIndex = 0
         ModificaValori()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the denied contract item, selected without rerunning the reload, and locks the
+    ''' contract combo, after a failed contract lookup or connection. The caller sets the SIDs.
+    ''' </summary>
+    Private Sub BloccaContrattoNegato()
+        Dim ImageControlItem As New ImageControlItem
+
+        LabelTipoContratto.Text = My.Resources.ACCESSO_NEGATO
+        LabelTipoContratto.ForeColor = Color.Red
+
+        ImageControlItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO_VIETATO)
+        ImageControlItem.Text = My.Resources.ACCESSO_NEGATO
+        ImageControlItem.Tag = Me.SIDContratto
+        ImageComboContratti.AddItem(ImageControlItem)
+        Me.FinestraInCaricamento = True
+        ImageComboContratti.SelectedIndex = ImageComboContratti.Items.Count - 1
+        Me.FinestraInCaricamento = False
+        ImageComboContratti.Enabled = False
     End Sub
 
     Private Sub ImageComboFornitori_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageComboFornitori.Load
