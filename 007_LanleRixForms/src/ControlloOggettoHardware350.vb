@@ -716,11 +716,7 @@ Public Class ControlloOggettoHardware350
 
                 End If
 
-                .Close()
-
             End With
-
-            CS.Close()
 
         Else
 

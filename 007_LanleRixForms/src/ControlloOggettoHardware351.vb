@@ -540,9 +540,7 @@ Public Class ControlloOggettoHardware351
                     Call ResettaDatiControllo()
                     Call DisabilitaSottocontrolli()
                 End If
-                .Close()
             End With
-            Connessione.Close()
         Else
             ' If opening the connection or running the query fails, the exception text is shown.
             ' The control then ends in the same reset, disabled state as for a missing row.
