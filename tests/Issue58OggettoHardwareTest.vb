@@ -41,14 +41,10 @@ Public Class Issue58OggettoHardwareTest
         Return Tipo.GetMethods(T).First(Function(M) M.Name = Nome AndAlso M.GetParameters().Length = Argomenti.Length).Invoke(O, Argomenti)
     End Function
 
-    Private Shared Function Combo(Card As Control, Nome As String) As ImageComboBox
-        Return DirectCast(Card.Controls.Find(Nome, True)(0), ImageComboBox)
-    End Function
-
     ''' <summary>Fills Nome with one entry per SID (as a load does, the first selected) and sets the
     ''' card's field and its initial copy to the first.</summary>
     Private Shared Function Riempi(Card As Control, Nome As String, Campo As String, ParamArray SID() As Guid) As ImageComboBox
-        Dim Lista = Combo(Card, Nome)
+        Dim Lista = Trova(Of ImageComboBox)(Card, Nome)
         Poni(Card, "FinestraInCaricamento", True)
         For Each S In SID
             Lista.AddItem(New ImageControlItem With {.Text = S.ToString(), .Tag = S})
@@ -78,7 +74,7 @@ Public Class Issue58OggettoHardwareTest
             Modali(Sub() Centri.SelectedIndex = 1)
             Xunit.Assert.Equal(A, Leggi(Card, "SIDCentroCosto"))
             Xunit.Assert.False(Centri.Enabled)
-            Xunit.Assert.Equal("ACCESSO NEGATO", Combo(Card, "ImageComboCentriSubCosto").SelectedItem.Text)
+            Xunit.Assert.Equal("ACCESSO NEGATO", Trova(Of ImageComboBox)(Card, "ImageComboCentriSubCosto").SelectedItem.Text)
 
             Dim Contratti = Riempi(Card, "ImageComboContratti", "SIDContratto", A, B)
             Modali(Sub() Contratti.SelectedIndex = 1)
@@ -113,8 +109,8 @@ Public Class Issue58OggettoHardwareTest
     Public Sub StringaEstesaSenzaDescrizioneNonFinisceConUnoSpazio()
         For Each Card In Schede()
             Poni(Card, "FinestraInCaricamento", True)
-            Combo(Card, "ImageComboTipiHardware").AddItem(New ImageControlItem With {.Text = "Notebook", .Tag = Guid.NewGuid})
-            Combo(Card, "ImageComboTipiHardware").SelectedIndex = 0
+            Trova(Of ImageComboBox)(Card, "ImageComboTipiHardware").AddItem(New ImageControlItem With {.Text = "Notebook", .Tag = Guid.NewGuid})
+            Trova(Of ImageComboBox)(Card, "ImageComboTipiHardware").SelectedIndex = 0
             Poni(Card, "DescrizioneHardware", "")
             Xunit.Assert.Equal("Notebook", Invoca(Card, "CalcolaStringaHardwareEstesa"))
             Card.Dispose()
@@ -128,15 +124,15 @@ Public Class Issue58OggettoHardwareTest
         Using Pannello As New ControlloOggettoHardwareEreditatoTipoHardware350
             Invoca(Pannello, "InizializzaControllo", SERVER, "LanleRix", 5S)
             For Each Nome In {"ImageComboBoxProduttoriHardware", "ImageComboBoxModelliHardware"}
-                Combo(Pannello, Nome).AddItem(New ImageControlItem With {.Text = "vecchio", .Tag = Guid.NewGuid})
+                Trova(Of ImageComboBox)(Pannello, Nome).AddItem(New ImageControlItem With {.Text = "vecchio", .Tag = Guid.NewGuid})
             Next
             Dim Viste = Modali(Sub()
                                    Pannello.CaricaComboBoxProduttoriHardware(Guid.NewGuid, Guid.Empty)
                                    Pannello.CaricaComboBoxModelliHardware(Guid.NewGuid, Guid.NewGuid, Guid.Empty)
                                End Sub)
             Xunit.Assert.Equal(2, Viste.Count)
-            Xunit.Assert.Equal(0, Combo(Pannello, "ImageComboBoxProduttoriHardware").Items.Count)
-            Xunit.Assert.Equal(0, Combo(Pannello, "ImageComboBoxModelliHardware").Items.Count)
+            Xunit.Assert.Equal(0, Trova(Of ImageComboBox)(Pannello, "ImageComboBoxProduttoriHardware").Items.Count)
+            Xunit.Assert.Equal(0, Trova(Of ImageComboBox)(Pannello, "ImageComboBoxModelliHardware").Items.Count)
         End Using
     End Sub
 
@@ -146,9 +142,9 @@ Public Class Issue58OggettoHardwareTest
     <Xunit.Fact>
     Public Sub PannelliFlagEDocumenti()
         Using Flag As New ControlloOggettoHardwareEreditatoFlag350
-            Dim Tabella = DirectCast(Flag.Controls.Find("TableLayoutPanel1", True)(0), TableLayoutPanel)
+            Dim Tabella = Trova(Of TableLayoutPanel)(Flag, "TableLayoutPanel1")
             For Each Nome In {"ImageComboBoxFlag1Hardware", "TextBoxNoteFlag3Hardware"}
-                Xunit.Assert.Equal(0, Tabella.GetColumn(Flag.Controls.Find(Nome, True)(0)))
+                Xunit.Assert.Equal(0, Tabella.GetColumn(Trova(Of Control)(Flag, Nome)))
             Next
         End Using
         Using Documenti As New ControlloOggettoHardwareEreditatoDocumenti350
