@@ -22,7 +22,7 @@ Public Class Issue58ControlliChiamataTest
     <Xunit.Fact>
     Public Sub BarraCompletamentoSiAllineaAlTickInferiore()
         Using Pannello As New ControlloChiamataEreditatoTipoSoluzione350
-            Dim Barra = DirectCast(Pannello.Controls.Find("TrackBarPercentualeCompletamento", True)(0), TrackBar)
+            Dim Barra = Trova(Of TrackBar)(Pannello, "TrackBarPercentualeCompletamento")
             Campo(Pannello, "SwControlloInCaricamento_inherited").SetValue(Pannello, False)
             Barra.Value = 47
             Pannello.GetType().GetMethod("TrackBarPercentualeCompletamento_Scroll", Tutti).Invoke(Pannello, {Barra, EventArgs.Empty})
@@ -34,9 +34,9 @@ Public Class Issue58ControlliChiamataTest
     <Xunit.Fact>
     Public Sub TipiFlagStannoNellaSecondaColonna()
         Using Pannello As New ControlloChiamataEreditatoTipiFlag350
-            Dim Tabella = DirectCast(Pannello.Controls.Find("TableLayoutPanel1", True)(0), TableLayoutPanel)
+            Dim Tabella = Trova(Of TableLayoutPanel)(Pannello, "TableLayoutPanel1")
             For Each Nome In {"ImageComboBoxTipiFlag1", "TextBoxNoteFlag1", "ImageComboBoxTipiFlag2", "TextBoxNoteFlag2", "ImageComboBoxTipiFlag3", "TextBoxNoteFlag3"}
-                Xunit.Assert.Equal(1, Tabella.GetColumn(Pannello.Controls.Find(Nome, True)(0)))
+                Xunit.Assert.Equal(1, Tabella.GetColumn(Trova(Of Control)(Pannello, Nome)))
             Next
         End Using
     End Sub
@@ -48,7 +48,7 @@ Public Class Issue58ControlliChiamataTest
             Campo(Pannello, "SwControlloInCaricamento_inherited").SetValue(Pannello, False)
             Dim Volte = 0
             AddHandler Pannello.ValoriModificati, Sub() Volte += 1
-            DirectCast(Pannello.Controls.Find("ControlloOggettoChiamata", True)(0), _ControlloChiamataGenerico).EseguiEventoClasseBaseValoriModificati()
+            Trova(Of _ControlloChiamataGenerico)(Pannello, "ControlloOggettoChiamata").EseguiEventoClasseBaseValoriModificati()
             Xunit.Assert.Equal(1, Volte)
         End Using
     End Sub
@@ -72,7 +72,7 @@ Public Class Issue58ControlliChiamataTest
             Dim Nullo = ModuloFunzioni.GUID_NULLO
             Dim Carica As Action = Sub() Pannello.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, LanleRix.StoredProcedures.StatusChiamata.APERTA, Nullo, Nullo, Nullo)
             Modali(Carica)
-            Dim Griglia = DirectCast(Pannello.Controls.Find("DataGridViewChiamatePrincipali", True)(0), DataGridView)
+            Dim Griglia = Trova(Of DataGridView)(Pannello, "DataGridViewChiamatePrincipali")
             Griglia.Rows.Add()
             Xunit.Assert.Contains("MessageBoxForm", Modali(Carica))
             Xunit.Assert.Equal(0, Griglia.Rows.Count)
