@@ -189,9 +189,8 @@ Public Class ControlloPostazioneEreditatoPostazioniAssistite350
                 End Try
             Else
                 AggiungiTestataTabellaPostazioniAssistiteAccessoNegato(DescrizioneErrore)
+                cn.Close()
             End If
-
-            cn.Close()
         Else
             AggiungiTestataTabellaPostazioniAssistiteAccessoNegato(DescrizioneErrore)
         End If
