@@ -358,10 +358,8 @@ Public Class ControlloPostazioneEreditatoDatiRentador350
                 Me.ImageComboBoxTipoPostazione.AddItem(ImageControlItem)
                 Me.ImageComboBoxTipoPostazione.SelectedIndex = 1
                 Me.ImageComboBoxTipoPostazione.Enabled = False
+                SqlConnectionLanleRix.Close()
             End If
-
-            ' Reached only when the connection was opened.
-            SqlConnectionLanleRix.Close()
 
         Else
             ' The connection did not open. The fallback is the same as for a failed query, and
