@@ -406,8 +406,8 @@ Public Class ControlloPostazioneEreditatoDatiRentador351
                 ImageComboBoxTipoPostazione.AddItem(ic)
                 ImageComboBoxTipoPostazione.SelectedIndex = 1
                 ImageComboBoxTipoPostazione.Enabled = False
+                cn.Close()
             End If
-            cn.Close()
         Else
             ' This is the same placeholder as above, used when the connection cannot be opened.
             ic = New ImageControls.ImageControlItem
