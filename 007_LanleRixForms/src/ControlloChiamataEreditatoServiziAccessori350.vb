@@ -495,11 +495,11 @@ Public Class ControlloChiamataEreditatoServiziAccessori350
                 CellaCorrente.Style.SelectionForeColor = Color.Black
                 '// #fineblocco
 
+                Connessione.Close()
+
             End If
 
         End If
-
-        Connessione.Close()
 
     End Sub
 
