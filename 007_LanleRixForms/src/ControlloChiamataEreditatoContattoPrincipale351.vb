@@ -472,16 +472,13 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
                 End If
             End With
 
-            ' The reader is closed before its connection.
-            SqlDataReader.Close()
-            SqlDataReader = Nothing
-
         Else
 
             MsgBox(MessaggioErroreLocale, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
         Finally
+            ' The reader is closed before its connection.
             If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
             SqlConnessioneCompleta.Close()
         End Try
