@@ -783,16 +783,12 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                                                ByVal DataFixLimiteNoSuspension As Date)
         If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaChiusura.Text = My.Resources.Non_approvato.ToUpper()
-        Else
-            LabelScadenzaChiusura.Text = Format(DataFixLimiteNoSuspension, FormatoDataOraBreve_inherited)
-        End If
-        LabelScadenzaChiusura.ForeColor = Drawing.Color.DarkGray
-        '
-        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
             LabelDataChiusura.Text = My.Resources.Non_approvato.ToUpper()
         Else
+            LabelScadenzaChiusura.Text = Format(DataFixLimiteNoSuspension, FormatoDataOraBreve_inherited)
             LabelDataChiusura.Text = Format(DataChiusura, FormatoDataOraBreve_inherited)
         End If
+        LabelScadenzaChiusura.ForeColor = Drawing.Color.DarkGray
         LabelDataChiusura.ForeColor = Drawing.Color.DarkGray
         '
         LabelStatoObiettivoChiusura.Text = My.Resources.Non_approvato.ToUpper()
