@@ -2,8 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The answering of the modal windows a test's action opens, the finding of a control by name and
-''' the recording of the events a control raises, shared by the tests that drive the trees' menus.
+''' The answering of the modal windows a test's action opens, the finding of a control by name, the
+''' clicking of a button and the recording of the events a control raises, shared by the tests that
+''' drive the trees' menus.
 ''' </summary>
 Friend Module FinestreDiProva
 
@@ -38,6 +39,11 @@ Friend Module FinestreDiProva
     Function Trova(Of T As Control)(Contenitore As Control, Nome As String) As T
         Return DirectCast(Contenitore.Controls.Find(Nome, True)(0), T)
     End Function
+
+    ''' <summary>Clicks the button named Nome inside Padre as a user would, also while its form is not shown.</summary>
+    Sub Premi(Padre As Control, Nome As String)
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Trova(Of Button)(Padre, Nome), {EventArgs.Empty})
+    End Sub
 
     ''' <summary>Records the name of every event the control declares, each time it raises it.</summary>
     Function Eventi(Controllo As Control) As List(Of String)

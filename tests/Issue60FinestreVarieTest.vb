@@ -13,11 +13,6 @@ Public Class Issue60FinestreVarieTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    ' Clicks the named button as a user would, also while its form is not shown.
-    Private Shared Sub Premi(Padre As Control, Nome As String)
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Trova(Of Button)(Padre, Nome), {EventArgs.Empty})
-    End Sub
-
     ' A rating dialog closed without saving does not report a saved rating.
     <Xunit.Fact>
     Public Sub ValutazioneAnnullataNonRisultaSalvata()

@@ -10,11 +10,6 @@ Public Class Issue62PostazioniTest
 
     Private Const SERVER As String = "np:nessuno"
 
-    ' Clicks the named button as a user would, also while its form is not shown.
-    Private Shared Sub Premi(Padre As Control, Nome As String)
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Trova(Of Button)(Padre, Nome), {EventArgs.Empty})
-    End Sub
-
     ' An existing workstation loaded after a new one on the same panel shows the assisted, assistants and
     ' documents pages again.
     <Xunit.Fact>
