@@ -28,7 +28,7 @@ Public Class Issue58ControlliCondizionatiTest
 
     ' Adds an item carrying Tag to the named combo, selected as a user would, or not selected.
     Private Shared Function Aggiungi(C As Control, Combo As String, Tag As Object, Seleziona As Boolean) As ImageComboBox
-        Dim Lista = DirectCast(C.Controls.Find(Combo, True)(0), ImageComboBox)
+        Dim Lista = Trova(Of ImageComboBox)(C, Combo)
         Lista.AddItem(New ImageControlItem With {.Text = "x", .Tag = Tag})
         If Seleziona Then Modali(Sub() Lista.SelectedIndex = Lista.Items.Count - 1)
         Return Lista
@@ -59,7 +59,7 @@ Public Class Issue58ControlliCondizionatiTest
             Aggiungi(C, "ImageComboBoxTipiPriorità", Nothing, True)
             Modali(Sub() C.Renderizza())
             Xunit.Assert.Equal(ModuloFunzioni.GUID_NULLO, C.SIDPrioritàSelezionato)
-            Xunit.Assert.Equal("", C.Controls.Find("LabelMinutiFix", True)(0).Text)
+            Xunit.Assert.Equal("", Trova(Of Label)(C, "LabelMinutiFix").Text)
         End Using
     End Sub
 

@@ -46,7 +46,7 @@ Public Class Issue58PostazioneServizioTest
             C.Dock = DockStyle.Fill
             Finestra.Controls.Add(C)
             Finestra.Show()
-            Xunit.Assert.Equal(C.Controls.Find("TableLayoutPanel1", True)(0).Width - 6, Trova(Of Control)(C, "LabelDescrizioneFlag1").Width)
+            Xunit.Assert.Equal(Trova(Of Control)(C, "TableLayoutPanel1").Width - 6, Trova(Of Control)(C, "LabelDescrizioneFlag1").Width)
         End Using
     End Sub
 
