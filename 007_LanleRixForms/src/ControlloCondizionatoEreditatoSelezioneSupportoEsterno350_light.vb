@@ -1480,8 +1480,6 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light
         Dim MessaggioErrore As String = ""
         Dim I As Integer
         Dim CondizioneSQL As String = ""
-        Dim CondizioneRing As String = ""
-        Dim CondizioneBlue As String = ""
 
         Cn = New SqlConnection(LogiXSP_inherited.StringaConnessione(NomeServer_inherited, NomeDatabase_inherited))
 
