@@ -1550,8 +1550,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
                                                                                Me.SIDTipoGruppoSupporto1PredefinitoSuOggetto, _
                                                                                Me.SIDTipoGruppoSupporto2PredefinitoSuOggetto, _
                                                                                Me.SIDGruppoSupportoPredefinitoSuOggetto)
+            Else
+                DBConnection.Close()
             End If
-            DBConnection.Close()
         End If
 
         If SwErrore Then
