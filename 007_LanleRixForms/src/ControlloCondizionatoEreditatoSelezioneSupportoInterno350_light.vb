@@ -1973,9 +1973,11 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
                                                                                     SIDGruppoSupportoPredefinitoSuOggetto_internal)
 
 
-            End If
+            Else
 
-            Cn.Close()
+                Cn.Close()
+
+            End If
 
         End If
 
