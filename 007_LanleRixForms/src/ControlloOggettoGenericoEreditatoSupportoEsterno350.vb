@@ -1056,7 +1056,6 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
         Catch ExceptionSQL As Exception
             Errore = True
             MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            LabelTipoContratto.Text = ""
         End Try
 
         If Not Errore Then
@@ -1144,11 +1143,11 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
 
             End Select
 
-            If Errore Then
-                LabelTipoContratto.Text = ""
-            End If
-
             SQLDBConnection.Close()
+        End If
+
+        If Errore Then
+            LabelTipoContratto.Text = ""
         End If
     End Sub
 
@@ -1178,9 +1177,6 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
         Catch ExceptionSQL As Exception
             Errore = True
             MsgBox(ExceptionSQL.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            LabelMinutiResponse.Text = ""
-            LabelMinutiStartProcessing.Text = ""
-            LabelMinutiFix.Text = ""
         End Try
 
         If Not Errore Then
@@ -1235,13 +1231,13 @@ Public Class ControlloOggettoGenericoEreditatoSupportoEsterno350
             LabelMinutiStartProcessing.Text = MinutiStartProcessing
             LabelMinutiFix.Text = MinutiFix
 
-            If Errore Then
-                LabelMinutiResponse.Text = ""
-                LabelMinutiStartProcessing.Text = ""
-                LabelMinutiFix.Text = ""
-            End If
-
             SQLDBConnection.Close()
+        End If
+
+        If Errore Then
+            LabelMinutiResponse.Text = ""
+            LabelMinutiStartProcessing.Text = ""
+            LabelMinutiFix.Text = ""
         End If
     End Sub
 
