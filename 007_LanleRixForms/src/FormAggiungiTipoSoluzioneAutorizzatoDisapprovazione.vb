@@ -234,7 +234,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
-                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -280,13 +279,10 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             ' This runs even when ExecuteReader failed, because it sits outside the inner check.
             ' The reader is always closed before the connection.
             cn.Close()
-        Else
-            ' Only a failed Open reaches this message box. A failed ExecuteReader shows its own
-            ' message where it is caught and disables the lists.
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If Errore = True Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
@@ -728,7 +724,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
-                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -781,11 +776,10 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
                 End With
             End If
             cn.Close()
-        Else
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If Errore = True Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
@@ -1232,7 +1226,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
-                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Errore = False Then
@@ -1277,11 +1270,10 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoDisapprovazione
                 End With
             End If
             cn.Close()
-        Else
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
 
         If Errore = True Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
