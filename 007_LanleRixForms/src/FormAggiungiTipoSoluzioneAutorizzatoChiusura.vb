@@ -189,7 +189,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -227,14 +226,11 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
 
             ConnessioneDB.Close()
 
-        Else
-            ' Only a failed Open reaches this message. A failed query shows its message where it
-            ' is caught and still disables the combos below.
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         ' On failure all three combos are disabled and the notes are cleared. ShowDialogConDati
         ' then does not open the dialog, since it tests the returned value.
         If Errore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
@@ -531,7 +527,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -571,10 +566,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
 
             ConnessioneDB.Close()
 
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         If Errore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
@@ -877,7 +871,6 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
             Catch excEccezione As Exception
                 DescrizioneErrore = excEccezione.Message
                 Errore = True
-                MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Errore = False Then
                 With DBReader
@@ -911,10 +904,9 @@ Public Class FormAggiungiTipoSoluzioneAutorizzatoChiusura
 
             ConnessioneDB.Close()
 
-        Else
-            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         If Errore Then
+            MsgBox(DescrizioneErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ImageComboTipiSoluzione1.Enabled = False
             ImageComboTipiSoluzione2.Enabled = False
             ImageComboTipiSoluzione3.Enabled = False
