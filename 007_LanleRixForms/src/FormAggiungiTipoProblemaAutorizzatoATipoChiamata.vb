@@ -193,7 +193,6 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             Catch ex As Exception
                 MessaggioErrore = ex.Message
                 Errore = True
-                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not Errore Then
@@ -248,11 +247,9 @@ Public Class FormAggiungiTipoProblemaAutorizzatoATipoChiamata
             End If
             ' Runs whether or not the query failed, as long as the connection opened.
             DBConn.Close()
-        Else
-            ' Reached only when the connection could not be opened.
-            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
         If Errore Then
+            MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             ' Qualcosa e' andato male
             ImageComboTipiProblema1.Enabled = False
             ImageComboTipiProblema2.Enabled = False
