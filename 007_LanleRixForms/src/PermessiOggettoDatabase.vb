@@ -552,9 +552,9 @@ Public Class PermessiOggettoDatabase
         End If
 
         Finally
-            ' Also reached when an exception leaves the normal path; Close may run twice.
-            If MyReader IsNot Nothing Then MyReader.Close()
-            If ConnessioneSQL IsNot Nothing Then ConnessioneSQL.Close()
+            ' Closes only what an exception left open, not again what the load has closed.
+            If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
+            If ConnessioneSQL IsNot Nothing AndAlso ConnessioneSQL.State <> ConnectionState.Closed Then ConnessioneSQL.Close()
         End Try
 
     End Sub
@@ -917,9 +917,9 @@ Public Class PermessiOggettoDatabase
         End If
 
         Finally
-            ' Also reached when an exception leaves the normal path; Close may run twice.
-            If MyReader IsNot Nothing Then MyReader.Close()
-            If ConnessioneSQL IsNot Nothing Then ConnessioneSQL.Close()
+            ' Closes only what an exception left open, not again what the load has closed.
+            If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
+            If ConnessioneSQL IsNot Nothing AndAlso ConnessioneSQL.State <> ConnectionState.Closed Then ConnessioneSQL.Close()
         End Try
 
     End Sub
