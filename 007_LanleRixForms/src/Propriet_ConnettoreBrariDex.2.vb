@@ -85,27 +85,14 @@ Partial Public Class ProprietàConnettoreBrariDex
 
             InterrogaServizio()
 
-            ' When the console answers but the remote object is missing, it is treated as offline.
-            ' The defaults assigned here must stay identical to those in the Else branch further
-            ' down.
+            ' When the console answers but the remote object is missing, it is treated as offline
+            ' and gets the same defaults as the Else branch further down.
             If SwConsoleOnLine = True Then
                 If OggettoRemoto Is Nothing Then
                     MsgBox(My.Resources.Server_non_trovato_o_console_del_servizio_non_disponibile, vbOKCancel + vbCritical, My.Resources.Attenzione)
                     SwConsoleOnLine = False
 
-                    SIDOrganizzazioneLimite = GUID_NULLO
-
-                    DominioWorkGroupLimite = ""
-
-                    TipoAggiornamento = 0
-
-                    TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
-
-                    GiorniCancellazioneLog = 1
-
-                    VersioneConnettore = New Version(0, 0)
-
-                    ConnectionTimeOutConnettore = 0
+                    ImpostaConfigurazioneNonDisponibile()
                 Else
                     'Il servizio è raggiungibile in rete attraverso la console
                     If ControllaCorrettoPuntamentoConnettore(ServerSQL, DataBase) = True Then
@@ -152,39 +139,13 @@ Partial Public Class ProprietàConnettoreBrariDex
                             End Select
                         End If
                     Else
-                        SIDOrganizzazioneLimite = GUID_NULLO
-
-                        DominioWorkGroupLimite = ""
-
-                        TipoAggiornamento = 0
-
-                        TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
-
-                        GiorniCancellazioneLog = 1
-
-                        VersioneConnettore = New Version(0, 0)
-
-                        ConnectionTimeOutConnettore = 0
+                        ImpostaConfigurazioneNonDisponibile()
                     End If
                 End If
 
             Else
-                ' These defaults apply when the service console is offline: no organisation limit,
-                ' no domain limit, update type 0, errors-only logging and 1 day of retention. A
-                ' 0.0 connector version makes the version label show "not available".
-                SIDOrganizzazioneLimite = GUID_NULLO
-
-                DominioWorkGroupLimite = ""
-
-                TipoAggiornamento = 0
-
-                TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
-
-                GiorniCancellazioneLog = 1
-
-                VersioneConnettore = New Version(0, 0)
-
-                ConnectionTimeOutConnettore = 0
+                ' These defaults apply when the service console is offline.
+                ImpostaConfigurazioneNonDisponibile()
             End If
 
             ' The update type can only be chosen for databases below 3.5.0. From 3.5.0 on it is
@@ -290,6 +251,27 @@ Partial Public Class ProprietàConnettoreBrariDex
         CaricaDati = Not ErroreDurantePrimoInterrogazione
 
     End Function
+
+    ''' <summary>
+    ''' The values shown when the connector's configuration cannot be read: no organisation limit,
+    ''' no domain limit, update type 0, errors-only logging and 1 day of retention. A 0.0
+    ''' connector version makes the version label show "not available".
+    ''' </summary>
+    Private Sub ImpostaConfigurazioneNonDisponibile()
+        SIDOrganizzazioneLimite = GUID_NULLO
+
+        DominioWorkGroupLimite = ""
+
+        TipoAggiornamento = 0
+
+        TipoLogging = TipoLogging.TIPO_CRITICAL_SYSTEM
+
+        GiorniCancellazioneLog = 1
+
+        VersioneConnettore = New Version(0, 0)
+
+        ConnectionTimeOutConnettore = 0
+    End Sub
 
     ''' <summary>
     ''' Compares the server and database the connector is bound to with the ones this console uses.

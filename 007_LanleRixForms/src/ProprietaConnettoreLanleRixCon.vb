@@ -58,20 +58,11 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             InterrogaServizio()
             If SwConsoleOnLine Then
                 ' The service answered but no remote object is available. The same defaults as
-                ' the offline branch below are applied, so keep the two lists in step.
+                ' the offline branch below are applied.
                 If OggettoRemoto Is Nothing Then
                     MsgBox(My.Resources.Server_non_trovato_o_console_del_servizio_non_disponibile, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical, My.Resources.Attenzione)
                     SwConsoleOnLine = False
-                    SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
-                    DominioWorkGroupLimite = ""
-                    TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
-                    GiorniCancellazioneLog = 1
-                    PercorsoKiXtart = ""
-                    VersioneConnettore = New Version(0, 0)
-                    SwGeneraScriptPerFloppy = False
-                    SwCaricaAncheApplicazioniDiSistema = False
-                    ConnectionTimeOutConnettore = 0
+                    ImpostaConfigurazioneNonDisponibile()
                 ElseIf ControllaCorrettoPuntamentoConnettore(ServerSQL, DataBase) Then
                     ' Connectors up to 3.0.7 do not expose the system-component flag. The
                     ' checkbox is disabled and cleared so no value is sent to them.
@@ -102,28 +93,10 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                         SleepThreadTimeOutConnettore = SLEEP_THREAD_TIME_OUT_MINIMO
                     End If
                 Else
-                    SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
-                    DominioWorkGroupLimite = ""
-                    TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
-                    TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
-                    GiorniCancellazioneLog = 1
-                    PercorsoKiXtart = ""
-                    VersioneConnettore = New Version(0, 0)
-                    SwGeneraScriptPerFloppy = False
-                    SwCaricaAncheApplicazioniDiSistema = False
-                    ConnectionTimeOutConnettore = 0
+                    ImpostaConfigurazioneNonDisponibile()
                 End If
             Else
-                SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
-                DominioWorkGroupLimite = ""
-                TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
-                TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
-                GiorniCancellazioneLog = 1
-                PercorsoKiXtart = ""
-                VersioneConnettore = New Version(0, 0)
-                SwGeneraScriptPerFloppy = False
-                SwCaricaAncheApplicazioniDiSistema = False
-                ConnectionTimeOutConnettore = 0
+                ImpostaConfigurazioneNonDisponibile()
             End If
             ' Databases from 3.5.0 on support only NetBIOS updates, so the mode is forced and
             ' both choices are locked. Below 3.5.0, a mode other than NetBIOS or MAC leaves
@@ -205,6 +178,23 @@ Partial Public Class ProprietàConnettoreLanleRixCon
         ' that point are reported by message boxes and still return True.
         Return Not SwErrore
     End Function
+
+    ''' <summary>
+    ''' The values shown when the connector's configuration cannot be read: the console is offline,
+    ''' has no remote object, or the connector is bound to another server or database.
+    ''' </summary>
+    Private Sub ImpostaConfigurazioneNonDisponibile()
+        SIDOrganizzazioneLimite = ModuloFunzioni.GUID_NULLO
+        DominioWorkGroupLimite = ""
+        TipoAggiornamento = LanleRixCon.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS
+        TipoLogging = LanleRixCon.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM
+        GiorniCancellazioneLog = 1
+        PercorsoKiXtart = ""
+        VersioneConnettore = New Version(0, 0)
+        SwGeneraScriptPerFloppy = False
+        SwCaricaAncheApplicazioniDiSistema = False
+        ConnectionTimeOutConnettore = 0
+    End Sub
 
     ''' <summary>
     ''' Returns True only when the connector's stored server and database match the given ones,
