@@ -194,7 +194,7 @@ Public Class SospendiChiamata350
             sqlTicketAssigned_Private &=
                 "   and NumeroChiamata = " & NumeroChiamata_internal
 
-            SqlCmd_Private = New SqlCommand(sql_Private, SqlCnn_Private)
+            SqlCmd_Private = New SqlCommand(sqlStoricoChiamate_Private, SqlCnn_Private)
 
             Try
                 SrcReader_Private = SqlCmd_Private.ExecuteReader()
@@ -316,6 +316,7 @@ Public Class SospendiChiamata350
         Dim IndiceComboCorrente_Private As Integer = -1
 
         Dim IndiceSelezionato_Private As Integer = 0
+        ImageComboTipiSospensione.Items.Clear()
         '=== Crea la stringa SQL
         SqlCnn_Private = New SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 
