@@ -318,11 +318,11 @@ Partial Public Class WizardApriChiamata350
 
                         Try
                             ' A NULL ImmagineUtente comes back as DBNull, which cannot be cast to
-                            ' Byte(); the exception is swallowed and the image keeps whatever
-                            ' value it had before this call.
+                            ' Byte(); the exception is caught and the image is cleared.
                             ArrayImmagineUtente_internal = CType(.GetValue(oIdx), Byte())
                         Catch oEX As Exception
-                            'In questo punto aggancio l'eccezzione senza intervenire
+                            'In questo punto aggancio l'eccezzione e azzero l'immagine
+                            ArrayImmagineUtente_internal = Nothing
                         End Try
                     Else
                         MsgBox(My.Resources.La_postazione_selezionata_non_esiste,
@@ -334,6 +334,7 @@ Partial Public Class WizardApriChiamata350
 
                 oCNSL.Close()
             Else
+                oCNSL.Close()
                 MsgBox(oMessaggioErrore,
                        MsgBoxStyle.Critical + MsgBoxStyle.OkOnly,
                        My.Resources.Attenzione)
