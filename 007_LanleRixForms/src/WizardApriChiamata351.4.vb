@@ -288,6 +288,7 @@ Partial Public Class WizardApriChiamata351
 
                 SqlConn.Close()
             Else
+                SqlConn.Close()
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
             End If
         End If
