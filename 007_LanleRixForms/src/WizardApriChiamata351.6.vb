@@ -219,7 +219,7 @@ Partial Public Class WizardApriChiamata351
         '***    verifica messaggi di allerta per la compatibilità
         If ControlloNullaOstaPerEsecuzioneWizard() = True Then
 
-            Dim frmFinestraAperturaChiamata As New LanleRix.Forms.FormNuovaChiamataMultiplaLog350
+            Using frmFinestraAperturaChiamata As New LanleRix.Forms.FormNuovaChiamataMultiplaLog350
             ' The arguments are positional, and many neighbours share a type (Guid after Guid,
             ' String after String). A swap against the ShowDialogConDati signature therefore
             ' still compiles and quietly sends data to the wrong field. Keep this order in
@@ -264,6 +264,7 @@ Partial Public Class WizardApriChiamata351
                                                           Me.GrigliaAutorizzazioniChiamata.CacheCondivisioniXML,
                                                           Me.ProgressBarAperturaChiamate_internal,
                                                           ListaChiamateAperte)
+            End Using
 
             ' True means only that the checks passed and the dialog was shown. The outcome of
             ' ShowDialogConDati is not read here. ListaChiamateAperte is handed on to the
