@@ -157,7 +157,7 @@ Partial Public Class WizardOperazionePianoOperativo
     End Sub
 
     Private Sub ButtonSfogliaServizioEnterprise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSfogliaServizioEnterprise.Click
-        Dim FormSfoglia As New FormSfogliaOggettoOperazione
+        Using FormSfoglia As New FormSfogliaOggettoOperazione
         ' ModuloComune is created before the dialog opens, even when the user cancels. It is
         ' used only on a True return.
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
@@ -176,6 +176,7 @@ Partial Public Class WizardOperazionePianoOperativo
 
             ImpostaBottoni()
         End If
+        End Using
     End Sub
 
     Private Sub RadioButtonPostazioneSpecifica_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonSceltaOggettoPostazione.CheckedChanged
@@ -200,7 +201,7 @@ Partial Public Class WizardOperazionePianoOperativo
     End Sub
 
     Private Sub ButtonSfogliaPostazione_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSfogliaPostazione.Click
-        Dim FormSfoglia As New FormSfogliaOggettoOperazione
+        Using FormSfoglia As New FormSfogliaOggettoOperazione
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ' The same rule as for enterprise services applies. The search is restricted to
         ' workstations for the current problem type, and state changes only on a True return.
@@ -215,6 +216,7 @@ Partial Public Class WizardOperazionePianoOperativo
 
             ImpostaBottoni()
         End If
+        End Using
     End Sub
 
     Private Sub RadioButtonOggettoHardwareSpecifico_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonSceltaOggettoOggettoHardware.CheckedChanged
@@ -239,7 +241,7 @@ Partial Public Class WizardOperazionePianoOperativo
     End Sub
 
     Private Sub ButtonSfogliaOggettoHardware_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSfogliaOggettoHardware.Click
-        Dim FormSfoglia As New FormSfogliaOggettoOperazione
+        Using FormSfoglia As New FormSfogliaOggettoOperazione
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
         ' The same rule applies here, with the search restricted to hardware items for the
         ' current problem type.
@@ -254,6 +256,7 @@ Partial Public Class WizardOperazionePianoOperativo
 
             ImpostaBottoni()
         End If
+        End Using
     End Sub
 
     Private Sub RadioButtonSceltaContrattoNessunContratto_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButtonSceltaContrattoNessunContratto.CheckedChanged
