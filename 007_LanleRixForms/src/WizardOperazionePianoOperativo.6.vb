@@ -523,11 +523,15 @@ Partial Public Class WizardOperazionePianoOperativo
 
                             End While
 
+                            If ImageComboTipiSoluzione2.Items.Count = 0 Then
+                                Errore = True
+                            End If
+
                         Else
 
                             ' Unlike level 1, an empty level-2 result counts as an error and
                             ' disables lists 2 and 3. A result whose rows are all unauthorised
-                            ' does not set Errore.
+                            ' sets Errore as well.
                             Errore = True
                         End If
 
@@ -718,6 +722,10 @@ Partial Public Class WizardOperazionePianoOperativo
                                 End If
 
                             End While
+
+                            If ImageComboTipiSoluzione3.Items.Count = 0 Then
+                                Errore = True
+                            End If
 
                         Else
                             ' An empty level-3 result disables only list 3; lists 1 and 2 keep
