@@ -490,12 +490,10 @@ Partial Public Class WizardOperazionePianoOperativo
 
         'gestione etichette tipiCopertura
         If ErroreTrovato = True Or OK_è_presente_almeno_una_copertura = False Then
-            ' With nothing authorized, the coverage combo is disabled. This branch also clears the
-            ' priority time labels.
+            ' With nothing authorized, the coverage combo is disabled. This branch also replaces
+            ' the coverage chart with a copy of the forbidden template.
             ImageComboTipiCopertura.Enabled = False
-            LabelMinutiResponse.Text = ""
-            LabelMinutiStartProcessing.Text = ""
-            LabelMinutiFix.Text = ""
+            PictureBoxGrafico.Image = PictureBoxGraficoNascostoVietato.Image.Clone
             ImpostaBottoni()
         Else
             'Seleziono il tipo di copertura
