@@ -361,7 +361,7 @@ Partial Public Class _ControlloChiamataGenerico
         Dim SwWorkinfoPrivato As Boolean = False
 
         ' Mostra la pagina per l'inserimento del workinfo.
-        If (MsgBox(Confermi_la_rimozione_dell_approvazione, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, Attenzione) = MsgBoxResult.Yes AndAlso _
+        If (MsgBox(Confermi_la_rimozione_dell_approvazione, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, Attenzione) = MsgBoxResult.Yes AndAlso _
             FormInsWorkinfo.ShowDialogConDati(Workinfo, SwWorkinfoPrivato, False) = True) Then
 
             ' Rimuove l'approvazione della chiamata selezionata.
@@ -401,7 +401,7 @@ Partial Public Class _ControlloChiamataGenerico
         Dim SwWorkinfoPrivato As Boolean = False
 
         ' Mostra la pagina per l'inserimento del workinfo.
-        If (MsgBox(La_disapprovazione_del_ticket_sarà_rimossa_e_il_ticket_verrà_riaperto + ". " + Confermi_la_rimozione_della_disapprovazione_del_ticket, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, Attenzione) = MsgBoxResult.Yes AndAlso _
+        If (MsgBox(La_disapprovazione_del_ticket_sarà_rimossa_e_il_ticket_verrà_riaperto + ". " + Confermi_la_rimozione_della_disapprovazione_del_ticket, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, Attenzione) = MsgBoxResult.Yes AndAlso _
             FormInsWorkinfo.ShowDialogConDati(Workinfo, SwWorkinfoPrivato, False) = True) Then
 
             ' Rimuove la disapprovazione della chiamata selezionata.
