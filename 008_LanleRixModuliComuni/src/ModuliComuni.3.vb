@@ -667,8 +667,8 @@ Partial Public Class ModuliComuni
                         End With
                     End If
                 End If
-                Connessione.Close()
             End If
+            Connessione.Close()
         End If
     End Function
 
@@ -750,8 +750,8 @@ Partial Public Class ModuliComuni
                         End With
                     End If
                 End If
-                Connessione.Close()
             End If
+            Connessione.Close()
         End If
     End Function
 
