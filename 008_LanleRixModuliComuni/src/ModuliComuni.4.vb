@@ -688,7 +688,7 @@ Partial Public Class ModuliComuni
         ii = Len(StringaDaNormalizzare)
         For i = 1 To ii
             ' CERCO IL CARATTERE  N CHE INDICA RETURN E NEWLINE
-            If i < ii - 2 Then
+            If i < ii Then
                 If Mid(StringaDaNormalizzare, i, 2) = "\N" Then
                     ' Moving the For counter forward skips the second character of the pair,
                     ' so a matched pair is consumed as one unit. The replacement written below
