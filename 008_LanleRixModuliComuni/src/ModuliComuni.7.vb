@@ -59,21 +59,25 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    ' Only the first row is read. If several rows match, which one comes back
-                    ' is up to SQL Server, as there is no ORDER BY.
-                    If .HasRows Then
-                        .Read()
-                        ' GetString needs a non-NULL character value in column 0. Trim removes
-                        ' leading and trailing blanks, so a padded value like "Base     "
-                        ' comes back as "Base".
-                        Risultato = .GetString(0).Trim
-                    Else
-                        ' Not found yields the ID text, not an empty string, so display code
-                        ' always has something to show.
-                        Risultato = SIDCopertura.ToString
-                    End If
-                    ' The reader is closed before the connection it was using.
-                    .Close()
+                    Try
+                        ' Only the first row is read. If several rows match, which one comes back
+                        ' is up to SQL Server, as there is no ORDER BY.
+                        If .HasRows Then
+                            .Read()
+                            ' GetString needs a non-NULL character value in column 0. Trim removes
+                            ' leading and trailing blanks, so a padded value like "Base     "
+                            ' comes back as "Base".
+                            Risultato = .GetString(0).Trim
+                        Else
+                            ' Not found yields the ID text, not an empty string, so display code
+                            ' always has something to show.
+                            Risultato = SIDCopertura.ToString
+                        End If
+                    Finally
+                        ' The reader is closed before the connection it was using.
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             ' Reached after a query failure too, so the connection opened above is closed on
@@ -124,14 +128,18 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    ' As above, only the first matching row is used.
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDTipoHardware.ToString
-                    End If
-                    .Close()
+                    Try
+                        ' As above, only the first matching row is used.
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDTipoHardware.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -182,13 +190,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDProduttoreHardware.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDProduttoreHardware.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -240,13 +252,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDModelloHardware.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDModelloHardware.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -294,13 +310,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDTipoGruppoSupporto1.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDTipoGruppoSupporto1.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -350,13 +370,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDTipoGruppoSupporto2.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDTipoGruppoSupporto2.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -405,13 +429,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDGruppoSupporto.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDGruppoSupporto.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -463,13 +491,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDGruppoSupporto.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDGruppoSupporto.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -524,13 +556,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDOperatore.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDOperatore.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -597,15 +633,19 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        ' There is no ID to fall back to here, so not found is an empty
-                        ' string.
-                        Risultato = ""
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            ' There is no ID to fall back to here, so not found is an empty
+                            ' string.
+                            Risultato = ""
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -653,13 +693,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDGruppoDiServizi.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDGruppoDiServizi.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -709,13 +753,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDServizioEnterprise.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDServizioEnterprise.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -763,13 +811,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDSospensione.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDSospensione.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -817,13 +869,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDTipoChiamata.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDTipoChiamata.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
@@ -874,13 +930,17 @@ Partial Public Class ModuliComuni
 
             If Not Errore Then
                 With Riga_SC
-                    If .HasRows Then
-                        .Read()
-                        Risultato = .GetString(0).Trim
-                    Else
-                        Risultato = SIDTipoChiamata.ToString
-                    End If
-                    .Close()
+                    Try
+                        If .HasRows Then
+                            .Read()
+                            Risultato = .GetString(0).Trim
+                        Else
+                            Risultato = SIDTipoChiamata.ToString
+                        End If
+                    Finally
+                        .Close()
+                        Connessione_SC.Close()
+                    End Try
                 End With
             End If
             Connessione_SC.Close()
