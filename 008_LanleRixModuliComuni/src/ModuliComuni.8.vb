@@ -507,7 +507,7 @@ Partial Public Class ModuliComuni
     ''' Returns the trimmed description of a level-1 problem type. If no row matches, the SID is
     ''' returned in its string form instead. If the connection or query fails, the exception message
     ''' is returned in place of a description. The result is "" only when the stored description is
-    ''' blank.
+    ''' blank or NULL.
     ''' </summary>
     Public Function LeggiDescrizioneTipoProblema1(ByVal NomeServer As String, ByVal NomeDatabase As String, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoProblema1 As System.Guid) As String
 
@@ -560,7 +560,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
@@ -635,7 +635,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
@@ -711,7 +711,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
@@ -790,7 +790,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
@@ -864,7 +864,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
@@ -940,7 +940,7 @@ Partial Public Class ModuliComuni
                         .Read()
 
                         'Legge la risorsa
-                        Risultato = .GetString(0).Trim
+                        Risultato = If(.IsDBNull(0), "", .GetString(0).Trim)
 
                     Else
                         'Non trovato, restituisce l'identificativo
