@@ -45,9 +45,9 @@ Public Class OggettoControlloRemoto
 
             ' The image is rebuilt from the hex text on every read, replacing the stored byte
             ' array and stream. A failure to decode the bytes as an image returns Nothing.
-            ImmagineByteArray_internal = StringToByteArray(ImmagineStringa_internal)
-            ImmagineMemoryStream_internal = New MemoryStream(ImmagineByteArray_internal)
             Try
+                ImmagineByteArray_internal = StringToByteArray(ImmagineStringa_internal)
+                ImmagineMemoryStream_internal = New MemoryStream(ImmagineByteArray_internal)
                 ' Image.FromStream needs its stream open for as long as the image is in use.
                 ' This stream is not disposed here.
                 Return Image.FromStream(ImmagineMemoryStream_internal)
@@ -75,7 +75,7 @@ Public Class OggettoControlloRemoto
             ' written.
             ImmagineStringa_internal = value
             ImmagineByteArray_internal = StringToByteArray(ImmagineStringa_internal)
-            ImmagineMemoryStream_internal = New MemoryStream(ImmagineByteArray_internal)
+            ImmagineMemoryStream_internal = If(ImmagineByteArray_internal Is Nothing, New MemoryStream, New MemoryStream(ImmagineByteArray_internal))
         End Set
     End Property
 
@@ -490,41 +490,45 @@ Public Class OggettoControlloRemoto
             NomeErrore = ex.Message
         End Try
         If BError = False Then
-            nStringaSql = "Select NomeNetBIOS, IndirizzoIP"
-            nStringaSql += " from Hardware"
-            nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
-            nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
-
-            BError = False
-            SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
-            SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
-            SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
             Try
-                SqlDataReader = SqlCommand.ExecuteReader()
-            Catch ex As Exception
-                BError = True
-                NomeErrore = ex.Message
-            End Try
-            If BError = False Then
-                With SqlDataReader
-                    ' Only the first row is read. With no rows, the name and the list are left
-                    ' unchanged.
-                    If .HasRows Then
-                        .Read()
-                        i = 0
-                        NomeNetBIOS = .GetString(i).Trim
-                        i += 1
-                        s = .GetString(i).Trim
-                        If s.Trim <> "" Then
-                            ListaIndirizziIP.Add(s, s)
+                nStringaSql = "Select NomeNetBIOS, IndirizzoIP"
+                nStringaSql += " from Hardware"
+                nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
+                nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
+
+                BError = False
+                SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
+                SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
+                SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
+                Try
+                    SqlDataReader = SqlCommand.ExecuteReader()
+                Catch ex As Exception
+                    BError = True
+                    NomeErrore = ex.Message
+                End Try
+                If BError = False Then
+                    With SqlDataReader
+                        ' Only the first row is read. With no rows, the name and the list are left
+                        ' unchanged.
+                        If .HasRows Then
+                            .Read()
+                            i = 0
+                            NomeNetBIOS = .GetString(i).Trim
+                            i += 1
+                            s = .GetString(i).Trim
+                            If s.Trim <> "" Then
+                                ListaIndirizziIP.Add(s, s)
+                            End If
                         End If
-                    End If
-                    .Close()
-                End With
-            Else
-                MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-            SqlConnection.Close()
+                        .Close()
+                    End With
+                Else
+                    MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                End If
+            Finally
+                If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                SqlConnection.Close()
+            End Try
         End If
     End Sub
 
@@ -546,46 +550,50 @@ Public Class OggettoControlloRemoto
             NomeErrore = ex.Message
         End Try
         If BError = False Then
-            nStringaSql = "Select NomeNetBIOS, IndirizzoIPv4, IndirizzoIPv6"
-            nStringaSql += " from Hardware"
-            nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
-            nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
-
-            BError = False
-            SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
-            SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
-            SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
             Try
-                SqlDataReader = SqlCommand.ExecuteReader()
-            Catch ex As Exception
-                BError = True
-                NomeErrore = ex.Message
+                nStringaSql = "Select NomeNetBIOS, IndirizzoIPv4, IndirizzoIPv6"
+                nStringaSql += " from Hardware"
+                nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
+                nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
+
+                BError = False
+                SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
+                SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
+                SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
+                Try
+                    SqlDataReader = SqlCommand.ExecuteReader()
+                Catch ex As Exception
+                    BError = True
+                    NomeErrore = ex.Message
+                End Try
+                If BError = False Then
+                    With SqlDataReader
+                        If .HasRows Then
+                            .Read()
+                            i = 0
+                            NomeNetBIOS = .GetString(i).Trim
+                            i += 1
+                            s1 = .GetString(i).Trim
+                            i += 1
+                            s2 = .GetString(i).Trim
+                            If s1.Trim <> "" Then
+                                ListaIndirizziIP.Add(s1, s1)
+                            End If
+                            ' Both addresses are keys in the same SortedList, and Add throws if
+                            ' the key is already present.
+                            If s2.Trim <> "" Then
+                                ListaIndirizziIP.Add(s2, s2)
+                            End If
+                        End If
+                        .Close()
+                    End With
+                Else
+                    MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                End If
+            Finally
+                If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                SqlConnection.Close()
             End Try
-            If BError = False Then
-                With SqlDataReader
-                    If .HasRows Then
-                        .Read()
-                        i = 0
-                        NomeNetBIOS = .GetString(i).Trim
-                        i += 1
-                        s1 = .GetString(i).Trim
-                        i += 1
-                        s2 = .GetString(i).Trim
-                        If s1.Trim <> "" Then
-                            ListaIndirizziIP.Add(s1, s1)
-                        End If
-                        ' Both addresses are keys in the same SortedList, and Add throws if
-                        ' the key is already present.
-                        If s2.Trim <> "" Then
-                            ListaIndirizziIP.Add(s2, s2)
-                        End If
-                    End If
-                    .Close()
-                End With
-            Else
-                MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-            SqlConnection.Close()
         End If
     End Sub
 
@@ -605,35 +613,9 @@ Public Class OggettoControlloRemoto
             NomeErrore = ex.Message
         End Try
         If BError = False Then
-            nStringaSql = "Select NomeNetBIOS"
-            nStringaSql += " from Hardware"
-            nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
-            nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
-
-            BError = False
-            SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
-            SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
-            SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
             Try
-                SqlDataReader = SqlCommand.ExecuteReader()
-            Catch ex As Exception
-                BError = True
-                NomeErrore = ex.Message
-            End Try
-            If BError = False Then
-                With SqlDataReader
-                    If .HasRows Then
-                        .Read()
-                        NomeNetBIOS = .GetString(0).Trim
-                    End If
-                    ' The reader must be closed before the second command runs on the same
-                    ' connection, since a connection holds only one open reader at a time
-                    ' unless MARS is enabled.
-                    .Close()
-                End With
-
-                nStringaSql = "Select IndirizzoIP"
-                nStringaSql += " from HardwareInterfacceIndirizziIP"
+                nStringaSql = "Select NomeNetBIOS"
+                nStringaSql += " from Hardware"
                 nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
                 nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
 
@@ -650,27 +632,57 @@ Public Class OggettoControlloRemoto
                 If BError = False Then
                     With SqlDataReader
                         If .HasRows Then
-                            Do While .Read = True
-                                ' SortedList.Add throws on a key already present. The empty
-                                ' Catch skips only that row, so an address found on two
-                                ' interfaces is listed once, and a row whose value can't be
-                                ' read as text is skipped too.
-                                Try
-                                    ListaIndirizziIP.Add(.GetString(0).Trim, .GetString(0).Trim)
-                                Catch ex As Exception
-
-                                End Try
-                            Loop
+                            .Read()
+                            NomeNetBIOS = .GetString(0).Trim
                         End If
+                        ' The reader must be closed before the second command runs on the same
+                        ' connection, since a connection holds only one open reader at a time
+                        ' unless MARS is enabled.
                         .Close()
                     End With
+
+                    nStringaSql = "Select IndirizzoIP"
+                    nStringaSql += " from HardwareInterfacceIndirizziIP"
+                    nStringaSql = nStringaSql & " where SIDOrganizzazione = @SIDOrganizzazione"
+                    nStringaSql = nStringaSql & "   and SIDHardware = @SIDHardware"
+
+                    BError = False
+                    SqlCommand = New SqlClient.SqlCommand(nStringaSql, SqlConnection)
+                    SqlCommand.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione.ToString)
+                    SqlCommand.Parameters.AddWithValue("@SIDHardware", SIDHardware.ToString)
+                    Try
+                        SqlDataReader = SqlCommand.ExecuteReader()
+                    Catch ex As Exception
+                        BError = True
+                        NomeErrore = ex.Message
+                    End Try
+                    If BError = False Then
+                        With SqlDataReader
+                            If .HasRows Then
+                                Do While .Read = True
+                                    ' SortedList.Add throws on a key already present. The empty
+                                    ' Catch skips only that row, so an address found on two
+                                    ' interfaces is listed once, and a row whose value can't be
+                                    ' read as text is skipped too.
+                                    Try
+                                        ListaIndirizziIP.Add(.GetString(0).Trim, .GetString(0).Trim)
+                                    Catch ex As Exception
+
+                                    End Try
+                                Loop
+                            End If
+                            .Close()
+                        End With
+                    Else
+                        MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                    End If
                 Else
                     MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End If
-            Else
-                MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
-            End If
-            SqlConnection.Close()
+            Finally
+                If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                SqlConnection.Close()
+            End Try
         End If
     End Sub
 #End Region
