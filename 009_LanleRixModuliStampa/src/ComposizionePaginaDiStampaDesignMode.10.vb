@@ -265,6 +265,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
+            OggettoConnessione.Close()
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -340,6 +341,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
+            OggettoConnessione.Close()
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
