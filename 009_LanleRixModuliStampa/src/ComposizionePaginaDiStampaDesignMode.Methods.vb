@@ -20,7 +20,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 		Dim ErrDescription As Boolean
 		Dim DBConnection As SqlClient.SqlConnection
 		Dim DBCommand As SqlClient.SqlCommand
-		Dim DBDataReader As SqlClient.SqlDataReader
+		Dim DBDataReader As SqlClient.SqlDataReader = Nothing
 		Dim DBExeption As String
 		Dim Query As String
 		Dim TestoBlockStr As String
@@ -63,6 +63,9 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
 		' The panel is emptied first, so calling this again replaces the page's elements instead
 		' of stacking a second copy on top.
+		For IIndex = Me.PanelPagina.Controls.Count - 1 To 0 Step -1
+			Me.PanelPagina.Controls(IIndex).Dispose()
+		Next
 		Me.PanelPagina.Controls.Clear()
 
 		' Value is later set to the running row count, so this Maximum has to be at least the
@@ -78,6 +81,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 			ErrDescription = True
 			DBExeption = ex.Message
 		End Try
+		Try
 		If ErrDescription = False Then
 			'Estrazione elementi
 			Query = "Select CodiceElemento, ElementoTop, ElementoLeft, ElementoWidth, ElementoHeight, ResizableNS, ResizableWE, ImageElemento,"
@@ -114,6 +118,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 						IIndex = 0
 						Do While .Read = True
 							IIndex += 1
+							ErrDescription = False
 							Me.ProgressBarCaricamentoESalvataggioDati_internal.Value = IIndex
 							' Columns are read by position, so the order of these reads must match
 							' the select list exactly; adding or moving a column means shifting
@@ -418,6 +423,11 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 		Else
 			MsgBox(DBExeption, MsgBoxStyle.Critical, My.Resources.Attenzione)
 		End If
+		Finally
+			If DBDataReader IsNot Nothing Then DBDataReader.Close()
+			DBConnection.Close()
+			Me.ProgressBarCaricamentoESalvataggioDati_internal.Visible = False
+		End Try
 	End Sub
 
 #End Region
