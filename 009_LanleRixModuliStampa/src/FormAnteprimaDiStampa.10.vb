@@ -33,7 +33,9 @@ Partial Public Class FormAnteprimaDiStampa
                 HOO_SIDRoom_internal = FunzioniDiStampa.GUID_NULLO
                 HOO_DescrizionePostazione_internal = ""
                 HOO_SIDTipoPostazione_internal = FunzioniDiStampa.GUID_NULLO
+                HOO_Prefisso_internal = ""
                 HOO_DescrizioneTipoPostazione_internal = ""
+                HOO_Ruolo_internal = ""
                 HOO_UtenteDominioAssociato_internal = ""
                 HOO_Telefono_internal = ""
                 HOO_Telefono2_internal = ""
