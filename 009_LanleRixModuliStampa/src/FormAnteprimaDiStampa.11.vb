@@ -116,6 +116,7 @@ Partial Public Class FormAnteprimaDiStampa
 
 
                     With dr
+                        Try
 
                         ' The presence check ran through its own call before this connection was
                         ' opened, so the row can still be missing here. That case is handled by
@@ -279,7 +280,10 @@ Partial Public Class FormAnteprimaDiStampa
                         End If
 
 
-                        .Close()
+                        Finally
+                            .Close()
+                            cn.Close()
+                        End Try
 
 
                     End With
@@ -470,6 +474,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                     With dr
 
+                        Try
                         If .HasRows = True Then
 
 
@@ -626,7 +631,10 @@ Partial Public Class FormAnteprimaDiStampa
                         End If
 
 
-                        .Close()
+                        Finally
+                            .Close()
+                            cn.Close()
+                        End Try
 
 
                     End With
