@@ -87,6 +87,7 @@ Partial Public Class FormAnteprimaDiStampa
                 If Not Esito Then
                     'Leggo i risultati della query
                     With DR
+                      Try
                         ' Only the first row is read. Any further rows matching the two SIDs are
                         ' ignored.
                         If .HasRows Then
@@ -104,7 +105,7 @@ Partial Public Class FormAnteprimaDiStampa
                             Conta += 1
                             ' The typed getters do no conversion. A NULL value raises
                             ' SqlNullValueException, and a column of another SQL type raises
-                            ' InvalidCastException. These reads are outside any Try, so either
+                            ' InvalidCastException. These reads have no Catch, so either
                             ' exception leaves the method with the fields read so far already
                             ' replaced. Trim strips leading and trailing white space from every
                             ' text value.
@@ -246,6 +247,7 @@ Partial Public Class FormAnteprimaDiStampa
                             HO_IndirizzoIPv6_internal = HO_SIDHardware_internal.ToString
                             HO_UUID_internal = GUID_NULLO
                             HO_DescrizioneHardware_internal = HO_SIDHardware_internal.ToString
+                            HO_IMEI_internal = HO_SIDHardware_internal.ToString
                             HO_PUK_internal = HO_SIDHardware_internal.ToString
                             HO_MSISDN_internal = HO_SIDHardware_internal.ToString
                             HO_SIDFlag1Hardware_internal = GUID_NULLO
@@ -256,8 +258,11 @@ Partial Public Class FormAnteprimaDiStampa
                             HO_NoteFlag3Hardware_internal = HO_SIDHardware_internal.ToString
                         End If
 
+                      Finally
                         'Chiudo il recordset
                         .Close()
+                        Connessione.Close()
+                      End Try
                     End With
                 Else
                     ' The query failed. Each text field carries the exception message, so the
@@ -290,6 +295,7 @@ Partial Public Class FormAnteprimaDiStampa
                     HO_IndirizzoIPv6_internal = MessaggioErrore
                     HO_UUID_internal = GUID_NULLO
                     HO_DescrizioneHardware_internal = MessaggioErrore
+                    HO_IMEI_internal = MessaggioErrore
                     HO_PUK_internal = MessaggioErrore
                     HO_MSISDN_internal = MessaggioErrore
                     HO_SIDFlag1Hardware_internal = GUID_NULLO
@@ -331,6 +337,7 @@ Partial Public Class FormAnteprimaDiStampa
                 HO_IndirizzoIPv6_internal = MessaggioErrore
                 HO_UUID_internal = GUID_NULLO
                 HO_DescrizioneHardware_internal = MessaggioErrore
+                HO_IMEI_internal = MessaggioErrore
                 HO_PUK_internal = MessaggioErrore
                 HO_MSISDN_internal = MessaggioErrore
                 HO_SIDFlag1Hardware_internal = GUID_NULLO
@@ -415,6 +422,7 @@ Partial Public Class FormAnteprimaDiStampa
                 If Not Esito Then
                     'Leggo i risultati della query
                     With DR
+                      Try
                         ' Only the first matching row is read.
                         If .HasRows Then
                             .Read()
@@ -562,8 +570,11 @@ Partial Public Class FormAnteprimaDiStampa
                             HO_NoteFlag3Hardware_internal = HO_SIDHardware_internal.ToString
                         End If
 
+                      Finally
                         'Chiudo il recordset
                         .Close()
+                        Connessione.Close()
+                      End Try
                     End With
                 Else
                     ' Query failed: the same rules as the no-row case apply, with the error
