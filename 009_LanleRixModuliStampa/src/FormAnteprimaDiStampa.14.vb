@@ -145,6 +145,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 With LetturaDatiRisposta
 
+                    Try
                     If .HasRows Then
 
                         ' The four key parameters identify a single ticket, so only the first row
@@ -410,9 +411,12 @@ Partial Public Class FormAnteprimaDiStampa
 
                     End If
 
-                    ' The reader is closed on both branches before the connection is closed.
+                    Finally
+                    ' The reader is closed on both branches, and when a read fails, before the connection is closed.
                     .Close()
                     LetturaDatiRisposta = Nothing
+                    ConnessioneDiLettura.Close()
+                    End Try
 
                 End With
 
