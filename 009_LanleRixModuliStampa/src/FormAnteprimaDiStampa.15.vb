@@ -179,8 +179,8 @@ Partial Public Class FormAnteprimaDiStampa
 	'''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 	'''' </summary>
 	Public Sub RecuperaDatiIniziali_WS_TipiFlag2Postazione()
-		If WS_SwDatiCaricati_TipiFlag1Postazione_internal = False Then
-			WS_SwDatiCaricati_TipiFlag1Postazione_internal = True
+		If WS_SwDatiCaricati_TipiFlag2Postazione_internal = False Then
+			WS_SwDatiCaricati_TipiFlag2Postazione_internal = True
 
 			Call LeggiDescrizioneFlag2Postazione(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, _
 												 WS_SIDFlag2Postazione_internal, WS_DescrizioneFlag2_internal)
@@ -303,8 +303,8 @@ Partial Public Class FormAnteprimaDiStampa
 	'''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 	'''' </summary>
 	Public Sub RecuperaDatiIniziali_WSM_TipiFlag3Postazione()
-		If WSM_SwDatiCaricati_TipiFlag1Postazione_internal = False Then
-			WSM_SwDatiCaricati_TipiFlag1Postazione_internal = True
+		If WSM_SwDatiCaricati_TipiFlag3Postazione_internal = False Then
+			WSM_SwDatiCaricati_TipiFlag3Postazione_internal = True
 
 			Call LeggiDescrizioneFlag3Postazione(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, _
 												 WSM_SIDFlag3Postazione_internal, WSM_DescrizioneFlag3_internal)
@@ -809,7 +809,9 @@ Partial Public Class FormAnteprimaDiStampa
 
 			Call LeggiDatiTipoChiamata(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal, SIDOrganizzazione_internal, ST_SIDTipoChiamata_internal, _
 									   ST_CodiceTipoChiamata_internal, ST_DescrizioneTipoChiamata_internal)
-			ST_CodiceCompletoChiamata_internal = ST_CodiceCompletoChiamata_internal & "/" & CStr(ST_AnnoRiferimento_internal) & "/" & CStr(ST_NumeroChiamata_internal)
+			If ST_SwDatiCaricati_CodiceCompletoChiamata_internal = False Then
+				ST_CodiceCompletoChiamata_internal = ST_CodiceTipoChiamata_internal & "/" & CStr(ST_AnnoRiferimento_internal) & "/" & CStr(ST_NumeroChiamata_internal)
+			End If
 		End If
 	End Sub
 
