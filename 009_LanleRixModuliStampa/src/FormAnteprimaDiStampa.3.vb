@@ -249,9 +249,11 @@ Partial Public Class FormAnteprimaDiStampa
 
         StringaUltimaStampanteUtilizzata_internal = PrinterSettings.PrinterName
 
-        Dim carta As Printing.PaperSize = CType(Me.ImageComboBoxFormatiDisponibili.SelectedItem.Tag, Printing.PaperSize)
+        If Me.ImageComboBoxFormatiDisponibili.SelectedItem IsNot Nothing Then
+            Dim carta As Printing.PaperSize = CType(Me.ImageComboBoxFormatiDisponibili.SelectedItem.Tag, Printing.PaperSize)
 
-        StringaUltimoFormatoCartaUtilizzato_internal = carta.PaperName
+            StringaUltimoFormatoCartaUtilizzato_internal = carta.PaperName
+        End If
 
         With Registry_internal
 
@@ -456,6 +458,7 @@ Partial Public Class FormAnteprimaDiStampa
 
         Me.StringaUltimaStampanteUtilizzata_internal = Trim(UCase(Registry_internal.UltimaStampanteUtilizzata))
 
+        Me.ImageComboBoxStampanteCorrente.Items.Clear()
 
         For Each StampanteTmp In System.Drawing.Printing.PrinterSettings.InstalledPrinters
 
