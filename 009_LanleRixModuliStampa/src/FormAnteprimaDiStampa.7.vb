@@ -70,6 +70,7 @@ Partial Public Class FormAnteprimaDiStampa
                 With Dr
                     ' With no matching row the fields keep whatever values they held before the
                     ' call; nothing is reset. When several rows match, only the first is read.
+                    Try
                     If .HasRows Then
                         ' HasRows being true guarantees that this Read positions on a row, so its
                         ' result is not checked.
@@ -111,7 +112,10 @@ Partial Public Class FormAnteprimaDiStampa
                     End If
                     ' The reader is closed before the connection; the connection is not closed
                     ' while the reader is still open on it.
-                    .Close()
+                    Finally
+                        .Close()
+                        Conn.Close()
+                    End Try
                 End With
             Else
                 ' The query failed, so the error text goes into the text fields and the preview
@@ -134,6 +138,7 @@ Partial Public Class FormAnteprimaDiStampa
             ES_NoteFlag3ServizioEnterprise_internal = MessaggioErrore
             ES_Note_internal = MessaggioErrore
         End If
+        SWErroreRilevato = SWErroreDurantelaLetturaDatiDelModulo
         Return SWErroreRilevato
     End Function
 #End Region
@@ -290,6 +295,7 @@ Partial Public Class FormAnteprimaDiStampa
                 With Dr
                     ' No matching workstation leaves every owner field at its previous value. Only
                     ' the first row is used if more than one matches.
+                    Try
                     If .HasRows Then
                         .Read()
                         ' Only the domain-user read is guarded. A NULL in any other column makes
@@ -364,7 +370,10 @@ Partial Public Class FormAnteprimaDiStampa
                         ContaStr += 1
                         ESO_SIDCentroSubSubCosto_internal = .GetGuid(ContaStr)
                     End If
-                    .Close()
+                    Finally
+                        .Close()
+                        ConnSQL.Close()
+                    End Try
                 End With
             Else
                 ' On a query failure the message fills the text fields, including the cost-centre
@@ -565,6 +574,7 @@ Partial Public Class FormAnteprimaDiStampa
                 With Dr
                     ' No matching workstation leaves the manager fields unchanged. Only the first
                     ' row is used.
+                    Try
                     If .HasRows Then
                         .Read()
                         ' As in the owner routine, only the domain-user read is guarded against
@@ -633,7 +643,10 @@ Partial Public Class FormAnteprimaDiStampa
                         ContaStr += 1
                         WSM_SIDCentroSubSubCosto_internal = .GetGuid(ContaStr)
                     End If
-                    .Close()
+                    Finally
+                        .Close()
+                        ConnSQL.Close()
+                    End Try
                 End With
             Else
                 ' On a query failure the message fills the text fields, cost-centre descriptions
