@@ -736,6 +736,23 @@ Partial Public Class FormAnteprimaDiStampa
                             WS_SIDCentroSubCosto_internal = .GetGuid(_i)
                             _i += 1
                             WS_SIDCentroSubSubCosto_internal = .GetGuid(_i)
+                        Else
+                            WS_DescrizionePostazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_UtenteDominioAssociato_internal = WS_SIDPostazione_internal.ToString
+                            WS_Telefono_internal = WS_SIDPostazione_internal.ToString
+                            WS_Telefono2_internal = WS_SIDPostazione_internal.ToString
+                            WS_TelefonoMobile_internal = WS_SIDPostazione_internal.ToString
+                            WS_TelefonoFax_internal = WS_SIDPostazione_internal.ToString
+                            WS_TelefonoAbitazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_TelefonoAbitazione2_internal = WS_SIDPostazione_internal.ToString
+                            WS_eMail_internal = WS_SIDPostazione_internal.ToString
+                            WS_NotePostazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_NoteFlag1Postazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_NoteFlag2Postazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_NoteFlag3Postazione_internal = WS_SIDPostazione_internal.ToString
+                            WS_DescrizioneCentroCosto_internal = WS_SIDPostazione_internal.ToString
+                            WS_DescrizioneCentroSubCosto_internal = WS_SIDPostazione_internal.ToString
+                            WS_DescrizioneCentroSubSubCosto_internal = WS_SIDPostazione_internal.ToString
                         End If
                         .Close()
                     End With
