@@ -143,6 +143,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If errore = False Then
                 With Lettore
+                    Try
                     ' When no row matches, nothing is read and no error text is set, so the WS
                     ' fields keep whatever values they held before the call.
                     If .HasRows = True Then
@@ -225,9 +226,12 @@ Partial Public Class FormAnteprimaDiStampa
                         'dallla 3.1.5
                         WSM_SIDPostazioneManager_internal = .GetGuid(i)
                     End If
-                    ' The reader is closed before the connection is closed further down, and it is
+                    Finally
+                    ' The reader is closed before the connection, also when a read throws, and it is
                     ' only reached when ExecuteReader succeeded.
                     .Close()
+                    Connessione.Close()
+                    End Try
                 End With
             Else
                 ' Only text fields get the message so that it shows up in the preview; the Guid
@@ -438,6 +442,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If errore = False Then
                 With Lettore
+                    Try
                     ' A missing owner row leaves the HOO fields as they were, with no error
                     ' message.
                     If .HasRows = True Then
@@ -506,7 +511,10 @@ Partial Public Class FormAnteprimaDiStampa
                         ' would throw.
                         HOO_SIDCentroSubSubCosto_internal = .GetGuid(i)
                     End If
+                    Finally
                     .Close()
+                    Connessione.Close()
+                    End Try
                 End With
             Else
                 HOO_DescrizionePostazione_internal = msgErrore
