@@ -139,13 +139,13 @@ Public Class FormListaElementiStampaNonCompatibili
         Dim ImageCell As LanleRix.ImageControls.DataGridViewImageAndTextCell = CType(GrigliaDati(GrigliaDati.Columns(NOME_COLONNA_DESCRIZIONE_ELEMENTO).Index, RigaOld), LanleRix.ImageControls.DataGridViewImageAndTextCell)
         ImageCell.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.DOCUMENTO_GENERICO)
         ImageCell.Testo = DescrizioneElemento
-        ImageCell.Style.Font = New Font(GrigliaDati.Font, GrigliaDati.Font.Style Or FontStyle.Regular)
+        ImageCell.Style.Font = ColonnaDescrizioneElemento_internal.DefaultCellStyle.Font
 
         'ERRORE CARICAMENTO
         Dim ImageCellErrore As LanleRix.ImageControls.DataGridViewImageAndTextCell = CType(GrigliaDati(GrigliaDati.Columns(NOME_COLONNA_ERRORE_CARICAMENTO).Index, RigaOld), LanleRix.ImageControls.DataGridViewImageAndTextCell)
         ImageCellErrore.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_LOG_ERRORE)
         ImageCellErrore.Testo = TestoErrore
-        ImageCellErrore.Style.Font = New Font(GrigliaDati.Font, GrigliaDati.Font.Style Or FontStyle.Regular)
+        ImageCellErrore.Style.Font = ColonnaErroreCaricamento_internal.DefaultCellStyle.Font
 
         ' Columns are auto-sized only while the new row falls within the visible rows. With the
         ' first visible row 0 and 12 rows shown, rows 0 to 12 trigger a resize and later rows do
