@@ -201,6 +201,7 @@ Partial Friend Module LetturaOggettiEValori
                 With RsDati
                     ' Only the first matching row is read. There is no Else branch, so when no row
                     ' matches, every ByRef output keeps the value the caller passed in.
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -278,9 +279,11 @@ Partial Friend Module LetturaOggettiEValori
                         SIDCentroSubSubCosto = .GetGuid(Contatore)
 
                     End If
-                    ' The reader is closed before the connection below. Both are closed only on
-                    ' the path where Open and ExecuteReader succeeded.
+                    Finally
+                    ' The reader is closed before the connection, also when a getter throws.
                     .Close()
+                    DbConn.Close()
+                    End Try
                 End With
             End If
 
@@ -443,6 +446,7 @@ Partial Friend Module LetturaOggettiEValori
                     ' is 0, SIDGruppoSupporto 14, DataDecorrenzaGaranzia 15, RAM 26, IndirizzoIP
                     ' 32 and DescrizioneHardware 33, giving 34 columns. When no row matches, the
                     ' Else branch fills the outputs with SIDHardware.
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -563,7 +567,10 @@ Partial Friend Module LetturaOggettiEValori
                         DescrizioneHardware = SIDHardware.ToString
 
                     End If
+                    Finally
                     .Close()
+                    DbConn.Close()
+                    End Try
                 End With
             End If
 
@@ -715,6 +722,7 @@ Partial Friend Module LetturaOggettiEValori
             End Try
             If Not SwErrore Then
                 With RsDati
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -832,7 +840,10 @@ Partial Friend Module LetturaOggettiEValori
                         DescrizioneHardware = SIDHardware.ToString
 
                     End If
+                    Finally
                     .Close()
+                    DbConn.Close()
+                    End Try
                 End With
             End If
 
