@@ -208,12 +208,13 @@ Partial Friend Module LetturaOggettiEValori
                     Else
                         ' Only the first row is read. If more rows ever matched the two keys, the
                         ' rest would be ignored.
+                        Try
                         .Read()
                         Contatore = 0
                         ' Each column must be non-NULL and of the SQL type its getter expects:
                         ' uniqueidentifier for GetGuid, datetime for GetDateTime, tinyint for
                         ' GetByte, bigint for GetInt64 and smallint for GetInt16. Otherwise the
-                        ' getter throws, and nothing in this block catches it.
+                        ' getter throws; the reader and connection are closed and it is passed on.
                         SIDPostazione = .GetGuid(Contatore)
                         Contatore += 1
                         ' Trim removes leading and trailing spaces, so padding stored with the
@@ -295,6 +296,11 @@ Partial Friend Module LetturaOggettiEValori
                         UUID = .GetGuid(Contatore)
                         Contatore += 1
                         DescrizioneHardware = Trim(.GetString(Contatore))
+                        Catch
+                            .Close()
+                            Connessione.Close()
+                            Throw
+                        End Try
                     End If
                     ' The reader is closed before the connection, and this happens on both the row
                     ' and no-row paths.
@@ -506,6 +512,7 @@ Partial Friend Module LetturaOggettiEValori
                         DescrizioneHardware = SIDHardware.ToString
                     Else
                         ' Only the first matching row is read.
+                        Try
                         .Read()
                         Contatore = 0
                         ' Every column read here must be non-NULL and of the type its getter
@@ -581,6 +588,11 @@ Partial Friend Module LetturaOggettiEValori
                         ' Position 31 is the last column. It must stay aligned with the end of the
                         ' select list above.
                         DescrizioneHardware = Trim(.GetString(Contatore))
+                        Catch
+                            .Close()
+                            Connessione.Close()
+                            Throw
+                        End Try
                     End If
                     ' The reader is closed on both paths before the connection is closed.
                     .Close()
