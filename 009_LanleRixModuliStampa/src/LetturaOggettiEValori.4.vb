@@ -359,6 +359,7 @@ Partial Module LetturaOggettiEValori
       End Try
 
       ' Reading starts only if ExecuteReader succeeded. DBLettore is still Nothing otherwise.
+      Try
       If ErroreDiEsecuzione = False Then
         With DBLettore
           ' Typed getters do not convert and do not accept NULL. Each column must hold a non-null
@@ -542,9 +543,12 @@ Partial Module LetturaOggettiEValori
         End With
       End If
 
+      Finally
+        If DBLettore IsNot Nothing Then DBLettore.Close()
       ' This runs whenever the connection opened, including after a failed ExecuteReader, so the
       ' connection is released on both outcomes of the query.
       DBConnessione.Close()
+      End Try
 
     End If
 
@@ -874,6 +878,7 @@ Partial Module LetturaOggettiEValori
         NoteFlag3Hardware = Errore.Message
       End Try
 
+      Try
       If ErroreDiEsecuzione = False Then
         With DBLettore
           ' The typed-getter rules of the 302 variant apply here too. A NULL or mismatched column
@@ -1022,8 +1027,11 @@ Partial Module LetturaOggettiEValori
         End With
       End If
 
+      Finally
+        If DBLettore IsNot Nothing Then DBLettore.Close()
       ' The connection is released here on both outcomes of the query, as in the 302 variant.
       DBConnessione.Close()
+      End Try
 
     End If
 
