@@ -180,6 +180,7 @@ Partial Friend Module LetturaOggettiEValori
                 NoteFlag3Hardware = excErrore.Message
             End Try
 
+            Try
             If SwErrore = False Then
                 With Dr
 
@@ -390,10 +391,12 @@ Partial Friend Module LetturaOggettiEValori
                     .Close()
                 End With
             End If
-
+            Finally
             ' This line runs after a successful read, after a missing row and after a failed
             ' query, so any connection that opened is closed. Only a failed open skips it.
+            If Dr IsNot Nothing Then Dr.Close()
             SQLConn.Close()
+            End Try
         End If
 
         ' The result is True when a row was read and also when the row is missing, in which case
@@ -549,6 +552,7 @@ Partial Friend Module LetturaOggettiEValori
                 NoteFlag3Hardware = excErrore.Message
             End Try
 
+            Try
             If SwErrore = False Then
                 With Dr
 
@@ -723,10 +727,12 @@ Partial Friend Module LetturaOggettiEValori
                     .Close()
                 End With
             End If
-
+            Finally
             ' This closes the connection after a read, a missing row or a failed query. Only a
             ' failed open skips it.
+            If Dr IsNot Nothing Then Dr.Close()
             SQLConn.Close()
+            End Try
         End If
 
         ' The result is True for a read row or a missing row, and False only when opening or
