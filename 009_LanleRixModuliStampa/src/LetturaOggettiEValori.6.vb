@@ -169,6 +169,7 @@ Partial Module LetturaOggettiEValori
       End Try
 
       If Errore = False Then
+        Try
         With SQLDataReader1
           ' Only the first row is used, even if the key matches several.
           If .HasRows = True Then
@@ -401,6 +402,10 @@ Partial Module LetturaOggettiEValori
 
           .Close()
         End With
+        Finally
+          SQLDataReader1.Close()
+          SQLConnection1.Close()
+        End Try
       End If
 
       SQLConnection1.Close()
