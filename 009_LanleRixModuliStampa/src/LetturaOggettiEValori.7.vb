@@ -4,7 +4,7 @@ Imports LanleRix.StoredProcedures
 Partial Module LetturaOggettiEValori
 
     ''' <summary>
-    ''' Fills the three model outputs for a printed report. A GUID_SISTEMA hardware type gives
+    ''' Fills the three model outputs for a printed report. A GUID_SISTEMA hardware model gives
     ''' placeholder text. A failed open or query puts the exception message in all three outputs. No
     ''' matching row puts the model GUID text in all three. Otherwise the outputs hold the trimmed
     ''' columns.
@@ -20,9 +20,9 @@ Partial Module LetturaOggettiEValori
         Dim Query As String = ""
         Dim StoredProcedure As New SP(ConnectionTimeOut)
 
-        ' The test is on the hardware type, not the model. Any model under a GUID_SISTEMA type
-        ' gets the placeholder, and no connection is opened.
-        If SIDTipoHardware = GUID_SISTEMA Then
+        ' The test is on the model, not the hardware type. A GUID_SISTEMA model gets the
+        ' placeholder, and no connection is opened.
+        If SIDModelloHardware = GUID_SISTEMA Then
             DescrizioneModello = My.Resources.Modello_non_definito
             PartNumber = ""
             NoteModello = ""
