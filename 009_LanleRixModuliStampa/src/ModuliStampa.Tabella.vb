@@ -426,7 +426,13 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             SqlConnection1.Close()
         Else
 
-            CellaImmagineTabella = CType(GrigliaDati.Rows.Item(iRiga), DataGridViewRow).Cells(0)
+            'Svuota la tabella.
+            GrigliaDati.Rows.Clear()
+            For iRiga = 1 To RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
+
+            CellaImmagineTabella = CType(GrigliaDati.Rows.Item(0), DataGridViewRow).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
 
@@ -552,7 +558,13 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             SqlConnection1.Close()
         Else
 
-            CellaImmagineTabella = CType(GrigliaDati.Rows.Item(iRiga), DataGridViewRow).Cells(0)
+            'Svuota la tabella.
+            GrigliaDati.Rows.Clear()
+            For iRiga = 1 To RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
+
+            CellaImmagineTabella = CType(GrigliaDati.Rows.Item(0), DataGridViewRow).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_SOFTWARE_VIETATO)
 
