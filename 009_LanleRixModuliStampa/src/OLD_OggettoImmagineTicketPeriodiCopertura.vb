@@ -309,6 +309,7 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
                 REM CREAZIONE NUOVO CAMPO IMAGE PULITO
                 PictureBox.Image = CType(PictureBoxDefault.Image.Clone, Image)
 
+                Try
                 With SDR
                     If .HasRows Then
                         Do While .Read
@@ -337,13 +338,26 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
                                 REM z=(23:00 - 00:00)
                                 MinutiFineDalleOreZero = 24 * 60
                             End If
+                            If MinutiFineDalleOreZero < MinutiInizioDalleOreZero Then
+                                If MinutiFineDalleOreZero > 0 Then
+                                    Dim ColonnaGiornoSuccessivo As Long = ITEM_DATA_MATRIX_LEFT + _
+                                                                          (GiornoDellaSettimana Mod 7) * ValoreDefaultLarghezzaGiorno
+                                    DisegnaRettangolo(PictureBox.Image, _
+                                                      ColonnaGiornoSuccessivo, _
+                                                      OrdinataInizioGiorno_LONG, _
+                                                      ColonnaGiornoSuccessivo + ITEM_DATE_ROW_WIDTH, _
+                                                      CLng(MinutiFineDalleOreZero * ScalaSingoloMinutoInTwips + OrdinataInizioGiorno_LONG), _
+                                                      Color.Magenta, Color.Black)
+                                End If
+                                MinutiFineDalleOreZero = 24 * 60
+                            End If
 
                             REM COORDINATA ASSOLUTA DI ORIGINE
                             MinutiInizioDalleOreZero = CSng(MinutiInizioDalleOreZero * ScalaSingoloMinutoInTwips + OrdinataInizioGiorno_LONG)
                             ' Both variables now hold pixel rows, not minutes. An end of 00:00
                             ' that is later than the start as a full DateTime was raised to 1440
-                            ' above and maps to row 83. An end of 00:00 that is not later stays 0
-                            ' and maps to row 15, so the bar runs from row 15 up to the start row.
+                            ' above and maps to row 83. An end earlier than the start had its part
+                            ' after midnight drawn on the next day, was raised to 1440 and maps to row 83.
                             MinutiFineDalleOreZero = CSng(MinutiFineDalleOreZero * ScalaSingoloMinutoInTwips + OrdinataInizioGiorno_LONG)
 
                             REM POSIZIONE ORIZZONTALE VARIABILE PER VISUALIZZAZIONE ORARIO DI COPERTURA NEL GIORNO DELLA SETTIMANA INDICATO
@@ -371,9 +385,13 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
                                               Color.Magenta, Color.Black)
                         Loop
                     End If
-                    ' The reader is closed before the connection, and only on the success path.
+                    ' The reader is closed before the connection.
                     .Close()
                 End With
+                Finally
+                    SDR.Close()
+                    CONNESSIONE.Close()
+                End Try
 
             Else
                 ' Only a failed query switches to the not-available image. A failed connection
