@@ -316,6 +316,12 @@ Public Class OggettoTabellaTicketServiziAccessori
             SwErrore = True
         End Try
 
+        'Inizializzazione dell'elenco dei servizi
+        For Each RigaServizio As DataGridViewRow In GrigliaDati.Rows
+            RigaServizio.Cells(0).Value = ""
+            RigaServizio.Cells(1).Value = ""
+        Next
+
         'Apertura della connessione al database
         If SwErrore = False Then
 
@@ -343,10 +349,6 @@ Public Class OggettoTabellaTicketServiziAccessori
             Catch ex As Exception
                 SwErrore = True
             End Try
-
-            'Inizializzazione dell'elenco dei servizi
-            CellaTabella = GrigliaDati.Rows(0).Cells(0)
-            CellaTabella.Value = ""
 
             j = 0
             'Se non c'è stato un errore di accesso... aggiungo la descrizione
@@ -394,6 +396,8 @@ Public Class OggettoTabellaTicketServiziAccessori
             CellaTabella.Value = My.Resources.ACCESSO_NEGATO
 
         End If
+
+        Return SwErrore
 
     End Function
 
@@ -500,11 +504,13 @@ Public Class OggettoTabellaTicketServiziAccessori
                 ' colors. Changing those grid styles changes the printed output.
                 SfondoBrush = New SolidBrush(GrigliaDati.DefaultCellStyle.SelectionBackColor)
                 e.Graphics.FillRectangle(SfondoBrush, RectPos)
+                SfondoBrush.Dispose()
 
                 'Stampo a video il riquadro rappresentante il controllo
                 If SwBorder_internal = True Then
                     BorderPenStyle = New Pen(Color.Black)
                     e.Graphics.DrawRectangle(BorderPenStyle, BorderPos)
+                    BorderPenStyle.Dispose()
                 End If
 
                 'Stampo il testo del controllo
@@ -524,12 +530,14 @@ Public Class OggettoTabellaTicketServiziAccessori
                 ' the cell is cut at a word boundary.
                 StrFormatAllinea.FormatFlags = StrFormatAllinea.FormatFlags Or StringFormatFlags.NoWrap
                 e.Graphics.DrawString(CellaTabella.Value, GrigliaDati.Font, SfondoCaratterePieno, RectPos, StrFormatAllinea)
+                SfondoCaratterePieno.Dispose()
 
             Next
         Next
 
         'ReSetta delle impostazione della pagina (rimuove le rotazioni)
         e.Graphics.ResetTransform()
+        StrFormatAllinea.Dispose()
 
     End Sub
 
@@ -783,11 +791,13 @@ Public Class OggettoTabellaTicketServiziAccessoriIntestazione
 
                 SfondoBrush = New SolidBrush(GrigliaDati.DefaultCellStyle.SelectionBackColor)
                 e.Graphics.FillRectangle(SfondoBrush, RectPos)
+                SfondoBrush.Dispose()
 
                 'Stampo a video il riquadro rappresentante il controllo
                 If SwBorder_internal = True Then
                     BorderPenStyle = New Pen(Color.Black)
                     e.Graphics.DrawRectangle(BorderPenStyle, BorderPos)
+                    BorderPenStyle.Dispose()
                 End If
 
                 'Stampo il testo del controllo
@@ -803,12 +813,14 @@ Public Class OggettoTabellaTicketServiziAccessoriIntestazione
                 StrFormatAllinea.LineAlignment = StringAlignment.Center
                 StrFormatAllinea.FormatFlags = StrFormatAllinea.FormatFlags Or StringFormatFlags.NoWrap
                 e.Graphics.DrawString(CellaTabella.Value, GrigliaDati.Font, SfondoCaratterePieno, RectPos, StrFormatAllinea)
+                SfondoCaratterePieno.Dispose()
 
             Next
         Next
 
         'ReSetta delle impostazione della pagina (rimuove le rotazioni)
         e.Graphics.ResetTransform()
+        StrFormatAllinea.Dispose()
 
     End Sub
 
