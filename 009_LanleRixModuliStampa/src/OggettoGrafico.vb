@@ -515,7 +515,9 @@ Public Class OggettoGrafico
                 Try
                     ' If the family cannot take this style, the exception is swallowed and the
                     ' font keeps only the styles added so far.
+                    Dim FontPrecedente As Font = FontSenzaStyle
                     FontSenzaStyle = New Font(FontSenzaStyle, FontSenzaStyle.Style Or FontStyle.Bold)
+                    FontPrecedente.Dispose()
                 Catch exc As Exception
                 End Try
             End If
@@ -524,7 +526,9 @@ Public Class OggettoGrafico
         If StileFontDaEliminare <> FontStyle.Italic Then
             If VecchioFont.Italic Then
                 Try
+                    Dim FontPrecedente As Font = FontSenzaStyle
                     FontSenzaStyle = New Font(FontSenzaStyle, FontSenzaStyle.Style Or FontStyle.Italic)
+                    FontPrecedente.Dispose()
                 Catch exc As Exception
                 End Try
             End If
@@ -533,7 +537,9 @@ Public Class OggettoGrafico
         If StileFontDaEliminare <> FontStyle.Strikeout Then
             If VecchioFont.Strikeout Then
                 Try
+                    Dim FontPrecedente As Font = FontSenzaStyle
                     FontSenzaStyle = New Font(FontSenzaStyle, FontSenzaStyle.Style Or FontStyle.Strikeout)
+                    FontPrecedente.Dispose()
                 Catch exc As Exception
                 End Try
             End If
@@ -542,7 +548,9 @@ Public Class OggettoGrafico
         If StileFontDaEliminare <> FontStyle.Underline Then
             If VecchioFont.Underline Then
                 Try
+                    Dim FontPrecedente As Font = FontSenzaStyle
                     FontSenzaStyle = New Font(FontSenzaStyle, FontSenzaStyle.Style Or FontStyle.Underline)
+                    FontPrecedente.Dispose()
                 Catch exc As Exception
                 End Try
             End If
