@@ -117,9 +117,12 @@ Public Class OggettoImmagineBitmap
 
     Public Overrides ReadOnly Property ImmagineByte() As Byte()
         Get
-            ' Only valid after ImpostaImmagineManuale has run, because that is the only place the
-            ' stream is created; before then the field is Nothing. A failed Save leaves the stream
+            ' The stream is created only by ImpostaImmagineManuale; before then the bytes are taken
+            ' from the picture currently shown. A failed Save leaves the stream
             ' empty, so this returns an empty array.
+            If ImmagineMemoryStream_internal Is Nothing Then
+                Return CType(New ImageConverter().ConvertTo(PictureBox.Image, GetType(Byte())), Byte())
+            End If
             Return ImmagineMemoryStream_internal.ToArray
         End Get
     End Property
@@ -150,7 +153,9 @@ Public Class OggettoImmagineBitmap
         Try
             ' If Immagine is Nothing, Clone throws. The exception is swallowed and PictureBox
             ' keeps whatever picture it already had.
+            Dim ImmaginePrecedente As Image = PictureBox.Image
             PictureBox.Image = Immagine.Clone
+            If ImmaginePrecedente IsNot Nothing Then ImmaginePrecedente.Dispose()
         Catch ex As Exception
             'Nessuna impostazione iniziale d immagine!
         End Try
@@ -266,6 +271,8 @@ Public Class OggettoImmagineBitmap
 
         'Ripristino la rotazione del documento a quella precedente
         e.Graphics.ResetTransform()
+
+        myPen.Dispose()
 
     End Sub
 
