@@ -140,6 +140,7 @@ Public Class OggettoImmagineBitmapProprietà
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
+            TmpImmagine.Dispose()
         End If
     End Sub
 
@@ -155,7 +156,9 @@ Public Class OggettoImmagineBitmapProprietà
         If OpenFileDialogImmagine.ShowDialog() = DialogResult.OK Then
             SwImmagineModificata_internal = True
             Try
-                PictureBoxImmagine.Image = CType(Image.FromFile(OpenFileDialogImmagine.FileName).Clone(), Image)
+                Using ImmagineFile As Image = Image.FromFile(OpenFileDialogImmagine.FileName)
+                    PictureBoxImmagine.Image = CType(ImmagineFile.Clone(), Image)
+                End Using
 
                 If PictureBoxImmagine.Image.Width < PictureBoxImmagine.Width And PictureBoxImmagine.Image.Height < PictureBoxImmagine.Height Then
                     PictureBoxImmagine.SizeMode = PictureBoxSizeMode.CenterImage
