@@ -144,6 +144,7 @@ Public Class OggettoImmagineIconaTicketContattoPostazione
                 End Try
 
                 If Not SwErrore Then
+                    Try
                     QyStringa = "Select SIDTipoPostazione"
                     QyStringa = QyStringa & " from Postazioni"
                     QyStringa = QyStringa & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -164,6 +165,7 @@ Public Class OggettoImmagineIconaTicketContattoPostazione
 
                     If Not SwErrore Then
                         With dr
+                            Try
                             ' With no matching row the forbidden image is shown, but SwErrore
                             ' stays False, so the call still reports success.
                             If .HasRows Then
@@ -180,13 +182,17 @@ Public Class OggettoImmagineIconaTicketContattoPostazione
                                 Me.PictureBox.Image = angf.ImageListDinamica.Images(angf.IMMAGINE_POSTAZIONE_VIETATA)
                             End If
 
+                            Finally
                             .Close()
+                            End Try
                         End With
 
                     Else
                         Me.PictureBox.Image = angf.ImageListDinamica.Images(angf.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
+                    Finally
                     Cn.Close()
+                    End Try
 
                 Else
                     Me.PictureBox.Image = angf.ImageListDinamica.Images(angf.IMMAGINE_POSTAZIONE_VIETATA)
