@@ -143,6 +143,7 @@ Public Class OggettoImmagineOggettoHardwareProprietarioImmagineUtente
                                 ' picture, the same as corrupt data. Only the first row is read.
                                 b = .GetValue(0)
                                 ms.Write(b, 0, b.Length)
+                                ms.Position = 0
                                 i = Image.FromStream(ms)
                                 PictureBox.Image = i.Clone()
 
