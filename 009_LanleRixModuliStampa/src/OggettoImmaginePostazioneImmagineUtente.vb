@@ -152,8 +152,10 @@ Public Class OggettoImmaginePostazioneImmagineUtente
                             Try
                                 ArrayImmagine = CType(.GetValue(0), Byte())
                                 MSIStream.Write(ArrayImmagine, 0, ArrayImmagine.Length)
+                                MSIStream.Position = 0
                                 MyImage = Image.FromStream(MSIStream)
                                 PictureBox.Image = CType(MyImage.Clone(), Image)
+                                MyImage.Dispose()
                             Catch exImmagine As Exception
                                 PictureBox.Image = CType(PictureBoxDefaultVietato.Image.Clone(), Image)
                             End Try
