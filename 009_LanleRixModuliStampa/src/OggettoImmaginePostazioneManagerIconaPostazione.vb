@@ -148,6 +148,7 @@ Partial Public Class OggettoImmaginePostazioneManagerIconaPostazione
                     ' the plain workstation icon is used. From 3.0.1 to 3.0.3, both ends included,
                     ' the Contenitore flag picks the container icon or the plain one. Anything
                     ' later maps SIDTipoPostazione to a dynamic icon.
+                    Try
                     Select Case VersioneRidotta
                         Case Is < New Version(3, 0, 1)
                             Me.PictureBox.Image = Icona.ImageListDinamica.Images(Icona.IMMAGINE_POSTAZIONE)
@@ -226,7 +227,10 @@ Partial Public Class OggettoImmaginePostazioneManagerIconaPostazione
                             End If
                     End Select
 
-                    SqlConnection.Close()
+                    Finally
+                        If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                        SqlConnection.Close()
+                    End Try
                 Else
                     ' The connection could not be opened, so the forbidden icon is shown and the
                     ' function returns False.
