@@ -114,6 +114,7 @@ Partial Public Class OggettoImmaginePostazioneManagerImmagineUtente
         Dim Foto() As Byte
         Dim Postazione As OggettoPostazione
         Dim Immagine As Image = Nothing
+        Dim ImmaginePrecedente As Image = Me.PictureBox.Image
 
 
         Dim SqlConnection As SqlClient.SqlConnection
@@ -173,11 +174,13 @@ Partial Public Class OggettoImmaginePostazioneManagerImmagineUtente
                                     Foto = .GetValue(0)
 
                                     Stream.Write(Foto, 0, Foto.Length)
+                                    Stream.Position = 0
 
                                     Immagine = System.Drawing.Image.FromStream(Stream)
 
                                     ' The picture shown is a copy of the decoded image.
                                     Me.PictureBox.Image = CType(Immagine.Clone, System.Drawing.Image)
+                                    Immagine.Dispose()
                                 Catch ex As System.Exception
                                     Me.PictureBox.Image = CType(Me.PictureBoxDefaultVietato.Image.Clone, System.Drawing.Image)
                                 End Try
@@ -201,6 +204,12 @@ Partial Public Class OggettoImmaginePostazioneManagerImmagineUtente
                 End If
         End Select
 
+
+        If ImmaginePrecedente IsNot Nothing AndAlso _
+           ImmaginePrecedente IsNot Me.PictureBox.Image AndAlso _
+           ImmaginePrecedente IsNot Me.PictureBoxDefault.Image Then
+            ImmaginePrecedente.Dispose()
+        End If
 
         ' The stored picture can be any size, so the original dimensions are taken from whichever
         ' image ended up shown.
