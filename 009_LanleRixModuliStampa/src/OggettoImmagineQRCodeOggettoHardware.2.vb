@@ -186,7 +186,11 @@ Public Class OggettoImmagineQRCodeOggettoHardwareProprietà
             Dim qrCode As QRCode = New QRCode(qrCodeData)
 
             ' GetGraphic takes pixels per module, so size 3 draws each module 3 by 3 pixels.
+            Dim ImmaginePrecedente As System.Drawing.Image = PictureBoxImmagine.Image
             PictureBoxImmagine.Image = qrCode.GetGraphic(Dimensione)
+            If ImmaginePrecedente IsNot Nothing Then
+                ImmaginePrecedente.Dispose()
+            End If
         Catch ex As Exception
 
         End Try
