@@ -106,6 +106,7 @@ Partial Public Class OggettoImmagineQRCodeOggettoHardware
         Dim TempProprietà As New OggettoImmagineQRCodeOggettoHardwareProprietà
 
         TempProprietà.ShowDialogConDati(CType(Me, OggettoImmagineQRCodeOggettoHardware))
+        TempProprietà.Dispose()
     End Sub
 
     Private SitoRadice_internal As String = "https://servername/logixweb"
@@ -189,7 +190,7 @@ Partial Public Class OggettoImmagineQRCodeOggettoHardware
 
     ''' <summary>
     ''' The object passed in must be an OggettoQRCodeOggettoHardware, otherwise CType throws. The
-    ''' result is always True, even when QR generation fails and the previous image stays.
+    ''' result is False when QR generation fails, and True otherwise.
     ''' </summary>
     Public Overrides Function GeneraValoreAutomatico(ByRef Oggetto As Object) As Boolean
         Dim OggettoTemp As OggettoQRCodeOggettoHardware = CType(Oggetto, OggettoQRCodeOggettoHardware)
@@ -230,9 +231,15 @@ Partial Public Class OggettoImmagineQRCodeOggettoHardware
 
             ' Black modules on white with quiet zones drawn, so the printed code keeps its blank
             ' margin.
+            Dim TempImmaginePrecedente As Image = PictureBox.Image
             PictureBox.Image = TempQRCode.GetGraphic(TempGradiente, "black", "white", True)
+            If TempImmaginePrecedente IsNot Nothing Then
+                TempImmaginePrecedente.Dispose()
+            End If
 
         Catch ex As Exception
+
+            Return False
 
         End Try
 
@@ -335,6 +342,7 @@ Partial Public Class OggettoImmagineQRCodeOggettoHardware
         ' Transforms accumulate on e.Graphics, so they are cleared for the next element printed on
         ' the same page.
         e.Graphics.ResetTransform()
+        TempPen.Dispose()
     End Sub
 
 End Class
