@@ -207,7 +207,12 @@ Public Class OggettoImmagineQRCodeTicket
             Dim qrGenerator As New QRCodeGenerator
             Dim qrCodeData As QRCodeData = qrGenerator.CreateQrCode(TestoQRCode, QRCodeGenerator.ECCLevel.M)
             Dim qrCode As New QRCode(qrCodeData)
+            Dim VecchiaImmagine As Image = PictureBox.Image
             PictureBox.Image = qrCode.GetGraphic(CInt(Dimensioni))
+            If VecchiaImmagine IsNot Nothing Then VecchiaImmagine.Dispose()
+            qrCode.Dispose()
+            qrCodeData.Dispose()
+            qrGenerator.Dispose()
         Catch ex As Exception
 
         End Try
@@ -308,6 +313,7 @@ Public Class OggettoImmagineQRCodeTicket
         If SwBorder_internal Then
             e.Graphics.DrawRectangle(PenDisegno, CoordinateDisegno)
         End If
+        PenDisegno.Dispose()
 
         ' Clears the rotation so later elements are not drawn rotated. This also drops any
         ' transform that was set before this call.
