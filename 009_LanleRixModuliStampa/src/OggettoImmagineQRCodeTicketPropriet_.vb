@@ -158,9 +158,10 @@ Public Class OggettoImmagineQRCodeTicketProprietà
     End Sub
 
     Sub RigeneraQRCode(Testo As String, Dimensione As Integer)
-        Dim QRCode As QRCoder.QRCode
-        Dim QRCodeData As QRCodeData
+        Dim QRCode As QRCoder.QRCode = Nothing
+        Dim QRCodeData As QRCodeData = Nothing
         Dim qrGenerator As New QRCodeGenerator
+        Dim ImmaginePrecedente As Drawing.Image
 
         ' Any regeneration sets this flag, including those raised while ShowDialogConDati loads
         ' the text and size.
@@ -181,9 +182,22 @@ Public Class OggettoImmagineQRCodeTicketProprietà
             QRCode = New QRCoder.QRCode(QRCodeData)
             ' Dimensione is pixels per QR module. For example, a 25-module code at size 3 is 75 px
             ' square plus margin.
+            ImmaginePrecedente = Me.PictureBoxImmagine.Image
             Me.PictureBoxImmagine.Image = QRCode.GetGraphic(Dimensione)
+            If ImmaginePrecedente IsNot Nothing Then
+                ImmaginePrecedente.Dispose()
+            End If
         Catch ex As Exception
-
+            SwImmagineModificata_internal = False
+            MessageBox.Show(ex.Message)
+        Finally
+            If QRCode IsNot Nothing Then
+                QRCode.Dispose()
+            End If
+            If QRCodeData IsNot Nothing Then
+                QRCodeData.Dispose()
+            End If
+            qrGenerator.Dispose()
         End Try
 
     End Sub
