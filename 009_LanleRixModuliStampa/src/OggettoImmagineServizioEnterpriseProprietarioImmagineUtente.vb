@@ -172,10 +172,13 @@ Public Class OggettoImmagineServizioEnterpriseProprietarioImmagineUtente
                                     sBuffer = CType(.GetValue(0), Byte())
                                     MemoryStream.Write(sBuffer, 0, sBuffer.Length)
                                     objBinaryStream = Image.FromStream(MemoryStream)
-                                    PictureBox.Image = CType(objBinaryStream.Clone, Image)
+                                    PictureBox.Image = New Bitmap(objBinaryStream)
                                 Catch
                                     'Non c'è l'immagine, quindi setto quella di default
                                     PictureBox.Image = CType(PictureBoxDefaultVietato.Image.Clone, Image)
+                                Finally
+                                    If objBinaryStream IsNot Nothing Then objBinaryStream.Dispose()
+                                    MemoryStream.Dispose()
                                 End Try
                             Else
                                 'Non ci sono dati
