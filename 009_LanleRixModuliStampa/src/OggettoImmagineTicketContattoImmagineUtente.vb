@@ -138,6 +138,7 @@ Public Class OggettoImmagineTicketContattoImmagineUtente
                             ' picture, the same as corrupt data. Only the first row is read.
                             b = .GetValue(0)
                             ms.Write(b, 0, b.Length)
+                            ms.Position = 0
                             i = Image.FromStream(ms)
                             PictureBox.Image = i.Clone()
 
@@ -145,6 +146,9 @@ Public Class OggettoImmagineTicketContattoImmagineUtente
                             ' SwErrore stays False here, so undecodable data still returns True.
                             PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
 
+                        Finally
+                            If i IsNot Nothing Then i.Dispose()
+                            ms.Dispose()
                         End Try
 
                     Else
