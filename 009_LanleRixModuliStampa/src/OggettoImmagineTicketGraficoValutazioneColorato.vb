@@ -35,6 +35,12 @@ Partial Public Class OggettoImmagineTicketGraficoValutazioneColorato
     ''' <remarks></remarks>
     Private ArrayImmagine(1) As Byte
 
+    ''' <summary>
+    ''' ultima copia dell'immagine creata da GeneraValoreAutomatico
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private ImmagineGenerata As System.Drawing.Image
+
     '=============================================================
     'COSTRUTTORE
     '=============================================================
@@ -127,6 +133,7 @@ Partial Public Class OggettoImmagineTicketGraficoValutazioneColorato
 
         ' Scores 0 to 10 map one to one onto PictureBoxVoto00 to PictureBoxVoto10. Any other Byte
         ' (11 to 255) keeps the current picture and still returns True.
+        Dim ImmaginePrecedente As System.Drawing.Image = PictureBox.Image
         Select Case Valutazione
             Case 0
                 ' Clone gives the shown picture its own copy, so the source picture boxes keep
@@ -153,6 +160,11 @@ Partial Public Class OggettoImmagineTicketGraficoValutazioneColorato
             Case 10
                 PictureBox.Image = PictureBoxVoto10.Image.Clone
         End Select
+
+        If PictureBox.Image IsNot ImmaginePrecedente Then
+            If ImmagineGenerata IsNot Nothing Then ImmagineGenerata.Dispose()
+            ImmagineGenerata = PictureBox.Image
+        End If
 
         ImpostaDimensioniOriginali()
 
