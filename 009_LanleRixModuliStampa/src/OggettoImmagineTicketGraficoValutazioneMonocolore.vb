@@ -121,6 +121,8 @@ Public Class OggettoImmagineTicketGraficoValutazioneMonocolore
     Public Overrides Function GeneraValoreAutomatico(ByVal Valutazione As Byte) As Boolean
         ' A Byte from 11 to 255 matches no case: the current picture is kept, sizing still runs
         ' and True is returned.
+        Dim ImmaginePrecedente As System.Drawing.Image = PictureBox.Image
+
         Select Case Valutazione
             Case 0
                 ' Clone gives the element its own copy, so the displayed picture never shares its
@@ -148,6 +150,10 @@ Public Class OggettoImmagineTicketGraficoValutazioneMonocolore
                 PictureBox.Image = PictureBoxVoto10.Image.Clone
 
         End Select
+
+        If ImmaginePrecedente IsNot Nothing AndAlso ImmaginePrecedente IsNot PictureBox.Image AndAlso ImmaginePrecedente IsNot PictureBoxVoto00.Image Then
+            ImmaginePrecedente.Dispose()
+        End If
 
         '' Ritorno vero se tutto ok.
         ImpostaDimensioniOriginali()
