@@ -180,10 +180,17 @@ Public Class OggettoImmagineTicketOperatoreAssegnato
 
                             ' Clone gives the PictureBox its own copy. An Image from FromStream
                             ' depends on its stream for its whole lifetime.
+                            Dim ImmaginePrecedente As System.Drawing.Image = PictureBox.Image
                             PictureBox.Image = image.Clone
+                            If ImmaginePrecedente IsNot Nothing AndAlso ImmaginePrecedente IsNot PictureBoxDefault.Image AndAlso ImmaginePrecedente IsNot PictureBoxDefaultVietato.Image Then
+                                ImmaginePrecedente.Dispose()
+                            End If
 
                         Catch sqlexc As Exception
                             PictureBox.Image = PictureBoxDefaultVietato.Image.Clone
+                        Finally
+                            If image IsNot Nothing Then image.Dispose()
+                            Stream.Dispose()
                         End Try
 
                     End If
