@@ -127,6 +127,7 @@ Public Class OggettoRichTextBox
 
     Public Overrides Function GeneraValoreAutomatico(ByVal ValoreStringa As String) As Boolean
         ImpostaTestoManuale(ValoreStringa)
+        Return True
     End Function
 
     ''' <summary>
@@ -242,6 +243,7 @@ Public Class OggettoRichTextBox
         ' Clears the rotation so elements printed after this one on the same page are not rotated
         ' too. It must stay after every draw call above.
         e.Graphics.ResetTransform()
+        PenContorno.Dispose()
 
     End Sub
 
