@@ -123,7 +123,7 @@ Public Class OggettoTabella
         'aggiunge le colonne
         For i = 1 To ColonneElemento
 
-            Dim NuovaColonna As New DataGridViewTextBoxColumn
+            Dim NuovaColonna As New DataGridViewImageAndTextColumnModuloStampa
             GrigliaDati.Columns.Add(NuovaColonna)
 
         Next
@@ -136,8 +136,8 @@ Public Class OggettoTabella
         ' The first cell shows the element name, prefixed according to its compatibility with the
         ' module.
         If RigheElementoInterno_internal > 0 Then
-            CellaTabella = GrigliaDati.Rows(0).Cells(0)
-            CellaTabella.Value = ValorizzaCella(NomeElemento_internal, CompatibilitàConModulo)
+            CellaImmagineTabella = GrigliaDati.Rows(0).Cells(0)
+            CellaImmagineTabella.Testo = ValorizzaCella(NomeElemento_internal, CompatibilitàConModulo)
         End If
 
         'ridimensiona la griglia in modo tale che la dimensione delle banda sia la sommatoria di tutte le altezze delle righe
@@ -286,6 +286,7 @@ Public Class OggettoTabella
                 If SwBorder_internal Then
                     Dim BorderPen As New Pen(Color.Black)
                     e.Graphics.DrawRectangle(BorderPen, PosizioneElementoDrawRectAngle)
+                    BorderPen.Dispose()
                 End If
 
                 'disegna il testo e l'immagine di ogni cella
@@ -309,6 +310,9 @@ Public Class OggettoTabella
 
         'annulla gli effetti della rotazione del foglio sulla stampa
         e.Graphics.ResetTransform()
+        SfondoBrush.Dispose()
+        TastoBrush.Dispose()
+        Format.Dispose()
     End Sub
 
     Private Sub OggettoTabella_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
@@ -458,7 +462,9 @@ Public Class OggettoTabella
 
             ' If the Font constructor throws, the current font is kept unchanged.
             Try
-                GrigliaDati.Font = New Font(New Font(value, GrigliaDati.Font.Size), TastoFontStyle)
+                Using FontBase As New Font(value, GrigliaDati.Font.Size)
+                    GrigliaDati.Font = New Font(FontBase, TastoFontStyle)
+                End Using
             Catch ex As Exception
 
             End Try
@@ -481,7 +487,9 @@ Public Class OggettoTabella
             Try
                 ' The family and style are kept and only the size changes. A size the Font
                 ' constructor rejects leaves the current font.
-                GrigliaDati.Font = New Font(New Font(GrigliaDati.Font.Name, value), TastoFontStyle)
+                Using FontBase As New Font(GrigliaDati.Font.Name, value)
+                    GrigliaDati.Font = New Font(FontBase, TastoFontStyle)
+                End Using
             Catch ex As Exception
 
             End Try
@@ -528,7 +536,7 @@ Public Class OggettoTabella
             Return GrigliaDati.Font.Bold
         End Get
         Set(value As Boolean)
-            Dim TastoFont As Font
+            Dim TastoFont As Font = GrigliaDati.Font
             ' Only the bold bit is added or removed; the other style bits of the current font
             ' stay.
             If value = True Then
@@ -553,7 +561,7 @@ Public Class OggettoTabella
             Return GrigliaDati.Font.Italic
         End Get
         Set(value As Boolean)
-            Dim TastoFont As Font
+            Dim TastoFont As Font = GrigliaDati.Font
             ' Only the italic bit is added or removed; the other style bits stay.
             If value = True Then
                 Try
@@ -577,7 +585,7 @@ Public Class OggettoTabella
             Return GrigliaDati.Font.Underline
         End Get
         Set(value As Boolean)
-            Dim TastoFont As Font
+            Dim TastoFont As Font = GrigliaDati.Font
             ' Only the underline bit is added or removed; the other style bits stay.
             If value = True Then
                 Try
