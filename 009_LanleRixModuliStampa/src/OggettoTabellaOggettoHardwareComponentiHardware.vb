@@ -274,15 +274,21 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
     Private Function GeneraValoreAutomaticoNonCompatibile() As Boolean
         Dim W As Integer
 
+        For Each Riga As DataGridViewRow In Me.GrigliaDati.Rows
+            Dim Cella As DataGridViewImageAndTextCellModuloStampa = TryCast(Riga.Cells(0), DataGridViewImageAndTextCellModuloStampa)
+            ' The setter disposes the image the cell held.
+            If Cella IsNot Nothing Then Cella.Immagine = Nothing
+        Next
+
         Me.GrigliaDati.Rows.Clear()
 
         For W = 0 To Me.RigheElementoInterno_internal - 1
             Me.GrigliaDati.Rows.Add()
 
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(W).Cells(0), DataGridViewImageAndTextCellModuloStampa)
-            ' Each cell gets its own Clone of the image instead of sharing the PictureBox
-            ' instance.
-            Me.CellaImmagineTabella.Immagine = DirectCast(Me.PictureBoxNonCompatibile.Image.Clone(), Image)
+            ' The setter stores its own Clone of the image, so the PictureBox instance is not
+            ' shared.
+            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image
             Me.CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
         Next
 
