@@ -369,6 +369,11 @@ Public Class OggettoTabellaPostazioneManagerListaOggetti
 
         Else
             'in caso di errore nell'apertura della connessione
+            Me.GrigliaDati.Rows.Clear()
+            Dim Riga As Integer
+            For Riga = 1 To Me.RigheElementoInterno_internal
+                Me.GrigliaDati.Rows.Add()
+            Next
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows.Item(RigaCorrente).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
