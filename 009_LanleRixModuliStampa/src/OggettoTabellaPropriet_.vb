@@ -153,7 +153,7 @@ Public Class OggettoTabellaProprietà
 
         Dim FontCorrente_internal As FontFamily
 
-        Dim FontFamilyCorrente As FontFamily
+        Dim FontFamilyCorrente As FontFamily = GrigliaDati.Font.FontFamily
 
         Dim FontCombobox As Font
 
@@ -713,6 +713,10 @@ Public Class OggettoTabellaProprietà
             'Set anteprima
 
             For Each RigaTabella_internal In GrigliaDati.Rows
+
+                RigaTabella_internal.DefaultCellStyle.ForeColor = FontForeColorCorrente_internal
+
+                RigaTabella_internal.DefaultCellStyle.BackColor = FontBackColorCorrente_internal
 
                 CellaTabella_internal = GrigliaDati.Rows.Item(RigaTabella_internal.Index).Cells.Item(0)
 
