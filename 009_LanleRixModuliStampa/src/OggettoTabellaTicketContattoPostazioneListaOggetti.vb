@@ -166,12 +166,24 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
                 Errore = True
             End Try
             If Not Errore Then
-                ' Counts every Hardware row of the workstation, with no joins to the type,
-                ' manufacturer or model tables.
+                ' Counts the Hardware rows of the workstation with the same joins to the type,
+                ' manufacturer and model tables as the fill query.
                 Comando = "Select count(*)"
                 Comando = Comando & " from Hardware"
-                Comando = Comando & " where SIDOrganizzazione = @SIDOrganizzazione"
-                Comando = Comando & "   and SIDPostazione = @SIDPostazione"
+                Comando = Comando & " inner join TipiHardware"
+                Comando = Comando & "   on Hardware.SIDOrganizzazione = TipiHardware.SIDOrganizzazione"
+                Comando = Comando & "   and Hardware.SIDTipoHardware = TipiHardware.SIDTipoHardware"
+                Comando = Comando & " inner join ProduttoriHardware"
+                Comando = Comando & "   on Hardware.SIDOrganizzazione = ProduttoriHardware.SIDOrganizzazione"
+                Comando = Comando & "   and Hardware.SIDTipoHardware = ProduttoriHardware.SIDTipoHardware"
+                Comando = Comando & "   and Hardware.SIDProduttoreHardware = ProduttoriHardware.SIDProduttoreHardware"
+                Comando = Comando & " inner join ModelliHardware"
+                Comando = Comando & "   on Hardware.SIDOrganizzazione = ModelliHardware.SIDOrganizzazione"
+                Comando = Comando & "   and Hardware.SIDTipoHardware = ModelliHardware.SIDTipoHardware"
+                Comando = Comando & "   and Hardware.SIDProduttoreHardware = ModelliHardware.SIDProduttoreHardware"
+                Comando = Comando & "   and Hardware.SIDModelloHardware = ModelliHardware.SIDModelloHardware"
+                Comando = Comando & " where Hardware.SIDOrganizzazione = @SIDOrganizzazione"
+                Comando = Comando & "   and Hardware.SIDPostazione = @SIDPostazione"
                 cmd = New SqlClient.SqlCommand(Comando, cn)
                 cmd.Parameters.AddWithValue("@SIDOrganizzazione", oggettoModulo.SIDOrganizzazione.ToString)
                 cmd.Parameters.AddWithValue("@SIDPostazione", oggettoModulo.SIDPostazione.ToString)
@@ -381,10 +393,17 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
             'Chiude la connessione
             cn.Close()
         Else
+            'Cancella tutte le righe
+            GrigliaDati.Rows.Clear()
+            For elementoCorrente = 1 To Me.RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
+            elementoCorrente = 0
+
             'Aggiunge l'icona del risultato
             CellaImmagineTabella = GrigliaDati.Rows(elementoCorrente).Cells(0)
-            ' A failed connection changes only the first cell. The grid is neither cleared nor
-            ' rebuilt here, so the other rows keep their earlier content.
+            ' A failed connection marks only the first cell. The grid is rebuilt empty first, so
+            ' the other rows are blank.
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
         End If
