@@ -222,6 +222,11 @@ Partial Public Class OggettoTextBox
         'Resetta il contesto grafico alle impostazioni iniziali
         e.Graphics.ResetTransform()
 
+        fPenCorrente.Dispose()
+        fBrushBack.Dispose()
+        fBrushFore.Dispose()
+        sf.Dispose()
+
     End Sub
 
     Public Overrides Sub MostraProprietà()
@@ -336,7 +341,9 @@ Partial Public Class OggettoTextBox
             ' If the Font constructor throws, the exception is swallowed and the current font
             ' stays as it is.
             Try
-                LabelText.Font = New Font(New Font(Value, LabelText.Font.Size), StyleTemp)
+                Using FontBase As New Font(Value, LabelText.Font.Size)
+                    LabelText.Font = New Font(FontBase, StyleTemp)
+                End Using
             Catch ex As Exception
             End Try
         End Set
@@ -360,7 +367,9 @@ Partial Public Class OggettoTextBox
                 StyleTemp = StyleTemp Or FontStyle.Underline
             End If
             Try
-                LabelText.Font = New Font(New Font(LabelText.Font.Name, Value), StyleTemp)
+                Using FontBase As New Font(LabelText.Font.Name, Value)
+                    LabelText.Font = New Font(FontBase, StyleTemp)
+                End Using
             Catch ex As Exception
             End Try
         End Set
@@ -389,7 +398,7 @@ Partial Public Class OggettoTextBox
             Return LabelText.Font.Bold
         End Get
         Set(ByVal Value As Boolean)
-            Dim TempFont As Font = Nothing
+            Dim TempFont As Font = LabelText.Font
             If Value Then
                 Try
                     ' Or adds the bold bit and keeps any other style already set.
@@ -412,7 +421,7 @@ Partial Public Class OggettoTextBox
             Return LabelText.Font.Italic
         End Get
         Set(ByVal Value As Boolean)
-            Dim TempFont As Font = Nothing
+            Dim TempFont As Font = LabelText.Font
             If Value Then
                 Try
                     TempFont = New Font(LabelText.Font, LabelText.Font.Style Or FontStyle.Italic)
@@ -433,7 +442,7 @@ Partial Public Class OggettoTextBox
             Return LabelText.Font.Underline
         End Get
         Set(ByVal Value As Boolean)
-            Dim TempFont As Font = Nothing
+            Dim TempFont As Font = LabelText.Font
             If Value Then
                 Try
                     TempFont = New Font(LabelText.Font, LabelText.Font.Style Or FontStyle.Underline)
@@ -511,11 +520,13 @@ Partial Public Class OggettoTextBox
             If FontHasFormat_internal And FontFormatString.Trim <> "" Then
                 Try
                     LabelText.Text = Format(ValoreData, FontFormatString)
+                    SwValoreCorretto = True
                 Catch ex As Exception
                     LabelText.Text = ValoreData.ToString
                 End Try
             Else
                 LabelText.Text = ValoreData.ToString
+                SwValoreCorretto = True
             End If
         End If
         Return SwValoreCorretto
