@@ -80,6 +80,7 @@ Partial Public Class OggettoTextBoxGlobaleNumeroPagina
         ' For page 2 of 5 the label reads the Pagina resource text followed by " 2/5". The total
         ' comes from the caller, not from this control.
         LabelText.Text = My.Resources.Pagina & " " & PaginaOggetto.NumeroPagina & "/" & PaginaOggetto.NumeroPagineTotali
+        GeneraValoreAutomatico = True
 
 
     End Function
