@@ -17,10 +17,10 @@ Partial Class OggettoTextBoxOggettoHardwareDataScadenzaGaranzia
     Private Sub InitializeComponent()
         Me.SuspendLayout()
         '
-        'OggettoTextBoxOggettoHardwareDataDecorrenzaGaranzia
+        'OggettoTextBoxOggettoHardwareDataScadenzaGaranzia
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Name = "OggettoTextBoxOggettoHardwareDataDecorrenzaGaranzia"
+        Me.Name = "OggettoTextBoxOggettoHardwareDataScadenzaGaranzia"
         Me.Size = New System.Drawing.Size(100, 150)
         Me.ResumeLayout(False)
 
