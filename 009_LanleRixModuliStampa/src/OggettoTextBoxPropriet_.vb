@@ -101,6 +101,7 @@ Public Class OggettoTextBoxProprietà
             End If
             i = i + 1
         Next
+        If FontCorrente Is Nothing Then FontCorrente = LabelAnteprimaFont.Font.FontFamily
 
         ' Item order must match TipoAllineamentoOrizzontale, because the enum value is used as the
         ' index here and OK casts the index back. At this point the Y combo is still empty (index
