@@ -32,7 +32,8 @@ Partial Public Class ChiaviRegistro
             Catch ex As Exception
             End Try
 
-            Dim ChiaveControlloRemoto As RegistryKey
+            Dim ChiaveControlloRemoto As RegistryKey = Nothing
+            Try
             ChiaveControlloRemoto = ChiaveSoftwareCU.CreateSubKey(REGISTRY_KEY_CU_REMOTE_CONTROL)
 
 
@@ -99,7 +100,10 @@ Partial Public Class ChiaviRegistro
                 End If
 
             Next
-            ChiaveSoftwareCU.Close()
+            Finally
+                If ChiaveControlloRemoto IsNot Nothing Then ChiaveControlloRemoto.Close()
+                ChiaveSoftwareCU.Close()
+            End Try
         End If
     End Sub
 
