@@ -25,8 +25,13 @@ Partial Public Class ChiaviRegistro
             'System32
         End Try
         If Not ChiaveTemp Is Nothing Then EsitoWoW64 = True
+        ChiudiChiave(ChiaveTemp)
         Return EsitoWoW64
     End Function
+
+    Private Sub ChiudiChiave(ByVal Chiave As Microsoft.Win32.RegistryKey)
+        If Not Chiave Is Nothing AndAlso Not Chiave Is Microsoft.Win32.Registry.LocalMachine Then Chiave.Close()
+    End Sub
 
     Public Function ChiaveLocalMachineSystem() As Microsoft.Win32.RegistryKey
         Dim Registro As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine
@@ -317,57 +322,75 @@ Partial Public Class ChiaviRegistro
         Else
             ' Imposto nomi nodi
             Try
-                ' A missing Nodes\N key throws on the chained call and leaves "". A node key
+                ' A missing Nodes\N key throws on the GetValue call and leaves "". A node key
                 ' without NodeName leaves Nothing instead. Only nodes 1 to 8 are read.
-                Nodo1 = CType(RegistroNomeNodo.OpenSubKey("Nodes\1", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\1", False)
+                    Nodo1 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo1 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo2 = CType(RegistroNomeNodo.OpenSubKey("Nodes\2", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\2", False)
+                    Nodo2 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo2 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo3 = CType(RegistroNomeNodo.OpenSubKey("Nodes\3", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\3", False)
+                    Nodo3 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo3 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo4 = CType(RegistroNomeNodo.OpenSubKey("Nodes\4", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\4", False)
+                    Nodo4 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo4 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo5 = CType(RegistroNomeNodo.OpenSubKey("Nodes\5", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\5", False)
+                    Nodo5 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo5 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo6 = CType(RegistroNomeNodo.OpenSubKey("Nodes\6", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\6", False)
+                    Nodo6 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo6 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo7 = CType(RegistroNomeNodo.OpenSubKey("Nodes\7", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\7", False)
+                    Nodo7 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo7 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo8 = CType(RegistroNomeNodo.OpenSubKey("Nodes\8", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\8", False)
+                    Nodo8 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo8 = ""
             End Try
         End If
         Try
-            RegistroLocalMachine = ChiaveLocalMachineSoftware32Bit(False).OpenSubKey("Microsoft\Microsoft SQL Server")
+            Dim ChiaveSoftware As Microsoft.Win32.RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
+            RegistroLocalMachine = ChiaveSoftware.OpenSubKey("Microsoft\Microsoft SQL Server")
+            ChiudiChiave(ChiaveSoftware)
             Instance_Names_Sql = RegistroLocalMachine.OpenSubKey("Instance Names\SQL")
         Catch ex As Exception
 
@@ -392,8 +415,11 @@ Partial Public Class ChiaviRegistro
                             RegistroCurrentVersion = RegistryKeyProduct.OpenSubKey("MSSQLServer\CurrentVersion")
                             InformazioniSetup = RegistryKeyProduct.OpenSubKey("Setup")
                             RegistroDatiClusterVirtuale = RegistryKeyProduct.OpenSubKey("Cluster")
+                            RegistryKeyProduct.Close()
                         Catch ex As Exception
-
+                            RegistroCurrentVersion = Nothing
+                            InformazioniSetup = Nothing
+                            RegistroDatiClusterVirtuale = Nothing
                         End Try
                         ' Clustering is decided by the instance's own Cluster subkey, not by the
                         ' machine-wide Cluster key read above.
@@ -426,6 +452,12 @@ Partial Public Class ChiaviRegistro
                 Next
             End If
         End If
+        ChiudiChiave(RegistroCurrentVersion)
+        ChiudiChiave(InformazioniSetup)
+        ChiudiChiave(RegistroDatiClusterVirtuale)
+        ChiudiChiave(Instance_Names_Sql)
+        ChiudiChiave(RegistroLocalMachine)
+        ChiudiChiave(RegistroNomeNodo)
         ' Imposto se è un'istanza predefinita
         If NomeIstanza = "MSSQLSERVER" Then
             ' MSSQLSERVER is the default instance: it is flagged and reported with an empty name.
@@ -486,49 +518,65 @@ Partial Public Class ChiaviRegistro
             Try
                 ' Only nodes 1 to 8 are read. A missing key leaves "", and a key without NodeName
                 ' leaves Nothing.
-                Nodo1 = CType(RegistroNomeNodo.OpenSubKey("Nodes\1", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\1", False)
+                    Nodo1 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo1 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo2 = CType(RegistroNomeNodo.OpenSubKey("Nodes\2", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\2", False)
+                    Nodo2 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo2 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo3 = CType(RegistroNomeNodo.OpenSubKey("Nodes\3", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\3", False)
+                    Nodo3 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo3 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo4 = CType(RegistroNomeNodo.OpenSubKey("Nodes\4", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\4", False)
+                    Nodo4 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo4 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo5 = CType(RegistroNomeNodo.OpenSubKey("Nodes\5", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\5", False)
+                    Nodo5 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo5 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo6 = CType(RegistroNomeNodo.OpenSubKey("Nodes\6", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\6", False)
+                    Nodo6 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo6 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo7 = CType(RegistroNomeNodo.OpenSubKey("Nodes\7", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\7", False)
+                    Nodo7 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo7 = ""
             End Try
             ' Imposto nomi nodi
             Try
-                Nodo8 = CType(RegistroNomeNodo.OpenSubKey("Nodes\8", False).GetValue("NodeName"), String)
+                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\8", False)
+                    Nodo8 = CType(ChiaveNodo.GetValue("NodeName"), String)
+                End Using
             Catch ex As Exception
                 Nodo8 = ""
             End Try
@@ -557,8 +605,11 @@ Partial Public Class ChiaviRegistro
                             RegistroCurrentVersion = RegistryKeyProduct.OpenSubKey("MSSQLServer\CurrentVersion")
                             InformazioniSetup = RegistryKeyProduct.OpenSubKey("Setup")
                             RegistroDatiClusterVirtuale = RegistryKeyProduct.OpenSubKey("Cluster")
+                            RegistryKeyProduct.Close()
                         Catch ex As Exception
-
+                            RegistroCurrentVersion = Nothing
+                            InformazioniSetup = Nothing
+                            RegistroDatiClusterVirtuale = Nothing
                         End Try
                         If Not RegistroDatiClusterVirtuale Is Nothing Then IstanzaSulCluster = True Else IstanzaSulCluster = False
                         ' Se la chiave esiste allora
@@ -584,7 +635,12 @@ Partial Public Class ChiaviRegistro
                 Next
             End If
         End If
-
+        ChiudiChiave(RegistroCurrentVersion)
+        ChiudiChiave(InformazioniSetup)
+        ChiudiChiave(RegistroDatiClusterVirtuale)
+        ChiudiChiave(Instance_Names_Sql)
+        ChiudiChiave(RegistroLocalMachine)
+        ChiudiChiave(RegistroNomeNodo)
         ' Imposto se è un'istanza predefinita
         If NomeIstanza = "MSSQLSERVER" Then
             ' The default instance is reported with an empty name. The test above is
