@@ -93,6 +93,7 @@ Partial Public Class ChiaviRegistro
 				SleepThreadTimeOut = VALORE_MINIMO_SLEEPTHREAD_TIME_OUT
 				ErroreLettura = True
 			End Try
+			RegistryKeyConnettore.Close()
 		End If
 
 		' Restituisco TRUE (Positivo) o FALSE (Negativo) se sono riuscito a leggere tutto
@@ -163,6 +164,7 @@ Partial Public Class ChiaviRegistro
 				SleepThreadTimeOut = VALORE_MINIMO_SLEEPTHREAD_TIME_OUT
 				ErroreLettura = True
 			End Try
+			RegistryKeyConnettore.Close()
 		End If
 
 		' Restituisco TRUE (Positivo) o FALSE (Negativo) se sono riuscito a leggere tutto
@@ -189,6 +191,7 @@ Partial Public Class ChiaviRegistro
 					Conteggio += 1
 				End If
 			Next
+			RegistryKeyOpen.Close()
 		End If
 
 		Return Conteggio
@@ -220,6 +223,7 @@ Partial Public Class ChiaviRegistro
 			Catch ex As Exception
 				GUIDProdotto = GUID_NULLO
 			End Try
+			RegistryKeyConnettore.Close()
 		End If
 
 		' A subkey counts as installed only when its product code parses to a Guid different from
