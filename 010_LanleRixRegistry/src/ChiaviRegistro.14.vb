@@ -32,6 +32,7 @@ Partial Public Class ChiaviRegistro
 
             For s = 0 To 14
 
+                eccezione = False
                 Try
                     ArrayControlliRemoti_internal(s).TitoloControllo = CType(CoreKeyGenerale.GetValue(REGISTRY_VALUE_TITOLO & s), String)
                     If Trim(ArrayControlliRemoti_internal(s).TitoloControllo) = "" Then 'softlink
@@ -102,6 +103,8 @@ Partial Public Class ChiaviRegistro
                 End If
 
             Next s
+
+            CoreKeyGenerale.Close()
 
         Else
 
