@@ -38,14 +38,16 @@ Partial Public Class ChiaviRegistro
         Try
             ' The LanleRixNet key is opened read-only, so reading the update path needs no write
             ' rights on LocalMachine.
-            Dim KeyLogiXnetRegistry As RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
-            Dim KeyLogiXnetEnviromentLogiXtica As RegistryKey = ChiaveLocalMachineSoftware32Bit(False).OpenSubKey(REGISTRY_KEY_LM_SOFTWARE_LogiXtica_LanleRixNet, False)
+            Using KeyLogiXnetRegistry As RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
+                Using KeyLogiXnetEnviromentLogiXtica As RegistryKey = KeyLogiXnetRegistry.OpenSubKey(REGISTRY_KEY_LM_SOFTWARE_LogiXtica_LanleRixNet, False)
 
-            If KeyLogiXnetEnviromentLogiXtica IsNot Nothing Then
-                ' If the value holds a type CStr cannot convert, the exception lands in the Catch
-                ' and the function returns an empty string.
-                LeggiChiaveLocalMachineSoftwareLogiXticaPercorsoAggiornamentiAutomatici = CStr(KeyLogiXnetEnviromentLogiXtica.GetValue(REGISTRY_VALUE_PERCORSO_AGGIORNAMENTI))
-            End If
+                    If KeyLogiXnetEnviromentLogiXtica IsNot Nothing Then
+                        ' If the value holds a type CStr cannot convert, the exception lands in the Catch
+                        ' and the function returns an empty string.
+                        LeggiChiaveLocalMachineSoftwareLogiXticaPercorsoAggiornamentiAutomatici = CStr(KeyLogiXnetEnviromentLogiXtica.GetValue(REGISTRY_VALUE_PERCORSO_AGGIORNAMENTI))
+                    End If
+                End Using
+            End Using
 
         Catch ex As Exception
             ' Every failure to read the path ends as an empty string. Callers cannot tell a read
@@ -193,7 +195,8 @@ Partial Public Class ChiaviRegistro
         End Try
 
         ' When LogiXtica does not exist, OpenSubKey returns Nothing and Connettori is not created,
-        ' yet the function returns True.
+        ' so the function returns False.
+        If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
         If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
             Try
                 RegistryChiaveMacchinaSoftware32bitCon64bitWOW.CreateSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori)
@@ -244,7 +247,9 @@ Partial Public Class ChiaviRegistro
 
             ' Creating LanleRixCon needs LogiXtica\Connettori to exist already. Otherwise creation
             ' is skipped and no value is written.
-            If InstallazioneConnettoriCreaChiaveLanleRixCon() Then
+            If Not InstallazioneConnettoriCreaChiaveLanleRixCon() Then
+                errore = True
+            Else
 
                 Try
                     ' The key is reopened after creation because the RegistryKey returned by
@@ -337,7 +342,9 @@ Partial Public Class ChiaviRegistro
         Else ' la chiave non esiste e va creata
 
             ' Creation depends on LogiXtica\Connettori as for the single-value overload.
-            If InstallazioneConnettoriCreaChiaveLanleRixCon() Then
+            If Not InstallazioneConnettoriCreaChiaveLanleRixCon() Then
+                errore = True
+            Else
 
                 Try
                     KeyLogiXticaConnettoriLanleRixCon = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_LanleRixCon, True)
@@ -377,7 +384,7 @@ Partial Public Class ChiaviRegistro
 
         Try
             ' The parent Connettori key is opened writable so that LanleRixCon can be added under
-            ' it. A missing parent gives Nothing, and the function returns True without creating
+            ' it. A missing parent gives Nothing, and the function returns False without creating
             ' anything.
             RegistryChiaveMacchinaSoftware32bitCon64bitWOW = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori, True)
         Catch ex As Exception
@@ -385,6 +392,7 @@ Partial Public Class ChiaviRegistro
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
 
+        If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
         ' Crea la chiave LanleRixCon
         If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
             Try
@@ -430,7 +438,9 @@ Partial Public Class ChiaviRegistro
             End Try
         Else ' la chiave non esiste e va creata
             ' BrariDex is created under Connettori, which must already exist.
-            If InstallazioneConnettoriCreaChiaveBrariDex() Then
+            If Not InstallazioneConnettoriCreaChiaveBrariDex() Then
+                errore = True
+            Else
                 Try
                     KeyLogiXticaConnettoriBrariDex = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_BrariDex, True)
                 Catch ex As Exception
@@ -506,7 +516,9 @@ Partial Public Class ChiaviRegistro
             End Try
 
         Else ' la chiave non esiste e va creata
-            If InstallazioneConnettoriCreaChiaveBrariDex() Then
+            If Not InstallazioneConnettoriCreaChiaveBrariDex() Then
+                errore = True
+            Else
                 Try
                     KeyLogiXticaConnettoriBrariDex = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori_BrariDex, True)
                 Catch ex As Exception
@@ -539,12 +551,13 @@ Partial Public Class ChiaviRegistro
         Dim errore As Boolean = False
         Try
             ' The parent Connettori key must exist and be writable; if it is missing, nothing is
-            ' created and True is returned.
+            ' created and False is returned.
             RegistryChiaveMacchinaSoftware32bitCon64bitWOW = ChiaveLocalMachineSoftware32Bit(True).OpenSubKey(REGISTRY_PARTIAL_PATH_LogiXtica_Connettori, True)
         Catch ex As Exception
             errore = True
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
         End Try
+        If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
         ' Crea la chiave BrariDex
         If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
             Try
