@@ -62,6 +62,7 @@ Partial Public Class ChiaviRegistro
             ' conversion.
             Try
                 d = Drawing.Color.FromName(s)
+                If Not d.IsKnownColor Then d = Drawing.Color.FromArgb(Int32.Parse(s, System.Globalization.NumberStyles.HexNumber))
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_BACKLOG_Color_DEFAULT
             End Try
