@@ -29,7 +29,7 @@ Partial Public Class ChiaviRegistro
             Try
                 ' A named colour survives the round trip by name. Color.Red is written as "Red",
                 ' and FromName("Red") returns Red again.
-                Return Drawing.Color.FromName(valore_string)
+                Return ColoreDaNome(valore_string)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_ShadowColor_DEFAULT
             End Try
@@ -369,7 +369,7 @@ Partial Public Class ChiaviRegistro
             ' A failure while converting the text returns the default title colour instead of an
             ' exception.
             Try
-                Return Drawing.Color.FromName(valore_string)
+                Return ColoreDaNome(valore_string)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_X_FontTitoloColor_DEFAULT
             End Try
@@ -404,7 +404,7 @@ Partial Public Class ChiaviRegistro
                                               REGISTRY_VALUE_GRAFICI_ASSE_X_MajorGridLineColor_DEFAULT.Name)
             ' An exception from the conversion gives the default major grid colour.
             Try
-                Return Drawing.Color.FromName(valore_string)
+                Return ColoreDaNome(valore_string)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_X_MajorGridLineColor_DEFAULT
             End Try
@@ -438,7 +438,7 @@ Partial Public Class ChiaviRegistro
                                               REGISTRY_VALUE_GRAFICI_ASSE_X_MinorGridLineColor_DEFAULT.Name)
             ' Any exception while converting returns the minor grid default.
             Try
-                Return Drawing.Color.FromName(valore_string)
+                Return ColoreDaNome(valore_string)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_X_MinorGridLineColor_DEFAULT
             End Try
@@ -809,7 +809,7 @@ Partial Public Class ChiaviRegistro
                                               REGISTRY_VALUE_GRAFICI_ASSE_Y_FontTitoloColor_DEFAULT.Name)
             ' An exception from the conversion gives the default Y-axis title colour.
             Try
-                Return Drawing.Color.FromName(valore_string)
+                Return ColoreDaNome(valore_string)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_Y_FontTitoloColor_DEFAULT
             End Try
