@@ -27,9 +27,12 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_VALUTAZIONE, REGISTRY_VALUE_GRAFICI_VALUTAZIONE_ShadowColor, REGISTRY_VALUE_GRAFICI_VALUTAZIONE_ShadowColor_DEFAULT.Name)
 
             Try
-                ' The color is rebuilt from its stored name alone. An exception here returns the
-                ' default instead of reaching the caller.
-                GraficiValutazioneShadowColor = System.Drawing.Color.FromName(s)
+                ' The color is rebuilt from its stored name, or from the hex ARGB value that a custom
+                ' color has as its name. An exception here returns the default instead of reaching
+                ' the caller.
+                Dim c As System.Drawing.Color = System.Drawing.Color.FromName(s)
+                If Not c.IsKnownColor Then c = System.Drawing.Color.FromArgb(Integer.Parse(s, System.Globalization.NumberStyles.HexNumber))
+                GraficiValutazioneShadowColor = c
             Catch ex As Exception
                 GraficiValutazioneShadowColor = REGISTRY_VALUE_GRAFICI_VALUTAZIONE_ShadowColor_DEFAULT
             End Try
