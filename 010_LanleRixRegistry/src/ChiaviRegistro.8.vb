@@ -7,6 +7,14 @@ Imports System.Windows.Forms
 
 Partial Public Class ChiaviRegistro
 
+    ' Turns a stored colour name back into a Color: a predefined name gives its colour,
+    ' any other text is read as the hexadecimal ARGB digits that Name holds for a custom one.
+    Private Shared Function ColoreDaNome(ByVal nome As String) As Color
+        Dim c As Color = Color.FromName(nome)
+        If c.IsKnownColor Then Return c
+        Return Color.FromArgb(Integer.Parse(nome, System.Globalization.NumberStyles.HexNumber))
+    End Function
+
 #Region " Grafici - Legenda "
     ''' <summary>
     ''' Restituisce o imposta la proprietà BackColor
@@ -20,10 +28,10 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_LEGENDA, REGISTRY_VALUE_GRAFICI_LEGENDA_BackColor, REGISTRY_VALUE_GRAFICI_LEGENDA_BackColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' Color.FromName does not throw on a name it does not know. It returns a Color
-                ' that carries the given name, with all four ARGB components at zero. Only the
-                ' name goes through the registry, never the ARGB value.
-                Return Color.FromName(ret)
+                ' A predefined name gives its colour. Any other text is read as hexadecimal
+                ' ARGB digits; text that is neither throws and yields the default below. Only
+                ' the name goes through the registry.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 ' This is the same default whose Name was handed to the reader as fallback
                 ' text, so a missing value and a failed conversion both end at this colour.
@@ -50,9 +58,9 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_LEGENDA, REGISTRY_VALUE_GRAFICI_LEGENDA_BackSecondaryColor, REGISTRY_VALUE_GRAFICI_LEGENDA_BackSecondaryColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' As with BackColor, FromName turns any stored text into a Color. An unknown
-                ' name gives zero ARGB rather than the default.
-                Return Color.FromName(ret)
+                ' As with BackColor, a predefined name or hexadecimal ARGB digits give the
+                ' colour, and other text yields the default.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_LEGENDA_BackSecondaryColor_DEFAULT
             End Try
@@ -76,8 +84,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_LEGENDA, REGISTRY_VALUE_GRAFICI_LEGENDA_BorderColor, REGISTRY_VALUE_GRAFICI_LEGENDA_BorderColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for BackColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for BackColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_LEGENDA_BorderColor_DEFAULT
             End Try
@@ -101,8 +109,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_LEGENDA, REGISTRY_VALUE_GRAFICI_LEGENDA_ForeColor, REGISTRY_VALUE_GRAFICI_LEGENDA_ForeColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for BackColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for BackColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_LEGENDA_ForeColor_DEFAULT
             End Try
@@ -416,9 +424,9 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_TITOLO, REGISTRY_VALUE_GRAFICI_TITOLO_ForeColor, REGISTRY_VALUE_GRAFICI_TITOLO_ForeColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' The title colours use the title subkey with the same FromName rule as the
-                ' legend: an unknown name yields zero ARGB, not an exception.
-                Return Color.FromName(ret)
+                ' The title colours use the title subkey with the same conversion as the
+                ' legend: text that is neither a name nor ARGB digits yields the default.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_TITOLO_ForeColor_DEFAULT
             End Try
@@ -442,8 +450,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_TITOLO, REGISTRY_VALUE_GRAFICI_TITOLO_BackColor, REGISTRY_VALUE_GRAFICI_TITOLO_BackColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for the title ForeColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for the title ForeColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_TITOLO_BackColor_DEFAULT
             End Try
@@ -467,8 +475,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_TITOLO, REGISTRY_VALUE_GRAFICI_TITOLO_BackSecondaryColor, REGISTRY_VALUE_GRAFICI_TITOLO_BackSecondaryColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for the title ForeColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for the title ForeColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_TITOLO_BackSecondaryColor_DEFAULT
             End Try
@@ -492,8 +500,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_TITOLO, REGISTRY_VALUE_GRAFICI_TITOLO_BorderColor, REGISTRY_VALUE_GRAFICI_TITOLO_BorderColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for the title ForeColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for the title ForeColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_TITOLO_BorderColor_DEFAULT
             End Try
@@ -517,8 +525,8 @@ Partial Public Class ChiaviRegistro
             ret = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_TITOLO, REGISTRY_VALUE_GRAFICI_TITOLO_ShadowColor, REGISTRY_VALUE_GRAFICI_TITOLO_ShadowColor_DEFAULT.Name)
             ' Tenta la conversione della stringa letta a Color.
             Try
-                ' FromName accepts any text, the same as for the title ForeColor.
-                Return Color.FromName(ret)
+                ' The name is converted the same as for the title ForeColor.
+                Return ColoreDaNome(ret)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_TITOLO_ShadowColor_DEFAULT
             End Try
