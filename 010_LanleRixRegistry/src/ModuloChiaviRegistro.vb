@@ -132,7 +132,11 @@ Module ModuloChiaviRegistro
             Case TipoChiave.LOCAL_MACHINE
                 ' LocalMachine is opened writable but never created here. If the key is absent the
                 ' whole write is skipped silently.
-                BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Try
+                    BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                End Try
             Case TipoChiave.CURRENT_USER
                 BaseKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO, True)
 
@@ -296,7 +300,11 @@ Module ModuloChiaviRegistro
         'Gestione della chiave di base richiesta:
         Select Case ChiaveBase
             Case TipoChiave.LOCAL_MACHINE
-                BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Try
+                    BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                End Try
 
             Case TipoChiave.CURRENT_USER
                 BaseKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO, True)
@@ -377,7 +385,7 @@ Module ModuloChiaviRegistro
 
         If GarbeVoKey Is Nothing Then
             Try
-                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_KEY_CU_GARBEVO)
+                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO)
             Catch ex As Exception
                 RET_ERROR = True
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -451,7 +459,7 @@ Module ModuloChiaviRegistro
 
         If GarbeVoKey Is Nothing Then
             Try
-                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_KEY_CU_GARBEVO)
+                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO)
             Catch ex As Exception
                 RET_ERROR = True
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -525,7 +533,11 @@ Module ModuloChiaviRegistro
 
         Select Case ChiaveBase
             Case TipoChiave.LOCAL_MACHINE
-                BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Try
+                    BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                End Try
             Case TipoChiave.CURRENT_USER
                 BaseKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO, True)
 
@@ -626,15 +638,15 @@ Module ModuloChiaviRegistro
 
                 If SubK IsNot Nothing Then
                     Try
-                        ' No existence check is made here, so a missing value comes back from
-                        ' GetValue as Nothing, which converts to 0 and then goes through the clamp
-                        ' below. For example, with a minimum of 5 the result is 5.
-                        UIntV.IntValue = SubK.GetValue(NomeValore)
+                        ' A missing value comes back from GetValue as the default bits, which then
+                        ' go through the clamp below.
+                        UIntV.UIntValue = U_ValoreDefault
+                        UIntV.IntValue = SubK.GetValue(NomeValore, UIntV.IntValue)
                     Catch ex As Exception
                         UIntV.UIntValue = U_ValoreDefault
                     End Try
 
-                    ' The clamp applies only to a value actually read. The default paths below
+                    ' The clamp applies to a value read or defaulted here. The default paths below
                     ' return U_ValoreDefault unchanged, even if it lies outside the limits.
                     If UIntV.UIntValue < U_ValoreMinimo Then UIntV.UIntValue = U_ValoreMinimo
                     If UIntV.UIntValue > U_ValoreMassimo Then UIntV.UIntValue = U_ValoreMassimo
@@ -672,7 +684,11 @@ Module ModuloChiaviRegistro
         'Gestione della chiave di base richiesta:
         Select Case ChiaveBase
             Case TipoChiave.LOCAL_MACHINE
-                BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Try
+                    BaseKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_PATH_LOCAL_MACHINE_SOFTWARE_GARBEVO, True)
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
+                End Try
             Case TipoChiave.CURRENT_USER
                 BaseKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO, True)
 
@@ -754,7 +770,7 @@ Module ModuloChiaviRegistro
 
         If GarbeVoKey Is Nothing Then
             Try
-                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_KEY_CU_GARBEVO)
+                GarbeVoKey = BaseKey.CreateSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO)
             Catch ex As Exception
                 RET_ERROR = True
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -835,7 +851,7 @@ Module ModuloChiaviRegistro
                         Try
                             Valore = SubK.GetValue(NomeValore)
                         Catch ex As Exception
-                            Valore = CInt(ValoreDefault)
+                            Valore = If(ValoreDefault, 1, 0)
                         End Try
 
                         ' Only a stored 1 reads as True. Any other number, including 2 or -1,
