@@ -44,7 +44,7 @@ Public Class OggettoControlloRemoto2
 			ImmagineByteArray_internal = StringToByteArray(ImmagineStringa_internal)
 			' The stream is kept in a field because an image loaded with Image.FromStream needs
 			' its stream to stay open for as long as the image is used.
-			ImmagineMemoryStream_internal = New System.IO.MemoryStream(ImmagineByteArray_internal)
+			If ImmagineByteArray_internal Is Nothing Then ImmagineMemoryStream_internal = Nothing Else ImmagineMemoryStream_internal = New System.IO.MemoryStream(ImmagineByteArray_internal)
 			Try
 				MyImage = System.Drawing.Image.FromStream(ImmagineMemoryStream_internal)
 			Catch ex As Exception
@@ -55,9 +55,12 @@ Public Class OggettoControlloRemoto2
 		End Get
 		Set(ByVal value As System.Drawing.Image)
 			ImmagineMemoryStream_internal = New System.IO.MemoryStream()
-			' Saving in the image's own RawFormat keeps its original encoding. All three stored
+			' Saving in the image's own RawFormat keeps its original encoding; an image made in
+			' memory has no encoder for its RawFormat and is saved as PNG. All three stored
 			' forms are then updated together.
-			value.Save(ImmagineMemoryStream_internal, value.RawFormat)
+			Dim FormatoImmagine As System.Drawing.Imaging.ImageFormat = value.RawFormat
+			If FormatoImmagine.Guid = System.Drawing.Imaging.ImageFormat.MemoryBmp.Guid Then FormatoImmagine = System.Drawing.Imaging.ImageFormat.Png
+			value.Save(ImmagineMemoryStream_internal, FormatoImmagine)
 			ImmagineByteArray_internal = ImmagineMemoryStream_internal.ToArray
 			ImmagineStringa_internal = ByteArrayToString(ImmagineByteArray_internal)
 		End Set
@@ -69,7 +72,7 @@ Public Class OggettoControlloRemoto2
 		Set(ByVal value As String)
 			ImmagineStringa_internal = value
 			ImmagineByteArray_internal = StringToByteArray(ImmagineStringa_internal)
-			ImmagineMemoryStream_internal = New System.IO.MemoryStream(ImmagineByteArray_internal)
+			If ImmagineByteArray_internal Is Nothing Then ImmagineMemoryStream_internal = Nothing Else ImmagineMemoryStream_internal = New System.IO.MemoryStream(ImmagineByteArray_internal)
 		End Set
 	End Property
 	Public ReadOnly Property ImmagineMemoryStream() As IO.MemoryStream
