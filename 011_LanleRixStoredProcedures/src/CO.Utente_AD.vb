@@ -144,7 +144,7 @@ Public Class UserObject
 			Dim AttributoXML_TelefonoAbitazione As New System.Xml.Linq.XAttribute(ValueName_XML_TelefonoAbitazione, TelefonoAbitazione)
 			Dim AttributoXML_TelefonoAbitazione2 As New System.Xml.Linq.XAttribute(ValueName_XML_TelefonoAbitazione2, TelefonoAbitazione2)
 			Dim AttributoXML_EMail As New System.Xml.Linq.XAttribute(ValueName_XML_EMail, eMail)
-			Dim AttributoXML_ManagerDescrizionePostazione As New System.Xml.Linq.XAttribute(ValueName_XML_ManagerDescrizionePostazione, ManagerDescrizionePostazione)
+			Dim AttributoXML_ManagerDescrizionePostazione As New System.Xml.Linq.XAttribute(ValueName_XML_ManagerDescrizionePostazione, If(ManagerDistinguishedName_internal = "", ManagerDescrizionePostazione_internal, ManagerDescrizionePostazione))
 			Dim AttributoXML_ManagerNomeUtente As New System.Xml.Linq.XAttribute(ValueName_XML_ManagerNomeUtente, ManagerNomeUtente)
 			Dim AttributoXML_ManagerDominioWorkgroup As New System.Xml.Linq.XAttribute(ValueName_XML_ManagerDominioWorkgroup, ManagerDominioWorkgroup)
 			Dim AttributoXML_MatricolaAziendale As New System.Xml.Linq.XAttribute(ValueName_XML_MatricolaAziendale, MatricolaAziendale)
@@ -349,9 +349,10 @@ Public Class UserObject
 			ImmagineUtente_internal = StringToBinary(ImmagineUtentePredefinitaStringa_internal)
 		End Try
 		Try
-			' Text that is not numeric throws and falls back to DONT_IMPORT. Any integer is
-			' accepted, even one not defined in ADImagePriority.
-			ImmagineUtenteAzione_internal = CInt(MainXElement.Attribute(ValueName_XML_ImmagineUtenteAzione).Value)
+			' Text that is neither a member name nor numeric throws and falls back to DONT_IMPORT.
+			' Any integer is accepted, even one not defined in ADImagePriority.
+			ImmagineUtenteAzione_internal = CType([Enum].Parse(GetType(ADImagePriority), MainXElement.Attribute(ValueName_XML_ImmagineUtenteAzione).Value), ADImagePriority)
+			IsPresent_XML_ImmagineUtenteAzione = True
 		Catch ex As Exception
 			Errore = True
 			ImmagineUtenteAzione_internal = ADImagePriority.DONT_IMPORT
