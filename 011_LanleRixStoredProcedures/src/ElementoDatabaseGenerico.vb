@@ -472,7 +472,7 @@ Public Class ElementoDatabaseGenerico
     End Function
 
     Public Overridable Function ScriptAggiuntaConstraint_3_5_0() As String
-        Return ScriptAggiuntaConstraint_3_0_2()
+        Return ScriptAggiuntaConstraint_3_0_3()
     End Function
 
     ''' <summary>
