@@ -563,7 +563,7 @@ Public Function ScriptIniziale_35SP0_RiattivaChiamateChiuseSospese() As String
 	   "           values(@SIDOrganizzazioneCorrente" & NomeCursoreChiamate & ", @AnnoRiferimentoCorrente" & NomeCursoreChiamate & "," &
 	   "           @NumeroChiamataCorrente" & NomeCursoreChiamate & ", 1," &
 	   "           @SIDSospensioneCorrente" & NomeCursoreChiamate & ", @DataSospensioneCorrente" & NomeCursoreChiamate & "," &
-	   "           @DataChiusuraCorrente" & NomeCursoreChiamate & ", @SIDOperatoreChiusuraCorrente" & NomeCursoreChiamate & "," &
+	   "           @DataChiusuraCorrente" & NomeCursoreChiamate & ", @SIDOperatoreSospensioneCorrente" & NomeCursoreChiamate & "," &
 	   "           @SIDOperatoreChiusuraCorrente" & NomeCursoreChiamate & ")" &
 	   "       end" &
 	   "     fetch next from CursoreStoricoChiamate" & NomeCursoreChiamate &
