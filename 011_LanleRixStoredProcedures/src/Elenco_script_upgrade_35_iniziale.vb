@@ -502,6 +502,7 @@ Module Elenco_script_upgrade_35_iniziale
         scriptRitorno += "               where SIDOrganizzazione = @SIDOrganizzazioneCorrente" & sPostFissoVariabili
         scriptRitorno += "                 and AnnoRiferimento = @AnnoRiferimentoCorrente" & sPostFissoVariabili
         scriptRitorno += "                 and NumeroChiamata = @NumeroChiamataCorrente" & sPostFissoVariabili
+        scriptRitorno += "                 and ProgressivoSospensione = @UltimoProgressivoSospensioneCorrente" & sPostFissoVariabili
         scriptRitorno += "           end"
         scriptRitorno += "         else"
         scriptRitorno += "           begin"
@@ -1026,8 +1027,8 @@ Module Elenco_script_upgrade_35_iniziale
         sRitorno += "  [NumeroChiamataChiamataDipendente] ASC"
         sRitorno += "   ) WITH( STATISTICS_NORECOMPUTE = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]" & vbCr
 
-        sRitorno += " grant view definition on [dbo].[TipiChiamata] to [public]" & vbCr
-        sRitorno += " grant select on [dbo].[TipiChiamata] to [LanleRix Supervisors], [LanleRix Operators], [LanleRix CallCenter]" & vbCr
+        sRitorno += " grant view definition on [dbo].[StoricoChiamateChiamateDipendenti] to [public]" & vbCr
+        sRitorno += " grant select on [dbo].[StoricoChiamateChiamateDipendenti] to [LanleRix Supervisors], [LanleRix Operators], [LanleRix CallCenter]" & vbCr
 
         sRitorno += " declare CursoreStoricoChiamateFiglie" & sPostFissoVariabili & " cursor"
         sRitorno += "   for select SIDOrganizzazione, AnnoRiferimento, NumeroChiamata, AnnoRiferimentoChiamataFiglia, NumeroChiamataFiglia"
