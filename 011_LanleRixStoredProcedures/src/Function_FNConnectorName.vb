@@ -7,7 +7,7 @@ Public Class Function_FNConnectorName : Inherits ElementoDatabaseGenerico
 		MyBase.New(VersioneSchema)
 		Me.TipoOggetto_inherited = TipoOggetto.FUNZIONE
 		Me.NomeOggetto_inherited = "FNConnectorName"
-		Me.VersioneDiCreazione_inherited = New Version(3, 0, 0)
+		Me.VersioneDiCreazione_inherited = New Version(3, 5, 0)
 	End Sub
 
 	Public Overrides ReadOnly Property ScriptGrant() As String
