@@ -534,6 +534,7 @@ Module FunzioniComuni30
             End If
         End If
 
+        Connessione.Close()
         LeggiDatiOggettoHardware_DescrizioneHardwareEstesa300 = StringaErrore
     End Function
     ''' <summary>
@@ -617,6 +618,7 @@ Module FunzioniComuni30
             End If
         End If
 
+        Connessione.Close()
         LeggiDatiOggettoHardware_DescrizioneTipoHardware300 = StringaErrore
     End Function
     ''' <summary>
@@ -645,6 +647,7 @@ Module FunzioniComuni30
             StringaErrore = e.Message
         End Try
 
+        Try
         If Not ErroreEsecuzione Then
             ' suser_sname maps the stored security identifier to a login name on the server. It
             ' yields NULL when the identifier is NULL or the server cannot resolve it.
@@ -689,6 +692,9 @@ Module FunzioniComuni30
                 End With
             End If
         End If
+        Finally
+            Connessione.Close()
+        End Try
 
         LeggiDatiPostazione_DescrizionePostazioneEstesa300 = StringaErrore
     End Function
