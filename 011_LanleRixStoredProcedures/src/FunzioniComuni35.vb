@@ -658,6 +658,7 @@ Module FunzioniComuni35
 
         End If 'Condizione su errore apertura connessione
 
+        SportoDellaComunicazione.Dispose()
         Return DescrizioneHardwareEstesa350
     End Function
 
@@ -759,6 +760,7 @@ Module FunzioniComuni35
 
         End If 'Condizione su errore apertura connessione
 
+        SportoDellaComunicazione.Dispose()
         Return DescrizioneTipoHardware350
     End Function
 
@@ -830,6 +832,8 @@ Module FunzioniComuni35
 
         End If 'Condizione su errore apertura connessione
 
+        SportoDellaComunicazione.Dispose()
+
     End Function
 
     ''' <summary>
@@ -892,6 +896,8 @@ Module FunzioniComuni35
             End If 'Condizione su errore select dati
 
         End If 'Condizione su errore apertura connessione
+
+        SportoDellaComunicazione.Dispose()
 
     End Function
 
@@ -979,6 +985,8 @@ Module FunzioniComuni35
 
         End If 'Condizione su errore apertura connessione
 
+        SportoDellaComunicazione.Dispose()
+
     End Function
 
     ''' <summary>
@@ -1054,6 +1062,8 @@ Module FunzioniComuni35
             End If 'Condizione su errore select dati
 
         End If 'Condizione su errore apertura connessione
+
+        SportoDellaComunicazione.Dispose()
 
     End Function
 
