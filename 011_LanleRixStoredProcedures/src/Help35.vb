@@ -177,6 +177,7 @@ Public Class Help35
 		TPConnettori = HelpFile & "::/TPConnettori.htm"
 		TPConsole = HelpFile & "::/TPConsole.htm"
 		TPDocumenti = HelpFile & "::/TPDocumenti.htm"
+		TPFornitori = HelpFile & "::/TPFornitori.htm"
 		TPHelpDesk = HelpFile & "::/TPHelpDesk.htm"
 		TPInstallazione = HelpFile & "::/TPInstallazione.htm"
 		' The field name keeps the accent, but the topic file name does not. The string must match
@@ -278,6 +279,13 @@ Public Class Help35
 		TPHelpdeskTicketRiapertura = HelpFile & "::/HelpDesk/TPHelpdeskTicketRiapertura.htm"
 		TPHelpDeskTicketSospensione = HelpFile & "::/HelpDesk/TPHelpDeskTicketSospensione.htm"
 		TPHelpDeskTicketValutazione = HelpFile & "::/HelpDesk/TPHelpDeskTicketValutazione.htm"
+
+		TPHelpDeskRuoli = HelpFile & "::/HelpDesk/TPHelpDeskRuoli.htm"
+		TPHelpDeskRuoliAmministratori = HelpFile & "::/HelpDesk/TPHelpDeskRuoliAmministratori.htm"
+		TPHelpDeskRuoliCallCenter = HelpFile & "::/HelpDesk/TPHelpDeskRuoliCallCenter.htm"
+		TPHelpDeskRuoliGruppiSupportoEOperatori = HelpFile & "::/HelpDesk/TPHelpDeskRuoliGruppiSupportoEOperatori.htm"
+		TPHelpDeskRuoliSupervisori = HelpFile & "::/HelpDesk/TPHelpDeskRuoliSupervisori.htm"
+		TPHelpDeskRuoliUtenti = HelpFile & "::/HelpDesk/TPHelpDeskRuoliUtenti.htm"
 
 		' Installation topics, including the connector and service account requirement pages, live
 		' in the Installazione folder.
