@@ -32,6 +32,9 @@ Partial Public Class MailToken35_Globalizzati
                     inToken = True
                     buffer = SEPARATORE_INIZIALE
                     i += 1
+                    If i = n Then
+                        output &= buffer
+                    End If
                 ElseIf c = SEPARATORE_FINALE Then
                     If inToken Then
                         inToken = False
