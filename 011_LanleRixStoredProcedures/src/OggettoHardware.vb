@@ -321,6 +321,7 @@ Public Class OggettoHardware
         OBSOLETO_VelocitàCPU2_internal = 0
 
         TipoCPU_internal = ""
+        VelocitàCPU_internal = 0
         VersioneBIOS_internal = ""
         DataBIOS_internal = #1/1/1800#
         UUID_internal = New Guid("00000000-0000-0000-0000-000000000000")
