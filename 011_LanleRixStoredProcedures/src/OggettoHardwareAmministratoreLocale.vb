@@ -268,14 +268,13 @@ Public Class OggettoHardwareAmministratoreLocale
                         End If
                     Else
                         ' A global admin with no global authorization and no local role maps
-                        ' to the LOCALE_NON_AUTORIZZATO types. For example, the flags set by
+                        ' to the GLOBALE_SCADUTO types. For example, the flags set by
                         ' the first constructor for GLOBALE_SCADUTO come back here as
-                        ' LOCALE_NON_AUTORIZZATO_NON_RILEVATO, so converting a type to flags
-                        ' and back does not always return the same type.
+                        ' GLOBALE_SCADUTO.
                         If SwAggiornamentoAutomatico Then
-                            Me.TipoAmministratoreLocale_internal = LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_RILEVATO
+                            Me.TipoAmministratoreLocale_internal = LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO_E_LOCALE_RILEVATO
                         Else
-                            Me.TipoAmministratoreLocale_internal = LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_LOCALE_NON_AUTORIZZATO_NON_RILEVATO
+                            Me.TipoAmministratoreLocale_internal = LanleRix.StoredProcedures.TipoAmministratoreLocale.AMMINISTRATORE_GLOBALE_SCADUTO
                         End If
                     End If
                 End If
