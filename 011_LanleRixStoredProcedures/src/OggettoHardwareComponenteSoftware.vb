@@ -135,9 +135,9 @@ Public Class OggettoHardwareComponenteSoftware
                 Me.InstallDateStringa_internal = LanleRix.StoredProcedures.Modulo_Comune.DATA_DUMMY_internal.ToString
             End If
 
-            ' Text containing a backslash or a dash goes to CDate, which follows the current
+            ' Text containing a backslash, a slash or a dash goes to CDate, which follows the current
             ' culture; any parse failure gives DateTime.MinValue.
-            If (Me.InstallDateStringa_internal.Contains("\") Or Me.InstallDateStringa_internal.Contains("-")) Then
+            If (Me.InstallDateStringa_internal.Contains("\") Or Me.InstallDateStringa_internal.Contains("/") Or Me.InstallDateStringa_internal.Contains("-")) Then
                 Try
                     Me.InstallDate_internal = CDate(Me.InstallDateStringa_internal)
                 Catch ex As Exception
