@@ -13,6 +13,7 @@ Partial Public Class SP
         Dim StringaComandoSQ As String = ""
         Dim AccessoDatabase As Boolean = False
         Dim RisultatoOperazioneAsincrona As IAsyncResult = Nothing
+        Dim RiprovaTreFunzioni As Boolean = False
 
         ' DescrizioneErrore is not cleared here; it keeps earlier text until a path below sets it.
         ErroreFunzione_internal = False
@@ -46,6 +47,7 @@ Partial Public Class SP
                 Try
                     RisultatoOperazioneAsincrona = ComandoSQL.BeginExecuteReader()
                 Catch Exc As Exception
+                    RiprovaTreFunzioni = True
                     ErroreFunzione_internal = True
                     StringaErrore_internal = Exc.Message
                 End Try
@@ -62,6 +64,7 @@ Partial Public Class SP
                             ' reader and rethrows any error the server raised.
                             ElencoRisultati = ComandoSQL.EndExecuteReader(RisultatoOperazioneAsincrona)
                         Catch Exc As Exception
+                            RiprovaTreFunzioni = True
                             ErroreFunzione_internal = True
                             StringaErrore_internal = Exc.Message
                         End Try
@@ -95,11 +98,12 @@ Partial Public Class SP
                         NumeroErrore_internal = -1002
                         StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                     End If
-                Else
-                    ' Reached only when BeginExecuteReader threw for the four-function query. The
-                    ' flag is cleared so a three-function query can run on the same open
-                    ' connection. A failure in EndExecuteReader, or a missing row in the first
-                    ' attempt, does not lead here.
+                End If
+                If RiprovaTreFunzioni Then
+                    ' Reached only when BeginExecuteReader or EndExecuteReader threw for the
+                    ' four-function query. The flag is cleared so a three-function query can run
+                    ' on the same open connection. A timeout or a missing row in the first
+                    ' attempt does not lead here.
                     ErroreFunzione_internal = False
                     StringaComandoSQ = "Select dbo.FNMajorVersion(), dbo.FNMinorVersion(), dbo.FNServicePackVersion()"
                     ComandoSQL = New SqlCommand(StringaComandoSQ, Connessione)
@@ -720,6 +724,8 @@ Partial Public Class SP
 
             End If
 
+            If ElencoRisultati IsNot Nothing Then ElencoRisultati.Close()
+            Connessione.Close()
         End If
 
     End Function
@@ -781,6 +787,8 @@ Partial Public Class SP
                     End If
                 End With
             End If
+            If ElencoRisultati IsNot Nothing Then ElencoRisultati.Close()
+            Connessione.Close()
         End If
         Return BloccoAmministrativo
     End Function
@@ -837,6 +845,8 @@ Partial Public Class SP
                     End If
                 End With
             End If
+            If ElencoRisultati IsNot Nothing Then ElencoRisultati.Close()
+            Connessione.Close()
         End If
         Return SospensioneAmministrativa
     End Function
