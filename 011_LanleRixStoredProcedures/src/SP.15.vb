@@ -95,7 +95,7 @@ Partial Public Class SP
             ' written on these databases.
             If .CompareTo(New Version(3, 0, 0)) < 0 Then
                 Dim NuovaClass As New SP25(ConnectionTimeOut_internal)
-                NuovaClass.NuovoFlag1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFlag2, DescrizioneFlag2)
+                NuovaClass.NuovoFlag2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFlag2, DescrizioneFlag2)
 
                 ImpostaValoriDiErrore(NuovaClass.ErroreProcedura, NuovaClass.DescrizioneErrore, NuovaClass.NumeroErroreProcedura)
                 Exit Sub
