@@ -44,7 +44,7 @@ Partial Public Class SP
         Dim SP As New SP35(ConnectionTimeOut_internal)
         SP.SPTipoProblema1AggiungiPostazioneAutorizzata350(Server, _
                                                            DataBase, _
-                                                           False, _
+                                                           SwTestaDirittiEsecuzione, _
                                                            Organizzazione, _
                                                            TipoProblema1, _
                                                            Postazione)
