@@ -533,8 +533,8 @@ Partial Public Class SP
     ''' <summary>
     ''' Creates a child ticket under the ticket given by AnnoChiamataMadre and ChiamataMadre,
     ''' passing SospensioneChiamataMadre and NoteSospensioneChiamataMadre through. The branches
-    ''' cover schemas below 3.5.0. 3.0.0 through 3.0.2 use the 300 procedure, and everything else
-    ''' below 3.5.0, anything older than 3.0.0 included, uses 303.
+    ''' cover every schema. 3.0.0 through 3.0.2 use the 300 procedure, and everything else,
+    ''' anything older than 3.0.0 and 3.5.0 or later included, uses 303.
     ''' </summary>
     Public Sub SPChiamataFigliaCrea(ByVal Server As String, _
                                     ByVal DataBase As String, _
@@ -611,7 +611,7 @@ Partial Public Class SP
             ' range.
             ImpostaValoriChiamata(CShort(Oggetto.AnnoRiferimento), CInt(Oggetto.NumeroChiamata))
 
-        ElseIf VersioneRidottaDataBase < New Version(3, 5, 0) Then
+        Else
 
             Dim Oggetto As New SP30(ConnectionTimeOut_internal)
 
