@@ -280,6 +280,7 @@ SIDOrganizzazione As Guid, SIDArea As Guid, SIDSito As Guid, SIDBuilding As Guid
                 Dim SPSLI_Y As SP35
                 SPSLI_Y = New SP35(ConnectionTimeOut_internal)
                 SPSLI_Y.SPHardwareLogModificheElimina350_ASYNC(Server, DataBase, SwTestaDirittiEsecuzione, Organizzazione, Hardware)
+                ImpostaValoriDiErrore(SPSLI_Y.ErroreProcedura, SPSLI_Y.DescrizioneErrore, SPSLI_Y.NumeroErroreProcedura)
         End Select
 
     End Sub
