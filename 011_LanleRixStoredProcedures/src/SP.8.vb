@@ -72,8 +72,8 @@ Partial Public Class SP
             VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
-        ' This Select has no Case Else. A version above 3.5.1, such as 3.5.2 or 3.6.0, calls no
-        ' procedure and does not call ImpostaValoriDiErrore either.
+        ' Every version from 3.5.1 upward, such as 3.5.2 or 3.6.0, is taken by the Case Else
+        ' branch.
         Select Case VersioneRidottaDataBase_internal
             Case Is < New Version(3, 0, 0) 'Vecchia SP25
                 TmpSP25 = New SP25(Me.ConnectionTimeOut_internal)
@@ -107,9 +107,9 @@ Partial Public Class SP
                 ' bytes, the manager and the CustomValues element.
                 TmpSP35.SPPostazioneCreaOModifica350(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, SwPublic, SIDTipoPostazione, MatricolaAziendale, Prefisso, DescrizionePostazione, Ruolo, UtenteDominioAssociato, ImmagineUtente, Telefono, Telefono2, TelefonoMobile, TelefonoFax, TelefonoAbitazione, TelefonoAbitazione2, EMail, Dipartimento, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto, AttivaAssistenza, AttivaAggiornamentoAutomatico, SIDPostazioneManager, SIDFornitoreSupporto, SIDContratto, SIDPriorità, SIDCopertura, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDFlag1Postazione, NoteFlag1Postazione, SIDFlag2Postazione, NoteFlag2Postazione, SIDFlag3Postazione, NoteFlag3Postazione, NotePostazione, CustomValues)
                 MyClass.ImpostaValoriDiErrore(TmpSP35.ErroreProcedura, TmpSP35.DescrizioneErrore, TmpSP35.NumeroErroreProcedura)
-            Case New Version(3, 5, 1) 'Ultima SP35
+            Case Else 'Ultima SP35
                 TmpSP35 = New SP35(Me.ConnectionTimeOut_internal)
-                ' Only 3.5.1 adds SwPostazionePredefinita, SIP and DataScadenzaElemento.
+                ' From 3.5.1 on, SwPostazionePredefinita, SIP and DataScadenzaElemento are sent.
                 TmpSP35.SPPostazioneCreaOModifica351(NomeServer, NomeDataBase, SwTestaDirittiEsecuzione, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, SwPublic, SIDTipoPostazione, MatricolaAziendale, Prefisso, DescrizionePostazione, Ruolo, SwPostazionePredefinita, UtenteDominioAssociato, ImmagineUtente, Telefono, Telefono2, TelefonoMobile, TelefonoFax, TelefonoAbitazione, TelefonoAbitazione2, EMail, SIP, Dipartimento, SIDCentroCosto, SIDCentroSubCosto, SIDCentroSubSubCosto, AttivaAssistenza, AttivaAggiornamentoAutomatico, SIDPostazioneManager, SIDFornitoreSupporto, SIDContratto, SIDPriorità, SIDCopertura, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDFlag1Postazione, NoteFlag1Postazione, SIDFlag2Postazione, NoteFlag2Postazione, SIDFlag3Postazione, NoteFlag3Postazione, NotePostazione, DataScadenzaElemento, CustomValues)
                 MyClass.ImpostaValoriDiErrore(TmpSP35.ErroreProcedura, TmpSP35.DescrizioneErrore, TmpSP35.NumeroErroreProcedura)
         End Select
