@@ -323,14 +323,19 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' ToString runs outside any Try, so a Nothing XElement throws out of this
-                    ' method instead of being reported through the error fields.
-                    .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
-                    'XMLDocumenti
-                    NomeParametroSQL_internal = "@XMLDocumenti"
-                    TipoParametroSQL_internal = SqlDbType.Xml
-                    ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                    ' ToString runs in a Try that closes the connection and rethrows, so a Nothing
+                    ' XElement throws out of this method instead of being reported through the error fields.
+                    Try
+                        .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                        'XMLDocumenti
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = SqlDbType.Xml
+                        ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                        .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                    Catch
+                        Cn.Close()
+                        Throw
+                    End Try
 
                     Try
                         .ExecuteNonQuery()
