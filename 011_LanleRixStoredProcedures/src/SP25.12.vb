@@ -276,7 +276,7 @@ Partial Public Class SP25
         ' Unlike the other two methods, notes go out untrimmed and with no fixed size.
         TipoParametroSQL = SqlDbType.VarChar
         ParametroSQL = Comando.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
-        Comando.Parameters(NomeParametroSQL).Value = Note
+        Comando.Parameters(NomeParametroSQL).Value = If(Note, String.Empty)
 
         Try
           Comando.ExecuteNonQuery()
