@@ -249,6 +249,7 @@ Partial Public Class SP25
                         End If
                         'Legge il messaggio di ritorno
                         Select Case NumeroErrore
+                            Case 1
                             ' -1 and -2 share one message. Callers can still tell them apart
                             ' through NumeroErrore.
                             Case -1
