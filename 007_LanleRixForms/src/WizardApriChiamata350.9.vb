@@ -371,6 +371,7 @@ Partial Public Class WizardApriChiamata350
             '*** Effettuiamo il caricamento estraendo i dati dal DataReader               ***
             '********************************************************************************
             If SwErroreLettura = False Then
+                Try
                 With MyRd
 
                     ' When no workstation matches, every output is set to an empty string rather
@@ -408,9 +409,11 @@ Partial Public Class WizardApriChiamata350
                         TelefonoAbitazione2 = ""
                     End If
 
-                    .Close()
-
                 End With
+                Finally
+                    MyRd.Close()
+                    MyCon.Close()
+                End Try
             End If
 
             ' Reached whenever the connection opened, including when ExecuteReader failed, so the
@@ -418,7 +421,7 @@ Partial Public Class WizardApriChiamata350
             MyCon.Close()
         End If
 
-        Return Not SwErrore
+        Return Not (SwErrore OrElse SwErroreLettura)
 
     End Function
     Private Sub TextBoxNomeContattoAlternativo_TextChanged(sender As Object, e As EventArgs) Handles TextBoxNomeContattoAlternativo.TextChanged
