@@ -366,6 +366,7 @@ Partial Public Class WizardApriChiamata351
             If Not SwErroreRecuperoTelefoni Then
                 'Lettura della postazione e dei numeri telefonici andata a buon fine
 
+                Try
                 With DataReader
                     ' Only the first row is read. If more than one row came back, the others would
                     ' be ignored.
@@ -410,17 +411,19 @@ Partial Public Class WizardApriChiamata351
 
                     End If
 
-                    ' The reader is closed before the connection it uses.
-                    .Close()
-
                 End With
+                Finally
+                    ' The reader is closed before the connection it uses.
+                    DataReader.Close()
+                    ConnessioneSql.Close()
+                End Try
 
             End If
             ConnessioneSql.Close()
 
         End If
 
-        Return Not SwErrore
+        Return Not (SwErrore OrElse SwErroreRecuperoTelefoni)
 
     End Function
 
