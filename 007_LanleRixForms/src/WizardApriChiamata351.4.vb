@@ -273,11 +273,12 @@ Partial Public Class WizardApriChiamata351
                         k = k + 1
                         DataScadenzaElemento_internal = .GetDateTime(k)
                         k = k + 1
-                        ' If the image read throws, ArrayImmagineUtente_internal keeps its
-                        ' previous value.
+                        ' If the image read throws (NULL image), ArrayImmagineUtente_internal
+                        ' is cleared.
                         Try
                             ArrayImmagineUtente_internal = .GetValue(k)
                         Catch ex As Exception
+                            ArrayImmagineUtente_internal = Nothing
                         End Try
                     Else
                         MsgBox(My.Resources.Resources.La_postazione_selezionata_non_esiste, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
