@@ -193,7 +193,7 @@ Partial Public Class WizardApriChiamata350
 
         If ControlloNullaOstaPerEsecuzioneWizard() Then
 
-            Dim ApriChiamateMultiple As New FormNuovaChiamataMultiplaLog350
+            Using ApriChiamateMultiple As New FormNuovaChiamataMultiplaLog350
 
             ' Every value is read from the controls at this moment, so the last edits on any page
             ' are the ones used. All arguments are positional, so their order must match
@@ -212,6 +212,7 @@ Partial Public Class WizardApriChiamata350
                                                         ControlloSelezioneFlag.NoteFlag2, ControlloSelezioneFlag.SIDFlag3Selezionato, ControlloSelezioneFlag.NoteFlag3,
                                                         GrigliaDocumentiAllegati.CacheDocumentiXML, GrigliaAutorizzazioniChiamata.CacheCondivisioniXML,
                                                         ProgressBarAperturaChiamate_internal, ListaChiamateAperte)
+            End Using
 
             Return True
         Else
