@@ -506,7 +506,7 @@ Partial Public Class OLD_WizardApriChiamata350
         If Me.ControlloNullaOstaPerEsecuzioneWizard = True Then
 
             ' A new dialog instance is created on every run.
-            Dim Wizard350 As New FormNuovaChiamataMultiplaLog350
+            Using Wizard350 As New FormNuovaChiamataMultiplaLog350
 
             ' The arguments are positional, so their order must match the parameters of
             ' ShowDialogConDati. The five alternative-contact text boxes, the title and notes, and
@@ -552,6 +552,7 @@ Partial Public Class OLD_WizardApriChiamata350
                                         GrigliaAutorizzazioniChiamata.CacheCondivisioniXML, _
                                         Me.ProgressBarAperturaChiamate_internal, _
                                         ListaChiamateAperte)
+            End Using
 
             ' Set as soon as ShowDialogConDati returns, whatever happened inside the dialog.
             Esito = True
