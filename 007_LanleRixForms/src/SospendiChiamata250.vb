@@ -237,6 +237,7 @@ Public Class SospendiChiamata250
             End If
 
             '*** riempo combobox con i possibili tipi sospensione
+            ImageComboTipiSospensione.Items.Clear()
             SwErroreSelect = False
             Conteggio = 0
             MiaSelect = "Select SIDSospensione, DescrizioneSospensione"
