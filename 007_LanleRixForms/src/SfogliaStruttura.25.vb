@@ -32,7 +32,7 @@ Partial Public Class SfogliaStruttura
 
 
                 ' Answering No leaves both the database and the tree untouched.
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDGruppoDiServizi As Guid
@@ -63,7 +63,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.ServizioEnterprise
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDGruppoDiServizi As Guid
@@ -87,7 +87,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Fornitore
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDFornitore As Guid
@@ -107,7 +107,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Contratto, TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDFornitore As Guid
@@ -132,7 +132,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Area
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -152,7 +152,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Sito
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -176,7 +176,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Edificio
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -204,7 +204,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Piano
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -232,7 +232,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Stanza
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -263,7 +263,7 @@ Partial Public Class SfogliaStruttura
 
             Case TipoNodoAlberoStruttura.Postazione
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDArea As Guid
@@ -297,7 +297,7 @@ Partial Public Class SfogliaStruttura
             Case TipoNodoAlberoStruttura.Hardware
 
 
-                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
                     Dim SIDOrganizzazione As Guid
                     Dim SIDHardware As Guid
