@@ -325,6 +325,7 @@ Partial Public Class OLD_WizardApriChiamata350
             End Try
 
             If Errore = False Then
+                Try
                 With IDataReader
                     ' Only the first matching row is read.
                     If .HasRows = True Then
@@ -357,9 +358,11 @@ Partial Public Class OLD_WizardApriChiamata350
                     End If
 
                 End With
-
+                Finally
                 IDataReader.Close()
                 IDataReader = Nothing
+                IConnessione.Close()
+                End Try
             End If
 
             ' Reached whenever the connection opened, including when the query itself failed.
