@@ -483,7 +483,7 @@ Partial Public Class ModuliComuni
                     If .HasRows Then
                         'Elemento trovato
                         .Read()
-                        DescrizioneTipoPostazione = .GetString(0).Trim
+                        DescrizioneTipoPostazione = If(.IsDBNull(0), "", .GetString(0).Trim)
                         LeggiDescrizioneTipoPostazione = DescrizioneTipoPostazione
                     Else
                         'TipoPostazione non trovato (Accade con gli elementi eliminati)
@@ -799,7 +799,7 @@ Partial Public Class ModuliComuni
                     If .HasRows Then
                         'Elemento trovato
                         .Read()
-                        DescrizioneServizioEnterprise = Trim(.GetString(0))
+                        DescrizioneServizioEnterprise = If(.IsDBNull(0), "", Trim(.GetString(0)))
                         LeggiDescrizioneServizioEnterprise = DescrizioneServizioEnterprise
                     Else
                         'Servizio Enterprise eliminato
