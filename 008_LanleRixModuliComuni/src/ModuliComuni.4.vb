@@ -626,9 +626,9 @@ Partial Public Class ModuliComuni
                             ' descrizione trovata
                             .Read()
                             ' Each level is trimmed and joined with "/", so "Rete ", " Cavo"
-                            ' and "Sostituito" give "Rete/Cavo/Sostituito". All three
-                            ' descriptions must be non-NULL, because GetString raises on NULL.
-                            Descrizione = .GetString(0).Trim & "/" & .GetString(1).Trim & "/" & .GetString(2).Trim
+                            ' and "Sostituito" give "Rete/Cavo/Sostituito". A NULL description
+                            ' counts as empty.
+                            Descrizione = If(.IsDBNull(0), "", .GetString(0).Trim) & "/" & If(.IsDBNull(1), "", .GetString(1).Trim) & "/" & If(.IsDBNull(2), "", .GetString(2).Trim)
                         Else
                             ' nessuno trovato
                             Errore = True
@@ -800,7 +800,7 @@ Partial Public Class ModuliComuni
                         If .HasRows Then
                             ' nome breve trovato
                             .Read()
-                            Descrizione = .GetString(0).Trim
+                            Descrizione = If(.IsDBNull(0), "", .GetString(0).Trim)
                         Else
                             ' nessun nome breve trovato
                             Errore = True
@@ -888,7 +888,7 @@ Partial Public Class ModuliComuni
                             .Read()
                             ' Same trim-and-join as the solution description: "Base ", "Notte"
                             ' and " Festivi" give "Base/Notte/Festivi".
-                            Descrizione = Trim(.GetString(0)) & "/" & Trim(.GetString(1)) & "/" & Trim(.GetString(2))
+                            Descrizione = If(.IsDBNull(0), "", Trim(.GetString(0))) & "/" & If(.IsDBNull(1), "", Trim(.GetString(1))) & "/" & If(.IsDBNull(2), "", Trim(.GetString(2)))
                         Else
                             ' nessuno trovato
                             Errore = True
