@@ -725,9 +725,8 @@ Partial Public Class ModuliComuni
                 With Dtr
                     If .HasRows Then
                         .Read()
-                        ' DescrizioneOrganizzazione must be non-NULL for a matching row, because
-                        ' GetString throws on NULL.
-                        Tabella = .GetString(0).Trim
+                        ' A NULL DescrizioneOrganizzazione reads as empty.
+                        Tabella = If(.IsDBNull(0), "", .GetString(0).Trim)
                     Else
                         Tabella = SIDOrganizzazione.ToString
                     End If
