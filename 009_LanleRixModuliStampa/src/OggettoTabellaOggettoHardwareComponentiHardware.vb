@@ -387,8 +387,12 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             DBConnection.Close()
 
         Else
-            ' On connection failure the grid is not rebuilt here. This relies on a row left by
-            ' DisegnaTabella or a previous page. C is still 0.
+            ' On connection failure the grid is rebuilt empty too, so no row of a previous page
+            ' stays. C is still 0.
+            Me.GrigliaDati.Rows.Clear()
+            For W As Integer = 1 To Me.RigheElementoInterno_internal
+                Me.GrigliaDati.Rows.Add()
+            Next W
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
 
