@@ -398,8 +398,12 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             DBConnection.Close()
 
         Else
-            ' On connection failure the grid is not rebuilt. This relies on a row left by
-            ' DisegnaTabella or a previous page.
+            ' On connection failure the grid is rebuilt empty too, so no row of a previous page
+            ' stays.
+            Me.GrigliaDati.Rows.Clear()
+            For W As Short = 1 To Me.RigheElementoInterno_internal
+                Me.GrigliaDati.Rows.Add()
+            Next W
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
