@@ -379,8 +379,11 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             'chiude connessione
             LocSQLConnection.Close()
         Else
-            ' The grid is not rebuilt on this path, so row 0 must already exist from an earlier
-            ' DisegnaTabella or page fill.
+            ' The grid is rebuilt empty on this path too, so no row of a previous page stays.
+            Me.GrigliaDati.Rows.Clear()
+            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
+                Me.GrigliaDati.Rows.Add()
+            Next
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(0).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -491,8 +494,12 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             'chiude connessione
             LocSQLConnection.Close()
         Else
-            ' Riga_Record still holds its default of 0 here, so this writes to row 0 of the grid
-            ' as the previous drawing left it.
+            ' Riga_Record still holds its default of 0 here. The grid is rebuilt empty first, so
+            ' no row of a previous page stays.
+            Me.GrigliaDati.Rows.Clear()
+            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
+                Me.GrigliaDati.Rows.Add()
+            Next
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(Riga_Record).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_SOFTWARE_VIETATO)
