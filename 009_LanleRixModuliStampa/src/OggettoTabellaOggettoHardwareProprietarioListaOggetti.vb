@@ -452,9 +452,13 @@ Public Class OggettoTabellaOggettoHardwareProprietarioListaOggetti
 
         Else
 
-            ' The grid is not rebuilt on this path, so the message overwrites the first row of
-            ' whatever the grid already holds.
-            CellaImmagineTabella = GrigliaDati.Rows(IndiceCorrenteGenerica).Cells(0)
+            ' The grid is rebuilt empty on this path too, so the message goes into the first row
+            ' and no row of a previous page stays.
+            GrigliaDati.Rows.Clear()
+            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
+            CellaImmagineTabella = GrigliaDati.Rows(0).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
 
