@@ -445,9 +445,13 @@ Public Class OggettoTabellaPostazioneListaOggetti
 
         Else
 
-            ' The grid is not rebuilt here, so the first of the rows it already holds is
-            ' overwritten.
-            CellaImmagineTabella = GrigliaDati.Rows(IndiceCorrenteGenerica).Cells(0)
+            ' The grid is rebuilt empty here too, so the message goes into the first row and no
+            ' row of a previous page stays.
+            GrigliaDati.Rows.Clear()
+            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
+            CellaImmagineTabella = GrigliaDati.Rows(0).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
 
