@@ -386,8 +386,12 @@ Public Class OggettoTabellaServizioEnterpriseProprietarioListaOggetti
 
             Conn.Close()
         Else
-            ' Without an open connection the rows are not rebuilt, so the message goes into the
-            ' grid's existing first row.
+            ' Without an open connection the rows are rebuilt empty as well, so the message goes
+            ' into the first row and no row of a previous page stays.
+            GrigliaDati.Rows.Clear()
+            For i = 1 To RigheElementoInterno_internal
+                GrigliaDati.Rows.Add()
+            Next
             CellaImmagineTabella = DirectCast(GrigliaDati.Rows(NumRecord).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
