@@ -293,12 +293,12 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             'Prima colonna.
             CellaImmagineTabella = GrigliaDati.Rows.Item(iRiga).Cells(0)
             ' Each cell gets its own copy of the image instead of sharing the PictureBox image.
-            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image.Clone()
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
 
             'Seconda colonna.
             CellaImmagineTabella = GrigliaDati.Rows.Item(iRiga).Cells(1)
-            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image.Clone()
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
 
         Next
