@@ -276,13 +276,13 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             Me.GrigliaDati.Rows.Add()
 
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(W).Cells(0), DataGridViewImageAndTextCellModuloStampa)
-            Me.CellaImmagineTabella.Immagine = DirectCast(Me.PictureBoxNonCompatibile.Image.Clone(), Image)
+            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image
             Me.CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
 
             ' The second column gets the same not-compatible image and text, so no cell in the row
             ' is left empty.
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(W).Cells(1), DataGridViewImageAndTextCellModuloStampa)
-            Me.CellaImmagineTabella.Immagine = DirectCast(Me.PictureBoxNonCompatibile.Image.Clone(), Image)
+            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image
             Me.CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
 
         Next
