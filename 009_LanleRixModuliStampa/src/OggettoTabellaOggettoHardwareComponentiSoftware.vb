@@ -280,7 +280,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(Riga).Cells(0)
             ' Each cell gets its own clone of the placeholder image instead of sharing the
             ' PictureBox instance.
-            Me.CellaImmagineTabella.Immagine = CType(Me.PictureBoxNonCompatibile.Image.Clone, Image)
+            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image
             Me.CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
         Next
         ' This always returns False, even though the grid has been filled.
