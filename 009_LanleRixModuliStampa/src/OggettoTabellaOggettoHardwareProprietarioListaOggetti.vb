@@ -297,7 +297,7 @@ Public Class OggettoTabellaOggettoHardwareProprietarioListaOggetti
 
             GrigliaDati.Rows.Add()
             CellaImmagineTabella = GrigliaDati.Rows(i).Cells(0)
-            CellaImmagineTabella.Immagine = CType(PictureBoxNonCompatibile.Image.Clone(), Image)
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(CompatibilitàConModulo)
 
         Next
