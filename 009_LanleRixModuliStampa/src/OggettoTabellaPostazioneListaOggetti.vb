@@ -289,7 +289,7 @@ Public Class OggettoTabellaPostazioneListaOggetti
 
             GrigliaDati.Rows.Add()
             CellaImmagineTabella = GrigliaDati.Rows(i).Cells(0)
-            CellaImmagineTabella.Immagine = CType(PictureBoxNonCompatibile.Image.Clone(), Image)
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(CompatibilitàConModulo)
 
         Next
