@@ -236,7 +236,7 @@ Public Class OggettoTabellaPostazioneManagerListaOggetti
             Me.GrigliaDati.Rows.Add()
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(Riga).Cells(0)
             ' Each cell gets its own copy of the not-compatible image.
-            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image.Clone
+            Me.CellaImmagineTabella.Immagine = Me.PictureBoxNonCompatibile.Image
             Me.CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
         Next
 
