@@ -265,7 +265,7 @@ Public Class OggettoTabellaServizioEnterpriseProprietarioListaOggetti
             GrigliaDati.Rows.Add()
             CellaImmagineTabella = DirectCast(GrigliaDati.Rows(i).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             ' Each cell gets its own copy of the image rather than sharing the PictureBox's one.
-            CellaImmagineTabella.Immagine = CType(PictureBoxNonCompatibile.Image.Clone, Image)
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = FunzioniDiStampa.StringaCompatibilitàCompatta(Me.CompatibilitàConModulo)
         Next
 
