@@ -272,7 +272,7 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
 
             'Contenuto riga
             CellaImmagineTabella = GrigliaDati.Rows(rigaCorrente).Cells(0)
-            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image.Clone
+            CellaImmagineTabella.Immagine = PictureBoxNonCompatibile.Image
             CellaImmagineTabella.Testo = StringaCompatibilitàCompatta(CompatibilitàConModulo)
         Next
 
