@@ -962,6 +962,7 @@ Partial Module LetturaOggettiEValori
             ' Lettura dei dati della postazione
             If Errore = False Then
                 With Reader
+                    Try
                     If .HasRows = True Then
                         .Read()
                         ' The ordinals follow the select list order and run 0 to 7: five Guid
@@ -996,7 +997,11 @@ Partial Module LetturaOggettiEValori
                         EMail = SIDPostazione.ToString()
                     End If
 
+                    Finally
+                    ' The reader and the connection are closed also when a getter throws.
                     .Close()
+                    Connection.Close()
+                    End Try
                 End With
             End If
             Connection.Close()
