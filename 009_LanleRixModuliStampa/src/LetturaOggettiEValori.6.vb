@@ -914,7 +914,7 @@ Partial Module LetturaOggettiEValori
 
     ' lo eseguo qui così 
     ' non devo fare la connessione al DB 
-    If SIDTipoHardware = GUID_SISTEMA Then
+    If SIDModelloHardware = GUID_SISTEMA Then
       DescrizioneModello = My.Resources.Modello_non_definito
       Exit Sub
     End If
