@@ -175,6 +175,7 @@ Public Class OggettoImmagineTicketOperatoreAssegnato
                             'E lo sparo nello Stream
 
                             Stream.Write(BArray, 0, BArray.Length)
+                            Stream.Position = 0
                             'e poi lo sparo in image
                             image = Drawing.Image.FromStream(Stream)
 
