@@ -171,6 +171,7 @@ Public Class OggettoImmagineServizioEnterpriseProprietarioImmagineUtente
                                     ' bytes that are not a valid image.
                                     sBuffer = CType(.GetValue(0), Byte())
                                     MemoryStream.Write(sBuffer, 0, sBuffer.Length)
+                                    MemoryStream.Position = 0
                                     objBinaryStream = Image.FromStream(MemoryStream)
                                     PictureBox.Image = New Bitmap(objBinaryStream)
                                 Catch
