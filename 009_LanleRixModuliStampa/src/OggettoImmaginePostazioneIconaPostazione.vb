@@ -149,6 +149,7 @@ Public Class OggettoImmaginePostazioneIconaPostazione
                 End Try
 
                 If Errore = False Then
+                    Try
                     Select Case VersioneServer
                         Case Is < New Version(3, 0, 1)
                             ' The connection is still opened on this path, so a failed open gives
@@ -231,8 +232,11 @@ Public Class OggettoImmaginePostazioneIconaPostazione
 
                     End Select
 
-                    ' Closed only here, on the path where Open succeeded.
-                    Sqlcn.Close()
+                    Finally
+                        If Sqlrd IsNot Nothing Then Sqlrd.Close()
+                        ' Closed only here, on the path where Open succeeded.
+                        Sqlcn.Close()
+                    End Try
                 Else
                     PictureBox.Image = RitornoSRC.ImageListDinamica.Images.Item(RitornoSRC.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
