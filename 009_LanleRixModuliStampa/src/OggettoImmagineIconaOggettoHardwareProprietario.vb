@@ -158,6 +158,7 @@ Public Class OggettoImmagineIconaOggettoHardwareProprietario
 
                 If ConnessioneKO = False Then
 
+                    Try
                     Select Case VersioneDB
 
                         Case Is < New Version(3, 0, 1)
@@ -278,7 +279,10 @@ Public Class OggettoImmagineIconaOggettoHardwareProprietario
                             End If
 
                     End Select
-                    ConnessioneDB.Close()
+                    Finally
+                        If rs IsNot Nothing Then rs.Close()
+                        ConnessioneDB.Close()
+                    End Try
 
                 Else
                     'Immagine Postazione Vietata
