@@ -135,6 +135,7 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
                 End Try
 
                 If Not Problema Then
+                    Try
                     'Ottengo l'immagine.
                     SQL = "Select SIDTipoPostazione"
                     SQL &= " from Postazioni"
@@ -153,6 +154,7 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
 
                     If Not Problema Then
                         With SQLDRSP
+                            Try
                             If .HasRows Then
                                 .Read()
                                 ' The column must be a non-null uniqueidentifier. A NULL throws
@@ -165,8 +167,10 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
                                 PictureBox.Image = IconeSDK.ImageListDinamica().Images(IconeSDK.IMMAGINE_POSTAZIONE_VIETATA)
                             End If
 
+                            Finally
                             ' The reader is closed before the connection closes below.
                             .Close()
+                            End Try
                         End With
 
                         SQLDRSP = Nothing
@@ -174,7 +178,9 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
                         PictureBox.Image = IconeSDK.ImageListDinamica().Images(IconeSDK.IMMAGINE_POSTAZIONE_VIETATA)
                     End If
 
+                    Finally
                     DBSqlConnection.Close()
+                    End Try
                 Else
                     PictureBox.Image = IconeSDK.ImageListDinamica().Images(IconeSDK.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
