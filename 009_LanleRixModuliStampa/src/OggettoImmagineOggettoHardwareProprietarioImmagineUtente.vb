@@ -152,6 +152,9 @@ Public Class OggettoImmagineOggettoHardwareProprietarioImmagineUtente
                                 ' True.
                                 PictureBox.Image = PictureBoxDefaultVietato.Image.Clone() 'Immagine non presente
 
+                            Finally
+                                If i IsNot Nothing Then i.Dispose()
+                                ms.Dispose()
                             End Try
 
                         Else
