@@ -132,6 +132,7 @@ Public Class OggettoImmagineBitmap
         Dim dlg As OggettoImmagineBitmapProprietà
         dlg = New OggettoImmagineBitmapProprietà
         Call dlg.ShowDialogConDati(Me, True, True)
+        dlg.Dispose()
     End Sub
 
     Public Overrides Sub ImpostaImmagineManuale(ByRef Immagine As Image)
