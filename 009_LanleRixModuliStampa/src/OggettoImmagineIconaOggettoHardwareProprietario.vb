@@ -306,5 +306,6 @@ Public Class OggettoImmagineIconaOggettoHardwareProprietario
 
         Dim Proprietà As New OggettoImmagineBitmapProprietà
         Proprietà.ShowDialogConDati(CType(Me, OggettoImmagineBitmap), MaschieraProprietàCornici, MaschieraProprietàFontReset)
+        Proprietà.Dispose()
     End Sub
 End Class
