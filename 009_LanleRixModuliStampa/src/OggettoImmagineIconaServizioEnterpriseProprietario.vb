@@ -197,6 +197,7 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
 
         'Ritorno le informazioni aggiornate.
         PropertyPage.ShowDialogConDati(Me, False, False)
+        PropertyPage.Dispose()
     End Sub
 #End Region
 
