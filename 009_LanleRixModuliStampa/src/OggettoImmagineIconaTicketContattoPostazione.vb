@@ -211,6 +211,7 @@ Public Class OggettoImmagineIconaTicketContattoPostazione
         Dim frmProprietà As New OggettoImmagineBitmapProprietà
 
         frmProprietà.ShowDialogConDati(Me, False, False)
+        frmProprietà.Dispose()
     End Sub
 
 End Class
