@@ -107,6 +107,7 @@ Public Class OggettoImmagineIconaTicketOggetto
         Dim Finestra As New OggettoImmagineBitmapProprietà
 
         Finestra.ShowDialogConDati(Me, False, False)
+        Finestra.Dispose()
 
     End Sub
 
