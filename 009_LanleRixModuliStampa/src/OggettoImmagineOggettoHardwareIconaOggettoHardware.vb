@@ -82,6 +82,7 @@ Public Class OggettoImmagineOggettoHardwareIconaOggettoHardware
     Public Overrides Sub MostraProprietà()
         Dim frmImmagineProprietà As New OggettoImmagineBitmapProprietà
         frmImmagineProprietà.ShowDialogConDati(Me, False, False)
+        frmImmagineProprietà.Dispose()
     End Sub
 
 End Class
