@@ -75,6 +75,7 @@ Public Class OggettoImmagineOggettoHardwareProprietarioImmagineUtente
     Public Overrides Sub MostraProprietà()
         Dim Temp2 As New OggettoImmagineBitmapProprietà
         Temp2.ShowDialogConDati(Me, False, False)
+        Temp2.Dispose()
     End Sub
 
     ''' <summary>
