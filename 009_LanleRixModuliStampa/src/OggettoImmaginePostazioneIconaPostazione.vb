@@ -253,6 +253,7 @@ Public Class OggettoImmaginePostazioneIconaPostazione
         Dim AFP As OggettoImmagineBitmapProprietà = New OggettoImmagineBitmapProprietà
 
         AFP.ShowDialogConDati(Me, False, False)
+        AFP.Dispose()
 
     End Sub
 
