@@ -94,6 +94,7 @@ Public Class OggettoImmaginePostazioneImmagineUtente
     Public Overrides Sub MostraProprietà()
         Dim frmImmagineProprietà As New OggettoImmagineBitmapProprietà
         frmImmagineProprietà.ShowDialogConDati(Me, False, False)
+        frmImmagineProprietà.Dispose()
     End Sub
 
     Public Overrides Function GeneraValoreAutomatico(ByRef Oggetto As Object) As Boolean
