@@ -254,6 +254,7 @@ Partial Public Class OggettoImmaginePostazioneManagerIconaPostazione
                                         False, _
                                         False _
                                      )
+        FormImmagine.Dispose()
 
     End Sub
 
