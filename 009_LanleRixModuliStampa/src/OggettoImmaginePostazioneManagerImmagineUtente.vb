@@ -99,6 +99,7 @@ Partial Public Class OggettoImmaginePostazioneManagerImmagineUtente
                                         False, _
                                         False _
                                      )
+        FormImmagine.Dispose()
 
     End Sub
 
