@@ -105,6 +105,7 @@ Public Class OggettoImmagineQRCodeTicket
         Dim Finestra As New OggettoImmagineQRCodeTicketProprietà
 
         Finestra.ShowDialogConDati(Me)
+        Finestra.Dispose()
 
     End Sub
 
