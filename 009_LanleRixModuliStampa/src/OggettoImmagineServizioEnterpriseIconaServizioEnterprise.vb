@@ -120,6 +120,7 @@ Public Class OggettoImmagineServizioEnterpriseIconaServizioEnterprise
     Public Overrides Sub MostraProprietà()
         Dim frmImmagineProprietà As New OggettoImmagineBitmapProprietà
         frmImmagineProprietà.ShowDialogConDati(Me, False, False)
+        frmImmagineProprietà.Dispose()
 
     End Sub
 
