@@ -94,6 +94,7 @@ Public Class OggettoImmagineServizioEnterpriseProprietarioImmagineUtente
     Public Overrides Sub MostraProprietà()
         Dim FrmProprietà As New OggettoImmagineBitmapProprietà
         FrmProprietà.ShowDialogConDati(Me, False, False)
+        FrmProprietà.Dispose()
     End Sub
 
     Private ArrayImmagine As Byte() = New Byte(1) {}
