@@ -77,6 +77,7 @@ Public Class OggettoImmagineTicketContattoImmagineUtente
     Public Overrides Sub MostraProprietà()
         Dim Temp2 As New OggettoImmagineBitmapProprietà
         Temp2.ShowDialogConDati(Me, False, False)
+        Temp2.Dispose()
     End Sub
 
     ''' <summary>
