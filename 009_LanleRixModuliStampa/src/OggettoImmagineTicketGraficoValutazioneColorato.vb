@@ -176,6 +176,7 @@ Partial Public Class OggettoImmagineTicketGraficoValutazioneColorato
 
         Dim thForm As New OggettoImmagineBitmapProprietà
         thForm.ShowDialogConDati(Me, False, True)
+        thForm.Dispose()
 
     End Sub
 
