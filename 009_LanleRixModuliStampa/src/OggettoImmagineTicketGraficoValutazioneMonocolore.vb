@@ -174,6 +174,7 @@ Public Class OggettoImmagineTicketGraficoValutazioneMonocolore
         Dim FormProprietàImmagine As New OggettoImmagineBitmapProprietà
 
         FormProprietàImmagine.ShowDialogConDati(Me, False, True)
+        FormProprietàImmagine.Dispose()
     End Sub
 
 #End Region
