@@ -132,6 +132,7 @@ Public Class OggettoImmagineTicketIconaTipoChiamata
     Public Overloads Overrides Sub MostraProprietà()
         Dim ImgProp As New OggettoImmagineBitmapProprietà
         ImgProp.ShowDialogConDati(Me, False, False)
+        ImgProp.Dispose()
     End Sub
 
 End Class
