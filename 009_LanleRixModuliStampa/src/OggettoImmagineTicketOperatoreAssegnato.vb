@@ -109,6 +109,7 @@ Public Class OggettoImmagineTicketOperatoreAssegnato
     Public Overrides Sub MostraProprietà()
         Dim FPropr As New OggettoImmagineBitmapProprietà
         FPropr.ShowDialogConDati(Me, False, False)
+        FPropr.Dispose()
     End Sub
 
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
