@@ -85,6 +85,7 @@ Public Class OggettoRichTextBox
     Public Overrides Sub MostraProprietà()
         Dim FormOggettoRichTextBox As New OggettoRichTextBoxProprietà
         FormOggettoRichTextBox.ShowDialogConDati(Me)
+        FormOggettoRichTextBox.Dispose()
     End Sub
 
     Public Overrides Property FontBackColor() As System.Drawing.Color
