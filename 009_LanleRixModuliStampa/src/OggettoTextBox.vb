@@ -232,6 +232,7 @@ Partial Public Class OggettoTextBox
     Public Overrides Sub MostraProprietà()
         Dim ProprietàOggetto As New OggettoTextBoxProprietà
         ProprietàOggetto.ShowDialogConDati(Me)
+        ProprietàOggetto.Dispose()
     End Sub
 
     Public Overrides ReadOnly Property FontFont() As Font
