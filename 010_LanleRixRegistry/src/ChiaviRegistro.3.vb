@@ -128,7 +128,7 @@ Partial Public Class ChiaviRegistro
             ' A failed conversion returns the default shadow colour instead of propagating the
             ' exception.
             Try
-                d = Drawing.Color.FromName(s)
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_BACKLOG_ShadowColor_DEFAULT
             End Try
@@ -522,7 +522,7 @@ Partial Public Class ChiaviRegistro
             Try
                 ' If the name cannot be turned back into a Color, the default fore colour is
                 ' returned instead.
-                d = Drawing.Color.FromName(s)
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_ForeColor_DEFAULT
             End Try
@@ -543,7 +543,7 @@ Partial Public Class ChiaviRegistro
             s = LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_AREA_DISEGNO, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackColor, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackColor_DEFAULT.Name)
             Try
                 ' A failed conversion falls back to the default back colour.
-                d = Drawing.Color.FromName(s)
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackColor_DEFAULT
             End Try
@@ -565,7 +565,7 @@ Partial Public Class ChiaviRegistro
             s = LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_AREA_DISEGNO, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackSecondaryColor, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackSecondaryColor_DEFAULT.Name)
             Try
                 ' A failed conversion falls back to the default secondary colour.
-                d = Drawing.Color.FromName(s)
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BackSecondaryColor_DEFAULT
             End Try
@@ -587,7 +587,7 @@ Partial Public Class ChiaviRegistro
             s = LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_AREA_DISEGNO, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BorderColor, REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BorderColor_DEFAULT.Name)
             Try
                 ' A failed conversion falls back to the default border colour.
-                d = Drawing.Color.FromName(s)
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_AREA_DISEGNO_BorderColor_DEFAULT
             End Try
