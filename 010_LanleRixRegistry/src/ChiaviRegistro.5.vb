@@ -48,7 +48,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_VALUE_GRAFICI_ASSE_Y_MinorGridLineColor, _
                                                                 REGISTRY_VALUE_GRAFICI_ASSE_Y_MinorGridLineColor_DEFAULT.Name)
             Try
-                Return System.Drawing.Color.FromName(valore)
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_Y_MinorGridLineColor_DEFAULT
             End Try
@@ -260,7 +260,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_VALUE_GRAFICI_GRAFICO_BorderlineColor_DEFAULT.Name)
 
             Try
-                Return System.Drawing.Color.FromName(valore)
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_GRAFICO_BorderlineColor_DEFAULT
             End Try
@@ -283,7 +283,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_VALUE_GRAFICI_GRAFICO_SfondoBackColor_DEFAULT.Name)
 
             Try
-                Return System.Drawing.Color.FromName(valore)
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_GRAFICO_SfondoBackColor_DEFAULT
             End Try
@@ -306,7 +306,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_VALUE_GRAFICI_GRAFICO_SfondoBackSecondaryColor_DEFAULT.Name)
 
             Try
-                Return System.Drawing.Color.FromName(valore)
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_GRAFICO_SfondoBackSecondaryColor_DEFAULT
             End Try
@@ -508,7 +508,7 @@ Partial Public Class ChiaviRegistro
                                                             REGISTRY_VALUE_GRAFICI_VALUTAZIONE_TicketColor_DEFAULT.Name)
             Try
                 ' Falls back to the default ticket colour if FromName throws.
-                Return System.Drawing.Color.FromName(valore)
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_VALUTAZIONE_TicketColor_DEFAULT
             End Try
