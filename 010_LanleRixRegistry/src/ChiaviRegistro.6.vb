@@ -148,7 +148,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_TicketTuttiColor, REGISTRY_VALUE_GRAFICI_SLA_TicketTuttiColor_DEFAULT.Name)
 
             Try
-                GraficiSLATicketTuttiColor = System.Drawing.Color.FromName(s)
+                GraficiSLATicketTuttiColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLATicketTuttiColor = REGISTRY_VALUE_GRAFICI_SLA_TicketTuttiColor_DEFAULT
             End Try
@@ -190,7 +190,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_TicketInTempoColor, REGISTRY_VALUE_GRAFICI_SLA_TicketInTempoColor_DEFAULT.Name)
 
             Try
-                GraficiSLATicketInTempoColor = System.Drawing.Color.FromName(s)
+                GraficiSLATicketInTempoColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLATicketInTempoColor = REGISTRY_VALUE_GRAFICI_SLA_TicketInTempoColor_DEFAULT
             End Try
@@ -231,7 +231,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_TicketFuoriTempoColor, REGISTRY_VALUE_GRAFICI_SLA_TicketFuoriTempoColor_DEFAULT.Name)
 
             Try
-                GraficiSLATicketFuoriTempoColor = System.Drawing.Color.FromName(s)
+                GraficiSLATicketFuoriTempoColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLATicketFuoriTempoColor = REGISTRY_VALUE_GRAFICI_SLA_TicketFuoriTempoColor_DEFAULT
             End Try
@@ -272,7 +272,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_TicketSospesiColor, REGISTRY_VALUE_GRAFICI_SLA_TicketSospesiColor_DEFAULT.Name)
 
             Try
-                GraficiSLATicketSospesiColor = System.Drawing.Color.FromName(s)
+                GraficiSLATicketSospesiColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLATicketSospesiColor = REGISTRY_VALUE_GRAFICI_SLA_TicketSospesiColor_DEFAULT
             End Try
@@ -312,7 +312,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_TicketValoreMinimoColor, REGISTRY_VALUE_GRAFICI_SLA_TicketValoreMinimoColor_DEFAULT.Name)
 
             Try
-                GraficiSLATicketValoreMinimoColor = System.Drawing.Color.FromName(s)
+                GraficiSLATicketValoreMinimoColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLATicketValoreMinimoColor = REGISTRY_VALUE_GRAFICI_SLA_TicketValoreMinimoColor_DEFAULT
             End Try
@@ -353,7 +353,7 @@ Partial Public Class ChiaviRegistro
             s = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, ModuloChiaviRegistro.REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SLA, REGISTRY_VALUE_GRAFICI_SLA_ShadowColor, REGISTRY_VALUE_GRAFICI_SLA_ShadowColor_DEFAULT.Name)
 
             Try
-                GraficiSLAShadowColor = System.Drawing.Color.FromName(s)
+                GraficiSLAShadowColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSLAShadowColor = REGISTRY_VALUE_GRAFICI_SLA_ShadowColor_DEFAULT
             End Try
@@ -460,7 +460,7 @@ Partial Public Class ChiaviRegistro
             Try
                 ' The color is rebuilt from the stored name. An exception returns the default
                 ' instead of reaching the caller.
-                GraficiSottotitoloForeColor = System.Drawing.Color.FromName(s)
+                GraficiSottotitoloForeColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiSottotitoloForeColor = REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_ForeColor_DEFAULT
             End Try
