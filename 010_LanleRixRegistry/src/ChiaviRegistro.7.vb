@@ -37,7 +37,7 @@ Partial Public Class ChiaviRegistro
             Dim prgValore As Drawing.Color
             strValore = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SOTTOTITOLO, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackSecondaryColor, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackSecondaryColor_DEFAULT.Name)
             Try
-                prgValore = Drawing.Color.FromName(strValore)
+                prgValore = ColoreDaNome(strValore)
             Catch ex As Exception
                 prgValore = REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackSecondaryColor_DEFAULT
             End Try
@@ -54,7 +54,7 @@ Partial Public Class ChiaviRegistro
             Dim prgValore As Drawing.Color
             strValore = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SOTTOTITOLO, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BorderColor, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BorderColor_DEFAULT.Name)
             Try
-                prgValore = Drawing.Color.FromName(strValore)
+                prgValore = ColoreDaNome(strValore)
             Catch ex As Exception
                 prgValore = REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BorderColor_DEFAULT
             End Try
@@ -71,7 +71,7 @@ Partial Public Class ChiaviRegistro
             Dim prgValore As Drawing.Color
             strValore = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SOTTOTITOLO, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_ShadowColor, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_ShadowColor_DEFAULT.Name)
             Try
-                prgValore = Drawing.Color.FromName(strValore)
+                prgValore = ColoreDaNome(strValore)
             Catch ex As Exception
                 prgValore = REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_ShadowColor_DEFAULT
             End Try
@@ -402,7 +402,7 @@ Partial Public Class ChiaviRegistro
             ' subtitle shadow colour, and follows the same name-based storage and fallback.
             strValore = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_LEGENDA, REGISTRY_VALUE_GRAFICI_LEGENDA_ShadowColor, REGISTRY_VALUE_GRAFICI_LEGENDA_ShadowColor_DEFAULT.Name)
             Try
-                prgValore = Drawing.Color.FromName(strValore)
+                prgValore = ColoreDaNome(strValore)
             Catch ex As Exception
                 prgValore = REGISTRY_VALUE_GRAFICI_LEGENDA_ShadowColor_DEFAULT
             End Try
