@@ -207,7 +207,7 @@ Partial Public Class ChiaviRegistro
                 Try
                     ' CreateSubKey returns the key opened for writing, so reg2 can be used below
                     ' just like the writable OpenSubKey result.
-                    reg2 = reg1.CreateSubKey(REGISTRY_KEY_CU_GARBEVO)
+                    reg2 = reg1.CreateSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO)
                 Catch ex As Exception
                     chiuso = True
                 End Try
@@ -280,7 +280,7 @@ Partial Public Class ChiaviRegistro
                 'la chiave non esiste
                 'La creo!
                 Try
-                    reg2 = reg1.CreateSubKey(REGISTRY_KEY_CU_GARBEVO)
+                    reg2 = reg1.CreateSubKey(REGISTRY_PATH_CURRENT_USER_SOFTWARE_GARBEVO)
                 Catch ex As Exception
                     chiuso = True
                 End Try
