@@ -586,7 +586,7 @@ Module Elenco_script_upgrade_35_iniziale
         scriptRitorno += "           values(@SIDOrganizzazioneCorrente" & sPostFissoVariabili & ", @AnnoRiferimentoCorrente" & sPostFissoVariabili & ","
         scriptRitorno += "           @NumeroChiamataCorrente" & sPostFissoVariabili & ", 1,"
         scriptRitorno += "           @SIDSospensioneCorrente" & sPostFissoVariabili & ", @DataSospensioneCorrente" & sPostFissoVariabili & ","
-        scriptRitorno += "           @DataChiusuraCorrente" & sPostFissoVariabili & ", @SIDOperatoreChiusuraCorrente" & sPostFissoVariabili & ","
+        scriptRitorno += "           @DataChiusuraCorrente" & sPostFissoVariabili & ", @SIDOperatoreSospensioneCorrente" & sPostFissoVariabili & ","
         scriptRitorno += "           @SIDOperatoreChiusuraCorrente" & sPostFissoVariabili & ")"
         scriptRitorno += "       end"
         scriptRitorno += "     fetch next from CursoreStoricoChiamate" & sPostFissoVariabili
