@@ -39,6 +39,9 @@ Partial Public Class MailToken35_Globalizzati
                     wToken = SEPARATORE_INIZIALE
                     ' Skips the marker's second character, since the loop adds only one.
                     i = i + 1
+                    If i = lunghezzaTesto Then
+                        Risultato += wToken
+                    End If
                 Else
                     If wLetto = SEPARATORE_FINALE Then
                         If TokenAperto Then
