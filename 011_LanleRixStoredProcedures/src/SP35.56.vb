@@ -360,16 +360,21 @@ Partial Public Class SP35
           NomeParametroSQL_internal = "@XMLCondivisioni"
           TipoParametroSQL_internal = SqlDbType.Xml
           ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-          ' ToString is called directly, so XMLCondivisioni must not be Nothing. An empty element
-          ' is sent as its serialized text.
-          ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+          ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+          ' after the Catch below has closed the connection.
+          Try
+            ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-          'XMLDocumenti
-          NomeParametroSQL_internal = "@XMLDocumenti"
-          TipoParametroSQL_internal = SqlDbType.Xml
-          ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-          ' Same rule as above: XMLDocumenti must not be Nothing.
-          ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+            'XMLDocumenti
+            NomeParametroSQL_internal = "@XMLDocumenti"
+            TipoParametroSQL_internal = SqlDbType.Xml
+            ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+            ' Same rule as above: XMLDocumenti must not be Nothing.
+            ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+          Catch
+            ConnessioneSQL.Close()
+            Throw
+          End Try
 
           'Esecuzione della Stored Procedure in modalità asincrona (giusto per vedere l'effetto che fa)
           Try
