@@ -290,14 +290,19 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' Neither XML argument may be Nothing, since ToString() on Nothing throws
-                    ' NullReferenceException and this line is not inside any Try.
-                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
+                    ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                    ' after the Catch below has closed the connection.
+                    Try
+                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
 
-                    NomeParametroSQL_internal = "@XMLDocumenti"
-                    TipoParametroSQL_internal = SqlDbType.Xml
-                    ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = SqlDbType.Xml
+                        ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
+                    Catch
+                        Connessione.Close()
+                        Throw
+                    End Try
 
                     Try
                         RisultatoAsincrono = Comando.BeginExecuteNonQuery()
