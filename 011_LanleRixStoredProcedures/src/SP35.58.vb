@@ -553,25 +553,30 @@ Partial Public Class SP35
                     ' Parametro
                     ' -----------
                     NomeParametroSQL_internal = "@XMLCondivisioni"
-                    ' ToString() is called on both XML arguments outside any Try, so
-                    ' XMLCondivisioni and XMLDocumenti must not be Nothing.
+                    ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                    ' after the Catch below has closed the connection.
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = ComandoSQL.Parameters.Add( _
                                             NomeParametroSQL_internal, _
                                             TipoParametroSQL_internal)
                     '
-                    ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
-                    '
-                    ' -----------
-                    ' Parametro
-                    ' -----------
-                    NomeParametroSQL_internal = "@XMLDocumenti"
-                    TipoParametroSQL_internal = SqlDbType.Xml
-                    ParametroSQL_internal = ComandoSQL.Parameters.Add( _
-                                            NomeParametroSQL_internal, _
-                                            TipoParametroSQL_internal)
-                    '
-                    ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
+                    Try
+                        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
+                        '
+                        ' -----------
+                        ' Parametro
+                        ' -----------
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = SqlDbType.Xml
+                        ParametroSQL_internal = ComandoSQL.Parameters.Add( _
+                                                NomeParametroSQL_internal, _
+                                                TipoParametroSQL_internal)
+                        '
+                        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
+                    Catch
+                        ConnessioneSQL.Close()
+                        Throw
+                    End Try
                     '
                     ' -----------
                     ' Query
