@@ -309,14 +309,19 @@ Partial Public Class SP35
           NomeParametroSQL_internal = "@XMLCondivisioni"
           TipoParametroSQL_internal = SqlDbType.Xml
           ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-          ' ToString is called directly on the XElement, so Nothing throws here outside any Try.
-          ' Callers must always pass an element, even an empty one.
-          Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+          ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+          ' after the Catch below has closed the connection.
+          Try
+            Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-          NomeParametroSQL_internal = "@XMLDocumenti"
-          TipoParametroSQL_internal = SqlDbType.Xml
-          ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-          Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+            NomeParametroSQL_internal = "@XMLDocumenti"
+            TipoParametroSQL_internal = SqlDbType.Xml
+            ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+            Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+          Catch
+            Connessione.Close()
+            Throw
+          End Try
 
           Try
             RisultatoAsincrono = Comando.BeginExecuteNonQuery
