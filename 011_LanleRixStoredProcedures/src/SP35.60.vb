@@ -378,16 +378,20 @@ Partial Public Class SP35
                         NomeParametroSQL_internal = "@XMLCondivisioni"
                         TipoParametroSQL_internal = SqlDbType.Xml
                         ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                        ' XMLCondivisioni and XMLDocumenti must not be Nothing. ToString is
-                        ' called here outside any Try, so a Nothing element throws out of the
-                        ' method and the connection stays open.
-                        .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                        ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                        ' after the Catch below has closed the connection.
+                        Try
+                            .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                        '@XMLDocumenti
-                        NomeParametroSQL_internal = "@XMLDocumenti"
-                        TipoParametroSQL_internal = SqlDbType.Xml
-                        ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                        .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                            '@XMLDocumenti
+                            NomeParametroSQL_internal = "@XMLDocumenti"
+                            TipoParametroSQL_internal = SqlDbType.Xml
+                            ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                            .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                        Catch
+                            ConnessioneSQL.Close()
+                            Throw
+                        End Try
 
                         ' BeginExecuteNonQuery returns without waiting. Completion is awaited
                         ' by SPSistema.AttendiRitardoQueryAsincrona using
