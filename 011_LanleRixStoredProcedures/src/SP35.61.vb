@@ -454,17 +454,22 @@ Partial Public Class SP35
 
                     Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
 
-                    ' XElement.ToString serializes the element. Both XML arguments must be
-                    ' non-Nothing, because these lines are outside any Try.
-                    ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                    ' after the Catch below has closed the connection.
+                    Try
+                        ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                    Me.NomeParametroSQL_internal = "@XMLDocumenti"
+                        Me.NomeParametroSQL_internal = "@XMLDocumenti"
 
-                    Me.TipoParametroSQL_internal = System.Data.SqlDbType.Xml
+                        Me.TipoParametroSQL_internal = System.Data.SqlDbType.Xml
 
-                    Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
+                        Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
 
-                    ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                        ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                    Catch
+                        ConnessioneSQL.Close()
+                        Throw
+                    End Try
 
                     Try
 
