@@ -315,15 +315,20 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' XMLCondivisioni and XMLDocumenti must not be Nothing. ToString is called
-                    ' outside any Try, so Nothing would throw out of the method.
-                    Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                    ' after the Catch below has closed the connection.
+                    Try
+                        Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                    '@XMLDocumenti
-                    NomeParametroSQL_internal = "@XMLDocumenti"
-                    TipoParametroSQL_internal = SqlDbType.Xml
-                    ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                        '@XMLDocumenti
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = SqlDbType.Xml
+                        ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                        Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                    Catch
+                        Connessione.Close()
+                        Throw
+                    End Try
 
                     Try
                         AsyncResult = Comando.BeginExecuteNonQuery()
