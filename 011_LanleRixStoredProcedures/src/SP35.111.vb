@@ -326,14 +326,19 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     TipoParametroSQL_internal = System.Data.SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' Both XML arguments must be non-Nothing. ToString on Nothing throws here,
-                    ' outside any Try, and the exception reaches the caller.
-                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
+                    ' after the Catch below has closed the connection.
+                    Try
+                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                    NomeParametroSQL_internal = "@XMLDocumenti"
-                    TipoParametroSQL_internal = System.Data.SqlDbType.Xml
-                    ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = System.Data.SqlDbType.Xml
+                        ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
+                    Catch
+                        Connessione.Close()
+                        Throw
+                    End Try
 
                     Try
                         Risultato = Comando.BeginExecuteNonQuery()
