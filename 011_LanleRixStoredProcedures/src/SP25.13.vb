@@ -109,7 +109,7 @@ Partial Public Class SP25
           NomeParametroSQL = "@NoteSospensione"
           TipoParametroSQL = SqlDbType.VarChar
           ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
-          ComandoSQL.Parameters(NomeParametroSQL).Value = Note
+          ComandoSQL.Parameters(NomeParametroSQL).Value = If(Note, String.Empty)
 
           Try
             ComandoSQL.ExecuteNonQuery()
