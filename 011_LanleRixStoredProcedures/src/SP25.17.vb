@@ -121,6 +121,7 @@ Partial Public Class SP25
             ' is outside the licence terms, and -4 means the object does not exist.
             Select Case NumeroErrore
 
+              Case 1
               Case -1
                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
 
@@ -690,6 +691,7 @@ Partial Public Class SP25
 
             Select Case NumeroErrore
 
+              Case 1
               Case -1
                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
 
