@@ -140,6 +140,7 @@ Partial Public Class SP25
 							ErroreFunzione = True
 						End If
 						Select Case NumeroErrore
+							Case Is = 1
 							Case Is = -1
 								' Both -1 and -2 show the same execution-error message, so callers
 								' can only tell them apart through NumeroErrore.
@@ -527,6 +528,7 @@ Partial Public Class SP25
 							ErroreFunzione = True
 						End If
 						Select Case NumeroErrore
+							Case Is = 1
 							Case Is = -1
 								StringaErrore = My.Resources.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
 							Case Is = -2
@@ -651,6 +653,7 @@ Partial Public Class SP25
 							ErroreFunzione = True
 						End If
 						Select Case NumeroErrore
+							Case Is = 1
 							Case Is = -1
 								StringaErrore = My.Resources.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
 							Case Is = -2
