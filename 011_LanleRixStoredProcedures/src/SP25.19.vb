@@ -250,6 +250,7 @@ Partial Public Class SP25
         End If
         ' Codes -1 and -2 both produce the same generic execution-error message.
         Select Case NumeroErrore
+            Case 1
             Case -1
                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
             Case -2
@@ -364,6 +365,7 @@ Partial Public Class SP25
             ErroreFunzione = True
         End If
         Select Case NumeroErrore
+            Case 1
             Case -1
                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
             Case -2
