@@ -123,6 +123,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 If Not _Errore Then
                     With RRDB
+                        Try
                         ' Only the first row is read. No row means the workstation does not
                         ' exist for this organisation.
                         If .HasRows Then
@@ -160,7 +161,10 @@ Partial Public Class FormAnteprimaDiStampa
                         End If
                         ' The reader is closed before the connection, and the reference is
                         ' cleared after.
+                        Finally
                         .Close()
+                        CNDB.Close()
+                        End Try
                     End With
                     RRDB = Nothing
                 Else
@@ -280,6 +284,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 If Not _Errore Then
                     With RRDB
+                        Try
                         If .HasRows Then
                             .Read()
                             '
@@ -319,7 +324,10 @@ Partial Public Class FormAnteprimaDiStampa
                             WS_eMail_internal = WS_SIDPostazione_internal.ToString
                             WS_NotePostazione_internal = WS_SIDPostazione_internal.ToString
                         End If
+                        Finally
                         .Close()
+                        CNDB.Close()
+                        End Try
                     End With
                     RRDB = Nothing
                 Else
@@ -449,6 +457,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 If Not _Errore Then
                     With RRDB
+                        Try
                         If .HasRows Then
                             .Read()
                             '
@@ -502,7 +511,10 @@ Partial Public Class FormAnteprimaDiStampa
                             WS_eMail_internal = WS_SIDPostazione_internal.ToString
                             WS_NotePostazione_internal = WS_SIDPostazione_internal.ToString
                         End If
+                        Finally
                         .Close()
+                        CNDB.Close()
+                        End Try
                     End With
                     RRDB = Nothing
                 Else
@@ -670,6 +682,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 If Not _Errore Then
                     With RRDB
+                        Try
                         If .HasRows Then
                             .Read()
                             '
@@ -754,7 +767,10 @@ Partial Public Class FormAnteprimaDiStampa
                             WS_DescrizioneCentroSubCosto_internal = WS_SIDPostazione_internal.ToString
                             WS_DescrizioneCentroSubSubCosto_internal = WS_SIDPostazione_internal.ToString
                         End If
+                        Finally
                         .Close()
+                        CNDB.Close()
+                        End Try
                     End With
                     RRDB = Nothing
                 Else
