@@ -139,6 +139,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If Not errore Then
                 With drSQL
+                    Try
                     ' When no workstation matches, nothing is assigned and every HOO_ field
                     ' keeps the value it had before the call.
                     If .HasRows Then
@@ -220,7 +221,10 @@ Partial Public Class FormAnteprimaDiStampa
                     End If
 
                     ' The reader is closed before the connection it uses.
+                    Finally
                     .Close()
+                    cnSQL.Close()
+                    End Try
 
                 End With
 
@@ -357,6 +361,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If Not errore Then
                 With drSQL
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -367,7 +372,10 @@ Partial Public Class FormAnteprimaDiStampa
 
                     End If
 
+                    Finally
                     .Close()
+                    cnSQL.Close()
+                    End Try
 
                 End With
 
@@ -437,6 +445,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If Not errore Then
                 With drSQL
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -447,7 +456,10 @@ Partial Public Class FormAnteprimaDiStampa
 
                     End If
 
+                    Finally
                     .Close()
+                    cnSQL.Close()
+                    End Try
 
                 End With
 
@@ -610,6 +622,7 @@ Partial Public Class FormAnteprimaDiStampa
 
             If Not errore Then
                 With drSQL
+                    Try
                     ' With no matching row the STC_ fields keep their previous values.
                     If .HasRows Then
                         .Read()
@@ -685,7 +698,10 @@ Partial Public Class FormAnteprimaDiStampa
 
                     End If
 
+                    Finally
                     .Close()
+                    cnSQL.Close()
+                    End Try
 
                 End With
 
