@@ -118,6 +118,7 @@ Partial Public Class FormAnteprimaDiStampa
       If ErroreRilevato = False Then
 
         With Results
+          Try
 
           ' Only the first row is read. Any further matching rows are ignored.
           If .HasRows = True Then
@@ -361,7 +362,10 @@ Partial Public Class FormAnteprimaDiStampa
           End If
 
           ' The reader is closed before the connection.
+          Finally
           .Close()
+          Connessione.Close()
+          End Try
         End With
       End If
 
