@@ -789,6 +789,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                 If swSQLErrore = False Then
                     With SQLDataReaderSQLServerAvvio
+                        Try
                         If .HasRows Then
                             'Ho trovato almeno una riga... dovrebbe essere solo una, quindi
                             'procedo con il suo caricamento.
@@ -808,7 +809,10 @@ Partial Public Class FormAnteprimaDiStampa
                                    MsgBoxStyle.Critical,
                                    My.Resources.Attenzione)
                         End If
+                        Finally
                         .Close()
+                        SQLConnessioneSQLServerAvvio.Close()
+                        End Try
                     End With
                 Else
                     'Visualizzo il messaggio WIN di errore.
