@@ -98,6 +98,7 @@ Partial Public Class FormAnteprimaDiStampa
             If Not ErroreSuIstruzioneSQL Then
 
                 With RDR
+                    Try
                     If .HasRows Then
 
                         While .Read()
@@ -521,6 +522,10 @@ Partial Public Class FormAnteprimaDiStampa
                         NumeroMaxPagine = 1
 
                     End If
+                    Finally
+                    .Close()
+                    CS.Close()
+                    End Try
                 End With
             Else
 
