@@ -125,6 +125,7 @@ Partial Public Class FormAnteprimaDiStampa
             If Errore = False Then
 
                 With Reader
+                    Try
 
                     ' With no rows nothing is drawn, no dialog appears and the function returns
                     ' True.
@@ -3143,7 +3144,10 @@ Partial Public Class FormAnteprimaDiStampa
 
                     ' Closes the reader on every path that opened it, before the connection is
                     ' closed.
+                    Finally
                     .Close()
+                    MyConnection.Close()
+                    End Try
 
                 End With
 
