@@ -242,6 +242,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
             If FlagErrore = False Then
                 With OggettoReader
+                    Try
                     ' If no row matches, a message is shown but FlagErrore stays False. The
                     ' function still returns True, and the type and page size keep their previous
                     ' values.
@@ -259,7 +260,10 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
                         MsgBox(My.Resources.Impossibile_recuperare_le_dimensioni_della_pagina_per_questo_modulo, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
 
+                    Finally
                     .Close()
+                    OggettoConnessione.Close()
+                    End Try
 
                 End With
             Else
@@ -324,6 +328,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
             If FlagErrore = False Then
                 With OggettoReader
+                    Try
                     ' No matching row still returns True and leaves the previous type and page
                     ' size in place.
                     If .HasRows Then
@@ -335,7 +340,10 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
                         MsgBox(My.Resources.Impossibile_recuperare_le_dimensioni_della_pagina_per_questo_modulo, MsgBoxStyle.Critical, My.Resources.Attenzione)
                     End If
 
+                    Finally
                     .Close()
+                    OggettoConnessione.Close()
+                    End Try
 
                 End With
             Else
