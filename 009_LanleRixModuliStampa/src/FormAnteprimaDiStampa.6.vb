@@ -34,6 +34,7 @@ Partial Public Class FormAnteprimaDiStampa
         ' ************************************************************************************************
 
         Dim Errore As Boolean = False
+        Dim ErroreRiga As Boolean
         Dim StringaErrore As String = ""
         Dim StringaSql As String = ""
         Dim TestoElemento As String = ""
@@ -132,6 +133,7 @@ Partial Public Class FormAnteprimaDiStampa
                     If .HasRows = True Then
 
                         Do While .Read
+                            ErroreRiga = False
 
                             ' Counter is the column ordinal and restarts at 0 on every row. Each
                             ' getter must stay in the same position as its column in the select
@@ -175,6 +177,7 @@ Partial Public Class FormAnteprimaDiStampa
                                 MemoryStream.Write(ImageBytes, 0, ImageBytes.Length)
                             Catch ex As Exception
                                 Errore = True
+                                ErroreRiga = True
                                 StringaErrore = ex.Message
                             End Try
                             Counter = Counter + 1
@@ -210,10 +213,9 @@ Partial Public Class FormAnteprimaDiStampa
                             Counter = Counter + 1
                             Border = .GetBoolean(Counter)
 
-                            ' Errore is never set back to False inside the loop. After one row
-                            ' fails, every later row skips building and drawing and shows the
-                            ' message instead, and the function returns False.
-                            If Errore = False Then
+                            ' ErroreRiga marks only this row; Errore stays set once any row fails,
+                            ' so the function then returns False.
+                            If ErroreRiga = False Then
 
                                 ' CreaElementoStampa chooses the object for CodiceElemento.
                                 ' InizializzaOggetto gives it TipoModulo and FontFormatString
@@ -3120,8 +3122,7 @@ Partial Public Class FormAnteprimaDiStampa
 
                             Else
 
-                                ' Shown once for each row that is reached after a failure, with
-                                ' the current StringaErrore.
+                                ' Shown for the row whose bytes could not be read.
                                 MsgBox(StringaErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
 
                             End If
