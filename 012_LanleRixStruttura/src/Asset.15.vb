@@ -133,13 +133,11 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ' The style adds up as YesNo 4 + Question 32 + Critical 16 = 52. The two icon
-                    ' bits together give 48, the Exclamation value, so that is the icon shown.
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
                     ' The count sits between two resource strings; a count of 3 reads as the first
                     ' text, " 3 ", then the second text.
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
 
         End Select
@@ -196,9 +194,9 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
 
         End Select
@@ -251,9 +249,9 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
 
         End Select
@@ -301,9 +299,9 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_una_chiamata_aperta_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.chiamate_aperte_Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
 
         End Select
@@ -386,9 +384,9 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
         End Select
 
@@ -446,9 +444,9 @@ Partial Public Class Asset
                 ris = MsgBoxResult.Yes
             Case Is > 0
                 If chiamate_aperte = 1 Then
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 Else
-                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
+                    ris = MsgBox(My.Resources.L_oggetto_selezionato_ha_già & " " & chiamate_aperte & " " & My.Resources.Ticket_aperti.ToLower & ". " & My.Resources.Vuoi_procedere_ugualmente, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), My.Resources.Attenzione)
                 End If
         End Select
 
