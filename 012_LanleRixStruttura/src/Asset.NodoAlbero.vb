@@ -461,7 +461,7 @@ Partial Public Class Asset
         End If
         If Elimina Is Nothing Then Exit Sub
 
-        If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+        If MsgBox(My.Resources.Confermi_l_eliminazione_di_questo_oggetto, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             ' The outcome is read from the SP instance after the call.
             Elimina()
             If Procedure.ErroreProcedura = False Then
