@@ -699,7 +699,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                 If Not OggettoOrganizzazione = OggettoOrganizzazioneCorrente Then
 
                                     GrigliaDatiVB.AutoResizeColumns()
-                                    Dim ProceedAggiornamentoOrganizzazione As MsgBoxResult = MsgBox(My.Resources.Attenzione_l_organizzazione + " '" + StringaDescrizioneOrganizzazione + "' " + My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, My.Resources.Attenzione)
+                                    Dim ProceedAggiornamentoOrganizzazione As MsgBoxResult = MsgBox(My.Resources.Attenzione_l_organizzazione + " '" + StringaDescrizioneOrganizzazione + "' " + My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, My.Resources.Attenzione)
                                     Application.DoEvents()
 
                                     If ProceedAggiornamentoOrganizzazione = MsgBoxResult.No Then
