@@ -85,9 +85,9 @@ Partial Public Class FormElencoPostazioniEreditato351
                             ' MsgBox returns a MsgBoxResult. Its Yes has the same value as
                             ' DialogResult.Yes, so the test on the status below still matches the
                             ' user's answer.
-                            StatoChiusuraFormNuovaChiamata = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
+                            StatoChiusuraFormNuovaChiamata = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già_un_ticket_aperto + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Critical + MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
                         Else
-                            StatoChiusuraFormNuovaChiamata = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già + " " + CStr(NumeroTicketsAperti) + " " + My.Resources.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
+                            StatoChiusuraFormNuovaChiamata = MsgBox(My.Resources.Resources.L_oggetto_selezionato_ha_già + " " + CStr(NumeroTicketsAperti) + " " + My.Resources.Resources.Ticket_aperti.ToLower + "! " + My.Resources.Resources.Vuoi_procedere_ugualmente, MsgBoxStyle.Critical + MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
                         End If
                 End Select
 
