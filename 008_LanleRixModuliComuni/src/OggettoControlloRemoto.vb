@@ -57,8 +57,11 @@ Public Class OggettoControlloRemoto
         End Get
         Set(value As Image)
             ImmagineMemoryStream_internal = New MemoryStream
-            ' RawFormat saves the image in the format it was loaded in.
-            value.Save(ImmagineMemoryStream_internal, value.RawFormat)
+            ' RawFormat saves the image in the format it was loaded in; an image made in memory
+            ' has no encoder for its RawFormat and is saved as PNG.
+            Dim FormatoImmagine As System.Drawing.Imaging.ImageFormat = value.RawFormat
+            If FormatoImmagine.Guid = System.Drawing.Imaging.ImageFormat.MemoryBmp.Guid Then FormatoImmagine = System.Drawing.Imaging.ImageFormat.Png
+            value.Save(ImmagineMemoryStream_internal, FormatoImmagine)
             ImmagineByteArray_internal = ImmagineMemoryStream_internal.ToArray
             ImmagineStringa_internal = ByteArrayToString(ImmagineByteArray_internal)
 
