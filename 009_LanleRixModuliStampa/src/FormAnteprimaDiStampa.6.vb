@@ -268,7 +268,9 @@ Partial Public Class FormAnteprimaDiStampa
                                                 ' A stream that does not hold a valid image makes
                                                 ' FromStream throw. The exception is swallowed, and
                                                 ' the element goes on to ImpostaImmagineManuale and
-                                                ' the drawing step.
+                                                ' the drawing step. Write left Position at the
+                                                ' end of the data, so the stream is rewound first.
+                                                MemoryStream.Position = 0
                                                 Immagine = Image.FromStream(MemoryStream)
                                             Catch ex As Exception
 
