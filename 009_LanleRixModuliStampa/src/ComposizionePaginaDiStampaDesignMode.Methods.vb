@@ -179,6 +179,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 											Me.ImmagineElemento_internal.Dispose()
 										Catch ex As Exception
 										End Try
+										StreamBlock.Position = 0
 										Try
 											Me.ImmagineElemento_internal = Image.FromStream(StreamBlock)
 										Catch ex As Exception
