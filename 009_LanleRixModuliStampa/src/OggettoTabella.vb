@@ -395,6 +395,7 @@ Public Class OggettoTabella
     Public Overrides Sub MostraProprietà()
         Dim Fm As New OggettoTabellaProprietà
         Fm.ShowDialogConDati(Me)
+        Fm.Dispose()
     End Sub
 
 #Region "Proprietà"
