@@ -523,6 +523,7 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
         ' Passed as the base type so the shared properties dialog handles it.
         Dim SOURCE As OggettoImmagineBitmap = Me
         OBIP.ShowDialogConDati(SOURCE, False, True)
+        OBIP.Dispose()
     End Sub
 
     '***************************************************************************************
