@@ -66,6 +66,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     ' When more than one row matches, only the first row read is used and the rest
                     ' are ignored.
@@ -84,6 +85,10 @@ Partial Module LetturaOggettiEValori
                     ' would close the connection while the reader still holds it.
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             ' This close is reached only when Open succeeded. On an Open failure there is nothing
@@ -148,6 +153,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -159,6 +165,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -215,6 +225,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -224,6 +235,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -277,6 +292,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -286,6 +302,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -338,6 +358,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -347,6 +368,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -412,6 +437,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -421,6 +447,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -480,6 +510,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -489,6 +520,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -550,6 +585,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -559,6 +595,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -613,6 +653,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -622,6 +663,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -674,6 +719,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -683,6 +729,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -736,6 +786,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -745,6 +796,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
@@ -796,6 +851,7 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
+                Try
                 With dr
                     If .HasRows Then
                         .Read()
@@ -807,6 +863,10 @@ Partial Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    dr.Close()
+                    connessione.Close()
+                End Try
             End If
 
             connessione.Close()
