@@ -75,6 +75,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 ' Only the first row is read. If the keys match more than one row, the rest
                 ' are ignored.
@@ -93,6 +94,10 @@ Partial Friend Module LetturaOggettiEValori
                 ' connection and closes it at the end.
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -208,6 +213,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -218,6 +224,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -285,6 +295,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -295,6 +306,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -358,6 +373,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -368,6 +384,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -441,6 +461,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -451,6 +472,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -523,6 +548,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -533,6 +559,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -610,6 +640,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -620,6 +651,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -741,6 +776,7 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
+            Try
             With Tabella
                 If .HasRows Then
                     .Read()
@@ -751,6 +787,10 @@ Partial Friend Module LetturaOggettiEValori
 
                 .Close()
             End With
+            Finally
+                Tabella.Close()
+                Connessione.Close()
+            End Try
         End If
 
         Connessione.Close()
@@ -822,6 +862,7 @@ Partial Friend Module LetturaOggettiEValori
 
 
             If Not ErroreDB Then
+                Try
                 With Tabella
                     If .HasRows Then
                         .Read()
@@ -849,6 +890,10 @@ Partial Friend Module LetturaOggettiEValori
                     .Close()
 
                 End With
+                Finally
+                    Tabella.Close()
+                    Connessione.Close()
+                End Try
             End If
 
             Connessione.Close()
@@ -1017,6 +1062,7 @@ Partial Friend Module LetturaOggettiEValori
             End Try
 
             If Not ErroreDB Then
+                Try
                 With Tabella
                     If .HasRows Then
                         .Read()
@@ -1061,6 +1107,10 @@ Partial Friend Module LetturaOggettiEValori
                     End If
                     .Close()
                 End With
+                Finally
+                    Tabella.Close()
+                    Connessione.Close()
+                End Try
 
             End If
 
