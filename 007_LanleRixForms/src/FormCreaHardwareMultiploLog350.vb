@@ -401,7 +401,7 @@ Public Class FormCreaHardwareMultiploLog350
                 CellaOperazione.Immagine = Icone.ImageListDinamica.Images(Icone.IMMAGINE_LOG_ERRORE)
         End Select
         CellaOperazione.Testo = StringaMessaggio
-        CellaOperazione.Style.Font = New Font(Me.GrigliaDatiVB.Font, Me.GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        CellaOperazione.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
 
         ' rende visibile il messaggio
         If CodiceRiga <= GrigliaDatiVB.FirstDisplayedScrollingRowIndex + GrigliaDatiVB.DisplayedRowCount(False) Then
