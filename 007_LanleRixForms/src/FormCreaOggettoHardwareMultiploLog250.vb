@@ -271,7 +271,7 @@ Public Class FormCreaOggettoHardwareMultiploLog250
         CellaDescrizione.Testo = StringaMessaggio
 
         'Imposta il font della cella
-        CellaDescrizione.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        CellaDescrizione.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
 
         'Se la riga aggiunta rientra nell'area visibile ridimensiona le colonne
         If IndiceNuovaRiga <= GrigliaDatiVB.FirstDisplayedScrollingRowIndex + GrigliaDatiVB.DisplayedRowCount(False) Then
