@@ -288,7 +288,7 @@ Public Class FormCreaOggettoHardwareMultiploLog300
         End Select
 
         CellaDescrizioneOperazione.Testo = StringaMessaggio
-        CellaDescrizioneOperazione.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        CellaDescrizioneOperazione.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
 
         ' Resizes only while the new row is on screen or just below it. For example, with the
         ' first visible row at 0 and 10 rows shown, rows 0 to 10 trigger the resize and later rows
