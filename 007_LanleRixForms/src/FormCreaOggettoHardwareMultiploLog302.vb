@@ -502,8 +502,8 @@ Public Class FormCreaOggettoHardwareMultiploLog302
 
         ' Inserisce nella tabella la riga col messaggio
         CellColonnaDescrizioneOperazione.Testo = StringaMessaggio
-        ' Or FontStyle.Regular keeps the grid's style, as in the column default.
-        CellColonnaDescrizioneOperazione.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        ' The column's font is shared by every row, so no Font is made per row.
+        CellColonnaDescrizioneOperazione.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
 
         ' Verifica se il numero della riga inserita dà visibilità alla riga in questione
         If RigaAggiunta <= GrigliaDatiVB.FirstDisplayedScrollingRowIndex + GrigliaDatiVB.DisplayedRowCount(False) Then
