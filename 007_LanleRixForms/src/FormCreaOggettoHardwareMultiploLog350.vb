@@ -355,8 +355,8 @@ Public Class FormCreaOggettoHardwareMultiploLog350
         End Select
         cell0.Testo = StringaMessaggio
 
-        ' Same style-preserving copy of the grid font as the column default.
-        cell0.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        ' The column's font is shared by every row, so no Font is made per row.
+        cell0.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
 
         ' Columns are resized only while the new row is within or just past the visible rows,
         ' which keeps the resize cost off long batches. For example, with
