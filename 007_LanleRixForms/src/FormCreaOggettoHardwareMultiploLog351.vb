@@ -685,9 +685,8 @@ Public Class FormCreaOggettoHardwareMultiploLog351
         ' Imposta il messaggio
         '-----------------------------------------------------------------------------------------------------------------
         CellaDescrizioneOperazione.Testo = StringaMessaggio
-        ' As in the column setup, the Or with Regular keeps the grid's font style. A new Font is
-        ' created for each row.
-        CellaDescrizioneOperazione.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        ' The column's font is shared by every row, so no Font is made per row.
+        CellaDescrizioneOperazione.Style.Font = ColonnaDescrizioneOperazione.DefaultCellStyle.Font
         '-----------------------------------------------------------------------------------------------------------------
         ' Imposta la larghezza delle colonne
         '-----------------------------------------------------------------------------------------------------------------
