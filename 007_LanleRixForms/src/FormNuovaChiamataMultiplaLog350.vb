@@ -591,7 +591,7 @@ Public Class FormNuovaChiamataMultiplaLog350
         End Select
 
         CampoDescrizioneOperazione.Testo = StringaMessaggio
-        CampoDescrizioneOperazione.Style.Font = New Font(GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
+        CampoDescrizioneOperazione.Style.Font = ColonnaDescrizioneOperazione_internal.DefaultCellStyle.Font
 
         ' Columns are resized only while the new row is on screen or just below it. For example,
         ' with row 0 first and 10 rows shown, rows 0 to 10 trigger a resize and later ones do not,
