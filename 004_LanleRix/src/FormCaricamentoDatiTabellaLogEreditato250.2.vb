@@ -476,7 +476,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                 If idOrganizzazione <> idOrganizzazioneSistema Then
                                     ' trovata organizzazione
                                     GrigliaDatiVB.AutoResizeColumns() ' 23/11/2018
-                                    Dim risposta As MsgBoxResult = MsgBox(My.Resources.Attenzione_l_organizzazione + " '" + descrOrganizzazione + "' " + My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
+                                    Dim risposta As MsgBoxResult = MsgBox(My.Resources.Attenzione_l_organizzazione + " '" + descrOrganizzazione + "' " + My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.Critical + MsgBoxStyle.YesNo, My.Resources.Attenzione)
                                     System.Windows.Forms.Application.DoEvents()
                                     If risposta = MsgBoxResult.No Then
                                         swErroreFatale = True
