@@ -511,7 +511,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
                                     GrigliaDatiVB.AutoResizeColumns()
                                     RisultatoBottoneSceltoNellaMsgBox = MsgBox(My.Resources.Attenzione_l_organizzazione & " '" & StringaOrganizzazione & "' " & _
-                                                                               My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
+                                                                               My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
                                     Application.DoEvents()
 
                                     ' Answering No stops the whole import, not just this row.
