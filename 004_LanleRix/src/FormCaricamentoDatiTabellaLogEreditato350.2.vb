@@ -731,7 +731,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                     GrigliaDatiVB.AutoResizeColumns()
                                     MsgBoxRisposta = MsgBox(My.Resources.Attenzione_l_organizzazione & " '" & NomeOrganizzazione & "' " &
                                                             My.Resources.esiste_già_Continuando_con_l_importazione_i_suoi_elementi_potrebbero_essere_sovrascritti_Vuoi_proseguire,
-                                                            vbYesNo Or vbCritical Or vbQuestion, My.Resources.Attenzione)
+                                                            vbYesNo Or vbCritical, My.Resources.Attenzione)
                                     Application.DoEvents()
                                     ' Answering No stops the import as a user interruption, which
                                     ' also decides the final message.
