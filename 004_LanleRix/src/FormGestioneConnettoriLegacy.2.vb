@@ -81,7 +81,7 @@ Partial Public Class FormGestioneConnettoriLegacy
             ' otherwise the first Yes closes the form directly.
             If SwProcessoInstallaDisinstallaAvviato_internal Then
                 'Gestione del processo di disinstallazione
-                RispostaDisinstalla = MsgBox(My.Resources.Il_processo_di_aggiornamento_di_uno_o_più_connettori_è_tutt_ora_in_corso_Vuoi_fermarlo, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione)
+                RispostaDisinstalla = MsgBox(My.Resources.Il_processo_di_aggiornamento_di_uno_o_più_connettori_è_tutt_ora_in_corso_Vuoi_fermarlo, MsgBoxStyle.Critical + MsgBoxStyle.YesNo, My.Resources.Attenzione)
                 ' Both flags are set before CancelAsync, so they are already in place when the
                 ' cancelled download completes, since CancelAsync returns without waiting for it.
                 If RispostaDisinstalla = MsgBoxResult.Yes Then
