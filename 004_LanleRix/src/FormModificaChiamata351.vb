@@ -227,7 +227,7 @@ Public Class FormModificaChiamata351
             ' Controllo se i dati sono stati modificati
             If SwValoriModificati_internal = True Then
                 ' Chiedo conferma su come operare
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + vbCritical + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, vbCritical + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ' Choosing Yes resets every dirty marker before the other ticket loads, so
                     ' that ticket starts unmodified.
                     Procedi = True
@@ -293,7 +293,7 @@ Public Class FormModificaChiamata351
             ' Controllo se i dati sono stati modificati
             If SwValoriModificati_internal = True Then
                 ' Chiedo conferma su come operare
-                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, MsgBoxStyle.Question + vbCritical + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
+                If MsgBox(My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire, vbCritical + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
                     ' Choosing Yes resets every dirty marker before the other ticket loads, so
                     ' that ticket starts unmodified.
                     Procedi = True
