@@ -435,7 +435,7 @@ Public Class FormModificaHardware302
             Dim RispostaMsgBox As MsgBoxResult
             Dim TestoMessaggio As String
             TestoMessaggio = My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire
-            RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+            RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
             If RispostaMsgBox = vbYes Then
                 e.Cancel = False
             Else
@@ -471,7 +471,7 @@ Public Class FormModificaHardware302
             'Se ci sono delle modifiche al controllo chiede se procedere con le modifiche
             If Me.ValoriModificati_internal Then
                 TestoMessaggio = My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire
-                RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
                 ' On Yes the pending edits are dropped before loading. The flag and Apply are
                 ' cleared first so that loading the next record does not start out marked as
                 ' changed.
@@ -597,7 +597,7 @@ Public Class FormModificaHardware302
             'Se ci sono delle modifiche al controllo chiede se procedere con le modifiche
             If Me.ValoriModificati_internal Then
                 TestoMessaggio = My.Resources.Alcuni_valori_sono_stati_modificati_Procedendo_le_modifiche_andranno_perdute_Vuoi_proseguire
-                RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                RispostaMsgBox = MsgBox(TestoMessaggio, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
                 If RispostaMsgBox = vbYes Then
                     ProsegueSalvataggio = True
                     Me.ValoriModificati_internal = False
