@@ -700,7 +700,7 @@ Public Class FormUpgrade
             'Gestione avviso per le versioni precedenti alla 301
 
             If VersioneSulServerDaAggiornare <= New Version(3, 0, 0) Then
-                TastoPremuto = MsgBox(My.Resources.Le_versioni_di_LanleRix_precedenti_alla_301_possono_essere_aggiornate_soltanto_su_un_server_Microsoft_SQL_Server_2008_R2_o_versione_inferiore & ". " & My.Resources.Confermi_l_operazione, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
+                TastoPremuto = MsgBox(My.Resources.Le_versioni_di_LanleRix_precedenti_alla_301_possono_essere_aggiornate_soltanto_su_un_server_Microsoft_SQL_Server_2008_R2_o_versione_inferiore & ". " & My.Resources.Confermi_l_operazione, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, My.Resources.Attenzione)
             End If
 
             If TastoPremuto = DialogResult.Yes Then
