@@ -209,7 +209,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
             Dim Rispo As DialogResult
             If CheckBoxCaricaAncheSystemComponent.Checked Then
                 'avverte l'utente che la modifica può causare "disastri" a meno che non si sia esperti
-                Rispo = MsgBox(My.Resources.Questa_impostazione_può_comportare_un_considerevole_aumento_delle_dimensioni_del_database_di_LanleRix_per_poter_caricare_anche_le_applicazioni_di_questo_tipo_Si_consiglia_di_selezionarla_solo_se_è_ben_chiaro_il_suo_funzionamento_e_il_database_di_LanleRix_ha_sufficiente_spazio_per_poter_essere_espanso_Vuoi_proseguire, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
+                Rispo = MsgBox(My.Resources.Questa_impostazione_può_comportare_un_considerevole_aumento_delle_dimensioni_del_database_di_LanleRix_per_poter_caricare_anche_le_applicazioni_di_questo_tipo_Si_consiglia_di_selezionarla_solo_se_è_ben_chiaro_il_suo_funzionamento_e_il_database_di_LanleRix_ha_sufficiente_spazio_per_poter_essere_espanso_Vuoi_proseguire, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.Attenzione)
             Else
                 Rispo = Windows.Forms.DialogResult.Yes
             End If
