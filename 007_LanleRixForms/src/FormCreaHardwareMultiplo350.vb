@@ -108,7 +108,7 @@ Public Class FormCreaHardwareMultiplo350
     ''' </summary>
     Private Sub FormCreaHardwareMultiplo350_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If SwValoriModificati = True Then
-            If MsgBox(My.Resources.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, vbCritical + vbYesNo + vbQuestion, My.Resources.Resources.Attenzione) = vbYes Then
+            If MsgBox(My.Resources.Resources.Alcuni_valori_sono_stati_modificati_Chiudendo_la_finestra_le_modifiche_andranno_perdute_Vuoi_proseguire, vbCritical + vbYesNo, My.Resources.Resources.Attenzione) = vbYes Then
                 e.Cancel = False
             Else
                 e.Cancel = True
