@@ -284,7 +284,7 @@ Public Class FormDisinstallaInstallaConnettore
     Private Sub ButtonClose_Click(sender As Object, e As EventArgs) Handles ButtonClose.Click
         If SwProcessoInstallazioneModuloInEsecuzione Then
             If MsgBox(My.Resources.Il_processo_di_aggiornamento_del_connettore_è_ancora_in_corso & ". " & My.Resources.Vuoi_fermarlo,
-                      vbYesNo Or vbQuestion Or vbCritical, My.Resources.Attenzione) = True Then
+                      vbYesNo Or vbCritical, My.Resources.Attenzione) = True Then
                 SwPacchettoScaricatoCompletamente = False
                 'Interrompere il processo di scaricamento del file
                 '##################################################
