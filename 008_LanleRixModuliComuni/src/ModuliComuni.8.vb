@@ -783,7 +783,7 @@ Partial Public Class ModuliComuni
                 'Legge la resposta
                 With Reader
                     ' As with the problem types, a matching row gives the trimmed description, and
-                    ' a NULL description makes GetString throw.
+                    ' a NULL description gives "".
                     If .HasRows Then
 
                         'Legge la riga
