@@ -252,7 +252,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
                         .Read()
                         ' The column order must match the select list. TipoModulo must be a
                         ' smallint and both sizes must be int. A different SQL type throws here,
-                        ' outside any Try.
+                        ' outside any Catch.
                         TipoModulo_internal = CType(.GetInt16(0), TipoModulo)
                         PaginaWidth_internal = .GetInt32(1)
                         PaginaHeight_internal = .GetInt32(2)
