@@ -243,7 +243,7 @@ Partial Public Class FormAnteprimaDiStampa
     End Sub
 
     Private Sub FormAnteprimaDiStampa_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Both combos must have a selected item when the form closes, because their Tag values are
+        ' The printer combo must have a selected item when the form closes, because its Tag is
         ' cast directly.
         Dim PrinterSettings As Printing.PrinterSettings = CType(Me.ImageComboBoxStampanteCorrente.SelectedItem.Tag, Printing.PrinterSettings)
 
