@@ -533,8 +533,8 @@ Partial Public Class FormAnteprimaDiStampa
 
             End If
 
-            ' The connection is closed only on this path. An exception thrown inside the read loop
-            ' leaves this method before reaching this line.
+            ' An exception thrown inside the read loop leaves this method before reaching this
+            ' line; the Finally above has closed the connection then.
             CS.Close()
 
         Else
