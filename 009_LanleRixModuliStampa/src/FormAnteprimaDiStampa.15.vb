@@ -838,9 +838,7 @@ Partial Public Class FormAnteprimaDiStampa
 			Else
 				' This call must stay before the next line. It fills
 				' ST_CodiceTipoChiamata_internal, which the new format needs, and does nothing if
-				' the call types were already read. It also assigns
-				' ST_CodiceCompletoChiamata_internal itself, so the assignment below has to come
-				' after it for the dash-separated code to be the value that remains.
+				' the call types were already read.
 				Call RecuperaDatiIniziali_ST_TipiChiamata()
 				' In the newer format the call type code comes first. For example, type code
 				' "INC", year 24 and number 15 give "INC-24-15".
