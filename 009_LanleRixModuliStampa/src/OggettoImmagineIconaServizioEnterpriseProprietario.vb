@@ -158,7 +158,7 @@ Public Class OggettoImmagineIconaServizioEnterpriseProprietario
                             If .HasRows Then
                                 .Read()
                                 ' The column must be a non-null uniqueidentifier. A NULL throws
-                                ' here, and this call is not inside a Try.
+                                ' here, and no Catch here handles it.
                                 GuidPostazione = .GetGuid(0)
                                 PictureBox.Image = IconeSDK.ImageListDinamica().Images(IconeSDK.CodiceIconaDinamicaPerSIDTipoPostazione(Postazione.NomeServer, Postazione.NomeDataBase, Postazione.SIDOrganizzazione, GuidPostazione))
                             Else
