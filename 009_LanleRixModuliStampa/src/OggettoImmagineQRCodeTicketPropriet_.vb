@@ -164,7 +164,7 @@ Public Class OggettoImmagineQRCodeTicketProprietà
         Dim ImmaginePrecedente As Drawing.Image
 
         ' Any regeneration sets this flag, including those raised while ShowDialogConDati loads
-        ' the text and size.
+        ' the text and size; a failed one clears it again.
         SwImmagineModificata_internal = True
 
         If Dimensione < 1 Then
