@@ -17,7 +17,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_KEY_CU_GRAFICI_ASSE_Y, _
                                                                 REGISTRY_VALUE_GRAFICI_ASSE_Y_MajorGridLineColor, _
                                                                 REGISTRY_VALUE_GRAFICI_ASSE_Y_MajorGridLineColor_DEFAULT.Name)
-            ' If FromName throws, the default colour constant is returned instead.
+            ' If the conversion throws, the default colour constant is returned instead.
             Try
                 Dim colore As System.Drawing.Color = System.Drawing.Color.FromName(valore)
                 If Not colore.IsKnownColor Then
@@ -507,7 +507,7 @@ Partial Public Class ChiaviRegistro
                                                             REGISTRY_VALUE_GRAFICI_VALUTAZIONE_TicketColor, _
                                                             REGISTRY_VALUE_GRAFICI_VALUTAZIONE_TicketColor_DEFAULT.Name)
             Try
-                ' Falls back to the default ticket colour if FromName throws.
+                ' Falls back to the default ticket colour if the conversion throws.
                 Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_VALUTAZIONE_TicketColor_DEFAULT
