@@ -770,7 +770,7 @@ Partial Module LetturaOggettiEValori
 
     ' lo eseguo qui così 
     ' non devo fare la connessione al DB 
-    If SIDTipoHardware = GUID_SISTEMA Then
+    If SIDProduttoreHardware = GUID_SISTEMA Then
       DescrizioneProduttore = My.Resources.Produttore_non_definito
       Exit Sub
     End If
