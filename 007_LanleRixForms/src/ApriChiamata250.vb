@@ -2116,7 +2116,7 @@ Partial Public Class ApriChiamata250
                             ' 12:00 gives 720.
                             Minuti1 = (Ora1.Hour * 60) + Ora1.Minute
                             Minuti2 = (Ora2.Hour * 60) + Ora2.Minute
-                            ' An end of 00:00 that is later than the start means the end of the
+                            ' An end of 00:00 that differs from the start means the end of the
                             ' day, so it becomes 1440 and the bar reaches the bottom margin at 83.
                             If (Ora2 <> Ora1) And Minuti2 = 0 Then
                                 Minuti2 = 1440

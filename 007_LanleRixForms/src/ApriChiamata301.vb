@@ -2487,8 +2487,9 @@ Partial Public Class ApriChiamata301
               FloatOraInizio = (OraInizio.Hour * 60) + OraInizio.Minute ' Ogni mezz'ora avanza di 15 pixel
               FloatOraFine = (OraFine.Hour * 60) + OraFine.Minute       ' Ogni mezz'ora avanza di 15 pixel
 
-              ' OraFine > OraInizio compares the full DateTime values. An end read as 00:00 is
-              ' therefore stretched to minute 1440 only when its date is later than the start's.
+              ' OraFine <> OraInizio compares the full DateTime values. An end read as 00:00 is
+              ' therefore stretched to minute 1440 whenever it differs from the start, on the same
+              ' date or a later one.
               If (OraFine <> OraInizio) And (FloatOraFine = 0) Then
                 ' Qualora l'Orario sia full-day, qualora cioè coinvolga più di una mezza voce,
                 ' sistemo l'orario massimo

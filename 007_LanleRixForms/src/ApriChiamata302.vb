@@ -2028,10 +2028,10 @@ Partial Public Class ApriChiamata302
                             MinutiInizio = OraInizio.Hour * 60 + OraInizio.Minute
                             MinutiFine = OraFine.Hour * 60 + OraFine.Minute
                             ' A period ending at 00:00 gives minute 0 and would be drawn back up
-                            ' towards the top of the column. When OraFine is later than OraInizio,
+                            ' towards the top of the column. When OraFine differs from OraInizio,
                             ' 00:00 is read as 1440, the bottom of the day. The comparison uses
-                            ' the full DateTime, so this only applies when the stored end value is
-                            ' later than the stored start value, not just later in the day.
+                            ' the full DateTime, so only an end value equal to the start value
+                            ' stays at 0.
                             If Date.Compare(OraFine, OraInizio) <> 0 And MinutiFine = 0 Then
                                 MinutiFine = 1440
                             End If

@@ -1641,7 +1641,7 @@ Public Class ApriChiamataMultipla250
                             MinutiInizio = ((OraInizioBlocco.Hour * 60) + OraInizioBlocco.Minute)
                             MinutiFine = (OraFineBlocco.Hour * 60) + OraFineBlocco.Minute
 
-                            ' An end of 00:00 that is later than the start marks a block running
+                            ' An end of 00:00 that differs from the start marks a block running
                             ' to the end of the day. It becomes 1440 (row 83) instead of 0, which
                             ' would draw the block from the start row up to row 15. Equal start
                             ' and end at 00:00 stay at 0.

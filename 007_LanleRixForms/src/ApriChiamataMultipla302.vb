@@ -1654,7 +1654,7 @@ Public Class ApriChiamataMultipla302
 
                             Inizio = OraInizio.Hour * 60 + OraInizio.Minute
                             Fine = OraFine.Hour * 60 + OraFine.Minute
-                            ' An end time that reads 00:00 but is later than the start is a period
+                            ' An end time that reads 00:00 but differs from the start is a period
                             ' running up to midnight. It becomes 1440 minutes, so the bar reaches
                             ' the bottom of the day instead of collapsing to the top. An end of
                             ' 00:00 equal to the start stays 0.

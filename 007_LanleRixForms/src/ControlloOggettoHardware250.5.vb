@@ -101,7 +101,7 @@ Partial Public Class ControlloOggettoHardware250
                             OraInizio = DatoOraInizio.Hour * 60 + DatoOraInizio.Minute
                             OraFine = DatoOraFine.Hour * 60 + DatoOraFine.Minute
 
-                            ' An end time of 00:00 that lies after the start is taken as 24:00
+                            ' An end time of 00:00 that differs from the start is taken as 24:00
                             ' (1440 minutes), so a period running to midnight reaches the bottom
                             ' of the grid instead of collapsing onto the top row.
                             If DatoOraFine <> DatoOraInizio And OraFine = 0 Then OraFine = 1440

@@ -118,10 +118,10 @@ Partial Public Class ControlloOggettoHardware300
                             TempoInCalcolo1 = OraInizio.Hour * 60 + OraInizio.Minute
                             '--
                             TempoInCalcolo2 = (OraFine.Hour * 60 + OraFine.Minute)
-                            ' An end of 00:00 is read as the end of the day (1440 minutes) only
-                            ' when the stored end is later than the start as a full DateTime, date
-                            ' part included. Otherwise it stays 0, maps to the top of the band,
-                            ' and the rectangle runs from the start upward.
+                            ' An end of 00:00 is read as the end of the day (1440 minutes)
+                            ' whenever the stored end differs from the start as a full DateTime,
+                            ' date part included. Only an end equal to the start stays 0, maps to
+                            ' the top of the band, and the rectangle runs from the start upward.
                             If OraFine <> OraInizio And TempoInCalcolo2 = 0 Then
                                 TempoInCalcolo2 = 1439 + 1
                             End If

@@ -657,7 +657,7 @@ Partial Public Class ControlloOggettoHardware302
                             MinutiOraInizio = OraInizio.Hour * 60 + OraInizio.Minute
                             MinutiOraFine = OraFine.Hour * 60 + OraFine.Minute
 
-                            ' An end time of 00:00 after the start means midnight at the end of
+                            ' An end of 00:00 not equal to the start means midnight at the end of
                             ' the day. It is moved to minute 1440 so the box reaches the bottom
                             ' row 83 instead of collapsing back to the top. For example 18:00 to
                             ' 00:00 becomes minutes 1080 to 1440, rows 66 to 83. The comparison

@@ -2334,12 +2334,11 @@ Public Class ControlloServizioEnterprise302
                             ' minutes.
                             Dim MinutiInizio As Single = (CInt(OraInizio.Hour) * MINUTI_IN_UN_ORA) + CInt(OraInizio.Minute)
                             Fine = (CInt(OraFine.Hour) * MINUTI_IN_UN_ORA) + CInt(OraFine.Minute)
-                            ' An end of exactly 00:00 that is still later than the start is taken
-                            ' as the end of the day, so the bar runs down to row 83 instead of
-                            ' ending at row 15. The comparison uses the full DateTime values, so
-                            ' this only happens when the end carries a later date than the start.
-                            ' An end of 00:00 on the same date as an 18:00 start stays at minute
-                            ' 0.
+                            ' An end of exactly 00:00 that differs from the start is taken as the
+                            ' end of the day, so the bar runs down to row 83 instead of ending at
+                            ' row 15. The comparison uses the full DateTime values, so an end of
+                            ' 00:00 on the same date as an 18:00 start also becomes the end of the
+                            ' day; only an end equal to the start stays at minute 0.
                             If OraFine <> OraInizio And Fine = 0 Then
                                 Fine = MINUTI_IN_UN_GIORNO
                             End If
