@@ -335,7 +335,8 @@ Partial Public Class ControlloOggettoHardware250
 
     ''' <summary>
     ''' Sets NumeroPagineNelModulo, PaginaWidth and PaginaHeight of SIDModuloStampaHardwareSelezionato.
-    ''' False only when the connection or a query fails, after showing the error.
+    ''' False when the connection or a query fails, or the template row is missing, after showing
+    ''' the error.
     ''' </summary>
     Public Function RecuperaDatiModuloStampa() As Boolean
         Dim SwErrore As Boolean = False

@@ -86,10 +86,9 @@ Partial Public Class ControlloOggettoHardware300
     End Sub
     ''' <summary>
     ''' Sets NumeroPagineNelModulo, PaginaWidth and PaginaHeight for
-    ''' SIDModuloStampaHardwareSelezionato. Returns False only when opening the connection or
-    ''' running either query throws, and the error message has already been shown by then. When no
-    ''' template row is found, a message is shown but SwErrore stays False, so the function returns
-    ''' True and PaginaWidth and PaginaHeight keep their previous values.
+    ''' SIDModuloStampaHardwareSelezionato. Returns False when opening the connection or running
+    ''' either query throws, or when no template row is found; the message has already been shown
+    ''' by then. PaginaWidth and PaginaHeight then keep their previous values.
     ''' </summary>
     Public Function RecuperaDatiModuloStampa() As Boolean
         Dim Connessione As SqlClient.SqlConnection

@@ -125,7 +125,8 @@ Partial Public Class ControlloOggettoHardware302
 
     ''' <summary>
     ''' Reads the page count and page size of SIDModuloStampaHardwareSelezionato. Returns False
-    ''' if the connection or either query fails; each failure is shown to the user once.
+    ''' if the connection or either query fails, or the template row is missing; each failure is
+    ''' shown to the user once.
     ''' </summary>
     Public Function RecuperaDatiModuloStampa() As Boolean
         ' Starts False. Every later step runs only while it is still False.
