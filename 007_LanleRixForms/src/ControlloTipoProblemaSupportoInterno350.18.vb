@@ -218,7 +218,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                 End If
             End If
             Finally
-            If MyDR IsNot Nothing AndAlso Not MyDR.IsClosed Then MyDR.Close()
+            If MyDR IsNot Nothing Then MyDR.Close()
             'Chiusura Connessione al Database
             MyConnessione.Close()
             End Try
