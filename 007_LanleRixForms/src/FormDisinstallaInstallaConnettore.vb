@@ -338,7 +338,6 @@ Public Class FormDisinstallaInstallaConnettore
             End While
         End If
 
-        SwPacchettoScaricatoCorrettamente = SwPacchettoScaricatoCorrettamente And SwPacchettoEliminatoCorrettamente
         Return SwPacchettoScaricatoCorrettamente
     End Function
     Public Function RestituisciDirectoryPerIlDownload(ByRef PercorsoDirectory As String) As Boolean
