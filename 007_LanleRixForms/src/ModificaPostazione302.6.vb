@@ -454,31 +454,7 @@ Partial Public Class ModificaPostazione302
                 sqlconnessione.Close()
             Else
                 MsgBox(messaggioerrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
-                SIDCentroCosto = SIDCentroCostoIniziale
-                SIDCentroSubCosto = SIDCentroSubCostoIniziale
-                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                FinestraInCaricamento = True
-                For i = 0 To ImageComboCentriCosto.Items.Count - 1
-                    If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
-                        ImageComboCentriCosto.SelectedIndex = i
-                    End If
-                Next
-                centrosubcostoitem = New ImageControlItem
-                centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                centrosubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                centrosubcostoitem.Tag = SIDCentroSubCosto
-                ImageComboCentriSubCosto.AddItem(centrosubcostoitem)
-                ImageComboCentriSubCosto.SelectedIndex = 0
-                centrosubcostoitem = New ImageControlItem
-                centrosubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
-                centrosubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                centrosubcostoitem.Tag = SIDCentroSubSubCosto
-                ImageComboCentriSubSubCosto.AddItem(centrosubcostoitem)
-                ImageComboCentriSubSubCosto.SelectedIndex = 0
-                FinestraInCaricamento = False
-                ImageComboCentriCosto.Enabled = False
-                ImageComboCentriSubCosto.Enabled = False
-                ImageComboCentriSubSubCosto.Enabled = False
+                RipristinaCentriCostoIniziali()
             End If
             ModificaValori()
         End If
@@ -600,35 +576,47 @@ Partial Public Class ModificaPostazione302
                 sqlconnessione.Close()
             Else
                 MsgBox(messaggioerrore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
-                SIDCentroCosto = SIDCentroCostoIniziale
-                SIDCentroSubCosto = SIDCentroSubCostoIniziale
-                SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                FinestraInCaricamento = True
-                For i = 0 To ImageComboCentriCosto.Items.Count - 1
-                    If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
-                        ImageComboCentriCosto.SelectedIndex = i
-                    End If
-                Next
-                ImageComboCentriSubCosto.Clear()
-                centrosubsubcostoitem = New ImageControlItem
-                centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                centrosubsubcostoitem.Tag = SIDCentroSubCosto
-                ImageComboCentriSubCosto.AddItem(centrosubsubcostoitem)
-                ImageComboCentriSubCosto.SelectedIndex = 0
-                centrosubsubcostoitem = New ImageControlItem
-                centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
-                centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                centrosubsubcostoitem.Tag = SIDCentroSubSubCosto
-                ImageComboCentriSubSubCosto.AddItem(centrosubsubcostoitem)
-                ImageComboCentriSubSubCosto.SelectedIndex = 0
-                ImageComboCentriCosto.Enabled = False
-                ImageComboCentriSubCosto.Enabled = False
-                ImageComboCentriSubSubCosto.Enabled = False
-                FinestraInCaricamento = False
+                RipristinaCentriCostoIniziali()
             End If
             ModificaValori()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' When a cost centre handler cannot open its connection: the three levels go back to their
+    ''' loaded values, and the two lower combos are refilled with one "access denied" entry each,
+    ''' tagged with those values, under the loading guard. All three combos are then locked. (The
+    ''' second-level handler's failed-query branch does the same without the message.)
+    ''' </summary>
+    Private Sub RipristinaCentriCostoIniziali()
+        Dim VoceNegata As ImageControlItem
+
+        SIDCentroCosto = SIDCentroCostoIniziale
+        SIDCentroSubCosto = SIDCentroSubCostoIniziale
+        SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
+        FinestraInCaricamento = True
+        For i As Integer = 0 To ImageComboCentriCosto.Items.Count - 1
+            If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
+                ImageComboCentriCosto.SelectedIndex = i
+            End If
+        Next
+        ImageComboCentriSubCosto.Clear()
+        VoceNegata = New ImageControlItem
+        VoceNegata.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
+        VoceNegata.Text = My.Resources.Resources.ACCESSO_NEGATO
+        VoceNegata.Tag = SIDCentroSubCosto
+        ImageComboCentriSubCosto.AddItem(VoceNegata)
+        ImageComboCentriSubCosto.SelectedIndex = 0
+        VoceNegata = New ImageControlItem
+        VoceNegata.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
+        VoceNegata.Text = My.Resources.Resources.ACCESSO_NEGATO
+        VoceNegata.Tag = SIDCentroSubSubCosto
+        ImageComboCentriSubSubCosto.AddItem(VoceNegata)
+        ImageComboCentriSubSubCosto.SelectedIndex = 0
+        ImageComboCentriCosto.Enabled = False
+        ImageComboCentriSubCosto.Enabled = False
+        ImageComboCentriSubSubCosto.Enabled = False
+        FinestraInCaricamento = False
     End Sub
 
     Private Sub ImageComboCentriSubSubCosto_Load(sender As Object, e As EventArgs) Handles ImageComboCentriSubSubCosto.Load
