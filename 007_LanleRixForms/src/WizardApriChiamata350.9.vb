@@ -414,11 +414,11 @@ Partial Public Class WizardApriChiamata350
                     MyRd.Close()
                     MyCon.Close()
                 End Try
+            Else
+                ' ExecuteReader failed on an open connection, which is closed here; after a
+                ' successful read the Finally above has closed it.
+                MyCon.Close()
             End If
-
-            ' Reached whenever the connection opened, including when ExecuteReader failed, so the
-            ' connection is closed in both cases.
-            MyCon.Close()
         End If
 
         Return Not (SwErrore OrElse SwErroreLettura)
