@@ -418,8 +418,11 @@ Partial Public Class WizardApriChiamata351
                     ConnessioneSql.Close()
                 End Try
 
+            Else
+                ' ExecuteReader failed on an open connection, which is closed here; after a
+                ' successful read the Finally above has closed it.
+                ConnessioneSql.Close()
             End If
-            ConnessioneSql.Close()
 
         End If
 
