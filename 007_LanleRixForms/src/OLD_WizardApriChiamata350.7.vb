@@ -363,10 +363,11 @@ Partial Public Class OLD_WizardApriChiamata350
                 IDataReader = Nothing
                 IConnessione.Close()
                 End Try
+            Else
+                ' The query failed on an open connection, which is closed here; after a
+                ' successful query the Finally above has closed it.
+                IConnessione.Close()
             End If
-
-            ' Reached whenever the connection opened, including when the query itself failed.
-            IConnessione.Close()
         End If
 
         Return Not Errore
