@@ -298,7 +298,7 @@ Public Class SospendiChiamata250
 
             ' Closed only on the path where Open succeeded.
             Finally
-                If MyReader IsNot Nothing Then MyReader.Close()
+                If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
                 NomeConnessione.Close()
             End Try
         End If
