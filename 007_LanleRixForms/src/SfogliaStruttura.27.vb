@@ -320,14 +320,6 @@ Partial Public Class SfogliaStruttura
         Dim NodoCorrente As New TreeNode
         Dim NodoCorrenteNullo As Boolean = False
 
-        ' Tag is read only when a node is selected. An exception only sets
-        ' NodoCorrenteNullo, and in that case OK raises no event and shows no message.
-        Try
-            Dim temp As System.Object = If(Albero.SelectedNode IsNot Nothing, Albero.SelectedNode.Tag, Nothing)
-        Catch ex As Exception
-
-            NodoCorrenteNullo = True
-        End Try
         If (NodoCorrenteNullo = False) Then
             If Albero.SelectedNode IsNot Nothing Then
 
