@@ -1592,16 +1592,6 @@ Public Class SfogliaStrutturaPianiOperativi
         Dim SIDTipoPianoOperativo2 As Guid
         Dim SIDTipoPianoOperativo3 As Guid
 
-        Try
-
-            ' Tag is read only when a node is selected, so with nothing selected the click shows
-            ' the warning below.
-            Dim tag = If(Albero.SelectedNode IsNot Nothing, Albero.SelectedNode.Tag, Nothing)
-
-        Catch excp As Exception
-            Errore = True
-        End Try
-
         If Errore = False Then
 
             If Not Albero.SelectedNode Is Nothing Then
