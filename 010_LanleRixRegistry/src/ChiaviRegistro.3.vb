@@ -61,8 +61,7 @@ Partial Public Class ChiaviRegistro
             ' replaced by the default colour, so this getter does not throw from the
             ' conversion.
             Try
-                d = Drawing.Color.FromName(s)
-                If Not d.IsKnownColor Then d = Drawing.Color.FromArgb(Int32.Parse(s, System.Globalization.NumberStyles.HexNumber))
+                d = ColoreDaNome(s)
             Catch ex As Exception
                 d = REGISTRY_VALUE_GRAFICI_BACKLOG_Color_DEFAULT
             End Try

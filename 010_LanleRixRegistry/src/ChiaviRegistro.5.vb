@@ -19,11 +19,7 @@ Partial Public Class ChiaviRegistro
                                                                 REGISTRY_VALUE_GRAFICI_ASSE_Y_MajorGridLineColor_DEFAULT.Name)
             ' If the conversion throws, the default colour constant is returned instead.
             Try
-                Dim colore As System.Drawing.Color = System.Drawing.Color.FromName(valore)
-                If Not colore.IsKnownColor Then
-                    Return System.Drawing.Color.FromArgb(Integer.Parse(valore, System.Globalization.NumberStyles.HexNumber))
-                End If
-                Return colore
+                Return ColoreDaNome(valore)
             Catch ex As Exception
                 Return REGISTRY_VALUE_GRAFICI_ASSE_Y_MajorGridLineColor_DEFAULT
             End Try

@@ -30,9 +30,7 @@ Partial Public Class ChiaviRegistro
                 ' The color is rebuilt from its stored name, or from the hex ARGB value that a custom
                 ' color has as its name. An exception here returns the default instead of reaching
                 ' the caller.
-                Dim c As System.Drawing.Color = System.Drawing.Color.FromName(s)
-                If Not c.IsKnownColor Then c = System.Drawing.Color.FromArgb(Integer.Parse(s, System.Globalization.NumberStyles.HexNumber))
-                GraficiValutazioneShadowColor = c
+                GraficiValutazioneShadowColor = ColoreDaNome(s)
             Catch ex As Exception
                 GraficiValutazioneShadowColor = REGISTRY_VALUE_GRAFICI_VALUTAZIONE_ShadowColor_DEFAULT
             End Try

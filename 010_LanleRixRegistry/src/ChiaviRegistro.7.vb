@@ -17,8 +17,7 @@ Partial Public Class ChiaviRegistro
             Dim prgValore As Drawing.Color
             strValore = ModuloChiaviRegistro.LeggiValoreSTRINGZ(TipoChiave.CURRENT_USER, REGISTRY_KEY_CU_GRAFICI, REGISTRY_KEY_CU_GRAFICI_SOTTOTITOLO, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackColor, REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackColor_DEFAULT.Name)
             Try
-                prgValore = Drawing.Color.FromName(strValore)
-                If Not prgValore.IsKnownColor Then prgValore = Drawing.Color.FromArgb(Integer.Parse(strValore, System.Globalization.NumberStyles.HexNumber))
+                prgValore = ColoreDaNome(strValore)
             Catch ex As Exception
                 prgValore = REGISTRY_VALUE_GRAFICI_SOTTOTITOLO_BackColor_DEFAULT
             End Try
