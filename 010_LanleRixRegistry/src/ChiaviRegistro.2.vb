@@ -197,7 +197,7 @@ Partial Public Class ChiaviRegistro
         ' When LogiXtica does not exist, OpenSubKey returns Nothing and Connettori is not created,
         ' so the function returns False.
         If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
-        If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
+        If Not errore Then
             Try
                 RegistryChiaveMacchinaSoftware32bitCon64bitWOW.CreateSubKey(REGISTRY_KEY_LM_LogiXtica_Connettori)
             Catch ex As Exception
@@ -394,7 +394,7 @@ Partial Public Class ChiaviRegistro
 
         If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
         ' Crea la chiave LanleRixCon
-        If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
+        If Not errore Then
             Try
                 ' Opens the key when it already exists, so repeated installs do not fail here.
                 RegistryChiaveMacchinaSoftware32bitCon64bitWOW.CreateSubKey(REGISTRY_KEY_LM_LanleRixCon)
@@ -559,7 +559,7 @@ Partial Public Class ChiaviRegistro
         End Try
         If RegistryChiaveMacchinaSoftware32bitCon64bitWOW Is Nothing Then errore = True
         ' Crea la chiave BrariDex
-        If Not errore And RegistryChiaveMacchinaSoftware32bitCon64bitWOW IsNot Nothing Then
+        If Not errore Then
             Try
                 RegistryChiaveMacchinaSoftware32bitCon64bitWOW.CreateSubKey(REGISTRY_KEY_LM_BrariDex)
             Catch ex As Exception
