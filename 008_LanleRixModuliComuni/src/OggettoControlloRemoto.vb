@@ -523,7 +523,6 @@ Public Class OggettoControlloRemoto
                                 ListaIndirizziIP.Add(s, s)
                             End If
                         End If
-                        .Close()
                     End With
                 Else
                     MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -588,7 +587,6 @@ Public Class OggettoControlloRemoto
                                 ListaIndirizziIP.Add(s2, s2)
                             End If
                         End If
-                        .Close()
                     End With
                 Else
                     MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -674,7 +672,6 @@ Public Class OggettoControlloRemoto
                                     End Try
                                 Loop
                             End If
-                            .Close()
                         End With
                     Else
                         MsgBox(NomeErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
