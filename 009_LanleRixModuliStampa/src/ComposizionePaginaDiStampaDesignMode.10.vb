@@ -268,8 +268,8 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
                 End With
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                OggettoConnessione.Close()
             End If
-            OggettoConnessione.Close()
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -348,8 +348,8 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
                 End With
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                OggettoConnessione.Close()
             End If
-            OggettoConnessione.Close()
 
         Else
             MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
