@@ -169,8 +169,8 @@ Partial Module LetturaOggettiEValori
       End Try
 
       If Errore = False Then
-        Try
         With SQLDataReader1
+          Try
           ' Only the first row is used, even if the key matches several.
           If .HasRows = True Then
             .Read()
@@ -400,12 +400,11 @@ Partial Module LetturaOggettiEValori
             Errore = True
           End If
 
+          Finally
           .Close()
-        End With
-        Finally
-          SQLDataReader1.Close()
           SQLConnection1.Close()
-        End Try
+          End Try
+        End With
       End If
 
       SQLConnection1.Close()

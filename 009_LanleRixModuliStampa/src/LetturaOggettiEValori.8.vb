@@ -66,8 +66,8 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     ' When more than one row matches, only the first row read is used and the rest
                     ' are ignored.
                     If .HasRows Then
@@ -81,14 +81,13 @@ Partial Module LetturaOggettiEValori
                         ' produced on this path.
                         DescrizioneTipoSoluzione2 = SIDTipoSoluzione2.ToString
                     End If
+                    Finally
                     ' The reader is closed before the connection it reads from. Changing the order
                     ' would close the connection while the reader still holds it.
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             ' This close is reached only when Open succeeded. On an Open failure there is nothing
@@ -153,8 +152,8 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneTipoSoluzione3 = Trim(.GetString(0))
@@ -163,12 +162,11 @@ Partial Module LetturaOggettiEValori
                         ' second level.
                         DescrizioneTipoSoluzione3 = SIDTipoSoluzione3.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -225,20 +223,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag1Hardware = Trim(.GetString(0))
                     Else
                         DescrizioneFlag1Hardware = SIDFlag1Hardware.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -292,20 +289,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag2Hardware = Trim(.GetString(0))
                     Else
                         DescrizioneFlag2Hardware = SIDFlag2Hardware.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -358,20 +354,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag3Hardware = Trim(.GetString(0))
                     Else
                         DescrizioneFlag3Hardware = SIDFlag3Hardware.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -437,20 +432,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag1Postazione = Trim(.GetString(0))
                     Else
                         DescrizioneFlag1Postazione = SIDFlag1Postazione.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -510,20 +504,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag2Postazione = Trim(.GetString(0))
                     Else
                         DescrizioneFlag2Postazione = SIDFlag2Postazione.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -585,20 +578,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag3Postazione = Trim(.GetString(0))
                     Else
                         DescrizioneFlag3Postazione = SIDFlag3Postazione.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -653,20 +645,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag1ServizioEnterprise = Trim(.GetString(0))
                     Else
                         DescrizioneFlag1ServizioEnterprise = SIDFlag1ServizioEnterprise.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -719,20 +710,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag2ServizioEnterprise = Trim(.GetString(0))
                     Else
                         DescrizioneFlag2ServizioEnterprise = SIDFlag2ServizioEnterprise.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -786,20 +776,19 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneFlag3ServizioEnterprise = Trim(.GetString(0))
                     Else
                         DescrizioneFlag3ServizioEnterprise = SIDFlag3ServizioEnterprise.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()
@@ -851,8 +840,8 @@ Partial Module LetturaOggettiEValori
             End Try
 
             If ConnessioneChiusa = False Then
-                Try
                 With dr
+                    Try
                     If .HasRows Then
                         .Read()
                         DescrizioneTipoGruppoSupporto1 = Trim(.GetString(0))
@@ -861,12 +850,11 @@ Partial Module LetturaOggettiEValori
                         ' text, as in the other lookups.
                         DescrizioneTipoGruppoSupporto1 = SIDTipoGruppoSupporto1.ToString
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    dr.Close()
                     connessione.Close()
-                End Try
+                    End Try
+                End With
             End If
 
             connessione.Close()

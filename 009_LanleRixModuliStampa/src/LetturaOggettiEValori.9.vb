@@ -75,8 +75,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 ' Only the first row is read. If the keys match more than one row, the rest
                 ' are ignored.
                 If .HasRows Then
@@ -90,14 +90,13 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneTipoGruppoSupporto2 = SIDTipoGruppoSupporto2.ToString
                 End If
 
+                Finally
                 ' The reader is closed before the connection. Each call opens its own
                 ' connection and closes it at the end.
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -213,8 +212,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneGruppoSupporto = Trim(.GetString(0))
@@ -222,12 +221,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneGruppoSupporto = SIDGruppoSupporto.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -295,8 +293,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneGruppoSupporto = Trim(.GetString(0))
@@ -304,12 +302,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneGruppoSupporto = SIDGruppoSupporto.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -373,8 +370,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneGruppoDiServizi = Trim(.GetString(0))
@@ -382,12 +379,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneGruppoDiServizi = SIDGruppoDiServizi.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -461,8 +457,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneCentroCosto = Trim(.GetString(0))
@@ -470,12 +466,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneCentroCosto = SIDCentroCosto.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -548,8 +543,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneCentroSubCosto = Trim(.GetString(0))
@@ -557,12 +552,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneCentroSubCosto = SIDCentroSubCosto.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -640,8 +634,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneCentroSubSubCosto = Trim(.GetString(0))
@@ -649,12 +643,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneCentroSubSubCosto = SIDCentroSubSubCosto.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -776,8 +769,8 @@ Partial Friend Module LetturaOggettiEValori
         End Try
 
         If Not ErroreDB Then
-            Try
             With Tabella
+                Try
                 If .HasRows Then
                     .Read()
                     DescrizioneFornitore = Trim(.GetString(0))
@@ -785,12 +778,11 @@ Partial Friend Module LetturaOggettiEValori
                     DescrizioneFornitore = SIDFornitore.ToString
                 End If
 
+                Finally
                 .Close()
-            End With
-            Finally
-                Tabella.Close()
                 Connessione.Close()
-            End Try
+                End Try
+            End With
         End If
 
         Connessione.Close()
@@ -862,8 +854,8 @@ Partial Friend Module LetturaOggettiEValori
 
 
             If Not ErroreDB Then
-                Try
                 With Tabella
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -887,13 +879,12 @@ Partial Friend Module LetturaOggettiEValori
                         DescrizioneFornitore = SIDFornitore.ToString
                     End If
 
+                    Finally
                     .Close()
+                    Connessione.Close()
+                    End Try
 
                 End With
-                Finally
-                    Tabella.Close()
-                    Connessione.Close()
-                End Try
             End If
 
             Connessione.Close()
@@ -1062,8 +1053,8 @@ Partial Friend Module LetturaOggettiEValori
             End Try
 
             If Not ErroreDB Then
-                Try
                 With Tabella
+                    Try
                     If .HasRows Then
                         .Read()
 
@@ -1105,12 +1096,11 @@ Partial Friend Module LetturaOggettiEValori
                         NumeroTicketUsati = 0
 
                     End If
+                    Finally
                     .Close()
-                End With
-                Finally
-                    Tabella.Close()
                     Connessione.Close()
-                End Try
+                    End Try
+                End With
 
             End If
 

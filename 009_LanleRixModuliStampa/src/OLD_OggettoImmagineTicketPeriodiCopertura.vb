@@ -309,8 +309,8 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
                 REM CREAZIONE NUOVO CAMPO IMAGE PULITO
                 PictureBox.Image = CType(PictureBoxDefault.Image.Clone, Image)
 
-                Try
                 With SDR
+                    Try
                     If .HasRows Then
                         Do While .Read
                             REM RECUPERO DATI DAL RECORDSET IN VARIABILI
@@ -385,13 +385,12 @@ Public Class OLD_OggettoImmagineTicketPeriodiCopertura
                                               Color.Magenta, Color.Black)
                         Loop
                     End If
+                    Finally
                     ' The reader is closed before the connection.
                     .Close()
-                End With
-                Finally
-                    SDR.Close()
                     CONNESSIONE.Close()
-                End Try
+                    End Try
+                End With
 
             Else
                 ' Only a failed query switches to the not-available image. A failed connection
