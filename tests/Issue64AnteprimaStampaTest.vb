@@ -15,10 +15,6 @@ Public Class Issue64AnteprimaStampaTest
         Oggetto.GetType().GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Oggetto, Valore)
     End Sub
 
-    Private Shared Function Leggi(Oggetto As Object, Nome As String) As Object
-        Return Oggetto.GetType().GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Oggetto)
-    End Function
-
     Private Shared Function Anteprima() As FormAnteprimaDiStampa
         Dim Finestra As New FormAnteprimaDiStampa
         Imposta(Finestra, "NomeServer_internal", SERVER)
@@ -41,8 +37,8 @@ Public Class Issue64AnteprimaStampaTest
             Finestra.RecuperaDatiIniziali_WSM_TipiFlag1Postazione()
             Finestra.RecuperaDatiIniziali_WSM_TipiFlag3Postazione()
             ' The unreachable server's message stands where the description would be.
-            Xunit.Assert.NotEqual("", CStr(Leggi(Finestra, "WS_DescrizioneFlag2_internal")))
-            Xunit.Assert.NotEqual("", CStr(Leggi(Finestra, "WSM_DescrizioneFlag3_internal")))
+            Xunit.Assert.NotEqual("", CStr(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "WS_DescrizioneFlag2_internal")))
+            Xunit.Assert.NotEqual("", CStr(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "WSM_DescrizioneFlag3_internal")))
         End Using
     End Sub
 
@@ -56,7 +52,7 @@ Public Class Issue64AnteprimaStampaTest
             Imposta(Finestra, "ST_NumeroChiamata_internal", 15)
             Finestra.RecuperaDatiIniziali_ST_CodiceCompletoChiamata()
             Finestra.RecuperaDatiIniziali_ST_TipiChiamata()
-            Xunit.Assert.Equal("24-15", CStr(Leggi(Finestra, "ST_CodiceCompletoChiamata_internal")))
+            Xunit.Assert.Equal("24-15", CStr(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "ST_CodiceCompletoChiamata_internal")))
         End Using
     End Sub
 
@@ -68,8 +64,8 @@ Public Class Issue64AnteprimaStampaTest
             Imposta(Finestra, "HOO_Ruolo_internal", "Segreteria")
             Imposta(Finestra, "HOO_SIDPostazioneProprietario_internal", Guid.Empty)
             Finestra.RecuperaDatiInizialiPostazioneProprietarioOggettoHardware350()
-            Xunit.Assert.Equal("", CStr(Leggi(Finestra, "HOO_Prefisso_internal")))
-            Xunit.Assert.Equal("", CStr(Leggi(Finestra, "HOO_Ruolo_internal")))
+            Xunit.Assert.Equal("", CStr(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "HOO_Prefisso_internal")))
+            Xunit.Assert.Equal("", CStr(Issue46ContrattiBacklogChiamateTest.Membro(Finestra, "HOO_Ruolo_internal")))
         End Using
     End Sub
 
