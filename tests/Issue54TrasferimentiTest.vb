@@ -14,6 +14,8 @@ Public Class Issue54TrasferimentiTest
     Public Sub New()
         Dim Chiavi = GetType(LanleRix.FormMDIMain).Assembly.GetType("LanleRix.ModuloInizio").GetField("ChiaviRegistro_public")
         If Chiavi.GetValue(Nothing) Is Nothing Then Chiavi.SetValue(Nothing, New LanleRix.Registry.ChiaviRegistro)
+        ' As the start creates it: the transfer tables keep their column layouts beneath it and only open it.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GarbeVo").Close()
     End Sub
 
     ' Loading from a server that cannot be reached reports the error instead of leaving an empty grid.
