@@ -318,6 +318,7 @@ Errore:
             NomeParametroSQL = "@Stringa"
             TipoParametroSQL = SqlDbType.VarChar
             ParametroSQL = Comando.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
+            Comando.Parameters.Item(NomeParametroSQL).Value = StringaDebug
 
             Try
                 Comando.ExecuteNonQuery()
