@@ -507,7 +507,7 @@ Partial Public Class SP30
                             Case -1
 
                             Case 1 ' Tutto bene
-                                StringaErrore = My.Resources.Oggetto_eliminato_correttamente
+                                StringaErrore = ""
 
                             Case -19 'Servizio enterprise inesistente
                                 StringaErrore = My.Resources.Impossibile_eseguire_il_comando_Il_servizio_enterprise_specificato_non_esiste
