@@ -149,7 +149,7 @@ Partial Public Class SP30
                         Select Case NumeroErrore
                             ' -1 keeps the text the procedure returned in @StringaErrore.
                             Case -1
-                            Case 1 : StringaErrore = My.Resources.Oggetto_eliminato_correttamente
+                            Case 1 : StringaErrore = FunzioniComuni30.StringaDescrizioneErrore30(NomeComando, NumeroErrore)
                             Case -8 : StringaErrore = My.Resources.Impossibile_eseguire_il_comando_L_oggetto_non_esiste
                             Case -7 : StringaErrore = My.Resources.Impossibile_eseguire_il_comando_L_oggetto_padre_non_esiste
                             Case -6 : StringaErrore = My.Resources.Impossibile_eseguire_il_comando_Organizzazione_di_sola_lettura
