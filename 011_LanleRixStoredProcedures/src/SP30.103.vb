@@ -171,7 +171,7 @@ Partial Public Class SP30
                             ' code is still a success, but it falls to Case Else and gets the
                             ' unspecified-error text.
                             Case Is = 1
-                                StringaErrore = My.Resources.Oggetto_eliminato_correttamente
+                                StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
                             ' These codes belong to the add procedure. The same numbers mean
                             ' different things for the remove procedure.
                             Case Is = -9
