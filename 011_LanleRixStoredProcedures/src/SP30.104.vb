@@ -416,9 +416,9 @@ Errore:
         End If
 
         Select Case NumeroErrore
-            ' Only -1 keeps the procedure's own text here. Unlike the create variant, -2 falls to
-            ' Case Else and gets the generic message.
-            Case -1
+            ' For -2 and -1 no branch runs, so StringaErrore keeps the text the procedure returned
+            ' in @StringaErrore, as in the create variant.
+            Case -2, -1
             Case 1
                 StringaErrore = My.Resources.Resources.Oggetto_eliminato_correttamente
             Case -8
