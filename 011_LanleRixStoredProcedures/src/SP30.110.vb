@@ -596,9 +596,19 @@ Partial Public Class SP30
                         ' to" cases take -10 to -12, and -4 is the database-update message.
                         Select Case NumeroErrore
 
-                            ' -1 assigns no text, so StringaErrore keeps the empty string left by
-                            ' the existence check while ErroreFunzione stays True.
+                            ' -1 takes the text the procedure put in @StringaErrore, while
+                            ' ErroreFunzione stays True.
                             Case -1
+
+                                Try
+
+                                    StringaErrore = ComandoSQL.Parameters("@StringaErrore").Value
+
+                                Catch ex As Exception
+
+                                    StringaErrore = ""
+
+                                End Try
 
                             Case 1
 
