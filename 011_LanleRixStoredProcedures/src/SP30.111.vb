@@ -654,11 +654,17 @@ Partial Public Class SP30
                             ErroreFunzione = True
                         End If
 
+                        Try
+                            StringaErrore = CType(Comando.Parameters("@StringaErrore").Value, String)
+                        Catch ex As Exception
+                            StringaErrore = ""
+                        End Try
+
                         ' This table differs from SPCoperturaElimina300 from -4 (database being
                         ' updated) onward. Keep it aligned with the procedure it calls.
                         Select Case NumeroErrore
-                            ' Code -1 assigns no message, so StringaErrore keeps the empty value
-                            ' from the existence check.
+                            ' Code -1 assigns no message, so StringaErrore keeps the text the
+                            ' procedure wrote into @StringaErrore.
                             Case -1
                             Case 1
                                 StringaErrore = My.Resources.Oggetto_eliminato_correttamente
