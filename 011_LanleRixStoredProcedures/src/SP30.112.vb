@@ -422,10 +422,15 @@ ErroreAperturaConnessione:
                     ' "database being updated" here. Keep each table matched to its own procedure
                     ' version.
                     Select Case NumeroErrore
-                        ' Code -1 has no text of its own here, so it keeps the empty StringaErrore
-                        ' left by the existence check.
+                        ' Code -1 has no text of its own here, so it takes the text the procedure
+                        ' returned in @StringaErrore.
                         Case -1
                             ' -1 : Errori riscontrati durante l'esecuzione
+                            Try
+                                StringaErrore = ComandoSQL.Parameters("@StringaErrore").Value
+                            Catch ex As Exception
+                                StringaErrore = ""
+                            End Try
                         Case 1
                             ' 1 : Oggetto eliminato correttamente
                             StringaErrore = My.Resources.Oggetto_eliminato_correttamente
