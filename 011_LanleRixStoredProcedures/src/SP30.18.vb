@@ -642,6 +642,13 @@ Partial Public Class SP30
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
                     ComandoSQL.Parameters(NomeParametroSQL).Value = OggettoComponenteHardware.Descrizione
 
+                    NomeParametroSQL = "@StringaErrore"
+                    TipoParametroSQL = SqlDbType.NVarChar
+                    ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
+                    ParametroSQL.Size = 4000
+                    ParametroSQL.Value = ""
+                    ParametroSQL.Direction = ParameterDirection.Output
+
                     Try
                         ' Blocks until the procedure returns, fails or reaches the default command
                         ' timeout.
