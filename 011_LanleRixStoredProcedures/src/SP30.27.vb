@@ -287,9 +287,9 @@ Partial Public Class SP30
 			ErroreFunzione = True
 		End If
 		Select Case NumeroErrore
-			' -2 and -1 are failures that leave StringaErrore as it was set after the existence
-			' check.
+			' -2 and -1 are failures whose text comes from the procedure's @StringaErrore output.
 			Case -2, -1
+				StringaErrore = Convert.ToString(ComandoSQL.Parameters("@StringaErrore").Value)
 			Case 1
 				StringaErrore = My.Resources.Resources.Oggetto_creato_correttamente
 			Case 2
