@@ -478,10 +478,18 @@ Partial Public Class SP30
 								Select Case Me.NumeroErrore
 
 									Case Is > 0
-										' These reads have no fallback, so a NULL output here
-										' throws out of the method.
-										Me.AnnoRiferimentoInterno = Comando.Parameters("@O_AnnoRiferimento").Value
-										Me.NumeroChiamataInterno = Comando.Parameters("@O_NumeroChiamata").Value
+										' A NULL output here falls back to the caller's own year
+										' and call number.
+										Try
+											Me.AnnoRiferimentoInterno = Comando.Parameters("@O_AnnoRiferimento").Value
+										Catch ex As Exception
+											Me.AnnoRiferimentoInterno = Anno
+										End Try
+										Try
+											Me.NumeroChiamataInterno = Comando.Parameters("@O_NumeroChiamata").Value
+										Catch ex As Exception
+											Me.NumeroChiamataInterno = Chiamata
+										End Try
 
 										Me.StringaErrore = My.Resources.Chiamata_aperta_modificata_correttamente_con_il_numero & " " & Me.NumeroChiamataInterno & "-" & Me.AnnoRiferimentoInterno & "."
 
