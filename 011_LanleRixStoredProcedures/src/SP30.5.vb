@@ -622,11 +622,13 @@ Partial Public Class SP30
                         Else
                             ErroreFunzione = True
                         End If
-                        ' Negativo has no branch here, so it falls into Case Else and its
-                        ' procedure text is replaced by the generic message.
+                        ' Positivo and Negativo have empty branches, so the procedure's own
+                        ' text stays.
                         Select Case NumeroErrore
                             Case CodiciErrore30.Positivo
                             ' Positivo keeps the procedure's own text.
+                            Case CodiciErrore30.Negativo
+
                             Case CodiciErrore30.OggettoEliminatoCorrettamente
                                 StringaErrore = My.Resources.Oggetto_eliminato_correttamente
                             ' Linked-document codes explain why the deletion was refused. The
