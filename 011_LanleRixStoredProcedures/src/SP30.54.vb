@@ -732,6 +732,8 @@ Partial Public Class SP30
                             ' no procedure text to keep.
                             Case -1, -2
                                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
+                            Case 1
+                                StringaErrore = ""
                             Case -4
                                 StringaErrore = My.Resources.Impossibile_eseguire_il_comando_L_oggetto_non_esiste
                             Case -3
