@@ -134,9 +134,9 @@ Partial Public Class SP30
 						Catch exSQL As Exception
 							Me.StringaErrore = ""
 						End Try
-						' Only a positive return code clears the error flag. Zero and every
-						' negative code leave ErroreFunzione set.
-						If Me.NumeroErrore > 0 Then
+						' Zero (modification) and positive (creation) return codes clear the
+						' error flag. Every negative code leaves ErroreFunzione set.
+						If Me.NumeroErrore >= 0 Then
 							Me.ErroreFunzione = False
 						Else
 							Me.ErroreFunzione = True
