@@ -361,6 +361,8 @@ Partial Public Class SP30
                         ErroreFunzione = True
                     End If
                     Select Case NumeroErrore
+                        Case Is > 0
+                            'Riuscita
                         Case -1
                             StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
                         Case -2
