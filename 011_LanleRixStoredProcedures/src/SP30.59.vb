@@ -500,10 +500,11 @@ Partial Public Class SP30
                         ErroreFunzione = True
                     End If
 
-                    ' No case covers positive codes, so a successful call ends in Case Else:
-                    ' ErroreFunzione is False while StringaErrore holds the unspecified-error text
-                    ' with the code. Test ErroreFunzione to tell success from failure.
+                    ' Positive codes leave StringaErrore empty, with ErroreFunzione False.
+                    ' Test ErroreFunzione to tell success from failure.
                     Select Case NumeroErrore
+                        Case Is > 0
+                            StringaErrore = ""
                         Case -1
                             StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
                         ' -2 gets the same message as -1. This variant draws no distinction
