@@ -561,9 +561,8 @@ Partial Public Class SP30
 					If Not ErroreFunzione Then
 						NumeroErrore = Comando.Parameters("@Ritorno").Value
 
-						' Callers should test ErroreFunzione. Positive codes have no case of their
-						' own below and reach Case Else, so a success also carries the generic
-						' text with its code.
+						' Callers should test ErroreFunzione. Positive codes leave StringaErrore
+						' empty.
 						If NumeroErrore > 0 Then
 							ErroreFunzione = False
 						Else
@@ -571,6 +570,8 @@ Partial Public Class SP30
 						End If
 
 						Select Case NumeroErrore
+							Case Is > 0
+								StringaErrore = ""
 							Case Is = -1
 								StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
 							' -1 and -2 deliberately share one message here, while the 303 methods
