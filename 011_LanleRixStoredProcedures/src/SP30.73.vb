@@ -146,7 +146,7 @@ Partial Public Class SP30
                             ' text.
                             Case -1
                             Case 1
-                                StringaErrore = My.Resources.Resources.Oggetto_creato_correttamente
+                                StringaErrore = My.Resources.Resources.Oggetto_eliminato_correttamente
                             Case -7
                                 StringaErrore = My.Resources.Resources.Impossibile_eseguire_il_comando_L_associazione_manager_assistente_specificata_non_esiste
                             Case -6
