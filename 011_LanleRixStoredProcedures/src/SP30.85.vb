@@ -484,9 +484,10 @@ Partial Public Class SP30
             ErroreFunzione = True
         End If
 
-        ' Unlike the create/modify table, -2 is not listed here. A -2 from the delete
-        ' procedure therefore loses its own text and reaches Case Else.
+        ' As in the create/modify table, -2 and -1 keep the text the delete procedure
+        ' wrote to @StringaErrore.
         Select Case NumeroErrore
+            Case -2
             Case -1
             Case 1
                 StringaErrore = My.Resources.Oggetto_eliminato_correttamente
