@@ -508,7 +508,7 @@ EsciDalleQuery:
         ' accessory are the same model.
         Select Case NumeroErrore
             Case 1
-                StringaErrore = My.Resources.Oggetto_eliminato_correttamente
+                StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
             Case -1
                 StringaErrore = My.Resources.Errori_riscontrati_durante_l_esecuzione_del_comando
             Case -10
