@@ -157,7 +157,8 @@ Partial Public Class SP30
     End Sub
     '
     Friend Sub SPDormeNixComponenteSoftwareAggiungi303(Server As String, DataBase As String, Organizzazione As Guid, Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
-        ' Same call and parameters as the 300 variant. Here the message text for most codes comes
+        ' Same call and parameters as the 300 variant, plus the @StringaErrore output parameter.
+        ' Here the message text for most codes comes
         ' from StringaDescrizioneErrore30 rather than a fixed table.
         NomeComando = Schema.OggettoDataBase(CodiceOggetto30.SPDormeNixComponenteSoftwareAggiungi).NomeOggetto
         '
@@ -219,6 +220,13 @@ Partial Public Class SP30
                     TipoParametroSQL = SqlDbType.Int
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
                     ParametroSQL.Value = 0
+                    ParametroSQL.Direction = ParameterDirection.Output
+                    '
+                    NomeParametroSQL = "@StringaErrore"
+                    TipoParametroSQL = SqlDbType.NVarChar
+                    ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
+                    ParametroSQL.Size = 4000
+                    ParametroSQL.Value = ""
                     ParametroSQL.Direction = ParameterDirection.Output
                     '
                     NomeParametroSQL = "@SIDOrganizzazione"
