@@ -217,10 +217,15 @@ Fine:
         End Try
 
         NumeroErrore = MyCommand.Parameters("@Ritorno").Value
+        Try
+            StringaErrore = MyCommand.Parameters("@StringaErrore").Value
+        Catch ex As Exception
+            StringaErrore = ""
+        End Try
         If NumeroErrore > 0 Then ErroreFunzione = False Else ErroreFunzione = True
         Select Case NumeroErrore
             ' -1 has its own empty branch so it does not fall to Else. The message then stays as
-            ' it was after the existence check.
+            ' the procedure returned it in @StringaErrore.
             Case -1
             Case 1
                 StringaErrore = My.Resources.Resources.Oggetto_eliminato_correttamente
