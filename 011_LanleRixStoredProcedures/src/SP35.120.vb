@@ -39,7 +39,7 @@ Partial Public Class SP35
 
         ' The name is resolved from the schema on every call, so the procedure actually run is
         ' whatever Schema_internal maps this code to.
-        NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPChiamataModificaSupportoInterno).NomeOggetto
+        NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPChiamataModificaSupportoEsterno).NomeOggetto
         ' Resetting the flag and code here keeps results from a previous call from leaking into
         ' this one. StringaErrore_internal is left as it was until a step sets it.
         ErroreFunzione_internal = False
