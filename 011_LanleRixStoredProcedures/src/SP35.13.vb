@@ -738,11 +738,11 @@ Partial Public Class SP35
                 NomeParametroSQL_internal = "@CustomValues"
                 TipoParametroSQL_internal = SqlDbType.Xml
                 ParametroSQL_internal = Comm.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                ' CustomValues must not be Nothing. ToString on Nothing throws
-                ' NullReferenceException, and this line sits outside any Try, so the exception
-                ' would leave the method with the connection still open. The Xml parameter
-                ' receives the serialized element text.
-                Comm.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString()
+                ' A Nothing CustomValues leaves the parameter unsupplied, as in the 351 variant.
+                ' Otherwise the Xml parameter receives the serialized element text.
+                If CustomValues IsNot Nothing Then
+                    Comm.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString()
+                End If
 
                 ' -----------------------------------------------------
                 ' Esecuzione comando
