@@ -463,10 +463,11 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@CustomValues"
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' CustomValues must not be Nothing. This line sits outside any Try, so the
-                    ' resulting exception reaches the caller and skips the Close below. The
-                    ' element is sent as its XML text.
-                    Comando.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+                    ' A Nothing CustomValues leaves the parameter unsupplied, like the untrimmed
+                    ' text parameters above. The element is sent as its XML text.
+                    If CustomValues IsNot Nothing Then
+                        Comando.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+                    End If
 
                     '-esecuzione della query e attesa del completamento della query attendendo intervallini di 2 secondi per 10 volte
                     Try
