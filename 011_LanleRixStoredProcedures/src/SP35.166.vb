@@ -708,14 +708,14 @@ Partial Public Class SP35
 						ConfigurazioneReale = ComandoSQL.Parameters("@ConfigurazioneReale").Value
 						ConfigurazioneEmulata = ComandoSQL.Parameters("@ConfigurazioneEmulata").Value
 
-                        If NumeroErrore_internal > 0 Then
+                        If NumeroErrore_internal >= 0 Then
                             ErroreFunzione_internal = False
                         Else
                             ErroreFunzione_internal = True
                         End If
 
                         If NumeroErrore_internal <> -1 _
-                            And NumeroErrore_internal <> -2 Then 'E' un errore Personalizzato
+                            And NumeroErrore_internal <> -2 And NumeroErrore_internal <> 0 Then 'E' un errore Personalizzato
 
                             StringaErrore_internal = FunzioniComuni35.StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
 
