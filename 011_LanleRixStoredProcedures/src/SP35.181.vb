@@ -39,13 +39,21 @@ Partial Public Class SP35
                 StringaErrore_internal = ex.Message
             End Try
             If ErroreLocale = False Then
-                With TabellaSQL_internal
-                    If .HasRows Then
-                        .Read()
-                        RitornoSIDPostazione = .GetGuid(0)
-                    End If
-                    .Close()
-                End With
+                Try
+                    With TabellaSQL_internal
+                        If .HasRows Then
+                            .Read()
+                            If Not .IsDBNull(0) Then
+                                RitornoSIDPostazione = .GetGuid(0)
+                            End If
+                        End If
+                    End With
+                Catch ex As Exception
+                    ErroreLocale = True
+                    StringaErrore_internal = ex.Message
+                Finally
+                    TabellaSQL_internal.Close()
+                End Try
             End If
             ConnessioneSQL.Close()
         End If
