@@ -424,9 +424,9 @@ Partial Public Class SP35
         Dim Cmd As SqlCommand
         Dim ErroreConnessione As Boolean
 
-        ' The code used here is SPAddAWorkinfoToATicketOnAnEnterpriseServiceIOwn. The existence
+        ' The code used here is SPShareATicketOnAnEnterpriseServiceIOwn. The existence
         ' check, the call and the description lookup all use the name it resolves to.
-        NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAnEnterpriseServiceIOwn).NomeOggetto
+        NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAnEnterpriseServiceIOwn).NomeOggetto
         ErroreFunzione_internal = False
         NumeroErrore_internal = 0
         CnAd = New SqlConnection(StringaConnessione(NomeServer, NomeDataBase))
