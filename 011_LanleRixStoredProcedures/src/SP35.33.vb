@@ -19,7 +19,7 @@ Partial Public Class SP35
 
         ' The asynchronous variants open with StringaConnessioneAsincrona, while the port change
         ' uses StringaConnessione and runs synchronously.
-        Dim ConnessioneSQL As New SqlConnection(StringaConnessioneAsincrona(NomeServer, NomeDataBase))
+        Using ConnessioneSQL As New SqlConnection(StringaConnessioneAsincrona(NomeServer, NomeDataBase))
 
         Dim ErroreConnessione As Boolean
         Try
@@ -250,12 +250,15 @@ Partial Public Class SP35
             End If
 
             ' Reached on every path after a successful open, including timeouts and failed checks.
-            ' An exception thrown outside the Try blocks skips this Close.
+            ' An exception thrown outside the Try blocks skips this Close, and the Using block then
+            ' disposes the connection.
             ConnessioneSQL.Close()
 
         Else
             Me.ErroreFunzione_internal = True
         End If
+
+        End Using
 
     End Sub
 
@@ -269,7 +272,7 @@ Partial Public Class SP35
         Me.ErroreFunzione_internal = False
         Me.NumeroErrore_internal = 0
 
-        Dim ConnessioneSQL As New SqlConnection(StringaConnessioneAsincrona(NomeServer, NomeDataBase))
+        Using ConnessioneSQL As New SqlConnection(StringaConnessioneAsincrona(NomeServer, NomeDataBase))
 
         Dim ErroreConnessione As Boolean
         Try
@@ -477,6 +480,8 @@ Partial Public Class SP35
         Else
             Me.ErroreFunzione_internal = True
         End If
+
+        End Using
 
     End Sub
 
