@@ -512,9 +512,8 @@ Partial Public Class SP35
                                 ErroreFunzione_internal = True
                             End If
 
-                            ' On success the ticket code is the type code, the call number and the
-                            ' year joined by hyphens. For example, call 57 of year Y with type
-                            ' code C reads "C-57-Y.".
+                            ' On success the message is the description looked up for this
+                            ' procedure, as in the synchronous path.
                             If NumeroErrore_internal > 0 Then
                                 Try
                                     ' If the year output cannot be read, the year passed in is
@@ -528,20 +527,11 @@ Partial Public Class SP35
                                 Catch Ecc As Exception
                                     NumeroChiamata_internal = NumeroChiamata
                                 End Try
-                                ' A return of 20 still counts as success, but the message gains
-                                ' the resource text saying at least one email send failed.
-                                If NumeroErrore_internal <> 20 Then
-                                    ' Building this message makes a separate lookup with the same
-                                    ' server, database and connection timeout, once for each
-                                    ' successful call.
-                                    StringaErrore_internal = My.Resources.Resources.Ticket_creato_correttamente_con_il_codice & " " & LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoChiamata) & "-" & NumeroChiamata_internal & "-" & AnnoRiferimento_internal & "."
-                                Else
-                                    StringaErrore_internal = My.Resources.Resources.Ticket_creato_correttamente_con_il_codice & " " & LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, SIDTipoChiamata) & "-" & NumeroChiamata_internal & "-" & AnnoRiferimento_internal & " " & My.Resources.Resources.ma_almeno_un_invio_email_è_fallito & "."
-                                End If
+                                StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
                             ElseIf NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
-                                ' Positive results skip this branch and keep the ticket message
-                                ' built above. Only non-positive codes other than -1 and -2 get
-                                ' the looked-up description.
+                                ' Positive results skip this branch and keep the description
+                                ' set above. Non-positive codes other than -1 and -2 get the
+                                ' looked-up description here.
                                 StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
                             End If
                         End If
