@@ -130,17 +130,17 @@ Partial Public Class SP35
 
             If ErroreFunzione_internal = False Then
                 Try
+                    StringaErrore_internal = c.Parameters("@StringaErrore").Value
+                Catch ex As Exception
+                    StringaErrore_internal = ""
+                End Try
+
+                Try
                     ' -1 here means @Ritorno could not convert, usually because it came back NULL.
                     NumeroErrore_internal = c.Parameters("@Ritorno").Value
                 Catch ex As Exception
                     NumeroErrore_internal = -1
                     StringaErrore_internal = ex.Message
-                End Try
-
-                Try
-                    StringaErrore_internal = c.Parameters("@StringaErrore").Value
-                Catch ex As Exception
-                    StringaErrore_internal = ""
                 End Try
 
                 '/* Se NumeroErrore > 0 Stored eseguita correttamente (allora stringaerrore e' errore applicativo) 
