@@ -224,14 +224,14 @@ Partial Public Class SP35
                                 ErroreFunzione_internal = True
                             End If
 
-                            ' Only a positive return builds the composed message. A non-positive
-                            ' code other than -1 or -2 gets its text from the error table. -1 and
+                            ' Every code other than -1 or -2, positive codes included, gets its
+                            ' text from the error table. -1 and
                             ' -2 keep the text the procedure returned in @StringaErrore.
                             If NumeroErrore_internal > 0 Then
                                 Try
                                     ' If the output value cannot be read or converted, the year
-                                    ' passed in by the caller is used instead, so the composed
-                                    ' ticket code is always built.
+                                    ' passed in by the caller is used instead, so the year is
+                                    ' always set.
                                     AnnoRiferimento_internal = CType(Comando_T.Parameters("@O_AnnoRiferimento").Value, Integer)
                                 Catch ex As Exception
                                     AnnoRiferimento_internal = AnnoRiferimento
@@ -245,23 +245,9 @@ Partial Public Class SP35
                                     NumeroChiamata_internal = NumeroChiamata
                                 End Try
 
-                                ' Return code 20 appends a second resource text after the ticket
-                                ' code; any other positive code ends the message with a period.
-                                ' Example: type code X, call 15, year 2024 gives "... X-15-2024."
-                                If NumeroErrore_internal <> 20 Then
-                                    StringaErrore_internal = My.Resources.Resources.Ticket_creato_correttamente_con_il_codice & " " & _
-                                                        LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
-                                                        SIDOrganizzazione, SIDTipoChiamata) & _
-                                                        "-" & CType(NumeroChiamata_internal, String) & "-" & _
-                                                        CType(AnnoRiferimento_internal, String) & "."
-                                Else
-                                    StringaErrore_internal = My.Resources.Resources.Ticket_creato_correttamente_con_il_codice & " " & _
-                                                        LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
-                                                        SIDOrganizzazione, SIDTipoChiamata) & _
-                                                        "-" & CType(NumeroChiamata_internal, String) & "-" & _
-                                                        CType(AnnoRiferimento_internal, String) & " " & _
-                                                        My.Resources.Resources.ma_almeno_un_invio_email_è_fallito & "."
-                                End If
+                                ' A positive code takes its confirmation text from the error table
+                                ' for this procedure.
+                                StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, CType(NumeroErrore_internal, CodiciErrore35))
 
                             ElseIf NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
                                 StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, CType(NumeroErrore_internal, CodiciErrore35))
