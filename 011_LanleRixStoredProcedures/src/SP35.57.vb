@@ -333,17 +333,17 @@ Partial Public Class SP35
                                     ' Output parameters are filled only once EndExecuteNonQuery
                                     ' has completed, so they are read here and never straight
                                     ' after BeginExecuteNonQuery.
+                                    StringaErrore_internal = CStr(Comando.Parameters("@StringaErrore").Value)
+                                Catch ex As Exception
+                                    StringaErrore_internal = ""
+                                End Try
+                                Try
                                     NumeroErrore_internal = CInt(Comando.Parameters("@Ritorno").Value)
                                 Catch ex As Exception
                                     ' -1 keeps the exception text as the message and leads into
                                     ' the failure branch.
                                     NumeroErrore_internal = -1
                                     StringaErrore_internal = ex.Message
-                                End Try
-                                Try
-                                    StringaErrore_internal = CStr(Comando.Parameters("@StringaErrore").Value)
-                                Catch ex As Exception
-                                    StringaErrore_internal = ""
                                 End Try
 
                                 ' A positive return code means the ticket was created. Zero or any
