@@ -40,6 +40,7 @@ Partial Public Class SP35
 		End Try
 
 		If Not ErroreCreazione Then
+			Try
 			StringaSQL_internal = "Select * from Sysobjects"
 			' Checks that the procedure exists before calling it. The name comes from the schema
 			' object, not from the caller. When no row is returned, the call stops with the "not
@@ -421,8 +422,10 @@ Partial Public Class SP35
                     End If
                 End If
             End If
+            Finally
             ' Reached on every path after a successful open, whether the call succeeded or failed.
             Connessione.Close()
+            End Try
         Else
             ErroreFunzione_internal = True
         End If
