@@ -150,10 +150,8 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@NoteSoluzione"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' NoteSoluzione must not be Nothing. Trim would throw NullReferenceException,
-                    ' and this line is outside any Try, so the exception reaches the caller with
-                    ' the connection still open.
-                    MyCommand.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' A NoteSoluzione of Nothing is sent as an empty string.
+                    MyCommand.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
 
                     'ESECUZIONE
@@ -371,8 +369,8 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@NoteSoluzione"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' NoteSoluzione must not be Nothing, since Trim is called outside any Try.
-                    MyCommand.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' A NoteSoluzione of Nothing is sent as an empty string.
+                    MyCommand.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
                     Dim ris As IAsyncResult = Nothing
 
@@ -575,8 +573,8 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@TestoWorkinfo"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' TestoWorkinfo must not be Nothing, since Trim is called outside any Try.
-                    MyCommand.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+                    ' A TestoWorkinfo of Nothing is sent as an empty string.
+                    MyCommand.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
                     '@SwPublic
                     NomeParametroSQL_internal = "@SwPublic"
