@@ -99,13 +99,14 @@ Partial Public Class SP
 
         NomeServer_internal = NomeServer
         NomeDataBase_internal = NomeDataBase
-        VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-        VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
 
         ConnectionTimeOut_internal = ConnectionTimeOut
 
         NomeUtenteSQL_internal = UtenteSQL
         PasswordUtenteSQL_internal = PasswordSQL
+
+        VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
+        VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
 
     End Sub
 
