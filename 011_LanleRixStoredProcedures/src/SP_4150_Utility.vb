@@ -346,7 +346,7 @@ Partial Public Class SP
             End If
         End If
         ErroreFunzione_internal = ErroreApertura
-        Return Not (ErroreApertura)
+        Return (Server.Trim <> "") And (Database.Trim <> "") And Not (ErroreApertura)
     End Function
 
     ''' <summary>
