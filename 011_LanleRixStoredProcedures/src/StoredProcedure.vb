@@ -43,6 +43,8 @@ Public Class StoredProcedure_SPImpostaDimensioneMassimaAllegato
             ' Only a carriage return (vbCr, no line feed) ends the grant line. View definition
             ' lets these users see the procedure's metadata; it does not let them run it.
             stringaScript = stringaScript & "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
+            ' Execute goes to the supervisors only.
+            stringaScript = stringaScript & "grant execute on [dbo].[" & Me.NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
 
             Return stringaScript
 
