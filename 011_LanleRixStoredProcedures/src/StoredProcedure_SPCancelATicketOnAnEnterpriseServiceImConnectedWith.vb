@@ -9,7 +9,7 @@ Public Class StoredProcedure_SPCancelATicketOnAnEnterpriseServiceImConnectedWith
 
     TipoOggetto_inherited = TipoOggetto.STOREDPROCEDURE
     NomeOggetto_inherited = "SPCancelATicketOnAnEnterpriseServiceImConnectedWith"
-    VersioneDiCreazione_inherited = New Version(2, 5, 0)
+    VersioneDiCreazione_inherited = New Version(3, 5, 0)
   End Sub
 
 #End Region
