@@ -17,8 +17,9 @@ Public Class StoredProcedure_SPChiamataMiaRimuoviWorkinfo
     Public Overrides ReadOnly Property ScriptGrant As String
         Get
             Dim TestoScript As String
-            ' Only view definition is granted. No role in this script receives execute.
+            ' View definition and execute are granted to the public users role.
             TestoScript = "grant view definition on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]" & Chr(13)
+            TestoScript = TestoScript & "grant execute on [dbo].[" & Me.NomeOggetto & "] to [" & UtentiPublic & "]" & Chr(13)
             Return TestoScript
         End Get
     End Property
