@@ -145,18 +145,18 @@ Public Class Tabella_AggiornamentoConnettori
     sScript &= vbTab & "          EXEC('INSERT INTO dbo.Tmp_" & Me.NomeOggetto & " (GUIDConnettore, NomeServerConnettore, NomeServizioNT, NomeConnettore,"
     sScript &= "                 PortaTCP, TipoConnettore, IconaConnettore, ManageHardwareObjects, ManageWorkstations, ManageTickets,"
     sScript &= "                 ApprovazioneClientRichiesta, UltimaRigaLog, DataModifica, SIDOperatoreModifica)"
-    ' Every migrated row starts with the all-zero GUID, the name 'Connettore', type 0, a one-byte
+    ' Every migrated row starts with its own NEWID() GUID, the name 'Connettore', type 0, a one-byte
     ' icon and every flag 0. The UPDATEs below overwrite only the rows whose service they
     ' recognise.
-    sScript &= "                 SELECT ''00000000-0000-0000-0000-000000000000'', NomeServerConnettore, NomeServizioNT, ''Connettore'', PortaTCP,"
+    sScript &= "                 SELECT NEWID(), NomeServerConnettore, NomeServizioNT, ''Connettore'', PortaTCP,"
     ' HOLDLOCK TABLOCKX keeps an exclusive lock on the old table until COMMIT, so no rows can
     ' change between the copy and the DROP.
     sScript &= "                 0, 0x00, 0, 0, 0, 0, UltimaRigaLog, DataModifica, SIDOperatoreModifica FROM dbo." & Me.NomeOggetto & " WITH (HOLDLOCK TABLOCKX)'" & ")"
     'Aggiornamento tabella
     sScript &= "           UPDATE dbo.Tmp_" & Me.NomeOggetto
     ' Each known service gets a fixed GUID ending 1 to 4. The old key was server plus service, so
-    ' each of these GUIDs appears at most once per server. Rows left with the zero GUID share it,
-    ' and the new key allows only one such row per server.
+    ' each of these GUIDs appears at most once per server. Rows not matched keep their own distinct
+    ' NEWID() value.
     sScript &= "             SET GUIDConnettore = '00000000-0000-0000-0000-000000000001',"
     sScript &= "               NomeConnettore = 'LanleRix Connector',"
     sScript &= "               TipoConnettore = 1,"
