@@ -134,7 +134,8 @@ Public Class Tabella_CentriSubCosto
       "  PK_" & NomeOggetto & " PRIMARY KEY CLUSTERED" & _
       "  (" & _
         "  [SIDOrganizzazione] ASC," & _
-        "  [SIDCentroCosto] ASC" & _
+        "  [SIDCentroCosto] ASC," & _
+        "  [SIDCentroSubCosto] ASC" & _
       "  ) WITH( STATISTICS_NORECOMPUTE = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]"
 
     Return sTmp
