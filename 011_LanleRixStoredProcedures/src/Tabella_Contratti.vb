@@ -381,27 +381,26 @@ Public Class Tabella_Contratti
 		res &= "          StringaFallBackFormatoNumericoPerMail, StringaFallBackFormatoDataPerMail,"
 		res &= "          NoteContratto, SIDOperatoreModifica, DataModifica)"
 
-		' This copy reads only the columns that existed in 2.5.9. Mail flags, fallback texts,
-		' format strings and NoteContratto saved under 3.0.0 are reset to 0 or empty strings,
-		' and so are ConsentiRiattivazioneChiamate and ConsentiChiamateFiglie.
+		' This copy reads every column of the 3.0.0 layout from the old table. Only the four
+		' new AGruppoSupporto columns are set to 0 or empty strings.
 		res &= "          SELECT SIDOrganizzazione, SIDContratto, DescrizioneContratto, TipoContratto,"
-		res &= "            DataScadenzaContratto, NumeroTicketMax, NumeroTicketUsati, 0, 0,"
+		res &= "            DataScadenzaContratto, NumeroTicketMax, NumeroTicketUsati, ConsentiRiattivazioneChiamate, ConsentiChiamateFiglie,"
 
-		res &= "            0, 0, '''', '''',"
-		res &= "            0, 0, '''', '''',"
-		res &= "            0, 0, '''', '''',"
+		res &= "            InviaMailAperturaChiamataAUtente, InviaMailAperturaChiamataAUtenteComeHTML, TestoFallBackOggettoAperturaChiamataAUtente, TestoFallBackMailAperturaChiamataAUtente,"
 		' This added row of four values fills the four AGruppoSupporto columns. It sits after
 		' the Apertura AUtente group to match the order of the column list.
 		res &= "            0, 0, '''', '''',"
+		res &= "            InviaMailAssegnazioneChiamataAUtente, InviaMailAssegnazioneChiamataAUtenteComeHTML, TestoFallBackOggettoAssegnazioneChiamataAUtente, TestoFallBackMailAssegnazioneChiamataAUtente,"
+		res &= "            InviaMailAssegnazioneChiamataAOperatore, InviaMailAssegnazioneChiamataAOperatoreComeHTML, TestoFallBackOggettoAssegnazioneChiamataAOperatore, TestoFallBackMailAssegnazioneChiamataAOperatore,"
 
-		res &= "            0, 0, '''', '''', '''', '''',"
-		res &= "            0, 0, '''', '''', '''', '''',"
-		res &= "            0, 0, '''', '''',"
-		res &= "            0, 0, '''', '''',"
+		res &= "            InviaMailSospensioneChiamataAUtente, InviaMailSospensioneChiamataAUtenteComeHTML, TestoFallBackOggettoSospensioneChiamataAUtente, TestoFallBackMailSospensioneChiamataAUtente, TestoFallBackOggettoRiattivazioneChiamataAUtente, TestoFallBackMailRiattivazioneChiamataAUtente,"
+		res &= "            InviaMailSospensioneChiamataAOperatore, InviaMailSospensioneChiamataAOperatoreComeHTML, TestoFallBackOggettoSospensioneChiamataAOperatore, TestoFallBackMailSospensioneChiamataAOperatore, TestoFallBackOggettoRiattivazioneChiamataAOperatore, TestoFallBackMailRiattivazioneChiamataAOperatore,"
+		res &= "            InviaMailChiusuraChiamataAUtente, InviaMailChiusuraChiamataAUtenteComeHTML, TestoFallBackOggettoChiusuraChiamataAUtente, TestoFallBackMailChiusuraChiamataAUtente,"
+		res &= "            InviaMailChiusuraChiamataAOperatore, InviaMailChiusuraChiamataAOperatoreComeHTML, TestoFallBackOggettoChiusuraChiamataAOperatore, TestoFallBackMailChiusuraChiamataAOperatore,"
 
-		res &= "            '''', '''',"
+		res &= "            StringaFallBackFormatoNumericoPerMail, StringaFallBackFormatoDataPerMail,"
 
-		res &= "            '''', SIDOperatoreModifica, DataModifica FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+		res &= "            NoteContratto, SIDOperatoreModifica, DataModifica FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
 		res &= "       DROP TABLE dbo." & NomeOggetto
 		res &= "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
 		res &= "       " & SPAggiuntaConstraint
