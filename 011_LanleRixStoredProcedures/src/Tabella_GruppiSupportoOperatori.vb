@@ -206,8 +206,8 @@ Public Class Tabella_GruppiSupportoOperatori
     sTmp = sTmp & "  [SIDTipoGruppoSupporto2] ASC," ' Identificativo tipologia gruppo di supporto secondario
     sTmp = sTmp & vbTab & " [SIDGruppoSupporto] ASC," ' identificativo del gruppo di supporto
     ' The key drops SIDOperatore and adds the two type columns. Old rows that differed only in
-    ' SIDOperatore end up with equal keys, and adding this constraint then fails inside the
-    ' transaction.
+    ' SIDOperatore would end up with equal keys, so the upgrade copy keeps only the most recently
+    ' modified one of them.
     sTmp = sTmp & vbTab & " [SIDOperatoreNT] ASC" ' identificativo in formato Windows NT dell'operatore
     sTmp = sTmp & "  ) WITH( STATISTICS_NORECOMPUTE = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]"
     Return sTmp
@@ -245,7 +245,8 @@ Public Class Tabella_GruppiSupportoOperatori
     ' 3.0.0 step must already have run. SIDOperatore is not carried over.
     sTmp = sTmp & "         SIDGruppoSupporto, SIDOperatoreNT, DescrizioneOperatore, 0, EMailOperatore, TelefonoOperatore,"
     sTmp = sTmp & "         SIDOperatoreModifica, DataModifica"
-    sTmp = sTmp & "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+    sTmp = sTmp & "         FROM (SELECT *, ROW_NUMBER() OVER (PARTITION BY SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT ORDER BY DataModifica DESC) AS NumeroRiga"
+    sTmp = sTmp & "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)) AS Origine WHERE NumeroRiga = 1')"
     sTmp = sTmp & "       DROP TABLE dbo." & NomeOggetto
     sTmp = sTmp & "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
     sTmp = sTmp & "       " & sTmp_ScriptAggiuntaConstraint
