@@ -145,6 +145,8 @@ End Function
    Result &= "       DECLARE @SIDOrganizzazioneTrovato uniqueidentifier"
    Result &= "       DECLARE @SIDOrganizzazioneCorrente uniqueidentifier"
    Result &= "       DECLARE @SIDHardwareCorrente uniqueidentifier"
+   Result &= "       DECLARE @NuovoSIDOrganizzazione uniqueidentifier"
+   Result &= "       DECLARE @NuovoSIDHardware uniqueidentifier"
    Result &= "       DECLARE @SIDContrattoCorrente uniqueidentifier"
    Result &= "       DECLARE Cursore" & NomeOggetto & " CURSOR"
    Result &= "         FOR SELECT SIDOrganizzazione, SIDHardware, ProgressivoModifica"
@@ -197,7 +199,7 @@ End Function
    Result &= "                 WHERE SIDOrganizzazione = @SIDOrganizzazioneCorrente"
    Result &= "                 AND SIDHardware = @SIDHardwareCorrente"
    Result &= "                 AND ProgressivoModifica = @ProgressivoModificaCorrente"
-   Result &= "                 AND ValoreStringaNuovo = '00000000-0000-0000-0000-000000000001'"
+   Result &= "                 AND ValoreStringaVecchio = '00000000-0000-0000-0000-000000000001'"
    Result &= "                 AND (CodiceCampoModificato = 9 OR CodiceCampoModificato = 8)"
    Result &= "             END"
    Result &= "           ELSE"
@@ -217,13 +219,16 @@ End Function
    Result &= "                 AND ValoreStringaVecchio = '00000000-0000-0000-0000-000000000001'"
    Result &= "                 AND (CodiceCampoModificato = 9 OR CodiceCampoModificato = 8)"
    Result &= "             END"
-   ' This fetch goes into a separate variable so a new ProgressivoModifica can be told apart from
-   ' another field row of the same change. The contract is reloaded from Hardware only when the
-   ' change number moves on.
-   Result &= "           FETCH NEXT FROM Cursore" & NomeOggetto & " INTO @SIDOrganizzazioneCorrente, @SIDHardwareCorrente, @NuovoProgressivoModifica"
-   Result &= "           IF @NuovoProgressivoModifica <> @ProgressivoModificaCorrente"
+   ' This fetch goes into separate variables so a new hardware item can be told apart from
+   ' another row of the same one. The contract is reloaded from Hardware only when the
+   ' hardware item changes.
+   Result &= "           FETCH NEXT FROM Cursore" & NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoSIDHardware, @NuovoProgressivoModifica"
+   Result &= "           SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+   Result &= "           IF @NuovoSIDOrganizzazione <> @SIDOrganizzazioneCorrente OR @NuovoSIDHardware <> @SIDHardwareCorrente"
    Result &= "             BEGIN"
-   Result &= "               SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+   Result &= "               SET @SIDOrganizzazioneCorrente = @NuovoSIDOrganizzazione"
+   Result &= "               SET @SIDHardwareCorrente = @NuovoSIDHardware"
+   Result &= "               SET @SIDContrattoCorrente = NULL"
    Result &= "               SELECT @SIDContrattoCorrente = SIDContratto"
    Result &= "                 FROM Hardware"
    Result &= "                 WHERE SIDOrganizzazione = @SIDOrganizzazioneCorrente AND SIDHardware = @SIDHardwareCorrente"
