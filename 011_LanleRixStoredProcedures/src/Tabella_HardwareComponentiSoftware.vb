@@ -171,7 +171,7 @@ Public Class Tabella_HardwareComponentiSoftware
         ' "[WINFIX]" is 8 characters, so the kept text starts at 12 with length LEN - 11.
         Script &= "             SELECT SIDOrganizzazione, SIDHardware, ''WINFIX'', SUBSTRING(DescrizioneComponenteSoftware, 12, LEN(DescrizioneComponenteSoftware) - 11), 1, Patch, SIDOperatoreModifica, DataModifica"
         Script &= "             FROM dbo." & MyBase.NomeOggetto & " WITH (HOLDLOCK TABLOCKX) WHERE TipoAggiornamento = ''A'' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 8) = ''[WINFIX]''')"
-        Script &= "           DELETE FROM dbo." & MyBase.NomeOggetto & " WHERE TipoAggiornamento = 'A' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 5) = '[WINFIX]'"
+        Script &= "           DELETE FROM dbo." & MyBase.NomeOggetto & " WHERE TipoAggiornamento = 'A' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 8) = '[WINFIX]'"
         Script &= "           EXEC('INSERT INTO dbo.Tmp_" & MyBase.NomeOggetto & " (SIDOrganizzazione, SIDHardware, SoftwareProvider, DescrizioneComponenteSoftware, AggiornamentoAutomatico, Patch, SIDOperatoreModifica, DataModifica)"
         ' The tag [QFE] becomes provider WINQFE. "[QFE]" is 5 characters, so the kept text starts
         ' at 9.
@@ -184,13 +184,12 @@ Public Class Tabella_HardwareComponentiSoftware
         Script &= "             SELECT SIDOrganizzazione, SIDHardware, ''ORAUI'', SUBSTRING(DescrizioneComponenteSoftware, 13, LEN(DescrizioneComponenteSoftware) - 12), 1, Patch, SIDOperatoreModifica, DataModifica"
         Script &= "             FROM dbo." & MyBase.NomeOggetto & " WITH (HOLDLOCK TABLOCKX) WHERE TipoAggiornamento = ''A'' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 9) = ''[OraInst]''')"
         Script &= "           DELETE FROM dbo." & MyBase.NomeOggetto & " WHERE TipoAggiornamento = 'A' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 9) = '[OraInst]'"
-        ' Here 'A' rows whose description does not start with '[' are copied whole under WIN32. An
-        ' 'A' row that starts with '[' but carries none of the five tags above is copied by no
-        ' statement, and it goes when the old table is dropped.
+        ' Here the remaining 'A' rows, whose description carries none of the five tags above, are
+        ' copied whole under WIN32.
         Script &= "           EXEC('INSERT INTO dbo.Tmp_" & MyBase.NomeOggetto & " (SIDOrganizzazione, SIDHardware, SoftwareProvider, DescrizioneComponenteSoftware, AggiornamentoAutomatico, Patch, SIDOperatoreModifica, DataModifica)"
         Script &= "             SELECT SIDOrganizzazione, SIDHardware, ''WIN32'', DescrizioneComponenteSoftware, 1, Patch, SIDOperatoreModifica, DataModifica"
-        Script &= "             FROM dbo." & MyBase.NomeOggetto & " WITH (HOLDLOCK TABLOCKX) WHERE TipoAggiornamento = ''A'' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 1) <> ''[''')"
-        Script &= "           DELETE FROM dbo." & MyBase.NomeOggetto & " WHERE TipoAggiornamento = 'A' AND SUBSTRING(DescrizioneComponenteSoftware, 1, 1) <> '['"
+        Script &= "             FROM dbo." & MyBase.NomeOggetto & " WITH (HOLDLOCK TABLOCKX) WHERE TipoAggiornamento = ''A''')"
+        Script &= "           DELETE FROM dbo." & MyBase.NomeOggetto & " WHERE TipoAggiornamento = 'A'"
         ' Rows with any other TipoAggiornamento keep their description as stored, tag included.
         ' They get provider WIN32 and AggiornamentoAutomatico 0.
         Script &= "           EXEC('INSERT INTO dbo.Tmp_" & MyBase.NomeOggetto & " (SIDOrganizzazione, SIDHardware, SoftwareProvider, DescrizioneComponenteSoftware, AggiornamentoAutomatico, Patch, SIDOperatoreModifica, DataModifica)"
