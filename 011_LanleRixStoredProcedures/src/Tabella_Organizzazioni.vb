@@ -212,6 +212,7 @@ Public Class Tabella_Organizzazioni
     ' The new layout is built beside the old one as Tmp_<name>, so a table with that name must not
     ' already exist when the script runs.
     Script &= "       CREATE TABLE dbo.Tmp_" & NomeOggetto & ScriptColonne
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     ' IF EXISTS guards only the EXEC that follows. The DROP, rename and constraint below run
     ' whether or not the old table had rows, so an empty table is still replaced by one in the new
     ' layout.
@@ -253,6 +254,7 @@ Public Class Tabella_Organizzazioni
     ' HOLDLOCK TABLOCKX keeps an exclusive lock on the old table until COMMIT, so no row can be
     ' added or changed between the copy and the DROP.
     Script &= "         SIDOperatoreModifica, DataModifica FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     ' Dropping the old table also drops its PK_ constraint. This frees the name that is reused
     ' when the key is added again after the rename.
     Script &= "       DROP TABLE dbo." & NomeOggetto
