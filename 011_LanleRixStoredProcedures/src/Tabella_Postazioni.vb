@@ -219,10 +219,10 @@ Public Class Tabella_Postazioni
         Aggiornamento += "       CREATE TABLE dbo.Tmp_" & NomeOggetto & ScriptColonne
         Aggiornamento += "       IF EXISTS(SELECT * FROM dbo." & NomeOggetto & ")"
         Aggiornamento += "	        EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, SIDArea,"
-        Aggiornamento += " 	      SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, DescrizionePostazione, Telefono, EMail,"
+        Aggiornamento += " 	      SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, DescrizionePostazione, SIDUtenteDominioAssociato, Telefono, EMail,"
         Aggiornamento += " 	      NotePostazione, SIDOperatoreModifica, DataModifica)"
-        Aggiornamento += " 		    SELECT SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, DescrizionePostazione, Telefono, EMail,"
-        Aggiornamento += " 		    '''', SIDOperatoreModifica, DataModifica"
+        Aggiornamento += " 		    SELECT SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano, SIDRoom, SIDPostazione, DescrizionePostazione, SIDUtenteDominioAssociato, Telefono, EMail,"
+        Aggiornamento += " 		    NotePostazione, SIDOperatoreModifica, DataModifica"
         Aggiornamento += "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
         Aggiornamento += "       DROP TABLE dbo." & NomeOggetto
         Aggiornamento += "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
