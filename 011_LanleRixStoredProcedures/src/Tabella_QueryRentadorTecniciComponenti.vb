@@ -214,6 +214,8 @@ Public Class Tabella_QueryRentadorTecniciComponenti
         RigaElencoColonne = ScriptCreazioneColonne_3_5_0()
         RigaAggiuntaConstraint = ScriptAggiuntaConstraint_3_5_0()
 
+        ' XACT_ABORT makes any failing statement roll back the whole transaction, old table included.
+        Risultato &= "  SET XACT_ABORT ON"
         Risultato &= "  BEGIN TRANSACTION"
         ' UCase gives the same result as ToUpper in the other methods.
         Risultato &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
