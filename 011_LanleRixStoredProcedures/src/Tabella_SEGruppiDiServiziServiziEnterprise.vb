@@ -217,6 +217,7 @@ End Sub
       ' The exclusive lock is held until COMMIT, which keeps new rows from reaching the old
       ' table before the DROP.
       Ris &= "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+      Ris &= "       IF @@ERROR <> 0 BEGIN ROLLBACK TRANSACTION; RETURN; END"
       ' The order is drop, rename, then add the key. Renaming before the drop fails because the
       ' name is still in use.
       Ris &= "       DROP TABLE dbo." & NomeOggetto
