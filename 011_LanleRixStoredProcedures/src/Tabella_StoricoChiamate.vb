@@ -70,7 +70,9 @@ Public Class Tabella_StoricoChiamate
                 "" & vbTab & "[SIDFlag3] [uniqueidentifier] NOT NULL," &
                 "" & vbTab & "[NoteFlag3] [char](255) NOT NULL," &
                 "" & vbTab & "[SIDOperatoreModifica] [varbinary](85) NOT NULL," &
-                "" & vbTab & "[DataModifica] [datetime] NOT NULL" &
+                "" & vbTab & "[DataModifica] [datetime] NOT NULL," &
+                " [UltimoProgressivoModifica] [int] NOT NULL," &
+                " [UltimoProgressivoSospensione] [int] NOT NULL" &
                 " ) ON [PRIMARY]"
         Return Script
     End Function
@@ -127,7 +129,7 @@ Public Class Tabella_StoricoChiamate
         script = script & "                 DataAssegnazione, SIDOperatoreAssegnazione, SIDOperatoreAssegnato, DataSospensione, SIDOperatoreSospensione, SIDSospensione, CONVERT(varchar(MAX), NoteSospensione),"
         script = script & "                 DataChiusura, SIDOperatoreChiusura, SIDRiparazione, CONVERT(varchar(MAX), NoteRiparazione),"
         script = script & "                 SIDFlag1, CONVERT(varchar(MAX), NoteFlag1), SIDFlag2, CONVERT(varchar(MAX), NoteFlag2), SIDFlag3, CONVERT(varchar(MAX), NoteFlag3),"
-        script = script & "                 SIDOperatoreModifica, DataModifica, 0, 0 FROM dbo.StoricoChiamate WITH (HOLDLOCK TABLOCKX)')"
+        script = script & "                 SIDOperatoreModifica, DataModifica, 0, 0"
         script = script & "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
         ' The old table is dropped before the rename because Tmp_ must take over its exact
         ' name.
@@ -146,7 +148,7 @@ Public Class Tabella_StoricoChiamate
 #Region " Servicepack 3.0.0 "
 
     ''' <summary>
-    ''' Compared with 2.5.9, the note columns become varchar(MAX), and four NOT NULL integer
+    ''' Compared with 2.5.9, the note columns become varchar(MAX), and two NOT NULL integer
     ''' columns are added at the end.
     ''' </summary>
     Public Overrides Function ScriptCreazioneColonne_3_0_0() As String
@@ -549,7 +551,7 @@ Public Class Tabella_StoricoChiamate
         Script = Script & "                     DataChiusura, SIDOperatoreChiusura,"
         ' The old repair type becomes the first solution level, and NoteRiparazione carries
         ' over as NoteSoluzione.
-        Script = Script & "                     SIDRiparazione,''00000000-0000-0000-0000-000000000000'',"
+        Script = Script & "                     ISNULL(SIDRiparazione, ''00000000-0000-0000-0000-000000000000''),''00000000-0000-0000-0000-000000000000'',"
         Script = Script & "                     ''00000000-0000-0000-0000-000000000000'', NoteRiparazione,"
         Script = Script & "                     SIDFlag1, NoteFlag1, SIDFlag2, NoteFlag2, SIDFlag3, NoteFlag3,"
         Script = Script & "                     SIDOperatoreModifica, DataModifica, UltimoProgressivoModifica,"
