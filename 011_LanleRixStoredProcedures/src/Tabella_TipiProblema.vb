@@ -139,7 +139,7 @@ Public Class Tabella_TipiProblema3
     ' The copy runs through EXEC so that the INSERT is compiled only when this branch runs.
     ' Names in it that differ between the old and the new table are then not resolved when the
     ' whole batch is parsed.
-    sSQLAggiornaVersione = sSQLAggiornaVersione & vbTab & "          EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, SIDTipoProblema3, DescrizioneTipoProblema3, SwDisabled,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & vbTab & "          EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3, DescrizioneTipoProblema3, SwDisabled,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwUtilizzabileSenzaFornitoreEContratto, SwUtilizzabileConFornitoreEContratto, SwAutorizzaFornitoreEContrattoPredefinitiSuOggetto,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazione, SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusura,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     SwIlTicketRichiedeApprovazioneEsplicita, SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazione,"
@@ -153,13 +153,15 @@ Public Class Tabella_TipiProblema3
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwAutorizzatoPerServiziEnterprise,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     SwAutorizzatoPerServiziEnterpriseConsentiAperturaAllUsers,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwSelezionaFornitoreEContrattoPredefinitiSuOggettoPerAperturaChiamata, SIDFornitoreSupportoPredefinitoAperturaChiamata, SIDContrattoPredefinitoAperturaChiamata, SIDPrioritàPredefinitoAperturaChiamata, SIDCoperturaPredefinitoAperturaChiamata,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwSelezionaGruppoSupportoPredefinitoSuOggettoPerAperturaChiamata, SIDTipoGruppoSupporto1PredefinitoAperturaChiamata, SIDTipoGruppoSupporto2PredefinitoAperturaChiamata, SIDGruppoSupportoPredefinitoAperturaChiamata,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   NoteTipoProblema3, SIDOperatoreModifica, DataModifica, SIDOperatoreCreazione, DataCreazione)"
     ' Values pair up by position with the column list above, not with table order. Copied rows
     ' come out enabled, usable with and without supplier and contract, and not requiring
     ' approval. They are authorised for hardware objects with self-service opening, and not for
     ' workstations or enterprise services. A new column must be added to both lists at the same
     ' position.
-    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SELECT SIDOrganizzazione, SIDTipoProblema3, DescrizioneTipoProblema3, 0,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SELECT SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2, SIDTipoProblema3, DescrizioneTipoProblema3, 0,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     1, 1, 1,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     1, 1,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0, 0,"
@@ -173,6 +175,8 @@ Public Class Tabella_TipiProblema3
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0, ''00000000-0000-0000-0000-000000000000'', ''00000000-0000-0000-0000-000000000000'', ''00000000-0000-0000-0000-000000000000'', ''00000000-0000-0000-0000-000000000000'',"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0, ''00000000-0000-0000-0000-000000000000'', ''00000000-0000-0000-0000-000000000000'', ''00000000-0000-0000-0000-000000000000'',"
     ' The four quotes sit inside the EXEC literal, where each pair stands for one quote. The
     ' executed INSERT therefore sees '' and stores an empty note, which meets the NOT NULL on
     ' the note column.
@@ -315,7 +319,7 @@ Public Class Tabella_TipiProblema2
     sSQLAggiornaVersione = sSQLAggiornaVersione & vbTab & "        BEGIN"
     ' Wrapped in EXEC for the same reason as in Tabella_TipiProblema3: it is compiled only when
     ' this branch runs.
-    sSQLAggiornaVersione = sSQLAggiornaVersione & vbTab & "          EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, SIDTipoProblema2, DescrizioneTipoProblema2, SwDisabled,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & vbTab & "          EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2, DescrizioneTipoProblema2, SwDisabled,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwUtilizzabileSenzaFornitoreEContratto, SwUtilizzabileConFornitoreEContratto, SwAutorizzaFornitoreEContrattoPredefinitiSuOggetto,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SwAutorizzaGruppoSupportoPredefinitoSuOggettoAAssegnazione, SwAutorizzaGruppoSupportoPredefinitoSuOggettoAChiusura,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     SwIlTicketRichiedeApprovazioneEsplicita, SwAutorizzaGruppoSupportoPredefinitoSuOggettoAApprovazione,"
@@ -332,7 +336,7 @@ Public Class Tabella_TipiProblema2
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                   NoteTipoProblema2, SIDOperatoreModifica, DataModifica, SIDOperatoreCreazione, DataCreazione)"
     ' Same default values as for the third level, matched by position with the column list
     ' above.
-    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SELECT SIDOrganizzazione, SIDTipoProblema2, DescrizioneTipoProblema2, 0,"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "                   SELECT SIDOrganizzazione, SIDTipoProblema1, SIDTipoProblema2, DescrizioneTipoProblema2, 0,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     1, 1, 1,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     1, 1,"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "                     0, 0,"
