@@ -1,5 +1,5 @@
 ''' <summary>
-''' First level of solution types. At 3.5.0 an existing table is rebuilt into the new layout instead
+''' First level of solution types. At 3.5.0 an existing old-layout table is rebuilt into the new layout instead
 ''' of being left alone.
 ''' </summary>
 Public Class Tabella_TipiSoluzione1 : Inherits ElementoDatabaseGenerico
@@ -79,7 +79,7 @@ Public Class Tabella_TipiSoluzione1 : Inherits ElementoDatabaseGenerico
         Script += "       CREATE TABLE dbo." & NomeOggetto & CreazioneColonne
         Script += "       " & CreazioneConstraint
         Script += "     END"
-        Script += "   ELSE"
+        Script += "   ELSE IF COL_LENGTH('dbo." & NomeOggetto & "', 'SwDisabled') IS NULL"
         Script += "     BEGIN"
         Script += "       PRINT 'Version " & VersioneServicePack.ToString & " - Aggiornamento oggetto " & NomeOggetto & "'"
         ' The table is rebuilt through Tmp_ because SwDisabled and NoteTipoSoluzione1 are NOT NULL
@@ -99,6 +99,7 @@ Public Class Tabella_TipiSoluzione1 : Inherits ElementoDatabaseGenerico
         ' HOLDLOCK TABLOCKX holds an exclusive table lock until COMMIT, so no row can change
         ' between the copy and the drop.
         Script += "                     FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+        Script += "          IF @@ERROR <> 0 BEGIN ROLLBACK TRANSACTION; RETURN; END"
         Script += "         END"
         ' Dropping first frees both the table name and the PK_ constraint name for the rebuilt
         ' table.
