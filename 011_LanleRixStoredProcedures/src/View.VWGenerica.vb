@@ -55,12 +55,12 @@ Public Class View_VWGenerica
     End Function
 
     ''' <summary>
-    ''' Builds the header followed by the 2.5.9 tail, e.g. " CREATE VIEW [dbo].[FNGenerica] ()" and
+    ''' Builds the header followed by the 2.5.9 tail, e.g. " CREATE FUNCTION [dbo].[FNGenerica] ()" and
     ''' then the RETURNS clause. Each version's script calls only its own tail method.
     ''' </summary>
     Public Overrides Function ScriptServicePack_2_5_9() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_2_5_9
         Return Stringa
     End Function
@@ -83,7 +83,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_0_0() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_0_0
         Return Stringa
     End Function
@@ -103,7 +103,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_0_1() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_0_1
         Return Stringa
     End Function
@@ -123,7 +123,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_0_2() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_0_2
         Return Stringa
     End Function
@@ -143,7 +143,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_0_3() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_0_3
         Return Stringa
     End Function
@@ -163,7 +163,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_5_0() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_5_0
         Return Stringa
     End Function
@@ -182,7 +182,7 @@ Public Class View_VWGenerica
 
     Public Overrides Function ScriptServicePack_3_5_1() As String
         Dim Stringa As String
-        Stringa = " CREATE VIEW [dbo].[" & Me.NomeOggetto & "]"
+        Stringa = " CREATE FUNCTION [dbo].[" & Me.NomeOggetto & "]"
         Stringa &= Me.ScriptCreazioneParametri_3_5_1
         Return Stringa
     End Function
