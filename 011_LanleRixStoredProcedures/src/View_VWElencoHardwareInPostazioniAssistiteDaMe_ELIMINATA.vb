@@ -148,7 +148,7 @@ Public Class View_VWElencoHardwareInPostazioniAssistiteDaMe_ELIMINATA : Inherits
 		Script &= "   and Hardware.SIDFornitore = Fornitori.SIDFornitore"
 		Script &= " inner join GruppiSupporto"
 		Script &= "   on Hardware.SIDOrganizzazione = GruppiSupporto.SIDOrganizzazione"
-		Script &= "   and Hardware.SIDFornitore = GruppiSupporto.SIDGruppoSupporto"
+		Script &= "   and Hardware.SIDGruppoSupporto = GruppiSupporto.SIDGruppoSupporto"
 		' suser_sid() is evaluated each time the view is queried, so each login sees only hardware
 		' at workstations where its own SID is recorded as the assisting user.
 		Script &= " where VWElencoPostazioniAssistiteDaMe.SIDUtenteAssistente = suser_sid()"
