@@ -302,6 +302,7 @@ Public Class View_VWElencoHardwareInPostazioniMie_ELIMINATA
 		sb.Append(" inner join TipiFlag3Hardware")
 		sb.Append("   on Hardware.SIDOrganizzazione = TipiFlag3Hardware.SIDOrganizzazione")
 		sb.Append("   and Hardware.SIDFlag3Hardware = TipiFlag3Hardware.SIDFlag3Hardware")
+		sb.Append(" where Postazioni.SIDUtenteDominioAssociato = suser_sid()")
 
 		Return sb.ToString
 	End Function
