@@ -86,7 +86,8 @@ Partial Public Class Asset
             End Try
 
             ' Any failure of ExecuteReader ends up here, not only a permissions error. The
-            ' connection stays open and is closed at 326.
+            ' connection stays open and is closed in the Finally below.
+            Try
             If CheckQuery Then
 
                 nd = NodoPadre.Nodes.Add(My.Resources.Resources.ACCESSO_NEGATO)
@@ -358,7 +359,7 @@ Partial Public Class Asset
 
                     End If
 
-                    ' The reader is closed before the connection so that Cn.Close at 326 runs
+                    ' The reader is closed before the connection so that Cn.Close in the Finally runs
                     ' on a connection with no open reader.
                     .Close()
 
@@ -366,7 +367,10 @@ Partial Public Class Asset
 
             End If
 
-            Cn.Close()
+            Finally
+                If myReader IsNot Nothing Then myReader.Close()
+                Cn.Close()
+            End Try
 
         Else
 
