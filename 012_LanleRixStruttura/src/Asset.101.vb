@@ -53,6 +53,7 @@ Partial Public Class Asset
 
         ' Each failure point sets LocalError, so later steps run only when every earlier step
         ' succeeded.
+        Try
         If LocalError = False Then
 
             SQL = "Select SIDContratto, DescrizioneContratto, SwDisabled"
@@ -334,7 +335,7 @@ Partial Public Class Asset
                         End If
 
                     End If
-                    ' The reader is closed only on the successful-query path, and always before
+                    ' The reader is closed here on the successful-query path, and always before
                     ' the connection is closed.
                     .Close()
                 End With
@@ -359,6 +360,10 @@ Partial Public Class Asset
             ' reported to the user.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & LocalErrorText, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If SQLReader IsNot Nothing AndAlso Not SQLReader.IsClosed Then SQLReader.Close()
+            SQLServer.Close()
+        End Try
 
     End Sub
 
