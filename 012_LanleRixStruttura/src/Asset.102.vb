@@ -88,6 +88,7 @@ Partial Public Class Asset
         ' reports.
         connessione = New System.Data.SqlClient.SqlConnection(stringaconnessione)
         Try
+        Try
             connessione.Open()
         Catch ex As Exception
             ErroreConnessione = True
@@ -427,11 +428,15 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
         '-------------------------------------------------------------------
+        Finally
         If ControlloRappresentazioneGrafica Then ProgressBarCaricamentoDati_internal.Visible = False
         '-------------------------------------------------------------------
         Albero.EndUpdate()
         '-------------------------------------------------------------------
         RaiseEvent MostraCursoreDefault()
+        If Not myReader Is Nothing Then myReader.Close()
+        connessione.Close()
+        End Try
 
     End Sub
 
