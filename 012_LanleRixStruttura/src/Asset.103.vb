@@ -110,6 +110,7 @@ Partial Public Class Asset
             Next
         End If
 
+        Try
         ConnessioneDB = New SqlConnection(StoredProc.StringaConnessione(NomeServer, NomeDataBase))
 
         ' An open failure only sets the flag. No query runs, no node is added, and the message
@@ -405,7 +406,7 @@ Partial Public Class Asset
                                     '
                                     ' Nodi successivi
                                     '
-                                    For Indice = NodoPadre.FirstNode.Index _
+                                    For Indice1 = NodoPadre.FirstNode.Index _
                                         To NodoPadre.LastNode.Index
 
                                         ' GUIDs are compared through their string form. The
@@ -593,7 +594,7 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on the branch where it was opened.
+            ' The connection is closed here on the branch where it was opened.
             ConnessioneDB.Close()
 
         Else
@@ -603,6 +604,10 @@ Partial Public Class Asset
                 My.Resources.Attenzione)
 
         End If
+
+        Finally
+        If Not DrLANLERIX Is Nothing Then DrLANLERIX.Close()
+        If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
 
         ' The bar is hidden only if this call made it visible.
         If ProgressBar Then
@@ -614,6 +619,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
