@@ -240,7 +240,7 @@ Partial Public Class Asset
                                     ' get the new text and NodoCorrente ends on the last one.
                                     ' Every child's Tag must expose SIDCopertura, since the
                                     ' member is read late-bound.
-                                    For IndiceCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceUltimoNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If DatareaderNodoFiglio.Tag.SIDCopertura.ToString = SIDCopertura.ToString Then
                                             CoperturaEsistente = True
                                             NodoCorrente = DatareaderNodoFiglio
@@ -511,7 +511,7 @@ Partial Public Class Asset
                                 Else
                                     ' Matching uses the string form of SIDCopertura. A match
                                     ' keeps its node and only its text changes.
-                                    For IndiceCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceUltimoNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If DatareaderNodoFiglio.Tag.SIDCopertura.ToString = SIDCopertura.ToString Then
                                             CoperturaEsistente = True
                                             NodoCorrente = DatareaderNodoFiglio
