@@ -51,6 +51,7 @@ Partial Public Class Asset
         IDTipoGruppoSupporto1 = NodoPadre.Tag.SIDTipoGruppoSupporto1
 
         Connessione = New SqlConnection(ProcSP.StringaConnessione(nomeserver, NomeDataBase))
+        Try
         'apertura della connessione
         Try
             ' If opening fails, the query is skipped and the only outcome is the message box at
@@ -260,6 +261,10 @@ Partial Public Class Asset
             ' exception text from the open.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            Connessione.Close()
+        End Try
     End Sub
 
 #End Region
