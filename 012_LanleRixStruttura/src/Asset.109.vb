@@ -245,7 +245,7 @@ Partial Public Class Asset
                 ' whose description changed keeps its node and subtree, and only its label is
                 ' refreshed. The scan does not stop at the first match, so if two children share
                 ' the SID, the last one becomes NodoTemp.
-                For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                   If NodoFiglio1.Tag.SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2 Then
                     Salta = True
                     NodoTemp = NodoFiglio1
@@ -409,7 +409,7 @@ Partial Public Class Asset
                     NodoFiglio.ImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRAFICO_VALUTAZIONE)
                     NodoFiglio.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_GRAFICO_VALUTAZIONE)
                   Else
-                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                       If NodoFiglio1.Tag.SIDTipoGruppoSupporto2 = SIDTipoGruppoSupporto2 Then
                         Salta = True
                         NodoTemp = NodoFiglio1
