@@ -26,6 +26,7 @@ Partial Public Class Asset
     Dim Nodo As New TreeNode
     Dim Iterazione As Long
     Dim IterazioneMassima As Long
+    Dim IterazioneFigli As Long
     Dim Trovato As Boolean
     Dim NodoCorr As TreeNode
     Dim NodoFiglio As TreeNode
@@ -227,7 +228,7 @@ Partial Public Class Asset
 
                   ' The scan runs over the parent's current children, including nodes added
                   ' earlier in this same read loop.
-                  For Iterazione = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                  For IterazioneFigli = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                     ' An existing group node is matched by its id and only renamed in place, so
                     ' its charts folder and subtree stay as they are. The scan does not stop at
                     ' the first match. Nodes whose group is missing from the result are left in
@@ -238,7 +239,7 @@ Partial Public Class Asset
                       Nodo.Text = DescrizioneGruppoSupporto
                     End If
                     NodoCorr = NodoCorr.NextNode
-                  Next Iterazione
+                  Next IterazioneFigli
 
                   If Not Trovato Then
                     Nodo = NodoPadre.Nodes.Add(DescrizioneGruppoSupporto)
