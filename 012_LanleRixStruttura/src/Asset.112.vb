@@ -86,6 +86,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
         If ErroreDiAccesso = False Then
+            Try
             '
             'ELENCO GRUPPI SUPPORTO
             '                
@@ -119,8 +120,8 @@ Partial Public Class Asset
                     If .HasRows = True Then
                         .Read()
                         SIDGruppoSupporto = .GetGuid(0)
-                        ' GetString throws on a NULL description and this call sits outside
-                        ' any Try, so the column must hold a value. Trim drops padding: a
+                        ' GetString throws on a NULL description and no Catch here handles it,
+                        ' so the column must hold a value. Trim drops padding: a
                         ' fixed-width value "Help    " becomes "Help".
                         DescrizioneGruppoSupporto = .GetString(1).Trim
                         ' The localized label is appended with no space, so "Help" becomes
@@ -336,7 +337,11 @@ Partial Public Class Asset
                 '
             End If
             '
-            cn.Close()
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                If cmd IsNot Nothing Then cmd.Dispose()
+                cn.Close()
+            End Try
         Else
             'Il database non è raggiungibile. Restituisce un avvertimento.
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
