@@ -97,6 +97,7 @@ Partial Public Class Asset
 
     ' The connection string is built from the server and database stored on the parent node's tag,
     ' and not from any global setting.
+    Try
     Conn_Global = New SqlClient.SqlConnection(sp.StringaConnessione(NomeServer, NomeDatabase))
 
 #Region " Apro la connessione "
@@ -769,6 +770,10 @@ Partial Public Class Asset
 
 #End Region
 
+    Finally
+    If Rec IsNot Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
+    If Conn_Global IsNot Nothing Then Conn_Global.Close()
+
     ' This must pair with BeginUpdate above. A path that leaves the method between the two would
     ' leave the tree without redraws.
     Albero.EndUpdate()
@@ -780,6 +785,8 @@ Partial Public Class Asset
     RaiseEvent MostraCursoreDefault()
 
 #End Region
+
+    End Try
 
   End Sub
 
