@@ -295,7 +295,7 @@ Partial Public Class Asset
                                     ' operator is no longer returned stay in place. Every
                                     ' remaining child is read as an operator node, which holds
                                     ' because the placeholders were removed at the start.
-                                    For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For NumeroRecord = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoAttuale.Tag.SIDOperatore.ToString = SIDOperatore.ToString Then
                                             ' Esiste il nodo e lo aggiorno
                                             NodoOperatore = True
