@@ -67,6 +67,7 @@ Partial Public Class Asset
     End Try
 
     If Not ErroreDb Then
+      Try
 
       ' Columns are read by position: 0 is the raw SID bytes, 1 is the login name SQL Server
       ' resolves from that SID, 2 is the description. Reordering the select list breaks the reads
@@ -461,7 +462,10 @@ Partial Public Class Asset
 
       ' Runs after both a successful query and a failed one, but is never reached when Open
       ' failed, since then there was no open connection.
-      Connessione.Close()
+      Finally
+        If Lettore IsNot Nothing Then Lettore.Close()
+        Connessione.Close()
+      End Try
 
     Else
 
