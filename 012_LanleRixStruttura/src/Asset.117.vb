@@ -182,6 +182,7 @@ Partial Public Class Asset
                 If Not Errore Then
                     With Lettore
                         If .HasRows Then
+                            Try
                             While .Read()
                                 If UsaProgressBar Then
                                     Contatore = Contatore + 1
@@ -351,7 +352,7 @@ Partial Public Class Asset
                                     ' does not stop at a match; Trovato only records that one was
                                     ' seen. The chart children of a matched node are left
                                     ' untouched.
-                                    For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoScorrimento.Tag.StringaSIDOperatoreNT = FunzioniRentador.BinaryToSQLString(SIDOperatoreNT) Then
                                             Trovato = True
                                             Nodo = NodoScorrimento
@@ -480,6 +481,15 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End While
+                            Catch ex As Exception
+                                Errore = True
+                                MessaggioErrore = ex.Message
+                                Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
+                                Nodo.ForeColor = System.Drawing.Color.Red
+                                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoAccessoNegato)
+                                Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
+                                Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
+                            End Try
                         End If
                         .Close()
                     End With
