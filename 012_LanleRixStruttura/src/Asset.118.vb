@@ -477,7 +477,7 @@ Partial Public Class Asset
                                     NodoAppoggio.SelectedImageIndex =
                                         Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO1)
                                 Else
-                                    For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceAppoggio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         '*************************************************
                                         'SE IL NODO ESISTE GIA' NON LO SOSTITUISCE CON UNO
@@ -493,7 +493,7 @@ Partial Public Class Asset
 
                                         NodoIterazione = NodoIterazione.NextNode
 
-                                    Next Contatore
+                                    Next IndiceAppoggio
 
                                     If NodoTrovato = False Then
                                         NodoAppoggio = NodoPadre.Nodes.Add(DescrizioneTipoPianoOperativo1)
