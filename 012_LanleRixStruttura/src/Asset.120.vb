@@ -79,6 +79,7 @@ Partial Public Class Asset
 				Messaggio = ex.Message
 			End Try
 			If Errore = False Then
+				Try
 				With Reader
 					If .HasRows Then
 						' Only one Read is made. Further rows are ignored, and with no rows
@@ -195,6 +196,10 @@ Partial Public Class Asset
 					End If
 					.Close()
 				End With
+				Finally
+					Reader.Close()
+					Conn.Close()
+				End Try
 			Else
 				Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
 				Nodo.ForeColor = System.Drawing.Color.Red
