@@ -252,7 +252,7 @@ Partial Public Class Asset
                                     GoTo Inseriscichiave
                                 End If
 
-                                For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For J = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                     If CType(NodoT.Tag.SIDTipoPianoOperativo3, Guid) = SIDTipoPianoOperativo3 Then
                                         ItemTrovato = True
                                         NodoZ = NodoT
