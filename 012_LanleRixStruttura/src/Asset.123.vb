@@ -434,7 +434,7 @@ Partial Public Class Asset
                                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_VERSIONE_TIPO_PIANO_OPERATIVO)
                                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_VERSIONE_TIPO_PIANO_OPERATIVO)
                                 Else
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' As in the single-row load, an existing child with the
                                         ' same Version is renamed rather than duplicated. Each row
