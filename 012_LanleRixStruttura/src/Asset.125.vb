@@ -369,7 +369,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_REGIONE)
                                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_REGIONE)
                                 Else
-                                    For K = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For J = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCorrente.Tag.SIDRegione.ToString = SIDRegione.ToString Then
                                             AnalogoEsiste = True
                                             NodoFiglio = NodoCorrente
