@@ -185,7 +185,7 @@ Partial Public Class Asset
                                 NodoTmp = NodoPadre.FirstNode
                                 Trovato = False
                                 If NodoPadre.FirstNode IsNot Nothing Then
-                                    For IndiceTmp = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by area alone; region and organisation
                                         ' already equal the parent's through the query filter. A
                                         ' match only gets its text refreshed, so a reload renames
