@@ -83,6 +83,7 @@ Partial Public Class Asset
             '
             gbConnessione = New System.Data.SqlClient.SqlConnection(gbSP.StringaConnessione(NomeServer, NomeDataBase))
             Try
+            Try
                 '
                 ' Apro la connessione
                 '
@@ -229,13 +230,17 @@ Partial Public Class Asset
             Else
                 MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End If
-            ' The bar is hidden only when this call made it visible.
-            If ValorizzaProgressBar = True Then
-                ProgressBarCaricamentoDati_internal.Visible = False
-            End If
+            Finally
+                If Not gbReader Is Nothing Then gbReader.Close()
+                gbConnessione.Close()
+                ' The bar is hidden only when this call made it visible.
+                If ValorizzaProgressBar = True Then
+                    ProgressBarCaricamentoDati_internal.Visible = False
+                End If
 
-            Albero.EndUpdate()
-            RaiseEvent MostraCursoreDefault()
+                Albero.EndUpdate()
+                RaiseEvent MostraCursoreDefault()
+            End Try
         End Sub
 
         ''' <summary>
