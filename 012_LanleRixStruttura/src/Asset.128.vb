@@ -315,7 +315,7 @@ Partial Public Class Asset
                                     ' Every child is scanned without stopping, so if several
                                     ' children carry the same organisation, the last one is the
                                     ' one used.
-                                    For Ctr = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
+                                    For Max = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
 
                                         ' Both Guids are compared through their string form, which
                                         ' matches when the values are equal.
@@ -658,7 +658,7 @@ Partial Public Class Asset
 
                                 Else
 
-                                    For Ctr = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
+                                    For Max = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
 
                                         ' The Tag member is late-bound, so it is cast to Guid to
                                         ' compare by value with the row's organisation.
