@@ -222,7 +222,7 @@ Partial Public Class Asset
                                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1)
 
                                 Else
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Every child reached here must have a Tag exposing
                                         ' SIDTipoGruppoSupporto1 that converts to Guid.
                                         If CType(MyNextNode.Tag.SIDTipoGruppoSupporto1, Guid) = SIDTipoGruppoSupporto1 Then
