@@ -51,6 +51,7 @@ Partial Public Class Asset
         Dim SIDTipoGruppoSupporto2 As Guid = GUID_NULLO
         Dim DescrizioneTipoGruppoSupporto2 As String = vbNullString
         Dim NumeroRecordAggiunti As Long
+        Dim IndiceFiglio As Long
         Dim AperturaAdHoc As Boolean
         Dim NumeroRecord As Long
         Dim SpMgr As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
@@ -294,7 +295,7 @@ Partial Public Class Asset
                                     ' Every child's Tag must expose SIDTipoGruppoSupporto2.
                                     ' The loop does not stop at the first match, so if several
                                     ' children share the same id, the last one wins.
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(DirectCast(NodoIniziale.Tag, Object).SIDTipoGruppoSupporto2, Guid) = SIDTipoGruppoSupporto2 Then
                                             NodoTrovato = True
                                             NodoFiglio = NodoIniziale
@@ -435,6 +436,7 @@ Partial Public Class Asset
             StringaSQL = StringaSQL & "   on QueryRentadorTecniciComponenti.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
             StringaSQL = StringaSQL & " inner join TipiGruppoSupporto2"
             StringaSQL = StringaSQL & "   on (QueryRentadorTecniciComponenti.SIDOrganizzazione = TipiGruppoSupporto2.SIDOrganizzazione"
+            StringaSQL = StringaSQL & "   and QueryRentadorTecniciComponenti.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
             StringaSQL = StringaSQL & "   and QueryRentadorTecniciComponenti.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
             StringaSQL = StringaSQL & " where QueryRentadorTecniciComponenti.SIDTecnico = @SIDTecnico"
             StringaSQL = StringaSQL & "   and QueryRentadorTecniciComponenti.SIDOrganizzazione = @SIDOrganizzazione"
