@@ -355,7 +355,7 @@ Partial Public Class Asset
                                 Else
                                     ' Same match as the first-value method: every child with this
                                     ' group id is renamed, and Nodo ends on the last match.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If SliceNodiFigliSupporto.Tag.SIDGruppoSupporto.ToString = SIDGruppoSupporto.ToString Then
                                             NodoTrovato = True
                                             Nodo = SliceNodiFigliSupporto
