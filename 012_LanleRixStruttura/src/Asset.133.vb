@@ -377,7 +377,7 @@ Partial Public Class Asset
                                     ' ------------------------------------------------------------------------------
                                     ' Loop per aggiornare GruppiSupporto già esistenti
                                     ' ------------------------------------------------------------------------------
-                                    For iIndice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For iNumeroRecord = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' The scan does not stop at the first match, so every
                                         ' child is compared. A group that appears in several rows
                                         ' reuses its node instead of getting a duplicate. A
