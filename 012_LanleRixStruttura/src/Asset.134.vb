@@ -105,6 +105,7 @@ Partial Public Class Asset
         ' If Open fails, only the message box below is shown. No red node is added in that case.
         Vero = New SqlConnection(SharedMethods.StringaConnessione(NomeServer, NomeDatabase))
         Try
+        Try
             Vero.Open()
         Catch ex As Exception
             AccessoNega = True
@@ -247,7 +248,7 @@ Partial Public Class Asset
                                 Else
                                     ' The scan does not stop at the first match, so every child
                                     ' with the same SIDOperatore gets the new text.
-                                    For c = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For d = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If RamoEsistente.Tag.SIDOperatore.ToString = SIDOperatore1.ToString Then
                                             NodoTrovato = True
                                             NodoFiglio = RamoEsistente
@@ -286,11 +287,17 @@ Partial Public Class Asset
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                 End If
             End If
-            ' The connection is closed only on the path where Open succeeded.
+            ' The connection is closed here on the path where Open succeeded, and again below on every path.
             Vero.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+
+        Finally
+        If Not LettoreDati Is Nothing Then
+            LettoreDati.Close()
+        End If
+        Vero.Close()
 
         If ConProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -301,6 +308,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
