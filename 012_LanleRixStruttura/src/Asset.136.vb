@@ -313,7 +313,7 @@ Partial Public Class Asset
                            ' added by earlier rows are also searched. Children whose operator is
                            ' no longer returned are kept, because only access-denied nodes are
                            ' removed before reloading.
-                           For CoutoI = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                           For CoutoF = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                               ' Operators are matched by the string form of their SID and not by
                               ' text, so a renamed operator keeps its node. The loop does not stop
