@@ -25,7 +25,7 @@ Partial Public Class Asset
         Dim VersioneDB As Version
         Dim Trovato As Boolean
         Dim NodoAltroFiglio As TreeNode
-        Dim Conn As SqlConnection
+        Dim Conn As SqlConnection = Nothing
         Dim Comm As SqlCommand
         Dim Data As SqlDataReader = Nothing
         Dim ExErrore As Boolean
@@ -44,9 +44,11 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
 
-        ' Paired with EndUpdate before the method returns. Every database error is caught, so both
-        ' the success and failure paths reach it.
+        ' Paired with EndUpdate in the Finally block below, so it is reached even if reading the
+        ' rows throws.
         Me.Albero.BeginUpdate()
+
+        Try
 
         'Identifico i valori caratterizzanti del nodopadre
         NomeServer = NodoPadre.Tag.NomeServer
@@ -215,7 +217,7 @@ Partial Public Class Asset
                                     NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_QG_FLAG)
                                 Else
                                     'Conto gli elementi
-                                    For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For X = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         'Verifico se il nodo e' presente
                                         If NodoAltroFiglio.Tag.SIDQGFlag1.ToString = SIDQGFlag1.ToString Then
                                             'Il nodo e' presente
@@ -225,7 +227,7 @@ Partial Public Class Asset
                                         End If
 
                                         NodoAltroFiglio = NodoAltroFiglio.NextNode
-                                    Next I
+                                    Next X
 
                                     'Se il nodo non e' stato trovato lo creo
                                     If Not Trovato Then
@@ -274,14 +276,19 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
-        If ProgressBar Then
-            Me.ProgressBarCaricamentoDati_internal.Visible = False
-        End If
+        Finally
+            If ProgressBar Then
+                Me.ProgressBarCaricamentoDati_internal.Visible = False
+            End If
 
-        Me.Albero.EndUpdate()
+            If Not Data Is Nothing Then Data.Close()
+            If Not Conn Is Nothing Then Conn.Close()
 
-        ' Raised after EndUpdate, so the cursor returns to normal only once the tree repaints.
-        RaiseEvent MostraCursoreDefault()
+            Me.Albero.EndUpdate()
+
+            ' Raised after EndUpdate, so the cursor returns to normal only once the tree repaints.
+            RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
