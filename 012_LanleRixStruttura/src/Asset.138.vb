@@ -47,6 +47,7 @@ Partial Public Class Asset
         ' Every path below has to reach EndUpdate and MostraCursoreDefault at the end, or the tree
         ' stays frozen and the hourglass cursor stays on.
         Me.Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDB = NodoPadre.Tag.NomeDataBase
@@ -263,10 +264,14 @@ Partial Public Class Asset
             Call MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & DescrizioneErrore, 0 + 0, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not SQLDataReader Is Nothing Then SQLDataReader.Close()
+        If Not SQLConnection Is Nothing Then SQLConnection.Close()
         ' The bar is hidden only if this call showed it.
         If eseguiProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
         Me.Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -310,6 +315,7 @@ Partial Public Class Asset
         If Errore1 = False Then
 
 
+            Try
             QueryString = "Select SIDQGFlag2, DescrizioneQGFlag2"
             QueryString = QueryString & " from QueryRentadorQGFlag2"
             QueryString = QueryString & " order by DescrizioneQGFlag2"
@@ -379,7 +385,10 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
             End If
-            SQLConnection.Close()
+            Finally
+                If Not SQLDataReader Is Nothing Then SQLDataReader.Close()
+                SQLConnection.Close()
+            End Try
         Else
             Call MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & DescrizioneErrore, 0 + 0, My.Resources.Attenzione)
         End If
