@@ -387,7 +387,7 @@ Partial Public Class Asset
                                     Anno = Strings.Right("0000" & CStr(DataAppoggio.Year), 4)
                                     Mese = Strings.Right("00" & CStr(DataAppoggio.Month), 2)
                                     Giorno = Strings.Right("00" & CStr(DataAppoggio.Day), 2)
-                                    queryAppoggio &= " and DataModifica <= { d '" & Anno & "-" & Mese & "-" & Giorno & "' }"
+                                    queryAppoggio &= " and DataModifica < dateadd(day, 1, { d '" & Anno & "-" & Mese & "-" & Giorno & "' })"
                                 End If
 
                                 SID_ROOM = NodoSelezionato.Tag.SIDRoom
@@ -543,7 +543,7 @@ Partial Public Class Asset
                                     Anno = Strings.Right("0000" & CStr(DataAppoggio.Year), 4)
                                     Mese = Strings.Right("00" & CStr(DataAppoggio.Month), 2)
                                     Giorno = Strings.Right("00" & CStr(DataAppoggio.Day), 2)
-                                    queryAppoggio &= " and DataModifica <= { d '" & Anno & "-" & Mese & "-" & Giorno & "' }"
+                                    queryAppoggio &= " and DataModifica < dateadd(day, 1, { d '" & Anno & "-" & Mese & "-" & Giorno & "' })"
                                 End If
 
                                 SID_Pos = NodoSelezionato.Tag.SIDPostazione
