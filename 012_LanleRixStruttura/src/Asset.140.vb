@@ -30,6 +30,7 @@ Partial Public Class Asset
         Dim VersioneDataBase As Version
         Dim indice As Long
         Dim IndiceUltimo As Long
+        Dim indiceFiglio As Long
         Dim TreeNodeTemporaneo As System.Windows.Forms.TreeNode
         Dim trovato As Boolean
         Dim Cnn1 As System.Data.SqlClient.SqlConnection
@@ -230,7 +231,7 @@ Partial Public Class Asset
                                     ' does not stop at a match, so every child with that
                                     ' SIDFlag2 gets the new text, and itemAttuale ends on the
                                     ' last one.
-                                    For indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For indiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If TreeNodeTemporaneo.Tag.SIDFlag2.ToString = SIDFlag2.ToString Then
                                             trovato = True
                                             itemAttuale = TreeNodeTemporaneo
