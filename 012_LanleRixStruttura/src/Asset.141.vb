@@ -42,6 +42,7 @@ Partial Public Class Asset
         Dim VersioneDataBase As Version
         Dim indice As Long
         Dim numeroNodi As Long
+        Dim indiceFratello As Long
         Dim NodoTemp As TreeNode
         Dim TrovatoNodo As Boolean
 
@@ -64,10 +65,10 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
 
-        ' Every branch below falls through to EndUpdate and MostraCursoreDefault, so no early
-        ' Return may be added between here and there, or the tree stays frozen and the hourglass
-        ' stays on.
+        ' EndUpdate and MostraCursoreDefault run in the Finally block below, so the tree is
+        ' unfrozen and the hourglass cleared on every path, errors included.
         Albero.BeginUpdate()
+        Try
 
         'Recupero le informazioni relative al server e al database
         Server = NodoPadre.Tag.NomeServer
@@ -202,7 +203,7 @@ Partial Public Class Asset
                                     ' is read from each Tag. This relies on the access-denied
                                     ' markers having been removed above. Guids are compared
                                     ' through their string form.
-                                    For indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For indiceFratello = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoTemp.Tag.SIDQGFlag3.ToString = SidQGFlag3.ToString Then
                                             TrovatoNodo = True
                                             NodoFiglio = NodoTemp
@@ -245,6 +246,14 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If rs IsNot Nothing AndAlso Not rs.IsClosed Then
+            rs.Close()
+        End If
+        If Connessione IsNot Nothing Then
+            Connessione.Close()
+        End If
+
         ' ProgressBarDaUsare is True only when the bar was made visible above, so the bar is
         ' hidden exactly when it was shown.
         If ProgressBarDaUsare Then
@@ -254,6 +263,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -293,6 +303,13 @@ Partial Public Class Asset
         Database = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+
+        'Elimino eventuali nodi di accesso negato
+        For indice = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(indice).Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
+                NodoPadre.Nodes(indice).Remove()
+            End If
+        Next
 
         'Apro la connessione
         Connessione = New SqlConnection(SP.StringaConnessione(Server, Database))
