@@ -26,6 +26,7 @@ Partial Public Class Asset
         Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix
         Dim VersioneDB As Version
         Dim IndiceNodo As Long
+        Dim IndiceFiglio As Long
         Dim NumeroNodiNelRamo As Long
         Dim Aggiorna As Boolean
 
@@ -226,7 +227,7 @@ Partial Public Class Asset
                                     ' Tag that exposes SIDFlag3. A match only refreshes the text,
                                     ' so re-expanding the node never lists the same flag twice.
                                     ' Nodes whose flag is no longer returned are left in place.
-                                    For IndiceNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If Nodo.Tag.SIDFlag3.ToString = SIDFlag.ToString Then
                                             Aggiorna = True
                                             NodoFiglio = Nodo
