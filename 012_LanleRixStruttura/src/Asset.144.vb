@@ -30,6 +30,7 @@ Partial Public Class Asset
         Dim VersioneDataBase As System.Version
         Dim Index As Long
         Dim UltimoIndice As Long
+        Dim IndiceFiglio As Long
         Dim NodoAggiunto As Boolean
         Dim NodoOriginale As TreeNode
         ' Used here only to build the connection string with the control's timeout.
@@ -231,7 +232,7 @@ Partial Public Class Asset
                                     End If
                                 Else
                                     'Verifico se il nodo e' gia' presente
-                                    For Index = (NodoPadre.FirstNode.Index) To (NodoPadre.LastNode.Index)
+                                    For IndiceFiglio = (NodoPadre.FirstNode.Index) To (NodoPadre.LastNode.Index)
                                         If NodoOriginale.Text = LoginOperatore Then
                                             NodoAggiunto = True
                                             Figlio = NodoOriginale
@@ -245,7 +246,7 @@ Partial Public Class Asset
                                             End If
                                         End If
                                         NodoOriginale = NodoOriginale.NextNode
-                                    Next Index
+                                    Next IndiceFiglio
                                     If Not NodoAggiunto Then
                                         Figlio = NodoPadre.Nodes.Add(LoginOperatore)
                                         If IsNTGroup Then
