@@ -45,7 +45,8 @@ Partial Public Class Asset
         If Not Errore Then
             Dim SQLSL As String
             Dim Comando As SqlCommand
-            Dim Reader As SqlDataReader
+            Dim Reader As SqlDataReader = Nothing
+            Try
             'Cerco i servizi del gruppo di servizi
             SQLSL = "Select SIDServizioEnterprise, DescrizioneServizioEnterprise"
             SQLSL = SQLSL & " from SEGruppiDiServiziServiziEnterprise"
@@ -247,7 +248,10 @@ Partial Public Class Asset
             End If
             ' The connection is closed only on this path, because it was never opened when Open
             ' failed.
-            Connessione.Close()
+            Finally
+                If Reader IsNot Nothing Then Reader.Close()
+                Connessione.Close()
+            End Try
         Else
             ' An Open failure is the only case that shows a message box. The tree stays unchanged.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
