@@ -438,7 +438,7 @@ Partial Public Class Asset
                                     ' would be kept. Every sibling must carry a
                                     ' SIDServizioEnterprise that converts to Guid. The cleanup at
                                     ' the top keeps error nodes out of this scan.
-                                    For ConteggioNodi = NodoPadre.FirstNode.Index To _
+                                    For ConteggioNodiFigli = NodoPadre.FirstNode.Index To _
                                         NodoPadre.LastNode.Index
                                         If CType(NodoServizioEnterprise.Tag.
                                                     SIDServizioEnterprise, Guid) =
