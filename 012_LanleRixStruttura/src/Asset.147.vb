@@ -58,6 +58,7 @@ Partial Public Class Asset
             Comando.Parameters.AddWithValue("@SIDOrganizzazione", LocaleIDOrganizzazione)
             Comando.Parameters.AddWithValue("@SIDGruppoDiServizi", LocaleIDGruppoDiServizi)
             Dim LettoreDati As System.Data.SqlClient.SqlDataReader = Nothing
+            Try
             ' Any exception from ExecuteReader, not only a permission error, leads to the
             ' access-denied node below.
             Try
@@ -218,7 +219,10 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO)
             End If
-            ConnessioneSQL.Close()
+            Finally
+                If LettoreDati IsNot Nothing Then LettoreDati.Close()
+                ConnessioneSQL.Close()
+            End Try
         Else
             ' A connection failure adds nothing to the tree. The user only sees the message
             ' returned by the provider.
