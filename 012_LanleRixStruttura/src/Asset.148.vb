@@ -28,6 +28,7 @@ Partial Public Class Asset
         Dim SottoNodo As TreeNode
         Dim ContaNodi As Int64
         Dim IndiceUltimoNodo As Int64
+        Dim ContaSottoNodi As Int64
 
         'Flag per stabilire se una coppia esiste già nell'albero
         Dim ServizioEnterpriseEsistente As Boolean
@@ -294,7 +295,7 @@ Partial Public Class Asset
                                     ' The scan does not stop at the first match, so if two
                                     ' children carry the same SIDServizioEnterprise, both are
                                     ' renamed and the later one becomes NodoCorrente.
-                                    For ContaNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For ContaSottoNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' All remaining children are service nodes here, because
                                         ' dummy nodes were removed at the start. This conversion
                                         ' depends on every child Tag carrying
