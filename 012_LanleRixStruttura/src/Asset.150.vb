@@ -118,6 +118,7 @@ Partial Public Class Asset
             End Try
             If Not swErrore Then
                 With Select_SqlDataReader
+                    Try
                     ' With no rows, nothing is added and existing children are left untouched.
                     If .HasRows Then
 
@@ -215,8 +216,11 @@ Partial Public Class Asset
                         End If
 
                     End If
+                    Finally
                     ' The reader is closed only on the success path, where it exists.
                     .Close()
+                    ConnessioneSQL.Close()
+                    End Try
                 End With
 
             Else
