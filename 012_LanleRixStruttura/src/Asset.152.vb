@@ -413,7 +413,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_RUOLO_TECNICO)
                                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_RUOLO_TECNICO)
                                 Else
-                                    For y = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For z = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(NodoTmp.Tag.SIDRuoloTecnico, Guid) = SID_RuoloTecnico Then
                                             APiudiUno = True
                                             NodoFiglio = NodoTmp
