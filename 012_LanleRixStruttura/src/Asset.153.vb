@@ -73,6 +73,7 @@ Partial Public Class Asset
         ' If the database cannot be opened, the query is skipped and a message box shows the error
         ' text. No node is added in that case.
         If FlagErrore = False Then
+            Try
             'Organizzo la query da inviare al server
             strOriginalCommand = _
                     "select Postazioni.SIDOrganizzazione, Postazioni.SIDPostazione," & _
@@ -107,6 +108,7 @@ Partial Public Class Asset
             'Carico il risultato
             If FlagErrore = False Then
                 With objReader
+                    Try
                     If .HasRows Then
 
                         ' Only the first row is read, which is the workstation whose description
@@ -204,9 +206,11 @@ Partial Public Class Asset
                             End If
                         End If
                     End If
+                    Finally
                     ' The reader is closed even when there are no rows. This happens before the
                     ' connection is closed below.
                     .Close()
+                    End Try
                 End With
             Else
                 NodoFiglio = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
@@ -217,7 +221,9 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
 
             End If
+            Finally
             objDbConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & RispostaDB, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
