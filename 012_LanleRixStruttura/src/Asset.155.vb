@@ -97,6 +97,7 @@ Partial Public Class Asset
             DescErr = ex.Message
         End Try
 
+        Try
         If Not ErrApertura Then
 
             ' The progress bar is optional. When it is Nothing, the extra count query is skipped.
@@ -298,14 +299,16 @@ Partial Public Class Asset
                     SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
                 End If
             End If
-            ' The connection is closed only on this path, because the failed Open leaves nothing
-            ' to close.
+            ' The connection is closed here on the normal path. Close is safe to repeat, and the
+            ' Finally block below also runs it, closing any open reader with it.
             ConnessioneDB.Close()
         Else
             ' A connection failure shows a message box, and no placeholder node is added, so the
             ' parent's children stay as they were after the cleanup above.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDB.Close()
         ' The bar is hidden only if this call showed it.
         If CaricamentoProgressivo Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -315,6 +318,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' Segnala che il sottoalbero è stato ricostruito
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
