@@ -244,7 +244,7 @@ Partial Public Class Asset
 									' so if there are duplicates the last one wins. New areas are
 									' appended, so ordering by DescrizioneArea holds only among
 									' nodes added in this pass.
-									For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+									For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 										If NodoCorrente.Tag.SIDArea.ToString = SIDArea.ToString Then
 											NodoAggiunto = True
 											NodoInAttesa = NodoCorrente
