@@ -186,7 +186,7 @@ Partial Public Class Asset
                                     ' the same SIDSito the last one is updated. A reused node
                                     ' keeps its place and only takes the current description,
                                     ' while new sites are appended after the existing nodes.
-                                    For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For J As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Access-denied children were removed at the top, so every
                                         ' child scanned here is read through SIDSito.
                                         If NodoF.Tag.SIDSito.ToString = SIDSito.ToString Then
