@@ -179,10 +179,10 @@ Partial Public Class Asset
                                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING)
                                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING)
                                 Else
-                                    ' The loop walks the siblings through temp, and indice only
+                                    ' The loop walks the siblings through temp, and indiceNodo only
                                     ' bounds the number of steps. temp is Nothing after the last
                                     ' step and is not used again.
-                                    For indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For indiceNodo As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Each remaining child's Tag must expose SIDBuilding. The
                                         ' access-denied nodes, which lack it, were removed above.
                                         ' The comparison uses ToString because Tag is late-bound.
