@@ -49,6 +49,7 @@ Partial Public Class Asset
 
         'Apro la connessione al DataBase
         ConnectionSQL = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Try
             ConnectionSQL.Open()
@@ -185,6 +186,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & TestoErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If DataReaderSql IsNot Nothing Then DataReaderSql.Close()
+            ConnectionSQL.Close()
+        End Try
 
     End Sub
 
