@@ -67,9 +67,10 @@ Partial Public Class Asset
             For i = NodoPadre.FirstNode.Index To UltimoIndice
                 NodoAppoggio = NodoCorrente
                 If i <> UltimoIndice Then NodoCorrente = NodoCorrente.NextNode
-                ' Only NODO_ITEM children are dropped. Room nodes from an earlier load stay, with
-                ' their own children, and are matched by SIDRoom below.
-                If NodoAppoggio.Tag.TipoNodo = TipoNodoAlberoStruttura.NODO_ITEM Then
+                ' Only NODO_ITEM and access-denied children (this loader's and CaricaRoomsPrimoValore's)
+                ' are dropped. Room nodes from an earlier load stay, with their own children, and are
+                ' matched by SIDRoom below.
+                If NodoAppoggio.Tag.TipoNodo = TipoNodoAlberoStruttura.NODO_ITEM OrElse NodoAppoggio.Tag.TipoNodo = TipoNodoAlberoStruttura.NODO_ACCESSONEGATO OrElse NodoAppoggio.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
                     NodoAppoggio.Remove()
                 End If
             Next 'i
@@ -87,6 +88,8 @@ Partial Public Class Asset
         Dim NumeroRecord As Long
 
         SQLConnection = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+
+        Try
 
         ' Only a failure to open shows a message box, and no marker node is added then. The
         ' NODO_ITEM children are already removed by this point.
@@ -233,7 +236,7 @@ Partial Public Class Asset
                                     ' child is compared with no early exit, so if two children
                                     ' share a SIDRoom, the last one becomes NodoAppoggio. The
                                     ' GUIDs are compared by their string form.
-                                    For j = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' controllo se il nodo e' gia' presente
                                         If NodoCorrente.Tag.SIDRoom.ToString = SIDRoom.ToString Then
                                             NodoSelezionato = True
@@ -242,7 +245,7 @@ Partial Public Class Asset
                                         End If
                                         ' incremento i nodi per il check su eventuali nodi gia' inseriti
                                         NodoCorrente = NodoCorrente.NextNode
-                                    Next 'j
+                                    Next 'i
                                     ' New rooms are appended after the existing children, so the
                                     ' children follow DescrizioneRoom order only on a first load.
                                     If NodoSelezionato = False Then
@@ -327,6 +330,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If IsNothing(SqlDataReader) = False Then SqlDataReader.Close()
+        SQLConnection.Close()
+
         ' The bar is hidden only if this call showed it.
         If LetturaProgressBar = True Then
             ' disbilito la progress bar
@@ -337,6 +344,7 @@ Partial Public Class Asset
 
         ' lancio evento mostra cursore default
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 #End Region
