@@ -87,6 +87,7 @@ Partial Public Class Asset
             ErroreConnessione = True
             MessaggioErrore = ex.Message
         End Try
+        Try
         If Not ErroreConnessione Then
             If ProgressBarCaricamentoDati_internal IsNot Nothing Then
                 EseguiAggiornamentoDiBarra = True
@@ -293,14 +294,16 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
             End If
-            ' Close is reached only when Open succeeded. A failed Open leaves nothing open to
-            ' close.
+            ' The connection is closed here on the normal path. Close is safe to repeat, and the
+            ' Finally block below also runs it.
             ConnessioneAperta.Close()
         Else
             ' When the connection fails no node is added under the room, and only this message box
             ' reports the error.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneAperta.Close()
 
         ' The bar is hidden only if this call made it visible.
         If EseguiAggiornamentoDiBarra Then
@@ -310,6 +313,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
