@@ -266,7 +266,7 @@ Partial Public Class Asset
                                     ' Linear scan over all current children, comparing the GUIDs
                                     ' as strings. A match only refreshes the text, so the user
                                     ' shown stays current while the icon and Tag are kept.
-                                    For Counter = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoSuccessivo.Tag.SIDPostazione.ToString = SIDPostazione.ToString Then
                                             Trovato = True
                                             NodoFiglio = NodoSuccessivo
