@@ -145,6 +145,7 @@ Partial Public Class Asset
             '-----------------------------------------------------------------------
             ' SE LA QUERY E' STATA SCRITTA SENZA PROBLEMI
             '-----------------------------------------------------------------------
+            Try
             If Not ErroreSQL Then
                 With SQLDataReader
                     '-----------------------------------------------------------------------
@@ -256,7 +257,10 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
             End If
-            SQLConnection.Close()
+            Finally
+                If SQLDataReader IsNot Nothing Then SQLDataReader.Close()
+                SQLConnection.Close()
+            End Try
         Else
             ' On a failed Open no node is added or changed; only the message is shown.
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreSQLMessaggio, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
