@@ -334,7 +334,7 @@ Partial Public Class Asset
 
                                 Else
 
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For i2 = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' Error nodes were removed at the start, so every child
                                         ' left here is expected to carry SIDPostazione. The loop
@@ -351,7 +351,7 @@ Partial Public Class Asset
 
                                         NodoCorrente = NodoCorrente.NextNode()
 
-                                    Next i
+                                    Next i2
 
                                     ' Only missing workstations are added. A matched node keeps
                                     ' its children and expansion state. Children whose workstation
