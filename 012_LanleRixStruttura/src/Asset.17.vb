@@ -1757,7 +1757,7 @@ Partial Public Class Asset
                 If ExistFirst Then
                     For N As Integer = myNode.FirstNode.Index To myNode.LastNode.Index
                         TNPostazioni = TN.NextNode
-                        If TN.Tag.TipoNodo = TipoNodoAlberoStruttura.TipoSoluzione2 Then
+                        If TN.Tag.TipoNodo = TipoNodoAlberoStruttura.TipoSoluzione3 Then
                             TN.Remove()
                         End If
                         TN = TNPostazioni
