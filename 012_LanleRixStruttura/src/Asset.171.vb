@@ -32,7 +32,7 @@ Partial Public Class Asset
         Dim UltimoIndice_ As Long
         Dim PrimoNodoStruttura_ As Boolean
         Dim NodoScaricoEsaminato_ As TreeNode
-        Dim Connessione_ As SqlConnection
+        Dim Connessione_ As SqlConnection = Nothing
         Dim Comando_ As SqlCommand
         Dim Reader_ As SqlDataReader = Nothing
         Dim ErroreConnessione_ As Boolean
@@ -89,6 +89,7 @@ Partial Public Class Asset
             Next
         End If
 
+        Try
         Connessione_ = New SqlClient.SqlConnection _
             (SP_.StringaConnessione(Organizzazione350_, DataBaseOrganizzazione350_))
 
@@ -273,7 +274,7 @@ Partial Public Class Asset
                                     ' only gets its text replaced; its icon, tag and children
                                     ' stay as they were. The loop does not stop at the first
                                     ' match, so with duplicate ids the last one is kept.
-                                    For ConteggiTreeNode_ = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceRicerca_ As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Se il nodo ha l'id dell'organizzazione ne aggiorno il testo
                                         If CType(NodoScaricoEsaminato_.Tag.SIDOrganizzazione, Guid) = IdOrganizzazione_ Then
                                             PrimoNodoStruttura_ = True
@@ -282,7 +283,7 @@ Partial Public Class Asset
                                         End If
                                         ' Passo al successivo
                                         NodoScaricoEsaminato_ = NodoScaricoEsaminato_.NextNode
-                                    Next ConteggiTreeNode_
+                                    Next IndiceRicerca_
 
                                     ' Se la ricerca determina che non c'è lo inserisco
                                     If Not PrimoNodoStruttura_ Then
@@ -481,6 +482,14 @@ Partial Public Class Asset
 
         End If    ' Controllo dell'apertura della connessione
 
+        Finally
+            If Reader_ IsNot Nothing AndAlso Not Reader_.IsClosed Then
+                Reader_.Close()
+            End If
+            If Connessione_ IsNot Nothing Then
+                Connessione_.Close()
+            End If
+
         ' The bar is hidden only when it was shown.
         If ProgressBarLanleRixAttiva_ Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -489,6 +498,8 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+
+        End Try
 
     End Sub
 
