@@ -368,7 +368,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = CodiceImmagine
                                     NodoFiglio.SelectedImageIndex = CodiceImmagine
                                 Else
-                                    For cont = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For max = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(NodoCorrente.Tag.SIDTipoHardware, Guid) = SIDTipoHardware Then
                                             TrovatoNodo = True
                                             NodoFiglio = NodoCorrente
