@@ -189,7 +189,7 @@ Partial Public Class Asset
                                     NuovoNodo.ImageIndex = NodoPadre.Tag.TipoIcona
                                     NuovoNodo.SelectedImageIndex = NodoPadre.Tag.TipoIcona
                                 Else
-                                    For x = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For y = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' A manufacturer already in the tree is matched by its
                                         ' SID, not its text. Its text and icon are refreshed in
                                         ' place instead of a duplicate being added. The
