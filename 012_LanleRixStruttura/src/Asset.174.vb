@@ -61,6 +61,7 @@ Partial Public Class Asset
         End Try
 
         If InErrore = False Then
+            Try
 
             Sql = "Select SIDModelloHardware, DescrizioneModello"
             Sql = Sql & " from ModelliHardware"
@@ -244,7 +245,10 @@ Partial Public Class Asset
 
             End If
 
-            cn.Close()
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                cn.Close()
+            End Try
 
         Else
 
