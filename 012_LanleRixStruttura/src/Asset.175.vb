@@ -66,6 +66,7 @@ Inherits System.Windows.Forms.UserControl
         End Try
 
         If Not Errore Then
+            Try
             ' Inizializzo il reader per l'interrogazione della tabella
             Sql = "Select SIDModelloHardware, DescrizioneModello, PartNumber"
             Sql = Sql & " from ModelliHardware"
@@ -308,7 +309,10 @@ Inherits System.Windows.Forms.UserControl
 
             ' Reached both after a successful read and after a failed query, so the connection is
             ' released on either outcome.
-            SqlConnessione.Close()
+            Finally
+                If SqlDataReader IsNot Nothing Then SqlDataReader.Close()
+                SqlConnessione.Close()
+            End Try
         Else
             ' Shown only when the connection could not be opened. The server's own message is
             ' appended after the localized text.
