@@ -223,7 +223,7 @@ Partial Public Class Asset
                                     ' is updated in place, keeping its expansion state and its
                                     ' place in the tree. The loop does not stop at a match, so
                                     ' every matching child is updated.
-                                    For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Every child's Tag must hold Guid values for all six
                                         ' fields, because the CType conversions run for each
                                         ' child.
