@@ -115,6 +115,8 @@ Partial Public Class Asset
             MessaggioDiErrore = EX.Message
         End Try
 
+        Try
+
         '--------------------------------------------------------------------------
         'MEMORIZZA IL NUMERO DI ITEM PRESENTI NEL MENU DI TIPO "ACCESSORIO"
         'DELL'ACCESSORIO E INIZIALIZZA LA PROGRESSBAR CHE SERVE PER VISUALIZZARE
@@ -305,7 +307,7 @@ Partial Public Class Asset
                                     ' refreshes the text and icon, so the node and its subtree
                                     ' stay where they are. Children that match no row are not
                                     ' removed here.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(N.Tag.SIDTipoHardware, Guid) = SIDTipoHardware And
                                                CType(N.Tag.SIDProduttoreHardware, Guid) = SIDProduttoreHardware And
                                                CType(N.Tag.SIDModelloHardware, Guid) = SIDModelloHardware And
@@ -382,6 +384,12 @@ Partial Public Class Asset
             ' the server's message.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioDiErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If LanleRixDr IsNot Nothing Then
+                LanleRixDr.Close()
+            End If
+            LogiXconnection.Close()
+        End Try
 
         ' StatoProgressBar is True only when the connection opened and a progress bar is set.
         If StatoProgressBar Then
