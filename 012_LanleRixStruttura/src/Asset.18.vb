@@ -108,6 +108,7 @@ Partial Public Class Asset
 				MsgBox(My.Resources.Per_eseguire_questa_funzione_l_utente_deve_essere_DbOwner_oppure_deve_far_parte_del_gruppo_SysAdmin, MsgBoxStyle.Critical, My.Resources.Attenzione)
 			End If
 		End With
+		FormUpgrade.Dispose()
 	End Sub
 
 	''' <summary>
