@@ -127,8 +127,10 @@ Partial Public Class Asset
                 ErroreTabelle = True
                 MessaggioErroreConnessione = EX.Message
             End Try
+            Try
             If Not ErroreTabelle Then
                 With SelezioneHardware
+                    Try
                     If .HasRows Then
                         .Read()
                         ' Columns 3 to 6 must not be NULL, because GetString throws on DBNull.
@@ -218,8 +220,10 @@ Partial Public Class Asset
                             End If
                         End If
                     End If
+                    Finally
                     ' The reader is closed before its connection is closed.
                     .Close()
+                    End Try
                 End With
             Else
                 ' This is tagged as a loading message, so the cleanup at the start of the next
@@ -230,7 +234,9 @@ Partial Public Class Asset
                 NodoSistemaMaster.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 NodoSistemaMaster.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
+            Finally
             ConnessioneHardware.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio &
                    ": " & MessaggioErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
