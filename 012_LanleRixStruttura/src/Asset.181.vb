@@ -235,6 +235,7 @@ Partial Public Class Asset
                     With Lettore
                         If .HasRows = True Then
 
+                            Try
                             While .Read()
                                 ' --- LEGGE I VALORI DEL DATA READER E LI ASSEGNA ALLE VARIABILI
 
@@ -301,7 +302,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = CodiceIcona
                                     NodoFiglio.SelectedImageIndex = CodiceIcona
                                 Else
-                                    For appoggio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For NumeroNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' The match needs the same accessory and the same master,
                                         ' so one master appears only once under a given accessory.
                                         If NodoConFigli.Tag.SIDTipoHardware = SIDTipoHardware And NodoConFigli.Tag.SIDProduttoreHardware = SIDProduttoreHardware And NodoConFigli.Tag.SIDModelloHardware = SIDModelloHardware And NodoConFigli.Tag.SIDTipoHardwareMaster = SIDTipoHardwareMaster And NodoConFigli.Tag.SIDProduttoreHardwareMaster = SIDProduttoreHardwareMaster And NodoConFigli.Tag.SIDModelloHardwareMaster = SIDModelloHardwareMaster Then
@@ -321,7 +322,7 @@ Partial Public Class Asset
                                         Else
                                         End If
                                         NodoConFigli = NodoConFigli.NextNode
-                                    Next appoggio
+                                    Next NumeroNodo
                                     If TrovatoRecord = False Then
                                         Descrizione = DescrizioneTipoHardware & " " & DescrizioneProduttore & " " & DescrizioneModello
                                         If Trim(PartNumber) = "" Then
@@ -350,6 +351,16 @@ Partial Public Class Asset
                                 End If
 
                             End While
+                            Catch
+                                .Close()
+                                Server.Close()
+                                If CheckProgressBar = True Then
+                                    ProgressBarCaricamentoDati_internal.Visible = False
+                                End If
+                                Albero.EndUpdate()
+                                RaiseEvent MostraCursoreDefault()
+                                Throw
+                            End Try
 
                         Else
                         End If
