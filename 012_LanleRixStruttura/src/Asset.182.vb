@@ -421,7 +421,7 @@ Partial Public Class Asset
                                     ' is walked through Figlio1.NextNode. The loop does not stop
                                     ' at a match, so Figlio1 ends as Nothing after the last child.
                                     ' Every child's Tag must expose SIDGuasto here.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For j As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(Figlio1.Tag.SIDGuasto, Guid) = SIDGuasto Then
                                             Presente = True
                                             Figlio = Figlio1
