@@ -433,7 +433,7 @@ Partial Public Class Asset
                                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA1)
                                 Else
                                     ' *** Il nodo NON è vuoto
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' *** Ricerco elemento
                                         If NodoFiglio.Tag.SIDTipoProblema1 = SIDTipoProblema1 Then
                                             ' *** Elemento trovato
@@ -442,7 +442,7 @@ Partial Public Class Asset
                                             Nodo.Text = DescrizioneTipoProblema1
                                         End If
                                         NodoFiglio = NodoFiglio.NextNode
-                                    Next Indice
+                                    Next IndiceFiglio
 
                                     If NodoPresente = False Then
                                         ' *** Creo il nuovo nodo
