@@ -211,7 +211,7 @@ Partial Public Class Asset
                                     ' SIDRiparazione is renamed in place, and an unmatched row
                                     ' is appended. Children with no matching row are never
                                     ' removed here.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For c = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' GUIDs are compared through their string form. The
                                         ' Tag is late bound, so every child Tag must expose
                                         ' SIDRiparazione.
