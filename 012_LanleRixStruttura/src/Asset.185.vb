@@ -369,6 +369,9 @@ Partial Public Class Asset
                                 ' be NULL in the table. Trim strips leading and trailing spaces
                                 ' before the text is shown.
                                 DescrizioneTipoSoluzione1 = Trim(.GetString(1))
+                                If SIDTipoSoluzione1 = GUID_SISTEMA Then
+                                    DescrizioneTipoSoluzione1 = My.Resources.Tipo_di_soluzione_non_definito
+                                End If
 
                                 NodoCorrente = NodoPadre.FirstNode
                                 NodoTrovato = False
