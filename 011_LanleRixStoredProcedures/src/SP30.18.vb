@@ -145,9 +145,8 @@ Partial Public Class SP30
 
                     'Attendo il completamento della query per 'AsyncQueryTimeOut' secondi massimo
                     If Not Me.ErroreFunzione Then
-                        ' A False result is treated as a timeout and ends with -1002.
-                        ' EndExecuteNonQuery is then never called, and the connection is closed
-                        ' with the command unfinished.
+                        ' A False result is treated as a timeout: the command is cancelled and
+                        ' ended, and the call ends with -1002.
                         If SP.AttendiRitardoQueryAsincrona(IAResult, AsyncQueryTimeOut, SleepThreadTimeOut) Then
                             Try
                                 ' Errors raised by the procedure surface here rather than at
@@ -213,6 +212,11 @@ Partial Public Class SP30
                                 End Select
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAResult)
+                            Catch excErrore As Exception
+                            End Try
                             Me.ErroreFunzione = True
                             ' The same fields as Me.NumeroErrore and Me.StringaErrore.
                             NumeroErrore = -1002
@@ -385,6 +389,11 @@ Partial Public Class SP30
 
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAResult)
+                            Catch excErrore As Exception
+                            End Try
                             Me.ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
