@@ -225,8 +225,8 @@ Partial Public Class SP30
 					End Try
 
 					If Not Me.ErroreFunzione Then
-						' A False result takes the timeout path, and EndExecuteNonQuery is then
-						' not called.
+						' A False result takes the timeout path, which cancels the command and
+						' then ends it.
 						If SP.AttendiRitardoQueryAsincrona(CallBack, Me.AsyncQueryTimeOut, Me.SleepThreadTimeOut) Then
 							Try
 								Comando.EndExecuteNonQuery(CallBack)
@@ -288,6 +288,11 @@ Partial Public Class SP30
 								End If
 							End If
 						Else
+							Try
+								Comando.Cancel()
+								Comando.EndExecuteNonQuery(CallBack)
+							Catch ex As Exception
+							End Try
 							Me.ErroreFunzione = True
 							' The value -1002 is set only here and marks the time limit, kept
 							' apart from the codes the procedure itself returns.
@@ -558,6 +563,11 @@ Partial Public Class SP30
 
 							End If
 						Else
+							Try
+								Comando.Cancel()
+								Comando.EndExecuteNonQuery(CallBack)
+							Catch ex As Exception
+							End Try
 							Me.ErroreFunzione = True
 							Me.NumeroErrore = -1002
 							Me.StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
