@@ -74,6 +74,7 @@ Partial Public Class SP35
         End Try
         '
         If Not (ErroreConnessione) Then
+            Try
             '
             StringaSQL_internal = "Select * from Sysobjects"
             ' object_id gives NULL for an unknown name, so an empty result means the procedure is
@@ -675,8 +676,9 @@ Partial Public Class SP35
                                         ' text joins type code, call number and reference year
                                         ' with hyphens, so call number 125 reads "<message> <type
                                         ' code>-125-<year>.". The type code comes from a further
-                                        ' call outside any Try, so an exception there leaves this
-                                        ' method instead of landing in the error fields.
+                                        ' call outside any Catch, so an exception there leaves this
+                                        ' method, after the Finally below has closed the
+                                        ' connection, instead of landing in the error fields.
                                         StringaErrore_internal = My.Resources.Ticket_creato_correttamente_con_il_codice & " " _
                                                                 & LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, _
                                                                     NomeDataBase, _
@@ -724,7 +726,9 @@ Partial Public Class SP35
                 '
             End If
             '
-            ConnessioneSQL.Close()
+            Finally
+                ConnessioneSQL.Close()
+            End Try
             '
         Else
             ' devo uscire con errore
