@@ -209,6 +209,7 @@ Partial Public Class SP35
       StringaErrore_internal = ex.Message
     End Try
     If ErroreConnessione = False Then
+      Try
       StringaSQL_internal = "Select * from Sysobjects"
       StringaSQL_internal += " where id = object_id(N'[dbo].' + QUOTENAME(@NomeComando))"
       SQLCommand = New SqlClient.SqlCommand(StringaSQL_internal, SQLConnessione)
@@ -492,9 +493,12 @@ Partial Public Class SP35
           End If
         End If
       End If
-      ' Closed only on the path where the connection opened. A timed-out command is not waited for
+      ' Closed only on the path where the connection opened, also when an exception such as a
+      ' failed ticket-code lookup leaves the method. A timed-out command is not waited for
       ' any longer.
-      SQLConnessione.Close()
+      Finally
+        SQLConnessione.Close()
+      End Try
     Else
       ErroreFunzione_internal = True
     End If
