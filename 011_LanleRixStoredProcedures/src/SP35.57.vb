@@ -53,6 +53,7 @@ Partial Public Class SP35
         End Try
 
         If Not SwErrore Then
+            Try
             ' The existence check runs first, so a database without this procedure gets a clear
             ' message instead of an execution error.
             StringaSQL_internal = "Select * from Sysobjects"
@@ -393,7 +394,9 @@ Partial Public Class SP35
                 End If
             End If
 
-            Connessione.Close()
+            Finally
+                Connessione.Close()
+            End Try
         Else
             ErroreFunzione_internal = True
         End If
