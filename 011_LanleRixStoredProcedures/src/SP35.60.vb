@@ -85,6 +85,7 @@ Partial Public Class SP35
         End Try
         'controllo se non ci sono stati errori sulla connessione
         If Not ErroreConnessione Then
+            Try
             'dichiarazione della stringa SQL
             StringaSQL_internal = "Select * from Sysobjects"
             'costruzione della stringa SQL
@@ -522,7 +523,9 @@ Partial Public Class SP35
                 End If
             End If
             'chiusura della connessione al DataBase
-            ConnessioneSQL.Close()
+            Finally
+                ConnessioneSQL.Close()
+            End Try
         Else
             'errore di connessione al database
             ErroreFunzione_internal = True
