@@ -507,8 +507,10 @@ Partial Public Class SP35
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                     ' The XML goes as the element's text from XElement.ToString. The header marks
-                    ' CustomValues as required, and the caller must pass an element here.
-                    ComandoSQL.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+                    ' CustomValues as required; a Nothing element leaves the parameter unsupplied.
+                    If CustomValues IsNot Nothing Then
+                        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+                    End If
 
                     Try
                         ' Any exception from the call, including an error raised inside the
