@@ -177,19 +177,18 @@ Partial Public Class SP35
                         'la stored procedure ha eseguito: vedo se ha tornato dei valori
                         'Verifico il parametro di ritorno
                         Try
+                            ' Read before @Ritorno, so the conversion message from a NULL
+                            ' @Ritorno below replaces this text. A NULL @StringaErrore gives "".
+                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
+                        Catch Ex As Exception
+                            StringaErrore_internal = ""
+                        End Try
+                        Try
                             ' If @Ritorno comes back as NULL, CInt throws and the code becomes -1.
                             NumeroErrore_internal = CInt(Cmd.Parameters.Item("@Ritorno").Value)
                         Catch Ex As Exception
                             NumeroErrore_internal = -1
                             StringaErrore_internal = Ex.Message
-                        End Try
-                        Try
-                            ' This text replaces any message set just above, so the conversion
-                            ' message from a NULL @Ritorno is not kept. A NULL @StringaErrore
-                            ' gives "".
-                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
-                        Catch Ex As Exception
-                            StringaErrore_internal = ""
                         End Try
                         ' Only a positive code counts as success. Zero and every negative code are
                         ' failures; for example, 1 succeeds and 0 fails.
@@ -371,15 +370,15 @@ Partial Public Class SP35
                         'la stored procedure ha eseguito: vedo se ha tornato dei valori
                         'Verifico il parametro di ritorno
                         Try
+                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
+                        Catch Ex As Exception
+                            StringaErrore_internal = ""
+                        End Try
+                        Try
                             NumeroErrore_internal = CInt(Cmd.Parameters.Item("@Ritorno").Value)
                         Catch Ex As Exception
                             NumeroErrore_internal = -1
                             StringaErrore_internal = Ex.Message
-                        End Try
-                        Try
-                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
-                        Catch Ex As Exception
-                            StringaErrore_internal = ""
                         End Try
                         ' Only a positive code is success; 0 and negatives set the failure flag.
                         If NumeroErrore_internal > 0 Then
@@ -556,15 +555,15 @@ Partial Public Class SP35
                         'la stored procedure ha eseguito: vedo se ha tornato dei valori
                         'Verifico il parametro di ritorno
                         Try
+                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
+                        Catch Ex As Exception
+                            StringaErrore_internal = ""
+                        End Try
+                        Try
                             NumeroErrore_internal = CInt(Cmd.Parameters.Item("@Ritorno").Value)
                         Catch Ex As Exception
                             NumeroErrore_internal = -1
                             StringaErrore_internal = Ex.Message
-                        End Try
-                        Try
-                            StringaErrore_internal = CStr(Cmd.Parameters.Item("@StringaErrore").Value)
-                        Catch Ex As Exception
-                            StringaErrore_internal = ""
                         End Try
                         ' Success needs a positive code; 0, -1 and -2 all count as failure.
                         If NumeroErrore_internal > 0 Then
