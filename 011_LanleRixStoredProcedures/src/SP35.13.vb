@@ -777,6 +777,15 @@ Partial Public Class SP35
 
                         If ErroreFunzione_internal = False Then
                             Try
+                                ' CStr on a DBNull output throws in Visual Basic, so a procedure
+                                ' that leaves @StringaErrore NULL ends with an empty message. A
+                                ' failed @Ritorno read below replaces it with the exception text.
+                                StringaErrore_internal = CStr(Comm.Parameters("@StringaErrore").Value)
+                            Catch ex As Exception
+                                StringaErrore_internal = ""
+                            End Try
+
+                            Try
                                 ' CInt throws when @Ritorno comes back as DBNull. The catch below
                                 ' then stores -1, and -1 is excluded from the description lookup
                                 ' further down.
@@ -788,16 +797,6 @@ Partial Public Class SP35
                                 ' la maschera di gestione diretta del database.
                                 NumeroErrore_internal = -1
                                 StringaErrore_internal = ex.Message
-                            End Try
-
-                            Try
-                                ' CStr on a DBNull output throws in Visual Basic, so a procedure
-                                ' that leaves @StringaErrore NULL ends with an empty message. When
-                                ' this succeeds it overwrites the exception text stored by the
-                                ' catch above.
-                                StringaErrore_internal = CStr(Comm.Parameters("@StringaErrore").Value)
-                            Catch ex As Exception
-                                StringaErrore_internal = ""
                             End Try
 
                             ' A positive return code means success; zero or a negative code means
