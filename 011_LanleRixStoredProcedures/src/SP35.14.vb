@@ -500,21 +500,21 @@ Partial Public Class SP35
                             End Try
                             If ErroreFunzione_internal = False Then
                                 Try
-                                    ' If @Ritorno comes back as DBNull or cannot be converted, the
-                                    ' code becomes -1. The message set here is then overwritten by
-                                    ' the read of @StringaErrore just below.
-                                    NumeroErrore_internal = CInt(Comando.Parameters("@Ritorno").Value)
-                                Catch ex As Exception
-                                    NumeroErrore_internal = -1
-                                    StringaErrore_internal = ex.Message
-                                End Try
-                                Try
                                     ' CStr fails on DBNull, and in that case the message falls
                                     ' back to an empty string instead of leaving the function in
                                     ' error.
                                     StringaErrore_internal = CStr(Comando.Parameters("@StringaErrore").Value)
                                 Catch ex As Exception
                                     StringaErrore_internal = ""
+                                End Try
+                                Try
+                                    ' If @Ritorno comes back as DBNull or cannot be converted, the
+                                    ' code becomes -1, and the message set here replaces the text
+                                    ' read from @StringaErrore just above.
+                                    NumeroErrore_internal = CInt(Comando.Parameters("@Ritorno").Value)
+                                Catch ex As Exception
+                                    NumeroErrore_internal = -1
+                                    StringaErrore_internal = ex.Message
                                 End Try
                                 ' A positive return code is the only success case. Zero counts as
                                 ' failure as well as negative codes, so a procedure that leaves
