@@ -526,6 +526,14 @@ Partial Public Class SP35
 
                     If ErroreFunzione_internal = False Then
                         Try
+                            StringaErrore_internal = ComandoSQL.Parameters("@StringaErrore").Value
+                        Catch ex As Exception
+                            StringaErrore_internal = ""
+                        End Try
+                        ' A failed @Ritorno read below replaces the message read above. If
+                        ' @StringaErrore comes back as DBNull, its conversion to String throws and
+                        ' the message becomes empty.
+                        Try
                             ' The output value is converted from Object to Integer. If the
                             ' procedure leaves @Ritorno as DBNull, the conversion throws and the
                             ' code becomes -1.
@@ -533,14 +541,6 @@ Partial Public Class SP35
                         Catch ex As Exception
                             NumeroErrore_internal = -1
                             StringaErrore_internal = ex.Message
-                        End Try
-                        ' This read always overwrites any message set while reading @Ritorno. If
-                        ' @StringaErrore comes back as DBNull, its conversion to String throws and
-                        ' the message becomes empty.
-                        Try
-                            StringaErrore_internal = ComandoSQL.Parameters("@StringaErrore").Value
-                        Catch ex As Exception
-                            StringaErrore_internal = ""
                         End Try
                         Try
                             ' If the output comes back as DBNull, the conversion fails and
