@@ -194,21 +194,20 @@ Partial Public Class SP35
                             If Me.ErroreFunzione_internal = False Then
 
                                 Try
+                                    Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
+                                Catch ex As Exception
+                                    Me.StringaErrore_internal = ""
+                                End Try
+
+                                ' A DBNull @StringaErrore above gives an empty string. A failed
+                                ' @Ritorno read below replaces the text with the exception text.
+                                Try
                                     ' If the procedure leaves @Ritorno unset, it comes back as
                                     ' DBNull, which fails this conversion and yields -1.
                                     Me.NumeroErrore_internal = CType(ComandoSQL.Parameters("@Ritorno").Value, Integer)
                                 Catch ex As Exception
                                     Me.NumeroErrore_internal = -1
                                     Me.StringaErrore_internal = ex.Message
-                                End Try
-
-                                ' This read runs even after the -1 path, so the exception text
-                                ' stored there is replaced by @StringaErrore. If @StringaErrore is
-                                ' DBNull, the text becomes an empty string instead.
-                                Try
-                                    Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
-                                Catch ex As Exception
-                                    Me.StringaErrore_internal = ""
                                 End Try
 
                                 ' Success is a strictly positive @Ritorno; zero and every negative
@@ -428,19 +427,18 @@ Partial Public Class SP35
                             If Me.ErroreFunzione_internal = False Then
 
                                 Try
+                                    ' A failed @Ritorno read below replaces this text.
+                                    Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
+                                Catch ex As Exception
+                                    Me.StringaErrore_internal = ""
+                                End Try
+
+                                Try
                                     ' An unset @Ritorno arrives as DBNull and becomes -1.
                                     Me.NumeroErrore_internal = CType(ComandoSQL.Parameters("@Ritorno").Value, Integer)
                                 Catch ex As Exception
                                     Me.NumeroErrore_internal = -1
                                     Me.StringaErrore_internal = ex.Message
-                                End Try
-
-                                Try
-                                    ' This read also overwrites the exception text from the -1
-                                    ' path.
-                                    Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
-                                Catch ex As Exception
-                                    Me.StringaErrore_internal = ""
                                 End Try
 
                                 ' Only a positive @Ritorno counts as success, while 1001 above
@@ -591,18 +589,18 @@ Partial Public Class SP35
                     If Me.ErroreFunzione_internal = False Then
 
                         Try
-                            ' An unset @Ritorno arrives as DBNull and becomes -1, and the next
-                            ' read overwrites that exception text.
+                            Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
+                        Catch ex As Exception
+                            Me.StringaErrore_internal = ""
+                        End Try
+
+                        Try
+                            ' An unset @Ritorno arrives as DBNull and becomes -1, with the
+                            ' exception text as the message.
                             Me.NumeroErrore_internal = CType(ComandoSQL.Parameters("@Ritorno").Value, Integer)
                         Catch ex As Exception
                             Me.NumeroErrore_internal = -1
                             Me.StringaErrore_internal = ex.Message
-                        End Try
-
-                        Try
-                            Me.StringaErrore_internal = CType(ComandoSQL.Parameters("@StringaErrore").Value, String)
-                        Catch ex As Exception
-                            Me.StringaErrore_internal = ""
                         End Try
 
                         ' Only a positive @Ritorno counts as success. The 1001 set when
