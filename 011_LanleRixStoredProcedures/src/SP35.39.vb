@@ -229,6 +229,14 @@ Partial Public Class SP35
                     'Analisi dell'esito
                     If Not ErroreFunzione_internal Then
                         Try
+                            ' This read runs before the @Ritorno read, so an exception message
+                            ' stored there wins over its text. A DBNull output fails the String
+                            ' conversion and leaves an empty message.
+                            StringaErrore_internal = CType(CMD.Parameters.Item("@StringaErrore").Value, String)
+                        Catch Ecc As Exception
+                            StringaErrore_internal = ""
+                        End Try
+                        Try
                             ' A DBNull or non-numeric output makes CInt throw, which is handled by
                             ' setting -1.
                             NumeroErrore_internal = CInt(CMD.Parameters.Item("@Ritorno").Value)
@@ -237,14 +245,6 @@ Partial Public Class SP35
                             ' DBNull. It is treated as a failure and keeps its own message.
                             NumeroErrore_internal = -1
                             StringaErrore_internal = Ecc.Message
-                        End Try
-                        Try
-                            ' This read runs after the @Ritorno read, so its text wins over an
-                            ' exception message stored there. A DBNull output fails the String
-                            ' conversion and leaves an empty message.
-                            StringaErrore_internal = CType(CMD.Parameters.Item("@StringaErrore").Value, String)
-                        Catch Ecc As Exception
-                            StringaErrore_internal = ""
                         End Try
                         ' Only a positive return counts as success. Zero, which is also the value
                         ' left when the procedure never sets @Ritorno, counts as failure, and so
@@ -492,17 +492,17 @@ Partial Public Class SP35
                         End Try
                         If Not ErroreFunzione_internal Then
                             Try
-                                ' Conversion errors on @Ritorno set -1 and keep the exception text
-                                ' unless @StringaErrore is read next.
+                                StringaErrore_internal = CType(CMD.Parameters.Item("@StringaErrore").Value, String)
+                            Catch Ecc As Exception
+                                StringaErrore_internal = ""
+                            End Try
+                            Try
+                                ' Conversion errors on @Ritorno set -1 and keep the exception
+                                ' text.
                                 NumeroErrore_internal = CInt(CMD.Parameters.Item("@Ritorno").Value)
                             Catch Ecc As Exception
                                 NumeroErrore_internal = -1
                                 StringaErrore_internal = Ecc.Message
-                            End Try
-                            Try
-                                StringaErrore_internal = CType(CMD.Parameters.Item("@StringaErrore").Value, String)
-                            Catch Ecc As Exception
-                                StringaErrore_internal = ""
                             End Try
                             ' As in the synchronous path, success means a positive @Ritorno, and
                             ' zero or negative means failure.
