@@ -198,22 +198,22 @@ Partial Public Class SP35
 
                             ' Legge il Risultato ottenuto
                             Try
+                                StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
+                            Catch ex As Exception
+                                StringaErrore_internal = ""
+                            End Try
+
+                            ' A DBNull @StringaErrore above fails the cast, and the message
+                            ' becomes empty. A failed @Ritorno read below replaces it with the
+                            ' exception text.
+                            Try
                                 ' If the return value is missing or DBNull, the code becomes -1.
-                                ' That keeps the procedure's own text and skips the error-table
-                                ' lookup below.
+                                ' That keeps the exception text and skips the error-table lookup
+                                ' below.
                                 NumeroErrore_internal = CType(Comando_T.Parameters("@Ritorno").Value, Integer)
                             Catch ex As Exception
                                 NumeroErrore_internal = -1
                                 StringaErrore_internal = ex.Message
-                            End Try
-
-                            ' This runs even when reading @Ritorno failed, so the exception text
-                            ' stored just above is replaced by the procedure's message. A DBNull
-                            ' value fails the cast, and the message becomes empty.
-                            Try
-                                StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
-                            Catch ex As Exception
-                                StringaErrore_internal = ""
                             End Try
 
                             ' The convention is inverted from the usual one: a positive return
@@ -422,18 +422,18 @@ Partial Public Class SP35
 
                     ' Legge il Risultato ottenuto
                     Try
-                        ' A missing or DBNull return becomes -1. That keeps the procedure's
-                        ' message, which is read next and replaces this exception text.
+                        StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
+                    Catch ex As Exception
+                        StringaErrore_internal = ""
+                    End Try
+
+                    Try
+                        ' A missing or DBNull return becomes -1. Its exception text replaces
+                        ' the procedure's message read just above.
                         NumeroErrore_internal = CType(Comando_T.Parameters("@Ritorno").Value, Integer)
                     Catch ex As Exception
                         NumeroErrore_internal = -1
                         StringaErrore_internal = ex.Message
-                    End Try
-
-                    Try
-                        StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
-                    Catch ex As Exception
-                        StringaErrore_internal = ""
                     End Try
 
                     ' A positive code means success, while zero or negative means failure.
@@ -609,16 +609,16 @@ Partial Public Class SP35
 
                     ' Legge il Risultato ottenuto
                     Try
+                        StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
+                    Catch ex As Exception
+                        StringaErrore_internal = ""
+                    End Try
+
+                    Try
                         NumeroErrore_internal = CType(Comando_T.Parameters("@Ritorno").Value, Integer)
                     Catch ex As Exception
                         NumeroErrore_internal = -1
                         StringaErrore_internal = ex.Message
-                    End Try
-
-                    Try
-                        StringaErrore_internal = CType(Comando_T.Parameters("@StringaErrore").Value, String)
-                    Catch ex As Exception
-                        StringaErrore_internal = ""
                     End Try
 
                     If NumeroErrore_internal > 0 Then
