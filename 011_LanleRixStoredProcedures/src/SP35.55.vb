@@ -130,18 +130,18 @@ Partial Public Class SP35
           End Try
           If ErroreFunzione_internal = False Then
             Try
+              ' A failed read of the return code below replaces this message. A null message
+              ' becomes an empty string.
+              StringaErrore_internal = CStr(SQLCommand.Parameters("@StringaErrore").Value)
+            Catch ex As Exception
+              StringaErrore_internal = ""
+            End Try
+            Try
               ' A return value that is DBNull or cannot be converted turns into -1.
               NumeroErrore_internal = CInt(SQLCommand.Parameters("@Ritorno").Value)
             Catch ex As Exception
               NumeroErrore_internal = -1
               StringaErrore_internal = ex.Message
-            End Try
-            Try
-              ' This overwrites any message set while reading the return code. A null message
-              ' becomes an empty string.
-              StringaErrore_internal = CStr(SQLCommand.Parameters("@StringaErrore").Value)
-            Catch ex As Exception
-              StringaErrore_internal = ""
             End Try
             ' The procedure signals success with a positive return code. Zero or any negative code
             ' counts as a failure, and that includes -1 set just above when the code could not be
@@ -433,15 +433,15 @@ Partial Public Class SP35
               End Try
               If ErroreFunzione_internal = False Then
                 Try
+                  StringaErrore_internal = CStr(SQLCommand.Parameters("@StringaErrore").Value)
+                Catch ex As Exception
+                  StringaErrore_internal = ""
+                End Try
+                Try
                   NumeroErrore_internal = CInt(SQLCommand.Parameters("@Ritorno").Value)
                 Catch ex As Exception
                   NumeroErrore_internal = -1
                   StringaErrore_internal = ex.Message
-                End Try
-                Try
-                  StringaErrore_internal = CStr(SQLCommand.Parameters("@StringaErrore").Value)
-                Catch ex As Exception
-                  StringaErrore_internal = ""
                 End Try
                 If NumeroErrore_internal > 0 Then
                   ErroreFunzione_internal = False
