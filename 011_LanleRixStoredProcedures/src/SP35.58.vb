@@ -621,25 +621,24 @@ Partial Public Class SP35
                                 '
                                 Try
                                     '
-                                    NumeroErrore_internal = CInt(ComandoSQL.Parameters("@Ritorno").Value)
-                                    '
-                                Catch ex As Exception
-                                    '
-                                    NumeroErrore_internal = -1
-                                    ' This text does not survive. The read of @StringaErrore just
-                                    ' below replaces it, or clears it to an empty string if that
-                                    ' read fails too.
-                                    StringaErrore_internal = ex.Message
-                                    '
-                                End Try
-                                '
-                                Try
-                                    '
                                     StringaErrore_internal = CStr(ComandoSQL.Parameters("@StringaErrore").Value)
                                     '
                                 Catch ex As Exception
                                     '
                                     StringaErrore_internal = ""
+                                    '
+                                End Try
+                                '
+                                Try
+                                    '
+                                    NumeroErrore_internal = CInt(ComandoSQL.Parameters("@Ritorno").Value)
+                                    '
+                                Catch ex As Exception
+                                    '
+                                    NumeroErrore_internal = -1
+                                    ' This text replaces the one read from @StringaErrore just
+                                    ' above.
+                                    StringaErrore_internal = ex.Message
                                     '
                                 End Try
                                 '
