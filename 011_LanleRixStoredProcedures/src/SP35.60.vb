@@ -432,6 +432,13 @@ Partial Public Class SP35
                                 'controllo se non ci sono stati errori nelle chiamate precedenti
                                 If Not ErroreFunzione_internal Then
                                     Try
+                                        ' A DBNull output fails the conversion to String, and
+                                        ' the Catch clears the text.
+                                        StringaErrore_internal = .Parameters("@StringaErrore").Value
+                                    Catch ex As Exception
+                                        StringaErrore_internal = ""
+                                    End Try
+                                    Try
                                         ' Value is an Object. A DBNull or a non-numeric value
                                         ' fails the implicit conversion to Integer and is
                                         ' handled by the Catch.
@@ -441,13 +448,6 @@ Partial Public Class SP35
                                         ' instead of translating the code.
                                         NumeroErrore_internal = -1
                                         StringaErrore_internal = ex.Message
-                                    End Try
-                                    Try
-                                        ' A DBNull output fails the conversion to String, and
-                                        ' the Catch clears the text.
-                                        StringaErrore_internal = .Parameters("@StringaErrore").Value
-                                    Catch ex As Exception
-                                        StringaErrore_internal = ""
                                     End Try
                                     '@Ritorno = 0  - OK, completata con successo
                                     '@Ritorno > 0  - OK, completata con successo ma di seguito riporto la descrizione delle anomalie riscontrate nella costruzione del flusso
