@@ -66,6 +66,7 @@ Partial Public Class SP35
 
         If ErroreSQL = False Then
 
+            Try
 
             Me.StringaSQL_internal = "Select * from Sysobjects"
 
@@ -224,7 +225,7 @@ Partial Public Class SP35
                     Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
 
                     ' The enum travels as TinyInt, so its value must lie in 0–255. CByte throws
-                    ' otherwise, and this line is outside any Try.
+                    ' otherwise, and the Finally below still closes the connection.
                     ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = CByte(TipoOggetto)
 
                     Me.NomeParametroSQL_internal = "@SIDOggetto"
@@ -626,9 +627,13 @@ Partial Public Class SP35
 
             End If
 
-            ' Reached after a successful open whatever the later steps returned, unless an
-            ' exception leaves the method first.
+            Finally
+
+            ' Reached after a successful open whatever the later steps returned, even when an
+            ' exception leaves the method.
             ConnessioneSQL.Close()
+
+            End Try
 
         Else
 
