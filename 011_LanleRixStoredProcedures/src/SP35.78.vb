@@ -303,8 +303,8 @@ ChiudiConnessione:
         TipoParametroSQL_internal = SqlDbType.VarChar
         ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
         ' Leading and trailing blanks are removed before sending, so "  note  " is sent as "note".
-        ' A Nothing TestoWorkinfo throws here, outside any Try, before anything runs.
-        Comando.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+        ' A Nothing TestoWorkinfo is sent as an empty string.
+        Comando.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
         'Parametro di input Tipo Workinfo
         NomeParametroSQL_internal = "@SwPublic"
@@ -463,7 +463,7 @@ ChiudiConnessione:
         NomeParametroSQL_internal = "@TestoWorkinfo"
         TipoParametroSQL_internal = SqlDbType.VarChar
         ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-        Comando.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+        Comando.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
         'Parametro di input Tipo Workinfo
         NomeParametroSQL_internal = "@SwPublic"
