@@ -129,9 +129,9 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@TestoWorkinfo"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = Cmd.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' TestoWorkinfo must not be Nothing, since Trim would throw here, outside any
-                    ' Try. VarChar without a Size lets the length follow the trimmed value.
-                    Cmd.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+                    ' A TestoWorkinfo of Nothing is sent as an empty string. VarChar without a
+                    ' Size lets the length follow the trimmed value.
+                    Cmd.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
                     '// Parametro di ingresso della Stored Procedure
                     NomeParametroSQL_internal = "@SwPublic"
@@ -342,9 +342,8 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@NoteSoluzione"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = Cmd.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' NoteSoluzione must not be Nothing, since Trim would throw here, outside any
-                    ' Try.
-                    Cmd.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' A NoteSoluzione of Nothing is sent as an empty string.
+                    Cmd.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
                     Try
                         ' Positive 1001 again marks an exception. The result is failure even
@@ -523,9 +522,8 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@NoteSoluzione"
                     TipoParametroSQL_internal = SqlDbType.VarChar
                     ParametroSQL_internal = Cmd.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' NoteSoluzione must not be Nothing, since Trim would throw here, outside any
-                    ' Try.
-                    Cmd.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' A NoteSoluzione of Nothing is sent as an empty string.
+                    Cmd.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
                     Try
                         Result = Cmd.BeginExecuteNonQuery
