@@ -494,7 +494,7 @@ Partial Public Class SP35
 
                         ' The Integer timeout is narrowed with CShort, so it must stay within the
                         ' Short range or this line throws. False means the wait ran out, and the
-                        ' call is then reported as -1002 without EndExecuteNonQuery being called.
+                        ' call is then cancelled and reported as -1002.
                         If SPCommon.AttendiRitardoQueryAsincrona(AsyncResult, CShort(Me.AsyncQueryTimeOut_internal), Me.SleepThreadTimeOut_internal) Then
 
                             Try
@@ -611,6 +611,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
+                            Catch ex As Exception
+                            End Try
 
                             Me.ErroreFunzione_internal = True
 
