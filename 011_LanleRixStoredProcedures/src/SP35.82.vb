@@ -152,8 +152,8 @@ Partial Public Class SP35
                     If ErroreFunzione_internal = False Then
                         ' The wait is bounded by AsyncQueryTimeOut_internal and polled every
                         ' SleepThreadTimeOut_internal, and it returns False when that limit is
-                        ' passed. In that case EndExecuteNonQuery is never called and the
-                        ' connection is closed below.
+                        ' passed. In that case the call is cancelled and the connection is
+                        ' closed below.
                         If SP.AttendiRitardoQueryAsincrona(Result, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
                             Try
                                 Cmd.EndExecuteNonQuery(Result)
@@ -199,6 +199,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Cmd.Cancel()
+                                Cmd.EndExecuteNonQuery(Result)
+                            Catch ex As Exception
+                            End Try
                             ' -1002 marks a result that was abandoned at the time limit. It falls
                             ' outside the -1/-2 check because that check is only reached when the
                             ' wait completes.
@@ -570,9 +575,14 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Cmd.Cancel()
+                                Cmd.EndExecuteNonQuery(Result)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 marks a result abandoned at AsyncQueryTimeOut_internal.
-                            ' EndExecuteNonQuery is not called on this path.
+                            ' The call is cancelled on this path.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
