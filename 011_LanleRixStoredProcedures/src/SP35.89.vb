@@ -215,8 +215,13 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comm.Cancel()
+                                Comm.EndExecuteNonQuery(IAsync)
+                            Catch ex As Exception
+                            End Try
                             ' A False result from the wait is reported as a timeout with
-                            ' -1002. EndExecuteNonQuery is not called on this path.
+                            ' -1002. The call is cancelled on this path.
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
