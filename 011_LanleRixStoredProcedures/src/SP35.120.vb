@@ -256,10 +256,15 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                CommandoSQL.Cancel()
+                                CommandoSQL.EndExecuteNonQuery(AsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is negative, so it cannot be mistaken for a success code.
-                            ' EndExecuteNonQuery is never called on this path, so the output
-                            ' parameters are not read.
+                            ' The call is cancelled on this path, and the output parameters are
+                            ' not read.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
