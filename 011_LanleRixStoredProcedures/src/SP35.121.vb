@@ -169,8 +169,7 @@ Partial Public Class SP35
                     If ErroreFunzione_internal = False Then
                         ' CShort narrows the Integer timeout, so a value above 32767 throws
                         ' OverflowException here, outside any Try. When the wait returns False,
-                        ' EndExecuteNonQuery is never called and the call ends with code -1002 and
-                        ' the timeout message.
+                        ' the call is cancelled and ends with code -1002 and the timeout message.
                         If SPInterno.AttendiRitardoQueryAsincrona(IAsyncResultSQL, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) = True Then
                             Try
                                 ' EndExecuteNonQuery is reached only after the wait reports
@@ -223,6 +222,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResultSQL)
+                            Catch ex As Exception
+                            End Try
                             ' -1002 separates a wait that ran out from an execution that raised an
                             ' exception, which is reported as 1001.
                             ErroreFunzione_internal = True
@@ -530,6 +534,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResultSQL)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
