@@ -354,6 +354,7 @@ Public Class Tabella_Organizzazioni
               " - Aggiornamento oggetto " & NomeOggetto & "'"
 
     Script &= "       CREATE TABLE dbo.Tmp_" & NomeOggetto & ScriptColonne
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     Script &= "       IF EXISTS(SELECT * FROM dbo." & NomeOggetto & ")"
     Script &= vbTab & "        EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, DescrizioneOrganizzazione,"
     Script &= "         HomeServer, CallServer, CallServerModifica, CallServerSospensione, HardwareServerModifica,"
@@ -385,6 +386,7 @@ Public Class Tabella_Organizzazioni
     Script &= "         0, 0,"
     Script &= "         SIDOperatoreModifica, DataModifica"
     Script &= "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     Script &= "       DROP TABLE dbo." & NomeOggetto
     Script &= "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
     Script &= "       " & ScriptConstraint
@@ -480,6 +482,7 @@ Public Class Tabella_Organizzazioni
               " - Aggiornamento oggetto " & NomeOggetto & "'"
 
     Script &= "       CREATE TABLE dbo.Tmp_" & NomeOggetto & ScriptColonne
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     Script &= "       IF EXISTS(SELECT * FROM dbo." & NomeOggetto & ")"
     Script &= vbTab & "        EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, DescrizioneOrganizzazione,"
     Script &= "         HomeServer, CallServer, CallServerModifica, CallServerSospensione, HardwareServerModifica,"
@@ -509,6 +512,7 @@ Public Class Tabella_Organizzazioni
     Script &= "         0, 0,"
     Script &= "         SIDOperatoreModifica, DataModifica"
     Script &= "         FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     Script &= "       DROP TABLE dbo." & NomeOggetto
     Script &= "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
     Script &= "       " & ScriptConstraint
@@ -603,6 +607,7 @@ Public Class Tabella_Organizzazioni
               " - Aggiornamento oggetto " & NomeOggetto & "'"
 
     Script &= "       CREATE TABLE dbo.Tmp_" & NomeOggetto & ScriptColonne
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
     Script &= "       IF EXISTS(SELECT * FROM dbo." & NomeOggetto & ")"
 
     Script &= "         EXEC('INSERT INTO dbo.Tmp_" & NomeOggetto & " (SIDOrganizzazione, DescrizioneOrganizzazione, HomeServer, TicketServer,"
@@ -641,6 +646,7 @@ Public Class Tabella_Organizzazioni
     ' and date.
     Script &= "           SIDOperatoreModifica, DataModifica, SIDOperatoreModifica, DataModifica"
     Script &= "           FROM dbo." & NomeOggetto & " WITH (HOLDLOCK TABLOCKX)')"
+    Script &= "       IF @@ERROR <> 0 BEGIN ROLLBACK; RETURN; END"
 
     Script &= "       DROP TABLE dbo." & NomeOggetto
     Script &= "       EXECUTE sp_rename N'dbo.Tmp_" & NomeOggetto & "', N'" & NomeOggetto & "', 'OBJECT' "
