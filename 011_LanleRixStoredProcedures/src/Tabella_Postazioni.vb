@@ -107,7 +107,8 @@ Public Class Tabella_Postazioni
         ' The whole creation or migration sits in one transaction that ends with COMMIT. The
         ' fragments are joined with no line breaks, so each one starts with spaces. Without
         ' those spaces, keywords and identifiers from adjacent fragments would fuse.
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         ' The test compares upper(name) with UCase(NomeOggetto), so an existing object whose
         ' name differs only in case still selects the migration branch.
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
@@ -206,7 +207,8 @@ Public Class Tabella_Postazioni
         Dim ScriptConstraint As String = Me.ScriptAggiuntaConstraint_3_0_0() 'Recupero i vincoli applicati all'oggetto
 
         Dim Aggiornamento As String
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Aggiornamento += "     BEGIN"
         Aggiornamento += "       PRINT 'Version " & VersioneToCheck.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -294,7 +296,8 @@ Public Class Tabella_Postazioni
         Dim ScriptConstraint As String = Me.ScriptAggiuntaConstraint_3_0_1() 'Recupero i vincoli applicati all'oggetto
 
         Dim Aggiornamento As String
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Aggiornamento += "     BEGIN"
         Aggiornamento += "       PRINT 'Version " & VersioneToCheck.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -398,7 +401,8 @@ Public Class Tabella_Postazioni
         Dim ScriptConstraint As String = Me.ScriptAggiuntaConstraint_3_0_2() 'Recupero i vincoli applicati all'oggetto
 
         Dim Aggiornamento As String
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Aggiornamento += "     BEGIN"
         Aggiornamento += "       PRINT 'Versione " & VersioneToCheck.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -534,7 +538,8 @@ Public Class Tabella_Postazioni
         Dim ScriptConstraint As String = Me.ScriptAggiuntaConstraint_3_5_0() 'Recupero i vincoli applicati all'oggetto
 
         Dim Aggiornamento As String
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Aggiornamento += "     BEGIN"
         Aggiornamento += "       PRINT 'Version " & VersioneToCheck.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -796,7 +801,8 @@ Public Class Tabella_Postazioni
         Dim ScriptConstraint As String = Me.ScriptAggiuntaConstraint_3_5_1() 'Recupero i vincoli applicati all'oggetto
 
         Dim Aggiornamento As String
-        Aggiornamento = "  BEGIN TRANSACTION"
+        Aggiornamento = "  SET XACT_ABORT ON"
+        Aggiornamento += "  BEGIN TRANSACTION"
         Aggiornamento += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Aggiornamento += "     BEGIN"
         Aggiornamento += "       PRINT 'Version " & VersioneToCheck.ToString & " - Creazione oggetto " & NomeOggetto & "'"
