@@ -101,7 +101,8 @@ Public Class Tabella_StoricoChiamate
         Dim script As String
 
         ' Create, or rebuild and key, runs as one transaction ended by the COMMIT.
-        script = "  BEGIN TRANSACTION"
+        script = "  SET XACT_ABORT ON"
+        script = script & "  BEGIN TRANSACTION"
         ' The name test is case-insensitive because both sides are upper-cased.
         script = script & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         script = script & "     BEGIN"
@@ -221,7 +222,8 @@ Public Class Tabella_StoricoChiamate
         Dim ScriptAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_0_0()
         Dim Script As String
 
-        Script = "  BEGIN TRANSACTION"
+        Script = "  SET XACT_ABORT ON"
+        Script = Script & "  BEGIN TRANSACTION"
         ' The existence test compares upper-cased names, so any casing of the table name
         ' selects the update branch.
         Script = Script & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
@@ -482,7 +484,8 @@ Public Class Tabella_StoricoChiamate
 
         ' Both branches run inside one transaction, so the table lock taken during the copy
         ' lasts until the final COMMIT.
-        Script = "  BEGIN TRANSACTION"
+        Script = "  SET XACT_ABORT ON"
+        Script = Script & "  BEGIN TRANSACTION"
         ' The name is compared in upper case, so 'STORICOCHIAMATE' matches however the table
         ' name is cased. The check looks at every object in sys.objects, whatever its type or
         ' schema.
