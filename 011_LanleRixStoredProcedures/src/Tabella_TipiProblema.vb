@@ -117,7 +117,8 @@ Public Class Tabella_TipiProblema3
 
     ' One transaction wraps create, copy, drop, rename and key addition so that they commit
     ' together.
-    sSQLAggiornaVersione = "  BEGIN TRANSACTION"
+    sSQLAggiornaVersione = "  SET XACT_ABORT ON"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "  BEGIN TRANSACTION"
     ' The match ignores case and looks at every object in sys.objects, whatever its type or
     ' schema. Any object already carrying this name sends the script to the rebuild branch.
     sSQLAggiornaVersione = sSQLAggiornaVersione & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
@@ -304,7 +305,8 @@ Public Class Tabella_TipiProblema2
     Dim sSQLAggiornaVersione As String
     Dim Sql As String
 
-    sSQLAggiornaVersione = "  BEGIN TRANSACTION"
+    sSQLAggiornaVersione = "  SET XACT_ABORT ON"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "  BEGIN TRANSACTION"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "     BEGIN"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "       PRINT 'Version " & VersioneServicePack.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -463,7 +465,8 @@ Public Class Tabella_TipiProblema1
     Dim sSQLAggiornaVersione As String
     Dim Sql As String
 
-    sSQLAggiornaVersione = "  BEGIN TRANSACTION"
+    sSQLAggiornaVersione = "  SET XACT_ABORT ON"
+    sSQLAggiornaVersione = sSQLAggiornaVersione & "  BEGIN TRANSACTION"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "     BEGIN"
     sSQLAggiornaVersione = sSQLAggiornaVersione & "       PRINT 'Version " & VersioneServicePack.ToString & " - Creazione oggetto " & NomeOggetto & "'"
