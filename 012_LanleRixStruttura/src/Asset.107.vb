@@ -86,6 +86,7 @@ Partial Public Class Asset
 
         'Connessione al database
         SqlConnectionAlberoStruttura = New SqlClient.SqlConnection(SPContrattiTipiCopertura.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         ' A failed open is only recorded here. The message box at the end reports it, and no
         ' query runs.
@@ -291,6 +292,9 @@ Partial Public Class Asset
             ' node instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessErrConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not DatareaderContrattiTipiCopertura Is Nothing Then DatareaderContrattiTipiCopertura.Close()
+            SqlConnectionAlberoStruttura.Close()
 
         ' The bar is hidden only if it was shown above. After a failed open it was never made
         ' visible.
@@ -301,6 +305,7 @@ Partial Public Class Asset
 
         'Impostazione cursore default
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -379,6 +384,7 @@ Partial Public Class Asset
 
         'Connessione al database
         SqlConnectionAlberoStruttura = New SqlClient.SqlConnection(SPContrattiTipiCopertura.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Try
             'Apertura connessione
@@ -558,6 +564,9 @@ Partial Public Class Asset
             ' Reached only when opening the connection fails.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessErrConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not DatareaderContrattiTipiCopertura Is Nothing Then DatareaderContrattiTipiCopertura.Close()
+            SqlConnectionAlberoStruttura.Close()
 
         If AvanzamentoProgressBarCorretto = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
@@ -566,6 +575,7 @@ Partial Public Class Asset
 
         'Impostazione cursore default
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 
