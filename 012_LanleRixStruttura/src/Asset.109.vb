@@ -75,6 +75,7 @@ Partial Public Class Asset
     End If
     ' Apre la connessione
     ConnessioneAlDB = New System.Data.SqlClient.SqlConnection(mySP.StringaConnessione(NomeServer, NomeDataBase))
+    Try
     ' Open errors are caught so that the user sees the message box below rather than an
     ' exception.
     Try
@@ -506,10 +507,14 @@ Partial Public Class Asset
       ' set before this branch.
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & TestoMsg, MsgBoxStyle.OkOnly, My.Resources.Attenzione) ' 2016.05.14
     End If
+    Finally
+      If Not LettoreDati Is Nothing Then LettoreDati.Close()
+      ConnessioneAlDB.Close()
     ' The bar is hidden only if it was shown; ExitFlag is True exactly when it was made visible.
     If ExitFlag Then ProgressBarCaricamentoDati_internal.Visible = False
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
+    End Try
   End Sub
 
 #End Region
