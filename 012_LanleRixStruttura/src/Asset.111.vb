@@ -80,6 +80,7 @@ Partial Public Class Asset
 
     Cnsql = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
     Try
+    Try
       Cnsql.Open()
     Catch exSQL As Exception
       Errore = True
@@ -311,6 +312,9 @@ Partial Public Class Asset
       ' above.
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
     End If
+    Finally
+      If Not Rssql Is Nothing Then Rssql.Close()
+      Cnsql.Close()
     ' The flag is set only when the bar was shown, so it is hidden only in that case.
     If ProgressBarAbilitata Then
       ProgressBarCaricamentoDati_internal.Visible = False
@@ -319,6 +323,7 @@ Partial Public Class Asset
     ' are done.
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
+    End Try
   End Sub
 
 #End Region
