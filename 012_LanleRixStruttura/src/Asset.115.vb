@@ -84,6 +84,7 @@ Partial Public Class Asset
 
         ' Istruzione
         Connessione = New SqlConnection(ProcedureDB.StringaConnessione(NomeServerOperatore, NomeDataBaseOperatore))
+        Try
 
         ' Apro la connessione
         ErroreLettura = False
@@ -407,6 +408,9 @@ Partial Public Class Asset
             ' placeholder node.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Reader Is Nothing Then Reader.Close()
+            Connessione.Close()
 
         ' Elimino la barra del caricamento dei dati
         If BarraCaricamentoDati = True Then
@@ -418,6 +422,7 @@ Partial Public Class Asset
         ' Restores the cursor set at the start. This is raised on every path, including a failed
         ' connection.
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
