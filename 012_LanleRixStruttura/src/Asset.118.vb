@@ -53,6 +53,7 @@ Partial Public Class Asset
         'Apre la connessione con il database
         SC = New SqlConnection(ModuloSP.StringaConnessione(NomeServer,
                                                            NomeDataBase))
+        Try
 
         ' A failed Open is only recorded here; the message is shown further down, and no node is
         ' added for it.
@@ -200,6 +201,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not SqlDtr Is Nothing Then SqlDtr.Close()
+            SC.Close()
+        End Try
 
 
     End Sub
@@ -291,6 +296,7 @@ Partial Public Class Asset
         'Apre la connessione con il database
         SC = New SqlConnection(ModuloSP.StringaConnessione(NomeServer,
                                                            NomeDataBase))
+        Try
 
         Try
             SC.Open()
@@ -550,6 +556,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not SqlDtr Is Nothing Then SqlDtr.Close()
+            SC.Close()
 
         If ProgressBarAppesa = True Then
 
@@ -564,6 +573,7 @@ Partial Public Class Asset
         'Contrariamente all'immossione di un cursore clessidra,
         'questa attivita' deve essere legata ad un nodo in particolare
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
