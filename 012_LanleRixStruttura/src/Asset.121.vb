@@ -114,6 +114,7 @@ Partial Public Class Asset
         REM *********************************************************
         CNDB = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             ' A failed open is recorded, not thrown. The message is shown at the end and no
             ' node is added.
             Call CNDB.Open()
@@ -363,6 +364,9 @@ Inseriscichiave:
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not RDR Is Nothing Then RDR.Close()
+            CNDB.Close()
 
 
         ' StatoProgressBar stays False when the connection failed or no bar is attached, so
@@ -373,6 +377,7 @@ Inseriscichiave:
 
         Call Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
