@@ -69,6 +69,7 @@ Partial Public Class Asset
         Connessione = New System.Data.SqlClient.SqlConnection( _
                     SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             Connessione.Open()
         Catch ex As Exception
             Errore = True
@@ -208,6 +209,10 @@ Partial Public Class Asset
                         MsgBoxStyle.OkOnly, _
                         My.Resources.Attenzione)
         End If
+        Finally
+            If Not Reader Is Nothing Then Reader.Close()
+            Connessione.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -284,6 +289,7 @@ Partial Public Class Asset
         End If
 
         Connessione = New System.Data.SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Try
             Connessione.Open()
         Catch ex As Exception
@@ -497,6 +503,9 @@ Partial Public Class Asset
                         MsgBoxStyle.OkOnly, _
                         My.Resources.Attenzione)
         End If
+        Finally
+            If Not Reader Is Nothing Then Reader.Close()
+            Connessione.Close()
 
         ' The bar was shown only when one is set, so it is hidden only then.
         If CaricamentoConProgressBar = True Then
@@ -505,6 +514,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 #End Region
 
