@@ -69,6 +69,7 @@ Partial Public Class Asset
 
         ' Connessione al database
         ObjCon = New SqlConnection(MySP.StringaConnessione(NomeSrv, NomeDb))
+        Try
         ' A failed Open is turned into a flag, so the error is reported once below instead of
         ' propagating to the caller.
         Try
@@ -175,6 +176,10 @@ Partial Public Class Asset
             ' added.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not ObjRd Is Nothing Then ObjRd.Close()
+            ObjCon.Close()
+        End Try
 
     End Sub
 
@@ -243,6 +248,7 @@ Partial Public Class Asset
 
         ' Connessione al database
         ObjCon = New SqlConnection(MySP.StringaConnessione(NomeSrv, NomeDb))
+        Try
         Try
             ObjCon.Open()
         Catch ex As Exception
@@ -418,6 +424,9 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not ObjRd Is Nothing Then ObjRd.Close()
+            ObjCon.Close()
 
         ' Nasconde la progress bar
         If ElaborazioneAttiva Then
@@ -427,6 +436,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' Evento di attivazione del cursore di default
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -466,6 +476,7 @@ Partial Public Class Asset
 
         ' Connessione al database
         ObjCon = New SqlConnection(MySP.StringaConnessione(NomeSrv, NomeDb))
+        Try
         Try
             ObjCon.Open()
         Catch ex As Exception
@@ -571,6 +582,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not ObjRd Is Nothing Then ObjRd.Close()
+            ObjCon.Close()
+        End Try
 
     End Sub
 
