@@ -70,6 +70,7 @@ Partial Public Class Asset
         'Apre la connessione
         Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             ' A failed open adds no node; the message is shown in a box and the parent's children
             ' stay as they are.
             Connessione.Open()
@@ -229,6 +230,9 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Lettore Is Nothing Then Lettore.Close()
+            Connessione.Close()
         ' Hidden only if this method showed it. Painting is blocked from BeginUpdate until the
         ' EndUpdate that follows.
         If BarraCaricamento = True Then ProgressBarCaricamentoDati_internal.Visible = False
@@ -236,6 +240,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         'Segnalo che si devono disattivare i nodi "Hour Glass"
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds one technician under the parent: the first row of QueryRentadorTecnici by
@@ -268,6 +273,7 @@ Partial Public Class Asset
         VersioneDataBase = NodoPadre.Tag.VersioneDataBase
         'Apre la connessione
         Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Try
             Connessione.Open()
         Catch exc As Exception
@@ -346,6 +352,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Lettore Is Nothing Then Lettore.Close()
+            Connessione.Close()
+        End Try
     End Sub
 #End Region
 End Class
