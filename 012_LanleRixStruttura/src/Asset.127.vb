@@ -281,6 +281,7 @@ Partial Public Class Asset
             '
             gbConnessione = New System.Data.SqlClient.SqlConnection(gbSP.StringaConnessione(NomeServer, NomeDataBase))
             Try
+            Try
                 '
                 ' Apro la connessione
                 '
@@ -376,6 +377,10 @@ Partial Public Class Asset
                 ' therefore raise this box once for each remaining row.
                 MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End If
+            Finally
+                If Not gbReader Is Nothing Then gbReader.Close()
+                gbConnessione.Close()
+            End Try
 
         End Sub
 
