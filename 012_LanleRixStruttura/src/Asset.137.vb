@@ -325,6 +325,13 @@ Partial Public Class Asset
         ConfigLanlerix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDB = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For Indice = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(Indice).Tag.TipoNodo = TipoNodoAlberoStruttura.Vuoto Then
+                NodoPadre.Nodes(Indice).Remove()
+            End If
+        Next
+
         'Apro la connessione al database
         Conn = New SqlClient.SqlConnection(spDB.StringaConnessione(NomeServer, NomeDatabase))
 
@@ -337,6 +344,7 @@ Partial Public Class Asset
 
         If Not ExErrore Then
 
+            Try
             strSQL = "Select QueryRentadorQGFlag1Componenti.SIDQGFlag1 as SIDQGFlag1,"
             strSQL = strSQL & " QueryRentadorQGFlag1Componenti.SIDOrganizzazione as SIDOrganizzazione,"
             strSQL = strSQL & " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
@@ -436,8 +444,11 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
             End If
 
-            'Chiudo la connessione al database
-            Conn.Close()
+            Finally
+                If Not Data Is Nothing Then Data.Close()
+                'Chiudo la connessione al database
+                Conn.Close()
+            End Try
 
         Else
             ' Shown once per category whose connection fails, since the caller invokes this method
