@@ -323,6 +323,7 @@ Partial Public Class Asset
         'Se non ci sono stati problemi nell'apertura della connessione
         If Not (ErroreAperturaConnessione) Then
 
+            Try
             StringaSQL = "Select QueryRentadorQGFlag3Componenti.SIDQGFlag3 as SIDQGFlag3,"
             StringaSQL += " QueryRentadorQGFlag3Componenti.SIDOrganizzazione as SIDOrganizzazione,"
             StringaSQL += " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
@@ -403,7 +404,10 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
             End If
 
-            Connessione.Close()
+            Finally
+                If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
+                Connessione.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
