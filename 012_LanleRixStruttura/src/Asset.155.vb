@@ -384,6 +384,7 @@ Partial Public Class Asset
             DescErr = ex.Message
         End Try
 
+        Try
         If Not ErrApertura Then
 
             Sql = "Select SIDDocumento, NomeDocumento, IsLink"
@@ -492,6 +493,9 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDB.Close()
+        End Try
     End Sub
 
 #End Region
