@@ -124,6 +124,7 @@ Partial Public Class Asset
 		'------------------------------------------------------------------------------------
 		'	Carica i dati
 		'------------------------------------------------------------------------------------
+		Try
 		If Not ErroreConnessione Then
 
 			'----------------------------------------------------------------------
@@ -297,6 +298,8 @@ Partial Public Class Asset
 			' children are left as they are.
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
+		Finally
+		Connessione.Close()
 		If ProgressBarAttiva Then
 			Me.ProgressBarCaricamentoDati_internal.Visible = False
 		End If
@@ -304,6 +307,7 @@ Partial Public Class Asset
 
 		RaiseEvent MostraCursoreDefault()
 
+		End Try
 	End Sub
 
 	''' <summary>
@@ -363,6 +367,7 @@ Partial Public Class Asset
 		'------------------------------------------------------------------------------------
 		'	Carica i dati
 		'------------------------------------------------------------------------------------
+		Try
 		If Not ErroreConnessione Then
 
 			ComandoSql = "Select SIDSito, DescrizioneSito"
@@ -445,6 +450,9 @@ Partial Public Class Asset
 			' each area.
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
+		Finally
+		Connessione.Close()
+		End Try
 	End Sub
 
 #End Region
