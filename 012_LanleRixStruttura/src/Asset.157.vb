@@ -76,6 +76,7 @@ Partial Public Class Asset
             DescrizioneErrore = Errore.Message
         End Try
 
+        Try
         If Not ErroreAccessoDb Then
 
             'Individuo il numero complessivo di record da caricare
@@ -244,14 +245,16 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
                 End If
             End If
-            ' The connection is closed only on the connected path; a failed Open leaves nothing to
-            ' close.
+            ' The connection is closed here on the normal path. Close is safe to repeat, and the
+            ' Finally block below also runs it.
             ConnessioneSQL.Close()
         Else
             ' On a connection failure no node is added, and the error text from Open is shown
             ' instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneSQL.Close()
 
         ' The bar is hidden only when this call showed it.
         If CaricaProgressBar Then
@@ -260,6 +263,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
 
+        End Try
     End Sub
 
     ''' <summary>
@@ -308,6 +312,7 @@ Partial Public Class Asset
             DescrizioneErrore = Errore.Message
         End Try
 
+        Try
         If Not ErroreAccessoDb Then
 
             Comando = "Select SIDBuilding, DescrizioneBuilding"
@@ -393,6 +398,9 @@ Partial Public Class Asset
             ' This message is shown once for each site whose building connection fails.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneSQL.Close()
+        End Try
     End Sub
 
 End Class
