@@ -67,7 +67,7 @@ Partial Public Class Asset
                 End If
             Next
         End If
-        ' Each call opens its own connection and closes it only on the path where Open succeeded.
+        ' Each call opens its own connection and closes it in the Finally block at the end.
         connessione = New SqlConnection(spLanleRix.StringaConnessione(NomeServer, NomeDataBase))
         Try
             connessione.Open()
@@ -75,6 +75,7 @@ Partial Public Class Asset
             erroreConnessione = True
             messaggiodierrore = ex.Message
         End Try
+        Try
         If erroreConnessione = False Then
             'vedo se devo caricare la progressbar.
             If ProgressBarCaricamentoDati_internal IsNot Nothing Then
@@ -248,12 +249,15 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & messaggiodierrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        connessione.Close()
         ' The bar is hidden only if it was shown by this call.
         If ProgressBarPresente = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds or renames only the first floor of the building in NodoPadre, in DescrizionePiano
@@ -290,6 +294,7 @@ Partial Public Class Asset
             erroreConnessione = True
             messaggiodierrore = ex.Message
         End Try
+        Try
         If erroreConnessione = False Then
             stringaSql = "Select SIDPiano, DescrizionePiano"
             stringaSql = stringaSql & " from Piani"
@@ -381,5 +386,8 @@ Partial Public Class Asset
             ' A failed Open is reported here, and this building gets no child node.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & messaggiodierrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        connessione.Close()
+        End Try
     End Sub
 End Class
