@@ -95,6 +95,7 @@ Partial Public Class Asset
 
         ' No node is added when the connection fails. The server's message is only shown in the
         ' message box further down.
+        Try
         If ErroreConnessione = False Then
             ' The count query runs only to size the progress bar. Without a bar it is skipped
             ' entirely.
@@ -344,8 +345,8 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' The connection is opened and closed only on this branch. The readers are closed
-            ' before it.
+            ' The connection is opened only on this branch and closed here on the normal path. The
+            ' readers are closed before it, and the Finally block below also runs Close, which is safe.
             ConnessioneDatiMaestro.Close()
 
         Else
@@ -353,6 +354,8 @@ Partial Public Class Asset
             ' the server.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDatiMaestro.Close()
 
         ' The bar is hidden only if this method made it visible.
         If AbilitataBarraAvanzamento Then
@@ -364,6 +367,7 @@ Partial Public Class Asset
         ' This pairs with MostraCursoreClessidra raised at the start. It is raised on every path,
         ' including a failed connection.
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
