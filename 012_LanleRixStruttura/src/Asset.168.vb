@@ -101,6 +101,7 @@ Partial Public Class Asset
             sErrore = ex.Message
         End Try
 
+        Try
         If Not ErroreLetturaDatabase Then
 
             ' ''------------------------------------------------------------------------------------------------------------------------
@@ -447,6 +448,8 @@ Partial Public Class Asset
             ' as red ACCESSO_NEGATO nodes.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & sErrore, , My.Resources.Attenzione)
         End If
+        Finally
+        Cn.Close()
 
         ' The bar is hidden only if this call showed it.
         If EseguiCaricamentoProgressBar Then
@@ -456,6 +459,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
 
+        End Try
     End Sub
 
 #End Region
