@@ -83,6 +83,7 @@ Partial Public Class Asset
             ErrToCatch = True
             Message = caught.Message
         End Try
+        Try
         If Not ErrToCatch Then
 
             'Costruisco la query per estrarre i record effettivi nella tabella [TipiHardware]
@@ -184,6 +185,9 @@ Partial Public Class Asset
             ' children, minus the message nodes already removed.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Message, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        cn.Close()
+        End Try
 
     End Sub
 
@@ -254,6 +258,7 @@ Partial Public Class Asset
             ErrToCatch = True
             Message = caught.Message
         End Try
+        Try
         If Not ErrToCatch Then
 
             If Me.ProgressBarCaricamentoDati_internal IsNot Nothing Then
@@ -412,6 +417,8 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Message, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        cn.Close()
 
         ' The bar is hidden only when this call showed it.
         If ProgressBarteDefinito Then
@@ -423,6 +430,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreDefault()
 
 
+        End Try
     End Sub
 
 #End Region
