@@ -79,6 +79,7 @@ Partial Public Class Asset
         End Try
         ' If the connection fails, no node is added or removed apart from the placeholder
         ' clean-up. The message box is the only report.
+        Try
         If Not bErrore Then
             If Not ProgressBarCaricamentoDati_internal Is Nothing Then
                 bControlloBarraAvanzamento = True
@@ -246,11 +247,14 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & sDescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        cn.Close()
         ' The bar is only hidden when this method made it visible.
         If bControlloBarraAvanzamento Then ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
