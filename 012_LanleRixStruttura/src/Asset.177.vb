@@ -92,6 +92,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If Not ErroreConnessioneDB Then
             ' The count query runs only when a progress bar is attached. Without a progress bar,
             ' MostraProgressBar stays False and the main query runs directly.
@@ -284,6 +285,8 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & MessaggioErrore,
                    MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        Connessione.Close()
         If MostraProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
@@ -293,6 +296,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
 
+        End Try
     End Sub
 
 #End Region
