@@ -259,8 +259,8 @@ Partial Public Class Asset
                                 SIDModelloHardwareAccessorio = .GetGuid(5)
 
                                 ' GetString throws on a NULL column, and nothing here catches it.
-                                ' These four columns must therefore never be NULL, or EndUpdate
-                                ' and the cursor reset are skipped.
+                                ' The Finally block below still closes the connection, ends the
+                                ' update and resets the cursor.
                                 DescrizioneTipoHardware = Trim(.GetString(6))
                                 DescrizioneProduttore = Trim(.GetString(7))
                                 DescrizioneModello = Trim(.GetString(8))
@@ -389,7 +389,6 @@ Partial Public Class Asset
                 LanleRixDr.Close()
             End If
             LogiXconnection.Close()
-        End Try
 
         ' StatoProgressBar is True only when the connection opened and a progress bar is set.
         If StatoProgressBar Then
@@ -398,6 +397,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
