@@ -102,6 +102,7 @@ Partial Public Class Asset
 
         ' ErroreTrovato is set only when Open fails. In that case no query runs, and the user gets
         ' a message box instead.
+        Try
         If Not (ErroreTrovato) Then
             'Elenco dei tipi guasto che prevede il vincolo
             Risultato = "Select SIDGuasto, DescrizioneGuasto"
@@ -199,13 +200,16 @@ Partial Public Class Asset
                 Figlio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
                 Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
             End If
-            ' The connection is closed only on the path where Open succeeded.
+            ' The connection is closed here on the normal path; the Finally block below also closes it.
             Connessione.Close()        'Chiusura della connessione al database
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, _
                    MsgBoxStyle.OkOnly, _
                    My.Resources.Attenzione)
         End If
+        Finally
+        Connessione.Close()
+        End Try
     End Sub
 
     'Questa procedura carica l'elenco dei guasti all'interno del relativo nodo padre
@@ -298,6 +302,7 @@ Partial Public Class Asset
             DescrizioneErrore = ex.Message
         End Try
 
+        Try
         If Not ErroreTrovato Then
             ' The progress bar is optional. When it is Nothing, no count query runs and the bar is
             ' never touched.
@@ -457,14 +462,16 @@ Partial Public Class Asset
                     Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
                 End If
             End If
-            ' The connection is closed only on the path where Open succeeded; when Open fails,
-            ' nothing was opened.
+            ' The connection is closed here on the normal path; the Finally block below also closes
+            ' it, which is safe when Open failed.
             Connessione.Close()        'Chiusura della connessione al database
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, _
                    MsgBoxStyle.OkOnly, _
                    My.Resources.Attenzione)
         End If
+        Finally
+        Connessione.Close()
 
         ' The bar is hidden only if this call made it visible.
         If ProgressBarPresente Then
@@ -473,6 +480,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
