@@ -60,6 +60,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If ErroreLettura = False Then
             ' ********************************************************************************
             ' *** Connessione alla base dati EFFETTUATA
@@ -188,6 +189,9 @@ Partial Public Class Asset
             ' When the connection fails, no node is added and the user only gets this message.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDatabase.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -285,6 +289,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If ErroreLettura = False Then
             ' ********************************************************************************
             ' *** Connessione alla base dati EFFETTUATA
@@ -492,6 +497,8 @@ Partial Public Class Asset
             ' only this message is shown.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDatabase.Close()
 
         ' *****************************************************************
         ' *** Se la progress bar è visibile la resetto
@@ -507,6 +514,7 @@ Partial Public Class Asset
         ' This pairs with MostraCursoreClessidra raised at the start. Every path through the
         ' method reaches it.
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
