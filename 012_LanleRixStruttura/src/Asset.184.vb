@@ -91,6 +91,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If ErroreAccessoDatagridClienti = False Then
 
             ' The count query only sizes the progress bar. Without a progress bar it is
@@ -256,7 +257,7 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on the path where it opened.
+            ' The connection is closed here on the normal path; the Finally block below also closes it.
             cn.Close()
 
         Else
@@ -264,6 +265,8 @@ Partial Public Class Asset
             ' Messaggio nodes removed above are not restored.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        cn.Close()
 
         ' The progress bar is hidden only if this method made it visible.
         If UtilizzaProgressBar = True Then
@@ -274,6 +277,7 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreDefault()
 
+        End Try
     End Sub
 
     ''' <summary>
@@ -315,6 +319,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If ErroreAccessoDatagridClienti = False Then
 
             sql = "Select SIDRiparazione, DescrizioneRiparazione"
@@ -409,6 +414,9 @@ Partial Public Class Asset
             ' A failed connection is reported only through a message box.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        cn.Close()
+        End Try
 
     End Sub
 
