@@ -90,6 +90,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If Not ErroreGenerico Then
             Istruzione = "Select SIDTipoSoluzione1, DescrizioneTipoSoluzione1"
             Istruzione += " from TipiSoluzione1"
@@ -184,6 +185,9 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDB.Close()
+        End Try
 
     End Sub
 
@@ -271,6 +275,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
 
+        Try
         If Not ErroreGenerico Then
             'CREA LA GESTIONE DELLA PROGRESSBAR
             If ProgressBarCaricamentoDati_internal IsNot Nothing Then
@@ -442,6 +447,8 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ConnessioneDB.Close()
 
         ' The bar is hidden only if it was shown above.
         If GestioneProgressBar Then
@@ -454,6 +461,7 @@ Partial Public Class Asset
 
         'RIMOZIONE VISUALIZZAZIONE CLESSIDRA SE PREVISTO DAL PROGRAMMATORE
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
