@@ -527,7 +527,7 @@ Partial Public Class SP25
 
 				If Not ErroreFunzione Then
 					' A False result is reported as a timeout with NumeroErrore -102.
-					' EndExecuteNonQuery is not called on that path, so @Ritorno is never read.
+					' That path cancels and ends the command, and @Ritorno is never read.
 					If SPAsincrona.AttendiRitardoQueryAsincrona(Risultato, AsyncQueryTimeOut, SleepThreadTimeOut) Then
 						Try
 							' A failure while completing the call is reported as 1001, the same
@@ -586,6 +586,11 @@ Partial Public Class SP25
 					Else
 						' The timeout message replaces any earlier text. The connection is still
 						' closed at the end of the Sub.
+						Try
+							ComandoSQL.Cancel()
+							ComandoSQL.EndExecuteNonQuery(Risultato)
+						Catch ex As Exception
+						End Try
 						ErroreFunzione = True
 						NumeroErrore = -102
 						StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
