@@ -325,7 +325,7 @@ Partial Public Class SP25
 
                     If ErroreFunzione = False Then
 
-                        ' Only a True result leads to EndExecuteNonQuery. False is reported as
+                        ' False cancels and ends the command and is reported as
                         ' -102 with the time-limit message.
                         If SPAsync.AttendiRitardoQueryAsincrona(AttesaRisposta, AsyncQueryTimeOut, SleepThreadTimeOut) Then
 
@@ -372,6 +372,11 @@ Partial Public Class SP25
                                     StringaErrore = My.Resources.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
                             End Select
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(AttesaRisposta)
+                            Catch EX As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -102
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
