@@ -131,7 +131,7 @@ Partial Public Class SP25
                     If Not Me.ErroreFunzione Then
 
                         ' A False result is treated as the time limit expiring. In that case
-                        ' EndExecuteNonQuery is not called and no return code is read.
+                        ' the command is cancelled and ended, and no return code is read.
                         If spBrariDexComponentiHardwareSoftwareElimina.AttendiRitardoQueryAsincrona( _
                                     SQLAsyncResult, Me.AsyncQueryTimeOut, Me.SleepThreadTimeOut) Then
 
@@ -175,6 +175,11 @@ Partial Public Class SP25
                                 End Select
                             End If
                         Else
+                            Try
+                                cmSQL.Cancel()
+                                cmSQL.EndExecuteNonQuery(SQLAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             Me.ErroreFunzione = True
                             ' -102 is a local code and is not one of the procedure's return
                             ' values, so it cannot clash with the codes listed below.
