@@ -236,8 +236,8 @@ Partial Public Class SP25
 
                     If ErroreFunzione = False Then
 
-                        ' A False result is reported as timeout code -102, and EndExecuteNonQuery
-                        ' is then not called.
+                        ' A False result is reported as timeout code -102, and the command
+                        ' is then cancelled and ended.
                         If SP.AttendiRitardoQueryAsincrona(AsyncResult, AsyncQueryTimeOut, SleepThreadTimeOut) = True Then
 
                             Try
@@ -325,6 +325,11 @@ Partial Public Class SP25
 
                         Else
 
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
+                            Catch Errore As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -102
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
