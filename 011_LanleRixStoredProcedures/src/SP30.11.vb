@@ -163,7 +163,7 @@ Partial Public Class SP30
                     End Try
                     If Not (ErroreFunzione) Then
                         ' A False result is handled as a timeout below, giving -1002 with the
-                        ' time-limit message. Only a True result goes on to EndExecuteNonQuery.
+                        ' time-limit message, after the command is cancelled and ended.
                         If Sleeper.AttendiRitardoQueryAsincrona(ResultSQLAsincrono, _
                                                                 AsyncQueryTimeOut, _
                                                                 Me.SleepThreadTimeOut) = True Then
@@ -206,6 +206,11 @@ Partial Public Class SP30
                                 End If
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(ResultSQLAsincrono)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
