@@ -327,7 +327,7 @@ Partial Public Class SP30
 
     ''' <summary>
     ''' Time-limited variant that uses the RALBETO procedure code from the schema, not the Con one. The
-    ''' call is started asynchronously and abandoned if it does not finish within AsyncQueryTimeOut;
+    ''' call is started asynchronously and cancelled if it does not finish within AsyncQueryTimeOut;
     ''' messages come from the fixed list below.
     ''' </summary>
     Friend Sub SPBrariDexComponenteSoftwareAggiungi300_ASYNC(ByVal Server As String, ByVal DataBase As String, ByVal Organizzazione As Guid, ByVal Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
@@ -440,7 +440,7 @@ Partial Public Class SP30
                     If Not ErroreFunzione Then
 
                         ' The wait returns False when the command has not completed within
-                        ' AsyncQueryTimeOut. In that case EndExecuteNonQuery is never called and
+                        ' AsyncQueryTimeOut. In that case the command is cancelled and ended, and
                         ' the timeout path below sets the result.
                         If SP.AttendiRitardoQueryAsincrona(RisultatoASYNC, AsyncQueryTimeOut, SleepThreadTimeOut) Then
 
@@ -481,6 +481,11 @@ Partial Public Class SP30
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(RisultatoASYNC)
+                            Catch EX As System.Exception
+                            End Try
                             ErroreFunzione = True
                             ' -1002 is reserved for the time limit being exceeded. -101 means the
                             ' command could not be started, and 1001 means it failed while
@@ -644,6 +649,11 @@ Partial Public Class SP30
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(RisultatoASYNC)
+                            Catch EX As System.Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
