@@ -139,7 +139,7 @@ Partial Public Class SP30
 
                         ' AsyncQueryTimeOut is narrowed to Short here and must stay within
                         ' -32768..32767, or CType throws outside any Try. A False result from the
-                        ' wait is treated as a timeout, and EndExecuteNonQuery is not called.
+                        ' wait is treated as a timeout, and the command is cancelled and ended.
                         If SP.AttendiRitardoQueryAsincrona(IAsyncResult, CType(AsyncQueryTimeOut, Short), SleepThreadTimeOut) Then
 
                             Try
@@ -218,6 +218,11 @@ Partial Public Class SP30
 
                         Else
 
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -396,6 +401,11 @@ Partial Public Class SP30
 
                         Else
 
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
