@@ -443,8 +443,8 @@ Partial Public Class SP30
 
                     If ErroreFunzione = False Then
 
-                        ' False means the wait limit passed first. EndExecuteNonQuery is then not
-                        ' called, and the connection is closed below.
+                        ' False means the wait limit passed first. The command is then cancelled
+                        ' and ended, and the connection is closed below.
                         If SP.AttendiRitardoQueryAsincrona(RisultatoAsincrono, AsyncQueryTimeOut, SleepThreadTimeOut) = True Then
 
                             Try
@@ -588,6 +588,11 @@ Partial Public Class SP30
 
                         Else
 
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
+                            Catch Errore As Exception
+                            End Try
                             ErroreFunzione = True
                             NumeroErrore = -1002
 
