@@ -231,9 +231,14 @@ Partial Public Class SP30
 								End Select
 							End If
 						Else
+							Try
+								Comando.Cancel()
+								Comando.EndExecuteNonQuery(RisultatoAsincrono)
+							Catch ex As Exception
+							End Try
 							ErroreFunzione = True
 							' -1002 marks a failed wait and lies outside the codes the procedure
-							' returns. EndExecuteNonQuery is not called on this path, so no output
+							' returns. The command is cancelled and ended on this path, and no output
 							' parameter is read.
 							NumeroErrore = -1002
 							StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -437,6 +442,11 @@ Partial Public Class SP30
 								End Select
 							End If
 						Else
+							Try
+								Comando.Cancel()
+								Comando.EndExecuteNonQuery(RisultatoAsincrono)
+							Catch ex As Exception
+							End Try
 							ErroreFunzione = True
 							NumeroErrore = -1002
 							StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
