@@ -246,7 +246,7 @@ Partial Public Class SP30
 						' Attende il completamento della funzione entro il tempo massimo previsto
 						If SPUtility.AttendiRitardoQueryAsincrona(RisultatoAsincrono, AsyncQueryTimeOut, SleepThreadTimeOut) Then
 
-							' EndExecuteNonQuery is called only after the wait reports completion.
+							' Here EndExecuteNonQuery is called after the wait reports completion.
 							' Any SQL error raised by the procedure surfaces here.
 							Try
 								ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
@@ -358,9 +358,14 @@ Partial Public Class SP30
 							End If
 
 						Else
+							Try
+								ComandoSQL.Cancel()
+								ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
+							Catch ex As Exception
+							End Try
 							ErroreFunzione = True
 							' -1002 marks a wait that ran past AsyncQueryTimeOut. In that case
-							' EndExecuteNonQuery is never called and no output parameters are
+							' the command is cancelled and ended, and no output parameters are
 							' read.
 							NumeroErrore = -1002
 							StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
