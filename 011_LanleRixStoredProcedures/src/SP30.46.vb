@@ -373,9 +373,14 @@ Partial Public Class SP30
                         Else
                             'Se l'Asincrone è andata in TimeOut, allora viene gestito l'errore che non deve essere più elaborato
                             'perchè il risultato non è noto. Quindi va considerato un errore
+                            Try
+                                cm.Cancel()
+                                cm.EndExecuteNonQuery(AA)
+                            Catch Errore As Exception
+                            End Try
                             ErroreFunzione = True
                             ' The outcome of a timed-out call is unknown, so it is treated as
-                            ' an error. EndExecuteNonQuery is never called for it.
+                            ' an error. The command is cancelled and ended for it.
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
