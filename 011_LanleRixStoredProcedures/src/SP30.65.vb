@@ -553,7 +553,7 @@ Friend Sub SPOrganizzazioneConfiguraMail303(ByVal Server As String, ByVal DataBa
 
     If ErroreFunzione = False Then
 
-    ' When this wait returns False, EndExecuteNonQuery is never called and the call is reported as
+    ' When this wait returns False, the command is cancelled and ended and the call is reported as
     ' a timeout with -1002.
     If Ritardo.AttendiRitardoQueryAsincrona(Result, 2, 10) Then
 
@@ -612,6 +612,11 @@ Friend Sub SPOrganizzazioneConfiguraMail303(ByVal Server As String, ByVal DataBa
     StringaErrore = My.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
     End Select
     Else
+    Try
+      ComandoSQL.Cancel()
+      ComandoSQL.EndExecuteNonQuery(Result)
+    Catch EX As Exception
+    End Try
     ErroreFunzione = True
     ' -1002 separates a wait that ran out from an error reported by the procedure. StringaErrore
     ' gets the localized time-limit message.
@@ -807,6 +812,11 @@ errore:
     StringaErrore = My.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
     End Select
     Else
+    Try
+      ComandoSQL.Cancel()
+      ComandoSQL.EndExecuteNonQuery(Result)
+    Catch EX As Exception
+    End Try
     ErroreFunzione = True
     NumeroErrore = -1002
     ' -1002 marks a wait that ran out, not a code from the procedure.
