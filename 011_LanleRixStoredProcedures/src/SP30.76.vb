@@ -370,7 +370,7 @@ Partial Public Class SP30
 
                     If Not ErroreFunzione Then
                         ' True means the command finished within the allowed wait. On False,
-                        ' EndExecuteNonQuery is never called and the output parameters are not
+                        ' the command is cancelled and ended and the output parameters are not
                         ' read.
                         If SPx.AttendiRitardoQueryAsincrona(RisultatoAsyncSQL, 2, 10) Then
 
@@ -459,6 +459,11 @@ Partial Public Class SP30
 
                         Else
 
+                            Try
+                                CommandoSQL.Cancel()
+                                CommandoSQL.EndExecuteNonQuery(RisultatoAsyncSQL)
+                            Catch RunTimeException As Exception
+                            End Try
                             ErroreFunzione = True
                             ' A distinct code for the time limit, so callers can tell a
                             ' timeout from a rejection by the procedure.
