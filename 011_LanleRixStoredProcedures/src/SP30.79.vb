@@ -309,7 +309,7 @@ Partial Public Class SP30
 
           If Not ErroreFunzione Then
             ' If the wait returns False, the query is treated as timed out (-1002) and
-            ' EndExecuteNonQuery is never called.
+            ' the command is cancelled and ended.
             If A.AttendiRitardoQueryAsincrona(IAsync, 2, 10) Then
               Try
                 Comando.EndExecuteNonQuery(IAsync)
@@ -342,6 +342,11 @@ Partial Public Class SP30
                 End If
               End If
             Else
+              Try
+                Comando.Cancel()
+                Comando.EndExecuteNonQuery(IAsync)
+              Catch ex As Exception
+              End Try
               ErroreFunzione = True
               NumeroErrore = -1002
               StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
