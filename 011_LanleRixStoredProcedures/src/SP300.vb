@@ -149,7 +149,7 @@ Partial Public Class SP30
 
                 If Not ErroreFunzione Then
                     ' A False result means the command did not finish within the wait and the
-                    ' outcome becomes -1002. EndExecuteNonQuery is not called in that case.
+                    ' outcome becomes -1002. The command is then cancelled and ended.
                     If Attesa.AttendiRitardoQueryAsincrona(AsyncRet, 2, 10) Then
                         Try
                             ComandoSQL.EndExecuteNonQuery(AsyncRet)
@@ -205,6 +205,11 @@ Partial Public Class SP30
                             End Select
                         End If
                     Else
+                        Try
+                            ComandoSQL.Cancel()
+                            ComandoSQL.EndExecuteNonQuery(AsyncRet)
+                        Catch Eccezione As Exception
+                        End Try
                         ErroreFunzione = True
                         NumeroErrore = -1002
                         StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -368,6 +373,11 @@ Partial Public Class SP30
                             If NumeroErrore <> -1 And NumeroErrore <> -2 Then StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
                         End If
                     Else
+                        Try
+                            ComandoSQL.Cancel()
+                            ComandoSQL.EndExecuteNonQuery(AsyncRet)
+                        Catch Eccezione As Exception
+                        End Try
                         ErroreFunzione = True
                         NumeroErrore = -1002
                         StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
