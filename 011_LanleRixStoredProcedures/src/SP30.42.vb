@@ -399,8 +399,16 @@ Partial Public Class SP30
 										' Reads the O_ outputs. The I_ inputs are never read back,
 										' so the result can differ from the Anno and Chiamata
 										' passed in.
-										AnnoRiferimentoInterno = CInt(Comando.Parameters("@O_AnnoRiferimento").Value)
-										NumeroChiamataInterno = CLng(Comando.Parameters("@O_NumeroChiamata").Value)
+										Try
+											AnnoRiferimentoInterno = CInt(Comando.Parameters("@O_AnnoRiferimento").Value)
+										Catch ex As Exception
+											AnnoRiferimentoInterno = Anno
+										End Try
+										Try
+											NumeroChiamataInterno = CLng(Comando.Parameters("@O_NumeroChiamata").Value)
+										Catch ex As Exception
+											NumeroChiamataInterno = Chiamata
+										End Try
 										StringaErrore = My.Resources.Chiamata_aperta_modificata_correttamente_con_il_numero & " " & CStr(NumeroChiamataInterno) & "-" & CStr(AnnoRiferimentoInterno) & "."
 									Case -1, -2
 									Case -19
