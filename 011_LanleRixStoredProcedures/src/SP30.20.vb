@@ -669,6 +669,13 @@ Partial Public Class SP30
                     ParametroSQL.Value = 0
                     ParametroSQL.Direction = ParameterDirection.Output
 
+                    NomeParametroSQL = "@StringaErrore"
+                    TipoParametroSQL = SqlDbType.NVarChar
+                    ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
+                    ParametroSQL.Size = 4000
+                    ParametroSQL.Value = ""
+                    ParametroSQL.Direction = ParameterDirection.Output
+
                     NomeParametroSQL = "@SIDOrganizzazione"
                     TipoParametroSQL = SqlDbType.UniqueIdentifier
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
