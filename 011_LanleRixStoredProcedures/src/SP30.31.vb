@@ -579,6 +579,13 @@ Partial Public Class SP30
 					ParametroSQL.Value = 0
 					ParametroSQL.Direction = ParameterDirection.Output
 
+					NomeParametroSQL = "@StringaErrore"
+					TipoParametroSQL = SqlDbType.NVarChar
+					ParametroSQL = Comando.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
+					ParametroSQL.Size = 4000
+					ParametroSQL.Value = ""
+					ParametroSQL.Direction = ParameterDirection.Output
+
 					NomeParametroSQL = "@NomeServerConnettore"
 					TipoParametroSQL = SqlDbType.Char
 					ParametroSQL = Comando.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
