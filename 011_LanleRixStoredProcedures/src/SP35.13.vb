@@ -760,9 +760,8 @@ Partial Public Class SP35
                 End Try
 
                 If ErroreFunzione_internal = False Then
-                    ' A False return from the wait is treated as a time-out. EndExecuteNonQuery is
-                    ' not called on that path, and the result becomes -1002 with the time-limit
-                    ' message.
+                    ' A False return from the wait is treated as a time-out. The call is then
+                    ' cancelled, and the result becomes -1002 with the time-limit message.
                     If MySP.AttendiRitardoQueryAsincrona(CommRes, 2, 10) Then
                         ' Conclusione comando ok
                         Try
@@ -821,6 +820,11 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
+                        Try
+                            Comm.Cancel()
+                            Comm.EndExecuteNonQuery(CommRes)
+                        Catch ex As Exception
+                        End Try
                         ErroreFunzione_internal = True
                         NumeroErrore_internal = -1002
                         ' The text comes from resources and is not passed through
