@@ -485,9 +485,8 @@ Partial Public Class SP35
 
                     If ErroreFunzione_internal = False Then
                         ' A False result means the wait gave up before the call completed.
-                        ' EndExecuteNonQuery is not called on that path. The code goes straight to
-                        ' the timeout error, and the connection is closed below while the call may
-                        ' still be running.
+                        ' The call is then cancelled and ended, the code goes to the timeout
+                        ' error, and the connection is closed below.
                         If FunzioniSP.AttendiRitardoQueryAsincrona(CorrelazioneAsincrona, 2, 10) Then
                             Try
                                 ' Errors raised by the procedure itself surface here, not when the
@@ -535,6 +534,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(CorrelazioneAsincrona)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 tells a timeout apart from 1001, which both the start failure
                             ' and the completion failure use. Callers can therefore tell "too
