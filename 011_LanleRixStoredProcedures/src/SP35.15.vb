@@ -424,7 +424,7 @@ Partial Public Class SP35
                     'Passo 5 - Ricostruzione dell'errore in uscita
                     '----------------------------------------------
                     If Not ErroreFunzione_internal Then
-                        ' When this returns False, EndExecuteNonQuery is never reached and the
+                        ' When this returns False, the call is cancelled and the
                         ' outcome is reported as -1002 with the time-limit message.
                         If SP.AttendiRitardoQueryAsincrona(risultato, 2, 10) Then
                             Try
@@ -468,6 +468,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                ComandoVersioneSQL.Cancel()
+                                ComandoVersioneSQL.EndExecuteNonQuery(risultato)
+                            Catch ExcEsecuzione As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 gets its own message here and never goes through
                             ' StringaDescrizioneErrore35.
