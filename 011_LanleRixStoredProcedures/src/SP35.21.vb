@@ -434,6 +434,11 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
+                        Try
+                            CDatabase.Cancel()
+                            CDatabase.EndExecuteNonQuery(ResIAsyncResult)
+                        Catch ex As Exception
+                        End Try
                         ErroreFunzione_internal = True
                         ' -1002 is negative, so it is never passed to StringaDescrizioneErrore35.
                         ' The message is the localized time-limit text instead.
