@@ -127,8 +127,8 @@ Dim AsyncResult As IAsyncResult
 				End Try
 
 				If ErroreFunzione_internal = False Then
-					' EndExecuteNonQuery is called only when the wait returns True. False takes
-					' the time-limit branch.
+					' When the wait returns False, the call is cancelled and the time-limit
+					' branch is taken.
 					If SP.AttendiRitardoQueryAsincrona(AsyncResult, 2, 10) = True Then
 						Try
 							Call ComandoSQL.EndExecuteNonQuery(AsyncResult)
@@ -177,6 +177,11 @@ Dim AsyncResult As IAsyncResult
 							End If
 						End If
 					Else 'Query annullata per superamento tempo limite
+						Try
+							ComandoSQL.Cancel()
+							ComandoSQL.EndExecuteNonQuery(AsyncResult)
+						Catch ex As Exception
+						End Try
 						ErroreFunzione_internal = True
 						' Time-limit failures are reported as -1002, apart from the 1001 used for
 						' exceptions while starting or ending the command.
