@@ -264,6 +264,11 @@ Partial Public Class SP35
                             '******************************************
                             'IL COMANDO SI E' BLOCCATO E NON HA RISPOSTO
                             '******************************************
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult1)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' The timeout code is negative and distinct from 1001. Its resource
                             ' text is not passed through StringaDescrizioneErrore35, which only
@@ -509,6 +514,11 @@ Partial Public Class SP35
                             '******************************************
                             'IL COMANDO SI E' BLOCCATO E NON HA RISPOSTO
                             '******************************************
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult1)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' This timeout code is negative and distinct from 1001, and its text
                             ' comes from resources, not from StringaDescrizioneErrore35.
