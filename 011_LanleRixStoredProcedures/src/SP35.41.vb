@@ -178,7 +178,7 @@ Partial Public Class SP35
                 End Try
 
                 ' A False result means the wait exceeded AsyncQueryTimeOut_internal. The result is
-                ' then reported as -1002, and EndExecuteNonQuery is not called.
+                ' then reported as -1002, after the call is cancelled.
                 If ErroreFunzione_internal = False Then
 
                     ' Attende che sia terminata la Query
@@ -256,8 +256,13 @@ Partial Public Class SP35
                         End If
 
                     Else
-                        ' This path is taken only on timeout. The command may still be running on
-                        ' the server when the connection is closed below.
+                        ' This path is taken only on timeout. The command is cancelled before
+                        ' the connection is closed below.
+                        Try
+                            Comando_T.Cancel()
+                            Comando_T.EndExecuteNonQuery(ResultAsync)
+                        Catch ex As Exception
+                        End Try
                         ErroreFunzione_internal = True
                         NumeroErrore_internal = -1002
                         StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
