@@ -484,6 +484,11 @@ Partial Public Class SP35
                 End If
               End If
             Else
+              Try
+                SQLCommand.Cancel()
+                SQLCommand.EndExecuteNonQuery(RitornoSemaforo)
+              Catch ex As Exception
+              End Try
               ErroreFunzione_internal = True
               ' -1002 is kept apart from the 1001 used for exceptions, so callers can tell a time
               ' limit that ran out from a failed execution.
@@ -494,8 +499,8 @@ Partial Public Class SP35
         End If
       End If
       ' Closed only on the path where the connection opened, also when an exception such as a
-      ' failed ticket-code lookup leaves the method. A timed-out command is not waited for
-      ' any longer.
+      ' failed ticket-code lookup leaves the method. A timed-out command has been cancelled
+      ' before.
       Finally
         SQLConnessione.Close()
       End Try
