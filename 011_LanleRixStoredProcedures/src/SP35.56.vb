@@ -388,8 +388,8 @@ Partial Public Class SP35
             StringaErrore_internal = ex.Message
           End Try
 
-          ' When the wait helper returns False, EndExecuteNonQuery is never called and the timeout
-          ' result -1002 is set instead.
+          ' When the wait helper returns False, the call is cancelled and the timeout result
+          ' -1002 is set instead.
           If Not ErroreFunzione_internal Then
 
             'Attende il ritorno dal database
@@ -481,6 +481,11 @@ Partial Public Class SP35
               End If
             Else
               'Uscita per ritardo
+              Try
+                ComandoSQL.Cancel()
+                ComandoSQL.EndExecuteNonQuery(AsyncResult)
+              Catch ex As Exception
+              End Try
               ErroreFunzione_internal = True
               ' -1002 is kept apart from 1001, so callers can tell a timeout from a failure to
               ' start or finish the command.
