@@ -317,9 +317,8 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
                         ' CShort accepts at most 32767, so a larger AsyncQueryTimeOut_internal
-                        ' throws OverflowException here. EndExecuteNonQuery is called only when
-                        ' the wait reports completion; otherwise the call is reported as timed out
-                        ' with -1002.
+                        ' throws OverflowException here. If the wait does not report completion,
+                        ' the call is cancelled and reported as timed out with -1002.
                         If ProceduraSP.AttendiRitardoQueryAsincrona(RisultatoAsincrono, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) Then
                             Try
                                 Comando.EndExecuteNonQuery(RisultatoAsincrono)
@@ -385,6 +384,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(RisultatoAsincrono)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. No output parameter is read in this case.
                             NumeroErrore_internal = -1002
