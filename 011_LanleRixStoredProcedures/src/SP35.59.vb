@@ -454,9 +454,14 @@ Partial Public Class SP35
 
             Else
               ' la query non è stata completata; è stato superato il limite di attesa impostato
+              Try
+                Comando.Cancel()
+                Comando.EndExecuteNonQuery(RisultatoAsincrono)
+              Catch ExcEsecuzione As Exception
+              End Try
               ErroreFunzione_internal = True
-              ' -1002 marks a timeout. In that case EndExecuteNonQuery is never called and the
-              ' output parameters are never read.
+              ' -1002 marks a timeout. In that case the call is cancelled and the output
+              ' parameters are never read.
               NumeroErrore_internal = -1002
               StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
             End If
