@@ -511,10 +511,15 @@ Partial Public Class SP35
                             End With
                         Else
                             'errore di query (scaduto il tempo massimo) 
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(StatusResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             'raggruppamento degli errori nell'intervallo -1000..-1999
                             NumeroErrore_internal = -1002
-                            ' On timeout EndExecuteNonQuery is never called, so no output
+                            ' On timeout the call is cancelled, and no output
                             ' parameter is read. AnnoRiferimento_internal and
                             ' NumeroChiamata_internal keep their previous values.
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
