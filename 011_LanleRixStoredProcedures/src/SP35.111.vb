@@ -353,8 +353,8 @@ Partial Public Class SP35
                     If Not ErroreFunzione_internal Then
 
                         ' When this returns False, the query has not finished within
-                        ' AsyncQueryTimeOut_internal and the call ends as a timeout, -1002. Only a
-                        ' True result goes on to EndExecuteNonQuery and reads the outputs.
+                        ' AsyncQueryTimeOut_internal, so it is cancelled and the call ends as a
+                        ' timeout, -1002. Only a True result reads the outputs.
                         If FunzioniAsync.AttendiRitardoQueryAsincrona(Risultato, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
 
                             Try
@@ -440,6 +440,11 @@ Partial Public Class SP35
 
                         Else
 
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(Risultato)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. It is kept apart from the 1001 exception
                             ' code and from the procedure's own codes.
