@@ -84,6 +84,7 @@ Partial Public Class SP35
       StringaErrore_internal = ex.Message
     End Try
     If Not ErroreRilevato Then
+      Try
 
       'Verifica prezzenza Stored Procedure
       StringaSQL_internal = "Select * from Sysobjects"
@@ -500,7 +501,9 @@ Partial Public Class SP35
       End If
 
       'Chiude la connessione
-      ConnessioneSQL.Close()
+      Finally
+        ConnessioneSQL.Close()
+      End Try
 
     Else
       ' Reached only when the connection could not be opened. No further database work is
