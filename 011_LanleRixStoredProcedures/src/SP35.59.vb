@@ -46,6 +46,7 @@ Partial Public Class SP35
     ' If the connection fails, NumeroErrore_internal stays 0 and StringaErrore_internal holds the
     ' exception message. ErroreFunzione_internal is set only in the final Else.
     If ErroreDiConnessione = False Then
+      Try
 
       ' verifica della presenza della procedura nel database 
 
@@ -478,7 +479,9 @@ Partial Public Class SP35
 
       ' prima di concludere occorre chiudere la connessione al db
 
-      Connessione.Close()
+      Finally
+        Connessione.Close()
+      End Try
 
     Else
       ' condizione di errore di connessione al database
