@@ -35,6 +35,7 @@ Partial Public Class SP35
         ' below and NumeroErrore stays 0, which is how a connection failure differs from a
         ' procedure error.
         If Not SwErrore Then
+            Try
             'Controlla se la procedura esiste
             Me.StringaSQL_internal = "Select * from Sysobjects"
             Me.StringaSQL_internal &= " where id = object_id(@NomeOggetto)"
@@ -356,7 +357,9 @@ Partial Public Class SP35
                 End If
             End If
             'Chiude la connessione
-            Connessione.Close()
+            Finally
+                Connessione.Close()
+            End Try
         Else
             ' The connection never opened, so nothing was sent to the server. StringaErrore
             ' already holds the Open exception message.
