@@ -81,6 +81,7 @@ Partial Public Class SP35
         End Try
 
         If Not ErroreConnessione Then
+            Try
 
             ' Checks first that the procedure exists, so that an older database without it gets a
             ' readable message instead of a SQL error.
@@ -461,7 +462,9 @@ Partial Public Class SP35
 
             ' Reached on every path after a successful open, whether the procedure succeeded or
             ' not.
-            Connessione.Close()
+            Finally
+                Connessione.Close()
+            End Try
 
         Else
 
