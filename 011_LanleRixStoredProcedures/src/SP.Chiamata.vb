@@ -71,6 +71,7 @@ Partial Public Class SP35
         End Try
 
         If Not ErroreConnessione Then
+            Try
             ' Controllo che la sottoroutine SQL sia presente nella versione corrente 
             StringaSQL_internal = "Select * from Sysobjects"
             ' The name is passed as a parameter and resolved with object_id. No row means the
@@ -435,7 +436,9 @@ Partial Public Class SP35
 
             ' This point is reached after the output parameters and the ticket code have been
             ' read, so the connection stays open for all of them.
-            Cn.Close()
+            Finally
+                Cn.Close()
+            End Try
         Else
             ' On connection failure, the text is the exception message from Open.
             ErroreFunzione_internal = True
