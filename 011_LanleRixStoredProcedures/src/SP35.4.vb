@@ -17,8 +17,8 @@ Partial Public Class SP35
 #End Region
 
 	''' <summary>
-	''' Adds a work note to a ticket through the procedure registered under
-	''' SPAddAWorkinfoToATicketOnAWorkstationIAssist. Success is ErroreFunzione_internal False with
+	''' Shares a ticket through the procedure registered under
+	''' SPShareATicketOnAWorkstationIAssist. Success is ErroreFunzione_internal False with
 	''' a positive NumeroErrore_internal. Failures before the procedure runs leave
 	''' NumeroErrore_internal at 0, and a failed execution sets it to 1001.
 	''' </summary>
@@ -29,7 +29,7 @@ Partial Public Class SP35
 
 		' The same name drives both the existence check and the call, so both always target one
 		' procedure.
-		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAWorkstationIAssist).NomeOggetto
+		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAWorkstationIAssist).NomeOggetto
 
 		' Reset because the fields still hold the previous call's result. StringaErrore_internal
 		' is set on every path below, so it needs no reset here.
@@ -238,14 +238,14 @@ Partial Public Class SP35
 
 	''' <summary>
 	''' Same flow and result rules as the assist variant above, calling the procedure registered
-	''' under SPAddAWorkinfoToATicketOnAWorkstationIOwn.
+	''' under SPShareATicketOnAWorkstationIOwn.
 	''' </summary>
 	Friend Sub SPShareATicketOnAWorkstationIOwn350(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal SwTestaDirittiEsecuzione As Boolean, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As Int16, ByVal NumeroChiamata As Int32, ByVal SIDPostazione As System.Guid, ByVal TestoWorkInfo As String, ByVal SwPublic As Boolean)
 
 		Dim Connessione As SqlConnection
 		Dim Comando As SqlCommand
 
-		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAWorkstationIOwn).NomeOggetto
+		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAWorkstationIOwn).NomeOggetto
 
 		ErroreFunzione_internal = False
 		NumeroErrore_internal = 0
@@ -427,7 +427,7 @@ Partial Public Class SP35
 		Dim Connessione As SqlConnection
 		Dim Comando As SqlCommand
 
-		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAnHardwareObjectIAssist).NomeOggetto
+		NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAnHardwareObjectIAssist).NomeOggetto
 
 		ErroreFunzione_internal = False
 		NumeroErrore_internal = 0
