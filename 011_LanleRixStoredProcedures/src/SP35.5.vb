@@ -12,14 +12,14 @@ Partial Public Class SP35
 #Region " Funzioni usate internamente al namespace "
 
    ' ***********************************************************************************
-   ' Elabora i dati ricevuti ed esegue la store procedure SPAddAWorkinfoToATicketOnAnHardwareObjectIOwn.
+   ' Elabora i dati ricevuti ed esegue la store procedure SPShareATicketOnAnHardwareObjectIOwn.
    ' ***********************************************************************************
    Friend Sub SPShareATicketOnAnHardwareObjectIOwn350(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, SIDPostazione As Guid, TestoWorkInfo As String, SwPublic As Boolean)
 
       ' The outcome is left in ErroreFunzione_internal, NumeroErrore_internal and
       ' StringaErrore_internal for the caller to read. These are instance fields, so run only
       ' one call at a time on each instance. Schema_internal must be assigned before this runs.
-      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAnHardwareObjectIOwn).NomeOggetto
+      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAnHardwareObjectIOwn).NomeOggetto
       ErroreFunzione_internal = False
       NumeroErrore_internal = 0
 
@@ -200,13 +200,13 @@ Partial Public Class SP35
    End Sub
 
    ' ***********************************************************************************
-   ' Elabora i dati ricevuti ed esegue la store procedure SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIAssist.
+   ' Elabora i dati ricevuti ed esegue la store procedure SPShareATicketOnAnHardwareObjectInAWorkstationIAssist.
    ' ***********************************************************************************
    Friend Sub SPShareATicketOnAnHardwareObjectInAWorkstationIAssist350(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, SIDPostazione As Guid, TestoWorkInfo As String, SwPublic As Boolean)
 
       ' Same steps and result rules as SPShareATicketOnAnHardwareObjectIOwn350; only the
       ' procedure looked up from the schema differs.
-      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIAssist).NomeOggetto
+      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAnHardwareObjectInAWorkstationIAssist).NomeOggetto
       ErroreFunzione_internal = False
       NumeroErrore_internal = 0
 
@@ -355,13 +355,13 @@ Partial Public Class SP35
    End Sub
 
    ' ***********************************************************************************
-   ' Elabora i dati ricevuti ed esegue la store procedure SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIOwn.
+   ' Elabora i dati ricevuti ed esegue la store procedure SPShareATicketOnAnHardwareObjectInAWorkstationIOwn.
    ' ***********************************************************************************
    Friend Sub SPShareATicketOnAnHardwareObjectInAWorkstationIOwn350(NomeServer As String, NomeDataBase As String, SwTestaDirittiEsecuzione As Boolean, SIDOrganizzazione As Guid, SIDTipoChiamata As Guid, AnnoRiferimento As Short, NumeroChiamata As Integer, SIDPostazione As Guid, TestoWorkInfo As String, SwPublic As Boolean)
 
       ' Same steps and result rules as SPShareATicketOnAnHardwareObjectIOwn350; only the
       ' procedure looked up from the schema differs.
-      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPAddAWorkinfoToATicketOnAnHardwareObjectInAWorkstationIOwn).NomeOggetto
+      NomeComando_internal = Me.Schema_internal.OggettoDataBase(CodiceOggetto35.SPShareATicketOnAnHardwareObjectInAWorkstationIOwn).NomeOggetto
       ErroreFunzione_internal = False
       NumeroErrore_internal = 0
 
