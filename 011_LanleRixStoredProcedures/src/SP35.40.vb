@@ -231,8 +231,8 @@ Partial Public Class SP35
     ''' <summary>
     ''' Same parameters and checks as SPDocumentoChiamataMiaCreaOModifica350, but the procedure runs
     ''' asynchronously. The method waits through AttendiRitardoQueryAsincrona using
-    ''' AsyncQueryTimeOut_internal and SleepThreadTimeOut_internal. On success it returns a
-    ''' confirmation with the ticket code instead of the procedure's message.
+    ''' AsyncQueryTimeOut_internal and SleepThreadTimeOut_internal. On success it returns the
+    ''' looked-up description, as the synchronous method does.
     ''' </summary>
     Friend Sub SPDocumentoChiamataMiaCreaOModifica350_ASYNC(ByVal NomeServer As String, ByVal NomeDataBase As String,
                                                               ByVal SwTestaDirittiEsecuzione As Boolean,
@@ -440,34 +440,12 @@ Partial Public Class SP35
                                         Dim Eccezione As Exception = Errore
                                         NumeroChiamata_internal = NumeroChiamata
                                     End Try
-                                    ' On success the procedure's @StringaErrore text is replaced
-                                    ' by a confirmation ending "<type
-                                    ' code>-<NumeroChiamata>-<AnnoRiferimento>.". For example,
-                                    ' call 57 with year value 24 and type code T ends "T-57-24.".
-                                    ' Code 20 is still a success, but the
-                                    ' ma_almeno_un_invio_email_è_fallito resource text is appended
-                                    ' before the period.
-                                    If NumeroErrore_internal <> 20 Then
-                                        ' The type code comes from
-                                        ' LeggiDatiTicket_CodiceTipoChiamata350, called with
-                                        ' NomeServer, NomeDataBase and ConnectionTimeOut_internal
-                                        ' while LinkSQL is still open.
-                                        StringaErrore_internal = My.Resources.Ticket_creato_correttamente_con_il_codice & " " &
-                                                                 LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal,
-                                                                                                    SIDOrganizzazione, SIDTipoChiamata) &
-                                                                 "-" & NumeroChiamata_internal & "-" & AnnoRiferimento_internal & "."
-
-                                    Else
-                                        StringaErrore_internal = My.Resources.Ticket_creato_correttamente_con_il_codice & " " &
-                                                                 LeggiDatiTicket_CodiceTipoChiamata350(NomeServer, NomeDataBase, ConnectionTimeOut_internal,
-                                                                                                    SIDOrganizzazione, SIDTipoChiamata) &
-                                                                 "-" & NumeroChiamata_internal & "-" & AnnoRiferimento_internal & " " &
-                                                                 My.Resources.ma_almeno_un_invio_email_è_fallito & "."
-
-                                    End If
+                                    ' On success the message is the description looked up for this
+                                    ' procedure, as in the synchronous method.
+                                    StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
                                 Else
-                                    ' Unlike the synchronous methods, the code lookup runs only on
-                                    ' failure, so a success code never has its text replaced here.
+                                    ' Failure codes other than -1 and -2 get the looked-up
+                                    ' description here.
                                     Select Case NumeroErrore_internal
                                         Case -1, -2
                                         Case Else
