@@ -582,9 +582,11 @@ erroreConnessione:
         NomeParametroSQL_internal = "@CustomValues"
         TipoParametroSQL_internal = SqlDbType.Xml
         ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-        ' The XML is sent as its string form. CustomValues must not be Nothing, because ToString
-        ' is called here outside any Try.
-        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+        ' The XML is sent as its string form. A Nothing CustomValues leaves the parameter
+        ' unsupplied.
+        If CustomValues IsNot Nothing Then
+            ComandoSQL.Parameters(NomeParametroSQL_internal).Value = CustomValues.ToString
+        End If
 
         Try
 
