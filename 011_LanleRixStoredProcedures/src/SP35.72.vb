@@ -149,7 +149,7 @@ Partial Public Class SP35
 
 	''' <summary>
 	''' Same deletion as the synchronous version, but started with BeginExecuteNonQuery and
-	''' abandoned if it does not finish within the asynchronous limit.
+	''' cancelled if it does not finish within the asynchronous limit.
 	''' </summary>
 	Friend Sub SPChiamataLogModificheElimina350_ASYNC(ByVal NomeServer As String, ByVal NomeDataBase As String, ByVal SwTestaDirittiEsecuzione As Boolean, ByVal SIDOrganizzazione As System.Guid, ByVal SIDTipoChiamata As System.Guid, ByVal AnnoRiferimento As Short, ByVal NumeroChiamata As Integer)
 		Dim SPDA As New SP(ConnectionTimeOut_internal)
@@ -206,8 +206,10 @@ Partial Public Class SP35
 								If NumeroErrore_internal > 0 Then : ErroreFunzione_internal = False : Else : ErroreFunzione_internal = True : If NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then : StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal) : End If : End If
 							End If
 						Else
+							Try : cmd.Cancel() : cmd.EndExecuteNonQuery(LockASyn)
+							Catch ex As Exception : End Try
 							' A timeout is reported as -1002 with a resource message.
-							' EndExecuteNonQuery is not called, so no output parameter is read.
+							' The call is cancelled and no output parameter is read.
 							ErroreFunzione_internal = True : NumeroErrore_internal = -1002 : StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
 						End If
 					End If
