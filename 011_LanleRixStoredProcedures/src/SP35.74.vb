@@ -152,8 +152,8 @@ Partial Public Class SP35
 					If ErroreFunzione_internal = False Then
 						' CShort throws OverflowException above 32767 and sits outside any Try, so
 						' AsyncQueryTimeOut_internal must stay within Short range. A False result
-						' means the command did not complete within the wait: EndExecuteNonQuery
-						' is not called and the outcome is -1002.
+						' means the command did not complete within the wait: the call is
+						' cancelled and the outcome is -1002.
 						If SPX.AttendiRitardoQueryAsincrona(IAR, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) = True Then
 							Try
 								ComandoSQL.EndExecuteNonQuery(IAR)
@@ -196,6 +196,11 @@ Partial Public Class SP35
 								End If
 							End If
 						Else
+							Try
+								ComandoSQL.Cancel()
+								ComandoSQL.EndExecuteNonQuery(IAR)
+							Catch ex As Exception
+							End Try
 							ErroreFunzione_internal = True
 							NumeroErrore_internal = -1002
 							StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -511,7 +516,7 @@ Partial Public Class SP35
 
 					If ErroreFunzione_internal = False Then
 						' As in the add variant, CShort here requires AsyncQueryTimeOut_internal
-						' to fit in a Short. A False result skips EndExecuteNonQuery and yields
+						' to fit in a Short. A False result cancels the call and yields
 						' -1002.
 						If SPX.AttendiRitardoQueryAsincrona(IAR, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) = True Then
 							Try
@@ -546,6 +551,11 @@ Partial Public Class SP35
 								End If
 							End If
 						Else
+							Try
+								ComandoSQL.Cancel()
+								ComandoSQL.EndExecuteNonQuery(IAR)
+							Catch ex As Exception
+							End Try
 							ErroreFunzione_internal = True
 							NumeroErrore_internal = -1002
 							StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
