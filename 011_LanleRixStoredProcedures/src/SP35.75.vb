@@ -408,8 +408,7 @@ Partial Public Class SP35
                     If Not ErroreFunzione_internal Then
 
                         ' True means the wait ended within the limit and the result may be
-                        ' collected. False leads to code -1002, and EndExecuteNonQuery is not
-                        ' called.
+                        ' collected. False leads to code -1002, and the call is cancelled.
                         ExRitardoQuery = SPTO.AttendiRitardoQueryAsincrona(IAR, CType(AsyncQueryTimeOut_internal, Short), SleepThreadTimeOut_internal)
 
                         If ExRitardoQuery Then
@@ -466,6 +465,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(IAR)
+                            Catch Ex As Exception
+                            End Try
                             ' -1002 is negative so it cannot be confused with a code returned by
                             ' the procedure. It is set only on this path and never goes through
                             ' the description lookup.
