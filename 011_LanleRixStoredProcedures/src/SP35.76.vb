@@ -180,7 +180,7 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
 
-                        ' When this returns False, EndExecuteNonQuery is not called and the
+                        ' When this returns False, the call is cancelled and the
                         ' routine reports -1002. Output parameters are read only on the True path.
                         If CfgRitardoQueryAsincrona.AttendiRitardoQueryAsincrona(IAsyncResult, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
 
@@ -233,6 +233,11 @@ Partial Public Class SP35
 
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is the value described on AsyncQueryTimeOut_internal for an
                             ' exceeded wait. Callers can tell it apart from 1001 and from the
@@ -593,7 +598,7 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
 
-                        ' When this returns False, EndExecuteNonQuery is not called and -1002 is
+                        ' When this returns False, the call is cancelled and -1002 is
                         ' reported.
                         If CfgRitardoQueryAsincrona.AttendiRitardoQueryAsincrona(IAsyncResult, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
 
@@ -635,6 +640,11 @@ Partial Public Class SP35
 
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
