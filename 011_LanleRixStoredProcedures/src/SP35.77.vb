@@ -373,8 +373,8 @@ Partial Public Class SP35
 
                 If ErroreFunzione_internal = False Then
 
-                    ' EndExecuteNonQuery is called only when this wait returns True. Otherwise the
-                    ' call is reported as a timeout.
+                    ' The result is collected only when this wait returns True. Otherwise the
+                    ' call is cancelled and reported as a timeout.
                     If Operazione.AttendiRitardoQueryAsincrona(QueryAsinc, _
                                                                AsyncQueryTimeOut_internal, _
                                                                SleepThreadTimeOut_internal) = True Then
@@ -421,6 +421,11 @@ Partial Public Class SP35
 
                         End If
                     Else
+                        Try
+                            ComandoSQL.Cancel()
+                            ComandoSQL.EndExecuteNonQuery(QueryAsinc)
+                        Catch ex As Exception
+                        End Try
                         ErroreFunzione_internal = True
                         ' -1002 marks a timeout, distinct from 1001 for an execution exception and
                         ' -1 for an unreadable return code.
