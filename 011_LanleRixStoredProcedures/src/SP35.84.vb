@@ -155,7 +155,7 @@ ByVal SwIgnoraScadenzaTempo As Boolean, ByVal Valutazione As Byte, ByVal NoteVal
                     End Try
                     If Not ErroreFunzione_internal Then
                         ' AttendiRitardoQueryAsincrona decides whether the run finished in time.
-                        ' On False the code reports -1002 and never calls EndExecuteNonQuery, so
+                        ' On False the code cancels the call and reports -1002, so
                         ' no output value is read.
                         If Funzioni.AttendiRitardoQueryAsincrona(Rit, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
                             Try
@@ -199,6 +199,11 @@ ByVal SwIgnoraScadenzaTempo As Boolean, ByVal Valutazione As Byte, ByVal NoteVal
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(Rit)
+                            Catch Ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. Being negative, it reads as a failure to
                             ' any caller that tests for a positive code.
