@@ -387,7 +387,7 @@ Partial Public Class SP35
                     If Not ErroreFunzione_internal Then
 
                         ' A False result is handled as a time-out in the Else branch.
-                        ' EndExecuteNonQuery is then not called, and the output parameters are
+                        ' The call is then cancelled, and the output parameters are
                         ' never read.
                         If SPComune.AttendiRitardoQueryAsincrona(AsyncResult, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
 
@@ -439,6 +439,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                CmSql.Cancel()
+                                CmSql.EndExecuteNonQuery(AsyncResult)
+                            Catch ex As Exception
+                            End Try
                             'Scadenza Timeout
                             ErroreFunzione_internal = True
                             ' On time-out, any earlier message is replaced by the fixed time-out
