@@ -383,9 +383,14 @@ Partial Public Class SP35
 					End If
 				End If
 			Else
+				Try
+					Comando.Cancel()
+					Comando.EndExecuteNonQuery(RisultatoAsincrono)
+				Catch ex As Exception
+				End Try
 				ErroreFunzione_internal = True
 				' -1002 is the code for a query stopped because the wait limit ran out.
-				' EndExecuteNonQuery is not called on this path.
+				' The call is cancelled on this path.
 				NumeroErrore_internal = -1002
 				StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
 			End If
