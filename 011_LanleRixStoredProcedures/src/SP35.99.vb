@@ -221,10 +221,15 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(ResultQuery)
+                            Catch Eccezione As Exception
+                            End Try
                             ' La query è andata in time out
                             ErroreFunzione_internal = True
-                            ' -1002 marks the timeout. EndExecuteNonQuery is not called on this
-                            ' path, so the output parameters are never read.
+                            ' -1002 marks the timeout. The call is cancelled on this path, and the
+                            ' output parameters are never read.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
@@ -531,6 +536,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(ResultQuery)
+                            Catch Eccezione As Exception
+                            End Try
                             ' La query è andata in time out
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
