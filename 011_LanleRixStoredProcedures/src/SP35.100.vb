@@ -407,6 +407,11 @@ Partial Public Class SP35
                         End If
 
                     Else
+                        Try
+                            MyCommand.Cancel()
+                            MyCommand.EndExecuteNonQuery(Async)
+                        Catch ex As Exception
+                        End Try
                         ' -1002 marks the timeout. This branch sets its own text and never reaches
                         ' the description lookup.
                         ErroreFunzione_internal = True
