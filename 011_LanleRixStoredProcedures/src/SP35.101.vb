@@ -229,9 +229,14 @@ Partial Public Class SP35
                 End If
             End If
         Else
+            Try
+                ComandoSQL.Cancel()
+                ComandoSQL.EndExecuteNonQuery(Attendi)
+            Catch ex As Exception
+            End Try
             'Il timeout scade nel non ricavare una risposta
             ErroreFunzione_internal = True
-            ' The wait gave up: EndExecuteNonQuery is not called, and the connection is closed
+            ' The wait gave up: the call is cancelled, and the connection is closed
             ' below.
             NumeroErrore_internal = -1002
             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -654,9 +659,14 @@ Partial Public Class SP35
                 End If
             End If
         Else
+            Try
+                ComandoSQL.Cancel()
+                ComandoSQL.EndExecuteNonQuery(Attendi)
+            Catch ex As Exception
+            End Try
             'Il timeout scade nel non ricavare una risposta
             ErroreFunzione_internal = True
-            ' Timeout path: the query result is never collected before the connection is closed.
+            ' Timeout path: the query is cancelled before the connection is closed.
             NumeroErrore_internal = -1002
             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
         End If
