@@ -418,7 +418,7 @@ Partial Public Class SP35
                     If Not (ErroreFunzione_internal) Then
 
                         ' A False result is treated as exceeding the time limit.
-                        ' EndExecuteNonQuery is then not called and the outcome is -1002.
+                        ' The call is then cancelled and the outcome is -1002.
                         If (METODO.AttendiRitardoQueryAsincrona(AsyncOpComando, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal)) Then
 
                             Try
@@ -467,6 +467,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(AsyncOpComando)
+                            Catch Errore As Exception
+                            End Try
 
                             ErroreFunzione_internal = True
                             ' -1002 bypasses the description lookup and uses the resource message
