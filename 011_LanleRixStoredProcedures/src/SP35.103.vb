@@ -182,7 +182,7 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
                         ' A False result from the wait is treated as a timeout. Only a True result
-                        ' moves on to EndExecuteNonQuery and the output parameters.
+                        ' moves on to the output parameters.
                         If SP.AttendiRitardoQueryAsincrona(Res, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
                             Try
                                 Comando.EndExecuteNonQuery(Res)
@@ -225,9 +225,14 @@ Partial Public Class SP35
                                 End If
                             End If    ' If Not ErroreFunzione_internal then
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(Res)
+                            Catch myException As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' A timeout is reported as -1002, kept apart from the 1001 used for
-                            ' exceptions. On this path EndExecuteNonQuery is not called and no
+                            ' exceptions. On this path the call is cancelled and no
                             ' output parameter is read.
                             NumeroErrore_internal = -1002    ' errore timeout
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -613,9 +618,14 @@ Partial Public Class SP35
                                 End If
                             End If    ' If Not ErroreFunzione_internal then
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(Res)
+                            Catch myException As Exception
+                            End Try
                             ErroreFunzione_internal = True
-                            ' A timeout is reported as -1002, and neither EndExecuteNonQuery nor
-                            ' the output parameters are touched on this path.
+                            ' A timeout is reported as -1002, the call is cancelled, and the output
+                            ' parameters are not touched on this path.
                             NumeroErrore_internal = -1002    ' errore timeout
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
