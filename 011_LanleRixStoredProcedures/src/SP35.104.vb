@@ -521,11 +521,16 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(AR_ASINCRONA)
+                            Catch Errore As Exception
+                            End Try
 
                             ErroreFunzione_internal = True
 
-                            ' -1002 marks the timeout. EndExecuteNonQuery is not called on this
-                            ' path, so no output parameters are read before the connection is
+                            ' -1002 marks the timeout. The call is cancelled on this path, and
+                            ' no output parameters are read before the connection is
                             ' closed.
                             NumeroErrore_internal = -1002
 
