@@ -242,9 +242,14 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                cmd1.Cancel()
+                                cmd1.EndExecuteNonQuery(IAsyncResult)
+                            Catch Errore As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 marks a wait that ran past AsyncQueryTimeOut_internal.
-                            ' EndExecuteNonQuery is not called on this path, so no output
+                            ' The call is cancelled on this path, and no output
                             ' parameter is read.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
