@@ -143,7 +143,7 @@ Partial Public Class SP35
                     If Not ErroreFunzione_internal Then
                         ' CShort throws OverflowException when AsyncQueryTimeOut_internal is
                         ' above 32767. This line is outside any Try, so that value must stay
-                        ' in Short range. On the False path EndExecuteNonQuery is not called,
+                        ' in Short range. On the False path the call is cancelled,
                         ' and the connection is closed at the end as on every other path.
                         If Tentativo.AttendiRitardoQueryAsincrona(Risultato, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) Then
                             Try
@@ -187,6 +187,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(Risultato)
+                            Catch Errore As Exception
+                            End Try
                             ' Time Out riportato dopo una attesa sufficiente alla query a terminarsi
                             ErroreFunzione_internal = True
                             ' -1002 is this layer's timeout code. Being negative, it cannot be
