@@ -207,8 +207,8 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
 
-                        ' A True result is the completion path: only then is EndExecuteNonQuery
-                        ' called and the outputs read. False is reported as a timeout with -1002,
+                        ' A True result is the completion path: only then are the outputs read.
+                        ' False cancels the call and is reported as a timeout with -1002,
                         ' and the outputs are never read.
                         ErroreAsincrono = SP.AttendiRitardoQueryAsincrona(ExecuteIAsyncResult, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal)
 
@@ -257,6 +257,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(ExecuteIAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
                             ' -1002 is set only here, when the wait ends without the command
                             ' completing. The outputs of the procedure are not read in this case.
@@ -634,6 +639,11 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(ExecuteIAsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ' Timeout path: the outputs are not read, and the code is -1002.
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
