@@ -398,8 +398,8 @@ Partial Public Class SP35
                         StringaErrore_internal = ex.Message
                     End Try
                     If Not ErroreFunzione_internal Then
-                        ' True means the query finished within the limit. Only then is
-                        ' EndExecuteNonQuery called and the outputs read, since they are set only
+                        ' True means the query finished within the limit. Only then are the
+                        ' outputs read, since they are set only
                         ' after completion.
                         If myLocalSP.AttendiRitardoQueryAsincrona(myResult, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
                             Try
@@ -436,9 +436,14 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                myCommand.Cancel()
+                                myCommand.EndExecuteNonQuery(myResult)
+                            Catch ex As Exception
+                            End Try
                             ErroreFunzione_internal = True
-                            ' -1002 marks the time limit. EndExecuteNonQuery is not called for the
-                            ' pending command before the connection is closed below.
+                            ' -1002 marks the time limit. The pending command is cancelled before the
+                            ' connection is closed below.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
                         End If
