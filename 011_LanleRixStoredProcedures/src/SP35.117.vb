@@ -847,10 +847,15 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
+                            Catch ex As Exception
+                            End Try
                             ' Si e' verificato un ritardo con una chiamata asincrona
                             ErroreFunzione_internal = True
                             ' -1002 separates the time-limit case from the 1001 exception codes.
-                            ' EndExecuteNonQuery is not called on this path.
+                            ' The call is cancelled on this path.
                             NumeroErrore_internal = -1002
                             ' The message comes from the resource file. No server description is
                             ' read on this path.
