@@ -529,11 +529,16 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                ComandoSQL.Cancel()
+                                ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
+                            Catch ex As Exception
+                            End Try
 
                             ' The wait gave up before the procedure finished.
                             ErroreFunzione_internal = True
                             ' -1002 is set only when the wait runs out. Output parameters are not
-                            ' read on this path, and EndExecuteNonQuery is not called.
+                            ' read on this path, and the call is cancelled.
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
 
