@@ -359,7 +359,12 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            ' When the wait returns False, EndExecuteNonQuery is never called. The
+                            Try
+                                SQLCmm.Cancel()
+                                SQLCmm.EndExecuteNonQuery(SQLAsyncResult)
+                            Catch ex As Exception
+                            End Try
+                            ' When the wait returns False, the call is cancelled. The
                             ' failure is reported as -1002 with the timeout message, and the
                             ' connection is still closed below.
                             ErroreFunzione_internal = True
