@@ -323,7 +323,7 @@ Partial Public Class SP35
 
                     If Not ErroreFunzione_internal Then
                         ' When this returns False the call is treated as timed out.
-                        ' EndExecuteNonQuery is not called, the output parameters are not
+                        ' The call is cancelled, the output parameters are not
                         ' read, and the code becomes -1002.
                         If Ritardo.AttendiRitardoQueryAsincrona(AsyncResult1, 2, 10) Then
                             Try
@@ -360,6 +360,11 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
+                            Try
+                                Comando.Cancel()
+                                Comando.EndExecuteNonQuery(AsyncResult1)
+                            Catch ex As Exception
+                            End Try
                             ' Unlike 1001, -1002 is negative. Neither code goes through the
                             ' description lookup, so StringaErrore_internal keeps the text set
                             ' beside it.
