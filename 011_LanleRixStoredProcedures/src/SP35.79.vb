@@ -429,6 +429,11 @@ Partial Public Class SP35
               End If
             End If
           Else
+            Try
+              CommandSQL.Cancel()
+              CommandSQL.EndExecuteNonQuery(LimitiTemporali)
+            Catch ex As Exception
+            End Try
             ErroreFunzione_internal = True
             ' -1002 marks a wait that exceeded the limit. Its message comes from resources and is
             ' not passed through StringaDescrizioneErrore35.
@@ -438,8 +443,7 @@ Partial Public Class SP35
         End If
       End If
     End If
-    ' Closed on timeout as well, without EndExecuteNonQuery having been called for the pending
-    ' command.
+    ' Closed on timeout as well, after the pending command has been cancelled.
     CnSQL.Close()
   End Sub
 
