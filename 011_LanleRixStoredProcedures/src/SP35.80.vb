@@ -167,6 +167,11 @@ Partial Public Class SP35
 							StringaErrore_internal = ExceptionSQL.Message
 						End Try
 					Else
+						Try
+							ComandoSQL.Cancel()
+							ComandoSQL.EndExecuteNonQuery(AsyncCall)
+						Catch ExceptionSQL As Exception
+						End Try
 						ErroreFunzione_internal = True
 						NumeroErrore_internal = -1002
 						StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -545,8 +550,8 @@ Partial Public Class SP35
 				End Try
 
 				If ErroreFunzione_internal = False Then
-					' EndExecuteNonQuery is reached only after the helper reports completion; on
-					' timeout the outcome becomes -1002.
+					' The result is collected only after the helper reports completion; on
+					' timeout the call is cancelled and the outcome becomes -1002.
 					If SP35Temp.AttendiRitardoQueryAsincrona(AsyncCall, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) = True Then
 						Try
 							ComandoSQL.EndExecuteNonQuery(AsyncCall)
@@ -556,6 +561,11 @@ Partial Public Class SP35
 							StringaErrore_internal = ExceptionSQL.Message
 						End Try
 					Else
+						Try
+							ComandoSQL.Cancel()
+							ComandoSQL.EndExecuteNonQuery(AsyncCall)
+						Catch ExceptionSQL As Exception
+						End Try
 						ErroreFunzione_internal = True
 						NumeroErrore_internal = -1002
 						StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
