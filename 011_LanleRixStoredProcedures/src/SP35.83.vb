@@ -434,9 +434,14 @@ Partial Public Class SP35
                             End If
 
                         Else
+                            Try
+                                myCMD.Cancel()
+                                myCMD.EndExecuteNonQuery(myAR)
+                            Catch ex As Exception
+                            End Try
                             ' -1002 marks a wait that did not end in completion. It is kept apart
                             ' from 1001, which covers exceptions from starting or ending the
-                            ' command. EndExecuteNonQuery is not called on this path.
+                            ' command. The call is cancelled on this path.
                             Me.ErroreFunzione_internal = True
                             Me.NumeroErrore_internal = -1002
                             Me.StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
