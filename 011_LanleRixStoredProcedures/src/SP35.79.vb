@@ -174,9 +174,8 @@ Partial Public Class SP35
         ' Size is set, so the length is taken from the value.
         TipoParametroSQL_internal = SqlDbType.VarChar
         ParametroSQL_internal = CommandSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-        ' TestoWorkinfo must not be Nothing. Trim runs outside any Try, so a Nothing value raises
-        ' an exception to the caller before the command is executed.
-        CommandSQL.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+        ' A Nothing TestoWorkinfo is sent as an empty string.
+        CommandSQL.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
         ' Parametro: @SwPublic 
         NomeParametroSQL_internal = "@SwPublic"
@@ -358,7 +357,7 @@ Partial Public Class SP35
         NomeParametroSQL_internal = "@TestoWorkinfo"
         TipoParametroSQL_internal = SqlDbType.VarChar
         ParametroSQL_internal = CommandSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-        CommandSQL.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+        CommandSQL.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
         ' Parametro: @SwPublic 
         NomeParametroSQL_internal = "@SwPublic"
@@ -564,9 +563,9 @@ Partial Public Class SP35
         NomeParametroSQL_internal = "@TestoWorkinfo"
         TipoParametroSQL_internal = SqlDbType.VarChar
         ParametroSQL_internal = CommandSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-        ' TestoWorkinfo must not be Nothing, because Trim runs outside any Try. The text is sent
-        ' as non-Unicode VarChar.
-        CommandSQL.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+        ' A Nothing TestoWorkinfo is sent as an empty string. The text is sent as non-Unicode
+        ' VarChar.
+        CommandSQL.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 
         ' Parametro: @SwPublic 
         NomeParametroSQL_internal = "@SwPublic"
