@@ -130,9 +130,8 @@ Partial Public Class SP35
 				NomeParametroSQL_internal = "@TestoWorkinfo"
 				TipoParametroSQL_internal = SqlDbType.VarChar
 				ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-				' Trim runs outside any Try and throws on Nothing, so TestoWorkinfo must not be
-				' Nothing; the exception would reach the caller.
-				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo.Trim
+				' A Nothing TestoWorkinfo is sent as an empty string.
+				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = If(TestoWorkinfo, "").Trim
 				NomeParametroSQL_internal = "@SwPublic"
 				TipoParametroSQL_internal = SqlDbType.Bit
 				ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
@@ -352,8 +351,8 @@ Partial Public Class SP35
 				NomeParametroSQL_internal = "@NoteSoluzione"
 				TipoParametroSQL_internal = SqlDbType.VarChar
 				ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-				' NoteSoluzione must not be Nothing, because Trim throws outside any Try.
-				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+				' A NoteSoluzione of Nothing is sent as an empty string.
+				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
 				'*****	Lancio della Stored Procedure	*****
 				'*************************************************
@@ -532,9 +531,8 @@ Partial Public Class SP35
 				NomeParametroSQL_internal = "@NoteSoluzione"
 				TipoParametroSQL_internal = SqlDbType.VarChar
 				ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-				' Trim throws on Nothing outside any Try, so the note must be a string, even an
-				' empty one.
-				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+				' A NoteSoluzione of Nothing is sent as an empty string.
+				ComandoSQL.Parameters(NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
 				'*****	Lancio della Stored Procedure	*****
 				'*************************************************
