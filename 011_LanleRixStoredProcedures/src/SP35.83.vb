@@ -162,10 +162,9 @@ Partial Public Class SP35
                     Me.NomeParametroSQL_internal = "@NoteSoluzione"
                     Me.TipoParametroSQL_internal = SqlDbType.VarChar
                     Me.ParametroSQL_internal = myCMD.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
-                    ' NoteSoluzione must not be Nothing. Trim runs outside any Try, so Nothing
-                    ' raises a NullReferenceException to the caller. The note is sent trimmed and
-                    ' as non-Unicode VarChar.
-                    myCMD.Parameters.Item(Me.NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' A NoteSoluzione of Nothing is sent as an empty string. The note is sent
+                    ' trimmed and as non-Unicode VarChar.
+                    myCMD.Parameters.Item(Me.NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
                     Try
                         myCMD.ExecuteNonQuery()
@@ -373,9 +372,9 @@ Partial Public Class SP35
                     Me.NomeParametroSQL_internal = "@NoteSoluzione"
                     Me.TipoParametroSQL_internal = SqlDbType.VarChar
                     Me.ParametroSQL_internal = myCMD.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
-                    ' Same rule as the synchronous close: NoteSoluzione must not be Nothing, and
-                    ' it is sent trimmed.
-                    myCMD.Parameters.Item(Me.NomeParametroSQL_internal).Value = NoteSoluzione.Trim
+                    ' Same rule as the synchronous close: a NoteSoluzione of Nothing is sent as an
+                    ' empty string, and it is sent trimmed.
+                    myCMD.Parameters.Item(Me.NomeParametroSQL_internal).Value = If(NoteSoluzione, "").Trim
 
                     Try
                         ' A failure to start the command is reported as 1001, the same code used
