@@ -685,7 +685,9 @@ Partial Public Class SP35
                     If .HasRows Then
                         .Read()
                         ' GetGuid requires the function to return uniqueidentifier.
-                        Risultato = .GetGuid(0)
+                        If Not .IsDBNull(0) Then
+                            Risultato = .GetGuid(0)
+                        End If
                     End If
                     .Close()
                 End With
