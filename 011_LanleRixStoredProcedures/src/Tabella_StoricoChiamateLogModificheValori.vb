@@ -146,6 +146,9 @@ Public Class Tabella_StoricoChiamateLogModificheValori
         strSQL &= "       DECLARE @SIDContrattoCorrente uniqueidentifier"
         strSQL &= "       DECLARE @AnnoRiferimentoCorrente smallint"
         strSQL &= "       DECLARE @NumeroChiamataCorrente int"
+        strSQL &= "       DECLARE @NuovoSIDOrganizzazione uniqueidentifier"
+        strSQL &= "       DECLARE @NuovoAnnoRiferimento smallint"
+        strSQL &= "       DECLARE @NuovoNumeroChiamata int"
 
         ' Rows come grouped by call, with the highest ProgressivoModifica first. Several rows
         ' share one ProgressivoModifica, one for each CodiceCampoModificato.
@@ -192,16 +195,17 @@ Public Class Tabella_StoricoChiamateLogModificheValori
         strSQL &= "             AND ValoreStringaVecchio = '00000000-0000-0000-0000-000000000001'"
         strSQL &= "             AND (CodiceCampoModificato = 2 OR CodiceCampoModificato = 3)"
 
-        ' The row is fetched into a separate variable so its ProgressivoModifica can be
-        ' compared with the last one.
-        strSQL &= "           FETCH NEXT FROM Cursore" & Me.NomeOggetto & " INTO @SIDOrganizzazioneCorrente, @AnnoRiferimentoCorrente, @NumeroChiamataCorrente, @NuovoProgressivoModifica"
-        ' The contract is looked up again only when ProgressivoModifica changes. Example: for
-        ' rows (call A, 2, code 2), (A, 2, code 3) and (A, 1, code 2), the lookup runs at the
-        ' first and third row. A new call whose first ProgressivoModifica equals the last one
-        ' of the previous call keeps the previous contract.
-        strSQL &= "           IF @NuovoProgressivoModifica <> @ProgressivoModificaCorrente"
+        ' The row is fetched into separate variables so a new call can be told apart from
+        ' another row of the same one.
+        strSQL &= "           FETCH NEXT FROM Cursore" & Me.NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoAnnoRiferimento, @NuovoNumeroChiamata, @NuovoProgressivoModifica"
+        strSQL &= "           SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+        ' The contract is looked up again only when the call changes.
+        strSQL &= "           IF @NuovoSIDOrganizzazione <> @SIDOrganizzazioneCorrente OR @NuovoAnnoRiferimento <> @AnnoRiferimentoCorrente OR @NuovoNumeroChiamata <> @NumeroChiamataCorrente"
         strSQL &= "             BEGIN"
-        strSQL &= "               SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+        strSQL &= "               SET @SIDOrganizzazioneCorrente = @NuovoSIDOrganizzazione"
+        strSQL &= "               SET @AnnoRiferimentoCorrente = @NuovoAnnoRiferimento"
+        strSQL &= "               SET @NumeroChiamataCorrente = @NuovoNumeroChiamata"
+        strSQL &= "               SET @SIDContrattoCorrente = NULL"
         strSQL &= "               SELECT @SIDContrattoCorrente = SIDContratto"
         strSQL &= "                 FROM StoricoChiamate"
         strSQL &= "                 WHERE SIDOrganizzazione = @SIDOrganizzazioneCorrente"
