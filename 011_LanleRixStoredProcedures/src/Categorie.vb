@@ -386,7 +386,8 @@ Public Class Tabella_TipiFlag3
         Dim strColonne As String = Me.ScriptCreazioneColonne_3_5_0
         Dim strConstraint As String = Me.ScriptAggiuntaConstraint_3_5_0
 
-        Dim StrScript As String = "  BEGIN TRANSACTION"
+        Dim StrScript As String = "  SET XACT_ABORT ON"
+        StrScript = StrScript & "  BEGIN TRANSACTION"
 
         ' Both sides are upper-cased, so the match ignores case whatever the database collation.
         ' Any object with this name, of any type or schema, counts as present and sends the script
@@ -608,7 +609,8 @@ Public Class Tabella_TipiFlag1
         Dim strColonne As String = Me.ScriptCreazioneColonne_3_5_0
         Dim strConstraint As String = Me.ScriptAggiuntaConstraint_3_5_0
 
-        Dim StrScript As String = "  BEGIN TRANSACTION"
+        Dim StrScript As String = "  SET XACT_ABORT ON"
+        StrScript = StrScript & "  BEGIN TRANSACTION"
 
         StrScript = StrScript & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
         StrScript = StrScript & "     BEGIN"
