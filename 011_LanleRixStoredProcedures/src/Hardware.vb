@@ -145,7 +145,8 @@ Public Class Tabella_TipiFlag1Hardware
 
         ' Create, copy, drop and rename all sit between BEGIN TRANSACTION and COMMIT, so the
         ' rebuilt table replaces the old one in a single commit.
-        Dim sScript As String = "  BEGIN TRANSACTION"
+        Dim sScript As String = "  SET XACT_ABORT ON"
+        sScript += "  BEGIN TRANSACTION"
         sScript += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sScript += "     BEGIN"
         sScript += "       PRINT 'Version " & cVersion.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -311,7 +312,8 @@ Public Class Tabella_TipiFlag2Hardware
         Dim sCreazioneColonne As String = ScriptCreazioneColonne_3_5_0()
         Dim sAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_5_0()
 
-        Dim sScript As String = "  BEGIN TRANSACTION"
+        Dim sScript As String = "  SET XACT_ABORT ON"
+        sScript += "  BEGIN TRANSACTION"
         sScript += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sScript += "     BEGIN"
         sScript += "       PRINT 'Version " & cVersion.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -471,7 +473,8 @@ Public Class Tabella_ModelliHardware
         Dim sCreazioneColonne As String = ScriptCreazioneColonne_3_0_0()
         Dim sAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_0_0()
 
-        Dim sScript As String = "  BEGIN TRANSACTION"
+        Dim sScript As String = "  SET XACT_ABORT ON"
+        sScript += "  BEGIN TRANSACTION"
         sScript += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sScript += "     BEGIN"
         sScript += "       PRINT 'Version " & cVersion.ToString & " - Creazione oggetto " & NomeOggetto & "'"
