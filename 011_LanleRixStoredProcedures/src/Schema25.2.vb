@@ -638,6 +638,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_AggiornamentoLog" & _
                  " " & vbTab & "(" & _
@@ -1003,6 +1004,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_Hardware" & _
                  " " & vbTab & "(" & _
@@ -1204,6 +1206,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_HardwareDocumenti" & _
                  "   (" & _
@@ -1279,6 +1282,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_HardwareDriverClasses" & _
                  " " & vbTab & "(" & _
@@ -1399,6 +1403,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_ModelliHardwareDocumenti" & _
                  " " & vbTab & "(" & _
@@ -1577,6 +1582,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_ModuliStampaPagineElementi" & _
                  " " & vbTab & "(" & _
@@ -1775,6 +1781,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_Postazioni" & _
                  " " & vbTab & "(" & _
@@ -2470,6 +2477,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_StoricoChiamate" & _
                  " " & vbTab & "(" & _
@@ -2582,6 +2590,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_StoricoChiamateDocumenti" & _
                  " " & vbTab & "(" & _
@@ -2880,6 +2889,7 @@ Partial Public Class Schema25
                  " SET ANSI_PADDING ON" & _
                  " SET ANSI_WARNINGS ON" & _
                  " COMMIT" & _
+                 " SET XACT_ABORT ON" & _
                  " BEGIN TRANSACTION" & _
                  " CREATE TABLE dbo.Tmp_TipiHardware" & _
                  " " & vbTab & "(" & _
