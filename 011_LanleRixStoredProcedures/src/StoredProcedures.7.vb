@@ -221,6 +221,7 @@ Public Class Tabella_ContrattiTipiCoperturaPeriodi
         ' PK_NomeOggetto, and the old table still holds a constraint with that name until it
         ' is dropped.
         Dim strScript As String = "" _
+            & "  SET XACT_ABORT ON" _
             & "  BEGIN TRANSACTION" _
             & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')" _
             & "     BEGIN" _
@@ -529,6 +530,7 @@ Public Class Tabella_ContrattiTipiPriorità
         ' The flow matches the coverage-period migration: create Tmp_, copy inside EXEC, drop,
         ' rename, then add the key once the old PK_ name is free.
         Dim strScript As String = "" _
+            & "  SET XACT_ABORT ON" _
             & "  BEGIN TRANSACTION" _
             & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')" _
             & "     BEGIN" _
