@@ -123,7 +123,8 @@ Public Class Tabella_AggiornamentoConnettori
 
     ' Same check as in 2.5.9. A missing table gets the 3.5.0 layout directly, and an existing one
     ' is rebuilt through a Tmp_ copy.
-    Dim sScript As String = "  BEGIN TRANSACTION"
+    Dim sScript As String = "  SET XACT_ABORT ON"
+    sScript &= "  BEGIN TRANSACTION"
     sScript &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
     sScript &= "     BEGIN"
     sScript &= "       PRINT 'Version " & VERSIONE.ToString & " - Creazione oggetto " & Me.NomeOggetto & "'"
