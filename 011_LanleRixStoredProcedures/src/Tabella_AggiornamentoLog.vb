@@ -267,7 +267,8 @@ Public Class Tabella_AggiornamentoLog
         ScriptCreateOggetto = ScriptCreazioneColonne_3_5_0()
         ScriptAggiungiConstraint = ScriptAggiuntaConstraint_3_5_0()
 
-        sResult = "  BEGIN TRANSACTION"
+        sResult = "  SET XACT_ABORT ON"
+        sResult &= "  BEGIN TRANSACTION"
         sResult &= "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sResult &= "     " & "BEGIN"
         '1) Creo l oggetto (lo faccio nella versione del ServicePack solo se necessario, altrimenti creo direttamente la versione più aggiornata, nelle prossime versioni)
