@@ -215,7 +215,8 @@ Public Class Tabella_CentriSubCosto
     ScriptTabella = ScriptCreazioneColonne_3_5_0()
     ScriptVincoli = ScriptAggiuntaConstraint_3_5_0()
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp &= "  BEGIN TRANSACTION"
     sTmp &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp &= "     BEGIN"
     sTmp &= "       PRINT 'Version " & VersioneCodice.ToString & " - Creazione oggetto " & NomeOggetto & "'"
