@@ -221,7 +221,8 @@ Public Class Tabella_CentriSubSubCosto
     ScriptTabella = ScriptCreazioneColonne_3_5_0()
     ScriptVincoli = ScriptAggiuntaConstraint_3_5_0()
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp &= "  BEGIN TRANSACTION"
     ' UCase and ToUpper give the same result for this ASCII name.
     sTmp &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp &= "     BEGIN"
