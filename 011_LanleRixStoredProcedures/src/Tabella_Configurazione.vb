@@ -138,7 +138,8 @@ Public Class Tabella_Configurazione
         Dim sColonne As String = ScriptCreazioneColonne_3_0_1()
         Dim sConstraint As String = ScriptAggiuntaConstraint_3_0_1()
 
-        Dim sRis As String = "  BEGIN TRANSACTION"
+        Dim sRis As String = "  SET XACT_ABORT ON"
+        sRis &= "  BEGIN TRANSACTION"
         sRis &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sRis &= "     BEGIN"
         sRis &= "       PRINT 'Version " & v3.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -295,7 +296,8 @@ Public Class Tabella_Configurazione
         Dim sColonne As String = ScriptCreazioneColonne_3_5_0()
         Dim sConstraint As String = ScriptAggiuntaConstraint_3_5_0()
 
-        Dim sRis As String = "  BEGIN TRANSACTION"
+        Dim sRis As String = "  SET XACT_ABORT ON"
+        sRis &= "  BEGIN TRANSACTION"
         sRis &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         sRis &= "     BEGIN"
         sRis &= "       PRINT 'Version " & v35.ToString & " - Creazione oggetto " & NomeOggetto & "'"
