@@ -97,7 +97,8 @@ Public Class Tabella_ConfigurazioneMail
     Dim VersioneDiCreazione As New Version(3, 5, 0)
     Dim ScriptCreaColonne As String = ScriptCreazioneColonne_3_5_0()
     Dim ScriptAggiuntaConstraints As String = ScriptAggiuntaConstraint_3_5_0()
-    ScriptServicePack_3_5_0 = "  BEGIN TRANSACTION"
+    ScriptServicePack_3_5_0 = "  SET XACT_ABORT ON"
+    ScriptServicePack_3_5_0 += "  BEGIN TRANSACTION"
     ScriptServicePack_3_5_0 += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
     ScriptServicePack_3_5_0 += "     BEGIN"
     ScriptServicePack_3_5_0 += "       PRINT 'Version " & VersioneDiCreazione.ToString & " - Creazione oggetto " & Me.NomeOggetto & "'"
