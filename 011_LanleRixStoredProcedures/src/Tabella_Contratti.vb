@@ -185,7 +185,8 @@ Public Class Tabella_Contratti
 		Dim SPCreazione As String = ScriptCreazioneColonne_3_0_0()
 		Dim SPAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_0_0()
 		Dim res As String
-		res = "  BEGIN TRANSACTION"
+		res = "  SET XACT_ABORT ON"
+		res &= "  BEGIN TRANSACTION"
 
 		'Se la tabella non esiste --> Creazione
 		res &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"  'Verifica l'esistenza della tabella
@@ -346,7 +347,8 @@ Public Class Tabella_Contratti
 		Dim SPCreazione As String = ScriptCreazioneColonne_3_0_1()
 		Dim SPAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_0_1()
 		Dim res As String
-		res = "  BEGIN TRANSACTION"
+		res = "  SET XACT_ABORT ON"
+		res &= "  BEGIN TRANSACTION"
 
 		'Se la tabella non esiste --> Creazione
 		res &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"  'Verifica l'esistenza della tabella
@@ -477,7 +479,8 @@ Public Class Tabella_Contratti
 		Dim SPCreazione As String = ScriptCreazioneColonne_3_5_0()
 		Dim SPAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_5_0()
 		Dim res As String
-		res = "  BEGIN TRANSACTION"
+		res = "  SET XACT_ABORT ON"
+		res &= "  BEGIN TRANSACTION"
 
 		'Se la tabella non esiste --> Creazione
 		res &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"  'Verifica l'esistenza della tabella
