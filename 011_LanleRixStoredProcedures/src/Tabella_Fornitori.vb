@@ -122,7 +122,8 @@ Public Class Tabella_Fornitori
     Dim _ColonneTabella As String, _ConstraintTabella As String, _Script As String
     _ColonneTabella = ScriptCreazioneColonne_3_5_0()
     _ConstraintTabella = ScriptAggiuntaConstraint_3_5_0()
-    _Script = "  BEGIN TRANSACTION"
+    _Script = "  SET XACT_ABORT ON"
+    _Script &= "  BEGIN TRANSACTION"
     ' Same name check as in 2.5.9.
     _Script &= $"   IF NOT EXISTS(select name from sys.objects where upper(name) = '{UCase(NomeOggetto)}')"
     _Script &= "     BEGIN"
