@@ -145,7 +145,8 @@ Public Class Tabella_GruppiSupporto
 
     Dim sTmp As String
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp = sTmp & "  BEGIN TRANSACTION"
     sTmp = sTmp & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp = sTmp & "     BEGIN"
     sTmp = sTmp & "       PRINT 'Version " & VersioneCreazione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -221,7 +222,8 @@ Public Class Tabella_GruppiSupporto
 
     Dim sTmp As String
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp = sTmp & "  BEGIN TRANSACTION"
     ' Matches any object of this name in any schema, case-insensitively. A match of another type
     ' sends the script into the upgrade branch.
     sTmp = sTmp & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
@@ -306,7 +308,8 @@ Public Class Tabella_GruppiSupporto
 
     Dim sTmp As String
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp = sTmp & "  BEGIN TRANSACTION"
     sTmp = sTmp & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp = sTmp & "     BEGIN"
     sTmp = sTmp & "       PRINT 'Version " & VersioneCreazione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
