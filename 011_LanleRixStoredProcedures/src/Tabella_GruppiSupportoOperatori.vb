@@ -134,7 +134,8 @@ Public Class Tabella_GruppiSupportoOperatori
 
     ' The whole rebuild (create Tmp_, copy, drop, rename, add key) sits in one transaction, so the
     ' final COMMIT publishes it all at once.
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp = sTmp & "  BEGIN TRANSACTION"
     sTmp = sTmp & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp = sTmp & "     BEGIN"
     sTmp = sTmp & "       PRINT 'Version " & VersioneCreazione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -223,7 +224,8 @@ Public Class Tabella_GruppiSupportoOperatori
 
     Dim sTmp As String
 
-    sTmp = "  BEGIN TRANSACTION"
+    sTmp = "  SET XACT_ABORT ON"
+    sTmp = sTmp & "  BEGIN TRANSACTION"
     sTmp = sTmp & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     sTmp = sTmp & "     BEGIN"
     sTmp = sTmp & "       PRINT 'Version " & VersioneCreazione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
