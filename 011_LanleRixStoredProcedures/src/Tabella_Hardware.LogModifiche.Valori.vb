@@ -280,7 +280,8 @@ Public Overrides Function ScriptServicePack_3_5_0() As String
 	Dim sConstraint As String = Me.ScriptAggiuntaConstraint_3_5_0()
 
 	'-----
-	Dim Result As String = "  BEGIN TRANSACTION"
+	Dim Result As String = "  SET XACT_ABORT ON"
+	Result &= "  BEGIN TRANSACTION"
 	Result &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
 	Result &= "     BEGIN"
 	Result &= "       PRINT 'Version " & VersioneCorrente.ToString & " - Creazione oggetto " & NomeOggetto & "'"
