@@ -242,7 +242,8 @@ Public Class Tabella_Hardware
 
         ' Creation and migration run in one transaction. SQL Server DDL is transactional, so on
         ' rollback CREATE, DROP and sp_rename are undone together with the data copy.
-        ScriptAzioni = "  BEGIN TRANSACTION"
+        ScriptAzioni = "  SET XACT_ABORT ON"
+        ScriptAzioni = ScriptAzioni & "  BEGIN TRANSACTION"
         ' The existence check is by name only, in upper case, over every object in sys.objects.
         ' Any object named Hardware, whatever its type or schema, sends the script to the
         ' migration branch.
@@ -436,7 +437,8 @@ Public Class Tabella_Hardware
 
         Dim ScriptAzioni As String
 
-        ScriptAzioni = "  BEGIN TRANSACTION"
+        ScriptAzioni = "  SET XACT_ABORT ON"
+        ScriptAzioni = ScriptAzioni & "  BEGIN TRANSACTION"
         ScriptAzioni = ScriptAzioni & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         ScriptAzioni = ScriptAzioni & "     BEGIN"
         ScriptAzioni = ScriptAzioni & "       PRINT 'Version " & VersioneFix.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -627,7 +629,8 @@ Public Class Tabella_Hardware
 
         Dim ScriptAzioni As String
 
-        ScriptAzioni = "  BEGIN TRANSACTION"
+        ScriptAzioni = "  SET XACT_ABORT ON"
+        ScriptAzioni = ScriptAzioni & "  BEGIN TRANSACTION"
         ScriptAzioni = ScriptAzioni & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         ScriptAzioni = ScriptAzioni & "     BEGIN"
         ScriptAzioni = ScriptAzioni & "       PRINT 'Version " & VersioneFix.ToString & " - Creazione oggetto " & NomeOggetto & "'"
@@ -846,7 +849,8 @@ Public Class Tabella_Hardware
 
         Dim ScriptAzioni As String
 
-        ScriptAzioni = "  BEGIN TRANSACTION"
+        ScriptAzioni = "  SET XACT_ABORT ON"
+        ScriptAzioni = ScriptAzioni & "  BEGIN TRANSACTION"
         ScriptAzioni = ScriptAzioni & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         ScriptAzioni = ScriptAzioni & "     BEGIN"
         ScriptAzioni = ScriptAzioni & "       PRINT 'Version " & VersioneFix.ToString & " - Creazione oggetto " & NomeOggetto & "'"
