@@ -141,7 +141,8 @@ Public Class Tabella_HardwareComponentiHardware
 
         Dim Script As String
 
-        Script = "  BEGIN TRANSACTION"
+        Script = "  SET XACT_ABORT ON"
+        Script &= "  BEGIN TRANSACTION"
         Script &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(MyBase.NomeOggetto) & "')"
         Script &= "     BEGIN"
         Script &= "       PRINT 'Version " & VersioneServicePack.ToString & " - Creazione oggetto " & MyBase.NomeOggetto & "'"
