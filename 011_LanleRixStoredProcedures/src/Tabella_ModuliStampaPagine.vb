@@ -196,7 +196,8 @@ Public Class Tabella_ModuliStampaPagine
            Dim ScriptAggiuntaConstraint As String = ScriptAggiuntaConstraint_3_5_0()
 
            Dim Script As String
-           Script = "  BEGIN TRANSACTION"
+           Script = "  SET XACT_ABORT ON"
+           Script += "  BEGIN TRANSACTION"
            ' Both sides are upper-cased, so the match ignores case. Any object type with this
            ' name sends the script to the migration branch.
            Script += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(MyBase.NomeOggetto) & "')"
