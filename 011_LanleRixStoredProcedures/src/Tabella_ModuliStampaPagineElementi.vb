@@ -252,7 +252,8 @@ Public Class Tabella_ModuliStampaPagineElementi
 
 		Dim ColonneCreazione_3_5_0 As String = Me.ScriptCreazioneColonne_3_5_0
 		Dim ColonneAggiuntaConstraint_3_5_0 As String = Me.ScriptAggiuntaConstraint_3_5_0
-		Dim sc As String = "  BEGIN TRANSACTION"
+		Dim sc As String = "  SET XACT_ABORT ON"
+		sc &= "  BEGIN TRANSACTION"
 		sc &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
 		sc &= "     BEGIN"
 		sc &= "       PRINT 'Version " & v.ToString & " - Creazione oggetto " & Me.NomeOggetto & "'"
