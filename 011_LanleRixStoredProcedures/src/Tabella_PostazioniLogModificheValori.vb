@@ -157,7 +157,8 @@ Public Class Tabella_PostazioniLogModificheValori
     Dim sSqlColonne As String = Me.ScriptCreazioneColonne_3_5_1
     Dim sSqlConstraint As String = Me.ScriptAggiuntaConstraint_3_5_1
 
-    Dim sSql As String = "  BEGIN TRANSACTION"
+    Dim sSql As String = "  SET XACT_ABORT ON"
+    sSql &= "  BEGIN TRANSACTION"
     ' Any object of this name, of any type or schema, sends the script to the rebuild branch.
     sSql &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
     sSql &= "     BEGIN"
