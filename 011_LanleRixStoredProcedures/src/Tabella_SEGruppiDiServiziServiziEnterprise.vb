@@ -170,7 +170,8 @@ End Sub
 
       Dim Ris As String
 
-      Ris = "  BEGIN TRANSACTION"
+      Ris = "  SET XACT_ABORT ON"
+      Ris &= "  BEGIN TRANSACTION"
       Ris &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
       Ris &= "     BEGIN"
       Ris &= "       PRINT 'Version " & Versione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
