@@ -157,7 +157,8 @@ Public Class Tabella_StoricoChiamateDocumenti
 
         Dim Ris As String
 
-        Ris = "  BEGIN TRANSACTION"
+        Ris = "  SET XACT_ABORT ON"
+        Ris &= "  BEGIN TRANSACTION"
         Ris &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Ris &= "     BEGIN"
         Ris &= "       PRINT 'Version " & Versione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
