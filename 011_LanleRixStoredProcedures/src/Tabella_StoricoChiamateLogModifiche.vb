@@ -122,7 +122,8 @@ Public Class Tabella_StoricoChiamateLogModifiche
 
         'Scrittura dello script
         Dim strSQL As String
-        strSQL = "  BEGIN TRANSACTION"
+        strSQL = "  SET XACT_ABORT ON"
+        strSQL &= "  BEGIN TRANSACTION"
         strSQL &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
         strSQL &= "     BEGIN"
         strSQL &= "       PRINT 'Version " & VersioneCorrente.ToString & " - Creazione oggetto " & Me.NomeOggetto & "'"
