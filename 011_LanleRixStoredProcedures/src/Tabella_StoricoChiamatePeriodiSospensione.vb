@@ -140,7 +140,8 @@ Public Class Tabella_StoricoChiamatePeriodiSospensione
     Dim stmColonne = ScriptCreazioneColonne_3_5_0()
     Dim stmConstraint = ScriptAggiuntaConstraint_3_5_0()
 
-    Script = "  " & "BEGIN TRANSACTION"
+    Script = "  " & "SET XACT_ABORT ON"
+    Script += "  " & "BEGIN TRANSACTION"
     ' UCase gives the same upper-cased name as ToUpper does elsewhere. The check is
     ' case-insensitive and covers any object type.
     Script += "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
