@@ -189,7 +189,8 @@ Public Class Tabella_StoricoChiamateServiziAccessori
     Dim stmColonne = ScriptCreazioneColonne_3_5_0()
     Dim stmConstraint = ScriptAggiuntaConstraint_3_5_0()
 
-    Script = "  " & "BEGIN TRANSACTION"
+    Script = "  " & "SET XACT_ABORT ON"
+    Script += "  " & "BEGIN TRANSACTION"
     Script += "   " & "IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     Script += "     " & "BEGIN"
     Script += "       " & "PRINT 'Version " & versioneCreazione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
