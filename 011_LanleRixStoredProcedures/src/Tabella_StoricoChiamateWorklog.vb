@@ -129,7 +129,8 @@ Public Class Tabella_StoricoChiamateWorklog
 
         'Scrittura dello script
         Dim strSQL As String
-        strSQL = "  BEGIN TRANSACTION"
+        strSQL = "  SET XACT_ABORT ON"
+        strSQL &= "  BEGIN TRANSACTION"
         strSQL &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
         strSQL &= "     BEGIN"
         strSQL &= "       PRINT 'Version " & VersioneCorrente.ToString & " - Creazione oggetto " & Me.NomeOggetto & "'"
