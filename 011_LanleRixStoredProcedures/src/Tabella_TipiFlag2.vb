@@ -162,7 +162,8 @@ Public Class Tabella_TipiFlag2
         Dim ScriptAggiuntaConstraintRitornato As String
         ScriptAggiuntaConstraintRitornato = ScriptAggiuntaConstraint_3_5_0()
 
-        BufferScritturaScript = "  BEGIN TRANSACTION"
+        BufferScritturaScript = "  SET XACT_ABORT ON"
+        BufferScritturaScript &= "  BEGIN TRANSACTION"
 
         BufferScritturaScript &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
         BufferScritturaScript &= "     BEGIN"
