@@ -128,7 +128,8 @@ Public Class Tabella_TipiFlag2ServizioEnterprise
 
     Dim Script As String
 
-    Script = "  BEGIN TRANSACTION"
+    Script = "  SET XACT_ABORT ON"
+    Script = Script & "  BEGIN TRANSACTION"
     Script = Script & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     Script = Script & "     BEGIN"
     Script = Script & "       PRINT 'Version " & VersioneCorrente.ToString & " - Creazione oggetto " & NomeOggetto & "'"
