@@ -167,7 +167,8 @@ Public Class Tabella_TipiFlag3Hardware
 
         ScriptConstraint = ScriptAggiuntaConstraint_3_5_0()
 
-        Script = "  BEGIN TRANSACTION"
+        Script = "  SET XACT_ABORT ON"
+        Script = Script & "  BEGIN TRANSACTION"
 
         Script = Script & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         Script = Script & "     BEGIN"
