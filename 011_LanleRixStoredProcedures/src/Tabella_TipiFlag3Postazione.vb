@@ -172,7 +172,8 @@ Public Class Tabella_TipiFlag3Postazione
     Dim sSqlColonne As String = Me.ScriptCreazioneColonne_3_5_0
     Dim sSqlConstraint As String = Me.ScriptAggiuntaConstraint_3_5_0
 
-    Dim sSql As String = "  BEGIN TRANSACTION"
+    Dim sSql As String = "  SET XACT_ABORT ON"
+    sSql &= "  BEGIN TRANSACTION"
     ' Any object of this name, of any type or schema, leads to the rebuild branch.
     sSql &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(Me.NomeOggetto) & "')"
     sSql &= "     BEGIN"
