@@ -176,7 +176,8 @@ Public Class Tabella_TipiFlag3ServizioEnterprise
 
 
     ' Crea l'oggetto
-    Corpo = "  BEGIN TRANSACTION"
+    Corpo = "  SET XACT_ABORT ON"
+    Corpo = Corpo & "  BEGIN TRANSACTION"
     Corpo = Corpo & "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
     Corpo = Corpo & "     BEGIN"
     Corpo = Corpo & "       PRINT 'Version " & Versione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
