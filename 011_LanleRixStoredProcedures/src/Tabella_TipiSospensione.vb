@@ -210,7 +210,8 @@ Public Class Tabella_TipiSospensione : Inherits ElementoDatabaseGenerico
         CreazioneColonne = ScriptCreazioneColonne_3_5_0()
         CreazioneConstraint = ScriptAggiuntaConstraint_3_5_0()
 
-        Script = "  BEGIN TRANSACTION"
+        Script = "  SET XACT_ABORT ON"
+        Script += "  BEGIN TRANSACTION"
         Script += "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & NomeOggetto.ToUpper & "')"
         Script += "     BEGIN"
         Script += "       PRINT 'Version " & VersioneServicePack.ToString & " - Creazione oggetto " & NomeOggetto & "'"
