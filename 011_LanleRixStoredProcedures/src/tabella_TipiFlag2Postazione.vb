@@ -163,7 +163,8 @@ Public Class Tabella_TipiFlag2Postazione
 
         Dim _s As String
 
-        _s = "  BEGIN TRANSACTION"
+        _s = "  SET XACT_ABORT ON"
+        _s &= "  BEGIN TRANSACTION"
         _s &= "   IF NOT EXISTS(select name from sys.objects where upper(name) = '" & UCase(NomeOggetto) & "')"
         _s &= "     BEGIN"
         _s &= "       PRINT 'Version " & _versione.ToString & " - Creazione oggetto " & NomeOggetto & "'"
