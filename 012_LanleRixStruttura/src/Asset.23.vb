@@ -304,7 +304,7 @@ Partial Public Class Asset
                                 If NodoPadre.FirstNode IsNot Nothing Then
 
                                     'Scorre i nodi
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         'Verifica Esistenza
                                         If PrimoNodo.Tag.AnnoScaricamento = AnnoScaricamento Then
@@ -321,7 +321,7 @@ Partial Public Class Asset
                                         'Assegnazione Nodo successivo
                                         PrimoNodo = PrimoNodo.NextNode
 
-                                    Next i
+                                    Next IndiceFiglio
 
                                 End If
 
