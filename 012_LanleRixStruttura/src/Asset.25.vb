@@ -77,8 +77,8 @@ Partial Public Class Asset
 
         Dim SP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
-        ' IndiceContatore is reused as the index of the removal loop, as the progress counter and
-        ' as the index of the child search loop, so a change to one use must allow for the others.
+        ' IndiceContatore is reused as the index of the removal loop and as the progress counter,
+        ' so a change to one use must allow for the other.
         Dim IndiceContatore As Long
         Dim IndiceContatoreMassimo As Long
         Dim IndiceUltimoNodo As Long
@@ -338,7 +338,7 @@ Partial Public Class Asset
                                     ' ********************************************************************************
                                     ' Il nodo padre ha dei figli e va solo aggiornato il testo del nodo corrente (ELSE).
                                     ' ********************************************************************************
-                                    For IndiceContatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Every child compared here must have a Tag exposing
                                         ' AnnoScaricamento, which is read late-bound. The Vuoto
                                         ' placeholders were already removed at the start.
