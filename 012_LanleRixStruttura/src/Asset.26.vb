@@ -186,7 +186,7 @@ Partial Public Class Asset
                                     Figlio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO)
                                     Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO)
                                 Else
-                                    For k = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Guids are compared in text form. The loop does not stop
                                         ' at the first match, so with duplicate ids the last
                                         ' matching node is the one refreshed.
