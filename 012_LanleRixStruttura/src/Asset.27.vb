@@ -273,7 +273,7 @@ Partial Public Class Asset
 
                   '*** Verifica che non sia già stato aggiunto 
 
-                  For l_LivelloMassimoNodoCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                  For l_IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                     ' The comparison uses the text form of both values. The loop does not stop at
                     ' the first match, so the last matching sibling wins.
