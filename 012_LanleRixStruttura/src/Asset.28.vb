@@ -203,7 +203,7 @@ Partial Public Class Asset
                                     ' Linear scan over every child. A match updates only the text,
                                     ' so the existing Tag and node position are kept. The scan
                                     ' relies on each remaining child's Tag exposing SIDFornitore.
-                                    For Ordine = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' Both sides are Guid values turned into text with the
                                         ' same default format, so equal Guids compare equal.
