@@ -269,7 +269,7 @@ Partial Public Class Asset
                                 End If
                             Else
                                 'Verifico se il nodo fornitore è già presente...
-                                For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                     If NodoScorri.Tag.SIDFornitore = SIDFornitore Then
                                         AlberoScorri = True
                                         NodoFornitore = NodoScorri
@@ -495,7 +495,7 @@ Partial Public Class Asset
                                         End If
                                     Else
                                         'Verifico se il nodo fornitore è già presente...
-                                        For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                             If NodoScorri.Tag.SIDFornitore = SIDFornitore Then
                                                 AlberoScorri = True
                                                 NodoFornitore = NodoScorri
