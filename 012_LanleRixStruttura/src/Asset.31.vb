@@ -410,7 +410,7 @@ Partial Public Class Asset
                                     ' renamed in place. Every child with that SID is renamed,
                                     ' and children whose SID no longer comes back from the
                                     ' table stay in the tree.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCorrente.Tag.SIDFlag1Hardware.ToString = SIDFlag1Hardware.ToString Then
                                             AggiornamentoEffettuato = True
 
