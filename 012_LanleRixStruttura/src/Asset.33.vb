@@ -403,7 +403,7 @@ Partial Public Class Asset
                                     TN.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE)
 
                                 Else
-                                    For Conta = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         If NodoX.Tag.SIDFlag3Hardware.ToString = SIDTipiFlag3HardwareTemp.ToString Then
                                             NodoTrovato = True
