@@ -431,7 +431,7 @@ Partial Public Class Asset
                                 Else
                                     'Se ci sono nodi figli effettuo il controllo sulla presenza del nodo
                                     'che sto aggiungendo. In tal caso procedo alla sola modifica dell'etichetta.
-                                    For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' A child counts as the same flag when the text forms of
                                         ' both SIDs match. The scan does not stop at a match, so
                                         ' with duplicate SIDs every matching node is relabelled
