@@ -482,7 +482,7 @@ Partial Public Class Asset
                                     ' including nodes added for earlier rows. A repeated SID in
                                     ' the result therefore updates the node already added rather
                                     ' than adding a second one.
-                                    For Progress = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         'Controllo la presenza del Flag2Postazione nei nodi figli
                                         If NodoInterno.Tag.SIDFlag2Postazione.ToString = SIDFlag2Postazione.ToString Then
