@@ -300,7 +300,7 @@ Partial Public Class Asset
                                 Else
                                     ' The same SID match and rename rules as in
                                     ' CaricaTipiFlag2ServizioEnterprisePrimoValore apply here.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoTemp.Tag.SIDFlag2ServizioEnterprise.ToString = SIDFlag2ServizioEnterprise.ToString Then
                                             GiaPresente = True
                                             Nodo = NodoTemp
