@@ -165,7 +165,7 @@ Partial Public Class Asset
                                 ' The loop variable only bounds the number of steps; NodoCorrente
                                 ' walks the children through NextNode, and the loop does not stop
                                 ' at the first match.
-                                For LivelloIniziale = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index 'Cos'ho inserito i nodi in testa devo includere il primo
+                                For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index 'Cos'ho inserito i nodi in testa devo includere il primo
                                     ' Every existing child's Tag must expose SIDTipoChiamata as a
                                     ' Guid; a match only refreshes text and icons and leaves the
                                     ' rest of the Tag as it was.
@@ -251,7 +251,7 @@ Partial Public Class Asset
                                         NodoChiamataAziendale.ImageIndex = TipoIcona
                                         NodoChiamataAziendale.SelectedImageIndex = TipoIcona
                                     Else
-                                        For LivelloIniziale = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index 'Cos'ho inserito il nodo in testa devo includere il primo
+                                        For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index 'Cos'ho inserito il nodo in testa devo includere il primo
                                             ' A row whose ID already has a node, including a
                                             ' duplicate ID in the results, refreshes that node
                                             ' rather than adding a second one.
