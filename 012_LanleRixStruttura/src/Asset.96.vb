@@ -214,7 +214,7 @@ Partial Public Class Asset
                                     Nodo.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_SERVIZIOACCESSORIO)
                                     Nodo.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_SERVIZIOACCESSORIO)
                                 Else
-                                    For A = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by SID string, and the loop does not stop at
                                         ' the first match. With duplicate SIDs, the last matching
                                         ' node gets the new text. Every remaining child must carry
