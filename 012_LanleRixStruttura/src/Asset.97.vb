@@ -211,7 +211,7 @@ Partial Public Class Asset
                                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG)
                                 Else
                                     ' Se ci sono gi nodi inseriti controlla che non sia gi inserito il NodoFiglio.
-                                    For Posizione = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Existing children are matched by SIDFlag1, not by text,
                                         ' so a flag whose description changed gets its text
                                         ' updated in place instead of being added twice.
