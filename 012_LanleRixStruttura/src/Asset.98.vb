@@ -265,7 +265,7 @@ Partial Public Class Asset
 
                                 Else
 
-                                    For I = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Matching is by SIDFlag2 only, so an existing node keeps
                                         ' its position, children and state and just receives the
                                         ' current description.
