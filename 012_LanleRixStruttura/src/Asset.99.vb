@@ -240,7 +240,7 @@ Partial Public Class Asset
 
                                 Else
 
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index Step 1
 
                                         ' GUIDs are compared by their string form. Every sibling
                                         ' is visited and no exit is taken on a match, so every
@@ -253,7 +253,7 @@ Partial Public Class Asset
 
                                         NuovoNodo = NuovoNodo.NextNode
 
-                                    Next i
+                                    Next IndiceFiglio
 
                                     ' New flags are appended after the existing nodes. Rows come
                                     ' ordered by description, so only a first load is fully
