@@ -253,7 +253,7 @@ Partial Public Class Asset
                                     ' text. The scan does not stop at a match, so every child with
                                     ' that SID gets the new description. A node found here keeps
                                     ' its position, and only new rows are appended.
-                                    For indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         '***** Cerco se Esiste il Nodo e gli Aggiorno il testo
                                         If NodoCorrente.Tag.SIDPriorità.ToString = SIDPriorità.ToString Then
