@@ -343,7 +343,7 @@ Partial Public Class Asset
                                 ' There is no exit on a match, so the scan always visits every
                                 ' child present when the loop starts. Each child must carry a
                                 ' SIDTipoGruppoSupporto1 in its Tag that converts to Guid.
-                                For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                     'Verifico se il nodo corrente è già presente
                                     If CType(NodoTree.Tag.SIDTipoGruppoSupporto1, Guid) = SIDTipoGruppoSupporto1 Then
                                         'Già presente
@@ -572,7 +572,7 @@ Partial Public Class Asset
                                         ' Same scan as for the default type. It also meets the
                                         ' default node, but this query never returns GUID_SISTEMA,
                                         ' so the two do not match.
-                                        For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                             'Verifico se il nodo corrente è già presente
                                             If CType(NodoTree.Tag.SIDTipoGruppoSupporto1, Guid) = SIDTipoGruppoSupporto1 Then
                                                 'Già presente
