@@ -215,7 +215,7 @@ Partial Public Class Asset
                                         Padre.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
                                     Else
                                         'cerco se esiste già un nodo con i parametri cercati
-                                        For CercaNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                             ' Guid.ToString gives the same text for equal Guids,
                                             ' so comparing the strings matches the organisations
                                             ' by identity.
