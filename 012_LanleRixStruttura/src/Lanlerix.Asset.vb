@@ -320,7 +320,7 @@ Partial Public Class Asset
                                 ' Walks every sibling by NextNode and keeps going after a
                                 ' match. NodoAppoggio becomes Nothing only after the last
                                 ' sibling, when the loop also ends.
-                                For ContatoreNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                     ' SIDs are compared as strings. Guid.ToString always uses
                                     ' the same format, so equal Guids give equal text.
                                     If NodoAppoggio.Tag.SIDContratto.ToString = SidContratto.ToString Then
@@ -623,7 +623,7 @@ Partial Public Class Asset
 
                                     Else
 
-                                        For ContatoreNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                        For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                             If NodoAppoggio.Tag.SIDContratto.ToString = SidContratto.ToString Then
                                                 SwNodoTrovato = True
                                                 NodoContratti = NodoAppoggio
