@@ -338,7 +338,7 @@ Partial Public Class Asset
 
 								Else
 
-									For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+									For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
 										' Matching compares the GUIDs as text. The first match is
 										' used and its text, icon and folder references are
