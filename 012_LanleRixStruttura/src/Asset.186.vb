@@ -356,7 +356,7 @@ Partial Public Class Asset
                                 Else
                                     ' The loop does not stop at the first match. If two children
                                     ' hold the same SID, the later one is renamed and used.
-                                    For ContatoreNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' A matching child is renamed rather than replaced, so its
                                         ' Tag, its own children and its expanded state survive a
                                         ' reload. Only the text follows the database.
