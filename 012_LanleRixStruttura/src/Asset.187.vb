@@ -393,7 +393,7 @@ Partial Public Class Asset
                                     ' Nodes are matched by SIDTipoSoluzione3, so each row either
                                     ' renames its existing node or adds a new one. Nodes whose
                                     ' type is no longer returned are kept.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If appNodo.Tag.SIDTipoSoluzione3 = SIDTipoSoluzione3 Then
                                             TrovatoNodo = True
                                             NodoTreeView = appNodo
