@@ -240,7 +240,7 @@ Partial Public Class Asset
                                     ' *** Sospensione trovata - AGGIORNA ***
                                     ' ***************************************
                                     '
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Tag is read late-bound, so every child left after the
                                         ' Vuoto cleanup must expose SIDSospensione. Both sides are
                                         ' compared as text. The loop does not stop on a match, so
@@ -524,7 +524,7 @@ Partial Public Class Asset
                                     ' *** Sospensione trovata - AGGIORNA ***
                                     ' ***************************************
                                     '
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Late-bound; every child left after the cleanup must
                                         ' expose SIDSospensione. All matches are renamed, not only
                                         ' the first.
