@@ -196,7 +196,7 @@ Partial Public Class Asset
                                     ' SIDTipoWorkInfo; this holds because the informative nodes
                                     ' were removed at the start, before any access-denied marker
                                     ' can be added.
-                                    For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Children are matched by type ID, so reloading renames an
                                         ' existing node instead of adding a duplicate. The scan
                                         ' does not stop at a match, nodes for types no longer
