@@ -591,7 +591,7 @@ Partial Public Class Asset
                                     End Select
                                 Else
                                     'sono nel caso in cui esista un figlio 
-                                    For x = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' Only the connector GUID and the trimmed server name
                                         ' identify a connector here; the connector name is not
                                         ' part of the key. On a match, only the node text is
@@ -610,7 +610,7 @@ Partial Public Class Asset
                                         ' After the last sibling, NodoCorrente becomes Nothing,
                                         ' and that is exactly when the loop ends.
                                         NodoCorrente = NodoCorrente.NextNode
-                                    Next x
+                                    Next IndiceFiglio
 
                                     ' No existing node matched, so a new connector node is added.
                                     ' Everything from here to End Select has to build exactly what
