@@ -657,7 +657,7 @@ Partial Public Class Asset
 
                                 Else
                                     ' verifica il livello 0 della struttura
-                                    For n = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         ' A row matches an existing level-0 node when both its
                                         ' GUID and its trimmed server name are equal. The server
                                         ' names stored in Tags by this method are already
