@@ -474,7 +474,7 @@ Partial Public Class Asset
                                     Nodo.SelectedImageIndex = TipoIcona
 
                                 Else
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         If UCase(NodoTemp.Tag.SoftwareProvider) = UCase(SoftwareProvider) Then
                                             IconaSelezionata = True
@@ -490,7 +490,7 @@ Partial Public Class Asset
                                         End If
 
                                         NodoTemp = NodoTemp.NextNode
-                                    Next i
+                                    Next IndiceFiglio
 
                                     If IconaSelezionata = False Then
                                         If Not Trim(DescrizioneSoftwareProvider) = "" Then
