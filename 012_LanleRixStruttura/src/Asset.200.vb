@@ -388,7 +388,7 @@ Partial Public Class Asset
                                     ' Existing children are matched by SIDModuloStampa, so a
                                     ' reload renames them instead of adding duplicates. All
                                     ' matches are renamed, and Nodo ends on the last one.
-                                    For NumeroNodo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCorrente.Tag.SIDModuloStampa.ToString = SIDModuloStampa.ToString Then
                                             CreaNodo = True
                                             Nodo = NodoCorrente
