@@ -263,7 +263,7 @@ Partial Public Class Asset
                                 Else
 
                                     'Le inserzioni successive
-                                    For P1 = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         ' Each Guid is compared by its string form, so an
                                         ' existing node is matched by template identity, not
