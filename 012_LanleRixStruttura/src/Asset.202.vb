@@ -609,7 +609,7 @@ Partial Public Class Asset
                                     ' There is no Exit For, so every child is checked; if two
                                     ' children share the SID, both are renamed and NodoFiglio ends
                                     ' on the last one.
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         If Altro.Tag.SIDPagina.ToString = SIDPagina.ToString Then
 
