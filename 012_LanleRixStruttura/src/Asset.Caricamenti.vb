@@ -387,7 +387,7 @@ Partial Public Class Asset
 
                                 Else
 
-                                    For Progress = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                                         If NodoInterno.Tag.SIDFlag3Postazione.ToString = SIDFlag3Postazione.ToString Then
 
@@ -614,7 +614,7 @@ Partial Public Class Asset
                                     NodoAlbero.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA2)
                                     NodoAlbero.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA2)
                                 Else
-                                    For ContatoreNodi = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(NodoCorrente.Tag.SIDTipoProblema2, Guid) = SIDTipoProblema2 Then
                                             NodoTrovato = True
                                             NodoAlbero = NodoCorrente
@@ -959,7 +959,7 @@ Partial Public Class Asset
                                     NodoTreeView.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA3)
                                     NodoTreeView.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA3)
                                 Else
-                                    For i = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If appNodo.Tag.SIDTipoProblema3 = SIDTipoProblema3 Then
                                             TrovatoNodo = True
                                             NodoTreeView = appNodo
@@ -1914,7 +1914,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = CodiceImmagine
                                     NodoFiglio.SelectedImageIndex = CodiceImmagine
                                 Else
-                                    For cont = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If CType(NodoCorrente.Tag.SIDTipoPostazione, Guid) = SIDTipoPostazione Then
                                             TrovatoNodo = True
                                             NodoFiglio = NodoCorrente
@@ -2269,7 +2269,7 @@ Partial Public Class Asset
                                     NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_MACROORGANIZZAZIONE)
                                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_MACROORGANIZZAZIONE)
                                 Else
-                                    For K = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If NodoCorrente.Tag.SIDMacroOrganizzazione.ToString = SIDMacroOrganizzazione.ToString Then
                                             AnalogoEsiste = True
                                             NodoFiglio = NodoCorrente
@@ -2472,7 +2472,7 @@ Partial Public Class Asset
                                     Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO)
                                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO)
                                 Else
-                                    For indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If temp.Tag.SIDPiano.ToString = SIDPiano.ToString Then
                                             trovato = True
                                             Nodo = temp
@@ -3317,7 +3317,7 @@ Partial Public Class Asset
                 Else
 
 
-                  For l_LivelloMassimoNodoCorrente = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                  For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 
                     If n_Nodo.Tag.SIDCentroSubSubCosto.ToString = g_SIDCentroSubSubCosto.ToString Then
 
@@ -3612,6 +3612,7 @@ Partial Public Class Asset
 				End If
 			Next
 		End If
+		If NodoPadre.FirstNode.Tag.TipoNodo = TipoNodoAlberoStruttura.ErroreAccessoNegato Then NodoPadre.FirstNode.Remove()
 
 		Dim Connessione As New SqlConnection(sp.StringaConnessione(NomeServer, NomeDataBase))
 
@@ -3718,7 +3719,7 @@ Partial Public Class Asset
 									NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
 									NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI)
 								Else
-									For Contatore = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+									For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
 										If NodoCorrente.Tag.SIDGruppoDiServizi.ToString = SIDGruppoDiServizi.ToString Then
 											NodoAggiunto = True
 											NodoInAttesa = NodoCorrente
