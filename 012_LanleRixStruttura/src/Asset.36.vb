@@ -841,7 +841,7 @@ Partial Public Class Asset
                                             Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
                                             ' The end bound compares DataApertura with a date-only
                                             ' literal built in the same way as the start.
-                                            CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                            CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                                         End If
 
                                         ' Tickets come from StoricoChiamate, joined to the
@@ -961,7 +961,7 @@ Partial Public Class Asset
                                             Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                             Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                             Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                            CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                            CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                                         End If
 
                                         Criteri = " from StoricoChiamate"
@@ -1067,7 +1067,7 @@ Partial Public Class Asset
                                             Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                             Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                             Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                            CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                            CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                                         End If
 
                                         Criteri = " from StoricoChiamate"
@@ -1168,7 +1168,7 @@ Partial Public Class Asset
                                             Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                             Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                             Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                            CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                            CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                                         End If
 
                                         ' Tickets join GruppiSupporto through the group stored on
@@ -1350,7 +1350,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
@@ -1430,7 +1430,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
@@ -1504,7 +1504,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
@@ -1576,7 +1576,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
@@ -1651,7 +1651,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
@@ -1725,7 +1725,7 @@ Partial Public Class Asset
                                 Dim AnnoInizio As String = Strings.Right("0000" & DataFine.Year, 4)
                                 Dim MeseInizio As String = Strings.Right("00" & DataFine.Month, 2)
                                 Dim GiornoInizio As String = Strings.Right("00" & DataFine.Day, 2)
-                                CriteriDate += " and DataApertura <= { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' }"
+                                CriteriDate += " and DataApertura < dateadd(day, 1, { d '" & AnnoInizio & "-" & MeseInizio & "-" & GiornoInizio & "' })"
                             End If
 
                         End If
