@@ -976,12 +976,12 @@ Partial Public Class Asset
                             anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                             mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                             giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                            ' The literal has no time part, so it compares as midnight at the
-                            ' start of the chosen day. If DataApertura carries a time of day,
-                            ' tickets opened later on the end day fall outside the range. The
+                            ' The literal has no time part, so the bound is midnight at the
+                            ' start of the day after the chosen one, and tickets opened at any
+                            ' time of the end day fall inside the range. The
                             ' start and end dates are not checked against each other, and an
                             ' inverted range matches no ticket and gives an empty chart.
-                            queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                            queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                         End If
 
                         ' Ticket counts come from StoricoChiamate, filtered by organisation and
@@ -1093,7 +1093,7 @@ Partial Public Class Asset
                             anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                             mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                             giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                            queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                            queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                         End If
 
                         queryFrom = " from StoricoChiamate"
@@ -1198,7 +1198,7 @@ Partial Public Class Asset
                             anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                             mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                             giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                            queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                            queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                         End If
 
                         queryFrom = " from StoricoChiamate"
@@ -1298,7 +1298,7 @@ Partial Public Class Asset
                             anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                             mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                             giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                            queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                            queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                         End If
 
                         queryFrom = " from StoricoChiamate"
@@ -1782,7 +1782,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
@@ -1857,7 +1857,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
@@ -1932,7 +1932,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
@@ -2005,7 +2005,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
@@ -2078,7 +2078,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
@@ -2151,7 +2151,7 @@ Partial Public Class Asset
                     anno = Strings.Right("0000" + CType(dataFine.Year, String), 4)
                     mese = Strings.Right("00" + CType(dataFine.Month, String), 2)
                     giorno = Strings.Right("00" + CType(dataFine.Day, String), 2)
-                    queryDataApertura &= " and DataApertura <= { d '" + anno + "-" + mese + "-" + giorno + "' }"
+                    queryDataApertura &= " and DataApertura < dateadd(day, 1, { d '" + anno + "-" + mese + "-" + giorno + "' })"
                 End If
 
                 queryFrom = " from StoricoChiamate"
