@@ -1069,7 +1069,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     ' The from clause is built only after both date dialogs have
                                     ' been accepted. A cancelled start date or a cancelled end
@@ -1219,7 +1219,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join Contratti"
@@ -1356,7 +1356,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join ContrattiTipiPriorità"
@@ -1491,7 +1491,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join ContrattiTipiCopertura"
@@ -1620,7 +1620,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join TipiGruppoSupporto1"
@@ -1684,6 +1684,7 @@ Partial Public Class Asset
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from SEGruppiDiServiziServiziEnterprise"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join TipiGruppoSupporto2"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   on (SEGruppiDiServiziServiziEnterprise.SIDOrganizzazione = TipiGruppoSupporto2.SIDOrganizzazione"
+                            MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and SEGruppiDiServiziServiziEnterprise.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and SEGruppiDiServiziServiziEnterprise.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " where SEGruppiDiServiziServiziEnterprise.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                             ' The selected first-level type is a filter, while the groups follow
@@ -1696,6 +1697,7 @@ Partial Public Class Asset
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from Postazioni"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join TipiGruppoSupporto2"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   on (Postazioni.SIDOrganizzazione = TipiGruppoSupporto2.SIDOrganizzazione"
+                            MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and Postazioni.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and Postazioni.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " where Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                             ' The same parent filter applies to workstations.
@@ -1712,6 +1714,7 @@ Partial Public Class Asset
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from Hardware"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join TipiGruppoSupporto2"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   on (Hardware.SIDOrganizzazione = TipiGruppoSupporto2.SIDOrganizzazione"
+                            MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and Hardware.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and Hardware.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
                             Titolo = My.Resources.Composizione_tipo_di_gruppo_di_supporto_di_primo_livello & " " & DescrizioneTipoGruppoSupporto1
                             Sottotitolo = My.Resources.Oggetti_hardware_raggruppati_per & " " & My.Resources.Tipo_di_gruppo_di_supporto_di_secondo_livello.ToLower
@@ -1752,11 +1755,12 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join TipiGruppoSupporto2"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   on (StoricoChiamate.SIDOrganizzazione = TipiGruppoSupporto2.SIDOrganizzazione"
+                                    MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and StoricoChiamate.SIDTipoGruppoSupporto1 = TipiGruppoSupporto2.SIDTipoGruppoSupporto1"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and StoricoChiamate.SIDTipoGruppoSupporto2 = TipiGruppoSupporto2.SIDTipoGruppoSupporto2)"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " where StoricoChiamate.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                                     ' Tickets are limited to the selected first-level type before
@@ -1889,7 +1893,7 @@ Partial Public Class Asset
                                         DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                                         DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                                         DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                                        MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                                        MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                                     End If
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " from StoricoChiamate"
                                     MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join GruppiSupporto"
@@ -2372,7 +2376,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     ' This guard keeps a cancelled end date from building the tail. Unlike the
@@ -2449,7 +2453,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2524,7 +2528,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2598,7 +2602,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2669,7 +2673,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2744,7 +2748,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2818,7 +2822,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2888,7 +2892,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
@@ -2958,7 +2962,7 @@ Partial Public Class Asset
                             DataIniziale_Anno = Strings.Right("0000" & DataFinale.Year, 4)
                             DataIniziale_Mese = Strings.Right("00" & DataFinale.Month, 2)
                             DataIniziale_Giorno = Strings.Right("00" & DataFinale.Day, 2)
-                            MyQueryWhere = MyQueryWhere & " and DataApertura <= { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' }"
+                            MyQueryWhere = MyQueryWhere & " and DataApertura < dateadd(day, 1, { d '" & DataIniziale_Anno & "-" & DataIniziale_Mese & "-" & DataIniziale_Giorno & "' })"
                         End If
                     End If
                     If ViSonoCriteriDiRicerca = False Then
