@@ -289,11 +289,11 @@ Partial Public Class Asset
                 AnnoF = Strings.Right("0000" & DataFinale.Year, 4)
                 MeseF = Strings.Right("00" & DataFinale.Month, 2)
                 GiornoF = Strings.Right("00" & DataFinale.Day, 2)
-                ' With both dates given, FiltroData holds the >= piece and then the <= piece.
+                ' With both dates given, FiltroData holds the >= piece and then the < piece.
                 ' Either piece alone also forms a valid condition, because each carries its own
                 ' leading "and".
                 FiltroData = FiltroData + _
-                    " and DataApertura <= { d '" & AnnoF & "-" & MeseF & "-" & GiornoF & "' }"
+                    " and DataApertura < dateadd(day, 1, { d '" & AnnoF & "-" & MeseF & "-" & GiornoF & "' })"
             End If
 
             ' Only the node types listed here produce queries. For any other TipoNodo the Select
