@@ -281,10 +281,10 @@ Partial Public Class Asset
                         strMese = Microsoft.VisualBasic.Right("00" & CStr(dtbData.Month), 2)
                         strGiorno = Microsoft.VisualBasic.Right("00" & CStr(dtbData.Day), 2)
                         ' The literal has no time part, so the upper bound is midnight at the
-                        ' start of the chosen day. If DataApertura stores a time, calls opened
-                        ' later on that day fall outside the range. An end date earlier than the
+                        ' start of the day after the chosen one, so calls opened at any time of
+                        ' the chosen day fall inside the range. An end date earlier than the
                         ' start date is accepted as it is and simply matches no rows.
-                        strWhereCondition += " and DataApertura <= { d '" & strAnno & "-" & strMese & "-" & strGiorno & "' }"
+                        strWhereCondition += " and DataApertura < dateadd(day, 1, { d '" & strAnno & "-" & strMese & "-" & strGiorno & "' })"
                     End If
 
                     ' Every branch repeats one pattern per source. strSQLWhere is built as joins,
