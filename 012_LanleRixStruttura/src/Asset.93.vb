@@ -153,13 +153,13 @@ Partial Public Class Asset
                         meseCampoDal = Strings.Right("00" & data_al.Month, 2)
                         giornoCampoDal = Strings.Right("00" & data_al.Day, 2)
 
-                        ' The upper bound uses <=, so a DataApertura equal to the escaped value is
-                        ' kept. Both bounds build up in one string, lower bound first, and that
+                        ' The upper bound is < the day after the escaped value, so the whole end day
+                        ' is kept. Both bounds build up in one string, lower bound first, and that
                         ' string is appended unchanged to every where clause below.
-                        strCondizioneCampoDalData = strCondizioneCampoDalData & " and DataApertura <= { d '" & _
+                        strCondizioneCampoDalData = strCondizioneCampoDalData & " and DataApertura < dateadd(day, 1, { d '" & _
                             annoCampoDal & "-" & _
                             meseCampoDal & "-" & _
-                            giornoCampoDal & "' }"
+                            giornoCampoDal & "' })"
                     End If
 
                     ' This dispatches on the kind of tree node. Each handled kind builds three
