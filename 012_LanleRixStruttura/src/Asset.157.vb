@@ -62,7 +62,7 @@ Partial Public Class Asset
                 If I <> UltimoIndice Then
                     FirstN = FirstN.NextNode
                 End If
-                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
+                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato OrElse Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.PlaceHolder Then
                     Nodo.Remove()
                 End If
             Next I
