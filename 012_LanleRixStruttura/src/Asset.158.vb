@@ -62,7 +62,7 @@ Partial Public Class Asset
                 If indice <> NumeroRecord Then
                     temp = temp.NextNode
                 End If
-                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNonAutorizzato Then
+                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNonAutorizzato OrElse Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
                     Nodo.Remove()
                 End If
             Next
