@@ -73,7 +73,7 @@ Partial Public Class Asset
 
                 ' Clears earlier access denied placeholders so that reloading the room does not
                 ' stack them.
-                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.NodoInserisci Then
+                If Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.NodoInserisci OrElse Nodo.Tag.TipoNodo = TipoNodoAlberoStruttura.ACCESSO_NEGATO Then
                     Nodo.Remove()
                 End If
             Next
