@@ -76,7 +76,7 @@ Partial Public Class Asset
                     NodoSuccessivo = NodoSuccessivo.NextNode
                 End If
 
-                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.SignorNullaTrovato Then 'elimina gli elementi che non hanno trovato con la query precedente al suo arrivo, perchè questa è una ricostruzione
+                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.SignorNullaTrovato OrElse NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.CondivisioneVietata Then 'elimina gli elementi che non hanno trovato con la query precedente al suo arrivo, perchè questa è una ricostruzione
                     NodoFiglio.Remove()
                 End If
             Next
