@@ -83,7 +83,7 @@ Partial Public Class Asset
 
                 ' ''------------------------------------------------------------------------------------------------------------------
                 '' Se è un nodo di errore di lettura cancellalo
-                If NodoPostazione.Tag.TipoNodo = TipoNodoAlberoStruttura.ErroreLetturaDatabase Then
+                If NodoPostazione.Tag.TipoNodo = TipoNodoAlberoStruttura.ErroreLetturaDatabase OrElse NodoPostazione.Tag.TipoNodo = TipoNodoAlberoStruttura.NodoPostazioneErrore Then
                     NodoPostazione.Remove()
 
                 End If
