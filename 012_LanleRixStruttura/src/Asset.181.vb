@@ -94,7 +94,7 @@ Partial Public Class Asset
                     ' at the start.
                     NodoConFigli = NodoConFigli.NextNode
                 End If
-                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.NonDefinito Then
+                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.NonDefinito OrElse NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.MESSAGGIO_DI_CARICAMENTO Then
                     ' erroneamente inserito
                     NodoFiglio.Remove()
                 Else
