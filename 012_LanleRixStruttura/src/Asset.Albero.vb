@@ -33,6 +33,7 @@ Partial Public Class Asset
         Dim SIDQGFlag2 As Guid
         Dim DescrizioneQGFlag2 As String
         Dim NumeroRecord As Long
+        Dim IndiceFiglio As Long
         Dim ProgressBarDisponibile As Boolean = False
 
         ' Tag is late-bound, so NomeServer, NodoAperto and the other members are resolved at run
@@ -169,7 +170,7 @@ Partial Public Class Asset
                                 Else
                                     ' The scan does not stop at the first match, so every sibling
                                     ' is compared. Guids are compared as strings.
-                                    For Progressivo = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
+                                    For IndiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                                         If TmpNodo.Tag.SIDQGFlag2.ToString = SIDQGFlag2.ToString Then
                                             EsisteNodo = True
                                             Nodo = TmpNodo
@@ -336,7 +337,7 @@ Partial Public Class Asset
                 ' denied group.
                 Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                 Nodo.ForeColor = Color.Red
-                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.AccessoVietato)
+                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.AccessoNegato)
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
             End If
