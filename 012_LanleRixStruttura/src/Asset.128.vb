@@ -129,6 +129,7 @@ Partial Public Class Asset
         End If
 
         CNSQL = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Try
 
@@ -391,6 +392,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDescrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not Reader Is Nothing Then Reader.Close()
+            CNSQL.Close()
 
         ' The bar is hidden only when this method showed it. When no bar is set, nothing is
         ' touched.
@@ -403,6 +407,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -486,6 +491,7 @@ Partial Public Class Asset
         End If
 
         CNSQL = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Try
 
@@ -745,6 +751,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDescrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not Reader Is Nothing Then Reader.Close()
+            CNSQL.Close()
 
         If ValoreProgressBarCaricamentoDati Then
 
@@ -756,6 +765,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
