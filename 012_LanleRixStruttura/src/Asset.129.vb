@@ -72,6 +72,7 @@ Partial Public Class Asset
 
         Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             Connessione.Open()
         Catch ex As Exception
             ErroreSQL = True
@@ -288,6 +289,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErroreSQL, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not MyDataReader Is Nothing Then MyDataReader.Close()
+            Connessione.Close()
 
         ' Configurazione is True only when a progress bar was present and the connection opened,
         ' so this never touches a missing bar.
@@ -299,6 +303,7 @@ Partial Public Class Asset
         ' event that follows pairs with the hourglass event raised at the start.
         Me.Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -336,6 +341,7 @@ Partial Public Class Asset
         Dim DescrizioneTipoGruppoSupporto1 As String
 
         Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Try
             Connessione.Open()
         Catch ex As Exception
@@ -455,6 +461,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErroreSQL, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not MyDataReader Is Nothing Then MyDataReader.Close()
+            Connessione.Close()
+        End Try
 
     End Sub
 
