@@ -100,6 +100,7 @@ Partial Public Class Asset
 
         'Crea la connessione
         ConnessioneDB = New SqlClient.SqlConnection(SpMgr.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         'apre la connessione
         Try
@@ -350,13 +351,16 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on the path where Open succeeded.
+            ' The connection is closed here on the path where Open succeeded, and again below on every path.
             ConnessioneDB.Close()
         Else
             ' On a connection failure no placeholder node is added, only the message box with
             ' the driver's error text.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not LettoreDati Is Nothing Then LettoreDati.Close()
+            ConnessioneDB.Close()
 
         ' The bar is hidden only if this call made it visible.
         If AperturaAdHoc Then
@@ -369,6 +373,7 @@ Partial Public Class Asset
 
         ' This restores the cursor that MostraCursoreClessidra switched at the start.
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -413,6 +418,7 @@ Partial Public Class Asset
 
         'Crea la connessione
         ConnessioneDB = New SqlClient.SqlConnection(SpMgr.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         'apre la connessione
         Try
@@ -548,6 +554,10 @@ Partial Public Class Asset
             ' an expander.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not LettoreDati Is Nothing Then LettoreDati.Close()
+            ConnessioneDB.Close()
+        End Try
 
     End Sub
 #End Region
