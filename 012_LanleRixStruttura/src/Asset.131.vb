@@ -46,6 +46,7 @@ Partial Public Class Asset
         SIDGruppoSupporto = NodoPadre.Tag.SIDGruppoSupporto
 
         ConnessioneLanleRix = New SqlConnection(OggettoControllaStringaConnessione.StringaConnessione(NomeServer, NomeDatabase))
+        Try
 
         Try
             ConnessioneLanleRix.Open()
@@ -154,6 +155,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDB, vbOKOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Lettore Is Nothing Then Lettore.Close()
+            ConnessioneLanleRix.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Reloads all support groups of the technician and organization in NodoPadre.Tag. Existing
@@ -221,6 +226,7 @@ Partial Public Class Asset
             Next
         End If
         ConnessioneLanleRix = New SqlConnection(OggettoControllaStringaConnessione.StringaConnessione(NomeServer, NomeDatabase))
+        Try
 
         Try
             ConnessioneLanleRix.Open()
@@ -404,10 +410,14 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDB, vbOKOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Lettore Is Nothing Then Lettore.Close()
+            ConnessioneLanleRix.Close()
         ' Hidden only if this call showed it. If no progress bar was set, it is left untouched.
         If SettaMassimoProgressBar = True Then Me.ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 #End Region
 
