@@ -145,6 +145,7 @@ Partial Public Class Asset
         ' Apre la connessione col database
         ' ------------------------------------------------------------------------------
         cnAlbero = New System.Data.SqlClient.SqlConnection(sp.StringaConnessione(NomeServer, NomeDatabase))
+        Try
         ' A failed Open is not rethrown. Its message is kept and shown in the box at the end of
         ' the method, and no node is added in that case.
         Try
@@ -481,6 +482,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + messaggioerrore, , My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not drAlbero Is Nothing Then drAlbero.Close()
+            cnAlbero.Close()
 
         ' ------------------------------------------------------------------------------
         ' Progress bar
@@ -500,6 +504,7 @@ Partial Public Class Asset
         ' Ripristina il cursore in default
         ' ------------------------------------------------------------------------------
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -553,6 +558,7 @@ Partial Public Class Asset
         ' Apre la connessione col database
         ' ------------------------------------------------------------------------------
         cnAlbero = New System.Data.SqlClient.SqlConnection(sp.StringaConnessione(NomeServer, NomeDatabase))
+        Try
         Try
             cnAlbero.Open()
         Catch ex As Exception
@@ -757,6 +763,10 @@ Partial Public Class Asset
             ' ------------------------------------------------------------------------------
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + messaggioerrore, , My.Resources.Attenzione)
         End If
+        Finally
+            If Not drAlbero Is Nothing Then drAlbero.Close()
+            cnAlbero.Close()
+        End Try
     End Sub
 
 #End Region
