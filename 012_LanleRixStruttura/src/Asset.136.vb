@@ -95,6 +95,7 @@ Partial Public Class Asset
 
       'Connessione al database
       Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+      Try
 
       'Verifico che non ci siano connessioni aperte
       Try
@@ -380,6 +381,9 @@ Partial Public Class Asset
          MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
       End If
+      Finally
+         If Not Lettore Is Nothing Then Lettore.Close()
+         Connessione.Close()
 
       ' The bar is hidden only when this call made it visible.
       If (MostraProgressBarCaricamentoDati) Then
@@ -391,6 +395,7 @@ Partial Public Class Asset
       Albero.EndUpdate()
 
       RaiseEvent MostraCursoreDefault()
+      End Try
 
    End Sub
 
@@ -424,6 +429,7 @@ Partial Public Class Asset
 
       'Connessione al database
       Connessione = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+      Try
 
       'Verifico che non ci siano connessioni aperte
       Try
@@ -542,6 +548,10 @@ Partial Public Class Asset
          MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
       End If
+      Finally
+         If Not Lettore Is Nothing Then Lettore.Close()
+         Connessione.Close()
+      End Try
 
    End Sub
 
