@@ -87,6 +87,7 @@ Partial Public Class Asset
         Dim Server As String = objSP.StringaConnessione(NomeServer, NomeDataBase)
         Cnn1 = New System.Data.SqlClient.SqlConnection(Server)
         Try
+        Try
             Cnn1.Open()
         Catch exErr As System.Exception
             ErrConn = True
@@ -267,8 +268,8 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' The connection is closed only when Open succeeded. Each reader is closed before
-            ' this point.
+            ' The connection is closed here when Open succeeded, and again below on every path.
+            ' Each reader is closed before this point.
             Cnn1.Close()
 
         Else
@@ -276,6 +277,9 @@ Partial Public Class Asset
             ' denied node instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Ds1 Is Nothing Then Ds1.Close()
+            Cnn1.Close()
 
         ' The bar is hidden only when this load made it visible.
         If UsaProgressBar Then
@@ -284,6 +288,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -318,6 +323,7 @@ Partial Public Class Asset
 
         Dim Server As String = objSP.StringaConnessione(NomeServer, NomeDataBase)
         Cnn1 = New System.Data.SqlClient.SqlConnection(Server)
+        Try
         Try
             Cnn1.Open()
         Catch exErr As System.Exception
@@ -397,6 +403,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Ds1 Is Nothing Then Ds1.Close()
+            Cnn1.Close()
+        End Try
     End Sub
 
 #End Region
