@@ -85,6 +85,7 @@ Partial Public Class Asset
         'Si stabilisce la connessione
         ConnessioneLanleRix = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             ' Connection errors are caught and kept in DescrizioneErrore for the message box,
             ' instead of propagating to the caller.
             ConnessioneLanleRix.Open()
@@ -273,6 +274,9 @@ Partial Public Class Asset
             'Carica - Mostra il messaggio
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not Cursore Is Nothing Then Cursore.Close()
+            ConnessioneLanleRix.Close()
         'L'aggiornamento viene completato
         If GestioneBarraAvanzamento = True Then
             ' The bar is hidden only when this call showed it.
@@ -280,6 +284,7 @@ Partial Public Class Asset
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds the security folder, with its users-and-groups and roles subfolders, only for a
@@ -317,6 +322,7 @@ Partial Public Class Asset
         VersioneDB = NodoPadre.Tag.VersioneDataBase
         'Si stabilisce la connessione
         ConnessioneLanleRix = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Try
             ConnessioneLanleRix.Open()
         Catch eccezzione As Exception
@@ -382,6 +388,10 @@ Partial Public Class Asset
             End If
             ConnessioneLanleRix.Close()
         End If
+        Finally
+            If Not DataReader Is Nothing Then DataReader.Close()
+            ConnessioneLanleRix.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds only the first custom database role, by name, under the parent. It does so only when
@@ -413,6 +423,7 @@ Partial Public Class Asset
         VersioneDB = NodoPadre.Tag.VersioneDataBase
         'Si stabilisce la connessione
         ConnessioneLanleRix = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Try
             ConnessioneLanleRix.Open()
         Catch eccezzione As Exception
@@ -472,6 +483,10 @@ Partial Public Class Asset
             'Carica - Mostra il messaggio
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not DataReader Is Nothing Then DataReader.Close()
+            ConnessioneLanleRix.Close()
+        End Try
     End Sub
 #End Region
 
