@@ -83,6 +83,7 @@ Partial Public Class Asset
         End If
 
         ConnessioneDB = New SqlConnection(SP.StringaConnessione(NewNome, NomeDataBase))
+        Try
 
         Try
             ConnessioneDB.Open()
@@ -289,6 +290,9 @@ Partial Public Class Asset
             ' in the tree instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not DataReader Is Nothing Then DataReader.Close()
+            ConnessioneDB.Close()
 
         ' The bar is hidden only when this call made it visible.
         If ConProgressBar Then
@@ -297,6 +301,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -332,6 +337,7 @@ Partial Public Class Asset
         Dim SIDDelGruppoDiServizi As Guid
 
         ConnessioneDB = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Try
             ConnessioneDB.Open()
@@ -421,6 +427,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not DataReader Is Nothing Then DataReader.Close()
+            ConnessioneDB.Close()
+        End Try
 
     End Sub
 
