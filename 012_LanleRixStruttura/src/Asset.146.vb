@@ -154,6 +154,7 @@ Partial Public Class Asset
         ConnessioneDati = New SqlClient.SqlConnection(
             Ogg_StoreProcedure.
             StringaConnessione(NomeServer, NomeDatabase))
+        Try
         ' A failed Open is recorded, not rethrown. No tree node is added, and the message reaches
         ' the user through the message box at the end.
         Try
@@ -643,11 +644,15 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio _
                    & ": " & Messaggio, , My.Resources.Attenzione)
         End If
+        Finally
+            If Not RSTemporaneo Is Nothing Then RSTemporaneo.Close()
+            ConnessioneDati.Close()
         ' The bar is hidden only when this method made it visible.
         If FlagCaricaAvanzamentoLavori Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 End Class
