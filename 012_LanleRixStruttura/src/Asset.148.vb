@@ -100,6 +100,7 @@ Partial Public Class Asset
         Dim NumeroRecord As Int64
         Dim SIDServizioEnterprise As System.Guid
         Dim FlagProgressBar As Boolean
+        Try
 
         'If riservato a SELECT
         If FlagErrore = False Then
@@ -414,6 +415,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If 'If FlagErrore = False
+        Finally
+            If Not rdr Is Nothing Then rdr.Close()
+            cn.Close()
 
 
         ' The bar is hidden only when this call made it visible.
@@ -425,6 +429,7 @@ Partial Public Class Asset
 
         'Cursore in stato ridefinito
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
