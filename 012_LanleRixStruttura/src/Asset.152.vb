@@ -61,6 +61,7 @@ Partial Public Class Asset
 
         Dim cn As String = SP.StringaConnessione(Server, DB)
         Co = New SqlConnection(cn)
+        Try
 
         ' A failure to open the connection sets OpSql. The user then sees a message box, and no
         ' node is added.
@@ -178,6 +179,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not sqlDR Is Nothing Then sqlDR.Close()
+            Co.Close()
+        End Try
 
         ''///////////////////////////////////////////////////////
 
@@ -273,6 +278,7 @@ Partial Public Class Asset
 
         Dim cn As String = SP.StringaConnessione(Server, DB)
         Co = New SqlConnection(cn)
+        Try
 
         Try
             Co.Open()
@@ -464,6 +470,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+        Finally
+            If Not sqlDR Is Nothing Then sqlDR.Close()
+            Co.Close()
 
         ' The bar is hidden only if this call showed it.
         If Barra = True Then
@@ -473,6 +482,7 @@ Partial Public Class Asset
         Me.Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
         ''///////////////////////////////////////////////////////
 
