@@ -350,6 +350,13 @@ Partial Public Class Asset
 		ConfigurazioneLanleRix = CType(NodoPadre.Tag.ConfigurazioneLanleRix, ConfigurazioneLanleRix)
 		VersioneDataBase = CType(NodoPadre.Tag.VersioneDataBase, Version)
 
+		'Elimino eventuali nodi di accesso negato
+		For Contatore = NodoPadre.Nodes.Count - 1 To 0 Step -1
+			If NodoPadre.Nodes(Contatore).Tag.TipoNodo = TipoNodoAlberoStruttura.PlaceHolder Then
+				NodoPadre.Nodes(Contatore).Remove()
+			End If
+		Next
+
 		'------------------------------------------------------------------------------------
 		'	Costruisce la stringa di connessione
 		'------------------------------------------------------------------------------------
