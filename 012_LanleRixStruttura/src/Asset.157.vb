@@ -302,6 +302,13 @@ Partial Public Class Asset
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For I = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(I).Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
+                NodoPadre.Nodes(I).Remove()
+            End If
+        Next
+
         ' Each site gets its own connection, since the caller's reader is still open on the site
         ' connection.
         ConnessioneSQL = New SqlConnection(SPDB.StringaConnessione(NomeServer, NomeDatabase))
