@@ -36,6 +36,13 @@ Partial Public Class Asset
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDB = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For i = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(i).Tag.TipoNodo = TipoNodoAlberoStruttura.ACCESSO_NEGATO Then
+                NodoPadre.Nodes(i).Remove()
+            End If
+        Next
+
         SQLConnection1 = New SqlConnection(sp.StringaConnessione(NomeServer, NomeDB))
 
         Try
