@@ -53,6 +53,12 @@ Partial Public Class Asset
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDataBase = NodoPadre.Tag.VersioneDataBase
+        'Elimino eventuali nodi di accesso negato
+        For Contatore = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(Contatore).Tag.TipoNodo = TipoNodoAlberoStruttura.NodoPostazioneErrore Then
+                NodoPadre.Nodes(Contatore).Remove()
+            End If
+        Next
         ' The connection string comes from SP using the server and database taken from the parent
         ' tag, so children inherit the same target.
         SQLConnection = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
