@@ -250,6 +250,13 @@ Partial Public Class Asset
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For Progressivo = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(Progressivo).Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
+                NodoPadre.Nodes(Progressivo).Remove()
+            End If
+        Next
+
         ' Opens a separate connection per call because the caller still holds an open reader on
         ' its own connection.
         ConnessioneDB = New SqlClient.SqlConnection(SPArrivo.StringaConnessione(NomeServer, NomeDataBase))
