@@ -466,8 +466,8 @@ End Sub
 ''' <summary>
 ''' Calls the same procedure as SPServiziEnterpriseGruppoDiServiziCreaOModifica303, resolved through
 ''' the same object code and given the same parameters. The only difference is that it turns the
-''' return code into a message with its own table of resource strings, using
-''' StringaDescrizioneErrore30 only for OperazioneEffettuata.
+''' return code into a message with its own table of resource strings instead of
+''' StringaDescrizioneErrore30.
 ''' </summary>
 Friend Sub SPServiziEnterpriseGruppoDiServiziCreaOModifica302( _
     ByVal Server As String, _
@@ -599,7 +599,7 @@ Friend Sub SPServiziEnterpriseGruppoDiServiziCreaOModifica302( _
             Select Case NumeroErrore
                 Case -1
                 Case CodiciErrore30.OperazioneEffettuata
-                    StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
+                    StringaErrore = ""
             Case CodiciErrore30.OggettoInesistente
                 StringaErrore = My.Resources.Impossibile_eseguire_il_comando_L_oggetto_non_esiste
             Case CodiciErrore30.DatabaseInAggiornamento
