@@ -158,8 +158,8 @@ Partial Public Class SP30
     '
     Friend Sub SPDormeNixComponenteSoftwareAggiungi303(Server As String, DataBase As String, Organizzazione As Guid, Hardware As Guid, ByRef OggettoSoftware As OggettoHardwareComponenteSoftware)
         ' Same call and parameters as the 300 variant, plus the @StringaErrore output parameter.
-        ' Here the message text for most codes comes
-        ' from StringaDescrizioneErrore30 rather than a fixed table.
+        ' Here the message text for most codes comes from StringaDescrizioneErrore30 rather than a
+        ' fixed table.
         NomeComando = Schema.OggettoDataBase(CodiceOggetto30.SPDormeNixComponenteSoftwareAggiungi).NomeOggetto
         '
         ErroreFunzione = False
