@@ -225,8 +225,7 @@ Partial Public Class SP35
                             End If
 
                             ' Every code other than -1 or -2, positive codes included, gets its
-                            ' text from the error table. -1 and
-                            ' -2 keep the text the procedure returned in @StringaErrore.
+                            ' text from the error table. -1 and -2 keep the text already read.
                             If NumeroErrore_internal > 0 Then
                                 Try
                                     ' If the output value cannot be read or converted, the year
