@@ -170,7 +170,7 @@ Partial Public Class SP35
                     TipoParametroSQL_internal = SqlDbType.TinyInt
                     ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                     ' CByte throws OverflowException for a value outside 0–255, and this
-                    ' assignment is not inside a Try.
+                    ' assignment is outside any Catch.
                     .Parameters(NomeParametroSQL_internal).Value = CByte(TipoOggetto)
                     'SIDOggetto
                     NomeParametroSQL_internal = "@SIDOggetto"
