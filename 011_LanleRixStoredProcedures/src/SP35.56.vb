@@ -188,7 +188,7 @@ Partial Public Class SP35
           TipoParametroSQL_internal = SqlDbType.TinyInt
           ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
           ' TinyInt holds 0 to 255. An enum value outside that range makes CByte throw
-          ' OverflowException, and this code is not inside a Try.
+          ' OverflowException, and this code is outside any Catch.
           ComandoSQL.Parameters(NomeParametroSQL_internal).Value = CByte(TipoOggetto)
 
           'ParametroSQL_internal SIDOggetto
