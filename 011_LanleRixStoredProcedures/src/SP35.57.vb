@@ -143,7 +143,7 @@ Partial Public Class SP35
                     TipoParametroSQL_internal = SqlDbType.TinyInt
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                     ' TinyInt holds 0 to 255. An enum value outside that range makes CByte throw
-                    ' OverflowException, and this line is not inside any Try.
+                    ' OverflowException, and this line is outside any Catch.
                     Comando.Parameters(NomeParametroSQL_internal).Value = CByte(TipoOggetto)
 
                     NomeParametroSQL_internal = "@SIDOggetto"
