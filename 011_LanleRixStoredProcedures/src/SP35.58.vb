@@ -237,7 +237,7 @@ Partial Public Class SP35
                     ' -----------
                     NomeParametroSQL_internal = "@TipoOggetto"
                     ' The enum is sent as tinyint. CByte throws OverflowException for values
-                    ' outside 0-255, and this line is outside any Try, so such a value ends the
+                    ' outside 0-255, and this line is outside any Catch, so such a value ends the
                     ' method with an exception rather than through the error fields.
                     TipoParametroSQL_internal = SqlDbType.TinyInt
                     ParametroSQL_internal = ComandoSQL.Parameters.Add( _
