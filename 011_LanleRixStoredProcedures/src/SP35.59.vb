@@ -163,7 +163,7 @@ Partial Public Class SP35
           TipoParametroSQL_internal = SqlDbType.TinyInt
           ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
           ' TinyInt holds 0 to 255. CByte throws OverflowException for an enum value outside that
-          ' range, and this happens outside any Try, so the exception reaches the caller.
+          ' range, and this happens outside any Catch, so the exception reaches the caller.
           Comando.Parameters(NomeParametroSQL_internal).Value = CByte(TipoOggetto)
 
           NomeParametroSQL_internal = "@SIDOggetto"
