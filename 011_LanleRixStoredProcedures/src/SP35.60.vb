@@ -200,8 +200,8 @@ Partial Public Class SP35
                         TipoParametroSQL_internal = SqlDbType.TinyInt
                         ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                         ' @TipoOggetto is a TinyInt, so the enum value must fit 0..255. CByte
-                        ' throws OverflowException outside that range, and this line is not
-                        ' inside a Try.
+                        ' throws OverflowException outside that range, and this line is
+                        ' outside any Catch.
                         .Parameters(NomeParametroSQL_internal).Value = CByte(TipoOggetto)
 
                         '@SIDOggetto
