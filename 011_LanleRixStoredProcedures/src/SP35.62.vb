@@ -346,7 +346,7 @@ Partial Public Class SP35
                     If Not ErroreFunzione_internal Then
                         ' A False result is treated as a timeout and gives -1002. CShort means an
                         ' AsyncQueryTimeOut_internal above 32767 throws OverflowException here,
-                        ' outside any Try.
+                        ' outside any Catch.
                         If Manager.AttendiRitardoQueryAsincrona(AsyncResult, CShort(AsyncQueryTimeOut_internal), SleepThreadTimeOut_internal) Then
                             Try
                                 Comando.EndExecuteNonQuery(AsyncResult)
