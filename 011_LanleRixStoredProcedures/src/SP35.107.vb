@@ -156,8 +156,8 @@ Partial Public Class SP35
                         StringaErrore_internal = ex.Message
                     End Try
                     If ErroreFunzione_internal = False Then
-                        ' A False result is taken as a timeout. EndExecuteNonQuery is then not
-                        ' called and the output parameters are not read.
+                        ' A False result is taken as a timeout. The call is then cancelled
+                        ' and the output parameters are not read.
                         If (SPNetwork.AttendiRitardoQueryAsincrona(AsyncResult,
                                                                    AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) = True) Then
                             Try
