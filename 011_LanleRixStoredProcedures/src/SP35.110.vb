@@ -201,8 +201,8 @@ Partial Public Class SP35
             Exit Sub
         End If
 
-        ' EndExecuteNonQuery is reached only when this wait returns True. On False the Else branch
-        ' reports a timeout.
+        ' The result is collected only when this wait returns True. On False the Else branch
+        ' cancels the call and reports a timeout.
         If SP.AttendiRitardoQueryAsincrona(RisultatoAsincrono, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
             Try
                 SQLComando_locale.EndExecuteNonQuery(RisultatoAsincrono)
@@ -653,7 +653,7 @@ Partial Public Class SP35
             Exit Sub
         End If
 
-        ' As in the first routine, EndExecuteNonQuery is called only when the wait returns True.
+        ' As in the first routine, the result is collected only when the wait returns True.
         If SP.AttendiRitardoQueryAsincrona(RisultatoAsincrono, AsyncQueryTimeOut_internal, SleepThreadTimeOut_internal) Then
             Try
                 SQLComando_locale.EndExecuteNonQuery(RisultatoAsincrono)
