@@ -90,6 +90,7 @@ Partial Public Class Asset
         ' shown as an access-denied node instead.
         Connessione = New SqlConnection(StoredProc.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             Connessione.Open()
         Catch ex As Exception
             Errore = True
@@ -182,7 +183,6 @@ Partial Public Class Asset
                 If Not Errore Then
                     With Lettore
                         If .HasRows Then
-                            Try
                             While .Read()
                                 If UsaProgressBar Then
                                     Contatore = Contatore + 1
@@ -481,15 +481,6 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End While
-                            Catch ex As Exception
-                                Errore = True
-                                MessaggioErrore = ex.Message
-                                Nodo = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
-                                Nodo.ForeColor = System.Drawing.Color.Red
-                                Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.NodoAccessoNegato)
-                                Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
-                                Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
-                            End Try
                         End If
                         .Close()
                     End With
@@ -511,6 +502,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+            If Lettore IsNot Nothing Then Lettore.Close()
+            Connessione.Close()
         ' The bar is hidden only if this call showed it.
         If UsaProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -519,6 +513,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
