@@ -764,15 +764,15 @@ Partial Public Class Asset
 
     End If
 
+    Finally
+    If Rec IsNot Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
+    If Conn_Global IsNot Nothing Then Conn_Global.Close()
+
     ' CaricaBarraAvanzamento is true only when the bar was made visible above, so this hides only
     ' a bar this method showed.
     If CaricaBarraAvanzamento Then ProgressBarCaricamentoDati_internal.Visible = False
 
 #End Region
-
-    Finally
-    If Rec IsNot Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
-    If Conn_Global IsNot Nothing Then Conn_Global.Close()
 
     ' This must pair with BeginUpdate above. A path that leaves the method between the two would
     ' leave the tree without redraws.
