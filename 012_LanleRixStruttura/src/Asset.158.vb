@@ -287,6 +287,13 @@ Partial Public Class Asset
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         Versione = NodoPadre.Tag.VersioneDataBase
+        'Elimino eventuali nodi di accesso negato
+        For indice = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(indice).Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNonAutorizzato Then
+                NodoPadre.Nodes(indice).Remove()
+            End If
+        Next
+
         connessione = New SqlConnection(spLanleRix.StringaConnessione(NomeServer, NomeDataBase))
         Try
             connessione.Open()
