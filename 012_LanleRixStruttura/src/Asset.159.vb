@@ -47,6 +47,13 @@ Partial Public Class Asset
         ConfigurazioneLanleRix = CType(NodoPadre.Tag.ConfigurazioneLanleRix, StoredProcedures.ConfigurazioneLanleRix)
         VersioneDataBase = CType(NodoPadre.Tag.VersioneDataBase, Version)
 
+        'Elimino eventuali nodi di accesso negato
+        For S = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(S).Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then
+                NodoPadre.Nodes(S).Remove()
+            End If
+        Next
+
         'Apro la connessione al DataBase
         ConnectionSQL = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
