@@ -34,6 +34,13 @@ Partial Public Class Asset
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
         VersioneDb = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For i = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(i).Tag.TipoNodo = TipoNodoAlberoStruttura.nodoForzatoLeaf Then
+                NodoPadre.Nodes(i).Remove()
+            End If
+        Next
+
         Dim mdCn As New SqlConnection(SP.StringaConnessione(NomeServer, NomeDB))
 
         Try
