@@ -56,6 +56,13 @@ Partial Public Class Asset
         configurazione = NodoPadre.Tag.ConfigurazioneLanleRix
         versione = NodoPadre.Tag.VersioneDataBase
 
+        'Elimino eventuali nodi di accesso negato
+        For numerofigli = NodoPadre.Nodes.Count - 1 To 0 Step -1
+            If NodoPadre.Nodes(numerofigli).Tag.TipoNodo = TipoNodoAlberoStruttura.CondivisioneVietata Then
+                NodoPadre.Nodes(numerofigli).Remove()
+            End If
+        Next
+
         'provo a connettermi al database
         connessioneSQL = New SqlClient.SqlConnection(SP.StringaConnessione(nomeserver, nomedatabase))
 
