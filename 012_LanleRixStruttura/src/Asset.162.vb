@@ -97,7 +97,7 @@ Partial Public Class Asset
 
                 If Not iNodo = UltimoIndice Then iCN = iCN.NextNode
 
-                If DirectCast(iC.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.AccessoNegato Then iC.Remove()
+                If DirectCast(iC.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.AccessoNegato OrElse DirectCast(iC.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.nodoForzatoLeaf Then iC.Remove()
 
 
             Next
