@@ -478,7 +478,6 @@ Partial Public Class ModificaPostazione302
         Dim centrosubsubcostoid As Guid
         Dim centrosubsubcostotestomsg As String = ""
         Dim centrosubsubcostoitem As ImageControlItem
-        Dim i As Integer
 
         If FinestraInCaricamento = False Then
             If SwPrimaModificaCentroDiCosto = True Then
@@ -544,34 +543,7 @@ Partial Public Class ModificaPostazione302
                     ' Rollback after a failed query: the three levels go back to their loaded
                     ' values and all three combos are locked with "access denied" entries tagged
                     ' with those values.
-                    SIDCentroCosto = SIDCentroCostoIniziale
-                    SIDCentroSubCosto = SIDCentroSubCostoIniziale
-                    SIDCentroSubSubCosto = SIDCentroSubSubCostoIniziale
-                    ' The guard is raised so that reselecting the first level and refilling the
-                    ' second level do not fire the cost centre handlers again.
-                    FinestraInCaricamento = True
-                    For i = 0 To ImageComboCentriCosto.Items.Count - 1
-                        If ImageComboCentriCosto.Items(i).Tag.ToString = SIDCentroCosto.ToString Then
-                            ImageComboCentriCosto.SelectedIndex = i
-                        End If
-                    Next
-                    ImageComboCentriSubCosto.Clear()
-                    centrosubsubcostoitem = New ImageControlItem
-                    centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBCOSTO_VIETATO))
-                    centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                    centrosubsubcostoitem.Tag = SIDCentroSubCosto
-                    ImageComboCentriSubCosto.AddItem(centrosubsubcostoitem)
-                    ImageComboCentriSubCosto.SelectedIndex = 0
-                    centrosubsubcostoitem = New ImageControlItem
-                    centrosubsubcostoitem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROSUBSUBCOSTO_VIETATO))
-                    centrosubsubcostoitem.Text = My.Resources.Resources.ACCESSO_NEGATO
-                    centrosubsubcostoitem.Tag = SIDCentroSubSubCosto
-                    ImageComboCentriSubSubCosto.AddItem(centrosubsubcostoitem)
-                    ImageComboCentriSubSubCosto.SelectedIndex = 0
-                    ImageComboCentriCosto.Enabled = False
-                    ImageComboCentriSubCosto.Enabled = False
-                    ImageComboCentriSubSubCosto.Enabled = False
-                    FinestraInCaricamento = False
+                    RipristinaCentriCostoIniziali()
                 End If
                 sqlconnessione.Close()
             Else
@@ -583,10 +555,11 @@ Partial Public Class ModificaPostazione302
     End Sub
 
     ''' <summary>
-    ''' When a cost centre handler cannot open its connection: the three levels go back to their
-    ''' loaded values, and the two lower combos are refilled with one "access denied" entry each,
-    ''' tagged with those values, under the loading guard. All three combos are then locked. (The
-    ''' second-level handler's failed-query branch does the same without the message.)
+    ''' When a cost centre handler cannot open its connection, or the second-level handler's
+    ''' query fails: the three levels go back to their loaded values, and the two lower combos are
+    ''' refilled with one "access denied" entry each, tagged with those values, under the loading
+    ''' guard, so that reselecting the first level and refilling the second level do not fire the
+    ''' cost centre handlers again. All three combos are then locked.
     ''' </summary>
     Private Sub RipristinaCentriCostoIniziali()
         Dim VoceNegata As ImageControlItem
