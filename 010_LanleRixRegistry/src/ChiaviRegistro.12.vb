@@ -33,6 +33,19 @@ Partial Public Class ChiaviRegistro
         If Not Chiave Is Nothing AndAlso Not Chiave Is Microsoft.Win32.Registry.LocalMachine Then Chiave.Close()
     End Sub
 
+    ' Reads NodeName under the cluster's Nodes\<Numero> key, which is closed again. A missing
+    ' node key throws on the GetValue call and gives ""; a node key without NodeName gives
+    ' Nothing instead.
+    Private Shared Function LeggiNomeNodo(ByVal RegistroNomeNodo As Microsoft.Win32.RegistryKey, ByVal Numero As Integer) As String
+        Try
+            Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\" & Numero, False)
+                Return CType(ChiaveNodo.GetValue("NodeName"), String)
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
     Public Function ChiaveLocalMachineSystem() As Microsoft.Win32.RegistryKey
         Dim Registro As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine
         Dim RegistroLocalMachine As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine
@@ -320,72 +333,15 @@ Partial Public Class ChiaviRegistro
         If RegistroNomeNodo Is Nothing Then
             IstanzaSulCluster = False
         Else
-            ' Imposto nomi nodi
-            Try
-                ' A missing Nodes\N key throws on the GetValue call and leaves "". A node key
-                ' without NodeName leaves Nothing instead. Only nodes 1 to 8 are read.
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\1", False)
-                    Nodo1 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo1 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\2", False)
-                    Nodo2 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo2 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\3", False)
-                    Nodo3 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo3 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\4", False)
-                    Nodo4 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo4 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\5", False)
-                    Nodo5 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo5 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\6", False)
-                    Nodo6 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo6 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\7", False)
-                    Nodo7 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo7 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\8", False)
-                    Nodo8 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo8 = ""
-            End Try
+            ' Imposto nomi nodi. Only nodes 1 to 8 are read.
+            Nodo1 = LeggiNomeNodo(RegistroNomeNodo, 1)
+            Nodo2 = LeggiNomeNodo(RegistroNomeNodo, 2)
+            Nodo3 = LeggiNomeNodo(RegistroNomeNodo, 3)
+            Nodo4 = LeggiNomeNodo(RegistroNomeNodo, 4)
+            Nodo5 = LeggiNomeNodo(RegistroNomeNodo, 5)
+            Nodo6 = LeggiNomeNodo(RegistroNomeNodo, 6)
+            Nodo7 = LeggiNomeNodo(RegistroNomeNodo, 7)
+            Nodo8 = LeggiNomeNodo(RegistroNomeNodo, 8)
         End If
         Try
             Dim ChiaveSoftware As Microsoft.Win32.RegistryKey = ChiaveLocalMachineSoftware32Bit(False)
@@ -514,72 +470,15 @@ Partial Public Class ChiaviRegistro
         If RegistroNomeNodo Is Nothing Then
             IstanzaSulCluster = False
         Else
-            ' Imposto nomi nodi
-            Try
-                ' Only nodes 1 to 8 are read. A missing key leaves "", and a key without NodeName
-                ' leaves Nothing.
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\1", False)
-                    Nodo1 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo1 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\2", False)
-                    Nodo2 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo2 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\3", False)
-                    Nodo3 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo3 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\4", False)
-                    Nodo4 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo4 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\5", False)
-                    Nodo5 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo5 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\6", False)
-                    Nodo6 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo6 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\7", False)
-                    Nodo7 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo7 = ""
-            End Try
-            ' Imposto nomi nodi
-            Try
-                Using ChiaveNodo As Microsoft.Win32.RegistryKey = RegistroNomeNodo.OpenSubKey("Nodes\8", False)
-                    Nodo8 = CType(ChiaveNodo.GetValue("NodeName"), String)
-                End Using
-            Catch ex As Exception
-                Nodo8 = ""
-            End Try
+            ' Imposto nomi nodi. Only nodes 1 to 8 are read.
+            Nodo1 = LeggiNomeNodo(RegistroNomeNodo, 1)
+            Nodo2 = LeggiNomeNodo(RegistroNomeNodo, 2)
+            Nodo3 = LeggiNomeNodo(RegistroNomeNodo, 3)
+            Nodo4 = LeggiNomeNodo(RegistroNomeNodo, 4)
+            Nodo5 = LeggiNomeNodo(RegistroNomeNodo, 5)
+            Nodo6 = LeggiNomeNodo(RegistroNomeNodo, 6)
+            Nodo7 = LeggiNomeNodo(RegistroNomeNodo, 7)
+            Nodo8 = LeggiNomeNodo(RegistroNomeNodo, 8)
         End If
         Try
             RegistroLocalMachine = Registro.OpenSubKey("Software\Microsoft\Microsoft SQL Server")
