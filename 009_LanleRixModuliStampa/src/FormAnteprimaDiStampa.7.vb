@@ -17,7 +17,6 @@ Partial Public Class FormAnteprimaDiStampa
     End Sub
     '-------------------------------------------------------- Inizializzazione generale del modulo
     Public Function RecuperaDatiInizialiModuloDiTipoServizioEnterprise350() As Boolean
-        Dim SWErroreRilevato As Boolean
         Dim Conn As SqlConnection
         Dim Cmd As SqlCommand
         Dim Dr As SqlDataReader = Nothing
@@ -138,8 +137,7 @@ Partial Public Class FormAnteprimaDiStampa
             ES_NoteFlag3ServizioEnterprise_internal = MessaggioErrore
             ES_Note_internal = MessaggioErrore
         End If
-        SWErroreRilevato = SWErroreDurantelaLetturaDatiDelModulo
-        Return SWErroreRilevato
+        Return SWErroreDurantelaLetturaDatiDelModulo
     End Function
 #End Region
 
