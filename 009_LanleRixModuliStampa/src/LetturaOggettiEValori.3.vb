@@ -62,7 +62,7 @@ Partial Friend Module LetturaOggettiEValori
         Dim Comando As SqlCommand
         Dim Contatore As Integer
         Dim Errore As Boolean
-        Dim Lettore As SqlDataReader
+        Dim Lettore As SqlDataReader = Nothing
         Dim SQL As String = ""
 
         Dim Sp As New SP(ConnectionTimeOut)
@@ -173,6 +173,7 @@ Partial Friend Module LetturaOggettiEValori
                 DescrizioneHardware = Er.Message
             End Try
 
+            Try
             If Not Errore Then
                 With Lettore
                     ' With no matching row, each string output is filled with
@@ -208,7 +209,6 @@ Partial Friend Module LetturaOggettiEValori
                     Else
                         ' Only the first row is read. If more rows ever matched the two keys, the
                         ' rest would be ignored.
-                        Try
                         .Read()
                         Contatore = 0
                         ' Each column must be non-NULL and of the SQL type its getter expects:
@@ -296,20 +296,17 @@ Partial Friend Module LetturaOggettiEValori
                         UUID = .GetGuid(Contatore)
                         Contatore += 1
                         DescrizioneHardware = Trim(.GetString(Contatore))
-                        Catch
-                            .Close()
-                            Connessione.Close()
-                            Throw
-                        End Try
                     End If
-                    ' The reader is closed before the connection, and this happens on both the row
-                    ' and no-row paths.
-                    .Close()
                 End With
             End If
 
-            ' Reached whenever Open succeeded, including when ExecuteReader failed.
+            Finally
+            ' The reader is closed before the connection, on both the row and no-row paths and
+            ' also when a getter throws. Reached whenever Open succeeded, including when
+            ' ExecuteReader failed.
+            If Lettore IsNot Nothing Then Lettore.Close()
             Connessione.Close()
+            End Try
         End If
 
         ' True means the database was reached and queried. Callers must still expect placeholder
@@ -480,6 +477,7 @@ Partial Friend Module LetturaOggettiEValori
                 DescrizioneHardware = Er.Message
             End Try
 
+            Try
             If Not Errore Then
                 With Lettore
                     ' A missing row is the only case that sets SwOggettoEliminato. The string
@@ -512,7 +510,6 @@ Partial Friend Module LetturaOggettiEValori
                         DescrizioneHardware = SIDHardware.ToString
                     Else
                         ' Only the first matching row is read.
-                        Try
                         .Read()
                         Contatore = 0
                         ' Every column read here must be non-NULL and of the type its getter
@@ -588,18 +585,16 @@ Partial Friend Module LetturaOggettiEValori
                         ' Position 31 is the last column. It must stay aligned with the end of the
                         ' select list above.
                         DescrizioneHardware = Trim(.GetString(Contatore))
-                        Catch
-                            .Close()
-                            Connessione.Close()
-                            Throw
-                        End Try
                     End If
-                    ' The reader is closed on both paths before the connection is closed.
-                    .Close()
                 End With
             End If
 
+            Finally
+            ' The reader is closed on both paths, and when a getter throws, before the connection
+            ' is closed.
+            If Lettore IsNot Nothing Then Lettore.Close()
             Connessione.Close()
+            End Try
         End If
 
         ' True whenever the query ran. SwOggettoEliminato, not the return value, tells the caller
