@@ -411,20 +411,17 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 							FormListaElementiNonCompatibili = New FormListaElementiStampaNonCompatibili
 							FormListaElementiNonCompatibili.ShowDialogConDati(ListaElementiNonCompatibili)
 						End If
-						Me.ProgressBarCaricamentoESalvataggioDati_internal.Visible = False
 					End If
-					' The reader is closed before the connection, on both the rows and no-rows
-					' paths.
-					.Close()
 				End With
 			Else
 				MsgBox(DBExeption, MsgBoxStyle.Critical, My.Resources.Attenzione)
 			End If
-			DBConnection.Close()
 		Else
 			MsgBox(DBExeption, MsgBoxStyle.Critical, My.Resources.Attenzione)
 		End If
 		Finally
+			' The reader is closed before the connection, on both the rows and no-rows paths and
+			' when a read throws; the progress bar is hidden on every path.
 			If DBDataReader IsNot Nothing Then DBDataReader.Close()
 			DBConnection.Close()
 			Me.ProgressBarCaricamentoESalvataggioDati_internal.Visible = False
