@@ -341,6 +341,17 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             swErrore = True
             Dim sMessaggio As String = exc.Message
         End Try
+
+        'Svuota la tabella.
+        GrigliaDati.Rows.Clear()
+
+        'Crea le righe della tabella.
+        For iRiga = 1 To RigheElementoInterno_internal
+            ' The grid is rebuilt empty before reading, so rows without a program on the last
+            ' page stay blank.
+            GrigliaDati.Rows.Add()
+        Next
+
         If Not swErrore Then
             strQuery = "Select DescrizioneComponenteSoftware"
             strQuery = strQuery & " from HardwareComponentiSoftware"
@@ -357,16 +368,6 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
                 swErrore = True
                 Dim sMessaggio As String = exc.Message
             End Try
-
-            'Svuota la tabella.
-            GrigliaDati.Rows.Clear()
-
-            'Crea le righe della tabella.
-            For iRiga = 1 To RigheElementoInterno_internal
-                ' The grid is rebuilt empty before reading, so rows without a program on the last
-                ' page stay blank.
-                GrigliaDati.Rows.Add()
-            Next
 
             ' The slot counter advances for every row read, including rows of earlier pages, so
             ' the page window is found by position in the sorted result.
@@ -426,12 +427,6 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             SqlConnection1.Close()
         Else
 
-            'Svuota la tabella.
-            GrigliaDati.Rows.Clear()
-            For iRiga = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
-
             CellaImmagineTabella = CType(GrigliaDati.Rows.Item(0), DataGridViewRow).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -476,6 +471,15 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             swErrore = True
             Dim sMessaggio As String = exc.Message
         End Try
+
+        'Svuota la tabella.
+        GrigliaDati.Rows.Clear()
+
+        'Crea le righe della tabella.
+        For iRiga = 1 To RigheElementoInterno_internal
+            GrigliaDati.Rows.Add()
+        Next
+
         If Not swErrore Then
             strQuery = "Select SoftwareProvider, DescrizioneComponenteSoftware"
             strQuery = strQuery & " from HardwareComponentiSoftware"
@@ -492,14 +496,6 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
                 swErrore = True
                 Dim sMessaggio As String = exc.Message
             End Try
-
-            'Svuota la tabella.
-            GrigliaDati.Rows.Clear()
-
-            'Crea le righe della tabella.
-            For iRiga = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
 
             nSlotCorrente = 0
             If Not swErrore Then
@@ -557,12 +553,6 @@ Partial Public Class OggettoTabellaOggettoHardwareComponentiSoftwareDueColonne
             End If
             SqlConnection1.Close()
         Else
-
-            'Svuota la tabella.
-            GrigliaDati.Rows.Clear()
-            For iRiga = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
 
             CellaImmagineTabella = CType(GrigliaDati.Rows.Item(0), DataGridViewRow).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
