@@ -324,6 +324,16 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             SwErrore = True
             ex.Message.ToString()
         End Try
+
+        ' Rows are recreated even when the connection or the query failed. This clears the
+        ' previous page's text and lets the error cell at Rows(0) exist whenever
+        ' RigheElementoInterno is at least 1.
+        Me.GrigliaDati.Rows.Clear()
+        For C = 1 To Me.RigheElementoInterno_internal
+            Me.GrigliaDati.Rows.Add()
+        Next C
+        C = 0
+
         If Not SwErrore Then
             strComando = "Select DriverClass, DescrizioneComponenteHardware"
             strComando = strComando & " from HardwareComponentiHardware"
@@ -342,14 +352,6 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
                 SwErrore = True
                 ex.Message.ToString()
             End Try
-            ' Rows are recreated even when the query failed. This clears the previous page's text
-            ' and lets the error cell at Rows(0) exist whenever RigheElementoInterno is at least
-            ' 1.
-            Me.GrigliaDati.Rows.Clear()
-            For C = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next C
-            C = 0
             If Not SwErrore Then
 
                 With pReader
@@ -387,12 +389,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardware
             DBConnection.Close()
 
         Else
-            ' On connection failure the grid is rebuilt empty too, so no row of a previous page
-            ' stays. C is still 0.
-            Me.GrigliaDati.Rows.Clear()
-            For W As Integer = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next W
+            ' The grid was rebuilt empty above, so no row of a previous page stays, and C is 0.
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
 
