@@ -319,6 +319,15 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             SwErrore = True
             ex.Message.ToString()
         End Try
+
+        ' Rows are recreated even when the connection or the query failed. This clears the
+        ' previous page and makes sure Rows(0) exists for the error cell whenever
+        ' RigheElementoInterno is at least 1.
+        Me.GrigliaDati.Rows.Clear()
+        For W As Short = 1 To Me.RigheElementoInterno_internal
+            Me.GrigliaDati.Rows.Add()
+        Next W
+
         If Not SwErrore Then
             strComando = "Select DriverClass, DescrizioneComponenteHardware"
             strComando = strComando & " from HardwareComponentiHardware"
@@ -337,13 +346,6 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
                 SwErrore = True
                 ex.Message.ToString()
             End Try
-            ' Rows are recreated even when the query failed. This clears the previous page and
-            ' makes sure Rows(0) exists for the error cell whenever RigheElementoInterno is at
-            ' least 1.
-            Me.GrigliaDati.Rows.Clear()
-            For W As Short = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next W
             C = 0
             If Not SwErrore Then
 
@@ -398,12 +400,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiHardwareDueColonne
             DBConnection.Close()
 
         Else
-            ' On connection failure the grid is rebuilt empty too, so no row of a previous page
-            ' stays.
-            Me.GrigliaDati.Rows.Clear()
-            For W As Short = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next W
+            ' The grid was rebuilt empty above, so no row of a previous page stays.
             Me.CellaImmagineTabella = DirectCast(Me.GrigliaDati.Rows(C).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
