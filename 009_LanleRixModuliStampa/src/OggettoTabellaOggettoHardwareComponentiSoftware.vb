@@ -316,6 +316,14 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             Loc_ERRORE_PROGRAMMA = True
             LocMessaggioErroreProgramma = ex.Message
         End Try
+
+        '--- Pulisce il controllo griglia dati
+        Me.GrigliaDati.Rows.Clear()
+        '--- Crea elementi di riferimento per i record, creando le righe nella tabella
+        '    Elimina una riga eccedente quando visualizza la Caption
+        For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
+            Me.GrigliaDati.Rows.Add()
+        Next
         '-------------------------------------------------------------------------------------
         '--- Lettura dei record dalla tabella
         '-------------------------------------------------------------------------------------
@@ -338,13 +346,6 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
                 Loc_ERRORE_PROGRAMMA = True
                 LocMessaggioErroreProgramma = ex.Message
             End Try
-            '--- Pulisce il controllo griglia dati
-            Me.GrigliaDati.Rows.Clear()
-            '--- Crea elementi di riferimento per i record, creando le righe nella tabella
-            '    Elimina una riga eccedente quando visualizza la Caption
-            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
             If Not Loc_ERRORE_PROGRAMMA Then
                 '--- Aggiornamento dei campi nella tabella virtuale
                 Dim Riga_Record As Integer = 0
@@ -379,11 +380,7 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             'chiude connessione
             LocSQLConnection.Close()
         Else
-            ' The grid is rebuilt empty on this path too, so no row of a previous page stays.
-            Me.GrigliaDati.Rows.Clear()
-            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
+            ' The grid was rebuilt empty above, so no row of a previous page stays.
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(0).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
@@ -425,6 +422,14 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             Loc_ERRORE_PROGRAMMA = True
             LocMessaggioErroreProgramma = ex.Message
         End Try
+
+        '--- Pulisce il controllo griglia dati
+        Me.GrigliaDati.Rows.Clear()
+        '--- Crea elementi di riferimento per i record, creando le righe nella tabella
+        '    Elimina una riga eccedente quando visualizza la Caption
+        For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
+            Me.GrigliaDati.Rows.Add()
+        Next
         '-------------------------------------------------------------------------------------
         '--- Lettura dei record dalla tabella
         '-------------------------------------------------------------------------------------
@@ -449,13 +454,6 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
                 Loc_ERRORE_PROGRAMMA = True
                 LocMessaggioErroreProgramma = ex.Message
             End Try
-            '--- Pulisce il controllo griglia dati
-            Me.GrigliaDati.Rows.Clear()
-            '--- Crea elementi di riferimento per i record, creando le righe nella tabella
-            '    Elimina una riga eccedente quando visualizza la Caption
-            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
             Riga_Record = 0
             If Not Loc_ERRORE_PROGRAMMA Then
                 '--- Aggiornamento dei campi nella tabella virtuale
@@ -494,12 +492,8 @@ Public Class OggettoTabellaOggettoHardwareComponentiSoftware
             'chiude connessione
             LocSQLConnection.Close()
         Else
-            ' Riga_Record still holds its default of 0 here. The grid is rebuilt empty first, so
+            ' Riga_Record still holds its default of 0 here. The grid was rebuilt empty above, so
             ' no row of a previous page stays.
-            Me.GrigliaDati.Rows.Clear()
-            For Riga_Tabella = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows(Riga_Record).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_SOFTWARE_VIETATO)
