@@ -337,6 +337,16 @@ Public Class OggettoTabellaOggettoHardwareProprietarioListaOggetti
 
         End Try
 
+        ' Rows are rebuilt even when the connection or the query failed, so the access-denied
+        ' message below has a row to go into.
+        GrigliaDati.Rows.Clear()
+
+        For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
+
+            GrigliaDati.Rows.Add()
+
+        Next
+
         If erroreAccessoDati = False Then
 
             testoQuery = "Select Hardware.SIDHardware"
@@ -371,16 +381,6 @@ Public Class OggettoTabellaOggettoHardwareProprietarioListaOggetti
                 Dim messaggioErrore As String = ex.Message
 
             End Try
-
-            ' Rows are rebuilt even when the query failed, so the access-denied message below has
-            ' a row to go into.
-            GrigliaDati.Rows.Clear()
-
-            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
-
-                GrigliaDati.Rows.Add()
-
-            Next
 
             ' Counts every row read, including those before the requested page.
             IndiceCorrenteGenerica = 0
@@ -452,12 +452,8 @@ Public Class OggettoTabellaOggettoHardwareProprietarioListaOggetti
 
         Else
 
-            ' The grid is rebuilt empty on this path too, so the message goes into the first row
-            ' and no row of a previous page stays.
-            GrigliaDati.Rows.Clear()
-            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
+            ' The grid was rebuilt empty above, so the message goes into the first row and no row
+            ' of a previous page stays.
             CellaImmagineTabella = GrigliaDati.Rows(0).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
