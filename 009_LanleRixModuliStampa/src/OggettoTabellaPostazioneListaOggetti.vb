@@ -328,6 +328,17 @@ Public Class OggettoTabellaPostazioneListaOggetti
             Dim messaggioErrore As String = ex.Message
 
         End Try
+
+        ' Rebuilt before the error checks so the access-denied branches below always have rows
+        ' to write into.
+        GrigliaDati.Rows.Clear()
+
+        For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
+
+            GrigliaDati.Rows.Add()
+
+        Next
+
         If erroreAccessoDati = False Then
 
             testoQuery = "Select Hardware.SIDHardware"
@@ -363,16 +374,6 @@ Public Class OggettoTabellaPostazioneListaOggetti
                 Dim messaggioErrore As String = ex.Message
 
             End Try
-
-            ' Rebuilt before the error check so the access-denied branch below always has rows to
-            ' write into.
-            GrigliaDati.Rows.Clear()
-
-            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
-
-                GrigliaDati.Rows.Add()
-
-            Next
 
             ' Reset to count every row read from the start of the result, not just the requested
             ' page.
@@ -445,12 +446,8 @@ Public Class OggettoTabellaPostazioneListaOggetti
 
         Else
 
-            ' The grid is rebuilt empty here too, so the message goes into the first row and no
+            ' The grid was rebuilt empty above, so the message goes into the first row and no
             ' row of a previous page stays.
-            GrigliaDati.Rows.Clear()
-            For IndiceCorrenteGenerica = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
             CellaImmagineTabella = GrigliaDati.Rows(0).Cells(0)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images.Item(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
