@@ -284,6 +284,14 @@ Public Class OggettoTabellaPostazioneManagerListaOggetti
             Dim MessaggioErrore As String = Errore.Message
         End Try
 
+        ' Rebuilt on each call so rows from another page do not remain. The rows exist before
+        ' a failed query writes its message.
+        Me.GrigliaDati.Rows.Clear()
+        Dim Riga As Integer
+        For Riga = 1 To Me.RigheElementoInterno_internal
+            Me.GrigliaDati.Rows.Add()
+        Next
+
         If Not SwErrore1 Then
             'definisco la stringa per determinare il numero degli oggetti in postazione
             Stringa = "Select Hardware.SIDHardware"
@@ -317,14 +325,6 @@ Public Class OggettoTabellaPostazioneManagerListaOggetti
                 SwErrore1 = True
                 Dim MessaggioErrore As String = Errore.Message
             End Try
-
-            ' Rebuilt on each call so rows from another page do not remain. The rows exist before
-            ' a failed query writes its message.
-            Me.GrigliaDati.Rows.Clear()
-            Dim Riga As Integer
-            For Riga = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
 
             RigaCorrente = 0
             If Not SwErrore1 Then
@@ -369,11 +369,6 @@ Public Class OggettoTabellaPostazioneManagerListaOggetti
 
         Else
             'in caso di errore nell'apertura della connessione
-            Me.GrigliaDati.Rows.Clear()
-            Dim Riga As Integer
-            For Riga = 1 To Me.RigheElementoInterno_internal
-                Me.GrigliaDati.Rows.Add()
-            Next
             Me.CellaImmagineTabella = Me.GrigliaDati.Rows.Item(RigaCorrente).Cells(0)
             Me.CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             Me.CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
