@@ -300,6 +300,13 @@ Public Class OggettoTabellaServizioEnterpriseProprietarioListaOggetti
             Err = True
         End Try
 
+        ' Rows are rebuilt before the connection and the query result are checked, so both error
+        ' branches below have a first row to write into.
+        GrigliaDati.Rows.Clear()
+        For i = 1 To RigheElementoInterno_internal
+            GrigliaDati.Rows.Add()
+        Next
+
         If Not (Err) Then
 
             StringaSQL = "Select Hardware.SIDHardware"
@@ -337,13 +344,6 @@ Public Class OggettoTabellaServizioEnterpriseProprietarioListaOggetti
                 Dim MessaggioErrore As String = ex.Message
                 Err = True
             End Try
-
-            ' Rows are rebuilt before the query result is checked, so the error branch below has a
-            ' first row to write into.
-            GrigliaDati.Rows.Clear()
-            For i = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
 
             NumRecord = 0
 
@@ -386,12 +386,8 @@ Public Class OggettoTabellaServizioEnterpriseProprietarioListaOggetti
 
             Conn.Close()
         Else
-            ' Without an open connection the rows are rebuilt empty as well, so the message goes
-            ' into the first row and no row of a previous page stays.
-            GrigliaDati.Rows.Clear()
-            For i = 1 To RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
+            ' The rows were rebuilt empty above, so the message goes into the first row and no
+            ' row of a previous page stays.
             CellaImmagineTabella = DirectCast(GrigliaDati.Rows(NumRecord).Cells(0), DataGridViewImageAndTextCellModuloStampa)
             CellaImmagineTabella.Testo = My.Resources.ACCESSO_NEGATO
             CellaImmagineTabella.Immagine = Icone_global.ImageListDinamica.Images(Icone_global.IMMAGINE_ICONA_IGNOTO_VIETATO)
