@@ -301,6 +301,17 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
         Catch ex As Exception
             Errore = True
         End Try
+
+        'Cancella tutte le righe
+        GrigliaDati.Rows.Clear()
+
+        ' The grid gets its full row count before reading, so a short last page keeps the same
+        ' height with blank rows.
+        For elementoCorrente = 1 To Me.RigheElementoInterno_internal
+            'Aggiunge la riga
+            GrigliaDati.Rows.Add()
+        Next
+
         If Not Errore Then
             ' The inner joins leave out any hardware that has no matching type, manufacturer or
             ' model row.
@@ -331,16 +342,6 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
             Catch ex As Exception
                 Errore = True
             End Try
-
-            'Cancella tutte le righe
-            GrigliaDati.Rows.Clear()
-
-            ' The grid gets its full row count before reading, so a short last page keeps the same
-            ' height with blank rows.
-            For elementoCorrente = 1 To Me.RigheElementoInterno_internal
-                'Aggiunge la riga
-                GrigliaDati.Rows.Add()
-            Next
 
             ' Counts items across all pages. With RigheElemento 10 and page 3, items 20 to 29 go
             ' to rows 0 to 9; the others are read and skipped.
@@ -393,11 +394,6 @@ Public Class OggettoTabellaTicketContattoPostazioneListaOggetti
             'Chiude la connessione
             cn.Close()
         Else
-            'Cancella tutte le righe
-            GrigliaDati.Rows.Clear()
-            For elementoCorrente = 1 To Me.RigheElementoInterno_internal
-                GrigliaDati.Rows.Add()
-            Next
             elementoCorrente = 0
 
             'Aggiunge l'icona del risultato
