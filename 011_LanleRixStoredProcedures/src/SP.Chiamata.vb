@@ -324,19 +324,15 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ' ToString runs in a Try that closes the connection and rethrows, so a Nothing
-                    ' XElement throws out of this method instead of being reported through the error fields.
-                    Try
-                        .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
-                        'XMLDocumenti
-                        NomeParametroSQL_internal = "@XMLDocumenti"
-                        TipoParametroSQL_internal = SqlDbType.Xml
-                        ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                        .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                    Catch
-                        Cn.Close()
-                        Throw
-                    End Try
+                    ' ToString runs outside any Catch, so a Nothing XElement throws out of this
+                    ' method instead of being reported through the error fields; the Finally below
+                    ' still closes the connection.
+                    .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    'XMLDocumenti
+                    NomeParametroSQL_internal = "@XMLDocumenti"
+                    TipoParametroSQL_internal = SqlDbType.Xml
+                    ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                    .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
                     Try
                         .ExecuteNonQuery()
