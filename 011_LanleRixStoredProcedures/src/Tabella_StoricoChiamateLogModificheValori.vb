@@ -139,7 +139,6 @@ Public Class Tabella_StoricoChiamateLogModificheValori
 
         ' An existing table keeps its columns and key here. Only text values of fields 2 and 3
         ' are rewritten.
-        strSQL &= "       DECLARE @NuovoProgressivoModifica int"
         strSQL &= "       DECLARE @ProgressivoModificaCorrente int"
         strSQL &= "       DECLARE @SIDOrganizzazioneTrovato uniqueidentifier"
         strSQL &= "       DECLARE @SIDOrganizzazioneCorrente uniqueidentifier"
@@ -195,10 +194,9 @@ Public Class Tabella_StoricoChiamateLogModificheValori
         strSQL &= "             AND ValoreStringaVecchio = '00000000-0000-0000-0000-000000000001'"
         strSQL &= "             AND (CodiceCampoModificato = 2 OR CodiceCampoModificato = 3)"
 
-        ' The row is fetched into separate variables so a new call can be told apart from
-        ' another row of the same one.
-        strSQL &= "           FETCH NEXT FROM Cursore" & Me.NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoAnnoRiferimento, @NuovoNumeroChiamata, @NuovoProgressivoModifica"
-        strSQL &= "           SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+        ' The call columns are fetched into separate variables so a new call can be told apart
+        ' from another row of the same one.
+        strSQL &= "           FETCH NEXT FROM Cursore" & Me.NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoAnnoRiferimento, @NuovoNumeroChiamata, @ProgressivoModificaCorrente"
         ' The contract is looked up again only when the call changes.
         strSQL &= "           IF @NuovoSIDOrganizzazione <> @SIDOrganizzazioneCorrente OR @NuovoAnnoRiferimento <> @AnnoRiferimentoCorrente OR @NuovoNumeroChiamata <> @NumeroChiamataCorrente"
         strSQL &= "             BEGIN"
