@@ -140,7 +140,6 @@ End Function
    Result &= "   ELSE"
    Result &= "     BEGIN"
    Result &= "       PRINT 'Version " & VersioneCorrente.ToString & " - Aggiornamento oggetto " & NomeOggetto & "'"
-   Result &= "       DECLARE @NuovoProgressivoModifica int"
    Result &= "       DECLARE @ProgressivoModificaCorrente int"
    Result &= "       DECLARE @SIDOrganizzazioneTrovato uniqueidentifier"
    Result &= "       DECLARE @SIDOrganizzazioneCorrente uniqueidentifier"
@@ -219,11 +218,10 @@ End Function
    Result &= "                 AND ValoreStringaVecchio = '00000000-0000-0000-0000-000000000001'"
    Result &= "                 AND (CodiceCampoModificato = 9 OR CodiceCampoModificato = 8)"
    Result &= "             END"
-   ' This fetch goes into separate variables so a new hardware item can be told apart from
-   ' another row of the same one. The contract is reloaded from Hardware only when the
-   ' hardware item changes.
-   Result &= "           FETCH NEXT FROM Cursore" & NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoSIDHardware, @NuovoProgressivoModifica"
-   Result &= "           SET @ProgressivoModificaCorrente = @NuovoProgressivoModifica"
+   ' The hardware columns are fetched into separate variables so a new hardware item can be
+   ' told apart from another row of the same one. The contract is reloaded from Hardware only
+   ' when the hardware item changes.
+   Result &= "           FETCH NEXT FROM Cursore" & NomeOggetto & " INTO @NuovoSIDOrganizzazione, @NuovoSIDHardware, @ProgressivoModificaCorrente"
    Result &= "           IF @NuovoSIDOrganizzazione <> @SIDOrganizzazioneCorrente OR @NuovoSIDHardware <> @SIDHardwareCorrente"
    Result &= "             BEGIN"
    Result &= "               SET @SIDOrganizzazioneCorrente = @NuovoSIDOrganizzazione"
