@@ -396,17 +396,12 @@ Partial Public Class SP35
           TipoParametroSQL_internal = SqlDbType.Xml
           ParametroSQL_internal = SQLCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
           ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-          ' after the Catch below has closed the connection.
-          Try
-            SQLCommand.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
-            NomeParametroSQL_internal = "@XMLDocumenti"
-            TipoParametroSQL_internal = SqlDbType.Xml
-            ParametroSQL_internal = SQLCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-            SQLCommand.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-          Catch
-            SQLConnessione.Close()
-            Throw
-          End Try
+          ' after the Finally below has closed the connection.
+          SQLCommand.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+          NomeParametroSQL_internal = "@XMLDocumenti"
+          TipoParametroSQL_internal = SqlDbType.Xml
+          ParametroSQL_internal = SQLCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+          SQLCommand.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
           Try
             ' Returns at once. No output parameter holds a value until EndExecuteNonQuery has run.
