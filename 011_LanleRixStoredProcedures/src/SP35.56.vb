@@ -362,20 +362,15 @@ Partial Public Class SP35
           TipoParametroSQL_internal = SqlDbType.Xml
           ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
           ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-          ' after the Catch below has closed the connection.
-          Try
-            ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+          ' after the Finally below has closed the connection.
+          ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-            'XMLDocumenti
-            NomeParametroSQL_internal = "@XMLDocumenti"
-            TipoParametroSQL_internal = SqlDbType.Xml
-            ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-            ' Same rule as above: XMLDocumenti must not be Nothing.
-            ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-          Catch
-            ConnessioneSQL.Close()
-            Throw
-          End Try
+          'XMLDocumenti
+          NomeParametroSQL_internal = "@XMLDocumenti"
+          TipoParametroSQL_internal = SqlDbType.Xml
+          ParametroSQL_internal = ComandoSQL.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+          ' Same rule as above: XMLDocumenti must not be Nothing.
+          ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
           'Esecuzione della Stored Procedure in modalità asincrona (giusto per vedere l'effetto che fa)
           Try
