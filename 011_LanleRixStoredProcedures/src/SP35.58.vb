@@ -555,29 +555,24 @@ Partial Public Class SP35
                     ' -----------
                     NomeParametroSQL_internal = "@XMLCondivisioni"
                     ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-                    ' after the Catch below has closed the connection.
+                    ' after the Finally below has closed the connection.
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = ComandoSQL.Parameters.Add( _
                                             NomeParametroSQL_internal, _
                                             TipoParametroSQL_internal)
                     '
-                    Try
-                        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
-                        '
-                        ' -----------
-                        ' Parametro
-                        ' -----------
-                        NomeParametroSQL_internal = "@XMLDocumenti"
-                        TipoParametroSQL_internal = SqlDbType.Xml
-                        ParametroSQL_internal = ComandoSQL.Parameters.Add( _
-                                                NomeParametroSQL_internal, _
-                                                TipoParametroSQL_internal)
-                        '
-                        ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
-                    Catch
-                        ConnessioneSQL.Close()
-                        Throw
-                    End Try
+                    ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString()
+                    '
+                    ' -----------
+                    ' Parametro
+                    ' -----------
+                    NomeParametroSQL_internal = "@XMLDocumenti"
+                    TipoParametroSQL_internal = SqlDbType.Xml
+                    ParametroSQL_internal = ComandoSQL.Parameters.Add( _
+                                            NomeParametroSQL_internal, _
+                                            TipoParametroSQL_internal)
+                    '
+                    ComandoSQL.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString()
                     '
                     ' -----------
                     ' Query
