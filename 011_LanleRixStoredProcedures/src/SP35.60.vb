@@ -380,19 +380,14 @@ Partial Public Class SP35
                         TipoParametroSQL_internal = SqlDbType.Xml
                         ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                         ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-                        ' after the Catch below has closed the connection.
-                        Try
-                            .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                        ' after the Finally below has closed the connection.
+                        .Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                            '@XMLDocumenti
-                            NomeParametroSQL_internal = "@XMLDocumenti"
-                            TipoParametroSQL_internal = SqlDbType.Xml
-                            ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                            .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                        Catch
-                            ConnessioneSQL.Close()
-                            Throw
-                        End Try
+                        '@XMLDocumenti
+                        NomeParametroSQL_internal = "@XMLDocumenti"
+                        TipoParametroSQL_internal = SqlDbType.Xml
+                        ParametroSQL_internal = .Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                        .Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
                         ' BeginExecuteNonQuery returns without waiting. Completion is awaited
                         ' by SPSistema.AttendiRitardoQueryAsincrona using
