@@ -456,21 +456,16 @@ Partial Public Class SP35
                     Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
 
                     ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-                    ' after the Catch below has closed the connection.
-                    Try
-                        ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' after the Finally below has closed the connection.
+                    ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                        Me.NomeParametroSQL_internal = "@XMLDocumenti"
+                    Me.NomeParametroSQL_internal = "@XMLDocumenti"
 
-                        Me.TipoParametroSQL_internal = System.Data.SqlDbType.Xml
+                    Me.TipoParametroSQL_internal = System.Data.SqlDbType.Xml
 
-                        Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
+                    Me.ParametroSQL_internal = ComandoSQL.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
 
-                        ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                    Catch
-                        ConnessioneSQL.Close()
-                        Throw
-                    End Try
+                    ComandoSQL.Parameters.Item(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
                     Try
 
