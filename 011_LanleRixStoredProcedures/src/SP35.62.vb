@@ -317,19 +317,14 @@ Partial Public Class SP35
                     TipoParametroSQL_internal = SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                     ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-                    ' after the Catch below has closed the connection.
-                    Try
-                        Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' after the Finally below has closed the connection.
+                    Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                        '@XMLDocumenti
-                        NomeParametroSQL_internal = "@XMLDocumenti"
-                        TipoParametroSQL_internal = SqlDbType.Xml
-                        ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                        Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                    Catch
-                        Connessione.Close()
-                        Throw
-                    End Try
+                    '@XMLDocumenti
+                    NomeParametroSQL_internal = "@XMLDocumenti"
+                    TipoParametroSQL_internal = SqlDbType.Xml
+                    ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                    Comando.Parameters.Item(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
                     Try
                         AsyncResult = Comando.BeginExecuteNonQuery()
