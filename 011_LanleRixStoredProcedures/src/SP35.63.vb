@@ -244,16 +244,11 @@ Partial Public Class SP35
                     ' Both XML arguments must be real elements, never Nothing, because ToString is
                     ' called on them directly. An empty sharing or document list still has to be
                     ' sent as an element.
-                    Try
-                        Comando.Parameters(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
-                        Me.NomeParametroSQL_internal = "@XMLDocumenti"
-                        Me.TipoParametroSQL_internal = SqlDbType.Xml
-                        Me.ParametroSQL_internal = Comando.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
-                        Comando.Parameters(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                    Catch
-                        Connessione.Close()
-                        Throw
-                    End Try
+                    Comando.Parameters(Me.NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    Me.NomeParametroSQL_internal = "@XMLDocumenti"
+                    Me.TipoParametroSQL_internal = SqlDbType.Xml
+                    Me.ParametroSQL_internal = Comando.Parameters.Add(Me.NomeParametroSQL_internal, Me.TipoParametroSQL_internal)
+                    Comando.Parameters(Me.NomeParametroSQL_internal).Value = XMLDocumenti.ToString
                     'Invia la richiesta asincrona
                     Try
                         ' BeginExecuteNonQuery is the reason this method opens its connection with
