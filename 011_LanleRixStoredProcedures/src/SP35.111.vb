@@ -328,18 +328,13 @@ Partial Public Class SP35
                     TipoParametroSQL_internal = System.Data.SqlDbType.Xml
                     ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                     ' Both XML arguments must not be Nothing. ToString on Nothing throws out of the method,
-                    ' after the Catch below has closed the connection.
-                    Try
-                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
+                    ' after the Finally below has closed the connection.
+                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLCondivisioni.ToString
 
-                        NomeParametroSQL_internal = "@XMLDocumenti"
-                        TipoParametroSQL_internal = System.Data.SqlDbType.Xml
-                        ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                        Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
-                    Catch
-                        Connessione.Close()
-                        Throw
-                    End Try
+                    NomeParametroSQL_internal = "@XMLDocumenti"
+                    TipoParametroSQL_internal = System.Data.SqlDbType.Xml
+                    ParametroSQL_internal = Comando.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
+                    Comando.Parameters(NomeParametroSQL_internal).Value = XMLDocumenti.ToString
 
                     Try
                         Risultato = Comando.BeginExecuteNonQuery()
