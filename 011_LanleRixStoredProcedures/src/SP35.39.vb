@@ -512,8 +512,6 @@ Partial Public Class SP35
                                 ErroreFunzione_internal = True
                             End If
 
-                            ' On success the message is the description looked up for this
-                            ' procedure, as in the synchronous path.
                             If NumeroErrore_internal > 0 Then
                                 Try
                                     ' If the year output cannot be read, the year passed in is
@@ -527,11 +525,10 @@ Partial Public Class SP35
                                 Catch Ecc As Exception
                                     NumeroChiamata_internal = NumeroChiamata
                                 End Try
-                                StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
-                            ElseIf NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
-                                ' Positive results skip this branch and keep the description
-                                ' set above. Non-positive codes other than -1 and -2 get the
-                                ' looked-up description here.
+                            End If
+                            ' As in the synchronous path, every code other than -1 and -2,
+                            ' success included, takes the description looked up for this procedure.
+                            If NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
                                 StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
                             End If
                         End If
