@@ -440,18 +440,14 @@ Partial Public Class SP35
                                         Dim Eccezione As Exception = Errore
                                         NumeroChiamata_internal = NumeroChiamata
                                     End Try
-                                    ' On success the message is the description looked up for this
-                                    ' procedure, as in the synchronous method.
-                                    StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
-                                Else
-                                    ' Failure codes other than -1 and -2 get the looked-up
-                                    ' description here.
-                                    Select Case NumeroErrore_internal
-                                        Case -1, -2
-                                        Case Else
-                                            StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
-                                    End Select
                                 End If
+                                ' As in the synchronous method, every code other than -1 and -2,
+                                ' success included, gets the looked-up description.
+                                Select Case NumeroErrore_internal
+                                    Case -1, -2
+                                    Case Else
+                                        StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal)
+                                End Select
                             End If
                         Else
                             ' -1002 is set only here and marks the timeout, distinct from 1001,
