@@ -224,8 +224,6 @@ Partial Public Class SP35
                                 ErroreFunzione_internal = True
                             End If
 
-                            ' Every code other than -1 or -2, positive codes included, gets its
-                            ' text from the error table. -1 and -2 keep the text already read.
                             If NumeroErrore_internal > 0 Then
                                 Try
                                     ' If the output value cannot be read or converted, the year
@@ -244,11 +242,11 @@ Partial Public Class SP35
                                     NumeroChiamata_internal = NumeroChiamata
                                 End Try
 
-                                ' A positive code takes its confirmation text from the error table
-                                ' for this procedure.
-                                StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, CType(NumeroErrore_internal, CodiciErrore35))
+                            End If
 
-                            ElseIf NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
+                            ' Every code other than -1 or -2, positive codes included, gets its
+                            ' text from the error table. -1 and -2 keep the text already read.
+                            If NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then
                                 StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, CType(NumeroErrore_internal, CodiciErrore35))
                             End If
 
