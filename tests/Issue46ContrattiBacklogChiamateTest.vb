@@ -23,7 +23,7 @@ Public Class Issue46ContrattiBacklogChiamateTest
         Return Nothing
     End Function
 
-    Private Shared Sub Imposta(Oggetto As Object, Nome As String, Valore As Object)
+    Friend Shared Sub Imposta(Oggetto As Object, Nome As String, Valore As Object)
         Oggetto.GetType().GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Oggetto, Valore)
     End Sub
 

@@ -1,6 +1,6 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports LanleRix.ModuliStampa
+Imports LanleRix.Tests.Issue46ContrattiBacklogChiamateTest
 
 ''' <summary>
 ''' 009 ModuliStampa, issue 64: the print preview's lookups of flag descriptions and of the full call
@@ -10,10 +10,6 @@ Imports LanleRix.ModuliStampa
 Public Class Issue64AnteprimaStampaTest
 
     Private Const SERVER As String = "np:nessuno"
-
-    Private Shared Sub Imposta(Oggetto As Object, Nome As String, Valore As Object)
-        Oggetto.GetType().GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Oggetto, Valore)
-    End Sub
 
     Private Shared Function Anteprima() As FormAnteprimaDiStampa
         Dim Finestra As New FormAnteprimaDiStampa
