@@ -30,7 +30,7 @@ Public Class Issue62ProprietaVarieTest
         Using Picker As New MonthPicker
             Picker.PrimaDataPossibile = #4/1/2020#
             Picker.DataCorrente = #2/1/2021#
-            Trova(Of Button)(Picker, "ButtonAnnoMeno").PerformClick()
+            Premi(Picker, "ButtonAnnoMeno")
             Xunit.Assert.Equal(#4/1/2020#, Picker.DataCorrente)
         End Using
     End Sub
