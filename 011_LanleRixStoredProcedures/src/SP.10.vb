@@ -951,8 +951,8 @@ Partial Public Class SP
     ''' Polls IsCompleted until the asynchronous query ends. MinutiMassimaAttesa 0 waits without
     ''' limit. A positive value returns False once the elapsed minutes exceed it, checked after each
     ''' pause; with 2 minutes and 500 ms pauses that is about 240 checks. The query itself is not
-    ''' cancelled on False. A negative limit returns False after the first pause unless the query
-    ''' has already completed.
+    ''' cancelled on False; AnnullaQueryAsincrona does that. A negative limit returns False after the
+    ''' first pause unless the query has already completed.
     ''' </summary>
     Public Function AttendiRitardoQueryAsincrona(ByRef RisultatoQueryAsincrona As IAsyncResult, ByVal MinutiMassimaAttesa As Short, ByVal MillisecondiPausaThread As Short) As Boolean
         AttendiRitardoQueryAsincrona = True
@@ -973,6 +973,18 @@ Partial Public Class SP
         End If
         Cronometro.Stop()
     End Function
+
+    ''' <summary>
+    ''' Cancels and ends a call that AttendiRitardoQueryAsincrona gave up on, before the timeout is
+    ''' reported. An error while cancelling or ending is ignored.
+    ''' </summary>
+    Public Sub AnnullaQueryAsincrona(ByVal Comando As SqlCommand, ByVal RisultatoQueryAsincrona As IAsyncResult)
+        Try
+            Comando.Cancel()
+            Comando.EndExecuteNonQuery(RisultatoQueryAsincrona)
+        Catch ex As Exception
+        End Try
+    End Sub
 
 #End Region
 End Class

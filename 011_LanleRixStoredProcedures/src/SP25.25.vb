@@ -321,11 +321,7 @@ Partial Public Class SP25
     ' When the wait returns False, the command is cancelled and ended, the connection is closed,
     ' and the result is -1002 with the timeout message.
     If Not SP.AttendiRitardoQueryAsincrona(AttendiRisposta, 2, 10) Then
-      Try
-        Comando.Cancel()
-        Comando.EndExecuteNonQuery(AttendiRisposta)
-      Catch ex As Exception
-      End Try
+      SP.AnnullaQueryAsincrona(Comando, AttendiRisposta)
       ErroreFunzione = True
       NumeroErrore = -1002
       StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -586,11 +586,7 @@ Partial Public Class SP25
 					Else
 						' The timeout message replaces any earlier text. The connection is still
 						' closed at the end of the Sub.
-						Try
-							ComandoSQL.Cancel()
-							ComandoSQL.EndExecuteNonQuery(Risultato)
-						Catch ex As Exception
-						End Try
+						SPAsincrona.AnnullaQueryAsincrona(ComandoSQL, Risultato)
 						ErroreFunzione = True
 						NumeroErrore = -102
 						StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -372,11 +372,7 @@ Partial Public Class SP25
                                     StringaErrore = My.Resources.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
                             End Select
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(AttesaRisposta)
-                            Catch EX As Exception
-                            End Try
+                            SPAsync.AnnullaQueryAsincrona(Comando, AttesaRisposta)
                             ErroreFunzione = True
                             NumeroErrore = -102
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

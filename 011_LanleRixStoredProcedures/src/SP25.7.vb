@@ -175,11 +175,7 @@ Partial Public Class SP25
                                 End Select
                             End If
                         Else
-                            Try
-                                cmSQL.Cancel()
-                                cmSQL.EndExecuteNonQuery(SQLAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            spBrariDexComponentiHardwareSoftwareElimina.AnnullaQueryAsincrona(cmSQL, SQLAsyncResult)
                             Me.ErroreFunzione = True
                             ' -102 is a local code and is not one of the procedure's return
                             ' values, so it cannot clash with the codes listed below.

@@ -325,11 +325,7 @@ Partial Public Class SP25
 
                         Else
 
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch Errore As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
                             ErroreFunzione = True
                             NumeroErrore = -102
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

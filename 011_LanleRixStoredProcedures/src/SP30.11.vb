@@ -206,11 +206,7 @@ Partial Public Class SP30
                                 End If
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(ResultSQLAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            Sleeper.AnnullaQueryAsincrona(ComandoSQL, ResultSQLAsincrono)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -168,11 +168,7 @@ Partial Public Class SP30
                                 If NumeroErrore <> -1 And NumeroErrore <> -2 Then StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
                             End If
                         Else
-                            Try
-                                dbCommand.Cancel()
-                                dbCommand.EndExecuteNonQuery(ResultAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            LibreriaSP.AnnullaQueryAsincrona(dbCommand, ResultAsincrono)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

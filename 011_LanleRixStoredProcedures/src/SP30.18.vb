@@ -212,11 +212,7 @@ Partial Public Class SP30
                                 End Select
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAResult)
-                            Catch excErrore As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, IAResult)
                             Me.ErroreFunzione = True
                             ' The same fields as Me.NumeroErrore and Me.StringaErrore.
                             NumeroErrore = -1002
@@ -389,11 +385,7 @@ Partial Public Class SP30
 
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAResult)
-                            Catch excErrore As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, IAResult)
                             Me.ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -481,11 +481,7 @@ Partial Public Class SP30
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(RisultatoASYNC)
-                            Catch EX As System.Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, RisultatoASYNC)
                             ErroreFunzione = True
                             ' -1002 is reserved for the time limit being exceeded. -101 means the
                             ' command could not be started, and 1001 means it failed while
@@ -649,11 +645,7 @@ Partial Public Class SP30
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(RisultatoASYNC)
-                            Catch EX As System.Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, RisultatoASYNC)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -218,11 +218,7 @@ Partial Public Class SP30
 
                         Else
 
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -401,11 +397,7 @@ Partial Public Class SP30
 
                         Else
 
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -344,11 +344,7 @@ Partial Public Class SP30
             End If
 
           Else
-            Try
-              ComandoADO.Cancel()
-              ComandoADO.EndExecuteNonQuery(AsyncResult)
-            Catch ex As Exception
-            End Try
+            SP.AnnullaQueryAsincrona(ComandoADO, AsyncResult)
             ErroreFunzione = True
             NumeroErrore = -1002
             StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -588,11 +588,7 @@ Partial Public Class SP30
 
                         Else
 
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch Errore As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, RisultatoAsincrono)
                             ErroreFunzione = True
                             NumeroErrore = -1002
 

@@ -362,11 +362,7 @@ Partial Public Class SP30
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(Result)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, Result)
                             ErroreFunzione = True
                             NumeroErrore = -1002
                             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -231,11 +231,7 @@ Partial Public Class SP30
 								End Select
 							End If
 						Else
-							Try
-								Comando.Cancel()
-								Comando.EndExecuteNonQuery(RisultatoAsincrono)
-							Catch ex As Exception
-							End Try
+							GestoreSP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
 							ErroreFunzione = True
 							' -1002 marks a failed wait and lies outside the codes the procedure
 							' returns. The command is cancelled and ended on this path, and no output
@@ -450,11 +446,7 @@ Partial Public Class SP30
 								End Select
 							End If
 						Else
-							Try
-								Comando.Cancel()
-								Comando.EndExecuteNonQuery(RisultatoAsincrono)
-							Catch ex As Exception
-							End Try
+							GestoreSP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
 							ErroreFunzione = True
 							NumeroErrore = -1002
 							StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -358,11 +358,7 @@ Partial Public Class SP30
 							End If
 
 						Else
-							Try
-								ComandoSQL.Cancel()
-								ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
-							Catch ex As Exception
-							End Try
+							SPUtility.AnnullaQueryAsincrona(ComandoSQL, RisultatoAsincrono)
 							ErroreFunzione = True
 							' -1002 marks a wait that ran past AsyncQueryTimeOut. In that case
 							' the command is cancelled and ended, and no output parameters are

@@ -288,11 +288,7 @@ Partial Public Class SP30
 								End If
 							End If
 						Else
-							Try
-								Comando.Cancel()
-								Comando.EndExecuteNonQuery(CallBack)
-							Catch ex As Exception
-							End Try
+							SP.AnnullaQueryAsincrona(Comando, CallBack)
 							Me.ErroreFunzione = True
 							' The value -1002 is set only here and marks the time limit, kept
 							' apart from the codes the procedure itself returns.
@@ -563,11 +559,7 @@ Partial Public Class SP30
 
 							End If
 						Else
-							Try
-								Comando.Cancel()
-								Comando.EndExecuteNonQuery(CallBack)
-							Catch ex As Exception
-							End Try
+							SP.AnnullaQueryAsincrona(Comando, CallBack)
 							Me.ErroreFunzione = True
 							Me.NumeroErrore = -1002
 							Me.StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

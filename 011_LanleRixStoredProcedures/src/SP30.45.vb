@@ -282,11 +282,7 @@ Partial Public Class SP30
                                 End Select
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            ProceduraSP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
                             ErroreFunzione = True
                             ' -1002 marks a query that did not finish within the time limit, which
                             ' keeps it apart from driver exceptions, reported as 1001.

@@ -373,11 +373,7 @@ Partial Public Class SP30
                         Else
                             'Se l'Asincrone è andata in TimeOut, allora viene gestito l'errore che non deve essere più elaborato
                             'perchè il risultato non è noto. Quindi va considerato un errore
-                            Try
-                                cm.Cancel()
-                                cm.EndExecuteNonQuery(AA)
-                            Catch Errore As Exception
-                            End Try
+                            OggettoSP.AnnullaQueryAsincrona(cm, AA)
                             ErroreFunzione = True
                             ' The outcome of a timed-out call is unknown, so it is treated as
                             ' an error. The command is cancelled and ended for it.

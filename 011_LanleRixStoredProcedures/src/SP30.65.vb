@@ -612,11 +612,7 @@ Friend Sub SPOrganizzazioneConfiguraMail303(ByVal Server As String, ByVal DataBa
     StringaErrore = My.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
     End Select
     Else
-    Try
-      ComandoSQL.Cancel()
-      ComandoSQL.EndExecuteNonQuery(Result)
-    Catch EX As Exception
-    End Try
+    Ritardo.AnnullaQueryAsincrona(ComandoSQL, Result)
     ErroreFunzione = True
     ' -1002 separates a wait that ran out from an error reported by the procedure. StringaErrore
     ' gets the localized time-limit message.
@@ -812,11 +808,7 @@ errore:
     StringaErrore = My.Resources.Errore_non_specificato & " (" & NomeComando & " [" & NumeroErrore & "])"
     End Select
     Else
-    Try
-      ComandoSQL.Cancel()
-      ComandoSQL.EndExecuteNonQuery(Result)
-    Catch EX As Exception
-    End Try
+    Ritardo.AnnullaQueryAsincrona(ComandoSQL, Result)
     ErroreFunzione = True
     NumeroErrore = -1002
     ' -1002 marks a wait that ran out, not a code from the procedure.

@@ -151,11 +151,7 @@ Partial Public Class SP30
                      End If
                   Else
                      'Errore 
-                     Try
-                        Comando.Cancel()
-                        Comando.EndExecuteNonQuery(IAR)
-                     Catch ex As Exception
-                     End Try
+                     SPGenerale.AnnullaQueryAsincrona(Comando, IAR)
                      ErroreFunzione = True
                      NumeroErrore = -1002
                      StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

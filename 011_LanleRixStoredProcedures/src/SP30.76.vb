@@ -459,11 +459,7 @@ Partial Public Class SP30
 
                         Else
 
-                            Try
-                                CommandoSQL.Cancel()
-                                CommandoSQL.EndExecuteNonQuery(RisultatoAsyncSQL)
-                            Catch RunTimeException As Exception
-                            End Try
+                            SPx.AnnullaQueryAsincrona(CommandoSQL, RisultatoAsyncSQL)
                             ErroreFunzione = True
                             ' A distinct code for the time limit, so callers can tell a
                             ' timeout from a rejection by the procedure.

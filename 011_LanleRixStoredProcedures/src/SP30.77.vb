@@ -428,11 +428,7 @@ Partial Public Class SP30
 								End Select
 							End If
 						Else
-							Try
-								Comando.Cancel()
-								Comando.EndExecuteNonQuery(RisultatoAsincrono)
-							Catch Errore As Exception
-							End Try
+							SP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
 							ErroreFunzione = True
 							NumeroErrore = -1002
 							StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

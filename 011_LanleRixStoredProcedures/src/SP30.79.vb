@@ -342,11 +342,7 @@ Partial Public Class SP30
                 End If
               End If
             Else
-              Try
-                Comando.Cancel()
-                Comando.EndExecuteNonQuery(IAsync)
-              Catch ex As Exception
-              End Try
+              A.AnnullaQueryAsincrona(Comando, IAsync)
               ErroreFunzione = True
               NumeroErrore = -1002
               StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

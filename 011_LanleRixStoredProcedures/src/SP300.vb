@@ -205,11 +205,7 @@ Partial Public Class SP30
                             End Select
                         End If
                     Else
-                        Try
-                            ComandoSQL.Cancel()
-                            ComandoSQL.EndExecuteNonQuery(AsyncRet)
-                        Catch Eccezione As Exception
-                        End Try
+                        Attesa.AnnullaQueryAsincrona(ComandoSQL, AsyncRet)
                         ErroreFunzione = True
                         NumeroErrore = -1002
                         StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -373,11 +369,7 @@ Partial Public Class SP30
                             If NumeroErrore <> -1 And NumeroErrore <> -2 Then StringaErrore = StringaDescrizioneErrore30(NomeComando, NumeroErrore)
                         End If
                     Else
-                        Try
-                            ComandoSQL.Cancel()
-                            ComandoSQL.EndExecuteNonQuery(AsyncRet)
-                        Catch Eccezione As Exception
-                        End Try
+                        Attesa.AnnullaQueryAsincrona(ComandoSQL, AsyncRet)
                         ErroreFunzione = True
                         NumeroErrore = -1002
                         StringaErrore = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -407,11 +407,7 @@ Partial Public Class SP35
                         End If
 
                     Else
-                        Try
-                            MyCommand.Cancel()
-                            MyCommand.EndExecuteNonQuery(Async)
-                        Catch ex As Exception
-                        End Try
+                        GestioneSP.AnnullaQueryAsincrona(MyCommand, Async)
                         ' -1002 marks the timeout. This branch sets its own text and never reaches
                         ' the description lookup.
                         ErroreFunzione_internal = True

@@ -229,11 +229,7 @@ Partial Public Class SP35
                 End If
             End If
         Else
-            Try
-                ComandoSQL.Cancel()
-                ComandoSQL.EndExecuteNonQuery(Attendi)
-            Catch ex As Exception
-            End Try
+            OggettoSP.AnnullaQueryAsincrona(ComandoSQL, Attendi)
             'Il timeout scade nel non ricavare una risposta
             ErroreFunzione_internal = True
             ' The wait gave up: the call is cancelled, and the connection is closed
@@ -659,11 +655,7 @@ Partial Public Class SP35
                 End If
             End If
         Else
-            Try
-                ComandoSQL.Cancel()
-                ComandoSQL.EndExecuteNonQuery(Attendi)
-            Catch ex As Exception
-            End Try
+            OggettoSP.AnnullaQueryAsincrona(ComandoSQL, Attendi)
             'Il timeout scade nel non ricavare una risposta
             ErroreFunzione_internal = True
             ' Timeout path: the query is cancelled before the connection is closed.

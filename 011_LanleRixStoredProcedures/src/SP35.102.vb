@@ -467,11 +467,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncOpComando)
-                            Catch Errore As Exception
-                            End Try
+                            METODO.AnnullaQueryAsincrona(ComandoSQL, AsyncOpComando)
 
                             ErroreFunzione_internal = True
                             ' -1002 bypasses the description lookup and uses the resource message

@@ -225,11 +225,7 @@ Partial Public Class SP35
                                 End If
                             End If    ' If Not ErroreFunzione_internal then
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Res)
-                            Catch myException As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Comando, Res)
                             ErroreFunzione_internal = True
                             ' A timeout is reported as -1002, kept apart from the 1001 used for
                             ' exceptions. On this path the call is cancelled and no
@@ -618,11 +614,7 @@ Partial Public Class SP35
                                 End If
                             End If    ' If Not ErroreFunzione_internal then
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Res)
-                            Catch myException As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Comando, Res)
                             ErroreFunzione_internal = True
                             ' A timeout is reported as -1002, the call is cancelled, and the output
                             ' parameters are not touched on this path.

@@ -521,11 +521,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(AR_ASINCRONA)
-                            Catch Errore As Exception
-                            End Try
+                            SP_ASINCRONA.AnnullaQueryAsincrona(Comando, AR_ASINCRONA)
 
                             ErroreFunzione_internal = True
 

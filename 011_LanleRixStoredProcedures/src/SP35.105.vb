@@ -242,11 +242,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                cmd1.Cancel()
-                                cmd1.EndExecuteNonQuery(IAsyncResult)
-                            Catch Errore As Exception
-                            End Try
+                            ProceduraSP.AnnullaQueryAsincrona(cmd1, IAsyncResult)
                             ErroreFunzione_internal = True
                             ' -1002 marks a wait that ran past AsyncQueryTimeOut_internal.
                             ' The call is cancelled on this path, and no output

@@ -187,11 +187,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Risultato)
-                            Catch Errore As Exception
-                            End Try
+                            Tentativo.AnnullaQueryAsincrona(Comando, Risultato)
                             ' Time Out riportato dopo una attesa sufficiente alla query a terminarsi
                             ErroreFunzione_internal = True
                             ' -1002 is this layer's timeout code. Being negative, it cannot be

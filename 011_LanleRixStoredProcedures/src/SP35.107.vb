@@ -201,11 +201,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SPNetwork.AnnullaQueryAsincrona(Comando, AsyncResult)
                             ErroreFunzione_internal = True
                             ' -1002 marks the timeout, kept apart from 1001, which marks an
                             ' exception while starting or completing the command.

@@ -257,11 +257,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(ExecuteIAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, ExecuteIAsyncResult)
                             ErroreFunzione_internal = True
                             ' -1002 is set only here, when the wait ends without the command
                             ' completing. The outputs of the procedure are not read in this case.
@@ -639,11 +635,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(ExecuteIAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoSQL, ExecuteIAsyncResult)
                             ' Timeout path: the outputs are not read, and the code is -1002.
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002

@@ -299,11 +299,7 @@ Partial Public Class SP35
               End If
             End If
           Else
-            Try
-              ComandoSQL_Renamed.Cancel()
-              ComandoSQL_Renamed.EndExecuteNonQuery(Risultato_BeginExecute)
-            Catch eccezione As Exception
-            End Try
+            SP_Renamed.AnnullaQueryAsincrona(ComandoSQL_Renamed, Risultato_BeginExecute)
             Me.ErroreFunzione_internal = True
             ' -1002 keeps a time-out apart from 1001 (execution error) and from the codes the
             ' procedure returns. The method goes straight on to close the connection.

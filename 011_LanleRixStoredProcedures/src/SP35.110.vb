@@ -243,11 +243,7 @@ Partial Public Class SP35
                 End If
             End If
         Else
-            Try
-                SQLComando_locale.Cancel()
-                SQLComando_locale.EndExecuteNonQuery(RisultatoAsincrono)
-            Catch ex As Exception
-            End Try
+            SP.AnnullaQueryAsincrona(SQLComando_locale, RisultatoAsincrono)
             ErroreFunzione_internal = True
             ' -1002 marks the time limit. It is distinct from the -1 and -2 codes and from 1001,
             ' which is used for exceptions during execution.
@@ -691,11 +687,7 @@ Partial Public Class SP35
                 End If
             End If
         Else
-            Try
-                SQLComando_locale.Cancel()
-                SQLComando_locale.EndExecuteNonQuery(RisultatoAsincrono)
-            Catch ex As Exception
-            End Try
+            SP.AnnullaQueryAsincrona(SQLComando_locale, RisultatoAsincrono)
             ErroreFunzione_internal = True
             NumeroErrore_internal = -1002
             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -436,11 +436,7 @@ Partial Public Class SP35
 
                         Else
 
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Risultato)
-                            Catch ex As Exception
-                            End Try
+                            FunzioniAsync.AnnullaQueryAsincrona(Comando, Risultato)
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. It is kept apart from the 1001 exception
                             ' code and from the procedure's own codes.

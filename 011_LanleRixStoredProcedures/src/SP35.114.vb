@@ -427,11 +427,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Risultato)
-                            Catch Errore As Exception
-                            End Try
+                            DLL.AnnullaQueryAsincrona(Comando, Risultato)
                             ' è andato in timeout quindi segnala il problema
                             Me.ErroreFunzione_internal = True
                             ' On timeout the output parameters are never read; the result is code

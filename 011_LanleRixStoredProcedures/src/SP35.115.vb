@@ -346,11 +346,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            ProceduraSP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
                             ErroreFunzione_internal = True
                             ' -1002 marks a wait that did not complete. The message is the
                             ' localized time-limit text, not anything from the server.

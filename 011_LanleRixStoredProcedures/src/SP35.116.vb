@@ -436,11 +436,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                myCommand.Cancel()
-                                myCommand.EndExecuteNonQuery(myResult)
-                            Catch ex As Exception
-                            End Try
+                            myLocalSP.AnnullaQueryAsincrona(myCommand, myResult)
                             ErroreFunzione_internal = True
                             ' -1002 marks the time limit. The pending command is cancelled before the
                             ' connection is closed below.

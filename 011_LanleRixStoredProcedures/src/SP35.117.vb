@@ -847,11 +847,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SPSql.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
                             ' Si e' verificato un ritardo con una chiamata asincrona
                             ErroreFunzione_internal = True
                             ' -1002 separates the time-limit case from the 1001 exception codes.

@@ -529,11 +529,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            FunzioniSP.AnnullaQueryAsincrona(ComandoSQL, RisultatoAsincrono)
 
                             ' The wait gave up before the procedure finished.
                             ErroreFunzione_internal = True

@@ -259,11 +259,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(ISincrona)
-                            Catch ex As Exception
-                            End Try
+                            FunzioniComuni.AnnullaQueryAsincrona(ComandoSQL, ISincrona)
                             ErroreFunzione_internal = True
                             ' -1002 keeps a timeout apart from 1001, which covers exceptions while
                             ' starting or finishing the query.

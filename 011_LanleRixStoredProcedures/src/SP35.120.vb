@@ -256,11 +256,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                CommandoSQL.Cancel()
-                                CommandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(CommandoSQL, AsyncResult)
                             ErroreFunzione_internal = True
                             ' -1002 is negative, so it cannot be mistaken for a success code.
                             ' The call is cancelled on this path, and the output parameters are

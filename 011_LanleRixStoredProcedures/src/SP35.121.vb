@@ -222,11 +222,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResultSQL)
-                            Catch ex As Exception
-                            End Try
+                            SPInterno.AnnullaQueryAsincrona(ComandoSQL, IAsyncResultSQL)
                             ' -1002 separates a wait that ran out from an execution that raised an
                             ' exception, which is reported as 1001.
                             ErroreFunzione_internal = True
@@ -534,11 +530,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResultSQL)
-                            Catch ex As Exception
-                            End Try
+                            SPInterno.AnnullaQueryAsincrona(ComandoSQL, IAsyncResultSQL)
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -359,11 +359,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                SQLCmm.Cancel()
-                                SQLCmm.EndExecuteNonQuery(SQLAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SPAsincrona.AnnullaQueryAsincrona(SQLCmm, SQLAsyncResult)
                             ' When the wait returns False, the call is cancelled. The
                             ' failure is reported as -1002 with the timeout message, and the
                             ' connection is still closed below.

@@ -212,11 +212,7 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
-                        Try
-                            Comando.Cancel()
-                            Comando.EndExecuteNonQuery(RisultatoQuery)
-                        Catch ex As Exception
-                        End Try
+                        sp.AnnullaQueryAsincrona(Comando, RisultatoQuery)
                         'query terminata per superamento dei limiti di tempo
                         ErroreFunzione_internal = True
                         ' -1002 keeps a timeout apart from 1001, which marks an exception while
@@ -576,11 +572,7 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
-                        Try
-                            Comando.Cancel()
-                            Comando.EndExecuteNonQuery(RisultatoQuery)
-                        Catch ex As Exception
-                        End Try
+                        sp.AnnullaQueryAsincrona(Comando, RisultatoQuery)
                         'query terminata per superamento dei limiti di tempo
                         ErroreFunzione_internal = True
                         ' -1002 marks the timeout, apart from the 1001 used for exceptions.

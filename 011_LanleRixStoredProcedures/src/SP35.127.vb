@@ -360,11 +360,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(AsyncResult1)
-                            Catch ex As Exception
-                            End Try
+                            Ritardo.AnnullaQueryAsincrona(Comando, AsyncResult1)
                             ' Unlike 1001, -1002 is negative. Neither code goes through the
                             ' description lookup, so StringaErrore_internal keeps the text set
                             ' beside it.

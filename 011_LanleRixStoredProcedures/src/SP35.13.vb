@@ -820,11 +820,7 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
-                        Try
-                            Comm.Cancel()
-                            Comm.EndExecuteNonQuery(CommRes)
-                        Catch ex As Exception
-                        End Try
+                        MySP.AnnullaQueryAsincrona(Comm, CommRes)
                         ErroreFunzione_internal = True
                         NumeroErrore_internal = -1002
                         ' The text comes from resources and is not passed through

@@ -534,11 +534,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(CorrelazioneAsincrona)
-                            Catch ex As Exception
-                            End Try
+                            FunzioniSP.AnnullaQueryAsincrona(Comando, CorrelazioneAsincrona)
                             ErroreFunzione_internal = True
                             ' -1002 tells a timeout apart from 1001, which both the start failure
                             ' and the completion failure use. Callers can therefore tell "too

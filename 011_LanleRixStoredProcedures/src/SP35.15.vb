@@ -468,11 +468,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                ComandoVersioneSQL.Cancel()
-                                ComandoVersioneSQL.EndExecuteNonQuery(risultato)
-                            Catch ExcEsecuzione As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(ComandoVersioneSQL, risultato)
                             ErroreFunzione_internal = True
                             ' -1002 gets its own message here and never goes through
                             ' StringaDescrizioneErrore35.

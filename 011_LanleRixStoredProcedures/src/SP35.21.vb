@@ -434,11 +434,7 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
-                        Try
-                            CDatabase.Cancel()
-                            CDatabase.EndExecuteNonQuery(ResIAsyncResult)
-                        Catch ex As Exception
-                        End Try
+                        spObj.AnnullaQueryAsincrona(CDatabase, ResIAsyncResult)
                         ErroreFunzione_internal = True
                         ' -1002 is negative, so it is never passed to StringaDescrizioneErrore35.
                         ' The message is the localized time-limit text instead.

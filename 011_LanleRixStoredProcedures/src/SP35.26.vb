@@ -177,11 +177,7 @@ Dim AsyncResult As IAsyncResult
 							End If
 						End If
 					Else 'Query annullata per superamento tempo limite
-						Try
-							ComandoSQL.Cancel()
-							ComandoSQL.EndExecuteNonQuery(AsyncResult)
-						Catch ex As Exception
-						End Try
+						SP.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
 						ErroreFunzione_internal = True
 						' Time-limit failures are reported as -1002, apart from the 1001 used for
 						' exceptions while starting or ending the command.

@@ -264,11 +264,7 @@ Partial Public Class SP35
                             '******************************************
                             'IL COMANDO SI E' BLOCCATO E NON HA RISPOSTO
                             '******************************************
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult1)
-                            Catch ex As Exception
-                            End Try
+                            SPTemp.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult1)
                             ErroreFunzione_internal = True
                             ' The timeout code is negative and distinct from 1001. Its resource
                             ' text is not passed through StringaDescrizioneErrore35, which only
@@ -514,11 +510,7 @@ Partial Public Class SP35
                             '******************************************
                             'IL COMANDO SI E' BLOCCATO E NON HA RISPOSTO
                             '******************************************
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult1)
-                            Catch ex As Exception
-                            End Try
+                            SPTemp.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult1)
                             ErroreFunzione_internal = True
                             ' This timeout code is negative and distinct from 1001, and its text
                             ' comes from resources, not from StringaDescrizioneErrore35.

@@ -236,11 +236,7 @@ Partial Public Class SP35
                             ' On timeout the call is cancelled and no output is read, so the
                             ' caller cannot tell from this result whether the procedure made its
                             ' changes before the cancel. -1002 marks only this case.
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            CustomSP.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
                             Me.ErroreFunzione_internal = True
                             Me.NumeroErrore_internal = -1002
                             Me.StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -466,11 +462,7 @@ Partial Public Class SP35
 
                             ' The procedure outcome is unknown to the caller when this timeout
                             ' branch is taken.
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            CustomSP.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
                             Me.ErroreFunzione_internal = True
                             Me.NumeroErrore_internal = -1002
                             Me.StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

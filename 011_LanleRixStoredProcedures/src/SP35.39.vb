@@ -533,11 +533,7 @@ Partial Public Class SP35
                             End If
                         End If
                     Else
-                        Try
-                            CMD.Cancel()
-                            CMD.EndExecuteNonQuery(ResultSincronizzazione)
-                        Catch Ecc As Exception
-                        End Try
+                        SP.AnnullaQueryAsincrona(CMD, ResultSincronizzazione)
                         ErroreFunzione_internal = True
                         ' -1002 separates a timeout from an execution failure (1001). No output
                         ' parameters are read in this case.

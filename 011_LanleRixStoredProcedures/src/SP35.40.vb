@@ -452,11 +452,7 @@ Partial Public Class SP35
                         Else
                             ' -1002 is set only here and marks the timeout, distinct from 1001,
                             ' which marks an exception raised by the call.
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(QueryAsincrona)
-                            Catch Errore As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Comando, QueryAsincrona)
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

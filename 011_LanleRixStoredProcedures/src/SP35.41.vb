@@ -255,11 +255,7 @@ Partial Public Class SP35
                     Else
                         ' This path is taken only on timeout. The command is cancelled before
                         ' the connection is closed below.
-                        Try
-                            Comando_T.Cancel()
-                            Comando_T.EndExecuteNonQuery(ResultAsync)
-                        Catch ex As Exception
-                        End Try
+                        oSP.AnnullaQueryAsincrona(Comando_T, ResultAsync)
                         ErroreFunzione_internal = True
                         NumeroErrore_internal = -1002
                         StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

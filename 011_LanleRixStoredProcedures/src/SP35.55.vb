@@ -479,11 +479,7 @@ Partial Public Class SP35
                 End If
               End If
             Else
-              Try
-                SQLCommand.Cancel()
-                SQLCommand.EndExecuteNonQuery(RitornoSemaforo)
-              Catch ex As Exception
-              End Try
+              SP.AnnullaQueryAsincrona(SQLCommand, RitornoSemaforo)
               ErroreFunzione_internal = True
               ' -1002 is kept apart from the 1001 used for exceptions, so callers can tell a time
               ' limit that ran out from a failed execution.

@@ -477,11 +477,7 @@ Partial Public Class SP35
               End If
             Else
               'Uscita per ritardo
-              Try
-                ComandoSQL.Cancel()
-                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-              Catch ex As Exception
-              End Try
+              ProceduraSP.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
               ErroreFunzione_internal = True
               ' -1002 is kept apart from 1001, so callers can tell a timeout from a failure to
               ' start or finish the command.

@@ -379,11 +379,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            ProceduraSP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. No output parameter is read in this case.
                             NumeroErrore_internal = -1002

@@ -710,11 +710,7 @@ Partial Public Class SP35
                         Else
                             ' When the wait returns False, the result is -1002 with the time-limit
                             ' message. No output parameter is read on this path.
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(Async_SPResult)
-                            Catch ex As Exception
-                            End Try
+                            errSP.AnnullaQueryAsincrona(ComandoSQL, Async_SPResult)
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

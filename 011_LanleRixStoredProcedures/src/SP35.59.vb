@@ -450,11 +450,7 @@ Partial Public Class SP35
 
             Else
               ' la query non è stata completata; è stato superato il limite di attesa impostato
-              Try
-                Comando.Cancel()
-                Comando.EndExecuteNonQuery(RisultatoAsincrono)
-              Catch ExcEsecuzione As Exception
-              End Try
+              SPAsincrono.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
               ErroreFunzione_internal = True
               ' -1002 marks a timeout. In that case the call is cancelled and the output
               ' parameters are never read.

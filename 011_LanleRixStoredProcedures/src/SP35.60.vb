@@ -506,11 +506,7 @@ Partial Public Class SP35
                             End With
                         Else
                             'errore di query (scaduto il tempo massimo) 
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(StatusResult)
-                            Catch ex As Exception
-                            End Try
+                            SPSistema.AnnullaQueryAsincrona(ComandoSQL, StatusResult)
                             ErroreFunzione_internal = True
                             'raggruppamento degli errori nell'intervallo -1000..-1999
                             NumeroErrore_internal = -1002

@@ -606,11 +606,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SPCommon.AnnullaQueryAsincrona(ComandoSQL, AsyncResult)
 
                             Me.ErroreFunzione_internal = True
 

@@ -410,11 +410,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            Manager.AnnullaQueryAsincrona(Comando, AsyncResult)
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

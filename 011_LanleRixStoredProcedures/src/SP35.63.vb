@@ -337,11 +337,7 @@ Partial Public Class SP35
                             End If
                         Else
                             'altrimenti esce con il messaggio dell'utente che spiega che si sono superati i tempi limite prefissati.
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(RisultatoAsincrono)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
                             Me.ErroreFunzione_internal = True
                             ' -1002 is the code kept for the time limit running out, and it is
                             ' separate from the 1001 used for execution errors.

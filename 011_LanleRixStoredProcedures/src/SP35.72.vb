@@ -206,8 +206,7 @@ Partial Public Class SP35
 								If NumeroErrore_internal > 0 Then : ErroreFunzione_internal = False : Else : ErroreFunzione_internal = True : If NumeroErrore_internal <> -1 And NumeroErrore_internal <> -2 Then : StringaErrore_internal = StringaDescrizioneErrore35(NomeComando_internal, NumeroErrore_internal) : End If : End If
 							End If
 						Else
-							Try : cmd.Cancel() : cmd.EndExecuteNonQuery(LockASyn)
-							Catch ex As Exception : End Try
+							SPDA.AnnullaQueryAsincrona(cmd, LockASyn)
 							' A timeout is reported as -1002 with a resource message.
 							' The call is cancelled and no output parameter is read.
 							ErroreFunzione_internal = True : NumeroErrore_internal = -1002 : StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

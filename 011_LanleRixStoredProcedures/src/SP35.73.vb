@@ -482,11 +482,7 @@ Partial Public Class SP35
                         End If
 
                     Else
-                        Try
-                            objComando.Cancel()
-                            objComando.EndExecuteNonQuery(DatiRisultato)
-                        Catch ex As Exception
-                        End Try
+                        objStoredProcedure.AnnullaQueryAsincrona(objComando, DatiRisultato)
                         ErroreFunzione_internal = True
                         ' -1002 is kept apart from -1 and 1001 so callers can tell a timeout from
                         ' a conversion or execution failure.

@@ -196,11 +196,7 @@ Partial Public Class SP35
 								End If
 							End If
 						Else
-							Try
-								ComandoSQL.Cancel()
-								ComandoSQL.EndExecuteNonQuery(IAR)
-							Catch ex As Exception
-							End Try
+							SPX.AnnullaQueryAsincrona(ComandoSQL, IAR)
 							ErroreFunzione_internal = True
 							NumeroErrore_internal = -1002
 							StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -551,11 +547,7 @@ Partial Public Class SP35
 								End If
 							End If
 						Else
-							Try
-								ComandoSQL.Cancel()
-								ComandoSQL.EndExecuteNonQuery(IAR)
-							Catch ex As Exception
-							End Try
+							SPX.AnnullaQueryAsincrona(ComandoSQL, IAR)
 							ErroreFunzione_internal = True
 							NumeroErrore_internal = -1002
 							StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -465,11 +465,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(IAR)
-                            Catch Ex As Exception
-                            End Try
+                            SPTO.AnnullaQueryAsincrona(Comando, IAR)
                             ' -1002 is negative so it cannot be confused with a code returned by
                             ' the procedure. It is set only on this path and never goes through
                             ' the description lookup.

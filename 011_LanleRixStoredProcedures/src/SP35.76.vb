@@ -233,11 +233,7 @@ Partial Public Class SP35
 
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            CfgRitardoQueryAsincrona.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult)
                             ErroreFunzione_internal = True
                             ' -1002 is the value described on AsyncQueryTimeOut_internal for an
                             ' exceeded wait. Callers can tell it apart from 1001 and from the
@@ -640,11 +636,7 @@ Partial Public Class SP35
 
                             End If
                         Else
-                            Try
-                                ComandoSQL.Cancel()
-                                ComandoSQL.EndExecuteNonQuery(IAsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            CfgRitardoQueryAsincrona.AnnullaQueryAsincrona(ComandoSQL, IAsyncResult)
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002
                             StringaErrore_internal = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -421,11 +421,7 @@ Partial Public Class SP35
 
                         End If
                     Else
-                        Try
-                            ComandoSQL.Cancel()
-                            ComandoSQL.EndExecuteNonQuery(QueryAsinc)
-                        Catch ex As Exception
-                        End Try
+                        Operazione.AnnullaQueryAsincrona(ComandoSQL, QueryAsinc)
                         ErroreFunzione_internal = True
                         ' -1002 marks a timeout, distinct from 1001 for an execution exception and
                         ' -1 for an unreadable return code.

@@ -186,11 +186,7 @@ Partial Public Class SP35
                 End If
             End If
         Else
-            Try
-                Comando.Cancel()
-                Comando.EndExecuteNonQuery(Risultato)
-            Catch ex As Exception
-            End Try
+            Funzioni.AnnullaQueryAsincrona(Comando, Risultato)
             'Il thread è andato in time-out
             ErroreFunzione_internal = True
             ' -1002 is not -1 or -2, and it is reported with its own resource message rather than
@@ -524,11 +520,7 @@ ChiudiConnessione:
                 End If
             End If
         Else
-            Try
-                Comando.Cancel()
-                Comando.EndExecuteNonQuery(Risultato)
-            Catch ex As Exception
-            End Try
+            Funzioni.AnnullaQueryAsincrona(Comando, Risultato)
             'Il thread è andato in time-out
             ErroreFunzione_internal = True
             ' A timeout gives -1002 with the resource message, and no error-table lookup is made.

@@ -428,11 +428,7 @@ Partial Public Class SP35
               End If
             End If
           Else
-            Try
-              CommandSQL.Cancel()
-              CommandSQL.EndExecuteNonQuery(LimitiTemporali)
-            Catch ex As Exception
-            End Try
+            FunzioniDiBase.AnnullaQueryAsincrona(CommandSQL, LimitiTemporali)
             ErroreFunzione_internal = True
             ' -1002 marks a wait that exceeded the limit. Its message comes from resources and is
             ' not passed through StringaDescrizioneErrore35.

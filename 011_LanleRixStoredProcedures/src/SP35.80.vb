@@ -166,11 +166,7 @@ Partial Public Class SP35
 							StringaErrore_internal = ExceptionSQL.Message
 						End Try
 					Else
-						Try
-							ComandoSQL.Cancel()
-							ComandoSQL.EndExecuteNonQuery(AsyncCall)
-						Catch ExceptionSQL As Exception
-						End Try
+						SP35Temp.AnnullaQueryAsincrona(ComandoSQL, AsyncCall)
 						ErroreFunzione_internal = True
 						NumeroErrore_internal = -1002
 						StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
@@ -559,11 +555,7 @@ Partial Public Class SP35
 							StringaErrore_internal = ExceptionSQL.Message
 						End Try
 					Else
-						Try
-							ComandoSQL.Cancel()
-							ComandoSQL.EndExecuteNonQuery(AsyncCall)
-						Catch ExceptionSQL As Exception
-						End Try
+						SP35Temp.AnnullaQueryAsincrona(ComandoSQL, AsyncCall)
 						ErroreFunzione_internal = True
 						NumeroErrore_internal = -1002
 						StringaErrore_internal = My.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati

@@ -438,11 +438,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                MyCommand.Cancel()
-                                MyCommand.EndExecuteNonQuery(ris)
-                            Catch ex As Exception
-                            End Try
+                            Functions.AnnullaQueryAsincrona(MyCommand, ris)
                             ErroreFunzione_internal = True
                             ' -1002 marks the time limit. No description lookup is made in this
                             ' branch, so the message is the resource text.

@@ -199,11 +199,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Cmd.Cancel()
-                                Cmd.EndExecuteNonQuery(Result)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Cmd, Result)
                             ' -1002 marks a result that was abandoned at the time limit. It falls
                             ' outside the -1/-2 check because that check is only reached when the
                             ' wait completes.
@@ -575,11 +571,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Cmd.Cancel()
-                                Cmd.EndExecuteNonQuery(Result)
-                            Catch ex As Exception
-                            End Try
+                            SP.AnnullaQueryAsincrona(Cmd, Result)
                             ErroreFunzione_internal = True
                             ' -1002 marks a result abandoned at AsyncQueryTimeOut_internal.
                             ' The call is cancelled on this path.

@@ -433,11 +433,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                myCMD.Cancel()
-                                myCMD.EndExecuteNonQuery(myAR)
-                            Catch ex As Exception
-                            End Try
+                            mySP.AnnullaQueryAsincrona(myCMD, myAR)
                             ' -1002 marks a wait that did not end in completion. It is kept apart
                             ' from 1001, which covers exceptions from starting or ending the
                             ' command. The call is cancelled on this path.

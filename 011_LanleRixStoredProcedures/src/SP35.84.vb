@@ -199,11 +199,7 @@ ByVal SwIgnoraScadenzaTempo As Boolean, ByVal Valutazione As Byte, ByVal NoteVal
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(Rit)
-                            Catch Ex As Exception
-                            End Try
+                            Funzioni.AnnullaQueryAsincrona(Comando, Rit)
                             ErroreFunzione_internal = True
                             ' -1002 is the timeout code. Being negative, it reads as a failure to
                             ' any caller that tests for a positive code.

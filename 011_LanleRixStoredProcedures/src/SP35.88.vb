@@ -439,11 +439,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                CmSql.Cancel()
-                                CmSql.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            SPComune.AnnullaQueryAsincrona(CmSql, AsyncResult)
                             'Scadenza Timeout
                             ErroreFunzione_internal = True
                             ' On time-out, any earlier message is replaced by the fixed time-out

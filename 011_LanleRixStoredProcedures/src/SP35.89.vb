@@ -215,11 +215,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comm.Cancel()
-                                Comm.EndExecuteNonQuery(IAsync)
-                            Catch ex As Exception
-                            End Try
+                            smo.AnnullaQueryAsincrona(Comm, IAsync)
                             ' A False result from the wait is reported as a timeout with
                             ' -1002. The call is cancelled on this path.
                             ErroreFunzione_internal = True

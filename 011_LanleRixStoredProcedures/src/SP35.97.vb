@@ -257,11 +257,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                SqlCommand.Cancel()
-                                SqlCommand.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            MySP.AnnullaQueryAsincrona(SqlCommand, AsyncResult)
 
                             ErroreFunzione_internal = True
                             ' -1002 is kept apart from the procedure's own codes and from 1001, so
@@ -745,11 +741,7 @@ Partial Public Class SP35
                             End If
 
                         Else
-                            Try
-                                SqlCommand.Cancel()
-                                SqlCommand.EndExecuteNonQuery(AsyncResult)
-                            Catch ex As Exception
-                            End Try
+                            MySP.AnnullaQueryAsincrona(SqlCommand, AsyncResult)
 
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002

@@ -383,11 +383,7 @@ Partial Public Class SP35
 					End If
 				End If
 			Else
-				Try
-					Comando.Cancel()
-					Comando.EndExecuteNonQuery(RisultatoAsincrono)
-				Catch ex As Exception
-				End Try
+				SP.AnnullaQueryAsincrona(Comando, RisultatoAsincrono)
 				ErroreFunzione_internal = True
 				' -1002 is the code for a query stopped because the wait limit ran out.
 				' The call is cancelled on this path.

@@ -221,11 +221,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(ResultQuery)
-                            Catch Eccezione As Exception
-                            End Try
+                            SPUtils.AnnullaQueryAsincrona(Comando, ResultQuery)
                             ' La query è andata in time out
                             ErroreFunzione_internal = True
                             ' -1002 marks the timeout. The call is cancelled on this path, and the
@@ -536,11 +532,7 @@ Partial Public Class SP35
                                 End If
                             End If
                         Else
-                            Try
-                                Comando.Cancel()
-                                Comando.EndExecuteNonQuery(ResultQuery)
-                            Catch Eccezione As Exception
-                            End Try
+                            SPUtils.AnnullaQueryAsincrona(Comando, ResultQuery)
                             ' La query è andata in time out
                             ErroreFunzione_internal = True
                             NumeroErrore_internal = -1002

@@ -556,11 +556,7 @@ Partial Public Class SP30
         Else
             ' When the wait gives up, the outcome is reported as a timeout with code -1002, and
             ' the output parameters are never read.
-            Try
-                WRK_Comando.Cancel()
-                WRK_Comando.EndExecuteNonQuery(ReturnAsync)
-            Catch ex As Exception
-            End Try
+            Sincronizzatore.AnnullaQueryAsincrona(WRK_Comando, ReturnAsync)
             ErroreFunzione = True
             NumeroErrore = -1002
             StringaErrore = My.Resources.Resources.La_query_è_stata_terminata_per_superamento_dei_limiti_di_tempo_prefissati
