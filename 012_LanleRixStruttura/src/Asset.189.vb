@@ -66,6 +66,7 @@ Partial Public Class Asset
             End Try
             If ErroreComando = False Then
                 With LettoreClient
+                    Try
                     If .HasRows = True Then
                         Dim SIDSospensione As Guid
                         Dim DescrizioneSospensione As String
@@ -133,7 +134,10 @@ Partial Public Class Asset
                         End If
 
                     End If
+                    Finally
                     .Close()
+                    ConnessioneClient.Close()
+                    End Try
                 End With
             Else
                 ' A failing query is shown as a red access-denied child and no message box
