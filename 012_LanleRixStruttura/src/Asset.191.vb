@@ -226,6 +226,7 @@ Partial Public Class Asset
 
                         If .HasRows = True Then
 
+                            Try
                             Do While .Read()
 
                                 'Far avanzare la barra di progressione
@@ -588,6 +589,14 @@ Partial Public Class Asset
                                 End If
 
                             Loop
+                            Catch
+                                .Close()
+                                connessione.Close()
+                                If BloccaProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
+                                Albero.EndUpdate()
+                                RaiseEvent MostraCursoreDefault()
+                                Throw
+                            End Try
                         End If
 
                         .Close()
