@@ -50,6 +50,7 @@ Partial Public Class Asset
 
 
         If ErroreConnessione = False Then
+          Try
             Dim strSQL As String
             Dim cmd As SqlCommand
             Dim rD As SqlDataReader = Nothing
@@ -239,6 +240,7 @@ Partial Public Class Asset
                                         NodoServerConnettore.Tag.NomeConnettore = NomeConnettore
                                         NodoServerConnettore.Tag.NomeServizioNT = NomeServizioNTClient
                                         NodoServerConnettore.Tag.StatoConnettore = StatoConnettore
+                                        NodoServerConnettore.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoServerConnettore.Tag.NomeServer = NomeServer
                                         NodoServerConnettore.Tag.NomeDataBase = NomeDatabase
                                         '/! Variabile Di Controllo Assegnamento Icona Nodo in Sospeso
@@ -253,6 +255,7 @@ Partial Public Class Asset
                                         NodoServerConnettore.Tag.NomeConnettore = NomeConnettore
                                         NodoServerConnettore.Tag.NomeServizioNT = ""
                                         NodoServerConnettore.Tag.StatoConnettore = StatoConnettore
+                                        NodoServerConnettore.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoServerConnettore.Tag.NomeServer = NomeServer
                                         NodoServerConnettore.Tag.NomeDataBase = NomeDatabase
                                         '/! Variabile Di Controllo Assegnamento Icona Nodo in Sospeso
@@ -267,6 +270,7 @@ Partial Public Class Asset
                                         NodoServerConnettore.Tag.NomeConnettore = NomeConnettore
                                         NodoServerConnettore.Tag.NomeServizioNT = ""
                                         NodoServerConnettore.Tag.StatoConnettore = StatoConnettore
+                                        NodoServerConnettore.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoServerConnettore.Tag.NomeServer = NomeServer
                                         NodoServerConnettore.Tag.NomeDataBase = NomeDatabase
                                         '/! Variabile Di Controllo Assegnamento Icona Nodo in Sospeso
@@ -281,6 +285,7 @@ Partial Public Class Asset
                                         NodoServerConnettore.Tag.NomeConnettore = NomeConnettore
                                         NodoServerConnettore.Tag.NomeServizioNT = NomeServizioNTClient
                                         NodoServerConnettore.Tag.StatoConnettore = StatoConnettore
+                                        NodoServerConnettore.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoServerConnettore.Tag.NomeServer = NomeServer
                                         NodoServerConnettore.Tag.NomeDataBase = NomeDatabase
                                         '/! Variabile Di Controllo Assegnamento Icona Nodo in Sospeso
@@ -295,6 +300,7 @@ Partial Public Class Asset
                                         NodoServerConnettore.Tag.NomeConnettore = NomeConnettore
                                         NodoServerConnettore.Tag.NomeServizioNT = NomeServizioNTClient
                                         NodoServerConnettore.Tag.StatoConnettore = StatoConnettore
+                                        NodoServerConnettore.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoServerConnettore.Tag.NomeServer = NomeServer
                                         NodoServerConnettore.Tag.NomeDataBase = NomeDatabase
                                         '/! Variabile Di Controllo Assegnamento Icona Nodo in Sospeso
@@ -321,7 +327,9 @@ Partial Public Class Asset
 
             ' The connection is closed on both the success and the query-failure paths. When the
             ' open itself failed, there is no open connection to close.
+          Finally
             NewcnT.Close()
+          End Try
         Else
             ' Shown only when opening the connection failed, and it includes the exception message
             ' kept at that point.
