@@ -81,6 +81,7 @@ Partial Public Class Asset
         End Try
         '- Se la connessione è ok continue ad effettuare le operazioni
         If Not ErroreConnessione Then
+            Try
             '- Compila la query SQL
             StringaSql = "Select GUIDConnettore, NomeConnettore, NomeServerConnettore, NomeConnettore, NomeServizioNT, ApprovazioneClientRichiesta"
             ' The table name is fixed text, and no value from the tree goes into the SQL.
@@ -558,6 +559,7 @@ Partial Public Class Asset
                                         NodoCorrente.Tag.NomeConnettore = NomeConnettore
                                         NodoCorrente.Tag.NomeServizioNT = NomeServizioNT
                                         NodoCorrente.Tag.StatoConnettore = StatoConnettore
+                                        NodoCorrente.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoCorrente.Tag.NomeServer = NomeServer
                                         NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -641,6 +643,7 @@ Partial Public Class Asset
                                         ' node only for a row with an empty NomeServizioNT.
                                         NodoCorrente.Tag.NomeServizioNT = ""
                                         NodoCorrente.Tag.StatoConnettore = StatoConnettore
+                                        NodoCorrente.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoCorrente.Tag.NomeServer = NomeServer
                                         NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -660,6 +663,7 @@ Partial Public Class Asset
                                         ' match this node later.
                                         NodoCorrente.Tag.NomeServizioNT = ""
                                         NodoCorrente.Tag.StatoConnettore = StatoConnettore
+                                        NodoCorrente.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoCorrente.Tag.NomeServer = NomeServer
                                         NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -679,6 +683,7 @@ Partial Public Class Asset
                                         NodoCorrente.Tag.NomeConnettore = NomeConnettore
                                         NodoCorrente.Tag.NomeServizioNT = NomeServizioNT
                                         NodoCorrente.Tag.StatoConnettore = StatoConnettore
+                                        NodoCorrente.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoCorrente.Tag.NomeServer = NomeServer
                                         NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -719,6 +724,7 @@ Partial Public Class Asset
                                         NodoCorrente.Tag.NomeConnettore = NomeConnettore
                                         NodoCorrente.Tag.NomeServizioNT = NomeServizioNT
                                         NodoCorrente.Tag.StatoConnettore = StatoConnettore
+                                        NodoCorrente.Tag.NomeServerConnettore = NomeServerConnettore
                                         NodoCorrente.Tag.NomeServer = NomeServer
                                         NodoCorrente.Tag.NomeDataBase = NomeDataBase
                                         NodoCorrente.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
@@ -896,7 +902,9 @@ Partial Public Class Asset
                 NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CONNETTORE_VIETATO)
             End If
             '- Chiude la connessione esistente
+            Finally
             ConnessioneMaster.Close()
+            End Try
         Else
             '==========================================================
             '= Errore durante la connessione
