@@ -271,6 +271,7 @@ Partial Public Class Asset
 
         MySqlConnection = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
         Try
+        Try
             ' Apertura della connessione:
             MySqlConnection.Open()
         Catch ex As Exception
@@ -429,8 +430,7 @@ Partial Public Class Asset
                             Loop
 
                         End If
-                        ' The reader is closed before the connection is closed, which happens only
-                        ' on the path where Open succeeded.
+                        ' On a normal run the reader is closed before the connection is closed.
                         .Close()
                     End With
 
@@ -452,12 +452,16 @@ Partial Public Class Asset
 
         End If
 
-        ' The bar is hidden only if this call showed it. A bar that is not set is never touched.
-        If ProgressBarAttivata Then ProgressBarCaricamentoDati_internal.Visible = False
+        Finally
+            MySqlConnection.Close()
 
-        Albero.EndUpdate()
+            ' The bar is hidden only if this call showed it. A bar that is not set is never touched.
+            If ProgressBarAttivata Then ProgressBarCaricamentoDati_internal.Visible = False
 
-        RaiseEvent MostraCursoreDefault()
+            Albero.EndUpdate()
+
+            RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
