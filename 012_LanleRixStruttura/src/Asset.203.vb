@@ -166,19 +166,26 @@ Partial Public Class Asset
                             FileXml = New XmlTextReader(StreamFile)
                             i = 0
 
-                            Do While Not FileXml.EOF
-                                FileXml.Read()
-                                If UCase(FileXml.Name) = "ELEMENTO" Then
-                                    i += 1
-                                End If
-                            Loop
+                            Try
+                                Do While Not FileXml.EOF
+                                    FileXml.Read()
+                                    If UCase(FileXml.Name) = "ELEMENTO" Then
+                                        i += 1
+                                    End If
+                                Loop
+                            Catch ex As Exception
+                                ErroreFile = True
+                                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                            End Try
                             ' XmlTextReader reports the name on both the start tag and the end
                             ' tag, so each <Elemento>…</Elemento> is counted twice and halving
                             ' gives the element count. For example, 4 elements give 8 matches and
                             ' a maximum of 4. A self-closing <Elemento/> is counted only once, so
                             ' the maximum can come out below the real count.
                             i = Int(i / 2)
-                            ProgressBarCaricamentoDati_internal.Maximum = i
+                            If Not ProgressBarCaricamentoDati_internal Is Nothing Then
+                                ProgressBarCaricamentoDati_internal.Maximum = i
+                            End If
                             FileXml.Close()
                             FileXml = Nothing
 
@@ -237,6 +244,7 @@ Partial Public Class Asset
 
                                             If VersioneCompatibile Then
 
+                                                CompatibilitàDelModello = False
                                                 If TipoModuloDelTemplate = TipoModuloDelNodoDellaStruttura Then
                                                     CompatibilitàDelModello = True
                                                 ElseIf TipoModuloDelTemplate = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO And TipoModuloDelNodoDellaStruttura = LanleRix.ModuliStampa.TipoModulo.MODULO_STAMPA_TICKET_GENERICO Then
@@ -590,6 +598,7 @@ Partial Public Class Asset
                                                             MsgBox(My.Resources.Errore_durante_la_creazione_del_modulo_Il_sistema_ha_risposto_con_il_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Attenzione)
                                                             VersioneCompatibile = False
                                                         End If
+                                                        Connessione.Close()
                                                     End If
 
                                                     ' The list holds both incompatibility notes and
@@ -597,7 +606,7 @@ Partial Public Class Asset
                                                     If ElementiIncompatibiliTrovati Then
                                                         Dim FormIncompatibili As New LanleRix.ModuliStampa.FormListaElementiStampaNonCompatibili()
                                                         FormIncompatibili.ShowDialogConDati(ListaElementiIncompatibili)
-                                                    Else
+                                                    ElseIf VersioneCompatibile Then
                                                         MsgBox(My.Resources.Il_modulo_di_stampa_è_stato_importato_correttamente, MsgBoxStyle.Information, My.Resources.Attenzione)
                                                     End If
 
