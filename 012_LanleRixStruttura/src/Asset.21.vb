@@ -122,7 +122,7 @@ Partial Public Class Asset
         If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             Dim ver As Version = Albero.SelectedNode.Tag.VersioneDataBase
 
-            If ver = New System.Version(3, 0, 1) Then
+            If ver <= New System.Version(3, 0, 1) Then
                 EnumeraPostazioniDiTipoSpecifico301()
             ElseIf ver >= New System.Version(3, 0, 2) AndAlso ver <= New System.Version(3, 0, 3) Then
                 EnumeraPostazioniDiTipoSpecifico302()
@@ -163,7 +163,7 @@ Partial Public Class Asset
         If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
             Dim ver As Version = Albero.SelectedNode.Tag.VersioneDataBase
 
-            If ver = New System.Version(3, 0, 1) Then
+            If ver <= New System.Version(3, 0, 1) Then
                 EnumeraOggettiHardwareInPostazioniDiTipoSpecifico301()
             ElseIf ver >= New System.Version(3, 0, 2) AndAlso ver <= New System.Version(3, 0, 3) Then
                 EnumeraOggettiHardwareInPostazioniDiTipoSpecifico302()
