@@ -46,6 +46,7 @@ Partial Public Class Asset
 
         If Not Errore Then
 
+            Try
             Dim Comando As String
 
             ' DISTINCT and GROUP BY both drop repeated years, so each year comes back once.
@@ -178,8 +179,11 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             ' The connection is closed on both the success and the access-denied path.
+            If DBReader IsNot Nothing Then DBReader.Close()
             Connessione.Close()
+            End Try
 
         Else
 
