@@ -738,9 +738,10 @@ Partial Public Class Asset
                     Criteri &= " inner join Fornitori"
                     Criteri &= "   on (Hardware.SIDOrganizzazione = Fornitori.SIDOrganizzazione"
                     Criteri &= "   and Hardware.SIDFornitore = Fornitori.SIDFornitore)"
+                    Criteri += " where Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
 
-                    ' The group by directly follows the join, because this branch adds no where
-                    ' terms.
+                    ' The group by follows the organization filter, which is the only where term
+                    ' in this branch.
                     Criteri += " group by Fornitori.DescrizioneFornitore, Fornitori.SIDFornitore"
                     QueryCount += Criteri
                     QueryAffinamento = " order by Descrizione"
