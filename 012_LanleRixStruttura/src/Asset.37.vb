@@ -885,6 +885,8 @@ Partial Public Class Asset
                 ' does not appear in either query.
                 queryFrom &= "   and Hardware.SIDFornitore = Fornitori.SIDFornitore)"
 
+                queryFrom &= " where Hardware.SIDOrganizzazione = '" + sidOrganizzazione.ToString + "'"
+
                 queryFrom &= " group by Fornitori.DescrizioneFornitore, Fornitori.SIDFornitore"
                 selectQueryNumeroRecord &= queryFrom
                 queryOrderBy = " order by Descrizione"
