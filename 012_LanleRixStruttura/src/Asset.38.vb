@@ -1002,6 +1002,8 @@ Partial Public Class Asset
                                     Titolo = My.Resources.Composizione_fornitori & " (" & My.Resources.Organizzazione.ToLower & " " & DescrizioneOrganizzazione & ")"
                                     Sottotitolo = My.Resources.Oggetti_hardware_raggruppati_per & " " & My.Resources.Fornitore_di_supporto.ToLower
                                 End If
+                            Else
+                                ViSonoCriteriDiRicerca = True
                             End If
                             ' The organization filter and the optional retired filter belong to
                             ' both supplier joins above. They are appended once after the If
@@ -1177,7 +1179,7 @@ Partial Public Class Asset
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " inner join Contratti"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & "   and Hardware.SIDContratto = Contratti.SIDContratto)"
-                            Titolo = My.Resources.Composizione_contratti
+                            Titolo = My.Resources.Composizione_contratti & " (" & My.Resources.Fornitore_di_supporto.ToLower & " " & DescrizioneFornitore & ")"
                             Sottotitolo = My.Resources.Oggetti_hardware_raggruppati_per & " " & My.Resources.Contratto.ToLower
                             MyQueryGroupAndOrder = MyQueryGroupAndOrder & " where Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                             ' The supplier filter on hardware uses its support supplier column,
