@@ -252,8 +252,8 @@ Partial Public Class Asset
                             DescrizioneGruppoSupporto = ModuliComuni_internal.LeggiDescrizioneGruppoSupporto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDGruppoSupporto)
                             DescrizioneOperatore = ModuliComuni_internal.LeggiDescrizioneOperatore250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDGruppoSupporto, SIDOperatore)
                             ' Calls are grouped by SIDOperatoreAssegnato, renamed SIDOperatoreNT.
-                            ' The join to GruppiSupportoOperatori on organization and
-                            ' SIDOperatoreNT then lets the filter use SIDOperatore.
+                            ' The join to GruppiSupportoOperatori on organization, support group
+                            ' and SIDOperatoreNT then lets the filter use SIDOperatore.
                             FromClause = " from (select SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, Data, sum(ChiamateAperte) as ChiamateAperteTotali, sum(ChiamateChiuse) as ChiamateChiuseTotali, sum(ChiamateSospese) as ChiamateSospeseTotali"
                             FromClause = FromClause & " from (select SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato as SIDOperatoreNT, cast(DataApertura as date) as Data, count(*) as ChiamateAperte, 0 as ChiamateChiuse, 0 as ChiamateSospese"
                             FromClause = FromClause & "        from StoricoChiamate"
@@ -271,7 +271,8 @@ Partial Public Class Asset
                             FromClause = FromClause & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, Data) as QueryEsterna"
                             FromClause = FromClause & " inner join GruppiSupportoOperatori"
                             FromClause = FromClause & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
-                            FromClause = FromClause & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
+                            FromClause = FromClause & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT"
+                            FromClause = FromClause & "   and QueryEsterna.SIDGruppoSupporto = GruppiSupportoOperatori.SIDGruppoSupporto)"
                             QueryTotali = "Select sum(ChiamateAperteTotali) as ChiamateAperteTotali,"
                             QueryTotali = QueryTotali & " sum(ChiamateChiuseTotali) as ChiamateChiuseTotali"
                             QueryGrafico = "Select Data, ChiamateAperteTotali, ChiamateChiuseTotali"
