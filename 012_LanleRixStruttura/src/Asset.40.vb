@@ -50,7 +50,7 @@ Partial Public Class Asset
         NomeDatabase = NodoSelezionato.Tag.NomeDataBase
 
         ' Answering No ends the method before any dialog appears or any query is built.
-        If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then Exit Sub
+        If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then F.Dispose() : Exit Sub
 
 #End Region
 
@@ -467,11 +467,11 @@ Partial Public Class Asset
                         ' The outer group by uses the alias SIDOperatoreNT, which is a real column
                         ' of the QueryInterna derived table.
                         AP &= " group by SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2, SIDGruppoSupporto, SIDOperatoreNT, Data) as QueryEsterna"
-                        ' The inner join yields one copy of each daily row for every
-                        ' GruppiSupportoOperatori row that matches the organization and operator.
+                        ' The inner join yields one copy of each daily row when the organization
+                        ' and operator appear in GruppiSupportoOperatori.
                         ' Calls whose assigned operator is null never match, because the join
                         ' compares with =.
-                        AP &= " inner join GruppiSupportoOperatori"
+                        AP &= " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                         AP &= "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                         AP &= "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -540,7 +540,7 @@ Partial Public Class Asset
                         AP &= "        where DataSospensione is not null and DataChiusura is not null"
                         AP &= "        group by SIDOrganizzazione, SIDOperatoreAssegnato, cast(DataChiusura as date)) as QueryInterna"
                         AP &= " group by SIDOrganizzazione, SIDOperatoreNT, Data) as QueryEsterna"
-                        AP &= " inner join GruppiSupportoOperatori"
+                        AP &= " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                         AP &= "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                         AP &= "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -599,6 +599,7 @@ Partial Public Class Asset
 
             End If
         End If
+        F.Dispose()
 
     End Sub
 
