@@ -210,17 +210,16 @@ Partial Public Class Asset
                                             Ora = Strings.Right("00" & DataScelta1.Hour, 2)
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
-                                            ' The chosen start moment is compared with
+                                            ' The chosen start day is compared with
                                             ' DataAssegnazione in QueryEsterna. That column was
                                             ' already cast to date inside the subquery, so it
-                                            ' holds midnight of each day. A start time of 14:30
-                                            ' therefore leaves out that whole first day, because
-                                            ' midnight of that day is earlier than 14:30. A start
-                                            ' time of exactly 00:00:00 keeps the first day. Any
+                                            ' holds midnight of each day. The bound therefore
+                                            ' uses midnight of the chosen day, so the whole
+                                            ' first day is kept whatever the time part. Any
                                             ' change to the inner cast changes which days fall
                                             ' inside the range.
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -317,10 +316,10 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             ' This start bound compares with DataChiusura, which
-                                            ' was cast to date. A time part later than midnight
-                                            ' drops the whole first day.
+                                            ' was cast to date, so it uses midnight of the chosen
+                                            ' day and keeps the whole first day.
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -444,7 +443,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -532,7 +531,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -645,7 +644,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -733,7 +732,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -854,13 +853,12 @@ Partial Public Class Asset
                                         ' exists as a real column of the inner derived table.
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataAssegnazione) as QueryEsterna"
                                         ' The join maps the NT account stored on the ticket to an
-                                        ' operator row. Each QueryEsterna row is repeated once for
-                                        ' every GruppiSupportoOperatori row that matches on
-                                        ' organisation and SIDOperatoreNT. With two matching rows,
-                                        ' every count for that account is summed twice in the
-                                        ' outer totals.
+                                        ' operator row. Each QueryEsterna row is matched on
+                                        ' organisation, support group and SIDOperatoreNT, so
+                                        ' membership rows of other groups do not repeat the counts.
                                         QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
+                                        QueryInterna = QueryInterna & "   and QueryEsterna.SIDGruppoSupporto = GruppiSupportoOperatori.SIDGruppoSupporto"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataScelta1 <> DATA_DUMMY Then
@@ -871,7 +869,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -958,10 +956,11 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "            SIDContratto, SIDCopertura, SIDPriorità, SIDHardware, DataApertura) < DataChiusura"
                                         QueryInterna = QueryInterna & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataChiusura as date)) as QueryInterna"
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataChiusura) as QueryEsterna"
-                                        ' This join has the same multiplicity as the assignment
-                                        ' case. Counts repeat once for each matching operator row.
+                                        ' This join matches as in the assignment case, on the
+                                        ' support group too, so each count is taken once.
                                         QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
+                                        QueryInterna = QueryInterna & "   and QueryEsterna.SIDGruppoSupporto = GruppiSupportoOperatori.SIDGruppoSupporto"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataScelta1 <> DATA_DUMMY Then
@@ -972,7 +971,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -1101,7 +1100,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
@@ -1197,7 +1196,7 @@ Partial Public Class Asset
                                             Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
                                             Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
-                                                Mese & "-" & Giorno & " " & Ora & ":" & Minuti & ":" & Secondi & "' }"
+                                                Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
 
                                         If DataScelta <> DATA_DUMMY Then
