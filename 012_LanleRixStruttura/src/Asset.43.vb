@@ -372,11 +372,11 @@ Partial Public Class Asset
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 ' The date conditions start with " and", so StrFiltroData is
                                 ' only valid after the where clause built below. They test
-                                ' QueryEsterna.DataValutazione, which holds the day only. Each
-                                ' bound is therefore compared with midnight of each day. With
-                                ' a start of 14:30 on a given day, that day's row (dated
-                                ' 00:00) is left out and counting begins on the next day.
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                ' QueryEsterna.DataValutazione, which holds the day only. The
+                                ' start bound is therefore set to midnight of its day, so a
+                                ' start of 14:30 on a given day still takes that day's row
+                                ' (dated 00:00).
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -648,7 +648,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -926,7 +926,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -1187,7 +1187,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -1461,7 +1461,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -1750,7 +1750,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -2077,7 +2077,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
@@ -2350,7 +2350,7 @@ Partial Public Class Asset
                             ' The join matches on organisation and operator only. An outer row
                             ' is kept when the operator has a row in GruppiSupportoOperatori
                             ' for that organisation, whatever group that row belongs to.
-                            StrFiltro = StrFiltro & " inner join GruppiSupportoOperatori"
+                            StrFiltro = StrFiltro & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                             StrFiltro = StrFiltro & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                             StrFiltro = StrFiltro & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -2361,7 +2361,7 @@ Partial Public Class Asset
                                 StrOre = Strings.Right("00" & DataInizio.Hour, 2)
                                 StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
                                 StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
-                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " " & StrOre & ":" & StrMinuti & ":" & StrSecondi & "' }"
+                                StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
                             If DataFine <> DATA_DUMMY Then
