@@ -288,6 +288,7 @@ Partial Public Class Asset
                     ErrDescr = ex.Message
                 End Try
                 If Not ErrFlag Then
+                    Try
                     ' All reading and writing of the template sits inside this check. With no
                     ' progress bar assigned, the connections are opened and closed and no file is
                     ' written.
@@ -385,6 +386,9 @@ Partial Public Class Asset
                                     XmlWriter.WriteStartAttribute("PaginaHeight")
                                     XmlWriter.WriteString(PaginaHeight.ToString)
                                     XmlWriter.WriteEndAttribute()
+                                Else
+                                    ErrFlag2 = True
+                                    ErrDescr = My.Resources.L_oggetto_non_è_stato_trovato_nel_database
                                 End If
                                 .Close()
                             End With
@@ -407,7 +411,7 @@ Partial Public Class Asset
                                 If Not ErrFlag2 Then
                                     With r1
                                         If .HasRows Then
-                                            Do While .Read()
+                                            Do While Not ErrFlag2 AndAlso .Read()
                                                 SIDPagina = .GetGuid(0)
                                                 ' Trim removes leading and trailing spaces, so the
                                                 ' description is exported without padding.
@@ -466,6 +470,7 @@ Partial Public Class Asset
                                                                     ElementoHeight = .GetInt32(5)
                                                                     ResizableNS = .GetBoolean(6)
                                                                     ResizableWE = .GetBoolean(7)
+                                                                    ImageElemento = New Byte() {}
                                                                     Try
                                                                         ImageElemento = .GetValue(8)
                                                                     Catch ex As Exception
@@ -599,6 +604,9 @@ Partial Public Class Asset
                                                                     ' every other field is written above as a child
                                                                     ' element.
                                                                     XmlWriter.WriteEndElement()
+                                                                    If Me.ProgressBarCaricamentoDati_internal.Value < Me.ProgressBarCaricamentoDati_internal.Maximum Then
+                                                                        Me.ProgressBarCaricamentoDati_internal.Value += 1
+                                                                    End If
                                                                 Loop
                                                             End If
                                                             .Close()
@@ -614,20 +622,29 @@ Partial Public Class Asset
                                     End With
                                 End If
                             End If
-                            XmlWriter.Flush()
-                            ' Closing the XmlTextWriter also ends any element still open. This is
-                            ' how the Modulo root started above gets its closing tag.
-                            XmlWriter.Close()
-                        Else
-                            ' Reached when one of the count or header queries failed. ErrDescr
-                            ' holds the message of the last failure.
-                            MsgBox(ErrDescr, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                            If Not XmlWriter Is Nothing Then
+                                XmlWriter.Flush()
+                                ' Closing the XmlTextWriter also ends any element still open. This is
+                                ' how the Modulo root started above gets its closing tag.
+                                XmlWriter.Close()
+                            End If
                         End If
                         Me.ProgressBarCaricamentoDati_internal.Visible = False
-                        MsgBox(My.Resources.Esportazione_completata, MsgBoxStyle.Information, My.Resources.Attenzione)
+                        If ErrFlag2 Then
+                            ' Reached when one of the queries failed or the template header was not
+                            ' found. ErrDescr holds the message of the last failure.
+                            MsgBox(ErrDescr, MsgBoxStyle.Critical, My.Resources.Attenzione)
+                        Else
+                            MsgBox(My.Resources.Esportazione_completata, MsgBoxStyle.Information, My.Resources.Attenzione)
+                        End If
                     End If
-                    Cn1.Close()
-                    Cn2.Close()
+                    Finally
+                        If Not XmlWriter Is Nothing Then XmlWriter.Close()
+                        If Not r2 Is Nothing Then r2.Close()
+                        If Not r1 Is Nothing Then r1.Close()
+                        Cn1.Close()
+                        Cn2.Close()
+                    End Try
                 Else
                     ' Reached when either connection fails to open. The message is the exception
                     ' text.
