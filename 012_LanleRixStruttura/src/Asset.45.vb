@@ -193,7 +193,7 @@ Partial Public Class Asset
             queryBase = queryBase & " inner join CentriSubSubCosto"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubSubCosto.SIDOrganizzazione"
             queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubSubCosto.SIDCentroCosto"
-            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubSubCosto.SIDCentroSubCosto"
             queryBase = queryBase & "   and Hardware.SIDCentroSubSubCosto = CentriSubSubCosto.SIDCentroSubSubCosto)"
             queryBase = queryBase & " inner join Contratti"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
