@@ -1114,7 +1114,7 @@ Partial Public Class Asset
                     ' transfer into the decommission location exists.
                     OrderBy += " order by Organizzazioni.DescrizioneOrganizzazione"
 
-                    TestoQueryConteggio += Proiezioni & Sorgenti & Where
+                    TestoQueryConteggio = "Select count(distinct Hardware.SIDHardware) as NumeroRecord" & Proiezioni & Sorgenti & Where
                     TestoQuery += Proiezioni & Sorgenti & Where & OrderBy
 
                     TitoloElenco = My.Resources.Resources.Elenco_oggetti_hardware_per_postazione_scarico_anno & " " & .Text
