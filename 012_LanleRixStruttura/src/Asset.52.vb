@@ -67,8 +67,8 @@ Partial Public Class Asset
         CampiConta = "Select count(*) as NumeroRecord"
         ' Only the disposal-year case joins StoricoTrasferimenti, which has one row per transfer.
         ' Without distinct, hardware moved into the disposal station more than once would be
-        ' listed once per such transfer. The keyword goes into the list query only; CampiConta
-        ' stays a plain count(*) over the joined rows.
+        ' listed once per such transfer. The keyword goes into the list query; that case sets
+        ' its own CampiConta, which counts distinct hardware.
         If TipoNodo = TipoNodoAlberoStruttura.AnnoScaricoHardware Then
             CriterioQuery = "select distinct"
         Else
@@ -330,6 +330,8 @@ Partial Public Class Asset
                 ' condition runs once per candidate row.
                 WhereQuery += "   and year(dbo.FNHardwareLastMove(Hardware.SIDOrganizzazione, Hardware.SIDHardware)) = " + Val(NodoSelezionato.Text).ToString(Globalization.CultureInfo.InvariantCulture)
                 OrderQuery = " order by Organizzazioni.DescrizioneOrganizzazione"
+                ' The organisation is fixed by the filter, so each hardware item is counted once.
+                CampiConta = "Select count(distinct Hardware.SIDHardware) as NumeroRecord"
                 CampiConta = CampiConta + FromQuery + JoinQuery + WhereQuery
                 CriterioQuery = CriterioQuery + FromQuery + JoinQuery + WhereQuery + OrderQuery
                 TitoloQuery = My.Resources.Elenco_oggetti_hardware_per_postazione_scarico_anno + " " + NodoSelezionato.Text
