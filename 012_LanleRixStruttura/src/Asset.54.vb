@@ -804,6 +804,8 @@ TuttiGliOggettiHardware_Fornitori:
             tipoFornitoreScelto = fSceltaTipoFornitore.ShowDialogConDati(configurazione)
         End If
 
+        fSceltaTipoFornitore.Dispose()
+
         ' The chosen type decides which Hardware column the supplier SID is compared with.
         Select Case tipoFornitoreScelto
             Case TipoFornitore.FORNITORE_ACQUISTO
