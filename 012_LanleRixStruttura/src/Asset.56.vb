@@ -85,6 +85,7 @@ Partial Public Class Asset
 
         ' Visualizza il form modale di ricerca.
         Contenitore = FormScegliContenitore.ShowDialogConDati
+        FormScegliContenitore.Dispose()
 
         ' Only a chosen container type builds and raises the queries. On -1 the method ends
         ' without raising anything.
