@@ -844,6 +844,10 @@ Partial Public Class Asset
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
 
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
+
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
 
@@ -919,6 +923,10 @@ Partial Public Class Asset
 
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
@@ -1001,6 +1009,10 @@ Partial Public Class Asset
 
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
@@ -1088,6 +1100,10 @@ Partial Public Class Asset
 
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
@@ -1182,6 +1198,10 @@ Partial Public Class Asset
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
 
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
+
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
@@ -1271,6 +1291,10 @@ Partial Public Class Asset
 
                     FromQuerySistema = " inner join Organizzazioni"
                     FromQuerySistema &= "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+
+                    FromQuerySistema &= " inner join Postazioni"
+                    FromQuerySistema &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    FromQuerySistema &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                     WhereQuerySistema = " and Postazioni.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
