@@ -114,6 +114,7 @@ Partial Public Class Asset
                 Conn = New SqlConnection(sp.StringaConnessione(NomeServer, NomeDataBase))
             Catch ex As Exception
                 ErroreConnessione = True
+                Cursor = Cursors.Default
                 ' Only a failure to build the connection is shown at once. An Open failure is
                 ' reported later, either by message or through the node.
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -226,16 +227,18 @@ Partial Public Class Asset
                             End If
 
                             ' This runs whether or not the configuration was restored.
+                            Dim ErroreVersioneMinima As Boolean = False
                             SingCom = "Select dbo.FNVersioneMinimaConsole()"
                             cmd = New SqlCommand(SingCom, Conn)
                             Try
                                 myReader = cmd.ExecuteReader()
                             Catch ex As Exception
+                                ErroreVersioneMinima = True
                                 ErroreConnessione = True
                                 DescrizioneErrore = ex.Message
                             End Try
 
-                            If Not ErroreConnessione Then
+                            If Not ErroreVersioneMinima Then
 
                                 With myReader
 
