@@ -158,8 +158,11 @@ Partial Public Class Asset
                 ' counts 1 here. Over an empty selection count(distinct) returns 0, not NULL.
                 ContatoreString = "select count(distinct HardwareComponentiHardware.DescrizioneComponenteHardware) as QuantitàHardware"
                 ContatoreString &= " from Organizzazioni"
+                ContatoreString &= " inner join Postazioni"
+                ContatoreString &= "   on Organizzazioni.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 ContatoreString &= " inner join Hardware"
-                ContatoreString &= "   on Organizzazioni.SIDOrganizzazione = Hardware.SIDOrganizzazione"
+                ContatoreString &= "   on (Postazioni.SIDOrganizzazione = Hardware.SIDOrganizzazione"
+                ContatoreString &= "   and Postazioni.SIDPostazione = Hardware.SIDPostazione)"
                 ContatoreString &= " inner join HardwareComponentiHardware"
                 ContatoreString &= "   on (Hardware.SIDOrganizzazione = HardwareComponentiHardware.SIDOrganizzazione"
                 ContatoreString &= "   and Hardware.SIDHardware = HardwareComponentiHardware.SIDHardware)"
