@@ -577,6 +577,7 @@ Partial Public Class Asset
                     SelectDati = SelectDati + Predicate + GroupBy + OrderBy
                     Where = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Where = Where + " and Hardware.SIDTipoHardware = '" & SIDTipoHardware.ToString & "'"
+                    Where = Where + " and Hardware.SIDProduttoreHardware = '" & SIDProduttoreHardware.ToString & "'"
                     Where = Where + " and Hardware.SIDModelloHardware = '" & SIDModelloHardware.ToString & "'"
                     Where = Where + FiltroScarico
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_modello + " " + Nodo.Text
