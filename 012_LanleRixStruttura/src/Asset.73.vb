@@ -180,7 +180,7 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_area + " " + NodoInteressato.Text
 			' Each deeper level repeats every ancestor's filter. The node's Tag must therefore
 			' carry the SIDs of all its ancestors, not only its own.
@@ -198,8 +198,8 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
-				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_sito + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Building
 				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -216,9 +216,9 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
-				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
-				WhereFinale = " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_building + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Piano
 				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -236,10 +236,10 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
-				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
-				WhereFinale = " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
-				WhereFinale = " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_piano + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Room
 				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -258,11 +258,11 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
-				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
-				WhereFinale = " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
-				WhereFinale = " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
-				WhereFinale = " and Postazioni.SIDRoom = '" + SIDRoom.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDRoom = '" + SIDRoom.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_room + " " + NodoInteressato.Text
 			Case TipoNodoAlberoStruttura.Postazione
 				StatoHardware = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -282,12 +282,12 @@ Partial Public Class Asset
 				SelectTabellaFinta &= SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + ") as TabellaFinta"
 				SelectTabellaReale = SelectTabellaReale + InnerJoin + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Postazioni.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
-				WhereFinale = " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
-				WhereFinale = " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
-				WhereFinale = " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
-				WhereFinale = " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
-				WhereFinale = " and Postazioni.SIDRoom = '" + SIDRoom.ToString + "'"
-				WhereFinale = " and Postazioni.SIDPostazione = '" + SIDPostazione.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDArea = '" + SIDArea.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDSito = '" + SIDSito.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDBuilding = '" + SIDBuilding.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDPiano = '" + SIDPiano.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDRoom = '" + SIDRoom.ToString + "'"
+				WhereFinale &= " and Postazioni.SIDPostazione = '" + SIDPostazione.ToString + "'"
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_postazione + " " + NodoInteressato.Text
 			' Service nodes link hardware through
 			' SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware rather than through
