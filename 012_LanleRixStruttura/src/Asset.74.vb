@@ -161,8 +161,11 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_area & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -198,9 +201,12 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_sito & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -239,10 +245,13 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_building & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -283,11 +292,14 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_piano & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -331,12 +343,15 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDRoom = '" & Qs_IDRoom350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDRoom = '" & Qs_IDRoom350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_room & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -385,13 +400,16 @@ Partial Public Class Asset
                     FromQuerySelect350 = " from Hardware"
                     InnerJoinQuerySelect350 = " inner join Organizzazioni"
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & " inner join Postazioni"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                    InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                     WhereQuerySelect350 = " and Postazioni.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDRoom = '" & Qs_IDRoom350.ToString & "'"
-                    WhereQuerySelect350 = " and Postazioni.SIDPostazione = '" & Qs_IDPostazione350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDArea = '" & Qs_IDArea350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDSito = '" & Qs_IDSito350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDBuilding = '" & Qs_IDBuilding350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDPiano = '" & Qs_IDPiano350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDRoom = '" & Qs_IDRoom350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Postazioni.SIDPostazione = '" & Qs_IDPostazione350.ToString & "'"
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_postazione & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
