@@ -208,6 +208,7 @@ Partial Public Class Asset
 
                     WhereOrganizzazioneQuery = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_area & " " & Nodo.Text
 
@@ -242,6 +243,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_sito & " " & Nodo.Text
 
@@ -277,6 +279,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_building & " " & Nodo.Text
 
@@ -315,6 +318,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_piano & " " & Nodo.Text
 
@@ -356,6 +360,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_room & " " & Nodo.Text
 
@@ -402,6 +407,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
                     WhereOrganizzazioneQuery &= " and Postazioni.SIDPostazione = '" & SIDPostazione.ToString & "'"
+                    JoinOrganizzazioneQuery &= FromQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_postazione & " " & Nodo.Text
 
@@ -485,6 +491,7 @@ Partial Public Class Asset
 
                     WhereOrganizzazioneQuery = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
+                    WhereOrganizzazioneQuery &= OtherHardwareQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_gruppo_di_servizi & " " & Nodo.Text
 
@@ -543,6 +550,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
+                    WhereOrganizzazioneQuery &= OtherHardwareQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_servizio_enterprise & " " & Nodo.Text
 
@@ -604,6 +612,7 @@ Partial Public Class Asset
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                     WhereOrganizzazioneQuery &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
+                    WhereOrganizzazioneQuery &= OtherHardwareQuery
 
                     TestoQuery = My.Resources.Elenco_sistemi_operativi_per_gruppo_di_oggetti & " " & Nodo.Text
 
