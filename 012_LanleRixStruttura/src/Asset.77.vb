@@ -183,6 +183,9 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 QueryWhereOrganizzazioni = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_area & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -227,6 +230,9 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_sito & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -276,6 +282,9 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_building & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -329,6 +338,9 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_piano & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -386,6 +398,9 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_room & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -440,6 +455,9 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Postazioni.SIDPostazione = '" & SIDPostazione.ToString & "'"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & " inner join Postazioni"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_postazione & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
