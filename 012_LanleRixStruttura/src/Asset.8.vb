@@ -26,7 +26,7 @@ Partial Public Class Asset
 
         ' Every node variable starts as a detached New TreeNode and is replaced by the node
         ' Nodes.Add returns. Variables for branches that do not run keep that detached
-        ' placeholder, so they are never Nothing.
+        ' placeholder, unless the reload branch below clears them.
         Dim Nodo_M As New TreeNode
         Dim Nodo_HDA_Fn As New TreeNode
         Dim NomeServer As String
@@ -82,6 +82,7 @@ Partial Public Class Asset
         ' The hourglass stays on for the whole build, including every loader's database call,
         ' and is restored at the end of the method.
         RaiseEvent MostraCursoreClessidra()
+        Try
 
         ' Tag is read late-bound, so the parent's Tag must expose these five members or the
         ' call fails at run time. Every node created below copies them into its own Tag,
@@ -921,6 +922,7 @@ Partial Public Class Asset
             If Not NodoEspandi Is Nothing Then
 
                 Nodo_Figlio = NodoPadre.FirstNode
+                Nodo_GrServiziEnt = Nothing
 
                 ' The Else branch guarantees FirstNode exists, so LastNode does too. Indice
                 ' only counts the children; the walk itself moves through
@@ -970,7 +972,9 @@ Partial Public Class Asset
 
         End If
 
-        RaiseEvent MostraCursoreDefault()
+        Finally
+            RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
