@@ -232,7 +232,7 @@ Partial Public Class Asset
                     ' not-found result left by the fallback call.
                     Case Else
                         MsgBox(My.Resources.Errori_riscontrati_durante_l_eliminazione_dell_oggetto_selezionato, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                        MsgBox(StringaErrore)
+                        If StringaErrore <> "" Then MsgBox(StringaErrore)
                 End Select
             End If
         End If
