@@ -148,11 +148,12 @@ Partial Public Class Asset
                 Dim NomeShare As String
 
                 Try
-                    ' Only this first read is inside Try. Exceptions from the reads in the loop
-                    ' below reach the caller.
+                    ' Only this first read is inside Try. Exceptions from this read and from the
+                    ' reads in the loop below reach the caller.
                     mcro = MetodiRemoti.LeggiScriptShare(NumeroScriptShare, NomeShare)
                 Catch Ecc As Exception
                     Dim stringa As String = Ecc.Message
+                    Throw
                 End Try
 
                 If mcro = ReturnGestioneScriptShare.LETTURA_VALORE_SCRIPTSHARE_ESEGUITO Then
