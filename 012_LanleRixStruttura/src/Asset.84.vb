@@ -48,6 +48,7 @@ Partial Public Class Asset
         Dim DescrizioneFlag1ServizioEnterprise As String
 
         Try
+        Try
             Connessione.Open()
         Catch ex As Exception
             ErroreAccessoNegato = True
@@ -154,6 +155,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If RecordLetti IsNot Nothing Then RecordLetti.Close()
+            Connessione.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -191,6 +196,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
 
         Albero.BeginUpdate()
+        Try
 
         'Memorizzo le info di connessione
         NomeServer = CStr(NodoPadre.Tag.NomeServer)
@@ -401,9 +407,13 @@ Partial Public Class Asset
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
-        Albero.EndUpdate()
+        Finally
+            If RecordLetti IsNot Nothing Then RecordLetti.Close()
+            If Connessione IsNot Nothing Then Connessione.Close()
+            Albero.EndUpdate()
 
-        RaiseEvent MostraCursoreDefault()
+            RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
