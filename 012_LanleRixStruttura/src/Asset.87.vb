@@ -2252,7 +2252,14 @@ Partial Public Class Asset
             " where VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'" & _
             "   and StoricoChiamateServiziAccessori.SIDServizioAccessorio = '" & SIDServizioAccessorio.ToString & "'" & _
                "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.DataChiusura is null"
-                CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico = CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico & AppoggioCommandTextNonAssegnateEAssegnateAMe
+                CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico = CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico & AppoggioCommandTextNonAssegnateEAssegnateAMe & _
+                    " inner join StoricoChiamateServiziAccessori" & _
+                    "   on (VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = StoricoChiamateServiziAccessori.SIDOrganizzazione" & _
+                    "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.AnnoRiferimento = StoricoChiamateServiziAccessori.AnnoRiferimento" & _
+                    "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.NumeroChiamata = StoricoChiamateServiziAccessori.NumeroChiamata)" & _
+                    " where VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'" & _
+                    "   and StoricoChiamateServiziAccessori.SIDServizioAccessorio = '" & SIDServizioAccessorio.ToString & "'" & _
+                    "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.DataChiusura is null"
                 ' The view helper fragment is still empty in this branch. This line therefore adds
                 ' only the order by to the select built above, which already holds the join and
                 ' the filter.
@@ -2315,7 +2322,14 @@ Partial Public Class Asset
             " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'" & _
             "   and StoricoChiamateServiziAccessori.SIDServizioAccessorio = '" & SIDServizioAccessorio.ToString & "'" & _
                "   and VWStoricoChiamateAssegnateAMe.DataChiusura is null"
-                CommandTextCountRecordAssegnateAMeAreaCaricoScarico = CommandTextCountRecordAssegnateAMeAreaCaricoScarico & AppoggioCommandTextAssegnateAMe
+                CommandTextCountRecordAssegnateAMeAreaCaricoScarico = CommandTextCountRecordAssegnateAMeAreaCaricoScarico & AppoggioCommandTextAssegnateAMe & _
+                    " inner join StoricoChiamateServiziAccessori" & _
+                    "   on (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = StoricoChiamateServiziAccessori.SIDOrganizzazione" & _
+                    "   and VWStoricoChiamateAssegnateAMe.AnnoRiferimento = StoricoChiamateServiziAccessori.AnnoRiferimento" & _
+                    "   and VWStoricoChiamateAssegnateAMe.NumeroChiamata = StoricoChiamateServiziAccessori.NumeroChiamata)" & _
+                    " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'" & _
+                    "   and StoricoChiamateServiziAccessori.SIDServizioAccessorio = '" & SIDServizioAccessorio.ToString & "'" & _
+                    "   and VWStoricoChiamateAssegnateAMe.DataChiusura is null"
                 ' As for the other view, only the order by is appended here. The helper fragment
                 ' for this view was never set in this branch, so it adds no text.
                 CommandTextAllRecordAssegnateAMeAreaCaricoScarico = CommandTextAllRecordAssegnateAMeAreaCaricoScarico & AppoggioCommandTextAssegnateAMe & OrderByAreaCaricoScaricoAssegnateAMe
