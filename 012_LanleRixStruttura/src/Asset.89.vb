@@ -1889,6 +1889,7 @@ Partial Public Class Asset
                 ' until a button is chosen. The four resource strings are the title, the
                 ' question and the two button captions, passed in that order.
                 DialogResultDialogoSelezioneDatiElemcoTicket = FormDialogoSelezioneDatiElencoTicket.ShowDialogConDati(My.Resources.Selezionare_il_tipo_di_elenco_desiderato, My.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi, My.Resources.Per_gruppo, My.Resources.Per_tutti_i_gruppi)
+                FormDialogoSelezioneDatiElencoTicket.Dispose()
                 ' DoEvents processes the window messages that are pending once the dialog has
                 ' closed. This runs before the string building and the event, which then
                 ' continue on the same UI thread.
