@@ -202,6 +202,7 @@ Partial Public Class Asset
                             SqlSIR = SqlSIR & " where SIDOrganizzazione = @SIDOrganizzazione"
                             SqlSIR = SqlSIR & "   and SIDPostazioneA = @SIDPostazioneA"
                             SqlSIR = SqlSIR & "   and SIDHardware = @SIDHardware"
+                            SqlSIR = SqlSIR & " order by DataModifica desc"
                         Else
                             SqlSIR = "Select year(dbo.FNHardwareLastMove(@SIDOrganizzazione, @SIDHardware))"
                         End If
@@ -216,6 +217,7 @@ Partial Public Class Asset
                         Catch ex As Exception
                             Errore = True
                             MsgErrore = ex.Message
+                            MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto_Il_sistema_ha_risposto_con_il_messaggio & " " & MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
                         If Not Errore Then
                             With DRSIR
@@ -231,8 +233,7 @@ Partial Public Class Asset
                             End With
                         End If
                         ' Reached only after a successful Open. The message box in the Else branch
-                        ' covers only a failed Open, while a failed query sets Errore without
-                        ' showing a message.
+                        ' covers a failed Open, while a failed query shows its own message.
                         CNSIR.Close()
                     Else
                         MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto_Il_sistema_ha_risposto_con_il_messaggio & " " & MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
@@ -344,6 +345,7 @@ Partial Public Class Asset
                         Catch ex As Exception
                             Errore = True
                             MsgErrore = ex.Message
+                            MsgBox(My.Resources.Impossibile_recuperare_l_anno_di_scaricamento_dell_oggetto_Il_sistema_ha_risposto_con_il_messaggio & " " & MsgErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                         End Try
 
                         If Not Errore Then
@@ -360,7 +362,7 @@ Partial Public Class Asset
                             End With
                         End If
 
-                        ' Reached only after a successful Open. A failed query sets Errore with no
+                        ' Reached only after a successful Open. A failed query shows its own
                         ' message box.
                         CNSIR.Close()
                     Else
