@@ -2374,6 +2374,7 @@ Partial Public Class Asset
                 ' leaves every fragment at its starting value, and nothing half-built can reach
                 ' the event.
                 RispostaSelezione = FormSelezione.ShowDialogConDati(My.Resources.Selezionare_il_tipo_di_elenco_desiderato, My.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi, My.Resources.Per_gruppo, My.Resources.Per_tutti_i_gruppi)
+                FormSelezione.Dispose()
 
                 ' DoEvents lets the window messages that are still pending after the modal dialog
                 ' closes run first. Repaints are one example. This happens before the control
