@@ -20,7 +20,7 @@ Partial Public Class Asset
     ''' </summary>
     Public Sub EnumeraChiamateChiuse351()
         ' One dialog instance serves both the start-date and the end-date prompts.
-        Dim f As FormInserimentoData = New FormInserimentoData
+        Using f As FormInserimentoData = New FormInserimentoData
 
         Dim data_dal As Date
         Dim data_al As Date
@@ -2000,6 +2000,7 @@ Partial Public Class Asset
                                                              My.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi, _
                                                              My.Resources.Per_gruppo, _
                                                              My.Resources.Per_tutti_i_gruppi)
+                            dlg.Dispose()
                             ' This processes pending window messages, such as repaints left by the
                             ' closed dialog, before the query strings are built and the host is
                             ' called.
@@ -2704,6 +2705,7 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        End Using
     End Sub
 
 
