@@ -8,7 +8,7 @@ Partial Public Class Asset
     Inherits System.Windows.Forms.UserControl
 
     Private Sub CaricaTipiDiTicket(ByRef NodoPadre As TreeNode)
-        Dim Cn As SqlConnection
+        Dim Cn As SqlConnection = Nothing
         Dim Cm As SqlCommand
         Dim Dr As SqlDataReader = Nothing
         Dim Errore As Boolean
@@ -35,10 +35,10 @@ Partial Public Class Asset
         ' connection or a query fails.
         NodoPadre.Tag.NodoAperto = True
         RaiseEvent MostraCursoreClessidra()
-        ' Paired with EndUpdate and MostraCursoreDefault at the end; every branch falls through to
-        ' them, so an early Return added in between would leave the tree frozen and the hourglass
-        ' showing.
+        ' Paired with EndUpdate and MostraCursoreDefault in the Finally block at the end, which
+        ' runs on every exit, including an exception thrown while loading.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDatabase = NodoPadre.Tag.NomeDataBase
@@ -312,8 +312,12 @@ Partial Public Class Asset
         End If
         ' The bar is hidden only if this method made it visible.
         If ProgressBarAttiva Then ProgressBarCaricamentoDati_internal.Visible = False
-        Albero.EndUpdate()
-        RaiseEvent MostraCursoreDefault()
+        Finally
+            If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
+            If Cn IsNot Nothing Then Cn.Close()
+            Albero.EndUpdate()
+            RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 
