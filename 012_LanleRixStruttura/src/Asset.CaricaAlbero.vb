@@ -40,7 +40,7 @@ Partial Public Class Asset
 
         Dim NodoTmp2 As TreeNode
 
-        Dim Connessioneb2b As SqlConnection
+        Dim Connessioneb2b As SqlConnection = Nothing
         Dim CommandoSql As SqlCommand
         Dim DataReader1 As SqlDataReader = Nothing
 
@@ -71,6 +71,7 @@ Partial Public Class Asset
         ' This is paired with EndUpdate at the end of the method, so the tree repaints only
         ' once after all the nodes are added.
         Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -372,12 +373,17 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
-        ' The bar is hidden only if this call made it visible.
-        If ProgressBarAbilitata Then ProgressBarCaricamentoDati_internal.Visible = False
+        Finally
+            If DataReader1 IsNot Nothing Then DataReader1.Close()
+            If Connessioneb2b IsNot Nothing Then Connessioneb2b.Close()
 
-        Albero.EndUpdate()
-        ' The default cursor is raised on every path, including after a connection error.
-        RaiseEvent MostraCursoreDefault()
+            ' The bar is hidden only if this call made it visible.
+            If ProgressBarAbilitata Then ProgressBarCaricamentoDati_internal.Visible = False
+
+            Albero.EndUpdate()
+            ' The default cursor is raised on every path, including after a connection error.
+            RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
