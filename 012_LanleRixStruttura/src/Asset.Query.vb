@@ -505,7 +505,7 @@ Partial Public Class Asset
 
         OrderByStatement = " order by Organizzazioni.DescrizioneOrganizzazione"
 
-        SelectStatement1 = SelectStatement1 & FromStatement & WhereStatement
+        SelectStatement1 = "Select count(distinct Hardware.SIDHardware) as NumeroRecord" & FromStatement & WhereStatement
         SelectStatement2 = SelectStatement2 & FromStatement & WhereStatement & OrderByStatement
 
         'costruisco il titolo della stampa
