@@ -155,6 +155,7 @@ Partial Public Class Asset
 
 
             If Not ErroreDurantaIstruzione Then
+                Try
                 With MioSqlClientDataReader
                     If .HasRows Then
                         ' Only the first row is read. Any further accessories for the same model
@@ -277,6 +278,10 @@ Partial Public Class Asset
                     ' The reader is closed here only when the query ran.
                     .Close()
                 End With
+                Finally
+                    MioSqlClientDataReader.Close()
+                    MiaConnessione.Close()
+                End Try
             Else
 
                 ' A failed query is shown as a red entry tagged Ignoto. The next call removes it,
