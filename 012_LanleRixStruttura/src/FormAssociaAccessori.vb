@@ -376,6 +376,9 @@ Public Class FormAssociaAccessori
                         If SIDTipoHardware = SIDTipoHardwareDaCercare Then
                             ImageComboTipiHardware.SelectedIndex = Indice
                         End If
+                        ' Indice must equal the position the next item takes in the combo, because it is
+                        ' the value given to SelectedIndex on a match.
+                        Indice += 1
                     End If
 
                     ' The reader is closed before cmd is replaced, since the second query runs on
@@ -383,9 +386,6 @@ Public Class FormAssociaAccessori
                     .Close()
                 End With
                 dr = Nothing
-                ' Indice must equal the position the next item takes in the combo, because it is
-                ' the value given to SelectedIndex on a match.
-                Indice += 1
 
                 'Tutti gli altri
                 SQLString = "Select SIDTipoHardware, DescrizioneTipoHardware"
@@ -556,6 +556,8 @@ Public Class FormAssociaAccessori
 
             cn.Close()
 
+        Else
+            ImageComboProduttoriHardware.Enabled = False
         End If
 
         ' A disabled combo keeps SelectedIndex -1 instead of falling back to the first item.
@@ -673,10 +675,14 @@ Public Class FormAssociaAccessori
                 ImageControlItem.Tag = SIDModelloHardware
                 ImageComboModelliHardware.AddItem(ImageControlItem)
                 ImageComboModelliHardware.Enabled = False
+                ButtonOK.Enabled = False
             End If
 
             cn.Close()
 
+        Else
+            ImageComboModelliHardware.Enabled = False
+            ButtonOK.Enabled = False
         End If
 
         ' An enabled combo with no match falls back to the first model; a disabled one leaves the
