@@ -194,6 +194,9 @@ Public Class FormAssociaAccessorioAModelloDigitaPartNumber
                     End If
                     .Close()
                 End With
+            Else
+                ' Mostra messaggio errore.
+                MsgBox(StringaErroreDB, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End If
             ConnessioneDB.Close()
         Else
