@@ -83,7 +83,7 @@ Public Class FormCercaOggettiInListaApprovazione
         If Trim(TextBoxUUID.Text) <> "" Then
             ' UUID is an exact match, unlike the substring filters. ButtonOK_Click has already
             ' checked that it parses as a Guid.
-            ClausolaWhere += " and UUID = '" + Replace(TextBoxUUID.Text, "'", "''") + "'"
+            ClausolaWhere += " and UUID = '" + Replace(Trim(TextBoxUUID.Text), "'", "''") + "'"
         End If
 
         If Trim(TextBoxSerialNumber.Text) <> "" Then
@@ -224,6 +224,7 @@ Public Class FormCercaOggettiInListaApprovazione
                 UUID = New Guid(Trim(TextBoxUUID.Text))
             Catch ex As Exception
                 SwErroreRilevato = True
+                SwEseguiRicerca_internal = False
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
         End If
