@@ -149,13 +149,15 @@ Public Class FormCreaOggettoHardware351
 #Region " **************************************************************** ButtonOK "
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
 
-        ' Cleared before saving so that Me.Close does not raise the discard-changes prompt in
-        ' FormClosing.
-        SwValoriModificati_internal = False
+        ' Cleared only after a successful save so that Me.Close does not raise the discard-changes
+        ' prompt in FormClosing.
 
         ' The dialog closes only when SPHardwareCreaOModifica returns True; otherwise it stays
         ' open with the entered values.
-        If ControlloOggettoHardware351.SPHardwareCreaOModifica() Then Me.Close()
+        If ControlloOggettoHardware351.SPHardwareCreaOModifica() Then
+            SwValoriModificati_internal = False
+            Me.Close()
+        End If
 
     End Sub
 #End Region
