@@ -20,6 +20,7 @@ Partial Public Class FormImpostaDimensioneMassimaAllegato
 
         ' Incoming values outside 0..1024 are clamped rather than rejected, so -5 shows as 0 and
         ' 2000 shows as 1024.
+        NumericUpDownDimensioneMassimaAllegato.Maximum = 1024
         If DimensioneMassimaAllegato < 0 Then
             NumericUpDownDimensioneMassimaAllegato.Value = 0
         ElseIf DimensioneMassimaAllegato > 1024 Then
