@@ -29,7 +29,7 @@ Public Class Issue31AlberoTest
     Private Shared Messaggi As New List(Of String)
 
     ' Right-clicks the node and clicks the item (then runs Poi); returns the modal windows it opened
-    ' (message boxes too), each answered with Risposta.
+    ' (message boxes too), each answered with Risposta, also when a closed one is shown again.
     Friend Shared Function Clic(N As TreeNode, Voce As String, Optional Risposta As DialogResult = DialogResult.Cancel, Optional Poi As Action = Nothing) As List(Of String)
         Dim Albero As TreeView = N.TreeView, Viste As New List(Of String), Gestite As New List(Of Form)
         N.EnsureVisible()
@@ -43,6 +43,7 @@ Public Class Issue31AlberoTest
                                           Next
                                           For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
                                               Gestite.Add(F) : Viste.Add(F.GetType().Name)
+                                              AddHandler F.FormClosed, Sub() Gestite.Remove(F)
                                               If TypeOf F.Tag Is String OrElse F.GetType().Name = "MessageBoxForm" Then Messaggi.Add(String.Join(" ", F.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(C) C.FieldType Is GetType(String)).Select(Function(C) C.GetValue(F))))
                                               Dim OK = F.Controls.Find("ButtonOK", True)
                                               If Risposta = DialogResult.Yes AndAlso OK.Length > 0 Then F.BeginInvoke(New MethodInvoker(AddressOf DirectCast(OK(0), Button).PerformClick)) Else F.BeginInvoke(New MethodInvoker(Sub() F.DialogResult = Risposta))

@@ -18,6 +18,7 @@ Public Class FormInserimentoData
         'Imposto nella label il testo
         Me.LabelData.Text = StringaData
         CalendarioPersonalizzatoData.SetValue(Formato, StringaFormatoData, StringaFormatoOra, ValoreIniziale)
+        Me.ValoreRitorno = False
         'Mostro la maschera modale
         ShowDialog()
         'ritorno i dati
