@@ -150,6 +150,7 @@ Public Class FormNuovoModuloStampa
 
         ' This needs a selected printer item whose Tag holds its PrinterSettings, as set by
         ' CaricaListaStampanti.
+        If Me.ImageComboBoxStampante.SelectedItem Is Nothing Then Exit Sub
         PrinterSettings = Me.ImageComboBoxStampante.SelectedItem.Tag
 
         ' The list is cleared first so that switching printers replaces the formats instead of
@@ -199,10 +200,10 @@ Public Class FormNuovoModuloStampa
         Dim LarghezzaCM As Single = 0
         Dim AltezzaCM As Single = 0
 
-        ' Every item except the last copies its paper size into the numeric fields and locks them.
-        ' The last item leaves the values as they are, and unlocks them only when
+        ' Every selected item copies its paper size into the numeric fields and locks them.
+        ' With no selection the values stay as they are, and are unlocked only when
         ' SwModuloConPagine_internal is False.
-        If Me.ImageComboBoxFormatoModulo.SelectedIndex <> Me.ImageComboBoxFormatoModulo.Items.Count - 1 Then
+        If Me.ImageComboBoxFormatoModulo.SelectedIndex >= 0 Then
 
             PaperSize = Me.ImageComboBoxFormatoModulo.SelectedItem.Tag
 
