@@ -117,7 +117,7 @@ Partial Public Class FormNuovoRuoloDataBase
             ConnectionDataBase.Close()
         End If
         ' On a command error the dialog stays open with the name selected for another try.
-        If ErroreWarning Then
+        If ErroreWarning Or ErroreInfo Then
             MsgBox(ErroreStr, MsgBoxStyle.Critical, My.Resources.Attenzione)
             TextBoxNuovoRuolo.SelectAll()
         Else
