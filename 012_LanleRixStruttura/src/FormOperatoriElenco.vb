@@ -75,7 +75,7 @@ Public Class FormOperatoriElenco
         OperatoreCreato = False
 
         ConnessioneSQL = New SqlConnection(SP30.StringaConnessione(NomeServer, NomeDataBase))
-        ' A failed open only sets the error flag; the list stays empty and no message is shown.
+        ' A failed open sets the error flag; the list stays empty and the error is shown at the end of loading.
         Try
             ConnessioneSQL.Open()
         Catch ex As Exception
@@ -115,6 +115,7 @@ Public Class FormOperatoriElenco
 
                             ImmagineLista.Image = Icone.ImageListDinamica.Images(Icone.IMMAGINE_OPERATORE)
                             ImmagineLista.Text = DescrizioneOperatore
+                            ImmagineLista.Tag = LoginOperatore
 
                             ListBoxOperatori.AddItem(ImmagineLista)
                         Loop
@@ -122,6 +123,9 @@ Public Class FormOperatoriElenco
                 End With
             End If
             ConnessioneSQL.Close()
+        End If
+        If ErroreConnessioneSQL Or ErroreComandoSQL Then
+            MsgBox(DescrizioneErroreSQL, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End If
     End Sub
 
@@ -163,9 +167,9 @@ Public Class FormOperatoriElenco
                 NuovoOperatore.Text = My.Resources.Proprietà_operatore & " " & Lista.Text
                 OperatoreCorretto = NuovoOperatore.ShowDialogConDati(DescrizioneOperatoreInterna, EMailOperatoreInterna, TelefonoOperatoreInterno)
             End If
-            ' The caller receives the displayed item text here, even when the edit dialog was
+            ' The caller receives the login read for the item here, even when the edit dialog was
             ' cancelled.
-            LoginOperatoreInterno = Lista.Text
+            LoginOperatoreInterno = Lista.Tag
 
             If OperatoreCorretto Then
                 OperatoreCreato = True
