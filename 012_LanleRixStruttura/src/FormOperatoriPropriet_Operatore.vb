@@ -131,6 +131,9 @@ Public Class FormOperatoriProprietàOperatore250
             '
             ConnessioneSQL.Close()
             '
+        Else
+            MsgBox(DescrizioneErroreSQL, vbCritical + vbOKOnly, My.Resources.Attenzione)
+            Me.Close()
         End If
         '
     End Sub
