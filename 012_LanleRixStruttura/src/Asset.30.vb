@@ -500,14 +500,14 @@ Partial Public Class Asset
                                                 AlberoScorri = True
                                                 NodoFornitore = NodoScorri
                                                 NodoFornitore.Text = DescrizioneFornitore
+                                                'Verifico se il nodo attivita e' gia' presente...
+                                                For Each NodoFiglio As System.Windows.Forms.TreeNode In NodoFornitore.Nodes
+                                                    Select Case NodoFiglio.Tag.TipoNodo
+                                                        Case TipoNodoAlberoStruttura.GruppoContrattiFornitore : NodoContratti = NodoFiglio
+                                                        Case TipoNodoAlberoStruttura.GruppoFornitoreGrafici : NodoGrafici = NodoFiglio
+                                                    End Select
+                                                Next
                                             End If
-                                            'Verifico se il nodo attivita e' gia' presente...
-                                            For Each NodoFiglio As System.Windows.Forms.TreeNode In NodoFornitore.Nodes
-                                                Select Case NodoFiglio.Tag.TipoNodo
-                                                    Case TipoNodoAlberoStruttura.GruppoContrattiFornitore : NodoContratti = NodoFiglio
-                                                    Case TipoNodoAlberoStruttura.GruppoFornitoreGrafici : NodoGrafici = NodoFiglio
-                                                End Select
-                                            Next
                                             NodoScorri = NodoScorri.NextNode
                                         Next
                                         ' A new supplier is appended after all existing children,
