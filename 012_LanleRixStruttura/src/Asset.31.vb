@@ -329,8 +329,8 @@ Partial Public Class Asset
 
                     NuovoNodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.AccessoNegato)
 
-                    NuovoNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE)
-                    NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE)
+                    NuovoNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
+                    NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 End If
             Else
                 ' Without a progress bar the count query is skipped and only the flag query
