@@ -220,6 +220,7 @@ Partial Public Class Asset
             End Try
             If ErroreComando = False Then
                 With LettoreClient
+                    Try
                     If .HasRows = True Then
                         ' Each row repeats the search among the parent's children, including nodes
                         ' added for earlier rows. A row whose node already exists renames that
@@ -281,7 +282,10 @@ Partial Public Class Asset
                             End If
                         Loop
                     End If
+                    Finally
                     .Close()
+                    ConnessioneClient.Close()
+                    End Try
                 End With
             Else
                 ' Unlike a connection failure, a query failure is treated as missing permission on
