@@ -48,6 +48,7 @@ Partial Public Class Asset
         ' or the tree stays frozen and the cursor stays an hourglass.
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         'Utilizzo le informazioni accodate al Tag del nodo padre
         NomeServer = NodoPadre.Tag.NomeServer
@@ -245,6 +246,11 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
+        End If
+
         'Elimino la barra di avanzamento
         If CaricamentoIniziato = True Then
             ' Hidden only if this load showed it, so a bar owned by the host is left alone
@@ -254,6 +260,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
