@@ -304,6 +304,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
         If Errore = False Then
+            Try
             'Carico tutti i tipi di work info dell'organizzazione corrente (in questo caso
             'il valore 302, "Informazioni generiche"
             'Avvio le query per il caricamento dei tipi di work info
@@ -382,7 +383,9 @@ Partial Public Class Asset
             End If
 
             'Chiudo la connessione
+            Finally
             Connessione.Close()
+            End Try
         Else
             'La connessione non è stata aperta correttamente
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
