@@ -436,6 +436,7 @@ Partial Public Class Asset
         ' A failed connection or role query adds nothing and shows no message, so users without
         ' rights simply see no folder.
         If Errore = False Then
+            Try
             'Determino se l'utenza SQL ha privilegi di sysadmin
             'Se sì, viene caricato il nodo, altrimenti no
             SQL = "select is_srvrolemember('sysadmin'), is_member('db_owner')"
@@ -484,7 +485,9 @@ Partial Public Class Asset
                 End With
             End If
 
+            Finally
             Connessione.Close()
+            End Try
         End If
     End Sub
 
