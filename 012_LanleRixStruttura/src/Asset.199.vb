@@ -82,6 +82,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreConnessioneMSSQL = False Then
+            Try
 
             ' The rows come sorted by code, so appended nodes follow that order. Existing children
             ' keep their positions.
@@ -187,7 +188,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
 
+            Finally
             MySqlConnection.Close()
+            End Try
 
         Else
 
