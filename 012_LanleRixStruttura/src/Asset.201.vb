@@ -89,6 +89,8 @@ Partial Public Class Asset
         ConnAziende1 = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
 
         Try
+
+        Try
             ConnAziende1.Open()
         Catch Err As Exception
             Errore = True
@@ -349,13 +351,16 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on the path where it was opened.
+            ' The connection is closed here on the path where it was opened.
             ConnAziende1.Close()
         Else
             ' Only a failed Open reaches the message box. Query failures are shown as Vietato
             ' nodes in the tree.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+
+        Finally
+            ConnAziende1.Close()
 
         ' The bar is hidden only if this call showed it. If the connection failed,
         ' CaricamentoConProgressBar is still False and the bar is left as it was.
@@ -367,6 +372,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
