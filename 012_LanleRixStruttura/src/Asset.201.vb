@@ -446,6 +446,7 @@ Partial Public Class Asset
         End Try
 
         If Errore = False Then
+            Try
 
             SqlAziende1 = "Select SIDModuloStampa, DescrizioneModuloStampa"
             SqlAziende1 &= " from ModuliStampa"
@@ -597,7 +598,9 @@ Partial Public Class Asset
 
             ' The connection is closed here only when Open succeeded. The other path shows the
             ' error instead.
+            Finally
             ConnAziende1.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
