@@ -119,6 +119,8 @@ Partial Public Class Asset
         ' ********************************************************************************
         Me.Albero.BeginUpdate()
 
+        Try
+
         ' ********************************************************************************
         ' Le informazioni vengono ereditate dal nodo padre.
         ' ********************************************************************************
@@ -424,6 +426,9 @@ Partial Public Class Asset
         End If
 
 
+        Finally
+            If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
+
         ' The bar is hidden only when it was shown above. On a connection failure it was never
         ' made visible.
         If ProgressBarAbilitata = True Then
@@ -439,6 +444,8 @@ Partial Public Class Asset
         ' Viene ripristinato l'aspetto del cursore del mouse.
         ' ********************************************************************************
         RaiseEvent MostraCursoreDefault()
+
+        End Try
 
     End Sub
 
