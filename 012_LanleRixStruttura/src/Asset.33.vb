@@ -81,6 +81,7 @@ Partial Public Class Asset
 
 
             If ErroreDataReader = False Then
+                Try
                 With dataReaderTemp
 
                     ' An empty result adds no node and shows no message.
@@ -158,6 +159,10 @@ Partial Public Class Asset
                     .Close()
 
                 End With
+                Finally
+                    dataReaderTemp.Close()
+                    m_SQLDati.Close()
+                End Try
 
 
             Else
@@ -212,6 +217,7 @@ Partial Public Class Asset
         ' calls.
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         'definizione parametri connessione
         NomeServer = NodoPadre.Tag.NomeServer
@@ -355,6 +361,7 @@ Partial Public Class Asset
 
 
                 If ErroreDataReader = False Then
+                    Try
                     With dataReaderTemp
 
                         If .HasRows Then
@@ -438,6 +445,10 @@ Partial Public Class Asset
                         .Close()
 
                     End With
+                    Finally
+                        dataReaderTemp.Close()
+                        m_SQLDati.Close()
+                    End Try
 
                 Else
                     ' A failure of the main query adds the same red ACCESSO_NEGATO node. It is
@@ -459,12 +470,14 @@ Partial Public Class Asset
             MsgBox(MsgErroreAccessoAlDataBase, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
         ' The bar is hidden only if this call made it visible.
         If CaricaProgressBar = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
 
     End Sub
