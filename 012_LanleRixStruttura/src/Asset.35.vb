@@ -314,6 +314,8 @@ Partial Public Class Asset
         ConnessioneAlServer = New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
 
         Try
+
+        Try
             'Apro la connessione
             ConnessioneAlServer.Open()
 
@@ -549,12 +551,17 @@ Partial Public Class Asset
 
         End If
 
+        Finally
+        ConnessioneAlServer.Close()
+
         ' The bar is hidden only when it was shown by this call.
         If Caricamento Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+
+        End Try
 
     End Sub
 
