@@ -60,6 +60,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
 
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -257,7 +258,7 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' Closed only on the path where Open succeeded.
+            ' Closed here on the path where Open succeeded, and again in the Finally block below.
             ConnessioneDitta.Close()
         Else
             ' A connection failure is reported only by this message box, and no node is added to
@@ -265,12 +266,17 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Messaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+            If Not MyDataReader Is Nothing AndAlso Not MyDataReader.IsClosed Then MyDataReader.Close()
+            If Not ConnessioneDitta Is Nothing Then ConnessioneDitta.Close()
+
         ' ProgressBarMaxVal is True only when the bar was made visible above.
         If ProgressBarMaxVal Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
@@ -320,6 +326,7 @@ Partial Public Class Asset
             Messaggio = ex.Message
         End Try
 
+        Try
         If Not ErroreConnessione Then
 
             Query = "Select SIDFlag1, DescrizioneFlag1"
@@ -412,6 +419,10 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Messaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If Not MyDataReader Is Nothing AndAlso Not MyDataReader.IsClosed Then MyDataReader.Close()
+            ConnessioneDitta.Close()
+        End Try
 
     End Sub
 
