@@ -24,7 +24,7 @@ Partial Public Class Asset
         Dim ConnessioneNonRiuscita As Boolean = False
         Dim MessaggioConnessione As String = ""
         Dim SPArrivo As New SP(ConnectionTimeOut_internal)
-        Dim ConnessioneDB As SqlClient.SqlConnection
+        Dim ConnessioneDB As SqlClient.SqlConnection = Nothing
         Dim ComandoDB As SqlClient.SqlCommand
         Dim DataReaderDB As SqlClient.SqlDataReader = Nothing
         Dim Progressivo As Long
@@ -44,6 +44,7 @@ Partial Public Class Asset
         ' Must be paired with the EndUpdate at the end of the method; every branch below falls
         ' through to it.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -219,8 +220,12 @@ Partial Public Class Asset
         If ProgressBarDisponibile = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
-        Albero.EndUpdate()
-        RaiseEvent MostraCursoreDefault()
+        Finally
+            If DataReaderDB IsNot Nothing AndAlso Not DataReaderDB.IsClosed Then DataReaderDB.Close()
+            If ConnessioneDB IsNot Nothing Then ConnessioneDB.Close()
+            Albero.EndUpdate()
+            RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds under a group node only its first organization in description order. Only one row is
@@ -268,6 +273,7 @@ Partial Public Class Asset
         End Try
 
         If ConnessioneNonRiuscita = False Then
+            Try
             SQLcode = "Select QueryRentadorQGFlag2Componenti.SIDQGFlag2 as SIDQGFlag2,"
             SQLcode += " QueryRentadorQGFlag2Componenti.SIDOrganizzazione as SIDOrganizzazione,"
             SQLcode += " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
@@ -348,7 +354,10 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
             End If
-            ConnessioneDB.Close()
+            Finally
+                If DataReaderDB IsNot Nothing AndAlso Not DataReaderDB.IsClosed Then DataReaderDB.Close()
+                ConnessioneDB.Close()
+            End Try
         Else
             ' This method runs once per group, so an unreachable server can show this box once for
             ' each group row.
