@@ -42,7 +42,7 @@ Partial Public Class Asset
         Dim LastNodeTree As Long
         Dim NodoInserito As Boolean
         Dim NodoTree As TreeNode
-        Dim MySQLConnection As SqlConnection
+        Dim MySQLConnection As SqlConnection = Nothing
         Dim MySQLCommand As SqlCommand
         Dim MySQLDataReader As SqlDataReader = Nothing
         Dim Errore As Boolean
@@ -63,6 +63,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
         'Aggiorno lo stato dell'albero
         Albero.BeginUpdate()
+        Try
 
         'Recupero le informazioni di connessione al server e al database dal Tag del nodo
         NomeServer = NodoPadre.Tag.NomeServer
@@ -698,6 +699,9 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErroreDB, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If MySQLDataReader IsNot Nothing Then MySQLDataReader.Close()
+        If MySQLConnection IsNot Nothing Then MySQLConnection.Close()
         ' The bar is hidden only when it was shown, that is, when it exists.
         If CaricamentoSenzaMessaggio = True Then
             'Tolgo la proogress bar
@@ -707,6 +711,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
