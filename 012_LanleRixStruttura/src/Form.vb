@@ -102,6 +102,7 @@ Public Class FormProprietàTipoHardwareModello
             End Try
 
             If Not Errore Then
+                Try
                 With DbReader
                     If .HasRows = True Then
                         ' Only the first row is read. The where clause filters on the full key.
@@ -114,7 +115,7 @@ Public Class FormProprietàTipoHardwareModello
                         End Try
                         DescrizioneProduttore = Trim(.GetString(2))
 
-                        If Not Errore Then
+                        If Not Errore AndAlso Buffer IsNot Nothing Then
                             ' The icon bytes go through a MemoryStream because Image.FromStream
                             ' needs a stream. GDI+ keeps reading from that stream for the life of
                             ' the image, so ms must stay open while the picture is shown.
@@ -126,6 +127,10 @@ Public Class FormProprietàTipoHardwareModello
 
                     .Close()
                 End With
+                Finally
+                    DbReader.Close()
+                    Connection.Close()
+                End Try
             End If
 
             Connection.Close()
@@ -186,9 +191,11 @@ Public Class FormProprietàTipoHardwareModello
                             ' read.
                             DescrizioneModelloOriginario = DescrizioneModello
 
-                            ms.Write(Buffer, 0, Buffer.Length)
-                            ms.Position = 0
-                            PictureBoxIcona.Image = Image.FromStream(ms)
+                            If Buffer IsNot Nothing Then
+                                ms.Write(Buffer, 0, Buffer.Length)
+                                ms.Position = 0
+                                PictureBoxIcona.Image = Image.FromStream(ms)
+                            End If
                         End If
                     Else
                         ' Il modello non esiste più
