@@ -107,6 +107,7 @@ Partial Public Class Asset
 
             If Not ErroreSQL Then
 
+                Try
                 With DatiComando
 
                     If .HasRows Then
@@ -197,6 +198,10 @@ Partial Public Class Asset
                     .Close()
 
                 End With
+                Finally
+                    DatiComando.Close()
+                    ConnessioneAlServer.Close()
+                End Try
 
             Else
 
