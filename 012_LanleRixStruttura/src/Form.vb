@@ -160,6 +160,7 @@ Public Class FormProprietàTipoHardwareModello
             End Try
 
             If Not Errore Then
+                Try
                 With DbReader
                     If .HasRows = True Then
                         .Read()
@@ -210,6 +211,10 @@ Public Class FormProprietàTipoHardwareModello
 
                     .Close()
                 End With
+                Finally
+                    DbReader.Close()
+                    Connection.Close()
+                End Try
             Else
                 MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 DescrizioneModello = ""
