@@ -324,7 +324,7 @@ Partial Public Class Asset
                             FromClause = FromClause & "        where DataSospensione is not null and DataChiusura is not null"
                             FromClause = FromClause & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataChiusura as date)) as QueryInterna"
                             FromClause = FromClause & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, Data) as QueryEsterna"
-                            FromClause = FromClause & " inner join GruppiSupportoOperatori"
+                            FromClause = FromClause & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                             FromClause = FromClause & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                             FromClause = FromClause & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
                             QueryTotali = "Select sum(ChiamateAperteTotali) as ChiamateAperteTotali,"
