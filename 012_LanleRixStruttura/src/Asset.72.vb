@@ -167,7 +167,7 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_area + " " + Nodo.Text
 
                 ' Each deeper location level repeats all the ancestor conditions on the
@@ -187,8 +187,8 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
-                    Where = " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_sito + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.BuildingServerDB250
@@ -206,9 +206,9 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
-                    Where = " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
-                    Where = " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    Where = Where + " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_building + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.PianoServerDB250
@@ -227,10 +227,10 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
-                    Where = " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
-                    Where = " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
-                    Where = " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    Where = Where + " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                    Where = Where + " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_piano + " " + Nodo.Text
 
                 Case TipoNodoAlberoStruttura.RoomServerDB250
@@ -250,11 +250,11 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
-                    Where = " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
-                    Where = " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
-                    Where = " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
-                    Where = " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    Where = Where + " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                    Where = Where + " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
+                    Where = Where + " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_room + " " + Nodo.Text
 
                 ' When the selected workstation is the decommission one itself, the branch
@@ -277,12 +277,12 @@ Partial Public Class Asset
                     SelectCount = SelectCount + SelectDati + Join + Predicate + GroupBy + ") as TabellaFinta"
                     SelectDati = SelectDati + Join + Predicate + GroupBy + OrderBy
                     Where = " and Postazioni.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
-                    Where = " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
-                    Where = " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
-                    Where = " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
-                    Where = " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
-                    Where = " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
-                    Where = " and Postazioni.SIDPostazione = '" & SIDPostazione.ToString & "'"
+                    Where = Where + " and Postazioni.SIDArea = '" & SIDArea.ToString & "'"
+                    Where = Where + " and Postazioni.SIDSito = '" & SIDSito.ToString & "'"
+                    Where = Where + " and Postazioni.SIDBuilding = '" & SIDBuilding.ToString & "'"
+                    Where = Where + " and Postazioni.SIDPiano = '" & SIDPiano.ToString & "'"
+                    Where = Where + " and Postazioni.SIDRoom = '" & SIDRoom.ToString & "'"
+                    Where = Where + " and Postazioni.SIDPostazione = '" & SIDPostazione.ToString & "'"
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_postazione + " " + Nodo.Text
 
                 ' Service-group branches use their own queries. These also group by NumeroCore
