@@ -348,10 +348,11 @@ Partial Public Class Asset
                     SelectCount = SelectCount + "        as QueryEsterna"
                     ' Where names the link table directly, so it only applies to a query in
                     ' which SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware
-                    ' is in scope. Unlike the Hardware-column branches, it does not include
+                    ' is in scope. Like the Hardware-column branches, it ends with
                     ' FiltroScarico.
                     Where = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
+                    Where = Where + FiltroScarico
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_gruppo_di_servizi + " " + Nodo.Text
 
                 ' An enterprise service is matched together with its service group. The link
@@ -406,6 +407,7 @@ Partial Public Class Asset
                     Where = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
+                    Where = Where + FiltroScarico
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_servizio_enterprise + " " + Nodo.Text
 
                 ' An object group is matched together with its service group and enterprise
@@ -461,6 +463,7 @@ Partial Public Class Asset
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                     Where = Where + " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
+                    Where = Where + FiltroScarico
                     Titolo = My.Resources.Elenco_sistemi_hardware_per_gruppo_di_oggetti + " " + Nodo.Text
 
                 ' From here on, the branches filter on columns of Hardware itself, with no
