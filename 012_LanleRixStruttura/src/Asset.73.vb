@@ -545,6 +545,7 @@ Partial Public Class Asset
 				SelectTabellaReale = SelectTabellaReale + WhereIniziale + GroupBy + OrderBy
 				WhereFinale = " and Hardware.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
 				WhereFinale &= " and Hardware.SIDTipoHardware = '" + SIDTipoHardware.ToString + "'"
+				WhereFinale &= " and Hardware.SIDProduttoreHardware = '" + SIDProduttoreHardware.ToString + "'"
 				WhereFinale &= " and Hardware.SIDModelloHardware = '" + SIDModelloHardware.ToString + "'"
 				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_modello + " " + NodoInteressato.Text
