@@ -348,6 +348,7 @@ Partial Public Class Asset
 				' that table.
 				WhereFinale = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" + SIDGruppoDiServizi.ToString + "'"
+				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_gruppo_di_servizi + " " + NodoInteressato.Text
 			' The enterprise service filter is added on top of the service group filter, not in
 			' place of it.
@@ -398,6 +399,7 @@ Partial Public Class Asset
 				WhereFinale = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" + SIDOrganizzazione.ToString + "'"
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" + SIDGruppoDiServizi.ToString + "'"
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" + SIDServizioEnterprise.ToString + "'"
+				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_servizio_enterprise + " " + NodoInteressato.Text
 			' The object group filter is added on top of the service group and enterprise service
 			' filters.
@@ -451,6 +453,7 @@ Partial Public Class Asset
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" + SIDGruppoDiServizi.ToString + "'"
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" + SIDServizioEnterprise.ToString + "'"
 				WhereFinale &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" + SIDGruppoDiOggetti.ToString + "'"
+				WhereFinale &= FiltroScaricati
 				TitoloFinestraSistemi = My.Resources.Resources.Elenco_sistemi_hardware_per_gruppo_di_oggetti + " " + NodoInteressato.Text
 			' Supplier, type, producer, model, cost-centre and flag nodes filter columns of
 			' Hardware directly, with no join. In these cases FiltroScaricati is part of both
