@@ -733,6 +733,7 @@ Partial Public Class Asset
                     InnerJoinQuerySelect350 = InnerJoinQuerySelect350 & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                     WhereQuerySelect350 = " and Hardware.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and Hardware.SIDTipoHardware = '" & Qs_IDTipoHardware350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & " and Hardware.SIDProduttoreHardware = '" & Qs_IDProduttore350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and Hardware.SIDModelloHardware = '" & Qs_IDModello350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & ArgomentoInnerJoin
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_modello & " " & NodoSelezionato.Text
