@@ -488,6 +488,7 @@ Partial Public Class Asset
                     ' different hardware.
                     WhereQuerySelect350 = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & Qs_IDGruppoDiServizi350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & ArgomentoInnerJoin
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_gruppo_di_servizi & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -543,6 +544,7 @@ Partial Public Class Asset
                     WhereQuerySelect350 = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & Qs_IDOrganizzazione350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & Qs_IDGruppoDiServizi350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & Qs_IDServizioEnterprise350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & ArgomentoInnerJoin
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_servizio_enterprise & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
@@ -601,6 +603,7 @@ Partial Public Class Asset
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & Qs_IDGruppoDiServizi350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & Qs_IDServizioEnterprise350.ToString & "'"
                     WhereQuerySelect350 = WhereQuerySelect350 & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & Qs_IDGruppoDiOggetti350.ToString & "'"
+                    WhereQuerySelect350 = WhereQuerySelect350 & ArgomentoInnerJoin
                     TestoIntestazione = My.Resources.Elenco_sistemi_hardware_per_gruppo_di_oggetti & " " & NodoSelezionato.Text
                     RaiseEvent RichiestaQueryElencoHardwareSistemi350(TipoQSHS, NomeServer, NomeDataBase, ConnectionTimeOut_internal, _
                                     Qs_IDOrganizzazione350, _
