@@ -1520,6 +1520,7 @@ Partial Public Class Asset
 
                     WhereQuerySistema = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
+                    WhereQuerySistema &= OpCancellati
 
                     TitoloQuerySistema = My.Resources.Elenco_applicazioni_installate_per_gruppo_di_servizi & " " & NodoSel.Text
 
@@ -1637,6 +1638,7 @@ Partial Public Class Asset
                     WhereQuerySistema = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & CodiceOrganizzazione.ToString & "'"
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
+                    WhereQuerySistema &= OpCancellati
 
                     TitoloQuerySistema = My.Resources.Elenco_applicazioni_installate_per_servizio_enterprise & " " & NodoSel.Text
 
@@ -1757,6 +1759,7 @@ Partial Public Class Asset
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                     WhereQuerySistema &= " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
+                    WhereQuerySistema &= OpCancellati
 
                     TitoloQuerySistema = My.Resources.Elenco_applicazioni_installate_per_gruppo_di_oggetti & " " & NodoSel.Text
 
