@@ -602,6 +602,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 QueryWhereOrganizzazioni = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
+                QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_gruppo_di_servizi & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -675,6 +676,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
+                QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_servizio_enterprise & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
@@ -748,6 +750,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
+                QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_gruppo_di_oggetti & " " & _
                   CStr(NodoAlbero.Text)
                 SwCentratoSuIDBase = False
