@@ -1,0 +1,43 @@
+Imports System.Linq.Expressions
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports LanleRix.Forms
+
+''' <summary>
+''' Issue 68, the mends of 012 Asset's list requests (Asset.72 to Asset.74) that a run without SQL
+''' Server can show: the condition the list passes on for its elements.
+''' </summary>
+Public Class Issue68AssetElenchiTest
+
+    ' The arguments of each event the control raised, by event name (the last raise kept).
+    Private Shared Function Argomenti(Controllo As Control) As Dictionary(Of String, Object())
+        Dim Visti As New Dictionary(Of String, Object())
+        For Each Evento In Controllo.GetType().GetEvents(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            Dim Parametri = Evento.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(P) Expression.Parameter(P.ParameterType)).ToArray()
+            Dim Valori = Expression.NewArrayInit(GetType(Object), Parametri.Select(Function(P) Expression.Convert(P, GetType(Object))))
+            Dim Registra = Expression.Call(Expression.Constant(Visti), Visti.GetType().GetMethod("set_Item"), Expression.Constant(Evento.Name), Valori)
+            Evento.AddEventHandler(Controllo, Expression.Lambda(Evento.EventHandlerType, Registra, Parametri).Compile())
+        Next
+        Return Visti
+    End Function
+
+    ' Sistemi hardware on an area (Asset.72, .73, .74): the condition passed on for the elements
+    ' keeps the organisation with the area, not the area alone.
+    <Xunit.Theory>
+    <Xunit.InlineData("3.0.1", "RichiestaQueryElencoHardwareSistemi250")>
+    <Xunit.InlineData("3.0.2", "RichiestaQueryElencoHardwareSistemi250")>
+    <Xunit.InlineData("3.5.1", "RichiestaQueryElencoHardwareSistemi350")>
+    Public Sub SistemiHardwarePerAreaTengonoLOrganizzazione(Versione As String, Evento As String)
+        Issue31AlberoTest.ConAlbero(Sub(Struttura)
+                                        Dim Visti = Argomenti(Struttura)
+                                        Dim N As TreeNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "Area", Versione)
+                                        Dim Tag = DirectCast(N.Tag, TipoNodo)
+                                        Tag.SIDOrganizzazione = Guid.NewGuid : Tag.SIDArea = Guid.NewGuid
+                                        Issue31AlberoTest.Clic(N, "CTMenuStripAssetHardwareElencoSistemiHardware", DialogResult.Yes)
+                                        Dim Dove = CStr(Visti(Evento).Last())
+                                        Xunit.Assert.Contains("Postazioni.SIDOrganizzazione = '" & Tag.SIDOrganizzazione.ToString & "'", Dove)
+                                        Xunit.Assert.Contains("Postazioni.SIDArea = '" & Tag.SIDArea.ToString & "'", Dove)
+                                    End Sub)
+    End Sub
+
+End Class
