@@ -1088,7 +1088,7 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "            SIDContratto, SIDCopertura, SIDPriorità, SIDHardware, DataApertura) < DataAssegnazione"
                                         QueryInterna = QueryInterna & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataAssegnazione as date)) as QueryInterna"
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataAssegnazione) as QueryEsterna"
-                                        QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
+                                        QueryInterna = QueryInterna & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -1184,7 +1184,7 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "            SIDContratto, SIDCopertura, SIDPriorità, SIDHardware, DataApertura) < DataChiusura"
                                         QueryInterna = QueryInterna & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataChiusura as date)) as QueryInterna"
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataChiusura) as QueryEsterna"
-                                        QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
+                                        QueryInterna = QueryInterna & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -1215,9 +1215,8 @@ Partial Public Class Asset
                                 ' operator case, so all groups are summed together for this
                                 ' operator.
                                 QueryInterna = QueryInterna & " where QueryEsterna.SIDOrganizzazione = '" & Organizzazione1.ToString & "'"
-                                ' The same join multiplicity applies here as in the grouped
-                                ' operator case. Every matching GruppiSupportoOperatori row
-                                ' repeats the counts it joins to.
+                                ' The join takes each operator of the organisation once,
+                                ' whatever the number of groups it belongs to.
                                 QueryInterna = QueryInterna & "   and GruppiSupportoOperatori.SIDOperatore = '" & Operatore1.ToString & "'"
                                 QueryInterna = QueryInterna & WhereData
                                 Query = Query & QueryInterna
