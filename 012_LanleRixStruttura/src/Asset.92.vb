@@ -1903,7 +1903,7 @@ Partial Public Class Asset
                             ' SIDOperatoreAssegnato equal to SIDOperatoreNT, not on the group.
                             ' When a group limit is wanted, it is applied to the call's own
                             ' SIDGruppoSupporto below.
-                            strSQLWhere = " inner join GruppiSupportoOperatori" _
+                            strSQLWhere = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" _
                                         & "   on (StoricoChiamate.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" _
                                         & "   and StoricoChiamate.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)"
                             strSQLWhere &= " where StoricoChiamate.SIDOrganizzazione = '" & theSIDOrganizzazione.ToString & "'"
@@ -1924,7 +1924,7 @@ Partial Public Class Asset
                                          & "   StoricoChiamate.NumeroChiamata"
                             strSQLCount &= strSQLWhere
                             strSQLQuery &= strSQLOrder
-                            strSQLWhere = " inner join GruppiSupportoOperatori" _
+                            strSQLWhere = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" _
                                         & "   on (VWStoricoChiamateChiuse.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" _
                                         & "   and VWStoricoChiamateChiuse.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)"
                             strSQLWhere &= " where VWStoricoChiamateChiuse.SIDOrganizzazione = '" & theSIDOrganizzazione.ToString & "'"
@@ -1940,7 +1940,7 @@ Partial Public Class Asset
                                          & "   VWStoricoChiamateChiuse.NumeroChiamata"
                             strProstChiamateChiuseCount &= strSQLWhere
                             strProstChiamateChiuse &= strSQLOrder
-                            strSQLWhere = " inner join GruppiSupportoOperatori" _
+                            strSQLWhere = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" _
                                         & "   on (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" _
                                         & "   and VWStoricoChiamateAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)"
                             strSQLWhere &= " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & theSIDOrganizzazione.ToString & "'"
