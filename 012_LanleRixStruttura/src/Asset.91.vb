@@ -252,6 +252,7 @@ Partial Public Class Asset
                ) = False Then
                 ' When ShowDialogConDati returns False the method stops here. No event is raised,
                 ' and the end-date prompt never appears.
+                DialogFormInserimentoData.Dispose()
                 Exit Sub
             End If
             If DataIniziale <> DATA_DUMMY Then
@@ -283,8 +284,10 @@ Partial Public Class Asset
                ) = False Then
                 ' Cancelling the end-date dialog also aborts the whole request, and a start date
                 ' already entered is lost.
+                DialogFormInserimentoData.Dispose()
                 Exit Sub
             End If
+            DialogFormInserimentoData.Dispose()
             If DataFinale <> DATA_DUMMY Then
                 AnnoF = Strings.Right("0000" & DataFinale.Year, 4)
                 MeseF = Strings.Right("00" & DataFinale.Month, 2)
@@ -2180,19 +2183,19 @@ Partial Public Class Asset
                     ' DoEvents processes pending window messages once the selection dialog has
                     ' closed, before the queries are built.
                     Application.DoEvents()
+                    DialogFormDialogSelezioneGenerico.Dispose()
                     ' BUTTON_0 ends the method without raising the event, just as cancelling a
                     ' date dialog does. The dates the user already gave are discarded.
                     If DialogRisultatoDialogSelezioneGenerico = DialogSelezioneGenericoBottoni.BUTTON_NESSUNO Then
                         Exit Sub
                     Else
                         ' The join ties the ticket to GruppiSupportoOperatori only by organization
-                        ' and SIDOperatoreNT, not by support group. A ticket therefore matches
-                        ' once for every row of this operator in the organization that carries the
-                        ' ticket's SIDOperatoreNT. An operator listed in several groups can make a
-                        ' ticket appear more than once in both the count and the list, with or
-                        ' without the group restriction below.
+                        ' and SIDOperatoreNT, not by support group, so that "all groups" reaches
+                        ' the operator's tickets in every group. The rows are made distinct on the
+                        ' columns used here, so an operator listed in several groups still gives
+                        ' each ticket once in both the count and the list.
                         ElencoBase = _
-                            " inner join GruppiSupportoOperatori" & _
+                            " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                             "   on (StoricoChiamate.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                             "   and StoricoChiamate.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                             " where StoricoChiamate.SIDOrganizzazione = '" + SidOrganizzazione.ToString + "'"
@@ -2219,7 +2222,7 @@ Partial Public Class Asset
                         ElencoTicketsChiusiConta = ElencoTicketsChiusiConta + ElencoBase
                         ElencoTicketsChiusi = ElencoTicketsChiusi + ElencoOrdinato
                         ElencoBase = _
-                            " inner join GruppiSupportoOperatori" & _
+                            " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                             "   on (VWStoricoChiamateChiuse.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                             "   and VWStoricoChiamateChiuse.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                             " where VWStoricoChiamateChiuse.SIDOrganizzazione = '" + SidOrganizzazione.ToString + "'"
@@ -2239,7 +2242,7 @@ Partial Public Class Asset
                         ElencoChiamateChiuseConta = ElencoChiamateChiuseConta + ElencoBase
                         ElencoChiamateChiuse = ElencoChiamateChiuse + ElencoOrdinato
                         ElencoBase = _
-                            " inner join GruppiSupportoOperatori" & _
+                            " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                             "   on (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                             "   and VWStoricoChiamateAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                             " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" + SidOrganizzazione.ToString + "'"
@@ -2660,7 +2663,7 @@ Partial Public Class Asset
                         "   VWStoricoChiamateAssegnateAMe.NumeroChiamata"
                     ElencoChiamateAperteConta = ElencoChiamateAperteConta + ElencoBase
                     ElencoChiamateAperte = ElencoChiamateAperte + ElencoOrdinato
-                    NomeQuery = My.Resources.Elenco_chiamate_aperte_per_flag + " " + TN.Text
+                    NomeQuery = My.Resources.Elenco_chiamate_chiuse_per_flag + " " + TN.Text
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
                 Case TipoNodoAlberoStruttura.Flag2Hardware
@@ -2725,7 +2728,7 @@ Partial Public Class Asset
                         "   VWStoricoChiamateAssegnateAMe.NumeroChiamata"
                     ElencoChiamateAperteConta = ElencoChiamateAperteConta + ElencoBase
                     ElencoChiamateAperte = ElencoChiamateAperte + ElencoOrdinato
-                    NomeQuery = My.Resources.Elenco_chiamate_aperte_per_flag + " " + TN.Text
+                    NomeQuery = My.Resources.Elenco_chiamate_chiuse_per_flag + " " + TN.Text
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
                 Case TipoNodoAlberoStruttura.Flag3Hardware
@@ -2789,7 +2792,7 @@ Partial Public Class Asset
                         "   VWStoricoChiamateAssegnateAMe.NumeroChiamata"
                     ElencoChiamateAperteConta = ElencoChiamateAperteConta + ElencoBase
                     ElencoChiamateAperte = ElencoChiamateAperte + ElencoOrdinato
-                    NomeQuery = My.Resources.Elenco_chiamate_aperte_per_flag + " " + TN.Text
+                    NomeQuery = My.Resources.Elenco_chiamate_chiuse_per_flag + " " + TN.Text
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
                 Case TipoNodoAlberoStruttura.VoceContratto
@@ -3028,6 +3031,8 @@ Partial Public Class Asset
                     RaiseEvent RichiestaQueryChiamateChiuse250(NomeServer, NomeDataBase, ConnectionTimeOut_internal, VersioneDataBase, ElencoTicketsChiusiConta, ElencoChiamateChiuseConta, ElencoChiamateAperteConta, ElencoTicketsChiusi, ElencoChiamateChiuse, ElencoChiamateAperte, NomeQuery)
 
             End Select
+        Else
+            DialogFormInserimentoData.Dispose()
         End If
     End Sub ' EnumeraChiamateChiuse250
 
