@@ -68,11 +68,11 @@ Partial Public Class Asset
             Else
                 Dim SitoTemp As New SitoAggiornamento
                 Try
-                    ' Only site index 0 is read. An exception is caught here so loading the tree
-                    ' goes on. SitoTemp is then shown on the node and stored in its Tag.
+                    ' Only site index 0 is read. An exception from this read reaches the caller.
                     mcro = MetodiRemoti.LeggiSito(StringaShareConnettoreLanleRix, 0, SitoTemp)
                 Catch Ecc As Exception
                     Dim stringa As String = Ecc.Message
+                    Throw
                 End Try
 
                 If mcro = ReturnGestioneSiti.LETTURA_SITO_ESEGUITA Then
