@@ -1,0 +1,60 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Issue 68, the mends of 012 Asset's list and chart items (Asset.40 to Asset.93) that a run without
+''' SQL Server can show: the dialogs they open are released when they end, and the 2.5 list of
+''' closed tickets of a hardware flag is titled as a list of closed tickets.
+''' </summary>
+Public Class Issue68AssetDialoghiTest
+
+    ' The date and choice dialogs of the backlog chart (Asset.40), the 2.5 closed tickets (Asset.91),
+    ' the 3.5.1 closed tickets (Asset.93) and the hardware of a type of workstation (Asset.56) are
+    ' disposed once the item ends (a dialog is answered OK, and Cancel when shown again).
+    <Xunit.Theory>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1")>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Organizzazione250", "2.5.0")>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "ServerAggiornato", "3.5.1")>
+    <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiInPostazioniDiTipoSpecifico", "Area", "3.0.2")>
+    Public Sub IDialoghiSonoRilasciati(Voce As String, Tipo As String, Versione As String)
+        Issue31AlberoTest.ConAlbero(Sub(Struttura)
+                                        Dim Aperti As New List(Of Form)
+                                        Using Orologio As New Timer With {.Interval = 20}
+                                            AddHandler Orologio.Tick, Sub() Aperti.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal AndAlso F.GetType().Name <> "MessageBoxForm" AndAlso Not Aperti.Contains(F)).ToList())
+                                            Orologio.Start()
+                                            Issue31AlberoTest.Clic(Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, Tipo, Versione), Voce, DialogResult.Yes)
+                                        End Using
+                                        Xunit.Assert.NotEmpty(Aperti)
+                                        Xunit.Assert.All(Aperti, Sub(F) Xunit.Assert.True(F.IsDisposed, F.GetType().Name))
+                                    End Sub)
+    End Sub
+
+    ' The 2.5 list of closed tickets of a hardware flag is titled with the closed-tickets text (Asset.91).
+    <Xunit.Fact>
+    Public Sub ElencoChiusoDelFlagHardwareHaIlTitoloDelleChiuse()
+        Issue31AlberoTest.ConAlbero(Sub(Struttura)
+                                        Dim Titolo As String = Nothing
+                                        AddHandler Struttura.RichiestaQueryChiamateChiuse250, Sub(NomeServer, NomeDataBase, Attesa, Versione, Conta1, Conta2, Conta3, Elenco1, Elenco2, Elenco3, NomeQuery) Titolo = NomeQuery
+                                        Struttura.Albero.SelectedNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "Flag1Hardware", "2.5.0")
+                                        Conferma(AddressOf Struttura.EnumeraChiamateChiuse250)
+                                        Xunit.Assert.StartsWith("Elenco chiamate chiuse per flag ", Titolo)
+                                    End Sub)
+    End Sub
+
+    ' Runs Azione answering each showing of the modal windows it opens: OK where there is one, else Yes.
+    Private Shared Sub Conferma(Azione As Action)
+        Dim Risposte As New List(Of Form)
+        Using Orologio As New Timer With {.Interval = 50}
+            AddHandler Orologio.Tick, Sub()
+                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso A.Visible AndAlso Not Risposte.Contains(A)).ToList()
+                                              Risposte.Add(F)
+                                              AddHandler F.VisibleChanged, Sub() If Not F.Visible Then Risposte.Remove(F)
+                                              Dim OK = F.Controls.Find("ButtonOK", True)
+                                              F.BeginInvoke(New MethodInvoker(Sub() If OK.Length > 0 Then DirectCast(OK(0), Button).PerformClick() Else F.DialogResult = DialogResult.Yes))
+                                          Next
+                                      End Sub
+            Orologio.Start()
+            Azione()
+        End Using
+    End Sub
+
+End Class
