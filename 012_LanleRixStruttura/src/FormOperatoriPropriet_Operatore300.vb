@@ -132,7 +132,7 @@ Public Class FormOperatoriProprietàOperatore300
                         TelefonoOperatore = Trim(.GetString(2))
                         ' Only the login column is guarded. suser_sname returns NULL when the SID
                         ' cannot be resolved, and GetString throws on NULL. The placeholder then
-                        ' shows up in the node label and is passed to the save.
+                        ' shows up in the node label; the save sends an empty login instead.
                         Try
                             LoginOperatore = Trim(.GetString(3))
                         Catch ex As Exception
@@ -183,12 +183,13 @@ Public Class FormOperatoriProprietàOperatore300
         EMailOperatore = Trim(TextBoxEMailOperatore.Text)
         TelefonoOperatore = Trim(TextBoxTelefonoOperatore.Text)
         ' The procedure is given the login read in CaricaDati and never SIDOperatore, so the login
-        ' must be loaded before OK is pressed.
+        ' must be loaded before OK is pressed. The placeholder of an unresolved login never reaches
+        ' it: an empty login is sent, as FormOperatoriProprietàOperatore350 does.
         Variabili.SPOperatoreCreaOModifica_ASYNC(NomeServer, NomeDataBase, False, _
                                            SIDOrganizzazione, _
                                            FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, _
                                            SIDGruppoSupporto, _
-                                           LoginOperatore, _
+                                           If(LoginOperatore = "---\---", "", LoginOperatore), _
                                            DescrizioneOperatore, False, _
                                            EMailOperatore, TelefonoOperatore)
         If Not Variabili.ErroreProcedura Then
