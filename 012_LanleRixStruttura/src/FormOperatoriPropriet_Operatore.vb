@@ -163,10 +163,10 @@ Public Class FormOperatoriProprietàOperatore250
         ' ********************************************************************************
         DescrizioneOperatore = Trim$(TextBoxDescrizioneOperatore.Text)
         ' The trimmed description is kept in the field so the node label below uses the same text
-        ' that was sent.
+        ' that was sent. The placeholder of an unresolved login is sent as an empty login.
         SP.SPOperatoreCreaOModifica_ASYNC(NomeServer, NomeDataBase, False, _
                                           SIDOrganizzazione, SIDGruppoSupporto, FunzioniRentador.GUID_NULLO, FunzioniRentador.GUID_NULLO, _
-                                          LoginOperatore, DescrizioneOperatore, False, "", "")
+                                          If(LoginOperatore = "---\---", "", LoginOperatore), DescrizioneOperatore, False, "", "")
         ' The dialog stays open on error, so the user can correct the text and press OK again.
         If SP.ErroreProcedura = False Then
             ' Label format is description, space, login in brackets. For example, "Desk 1" and
