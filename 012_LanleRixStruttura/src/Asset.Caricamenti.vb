@@ -209,6 +209,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
 
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -442,18 +443,19 @@ Partial Public Class Asset
 
             End If
 
-            ConnessioneAlServer.Close()
-
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
 
         End If
 
+        Finally
+        If Not ConnessioneAlServer Is Nothing Then ConnessioneAlServer.Close()
         If Caricamento Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -489,6 +491,7 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -650,18 +653,19 @@ Partial Public Class Asset
                 End If
             End If
 
-            ConnessioneDatabase.Close()
-
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not ConnessioneDatabase Is Nothing Then ConnessioneDatabase.Close()
         If EsisteProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -811,6 +815,7 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -1001,17 +1006,19 @@ Partial Public Class Asset
             End If
 
 
-            cn.Close()
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
 
+        Finally
+        If Not cn Is Nothing Then cn.Close()
         If CaricaNumeroRecord Then
             Me.ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1328,6 +1335,7 @@ Partial Public Class Asset
         End If
 
         Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Dim ErroreDiConnessione As Boolean
         Dim EccezioneConnessione As Exception
@@ -1484,15 +1492,17 @@ Partial Public Class Asset
                     nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 End If
             End If
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        Connessione.Close()
         If ConProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1792,6 +1802,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
 
         Me.Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -1951,11 +1962,12 @@ Partial Public Class Asset
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
             End If
-            cn.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Message, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not cn Is Nothing Then cn.Close()
         If ProgressBarteDefinito Then
             Me.ProgressBarCaricamentoDati_internal.Visible = False
         End If
@@ -1963,6 +1975,7 @@ Partial Public Class Asset
         Me.Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
 
     End Sub
@@ -2142,6 +2155,7 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         NomeSrv = NodoPadre.Tag.NomeServer
         NomeDb = NodoPadre.Tag.NomeDataBase
@@ -2310,18 +2324,19 @@ Partial Public Class Asset
 
             End If
 
-            ObjCon.Close()
-
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not ObjCon Is Nothing Then ObjCon.Close()
         If ElaborazioneAttiva Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -2353,6 +2368,7 @@ Partial Public Class Asset
         NodoPadre.Tag.NodoAperto = True
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -2519,15 +2535,17 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO_VIETATO)
                 End If
             End If
-            connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & messaggiodierrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not connessione Is Nothing Then connessione.Close()
         If ProgressBarPresente = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -2704,6 +2722,7 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -2900,16 +2919,18 @@ Partial Public Class Asset
                     SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
                 End If
             End If
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
         If CaricamentoProgressivo Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -3111,6 +3132,7 @@ Partial Public Class Asset
     RaiseEvent MostraCursoreClessidra()
 
     Albero.BeginUpdate()
+    Try
 
     s_NomeServer = NodoPadre.Tag.NomeServer
     s_NomeDatabase = NodoPadre.Tag.NomeDataBase
@@ -3369,19 +3391,20 @@ Partial Public Class Asset
 
       End If
 
-      Cn.Close()
-
     Else
 
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & s_MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
     End If
 
+    Finally
+    If Not Cn Is Nothing Then Cn.Close()
     If ProgressBarVisibile Then
       ProgressBarCaricamentoDati_internal.Visible = False
     End If
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
+    End Try
 
   End Sub
 
@@ -3615,6 +3638,7 @@ Partial Public Class Asset
 		If NodoPadre.FirstNode.Tag.TipoNodo = TipoNodoAlberoStruttura.ErroreAccessoNegato Then NodoPadre.FirstNode.Remove()
 
 		Dim Connessione As New SqlConnection(sp.StringaConnessione(NomeServer, NomeDataBase))
+		Try
 
 		Try
 			Connessione.Open()
@@ -3763,16 +3787,18 @@ Partial Public Class Asset
 					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
 				End If
 			End If
-			Connessione.Close()
 		Else
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
+		Finally
+		Connessione.Close()
 		If ProgressBarAttiva Then
 			Me.ProgressBarCaricamentoDati_internal.Visible = False
 		End If
 		Me.Albero.EndUpdate()
 
 		RaiseEvent MostraCursoreDefault()
+		End Try
 
 	End Sub
 
@@ -3912,7 +3938,7 @@ Partial Public Class Asset
             queryBase = queryBase & " inner join CentriSubSubCosto"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubSubCosto.SIDOrganizzazione"
             queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubSubCosto.SIDCentroCosto"
-            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubSubCosto.SIDCentroSubCosto"
             queryBase = queryBase & "   and Hardware.SIDCentroSubSubCosto = CentriSubSubCosto.SIDCentroSubSubCosto)"
             queryBase = queryBase & " inner join Contratti"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
@@ -4085,7 +4111,7 @@ Partial Public Class Asset
             queryBase = queryBase & " inner join CentriSubSubCosto"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = CentriSubSubCosto.SIDOrganizzazione"
             queryBase = queryBase & "   and Hardware.SIDCentroCosto = CentriSubSubCosto.SIDCentroCosto"
-            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubCosto.SIDCentroSubCosto"
+            queryBase = queryBase & "   and Hardware.SIDCentroSubCosto = CentriSubSubCosto.SIDCentroSubCosto"
             queryBase = queryBase & "   and Hardware.SIDCentroSubSubCosto = CentriSubSubCosto.SIDCentroSubSubCosto)"
             queryBase = queryBase & " inner join Contratti"
             queryBase = queryBase & "   on (Hardware.SIDOrganizzazione = Contratti.SIDOrganizzazione"
@@ -4168,6 +4194,7 @@ Partial Public Class Asset
         End If
 
         Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Dim ErroreDiConnessione As Boolean
         Dim EccezioneConnessione As Exception
@@ -4324,15 +4351,17 @@ Partial Public Class Asset
                     nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 End If
             End If
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        Connessione.Close()
         If ConProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -4381,6 +4410,7 @@ Partial Public Class Asset
         End If
 
         Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
 
         Dim ErroreDiConnessione As Boolean
         Dim EccezioneConnessione As Exception
@@ -4535,15 +4565,17 @@ Partial Public Class Asset
                     nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 End If
             End If
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        Connessione.Close()
         If ConProgressBar = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
