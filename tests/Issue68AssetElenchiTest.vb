@@ -40,4 +40,19 @@ Public Class Issue68AssetElenchiTest
                                     End Sub)
     End Sub
 
+    ' Esporta elenco of an organisation on 2.5 and 3.0.0 (Asset.Caricamenti, like Asset.45): the
+    ' sub-sub-cost centres are joined on their own sub-cost key, so no hardware row is repeated.
+    <Xunit.Theory>
+    <Xunit.InlineData("Organizzazione250", "2.5.0", "RichiestaQueryEsportaOrganizzazione250")>
+    <Xunit.InlineData("Organizzazione", "3.0.0", "RichiestaQueryEsportaOrganizzazione300")>
+    Public Sub EsportaOrganizzazioneUnisceISottoSottoCentriPerIlLoroSottoCentro(Tipo As String, Versione As String, Evento As String)
+        Issue31AlberoTest.ConAlbero(Sub(Struttura)
+                                        Dim Visti = Argomenti(Struttura)
+                                        Issue31AlberoTest.Clic(Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, Tipo, Versione), "CTMenuStripAssetEsportaElenco", DialogResult.Yes)
+                                        For Each Query In {CStr(Visti(Evento)(3)), CStr(Visti(Evento)(4))}
+                                            Xunit.Assert.Contains("and Hardware.SIDCentroSubCosto = CentriSubSubCosto.SIDCentroSubCosto", Query)
+                                        Next
+                                    End Sub)
+    End Sub
+
 End Class
