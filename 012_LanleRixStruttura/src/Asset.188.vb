@@ -42,6 +42,7 @@ Partial Public Class Asset
         ' Paired with EndUpdate at the end. Any exit added in between must still reach EndUpdate
         ' and MostraCursoreDefault.
         Albero.BeginUpdate()
+        Try
 
         Server = NodoPadre.Tag.NomeServer
         DataBase = NodoPadre.Tag.NomeDataBase
@@ -297,9 +298,6 @@ Partial Public Class Asset
 
             End If
 
-            ' Reached only on the path where Open succeeded.
-            SQLConnection.Close()
-
         Else
             '
             ' ***************************************
@@ -309,6 +307,11 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If SQLConnection IsNot Nothing Then
+            SQLConnection.Close()
+        End If
+
         If UsaProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
@@ -316,6 +319,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' Restores the cursor switched to the hourglass at the start.
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -348,6 +352,7 @@ Partial Public Class Asset
         NodoPadre.Tag.NodoAperto = True
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         Server = NodoPadre.Tag.NomeServer
         DataBase = NodoPadre.Tag.NomeDataBase
@@ -578,8 +583,6 @@ Partial Public Class Asset
 
             End If
 
-            SQLConnection.Close()
-
         Else
             '
             ' ***************************************
@@ -589,12 +592,18 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If SQLConnection IsNot Nothing Then
+            SQLConnection.Close()
+        End If
+
         If UsaProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
