@@ -60,6 +60,7 @@ Partial Public Class Asset
         ' Redrawing of the tree is suspended until the EndUpdate call at the end of the method, so
         ' the two calls have to stay paired.
         Albero.BeginUpdate()
+        Try
 
         ' The parent Tag is read through late binding; casting it to Object does not change how
         ' the member is looked up.
@@ -963,12 +964,15 @@ Partial Public Class Asset
                     NuovoNodoConnettoreAggingomanto.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_CONNETTORE_VIETATO)
                 End If
             End If
-
-            'Chiudo e basta la connessione
-            ConnessioneDB.Close()
         Else
             'Errore di connessione al data Base
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreConnessioneMessaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        Finally
+        'Chiudo e basta la connessione
+        If ConnessioneDB IsNot Nothing Then
+            ConnessioneDB.Close()
         End If
 
         ' The bar is hidden only if this call made it visible.
@@ -979,6 +983,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' The default cursor is restored to match the hourglass raised at the start.
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
