@@ -108,6 +108,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErroreRilevato Then
+            Try
 
             CMD_SELECT = "Select SIDPagina, DescrizionePagina"
             CMD_SELECT &= " from ModuliStampaPagine"
@@ -292,7 +293,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             sc.Close()
+            End Try
 
         Else
 
@@ -352,6 +355,7 @@ Partial Public Class Asset
         ' Every branch below falls through to EndUpdate and MostraCursoreDefault at the end; an
         ' early Return here would leave the tree frozen and the hourglass showing.
         Albero.BeginUpdate()
+        Try
 
         ' Tag is Object, so these reads are late-bound at run time, and the parent's tag must
         ' expose every one of these members.
@@ -702,8 +706,6 @@ Partial Public Class Asset
 
             End If
 
-            sc.Close()
-
         Else
 
             ' A connection failure shows a message only; the existing page nodes are kept as they
@@ -711,6 +713,11 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & _
                                          DescrizioneErrore, , My.Resources.Attenzione)
 
+        End If
+
+        Finally
+        If Not sc Is Nothing Then
+            sc.Close()
         End If
 
         ' Conta is True only when the bar was made visible, so it is hidden on the same paths,
@@ -724,6 +731,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
