@@ -60,6 +60,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreConnessione = False Then
+            Try
 
             '-----------------------------------------------------------------------------------
             Sql = "Select SIDFlag2Hardware, DescrizioneFlag2Hardware"
@@ -169,7 +170,9 @@ Partial Public Class Asset
             End If
 
             '-----------------------------------------------------------------------------------
+            Finally
             Connessione.Close()
+            End Try
 
         Else
             ' On connection failure the reader is never opened and no node is added. The server's
@@ -216,6 +219,7 @@ Partial Public Class Asset
         ' the end of the method. Any new exit path must still reach them.
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         Server = NodoPadre.Tag.NomeServer
         DataBase = NodoPadre.Tag.NomeDataBase
@@ -444,13 +448,15 @@ Partial Public Class Asset
                 End If
             End If
 
-            '-----------------------------------------------------------------------------------
-            Connessione.Close()
-
         Else
             ' A failed connection adds no node, so the parent stays without children and only the
             ' message reports the error.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & TestoErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
 
         If EseguoProgressBar = True Then
@@ -458,6 +464,7 @@ Partial Public Class Asset
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
