@@ -64,6 +64,7 @@ Partial Public Class Asset
     End Try
 
     If NonConnesso = False Then
+      Try
 
       StrSql = "Select SIDFlag3ServizioEnterprise, DescrizioneFlag3ServizioEnterprise"
       StrSql = StrSql & " from TipiFlag3ServizioEnterprise"
@@ -165,7 +166,9 @@ Partial Public Class Asset
 
       End If
 
+      Finally
       Cnt.Close()
+      End Try
 
     Else
 
@@ -215,6 +218,7 @@ Partial Public Class Asset
 
     'Azioni rentador prima del caricamento dati
     Albero.BeginUpdate()
+    Try
 
     'Corrected-OptionOff: ArgumentsObbligatory
     NomeServer = NodoPadre.Tag.NomeServer
@@ -448,15 +452,18 @@ Partial Public Class Asset
         End If
       End If
 
-      ' The connection is closed on both the success and the read-failure paths.
-      Cnt.Close()
-
     Else
 
       ' On connection failure, only a message is shown. The cleanup above has already run, and the
       ' progress bar was never shown.
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & ErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
+    End If
+
+    Finally
+    ' The connection is closed on every path, also when reading a row throws.
+    If Not Cnt Is Nothing Then
+      Cnt.Close()
     End If
 
     ' The bar is hidden only when this call made it visible.
@@ -469,6 +476,7 @@ Partial Public Class Asset
     ' after them.
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
+    End Try
 
   End Sub
 
