@@ -46,6 +46,7 @@ Partial Public Class Asset
         Dim ConProgressBar As Boolean
         Dim MessaggioErrore As String
         Dim ObjSP As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
+        Dim Connessione As SqlClient.SqlConnection = Nothing
 
         ' The node is marked as opened before any query runs, so the flag is set even when the
         ' connection or a command fails.
@@ -55,6 +56,7 @@ Partial Public Class Asset
         ' Every path below reaches EndUpdate and the default-cursor event at the end. A new
         ' early exit must keep that pairing.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -82,7 +84,7 @@ Partial Public Class Asset
             Next i
         End If
 
-        Dim Connessione As New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
+        Connessione = New SqlClient.SqlConnection(ObjSP.StringaConnessione(NomeServer, NomeDataBase))
 
         Dim ErroreDiConnessione As Boolean
         Dim EccezioneConnessione As Exception
@@ -268,11 +270,15 @@ Partial Public Class Asset
                     nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 End If
             End If
-            Connessione.Close()
         Else
             ' A connection failure shows a message box and adds no node. A failed command
             ' instead adds a denied-access node.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
 
         ' The bar is hidden only if this call showed it.
@@ -280,6 +286,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 
@@ -325,6 +332,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreDiConnessione = False Then
+            Try
             Dim CommandSQL As String
 
 
@@ -433,7 +441,9 @@ Partial Public Class Asset
                 nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_FLAG_VIETATO)
             End If
 
+            Finally
             Connessione.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
