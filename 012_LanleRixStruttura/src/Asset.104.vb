@@ -60,6 +60,7 @@ Partial Public Class Asset
             DescrizioneErrore = ex.Message
         End Try
         If ErroreInConnessioneDataBase = False Then
+            Try
             Query = "Select SIDPriorità, DescrizionePriorità"
             Query &= " from ContrattiTipiPriorità"
             Query &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -148,7 +149,9 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
             End If
+            Finally
             Connessione.Close()
+            End Try
         Else
             ' Only a connection failure produces a message box. Query failures show up as tree
             ' nodes instead.
@@ -192,6 +195,7 @@ Partial Public Class Asset
         ' Redraw is suspended while many nodes are added. It is paired with EndUpdate at the
         ' end, which every branch reaches.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -364,9 +368,12 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                 End If
             End If
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
         ' The bar is hidden only when this method made it visible. Without a progress bar,
         ' OkSegnalibro stays False.
@@ -375,6 +382,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' This is raised on every path, pairing with MostraCursoreClessidra above.
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 #End Region
 
