@@ -49,6 +49,7 @@ Partial Public Class Asset
 
         ' Redraw is suspended until EndUpdate at the end, which every normal path reaches.
         Me.Albero.BeginUpdate()
+        Try
 
         ' Tag is late bound, so the parent's Tag must expose these members. They are copied into
         ' each new child so it can be loaded from its own Tag.
@@ -308,16 +309,17 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on this path. When the open failed there is nothing to
-            ' close.
-            cn.Close()
-
         Else
 
             ' After a connection error the tree keeps its earlier children, minus any
             ' access-denied nodes removed above.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
+        End If
+
+        Finally
+        If Not cn Is Nothing Then
+            cn.Close()
         End If
 
         ' The bar is hidden only when this call made it visible.
@@ -328,6 +330,7 @@ Partial Public Class Asset
         Me.Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -373,6 +376,7 @@ Partial Public Class Asset
         End Try
 
         If OccorsoErroreConnessione = False Then
+            Try
 
             SQL = "Select SIDCopertura, DescrizioneCopertura"
             SQL = SQL & " from ContrattiTipiCopertura"
@@ -477,7 +481,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             cn.Close()
+            End Try
 
         Else
 
