@@ -65,6 +65,7 @@ Partial Public Class Asset
         End Try
 
         If Not FlagErrore Then
+            Try
 
             '
             '   recupera la lista dei Tipi Piano Operativo 2 relativo al Tipo Piano Operativo 1
@@ -153,7 +154,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -206,6 +209,7 @@ Partial Public Class Asset
         ' Paired with EndUpdate and MostraCursoreDefault at the end. Nothing in between may leave
         ' the method early, or the tree stays frozen and the wait cursor stays on.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDB = NodoPadre.Tag.NomeDataBase
@@ -413,12 +417,15 @@ Partial Public Class Asset
                 End If
             End If
 
-            Connessione.Close()
-
         Else
             ' An open failure only shows the message box. No access-denied node is added, so the
             ' parent keeps whatever children it already had.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
 
         ' Hides the bar only if this call made it visible.
@@ -427,6 +434,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
