@@ -365,6 +365,7 @@ Partial Public Class Asset
         ' Suspends tree repainting while nodes are removed and added. It is matched by the
         ' EndUpdate at the end.
         Albero.BeginUpdate()
+        Try
 
         DB_NomeServer = NodoPadre.Tag.NomeServer
 
@@ -749,16 +750,15 @@ Partial Public Class Asset
 
             End If
 
-            ' Reached only when Open succeeded. Readers are closed before this, and the connection
-            ' is closed whether or not the queries failed.
-            Connessione.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore,
                    MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
 
         ' MostraBarraScorrimento is False when the connection failed, so the bar is hidden only if
         ' it was shown.
@@ -771,6 +771,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
