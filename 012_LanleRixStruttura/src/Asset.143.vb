@@ -43,6 +43,7 @@ Partial Public Class Asset
 
     ' Must stay paired with EndUpdate at the end of the method, or the tree stops repainting.
     Me.Albero.BeginUpdate()
+    Try
 
     'Prendo le informazioni del server e del database
     NomeServer = NodoPadre.Tag.NomeServer
@@ -243,12 +244,12 @@ Partial Public Class Asset
         End If
       End If
 
-      '-------------------------------------------------------------------------
-      cn.Close()
-
     Else
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + ConnessioneMessaggioAccessoNegato, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
     End If
+
+    Finally
+    If Not cn Is Nothing Then cn.Close()
 
     ' The bar is hidden only if this method showed it.
     If VuotaProgressBar = True Then
@@ -261,6 +262,7 @@ Partial Public Class Asset
 
     ' Restores the cursor set by the event raised at the start.
     RaiseEvent MostraCursoreDefault()
+    End Try
 
   End Sub
   Private Sub CaricaUtentiOGruppiPrimoValore(ByRef NodoPadre As TreeNode)
