@@ -294,6 +294,7 @@ Partial Public Class Asset
 
         Dim Errore As Boolean
 
+        Try
         If ErroreConnessione = False Then
 
             If ProgressBarCaricamentoDati_internal IsNot Nothing Then
@@ -531,16 +532,15 @@ Partial Public Class Asset
 
             End If
 
-            ' This is reached only when Open succeeded; on a failed Open there is nothing to
-            ' close.
-            CONN1.Close()
-
         Else
 
             ' MessaggioErrore here holds the text of the Open exception.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, , My.Resources.Attenzione)
 
         End If
+
+        Finally
+        CONN1.Close()
 
         ' The bar is hidden only if this call made it visible. With a connection error it was
         ' never shown.
@@ -554,6 +554,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
