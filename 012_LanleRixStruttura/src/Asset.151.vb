@@ -58,6 +58,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
         ' ---
         Albero.BeginUpdate()
+        Try
         ' ---
         NomeServerCorrente = NodoPadre.Tag.NomeServer
         ' These four values are copied onto every hardware node created below, so each child can
@@ -366,13 +367,14 @@ Partial Public Class Asset
                     NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
             End If
-            ' --- Chiudo la connessione al database
-            ConnessioneIstanza.Close()
         Else
             ' --- Errore apertura connessione al database
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore,
                    MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
+        Finally
+        ' --- Chiudo la connessione al database
+        If Not ConnessioneIstanza Is Nothing Then ConnessioneIstanza.Close()
         ' --- Se ho reso visibile il contatore in precedenza, qua svolgo il processo inverso
         If SwGestionePrgressBar Then
             ' The bar is hidden again when it was used, including when the count query failed.
@@ -382,6 +384,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
         ' ---
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 #End Region
 
