@@ -54,6 +54,7 @@ Partial Public Class Asset
         ' This is paired with EndUpdate at the end. Every path reaches it and the cursor reset, so
         ' no early Return should be added between them.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDBStruttura = NodoPadre.Tag.NomeDataBase
@@ -288,13 +289,13 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' This is reached only when Open succeeded. If Open failed there is nothing to close.
-            Connessione.Close()
-
         Else
             ' Only a failed Open produces a message box. Query failures are shown in the tree.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioDiErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
 
         If BarraCaricamentoUtilizzata = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -303,6 +304,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 #End Region
