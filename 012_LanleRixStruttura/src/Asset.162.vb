@@ -75,6 +75,7 @@ Partial Public Class Asset
         ' Redraw stays suspended until the EndUpdate at the end, so nodes added one by one do not
         ' repaint the tree each time.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = DirectCast(NodoPadre.Tag, Object).NomeServer
         NomeDB = DirectCast(NodoPadre.Tag, Object).NomeDataBase
@@ -407,8 +408,6 @@ Partial Public Class Asset
 
             End If
 
-            ConnessioneSQLServer.Close()
-
         Else
 
 
@@ -418,6 +417,8 @@ Partial Public Class Asset
 
         End If
 
+        Finally
+        If Not ConnessioneSQLServer Is Nothing Then ConnessioneSQLServer.Close()
 
         ' The bar is hidden only if this method made it visible.
         If FlagCaricamentoPostazioneEffettuato Then ProgressBarCaricamentoDati_internal.Visible = False
@@ -427,6 +428,7 @@ Partial Public Class Asset
 
         ' This pairs with the hourglass event raised at the start.
         RaiseEvent MostraCursoreDefault()
+        End Try
 
 
     End Sub
