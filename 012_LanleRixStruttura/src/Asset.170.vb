@@ -70,6 +70,7 @@ Partial Public Class Asset
         ' This pairs with EndUpdate near the end of the method; without it the tree repaints once
         ' per added node.
         Albero.BeginUpdate()
+        Try
 
 
         NomeServer = NodoPadre.Tag.NomeServer
@@ -456,9 +457,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed only on the branch where it was opened.
-            Connection.Close()
-
         Else
 
             ' Reached only when Open failed; MessaggioErrore then holds that exception's text.
@@ -469,6 +467,9 @@ Partial Public Class Asset
 
         End If
 
+        Finally
+        If Not Connection Is Nothing Then Connection.Close()
+
         ' The bar is hidden only if this call showed it.
         If FlagUsaProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -478,6 +479,7 @@ Partial Public Class Asset
 
         'Segnalazione in barra di stato
         RaiseEvent MostraCursoreDefault()
+        End Try
 
 
     End Sub
