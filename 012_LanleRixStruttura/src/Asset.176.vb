@@ -70,6 +70,7 @@ Partial Public Class Asset
 		RaiseEvent MostraCursoreClessidra()
 
 		Albero.BeginUpdate()
+		Try
 
 
 		NomeServer = CStr(NodoPadre.Tag.NomeServer)
@@ -496,8 +497,6 @@ Partial Public Class Asset
 
 			End If
 
-			MyConnection.Close()
-
 
 		Else
 			' On a connection failure nothing is added to the tree; only the server's message is
@@ -505,6 +504,9 @@ Partial Public Class Asset
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
 		End If
+
+		Finally
+		If Not MyConnection Is Nothing Then MyConnection.Close()
 
 		' Fine modelli Hardware ==================================================================================================
 
@@ -518,6 +520,7 @@ Partial Public Class Asset
 
 		' This pairs with the hourglass event raised at the start.
 		RaiseEvent MostraCursoreDefault()
+		End Try
 
 	End Sub
 
