@@ -257,6 +257,7 @@ Partial Public Class Asset
         ' BeginUpdate suspends redrawing until the EndUpdate at the end of the method. Any new
         ' early exit must still pass through EndUpdate and the default-cursor event.
         Albero.BeginUpdate()
+        Try
 
         '**********************************************************
         '*** Recupera le informazione memorizzate nel "Tag" 
@@ -459,10 +460,12 @@ Partial Public Class Asset
 
                 End If
             End If
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreConnessioneDescrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
 
         '*****************************************************
         '**** ProgressBar Lavoro - Termine Lavoro ************
@@ -476,6 +479,7 @@ Partial Public Class Asset
 
         ' The cursor is restored only after EndUpdate, once the tree has been redrawn.
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
