@@ -348,9 +348,7 @@ Partial Public Class Asset
 
                 ' The scan does not stop at a match, so every sibling is visited. Both GUIDs are
                 ' compared in their text form because Tag is late-bound.
-                ID = NodoPadre.FirstNode.Index
-                IDMax = NodoPadre.LastNode.Index
-                For ID = ID To IDMax
+                For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                   If NodoAppoggio.Tag.SIDGruppoSupporto.ToString = SIDGruppoSupporto.ToString Then
                     Presente = True
                     NodoRadice = NodoAppoggio
@@ -613,9 +611,7 @@ Partial Public Class Asset
 
                     ' Same full scan as for the default group. A sibling whose SID matches gets
                     ' the new description without the default suffix.
-                    ID = NodoPadre.FirstNode.Index
-                    IDMax = NodoPadre.LastNode.Index
-                    For ID = ID To IDMax
+                    For IndiceFiglio As Long = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
                       If NodoAppoggio.Tag.SIDGruppoSupporto.ToString = SIDGruppoSupporto.ToString Then
                         Presente = True
                         NodoRadice = NodoAppoggio
