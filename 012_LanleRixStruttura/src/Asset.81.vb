@@ -102,7 +102,7 @@ Partial Public Class Asset
                     Catch Eccezzione As Exception
                         Dim ss2 As String = Eccezzione.Message
                         ErroreRemoting = True
-                        Exit Try
+                        Throw
                     End Try
                 End If
 
