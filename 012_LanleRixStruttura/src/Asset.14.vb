@@ -110,6 +110,7 @@ Partial Public Class Asset
                                                    SID_Pos, _
                                                    SID_Hd)
         End Select
+        FormTrasfSfoglia.Dispose()
 
 
     End Sub
@@ -221,6 +222,7 @@ Partial Public Class Asset
                         End Select
 
                 End Select
+                FormTrasfCausale.Dispose()
 
             Case TipoNodoAlberoStruttura.Hardware
 
@@ -277,6 +279,7 @@ Partial Public Class Asset
                         End Select
 
                 End Select
+                FormTrasfCausale.Dispose()
 
         End Select
 
@@ -437,6 +440,7 @@ Partial Public Class Asset
                                                                  queryRecords, _
                                                                  Titolo)
         End Select
+        FinestraInserimentoData.Dispose()
     End Sub
 
     ''' <summary>
@@ -568,6 +572,7 @@ Partial Public Class Asset
                         End If
                 End Select
         End Select
+        FinestraInserimentoData.Dispose()
     End Sub
 
 #End Region
