@@ -56,6 +56,7 @@ Partial Public Class Asset
                     ' The chooser is given the two types it may return. At this level they are
                     ' workstations and hardware objects.
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
 
                     ' NESSUNO is how the chooser reports that no type was picked. The method then
                     ' builds nothing and raises no event.
@@ -154,6 +155,7 @@ Partial Public Class Asset
                     ' either query.
                     Dim DescrizioneOrganizzazione As String = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -234,6 +236,7 @@ Partial Public Class Asset
 
                     Dim DescrizioneArea As String = LeggiDescrizioneArea(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -297,6 +300,7 @@ Partial Public Class Asset
 
                     Dim DescrizioneSito As String = LeggiDescrizioneSito(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -361,6 +365,7 @@ Partial Public Class Asset
 
                     Dim DescrizioneBuilding As String = LeggiDescrizioneBuilding(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -425,6 +430,7 @@ Partial Public Class Asset
 
                     Dim DescrizionePiano As String = LeggiDescrizionePiano(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -530,6 +536,7 @@ Partial Public Class Asset
                     Dim DescrizioneOrganizzazione As String = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
 
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -598,6 +605,7 @@ Partial Public Class Asset
 
                     Dim DescrizioneCentroCosto As String = LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -664,6 +672,7 @@ Partial Public Class Asset
 
                     Dim DescrizioneCentroSubCosto As String = LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -760,6 +769,7 @@ Partial Public Class Asset
                     ' At contract level the chooser offers hardware or support tickets;
                     ' workstations are not offered.
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -879,6 +889,7 @@ Partial Public Class Asset
                                     End If
 
                                 End If
+                                DialogFormDataInizio.Dispose()
 
                         End Select
 
@@ -902,6 +913,7 @@ Partial Public Class Asset
                     Dim DescrizioneContratto As String = LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
 
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -992,6 +1004,7 @@ Partial Public Class Asset
                                     End If
 
                                 End If
+                                DialogFormDataInizio.Dispose()
 
                         End Select
 
@@ -1011,6 +1024,7 @@ Partial Public Class Asset
                     Dim DescrizioneContratto As String = LeggiDescrizioneContratto250(NomeServer, NomeDataBase, SIDOrganizzazione, SIDContratto)
 
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -1098,6 +1112,7 @@ Partial Public Class Asset
                                     End If
 
                                 End If
+                                DialogFormDataInizio.Dispose()
 
                         End Select
 
@@ -1115,6 +1130,7 @@ Partial Public Class Asset
 
                     ' The chooser offers hardware or support tickets, as at contract level.
                     Selezione = CType(DialogForm.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per), TipoOggettoComposizione)
+                    DialogForm.Dispose()
                     If Selezione = TipoOggettoComposizione.NESSUNO Then
                         IndietroDiUnLivello = True
                     Else
@@ -1198,6 +1214,7 @@ Partial Public Class Asset
                                     End If
 
                                 End If
+                                DialogFormDataInizio.Dispose()
 
                         End Select
 
@@ -1392,6 +1409,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
                 Case StoredProcedures.TipoNodoAlberoStruttura.RepairTicketsStopRepairTypes
 
@@ -1465,6 +1483,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
                 Case StoredProcedures.TipoNodoAlberoStruttura.RepairTicketsFixRepairTypes
 
@@ -1539,6 +1558,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
                 Case StoredProcedures.TipoNodoAlberoStruttura.ServiceTickets2SOF1
 
@@ -1613,6 +1633,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
                 Case StoredProcedures.TipoNodoAlberoStruttura.ServiceTickets2SOF2
 
@@ -1686,6 +1707,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
                 Case StoredProcedures.TipoNodoAlberoStruttura.ServiceTickets2Sof3
 
@@ -1762,6 +1784,7 @@ Partial Public Class Asset
                         QueryAffinamento = " order by Descrizione"
                         QuerySelezione += Criteri & QueryAffinamento
                     End If
+                    DialogFormDataInizio.Dispose()
 
             End Select
 
