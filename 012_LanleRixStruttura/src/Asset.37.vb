@@ -105,6 +105,7 @@ Partial Public Class Asset
                 ' NESSUNO, the initial value of tipoOggettoScelto, is what a cancelled dialog
                 ' yields and ends the method. The inner Select covers exactly those three types.
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 ' Descrizione, Quantità and SID are the fixed output shape. Quantità counts joined
@@ -208,6 +209,7 @@ Partial Public Class Asset
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Aree.DescrizioneArea as Descrizione,"
@@ -303,6 +305,7 @@ Partial Public Class Asset
                 descrizioneArea = LeggiDescrizioneArea(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Siti.DescrizioneSito as Descrizione,"
@@ -371,6 +374,7 @@ Partial Public Class Asset
                 descrizioneSito = LeggiDescrizioneSito(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Buildings.DescrizioneBuilding as Descrizione,"
@@ -440,6 +444,7 @@ Partial Public Class Asset
                 descrizioneBuilding = LeggiDescrizioneBuilding(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Piani.DescrizionePiano as Descrizione,"
@@ -508,6 +513,7 @@ Partial Public Class Asset
                 descrizionePiano = LeggiDescrizionePiano(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidArea, sidSito, sidBuilding, sidPiano)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Rooms.DescrizioneRoom as Descrizione,"
@@ -616,6 +622,7 @@ Partial Public Class Asset
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select CentriCosto.DescrizioneCentroCosto as Descrizione,"
@@ -702,6 +709,7 @@ Partial Public Class Asset
                 descrizioneCentroCosto = LeggiDescrizioneCentroCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select CentriSubCosto.DescrizioneCentroSubCosto as Descrizione,"
@@ -788,6 +796,7 @@ Partial Public Class Asset
                 descrizioneCentroSubCosto = LeggiDescrizioneCentroSubCosto(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidCentroCosto, sidCentroSubCosto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select CentriSubSubCosto.DescrizioneCentroSubSubCosto as Descrizione,"
@@ -908,6 +917,7 @@ Partial Public Class Asset
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select Contratti.DescrizioneContratto as Descrizione,"
@@ -940,7 +950,7 @@ Partial Public Class Asset
 
                         ' One FormInserimentoData instance serves both the start and the end
                         ' prompt.
-                        Dim formInserimentoData As New FormInserimentoData
+                        Using formInserimentoData As New FormInserimentoData
                         Dim dataInizio As Date = DATA_DUMMY
                         ' A False return from the dialog ends the whole command, even after a
                         ' branch was chosen. A date left at DATA_DUMMY adds no bound.
@@ -1020,6 +1030,7 @@ Partial Public Class Asset
                                 titoloAsse &= ". " + My.Resources.Fine + ": " + Format(dataFine, FormatoDataOraBreve_internal)
                             End If
                         End If
+                        End Using
 
                 End Select
 
@@ -1040,6 +1051,7 @@ Partial Public Class Asset
                 descrizioneContratto = LeggiDescrizioneContratto250(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidContratto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select ContrattiTipiPriorità.DescrizionePriorità as Descrizione,"
@@ -1072,7 +1084,7 @@ Partial Public Class Asset
 
                     Case TipoOggettoComposizione.TICKET_SUPPORTO
 
-                        Dim formInserimentoData As New FormInserimentoData
+                        Using formInserimentoData As New FormInserimentoData
                         Dim dataInizio As Date = DATA_DUMMY
                         If Not formInserimentoData.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataOraBreve_internal, "", dataInizio) Then Exit Sub
 
@@ -1124,6 +1136,7 @@ Partial Public Class Asset
                                 titoloAsse &= ". " + My.Resources.Fine + ": " + Format(dataFine, FormatoDataOraBreve_internal)
                             End If
                         End If
+                        End Using
 
                 End Select
 
@@ -1145,6 +1158,7 @@ Partial Public Class Asset
                 descrizioneContratto = LeggiDescrizioneContratto250(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione, sidContratto)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select ContrattiTipiCopertura.DescrizioneCopertura as Descrizione,"
@@ -1177,7 +1191,7 @@ Partial Public Class Asset
 
                     Case TipoOggettoComposizione.TICKET_SUPPORTO
 
-                        Dim formInserimentoData As New FormInserimentoData
+                        Using formInserimentoData As New FormInserimentoData
                         Dim dataInizio As Date = DATA_DUMMY
                         If Not formInserimentoData.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataOraBreve_internal, "", dataInizio) Then Exit Sub
 
@@ -1228,6 +1242,7 @@ Partial Public Class Asset
                                 titoloAsse &= ". " + My.Resources.Fine + ": " + Format(dataFine, FormatoDataOraBreve_internal)
                             End If
                         End If
+                        End Using
 
                 End Select
 
@@ -1247,6 +1262,7 @@ Partial Public Class Asset
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
 
                 tipoOggettoScelto = formSceltaTipoOggetto.ShowDialogConDati(configurazioneLanlerixSelezionato, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                formSceltaTipoOggetto.Dispose()
                 If tipoOggettoScelto = TipoOggettoComposizione.NESSUNO Then Exit Sub
 
                 selectQuery = "Select GruppiSupporto.DescrizioneGruppoSupporto as Descrizione,"
@@ -1277,7 +1293,7 @@ Partial Public Class Asset
 
                     Case TipoOggettoComposizione.TICKET_SUPPORTO
 
-                        Dim formInserimentoData As New FormInserimentoData
+                        Using formInserimentoData As New FormInserimentoData
                         Dim dataInizio As Date = DATA_DUMMY
                         If Not formInserimentoData.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataOraBreve_internal, "", dataInizio) Then Exit Sub
 
@@ -1327,6 +1343,7 @@ Partial Public Class Asset
                                 titoloAsse &= ". " + My.Resources.Fine + ": " + Format(dataFine, FormatoDataOraBreve_internal)
                             End If
                         End If
+                        End Using
 
                 End Select
 
@@ -1754,7 +1771,7 @@ Partial Public Class Asset
                 selectQuery &= " TipiGuasto.SIDGuasto as SID"
                 selectQueryNumeroRecord = "Select count(*) as NumeroRecord"
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
                 Dim dataInizio As Date = DATA_DUMMY
                 ' Cancelling either date prompt ends the method without raising the event.
                 If Not formInserimentoData.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataOraBreve_internal, "", dataInizio) Then
@@ -1818,6 +1835,7 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
             ' A TipiSospensione node counts tickets grouped by suspension type, with the same
             ' optional date range.
@@ -1832,7 +1850,7 @@ Partial Public Class Asset
                 selectQueryNumeroRecord = "Select count(*) as NumeroRecord"
 
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
                 Dim dataInizio As Date = DATA_DUMMY
                 If Not formInserimentoData.ShowDialogConDati(My.Resources.Data_iniziale, DateTimePickerFormat.Custom, FormatoDataOraBreve_internal, "", dataInizio) Then
                     Exit Sub
@@ -1893,12 +1911,13 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
             ' A TipiRiparazione node counts tickets grouped by repair type. The date form is
             ' created before the description is read, but is shown only afterwards.
             Case TipoNodoAlberoStruttura.TipiRiparazione
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
@@ -1966,12 +1985,13 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
             ' A TipiFlag1Chiamata node counts tickets grouped by ticket flag 1, using the
             ' TipiFlag1 table, with the optional date range.
             Case TipoNodoAlberoStruttura.TipiFlag1Chiamata
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
@@ -2039,12 +2059,13 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
             ' This is the same as the ticket flag 1 branch, using TipiFlag2 and
             ' StoricoChiamate.SIDFlag2.
             Case TipoNodoAlberoStruttura.TipiFlag2Chiamata
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
@@ -2112,12 +2133,13 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
             ' This is the same as the ticket flag 1 branch, using TipiFlag3 and
             ' StoricoChiamate.SIDFlag3.
             Case TipoNodoAlberoStruttura.TipiFlag3Chiamata
 
-                Dim formInserimentoData As New FormInserimentoData
+                Using formInserimentoData As New FormInserimentoData
 
                 sidOrganizzazione = CType(nodoSelezionato.Tag.SIDOrganizzazione, Guid)
                 descrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(nomeServerSelezionato, nomeDBSelezionato, sidOrganizzazione)
@@ -2185,6 +2207,7 @@ Partial Public Class Asset
 
                 selectQuery &= queryFrom
                 selectQuery &= queryOrderBy
+                End Using
 
         End Select
 
