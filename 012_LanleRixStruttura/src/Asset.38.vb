@@ -163,6 +163,7 @@ Partial Public Class Asset
 
                 Dim FormSelezioneTipoOggetto As New FormSceltaFraTreTipiDiOggettoPerGraficoComposizione
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ' The dialog returns NESSUNO when nothing is chosen. Setting the flag here is
@@ -278,6 +279,7 @@ Partial Public Class Asset
                 ' Only workstations and hardware are offered at this level; enterprise services
                 ' are not grouped by area.
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -360,6 +362,7 @@ Partial Public Class Asset
                 SIDArea = NodoSelezionato.Tag.SIDArea
                 DescrizioneArea = LeggiDescrizioneArea(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -429,6 +432,7 @@ Partial Public Class Asset
                 SIDSito = NodoSelezionato.Tag.SIDSito
                 DescrizioneSito = LeggiDescrizioneSito(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -498,6 +502,7 @@ Partial Public Class Asset
                 ' shown.
                 DescrizioneBuilding = LeggiDescrizioneBuilding(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -568,6 +573,7 @@ Partial Public Class Asset
                 ' The floor description is read for the title before the object dialog is shown.
                 DescrizionePiano = LeggiDescrizionePiano(NomeServer, NomeDataBase, SIDOrganizzazione, SIDArea, SIDSito, SIDBuilding, SIDPiano)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -685,6 +691,7 @@ Partial Public Class Asset
                 DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                 ' All three object kinds are offered here, unlike the location levels.
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -767,6 +774,7 @@ Partial Public Class Asset
                 ' The first-level centre description goes into the title of every arm.
                 DescrizioneCentroCosto = LeggiDescrizioneCentroCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -846,6 +854,7 @@ Partial Public Class Asset
                 ' The description lookup needs both parent keys, just like the filters below.
                 DescrizioneCentroSubCosto = LeggiDescrizioneCentroSubCosto(NomeServer, NomeDataBase, SIDOrganizzazione, SIDCentroCosto, SIDCentroSubCosto)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -930,6 +939,7 @@ Partial Public Class Asset
                 ' TICKET_SUPPORTO is offered only by the four-choice dialog used here and at the
                 ' contract and support-group nodes.
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -981,6 +991,7 @@ Partial Public Class Asset
                             ' workstations and tickets at this node always follow the support
                             ' supplier.
                             FornitoreResponsabileAcquisto = FormSelezioneTipoFornitore.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.FORNITORE_ACQUISTO, TipoOggettoComposizione.FORNITORE_SUPPORTO, My.Resources.Mostra_composizione_per_tipo_di_fornitore)
+                            FormSelezioneTipoFornitore.Dispose()
                             ' NESSUNO from the supplier dialog skips both joins.
                             If FornitoreResponsabileAcquisto <> TipoOggettoComposizione.NESSUNO Then
                                 If FornitoreResponsabileAcquisto = TipoOggettoComposizione.FORNITORE_ACQUISTO Then
@@ -1106,6 +1117,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1129,6 +1141,7 @@ Partial Public Class Asset
                 ' title.
                 DescrizioneFornitore = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1248,6 +1261,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1271,6 +1285,7 @@ Partial Public Class Asset
                 ' test organization and contract.
                 DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1384,6 +1399,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1406,6 +1422,7 @@ Partial Public Class Asset
                 ' As at the contract node, the supplier key serves only the description lookup.
                 DescrizioneContratto = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer, NomeDataBase, SIDOrganizzazione, SIDFornitore, SIDContratto)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1517,6 +1534,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1537,6 +1555,7 @@ Partial Public Class Asset
                 SIDOrganizzazione = NodoSelezionato.Tag.SIDOrganizzazione
                 DescrizioneOrganizzazione = ModuliComuni_internal.LeggiDescrizioneOrganizzazione(NomeServer, NomeDataBase, SIDOrganizzazione)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1646,6 +1665,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1667,6 +1687,7 @@ Partial Public Class Asset
                 ' The description lookup needs the organization and the first-level key.
                 DescrizioneTipoGruppoSupporto1 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto1(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1783,6 +1804,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -1805,6 +1827,7 @@ Partial Public Class Asset
                 ' The description lookup needs both parent keys, like the filters below.
                 DescrizioneTipoGruppoSupporto2 = ModuliComuni_internal.LeggiDescrizioneTipoGruppoSupporto2(NomeServer, NomeDataBase, SIDOrganizzazione, SIDTipoGruppoSupporto1, SIDTipoGruppoSupporto2)
                 Oggetto = FormSelezioneTipoOggetto.ShowDialogConDati(ConfigurazioneLanleRix, TipoOggettoComposizione.SERVIZIO_ENTERPRISE, TipoOggettoComposizione.POSTAZIONE, TipoOggettoComposizione.OGGETTO_HARDWARE, TipoOggettoComposizione.TICKET_SUPPORTO, My.Resources.Mostra_composizione_per)
+                FormSelezioneTipoOggetto.Dispose()
 
                 If Oggetto = TipoOggettoComposizione.NESSUNO Then
                     ViSonoCriteriDiRicerca = True
@@ -1921,6 +1944,7 @@ Partial Public Class Asset
                                     End If
                                 End If
                             End If
+                            FormInserimentoDataIniziale.Dispose()
 
                     End Select
 
@@ -2411,6 +2435,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Second-level problem type list under one first-level type: one group per
             ' second-level type.
@@ -2486,6 +2511,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Third-level problem type list under one second-level type.
             Case TipoNodoAlberoStruttura.ListaDeiTipiProblema3
@@ -2561,6 +2587,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' First-level solution type list: tickets of the organization grouped by solution
             ' type, within an optional date range.
@@ -2632,6 +2659,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Second-level solution type list under one first-level type.
             Case TipoNodoAlberoStruttura.ListaDeiTipiSoluzione2
@@ -2706,6 +2734,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Third-level solution type list under one second-level type.
             Case TipoNodoAlberoStruttura.ListaDeiTipiSoluzione3
@@ -2781,6 +2810,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' First ticket flag list: tickets of the organization grouped by this flag, within an
             ' optional date range.
@@ -2852,6 +2882,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Second ticket flag list, built like the first.
             Case TipoNodoAlberoStruttura.ListaDeiFlag2TicketDiSupporto
@@ -2922,6 +2953,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             ' Third ticket flag list, built like the first.
             Case TipoNodoAlberoStruttura.ListaDeiFlag3TicketDiSupporto
@@ -2992,6 +3024,7 @@ Partial Public Class Asset
                         MyQuerySelezione = MyQuerySelezione & MyQueryGroupAndOrder
                     End If
                 End If
+                FormiInserimentoData.Dispose()
 
             End Select
 
