@@ -374,6 +374,7 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        frmModule.Dispose()
 
     End Sub
 
