@@ -423,6 +423,7 @@ Partial Public Class Asset
         Dim FormScegliTipoPostazione301 As New FormScegliTipoPostazione301
         ' The dialog opens before any query is built, so cancelling it costs nothing.
         TipoPostazione = FormScegliTipoPostazione301.ShowDialogConDati
+        FormScegliTipoPostazione301.Dispose()
 
         ' A value of -1 from the dialog is treated as no choice made. In that case no query is
         ' built and no event is raised.
