@@ -50,6 +50,7 @@ Partial Public Class Asset
         ' A return of -1 ends the method with no event. Any other value becomes the
         ' Postazioni.Contenitore filter.
         ContenitorePostazione = frm302.ShowDialogConDati()
+        frm302.Dispose()
 
         'Verifica il risultato
         If ContenitorePostazione = -1 Then Exit Sub
@@ -256,6 +257,7 @@ Partial Public Class Asset
         ' The dialog needs server, database, timeout and organization, so these must be read from
         ' the tag before this call. A GUID_NULLO result ends the method with no event.
         SIDTipoPostazione = frm350.ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione)
+        frm350.Dispose()
 
         'Verifica il risultato
         If SIDTipoPostazione = GUID_NULLO Then Exit Sub
