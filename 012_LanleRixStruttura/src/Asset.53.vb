@@ -506,6 +506,7 @@ Partial Public Class Asset
                     ' returned TipoFornitore alone decides the branch below.
                     TipoFornitore = FormScelta.ShowDialogConDati(AttributoSTYPEFornitore)
                 End If
+                FormScelta.Dispose()
 
                 ' There is no Case Else. Any other returned value adds no supplier condition, and
                 ' the list runs filtered by organization alone.
