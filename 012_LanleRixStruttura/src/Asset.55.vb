@@ -67,6 +67,7 @@ Partial Public Class Asset
         ' The returned value is the container code compared with Postazioni.Contenitore below.
         ' A return of -1 ends the method without raising any request.
         NumeroRecord = FormSceltaContenitore.ShowDialogConDati
+        FormSceltaContenitore.Dispose()
 
 
         If NumeroRecord <> -1 Then
