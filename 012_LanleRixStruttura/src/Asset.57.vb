@@ -56,6 +56,7 @@ Partial Public Class Asset
 		' Server, database, timeout and organization all come from the selected node, so the
 		' type list matches the database the query will run on.
 		GuidTipoPostazione = FormScegliTipoPostazione350_.ShowDialogConDati(NomeServer, NomeDatabase, ConnectionTimeOut_internal, GuidOrganizzazione)
+		FormScegliTipoPostazione350_.Dispose()
 
 		' A result equal to GUID_NULLO ends the method before any fragment is built, so no
 		' event is raised.
@@ -271,6 +272,7 @@ Partial Public Class Asset
 					TipoFornitore_ = FormSceltaFraFornitoreAcquistoEFornitoreSupporto_.ShowDialogConDati(ConfigurazioneLanleRix_)
 
 				End If
+				FormSceltaFraFornitoreAcquistoEFornitoreSupporto_.Dispose()
 
 				' NESSUNO leaves with no event, even though the where text is already built.
 				' Only the two supplier kinds add a supplier filter; any other returned value
