@@ -69,6 +69,7 @@ Partial Public Class Asset
         ' or in Case Else, the dialog still appears and no event follows. The returned integer
         ' is later written unquoted into the query as the Contenitore value.
         paramTipoOperazione = formElencoTipoPostazioni.ShowDialogConDati()
+        formElencoTipoPostazioni.Dispose()
 
         ' A -1 from the dialog ends the method before any query is built, so no event is
         ' raised.
