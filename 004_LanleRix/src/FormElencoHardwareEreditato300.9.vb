@@ -453,6 +453,7 @@ Partial Public Class FormElencoHardwareEreditato300
                         ' -1 means the dialog was cancelled. Any other value is used directly
                         ' as the Postazioni.Contenitore filter.
                         Contenitore = FormScegliTipoPostazione301.ShowDialogConDati()
+                        FormScegliTipoPostazione301.Dispose()
                         ' A cancelled choice skips building and opening the query, and the
                         ' connection is still closed below.
                         If Contenitore = -1 Then SwAnnullaOperazione = True
