@@ -907,8 +907,8 @@ Public Class SfogliaStrutturaPianiOperativi
                     NodoElemento = NodoPadre.Nodes.Add(My.Resources.ACCESSO_NEGATO)
                     NodoElemento.ForeColor = Color.Red
                     NodoElemento.Tag = New TipoNodo(TipoNodoAlberoStruttura.Vuoto)
-                    NodoElemento.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO2)
-                    NodoElemento.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO2)
+                    NodoElemento.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO2_VIETATO)
+                    NodoElemento.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO2_VIETATO)
 
                 End If
 
@@ -1310,8 +1310,8 @@ Public Class SfogliaStrutturaPianiOperativi
                     ' reading again.
                     NodoElemento.Tag = New TipoNodo(TipoNodoAlberoStruttura.Vuoto)
 
-                    NodoElemento.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3)
-                    NodoElemento.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3)
+                    NodoElemento.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3_VIETATO)
+                    NodoElemento.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3_VIETATO)
 
                 End If
 
