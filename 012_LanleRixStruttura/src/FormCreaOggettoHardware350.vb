@@ -119,10 +119,10 @@ Public Class FormCreaOggettoHardware350
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
 
-        ' Cleared before saving so that Me.Close does not trigger the discard prompt in
-        ' FormClosing.
-        SwValoriModificati_internal = False
+        ' Cleared only after a successful save so that Me.Close does not trigger the discard
+        ' prompt in FormClosing.
         If ControlloOggettoHardware350.SPHardwareCreaOModifica() Then
+            SwValoriModificati_internal = False
             Me.Close()
         End If
 
