@@ -241,11 +241,10 @@ Partial Public Class Asset
                                             ' The ODBC { ts '...' } escape is read by SQL Server
                                             ' as a datetime literal. It is compared with the day
                                             ' key from cast(... as date), which is midnight, not
-                                            ' with the assignment time. A start at 09:30
-                                            ' therefore drops its whole day, because that day's
-                                            ' key 00:00 is earlier than 09:30. Only a start at
-                                            ' 00:00:00 includes its own day.
-                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            ' with the assignment time. The start bound therefore
+                                            ' uses midnight of its day, so a start at 09:30 still
+                                            ' includes its own day.
+                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -348,7 +347,7 @@ Partial Public Class Asset
                                             ' Compared against the day key, so a start time
                                             ' after 00:00:00 drops the tickets closed on that
                                             ' day entirely.
-                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -481,9 +480,9 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            ' Same day-key rule as the organisation case: a
-                                            ' start time after midnight excludes its own day.
-                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            ' Same day-key rule as the organisation case: the
+                                            ' start bound is midnight, so its own day is kept.
+                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -573,7 +572,7 @@ Partial Public Class Asset
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares with the closing day key,
                                             ' so only a start at 00:00:00 includes its own day.
-                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -689,9 +688,9 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            ' The start bound compares against the day key, so a
-                                            ' start time after midnight drops its own day.
-                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            ' The start bound compares against the day key, so it
+                                            ' uses midnight and keeps its own day.
+                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -777,7 +776,7 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -904,11 +903,13 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataAssegnazione) as QueryEsterna"
                                         ' This is an inner join. A ticket whose assigned
                                         ' account has no GruppiSupportoOperatori row for the
-                                        ' same organisation drops out of every column, total
-                                        ' included. A ticket with no assigned account never
-                                        ' matches either.
+                                        ' same organisation and group drops out of every
+                                        ' column, total included; the group keeps each row
+                                        ' from repeating once per membership. A ticket with
+                                        ' no assigned account never matches either.
                                         QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
+                                        QueryInterna = QueryInterna & "   and QueryEsterna.SIDGruppoSupporto = GruppiSupportoOperatori.SIDGruppoSupporto"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
@@ -921,7 +922,7 @@ Partial Public Class Asset
                                             ' The start bound compares against the day key of
                                             ' QueryEsterna, so the start-of-day rule of the
                                             ' other cases applies here too.
-                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -1004,9 +1005,11 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataChiusura) as QueryEsterna"
                                         ' Same inner join as the assignment branch: closures
                                         ' whose assigned account has no matching
-                                        ' GruppiSupportoOperatori row are not counted.
+                                        ' GruppiSupportoOperatori row in the ticket's group
+                                        ' are not counted.
                                         QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
+                                        QueryInterna = QueryInterna & "   and QueryEsterna.SIDGruppoSupporto = GruppiSupportoOperatori.SIDGruppoSupporto"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
                                         If DataInizio <> DATA_DUMMY Then
@@ -1016,7 +1019,7 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -1139,7 +1142,7 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "          and dbo.FNDateResponseLimit(SIDOrganizzazione, SIDContratto, SIDCopertura, SIDPriorità, SIDHardware, DataApertura) < DataAssegnazione"
                                         QueryInterna = QueryInterna & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataAssegnazione as date)) as QueryInterna"
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataAssegnazione) as QueryEsterna"
-                                        QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
+                                        QueryInterna = QueryInterna & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -1150,7 +1153,7 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -1231,7 +1234,7 @@ Partial Public Class Asset
                                         QueryInterna = QueryInterna & "          and dbo.FNDateFixLimit(SIDOrganizzazione, SIDContratto, SIDCopertura, SIDPriorità, SIDHardware, DataApertura) < DataChiusura"
                                         QueryInterna = QueryInterna & "        group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreAssegnato, cast(DataChiusura as date)) as QueryInterna"
                                         QueryInterna = QueryInterna & " group by SIDOrganizzazione, SIDGruppoSupporto, SIDOperatoreNT, DataChiusura) as QueryEsterna"
-                                        QueryInterna = QueryInterna & " inner join GruppiSupportoOperatori"
+                                        QueryInterna = QueryInterna & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         QueryInterna = QueryInterna & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         QueryInterna = QueryInterna & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -1242,7 +1245,7 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " " & ParteOraComune & ":" & ParteMinutiComune & ":" & ParteSecondiComune & "' }"
+                                            Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
                                             ParteAnnoComune = Strings.Right("0000" & DataFine.Year, 4)
@@ -1303,6 +1306,8 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        FinestraInserimentoData.Dispose()
+        FinestraSceltaFraTempi.Dispose()
     End Sub
 
 #End Region
