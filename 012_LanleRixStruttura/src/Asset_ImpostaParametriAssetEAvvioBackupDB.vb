@@ -255,15 +255,11 @@ Partial Public Class Asset
                                             ' QueryEsterna exposes the day produced by the cast,
                                             ' and a date compared with this timestamp literal
                                             ' counts as midnight of that day. So the start bound
-                                            ' acts on whole days. A start of day D at 08:30 leaves
-                                            ' out all of day D, because D at 00:00 is earlier than
-                                            ' the bound. A start at exactly 00:00:00 keeps day D.
+                                            ' uses midnight of its day: a start of day D at 08:30
+                                            ' still keeps all of day D.
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' This condition is added only when DataFinale differs
@@ -399,10 +395,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole day it falls on.
@@ -524,10 +517,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' End bound on the closing day, which keeps the whole day
@@ -692,10 +682,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound acts on the assignment day and keeps that
@@ -814,10 +801,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -930,10 +914,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -1091,10 +1072,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound acts on the assignment day, whole day
@@ -1213,10 +1191,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -1334,10 +1309,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -1485,10 +1457,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole assignment day.
@@ -1602,10 +1571,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -1719,10 +1685,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -1876,10 +1839,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole assignment day.
@@ -1998,10 +1958,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -2120,10 +2077,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -2288,10 +2242,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole assignment day.
@@ -2415,10 +2366,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -2542,10 +2490,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -2755,10 +2700,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole assignment day.
@@ -2904,10 +2846,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -3049,10 +2988,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -3214,8 +3150,8 @@ Partial Public Class Asset
                                         ' The join matches on organisation and operator only. An
                                         ' operator needs at least one GruppiSupportoOperatori row
                                         ' in that organisation, in any group, for its rows to
-                                        ' survive.
-                                        Query3 = Query3 & " inner join GruppiSupportoOperatori"
+                                        ' survive, and they are kept once, however many groups.
+                                        Query3 = Query3 & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         Query3 = Query3 & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         Query3 = Query3 & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -3229,10 +3165,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         ' The end bound keeps the whole assignment day.
@@ -3338,7 +3271,7 @@ Partial Public Class Asset
                                         Query3 = Query3 & " group by SIDOrganizzazione, SIDOperatoreNT, DataPrimaLavorazione) as QueryEsterna"
 
                                         ' The same two-key join as for assignment.
-                                        Query3 = Query3 & " inner join GruppiSupportoOperatori"
+                                        Query3 = Query3 & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         Query3 = Query3 & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         Query3 = Query3 & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -3352,10 +3285,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -3460,7 +3390,7 @@ Partial Public Class Asset
                                         Query3 = Query3 & " group by SIDOrganizzazione, SIDOperatoreNT, DataChiusura) as QueryEsterna"
 
                                         ' The same two-key join as above.
-                                        Query3 = Query3 & " inner join GruppiSupportoOperatori"
+                                        Query3 = Query3 & " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT from GruppiSupportoOperatori) as GruppiSupportoOperatori"
                                         Query3 = Query3 & "   on (QueryEsterna.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione"
                                         Query3 = Query3 & "   and QueryEsterna.SIDOperatoreNT = GruppiSupportoOperatori.SIDOperatoreNT)"
 
@@ -3474,10 +3404,7 @@ Partial Public Class Asset
                                             StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
-                                                     & "-" & StringaGiorno _
-                                                     & " " & StringaOra _
-                                                     & ":" & StringaMinuti _
-                                                     & ":" & StringaSecondi & "' }"
+                                                     & "-" & StringaGiorno & " 00:00:00' }"
                                         End If
 
                                         If DataFinale <> DATA_DUMMY Then
@@ -3551,6 +3478,8 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        frmInserimentoDateInizioFine.Dispose()
+        frmSceltaTempiPerGrafico.Dispose()
 
     End Sub
 
