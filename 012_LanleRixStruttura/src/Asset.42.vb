@@ -1257,6 +1257,8 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        Inserisci.Dispose()
+        Inserisci1.Dispose()
     End Sub
 #End Region
 
