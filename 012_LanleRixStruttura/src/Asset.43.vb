@@ -2414,6 +2414,7 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        FormInsData.Dispose()
 
     End Sub
 
