@@ -9,8 +9,9 @@ Public Class Issue68AssetDialoghiTest
 
     ' The date and choice dialogs of the backlog chart (Asset.40), the 2.5 closed tickets (Asset.91),
     ' the 3.5.1 closed tickets (Asset.93), the hardware of a type of workstation (Asset.56), the
-    ' transfers of a room's workstations (Asset.14) and the 2.5 composition chart (Asset.36) are
-    ' disposed once the item ends (a dialog is answered OK, and Cancel when shown again).
+    ' transfers of a room's workstations (Asset.14), the 2.5 composition chart (Asset.36), the 3.5
+    ' service-level chart (Asset_ImpostaParametriAssetEAvvioBackupDB) and the rating chart (Asset.43)
+    ' are disposed once the item ends (a dialog is answered OK, and Cancel when shown again).
     <Xunit.Theory>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1")>
     <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Organizzazione250", "2.5.0")>
@@ -18,6 +19,8 @@ Public Class Issue68AssetDialoghiTest
     <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiInPostazioniDiTipoSpecifico", "Area", "3.0.2")>
     <Xunit.InlineData("CTMenuStripAssetElencoTrasferimentiDiPostazioni", "NODO_ROOM", "3.5.1")>
     <Xunit.InlineData("CTMenuStripAssetComposizione", "Organizzazione250", "2.5.0")>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoSLA", "3.5.1")>
+    <Xunit.InlineData("CTMenuStripAssetProprietà", "Valutazione", "3.5.1")>
     Public Sub IDialoghiSonoRilasciati(Voce As String, Tipo As String, Versione As String)
         Issue31AlberoTest.ConAlbero(Sub(Struttura)
                                         Dim Aperti As New List(Of Form)
