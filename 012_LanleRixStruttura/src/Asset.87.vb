@@ -1962,6 +1962,7 @@ Partial Public Class Asset
                                                               My.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi, _
                                                               My.Resources.Per_gruppo, _
                                                               My.Resources.Per_tutti_i_gruppi)
+                DialogSelezione.Dispose()
                 ' Processes pending window messages, so the area behind the closed dialog can
                 ' repaint before the queries are raised and run.
                 Application.DoEvents()
@@ -1976,7 +1977,7 @@ Partial Public Class Asset
                 ' operator term can each be appended as an and clause. The open-ticket condition
                 ' is appended last. Every appended piece begins with spaces so it does not fuse
                 ' with the text before it.
-                AppoggioCommandText = " inner join GruppiSupportoOperatori" & _
+                AppoggioCommandText = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                     "   on (StoricoChiamate.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                     "   and StoricoChiamate.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                     " where StoricoChiamate.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -1995,7 +1996,7 @@ Partial Public Class Asset
 
                 ' The view fragment mirrors the base one: organisation first, the optional group,
                 ' then operator and open status.
-                AppoggioCommandTextNonAssegnateEAssegnateAMe = " inner join GruppiSupportoOperatori" & _
+                AppoggioCommandTextNonAssegnateEAssegnateAMe = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                     "   on (VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                     "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                     " where VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -2009,7 +2010,7 @@ Partial Public Class Asset
                 CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico = CommandTextCountRecordNonAssegnateEAssegnateAMeAreaCaricoScarico & AppoggioCommandTextNonAssegnateEAssegnateAMe
                 CommandTextAllRecordNonAssegnateEAssegnateAMeAreaCaricoScarico = CommandTextAllRecordNonAssegnateEAssegnateAMeAreaCaricoScarico & AppoggioCommandTextNonAssegnateEAssegnateAMe & OrderByAreaCaricoScaricoNonAssegnateEAssegnateAMe
 
-                AppoggioCommandTextAssegnateAMe = " inner join GruppiSupportoOperatori" & _
+                AppoggioCommandTextAssegnateAMe = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                     "   on (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                     "   and VWStoricoChiamateAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                     " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
