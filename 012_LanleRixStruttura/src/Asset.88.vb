@@ -2256,6 +2256,7 @@ Partial Public Class Asset
                                                    My.Resources.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi, _
                                                    My.Resources.Resources.Per_gruppo, _
                                                    My.Resources.Resources.Per_tutti_i_gruppi)
+                Dialogo.Dispose()
                 ' Il Dialogo.ShowDialog prende e trasferisce il focus il focus dutto, puo' capitare che si verifichino
                 '  problemi di visualizzazione delle form che seguono, allora processa i messaggi ancora da smaltire 
                 '  prima di ripartire 
@@ -2272,10 +2273,10 @@ Partial Public Class Asset
                 ' SIDOperatoreAssegnato must equal a membership's SIDOperatoreNT, and that
                 ' membership's SIDOperatore must be the selected operator. Unassigned calls have a
                 ' NULL SIDOperatoreAssegnato and never match. The join does not include the
-                ' support group. When the operator has several membership rows in the organisation
-                ' with the same SIDOperatoreNT, each call comes back once per row, in the list and
-                ' in the count, whichever button was chosen.
-                QuerySQLJoinConFiltri = " inner join GruppiSupportoOperatori" & _
+                ' support group. The memberships are made distinct on the columns used here, so an
+                ' operator with several membership rows in the organisation still gives each call
+                ' once, in the list and in the count, whichever button was chosen.
+                QuerySQLJoinConFiltri = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                         "   on (StoricoChiamate.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                         "   and StoricoChiamate.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                         " where StoricoChiamate.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -2292,8 +2293,7 @@ Partial Public Class Asset
                 QuerySQLJoinConFiltri = QuerySQLJoinConFiltri & _
                         "   and GruppiSupportoOperatori.SIDOperatore = '" & SIDOperatore.ToString & "'" & _
                         "   and StoricoChiamate.DataChiusura is null"
-                ' The count carries the operator join, so duplicate memberships raise it as they
-                ' do the rows.
+                ' The count carries the same operator join, so it matches the rows.
                 QuerySQLConteggioChiamateAperte = QuerySQLConteggioChiamateAperte & QuerySQLJoinConFiltri
                 ' Rows: operator filter, then sort.
                 QuerySQLChiamateAperte = QuerySQLChiamateAperte & QuerySQLJoinConFiltri & _
@@ -2301,7 +2301,7 @@ Partial Public Class Asset
 
                 ' The view filter is assembled in the same three pieces. The view must expose
                 ' SIDOperatoreAssegnato.
-                QuerySQLJoinConFiltriPerNonAssegnateEAssegnateAMe = " inner join GruppiSupportoOperatori" & _
+                QuerySQLJoinConFiltriPerNonAssegnateEAssegnateAMe = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                         "   on (VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                         "   and VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                         " where VWStoricoChiamateNonAssegnateEAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -2323,7 +2323,7 @@ Partial Public Class Asset
                                                             QuerySQLJoinConFiltriSecondoCriterioOrdinamentoPerNonAssegnateEAssegnateAMe
 
                 ' Assigned-to-me filter, built the same way.
-                QuerySQLJoinConFiltriPerAssegnateAMe = " inner join GruppiSupportoOperatori" & _
+                QuerySQLJoinConFiltriPerAssegnateAMe = " inner join (select distinct SIDOrganizzazione, SIDOperatoreNT, SIDOperatore from GruppiSupportoOperatori) as GruppiSupportoOperatori" & _
                                                        "   on (VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = GruppiSupportoOperatori.SIDOrganizzazione" & _
                                                        "   and VWStoricoChiamateAssegnateAMe.SIDOperatoreAssegnato = GruppiSupportoOperatori.SIDOperatoreNT)" & _
                                                        " where VWStoricoChiamateAssegnateAMe.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
