@@ -13,7 +13,7 @@ Partial Public Class Asset
     ''' operator dialog without a choice, or the node type has no branch.
     ''' </summary>
     Public Sub EnumeraChiamateChiuse300()
-        Dim objForm As New FormInserimentoData
+        Using objForm As New FormInserimentoData
         Dim dtbData As DateTime
         Dim strAnno, strMese, strGiorno As String
         Dim strNomeServer, strNomeDataBase As String
@@ -1892,6 +1892,7 @@ Partial Public Class Asset
                                                                       My.Resources.Vuoi_visualizzare_l_elenco_dei_ticket_per_gruppo_oppure_per_tutti_i_gruppi,
                                                                       My.Resources.Per_gruppo,
                                                                       My.Resources.Per_tutti_i_gruppi)
+                            theDialog.Dispose()
                             Application.DoEvents()
                             ' The user has already answered the confirmation and both date prompts
                             ' by this point. Closing this dialog without a choice still ends the
@@ -2791,6 +2792,7 @@ Partial Public Class Asset
                 End If
             End If
         End If
+        End Using
     End Sub
 
 
