@@ -152,6 +152,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 ' The organisation case also appends the exclusion clause here, so both queries
                 ' drop the same hardware.
@@ -226,6 +229,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 ' The tag conditions restate the same scope against Postazioni columns instead of
                 ' Aree.
@@ -290,6 +296,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 StrTagQueryThirdPart = " and Postazioni.SIDOrganizzazione = '" & GdOrganizzazione.ToString & "'"
                 StrTagQueryThirdPart += " and Postazioni.SIDArea = '" & GdArea.ToString & "'"
@@ -354,6 +363,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 StrTagQueryThirdPart = " and Postazioni.SIDOrganizzazione = '" & GdOrganizzazione.ToString & "'"
                 StrTagQueryThirdPart += " and Postazioni.SIDArea = '" & GdArea.ToString & "'"
@@ -421,6 +433,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 StrTagQueryThirdPart = " and Postazioni.SIDOrganizzazione = '" & GdOrganizzazione.ToString & "'"
                 StrTagQueryThirdPart += " and Postazioni.SIDArea = '" & GdArea.ToString & "'"
@@ -492,6 +507,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 StrTagQueryThirdPart = " and Postazioni.SIDOrganizzazione = '" & GdOrganizzazione.ToString & "'"
                 StrTagQueryThirdPart += " and Postazioni.SIDArea = '" & GdArea.ToString & "'"
@@ -560,6 +578,9 @@ Partial Public Class Asset
                 StrTagQueryFirstPart = " from Hardware"
                 StrTagQuerySecondPart = " inner join Organizzazioni"
                 StrTagQuerySecondPart += "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += " inner join Postazioni"
+                StrTagQuerySecondPart += "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
+                StrTagQuerySecondPart += "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
 
                 StrTagQueryThirdPart = " and Postazioni.SIDOrganizzazione = '" & GdOrganizzazione.ToString & "'"
                 StrTagQueryThirdPart += " and Postazioni.SIDArea = '" & GdArea.ToString & "'"
