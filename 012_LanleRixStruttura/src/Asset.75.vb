@@ -401,9 +401,11 @@ Partial Public Class Asset
                     QueryRecordCount = QueryRecordCount & "                as QueryMediana group by NomeSistemaOperativo, VersioneSistemaOperativo, ServicePackSistemaOperativo, LinguaSistemaOperativo)"
                     QueryRecordCount = QueryRecordCount & "        as QueryEsterna"
                     ' Condition names the link table, so it is only valid where that table is in
-                    ' the FROM clause. It carries the organization and group filters only.
+                    ' the FROM clause. It carries the organization and group filters and, like the
+                    ' Hardware-column cases, ends with ConditionPostazioni.
                     Condition = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
+                    Condition = Condition & ConditionPostazioni
                     NomeQuery = My.Resources.Elenco_sistemi_operativi_per_gruppo_di_servizi & " " & NodoCorrente.Text
 
                 ' Same as the service group case, with the enterprise service added to the
@@ -451,6 +453,7 @@ Partial Public Class Asset
                     Condition = " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
+                    Condition = Condition & ConditionPostazioni
                     NomeQuery = My.Resources.Elenco_sistemi_operativi_per_servizio_enterprise & " " & NodoCorrente.Text
 
                 ' Adds the object group as a third level. The organization and all three levels
@@ -500,6 +503,7 @@ Partial Public Class Asset
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                     Condition = Condition & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
+                    Condition = Condition & ConditionPostazioni
                     NomeQuery = My.Resources.Elenco_sistemi_operativi_per_gruppo_di_oggetti & " " & NodoCorrente.Text
 
                 ' The supplier, hardware and cost centre cases read Hardware alone with no join,
