@@ -7,15 +7,18 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class Issue68AssetDialoghiTest
 
-    ' The date and choice dialogs of the backlog chart (Asset.40), the 2.5 closed tickets (Asset.91),
-    ' the 3.5.1 closed tickets (Asset.93), the hardware of a type of workstation (Asset.56), the
-    ' transfers of a room's workstations (Asset.14), the 2.5 composition chart (Asset.36), the 3.5
-    ' service-level chart (Asset_ImpostaParametriAssetEAvvioBackupDB) and the rating chart (Asset.43)
-    ' are disposed once the item ends (a dialog is answered OK, and Cancel when shown again).
+    ' The date and choice dialogs of the backlog chart (Asset.40), the 2.5, 3.0 and 3.5.1 closed
+    ' tickets (Asset.91, Asset.92, Asset.93), the 3.0 open tickets of an operator (Asset.88), the
+    ' hardware of a type of workstation (Asset.56), the transfers of a room's workstations (Asset.14),
+    ' the 2.5 composition chart (Asset.36), the 3.5 service-level chart
+    ' (Asset_ImpostaParametriAssetEAvvioBackupDB) and the rating chart (Asset.43) are disposed once
+    ' the item ends (a dialog is answered OK, and Cancel when shown again).
     <Xunit.Theory>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1")>
     <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Organizzazione250", "2.5.0")>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "ServerAggiornato", "3.0.2")>
     <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "ServerAggiornato", "3.5.1")>
+    <Xunit.InlineData("CTMenuStripAssetElencoTicketAperti", "Operatore", "3.0.2")>
     <Xunit.InlineData("CTMenuStripAssetEnumeraOggettiInPostazioniDiTipoSpecifico", "Area", "3.0.2")>
     <Xunit.InlineData("CTMenuStripAssetElencoTrasferimentiDiPostazioni", "NODO_ROOM", "3.5.1")>
     <Xunit.InlineData("CTMenuStripAssetComposizione", "Organizzazione250", "2.5.0")>
