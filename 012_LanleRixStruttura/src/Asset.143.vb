@@ -296,6 +296,7 @@ Partial Public Class Asset
     End Try
 
     If ConnessioneException = False Then
+      Try
 
       '-------------------------------------------------------------------------
       'Prendo tutti gli utenti attivi sul database
@@ -381,8 +382,10 @@ Partial Public Class Asset
         NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
       End If
 
+      Finally
       '-------------------------------------------------------------------------
       cn.Close()
+      End Try
 
     Else
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + ConnessioneMessaggioAccessoNegato, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
