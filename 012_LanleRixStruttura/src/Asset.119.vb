@@ -206,8 +206,8 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
 
-        ' Paired with EndUpdate and MostraCursoreDefault at the end. Nothing in between may leave
-        ' the method early, or the tree stays frozen and the wait cursor stays on.
+        ' Paired with EndUpdate and MostraCursoreDefault in the Finally at the end, so the tree is
+        ' not left frozen with the wait cursor on even when the load fails.
         Albero.BeginUpdate()
         Try
 
