@@ -352,8 +352,8 @@ Partial Public Class Asset
         NodoPadre.Tag.NodoAperto = True
         RaiseEvent MostraCursoreClessidra()
 
-        ' Every branch below falls through to EndUpdate and MostraCursoreDefault at the end; an
-        ' early Return here would leave the tree frozen and the hourglass showing.
+        ' Every branch below falls through to EndUpdate and MostraCursoreDefault in the Finally at
+        ' the end, which also runs when a read fails, so the tree is not left frozen.
         Albero.BeginUpdate()
         Try
 
