@@ -458,12 +458,12 @@ Partial Public Class Asset
         Finally
             MySqlConnection.Close()
 
-            ' The bar is hidden only if this call showed it. A bar that is not set is never touched.
-            If ProgressBarAttivata Then ProgressBarCaricamentoDati_internal.Visible = False
+        ' The bar is hidden only if this call showed it. A bar that is not set is never touched.
+        If ProgressBarAttivata Then ProgressBarCaricamentoDati_internal.Visible = False
 
-            Albero.EndUpdate()
+        Albero.EndUpdate()
 
-            RaiseEvent MostraCursoreDefault()
+        RaiseEvent MostraCursoreDefault()
         End Try
 
     End Sub
