@@ -344,9 +344,9 @@ Partial Public Class Asset
                                             ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
-                                            ' Compared against the day key, so a start time
-                                            ' after 00:00:00 drops the tickets closed on that
-                                            ' day entirely.
+                                            ' Compared against the day key, so the start bound
+                                            ' uses midnight and keeps the tickets closed on that
+                                            ' day.
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
@@ -571,7 +571,7 @@ Partial Public Class Asset
                                             ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
                                             ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares with the closing day key,
-                                            ' so only a start at 00:00:00 includes its own day.
+                                            ' so it uses midnight and includes its own day.
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
