@@ -299,8 +299,9 @@ Partial Public Class Asset
                             ' For an operator within a group, the full description names group and
                             ' operator joined by "/".
                             DescrizioneCompleta = My.Resources.Backlog_per + " " + DescrizioneGruppoSupporto + "/" + DescrizioneOperatore + "."
-                        ' This case is the same as Operatore, except it has no filter on
-                        ' SIDGruppoSupporto. It covers the operator across every support group in
+                        ' This case is the same as Operatore, except that neither its filter nor
+                        ' its join uses SIDGruppoSupporto; the join takes each operator of the
+                        ' organization once. It covers the operator across every support group in
                         ' the organization.
                         Case LanleRix.StoredProcedures.TipoNodoAlberoStruttura.OperatoreOrganizzazione
                             SIDOrganizzazione = CType(TreeNodeInst.Tag.SIDOrganizzazione, System.Guid)
