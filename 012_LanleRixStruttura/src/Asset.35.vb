@@ -548,8 +548,6 @@ Partial Public Class Asset
 
             End If
 
-            ConnessioneAlServer.Close()
-
         Else
             'Errore
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
