@@ -640,6 +640,7 @@ Partial Public Class Asset
                     End If
                     Finally
                         If Not XmlWriter Is Nothing Then XmlWriter.Close()
+                        If Not Me.ProgressBarCaricamentoDati_internal Is Nothing Then Me.ProgressBarCaricamentoDati_internal.Visible = False
                         If Not r2 Is Nothing Then r2.Close()
                         If Not r1 Is Nothing Then r1.Close()
                         Cn1.Close()
