@@ -79,6 +79,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
             'La connessione è stata eseguita
 
             'stabilisco la query ed i suoi parametri
@@ -186,7 +187,9 @@ Partial Public Class Asset
                 NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
 
             End If
+            Finally
             connessione.Close()
+            End Try
         Else
             ' A failed connection only shows a message box. No node is added and the tree is
             ' left as it was.
@@ -243,6 +246,7 @@ Partial Public Class Asset
         ' EndUpdate, and an Exit Sub or an unhandled exception added above it would leave the
         ' tree frozen.
         Albero.BeginUpdate()
+        Try
 
         Server = NodoPadre.Tag.NomeServer
         DataBase = NodoPadre.Tag.NomeDataBase
@@ -455,11 +459,12 @@ Partial Public Class Asset
                     NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 End If
             End If
-            ' The connection is closed only when it opened, after the reader above has been
-            ' closed.
-            connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not connessione Is Nothing Then
+            connessione.Close()
         End If
 
         ' The bar is hidden only when it was shown, which happens only when the connection
@@ -471,6 +476,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
