@@ -73,6 +73,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErroreAperturaConnessione Then
+            Try
 
             'Connessione al db OK: preparo la stringa sql
             StringaSql = "Select SIDFlag1Postazione, DescrizioneFlag1Postazione"
@@ -169,8 +170,10 @@ Partial Public Class Asset
                 Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
             End If
 
+            Finally
             'Chiudo la connessione
             ConnessioneDB.Close()
+            End Try
 
         Else
             'Segnalo l'errore di connessione al database
@@ -182,8 +185,8 @@ Partial Public Class Asset
     ''' <summary>
     ''' Full load of the organisation's flag types under NodoPadre. Existing flag nodes are matched
     ''' by SID and relabelled, new ones appended, and earlier access-denied nodes removed first.
-    ''' Failures inside the Try blocks become flags, so EndUpdate and MostraCursoreDefault are
-    ''' reached; an exception anywhere else skips both.
+    ''' Failures inside the Try blocks become flags; the Finally closes the connection and
+    ''' reaches EndUpdate and MostraCursoreDefault on every path.
     ''' </summary>
     Private Sub CaricaTipiFlag1Postazione(ByRef NodoPadre As TreeNode)
         '-----------------------------------------------------------------------
@@ -225,6 +228,7 @@ Partial Public Class Asset
         'Prima di iniziare tale operazione lascio aggiornare
         'l'albero, dopo di che procedo al caricamento dei figli.
         Albero.BeginUpdate()
+        Try
 
         'Il caricamento del filtro prevede di aggiornare un nodo
         'dell'albero che è provvisto di Tag specifico.
@@ -481,12 +485,14 @@ Partial Public Class Asset
                 End If
             End If
 
-            'Chiudo la connessione
-            ConnessioneDB.Close()
-
         Else
             'Segnalo l'errore di connessione al database
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not ConnessioneDB Is Nothing Then
+            'Chiudo la connessione
+            ConnessioneDB.Close()
         End If
 
         'Nascondo la barra di avanzamento se è
@@ -502,6 +508,7 @@ Partial Public Class Asset
 
         'Ripristino la precedente immagine del cursore
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
