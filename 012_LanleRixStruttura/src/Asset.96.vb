@@ -61,6 +61,7 @@ Partial Public Class Asset
         ' skip that call or EndUpdate.
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -267,13 +268,14 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' Reached only when Open succeeded, so only an opened connection is closed here.
-            Connessione.Close()
-
         Else
             ' No node is added on a connection failure, so the tree keeps whatever children
             ' survived the cleanup loop.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
 
         If BarraAttiva Then
@@ -285,6 +287,7 @@ Partial Public Class Asset
         ' Closes the BeginUpdate above; without it the tree stays frozen.
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -333,6 +336,7 @@ Partial Public Class Asset
         End Try
 
         If Not (ErroreConnessione) Then
+            Try
             'In base a questo valore viene creato un nodo nell'albero di navigazione
             'I nodi devono essere mantenuti in ordine alfabetico
             SQL = "Select SIDServizioAccessorio, DescrizioneServizioAccessorio"
@@ -413,7 +417,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_SERVIZIOACCESSORIO_VIETATO)
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
