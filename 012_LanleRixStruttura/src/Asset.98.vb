@@ -83,6 +83,7 @@ Partial Public Class Asset
 
         ' Disabilito la visualizzazione dell'albero per effettuare il caricamento dei dati
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -318,16 +319,15 @@ Partial Public Class Asset
             End If
 
 
-            ' Reached in every path that opened the connection, whether or not the selects
-            ' succeeded.
-            Connessione.Close()
-
-
         Else
 
             ' A connection failure is reported with a message box and adds no node; a failing
             ' select instead adds a red access-denied child.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, Microsoft.VisualBasic.MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not Connessione Is Nothing Then
+            Connessione.Close()
         End If
 
         ' Nascondo ProgressBar di caricamento dati 
@@ -341,6 +341,7 @@ Partial Public Class Asset
 
         ' Rimodifico cursore nella situazione ordinaria poichè ho terminato il caricamento
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -381,6 +382,7 @@ Partial Public Class Asset
             MessaggioErrore = e.Message
         End Try
         If Not ErroreSuCollegamento Then
+            Try
             ' Effettuo la ricerca nella tabella per assegnare opportuna graficazione
             ' ===================================================================================================================
             '        Scelgo il primo valore come libero
@@ -486,7 +488,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
 
         Else
