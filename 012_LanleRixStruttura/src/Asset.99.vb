@@ -46,6 +46,7 @@ Partial Public Class Asset
 
         Dim cmd As SqlCommand
         Dim dr As SqlDataReader = Nothing
+        Dim conn As SqlConnection = Nothing
 
         Dim Errore As Boolean = False
         Dim ErroreAccessoNegato As Boolean = False
@@ -66,6 +67,7 @@ Partial Public Class Asset
         ' Every BeginUpdate needs the EndUpdate at the end of this method. An early return added
         ' in between would leave the tree frozen.
         Albero.BeginUpdate()
+        Try
 
 
         NomeServer = CStr(NodoPadre.Tag.NomeServer)
@@ -96,7 +98,7 @@ Partial Public Class Asset
 
         ' The server and database come from the parent's Tag, so each branch of the tree can point
         ' to a different database.
-        Dim conn As New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        conn = New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
 
         Try
             conn.Open()
@@ -300,11 +302,13 @@ Partial Public Class Asset
 
             End If
 
-            conn.Close()
-
         Else
             ' Shown only when the connection cannot be opened. No nodes are added in that case.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreTesto, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
+        End If
+        Finally
+        If Not conn Is Nothing Then
+            conn.Close()
         End If
 
         ' The bar is hidden only when it was shown by this call.
@@ -313,6 +317,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -372,6 +377,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
 
             sSQL = "Select SIDFlag3, DescrizioneFlag3"
             sSQL = sSQL & " from TipiFlag3"
@@ -477,7 +483,9 @@ Partial Public Class Asset
             End If
 
 
+            Finally
             conn.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreTesto, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
