@@ -51,6 +51,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
             SQL = "Select SIDCopertura, DescrizioneCopertura"
             SQL &= " from ContrattiTipiCopertura"
             SQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -148,7 +149,9 @@ Partial Public Class Asset
             End If
             ' The connection is closed whether the query succeeded or not. It is only left
             ' unopened when Open itself failed.
+            Finally
             SqlConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -198,6 +201,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
             SQL = "Select SIDCopertura, DescrizioneCopertura"
             SQL &= " from ContrattiTipiCopertura"
             SQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -278,7 +282,9 @@ Partial Public Class Asset
                 NodoCorrente.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_COPERTURA_VIETATA)
                 NodoCorrente.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_COPERTURA_VIETATA)
             End If
+            Finally
             SqlConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
