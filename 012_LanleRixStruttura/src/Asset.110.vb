@@ -55,6 +55,7 @@ Partial Public Class Asset
 
 
         If Errore = False Then
+            Try
             Dim ErroreSelect As Boolean
             ' The SQL text is built only from fixed pieces. The two ids travel as parameters.
             Stringa = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
@@ -242,7 +243,9 @@ Partial Public Class Asset
             End If
             '*****************************************************************
 
+            Finally
             ConnessioneLocale.Close()
+            End Try
         Else
             ' The message box shows the resource text followed by the exception message from Open.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
