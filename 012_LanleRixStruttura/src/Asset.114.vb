@@ -50,6 +50,7 @@ Partial Public Class Asset
 
         ' The query runs only if the connection opened; otherwise the message below is shown.
         If Errore = False Then
+            Try
 
 
             strSQL = "Select SIDOperatore, DescrizioneOperatore, suser_sname(SIDOperatoreNT) as LoginOperatore"
@@ -325,7 +326,9 @@ Partial Public Class Asset
 
             ' Reached after a successful or a failed read, so the connection is closed in both
             ' cases. The reader is closed above only when it was opened.
+            Finally
             Connessione.Close()
+            End Try
 
         Else
 
