@@ -111,6 +111,7 @@ Partial Public Class Asset
 
 
         If Errore = False Then
+            Try
 
             'Istruzione SQL
             Codice = "Select DescrizioneBozzaPianoOperativo"
@@ -289,7 +290,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
         Else
 
