@@ -164,6 +164,7 @@ Partial Public Class Asset
 		End Try
 
 		If ErroreLetturaLocale = False Then  ' altrimenti va in errore tutto
+			Try
 			SelectStringLocale = "Select SIDMacroOrganizzazione, DescrizioneMacroOrganizzazione"
 			SelectStringLocale = SelectStringLocale & " from QueryRentadorMacroOrganizzazioni"
 			SelectStringLocale = SelectStringLocale & " order by DescrizioneMacroOrganizzazione"
@@ -254,7 +255,9 @@ Partial Public Class Asset
 				NodoMacroOrganizzazione.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_MACROORGANIZZAZIONE_VIETATA)
 			End If
 
+			Finally
 			ConnLocale.Close()
+			End Try
 		Else
 			' This is reached only when Open failed, and it shows the message from the system.
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + ErroreDescrizioneLocale, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -311,6 +314,7 @@ Partial Public Class Asset
 		End Try
 
 		If ErroreLetturaLocale = False Then  ' altrimenti va in errore tutto
+			Try
 			SelectStringLocale = "Select QueryRentadorMacroOrganizzazioniComponenti.SIDMacroOrganizzazione as SIDMacroOrganizzazione,"
 			SelectStringLocale = SelectStringLocale & " QueryRentadorMacroOrganizzazioniComponenti.SIDOrganizzazione as SIDOrganizzazione,"
 			SelectStringLocale = SelectStringLocale & " Organizzazioni.DescrizioneOrganizzazione as DescrizioneOrganizzazione"
@@ -404,7 +408,9 @@ Partial Public Class Asset
 				NodoMacroOrganizzazione.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_MACROORGANIZZAZIONE_VIETATA)
 			End If
 
+			Finally
 			ConnLocale.Close()
+			End Try
 		Else
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + ErroreDescrizioneLocale, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
