@@ -78,6 +78,7 @@ Partial Public Class Asset
 		End Try
 
 		If Not Errore Then
+			Try
 			Stringa = "Select QueryRentadorTecniciComponenti.SIDTecnico as SIDTecnico,"
 			Stringa += "   QueryRentadorTecniciComponenti.SIDOrganizzazione as SIDOrganizzazione,"
 			Stringa += "   QueryRentadorTecniciComponenti.SIDGruppoSupporto as SIDGruppoSupporto,"
@@ -187,7 +188,9 @@ Partial Public Class Asset
             End If
 			' Reached after both a read and a failed query, so the connection opened above is
 			' closed on both paths.
+			Finally
 			Connessione.Close()
+			End Try
 		Else
             ' When the connection cannot be opened, the tree is left unchanged and only the
             ' message is shown.
