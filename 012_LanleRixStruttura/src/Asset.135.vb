@@ -81,6 +81,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
 
             'Ricerca i componenti del gruppo e fa puntare gli indici agli elementi trovati
             StringaSQL = "Select QueryRentadorTecniciComponenti.SIDTecnico as SIDTecnico,"
@@ -248,7 +249,9 @@ Partial Public Class Asset
 
             ' Reached after both the success and the access-denied paths; when opening fails there
             ' is no connection to close.
+            Finally
             SQLConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
