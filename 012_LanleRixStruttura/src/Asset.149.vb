@@ -59,6 +59,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreConnessione = False Then
+            Try
 
             Dim sSQL As String = "Select SIDGruppoDiOggetti, DescrizioneGruppoDiOggetti"
             sSQL += " from SEGruppiDiServiziServiziEnterpriseGruppiDiOggetti"
@@ -195,7 +196,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             CONN1.Close()
+            End Try
 
         Else
 
