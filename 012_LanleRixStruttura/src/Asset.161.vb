@@ -56,6 +56,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
             ' Cerca le postazioni
             'Costruzione della select SQL
 
@@ -202,7 +203,9 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
             End If
             ' Runs after both the success and the access-denied outcome, once the reader is done.
+            Finally
             mdCn.Close()
+            End Try
         Else
             ' A connection failure adds nothing to the tree. Only the message box reports it.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore,
