@@ -52,6 +52,7 @@ Partial Public Class Asset
             StrErr = ex.Message
         End Try
         If Not BoolErr Then
+            Try
             strSql = "Select SIDPostazione, DescrizionePostazione, suser_sname(SIDUtenteDominioAssociato)"
             strSql &= " from Postazioni"
             strSql &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -160,7 +161,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
             End If
 
+            Finally
             SQLConnection1.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StrErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
