@@ -76,6 +76,7 @@ Partial Public Class Asset
         End Try
 
         If Not GestioneErrore Then
+            Try
 
             If CType(NodoPadre.Tag.SIDRoom, Guid) = GUID_ROOM_USCITA Then
 
@@ -276,7 +277,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             connessioneSQL.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, , My.Resources.Attenzione)
