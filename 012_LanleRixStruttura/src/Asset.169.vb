@@ -84,6 +84,7 @@ Partial Public Class Asset
         End Try
 
         If Not SwErrore Then
+            Try
             ' The discharge workstation is filtered by the year its items were moved there,
             ' compared with AnnoScaricamento. Every other workstation is filtered by its own
             ' SIDPostazione.
@@ -317,7 +318,9 @@ Partial Public Class Asset
                 H1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
             ' The connection is closed only when Open succeeded.
+            Finally
             Cn.Close()
+            End Try
         Else
             ' After a connection failure the tree is left unchanged.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
