@@ -82,6 +82,7 @@ Partial Public Class Asset
     End Try
 
     If Not ErroreConnessione Then
+      Try
 
       Query = "Select ModelliHardwareAccessori.SIDTipoHardware,"
       Query = Query & " ModelliHardwareAccessori.SIDProduttoreHardware,"
@@ -200,7 +201,9 @@ Partial Public Class Asset
         Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
       End If
 
+      Finally
       ConnessioneSql.Close()
+      End Try
 
       ' Skips the message box, which is reached only when the connection could not be opened.
       Exit Sub
