@@ -60,6 +60,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreProvenienteDalDataBase = False Then
+            Try
 
             StringaSQL = "Select SIDTipoSoluzione2, DescrizioneTipoSoluzione2"
             StringaSQL &= " from TipiSoluzione2"
@@ -143,7 +144,9 @@ Partial Public Class Asset
                 NodoAlbero.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2_VIETATO)
                 NodoAlbero.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE2_VIETATO)
             End If
+            Finally
             ConnessioneDatabase.Close()
+            End Try
         Else
             ' A failed connection only shows a message, and no node is added under NodoPadre.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -192,6 +195,7 @@ Partial Public Class Asset
         ' including a failed connection, falls through to both, so an early exit placed in between
         ' would leave drawing suspended and the wait cursor showing.
         Albero.BeginUpdate()
+        Try
 
         'RECUPERO I VALORI DALLA VARIABILE DEL NODO
         NomeServer = NodoPadre.Tag.NomeServer
@@ -397,13 +401,14 @@ Partial Public Class Asset
                 End If
             End If
 
-            ConnessioneDatabase.Close()
-
         Else
             ' A failed connection only shows a message. No node is added, so nothing in the tree
             ' marks this branch.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+
+        Finally
+        If Not ConnessioneDatabase Is Nothing Then ConnessioneDatabase.Close()
 
         ' The bar is hidden again whether the load succeeded or failed, but only when it was made
         ' visible above.
@@ -416,6 +421,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 
