@@ -61,6 +61,7 @@ Partial Public Class Asset
         ' *************************************
 
         If Not Errore Then
+            Try
             ' Controllo se ho accesso ai dati del database
             MyQry = "Select SIDTipoSoluzione3, DescrizioneTipoSoluzione3"
             MyQry &= " from TipiSoluzione3"
@@ -165,7 +166,9 @@ Partial Public Class Asset
             ' *************************************
 
             ' Chiusura connessione al database
+            Finally
             cn.Close()
+            End Try
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
@@ -206,6 +209,7 @@ Partial Public Class Asset
         ' than leaving early, so both are reached.
         RaiseEvent MostraCursoreClessidra()
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -436,12 +440,12 @@ Partial Public Class Asset
             End If
 
             ' *************************************
-
-            ' Chiusura connessione al database
-            cn.Close()
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
+
+        Finally
+        If Not cn Is Nothing Then cn.Close()
 
         ' Nasconde la progressbar
         If CaricaNumeroRecord Then
@@ -450,6 +454,7 @@ Partial Public Class Asset
 
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 #End Region
