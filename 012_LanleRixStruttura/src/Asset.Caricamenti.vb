@@ -51,6 +51,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErroreComando Then
+            Try
 
             strComando = "Select SIDFlag3Postazione, DescrizioneFlag3Postazione"
             strComando = strComando & " from TipiFlag3Postazione"
@@ -159,7 +160,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             ConnessioneAlServer.Close()
+            End Try
 
         Else
 
@@ -708,6 +711,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreProvenienteDalDataBase = False Then
+            Try
 
             StringaSQL = "Select SIDTipoProblema2, DescrizioneTipoProblema2"
             StringaSQL &= " from TipiProblema2"
@@ -781,7 +785,9 @@ Partial Public Class Asset
                 NodoAlbero.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA2_VIETATO)
                 NodoAlbero.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA2_VIETATO)
             End If
+            Finally
             ConnessioneDatabase.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & StringaErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -1062,6 +1068,7 @@ Partial Public Class Asset
 
 
         If Not Errore Then
+            Try
             MyQry = "Select SIDTipoProblema3, DescrizioneTipoProblema3"
             MyQry &= " from TipiProblema3"
 
@@ -1149,7 +1156,9 @@ Partial Public Class Asset
             End If
 
 
+            Finally
             cn.Close()
+            End Try
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
@@ -1197,6 +1206,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreLettura = False Then
+            Try
 
             QueryString = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1"
             QueryString = QueryString & " from TipiGruppoSupporto1"
@@ -1283,7 +1293,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
             End If
 
+            Finally
             ConnessioneDatabase.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -1544,6 +1556,7 @@ Partial Public Class Asset
         End Try
 
         If OccorsoErroreConnessione = False Then
+            Try
 
             SQL = "Select SIDPriorità, DescrizionePriorità"
             SQL = SQL & " from ContrattiTipiPriorità"
@@ -1637,7 +1650,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             cn.Close()
+            End Try
 
         Else
 
@@ -1684,6 +1699,7 @@ Partial Public Class Asset
         End Try
 
         If Not Errore Then
+            Try
             SQL = "Select SIDPriorità, DescrizionePriorità"
             SQL &= " from ContrattiTipiPriorità"
             SQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -1757,7 +1773,9 @@ Partial Public Class Asset
                 NodoCorrente.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
                 NodoCorrente.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_PRIORITA_VIETATA)
             End If
+            Finally
             SqlConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -2019,6 +2037,7 @@ Partial Public Class Asset
         End Try
 
         If ErroreDiConnessione = False Then
+            Try
             Dim CommandSQL As String
 
 
@@ -2118,7 +2137,9 @@ Partial Public Class Asset
                 nodoAux.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_FLAG_VIETATO)
             End If
 
+            Finally
             Connessione.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -2606,6 +2627,7 @@ Partial Public Class Asset
             Message = caught.Message
         End Try
         If Not ErrToCatch Then
+            Try
 
             strSQL = "Select SIDTipoPostazione, DescrizioneTipoPostazione"
             strSQL &= " from TipiPostazione"
@@ -2681,7 +2703,9 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
+            Finally
             cn.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Message, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -2992,6 +3016,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErrApertura Then
+            Try
 
             Sql = "Select SIDDocumento, NomeDocumento, IsLink"
             Sql &= " from ModelliHardwareDocumenti"
@@ -3095,7 +3120,9 @@ Partial Public Class Asset
                 SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
             End If
 
+            Finally
             ConnessioneDB.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -3451,6 +3478,7 @@ Partial Public Class Asset
     End Try
 
     If Not b_Errore Then
+      Try
 
 
       s_Statement = "Select SIDCentroSubSubCosto, DescrizioneCentroSubSubCosto"
@@ -3568,7 +3596,9 @@ Partial Public Class Asset
 
       End If
 
+      Finally
       Cn.Close()
+      End Try
 
     Else
 
