@@ -50,6 +50,7 @@ Partial Public Class Asset
             MessaggioErrore = ex.Message
         End Try
         If Not FlagErrore Then
+            Try
             SqlQuery = "Select SIDFlag2ServizioEnterprise, DescrizioneFlag2ServizioEnterprise"
             SqlQuery = SqlQuery & " from TipiFlag2ServizioEnterprise"
             SqlQuery = SqlQuery & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -132,7 +133,9 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
             End If
+            Finally
             cn.Close()
+            End Try
         Else
             ' A connection failure adds no node and only informs the user.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -170,6 +173,7 @@ Partial Public Class Asset
         ' This is paired with EndUpdate at the end of the method, and every path must reach it
         ' so the tree repaints.
         Me.Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -335,10 +339,11 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
             End If
-            cn.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not cn Is Nothing Then cn.Close()
         ' When the connection fails, the flag keeps its default False, because the bar was
         ' never shown.
         If TestCaricamentoBarraTotale Then
@@ -347,6 +352,7 @@ Partial Public Class Asset
         Me.Albero.EndUpdate()
         ' This is raised on every path to undo MostraCursoreClessidra.
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
