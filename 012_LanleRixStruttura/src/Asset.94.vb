@@ -66,6 +66,7 @@ Partial Public Class Asset
             Errore = ex.Message
         End Try
         If ErroreRiscontrato = False Then
+            Try
             SQL = "Select SIDTipoChiamata, CodiceTipoChiamata, DescrizioneTipoChiamata"
             SQL &= " from TipiChiamata"
             SQL &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -178,7 +179,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_CHIAMATA_VIETATO)
             End If
             'Chiude la connessione con il database
+            Finally
             Connessione.Close()
+            End Try
             'Segnala l'errore
         Else
             ' Errore holds the message of the exception raised by Open.
