@@ -92,6 +92,7 @@ Partial Public Class Asset
         Dim NumeroRecord As Long
         Dim NumeroRecordNonDisponibili As Boolean
 
+        Try
         With Me
             Connection_internal = New SqlConnection(SPCaricaNodiAlbero.StringaConnessione(CodiceServer, CodiceDatabase))
             Try
@@ -261,14 +262,14 @@ Partial Public Class Asset
                     End If
                 End If
 
-                Connection_internal.Close()
-
             Else
                 ' A connection failure adds no node and only shows the message. The access-denied
                 ' nodes from the earlier load have already been removed.
                 MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + DescrizioneErrore_internal, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End If
         End With
+        Finally
+        If Not Connection_internal Is Nothing Then Connection_internal.Close()
 
         ' This is True only when the bar was made visible above.
         If NumeroRecordNonDisponibili = True Then
@@ -278,6 +279,7 @@ Partial Public Class Asset
         ' reaches it, so the tree repaints and the cursor is restored.
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -331,6 +333,7 @@ Partial Public Class Asset
             End Try
 
             If RilevatoErrore_internal = False Then
+                Try
 
                 SQL_internal = "Select QueryRentadorQGFlag3Componenti.SIDQGFlag3 as SIDQGFlag3,"
                 SQL_internal = SQL_internal + " QueryRentadorQGFlag3Componenti.SIDOrganizzazione as SIDOrganizzazione,"
@@ -420,7 +423,9 @@ Partial Public Class Asset
                     Padre.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
 
+                Finally
                 Connection_internal.Close()
+                End Try
 
             Else
                 MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + DescrizioneErrore_internal, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
