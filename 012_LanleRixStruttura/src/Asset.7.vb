@@ -123,6 +123,7 @@ Partial Public Class Asset
             'apro la connessione
             '----------------------------------------------------------------------------
             If Not ErroreConnessione Then
+                Try
 
                 Try
                     Conn.Open()
@@ -432,9 +433,6 @@ Partial Public Class Asset
 
                     End If
 
-                    'chiudo connessione
-                    Conn.Close()
-
                 Else
 
                     'errore connessione (non è permesso espandere il nodo)
@@ -475,8 +473,11 @@ Partial Public Class Asset
 
                 End If
 
+                Finally
+                Conn.Close()
                 'mouse
                 Cursor = Cursors.Default
+                End Try
 
             End If ' --------------------------------------------------------------------------------------
 
