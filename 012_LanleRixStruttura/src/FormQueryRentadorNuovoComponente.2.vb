@@ -57,6 +57,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
 
         If ErroreConnessione = False Then
+            Try
             QueryLeggiDati = "Select SIDArea, DescrizioneArea"
             QueryLeggiDati &= " from Aree"
             QueryLeggiDati &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -141,7 +142,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 NuovoNodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
                 NuovoNodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
             End If
+            Finally
             ConnDB.Close()
+            End Try
         Else
             ' Reached only when Open failed, so nothing is added to the tree.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -185,6 +188,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' BeginUpdate must stay paired with EndUpdate at the end. Open and ExecuteReader failures
         ' are caught and there is no early exit, so every path reaches it.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -374,11 +378,14 @@ Partial Public Class FormQueryRentadorNuovoComponente
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If ConnDB IsNot Nothing Then ConnDB.Close()
         ' The bar is hidden only if this call showed it.
         If AttivaMaschera = True Then ProgressBarCaricamentoDati_internal.Visible = False
 
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
@@ -420,6 +427,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
 
         If ErroreConnessione = False Then
+            Try
             QueryLeggiDati = "Select SIDTipoGruppoSupporto1, DescrizioneTipoGruppoSupporto1"
             QueryLeggiDati &= " from TipiGruppoSupporto1"
             QueryLeggiDati &= " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -508,7 +516,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
+            Finally
             ConnDB.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
