@@ -47,6 +47,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         ' disabilita l'albero
         Albero.BeginUpdate()
+        Try
         '
         '
         '
@@ -311,6 +312,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
             ' appear as a node in the tree instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If ConnessioneLocale IsNot Nothing Then ConnessioneLocale.Close()
         '
         '
         '
@@ -326,6 +329,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' visualizza il cursore attivo
         '
         Albero.Cursor = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>
@@ -376,6 +380,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
         '
         If Not FlagErrore Then
+            Try
             Stringa = "Select SIDTipoGruppoSupporto2, DescrizioneTipoGruppoSupporto2"
             Stringa = Stringa & " from TipiGruppoSupporto2"
             Stringa = Stringa & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
@@ -502,7 +507,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 MioNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
             End If
             '
+            Finally
             ConnessioneLocale.Close()
+            End Try
         Else
             ' This runs once per type row of the caller, so a server that refuses connections can
             ' raise this box once for each type.
