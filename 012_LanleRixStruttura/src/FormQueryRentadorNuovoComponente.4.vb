@@ -41,6 +41,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' Every path the code catches reaches EndUpdate and the cursor reset at the end of the
         ' method, so keep BeginUpdate paired with them.
         Albero.BeginUpdate()
+        Try
 
         ' Determino il server ed il database
         Server = NodoPadre.Tag.NomeServer
@@ -243,11 +244,14 @@ Partial Public Class FormQueryRentadorNuovoComponente
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If CnLavoro IsNot Nothing Then CnLavoro.Close()
         ' Fine Caricamento
 
         If AbilitaProgress = True Then ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
@@ -296,6 +300,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
 
         If FlagErrore = False Then
+            Try
 
             ' Inizio Query
             Q = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
@@ -390,7 +395,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
+            Finally
             CnLavoro.Close()
+            End Try
 
         Else
 
