@@ -45,6 +45,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' Every path must reach EndUpdate and the cursor reset at the end of this method, or the
         ' tree stays frozen with the wait cursor.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -224,6 +225,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, , My.Resources.Attenzione)
         End If
 
+        Finally
+        If ConnessioneDB IsNot Nothing Then ConnessioneDB.Close()
         ' The bar is hidden only when this method used it. The flag stays False when no progress
         ' bar is set.
         If BarraRiempita = True Then
@@ -232,6 +235,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>
@@ -280,6 +284,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
             DescrizioneErrore = ex.Message
         End Try
         If ErroreRilevato = False Then
+            Try
             ComandoSQL = "Select SIDGruppoSupporto, DescrizioneGruppoSupporto"
             ComandoSQL = ComandoSQL & " from GruppiSupporto"
             ComandoSQL = ComandoSQL & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -368,7 +373,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
             End If
+            Finally
             ConnessioneDB.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, , My.Resources.Attenzione)
         End If
